@@ -1,0 +1,51 @@
+Partial Class FRM_C15_001
+    Inherits MiteRio.FRM_COM01_001
+
+    Friend WithEvents bgWorkerHyoji As System.ComponentModel.BackgroundWorker
+    Friend WithEvents Ani_ProgressRev1 As Ani_ProgressRev
+    Friend WithEvents bgWorkerKousin As System.ComponentModel.BackgroundWorker
+    Friend WithEvents pnlSentaku As Panel
+    Friend WithEvents RadioButton1 As RadioButton
+    Friend WithEvents RadioButton2 As RadioButton
+    Friend WithEvents spdMain As FarPoint.Win.Spread.FpSpread
+    Friend WithEvents spdMain_Sheet1 As FarPoint.Win.Spread.SheetView
+    Friend WithEvents txtDummy As Ctl_GcColorText
+    Friend WithEvents cboItiranCombo As Ctl_GcColorCombo
+    Friend WithEvents txtItiranDate As Ctl_GcColorDate
+    Friend WithEvents txtItiranNum As Ctl_GcColorNum
+    Friend WithEvents txtItiranStr As Ctl_GcColorText
+    Friend WithEvents pnlDefault As Panel
+    Friend WithEvents pnlKaikei As Panel
+    Friend WithEvents lblTitleKAIKEI_SOFT As Label
+    Friend WithEvents cboKAIKEI_SOFT As Ctl_GcColorCombo
+    Friend WithEvents lblTitleSIWAKE_BMN As Label
+    Friend WithEvents cboSIWAKE_BMN As Ctl_GcColorCombo
+    Friend WithEvents lblTitleTENKIKYOKA_KBN As Label
+    Friend WithEvents lblTitleAKAKUROTENKI_KBN As Label
+    Friend WithEvents cboTENKIKYOKA_KBN As Ctl_GcColorCombo
+    Friend WithEvents cboAKAKUROTENKI_KBN As Ctl_GcColorCombo
+    Friend WithEvents grpBugyo As GroupBox
+    Friend WithEvents lblKAIKEI_SOFT As Label
+    Friend WithEvents lblTENKIKYOKA_KBN As Label
+    Friend WithEvents lblAKAKUROTENKI_KBN As Label
+    Friend WithEvents lblSIWAKE_BMN As Label
+    Friend WithEvents Panel1 As Panel
+    Friend WithEvents txtItiranMstCd As Ctl_GcCdBox
+    Friend WithEvents pnlHyoji As Panel
+    Friend WithEvents spdHyoji As FarPoint.Win.Spread.FpSpread
+    Friend WithEvents spdHyoji_Sheet1 As FarPoint.Win.Spread.SheetView
+    Friend WithEvents RadioButton3 As RadioButton
+    Friend WithEvents FpSpread1 As FarPoint.Win.Spread.FpSpread
+    Friend WithEvents SheetView1 As FarPoint.Win.Spread.SheetView
+    Friend WithEvents GcShortcut1 As GrapeCity.Win.Editors.GcShortcut
+    Friend WithEvents txtBUGYO_I_KETA_KMK_CD As Ctl_GcColorNum
+    Friend WithEvents SpinButton2 As GrapeCity.Win.Editors.SpinButton
+    Friend WithEvents lblBUGYO_I_KETA_KMK_CD As Label
+    Friend WithEvents lblTitleBUGYO_I_KETA_KMK_CD As Label
+    Friend WithEvents txtBUGYO_I_KETA_DENNO As Ctl_GcColorNum
+    Friend WithEvents SpinButton6 As GrapeCity.Win.Editors.SpinButton
+    Friend WithEvents lblBUGYO_I_KETA_DENNO As Label
+    Friend WithEvents lblTitleBUGYO_I_KETA_DENNO As Label
+    Friend WithEvents txtBUGYO_I_KETA_TORSK_CD As Ctl_GcColorNum
+    Friend WithEvents SpinButton5 As GrapeCity.Win.Editors.SpinButton
+End Class

@@ -1,0 +1,51 @@
+Partial Class FRM_DL13_001
+    Inherits MiteRio.FRM_COM01_001
+
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents btnSyosai As System.Windows.Forms.Button
+    Friend WithEvents btnSearch As System.Windows.Forms.Button
+    Friend WithEvents XlsxReport1 As AdvanceSoftware.VBReport.CellReport
+    Friend WithEvents GcShortcut1 As GrapeCity.Win.Editors.GcShortcut
+    Friend WithEvents chkPreview As Ctl_ColorCheck
+    Friend WithEvents lblEstDate As System.Windows.Forms.Label
+    Friend WithEvents txtHiktoriYmd As Ctl_GcColorDate
+    Friend WithEvents lblToksk As System.Windows.Forms.Label
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents lblHaitTime_Title As System.Windows.Forms.Label
+    Friend WithEvents txtKibouTime As MiteRio.Ctl_GcColorDate_NoFormat
+    Friend WithEvents lblTanto_Title As System.Windows.Forms.Label
+    Friend WithEvents lblTanRm As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents lblGotantou_Title As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents txtTokskNm2 As MiteRio.Ctl_GcColorText
+    Friend WithEvents txtTokskNm1 As MiteRio.Ctl_GcColorText
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents txtMemo1 As MiteRio.Ctl_GcColorText
+    Friend WithEvents txtMemo4 As MiteRio.Ctl_GcColorText
+    Friend WithEvents txtMemo3 As MiteRio.Ctl_GcColorText
+    Friend WithEvents txtMemo2 As MiteRio.Ctl_GcColorText
+    Friend WithEvents txtTanCd As MiteRio.Ctl_GcCdBox
+    Friend WithEvents txtTokskCd As MiteRio.Ctl_GcColorText
+    Friend WithEvents DropDownButton10 As GrapeCity.Win.Editors.DropDownButton
+    Friend WithEvents txtGenbaCd As MiteRio.Ctl_GcColorText
+    Friend WithEvents DropDownButton12 As GrapeCity.Win.Editors.DropDownButton
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents lblTokskNm1_2 As System.Windows.Forms.Label
+    Friend WithEvents lblGenbaRm As System.Windows.Forms.Label
+    Friend WithEvents lblGenbaNm1_2 As System.Windows.Forms.Label
+    Friend WithEvents lblGenbaTel As System.Windows.Forms.Label
+    Friend WithEvents lblGenbaAdr1_2 As System.Windows.Forms.Label
+    Friend WithEvents lblGenbaPostNo As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents grpMei As System.Windows.Forms.GroupBox
+    Friend WithEvents Panel4 As System.Windows.Forms.Panel
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents txtItiranStr As MiteRio.Ctl_GcColorText
+    Friend WithEvents txtItiranNum As MiteRio.Ctl_GcColorNum
+    Friend WithEvents txtDummy As MiteRio.Ctl_GcColorText
+    Friend WithEvents txtItiranDate As MiteRio.Ctl_GcColorDate
+End Class

@@ -1,0 +1,57 @@
+Partial Class FRM_M32_001
+    Inherits MiteRio.FRM_COM01_001
+
+    Friend WithEvents lblTokskBnrNm4 As Label
+    Friend WithEvents txtTokskBnrCd3 As Ctl_GcCdBox
+    Friend WithEvents lblTokskBnrNm3 As Label
+    Friend WithEvents txtTokskBnrCd2 As Ctl_GcCdBox
+    Friend WithEvents lblTokskBnrNm2 As Label
+    Friend WithEvents Panel3 As Panel
+    Friend WithEvents pnlItiranJoken As Panel
+    Friend WithEvents btnJokenSyosai As Button
+    Friend WithEvents grpJokenSyosai As GroupBox
+    Friend WithEvents txtFindTokskBnrCd As Ctl_GcCdBox
+    Friend WithEvents lblItiranHinBnr1 As Label
+    Friend WithEvents Label67 As Label
+    Friend WithEvents txtFindSimebi As Ctl_GcColorText
+    Friend WithEvents Panel4 As Panel
+    Friend WithEvents chkFindSimeTudo As Ctl_ColorCheck
+    Friend WithEvents chkFindSimeTuki As Ctl_ColorCheck
+    Friend WithEvents Label69 As Label
+    Friend WithEvents Label68 As Label
+    Friend WithEvents Panel5 As Panel
+    Friend WithEvents chkFindTaxProcIkkatu As Ctl_ColorCheck
+    Friend WithEvents chkFindTaxProcDenSoto As Ctl_ColorCheck
+    Friend WithEvents txtFindSeqskCd As Ctl_GcCdBox
+    Friend WithEvents Label70 As Label
+    Friend WithEvents Label62 As Label
+    Friend WithEvents txtFindAdr As Ctl_GcColorText
+    Friend WithEvents Label72 As Label
+    Friend WithEvents chkFindTaxProcNasi As Ctl_ColorCheck
+    Friend WithEvents cboSiyoKbn As Ctl_GcColorCombo
+    Friend WithEvents lblSeiqKakutei As Label
+    Friend WithEvents Panel10 As Panel
+    Friend WithEvents Panel9 As Panel
+    Friend WithEvents Panel8 As Panel
+    Friend WithEvents Panel7 As Panel
+    Friend WithEvents Panel6 As Panel
+    Friend WithEvents cboNyukinGrpKbn As Ctl_GcColorCombo
+    Friend WithEvents Label75 As Label
+    Friend WithEvents cboItiranNyukinGrpKbn As Ctl_GcColorCombo
+    Friend WithEvents Label30 As Label
+    Friend WithEvents Label49 As Label
+    Friend WithEvents Label48 As Label
+    Friend WithEvents Label47 As Label
+    Friend WithEvents Label54 As Label
+    Friend WithEvents txtTkaKakeRateRent As Ctl_GcColorNum
+    Friend WithEvents Label51 As Label
+    Friend WithEvents Label50 As Label
+    Friend WithEvents cboTkaSyuruiRent As Ctl_GcColorCombo
+    Friend WithEvents Label59 As Label
+    Friend WithEvents Label57 As Label
+    Friend WithEvents Label64 As Label
+    Friend WithEvents txtFindEigTntCd As Ctl_GcCdBox
+    Friend WithEvents Label26 As Label
+    Friend WithEvents cboHosyoSeq As Ctl_GcColorCombo
+    Friend WithEvents Label13 As Label
+End Class

@@ -1,0 +1,49 @@
+Partial Class FRM_M32_001
+    Inherits MiteRio.FRM_COM01_001
+
+    Friend WithEvents Label74 As Label
+    Friend WithEvents cboKensyuPrnFl As Ctl_GcColorCombo
+    Friend WithEvents Label63 As Label
+    Friend WithEvents cboHikitoriPrnFl As Ctl_GcColorCombo
+    Friend WithEvents txtHosyoNissu As Ctl_GcColorNum
+    Friend WithEvents lblHosyoNissu As Label
+    Friend WithEvents lblDaijinHjo As Label
+    Friend WithEvents txtDaijinHjo As Ctl_GcColorText
+    Friend WithEvents txtItiranDaijinHjo As Ctl_GcColorText
+    Friend WithEvents txtBikou3 As Ctl_GcColorText
+    Friend WithEvents Label81 As Label
+    Friend WithEvents txtBikou2 As Ctl_GcColorText
+    Friend WithEvents Label76 As Label
+    Friend WithEvents Label82 As Label
+    Friend WithEvents chkJidoHikiYouhi As Ctl_ColorCheck
+    Friend WithEvents Label92 As Label
+    Friend WithEvents pnlJidoHikiKozaFl As Panel
+    Friend WithEvents radJidoHikiKozaFl_KozaCd As Ctl_ColorRadio
+    Friend WithEvents radJidoHikiKozaFl_Toksk As Ctl_ColorRadio
+    Friend WithEvents pnlJidoKozaSyu As Panel
+    Friend WithEvents radJidoKozaSyu_Toza As Ctl_ColorRadio
+    Friend WithEvents radJidoKozaSyu_Futu As Ctl_ColorRadio
+    Friend WithEvents Label85 As Label
+    Friend WithEvents Label86 As Label
+    Friend WithEvents Label87 As Label
+    Friend WithEvents Label88 As Label
+    Friend WithEvents Label83 As Label
+    Friend WithEvents Label89 As Label
+    Friend WithEvents Label90 As Label
+    Friend WithEvents Label91 As Label
+    Friend WithEvents txtJidoMeigi As Ctl_GcColorText
+    Friend WithEvents txtJidoKozaNo As Ctl_GcColorText
+    Friend WithEvents txtJidoSitenNm As Ctl_GcColorText
+    Friend WithEvents txtJidoSitenCd As Ctl_GcColorText
+    Friend WithEvents txtJidoBankNm As Ctl_GcColorText
+    Friend WithEvents txtJidoBankCd As Ctl_GcColorText
+    Friend WithEvents Label84 As Label
+    Friend WithEvents txtIraininNm As Ctl_GcColorText
+    Friend WithEvents lblTitle_IraininNm As Label
+    Friend WithEvents chkTaxGenbaBetu As CheckBox
+    Friend WithEvents Label93 As Label
+    Friend WithEvents txtTkaKakeRateKihon As Ctl_GcColorNum
+    Friend WithEvents Label94 As Label
+    Friend WithEvents Label95 As Label
+    Friend WithEvents cboTkaSyuruiKihon As Ctl_GcColorCombo
+End Class

@@ -1,0 +1,696 @@
+Imports FarPoint.Win.Spread
+Imports FarPoint.Win.Spread.CellType
+Imports GrapeCity.Win.Editors.Fields
+Imports FarPoint.Win.Spread.Model
+Imports jp.co.DorlaNex.ACMLib
+Imports VBReport
+
+Partial Public Class FRM_M32_001
+    Inherits FRM_COM01_001
+
+#Region "一覧編集セットキー"
+    ''' <summary>
+    ''' 一覧編集セットキー
+    ''' </summary>
+    ''' <remarks></remarks>
+    Private Sub SetEditor()
+
+        ' Picks the shared editor for the current cell and copies the limits of the matching
+        ' detail box onto it, so grid input obeys the same length, IME and format rules as the
+        ' detail box. Locked cells get no editor.
+        Dim SpdState As Boolean = SpdComm.GetCellState_Editable(spdMaster.ActiveSheet, m_curRow, m_curCol)
+
+        If SpdState = False Then
+            m_curEditor = Nothing
+            Exit Sub
+        End If
+
+        ' Reset on every call because columns 62, 66, 67, 69, 72 and 73 copy AllowSpace from their
+        ' detail box. Without this reset, the next column would inherit that setting.
+        Me.txtItiranStr.AllowSpace = GrapeCity.Win.Editors.AllowSpace.Narrow + GrapeCity.Win.Editors.AllowSpace.Wide
+
+        Select Case m_curCol
+            Case 2
+                ' The code column gets an editor only while column 107 of the row is empty.
+                If spdMaster.ActiveSheet.Cells(m_curRow, 107).Text = "" Then
+                    m_curEditor = txtItiranCd
+                Else
+                    m_curEditor = Nothing
+                End If
+            Case 3
+                With txtNm1
+                    txtItiranStr.MaxLength = .MaxLength
+                    txtItiranStr.ImeMode = .ImeMode
+                    txtItiranStr.Format = .Format
+                End With
+                m_curEditor = txtItiranStr
+                ' The reading is collected fresh into txtItiranKm. After a column 3 edit,
+                ' CellUpdateFromEditor appends it to column 14.
+                txtItiranKm.Text = ""
+                ImeComp.SetReadingStringOutput(txtItiranStr, New GrapeCity.Win.Editors.ReadingStringOutput(txtItiranKm))
+            Case 4
+                With txtNm2
+                    txtItiranStr.MaxLength = .MaxLength
+                    txtItiranStr.ImeMode = .ImeMode
+                    txtItiranStr.Format = .Format
+                End With
+                m_curEditor = txtItiranStr
+                txtItiranKm.Text = ""
+                ImeComp.SetReadingStringOutput(txtItiranStr, New GrapeCity.Win.Editors.ReadingStringOutput(txtItiranKm))
+            Case 5
+                m_curEditor = cboItiranKeisyoNm
+            Case 6
+                With txtRm
+                    txtItiranStr.MaxLength = .MaxLength
+                    txtItiranStr.ImeMode = .ImeMode
+                    txtItiranStr.Format = .Format
+                End With
+                m_curEditor = txtItiranStr
+            Case 7
+                With txtPostNo
+                    txtItiranStr.MaxLength = .MaxLength
+                    txtItiranStr.ImeMode = .ImeMode
+                    txtItiranStr.Format = .Format
+                End With
+                m_curEditor = txtItiranStr
+            Case 8
+                With txtAdr1
+                    txtItiranStr.MaxLength = .MaxLength
+                    txtItiranStr.ImeMode = .ImeMode
+                    txtItiranStr.Format = .Format
+                End With
+                m_curEditor = txtItiranStr
+            Case 9
+                With txtAdr2
+                    txtItiranStr.MaxLength = .MaxLength
+                    txtItiranStr.ImeMode = .ImeMode
+                    txtItiranStr.Format = .Format
+                End With
+                m_curEditor = txtItiranStr
+            Case 10
+                With txtTelno
+                    txtItiranStr.MaxLength = .MaxLength
+                    txtItiranStr.ImeMode = .ImeMode
+                    txtItiranStr.Format = .Format
+                End With
+                m_curEditor = txtItiranStr
+            Case 11
+                With txtFaxno
+                    txtItiranStr.MaxLength = .MaxLength
+                    txtItiranStr.ImeMode = .ImeMode
+                    txtItiranStr.Format = .Format
+                End With
+                m_curEditor = txtItiranStr
+            Case 12
+                With txtMail
+                    txtItiranStr.MaxLength = .MaxLength
+                    txtItiranStr.ImeMode = .ImeMode
+                    txtItiranStr.Format = .Format
+                End With
+                m_curEditor = txtItiranStr
+            Case 13
+                With txtUrl
+                    txtItiranStr.MaxLength = .MaxLength
+                    txtItiranStr.ImeMode = .ImeMode
+                    txtItiranStr.Format = .Format
+                End With
+                m_curEditor = txtItiranStr
+            Case 14
+                With txtKm
+                    txtItiranStr.MaxLength = .MaxLength
+                    txtItiranStr.ImeMode = .ImeMode
+                    txtItiranStr.Format = .Format
+                End With
+                m_curEditor = txtItiranStr
+            Case 15
+                With txtBikou
+                    txtItiranStr.MaxLength = .MaxLength
+                    txtItiranStr.ImeMode = .ImeMode
+                    txtItiranStr.Format = .Format
+                End With
+                m_curEditor = txtItiranStr
+            Case 16
+                With txtBikou2
+                    txtItiranStr.MaxLength = .MaxLength
+                    txtItiranStr.ImeMode = .ImeMode
+                    txtItiranStr.Format = .Format
+                End With
+                m_curEditor = txtItiranStr
+            Case 17
+                With txtBikou3
+                    txtItiranStr.MaxLength = .MaxLength
+                    txtItiranStr.ImeMode = .ImeMode
+                    txtItiranStr.Format = .Format
+                End With
+                m_curEditor = txtItiranStr
+            ' Columns 100 to 104 all share the limits of txtTokskKbn1.
+            Case 100 To 104
+                With txtTokskKbn1
+                    txtItiranStr.MaxLength = .MaxLength
+                    txtItiranStr.ImeMode = .ImeMode
+                    txtItiranStr.Format = .Format
+                End With
+                m_curEditor = txtItiranStr
+            Case 24
+                ' Combo columns reload their list for this row and column before the shared combo
+                ' is used.
+                SetItiranCboList(m_curRow, m_curCol)
+                m_curEditor = cboItiranCombo
+            Case 98
+                With txtItiranMstCd
+                    .orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.TokskBnr
+                    .m_SeqSansyoGamen = False
+                End With
+                m_curEditor = txtItiranMstCd
+            Case 21
+                With txtItiranMstCd
+                    .orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Tanto
+                    .m_SeqSansyoGamen = False
+                End With
+                m_curEditor = txtItiranMstCd
+            Case 27
+                With txtItiranMstCd
+                    .orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Seqsk
+                    .m_SeqSansyoGamen = False
+                End With
+                m_curEditor = txtItiranMstCd
+            Case 33
+                cboItiranNyukinGrpKbn.ImeMode = cboNyukinGrpKbn.ImeMode
+                cboItiranNyukinGrpKbn.MaxLength = cboNyukinGrpKbn.MaxLength
+                m_curEditor = cboItiranNyukinGrpKbn
+            Case 29
+                SetItiranCboList(m_curRow, m_curCol)
+                m_curEditor = cboItiranCombo
+            Case 34,
+                35,
+                36,
+                37
+
+                With txtItiranMstCd
+                    .orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Kaisyu
+                    .m_SeqSansyoGamen = False
+                End With
+                m_curEditor = txtItiranMstCd
+            Case 74,
+                 76
+
+                m_curEditor = txtItiranDate
+
+            Case 75
+
+                With txtYsn_t_gak
+                    txtItiranNum.SetInputFields(.orgInputIntKeta, .orgInputDecKeta, "")
+                    txtItiranNum.orgMaxValue = .orgMaxValue
+                    txtItiranNum.orgMinValue = .orgMinValue
+                End With
+                m_curEditor = txtItiranNum
+
+            Case 77
+
+                With txtYsn_r_gak
+                    txtItiranNum.SetInputFields(.orgInputIntKeta, .orgInputDecKeta, "")
+                    txtItiranNum.orgMaxValue = .orgMaxValue
+                    txtItiranNum.orgMinValue = .orgMinValue
+                End With
+                m_curEditor = txtItiranNum
+
+            Case 39,
+                 41,
+                 43,
+                 45,
+                 47,
+                 49,
+                 51,
+                 53,
+                 79,
+                 82,
+                 85,
+                 88,
+                 91,
+                 93,
+                 95,
+                 97
+                SetItiranCboList(m_curRow, m_curCol)
+                m_curEditor = cboItiranCombo
+            Case 83,
+                 86,
+                 89
+                With txtTkaKakeRate
+                    txtItiranNum.SetInputFields(.orgInputIntKeta, .orgInputDecKeta, "")
+                    txtItiranNum.orgMaxValue = .orgMaxValue
+                    txtItiranNum.orgMinValue = .orgMinValue
+                End With
+                m_curEditor = txtItiranNum
+            Case 18
+                With txtGotantou
+                    txtItiranStr.MaxLength = .MaxLength
+                    txtItiranStr.ImeMode = .ImeMode
+                    txtItiranStr.Format = .Format
+                End With
+                m_curEditor = txtItiranStr
+
+            Case 54
+                With txtTegataSite
+                    txtItiranNum.SetInputFields(.orgInputIntKeta, .orgInputDecKeta, "")
+                    txtItiranNum.orgMaxValue = .orgMaxValue
+                    txtItiranNum.orgMinValue = .orgMinValue
+                End With
+                m_curEditor = txtItiranNum
+
+            Case 55
+                With txtItiranMstCd
+                    .orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Koza
+                    .m_SeqSansyoGamen = False
+                End With
+                m_curEditor = txtItiranMstCd
+            Case 57
+                With txtItiranMstCd
+                    .orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Sirsk
+                    ' Column 57 is the only master code column with m_SeqSansyoGamen set to True.
+                    .m_SeqSansyoGamen = True
+                End With
+                m_curEditor = txtItiranMstCd
+            Case 62
+                With txtIraininNm
+                    txtItiranStr.AllowSpace = .AllowSpace
+                    txtItiranStr.MaxLength = .MaxLength
+                    txtItiranStr.ImeMode = .ImeMode
+                    txtItiranStr.Format = .Format
+
+                End With
+                m_curEditor = txtItiranStr
+            Case 65
+                SetItiranCboList(m_curRow, m_curCol)
+                m_curEditor = cboItiranCombo
+            Case 66
+                With txtJidoBankCd
+                    txtItiranStr.AllowSpace = .AllowSpace
+                    txtItiranStr.MaxLength = .MaxLength
+                    txtItiranStr.ImeMode = .ImeMode
+                    txtItiranStr.Format = .Format
+                End With
+                m_curEditor = txtItiranStr
+            Case 67
+                With txtJidoBankNm
+                    txtItiranStr.AllowSpace = .AllowSpace
+                    txtItiranStr.MaxLength = .MaxLength
+                    txtItiranStr.ImeMode = .ImeMode
+                    txtItiranStr.Format = .Format
+                End With
+                m_curEditor = txtItiranStr
+
+            Case 68
+                With txtJidoSitenCd
+                    txtItiranStr.MaxLength = .MaxLength
+                    txtItiranStr.ImeMode = .ImeMode
+                    txtItiranStr.Format = .Format
+                End With
+                m_curEditor = txtItiranStr
+
+            Case 69
+                With txtJidoSitenNm
+                    txtItiranStr.AllowSpace = .AllowSpace
+                    txtItiranStr.MaxLength = .MaxLength
+                    txtItiranStr.ImeMode = .ImeMode
+                    txtItiranStr.Format = .Format
+                End With
+                m_curEditor = txtItiranStr
+
+            Case 71
+                SetItiranCboList(m_curRow, m_curCol)
+                m_curEditor = cboItiranCombo
+
+            Case 72
+                With txtJidoKozaNo
+                    txtItiranStr.AllowSpace = .AllowSpace
+                    txtItiranStr.MaxLength = .MaxLength
+                    txtItiranStr.ImeMode = .ImeMode
+                    txtItiranStr.Format = .Format
+                End With
+                m_curEditor = txtItiranStr
+
+            Case 73
+                With txtJidoMeigi
+                    txtItiranStr.AllowSpace = .AllowSpace
+                    txtItiranStr.MaxLength = .MaxLength
+                    txtItiranStr.ImeMode = .ImeMode
+                    txtItiranStr.Format = .Format
+                End With
+                m_curEditor = txtItiranStr
+            Case 59
+                m_curEditor = txtItiranYayoiHjo
+            Case 60
+                m_curEditor = txtItiranBugyoTorisk
+            Case 61
+                m_curEditor = txtItiranDaijinHjo
+
+            Case 20
+                SetItiranCboList(m_curRow, m_curCol)
+                m_curEditor = cboItiranCombo
+            Case 26
+                SetItiranCboList(m_curRow, m_curCol)
+                m_curEditor = cboItiranCombo
+            Case 80
+                With txtHosyoNissu
+                    txtItiranNum.SetInputFields(.orgInputIntKeta, .orgInputDecKeta, "")
+                    txtItiranNum.orgMaxValue = .orgMaxValue
+                    txtItiranNum.orgMinValue = .orgMinValue
+                End With
+                m_curEditor = txtItiranNum
+            Case 63
+            Case Else
+                m_curEditor = Nothing
+        End Select
+
+    End Sub
+#End Region
+
+#Region "一覧エディターを隠す"
+    ''' <summary>
+    ''' 一覧エディターを隠す
+    ''' </summary>
+    ''' <remarks></remarks>
+    Private Sub HideEditor(Optional PI_SpdFocus As Boolean = True)
+        Dim msg As String = ""
+        Dim st As StackTrace
+        Dim sf As StackFrame
+
+        Try
+
+            If m_curEditor Is Nothing Then Exit Sub
+
+            ' The value is written back before hiding, so the edit reaches the grid first.
+            CellUpdateFromEditor()
+            ' Focus goes to the grid before Hide, so hiding the focused editor does not move focus
+            ' to another input box.
+            Me.ActiveControl = spdMaster
+            m_curEditor.Hide()
+
+            If PI_SpdFocus = True Then Me.ActiveControl = spdMaster
+
+            m_curEditor = Nothing
+
+        Catch ex As Exception
+            ' Frame 0 is this method, so the message names this class and method.
+            st = New StackTrace
+            sf = st.GetFrame(0)
+            msg = ex.Message + vbCrLf + vbCrLf + sf.GetMethod.ReflectedType.ToString + vbCrLf + sf.GetMethod.Name
+        Finally
+            If msg <> "" Then
+                MessageBox.Show(msg, "得意先登録", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            End If
+        End Try
+    End Sub
+#End Region
+
+#Region "一覧エディタ⇒スプレッド設定"
+    ''' <summary>
+    ''' 一覧エディタ⇒スプレッド設定
+    ''' </summary>
+    ''' <remarks></remarks>
+    Private Sub CellUpdateFromEditor()
+        Dim msg As String = ""
+        Dim st As StackTrace
+        Dim sf As StackFrame
+        Dim changeFlg As Boolean = False        ''変更フラグ
+
+        Try
+            ' Writes the editor value back to its cell and marks the row as changed when the value
+            ' differs. It then updates the columns that depend on the edited one.
+            If m_curEditor Is Nothing Then Exit Sub
+
+            ''他セルにフォーカスを移してフォーカスロストを促す
+            Me.ActiveControl = Me.txtPostNo
+            ' This must stay before the comparisons below, which read the editor text after focus
+            ' has left it and returned.
+            Me.ActiveControl = m_curEditor
+
+            With spdMaster.ActiveSheet
+
+                Select Case True
+                    Case TypeOf m_curEditor Is GrapeCity.Win.Editors.GcComboBox
+                        Dim cb As GrapeCity.Win.Editors.GcComboBox = CType(m_curEditor, GrapeCity.Win.Editors.GcComboBox)
+
+                        Select Case m_curCol
+                            ' Column 29 is never written from the combo. It is rebuilt by
+                            ' CreateSimeTypeString after a column 27 change.
+                            Case 29
+                            Case 5,
+                                33
+                                ' Columns 5 and 33 store only the entered text, so they are
+                                ' compared by text.
+                                If .Cells(m_curRow, m_curCol).Text <> Trim(cb.Text) Then
+                                    changeFlg = True
+
+                                    .Cells(m_curRow, m_curCol).Text = Trim(m_curEditor.Text)
+
+                                End If
+                            Case Else
+                                ' Other combos keep the code from the selected item's Tag in the
+                                ' column to the left and the display text in this column. The
+                                ' change test uses the code, so items with the same text but
+                                ' different codes still count as a change.
+                                If .Cells(m_curRow, m_curCol - 1).Text <> CStr(cb.SelectedItem.Tag) Then
+                                    changeFlg = True
+                                    .Cells(m_curRow, m_curCol).Text = Trim(m_curEditor.Text)
+                                    .Cells(m_curRow, m_curCol - 1).Text = CStr(cb.SelectedItem.Tag)
+                                End If
+
+                        End Select
+
+
+                    Case TypeOf m_curEditor Is GrapeCity.Win.Editors.GcDateTime
+                        ' The cell shows the date with slashes and the editor without them, so
+                        ' slashes are stripped before comparing. The cell gets the value formatted
+                        ' by Com06_DayFmt.
+                        If Replace(Trim(.Cells(m_curRow, m_curCol).Text), "/", "") <> Trim(m_curEditor.Text) Then
+                            changeFlg = True
+                            .Cells(m_curRow, m_curCol).Text = Com06.Com06_DayFmt(Trim(m_curEditor.Text))
+                        End If
+
+                    Case TypeOf m_curEditor Is GrapeCity.Win.Editors.GcNumber
+                        ' Commas are stripped first, so a cell showing 1,500 and editor text 1500
+                        ' count as unchanged.
+                        If Replace(Trim(.Cells(m_curRow, m_curCol).Text), ",", "") <> Trim(m_curEditor.Text) Then
+                            changeFlg = True
+                            .Cells(m_curRow, m_curCol).Text = Trim(m_curEditor.Text)
+                        End If
+
+                    Case Else
+                        If m_curEditor Is txtItiranMstCd Then
+
+                            ' CdCheck is skipped when column 27 repeats this row's own code from
+                            ' column 2 on a row whose column 107 is empty.
+                            If Not (m_curCol = 27 And
+                                            .Cells(m_curRow, 107).Text = "" And
+                                            .Cells(m_curRow, 2).Text = m_curEditor.Text) Then
+
+                                txtItiranMstCd.CdCheck()
+                                ' The name from the check goes into the next column: m_Nm1 for
+                                ' column 55 and m_Rm for the rest. Columns 27 and 34 to 37 get no
+                                ' name.
+                                Select Case m_curCol
+                                    Case 27,
+                                     34,
+                                     35,
+                                     36,
+                                     37
+
+                                        '文字を表示しない
+                                    Case 55
+                                        .Cells(m_curRow, m_curCol + 1).Value = txtItiranMstCd.m_Nm1
+                                    Case Else
+                                        .Cells(m_curRow, m_curCol + 1).Value = txtItiranMstCd.m_Rm
+                                End Select
+                            End If
+                        End If
+                        ' The comparison is trimmed, so edits that only add or remove leading or
+                        ' trailing spaces are not recorded. txtItiranYayoiHjo is the one editor
+                        ' whose text is stored untrimmed.
+                        If Trim(.Cells(m_curRow, m_curCol).Text) <> Trim(m_curEditor.Text) Then
+                            changeFlg = True
+                            If m_curEditor Is txtItiranYayoiHjo Then
+                                .Cells(m_curRow, m_curCol).Text = m_curEditor.Text
+                            Else
+                                .Cells(m_curRow, m_curCol).Text = Trim(m_curEditor.Text)
+                            End If
+                        End If
+                End Select
+
+                If changeFlg Then
+
+                    ' Marks the row for saving and colors its header.
+                    .Cells(m_curRow, m_chgCol).Value = "1"
+
+                    .RowHeader.Rows(m_curRow).BackColor = gcolorChangeRow
+
+                    Select Case m_curCol
+                        Case 2
+                            ' While column 25 is 1, column 27 follows the code in column 2.
+                            If CInt(.Cells(m_curRow, 25).Value) = 1 Then
+                                .Cells(m_curRow, 27).Text = m_curEditor.Text
+                            End If
+
+                        Case 3
+                            ' The short name is filled from the name only when it is still empty,
+                            ' so a short name already entered is kept.
+                            If Trim(m_curEditor.Text) <> "" And
+                                Trim(.Cells(m_curRow, m_rmCol).Text) = "" Then
+                                txtRm.Text = Trim(m_curEditor.Text)
+                                .Cells(m_curRow, m_rmCol).Text = txtRm.Text
+                            End If
+
+                            ' The new reading is appended to the existing column 14 text rather
+                            ' than replacing it.
+                            txtItiranKm.Text = .Cells(m_curRow, 14).Text & txtItiranKm.Text
+                            .Cells(m_curRow, 14).Text = txtItiranKm.Text
+
+                            ' Column 59 is copied from the name only while column 107 is empty.
+                            If .Cells(m_curRow, 107).Text = "" Then
+                                txtYayoiHjo.Text = Trim(m_curEditor.Text)
+                                .Cells(m_curRow, 59).Text = txtYayoiHjo.Text
+                            End If
+                        Case 26
+                            ' Locks for the row are recomputed before dependent cells change. On
+                            ' failure, msg holds the reason, which Finally shows, and the row add
+                            ' and mode change below are skipped.
+                            If SetSpdCellLock_ByLine(m_curRow, m_curRow, msg) < 0 Then
+                                Exit Sub
+                            Else
+                                ' A column 25 value of 0 clears columns 27, 57 and 58. Otherwise
+                                ' column 27 takes the row's own code from column 2.
+                                If CInt(.Cells(m_curRow, 25).Value) = 0 Then
+                                    spdMaster.ActiveSheet.Cells.Item(m_curRow, 27).Text = ""
+                                    spdMaster.ActiveSheet.Cells.Item(m_curRow, 57).Text = ""
+                                    spdMaster.ActiveSheet.Cells.Item(m_curRow, 58).Text = ""
+                                Else
+                                    spdMaster.ActiveSheet.Cells.Item(m_curRow, 27).Text = spdMaster.ActiveSheet.Cells.Item(m_curRow, 2).Text
+                                End If
+                            End If
+
+
+                        Case 27
+                            If .Cells(m_curRow, 27).Text <> "" Then
+                                ' Dependent fields are read for the column 27 code, then column 29
+                                ' is rebuilt from the row. A failure leaves column 29 as it was.
+                                If ReadOyaIzonKoumoku(.Cells(m_curRow, 27).Text, m_curRow, msg) < 0 Then
+                                    Exit Sub
+                                Else
+                                    .Cells(m_curRow, 29).Text = CreateSimeTypeString(m_curRow)
+                                End If
+                            End If
+
+                        Case 65
+                            If SetSpdCellLock_ByLine(m_curRow, m_curRow, msg) < 0 Then
+                                Exit Sub
+                            Else
+                                ' A column 64 value of 0 clears columns 66 to 69, 72 and 73.
+                                ' Columns 70 and 71 are left as they are.
+                                If CInt(.Cells(m_curRow, 64).Value) = 0 Then
+
+                                    spdMaster.ActiveSheet.Cells.Item(m_curRow, 66).Text = ""
+                                    spdMaster.ActiveSheet.Cells.Item(m_curRow, 67).Text = ""
+                                    spdMaster.ActiveSheet.Cells.Item(m_curRow, 68).Text = ""
+                                    spdMaster.ActiveSheet.Cells.Item(m_curRow, 69).Text = ""
+                                    spdMaster.ActiveSheet.Cells.Item(m_curRow, 72).Text = ""
+                                    spdMaster.ActiveSheet.Cells.Item(m_curRow, 73).Text = ""
+                                End If
+                            End If
+                        Case 43
+                            If SetSpdCellLock_ByLine(m_curRow, m_curRow, msg) < 0 Then
+                                Exit Sub
+                            End If
+
+                            ' Any column 42 text other than "0" forces column 44 to 0 and column
+                            ' 45 to しない.
+                            If spdMaster.ActiveSheet.Cells.Item(m_curRow, 42).Text <> CStr(0) Then
+                                spdMaster.ActiveSheet.Cells.Item(m_curRow, 44).Text = CStr(0)
+                                spdMaster.ActiveSheet.Cells.Item(m_curRow, 45).Text = "しない"
+
+                            End If
+
+                    End Select
+
+                    ' Editing the last row appends a new one, so a blank row follows for the next
+                    ' entry.
+                    If (m_curRow = .RowCount - 1) Then
+#Disable Warning BC42016 ' アクセス不可能な型への暗黙的な変換です:
+                        SpdAddRow()
+#Enable Warning BC42016 ' アクセス不可能な型への暗黙的な変換です:
+                    End If
+
+                    ' The name display is refreshed through SetCurrentName only for the code and
+                    ' name columns.
+                    If m_curCol = 2 Or m_curCol = 3 Or m_curCol = 4 Then
+                        SetCurrentName(m_curRow)
+
+                    End If
+
+
+                    ' The screen mode switches only when a value actually changed.
+                    SubChangeMode(MyMode.ItiranChanged)
+
+                End If
+
+            End With
+
+        Catch ex As Exception
+            st = New StackTrace
+            sf = st.GetFrame(0)
+            msg = ex.Message + vbCrLf + vbCrLf + sf.GetMethod.ReflectedType.ToString + vbCrLf + sf.GetMethod.Name
+        Finally
+            ' Shown in Finally, so messages from the catch block and messages returned through msg
+            ' by the lock and read routines reach the user the same way.
+            If msg <> "" Then
+                MessageBox.Show(msg, "得意先登録", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            End If
+        End Try
+    End Sub
+#End Region
+
+#Region "セル背景色設定"
+    ''' <summary>
+    ''' セル背景色設定
+    ''' </summary>
+    ''' <param name="PI_Row">行番号</param>
+    ''' <remarks></remarks>
+    Private Sub SetLineBackColor(ByVal PI_Row As Integer)
+        Dim msg As String = ""
+        Dim st As StackTrace
+        Dim sf As StackFrame
+
+        Try
+
+            With spdMaster.ActiveSheet
+
+                ' When column 1 is true, columns 2 to the last are locked and painted with
+                ' spdDeathRowBackColor. Column 1 stays outside that range, so it can still be
+                ' changed.
+                If CBool(.Cells(PI_Row, 1).Value) = True Then
+                    SpdComm.SetCellState(spdMaster.ActiveSheet, PI_Row, 2, PI_Row, .ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
+                    .Cells(PI_Row, 2, PI_Row, .ColumnCount - 1).BackColor = SpdComm.spdDeathRowBackColor
+                    .RowHeader.Rows(PI_Row).BackColor = gcolorChangeRow
+                Else
+
+                    ' Otherwise, the row's locks are set by SetSpdCellLock, and a failure is
+                    ' reported through msg in Finally.
+                    If SetSpdCellLock(PI_Row, PI_Row, msg) < 0 Then Exit Sub
+
+                End If
+
+            End With
+
+        Catch ex As Exception
+            st = New StackTrace
+            sf = st.GetFrame(0)
+            msg = ex.Message + vbCrLf + vbCrLf + sf.GetMethod.ReflectedType.ToString + vbCrLf + sf.GetMethod.Name
+        Finally
+            If msg <> "" Then
+                MessageBox.Show(msg, "得意先登録", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            End If
+        End Try
+    End Sub
+#End Region
+
+
+End Class

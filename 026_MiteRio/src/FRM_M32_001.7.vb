@@ -1,0 +1,354 @@
+Imports FarPoint.Win.Spread
+Imports FarPoint.Win.Spread.CellType
+Imports GrapeCity.Win.Editors
+
+Partial Public Class FRM_M32_001
+    Inherits MiteRio.FRM_COM01_001
+
+
+    ''' <summary>
+    ''' Shows the help line for the detail field that just got focus. Most fields use ShowSetumei(0,
+    ''' n) with a fixed n per field.
+    ''' </summary>
+    Private Sub txtCd_Enter(sender As Object, e As EventArgs) Handles _
+        txtCd.Enter, _
+        txtNm1.Enter, _
+        txtNm2.Enter, _
+        cboKeisyoNm.Enter, _
+        txtRm.Enter, _
+        txtPostNo.Enter, _
+        txtAdr1.Enter, _
+        txtAdr2.Enter, _
+        txtTelno.Enter, _
+        txtFaxno.Enter, _
+        txtMail.Enter, _
+        txtUrl.Enter, _
+        txtKm.Enter, _
+        txtBikou.Enter, _
+        txtBikou2.Enter, _
+        txtBikou3.Enter, _
+        txtGotantou.Enter, _
+        cboSiyoKbn.Enter, _
+        txtEigTntCd.Enter, _
+        cboJigyou.Enter, _
+        chkOyaFl.Enter, _
+        txtSeqskCd.Enter, _
+        cboNyukinGrpKbn.Enter, _
+        radSimeTuki.Enter, radSimeTudo.Enter, _
+        cboSimeYmd1.Enter, _
+        txtKaisyuCd1.Enter, txtKaisyuCdTudo.Enter, txtChuketKaisyuCd.Enter, txtHonketKaisyuCd.Enter, _
+        cboChuketM.Enter, cboChuketD.Enter, _
+        cboHonketM.Enter, cboHonketD.Enter, _
+        cboSekPrnFl.Enter, _
+        cboKngHsuFl.Enter, _
+        cboTaxProcFl.Enter, _
+        chkTaxGenbaBetu.Enter, _
+        cboTaxHsuFl.Enter, _
+        cboGenkakeFl.Enter, _
+        cboTokskSyubetu.Enter, _
+        cboTesuuryoFl.Enter, _
+        txtTegataSite.Enter, _
+        txtKozaCd.Enter, _
+        txtSousaiSirskCd.Enter, _
+        txtYayoiHjo.Enter, _
+        txtBugyoTorisk.Enter, _
+        txtDaijinHjo.Enter, _
+        txtIraininNm.Enter, _
+        chkJidoHikiYouhi.Enter, radJidoHikiKozaFl_KozaCd.Enter, radJidoHikiKozaFl_Toksk.Enter, _
+        txtJidoBankCd.Enter, _
+        txtJidoBankNm.Enter, _
+        txtJidoSitenCd.Enter, _
+        txtJidoSitenNm.Enter, _
+        txtJidoKozaNo.Enter, _
+        txtJidoMeigi.Enter, _
+        txtYsn_t_day.Enter, _
+        txtYsn_t_gak.Enter, _
+        txtYsn_r_day.Enter, _
+        txtYsn_r_gak.Enter, _
+        cboHosyoSeq.Enter, _
+        txtHosyoNissu.Enter, _
+        cboTkaSyurui.Enter, _
+        txtTkaKakeRate.Enter, _
+        cboTkaSyuruiRent.Enter, _
+        txtTkaKakeRateRent.Enter, _
+        cboTkaSyuruiKihon.Enter, _
+        cboNhnPrnFl.Enter, _
+        cboNhnSeqPrnFl.Enter, _
+        cboHikitoriPrnFl.Enter, _
+        cboKensyuPrnFl.Enter, _
+        txtTokskBnrCd.Enter, txtTokskBnrCd2.Enter, txtTokskBnrCd3.Enter, txtTokskBnrCd4.Enter, txtTokskBnrCd5.Enter, _
+        txtTokskKbn1.Enter, txtTokskKbn2.Enter, txtTokskKbn3.Enter, txtTokskKbn4.Enter, txtTokskKbn5.Enter
+
+        ' Select Case True takes the first case whose sender test holds. The order only matters if
+        ' a control were listed twice.
+        Select Case True
+            Case sender Is txtCd : ShowSetumei(0, 2)
+            ' Routes the IME reading of what is typed into this name field to txtKm as hiragana.
+            ' It is set again on every Enter, so whichever name field has focus feeds txtKm.
+            Case sender Is txtNm1 : ShowSetumei(0, 3) : ImeComp.SetReadingStringOutput(txtNm1, New ReadingStringOutput(txtKm, ReadingStringOutputMode.Hiragana))
+            ' Same as for txtNm1. Both name fields write their reading into the one txtKm.
+            Case sender Is txtNm2 : ShowSetumei(0, 4) : ImeComp.SetReadingStringOutput(txtNm2, New ReadingStringOutput(txtKm, ReadingStringOutputMode.Hiragana))
+            Case sender Is cboKeisyoNm : ShowSetumei(0, 5)
+            Case sender Is txtRm : ShowSetumei(0, 6)
+            Case sender Is txtPostNo : ShowSetumei(0, 7)
+            Case sender Is txtAdr1 : ShowSetumei(0, 8)
+            Case sender Is txtAdr2 : ShowSetumei(0, 9)
+            Case sender Is txtTelno : ShowSetumei(0, 10)
+            Case sender Is txtFaxno : ShowSetumei(0, 11)
+            Case sender Is txtMail : ShowSetumei(0, 12)
+            Case sender Is txtUrl : ShowSetumei(0, 13)
+            Case sender Is txtKm : ShowSetumei(0, 14)
+            Case sender Is txtBikou : ShowSetumei(0, 15)
+            Case sender Is txtBikou2 : ShowSetumei(0, 16)
+            Case sender Is txtBikou3 : ShowSetumei(0, 17)
+            Case sender Is txtGotantou : ShowSetumei(0, 18)
+            Case sender Is cboSiyoKbn : ShowSetumei(0, 19)
+            Case sender Is txtEigTntCd : ShowSetumei(0, 21)
+            Case sender Is cboJigyou : ShowSetumei(0, 24)
+            ' This field and the closing-type and settlement-date fields below use literal text
+            ' instead of ShowSetumei.
+            Case sender Is chkOyaFl : lblSetumei.Text = "【請求先として使用】この得意先を請求先としても使用する場合はチェックをONにしてください。別の得意先を請求先にする場合はその得意先コードを右に指定して下さい。"
+            Case sender Is txtSeqskCd : ShowSetumei(0, 27)
+            Case sender Is cboNyukinGrpKbn : ShowSetumei(0, 33)
+            Case sender Is radSimeTuki, sender Is radSimeTudo : lblSetumei.Text = "【締切形式】締切形式を選択してください"
+            Case sender Is cboSimeYmd1 : ShowSetumei(0, 30)
+            Case sender Is txtKaisyuCd1, sender Is txtKaisyuCdTudo, sender Is txtChuketKaisyuCd, sender Is txtHonketKaisyuCd : ShowSetumei(0, 34)
+            ' The help tells the user that 99 means the last day of the month.
+            Case sender Is cboChuketM, sender Is cboChuketD : lblSetumei.Text = "【中間決算日】通常の締日と別に締切を行う場合は中間決算日を指定してください。末日は99です"
+            Case sender Is cboHonketM, sender Is cboHonketD : lblSetumei.Text = "【本決算日】通常の締日と別に締切を行う場合は本決算日を指定してください。末日は99です"
+            Case sender Is cboSekPrnFl : ShowSetumei(0, 39)
+            Case sender Is cboKngHsuFl : ShowSetumei(0, 41)
+            Case sender Is cboTaxProcFl : ShowSetumei(0, 43)
+            Case sender Is chkTaxGenbaBetu : ShowSetumei(0, 45)
+            Case sender Is cboTaxHsuFl : ShowSetumei(0, 47)
+            Case sender Is cboGenkakeFl : ShowSetumei(0, 49)
+            Case sender Is cboTokskSyubetu : ShowSetumei(0, 51)
+            Case sender Is cboTesuuryoFl : ShowSetumei(0, 53)
+            Case sender Is txtTegataSite : ShowSetumei(0, 54)
+            Case sender Is txtKozaCd : ShowSetumei(0, 55)
+            Case sender Is txtSousaiSirskCd : ShowSetumei(0, 57)
+            Case sender Is txtIraininNm : ShowSetumei(0, 62)
+            Case sender Is chkJidoHikiYouhi : ShowSetumei(0, 63)
+            Case sender Is radJidoHikiKozaFl_KozaCd, sender Is radJidoHikiKozaFl_Toksk : ShowSetumei(0, 64)
+            Case sender Is txtJidoBankCd : ShowSetumei(0, 66)
+            Case sender Is txtJidoBankNm : ShowSetumei(0, 67)
+            Case sender Is txtJidoSitenCd : ShowSetumei(0, 68)
+            Case sender Is txtJidoSitenNm : ShowSetumei(0, 69)
+            Case sender Is radJidoKozaSyu_Toza, sender Is radJidoKozaSyu_Futu : ShowSetumei(0, 71)
+            Case sender Is txtJidoKozaNo : ShowSetumei(0, 72)
+            Case sender Is txtJidoMeigi : ShowSetumei(0, 73)
+            Case sender Is txtYayoiHjo : ShowSetumei(0, 59)
+            Case sender Is txtBugyoTorisk : ShowSetumei(0, 60)
+            Case sender Is txtDaijinHjo : ShowSetumei(0, 61)
+            Case sender Is txtYsn_t_day : ShowSetumei(0, 74)
+            Case sender Is txtYsn_t_gak : ShowSetumei(0, 75)
+            Case sender Is txtYsn_r_day : ShowSetumei(0, 76)
+            Case sender Is txtYsn_r_gak : ShowSetumei(0, 77)
+            Case sender Is cboHosyoSeq : ShowSetumei(0, 79)
+            Case sender Is txtHosyoNissu : ShowSetumei(0, 80)
+            Case sender Is cboTkaSyurui : ShowSetumei(0, 82)
+            Case sender Is txtTkaKakeRate : ShowSetumei(0, 83)
+            Case sender Is cboTkaSyuruiRent : ShowSetumei(0, 85)
+            Case sender Is txtTkaKakeRateRent : ShowSetumei(0, 86)
+            Case sender Is cboTkaSyuruiKihon : ShowSetumei(0, 88)
+            Case sender Is txtTkaKakeRateKihon : ShowSetumei(0, 89)
+            Case sender Is cboNhnPrnFl : ShowSetumei(0, 91)
+            Case sender Is cboNhnSeqPrnFl : ShowSetumei(0, 93)
+            Case sender Is cboHikitoriPrnFl : ShowSetumei(0, 95)
+            Case sender Is cboKensyuPrnFl : ShowSetumei(0, 97)
+            Case sender Is txtTokskBnrCd : ShowSetumei(0, 98)
+            Case sender Is txtTokskKbn1, sender Is txtTokskKbn2, sender Is txtTokskKbn3, sender Is txtTokskKbn4, sender Is txtTokskKbn5 : ShowSetumei(0, 100)
+            ' Clears the label, so text from the previous field never stays on screen for a
+            ' control without help, such as txtTokskBnrCd2 to txtTokskBnrCd5.
+            Case Else : lblSetumei.Text = ""
+        End Select
+
+    End Sub
+
+
+    ''' <summary>
+    ''' Help line for the function-key buttons and the list and search-condition area.
+    ''' </summary>
+    Private Sub btnF5_Enter(sender As Object, e As EventArgs) Handles btnF5.Enter _
+        , btnF6.Enter, btnF7.Enter, btnF8.Enter, btnF9.Enter, btnF10.Enter, btnF11.Enter, btnF12.Enter _
+        , txtJoken.Enter, btnHyoji.Enter, btnJokenSyosai.Enter _
+        , radSearchCd.Enter, radSearchNm.Enter, radSearchKm.Enter _
+        , cboItiranJigyou.Enter _
+        , txtFindTokskBnrCd.Enter, txtFindSimebi.Enter, txtFindSeqskCd.Enter, txtFindAdr.Enter, txtFindEigTntCd.Enter _
+        , chkFindSimeTuki.Enter, chkFindSimeTudo.Enter _
+        , chkFindTaxProcDenSoto.Enter, chkFindTaxProcIkkatu.Enter, chkFindTaxProcNasi.Enter
+
+        Select Case True
+            Case sender Is btnF5 : lblSetumei.Text = "【登録】入力内容を保存します"
+            Case sender Is btnF6 : lblSetumei.Text = "【取消】入力内容を破棄して初期表示に戻ります"
+            ' btnF7 has no help text and blanks the label.
+            Case sender Is btnF7 : lblSetumei.Text = ""
+            ' Built from the button's current caption, so the help follows any change to
+            ' btnF8.Text.
+            Case sender Is btnF8 : lblSetumei.Text = "【" & Me.btnF8.Text & "】表示方法を" & Me.btnF8.Text & "に変更します"
+            Case sender Is btnF9 : lblSetumei.Text = "【削除】表示中の得意先を削除します"
+            Case sender Is btnF10 : lblSetumei.Text = "【印刷、出力】得意先の印刷、エクセル出力、テキスト出力します"
+            Case sender Is btnF11 : lblSetumei.Text = "【複写】現在選択中の得意先を新規得意先に複写します"
+            Case sender Is btnF12 : lblSetumei.Text = "【終了】入力/変更内容を破棄してこの画面を終了します"
+            Case sender Is cboItiranJigyou : lblSetumei.Text = "【事業所】指定した事業所で絞り込みます"
+            Case sender Is radSearchCd : lblSetumei.Text = "【コード】コードを指定して絞り込みます。あいまい検索します"
+            Case sender Is radSearchNm : lblSetumei.Text = "【名称】名称を指定して絞り込みます。名称１と２をあいまい検索します"
+            Case sender Is radSearchKm : lblSetumei.Text = "【カナ】カナを指定して絞り込みます。あいまい検索します"
+            Case sender Is txtJoken : lblSetumei.Text = "【絞込条件】絞り込む文字を入力してください"
+            Case sender Is btnHyoji : lblSetumei.Text = "【表示】クリックすると指定した条件で一覧表示します"
+            Case sender Is btnJokenSyosai : lblSetumei.Text = "【詳細条件】クリックすると検索条件欄を表示/非表示します"
+            Case sender Is chkFindSimeTuki, sender Is chkFindSimeTudo : lblSetumei.Text = "【締切形式】チェックONの締切形式の得意先のみ検索します"
+            Case sender Is txtFindSimebi : lblSetumei.Text = "【締日】指定した締日の得意先のみ検索します"
+            Case sender Is chkFindTaxProcIkkatu, sender Is chkFindTaxProcDenSoto, sender Is chkFindTaxProcNasi : lblSetumei.Text = "【税処理区分】チェックONの税処理区分の得意先のみ檢索します"
+            Case sender Is txtFindSeqskCd : lblSetumei.Text = "【請求先】指定した請求先の得意先のみ檢索します"
+            Case sender Is txtFindAdr : lblSetumei.Text = "【住所】指定した住所の得意先のみ檢索します。住所１、２をあいまい検索します"
+            Case sender Is txtFindTokskBnrCd : lblSetumei.Text = "【得意先分類】指定した得意先分類の得意先のみ檢索します"
+            Case sender Is txtFindEigTntCd : lblSetumei.Text = "【営業担当】指定した営業担当者の得意先のみ檢索します"
+
+            ' Clears the label so text from a previous control does not remain.
+            Case Else : lblSetumei.Text = ""
+        End Select
+
+    End Sub
+
+    ''' <summary>
+    ''' Refills the shared grid dropdown cboItiranCombo with the choices for the cell at PI_Row,
+    ''' PI_Col. Any error is shown in a message box and not rethrown.
+    ''' </summary>
+    Private Sub SetItiranCboList(PI_Row As Integer, PI_Col As Integer)
+        Dim WW_MSG As String = ""
+        Dim I As Integer
+        Dim lValList As List(Of MstDef.gtypValList) = Nothing
+        Try
+            '行列番号を保存
+            m_curCol = PI_Col
+            m_curRow = PI_Row
+
+            ' Cleared first so choices from the previously edited column never carry over. A
+            ' column not listed below ends up with an empty list.
+            cboItiranCombo.Items.Clear()
+
+            '事業所
+            Select Case m_curCol
+                Case 24
+                    ' The list is copied from the detail-form cboJigyou as it stands now, so both
+                    ' show the same offices with the same tags.
+                    For I = 0 To cboJigyou.Items.Count - 1
+                        cboItiranCombo.AddList(cboJigyou.Items(I).Text, cboJigyou.Items(I).Tag)
+                    Next
+                Case 26
+                    lValList = m_listSeqSiyoKbn
+                Case 29
+                    ' The first choice, valued "0", is the cell's current text, so the user can
+                    ' keep it. The second choice, valued "1", is the change-and-confirm action.
+                    cboItiranCombo.AddList(Me.spdMaster.ActiveSheet.ActiveCell.Text, "0")
+                    cboItiranCombo.AddList("変更、確認", "1")
+                Case 39
+                    lValList = m_listSekPrnFl
+                Case 41
+                    lValList = m_listKngHsuFl
+                Case 43
+                    lValList = m_listTaxProcFl
+                Case 45
+                    lValList = m_listTaxGenbaBetu
+                Case 47
+                    lValList = m_listTaxHsuFl
+                Case 49
+                    lValList = m_listGenkakeFl
+                Case 51
+                    lValList = m_listTokskSyubetu
+                Case 82
+                    lValList = m_listTkaSyurui
+                Case 85
+                    lValList = m_listTkaSyuruiRent
+                Case 88
+                    lValList = m_listTkaSyuruiKihon
+                Case 53
+                    lValList = m_listTesuuryoFl
+                Case 79
+                    lValList = m_listHosyoSeqFl
+                Case 91
+                    lValList = m_listNhnPrnFl
+                Case 93
+                    lValList = m_listNhnSeqPrnFl
+                Case 95
+                    lValList = m_listHikitoriPrnFl
+                Case 97
+                    lValList = m_listKensyuPrnFl
+                Case 65
+                    lValList = m_listJidoHikiKozaFl
+                Case 71
+                    lValList = m_listJidoKozaSyu
+                Case 20
+                    lValList = m_listSiyoKbn
+            End Select
+
+            ' Columns 24 and 29 fill the list directly and leave lValList as Nothing, so nothing
+            ' is added twice.
+            If Not (lValList Is Nothing) Then
+                For I = 0 To lValList.Count - 1
+                    ' Each entry shows nm and carries value, so the grid stores the value and not
+                    ' the display text.
+                    cboItiranCombo.AddList(lValList(I).nm, lValList(I).value)
+                Next
+            End If
+
+            ' Preselects the entry whose item matches the text of the cell one column left of the
+            ' dropdown column. For example, a dropdown for column 41 is matched against column 40
+            ' of the same row. Every column listed above relies on that left-hand cell.
+            FK04_GetComboSelectIndex(cboItiranCombo, spdMaster.ActiveSheet.Cells(PI_Row, PI_Col - 1).Text, True, 0, 0)
+
+        Catch ex As Exception
+            ' Frame 0 of a new StackTrace is this method, so the message names SetItiranCboList
+            ' and the class it was reflected from.
+            Dim st As New StackTrace()
+            Dim sf As StackFrame = st.GetFrame(0)
+            WW_MSG = ex.Message + vbCrLf + vbCrLf + sf.GetMethod.ReflectedType.ToString + vbCrLf + sf.GetMethod.Name
+        Finally
+            ' WW_MSG stays empty unless the Catch ran, so the box appears only on failure.
+            If WW_MSG <> "" Then
+                MessageBox.Show(WW_MSG, "得意先登録", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            End If
+        End Try
+
+    End Sub
+
+    ''' <summary>
+    ''' Every in-place grid editor, including the arrow-key event of txtItiranNum, passes its keys
+    ''' to FncItiranKeyDown.
+    ''' </summary>
+    Private Sub txtJigyouCd_KeyDown(sender As Object, e As KeyEventArgs) Handles txtItiranCd.KeyDown, txtItiranDate.KeyDown, txtItiranMstCd.KeyDown, txtItiranNum.KeyDown, txtItiranStr.KeyDown, txtItiranYmd.KeyDown, txtItiranYayoiHjo.KeyDown, txtItiranDaijinHjo.KeyDown, txtItiranBugyoTorisk.KeyDown, cboItiranKeisyoNm.KeyDown, cboItiranCombo.KeyDown, txtItiranNum.KeyDownArrow, cboItiranNyukinGrpKbn.KeyDown
+        FncItiranKeyDown(sender, e)
+    End Sub
+
+    ''' <summary>
+    ''' Tab inside a grid editor leaves the grid for the next control instead of moving between grid
+    ''' cells. All other keys, and all other controls, get the default handling.
+    ''' </summary>
+    Protected Overrides Function ProcessDialogKey(ByVal keyData As System.Windows.Forms.Keys) As Boolean
+
+        ' The grid's in-place editors are recognised only by the "txtItiran" or "cboItiran" name
+        ' prefix, so a new editor must keep that prefix to get this Tab handling. Shorter names
+        ' are fine, because Mid returns what there is.
+        If Mid(Me.ActiveControl.Name, 1, 9) = "txtItiran" Or Mid(Me.ActiveControl.Name, 1, 9) = "cboItiran" Then
+            ' Only a plain Tab is caught here. Shift+Tab arrives as Tab Or Shift, is not equal to
+            ' Keys.Tab, and goes to the base handler.
+            If keyData = Keys.Tab Then
+                ' The search starts from spdMaster rather than from the editor, so focus goes to
+                ' the control after the grid in tab order. It is forward only, tab stops only,
+                ' into nested containers, and wraps past the last control.
+                Me.SelectNextControl(Me.spdMaster, True, True, True, True)
+                ' Returning True consumes the key so the base class does not move focus a second
+                ' time.
+                Return True
+            Else
+                Return MyBase.ProcessDialogKey(keyData)
+            End If
+        Else
+            Return MyBase.ProcessDialogKey(keyData)
+        End If
+
+    End Function
+
+
+End Class

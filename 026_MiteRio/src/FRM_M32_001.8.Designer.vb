@@ -1,0 +1,51 @@
+Partial Class FRM_M32_001
+    Inherits FRM_COM01_001
+
+    Friend WithEvents Label38 As Label
+    Friend WithEvents Label39 As Label
+    Friend WithEvents Label40 As Label
+    Friend WithEvents Label41 As Label
+    Friend WithEvents Label20 As Label
+    Friend WithEvents txtTkaKakeRate As Ctl_GcColorNum
+    Friend WithEvents txtTegataSite As Ctl_GcColorNum
+    Friend WithEvents Label44 As Label
+    Friend WithEvents lblYayoiHjo As Label
+    Friend WithEvents txtYayoiHjo As Ctl_GcColorText
+    Friend WithEvents pnlFurikae As Panel
+    Friend WithEvents cboNhnPrnFl As Ctl_GcColorCombo
+    Friend WithEvents Label65 As Label
+    Friend WithEvents cboSekPrnFl As Ctl_GcColorCombo
+    Friend WithEvents Label66 As Label
+    Friend WithEvents Label73 As Label
+    Friend WithEvents Label71 As Label
+    Friend WithEvents cboTesuuryoFl As Ctl_GcColorCombo
+    Friend WithEvents cboSimeYmd1 As Ctl_GcColorCombo
+    Friend WithEvents Label45 As Label
+    Friend WithEvents pnlSime As Panel
+    Friend WithEvents Label53 As Label
+    Friend WithEvents Label52 As Label
+    Friend WithEvents Label15 As Label
+    Friend WithEvents Label21 As Label
+    Friend WithEvents Label16 As Label
+    Friend WithEvents Label29 As Label
+    Friend WithEvents Ani_ProgressRev1 As Ani_ProgressRev
+    Friend WithEvents txtKeisyoNm As Ctl_GcColorText
+    Friend WithEvents cboItiranJigyou As Ctl_GcColorCombo
+    Friend WithEvents cboJigyou As Ctl_GcColorCombo
+    Friend WithEvents txtKozaCd As Ctl_GcCdBox
+    Friend WithEvents lblKozaNm As Label
+    Friend WithEvents Label33 As Label
+    Friend WithEvents radSimeTuki As Ctl_ColorRadio
+    Friend WithEvents radSimeTudo As Ctl_ColorRadio
+    Friend WithEvents radSearchKm As Ctl_ColorRadio
+    Friend WithEvents radSearchCd As Ctl_ColorRadio
+    Friend WithEvents radSearchNm As Ctl_ColorRadio
+    Friend WithEvents Label32 As Label
+    Friend WithEvents bgWorkerHyoji As System.ComponentModel.BackgroundWorker
+    Friend WithEvents cboKeisyoNm As Ctl_GcColorCombo
+    Friend WithEvents cboItiranKeisyoNm As Ctl_GcColorCombo
+    Friend WithEvents lblCnter As Label
+    Friend WithEvents cboChuketM As Ctl_GcColorCombo
+    Friend WithEvents Label35 As Label
+    Friend WithEvents Label37 As Label
+End Class

@@ -1,0 +1,50 @@
+Partial Class FRM_F21_001
+    Inherits FRM_COM01_001
+
+    Friend WithEvents Ani_ProgressRev1 As Ani_ProgressRev
+    Friend WithEvents grpJoken As System.Windows.Forms.GroupBox
+    Friend WithEvents pnlJoken As System.Windows.Forms.Panel
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents grpTenkiKbn As System.Windows.Forms.GroupBox
+    Friend WithEvents pnlTenkiKbn As System.Windows.Forms.Panel
+    Friend WithEvents pnlSetumei As System.Windows.Forms.Panel
+    Friend WithEvents lblSetumei As System.Windows.Forms.Label
+    Friend WithEvents pnlOutKbn As System.Windows.Forms.Panel
+    Friend WithEvents radOutKbn_Sumi As Ctl_ColorRadio
+    Friend WithEvents radOutKbn_Mi As Ctl_ColorRadio
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents lblZeiSansyutu As System.Windows.Forms.Label
+    Friend WithEvents lblGaiyou As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents txtDenYmd_To As Ctl_GcColorDate
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents txtDenYmd_Fr As Ctl_GcColorDate
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents pnlUriTenkiKbn As System.Windows.Forms.Panel
+    Friend WithEvents radUriTenkiKbn_DayGrp As Ctl_ColorRadio
+    Friend WithEvents radUriTenkiKbn_Denpyo As Ctl_ColorRadio
+    Friend WithEvents radUriTenkiKbn_None As Ctl_ColorRadio
+    Friend WithEvents radUriTenkiKbn_Gokei As Ctl_ColorRadio
+    Friend WithEvents radUriTenkiKbn_ToriskGrp As Ctl_ColorRadio
+    Friend WithEvents chkUriFukugou As Ctl_ColorCheck
+    Friend WithEvents btnUriTekiyou As System.Windows.Forms.Button
+    Friend WithEvents btnNykTekiyou As System.Windows.Forms.Button
+    Friend WithEvents chkNykFukugou As Ctl_ColorCheck
+    Friend WithEvents pnlNykTenkiKbn As System.Windows.Forms.Panel
+    Friend WithEvents radNykTenkiKbn_None As Ctl_ColorRadio
+    Friend WithEvents radNykTenkiKbn_Gokei As Ctl_ColorRadio
+    Friend WithEvents radNykTenkiKbn_ToriskGrp As Ctl_ColorRadio
+    Friend WithEvents radNykTenkiKbn_DayGrp As Ctl_ColorRadio
+    Friend WithEvents radNykTenkiKbn_Denpyo As Ctl_ColorRadio
+    Friend WithEvents btnShaTekiyou As System.Windows.Forms.Button
+    Friend WithEvents chkShaFukugou As Ctl_ColorCheck
+    Friend WithEvents pnlShaTenkiKbn As System.Windows.Forms.Panel
+    Friend WithEvents radShaTenkiKbn_None As Ctl_ColorRadio
+    Friend WithEvents radShaTenkiKbn_Gokei As Ctl_ColorRadio
+    Friend WithEvents radShaTenkiKbn_ToriskGrp As Ctl_ColorRadio
+    Friend WithEvents radShaTenkiKbn_DayGrp As Ctl_ColorRadio
+End Class

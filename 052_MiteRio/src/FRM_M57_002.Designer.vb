@@ -1,0 +1,213 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class FRM_M57_002
+    Inherits System.Windows.Forms.Form
+
+    'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Windows フォーム デザイナーで必要です。
+    Private components As System.ComponentModel.IContainer
+
+    'メモ: 以下のプロシージャは Windows フォーム デザイナーで必要です。
+    'Windows フォーム デザイナーを使用して変更できます。  
+    'コード エディターを使って変更しないでください。
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FRM_M57_002))
+        Me.btnOK = New System.Windows.Forms.Button()
+        Me.btnPreview = New System.Windows.Forms.Button()
+        Me.TabControl1 = New System.Windows.Forms.TabControl()
+        Me.TabPage1 = New System.Windows.Forms.TabPage()
+        Me.Label7 = New System.Windows.Forms.Label()
+        Me.lbｌRm1 = New System.Windows.Forms.Label()
+        Me.txtCd1 = New MiteRio.Ctl_GcCdBox(Me.components)
+        Me.btnPrint = New System.Windows.Forms.Button()
+        Me.btnExcel = New System.Windows.Forms.Button()
+        Me.btnText = New System.Windows.Forms.Button()
+        Me.GcShortcut1 = New GrapeCity.Win.Editors.GcShortcut(Me.components)
+        Me.TabControl1.SuspendLayout()
+        Me.TabPage1.SuspendLayout()
+        CType(Me.txtCd1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'btnOK
+        '
+        Me.btnOK.BackColor = System.Drawing.Color.FromArgb(CType(CType(51, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer))
+        Me.btnOK.DialogResult = System.Windows.Forms.DialogResult.OK
+        Me.btnOK.ForeColor = System.Drawing.Color.White
+        Me.btnOK.Location = New System.Drawing.Point(409, 284)
+        Me.btnOK.Name = "btnOK"
+        Me.btnOK.Size = New System.Drawing.Size(125, 26)
+        Me.btnOK.TabIndex = 8
+        Me.btnOK.Text = "閉じる(Esc)"
+        Me.btnOK.UseVisualStyleBackColor = False
+        '
+        'btnPreview
+        '
+        Me.btnPreview.BackColor = System.Drawing.Color.FromArgb(CType(CType(51, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer))
+        Me.btnPreview.ForeColor = System.Drawing.Color.White
+        Me.btnPreview.Location = New System.Drawing.Point(14, 247)
+        Me.btnPreview.Name = "btnPreview"
+        Me.btnPreview.Size = New System.Drawing.Size(125, 26)
+        Me.btnPreview.TabIndex = 4
+        Me.btnPreview.Text = "プレビュー(&V)"
+        Me.btnPreview.UseVisualStyleBackColor = False
+        Me.btnPreview.Visible = False
+        '
+        'TabControl1
+        '
+        Me.TabControl1.Controls.Add(Me.TabPage1)
+        Me.TabControl1.Location = New System.Drawing.Point(14, 13)
+        Me.TabControl1.Name = "TabControl1"
+        Me.TabControl1.SelectedIndex = 0
+        Me.TabControl1.Size = New System.Drawing.Size(520, 228)
+        Me.TabControl1.TabIndex = 0
+        '
+        'TabPage1
+        '
+        Me.TabPage1.BackColor = System.Drawing.Color.FromArgb(CType(CType(240, Byte), Integer), CType(CType(245, Byte), Integer), CType(CType(240, Byte), Integer))
+        Me.TabPage1.Controls.Add(Me.Label7)
+        Me.TabPage1.Controls.Add(Me.lbｌRm1)
+        Me.TabPage1.Controls.Add(Me.txtCd1)
+        Me.TabPage1.Location = New System.Drawing.Point(4, 23)
+        Me.TabPage1.Name = "TabPage1"
+        Me.TabPage1.Padding = New System.Windows.Forms.Padding(3)
+        Me.TabPage1.Size = New System.Drawing.Size(512, 201)
+        Me.TabPage1.TabIndex = 0
+        Me.TabPage1.Text = "検索条件"
+        '
+        'Label7
+        '
+        Me.Label7.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.Label7.Location = New System.Drawing.Point(19, 38)
+        Me.Label7.Name = "Label7"
+        Me.Label7.Size = New System.Drawing.Size(71, 19)
+        Me.Label7.TabIndex = 23
+        Me.Label7.Text = "商品"
+        Me.Label7.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'lbｌRm1
+        '
+        Me.lbｌRm1.AutoSize = True
+        Me.lbｌRm1.Location = New System.Drawing.Point(225, 41)
+        Me.lbｌRm1.Name = "lbｌRm1"
+        Me.lbｌRm1.Size = New System.Drawing.Size(91, 13)
+        Me.lbｌRm1.TabIndex = 13
+        Me.lbｌRm1.Text = "商品略名From"
+        '
+        'txtCd1
+        '
+        Me.txtCd1.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtCd1.AllowSpace = GrapeCity.Win.Editors.AllowSpace.None
+        Me.txtCd1.BackColor = System.Drawing.Color.White
+        Me.txtCd1.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtCd1.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd
+        Me.txtCd1.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup
+        Me.txtCd1.ForeColor = System.Drawing.Color.Black
+        Me.txtCd1.Format = "Aa9#"
+        Me.txtCd1.HighlightText = True
+        Me.txtCd1.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtCd1.Location = New System.Drawing.Point(91, 38)
+        Me.txtCd1.MaxLength = 14
+        Me.txtCd1.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Char
+        Me.txtCd1.Name = "txtCd1"
+        Me.txtCd1.orgGenbaCdText = Nothing
+        Me.txtCd1.orgHinBnrCd1Text = Nothing
+        Me.txtCd1.orgHinBnrCd2Text = Nothing
+        Me.txtCd1.orgHinBnrCd3Text = Nothing
+        Me.txtCd1.orgInvalidCdClear = False
+        Me.txtCd1.orgLabelNm1 = Nothing
+        Me.txtCd1.orgLabelNm2 = Nothing
+        Me.txtCd1.orgLabelRm = Me.lbｌRm1
+        Me.txtCd1.orgNeedKeyDownSansyo = True
+        Me.txtCd1.orgNeedTanpinFl = MiteRio.FKDef.genmFindTapinFl.All
+        Me.txtCd1.orgNeedValidCheck = True
+        Me.txtCd1.orgNeedZaikoYou = False
+        Me.txtCd1.orgSiyoFlg = MiteRio.FK02.FK02Siyokbn.SiyoAll
+        Me.txtCd1.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Hin
+        Me.txtCd1.orgTokskCdText = Nothing
+        Me.txtCd1.Size = New System.Drawing.Size(128, 19)
+        Me.txtCd1.TabIndex = 1
+        '
+        'btnPrint
+        '
+        Me.btnPrint.BackColor = System.Drawing.Color.FromArgb(CType(CType(51, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer))
+        Me.btnPrint.ForeColor = System.Drawing.Color.White
+        Me.btnPrint.Location = New System.Drawing.Point(146, 247)
+        Me.btnPrint.Name = "btnPrint"
+        Me.btnPrint.Size = New System.Drawing.Size(125, 26)
+        Me.btnPrint.TabIndex = 5
+        Me.btnPrint.Text = "印刷(&P)"
+        Me.btnPrint.UseVisualStyleBackColor = False
+        Me.btnPrint.Visible = False
+        '
+        'btnExcel
+        '
+        Me.btnExcel.BackColor = System.Drawing.Color.FromArgb(CType(CType(51, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer))
+        Me.btnExcel.ForeColor = System.Drawing.Color.White
+        Me.btnExcel.Location = New System.Drawing.Point(278, 247)
+        Me.btnExcel.Name = "btnExcel"
+        Me.btnExcel.Size = New System.Drawing.Size(125, 26)
+        Me.btnExcel.TabIndex = 6
+        Me.btnExcel.Text = "エクセル出力(&E)"
+        Me.btnExcel.UseVisualStyleBackColor = False
+        '
+        'btnText
+        '
+        Me.btnText.BackColor = System.Drawing.Color.FromArgb(CType(CType(51, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer))
+        Me.btnText.ForeColor = System.Drawing.Color.White
+        Me.btnText.Location = New System.Drawing.Point(409, 247)
+        Me.btnText.Name = "btnText"
+        Me.btnText.Size = New System.Drawing.Size(125, 26)
+        Me.btnText.TabIndex = 7
+        Me.btnText.Text = "テキスト出力(&T)"
+        Me.btnText.UseVisualStyleBackColor = False
+        '
+        'FRM_M57_002
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(7.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.BackColor = System.Drawing.Color.FromArgb(CType(CType(240, Byte), Integer), CType(CType(245, Byte), Integer), CType(CType(240, Byte), Integer))
+        Me.ClientSize = New System.Drawing.Size(554, 315)
+        Me.Controls.Add(Me.btnText)
+        Me.Controls.Add(Me.btnExcel)
+        Me.Controls.Add(Me.btnPrint)
+        Me.Controls.Add(Me.TabControl1)
+        Me.Controls.Add(Me.btnPreview)
+        Me.Controls.Add(Me.btnOK)
+        Me.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.KeyPreview = True
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "FRM_M57_002"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.Text = "印刷・出力設定"
+        Me.TabControl1.ResumeLayout(False)
+        Me.TabPage1.ResumeLayout(False)
+        Me.TabPage1.PerformLayout()
+        CType(Me.txtCd1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+
+    End Sub
+
+    Friend WithEvents btnOK As System.Windows.Forms.Button
+    Friend WithEvents btnPreview As System.Windows.Forms.Button
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
+    Friend WithEvents lbｌRm1 As Label
+    Friend WithEvents txtCd1 As Ctl_GcCdBox
+    Friend WithEvents Label7 As Label
+    Friend WithEvents btnPrint As Button
+    Friend WithEvents btnExcel As Button
+    Friend WithEvents btnText As Button
+    Friend WithEvents GcShortcut1 As GrapeCity.Win.Editors.GcShortcut
+End Class

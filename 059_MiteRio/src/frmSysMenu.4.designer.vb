@@ -1,0 +1,49 @@
+Partial Class frmSysMenu
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Button4 As Button
+    Friend WithEvents Button83 As Button
+    Friend WithEvents Button81 As Button
+    Friend WithEvents Button84 As Button
+    Friend WithEvents Button88 As Button
+    Friend WithEvents Button23 As Button
+    Friend WithEvents Button89 As Button
+    Friend WithEvents Button1 As Button
+    Friend WithEvents 帳票ToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents マニュアルToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem_GyomuManual As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem_SousaManual As ToolStripMenuItem
+    Friend WithEvents 貸出管理帳票ToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU03 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU06 As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator2 As ToolStripSeparator
+    Friend WithEvents ToolStrip_DL11 As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As ToolStripSeparator
+    Friend WithEvents ToolStrip_LG01 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LG07 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LG03 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LG04 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LG02 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LG05 As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator3 As ToolStripSeparator
+    Friend WithEvents ToolStrip_LG06 As ToolStripMenuItem
+    Friend WithEvents 引取管理帳票ToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LG05_2 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU04 As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As ToolStripSeparator
+    Friend WithEvents ToolStrip_LG08 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LZ15 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LZ16 As ToolStripMenuItem
+    Friend WithEvents 請求管理帳票ToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU01 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU05 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU02 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU11 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU14 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU20 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU21 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU19 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU30 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU31 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU53 As ToolStripMenuItem
+End Class

@@ -1,0 +1,543 @@
+Partial Public Class FRM_D01_001
+    Inherits FRM_COM01_001
+
+#Region "定数"
+    ' 当フォームのタイトル(orXmlID)
+#End Region
+
+#Region "(フォームレベル)メンバー変数"
+#End Region
+
+
+    '-------------------------
+    ' スプレッドの入力後のイベントで使用する関数
+    '-------------------------
+#Region "SpdInput_On_HinCd_Clear"
+    ' ■機能       : 「商品CD」項目が空白になった場合の処理を行う
+    ' ■戻り値     :
+    ' ■機能説明   :
+    ' ■備考       :
+    '
+    ' ■履歴       :
+    Private Sub SpdInput_On_HinCd_Clear(ByVal PI_FirstRow As Integer _
+            , Optional ByVal PI_RefreshTotal As Boolean = True _
+            , Optional ByVal PI_RefreshGenZaiko As Boolean = True _
+        )
+        ' An empty string means no error. The Finally block shows a message only when this holds
+        ' text, and exceptions are never passed on to the caller.
+        Dim wErrTitle As String = ""
+
+        Try
+            ' Each line of the sheet starts at PI_FirstRow, and every cell is addressed as that
+            ' row plus the field's Dan offset, in the field's Retu column. PI_FirstRow must
+            ' therefore be a line's first row, or the wrong cells get cleared.
+            With m_SpdInfo
+
+                ' 商品名
+                SpdComm.SetCellValue_String(
+                    spd1_Main,
+                    PI_FirstRow + .Fld(5).Dan,
+                    .Fld(5).Retu,
+                    ""
+                )
+
+                ' 品名設定区分
+                SpdComm.SetCellValue_String(
+                    spd1_Main,
+                    PI_FirstRow + .Fld(6).Dan,
+                    .Fld(6).Retu,
+                    ""
+                )
+
+                ' 倉庫CD <有の場合に設定あり>
+                If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
+                    ' The warehouse code and name are cleared only when warehouse use is enabled;
+                    ' otherwise those two cells keep whatever they held.
+                    SpdComm.SetCellValue_String(
+                        spd1_Main,
+                        PI_FirstRow + .Fld(30).Dan,
+                        .Fld(30).Retu,
+                        ""
+                    )
+
+                    ' 倉庫名
+                    SpdComm.SetCellValue_String(
+                        spd1_Main,
+                        PI_FirstRow + .Fld(7).Dan,
+                        .Fld(7).Retu,
+                        ""
+                    )
+
+                End If
+
+                SpdComm.SetCellValue_Decimal(
+                    spd1_Main,
+                    PI_FirstRow + .Fld(8).Dan,
+                    .Fld(8).Retu,
+                    0
+                )
+
+                SpdComm.SetCellValue_String(
+                    spd1_Main,
+                    PI_FirstRow + .Fld(9).Dan,
+                    .Fld(9).Retu,
+                    ""
+                )
+
+                SpdComm.SetCellValue_String(
+                    spd1_Main,
+                    PI_FirstRow + .Fld(37).Dan,
+                    .Fld(37).Retu,
+                    ""
+                )
+
+                SpdComm.SetCellValue_String(
+                    spd1_Main,
+                    PI_FirstRow + .Fld(10).Dan,
+                    .Fld(10).Retu,
+                    ""
+                )
+
+                SpdComm.SetCellValue_Integer(
+                    spd1_Main,
+                    PI_FirstRow + .Fld(38).Dan,
+                    .Fld(38).Retu,
+                    0
+                )
+
+                ' 納品日
+                SpdComm.SetCellValue_Date(
+                    spd1_Main,
+                    PI_FirstRow + .Fld(11).Dan,
+                    .Fld(11).Retu,
+                    ""
+                )
+
+                SpdComm.SetCellValue_String(
+                    spd1_Main,
+                    PI_FirstRow + .Fld(39).Dan,
+                    .Fld(39).Retu,
+                    ""
+                )
+
+                SpdComm.SetCellValue_String(
+                    spd1_Main,
+                    PI_FirstRow + .Fld(12).Dan,
+                    .Fld(12).Retu,
+                    ""
+                )
+
+                SpdComm.SetCellValue_Decimal(
+                    spd1_Main,
+                    PI_FirstRow + .Fld(13).Dan,
+                    .Fld(13).Retu,
+                    0
+                )
+
+                SpdComm.SetCellValue_Decimal(
+                    spd1_Main,
+                    PI_FirstRow + .Fld(14).Dan,
+                    .Fld(14).Retu,
+                    0
+                )
+
+                SpdComm.SetCellValue_Decimal(
+                    spd1_Main,
+                    PI_FirstRow + .Fld(15).Dan,
+                    .Fld(15).Retu,
+                    0
+                )
+
+                SpdComm.SetCellValue_Decimal(
+                    spd1_Main,
+                    PI_FirstRow + .Fld(16).Dan,
+                    .Fld(16).Retu,
+                    0
+                )
+
+                SpdComm.SetCellValue_Decimal(
+                    spd1_Main,
+                    PI_FirstRow + .Fld(17).Dan,
+                    .Fld(17).Retu,
+                    0
+                )
+
+                SpdComm.SetCellValue_Decimal(
+                    spd1_Main,
+                    PI_FirstRow + .Fld(18).Dan,
+                    .Fld(18).Retu,
+                    0
+                )
+
+                SpdComm.SetCellValue_Decimal(
+                    spd1_Main,
+                    PI_FirstRow + .Fld(19).Dan,
+                    .Fld(19).Retu,
+                    0
+                )
+
+                SpdComm.SetCellValue_Decimal(
+                    spd1_Main,
+                    PI_FirstRow + .Fld(20).Dan,
+                    .Fld(20).Retu,
+                    0
+                )
+
+                SpdComm.SetCellValue_Decimal(
+                    spd1_Main,
+                    PI_FirstRow + .Fld(21).Dan,
+                    .Fld(21).Retu,
+                    0
+                )
+
+                SpdComm.SetCellValue_Decimal(
+                    spd1_Main,
+                    PI_FirstRow + .Fld(22).Dan,
+                    .Fld(22).Retu,
+                    0
+                )
+
+                SpdComm.SetCellValue_Decimal(
+                    spd1_Main,
+                    PI_FirstRow + .Fld(23).Dan,
+                    .Fld(23).Retu,
+                    0
+                )
+
+                SpdComm.SetCellValue_String(
+                    spd1_Main,
+                    PI_FirstRow + .Fld(40).Dan,
+                    .Fld(40).Retu,
+                    ""
+                )
+
+                SpdComm.SetCellValue_String(
+                    spd1_Main,
+                    PI_FirstRow + .Fld(24).Dan,
+                    .Fld(24).Retu,
+                    ""
+                )
+
+                SpdComm.SetCellValue_String(
+                    spd1_Main,
+                    PI_FirstRow + .Fld(31).Dan,
+                    .Fld(31).Retu,
+                    ""
+                )
+
+                SpdComm.SetCellValue_String(
+                    spd1_Main,
+                    PI_FirstRow + .Fld(27).Dan,
+                    .Fld(27).Retu,
+                    ""
+                )
+
+                SpdComm.SetCellValue_Integer(
+                    spd1_Main,
+                    PI_FirstRow + .Fld(32).Dan,
+                    .Fld(32).Retu,
+                    0
+                )
+
+                SpdComm.SetCellValue_Decimal(
+                    spd1_Main,
+                    PI_FirstRow + .Fld(33).Dan,
+                    .Fld(33).Retu,
+                    0
+                )
+
+                SpdComm.SetCellValue_Decimal(
+                    spd1_Main,
+                    PI_FirstRow + .Fld(34).Dan,
+                    .Fld(34).Retu,
+                    0
+                )
+
+                SpdComm.SetCellValue_Decimal(
+                    spd1_Main,
+                    PI_FirstRow + .Fld(35).Dan,
+                    .Fld(35).Retu,
+                    0
+                )
+
+                SpdComm.SetCellValue_Decimal(
+                    spd1_Main,
+                    PI_FirstRow + .Fld(36).Dan,
+                    .Fld(36).Retu,
+                    0
+                )
+
+                SpdComm.SetCellValue_Integer(
+                    spd1_Main,
+                    PI_FirstRow + .Fld(41).Dan,
+                    .Fld(41).Retu,
+                    0
+                )
+
+                SpdComm.SetCellValue_String(
+                    spd1_Main,
+                    PI_FirstRow + .Fld(42).Dan,
+                    .Fld(42).Retu,
+                    ""
+                )
+
+                SpdComm.SetCellValue_String(
+                    spd1_Main,
+                    PI_FirstRow + .Fld(43).Dan,
+                    .Fld(43).Retu,
+                    ""
+                )
+
+                SpdComm.SetCellValue_Decimal(
+                    spd1_Main,
+                    PI_FirstRow + .Fld(45).Dan,
+                    .Fld(45).Retu,
+                    0
+                )
+
+                SpdComm.SetCellValue_Decimal(
+                    spd1_Main,
+                    PI_FirstRow + .Fld(46).Dan,
+                    .Fld(46).Retu,
+                    0
+                )
+
+                SpdComm.SetCellValue_Decimal(
+                    spd1_Main,
+                    PI_FirstRow + .Fld(47).Dan,
+                    .Fld(47).Retu,
+                    0
+                )
+
+                SpdComm.SetCellValue_Decimal(
+                    spd1_Main,
+                    PI_FirstRow + .Fld(48).Dan,
+                    .Fld(48).Retu,
+                    0
+                )
+
+                SpdComm.SetCellValue_Decimal(
+                    spd1_Main,
+                    PI_FirstRow + .Fld(49).Dan,
+                    .Fld(49).Retu,
+                    0
+                )
+
+                SpdComm.SetCellValue_Decimal(
+                    spd1_Main,
+                    PI_FirstRow + .Fld(50).Dan,
+                    .Fld(50).Retu,
+                    0
+                )
+
+                SpdComm.SetCellValue_Decimal(
+                    spd1_Main,
+                    PI_FirstRow + .Fld(51).Dan,
+                    .Fld(51).Retu,
+                    0
+                )
+
+                SpdComm.SetCellValue_Decimal(
+                    spd1_Main,
+                    PI_FirstRow + .Fld(52).Dan,
+                    .Fld(52).Retu,
+                    0
+                )
+
+                SpdComm.SetCellValue_Decimal(
+                    spd1_Main,
+                    PI_FirstRow + .Fld(53).Dan,
+                    .Fld(53).Retu,
+                    0
+                )
+
+                SpdComm.SetCellValue_Integer(
+                    spd1_Main,
+                    PI_FirstRow + .Fld(54).Dan,
+                    .Fld(54).Retu,
+                    0
+                )
+
+                SpdComm.SetCellValue_Boolean(
+                    spd1_Main,
+                    PI_FirstRow + .Fld(55).Dan,
+                    .Fld(55).Retu,
+                    False
+                )
+
+                SpdComm.SetCellValue_Integer(
+                    spd1_Main,
+                    PI_FirstRow + .Fld(56).Dan,
+                    .Fld(56).Retu,
+                    0
+                )
+
+                SpdComm.SetCellValue_Decimal(
+                    spd1_Main,
+                    PI_FirstRow + .Fld(57).Dan,
+                    .Fld(57).Retu,
+                    0
+                )
+
+                SpdComm.SetCellValue_Decimal(
+                    spd1_Main,
+                    PI_FirstRow + .Fld(58).Dan,
+                    .Fld(58).Retu,
+                    0
+                )
+
+                SpdComm.SetCellValue_Decimal(
+                    spd1_Main,
+                    PI_FirstRow + .Fld(59).Dan,
+                    .Fld(59).Retu,
+                    0
+                )
+
+                ' This runs after every cell has been blanked, so the line's cell states are set
+                ' from the cleared values, not the old ones.
+                SpdSetCellState_OneLine(PI_FirstRow)
+
+                ' Callers can pass False to skip the total refresh; the cells are cleared either
+                ' way.
+                If PI_RefreshTotal = True Then
+                    '合計
+                    RefreshTotal(PI_FirstRow)
+                End If
+
+            End With
+
+        Catch ex As Exception
+            ' Frame 0 is this method, so the message names this class and this method.
+            Dim st As StackFrame = (New StackTrace).GetFrame(0)
+            wErrTitle = ex.Message & vbCrLf & vbCrLf _
+                    & st.GetMethod.ReflectedType.ToString & vbCrLf _
+                    & st.GetMethod.Name
+
+        Finally
+            ' This runs on every exit, including the early Exit Sub in SpdInput_On_Souko, so text
+            ' set before leaving is still shown.
+            If wErrTitle <> "" Then
+                MessageBox.Show(wErrTitle, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            End If
+        End Try
+
+    End Sub
+#End Region
+#Region "SpdInput_On_Souko"
+    ' ■機能       : 倉庫コード入力時のイベント処理
+
+    ' ■機能説明   :
+    ' ■備考       :
+    '
+    ' ■履歴       :
+    Private Sub SpdInput_On_Souko(ByVal PI_FirstRow As Integer _
+            , Optional ByVal PI_RefreshTotal As Boolean = True _
+            , Optional ByVal PI_RefreshGenZaiko As Boolean = True _
+        )
+        ' This is also passed to FK11_CalcSoukoAvgTnk. Any text that call leaves here is shown by
+        ' the Finally block.
+        Dim wErrTitle As String = ""
+        Dim w_flg As Boolean = False
+        Dim l_GenkaTanka As Decimal
+        Dim l_DenkuCd As String
+        Dim l_DenkuIdx As Integer
+        Dim l_SoukoCD As String
+        Dim l_HinCD As String
+        Dim l_HInSyubetu As FKDef.genmHinSyuBnr
+        Dim l_TanniCD As Integer
+        Dim l_GenkaProCD As Integer
+        Dim l_Suryo As Decimal
+        Dim l_KingaKu As Decimal
+
+
+        Try
+            With m_SpdInfo
+                l_DenkuCd = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(29).Dan, .Fld(29).Retu)
+                ' The index found here is used only when the slip type is "C10", to read
+                ' TANKA_FUGO.
+                l_DenkuIdx = FK07.FK07_GetDenkuIdx(m_DenkuMit, l_DenkuCd)
+                l_SoukoCD = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(30).Dan, .Fld(30).Retu)
+                l_HinCD = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(4).Dan, .Fld(4).Retu)
+                ' The integer cell value is cast straight to genmHinSyuBnr, so the checks below
+                ' compare the raw number.
+                l_HInSyubetu = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(38).Dan, .Fld(38).Retu), FKDef.genmHinSyuBnr)
+                l_TanniCD = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(32).Dan, .Fld(32).Retu)
+                l_GenkaProCD = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(56).Dan, .Fld(56).Retu)
+                l_Suryo = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(57).Dan, .Fld(57).Retu)
+
+                ' Only lines whose Fld(56) value is 12 fetch a warehouse average cost. For any
+                ' other value the method changes nothing.
+                If l_GenkaProCD = 12 Then
+
+                    ' On -255 the method leaves before touching any cell. The Finally block still
+                    ' runs, so an error text set by the call is shown.
+                    If FK11.FK11_CalcSoukoAvgTnk(0, l_SoukoCD, l_HinCD, m_KjnDate.GenkaKjnYmd, l_GenkaTanka, wErrTitle) = -255 Then
+                        Exit Sub
+                    End If
+
+                    ' w_flg comes back from this call, and the cost-price recalculation below runs
+                    ' only when it is True.
+                    SpdComm.SetCellValue_Decimal(
+                        spd1_Main,
+                        PI_FirstRow + .Fld(59).Dan,
+                        .Fld(59).Retu,
+                        l_GenkaTanka,
+                        w_flg
+                    )
+
+                    ' The cost-price recalculation applies only to slip type "C10".
+                    If w_flg = True AndAlso
+                    l_DenkuCd = "C10" Then
+                        ' Only product types numbered below 101 qualify, and Messon is excluded
+                        ' even though it passes that range check.
+                        If l_HInSyubetu < 101 AndAlso l_HInSyubetu <> FKDef.genmHinSyuBnr.Messon Then
+                            Dim l_Suryousitei As Decimal
+
+                            ' A zero average cost falls back to the Fld(57) value. For example,
+                            ' with a cost of 0 and Fld(57) holding 3, the amount is built from 3.
+                            If l_GenkaTanka <> 0 Then
+                                l_Suryousitei = l_GenkaTanka
+                            Else
+                                l_Suryousitei = l_Suryo
+                            End If
+
+                            ' Math.Abs removes any sign from the source value, so the result's
+                            ' sign comes only from TANKA_FUGO. For example, a cost of -120.5 with
+                            ' TANKA_FUGO of -1 gives -120.5, and with 1 gives 120.5. l_DenkuIdx
+                            ' from the lookup above is used here unchecked.
+                            l_KingaKu = Math.Abs(l_Suryousitei) * CDec(Me.m_DenkuMit(l_DenkuIdx).TANKA_FUGO)
+
+                            ' w_flg is reused here, so its value now reflects this second call,
+                            ' not the earlier one.
+                            SpdComm.SetCellValue_Decimal(
+                               spd1_Main,
+                               PI_FirstRow + .Fld(16).Dan,
+                               .Fld(16).Retu,
+                               l_KingaKu,
+                               w_flg
+                           )
+                            ' The cost-price follow-up runs only when this set leaves w_flg True.
+                            ' PI_RefreshTotal is passed through, so the caller's choice on totals
+                            ' still holds.
+                            If w_flg Then SpdInput_On_GenTanka(PI_FirstRow, PI_RefreshTotal)
+
+                        End If
+                    End If
+                End If
+            End With
+
+        Catch ex As Exception
+            Dim st As StackFrame = (New StackTrace).GetFrame(0)
+            wErrTitle = ex.Message & vbCrLf & vbCrLf _
+                    & st.GetMethod.ReflectedType.ToString & vbCrLf _
+                    & st.GetMethod.Name
+
+        Finally
+            If wErrTitle <> "" Then
+                MessageBox.Show(wErrTitle, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            End If
+        End Try
+
+    End Sub
+#End Region
+End Class

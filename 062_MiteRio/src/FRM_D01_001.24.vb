@@ -1,0 +1,293 @@
+Option Strict Off
+Option Explicit On
+Imports VB = Microsoft.VisualBasic
+Imports System.Data.SqlClient
+Imports FarPoint.Win.Spread
+Imports FarPoint.Win.Spread.CellType
+Imports GrapeCity.Win.Editors
+Imports FarPoint.Win
+
+Partial Public Class FRM_D01_001
+	Inherits MiteRio.FRM_COM01_001  '画面共通を継承
+#Region "一覧表：Spread 関連処理"
+	''' <summary>
+	''' SPREADセルのﾛｯｸ・色 設定(初期表示時)
+	''' </summary>
+	''' <param name="PI_FirstRow">行No ｽﾀｰﾄ位置</param>
+	''' <remarks></remarks>
+	Private Sub SpdSetCellState_OneLine(ByVal PI_FirstRow As Integer)
+
+		Dim strPrg As String = ""
+
+        Dim strHincd As String
+        Dim udtHBnrKB As FKDef.genmHinSyuBnr
+        Dim udtYouhi As FKDef.genmZaikoYouhi
+        Dim udtHosyo As Boolean
+        Dim udtTasyaFL As FKDef.genmJisyaTasyaFl
+        Dim blnAzukariLose As Boolean
+        Dim ufldType As String = ""
+
+		Try
+			' PI_FirstRow is the first grid row of the line, and each field sits at PI_FirstRow
+			' plus its Dan offset in column Retu. Only an empty grid is rejected here.
+			If spd1_Main.RowCount = 0 Then Exit Sub
+
+			With m_SpdInfo
+
+				' Read before field 1 is locked or unlocked below. Its value decides the loss
+				' check at the end.
+				blnAzukariLose = SpdComm.GetCellValue_Boolean(spd1_Main, PI_FirstRow + .Fld(1).Dan, .Fld(1).Retu)  '預かり品数量ﾛｽ 
+                strHincd = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(29).Dan, .Fld(29).Retu)
+
+                Dim strHinsyuBnr As String = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(4).Dan, .Fld(4).Retu)
+
+                ' Option Strict Off lets the integer convert to the enum implicitly. The
+                ' comparisons with 101 below are numeric.
+                udtHBnrKB = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(38).Dan, .Fld(38).Retu)
+                udtYouhi = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(54).Dan, .Fld(54).Retu)
+                udtHosyo = SpdComm.GetCellValue_Boolean(spd1_Main, PI_FirstRow + .Fld(55).Dan, .Fld(55).Retu)
+                udtTasyaFL = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(44).Dan, .Fld(44).Retu)
+                ufldType = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(11).Dan, .Fld(11).Retu)
+
+                ' Fields 2 and 25 are made editable for every line, before any branch on category
+                ' or item code.
+                Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(2).Dan, .Fld(2).Retu, True)
+                Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(25).Dan, .Fld(25).Retu, True)
+
+                ' 2016/02/05 ③売上不具合対応:STR
+                spd1_Main.Cells(PI_FirstRow + .Fld(26).Dan, .Fld(26).Retu).Locked = False
+                ' The Locked flag is cleared directly as well as through the helper. The same
+                ' pairing is used for fields 1 and 3, while other fields rely on the helper alone.
+                Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(26).Dan, .Fld(26).Retu, True)
+                ' 2016/02/05 ③売上不具合対応:END
+
+
+                If Trim(strHinsyuBnr) = "" Then
+                    '【SPREADの色変更】
+                    If strHincd = "C10" OrElse strHincd = "C12" OrElse strHincd = "C13" Then
+                        ' With no item category, codes C10, C12 and C13 open fields 1, 3 and 4 and
+                        ' lock 5. Every other code gets the reverse.
+                        spd1_Main.Cells(PI_FirstRow + .Fld(1).Dan, .Fld(1).Retu).Locked = False
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(1).Dan, .Fld(1).Retu, True)
+                        spd1_Main.Cells(PI_FirstRow + .Fld(3).Dan, .Fld(3).Retu).Locked = False
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(3).Dan, .Fld(3).Retu, True)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(4).Dan, .Fld(4).Retu, True)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(5).Dan, .Fld(5).Retu, False)
+                    Else
+                        'その他の場合
+                        spd1_Main.Cells(PI_FirstRow + .Fld(1).Dan, .Fld(1).Retu).Locked = True
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(1).Dan, .Fld(1).Retu, False)
+                        spd1_Main.Cells(PI_FirstRow + .Fld(3).Dan, .Fld(3).Retu).Locked = True
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(3).Dan, .Fld(3).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(4).Dan, .Fld(4).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(5).Dan, .Fld(5).Retu, True)
+                    End If
+
+                    ' In the no-category branch, fields 6 and 8 to 24 and 27 are always locked,
+                    ' whatever the item code.
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(6).Dan, .Fld(6).Retu, False)
+
+                    ' When USE_SOUKO is not Ari, field 7 is not touched here and keeps its
+                    ' previous state.
+                    If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(7).Dan, .Fld(7).Retu, False)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(8).Dan, .Fld(8).Retu, False)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(9).Dan, .Fld(9).Retu, False)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(10).Dan, .Fld(10).Retu, False)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(11).Dan, .Fld(11).Retu, False)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(12).Dan, .Fld(12).Retu, False)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(13).Dan, .Fld(13).Retu, False)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(14).Dan, .Fld(14).Retu, False)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, False)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu, False)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu, False)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(18).Dan, .Fld(18).Retu, False)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(19).Dan, .Fld(19).Retu, False)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(20).Dan, .Fld(20).Retu, False)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(21).Dan, .Fld(21).Retu, False)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(22).Dan, .Fld(22).Retu, False)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(23).Dan, .Fld(23).Retu, False)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(24).Dan, .Fld(24).Retu, False)
+
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(27).Dan, .Fld(27).Retu, False)
+
+                Else
+                    ' With a category, these fields are opened for every item code, including
+                    ' codes that match none of the branches below.
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(4).Dan, .Fld(4).Retu, True)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(5).Dan, .Fld(5).Retu, True)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(8).Dan, .Fld(8).Retu, True)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(9).Dan, .Fld(9).Retu, True)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(18).Dan, .Fld(18).Retu, True)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(19).Dan, .Fld(19).Retu, True)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(27).Dan, .Fld(27).Retu, True)
+
+
+                    ' Item codes other than C10, C12 and C13 get no branch here, so fields 1, 3,
+                    ' 6, 7, 10 to 17 and 20 to 24 keep whatever state they already had for this
+                    ' line.
+                    If strHincd = "C10" Then
+                        spd1_Main.Cells(PI_FirstRow + .Fld(1).Dan, .Fld(1).Retu).Locked = False
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(1).Dan, .Fld(1).Retu, True)
+                        spd1_Main.Cells(PI_FirstRow + .Fld(3).Dan, .Fld(3).Retu).Locked = False
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(3).Dan, .Fld(3).Retu, True)
+                        ' Follows the guarantee flag read from field 55.
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(6).Dan, .Fld(6).Retu, udtHosyo)
+                        ' Editable only when the stock requirement read from field 54 is Need.
+                        If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(7).Dan, .Fld(7).Retu, udtYouhi = FKDef.genmZaikoYouhi.Need)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(10).Dan, .Fld(10).Retu, True)
+                        ' Both a category of 101 or more and display setting 9 are needed. Setting
+                        ' 9 also drives the text colour of this field further down.
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(11).Dan, .Fld(11).Retu, (udtHBnrKB >= 101 AndAlso g_Settei.Hyoji_ItemValue(9)))
+                        ' Locked only for the Messon category.
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(12).Dan, .Fld(12).Retu, udtHBnrKB <> FKDef.genmHinSyuBnr.Messon)
+
+                        Dim bHostTanka As Boolean = False
+                        ' Rent_TukigimeHiwariNew is listed here and in the Select below. With
+                        ' field 11 empty, that category opens both fields 13 and 14, while
+                        ' Rent_TukigimeOnly opens only 13.
+                        If udtHBnrKB = FKDef.genmHinSyuBnr.Rent_TukigimeOnly OrElse udtHBnrKB = FKDef.genmHinSyuBnr.Rent_TukigimeHiwariNew Then
+                            ' ufldType is the value read from field 11. VB treats Nothing as equal
+                            ' to "", so a missing value counts as empty and leaves the field
+                            ' editable.
+                            If ufldType <> "" Then
+                                bHostTanka = False
+                            Else
+                                bHostTanka = True
+                            End If
+                        End If
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(13).Dan, .Fld(13).Retu, bHostTanka)
+
+                        Dim bHostOrderTanka As Boolean = False
+                        Select Case udtHBnrKB
+                            Case FKDef.genmHinSyuBnr.Rent_HigimeIkkatu,
+                                 FKDef.genmHinSyuBnr.Rent_Higime,
+                                 FKDef.genmHinSyuBnr.Rent_TukigimeHiwariNew
+                                If ufldType <> "" Then
+                                    bHostOrderTanka = False
+                                Else
+                                    bHostOrderTanka = True
+                                End If
+                        End Select
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(14).Dan, .Fld(14).Retu, bHostOrderTanka)
+
+                        Dim bTehai As Boolean = False
+                        ' Both a matching category and a customer HOSYO_SEIQ_FL other than inValid
+                        ' are needed; either one alone keeps field 15 locked.
+                        If udtHBnrKB = FKDef.genmHinSyuBnr.Rent_Higime OrElse udtHBnrKB = FKDef.genmHinSyuBnr.Rent_TukigimeHiwariNew Then
+                            If m_Toksk.HOSYO_SEIQ_FL <> FKDef.genmHosyoSeqFl.inValid Then
+                                bTehai = True
+                            End If
+                        End If
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, bTehai)
+
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu, g_Settei.Hyoji_ItemValue(13))
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu, g_Settei.Hyoji_ItemValue(13))
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(20).Dan, .Fld(20).Retu, (udtHBnrKB >= 101 AndAlso g_Settei.Hyoji_ItemValue(13)))
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(21).Dan, .Fld(21).Retu, (udtHBnrKB >= 101 AndAlso g_Settei.Hyoji_ItemValue(13)))
+                        ' Fields 22 and 23 depend only on the category, not on any display
+                        ' setting.
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(22).Dan, .Fld(22).Retu, (udtHBnrKB >= 101))
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(23).Dan, .Fld(23).Retu, (udtHBnrKB >= 101))
+
+                        ' Or binds before AndAlso, so this reads (category below 101 or Tasya) and
+                        ' setting 16. For example, a category of 101 that is not Tasya stays
+                        ' locked even with setting 16 on.
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(24).Dan, .Fld(24).Retu, (udtHBnrKB < 101 Or udtTasyaFL = FKDef.genmJisyaTasyaFl.Tasya) AndAlso g_Settei.Hyoji_ItemValue(16))
+                    ElseIf strHincd = "C12" Then
+                        spd1_Main.Cells(PI_FirstRow + .Fld(1).Dan, .Fld(1).Retu).Locked = False
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(1).Dan, .Fld(1).Retu, True)
+                        spd1_Main.Cells(PI_FirstRow + .Fld(3).Dan, .Fld(3).Retu).Locked = False
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(3).Dan, .Fld(3).Retu, True)
+                        ' C12 opens fields 1, 3 and 10. Field 7 follows the stock requirement, and
+                        ' every other field here is locked.
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(6).Dan, .Fld(6).Retu, False)
+                        If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(7).Dan, .Fld(7).Retu, udtYouhi = FKDef.genmZaikoYouhi.Need)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(10).Dan, .Fld(10).Retu, True)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(11).Dan, .Fld(11).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(12).Dan, .Fld(12).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(13).Dan, .Fld(13).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(14).Dan, .Fld(14).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(20).Dan, .Fld(20).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(21).Dan, .Fld(21).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(22).Dan, .Fld(22).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(23).Dan, .Fld(23).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(24).Dan, .Fld(24).Retu, False)
+                    ElseIf strHincd = "C13" Then
+                        spd1_Main.Cells(PI_FirstRow + .Fld(1).Dan, .Fld(1).Retu).Locked = False
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(1).Dan, .Fld(1).Retu, True)
+                        spd1_Main.Cells(PI_FirstRow + .Fld(3).Dan, .Fld(3).Retu).Locked = False
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(3).Dan, .Fld(3).Retu, True)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(6).Dan, .Fld(6).Retu, False)
+                        ' C13 differs from C12 in two ways: field 7 is always locked, and field 24
+                        ' follows display setting 16.
+                        If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(7).Dan, .Fld(7).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(10).Dan, .Fld(10).Retu, True)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(11).Dan, .Fld(11).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(12).Dan, .Fld(12).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(13).Dan, .Fld(13).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(14).Dan, .Fld(14).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(20).Dan, .Fld(20).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(21).Dan, .Fld(21).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(22).Dan, .Fld(22).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(23).Dan, .Fld(23).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(24).Dan, .Fld(24).Retu, g_Settei.Hyoji_ItemValue(16))
+                    End If
+                End If
+
+
+                ' A transparent fore colour hides the value without clearing it. The cell keeps
+                ' its data whether or not it is editable.
+                If g_Settei.Hyoji_ItemValue(9) Then
+                    spd1_Main.Cells(PI_FirstRow + .Fld(11).Dan, .Fld(11).Retu).ForeColor = Color.Black
+                Else
+                    spd1_Main.Cells(PI_FirstRow + .Fld(11).Dan, .Fld(11).Retu).ForeColor = Color.Transparent
+                End If
+
+                If g_Settei.Hyoji_ItemValue(16) Then
+                    spd1_Main.Cells(PI_FirstRow + .Fld(24).Dan, .Fld(24).Retu).ForeColor = Color.Black
+                Else
+                    spd1_Main.Cells(PI_FirstRow + .Fld(24).Dan, .Fld(24).Retu).ForeColor = Color.Transparent
+                End If
+
+                ' The CType calls below throw InvalidCastException if field 16 or 17 is not a
+                ' CurrencyCellType. The Catch then shows a warning, but the states already set
+                ' above stay applied.
+                Dim bHinritu As Boolean = g_Settei.Hyoji_ItemValue(13)
+
+                '歩留前工程ロス金額設定
+                CType(spd1_Main.Cells(PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu).CellType, CurrencyCellType).NegativeRed = bHinritu
+                ' NegativeRed follows the same setting as the text colour, so both change together
+                ' when setting 13 changes.
+                spd1_Main.Cells(PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu).ForeColor = (If(bHinritu, Color.Black, Color.Transparent))
+                CType(spd1_Main.Cells(PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu).CellType, CurrencyCellType).NegativeRed = bHinritu
+                spd1_Main.Cells(PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu).ForeColor = (If(bHinritu, Color.Black, Color.Transparent))
+
+                '歩りロス金額設定
+                spd1_Main.Cells(PI_FirstRow + .Fld(20).Dan, .Fld(20).Retu).ForeColor = (If(bHinritu, Color.Black, Color.Transparent))
+                spd1_Main.Cells(PI_FirstRow + .Fld(21).Dan, .Fld(21).Retu).ForeColor = (If(bHinritu, Color.Black, Color.Transparent))
+
+                ' Called last, so anything it changes on this line is not overwritten by the steps
+                ' above.
+                If blnAzukariLose Then Call SpdInput_On_LossChk(PI_FirstRow)   '預かり品数量ﾛｽの歩留返上時
+
+            End With
+
+		Catch ex As Exception
+			' Frame 0 of a new StackTrace is this method, so the message names this class and
+			' method rather than the place that threw.
+			Dim currentFrame As StackFrame = New StackTrace().GetFrame(0)
+			strPrg = ex.Message & vbCrLf & vbCrLf & currentFrame.GetMethod.ReflectedType.ToString & vbCrLf & currentFrame.GetMethod.Name
+		Finally
+			' Runs only after an exception, because strPrg stays empty otherwise. The early Exit
+			' Sub for an empty grid also passes here silently. Exceptions never reach the caller.
+			If strPrg <> "" Then MessageBox.Show(strPrg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+		End Try
+	End Sub
+#End Region
+End Class

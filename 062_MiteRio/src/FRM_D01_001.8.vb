@@ -1,0 +1,593 @@
+Imports FarPoint.Win.Spread
+
+Partial Public Class FRM_D01_001
+    Inherits FRM_COM01_001
+
+#Region "定数項目定義（列挙体から名称を生成しないもの）"
+#End Region
+
+#Region "変数宣言"
+#End Region
+
+    '=========================================================================================
+    ' 処 理 名：部門別課税処理フラグの選択インデックス設定
+    ' 関 数 名：SetSelectedIndex_CboTaxProcFl
+    ' 引    数：PI_TaxProcFl : 部門別課税処理フラグ
+    '           
+    ' 処理説明：部門別課税処理フラグコンボボックスの選択項目を設定します。
+    '=========================================================================================
+    Private Sub SetSelectedIndex_CboTaxProcFl(ByVal PI_TaxProcFl As genmTaxProcFl)
+
+        ' The indexes must follow the item order of cboTaxProcFl: SeiqSoto first, DenSoto second.
+        ' Any other value selects the third item.
+        Select Case PI_TaxProcFl
+            Case genmTaxProcFl.SeiqSoto
+                cboTaxProcFl.SelectedIndex = 0
+            Case genmTaxProcFl.DenSoto
+                cboTaxProcFl.SelectedIndex = 1
+            Case Else
+                cboTaxProcFl.SelectedIndex = 2
+        End Select
+
+    End Sub
+
+    '=========================================================================================
+    ' 処 理 名：スプレッドのスタイル設定
+    ' 関 数 名：SpdMakeNamedStyle
+    ' 戻 り 値：int   0 = 正常終了    -255 = エラー終了
+    '           
+    ' 処理説明：スプレッドセルのデフォルトスタイルを設定します。
+    '=========================================================================================
+    Private Function SpdMakeNamedStyle(ByRef PO_ErrMsg As String) As Integer
+        Const THIS_METHOD_NAME As String = "SpdMakeNamedStyle" '本メソッド名
+        ' The result stays -255 unless every style registers. A failed call exits at once with the
+        ' message SpdComm put into PO_ErrMsg, and the styles after it are not created.
+        SpdMakeNamedStyle = -255             '関数値（既定値＝エラー終了）
+        Try
+            PO_ErrMsg = ""
+
+            If SpdComm.AddNamedStyle_CheckBox(spd1, C_STYLENAME_CHK, PO_ErrMsg, False, CellHorizontalAlignment.Center, CellVerticalAlignment.Center) <> 0 _
+           Then Exit Function
+
+            If SpdComm.AddNamedStyle_Text(spd1, C_STYLENAME_TEXT, PO_ErrMsg, 255, True, (CellHorizontalAlignment.Left), CellVerticalAlignment.Center, "") _
+           <> 0 _
+           Then Exit Function
+
+            If SpdComm.AddNamedStyle_Text(spd1, C_STYLENAME_TEXT_MID, PO_ErrMsg, 255, True, (CellHorizontalAlignment.Center), CellVerticalAlignment.Center, "") _
+           <> 0 _
+           Then Exit Function
+
+            If SpdComm.AddNamedStyle_Text(spd1, C_STYLENAME_TEXT_RIGHT, PO_ErrMsg, 255, True, (CellHorizontalAlignment.Right), CellVerticalAlignment.Center, "") _
+           <> 0 _
+           Then Exit Function
+
+            If SpdComm.AddNamedStyle_DateTime(spd1, C_STYLENAME_YMD, PO_ErrMsg, CellType.DateTimeFormat.LongDate, True, CellHorizontalAlignment.Center, CellVerticalAlignment.Center) _
+           <> 0 _
+           Then Exit Function
+
+            ' Money amounts allow 0 decimals and ±99999999999, eleven digits. INTEGER below allows
+            ' ±999999999 with 0 decimals; SUR and JUR allow ±9999999 with decimals taken from
+            ' gKetaSUR_SYOSU_DISP and gKetaJUR_SYOSU_DISP.
+            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_KIN, 0, -99999999999, 99999999999, True, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, CellType.LeadingZero.UseRegional) _
+           <> 0 _
+           Then Exit Function
+            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_INTEGER, 0, -999999999, 999999999, False, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, CellType.LeadingZero.UseRegional) _
+           <> 0 _
+           Then Exit Function
+
+            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_SUR, gKetaSUR_SYOSU_DISP, -9999999, 9999999, True, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, CellType.LeadingZero.UseRegional) _
+           <> 0 _
+           Then Exit Function
+
+            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_JUR, gKetaJUR_SYOSU_DISP, -9999999, 9999999, True, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, CellType.LeadingZero.UseRegional) _
+           <> 0 _
+           Then Exit Function
+
+            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_TANKA, gKetaTANKA_SYOSU_DISP, -999999999, 999999999, True, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, CellType.LeadingZero.UseRegional) _
+           <> 0 _
+           Then Exit Function
+
+            ' GENKA is registered with the same arguments as KIN, and GEN_TANKA below with the
+            ' same as TANKA; the fields still refer to them by separate names.
+            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_GENKA, 0, -99999999999, 99999999999, True, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, CellType.LeadingZero.UseRegional) _
+           <> 0 _
+           Then Exit Function
+
+            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_GEN_TANKA, gKetaTANKA_SYOSU_DISP, -999999999, 999999999, True, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, CellType.LeadingZero.UseRegional) _
+           <> 0 _
+           Then Exit Function
+
+
+            SpdMakeNamedStyle = 0
+        Catch ex As System.Exception
+            ' Frame 0 of a new StackTrace is this method, so the message ends with this class and
+            ' method name; the result stays -255.
+            Dim st As StackFrame = New StackTrace().GetFrame(0)
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & st.GetMethod().ReflectedType.ToString & vbCrLf & st.GetMethod().Name
+        End Try
+    End Function
+
+    '=========================================================================================
+    ' 処 理 名：スプレッドの項目情報を設定
+    ' 関 数 名：SetSpdInfo
+    ' 戻 り 値：int   0 = 正常終了    -255 = エラー終了
+    '           
+    ' 処理説明：スプレッドの項目情報を設定します。
+    '=========================================================================================
+    Private Function SetSpdInfo(ByRef PO_ErrMsg As String) As Integer
+        Const THIS_METHOD_NAME As String = "SetSpdInfo" '本メソッド名
+        SetSpdInfo = -255             '関数値（既定値＝エラー終了）
+        Try
+            PO_ErrMsg = ""
+
+            With m_SpdInfo
+                '二段組
+                .DanSuu = 2
+
+                'ﾃﾞｰﾀ項目数
+                .ColCnt_Dsp = 0
+                ' The column counts start at zero and are raised only by the two loops below.
+                .ColCnt_All = 0
+                .FldCnt_Dsp = 28
+                .FldCnt_All = 60
+
+
+                '項目数だけ構造体初期化
+                ReDim .Fld(.FldCnt_All - 1)
+
+                '空白スタイル（結合されているが左端以外の列印字されないセル）
+                .BlankCellStyleNm = C_STYLENAME_TEXT
+                .BlankCellValue = ""
+
+                'データセル定義
+                Dim i As Integer
+
+                ' The bounds 0 to 27 and 28 to 59 must agree with FldCnt_Dsp, FldCnt_All and the
+                ' numbering of fldId. Fld holds only 60 entries, so an index past 59 throws and
+                ' ends in the Catch.
+                For i = 0 To 27
+
+                    With m_SpdInfo.Fld(i)
+
+                        'フィールド情報初期化
+                        .Initialize()
+
+                        '項目名
+                        .Nm = CType(i, fldId).ToString
+
+                        '表示する
+                        .IsDisp = True
+                        'スタート時のポインタをスキップする
+                        .IsSkip = False
+
+                        '新規行にコピーする
+                        .CanEditAsNewRow = False
+
+                        ' Each Retu and Dan pair in this Select belongs to a single field.
+                        ' DelCheck and InsCheck have RowSpan 2, so row 1 of columns 0 and 1 holds
+                        ' no field. KikakuType spans columns 5 and 6 on row 0 while Irisu and Unit
+                        ' take those columns on row 1. ShohinCode2 spans columns 3 and 4 on row 1
+                        ' while ShohinNm takes column 4 on row 0.
+                        Select Case i
+                            Case fldId.DelCheck
+                                .Retu = 0
+                                .Dan = 0
+                                .RowSpan = 2
+                                .IsSkip = True
+                                .CellStyleNm = C_STYLENAME_CHK
+                                .ValueAsNewRow = False
+
+                            Case fldId.InsCheck
+                                .Retu = 1
+                                .Dan = 0
+                                .RowSpan = 2
+                                .IsSkip = True
+                                .CellStyleNm = C_STYLENAME_CHK
+                                .ValueAsNewRow = False
+                                .CanEditAsNewRow = True
+                            Case fldId.ID
+                                .Retu = 2
+                                .Dan = 0
+                                .CellStyleNm = C_STYLENAME_TEXT
+                                .ValueAsNewRow = ""
+                                .CanEditAsNewRow = True
+                            Case fldId.SystemKanri
+                                .Retu = 2
+                                .Dan = 1
+                                .IsSkip = True
+                                .CellStyleNm = C_STYLENAME_CHK
+                                .ValueAsNewRow = False
+                                .CanEditAsNewRow = True
+                            Case fldId.ShohinCode
+                                .Retu = 3
+                                .Dan = 0
+                                .CellStyleNm = C_STYLENAME_TEXT
+                                .ValueAsNewRow = ""
+                                .CanEditAsNewRow = True
+                            Case fldId.ShohinCode2
+                                .Retu = 3
+                                .Dan = 1
+                                .ColSpan = 2
+                                .CellStyleNm = C_STYLENAME_TEXT
+                                .ValueAsNewRow = ""
+
+                            Case fldId.ShohinNm
+                                .Retu = 4
+                                .Dan = 0
+                                .CellStyleNm = C_STYLENAME_TEXT
+                                .ValueAsNewRow = ""
+                            Case fldId.KikakuType
+                                .Retu = 5
+                                .Dan = 0
+                                .ColSpan = 2
+                                .CellStyleNm = C_STYLENAME_TEXT
+                                .ValueAsNewRow = ""
+                            Case fldId.Irisu
+                                .Retu = 5
+                                .Dan = 1
+
+                                .CellStyleNm = C_STYLENAME_SUR
+                                .ValueAsNewRow = 0D
+
+                            Case fldId.Unit
+                                .Retu = 6
+                                .Dan = 1
+                                .CellStyleNm = C_STYLENAME_TEXT
+                                .ValueAsNewRow = ""
+
+                            Case fldId.Tubunrui
+                                .Retu = 7
+                                .Dan = 0
+                                .CellStyleNm = C_STYLENAME_TEXT
+                                .ValueAsNewRow = ""
+
+                            Case fldId.Teiban
+                                .Retu = 7
+                                .Dan = 1
+                                .CellStyleNm = C_STYLENAME_YMD
+                                .ValueAsNewRow = ""
+
+                            Case fldId.TaniRyaku
+                                .Retu = 8
+                                .Dan = 0
+                                .CellStyleNm = C_STYLENAME_TEXT
+                                .ValueAsNewRow = ""
+
+                            Case fldId.Zeigaku
+                                .Retu = 9
+                                .Dan = 0
+                                .CellStyleNm = C_STYLENAME_INTEGER
+                                .ValueAsNewRow = 0D
+
+                            Case fldId.Zei_Num
+                                .Retu = 9
+                                .Dan = 1
+                                .CellStyleNm = C_STYLENAME_INTEGER
+                                .ValueAsNewRow = 0D
+
+                            Case fldId.Zei_Den
+                                .Retu = 10
+                                .Dan = 1
+                                .CellStyleNm = C_STYLENAME_INTEGER
+                                .ValueAsNewRow = 0D
+
+                            Case fldId.ShireTanka
+                                .Retu = 11
+                                .Dan = 0
+                                .CellStyleNm = C_STYLENAME_GEN_TANKA
+                                .ValueAsNewRow = 0D
+
+                            Case fldId.Shiren
+                                .Retu = 12
+                                .Dan = 0
+                                .CellStyleNm = C_STYLENAME_GENKA
+                                .ValueAsNewRow = 0D
+
+                            Case fldId.Haiten
+                                .Retu = 11
+                                .Dan = 1
+                                .CellStyleNm = C_STYLENAME_TANKA
+                                .ValueAsNewRow = 0D
+
+                            Case fldId.BaikaHaiten
+                                .Retu = 12
+                                .Dan = 1
+                                .CellStyleNm = C_STYLENAME_KIN
+                                .ValueAsNewRow = 0D
+
+                            Case fldId.BaikaTanka
+                                .Retu = 13
+                                .Dan = 0
+                                .CellStyleNm = C_STYLENAME_GEN_TANKA
+                                .ValueAsNewRow = 0D
+
+                            Case fldId.BaikaKin
+                                .Retu = 14
+                                .Dan = 0
+                                .CellStyleNm = C_STYLENAME_GENKA
+                                .ValueAsNewRow = 0D
+
+                            Case fldId.BaikaTanka_Hai
+                                .Retu = 13
+                                .Dan = 1
+                                .CellStyleNm = C_STYLENAME_TANKA
+                                .ValueAsNewRow = 0D
+
+                            Case fldId.BaikaKin_Hai
+                                .Retu = 14
+                                .Dan = 1
+                                .CellStyleNm = C_STYLENAME_KIN
+                                .ValueAsNewRow = 0D
+
+                            Case fldId.JanCode
+                                .Retu = 15
+                                .Dan = 0
+                                .CellStyleNm = C_STYLENAME_TEXT
+                                .ValueAsNewRow = ""
+                            Case fldId.JanCode2
+                                .Retu = 15
+                                .Dan = 1
+                                .CellStyleNm = C_STYLENAME_TEXT
+                                .ValueAsNewRow = ""
+                                .CanEditAsNewRow = True
+                            Case fldId.HanKanTaisho
+                                .Retu = 16
+                                .Dan = 0
+                                .CellStyleNm = C_STYLENAME_CHK
+                                .ValueAsNewRow = False
+                                .CanEditAsNewRow = True
+
+                            Case fldId.YuukouKikan
+                                .Retu = 16
+                                .Dan = 1
+                                .CellStyleNm = C_STYLENAME_TEXT
+                                .ValueAsNewRow = ""
+
+                            ' An index with no matching Case means fldId and this Select no longer
+                            ' agree. The function exits with the result still -255 and this
+                            ' message in PO_ErrMsg, leaving the rest of Fld unset.
+                            Case Else
+                                PO_ErrMsg = "スプレッド項目情報の設定ロジックに不具合がありました。（→ SetSpdFldInfo）" & vbCrLf _
+                                          & "fldId列挙体の定義内容とSetSpdFldInfo関数の内部ロジックとの間で不整合が生じています。"
+                                Exit Function
+                        End Select
+                        ' The column counts grow to the rightmost column any field reaches,
+                        ' ColSpan included; ShohinCode2 at Retu 3 with ColSpan 2 reaches 5. Both
+                        ' counts move together here, so after this loop ColCnt_All equals
+                        ' ColCnt_Dsp, and only the hidden fields below push ColCnt_All further.
+                        If .Retu + .ColSpan > m_SpdInfo.ColCnt_Dsp Then
+                            m_SpdInfo.ColCnt_Dsp = .Retu + .ColSpan
+                            m_SpdInfo.ColCnt_All = .Retu + .ColSpan
+                        End If
+                    End With
+                Next i
+
+                Dim tmpRetu As Integer = m_SpdInfo.ColCnt_Dsp
+                Dim tmpDan As Integer = -1
+
+                ' Fields 28 to 59 are hidden and packed two per column to the right of the
+                ' displayed columns. tmpDan starts at -1, so the first hidden field lands on row 0
+                ' of column ColCnt_Dsp, and every second field moves one column right. If
+                ' ColCnt_Dsp were 17, fields 28 and 29 would sit in column 17, field 59 in column
+                ' 32, and ColCnt_All would end at 33.
+                For i = 28 To 59
+                    tmpDan = tmpDan + 1
+                    If tmpDan > 1 Then
+                        tmpDan = 0
+                        tmpRetu = tmpRetu + 1
+                    End If
+
+                    With m_SpdInfo.Fld(i)
+
+                        'フィールド情報初期化
+                        .Initialize()
+
+                        '項目名
+                        .Nm = CType(i, fldId).ToString
+
+                        .Retu = tmpRetu
+                        .Dan = tmpDan
+
+                        '表示しない
+                        .IsDisp = False
+                        'スタート時のポインタをスキップする
+                        .IsSkip = True
+
+                        '新規行にコピーする
+                        .CanEditAsNewRow = False
+
+                        Select Case i
+                            Case fldId.KANRI1
+                                .CellStyleNm = C_STYLENAME_INTEGER
+                                .ValueAsNewRow = 0
+                            Case fldId.KANRI2
+                                .CellStyleNm = C_STYLENAME_TEXT
+                                .ValueAsNewRow = ""
+                            Case fldId.KANRI3
+                                .CellStyleNm = C_STYLENAME_TEXT
+                                .ValueAsNewRow = ""
+                            Case fldId.KANRI4
+                                .CellStyleNm = C_STYLENAME_TEXT
+                                .ValueAsNewRow = ""
+                            Case fldId.KANRI5
+                                .CellStyleNm = C_STYLENAME_INTEGER
+                                .ValueAsNewRow = 0
+                            Case fldId.KANRI6
+                                .CellStyleNm = C_STYLENAME_KIN
+                                .ValueAsNewRow = 0D
+                            Case fldId.KANRI7
+                                .CellStyleNm = C_STYLENAME_KIN
+                                .ValueAsNewRow = 0D
+                            Case fldId.KANRI8
+                                .CellStyleNm = C_STYLENAME_KIN
+                                .ValueAsNewRow = 0D
+                            Case fldId.KANRI9
+                                .CellStyleNm = C_STYLENAME_KIN
+                                .ValueAsNewRow = 0D
+                            Case fldId.KANRI10
+                                .CellStyleNm = C_STYLENAME_TEXT
+                                .ValueAsNewRow = ""
+                            Case fldId.KANRI11
+                                .CellStyleNm = C_STYLENAME_INTEGER
+                                .ValueAsNewRow = 0
+                            Case fldId.KANRI12
+                                .CellStyleNm = C_STYLENAME_TEXT
+                                .ValueAsNewRow = ""
+                            Case fldId.KANRI13
+                                .CellStyleNm = C_STYLENAME_TEXT
+                                .ValueAsNewRow = ""
+                            Case fldId.KANRI14
+                                .CellStyleNm = C_STYLENAME_INTEGER
+                                .ValueAsNewRow = genmSetOyakoFl.Nasi
+                            Case fldId.KANRI15
+                                .CellStyleNm = C_STYLENAME_TEXT
+                                .ValueAsNewRow = ""
+                            Case fldId.KANRI16
+                                .CellStyleNm = C_STYLENAME_TEXT
+                                .ValueAsNewRow = ""
+                            Case fldId.KANRI17
+                                .CellStyleNm = C_STYLENAME_INTEGER
+                                .ValueAsNewRow = ""
+                            Case fldId.HosoShire
+                                .CellStyleNm = C_STYLENAME_JUR
+                                .ValueAsNewRow = 0D
+                            Case fldId.HosoBaika1
+                                .CellStyleNm = C_STYLENAME_TANKA
+                                .ValueAsNewRow = 0D
+                            Case fldId.HosoBaikaU
+                                .CellStyleNm = C_STYLENAME_TANKA
+                                .ValueAsNewRow = 0D
+                            Case fldId.HosoBaikaC
+                                .CellStyleNm = C_STYLENAME_TANKA
+                                .ValueAsNewRow = 0D
+                            Case fldId.HosoBaikaP
+                                .CellStyleNm = C_STYLENAME_TANKA
+                                .ValueAsNewRow = 0D
+                            Case fldId.HosoBaikaE
+                                .CellStyleNm = C_STYLENAME_TANKA
+                                .ValueAsNewRow = 0D
+                            Case fldId.HosoBaikaM
+                                .CellStyleNm = C_STYLENAME_TANKA
+                                .ValueAsNewRow = 0D
+                            Case fldId.HosoBaikaMP
+                                .CellStyleNm = C_STYLENAME_TANKA
+                                .ValueAsNewRow = 0D
+                            Case fldId.TanaCode
+                                .CellStyleNm = C_STYLENAME_INTEGER
+                                .ValueAsNewRow = 0
+                            Case fldId.ZaikoYouhi
+                                .CellStyleNm = C_STYLENAME_INTEGER
+                                .ValueAsNewRow = genmZaikoYouhi.NotNeed
+                            Case fldId.GenkaHou
+                                .CellStyleNm = C_STYLENAME_INTEGER
+                                .ValueAsNewRow = 0
+                            Case fldId.GenkaHou2
+                                .CellStyleNm = C_STYLENAME_INTEGER
+                                .ValueAsNewRow = genmGenkaHou.StandardCost
+                            Case fldId.GenkaHou2_Hai
+                                .CellStyleNm = C_STYLENAME_TANKA
+                                .ValueAsNewRow = 0D
+                            Case fldId.GenkaHou2_Net
+                                .CellStyleNm = C_STYLENAME_TANKA
+                                .ValueAsNewRow = 0D
+                            Case fldId.GenkaHou2_Hai_Net
+                                .CellStyleNm = C_STYLENAME_TANKA
+                                .ValueAsNewRow = 0D
+                            Case Else
+                                PO_ErrMsg = "スプレッド項目情報の設定ロジックに不具合がありました。（→ SetSpdFldInfo）" & vbCrLf _
+                                          & "fldId列挙体の定義内容とSetSpdFldInfo関数の内部ロジックとの間で不整合が生じています。"
+                                Exit Function
+                        End Select
+                        ' Hidden fields extend only ColCnt_All, so ColCnt_Dsp stays the width of
+                        ' the visible layout.
+                        If .Retu + 1 > m_SpdInfo.ColCnt_All Then
+                            m_SpdInfo.ColCnt_All = .Retu + 1
+                        End If
+                    End With
+                Next i
+            End With
+
+            SetSpdInfo = 0
+        Catch ex As System.Exception
+            Dim st As StackFrame = New StackTrace().GetFrame(0)
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & st.GetMethod().ReflectedType.ToString & vbCrLf & st.GetMethod().Name
+        End Try
+    End Function
+
+    '=========================================================================================
+    ' 処 理 名：フォーカス以外でのショートカット設定（ALL）
+    ' 関 数 名：SetShortcutsAll
+    ' 戻 り 値：int   0 = 正常終了    -255 = エラー終了
+    '           
+    ' 処理説明：ショートカットの設定(フォーカス関係なく処理したいショートカット)
+    '=========================================================================================
+    Private Function SetShortcutsAll(ByRef PO_ErrMsg As String) As Integer
+        Const THIS_METHOD_NAME As String = "SetShortcutsAll"    '本メソッド名
+        SetShortcutsAll = -255                  '関数値（既定値＝エラー終了）
+        ' The list stays empty, so GcShortcut1 is given an empty array and no form-wide shortcut
+        ' is set here.
+        Dim shortcuts As New List(Of String)    'フォーカス以外でのショートカット（ALL）一覧
+
+        Try
+            PO_ErrMsg = ""
+
+            'ショートカットをクリア
+            shortcuts.Clear()
+
+            'ショートカットをGcショートカットにセット
+            CtlDef.SetShortcuts(Me, Me.GcShortcut1, shortcuts.ToArray, False)
+
+
+            SetShortcutsAll = 0
+        Catch ex As System.Exception
+            Dim st As StackFrame = New StackTrace().GetFrame(0)
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & st.GetMethod().ReflectedType.ToString & vbCrLf & st.GetMethod().Name
+        End Try
+
+    End Function
+
+    '=========================================================================================
+    ' 処 理 名：伝票機能によってスプレッドの表示名称を変更します。
+    ' 関 数 名：DispSetting_By_DenpyoKinou
+    ' 戻 り 値：integer           0 = 正常終了　-255 = エラー発生
+    '           PO_ErrMsg       エラー発生時にエラーメッセージが返却されます。
+    ' 処理説明：
+    '           セット済みのスプレッドデータに依存した処理なので、
+    '           必ず SpdDataSet2 実行後に処理して下さい
+    '=========================================================================================
+    Private Function DispSetting_By_DenpyoKinou(ByRef PO_ErrMsg As String) As Integer
+        Const THIS_METHOD_NAME As String = "DispSetting_By_DenpyoKinou"    '本メソッド名
+        DispSetting_By_DenpyoKinou = -255                  '関数値（既定値＝エラー終了）
+        Try
+            PO_ErrMsg = ""
+
+            '企画項目名称を設定
+            '項目名称を設定します。
+            With m_SpdInfo.Fld(fldId.ShohinNm)
+                ' Header cells are addressed by row Dan and column Retu, the position the field
+                ' takes in the two-row layout. The ShohinNm column shows the caption held in
+                ' gstrKIKAKU_TITLE.
+                spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = gstrKIKAKU_TITLE
+            End With
+
+            '倉庫機能を使用しない場合
+
+            If gunyUSE_SOUKO <> genmKyokaKbn.Ari Then
+                With m_SpdInfo.Fld(fldId.KikakuType)
+                    .IsYuko = False
+                    .IsDisp = False
+                    .IsSkip = True
+
+                    spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""
+                End With
+                m_SpdInfo.Fld(fldId.KANRI3).IsYuko = False
+            End If
+
+            DispSetting_By_DenpyoKinou = 0
+        Catch ex As System.Exception
+            Dim st As StackFrame = New StackTrace().GetFrame(0)
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & st.GetMethod().ReflectedType.ToString & vbCrLf & st.GetMethod().Name
+        End Try
+    End Function
+
+End Class 'FRM_D01_001

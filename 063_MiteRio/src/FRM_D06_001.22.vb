@@ -1,0 +1,404 @@
+Option Strict Off
+Option Explicit On
+
+Imports FarPoint.Win.Spread
+Imports FarPoint.Win.Spread.CellType
+
+
+Imports VBReport
+
+Partial Public Class FRM_D06_001
+    Inherits FRM_COM01_001
+
+#Region "スプレッドイベント定義"
+
+    '------------------------------------------------------------------------------------------------------------------------------------------------------
+    '【SUB】電区情報出力_初期情報設定(Private)
+    '   @param  PI_FirstRow         - (I)     対象行
+    '                                         有効範囲：0から表の行数
+    '   @param  PI_RefreshTotal     - (I)     合計部を更新するかどうか
+    '   @param  PI_RefreshGenZaiko	- (I)     原材料一覧を更新するか否か 
+
+    '   <機能>  
+    '       商品を更新する					
+
+    '------------------------------------------------------------------------------------------------------------------------------------------------------
+    Private Sub SpdInput_On_Denku(ByVal PI_FirstRow As Integer, Optional ByVal PI_RefreshTotal As Boolean = True, Optional ByVal PI_RefreshGenZaiko As Boolean = True)
+
+        ' An empty WW_Err means no failure; Finally shows a message only when it has been set.
+        Dim WW_Err As String = ""
+
+        Dim WW_KihonKin As Decimal
+        Dim WW_Kin As Decimal
+        Dim WW_Genka As Decimal
+        Dim WW_KihonGenka As Decimal
+
+        Try
+
+            Dim I As Integer
+            Dim WW_SakuseiOR As Integer
+            Dim WW_DenkuCD As String
+            Dim WW_Strage As String
+            Dim WW_Suryo As Decimal
+            Dim WW_HinsyuCD As String
+            Dim WW_SyoriYmd As String
+            Dim I_HinSyuBnr As FKDef.genmHinSyuBnr
+            Dim WW_Tanka As Decimal
+            Dim WW_GenkaSuryo As Decimal
+            Dim WW_Genkatanka As Decimal
+            Dim WW_Kihon_Tanka As Decimal
+            Dim WW_Kihon_Tanka_G As Decimal
+            Dim WW_Teisei_Tanka As Decimal
+            Dim WW_Teisei_Tanka_G As Decimal
+
+            '作成OR項目
+            WW_SakuseiOR = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(47).Dan, m_SpdInfo.Fld(47).Retu)
+            '電区コード
+            WW_DenkuCD = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(32).Dan, m_SpdInfo.Fld(32).Retu)
+            I = FK07.FK07_GetDenkuIdx(m_DenkuJyuAll, WW_DenkuCD)
+            '貯区コード
+            WW_Strage = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(3).Dan, m_SpdInfo.Fld(3).Retu)
+            '数量
+            WW_Suryo = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(7).Dan, m_SpdInfo.Fld(7).Retu)
+            '品種コード
+            WW_HinsyuCD = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(40).Dan, m_SpdInfo.Fld(40).Retu)
+            '品種分類
+            I_HinSyuBnr = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(41).Dan, m_SpdInfo.Fld(41).Retu)
+            '処理年月日(接続日）
+            WW_SyoriYmd = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(10).Dan, m_SpdInfo.Fld(10).Retu)
+            '単価
+            WW_Tanka = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(12).Dan, m_SpdInfo.Fld(12).Retu)
+            '原材料数量
+            WW_GenkaSuryo = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(13).Dan, m_SpdInfo.Fld(13).Retu)
+            '原材料単価
+            WW_Genkatanka = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(15).Dan, m_SpdInfo.Fld(15).Retu)
+            '基本単価
+            WW_Kihon_Tanka = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(16).Dan, m_SpdInfo.Fld(16).Retu)
+            '基本原材料単価
+            WW_Kihon_Tanka_G = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(18).Dan, m_SpdInfo.Fld(18).Retu)
+            '訂正単価
+            WW_Teisei_Tanka = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(20).Dan, m_SpdInfo.Fld(20).Retu)
+            '訂正原材料単価
+            WW_Teisei_Tanka_G = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(22).Dan, m_SpdInfo.Fld(22).Retu)
+
+            ' The sign always comes from the category, never from the entered value. Taking Abs
+            ' first makes the step repeatable: -5 with SUR_FUGO = -1 stays -5 on every run instead
+            ' of flipping to 5. This runs for every row, before and regardless of the WW_SakuseiOR
+            ' check.
+            WW_Suryo = System.Math.Abs(WW_Suryo) * m_DenkuJyuAll(I).SUR_FUGO
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(7).Dan, m_SpdInfo.Fld(7).Retu, WW_Suryo)  'リビルド 20180710 
+
+            ' The four stored prices follow the same rule, all with TANKA_FUGO; for example 120
+            ' with TANKA_FUGO = -1 becomes -120. The unit prices in Fld(12) and Fld(15) are not
+            ' signed.
+            WW_Kihon_Tanka = System.Math.Abs(WW_Kihon_Tanka) * m_DenkuJyuAll(I).TANKA_FUGO
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(16).Dan, m_SpdInfo.Fld(16).Retu, WW_Kihon_Tanka)
+
+            WW_Kihon_Tanka_G = System.Math.Abs(WW_Kihon_Tanka_G) * m_DenkuJyuAll(I).TANKA_FUGO
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(18).Dan, m_SpdInfo.Fld(18).Retu, WW_Kihon_Tanka_G)
+
+            WW_Teisei_Tanka = System.Math.Abs(WW_Teisei_Tanka) * m_DenkuJyuAll(I).TANKA_FUGO
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(20).Dan, m_SpdInfo.Fld(20).Retu, WW_Teisei_Tanka)
+
+            WW_Teisei_Tanka_G = System.Math.Abs(WW_Teisei_Tanka_G) * m_DenkuJyuAll(I).TANKA_FUGO
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(22).Dan, m_SpdInfo.Fld(22).Retu, WW_Teisei_Tanka_G)
+
+            ' Clearing runs only for rows whose WW_SakuseiOR is 0. Other rows keep all their
+            ' fields and only get the signs and the recalculation below.
+            If WW_SakuseiOR = 0 Then
+                Select Case WW_DenkuCD
+                    Case "410", "420"
+                        ' For 410 and 420, only Fld(4) and Fld(5) are cleared, and only when there
+                        ' is no storage code. Product and prices stay.
+                        If WW_Strage = "" Then
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(4).Dan, m_SpdInfo.Fld(4).Retu, "")
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(5).Dan, m_SpdInfo.Fld(5).Retu, "")
+                        End If
+
+                    Case "412", "422"
+                        If WW_Strage = "" Then
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(4).Dan, m_SpdInfo.Fld(4).Retu, "")
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(5).Dan, m_SpdInfo.Fld(5).Retu, "")
+                            ' Exit Select skips the product substitution and all clearing below.
+                            ' With no storage code, the prices stay and are recalculated as they
+                            ' are.
+                            Exit Select
+                        End If
+
+                        '品種分類が100以上の場合は'001'単価変更用行'とする
+                        If CInt(I_HinSyuBnr) >= 100 Then
+                            WW_HinsyuCD = "001"
+                            I = FK07.FK07_GetHinsyuIdx(m_Hinsyu, WW_HinsyuCD, 0)
+                            ' The class comes from the "001" master entry so that the cell and the
+                            ' local passed to the calculations agree.
+                            I_HinSyuBnr = m_Hinsyu(I).HIN_SYU_BNR
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(40).Dan, m_SpdInfo.Fld(40).Retu, WW_HinsyuCD)
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(9).Dan, m_SpdInfo.Fld(9).Retu, m_Hinsyu(I).HIN_SYU_RM)
+                            SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(41).Dan, m_SpdInfo.Fld(41).Retu, I_HinSyuBnr)
+                        End If
+
+                        ' Only Fld(5) is cleared here, so Fld(4) keeps its value when a storage
+                        ' code is present.
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(5).Dan, m_SpdInfo.Fld(5).Retu, "")
+                        ' Emptying the local as well means the day count below gets an empty date,
+                        ' not the row's old one.
+                        WW_SyoriYmd = ""
+                        SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(10).Dan, m_SpdInfo.Fld(10).Retu, WW_SyoriYmd)
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(42).Dan, m_SpdInfo.Fld(42).Retu, "")
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(11).Dan, m_SpdInfo.Fld(11).Retu, "")
+
+                        ' Locals are zeroed together with their cells because the calculations
+                        ' after the Select read the locals, not the cells.
+                        WW_Tanka = 0
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(12).Dan, m_SpdInfo.Fld(12).Retu, WW_Tanka)
+                        WW_GenkaSuryo = 0
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(13).Dan, m_SpdInfo.Fld(13).Retu, WW_GenkaSuryo)
+                        SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(43).Dan, m_SpdInfo.Fld(43).Retu, 1)
+
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(14).Dan, m_SpdInfo.Fld(14).Retu, "")
+                        WW_Genkatanka = 0
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(15).Dan, m_SpdInfo.Fld(15).Retu, WW_Genkatanka)
+
+                        ' Fld(18) is not cleared in this branch, so its signed value still feeds
+                        ' the amount calculation below.
+                        WW_Kihon_Tanka = 0
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(16).Dan, m_SpdInfo.Fld(16).Retu, WW_Kihon_Tanka)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(17).Dan, m_SpdInfo.Fld(17).Retu, 0)
+
+                        WW_Teisei_Tanka = 0
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(20).Dan, m_SpdInfo.Fld(20).Retu, WW_Teisei_Tanka)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(21).Dan, m_SpdInfo.Fld(21).Retu, 0)
+                        WW_Teisei_Tanka_G = 0
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(22).Dan, m_SpdInfo.Fld(22).Retu, WW_Teisei_Tanka_G)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(23).Dan, m_SpdInfo.Fld(23).Retu, 0)
+
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(38).Dan, m_SpdInfo.Fld(38).Retu, 0)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(39).Dan, m_SpdInfo.Fld(39).Retu, 0)
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(44).Dan, m_SpdInfo.Fld(44).Retu, "")
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(24).Dan, m_SpdInfo.Fld(24).Retu, "")
+
+                    ' Unlike 412 and 422, this branch keeps Fld(5), Fld(44) and Fld(24) when a
+                    ' storage code is present, and it also clears Fld(33) and Fld(6) under the
+                    ' gunyUSE_SOUKO check.
+                    Case "413", "423"
+                        If WW_Strage = "" Then
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(4).Dan, m_SpdInfo.Fld(4).Retu, "")
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(5).Dan, m_SpdInfo.Fld(5).Retu, "")
+                            Exit Select
+                        End If
+
+                        '品種分類が100以上の場合は001行目とする
+                        If CInt(I_HinSyuBnr) >= 100 Then
+                            WW_HinsyuCD = "001"
+                            I = FK07.FK07_GetHinsyuIdx(m_Hinsyu, WW_HinsyuCD, 0)
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(40).Dan, m_SpdInfo.Fld(40).Retu, WW_HinsyuCD)
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(9).Dan, m_SpdInfo.Fld(9).Retu, m_Hinsyu(I).HIN_SYU_RM)
+                            I_HinSyuBnr = m_Hinsyu(I).HIN_SYU_BNR
+                            SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(41).Dan, m_SpdInfo.Fld(41).Retu, I_HinSyuBnr)
+                        End If
+
+                        'SUPPLY PILE
+                        If gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(33).Dan, m_SpdInfo.Fld(33).Retu, "")
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(6).Dan, m_SpdInfo.Fld(6).Retu, "")
+                        End If
+
+                        WW_SyoriYmd = ""
+                        SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(10).Dan, m_SpdInfo.Fld(10).Retu, WW_SyoriYmd)
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(42).Dan, m_SpdInfo.Fld(42).Retu, "")
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(11).Dan, m_SpdInfo.Fld(11).Retu, "")
+                        SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(43).Dan, m_SpdInfo.Fld(43).Retu, 1)
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(14).Dan, m_SpdInfo.Fld(14).Retu, "")
+
+                        WW_Tanka = 0
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(12).Dan, m_SpdInfo.Fld(12).Retu, WW_Tanka)
+                        WW_GenkaSuryo = 0
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(13).Dan, m_SpdInfo.Fld(13).Retu, WW_GenkaSuryo)
+
+                        WW_Genkatanka = 0
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(15).Dan, m_SpdInfo.Fld(15).Retu, WW_Genkatanka)
+
+                        ' As in 412 and 422, Fld(18) keeps its signed value here and is used for
+                        ' the amount.
+                        WW_Kihon_Tanka = 0
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(16).Dan, m_SpdInfo.Fld(16).Retu, WW_Kihon_Tanka)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(17).Dan, m_SpdInfo.Fld(17).Retu, 0)
+
+                        WW_Teisei_Tanka = 0
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(20).Dan, m_SpdInfo.Fld(20).Retu, WW_Teisei_Tanka)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(21).Dan, m_SpdInfo.Fld(21).Retu, 0)
+                        WW_Teisei_Tanka_G = 0
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(22).Dan, m_SpdInfo.Fld(22).Retu, WW_Teisei_Tanka_G)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(23).Dan, m_SpdInfo.Fld(23).Retu, 0)
+
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(38).Dan, m_SpdInfo.Fld(38).Retu, 0)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(39).Dan, m_SpdInfo.Fld(39).Retu, 0)
+
+                    Case Else
+
+                        ' Every code not listed above, including 490, clears the whole line,
+                        ' storage code included.
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(3).Dan, m_SpdInfo.Fld(3).Retu, "")
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(4).Dan, m_SpdInfo.Fld(4).Retu, "")
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(5).Dan, m_SpdInfo.Fld(5).Retu, "")
+
+                        'SUPPLY PILE
+                        If gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(33).Dan, m_SpdInfo.Fld(33).Retu, "")
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(6).Dan, m_SpdInfo.Fld(6).Retu, "")
+                        End If
+
+                        ' Zeroing WW_Suryo overrides the sign applied above, so the calculations
+                        ' receive quantity 0.
+                        WW_Suryo = 0
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(7).Dan, m_SpdInfo.Fld(7).Retu, WW_Suryo)
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(8).Dan, m_SpdInfo.Fld(8).Retu, "")
+                        WW_HinsyuCD = ""
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(40).Dan, m_SpdInfo.Fld(40).Retu, WW_HinsyuCD)
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(9).Dan, m_SpdInfo.Fld(9).Retu, "")
+                        ' The class is reset to Hanbai so that the calculations do not use the
+                        ' cleared product's class.
+                        I_HinSyuBnr = FKDef.genmHinSyuBnr.Hanbai
+                        SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(41).Dan, m_SpdInfo.Fld(41).Retu, I_HinSyuBnr)
+                        WW_SyoriYmd = ""
+                        SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(10).Dan, m_SpdInfo.Fld(10).Retu, WW_SyoriYmd)
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(42).Dan, m_SpdInfo.Fld(42).Retu, "")
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(11).Dan, m_SpdInfo.Fld(11).Retu, "")
+                        SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(43).Dan, m_SpdInfo.Fld(43).Retu, 1)
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(14).Dan, m_SpdInfo.Fld(14).Retu, "")
+
+                        WW_Tanka = 0
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(12).Dan, m_SpdInfo.Fld(12).Retu, WW_Tanka)
+                        WW_GenkaSuryo = 0
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(13).Dan, m_SpdInfo.Fld(13).Retu, WW_GenkaSuryo)
+
+                        WW_Genkatanka = 0
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(15).Dan, m_SpdInfo.Fld(15).Retu, WW_Genkatanka)
+
+                        WW_Kihon_Tanka = 0
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(16).Dan, m_SpdInfo.Fld(16).Retu, WW_Kihon_Tanka)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(17).Dan, m_SpdInfo.Fld(17).Retu, 0)
+                        WW_Kihon_Tanka_G = 0
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(18).Dan, m_SpdInfo.Fld(18).Retu, WW_Kihon_Tanka_G)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(19).Dan, m_SpdInfo.Fld(19).Retu, 0)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(36).Dan, m_SpdInfo.Fld(36).Retu, 0)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(37).Dan, m_SpdInfo.Fld(37).Retu, 0)
+
+                        WW_Teisei_Tanka = 0
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(20).Dan, m_SpdInfo.Fld(20).Retu, WW_Teisei_Tanka)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(21).Dan, m_SpdInfo.Fld(21).Retu, 0)
+                        WW_Teisei_Tanka_G = 0
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(22).Dan, m_SpdInfo.Fld(22).Retu, WW_Teisei_Tanka_G)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(23).Dan, m_SpdInfo.Fld(23).Retu, 0)
+
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(38).Dan, m_SpdInfo.Fld(38).Retu, 0)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(39).Dan, m_SpdInfo.Fld(39).Retu, 0)
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(44).Dan, m_SpdInfo.Fld(44).Retu, "")
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(24).Dan, m_SpdInfo.Fld(24).Retu, "")
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(34).Dan, m_SpdInfo.Fld(34).Retu, "")
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(27).Dan, m_SpdInfo.Fld(27).Retu, "")
+                        SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(35).Dan, m_SpdInfo.Fld(35).Retu, 0)
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(48).Dan, m_SpdInfo.Fld(48).Retu, "")
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(49).Dan, m_SpdInfo.Fld(49).Retu, "")
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(51).Dan, m_SpdInfo.Fld(51).Retu, 0)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(52).Dan, m_SpdInfo.Fld(52).Retu, 0)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(53).Dan, m_SpdInfo.Fld(53).Retu, 0)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(54).Dan, m_SpdInfo.Fld(54).Retu, 0)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(55).Dan, m_SpdInfo.Fld(55).Retu, 0)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(56).Dan, m_SpdInfo.Fld(56).Retu, 0)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(57).Dan, m_SpdInfo.Fld(57).Retu, 0)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(58).Dan, m_SpdInfo.Fld(58).Retu, 0)
+                        SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(60).Dan, m_SpdInfo.Fld(60).Retu, 0)
+                        SpdComm.SetCellValue_Boolean(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(61).Dan, m_SpdInfo.Fld(61).Retu, False)
+                        SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(62).Dan, m_SpdInfo.Fld(62).Retu, 0)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(63).Dan, m_SpdInfo.Fld(63).Retu, 0)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(64).Dan, m_SpdInfo.Fld(64).Retu, 0)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(65).Dan, m_SpdInfo.Fld(65).Retu, 0)
+
+                End Select
+            End If
+
+            '原価計算処理詳細設定
+            Dim WW_NOBESU As Decimal = 0
+            ' For rows cleared by the 412, 413 and Case Else branches, WW_SyoriYmd is the emptied
+            ' value here, not the date read from the row.
+            Com06.Com06_CalcNobeNissu(txtStartYmd.Text, WW_SyoriYmd, WW_NOBESU, 0, 0)
+
+            '原価
+            FK22.FK22_AutoCalc_Genka(WW_DenkuCD, I_HinSyuBnr, WW_Suryo, WW_Kihon_Tanka, WW_Tanka, WW_GenkaSuryo, WW_NOBESU, WW_Genkatanka, WW_Genka, "エラー表示する")
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(17).Dan, m_SpdInfo.Fld(17).Retu, WW_Genka)
+            SpdInput_On_Genka(PI_FirstRow, False)
+            '金額
+            FK22.FK22_AutoCalc_Kin_Jyu(WW_DenkuCD, I_HinSyuBnr, WW_Suryo, WW_Kihon_Tanka_G, WW_Tanka, WW_GenkaSuryo, WW_NOBESU, WW_Genkatanka, g_Toksk.KNG_HSU_FL, WW_Kin, "エラー表示する")
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(19).Dan, m_SpdInfo.Fld(19).Retu, WW_Kin)
+            SpdInput_On_Kin(PI_FirstRow, False)
+            '基本原価
+            FK22.FK22_AutoCalc_KihonKin(WW_DenkuCD, I_HinSyuBnr, WW_Suryo, WW_Teisei_Tanka, FKDef.genmKngHsuFl.Sisyagonyu, WW_KihonGenka, "エラー表示する")
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(21).Dan, m_SpdInfo.Fld(21).Retu, WW_KihonGenka)
+            SpdInput_On_KihonGenka(PI_FirstRow, False)
+            '基本金額
+            FK22.FK22_AutoCalc_KihonKin(WW_DenkuCD, I_HinSyuBnr, WW_Suryo, WW_Teisei_Tanka_G, g_Toksk.KNG_HSU_FL, WW_KihonKin, "エラー表示する")
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(23).Dan, m_SpdInfo.Fld(23).Retu, WW_KihonKin)
+            SpdInput_On_KihonKin(PI_FirstRow, False)
+
+
+            ' Cell states are set only after every value on the line is final.
+            SpdSetCellState_OneLine(PI_FirstRow)
+
+            '行を追加してよい場合
+            If m_GamenKyoka.RowAdd Then
+                ' Each slip line spans DanSuu sheet rows and PI_FirstRow is its first one, so this
+                ' holds only for the last line. With DanSuu = 2 and RowCount = 10, the last line
+                ' starts at row 8.
+                If PI_FirstRow = spd1_Main.RowCount - m_SpdInfo.DanSuu Then
+                    ' A new line is appended only when the last line receives category 490. 490 is
+                    ' not among the listed codes, so with WW_SakuseiOR = 0 the Case Else branch
+                    ' has already emptied this line.
+                    If WW_DenkuCD = "490" Then
+                        ' This unlocks Fld(0) on the line just completed, before the new line is
+                        ' appended below it.
+                        If m_GamenKyoka.RowDel AndAlso WW_SakuseiOR = 0 Then
+                            '行を削除してよい場合、　かつ、作成ORが0の1行のみのとき、最終行の削除を可能とする
+                            spd1_Main.Cells(PI_FirstRow + m_SpdInfo.Fld(0).Dan, m_SpdInfo.Fld(0).Retu).Locked = False
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(0).Dan, m_SpdInfo.Fld(0).Retu, True)
+                        End If
+                        ' Appending at RowCount puts the new line at the end. Renumbering has to
+                        ' follow so that the new line is included.
+                        Call SpdAddNewRow(spd1_Main.RowCount)
+                        SpdReNumber()
+                    End If
+
+                End If
+
+            End If
+
+            '******************************
+            '　 全て計算が終わった後に..
+            '******************************
+            If PI_RefreshTotal = True Then
+                ' Totals are refreshed after any new line has been added. When PI_RefreshTotal is
+                ' False, the totals are left as they were.
+                RefreshTotal(PI_FirstRow)
+            End If
+
+        Catch ex As Exception
+            ' The StackTrace is built here, so frame 0 names this method and its class, not the
+            ' called routine where the exception was thrown.
+            Dim st As New StackTrace
+            Dim sf As StackFrame
+            sf = st.GetFrame(0)
+            WW_Err = ex.Message & vbCrLf & vbCrLf & sf.GetMethod.ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
+        Finally
+            ' The exception is shown, not rethrown. Cells written before the failure keep their
+            ' new values and are not restored.
+            If WW_Err <> "" Then
+                MessageBox.Show(WW_Err, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            End If
+        End Try
+
+
+    End Sub
+
+#End Region
+
+End Class

@@ -1,0 +1,142 @@
+Option Strict Off
+Option Explicit On
+
+Imports FarPoint.Win.Spread.CellType
+Imports FarPoint.Win.Spread
+Imports FarPoint.Win
+Imports LornefenCommon
+Imports LornefenCommon.DbOperator
+Imports GrapeCity.Win.Editors
+Imports GrapeCity.Win.Editors.Fields
+
+
+Partial Public Class FRM_D06_001
+    Inherits FRM_COM01_001
+
+
+    '''<summary>
+    '''データ行の計算処理
+    '''</summary>
+    '''<param name="PI_FirstRow">処理を行う行（スプレッドの行）</param>
+    '''<param name="PI_RefreshTotal">行計の更新</param>
+    Private Sub SpdInput_On_Sur(ByVal PI_FirstRow As Integer, Optional ByVal PI_RefreshTotal As Boolean = True)
+
+        Dim strMsg As String = ""
+
+        'SetChange_Grid2をFALSEにすると他の入力項目との関連が消失
+        Dim bolSetChange_Grid2_IsTrue As Boolean = False
+
+        Dim strDenku_Index As String                            '伝区
+        Dim decSuryo As Decimal                                 '数量
+        Dim intHinSyuBnryo As FKDef.genmHinSyuBnr
+        Dim dteKyotuSet As String                               '共通設定（当日またはコピー元）
+        Dim decGenkaTanka As Decimal                            '原価単価
+        Dim decKihonGenTanka As Decimal                         '基本原単価
+        Dim decBaika As Decimal                                 '売価
+        Dim decHatYasu_GnrRt As Decimal                         '発注単価/原単価率
+        Dim decSejiGen_GnrRt As Decimal                         '製作原単価/原単価率
+        Dim decKbnTaniSryo_HinSyu As Decimal
+        Dim decKihonTanka As Decimal
+
+        Dim decGenkaHakouTanka As Decimal
+        Dim decGenkahakouGokeiKin As Decimal
+        Dim decJyutyuuTanka As Decimal
+        Dim decKihonGokeiKin As Decimal                         '基本金額合計
+
+
+        Try
+
+            'スプレッドから情報を抽出
+            With Me.m_SpdInfo
+
+                ' Each field sits at PI_FirstRow plus its .Dan offset, in column .Retu, so one
+                ' record can span several sheet rows.
+                strDenku_Index = SpdComm.GetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(32).Dan, .Fld(32).Retu)
+
+                '■伝区のIndex取得
+                FK07.FK07_GetDenkuIdx(m_DenkuJyuAll, strDenku_Index)
+
+                Call SpdComm.GetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(3).Dan, .Fld(3).Retu)
+
+                decSuryo = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(7).Dan, .Fld(7).Retu)                 '数量
+                intHinSyuBnryo = SpdComm.GetCellValue_Integer(Me.spd1_Main, PI_FirstRow + .Fld(41).Dan, .Fld(41).Retu)         '品種分類
+                ' dteKyotuSet is declared String, so the date value is converted implicitly under
+                ' Option Strict Off.
+                dteKyotuSet = SpdComm.GetCellValue_Date(Me.spd1_Main, PI_FirstRow + .Fld(10).Dan, .Fld(10).Retu)               '共通設定（当日またはコピー元）
+                decGenkaTanka = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(12).Dan, .Fld(12).Retu)           '原価単価                          
+                decKihonGenTanka = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(13).Dan, .Fld(13).Retu)        '基本原単価
+                decBaika = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu)                '売価                          
+                decHatYasu_GnrRt = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu)        '発注単価/原単価率
+                decSejiGen_GnrRt = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(18).Dan, .Fld(18).Retu)        '製作原単価/原単価率
+                decKbnTaniSryo_HinSyu = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(20).Dan, .Fld(20).Retu)   '区分単位数量
+                decKihonTanka = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(22).Dan, .Fld(22).Retu)           '基本単価
+
+
+            End With
+
+            Dim decNobesyuSuryo As Decimal
+            ' The elapsed-period quantity comes from the start-date box and this row's
+            ' common-setting date. It must be computed before both cost calculations below, which
+            ' take it as input.
+            Com06.Com06_CalcNobeNissu(Me.txtStartYmd.Text, dteKyotuSet, decNobesyuSuryo, 0, 0)
+
+
+            With Me.m_SpdInfo
+
+                '■原価単価計算
+                FK22.FK22_AutoCalc_Genka(strDenku_Index, intHinSyuBnryo, decSuryo, decHatYasu_GnrRt, decGenkaTanka,
+                                         decKihonGenTanka, decNobesyuSuryo, decBaika, decGenkaHakouTanka, "エラー表示する")
+
+                ' The flag is checked right after each write, and its follow-up handler runs only
+                ' when it is True. It is never reset to False here, so one True value also
+                ' triggers the later follow-up calls.
+                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu, decGenkaHakouTanka, bolSetChange_Grid2_IsTrue)
+                If bolSetChange_Grid2_IsTrue = True Then Call SpdInput_On_Genka(PI_FirstRow, False)
+
+                '■原価金額計算
+                FK22.FK22_AutoCalc_Kin_Jyu(strDenku_Index, intHinSyuBnryo, decSuryo, decSejiGen_GnrRt, decGenkaTanka,
+                                           decKihonGenTanka, decNobesyuSuryo, decBaika, MDL_Main.g_Toksk.KNG_HSU_FL, decGenkahakouGokeiKin, "エラー表示する")
+
+                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(19).Dan, .Fld(19).Retu, decGenkahakouGokeiKin, bolSetChange_Grid2_IsTrue)
+                If bolSetChange_Grid2_IsTrue = True Then Call SpdInput_On_Kin(PI_FirstRow, False)
+
+                '■基本原単価計算
+                FK22.FK22_AutoCalc_KihonKin(strDenku_Index, intHinSyuBnryo, decSuryo, decKbnTaniSryo_HinSyu, FKDef.genmKngHsuFl.KNG_HSU_FL_Maru2, decJyutyuuTanka, "エラー表示する")
+                ' Unlike the basic amount below, the basic cost unit price always uses the fixed
+                ' Maru2 rounding setting, not the customer's KNG_HSU_FL.
+                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(21).Dan, .Fld(21).Retu, decJyutyuuTanka, bolSetChange_Grid2_IsTrue)
+                If bolSetChange_Grid2_IsTrue = True Then Call SpdInput_On_KihonGenka(PI_FirstRow, False)
+
+                '■基本金額計算
+                FK22.FK22_AutoCalc_KihonKin(strDenku_Index, intHinSyuBnryo, decSuryo, decKihonTanka, MDL_Main.g_Toksk.KNG_HSU_FL, decKihonGokeiKin, "エラー表示する")
+                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(23).Dan, .Fld(23).Retu, decKihonGokeiKin, bolSetChange_Grid2_IsTrue)
+                If bolSetChange_Grid2_IsTrue = True Then Call SpdInput_On_KihonKin(PI_FirstRow, False)
+
+
+            End With
+
+            '行計の更新 20120202
+            If PI_RefreshTotal = True Then
+                ' When PI_RefreshTotal is False, the row totals are left stale and the caller must
+                ' refresh them.
+                Call RefreshTotal(PI_FirstRow)
+            End If
+
+        Catch ex As Exception
+            ' Frame 0 of a new StackTrace is this method, so the message names this class and
+            ' method.
+            Dim st As System.Diagnostics.StackTrace = New System.Diagnostics.StackTrace()
+            Dim sf As System.Diagnostics.StackFrame = st.GetFrame(0)
+            strMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod().ReflectedType.ToString() & vbCrLf & sf.GetMethod().Name
+        Finally
+            ' strMsg stays empty unless an exception was caught, so a successful run shows nothing
+            ' here.
+            If strMsg <> "" Then
+                MessageBox.Show(strMsg, Me.C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            End If
+        End Try
+
+    End Sub
+
+
+End Class

@@ -1,0 +1,2762 @@
+Partial Class FRM_D06_001
+    Inherits FRM_COM01_001
+
+    'この呼び出しは、Windows フォーム デザイナーで必要です。
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Dim DateMinuteDisplayField1 As GrapeCity.Win.Editors.Fields.DateMinuteDisplayField = New GrapeCity.Win.Editors.Fields.DateMinuteDisplayField()
+        Dim DateLiteralDisplayField1 As GrapeCity.Win.Editors.Fields.DateLiteralDisplayField = New GrapeCity.Win.Editors.Fields.DateLiteralDisplayField()
+        Dim DateSecondDisplayField1 As GrapeCity.Win.Editors.Fields.DateSecondDisplayField = New GrapeCity.Win.Editors.Fields.DateSecondDisplayField()
+        Dim DateMinuteField1 As GrapeCity.Win.Editors.Fields.DateMinuteField = New GrapeCity.Win.Editors.Fields.DateMinuteField()
+        Dim DateLiteralField1 As GrapeCity.Win.Editors.Fields.DateLiteralField = New GrapeCity.Win.Editors.Fields.DateLiteralField()
+        Dim DateSecondField1 As GrapeCity.Win.Editors.Fields.DateSecondField = New GrapeCity.Win.Editors.Fields.DateSecondField()
+        Dim ListHeader1 As GrapeCity.Win.Editors.ListHeader = New GrapeCity.Win.Editors.ListHeader()
+        Dim ItemTemplate1 As GrapeCity.Win.Editors.ItemTemplate = New GrapeCity.Win.Editors.ItemTemplate()
+        Dim ItemTemplate2 As GrapeCity.Win.Editors.ItemTemplate = New GrapeCity.Win.Editors.ItemTemplate()
+        Dim CheckBoxCellType1 As FarPoint.Win.Spread.CellType.CheckBoxCellType = New FarPoint.Win.Spread.CellType.CheckBoxCellType()
+        Dim TextCellType1 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Dim TextCellType2 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Dim TextCellType3 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Dim TextCellType4 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Dim TextCellType5 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Dim TextCellType6 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Dim TextCellType7 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Dim NumberCellType1 As FarPoint.Win.Spread.CellType.NumberCellType = New FarPoint.Win.Spread.CellType.NumberCellType()
+        Dim NumberCellType2 As FarPoint.Win.Spread.CellType.NumberCellType = New FarPoint.Win.Spread.CellType.NumberCellType()
+        Dim NumberCellType3 As FarPoint.Win.Spread.CellType.NumberCellType = New FarPoint.Win.Spread.CellType.NumberCellType()
+        Dim NumberCellType4 As FarPoint.Win.Spread.CellType.NumberCellType = New FarPoint.Win.Spread.CellType.NumberCellType()
+        Dim TextCellType9 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Dim CheckBoxCellType2 As FarPoint.Win.Spread.CellType.CheckBoxCellType = New FarPoint.Win.Spread.CellType.CheckBoxCellType()
+        Dim TextCellType10 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Dim TextCellType11 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Dim TextCellType12 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Dim TextCellType13 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Dim TextCellType14 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Dim TextCellType15 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Dim TextCellType16 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Dim NumberCellType5 As FarPoint.Win.Spread.CellType.NumberCellType = New FarPoint.Win.Spread.CellType.NumberCellType()
+        Dim TextCellType17 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Dim NumberCellType6 As FarPoint.Win.Spread.CellType.NumberCellType = New FarPoint.Win.Spread.CellType.NumberCellType()
+        Dim TextCellType18 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Dim TextCellType19 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Me.Ani_ProgressRev1 = New MiteRio.Ani_ProgressRev()
+        Me.grpKey = New System.Windows.Forms.GroupBox()
+        Me.pnlKey = New System.Windows.Forms.Panel()
+        Me.cboSimeType = New MiteRio.Ctl_GcColorCombo(Me.components)
+        Me.lblSimeType_Title = New System.Windows.Forms.Label()
+        Me.lblDenpyoSyu = New System.Windows.Forms.Label()
+        Me.txtMitNo = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.DropDownButton13 = New GrapeCity.Win.Editors.DropDownButton()
+        Me.lblMitNo_Title = New System.Windows.Forms.Label()
+        Me.cboTaxProcFl = New MiteRio.Ctl_GcColorCombo(Me.components)
+        Me.txtJyuNo = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.DropDownButton2 = New GrapeCity.Win.Editors.DropDownButton()
+        Me.lblJyuNo_Title = New System.Windows.Forms.Label()
+        Me.txtTokskCd = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.DropDownButton10 = New GrapeCity.Win.Editors.DropDownButton()
+        Me.txtTokskNm2 = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.lblZeiKbn_Title = New System.Windows.Forms.Label()
+        Me.lblTokskSime = New System.Windows.Forms.Label()
+        Me.lblToksk_Title = New System.Windows.Forms.Label()
+        Me.txtTokskNm1 = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.txtGenbaNm2 = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.txtGenbaNm1 = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.txtGenbaCd = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.DropDownButton12 = New GrapeCity.Win.Editors.DropDownButton()
+        Me.lblGenba_Title = New System.Windows.Forms.Label()
+        Me.grpHd = New System.Windows.Forms.GroupBox()
+        Me.pnlHd = New System.Windows.Forms.Panel()
+        Me.pnlHdLine_10 = New System.Windows.Forms.Panel()
+        Me.chkDenchoUpload = New System.Windows.Forms.CheckBox()
+        Me.lblFilePath = New System.Windows.Forms.LinkLabel()
+        Me.btnFileClear = New System.Windows.Forms.Button()
+        Me.btnFileSansyo = New System.Windows.Forms.Button()
+        Me.lblFilePath_Title = New System.Windows.Forms.Label()
+        Me.Panel2 = New System.Windows.Forms.Panel()
+        Me.pnlSimeYmdFirst = New System.Windows.Forms.Panel()
+        Me.txtSimeYmd = New MiteRio.Ctl_GcColorDate(Me.components)
+        Me.radSimeYmdFirst_SimeSitei = New MiteRio.Ctl_ColorRadio()
+        Me.radSimeYmdFirst_UriKijun = New MiteRio.Ctl_ColorRadio()
+        Me.lblSimeYmdFirst = New System.Windows.Forms.Label()
+        Me.Panel1 = New System.Windows.Forms.Panel()
+        Me.lblTekiyou_Title = New System.Windows.Forms.Label()
+        Me.lblMemo = New System.Windows.Forms.Label()
+        Me.txtTekiCd = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.DropDownButton5 = New GrapeCity.Win.Editors.DropDownButton()
+        Me.btnMemo = New System.Windows.Forms.Button()
+        Me.txtTekiNm = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.pnlHdLine_7 = New System.Windows.Forms.Panel()
+        Me.txtKenmei = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.lblKenmei_Title = New System.Windows.Forms.Label()
+        Me.lblTokskTno_Title = New System.Windows.Forms.Label()
+        Me.txtTokskTno = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.pnlHdLine_6 = New System.Windows.Forms.Panel()
+        Me.lblTanto_Title = New System.Windows.Forms.Label()
+        Me.lblJigyou_Title = New System.Windows.Forms.Label()
+        Me.lblGotantou_Sama = New System.Windows.Forms.Label()
+        Me.lblJigyouRm = New System.Windows.Forms.Label()
+        Me.txtGotantou = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.lblTanRm = New System.Windows.Forms.Label()
+        Me.txtTanCd = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.DropDownButton3 = New GrapeCity.Win.Editors.DropDownButton()
+        Me.lblGotantou_Title = New System.Windows.Forms.Label()
+        Me.pnlHdLine_4 = New System.Windows.Forms.Panel()
+        Me.txtUnsoTanCd = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.DropDownButton1 = New GrapeCity.Win.Editors.DropDownButton()
+        Me.lblJyuYmd_Title = New System.Windows.Forms.Label()
+        Me.lblUnsoTanto_Title = New System.Windows.Forms.Label()
+        Me.lblUnsoTanRm = New System.Windows.Forms.Label()
+        Me.txtDenYmd = New MiteRio.Ctl_GcColorDate(Me.components)
+        Me.lblStartYmd_Title = New System.Windows.Forms.Label()
+        Me.txtStartYmd = New MiteRio.Ctl_GcColorDate(Me.components)
+        Me.lblHaitYmd_Title = New System.Windows.Forms.Label()
+        Me.txtHaitYmd = New MiteRio.Ctl_GcColorDate(Me.components)
+        Me.txtHaitTime = New MiteRio.Ctl_GcColorDate_NoFormat(Me.components)
+        Me.lblHaitTime_Title = New System.Windows.Forms.Label()
+        Me.pnlHdLine_2 = New System.Windows.Forms.Panel()
+        Me.lblAdr_Title = New System.Windows.Forms.Label()
+        Me.txtAdr1 = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.txtAdr2 = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.txtPostNo = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.pnlHdLine_1 = New System.Windows.Forms.Panel()
+        Me.txtTelNo = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.lblTelNo_Title = New System.Windows.Forms.Label()
+        Me.pnlSetumei = New System.Windows.Forms.Panel()
+        Me.lblSetumei = New System.Windows.Forms.Label()
+        Me.pnlSokuden = New System.Windows.Forms.Panel()
+        Me.chkSokudenNhnSeq = New MiteRio.Ctl_ColorCheck()
+        Me.chkSokudenSyukka = New MiteRio.Ctl_ColorCheck()
+        Me.grpBd = New System.Windows.Forms.GroupBox()
+        Me.pnlBd_Spd = New System.Windows.Forms.Panel()
+        Me.cboEditor_IdleKbn = New MiteRio.Ctl_GcColorCombo(Me.components)
+        Me.cboEditor_KanriNo = New MiteRio.Ctl_GcColorCombo(Me.components)
+        Me.cboEditor_Kazei = New MiteRio.Ctl_GcColorCombo(Me.components)
+        Me.cboEditor_HenkKbn = New MiteRio.Ctl_GcColorCombo(Me.components)
+        Me.cboEditor_HaitKbn = New MiteRio.Ctl_GcColorCombo(Me.components)
+        Me.txtEditorStr_Cd = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.DropDownButton6 = New GrapeCity.Win.Editors.DropDownButton()
+        Me.cboEditor_Tani = New MiteRio.Ctl_GcColorCombo(Me.components)
+        Me.cboEditor_Hinsyu = New MiteRio.Ctl_GcColorCombo(Me.components)
+        Me.cboEditor_Denku = New MiteRio.Ctl_GcColorCombo(Me.components)
+        Me.txtEditorYmd = New MiteRio.Ctl_GcColorDate(Me.components)
+        Me.txtEditorNum = New MiteRio.Ctl_GcColorNum(Me.components)
+        Me.DropDownButton8 = New GrapeCity.Win.Editors.DropDownButton()
+        Me.txtEditorStr_Nm = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.DropDownButton7 = New GrapeCity.Win.Editors.DropDownButton()
+        Me.spd1 = New FarPoint.Win.Spread.FpSpread()
+        Me.spd1_Main = New FarPoint.Win.Spread.SheetView()
+        Me.pnlBd_Total = New System.Windows.Forms.Panel()
+        Me.btnMeisaiKakudai = New System.Windows.Forms.Button()
+        Me.btnSyukkaTorikesi = New System.Windows.Forms.Button()
+        Me.lblZeiOffSum = New System.Windows.Forms.Label()
+        Me.lblZeiOffSum_Title = New System.Windows.Forms.Label()
+        Me.lblGokeiKin = New System.Windows.Forms.Label()
+        Me.lblKihonSum = New System.Windows.Forms.Label()
+        Me.lblGokeiKin_Title = New System.Windows.Forms.Label()
+        Me.lblKihonSum_Title = New System.Windows.Forms.Label()
+        Me.lblOtherSum = New System.Windows.Forms.Label()
+        Me.lblOtherSum_Title = New System.Windows.Forms.Label()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.lblJurSum = New System.Windows.Forms.Label()
+        Me.lblJurSum_Title = New System.Windows.Forms.Label()
+        Me.txtZeiSum = New MiteRio.Ctl_GcColorNum(Me.components)
+        Me.DropDownButton9 = New GrapeCity.Win.Editors.DropDownButton()
+        Me.lblZeiSum_Title = New System.Windows.Forms.Label()
+        Me.lblArariRitu = New System.Windows.Forms.Label()
+        Me.lblArariRitu_Title = New System.Windows.Forms.Label()
+        Me.lblArariGak = New System.Windows.Forms.Label()
+        Me.lblArariGak_Title = New System.Windows.Forms.Label()
+        Me.lblRentalSum = New System.Windows.Forms.Label()
+        Me.lblRentalSum_Title = New System.Windows.Forms.Label()
+        Me.bgwKousin = New System.ComponentModel.BackgroundWorker()
+        Me.lblMode = New System.Windows.Forms.Label()
+        Me.mnuSpd = New System.Windows.Forms.ContextMenuStrip(Me.components)
+        Me.mnuRowIns = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuRowUp = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuRowDown = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator()
+        Me.mnuHint = New System.Windows.Forms.ToolStripMenuItem()
+        Me.bgwKick_WithWait = New System.ComponentModel.BackgroundWorker()
+        Me.GcShortcut1 = New GrapeCity.Win.Editors.GcShortcut(Me.components)
+        Me.bgwKick_NoWait = New System.ComponentModel.BackgroundWorker()
+        Me.bgwKick_NoWait_Mit = New System.ComponentModel.BackgroundWorker()
+        Me.bgwKick_NoWait_Nhn = New System.ComponentModel.BackgroundWorker()
+        Me.lblDenpyoInfo = New System.Windows.Forms.Label()
+        Me.txtGotantouCd = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.DropDownButton4 = New GrapeCity.Win.Editors.DropDownButton()
+        Me.lblGotantouTel = New System.Windows.Forms.Label()
+        Me.pnlFoot.SuspendLayout()
+        Me.pnlTitle.SuspendLayout()
+        Me.pnl1.SuspendLayout()
+        Me.grpKey.SuspendLayout()
+        Me.pnlKey.SuspendLayout()
+        CType(Me.cboSimeType, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtMitNo, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.cboTaxProcFl, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtJyuNo, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtTokskCd, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtTokskNm2, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtTokskNm1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtGenbaNm2, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtGenbaNm1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtGenbaCd, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.grpHd.SuspendLayout()
+        Me.pnlHd.SuspendLayout()
+        Me.pnlHdLine_10.SuspendLayout()
+        Me.Panel2.SuspendLayout()
+        Me.pnlSimeYmdFirst.SuspendLayout()
+        CType(Me.txtSimeYmd, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.Panel1.SuspendLayout()
+        CType(Me.txtTekiCd, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtTekiNm, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.pnlHdLine_7.SuspendLayout()
+        CType(Me.txtKenmei, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtTokskTno, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.pnlHdLine_6.SuspendLayout()
+        CType(Me.txtGotantou, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtTanCd, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.pnlHdLine_4.SuspendLayout()
+        CType(Me.txtUnsoTanCd, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtDenYmd, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtStartYmd, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtHaitYmd, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtHaitTime, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.pnlHdLine_2.SuspendLayout()
+        CType(Me.txtAdr1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtAdr2, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtPostNo, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.pnlHdLine_1.SuspendLayout()
+        CType(Me.txtTelNo, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.pnlSetumei.SuspendLayout()
+        Me.pnlSokuden.SuspendLayout()
+        Me.grpBd.SuspendLayout()
+        Me.pnlBd_Spd.SuspendLayout()
+        CType(Me.cboEditor_IdleKbn, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.cboEditor_KanriNo, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.cboEditor_Kazei, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.cboEditor_HenkKbn, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.cboEditor_HaitKbn, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtEditorStr_Cd, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.cboEditor_Tani, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.cboEditor_Hinsyu, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.cboEditor_Denku, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtEditorYmd, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtEditorNum, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtEditorStr_Nm, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.spd1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.spd1_Main, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.pnlBd_Total.SuspendLayout()
+        CType(Me.txtZeiSum, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.mnuSpd.SuspendLayout()
+        CType(Me.txtGotantouCd, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'pnlFoot
+        '
+        Me.pnlFoot.Controls.Add(Me.lblDenpyoInfo)
+        Me.pnlFoot.Location = New System.Drawing.Point(0, 560)
+        Me.pnlFoot.Size = New System.Drawing.Size(1582, 42)
+        Me.pnlFoot.TabIndex = 3
+        Me.pnlFoot.Controls.SetChildIndex(Me.lblF6, 0)
+        Me.pnlFoot.Controls.SetChildIndex(Me.lblF7, 0)
+        Me.pnlFoot.Controls.SetChildIndex(Me.lblF8, 0)
+        Me.pnlFoot.Controls.SetChildIndex(Me.lblF9, 0)
+        Me.pnlFoot.Controls.SetChildIndex(Me.lblF10, 0)
+        Me.pnlFoot.Controls.SetChildIndex(Me.lblF11, 0)
+        Me.pnlFoot.Controls.SetChildIndex(Me.lblF12, 0)
+        Me.pnlFoot.Controls.SetChildIndex(Me.lblF5, 0)
+        Me.pnlFoot.Controls.SetChildIndex(Me.btnF9, 0)
+        Me.pnlFoot.Controls.SetChildIndex(Me.btnF10, 0)
+        Me.pnlFoot.Controls.SetChildIndex(Me.btnF8, 0)
+        Me.pnlFoot.Controls.SetChildIndex(Me.btnF11, 0)
+        Me.pnlFoot.Controls.SetChildIndex(Me.btnF7, 0)
+        Me.pnlFoot.Controls.SetChildIndex(Me.btnF12, 0)
+        Me.pnlFoot.Controls.SetChildIndex(Me.btnF6, 0)
+        Me.pnlFoot.Controls.SetChildIndex(Me.btnF5, 0)
+        Me.pnlFoot.Controls.SetChildIndex(Me.lblDenpyoInfo, 0)
+        '
+        'btnF5
+        '
+        Me.btnF5.Text = "更新/出荷"
+        '
+        'btnF11
+        '
+        Me.btnF11.Text = "一時保存"
+        '
+        'btnF8
+        '
+        Me.btnF8.Text = "修正"
+        '
+        'btnF10
+        '
+        Me.btnF10.Text = "伝票複写"
+        '
+        'pnlTitle
+        '
+        Me.pnlTitle.Controls.Add(Me.lblMode)
+        Me.pnlTitle.Controls.Add(Me.Ani_ProgressRev1)
+        Me.pnlTitle.Size = New System.Drawing.Size(1582, 34)
+        Me.pnlTitle.TabIndex = 0
+        Me.pnlTitle.Controls.SetChildIndex(Me.Ani_ProgressRev1, 0)
+        Me.pnlTitle.Controls.SetChildIndex(Me.lblFrmTitle, 0)
+        Me.pnlTitle.Controls.SetChildIndex(Me.lblMode, 0)
+        '
+        'lblFrmTitle
+        '
+        Me.lblFrmTitle.TabIndex = 0
+        Me.lblFrmTitle.Text = C_GAMEN_NAME
+        '
+        'pnl1
+        '
+        Me.pnl1.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.pnl1.Controls.Add(Me.grpBd)
+        Me.pnl1.Controls.Add(Me.grpHd)
+        Me.pnl1.Controls.Add(Me.grpKey)
+        Me.pnl1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.pnl1.Location = New System.Drawing.Point(0, 34)
+        Me.pnl1.Size = New System.Drawing.Size(1582, 478)
+        Me.pnl1.TabIndex = 1
+        '
+        'Ani_ProgressRev1
+        '
+        Me.Ani_ProgressRev1.BackColor = System.Drawing.Color.Transparent
+        Me.Ani_ProgressRev1.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Ani_ProgressRev1.Location = New System.Drawing.Point(456, 3)
+        Me.Ani_ProgressRev1.Name = "Ani_ProgressRev1"
+        Me.Ani_ProgressRev1.Size = New System.Drawing.Size(80, 8)
+        Me.Ani_ProgressRev1.StepInterval = 100
+        Me.Ani_ProgressRev1.TabIndex = 1
+        Me.Ani_ProgressRev1.TopDotColor = System.Drawing.Color.OrangeRed
+        Me.Ani_ProgressRev1.Visible = False
+        '
+        'grpKey
+        '
+        Me.grpKey.BackColor = System.Drawing.Color.Transparent
+        Me.grpKey.Controls.Add(Me.pnlKey)
+        Me.grpKey.Dock = System.Windows.Forms.DockStyle.Top
+        Me.grpKey.Location = New System.Drawing.Point(0, 0)
+        Me.grpKey.Name = "grpKey"
+        Me.grpKey.Size = New System.Drawing.Size(1580, 64)
+        Me.grpKey.TabIndex = 1
+        Me.grpKey.TabStop = False
+        Me.grpKey.Text = "伝票指定"
+        '
+        'pnlKey
+        '
+        Me.pnlKey.Controls.Add(Me.cboSimeType)
+        Me.pnlKey.Controls.Add(Me.lblSimeType_Title)
+        Me.pnlKey.Controls.Add(Me.lblDenpyoSyu)
+        Me.pnlKey.Controls.Add(Me.txtMitNo)
+        Me.pnlKey.Controls.Add(Me.lblMitNo_Title)
+        Me.pnlKey.Controls.Add(Me.cboTaxProcFl)
+        Me.pnlKey.Controls.Add(Me.txtJyuNo)
+        Me.pnlKey.Controls.Add(Me.lblJyuNo_Title)
+        Me.pnlKey.Controls.Add(Me.txtTokskCd)
+        Me.pnlKey.Controls.Add(Me.txtTokskNm2)
+        Me.pnlKey.Controls.Add(Me.lblZeiKbn_Title)
+        Me.pnlKey.Controls.Add(Me.lblTokskSime)
+        Me.pnlKey.Controls.Add(Me.lblToksk_Title)
+        Me.pnlKey.Controls.Add(Me.txtTokskNm1)
+        Me.pnlKey.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.pnlKey.Location = New System.Drawing.Point(3, 16)
+        Me.pnlKey.Name = "pnlKey"
+        Me.pnlKey.Size = New System.Drawing.Size(1574, 45)
+        Me.pnlKey.TabIndex = 0
+        '
+        'cboSimeType
+        '
+        Me.cboSimeType.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.[Default]
+        Me.cboSimeType.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.cboSimeType.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.cboSimeType.DisabledForeColor = System.Drawing.Color.Black
+        Me.cboSimeType.DropDown.AllowResize = False
+        Me.cboSimeType.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboSimeType.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.cboSimeType.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.cboSimeType.ListDisabledItemStyle.BackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.cboSimeType.ListDisabledItemStyle.ForeColor = System.Drawing.Color.Black
+        Me.cboSimeType.ListHeaderPane.Visible = False
+        Me.cboSimeType.Location = New System.Drawing.Point(545, 1)
+        Me.cboSimeType.Name = "cboSimeType"
+        Me.cboSimeType.Padding = New System.Windows.Forms.Padding(1, 0, 1, 1)
+        Me.cboSimeType.Size = New System.Drawing.Size(75, 19)
+        Me.cboSimeType.Spin.Wrap = False
+        Me.cboSimeType.TabIndex = 3
+        '
+        'lblSimeType_Title
+        '
+        Me.lblSimeType_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblSimeType_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblSimeType_Title.Location = New System.Drawing.Point(454, 1)
+        Me.lblSimeType_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblSimeType_Title.Name = "lblSimeType_Title"
+        Me.lblSimeType_Title.Size = New System.Drawing.Size(90, 19)
+        Me.lblSimeType_Title.TabIndex = 25
+        Me.lblSimeType_Title.Text = "締切形式"
+        Me.lblSimeType_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'lblDenpyoSyu
+        '
+        Me.lblDenpyoSyu.AutoEllipsis = True
+        Me.lblDenpyoSyu.AutoSize = True
+        Me.lblDenpyoSyu.ForeColor = System.Drawing.Color.Blue
+        Me.lblDenpyoSyu.Location = New System.Drawing.Point(812, 25)
+        Me.lblDenpyoSyu.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblDenpyoSyu.MaximumSize = New System.Drawing.Size(430, 17)
+        Me.lblDenpyoSyu.Name = "lblDenpyoSyu"
+        Me.lblDenpyoSyu.Size = New System.Drawing.Size(77, 13)
+        Me.lblDenpyoSyu.TabIndex = 23
+        Me.lblDenpyoSyu.Text = "インポート"
+        Me.lblDenpyoSyu.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'txtMitNo
+        '
+        Me.txtMitNo.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.[Default]
+        Me.txtMitNo.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.[Default]
+        Me.txtMitNo.AllowSpace = GrapeCity.Win.Editors.AllowSpace.NotAllow
+        Me.txtMitNo.ContentAlignment = System.Drawing.ContentAlignment.MiddleRight
+        Me.txtMitNo.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtMitNo.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtMitNo.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.AutoFormatting
+        Me.txtMitNo.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtMitNo.Format = "Aa9"
+        Me.txtMitNo.HighlightText = True
+        Me.txtMitNo.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtMitNo.Location = New System.Drawing.Point(318, 1)
+        Me.txtMitNo.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.txtMitNo.MaxLength = 9
+        Me.txtMitNo.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Character
+        Me.txtMitNo.Name = "txtMitNo"
+        Me.txtMitNo.SideButtons.AddRange(New GrapeCity.Win.Editors.SideButtonBase() {Me.DropDownButton13})
+        Me.txtMitNo.Size = New System.Drawing.Size(90, 19)
+        Me.txtMitNo.TabIndex = 1
+        Me.txtMitNo.Text = "XXXXQXXXX"
+        '
+        'DropDownButton13
+        '
+        Me.DropDownButton13.Name = "DropDownButton13"
+        '
+        'lblMitNo_Title
+        '
+        Me.lblMitNo_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblMitNo_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblMitNo_Title.Location = New System.Drawing.Point(227, 1)
+        Me.lblMitNo_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblMitNo_Title.Name = "lblMitNo_Title"
+        Me.lblMitNo_Title.Size = New System.Drawing.Size(90, 19)
+        Me.lblMitNo_Title.TabIndex = 14
+        Me.lblMitNo_Title.Text = "見積No"
+        Me.lblMitNo_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'cboTaxProcFl
+        '
+        Me.cboTaxProcFl.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.[Default]
+        Me.cboTaxProcFl.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.cboTaxProcFl.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.cboTaxProcFl.DisabledForeColor = System.Drawing.Color.Black
+        Me.cboTaxProcFl.DropDown.AllowResize = False
+        Me.cboTaxProcFl.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboTaxProcFl.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.cboTaxProcFl.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.cboTaxProcFl.ListDisabledItemStyle.BackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.cboTaxProcFl.ListDisabledItemStyle.ForeColor = System.Drawing.Color.Black
+        Me.cboTaxProcFl.ListHeaderPane.Visible = False
+        Me.cboTaxProcFl.Location = New System.Drawing.Point(861, 1)
+        Me.cboTaxProcFl.Name = "cboTaxProcFl"
+        Me.cboTaxProcFl.Padding = New System.Windows.Forms.Padding(1, 0, 1, 1)
+        Me.cboTaxProcFl.Size = New System.Drawing.Size(125, 19)
+        Me.cboTaxProcFl.Spin.Wrap = False
+        Me.cboTaxProcFl.TabIndex = 4
+        '
+        'txtJyuNo
+        '
+        Me.txtJyuNo.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.[Default]
+        Me.txtJyuNo.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.[Default]
+        Me.txtJyuNo.AllowSpace = GrapeCity.Win.Editors.AllowSpace.NotAllow
+        Me.txtJyuNo.ContentAlignment = System.Drawing.ContentAlignment.MiddleRight
+        Me.txtJyuNo.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtJyuNo.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtJyuNo.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.AutoFormatting
+        Me.txtJyuNo.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtJyuNo.Format = "Aa9"
+        Me.txtJyuNo.HighlightText = True
+        Me.txtJyuNo.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtJyuNo.Location = New System.Drawing.Point(91, 1)
+        Me.txtJyuNo.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.txtJyuNo.MaxLength = 9
+        Me.txtJyuNo.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Character
+        Me.txtJyuNo.Name = "txtJyuNo"
+        Me.txtJyuNo.SideButtons.AddRange(New GrapeCity.Win.Editors.SideButtonBase() {Me.DropDownButton2})
+        Me.txtJyuNo.Size = New System.Drawing.Size(90, 19)
+        Me.txtJyuNo.TabIndex = 0
+        Me.txtJyuNo.Text = "XXXXQXXXX"
+        '
+        'DropDownButton2
+        '
+        Me.DropDownButton2.Name = "DropDownButton2"
+        '
+        'lblJyuNo_Title
+        '
+        Me.lblJyuNo_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblJyuNo_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblJyuNo_Title.Location = New System.Drawing.Point(0, 1)
+        Me.lblJyuNo_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblJyuNo_Title.Name = "lblJyuNo_Title"
+        Me.lblJyuNo_Title.Size = New System.Drawing.Size(90, 19)
+        Me.lblJyuNo_Title.TabIndex = 2
+        Me.lblJyuNo_Title.Text = "受注No"
+        Me.lblJyuNo_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'txtTokskCd
+        '
+        Me.txtTokskCd.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.[Default]
+        Me.txtTokskCd.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.[Default]
+        Me.txtTokskCd.AllowSpace = GrapeCity.Win.Editors.AllowSpace.NotAllow
+        Me.txtTokskCd.BackColor = System.Drawing.Color.White
+        Me.txtTokskCd.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtTokskCd.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtTokskCd.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtTokskCd.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.AutoFormatting
+        Me.txtTokskCd.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtTokskCd.ForeColor = System.Drawing.Color.Black
+        Me.txtTokskCd.Format = "Aa9"
+        Me.txtTokskCd.HighlightText = True
+        Me.txtTokskCd.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtTokskCd.Location = New System.Drawing.Point(91, 22)
+        Me.txtTokskCd.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.txtTokskCd.MaxLength = 14
+        Me.txtTokskCd.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Character
+        Me.txtTokskCd.Name = "txtTokskCd"
+        Me.txtTokskCd.SideButtons.AddRange(New GrapeCity.Win.Editors.SideButtonBase() {Me.DropDownButton10})
+        Me.txtTokskCd.Size = New System.Drawing.Size(135, 19)
+        Me.txtTokskCd.TabIndex = 2
+        Me.txtTokskCd.Text = "XXXXQXXXXQXXXX"
+        '
+        'DropDownButton10
+        '
+        Me.DropDownButton10.Name = "DropDownButton10"
+        '
+        'txtTokskNm2
+        '
+        Me.txtTokskNm2.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.[Default]
+        Me.txtTokskNm2.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.[Default]
+        Me.txtTokskNm2.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtTokskNm2.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtTokskNm2.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtTokskNm2.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.AutoFormatting
+        Me.txtTokskNm2.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtTokskNm2.HighlightText = True
+        Me.txtTokskNm2.ImeMode = System.Windows.Forms.ImeMode.Hiragana
+        Me.txtTokskNm2.Location = New System.Drawing.Point(519, 22)
+        Me.txtTokskNm2.MaxLength = 40
+        Me.txtTokskNm2.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Character
+        Me.txtTokskNm2.Name = "txtTokskNm2"
+        Me.txtTokskNm2.Size = New System.Drawing.Size(290, 19)
+        Me.txtTokskNm2.TabIndex = 6
+        Me.txtTokskNm2.Text = "ＫＫＫＫＱＫＫＫＫＱＫＫＫＫＱＫＫＫＫＱ"
+        '
+        'lblZeiKbn_Title
+        '
+        Me.lblZeiKbn_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblZeiKbn_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblZeiKbn_Title.Location = New System.Drawing.Point(770, 1)
+        Me.lblZeiKbn_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblZeiKbn_Title.Name = "lblZeiKbn_Title"
+        Me.lblZeiKbn_Title.Size = New System.Drawing.Size(90, 19)
+        Me.lblZeiKbn_Title.TabIndex = 12
+        Me.lblZeiKbn_Title.Text = "税処理区分"
+        Me.lblZeiKbn_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'lblTokskSime
+        '
+        Me.lblTokskSime.AutoSize = True
+        Me.lblTokskSime.ForeColor = System.Drawing.Color.Black
+        Me.lblTokskSime.Location = New System.Drawing.Point(995, 5)
+        Me.lblTokskSime.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblTokskSime.Name = "lblTokskSime"
+        Me.lblTokskSime.Size = New System.Drawing.Size(49, 13)
+        Me.lblTokskSime.TabIndex = 11
+        Me.lblTokskSime.Text = "XX締め"
+        Me.lblTokskSime.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'lblToksk_Title
+        '
+        Me.lblToksk_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblToksk_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblToksk_Title.Location = New System.Drawing.Point(0, 22)
+        Me.lblToksk_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblToksk_Title.Name = "lblToksk_Title"
+        Me.lblToksk_Title.Size = New System.Drawing.Size(90, 19)
+        Me.lblToksk_Title.TabIndex = 4
+        Me.lblToksk_Title.Text = "得意先"
+        Me.lblToksk_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'txtTokskNm1
+        '
+        Me.txtTokskNm1.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.[Default]
+        Me.txtTokskNm1.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.[Default]
+        Me.txtTokskNm1.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtTokskNm1.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtTokskNm1.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtTokskNm1.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.AutoFormatting
+        Me.txtTokskNm1.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtTokskNm1.HighlightText = True
+        Me.txtTokskNm1.ImeMode = System.Windows.Forms.ImeMode.Hiragana
+        Me.txtTokskNm1.Location = New System.Drawing.Point(227, 22)
+        Me.txtTokskNm1.MaxLength = 40
+        Me.txtTokskNm1.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Character
+        Me.txtTokskNm1.Name = "txtTokskNm1"
+        Me.txtTokskNm1.Size = New System.Drawing.Size(290, 19)
+        Me.txtTokskNm1.TabIndex = 5
+        Me.txtTokskNm1.Text = "ＫＫＫＫＱＫＫＫＫＱＫＫＫＫＱＫＫＫＫＱ"
+        '
+        'txtGenbaNm2
+        '
+        Me.txtGenbaNm2.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.[Default]
+        Me.txtGenbaNm2.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.[Default]
+        Me.txtGenbaNm2.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtGenbaNm2.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtGenbaNm2.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtGenbaNm2.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.AutoFormatting
+        Me.txtGenbaNm2.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtGenbaNm2.HighlightText = True
+        Me.txtGenbaNm2.ImeMode = System.Windows.Forms.ImeMode.Hiragana
+        Me.txtGenbaNm2.Location = New System.Drawing.Point(455, 1)
+        Me.txtGenbaNm2.MaxLength = 40
+        Me.txtGenbaNm2.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Character
+        Me.txtGenbaNm2.Name = "txtGenbaNm2"
+        Me.txtGenbaNm2.Size = New System.Drawing.Size(313, 19)
+        Me.txtGenbaNm2.TabIndex = 2
+        Me.txtGenbaNm2.Text = "ＫＫＫＫＱＫＫＫＫＱＫＫＫＫＱＫＫＫＫＱ"
+        '
+        'txtGenbaNm1
+        '
+        Me.txtGenbaNm1.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.[Default]
+        Me.txtGenbaNm1.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.[Default]
+        Me.txtGenbaNm1.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtGenbaNm1.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtGenbaNm1.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtGenbaNm1.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.AutoFormatting
+        Me.txtGenbaNm1.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtGenbaNm1.HighlightText = True
+        Me.txtGenbaNm1.ImeMode = System.Windows.Forms.ImeMode.Hiragana
+        Me.txtGenbaNm1.Location = New System.Drawing.Point(166, 1)
+        Me.txtGenbaNm1.MaxLength = 40
+        Me.txtGenbaNm1.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Character
+        Me.txtGenbaNm1.Name = "txtGenbaNm1"
+        Me.txtGenbaNm1.Size = New System.Drawing.Size(290, 19)
+        Me.txtGenbaNm1.TabIndex = 1
+        Me.txtGenbaNm1.Text = "ＫＫＫＫＱＫＫＫＫＱＫＫＫＫＱＫＫＫＫＱ"
+        '
+        'txtGenbaCd
+        '
+        Me.txtGenbaCd.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.[Default]
+        Me.txtGenbaCd.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.[Default]
+        Me.txtGenbaCd.AllowSpace = GrapeCity.Win.Editors.AllowSpace.NotAllow
+        Me.txtGenbaCd.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtGenbaCd.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtGenbaCd.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtGenbaCd.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.AutoFormatting
+        Me.txtGenbaCd.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtGenbaCd.Format = "Aa9"
+        Me.txtGenbaCd.HighlightText = True
+        Me.txtGenbaCd.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtGenbaCd.Location = New System.Drawing.Point(91, 1)
+        Me.txtGenbaCd.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.txtGenbaCd.MaxLength = 6
+        Me.txtGenbaCd.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Character
+        Me.txtGenbaCd.Name = "txtGenbaCd"
+        Me.txtGenbaCd.SideButtons.AddRange(New GrapeCity.Win.Editors.SideButtonBase() {Me.DropDownButton12})
+        Me.txtGenbaCd.Size = New System.Drawing.Size(75, 19)
+        Me.txtGenbaCd.TabIndex = 0
+        Me.txtGenbaCd.Text = "XXXXQX"
+        '
+        'DropDownButton12
+        '
+        Me.DropDownButton12.Name = "DropDownButton12"
+        '
+        'lblGenba_Title
+        '
+        Me.lblGenba_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblGenba_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblGenba_Title.Location = New System.Drawing.Point(0, 1)
+        Me.lblGenba_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblGenba_Title.Name = "lblGenba_Title"
+        Me.lblGenba_Title.Size = New System.Drawing.Size(90, 19)
+        Me.lblGenba_Title.TabIndex = 7
+        Me.lblGenba_Title.Text = "現場"
+        Me.lblGenba_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'grpHd
+        '
+        Me.grpHd.BackColor = System.Drawing.Color.Transparent
+        Me.grpHd.Controls.Add(Me.pnlHd)
+        Me.grpHd.Dock = System.Windows.Forms.DockStyle.Top
+        Me.grpHd.Location = New System.Drawing.Point(0, 64)
+        Me.grpHd.Name = "grpHd"
+        Me.grpHd.Size = New System.Drawing.Size(1580, 214)
+        Me.grpHd.TabIndex = 2
+        Me.grpHd.TabStop = False
+        Me.grpHd.Text = "基本情報"
+        '
+        'pnlHd
+        '
+        Me.pnlHd.AutoScroll = True
+        Me.pnlHd.Controls.Add(Me.pnlHdLine_10)
+        Me.pnlHd.Controls.Add(Me.Panel2)
+        Me.pnlHd.Controls.Add(Me.Panel1)
+        Me.pnlHd.Controls.Add(Me.pnlHdLine_7)
+        Me.pnlHd.Controls.Add(Me.pnlHdLine_6)
+        Me.pnlHd.Controls.Add(Me.pnlHdLine_4)
+        Me.pnlHd.Controls.Add(Me.pnlHdLine_2)
+        Me.pnlHd.Controls.Add(Me.pnlHdLine_1)
+        Me.pnlHd.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.pnlHd.Location = New System.Drawing.Point(3, 16)
+        Me.pnlHd.Name = "pnlHd"
+        Me.pnlHd.Size = New System.Drawing.Size(1574, 195)
+        Me.pnlHd.TabIndex = 0
+        '
+        'pnlHdLine_10
+        '
+        Me.pnlHdLine_10.Controls.Add(Me.chkDenchoUpload)
+        Me.pnlHdLine_10.Controls.Add(Me.lblFilePath)
+        Me.pnlHdLine_10.Controls.Add(Me.btnFileClear)
+        Me.pnlHdLine_10.Controls.Add(Me.btnFileSansyo)
+        Me.pnlHdLine_10.Controls.Add(Me.lblFilePath_Title)
+        Me.pnlHdLine_10.Dock = System.Windows.Forms.DockStyle.Top
+        Me.pnlHdLine_10.Location = New System.Drawing.Point(0, 147)
+        Me.pnlHdLine_10.Name = "pnlHdLine_10"
+        Me.pnlHdLine_10.Size = New System.Drawing.Size(1574, 45)
+        Me.pnlHdLine_10.TabIndex = 102
+        '
+        'chkDenchoUpload
+        '
+        Me.chkDenchoUpload.AutoSize = True
+        Me.chkDenchoUpload.Location = New System.Drawing.Point(92, 23)
+        Me.chkDenchoUpload.Name = "chkDenchoUpload"
+        Me.chkDenchoUpload.Size = New System.Drawing.Size(348, 17)
+        Me.chkDenchoUpload.TabIndex = 25
+        Me.chkDenchoUpload.Text = "電帳(pdf/png/bmp/jpg/jpeg/csv/txt)アップロード"
+        Me.chkDenchoUpload.UseVisualStyleBackColor = True
+        Me.chkDenchoUpload.Visible = False
+        '
+        'lblFilePath
+        '
+        Me.lblFilePath.AutoSize = True
+        Me.lblFilePath.Location = New System.Drawing.Point(257, 4)
+        Me.lblFilePath.Name = "lblFilePath"
+        Me.lblFilePath.Size = New System.Drawing.Size(77, 13)
+        Me.lblFilePath.TabIndex = 23
+        Me.lblFilePath.TabStop = True
+        Me.lblFilePath.Text = "LinkLabel1"
+        '
+        'btnFileClear
+        '
+        Me.btnFileClear.BackColor = System.Drawing.Color.FromArgb(CType(CType(51, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer))
+        Me.btnFileClear.ForeColor = System.Drawing.Color.White
+        Me.btnFileClear.Location = New System.Drawing.Point(172, 0)
+        Me.btnFileClear.Name = "btnFileClear"
+        Me.btnFileClear.Size = New System.Drawing.Size(79, 21)
+        Me.btnFileClear.TabIndex = 22
+        Me.btnFileClear.TabStop = False
+        Me.btnFileClear.Text = "クリア"
+        Me.btnFileClear.UseVisualStyleBackColor = False
+        '
+        'btnFileSansyo
+        '
+        Me.btnFileSansyo.BackColor = System.Drawing.Color.FromArgb(CType(CType(51, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer))
+        Me.btnFileSansyo.ForeColor = System.Drawing.Color.White
+        Me.btnFileSansyo.Location = New System.Drawing.Point(91, 0)
+        Me.btnFileSansyo.Name = "btnFileSansyo"
+        Me.btnFileSansyo.Size = New System.Drawing.Size(79, 21)
+        Me.btnFileSansyo.TabIndex = 21
+        Me.btnFileSansyo.TabStop = False
+        Me.btnFileSansyo.Text = "参照"
+        Me.btnFileSansyo.UseVisualStyleBackColor = False
+        '
+        'lblFilePath_Title
+        '
+        Me.lblFilePath_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblFilePath_Title.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.lblFilePath_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblFilePath_Title.Location = New System.Drawing.Point(0, 1)
+        Me.lblFilePath_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblFilePath_Title.Name = "lblFilePath_Title"
+        Me.lblFilePath_Title.Size = New System.Drawing.Size(90, 19)
+        Me.lblFilePath_Title.TabIndex = 20
+        Me.lblFilePath_Title.Text = "ファイル"
+        Me.lblFilePath_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'Panel2
+        '
+        Me.Panel2.Controls.Add(Me.pnlSimeYmdFirst)
+        Me.Panel2.Controls.Add(Me.lblSimeYmdFirst)
+        Me.Panel2.Dock = System.Windows.Forms.DockStyle.Top
+        Me.Panel2.Location = New System.Drawing.Point(0, 126)
+        Me.Panel2.Name = "Panel2"
+        Me.Panel2.Size = New System.Drawing.Size(1574, 21)
+        Me.Panel2.TabIndex = 8
+        '
+        'pnlSimeYmdFirst
+        '
+        Me.pnlSimeYmdFirst.BackColor = System.Drawing.Color.Transparent
+        Me.pnlSimeYmdFirst.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.pnlSimeYmdFirst.Controls.Add(Me.txtSimeYmd)
+        Me.pnlSimeYmdFirst.Controls.Add(Me.radSimeYmdFirst_SimeSitei)
+        Me.pnlSimeYmdFirst.Controls.Add(Me.radSimeYmdFirst_UriKijun)
+        Me.pnlSimeYmdFirst.Location = New System.Drawing.Point(102, 1)
+        Me.pnlSimeYmdFirst.Name = "pnlSimeYmdFirst"
+        Me.pnlSimeYmdFirst.Size = New System.Drawing.Size(372, 20)
+        Me.pnlSimeYmdFirst.TabIndex = 14
+        '
+        'txtSimeYmd
+        '
+        Me.txtSimeYmd.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.[Default]
+        Me.txtSimeYmd.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtSimeYmd.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtSimeYmd.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtSimeYmd.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtSimeYmd.HighlightText = GrapeCity.Win.Editors.HighlightText.All
+        Me.txtSimeYmd.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtSimeYmd.Location = New System.Drawing.Point(246, 0)
+        Me.txtSimeYmd.Name = "txtSimeYmd"
+        Me.txtSimeYmd.orgInvalidValueAction = GrapeCity.Win.Editors.ValueProcessOption.SpecifiedValue
+        Me.txtSimeYmd.orgMaxValue = "9999/12/31"
+        Me.txtSimeYmd.orgMinValue = "0001/01/01"
+        Me.txtSimeYmd.PromptChar = Global.Microsoft.VisualBasic.ChrW(32)
+        Me.txtSimeYmd.Size = New System.Drawing.Size(120, 19)
+        Me.txtSimeYmd.Spin.AllowSpin = False
+        Me.txtSimeYmd.Spin.SpinOnKeys = False
+        Me.txtSimeYmd.Spin.SpinOnWheel = False
+        Me.txtSimeYmd.Spin.Wrap = False
+        Me.txtSimeYmd.TabIndex = 2
+        Me.txtSimeYmd.Value = New Date(2010, 6, 11, 12, 0, 0, 0)
+        '
+        'radSimeYmdFirst_SimeSitei
+        '
+        Me.radSimeYmdFirst_SimeSitei.AutoSize = True
+        Me.radSimeYmdFirst_SimeSitei.Location = New System.Drawing.Point(117, 1)
+        Me.radSimeYmdFirst_SimeSitei.Name = "radSimeYmdFirst_SimeSitei"
+        Me.radSimeYmdFirst_SimeSitei.Size = New System.Drawing.Size(123, 17)
+        Me.radSimeYmdFirst_SimeSitei.TabIndex = 1
+        Me.radSimeYmdFirst_SimeSitei.TabStop = True
+        Me.radSimeYmdFirst_SimeSitei.Text = "締日を指定する"
+        Me.radSimeYmdFirst_SimeSitei.UseVisualStyleBackColor = True
+        '
+        'radSimeYmdFirst_UriKijun
+        '
+        Me.radSimeYmdFirst_UriKijun.AutoSize = True
+        Me.radSimeYmdFirst_UriKijun.Location = New System.Drawing.Point(2, 1)
+        Me.radSimeYmdFirst_UriKijun.Name = "radSimeYmdFirst_UriKijun"
+        Me.radSimeYmdFirst_UriKijun.Size = New System.Drawing.Size(109, 17)
+        Me.radSimeYmdFirst_UriKijun.TabIndex = 0
+        Me.radSimeYmdFirst_UriKijun.TabStop = True
+        Me.radSimeYmdFirst_UriKijun.Text = "売上日に従う"
+        Me.radSimeYmdFirst_UriKijun.UseVisualStyleBackColor = True
+        '
+        'lblSimeYmdFirst
+        '
+        Me.lblSimeYmdFirst.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblSimeYmdFirst.ForeColor = System.Drawing.Color.Black
+        Me.lblSimeYmdFirst.Location = New System.Drawing.Point(0, 1)
+        Me.lblSimeYmdFirst.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblSimeYmdFirst.Name = "lblSimeYmdFirst"
+        Me.lblSimeYmdFirst.Size = New System.Drawing.Size(103, 19)
+        Me.lblSimeYmdFirst.TabIndex = 13
+        Me.lblSimeYmdFirst.Text = "初回 請求締日"
+        Me.lblSimeYmdFirst.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'Panel1
+        '
+        Me.Panel1.Controls.Add(Me.lblTekiyou_Title)
+        Me.Panel1.Controls.Add(Me.lblMemo)
+        Me.Panel1.Controls.Add(Me.txtTekiCd)
+        Me.Panel1.Controls.Add(Me.btnMemo)
+        Me.Panel1.Controls.Add(Me.txtTekiNm)
+        Me.Panel1.Dock = System.Windows.Forms.DockStyle.Top
+        Me.Panel1.Location = New System.Drawing.Point(0, 105)
+        Me.Panel1.Name = "Panel1"
+        Me.Panel1.Size = New System.Drawing.Size(1574, 21)
+        Me.Panel1.TabIndex = 7
+        '
+        'lblTekiyou_Title
+        '
+        Me.lblTekiyou_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblTekiyou_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblTekiyou_Title.Location = New System.Drawing.Point(0, 1)
+        Me.lblTekiyou_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblTekiyou_Title.Name = "lblTekiyou_Title"
+        Me.lblTekiyou_Title.Size = New System.Drawing.Size(90, 19)
+        Me.lblTekiyou_Title.TabIndex = 0
+        Me.lblTekiyou_Title.Text = "摘要"
+        Me.lblTekiyou_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'lblMemo
+        '
+        Me.lblMemo.AutoEllipsis = True
+        Me.lblMemo.AutoSize = True
+        Me.lblMemo.ForeColor = System.Drawing.Color.Blue
+        Me.lblMemo.Location = New System.Drawing.Point(551, 4)
+        Me.lblMemo.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblMemo.MaximumSize = New System.Drawing.Size(430, 17)
+        Me.lblMemo.Name = "lblMemo"
+        Me.lblMemo.Size = New System.Drawing.Size(77, 13)
+        Me.lblMemo.TabIndex = 14
+        Me.lblMemo.Text = "ＫＫＫＫＱ"
+        Me.lblMemo.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.lblMemo.Visible = False
+        '
+        'txtTekiCd
+        '
+        Me.txtTekiCd.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.[Default]
+        Me.txtTekiCd.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.[Default]
+        Me.txtTekiCd.AllowSpace = GrapeCity.Win.Editors.AllowSpace.NotAllow
+        Me.txtTekiCd.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtTekiCd.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtTekiCd.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtTekiCd.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.AutoFormatting
+        Me.txtTekiCd.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtTekiCd.Format = "Aa9"
+        Me.txtTekiCd.HighlightText = True
+        Me.txtTekiCd.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtTekiCd.Location = New System.Drawing.Point(91, 1)
+        Me.txtTekiCd.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.txtTekiCd.MaxLength = 7
+        Me.txtTekiCd.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Character
+        Me.txtTekiCd.Name = "txtTekiCd"
+        Me.txtTekiCd.SideButtons.AddRange(New GrapeCity.Win.Editors.SideButtonBase() {Me.DropDownButton5})
+        Me.txtTekiCd.Size = New System.Drawing.Size(75, 19)
+        Me.txtTekiCd.TabIndex = 1
+        Me.txtTekiCd.Text = "XXXXQXX"
+        '
+        'DropDownButton5
+        '
+        Me.DropDownButton5.Name = "DropDownButton5"
+        '
+        'btnMemo
+        '
+        Me.btnMemo.BackColor = System.Drawing.Color.FromArgb(CType(CType(51, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer))
+        Me.btnMemo.ForeColor = System.Drawing.Color.White
+        Me.btnMemo.Location = New System.Drawing.Point(454, 0)
+        Me.btnMemo.Name = "btnMemo"
+        Me.btnMemo.Size = New System.Drawing.Size(94, 21)
+        Me.btnMemo.TabIndex = 6
+        Me.btnMemo.Text = "メモ 有"
+        Me.btnMemo.UseVisualStyleBackColor = False
+        '
+        'txtTekiNm
+        '
+        Me.txtTekiNm.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.[Default]
+        Me.txtTekiNm.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.[Default]
+        Me.txtTekiNm.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtTekiNm.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtTekiNm.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtTekiNm.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.AutoFormatting
+        Me.txtTekiNm.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtTekiNm.HighlightText = True
+        Me.txtTekiNm.ImeMode = System.Windows.Forms.ImeMode.Hiragana
+        Me.txtTekiNm.Location = New System.Drawing.Point(166, 1)
+        Me.txtTekiNm.MaxLength = 40
+        Me.txtTekiNm.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Character
+        Me.txtTekiNm.Name = "txtTekiNm"
+        Me.txtTekiNm.Size = New System.Drawing.Size(290, 19)
+        Me.txtTekiNm.TabIndex = 2
+        Me.txtTekiNm.Text = "ＫＫＫＫＱＫＫＫＫＱＫＫＫＫＱＫＫＫＫＱ"
+        '
+        'pnlHdLine_7
+        '
+        Me.pnlHdLine_7.Controls.Add(Me.txtKenmei)
+        Me.pnlHdLine_7.Controls.Add(Me.lblKenmei_Title)
+        Me.pnlHdLine_7.Controls.Add(Me.lblTokskTno_Title)
+        Me.pnlHdLine_7.Controls.Add(Me.txtTokskTno)
+        Me.pnlHdLine_7.Dock = System.Windows.Forms.DockStyle.Top
+        Me.pnlHdLine_7.Location = New System.Drawing.Point(0, 84)
+        Me.pnlHdLine_7.Name = "pnlHdLine_7"
+        Me.pnlHdLine_7.Size = New System.Drawing.Size(1574, 21)
+        Me.pnlHdLine_7.TabIndex = 6
+        '
+        'txtKenmei
+        '
+        Me.txtKenmei.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.[Default]
+        Me.txtKenmei.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.[Default]
+        Me.txtKenmei.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtKenmei.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtKenmei.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtKenmei.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.AutoFormatting
+        Me.txtKenmei.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtKenmei.HighlightText = True
+        Me.txtKenmei.ImeMode = System.Windows.Forms.ImeMode.Hiragana
+        Me.txtKenmei.Location = New System.Drawing.Point(91, 1)
+        Me.txtKenmei.MaxLength = 40
+        Me.txtKenmei.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Character
+        Me.txtKenmei.Name = "txtKenmei"
+        Me.txtKenmei.Size = New System.Drawing.Size(290, 19)
+        Me.txtKenmei.TabIndex = 0
+        Me.txtKenmei.Text = "ＫＫＫＫＱＫＫＫＫＱＫＫＫＫＱＫＫＫＫＱ"
+        '
+        'lblKenmei_Title
+        '
+        Me.lblKenmei_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblKenmei_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblKenmei_Title.Location = New System.Drawing.Point(0, 1)
+        Me.lblKenmei_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblKenmei_Title.Name = "lblKenmei_Title"
+        Me.lblKenmei_Title.Size = New System.Drawing.Size(90, 19)
+        Me.lblKenmei_Title.TabIndex = 2
+        Me.lblKenmei_Title.Text = "件名"
+        Me.lblKenmei_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'lblTokskTno_Title
+        '
+        Me.lblTokskTno_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblTokskTno_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblTokskTno_Title.Location = New System.Drawing.Point(454, 1)
+        Me.lblTokskTno_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblTokskTno_Title.Name = "lblTokskTno_Title"
+        Me.lblTokskTno_Title.Size = New System.Drawing.Size(90, 19)
+        Me.lblTokskTno_Title.TabIndex = 0
+        Me.lblTokskTno_Title.Text = "先方注文No"
+        Me.lblTokskTno_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'txtTokskTno
+        '
+        Me.txtTokskTno.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.[Default]
+        Me.txtTokskTno.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.[Default]
+        Me.txtTokskTno.AllowSpace = GrapeCity.Win.Editors.AllowSpace.NotAllow
+        Me.txtTokskTno.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtTokskTno.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtTokskTno.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtTokskTno.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.AutoFormatting
+        Me.txtTokskTno.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtTokskTno.HighlightText = True
+        Me.txtTokskTno.ImeMode = System.Windows.Forms.ImeMode.Off
+        Me.txtTokskTno.Location = New System.Drawing.Point(545, 1)
+        Me.txtTokskTno.MaxLength = 20
+        Me.txtTokskTno.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Character
+        Me.txtTokskTno.Name = "txtTokskTno"
+        Me.txtTokskTno.Size = New System.Drawing.Size(150, 19)
+        Me.txtTokskTno.TabIndex = 1
+        Me.txtTokskTno.Text = "XXXXQXXXXQXXXXQXXXXQ"
+        '
+        'pnlHdLine_6
+        '
+        Me.pnlHdLine_6.Controls.Add(Me.lblGotantouTel)
+        Me.pnlHdLine_6.Controls.Add(Me.txtGotantouCd)
+        Me.pnlHdLine_6.Controls.Add(Me.lblTanto_Title)
+        Me.pnlHdLine_6.Controls.Add(Me.lblJigyou_Title)
+        Me.pnlHdLine_6.Controls.Add(Me.lblGotantou_Sama)
+        Me.pnlHdLine_6.Controls.Add(Me.lblJigyouRm)
+        Me.pnlHdLine_6.Controls.Add(Me.txtGotantou)
+        Me.pnlHdLine_6.Controls.Add(Me.lblTanRm)
+        Me.pnlHdLine_6.Controls.Add(Me.txtTanCd)
+        Me.pnlHdLine_6.Controls.Add(Me.lblGotantou_Title)
+        Me.pnlHdLine_6.Dock = System.Windows.Forms.DockStyle.Top
+        Me.pnlHdLine_6.Location = New System.Drawing.Point(0, 63)
+        Me.pnlHdLine_6.Name = "pnlHdLine_6"
+        Me.pnlHdLine_6.Size = New System.Drawing.Size(1574, 21)
+        Me.pnlHdLine_6.TabIndex = 5
+        '
+        'lblTanto_Title
+        '
+        Me.lblTanto_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblTanto_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblTanto_Title.Location = New System.Drawing.Point(0, 1)
+        Me.lblTanto_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblTanto_Title.Name = "lblTanto_Title"
+        Me.lblTanto_Title.Size = New System.Drawing.Size(90, 19)
+        Me.lblTanto_Title.TabIndex = 0
+        Me.lblTanto_Title.Text = "担当者"
+        Me.lblTanto_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'lblJigyou_Title
+        '
+        Me.lblJigyou_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblJigyou_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblJigyou_Title.Location = New System.Drawing.Point(227, 1)
+        Me.lblJigyou_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblJigyou_Title.Name = "lblJigyou_Title"
+        Me.lblJigyou_Title.Size = New System.Drawing.Size(90, 19)
+        Me.lblJigyou_Title.TabIndex = 3
+        Me.lblJigyou_Title.Text = "事業所"
+        Me.lblJigyou_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'lblGotantou_Sama
+        '
+        Me.lblGotantou_Sama.BackColor = System.Drawing.Color.Transparent
+        Me.lblGotantou_Sama.ForeColor = System.Drawing.Color.Black
+        Me.lblGotantou_Sama.Location = New System.Drawing.Point(756, 1)
+        Me.lblGotantou_Sama.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblGotantou_Sama.Name = "lblGotantou_Sama"
+        Me.lblGotantou_Sama.Size = New System.Drawing.Size(20, 19)
+        Me.lblGotantou_Sama.TabIndex = 7
+        Me.lblGotantou_Sama.Text = "様"
+        Me.lblGotantou_Sama.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'lblJigyouRm
+        '
+        Me.lblJigyouRm.ForeColor = System.Drawing.Color.Black
+        Me.lblJigyouRm.Location = New System.Drawing.Point(318, 1)
+        Me.lblJigyouRm.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblJigyouRm.Name = "lblJigyouRm"
+        Me.lblJigyouRm.Size = New System.Drawing.Size(80, 19)
+        Me.lblJigyouRm.TabIndex = 4
+        Me.lblJigyouRm.Text = "ＫＫＫＫＱ"
+        Me.lblJigyouRm.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'txtGotantou
+        '
+        Me.txtGotantou.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.[Default]
+        Me.txtGotantou.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.[Default]
+        Me.txtGotantou.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtGotantou.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtGotantou.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtGotantou.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.AutoFormatting
+        Me.txtGotantou.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtGotantou.HighlightText = True
+        Me.txtGotantou.ImeMode = System.Windows.Forms.ImeMode.Hiragana
+        Me.txtGotantou.Location = New System.Drawing.Point(601, 1)
+        Me.txtGotantou.MaxLength = 20
+        Me.txtGotantou.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Character
+        Me.txtGotantou.Name = "txtGotantou"
+        Me.txtGotantou.Size = New System.Drawing.Size(150, 19)
+        Me.txtGotantou.TabIndex = 9
+        Me.txtGotantou.Text = "ＫＫＫＫＱＫＫＫＫＱ"
+        '
+        'lblTanRm
+        '
+        Me.lblTanRm.ForeColor = System.Drawing.Color.Black
+        Me.lblTanRm.Location = New System.Drawing.Point(146, 1)
+        Me.lblTanRm.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblTanRm.Name = "lblTanRm"
+        Me.lblTanRm.Size = New System.Drawing.Size(80, 19)
+        Me.lblTanRm.TabIndex = 2
+        Me.lblTanRm.Text = "ＫＫＫＫＱ"
+        Me.lblTanRm.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'txtTanCd
+        '
+        Me.txtTanCd.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.[Default]
+        Me.txtTanCd.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.[Default]
+        Me.txtTanCd.AllowSpace = GrapeCity.Win.Editors.AllowSpace.NotAllow
+        Me.txtTanCd.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtTanCd.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtTanCd.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtTanCd.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.AutoFormatting
+        Me.txtTanCd.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtTanCd.Format = "Aa9"
+        Me.txtTanCd.HighlightText = True
+        Me.txtTanCd.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtTanCd.Location = New System.Drawing.Point(91, 1)
+        Me.txtTanCd.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.txtTanCd.MaxLength = 4
+        Me.txtTanCd.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Character
+        Me.txtTanCd.Name = "txtTanCd"
+        Me.txtTanCd.SideButtons.AddRange(New GrapeCity.Win.Editors.SideButtonBase() {Me.DropDownButton3})
+        Me.txtTanCd.Size = New System.Drawing.Size(55, 19)
+        Me.txtTanCd.TabIndex = 1
+        Me.txtTanCd.Text = "XXXX"
+        '
+        'DropDownButton3
+        '
+        Me.DropDownButton3.Name = "DropDownButton3"
+        '
+        'lblGotantou_Title
+        '
+        Me.lblGotantou_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblGotantou_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblGotantou_Title.Location = New System.Drawing.Point(454, 1)
+        Me.lblGotantou_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblGotantou_Title.Name = "lblGotantou_Title"
+        Me.lblGotantou_Title.Size = New System.Drawing.Size(90, 19)
+        Me.lblGotantou_Title.TabIndex = 5
+        Me.lblGotantou_Title.Text = "先方担当者"
+        Me.lblGotantou_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'pnlHdLine_4
+        '
+        Me.pnlHdLine_4.Controls.Add(Me.txtUnsoTanCd)
+        Me.pnlHdLine_4.Controls.Add(Me.lblJyuYmd_Title)
+        Me.pnlHdLine_4.Controls.Add(Me.lblUnsoTanto_Title)
+        Me.pnlHdLine_4.Controls.Add(Me.lblUnsoTanRm)
+        Me.pnlHdLine_4.Controls.Add(Me.txtDenYmd)
+        Me.pnlHdLine_4.Controls.Add(Me.lblStartYmd_Title)
+        Me.pnlHdLine_4.Controls.Add(Me.txtStartYmd)
+        Me.pnlHdLine_4.Controls.Add(Me.lblHaitYmd_Title)
+        Me.pnlHdLine_4.Controls.Add(Me.txtHaitYmd)
+        Me.pnlHdLine_4.Controls.Add(Me.txtHaitTime)
+        Me.pnlHdLine_4.Controls.Add(Me.lblHaitTime_Title)
+        Me.pnlHdLine_4.Dock = System.Windows.Forms.DockStyle.Top
+        Me.pnlHdLine_4.Location = New System.Drawing.Point(0, 42)
+        Me.pnlHdLine_4.Name = "pnlHdLine_4"
+        Me.pnlHdLine_4.Size = New System.Drawing.Size(1574, 21)
+        Me.pnlHdLine_4.TabIndex = 3
+        '
+        'txtUnsoTanCd
+        '
+        Me.txtUnsoTanCd.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.[Default]
+        Me.txtUnsoTanCd.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.[Default]
+        Me.txtUnsoTanCd.AllowSpace = GrapeCity.Win.Editors.AllowSpace.NotAllow
+        Me.txtUnsoTanCd.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtUnsoTanCd.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtUnsoTanCd.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtUnsoTanCd.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.AutoFormatting
+        Me.txtUnsoTanCd.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtUnsoTanCd.Format = "Aa9"
+        Me.txtUnsoTanCd.HighlightText = True
+        Me.txtUnsoTanCd.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtUnsoTanCd.Location = New System.Drawing.Point(861, 1)
+        Me.txtUnsoTanCd.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.txtUnsoTanCd.MaxLength = 4
+        Me.txtUnsoTanCd.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Character
+        Me.txtUnsoTanCd.Name = "txtUnsoTanCd"
+        Me.txtUnsoTanCd.SideButtons.AddRange(New GrapeCity.Win.Editors.SideButtonBase() {Me.DropDownButton1})
+        Me.txtUnsoTanCd.Size = New System.Drawing.Size(55, 19)
+        Me.txtUnsoTanCd.TabIndex = 14
+        Me.txtUnsoTanCd.Text = "XXXX"
+        '
+        'DropDownButton1
+        '
+        Me.DropDownButton1.Name = "DropDownButton1"
+        '
+        'lblJyuYmd_Title
+        '
+        Me.lblJyuYmd_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblJyuYmd_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblJyuYmd_Title.Location = New System.Drawing.Point(0, 1)
+        Me.lblJyuYmd_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblJyuYmd_Title.Name = "lblJyuYmd_Title"
+        Me.lblJyuYmd_Title.Size = New System.Drawing.Size(90, 19)
+        Me.lblJyuYmd_Title.TabIndex = 4
+        Me.lblJyuYmd_Title.Text = "受注日"
+        Me.lblJyuYmd_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'lblUnsoTanto_Title
+        '
+        Me.lblUnsoTanto_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblUnsoTanto_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblUnsoTanto_Title.Location = New System.Drawing.Point(770, 1)
+        Me.lblUnsoTanto_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblUnsoTanto_Title.Name = "lblUnsoTanto_Title"
+        Me.lblUnsoTanto_Title.Size = New System.Drawing.Size(90, 19)
+        Me.lblUnsoTanto_Title.TabIndex = 5
+        Me.lblUnsoTanto_Title.Text = "運送担当者"
+        Me.lblUnsoTanto_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'lblUnsoTanRm
+        '
+        Me.lblUnsoTanRm.ForeColor = System.Drawing.Color.Black
+        Me.lblUnsoTanRm.Location = New System.Drawing.Point(916, 1)
+        Me.lblUnsoTanRm.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblUnsoTanRm.Name = "lblUnsoTanRm"
+        Me.lblUnsoTanRm.Size = New System.Drawing.Size(80, 19)
+        Me.lblUnsoTanRm.TabIndex = 7
+        Me.lblUnsoTanRm.Text = "ＫＫＫＫＱ"
+        Me.lblUnsoTanRm.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'txtDenYmd
+        '
+        Me.txtDenYmd.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.[Default]
+        Me.txtDenYmd.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtDenYmd.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtDenYmd.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtDenYmd.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtDenYmd.HighlightText = GrapeCity.Win.Editors.HighlightText.All
+        Me.txtDenYmd.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtDenYmd.Location = New System.Drawing.Point(91, 1)
+        Me.txtDenYmd.Name = "txtDenYmd"
+        Me.txtDenYmd.orgInvalidValueAction = GrapeCity.Win.Editors.ValueProcessOption.SpecifiedValue
+        Me.txtDenYmd.orgMaxValue = "9999/12/31"
+        Me.txtDenYmd.orgMinValue = "0001/01/01"
+        Me.txtDenYmd.PromptChar = Global.Microsoft.VisualBasic.ChrW(32)
+        Me.txtDenYmd.Size = New System.Drawing.Size(95, 19)
+        Me.txtDenYmd.TabIndex = 10
+        Me.txtDenYmd.Value = New Date(2010, 6, 11, 0, 0, 0, 0)
+        '
+        'lblStartYmd_Title
+        '
+        Me.lblStartYmd_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblStartYmd_Title.ForeColor = System.Drawing.Color.Blue
+        Me.lblStartYmd_Title.Location = New System.Drawing.Point(227, 1)
+        Me.lblStartYmd_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblStartYmd_Title.Name = "lblStartYmd_Title"
+        Me.lblStartYmd_Title.Size = New System.Drawing.Size(90, 19)
+        Me.lblStartYmd_Title.TabIndex = 6
+        Me.lblStartYmd_Title.Text = "開始日"
+        Me.lblStartYmd_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'txtStartYmd
+        '
+        Me.txtStartYmd.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.[Default]
+        Me.txtStartYmd.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtStartYmd.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtStartYmd.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtStartYmd.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtStartYmd.HighlightText = GrapeCity.Win.Editors.HighlightText.All
+        Me.txtStartYmd.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtStartYmd.Location = New System.Drawing.Point(318, 1)
+        Me.txtStartYmd.Name = "txtStartYmd"
+        Me.txtStartYmd.orgInvalidValueAction = GrapeCity.Win.Editors.ValueProcessOption.SpecifiedValue
+        Me.txtStartYmd.orgMaxValue = "9999/12/31"
+        Me.txtStartYmd.orgMinValue = "0001/01/01"
+        Me.txtStartYmd.PromptChar = Global.Microsoft.VisualBasic.ChrW(32)
+        Me.txtStartYmd.Size = New System.Drawing.Size(120, 19)
+        Me.txtStartYmd.Spin.AllowSpin = False
+        Me.txtStartYmd.Spin.SpinOnKeys = False
+        Me.txtStartYmd.Spin.SpinOnWheel = False
+        Me.txtStartYmd.Spin.Wrap = False
+        Me.txtStartYmd.TabIndex = 11
+        Me.txtStartYmd.Value = New Date(2010, 6, 11, 12, 0, 0, 0)
+        '
+        'lblHaitYmd_Title
+        '
+        Me.lblHaitYmd_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblHaitYmd_Title.ForeColor = System.Drawing.Color.Blue
+        Me.lblHaitYmd_Title.Location = New System.Drawing.Point(454, 1)
+        Me.lblHaitYmd_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblHaitYmd_Title.Name = "lblHaitYmd_Title"
+        Me.lblHaitYmd_Title.Size = New System.Drawing.Size(90, 19)
+        Me.lblHaitYmd_Title.TabIndex = 10
+        Me.lblHaitYmd_Title.Text = "配達日"
+        Me.lblHaitYmd_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'txtHaitYmd
+        '
+        Me.txtHaitYmd.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.[Default]
+        Me.txtHaitYmd.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtHaitYmd.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtHaitYmd.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtHaitYmd.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtHaitYmd.HighlightText = GrapeCity.Win.Editors.HighlightText.All
+        Me.txtHaitYmd.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtHaitYmd.Location = New System.Drawing.Point(545, 1)
+        Me.txtHaitYmd.Name = "txtHaitYmd"
+        Me.txtHaitYmd.orgInvalidValueAction = GrapeCity.Win.Editors.ValueProcessOption.SpecifiedValue
+        Me.txtHaitYmd.orgMaxValue = "9999/12/31"
+        Me.txtHaitYmd.orgMinValue = "0001/01/01"
+        Me.txtHaitYmd.PromptChar = Global.Microsoft.VisualBasic.ChrW(32)
+        Me.txtHaitYmd.Size = New System.Drawing.Size(120, 19)
+        Me.txtHaitYmd.Spin.AllowSpin = False
+        Me.txtHaitYmd.Spin.SpinOnKeys = False
+        Me.txtHaitYmd.Spin.SpinOnWheel = False
+        Me.txtHaitYmd.Spin.Wrap = False
+        Me.txtHaitYmd.TabIndex = 12
+        Me.txtHaitYmd.Value = New Date(2010, 6, 11, 12, 0, 0, 0)
+        '
+        'txtHaitTime
+        '
+        Me.txtHaitTime.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.[Default]
+        Me.txtHaitTime.ContentAlignment = System.Drawing.ContentAlignment.MiddleCenter
+        Me.txtHaitTime.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtHaitTime.DisabledForeColor = System.Drawing.Color.Black
+        DateMinuteDisplayField1.ShowLeadingZero = True
+        DateLiteralDisplayField1.Text = ":"
+        DateSecondDisplayField1.ShowLeadingZero = True
+        Me.txtHaitTime.DisplayFields.AddRange(New GrapeCity.Win.Editors.Fields.DateDisplayField() {DateMinuteDisplayField1, DateLiteralDisplayField1, DateSecondDisplayField1})
+        Me.txtHaitTime.DropDown.AllowDrop = False
+        DateLiteralField1.Text = ":"
+        Me.txtHaitTime.Fields.AddRange(New GrapeCity.Win.Editors.Fields.DateField() {DateMinuteField1, DateLiteralField1, DateSecondField1})
+        Me.txtHaitTime.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtHaitTime.HighlightText = GrapeCity.Win.Editors.HighlightText.All
+        Me.txtHaitTime.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtHaitTime.Location = New System.Drawing.Point(709, 1)
+        Me.txtHaitTime.Name = "txtHaitTime"
+        Me.txtHaitTime.orgDisableArrowKeys = False
+        Me.txtHaitTime.orgInvalidValueAction = GrapeCity.Win.Editors.ValueProcessOption.SpecifiedValue
+        Me.txtHaitTime.orgMaxValue = "9999/12/31"
+        Me.txtHaitTime.orgMinValue = "0001/01/01"
+        Me.txtHaitTime.PromptChar = Global.Microsoft.VisualBasic.ChrW(32)
+        Me.GcShortcut1.SetShortcuts(Me.txtHaitTime, New GrapeCity.Win.Editors.ShortcutCollection(New System.Windows.Forms.Keys() {System.Windows.Forms.Keys.F2, System.Windows.Forms.Keys.F5, CType((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.Enter), System.Windows.Forms.Keys)}, New Object() {Me.txtHaitTime, Me.txtHaitTime, Me.txtHaitTime}, New String() {"ShortcutClear", "SetNow", "ApplyRecommendedValue"}))
+        Me.txtHaitTime.Size = New System.Drawing.Size(50, 19)
+        Me.txtHaitTime.Spin.AllowSpin = False
+        Me.txtHaitTime.Spin.SpinOnKeys = False
+        Me.txtHaitTime.Spin.SpinOnWheel = False
+        Me.txtHaitTime.Spin.Wrap = False
+        Me.txtHaitTime.TabIndex = 13
+        Me.txtHaitTime.Value = New Date(2011, 4, 18, 22, 46, 6, 0)
+        '
+        'lblHaitTime_Title
+        '
+        Me.lblHaitTime_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblHaitTime_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblHaitTime_Title.Location = New System.Drawing.Point(666, 1)
+        Me.lblHaitTime_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblHaitTime_Title.Name = "lblHaitTime_Title"
+        Me.lblHaitTime_Title.Size = New System.Drawing.Size(45, 19)
+        Me.lblHaitTime_Title.TabIndex = 12
+        Me.lblHaitTime_Title.Text = "時刻"
+        Me.lblHaitTime_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'pnlHdLine_2
+        '
+        Me.pnlHdLine_2.Controls.Add(Me.lblAdr_Title)
+        Me.pnlHdLine_2.Controls.Add(Me.txtAdr1)
+        Me.pnlHdLine_2.Controls.Add(Me.txtAdr2)
+        Me.pnlHdLine_2.Controls.Add(Me.txtPostNo)
+        Me.pnlHdLine_2.Dock = System.Windows.Forms.DockStyle.Top
+        Me.pnlHdLine_2.Location = New System.Drawing.Point(0, 21)
+        Me.pnlHdLine_2.Name = "pnlHdLine_2"
+        Me.pnlHdLine_2.Size = New System.Drawing.Size(1574, 21)
+        Me.pnlHdLine_2.TabIndex = 1
+        '
+        'lblAdr_Title
+        '
+        Me.lblAdr_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblAdr_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblAdr_Title.Location = New System.Drawing.Point(0, 1)
+        Me.lblAdr_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblAdr_Title.Name = "lblAdr_Title"
+        Me.lblAdr_Title.Size = New System.Drawing.Size(90, 19)
+        Me.lblAdr_Title.TabIndex = 0
+        Me.lblAdr_Title.Text = "現場住所"
+        Me.lblAdr_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'txtAdr1
+        '
+        Me.txtAdr1.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.[Default]
+        Me.txtAdr1.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.[Default]
+        Me.txtAdr1.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtAdr1.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtAdr1.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtAdr1.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.AutoFormatting
+        Me.txtAdr1.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtAdr1.HighlightText = True
+        Me.txtAdr1.ImeMode = System.Windows.Forms.ImeMode.Hiragana
+        Me.txtAdr1.Location = New System.Drawing.Point(166, 1)
+        Me.txtAdr1.MaxLength = 40
+        Me.txtAdr1.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Character
+        Me.txtAdr1.Name = "txtAdr1"
+        Me.txtAdr1.Size = New System.Drawing.Size(290, 19)
+        Me.txtAdr1.TabIndex = 4
+        Me.txtAdr1.Text = "ＫＫＫＫＱＫＫＫＫＱＫＫＫＫＱＫＫＫＫＱ"
+        '
+        'txtAdr2
+        '
+        Me.txtAdr2.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.[Default]
+        Me.txtAdr2.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.[Default]
+        Me.txtAdr2.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtAdr2.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtAdr2.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtAdr2.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.AutoFormatting
+        Me.txtAdr2.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtAdr2.HighlightText = True
+        Me.txtAdr2.ImeMode = System.Windows.Forms.ImeMode.Hiragana
+        Me.txtAdr2.Location = New System.Drawing.Point(455, 1)
+        Me.txtAdr2.MaxLength = 40
+        Me.txtAdr2.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Character
+        Me.txtAdr2.Name = "txtAdr2"
+        Me.txtAdr2.Size = New System.Drawing.Size(313, 19)
+        Me.txtAdr2.TabIndex = 5
+        Me.txtAdr2.Text = "ＫＫＫＫＱＫＫＫＫＱＫＫＫＫＱＫＫＫＫＱ"
+        '
+        'txtPostNo
+        '
+        Me.txtPostNo.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.[Default]
+        Me.txtPostNo.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.[Default]
+        Me.txtPostNo.AllowSpace = GrapeCity.Win.Editors.AllowSpace.NotAllow
+        Me.txtPostNo.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtPostNo.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtPostNo.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtPostNo.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.AutoFormatting
+        Me.txtPostNo.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtPostNo.HighlightText = True
+        Me.txtPostNo.ImeMode = System.Windows.Forms.ImeMode.Off
+        Me.txtPostNo.Location = New System.Drawing.Point(91, 1)
+        Me.txtPostNo.MaxLength = 8
+        Me.txtPostNo.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Character
+        Me.txtPostNo.Name = "txtPostNo"
+        Me.txtPostNo.Size = New System.Drawing.Size(75, 19)
+        Me.txtPostNo.TabIndex = 3
+        Me.txtPostNo.Text = "XXXXQXXX"
+        '
+        'pnlHdLine_1
+        '
+        Me.pnlHdLine_1.Controls.Add(Me.txtTelNo)
+        Me.pnlHdLine_1.Controls.Add(Me.txtGenbaNm2)
+        Me.pnlHdLine_1.Controls.Add(Me.lblTelNo_Title)
+        Me.pnlHdLine_1.Controls.Add(Me.txtGenbaNm1)
+        Me.pnlHdLine_1.Controls.Add(Me.txtGenbaCd)
+        Me.pnlHdLine_1.Controls.Add(Me.lblGenba_Title)
+        Me.pnlHdLine_1.Dock = System.Windows.Forms.DockStyle.Top
+        Me.pnlHdLine_1.Location = New System.Drawing.Point(0, 0)
+        Me.pnlHdLine_1.Name = "pnlHdLine_1"
+        Me.pnlHdLine_1.Size = New System.Drawing.Size(1574, 21)
+        Me.pnlHdLine_1.TabIndex = 0
+        '
+        'txtTelNo
+        '
+        Me.txtTelNo.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.[Default]
+        Me.txtTelNo.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.[Default]
+        Me.txtTelNo.AllowSpace = GrapeCity.Win.Editors.AllowSpace.NotAllow
+        Me.txtTelNo.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtTelNo.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtTelNo.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtTelNo.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.AutoFormatting
+        Me.txtTelNo.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtTelNo.HighlightText = True
+        Me.txtTelNo.ImeMode = System.Windows.Forms.ImeMode.Off
+        Me.txtTelNo.Location = New System.Drawing.Point(816, 1)
+        Me.txtTelNo.MaxLength = 15
+        Me.txtTelNo.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Character
+        Me.txtTelNo.Name = "txtTelNo"
+        Me.txtTelNo.Size = New System.Drawing.Size(115, 19)
+        Me.txtTelNo.TabIndex = 6
+        Me.txtTelNo.Text = "XXXXQXXXXQXXXXQ"
+        '
+        'lblTelNo_Title
+        '
+        Me.lblTelNo_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblTelNo_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblTelNo_Title.Location = New System.Drawing.Point(770, 1)
+        Me.lblTelNo_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblTelNo_Title.Name = "lblTelNo_Title"
+        Me.lblTelNo_Title.Size = New System.Drawing.Size(45, 19)
+        Me.lblTelNo_Title.TabIndex = 4
+        Me.lblTelNo_Title.Text = "TEL"
+        Me.lblTelNo_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'pnlSetumei
+        '
+        Me.pnlSetumei.BackColor = System.Drawing.Color.Transparent
+        Me.pnlSetumei.Controls.Add(Me.lblSetumei)
+        Me.pnlSetumei.Controls.Add(Me.pnlSokuden)
+        Me.pnlSetumei.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.pnlSetumei.Location = New System.Drawing.Point(0, 512)
+        Me.pnlSetumei.Name = "pnlSetumei"
+        Me.pnlSetumei.Size = New System.Drawing.Size(1582, 48)
+        Me.pnlSetumei.TabIndex = 2
+        '
+        'lblSetumei
+        '
+        Me.lblSetumei.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.lblSetumei.Location = New System.Drawing.Point(0, 0)
+        Me.lblSetumei.Name = "lblSetumei"
+        Me.lblSetumei.Size = New System.Drawing.Size(1582, 27)
+        Me.lblSetumei.TabIndex = 22
+        Me.lblSetumei.Text = "項目説明文"
+        Me.lblSetumei.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'pnlSokuden
+        '
+        Me.pnlSokuden.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.pnlSokuden.Controls.Add(Me.chkSokudenNhnSeq)
+        Me.pnlSokuden.Controls.Add(Me.chkSokudenSyukka)
+        Me.pnlSokuden.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.pnlSokuden.Location = New System.Drawing.Point(0, 27)
+        Me.pnlSokuden.Name = "pnlSokuden"
+        Me.pnlSokuden.Size = New System.Drawing.Size(1582, 21)
+        Me.pnlSokuden.TabIndex = 23
+        '
+        'chkSokudenNhnSeq
+        '
+        Me.chkSokudenNhnSeq.AutoSize = True
+        Me.chkSokudenNhnSeq.Location = New System.Drawing.Point(355, 2)
+        Me.chkSokudenNhnSeq.Name = "chkSokudenNhnSeq"
+        Me.chkSokudenNhnSeq.Size = New System.Drawing.Size(96, 17)
+        Me.chkSokudenNhnSeq.TabIndex = 2
+        Me.chkSokudenNhnSeq.TabStop = False
+        Me.chkSokudenNhnSeq.Text = "納品請求書"
+        Me.chkSokudenNhnSeq.UseVisualStyleBackColor = True
+        '
+        'chkSokudenSyukka
+        '
+        Me.chkSokudenSyukka.AutoSize = True
+        Me.chkSokudenSyukka.Location = New System.Drawing.Point(16, 2)
+        Me.chkSokudenSyukka.Name = "chkSokudenSyukka"
+        Me.chkSokudenSyukka.Size = New System.Drawing.Size(334, 17)
+        Me.chkSokudenSyukka.TabIndex = 1
+        Me.chkSokudenSyukka.TabStop = False
+        Me.chkSokudenSyukka.Text = "納品書(出荷指示書・受領書・仕入先向け注文書)"
+        Me.chkSokudenSyukka.UseVisualStyleBackColor = True
+        '
+        'grpBd
+        '
+        Me.grpBd.BackColor = System.Drawing.Color.Transparent
+        Me.grpBd.Controls.Add(Me.pnlBd_Spd)
+        Me.grpBd.Controls.Add(Me.pnlBd_Total)
+        Me.grpBd.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.grpBd.Location = New System.Drawing.Point(0, 278)
+        Me.grpBd.Name = "grpBd"
+        Me.grpBd.Size = New System.Drawing.Size(1580, 198)
+        Me.grpBd.TabIndex = 3
+        Me.grpBd.TabStop = False
+        Me.grpBd.Text = "明細情報"
+        '
+        'pnlBd_Spd
+        '
+        Me.pnlBd_Spd.Controls.Add(Me.cboEditor_IdleKbn)
+        Me.pnlBd_Spd.Controls.Add(Me.cboEditor_KanriNo)
+        Me.pnlBd_Spd.Controls.Add(Me.cboEditor_Kazei)
+        Me.pnlBd_Spd.Controls.Add(Me.cboEditor_HenkKbn)
+        Me.pnlBd_Spd.Controls.Add(Me.cboEditor_HaitKbn)
+        Me.pnlBd_Spd.Controls.Add(Me.txtEditorStr_Cd)
+        Me.pnlBd_Spd.Controls.Add(Me.cboEditor_Tani)
+        Me.pnlBd_Spd.Controls.Add(Me.cboEditor_Hinsyu)
+        Me.pnlBd_Spd.Controls.Add(Me.cboEditor_Denku)
+        Me.pnlBd_Spd.Controls.Add(Me.txtEditorYmd)
+        Me.pnlBd_Spd.Controls.Add(Me.txtEditorNum)
+        Me.pnlBd_Spd.Controls.Add(Me.txtEditorStr_Nm)
+        Me.pnlBd_Spd.Controls.Add(Me.spd1)
+        Me.pnlBd_Spd.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.pnlBd_Spd.Location = New System.Drawing.Point(3, 16)
+        Me.pnlBd_Spd.Name = "pnlBd_Spd"
+        Me.pnlBd_Spd.Size = New System.Drawing.Size(1574, 139)
+        Me.pnlBd_Spd.TabIndex = 0
+        '
+        'cboEditor_IdleKbn
+        '
+        Me.cboEditor_IdleKbn.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.[Default]
+        Me.cboEditor_IdleKbn.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.cboEditor_IdleKbn.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.cboEditor_IdleKbn.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.cboEditor_IdleKbn.DisabledForeColor = System.Drawing.Color.Black
+        Me.cboEditor_IdleKbn.DropDown.AllowResize = False
+        Me.cboEditor_IdleKbn.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboEditor_IdleKbn.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.cboEditor_IdleKbn.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.cboEditor_IdleKbn.ListDisabledItemStyle.BackColor = System.Drawing.Color.PaleGreen
+        Me.cboEditor_IdleKbn.ListDisabledItemStyle.ForeColor = System.Drawing.Color.Black
+        Me.cboEditor_IdleKbn.ListHeaderPane.Visible = False
+        Me.cboEditor_IdleKbn.Location = New System.Drawing.Point(645, 75)
+        Me.cboEditor_IdleKbn.Name = "cboEditor_IdleKbn"
+        Me.cboEditor_IdleKbn.Padding = New System.Windows.Forms.Padding(1, 0, 1, 1)
+        Me.cboEditor_IdleKbn.Size = New System.Drawing.Size(58, 19)
+        Me.cboEditor_IdleKbn.Spin.AllowSpin = False
+        Me.cboEditor_IdleKbn.Spin.SpinOnKeys = False
+        Me.cboEditor_IdleKbn.Spin.Wrap = False
+        Me.cboEditor_IdleKbn.TabIndex = 102
+        Me.cboEditor_IdleKbn.Visible = False
+        '
+        'cboEditor_KanriNo
+        '
+        Me.cboEditor_KanriNo.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.[Default]
+        Me.cboEditor_KanriNo.AutoSelect = True
+        Me.cboEditor_KanriNo.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.cboEditor_KanriNo.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.cboEditor_KanriNo.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.cboEditor_KanriNo.HighlightText = True
+        Me.cboEditor_KanriNo.ImeMode = System.Windows.Forms.ImeMode.Off
+        Me.cboEditor_KanriNo.ListDefaultColumn.AutoWidth = True
+        ListHeader1.BackColor = System.Drawing.Color.FromArgb(CType(CType(180, Byte), Integer), CType(CType(214, Byte), Integer), CType(CType(115, Byte), Integer))
+        ListHeader1.Text = "Column"
+        Me.cboEditor_KanriNo.ListDefaultColumn.Header = ListHeader1
+        Me.cboEditor_KanriNo.ListGridLines.HorizontalLines = New GrapeCity.Win.Editors.Line(GrapeCity.Win.Editors.LineStyle.Raised, System.Drawing.Color.FromArgb(CType(CType(162, Byte), Integer), CType(CType(194, Byte), Integer), CType(CType(102, Byte), Integer)))
+        Me.cboEditor_KanriNo.ListGridLines.VerticalLines = New GrapeCity.Win.Editors.Line(GrapeCity.Win.Editors.LineStyle.Raised, System.Drawing.Color.FromArgb(CType(CType(162, Byte), Integer), CType(CType(194, Byte), Integer), CType(CType(102, Byte), Integer)))
+        Me.cboEditor_KanriNo.ListHeaderPane.BackColor = System.Drawing.Color.Gainsboro
+        ItemTemplate1.BackColor = System.Drawing.Color.FromArgb(CType(CType(241, Byte), Integer), CType(CType(254, Byte), Integer), CType(CType(201, Byte), Integer))
+        ItemTemplate2.BackColor = System.Drawing.Color.WhiteSmoke
+        Me.cboEditor_KanriNo.ListItemTemplates.Add(ItemTemplate1)
+        Me.cboEditor_KanriNo.ListItemTemplates.Add(ItemTemplate2)
+        Me.cboEditor_KanriNo.ListSelectedItemStyle.BackColor = System.Drawing.Color.FromArgb(CType(CType(159, Byte), Integer), CType(CType(201, Byte), Integer), CType(CType(207, Byte), Integer))
+        Me.cboEditor_KanriNo.Location = New System.Drawing.Point(190, 65)
+        Me.cboEditor_KanriNo.Name = "cboEditor_KanriNo"
+        Me.cboEditor_KanriNo.Padding = New System.Windows.Forms.Padding(1, 0, 1, 1)
+        Me.GcShortcut1.SetShortcuts(Me.cboEditor_KanriNo, New GrapeCity.Win.Editors.ShortcutCollection(New System.Windows.Forms.Keys() {System.Windows.Forms.Keys.F2, CType((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.Enter), System.Windows.Forms.Keys)}, New Object() {Me.cboEditor_KanriNo, Me.cboEditor_KanriNo}, New String() {"ShortcutClear", "ApplyRecommendedValue"}))
+        Me.cboEditor_KanriNo.Size = New System.Drawing.Size(120, 19)
+        Me.cboEditor_KanriNo.Spin.AllowSpin = False
+        Me.cboEditor_KanriNo.Spin.SpinOnKeys = False
+        Me.cboEditor_KanriNo.Spin.SpinOnWheel = False
+        Me.cboEditor_KanriNo.Spin.Wrap = False
+        Me.cboEditor_KanriNo.TabIndex = 101
+        Me.cboEditor_KanriNo.Text = "kanriNo"
+        Me.cboEditor_KanriNo.Visible = False
+        '
+        'cboEditor_Kazei
+        '
+        Me.cboEditor_Kazei.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.[Default]
+        Me.cboEditor_Kazei.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.cboEditor_Kazei.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.cboEditor_Kazei.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.cboEditor_Kazei.DisabledForeColor = System.Drawing.Color.Black
+        Me.cboEditor_Kazei.DropDown.AllowResize = False
+        Me.cboEditor_Kazei.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboEditor_Kazei.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.cboEditor_Kazei.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.cboEditor_Kazei.ListDisabledItemStyle.BackColor = System.Drawing.Color.PaleGreen
+        Me.cboEditor_Kazei.ListDisabledItemStyle.ForeColor = System.Drawing.Color.Black
+        Me.cboEditor_Kazei.ListHeaderPane.Visible = False
+        Me.cboEditor_Kazei.Location = New System.Drawing.Point(966, 51)
+        Me.cboEditor_Kazei.Name = "cboEditor_Kazei"
+        Me.cboEditor_Kazei.Padding = New System.Windows.Forms.Padding(1, 0, 1, 1)
+        Me.cboEditor_Kazei.Size = New System.Drawing.Size(58, 19)
+        Me.cboEditor_Kazei.Spin.AllowSpin = False
+        Me.cboEditor_Kazei.Spin.SpinOnKeys = False
+        Me.cboEditor_Kazei.Spin.Wrap = False
+        Me.cboEditor_Kazei.TabIndex = 11
+        Me.cboEditor_Kazei.Visible = False
+        '
+        'cboEditor_HenkKbn
+        '
+        Me.cboEditor_HenkKbn.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.[Default]
+        Me.cboEditor_HenkKbn.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.cboEditor_HenkKbn.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.cboEditor_HenkKbn.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.cboEditor_HenkKbn.DisabledForeColor = System.Drawing.Color.Black
+        Me.cboEditor_HenkKbn.DropDown.AllowResize = False
+        Me.cboEditor_HenkKbn.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboEditor_HenkKbn.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.cboEditor_HenkKbn.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.cboEditor_HenkKbn.ListDisabledItemStyle.BackColor = System.Drawing.Color.PaleGreen
+        Me.cboEditor_HenkKbn.ListDisabledItemStyle.ForeColor = System.Drawing.Color.Black
+        Me.cboEditor_HenkKbn.ListHeaderPane.Visible = False
+        Me.cboEditor_HenkKbn.Location = New System.Drawing.Point(902, 51)
+        Me.cboEditor_HenkKbn.Name = "cboEditor_HenkKbn"
+        Me.cboEditor_HenkKbn.Padding = New System.Windows.Forms.Padding(1, 0, 1, 1)
+        Me.cboEditor_HenkKbn.Size = New System.Drawing.Size(58, 19)
+        Me.cboEditor_HenkKbn.Spin.AllowSpin = False
+        Me.cboEditor_HenkKbn.Spin.SpinOnKeys = False
+        Me.cboEditor_HenkKbn.Spin.Wrap = False
+        Me.cboEditor_HenkKbn.TabIndex = 10
+        Me.cboEditor_HenkKbn.Visible = False
+        '
+        'cboEditor_HaitKbn
+        '
+        Me.cboEditor_HaitKbn.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.[Default]
+        Me.cboEditor_HaitKbn.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.cboEditor_HaitKbn.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.cboEditor_HaitKbn.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.cboEditor_HaitKbn.DisabledForeColor = System.Drawing.Color.Black
+        Me.cboEditor_HaitKbn.DropDown.AllowResize = False
+        Me.cboEditor_HaitKbn.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboEditor_HaitKbn.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.cboEditor_HaitKbn.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.cboEditor_HaitKbn.ListDisabledItemStyle.BackColor = System.Drawing.Color.PaleGreen
+        Me.cboEditor_HaitKbn.ListDisabledItemStyle.ForeColor = System.Drawing.Color.Black
+        Me.cboEditor_HaitKbn.ListHeaderPane.Visible = False
+        Me.cboEditor_HaitKbn.Location = New System.Drawing.Point(838, 51)
+        Me.cboEditor_HaitKbn.Name = "cboEditor_HaitKbn"
+        Me.cboEditor_HaitKbn.Padding = New System.Windows.Forms.Padding(1, 0, 1, 1)
+        Me.cboEditor_HaitKbn.Size = New System.Drawing.Size(58, 19)
+        Me.cboEditor_HaitKbn.Spin.AllowSpin = False
+        Me.cboEditor_HaitKbn.Spin.SpinOnKeys = False
+        Me.cboEditor_HaitKbn.Spin.Wrap = False
+        Me.cboEditor_HaitKbn.TabIndex = 9
+        Me.cboEditor_HaitKbn.Visible = False
+        '
+        'txtEditorStr_Cd
+        '
+        Me.txtEditorStr_Cd.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.[Default]
+        Me.txtEditorStr_Cd.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.[Default]
+        Me.txtEditorStr_Cd.AllowSpace = GrapeCity.Win.Editors.AllowSpace.NotAllow
+        Me.txtEditorStr_Cd.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.txtEditorStr_Cd.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtEditorStr_Cd.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtEditorStr_Cd.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtEditorStr_Cd.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.AutoFormatting
+        Me.txtEditorStr_Cd.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtEditorStr_Cd.Format = "Aa9"
+        Me.txtEditorStr_Cd.HighlightText = True
+        Me.txtEditorStr_Cd.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtEditorStr_Cd.Location = New System.Drawing.Point(160, 50)
+        Me.txtEditorStr_Cd.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Character
+        Me.txtEditorStr_Cd.Name = "txtEditorStr_Cd"
+        Me.txtEditorStr_Cd.SideButtons.AddRange(New GrapeCity.Win.Editors.SideButtonBase() {Me.DropDownButton6})
+        Me.txtEditorStr_Cd.Size = New System.Drawing.Size(61, 19)
+        Me.txtEditorStr_Cd.TabIndex = 1
+        Me.txtEditorStr_Cd.Text = "XXXXQ"
+        Me.txtEditorStr_Cd.Visible = False
+        '
+        'DropDownButton6
+        '
+        Me.DropDownButton6.Name = "DropDownButton6"
+        '
+        'cboEditor_Tani
+        '
+        Me.cboEditor_Tani.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.[Default]
+        Me.cboEditor_Tani.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.cboEditor_Tani.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.cboEditor_Tani.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.cboEditor_Tani.DisabledForeColor = System.Drawing.Color.Black
+        Me.cboEditor_Tani.DropDown.AllowResize = False
+        Me.cboEditor_Tani.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.cboEditor_Tani.HighlightText = True
+        Me.cboEditor_Tani.ImeMode = System.Windows.Forms.ImeMode.Hiragana
+        Me.cboEditor_Tani.ListDisabledItemStyle.BackColor = System.Drawing.Color.PaleGreen
+        Me.cboEditor_Tani.ListDisabledItemStyle.ForeColor = System.Drawing.Color.Black
+        Me.cboEditor_Tani.ListHeaderPane.Visible = False
+        Me.cboEditor_Tani.Location = New System.Drawing.Point(773, 50)
+        Me.cboEditor_Tani.Name = "cboEditor_Tani"
+        Me.cboEditor_Tani.Padding = New System.Windows.Forms.Padding(1, 0, 1, 1)
+        Me.cboEditor_Tani.Size = New System.Drawing.Size(50, 19)
+        Me.cboEditor_Tani.Spin.AllowSpin = False
+        Me.cboEditor_Tani.Spin.SpinOnKeys = False
+        Me.cboEditor_Tani.Spin.Wrap = False
+        Me.cboEditor_Tani.TabIndex = 8
+        Me.cboEditor_Tani.Text = "ＫＫ"
+        Me.cboEditor_Tani.Visible = False
+        '
+        'cboEditor_Hinsyu
+        '
+        Me.cboEditor_Hinsyu.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.[Default]
+        Me.cboEditor_Hinsyu.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.cboEditor_Hinsyu.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.cboEditor_Hinsyu.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.cboEditor_Hinsyu.DisabledForeColor = System.Drawing.Color.Black
+        Me.cboEditor_Hinsyu.DropDown.AllowResize = False
+        Me.cboEditor_Hinsyu.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboEditor_Hinsyu.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.cboEditor_Hinsyu.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.cboEditor_Hinsyu.ListDisabledItemStyle.BackColor = System.Drawing.Color.PaleGreen
+        Me.cboEditor_Hinsyu.ListDisabledItemStyle.ForeColor = System.Drawing.Color.Black
+        Me.cboEditor_Hinsyu.ListHeaderPane.Visible = False
+        Me.cboEditor_Hinsyu.Location = New System.Drawing.Point(709, 50)
+        Me.cboEditor_Hinsyu.Name = "cboEditor_Hinsyu"
+        Me.cboEditor_Hinsyu.Padding = New System.Windows.Forms.Padding(1, 0, 1, 1)
+        Me.cboEditor_Hinsyu.Size = New System.Drawing.Size(58, 19)
+        Me.cboEditor_Hinsyu.Spin.AllowSpin = False
+        Me.cboEditor_Hinsyu.Spin.SpinOnKeys = False
+        Me.cboEditor_Hinsyu.Spin.Wrap = False
+        Me.cboEditor_Hinsyu.TabIndex = 7
+        Me.cboEditor_Hinsyu.Visible = False
+        '
+        'cboEditor_Denku
+        '
+        Me.cboEditor_Denku.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.[Default]
+        Me.cboEditor_Denku.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.cboEditor_Denku.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.cboEditor_Denku.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.cboEditor_Denku.DisabledForeColor = System.Drawing.Color.Black
+        Me.cboEditor_Denku.DropDown.AllowResize = False
+        Me.cboEditor_Denku.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboEditor_Denku.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.cboEditor_Denku.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.cboEditor_Denku.ListDisabledItemStyle.BackColor = System.Drawing.Color.PaleGreen
+        Me.cboEditor_Denku.ListDisabledItemStyle.ForeColor = System.Drawing.Color.Black
+        Me.cboEditor_Denku.ListHeaderPane.Visible = False
+        Me.cboEditor_Denku.Location = New System.Drawing.Point(645, 50)
+        Me.cboEditor_Denku.Name = "cboEditor_Denku"
+        Me.cboEditor_Denku.Padding = New System.Windows.Forms.Padding(1, 0, 1, 1)
+        Me.cboEditor_Denku.Size = New System.Drawing.Size(58, 19)
+        Me.cboEditor_Denku.Spin.AllowSpin = False
+        Me.cboEditor_Denku.Spin.SpinOnKeys = False
+        Me.cboEditor_Denku.Spin.Wrap = False
+        Me.cboEditor_Denku.TabIndex = 6
+        Me.cboEditor_Denku.Visible = False
+        '
+        'txtEditorYmd
+        '
+        Me.txtEditorYmd.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.[Default]
+        Me.txtEditorYmd.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.txtEditorYmd.ContentAlignment = System.Drawing.ContentAlignment.MiddleCenter
+        Me.txtEditorYmd.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtEditorYmd.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtEditorYmd.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtEditorYmd.HighlightText = GrapeCity.Win.Editors.HighlightText.All
+        Me.txtEditorYmd.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtEditorYmd.Location = New System.Drawing.Point(471, 50)
+        Me.txtEditorYmd.Name = "txtEditorYmd"
+        Me.txtEditorYmd.orgInvalidValueAction = GrapeCity.Win.Editors.ValueProcessOption.SpecifiedValue
+        Me.txtEditorYmd.orgMaxValue = "9999/12/31"
+        Me.txtEditorYmd.orgMinValue = "0001/01/01"
+        Me.txtEditorYmd.PromptChar = Global.Microsoft.VisualBasic.ChrW(32)
+        Me.txtEditorYmd.Size = New System.Drawing.Size(97, 19)
+        Me.txtEditorYmd.Spin.AllowSpin = False
+        Me.txtEditorYmd.Spin.SpinOnKeys = False
+        Me.txtEditorYmd.Spin.SpinOnWheel = False
+        Me.txtEditorYmd.Spin.Wrap = False
+        Me.txtEditorYmd.TabIndex = 4
+        Me.txtEditorYmd.Value = New Date(2010, 6, 11, 12, 0, 0, 0)
+        Me.txtEditorYmd.Visible = False
+        '
+        'txtEditorNum
+        '
+        Me.txtEditorNum.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.[Default]
+        Me.txtEditorNum.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.txtEditorNum.ContentAlignment = System.Drawing.ContentAlignment.MiddleRight
+        Me.txtEditorNum.DisabledBackColor = System.Drawing.Color.PaleGreen
+        Me.txtEditorNum.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtEditorNum.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtEditorNum.HighlightText = True
+        Me.txtEditorNum.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtEditorNum.Location = New System.Drawing.Point(345, 50)
+        Me.txtEditorNum.Name = "txtEditorNum"
+        Me.txtEditorNum.orgDisableArrowKeys = True
+        Me.txtEditorNum.orgInvalidValueAction = GrapeCity.Win.Editors.ValueProcessOption.SpecifiedValue
+        Me.txtEditorNum.orgMaxValue = New Decimal(New Integer() {-1, -1, -1, 0})
+        Me.txtEditorNum.orgMinValue = New Decimal(New Integer() {-1, -1, -1, -2147483648})
+        Me.txtEditorNum.SideButtons.AddRange(New GrapeCity.Win.Editors.SideButtonBase() {Me.DropDownButton8})
+        Me.txtEditorNum.Size = New System.Drawing.Size(109, 19)
+        Me.txtEditorNum.Spin.AllowSpin = False
+        Me.txtEditorNum.Spin.SpinOnKeys = False
+        Me.txtEditorNum.Spin.Wrap = False
+        Me.txtEditorNum.TabIndex = 3
+        Me.txtEditorNum.Value = New Decimal(New Integer() {999999999, 0, 0, 0})
+        Me.txtEditorNum.Visible = False
+        '
+        'DropDownButton8
+        '
+        Me.DropDownButton8.Name = "DropDownButton8"
+        '
+        'txtEditorStr_Nm
+        '
+        Me.txtEditorStr_Nm.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.[Default]
+        Me.txtEditorStr_Nm.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.[Default]
+        Me.txtEditorStr_Nm.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.txtEditorStr_Nm.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtEditorStr_Nm.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtEditorStr_Nm.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtEditorStr_Nm.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.AutoFormatting
+        Me.txtEditorStr_Nm.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtEditorStr_Nm.HighlightText = True
+        Me.txtEditorStr_Nm.Location = New System.Drawing.Point(235, 50)
+        Me.txtEditorStr_Nm.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Character
+        Me.txtEditorStr_Nm.Name = "txtEditorStr_Nm"
+        Me.txtEditorStr_Nm.SideButtons.AddRange(New GrapeCity.Win.Editors.SideButtonBase() {Me.DropDownButton7})
+        Me.txtEditorStr_Nm.Size = New System.Drawing.Size(101, 19)
+        Me.txtEditorStr_Nm.TabIndex = 2
+        Me.txtEditorStr_Nm.Text = "ＫＫＫＫＱ"
+        Me.txtEditorStr_Nm.Visible = False
+        '
+        'DropDownButton7
+        '
+        Me.DropDownButton7.Name = "DropDownButton7"
+        '
+        'spd1
+        '
+        Me.spd1.AccessibleDescription = "spd1, Main, Row 0, Column 0, False"
+        Me.spd1.AllowUserZoom = False
+        Me.spd1.AutoClipboard = False
+        Me.spd1.BackColor = System.Drawing.Color.LightSkyBlue
+        Me.spd1.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.spd1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.spd1.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.spd1.Location = New System.Drawing.Point(0, 0)
+        Me.spd1.Name = "spd1"
+        Me.spd1.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.spd1.SelectionBlockOptions = FarPoint.Win.Spread.SelectionBlockOptions.None
+        Me.spd1.Sheets.AddRange(New FarPoint.Win.Spread.SheetView() {Me.spd1_Main})
+        Me.spd1.Size = New System.Drawing.Size(1574, 139)
+        Me.spd1.TabIndex = 99
+        Me.spd1.VisualStyles = FarPoint.Win.VisualStyles.On
+        Me.spd1.SetViewportLeftColumn(0, 0, 3)
+        Me.spd1.SetActiveViewport(0, 0, -1)
+        '
+        'spd1_Main
+        '
+        Me.spd1_Main.Reset()
+        Me.spd1_Main.SheetName = "Main"
+        '  Formulas and custom names must be loaded with R1C1 reference style
+        Me.spd1_Main.ReferenceStyle = FarPoint.Win.Spread.Model.ReferenceStyle.R1C1
+        Me.spd1_Main.ColumnCount = 50
+        Me.spd1_Main.ColumnHeader.RowCount = 2
+        Me.spd1_Main.RowCount = 48
+        Me.spd1_Main.ActiveSkin = New FarPoint.Win.Spread.SheetSkin("FKMultiLineSkin", System.Drawing.SystemColors.AppWorkspace, System.Drawing.Color.White, System.Drawing.Color.Black, System.Drawing.Color.LightGray, FarPoint.Win.Spread.GridLines.Both, System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer)), System.Drawing.Color.Empty, System.Drawing.Color.Black, System.Drawing.Color.Empty, System.Drawing.Color.FromArgb(CType(CType(204, Byte), Integer), CType(CType(51, Byte), Integer), CType(CType(51, Byte), Integer)), System.Drawing.Color.White, System.Drawing.Color.Empty, System.Drawing.Color.Empty, False, False, False, False, False, True, False, True, "HeaderDefault", "HeaderDefault", "HeaderDefault", "DataAreaDefault", "HeaderDefault")
+        Me.spd1_Main.Cells.Get(0, 0).CellType = CheckBoxCellType1
+        Me.spd1_Main.Cells.Get(0, 0).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.Cells.Get(0, 0).RowSpan = 2
+        Me.spd1_Main.Cells.Get(0, 0).Value = False
+        Me.spd1_Main.Cells.Get(0, 0).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.Cells.Get(0, 1).CellType = TextCellType1
+        Me.spd1_Main.Cells.Get(0, 1).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.General
+        Me.spd1_Main.Cells.Get(0, 1).Locked = True
+        Me.spd1_Main.Cells.Get(0, 1).ParseFormatString = "n"
+        Me.spd1_Main.Cells.Get(0, 1).Value = "ＫＫＫ ▼"
+        Me.spd1_Main.Cells.Get(0, 2).CellType = TextCellType2
+        Me.spd1_Main.Cells.Get(0, 2).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.General
+        Me.spd1_Main.Cells.Get(0, 2).ParseFormatString = "n"
+        Me.spd1_Main.Cells.Get(0, 2).Value = "XXXXQXXXXQXXXX ▼"
+        Me.spd1_Main.Cells.Get(0, 3).CellType = TextCellType3
+        Me.spd1_Main.Cells.Get(0, 3).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.General
+        Me.spd1_Main.Cells.Get(0, 3).ParseFormatString = "n"
+        Me.spd1_Main.Cells.Get(0, 3).Value = "ＫＫＫＫＱＫＫＫＫＱ"
+        Me.spd1_Main.Cells.Get(0, 4).CellType = TextCellType4
+        Me.spd1_Main.Cells.Get(0, 4).ColumnSpan = 2
+        Me.spd1_Main.Cells.Get(0, 4).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.General
+        Me.spd1_Main.Cells.Get(0, 4).ParseFormatString = "n"
+        Me.spd1_Main.Cells.Get(0, 4).Value = "ＫＫＫＫＫ ▼"
+        Me.spd1_Main.Cells.Get(0, 5).BackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.spd1_Main.Cells.Get(0, 6).CellType = TextCellType5
+        Me.spd1_Main.Cells.Get(0, 6).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.General
+        Me.spd1_Main.Cells.Get(0, 6).ParseFormatString = "n"
+        Me.spd1_Main.Cells.Get(0, 6).Value = "ＫＫＫＫ ▼"
+        Me.spd1_Main.Cells.Get(0, 7).CellType = TextCellType6
+        Me.spd1_Main.Cells.Get(0, 7).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.General
+        Me.spd1_Main.Cells.Get(0, 7).ParseFormatString = "n"
+        Me.spd1_Main.Cells.Get(0, 7).Value = "ＫＫ ▼"
+        Me.spd1_Main.Cells.Get(0, 8).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Right
+        Me.spd1_Main.Cells.Get(0, 8).ParseFormatString = "n"
+        Me.spd1_Main.Cells.Get(0, 8).Value = 999
+        Me.spd1_Main.Cells.Get(0, 9).CellType = TextCellType7
+        Me.spd1_Main.Cells.Get(0, 9).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.General
+        Me.spd1_Main.Cells.Get(0, 9).ParseFormatString = "n"
+        Me.spd1_Main.Cells.Get(0, 9).Value = "ＫＫ ▼"
+        NumberCellType1.DecimalPlaces = 4
+        NumberCellType1.ShowSeparator = True
+        Me.spd1_Main.Cells.Get(0, 10).CellType = NumberCellType1
+        Me.spd1_Main.Cells.Get(0, 10).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Right
+        Me.spd1_Main.Cells.Get(0, 10).Value = 9999999.9999R
+        NumberCellType2.DecimalPlaces = 0
+        NumberCellType2.ShowSeparator = True
+        Me.spd1_Main.Cells.Get(0, 11).CellType = NumberCellType2
+        Me.spd1_Main.Cells.Get(0, 11).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Right
+        Me.spd1_Main.Cells.Get(0, 11).Value = 999999999
+        NumberCellType3.DecimalPlaces = 4
+        NumberCellType3.ShowSeparator = True
+        Me.spd1_Main.Cells.Get(0, 12).CellType = NumberCellType3
+        Me.spd1_Main.Cells.Get(0, 12).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Right
+        Me.spd1_Main.Cells.Get(0, 12).Value = 9999999.9999R
+        NumberCellType4.DecimalPlaces = 0
+        NumberCellType4.ShowSeparator = True
+        Me.spd1_Main.Cells.Get(0, 13).CellType = NumberCellType4
+        Me.spd1_Main.Cells.Get(0, 13).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Right
+        Me.spd1_Main.Cells.Get(0, 13).Value = 999999999
+        Me.spd1_Main.Cells.Get(0, 14).CellType = TextCellType9
+        Me.spd1_Main.Cells.Get(0, 14).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.General
+        Me.spd1_Main.Cells.Get(0, 14).ParseFormatString = "n"
+        Me.spd1_Main.Cells.Get(0, 14).Value = "ＫＫＫＫＱＫＫＫＫＱ ▼"
+        Me.spd1_Main.Cells.Get(0, 15).CellType = CheckBoxCellType2
+        Me.spd1_Main.Cells.Get(0, 15).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.Cells.Get(0, 15).Value = False
+        Me.spd1_Main.Cells.Get(0, 15).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.Cells.Get(1, 1).BackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.spd1_Main.Cells.Get(1, 1).CellType = TextCellType10
+        Me.spd1_Main.Cells.Get(1, 1).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.Cells.Get(1, 1).Locked = True
+        Me.spd1_Main.Cells.Get(1, 1).Value = "ＫＫ"
+        Me.spd1_Main.Cells.Get(1, 2).CellType = TextCellType11
+        Me.spd1_Main.Cells.Get(1, 2).ColumnSpan = 2
+        Me.spd1_Main.Cells.Get(1, 2).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.General
+        Me.spd1_Main.Cells.Get(1, 2).ParseFormatString = "n"
+        Me.spd1_Main.Cells.Get(1, 2).Value = "ＫＫＫＫＱＫＫＫＫＱＫＫＫＫＱＫＫＫＫＱ"
+        Me.spd1_Main.Cells.Get(1, 4).CellType = TextCellType12
+        Me.spd1_Main.Cells.Get(1, 4).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Right
+        Me.spd1_Main.Cells.Get(1, 4).Locked = True
+        Me.spd1_Main.Cells.Get(1, 4).Value = "9,999,999.9999"
+        Me.spd1_Main.Cells.Get(1, 5).CellType = TextCellType13
+        Me.spd1_Main.Cells.Get(1, 5).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.General
+        Me.spd1_Main.Cells.Get(1, 5).ParseFormatString = "n"
+        Me.spd1_Main.Cells.Get(1, 5).Value = "ＫＫ ▼"
+        Me.spd1_Main.Cells.Get(1, 6).CellType = TextCellType14
+        Me.spd1_Main.Cells.Get(1, 6).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Right
+        Me.spd1_Main.Cells.Get(1, 6).Value = "YYYY/MM/DD ▼"
+        Me.spd1_Main.Cells.Get(1, 7).BackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.spd1_Main.Cells.Get(1, 7).CellType = TextCellType15
+        Me.spd1_Main.Cells.Get(1, 7).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.General
+        Me.spd1_Main.Cells.Get(1, 7).ParseFormatString = "n"
+        Me.spd1_Main.Cells.Get(1, 7).Value = " "
+        Me.spd1_Main.Cells.Get(1, 8).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Right
+        Me.spd1_Main.Cells.Get(1, 8).ParseFormatString = "n"
+        Me.spd1_Main.Cells.Get(1, 8).Value = 999
+        Me.spd1_Main.Cells.Get(1, 9).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Right
+        Me.spd1_Main.Cells.Get(1, 9).ParseFormatString = "n"
+        Me.spd1_Main.Cells.Get(1, 9).Value = 999
+        Me.spd1_Main.Cells.Get(1, 10).CellType = TextCellType16
+        Me.spd1_Main.Cells.Get(1, 10).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Right
+        Me.spd1_Main.Cells.Get(1, 10).ParseFormatString = "n"
+        Me.spd1_Main.Cells.Get(1, 10).Value = "9,999,999.9999 ▼"
+        NumberCellType5.DecimalPlaces = 0
+        NumberCellType5.ShowSeparator = True
+        Me.spd1_Main.Cells.Get(1, 11).CellType = NumberCellType5
+        Me.spd1_Main.Cells.Get(1, 11).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Right
+        Me.spd1_Main.Cells.Get(1, 11).Value = 999999999
+        Me.spd1_Main.Cells.Get(1, 12).CellType = TextCellType17
+        Me.spd1_Main.Cells.Get(1, 12).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Right
+        Me.spd1_Main.Cells.Get(1, 12).ParseFormatString = "n"
+        Me.spd1_Main.Cells.Get(1, 12).Value = "9,999,999.9999"
+        NumberCellType6.DecimalPlaces = 0
+        NumberCellType6.ShowSeparator = True
+        Me.spd1_Main.Cells.Get(1, 13).CellType = NumberCellType6
+        Me.spd1_Main.Cells.Get(1, 13).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Right
+        Me.spd1_Main.Cells.Get(1, 13).Value = 999999999
+        Me.spd1_Main.Cells.Get(1, 14).CellType = TextCellType18
+        Me.spd1_Main.Cells.Get(1, 14).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.General
+        Me.spd1_Main.Cells.Get(1, 14).ParseFormatString = "n"
+        Me.spd1_Main.Cells.Get(1, 14).Value = "ＫＫＫＫＱＫＫＫＫＱＫＫＫＫＱＫＫＫＫＱ"
+        Me.spd1_Main.Cells.Get(1, 15).CellType = TextCellType19
+        Me.spd1_Main.Cells.Get(1, 15).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Left
+        Me.spd1_Main.Cells.Get(1, 15).ParseFormatString = "n"
+        Me.spd1_Main.Cells.Get(1, 15).Value = "ＫＫ ▼"
+        Me.spd1_Main.ColumnFooter.Columns.Default.VisualStyles = FarPoint.Win.VisualStyles.Off
+        Me.spd1_Main.ColumnFooter.DefaultStyle.BackColor = System.Drawing.Color.Empty
+        Me.spd1_Main.ColumnFooter.DefaultStyle.ForeColor = System.Drawing.Color.Empty
+        Me.spd1_Main.ColumnFooter.DefaultStyle.Locked = False
+        Me.spd1_Main.ColumnFooter.DefaultStyle.Parent = "HeaderDefault"
+        Me.spd1_Main.ColumnFooter.DefaultStyle.VisualStyles = FarPoint.Win.VisualStyles.Off
+        Me.spd1_Main.ColumnFooter.Rows.Default.VisualStyles = FarPoint.Win.VisualStyles.Off
+        Me.spd1_Main.ColumnFooterSheetCornerStyle.BackColor = System.Drawing.Color.Empty
+        Me.spd1_Main.ColumnFooterSheetCornerStyle.ForeColor = System.Drawing.Color.Empty
+        Me.spd1_Main.ColumnFooterSheetCornerStyle.Locked = False
+        Me.spd1_Main.ColumnFooterSheetCornerStyle.Parent = "HeaderDefault"
+        Me.spd1_Main.ColumnFooterSheetCornerStyle.VisualStyles = FarPoint.Win.VisualStyles.Off
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 0).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 0).RowSpan = 2
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 0).Value = "削除"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 0).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 1).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 1).Value = "伝区"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 1).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 2).BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 2).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 2).Value = "商品コード"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 2).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 3).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 3).Value = "型番・規格"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 3).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 4).ColumnSpan = 2
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 4).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 4).Value = "倉庫"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 4).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 5).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 5).Value = " "
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 5).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 6).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 6).Value = "種別"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 6).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 7).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 7).Value = "配区"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 7).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 8).Value = "月数"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 9).Font = Nothing
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 9).ForeColor = System.Drawing.Color.Black
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 9).Value = "遊休区分"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 10).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 10).Value = "原単価"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 10).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 11).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 11).Value = "受注原価"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 11).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 12).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 12).Value = "基本料原単"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 12).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 13).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 13).Value = "基本料原価"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 13).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 14).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 14).Value = "仕入先"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 14).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 15).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 15).Value = "ﾏｰｸ"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 15).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 1).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 1).Value = "出荷"
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 1).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 2).ColumnSpan = 2
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 2).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 2).Value = "品名"
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 2).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 4).BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 4).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 4).Value = "数量"
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 4).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 5).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 5).Value = "単位"
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 5).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 6).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 6).Value = "返却予定日"
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 6).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 7).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 7).Value = " "
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 7).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 8).Value = "日数"
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 9).Font = Nothing
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 9).ForeColor = System.Drawing.Color.Blue
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 9).Value = "保証日数"
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 10).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 10).Value = "単価"
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 10).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 11).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 11).Value = "受注金額"
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 11).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 12).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 12).Value = "基本料単価"
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 12).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 13).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 13).Value = "基本料金額"
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 13).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 14).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 14).Value = "備考"
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 14).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 15).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 15).Value = "税区分"
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 15).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Columns.Default.VisualStyles = FarPoint.Win.VisualStyles.On
+        Me.spd1_Main.ColumnHeader.DefaultStyle.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.spd1_Main.ColumnHeader.DefaultStyle.ForeColor = System.Drawing.Color.Black
+        Me.spd1_Main.ColumnHeader.DefaultStyle.Locked = False
+        Me.spd1_Main.ColumnHeader.DefaultStyle.Parent = "HeaderDefault"
+        Me.spd1_Main.ColumnHeader.DefaultStyle.VisualStyles = FarPoint.Win.VisualStyles.On
+        Me.spd1_Main.ColumnHeader.Rows.Default.VisualStyles = FarPoint.Win.VisualStyles.On
+        Me.spd1_Main.ColumnHeader.Rows.Get(0).Height = 21.0!
+        Me.spd1_Main.ColumnHeader.Rows.Get(1).Height = 21.0!
+        Me.spd1_Main.Columns.Get(0).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.Columns.Get(0).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.Columns.Get(0).Width = 30.0!
+        Me.spd1_Main.Columns.Get(1).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Right
+        Me.spd1_Main.Columns.Get(1).Label = "出荷"
+        Me.spd1_Main.Columns.Get(1).Locked = False
+        Me.spd1_Main.Columns.Get(1).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.Columns.Get(1).Width = 65.0!
+        Me.spd1_Main.Columns.Get(2).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Right
+        Me.spd1_Main.Columns.Get(2).Label = "品名"
+        Me.spd1_Main.Columns.Get(2).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.Columns.Get(2).Width = 140.0!
+        Me.spd1_Main.Columns.Get(3).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.Columns.Get(3).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.Columns.Get(3).Width = 150.0!
+        Me.spd1_Main.Columns.Get(4).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.Columns.Get(4).Label = "数量"
+        Me.spd1_Main.Columns.Get(4).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.Columns.Get(4).Width = 45.0!
+        Me.spd1_Main.Columns.Get(5).Label = "単位"
+        Me.spd1_Main.Columns.Get(5).Width = 55.0!
+        Me.spd1_Main.Columns.Get(6).Label = "返却予定日"
+        Me.spd1_Main.Columns.Get(6).Width = 101.0!
+        Me.spd1_Main.Columns.Get(7).Label = " "
+        Me.spd1_Main.Columns.Get(7).Width = 55.0!
+        Me.spd1_Main.Columns.Get(8).Label = "日数"
+        Me.spd1_Main.Columns.Get(8).Width = 50.0!
+        Me.spd1_Main.Columns.Get(10).Label = "単価"
+        Me.spd1_Main.Columns.Get(10).Width = 90.0!
+        Me.spd1_Main.Columns.Get(11).Label = "受注金額"
+        Me.spd1_Main.Columns.Get(11).Width = 90.0!
+        Me.spd1_Main.Columns.Get(12).Label = "基本料単価"
+        Me.spd1_Main.Columns.Get(12).Width = 90.0!
+        Me.spd1_Main.Columns.Get(13).Label = "基本料金額"
+        Me.spd1_Main.Columns.Get(13).Width = 90.0!
+        Me.spd1_Main.Columns.Get(14).Label = "備考"
+        Me.spd1_Main.Columns.Get(14).Width = 165.0!
+        Me.spd1_Main.Columns.Get(15).Label = "税区分"
+        Me.spd1_Main.Columns.Get(15).Width = 54.0!
+        Me.spd1_Main.DefaultStyle.BackColor = System.Drawing.Color.White
+        Me.spd1_Main.DefaultStyle.ForeColor = System.Drawing.Color.Black
+        Me.spd1_Main.DefaultStyle.Locked = False
+        Me.spd1_Main.DefaultStyle.Parent = "DataAreaDefault"
+        Me.spd1_Main.FilterBar.DefaultStyle.BackColor = System.Drawing.Color.Empty
+        Me.spd1_Main.FilterBar.DefaultStyle.ForeColor = System.Drawing.Color.Empty
+        Me.spd1_Main.FilterBar.DefaultStyle.Locked = False
+        Me.spd1_Main.FilterBar.DefaultStyle.Parent = "FilterBarEnhanced"
+        Me.spd1_Main.FilterBar.DefaultStyle.VisualStyles = FarPoint.Win.VisualStyles.Off
+        Me.spd1_Main.FilterBarHeaderStyle.BackColor = System.Drawing.Color.Empty
+        Me.spd1_Main.FilterBarHeaderStyle.ForeColor = System.Drawing.Color.Empty
+        Me.spd1_Main.FilterBarHeaderStyle.Locked = False
+        Me.spd1_Main.FilterBarHeaderStyle.Parent = "RowHeaderEnhanced"
+        Me.spd1_Main.FilterBarHeaderStyle.VisualStyles = FarPoint.Win.VisualStyles.Off
+        Me.spd1_Main.FrozenColumnCount = 3
+        Me.spd1_Main.GrayAreaBackColor = System.Drawing.SystemColors.AppWorkspace
+        Me.spd1_Main.Protect = True
+        Me.spd1_Main.RowHeader.Cells.Get(0, 0).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Right
+        Me.spd1_Main.RowHeader.Cells.Get(0, 0).RowSpan = 2
+        Me.spd1_Main.RowHeader.Columns.Default.Resizable = False
+        Me.spd1_Main.RowHeader.Columns.Default.VisualStyles = FarPoint.Win.VisualStyles.On
+        Me.spd1_Main.RowHeader.Columns.Get(0).Width = 36.0!
+        Me.spd1_Main.RowHeader.DefaultStyle.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.spd1_Main.RowHeader.DefaultStyle.ForeColor = System.Drawing.Color.Black
+        Me.spd1_Main.RowHeader.DefaultStyle.HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Right
+        Me.spd1_Main.RowHeader.DefaultStyle.Locked = False
+        Me.spd1_Main.RowHeader.DefaultStyle.Parent = "HeaderDefault"
+        Me.spd1_Main.RowHeader.DefaultStyle.VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.RowHeader.DefaultStyle.VisualStyles = FarPoint.Win.VisualStyles.On
+        Me.spd1_Main.RowHeader.Rows.Default.VisualStyles = FarPoint.Win.VisualStyles.On
+        Me.spd1_Main.Rows.Get(0).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.Rows.Get(1).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.SelectionBackColor = System.Drawing.Color.FromArgb(CType(CType(204, Byte), Integer), CType(CType(51, Byte), Integer), CType(CType(51, Byte), Integer))
+        Me.spd1_Main.SelectionForeColor = System.Drawing.Color.White
+        Me.spd1_Main.SelectionPolicy = FarPoint.Win.Spread.Model.SelectionPolicy.[Single]
+        Me.spd1_Main.SheetCornerStyle.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.spd1_Main.SheetCornerStyle.ForeColor = System.Drawing.Color.Black
+        Me.spd1_Main.SheetCornerStyle.Locked = False
+        Me.spd1_Main.SheetCornerStyle.Parent = "HeaderDefault"
+        Me.spd1_Main.SheetCornerStyle.VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.SheetCornerStyle.VisualStyles = FarPoint.Win.VisualStyles.On
+        '
+        'pnlBd_Total
+        '
+        Me.pnlBd_Total.BackColor = System.Drawing.Color.Transparent
+        Me.pnlBd_Total.Controls.Add(Me.btnMeisaiKakudai)
+        Me.pnlBd_Total.Controls.Add(Me.btnSyukkaTorikesi)
+        Me.pnlBd_Total.Controls.Add(Me.lblZeiOffSum)
+        Me.pnlBd_Total.Controls.Add(Me.lblZeiOffSum_Title)
+        Me.pnlBd_Total.Controls.Add(Me.lblGokeiKin)
+        Me.pnlBd_Total.Controls.Add(Me.lblKihonSum)
+        Me.pnlBd_Total.Controls.Add(Me.lblGokeiKin_Title)
+        Me.pnlBd_Total.Controls.Add(Me.lblKihonSum_Title)
+        Me.pnlBd_Total.Controls.Add(Me.lblOtherSum)
+        Me.pnlBd_Total.Controls.Add(Me.lblOtherSum_Title)
+        Me.pnlBd_Total.Controls.Add(Me.Label1)
+        Me.pnlBd_Total.Controls.Add(Me.lblJurSum)
+        Me.pnlBd_Total.Controls.Add(Me.lblJurSum_Title)
+        Me.pnlBd_Total.Controls.Add(Me.txtZeiSum)
+        Me.pnlBd_Total.Controls.Add(Me.lblZeiSum_Title)
+        Me.pnlBd_Total.Controls.Add(Me.lblArariRitu)
+        Me.pnlBd_Total.Controls.Add(Me.lblArariRitu_Title)
+        Me.pnlBd_Total.Controls.Add(Me.lblArariGak)
+        Me.pnlBd_Total.Controls.Add(Me.lblArariGak_Title)
+        Me.pnlBd_Total.Controls.Add(Me.lblRentalSum)
+        Me.pnlBd_Total.Controls.Add(Me.lblRentalSum_Title)
+        Me.pnlBd_Total.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.pnlBd_Total.Location = New System.Drawing.Point(3, 155)
+        Me.pnlBd_Total.Name = "pnlBd_Total"
+        Me.pnlBd_Total.Size = New System.Drawing.Size(1574, 40)
+        Me.pnlBd_Total.TabIndex = 1
+        '
+        'btnMeisaiKakudai
+        '
+        Me.btnMeisaiKakudai.BackColor = System.Drawing.Color.FromArgb(CType(CType(51, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer))
+        Me.btnMeisaiKakudai.ForeColor = System.Drawing.Color.White
+        Me.btnMeisaiKakudai.Location = New System.Drawing.Point(1028, 6)
+        Me.btnMeisaiKakudai.Name = "btnMeisaiKakudai"
+        Me.btnMeisaiKakudai.Size = New System.Drawing.Size(100, 24)
+        Me.btnMeisaiKakudai.TabIndex = 41
+        Me.btnMeisaiKakudai.Text = "明細拡大(&M)"
+        Me.btnMeisaiKakudai.UseVisualStyleBackColor = False
+        '
+        'btnSyukkaTorikesi
+        '
+        Me.btnSyukkaTorikesi.BackColor = System.Drawing.Color.FromArgb(CType(CType(51, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer))
+        Me.btnSyukkaTorikesi.ForeColor = System.Drawing.Color.White
+        Me.btnSyukkaTorikesi.Location = New System.Drawing.Point(600, 0)
+        Me.btnSyukkaTorikesi.Name = "btnSyukkaTorikesi"
+        Me.btnSyukkaTorikesi.Size = New System.Drawing.Size(95, 40)
+        Me.btnSyukkaTorikesi.TabIndex = 40
+        Me.btnSyukkaTorikesi.Text = "出荷取消(&T)"
+        Me.btnSyukkaTorikesi.UseVisualStyleBackColor = False
+        '
+        'lblZeiOffSum
+        '
+        Me.lblZeiOffSum.BackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.lblZeiOffSum.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.lblZeiOffSum.ForeColor = System.Drawing.Color.Black
+        Me.lblZeiOffSum.Location = New System.Drawing.Point(480, 20)
+        Me.lblZeiOffSum.Margin = New System.Windows.Forms.Padding(0, 0, 0, 1)
+        Me.lblZeiOffSum.Name = "lblZeiOffSum"
+        Me.lblZeiOffSum.Size = New System.Drawing.Size(110, 19)
+        Me.lblZeiOffSum.TabIndex = 39
+        Me.lblZeiOffSum.Text = "99,999,999,999"
+        Me.lblZeiOffSum.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'lblZeiOffSum_Title
+        '
+        Me.lblZeiOffSum_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblZeiOffSum_Title.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.lblZeiOffSum_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblZeiOffSum_Title.Location = New System.Drawing.Point(480, 1)
+        Me.lblZeiOffSum_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 0)
+        Me.lblZeiOffSum_Title.Name = "lblZeiOffSum_Title"
+        Me.lblZeiOffSum_Title.Size = New System.Drawing.Size(110, 19)
+        Me.lblZeiOffSum_Title.TabIndex = 38
+        Me.lblZeiOffSum_Title.Text = "税抜合計"
+        Me.lblZeiOffSum_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'lblGokeiKin
+        '
+        Me.lblGokeiKin.BackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.lblGokeiKin.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.lblGokeiKin.ForeColor = System.Drawing.Color.Black
+        Me.lblGokeiKin.Location = New System.Drawing.Point(915, 19)
+        Me.lblGokeiKin.Margin = New System.Windows.Forms.Padding(0, 0, 0, 1)
+        Me.lblGokeiKin.Name = "lblGokeiKin"
+        Me.lblGokeiKin.Size = New System.Drawing.Size(110, 19)
+        Me.lblGokeiKin.TabIndex = 24
+        Me.lblGokeiKin.Text = "99,999,999,999"
+        Me.lblGokeiKin.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'lblKihonSum
+        '
+        Me.lblKihonSum.BackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.lblKihonSum.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.lblKihonSum.ForeColor = System.Drawing.Color.Black
+        Me.lblKihonSum.Location = New System.Drawing.Point(358, 20)
+        Me.lblKihonSum.Margin = New System.Windows.Forms.Padding(0, 0, 0, 1)
+        Me.lblKihonSum.Name = "lblKihonSum"
+        Me.lblKihonSum.Size = New System.Drawing.Size(110, 19)
+        Me.lblKihonSum.TabIndex = 24
+        Me.lblKihonSum.Text = "99,999,999,999"
+        Me.lblKihonSum.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'lblGokeiKin_Title
+        '
+        Me.lblGokeiKin_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblGokeiKin_Title.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.lblGokeiKin_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblGokeiKin_Title.Location = New System.Drawing.Point(915, 1)
+        Me.lblGokeiKin_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 0)
+        Me.lblGokeiKin_Title.Name = "lblGokeiKin_Title"
+        Me.lblGokeiKin_Title.Size = New System.Drawing.Size(110, 19)
+        Me.lblGokeiKin_Title.TabIndex = 23
+        Me.lblGokeiKin_Title.Text = "合計金額"
+        Me.lblGokeiKin_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'lblKihonSum_Title
+        '
+        Me.lblKihonSum_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblKihonSum_Title.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.lblKihonSum_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblKihonSum_Title.Location = New System.Drawing.Point(358, 1)
+        Me.lblKihonSum_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 0)
+        Me.lblKihonSum_Title.Name = "lblKihonSum_Title"
+        Me.lblKihonSum_Title.Size = New System.Drawing.Size(110, 19)
+        Me.lblKihonSum_Title.TabIndex = 23
+        Me.lblKihonSum_Title.Text = "基本料合計"
+        Me.lblKihonSum_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'lblOtherSum
+        '
+        Me.lblOtherSum.BackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.lblOtherSum.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.lblOtherSum.ForeColor = System.Drawing.Color.Black
+        Me.lblOtherSum.Location = New System.Drawing.Point(270, 20)
+        Me.lblOtherSum.Margin = New System.Windows.Forms.Padding(0, 0, 0, 1)
+        Me.lblOtherSum.Name = "lblOtherSum"
+        Me.lblOtherSum.Size = New System.Drawing.Size(88, 19)
+        Me.lblOtherSum.TabIndex = 22
+        Me.lblOtherSum.Text = "999,999,999"
+        Me.lblOtherSum.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'lblOtherSum_Title
+        '
+        Me.lblOtherSum_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblOtherSum_Title.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.lblOtherSum_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblOtherSum_Title.Location = New System.Drawing.Point(270, 1)
+        Me.lblOtherSum_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 0)
+        Me.lblOtherSum_Title.Name = "lblOtherSum_Title"
+        Me.lblOtherSum_Title.Size = New System.Drawing.Size(88, 19)
+        Me.lblOtherSum_Title.TabIndex = 21
+        Me.lblOtherSum_Title.Text = "その他計"
+        Me.lblOtherSum_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'Label1
+        '
+        Me.Label1.BackColor = System.Drawing.Color.Transparent
+        Me.Label1.ForeColor = System.Drawing.Color.Black
+        Me.Label1.Location = New System.Drawing.Point(785, 20)
+        Me.Label1.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(25, 19)
+        Me.Label1.TabIndex = 18
+        Me.Label1.Text = "Kg"
+        Me.Label1.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'lblJurSum
+        '
+        Me.lblJurSum.BackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.lblJurSum.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.lblJurSum.ForeColor = System.Drawing.Color.Black
+        Me.lblJurSum.Location = New System.Drawing.Point(705, 20)
+        Me.lblJurSum.Margin = New System.Windows.Forms.Padding(0, 0, 0, 1)
+        Me.lblJurSum.Name = "lblJurSum"
+        Me.lblJurSum.Size = New System.Drawing.Size(80, 19)
+        Me.lblJurSum.TabIndex = 17
+        Me.lblJurSum.Text = "99,999.99"
+        Me.lblJurSum.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'lblJurSum_Title
+        '
+        Me.lblJurSum_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblJurSum_Title.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.lblJurSum_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblJurSum_Title.Location = New System.Drawing.Point(705, 1)
+        Me.lblJurSum_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 0)
+        Me.lblJurSum_Title.Name = "lblJurSum_Title"
+        Me.lblJurSum_Title.Size = New System.Drawing.Size(80, 19)
+        Me.lblJurSum_Title.TabIndex = 16
+        Me.lblJurSum_Title.Text = "総重量"
+        Me.lblJurSum_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'txtZeiSum
+        '
+        Me.txtZeiSum.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.[Default]
+        Me.txtZeiSum.ContentAlignment = System.Drawing.ContentAlignment.MiddleRight
+        Me.txtZeiSum.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtZeiSum.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtZeiSum.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtZeiSum.HighlightText = True
+        Me.txtZeiSum.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtZeiSum.Location = New System.Drawing.Point(815, 19)
+        Me.txtZeiSum.Name = "txtZeiSum"
+        Me.txtZeiSum.orgDisableArrowKeys = False
+        Me.txtZeiSum.orgInvalidValueAction = GrapeCity.Win.Editors.ValueProcessOption.SpecifiedValue
+        Me.txtZeiSum.orgMaxValue = New Decimal(New Integer() {999999999, 0, 0, 0})
+        Me.txtZeiSum.orgMinValue = New Decimal(New Integer() {999999999, 0, 0, -2147483648})
+        Me.txtZeiSum.SideButtons.AddRange(New GrapeCity.Win.Editors.SideButtonBase() {Me.DropDownButton9})
+        Me.txtZeiSum.Size = New System.Drawing.Size(100, 19)
+        Me.txtZeiSum.Spin.Wrap = False
+        Me.txtZeiSum.TabIndex = 13
+        Me.txtZeiSum.Value = New Decimal(New Integer() {99999999, 0, 0, 0})
+        '
+        'DropDownButton9
+        '
+        Me.DropDownButton9.Name = "DropDownButton9"
+        '
+        'lblZeiSum_Title
+        '
+        Me.lblZeiSum_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblZeiSum_Title.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.lblZeiSum_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblZeiSum_Title.Location = New System.Drawing.Point(815, 1)
+        Me.lblZeiSum_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 0)
+        Me.lblZeiSum_Title.Name = "lblZeiSum_Title"
+        Me.lblZeiSum_Title.Size = New System.Drawing.Size(100, 19)
+        Me.lblZeiSum_Title.TabIndex = 12
+        Me.lblZeiSum_Title.Text = "外税計"
+        Me.lblZeiSum_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'lblArariRitu
+        '
+        Me.lblArariRitu.BackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.lblArariRitu.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.lblArariRitu.ForeColor = System.Drawing.Color.Black
+        Me.lblArariRitu.Location = New System.Drawing.Point(110, 20)
+        Me.lblArariRitu.Margin = New System.Windows.Forms.Padding(0, 0, 0, 1)
+        Me.lblArariRitu.Name = "lblArariRitu"
+        Me.lblArariRitu.Size = New System.Drawing.Size(40, 19)
+        Me.lblArariRitu.TabIndex = 9
+        Me.lblArariRitu.Text = "999%"
+        Me.lblArariRitu.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'lblArariRitu_Title
+        '
+        Me.lblArariRitu_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblArariRitu_Title.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.lblArariRitu_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblArariRitu_Title.Location = New System.Drawing.Point(110, 1)
+        Me.lblArariRitu_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 0)
+        Me.lblArariRitu_Title.Name = "lblArariRitu_Title"
+        Me.lblArariRitu_Title.Size = New System.Drawing.Size(40, 19)
+        Me.lblArariRitu_Title.TabIndex = 8
+        Me.lblArariRitu_Title.Text = "率"
+        Me.lblArariRitu_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'lblArariGak
+        '
+        Me.lblArariGak.BackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.lblArariGak.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.lblArariGak.ForeColor = System.Drawing.Color.Black
+        Me.lblArariGak.Location = New System.Drawing.Point(0, 20)
+        Me.lblArariGak.Margin = New System.Windows.Forms.Padding(0, 0, 0, 1)
+        Me.lblArariGak.Name = "lblArariGak"
+        Me.lblArariGak.Size = New System.Drawing.Size(110, 19)
+        Me.lblArariGak.TabIndex = 7
+        Me.lblArariGak.Text = "99,999,999,999"
+        Me.lblArariGak.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'lblArariGak_Title
+        '
+        Me.lblArariGak_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblArariGak_Title.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.lblArariGak_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblArariGak_Title.Location = New System.Drawing.Point(0, 1)
+        Me.lblArariGak_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 0)
+        Me.lblArariGak_Title.Name = "lblArariGak_Title"
+        Me.lblArariGak_Title.Size = New System.Drawing.Size(110, 19)
+        Me.lblArariGak_Title.TabIndex = 6
+        Me.lblArariGak_Title.Text = "粗利"
+        Me.lblArariGak_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'lblRentalSum
+        '
+        Me.lblRentalSum.BackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.lblRentalSum.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.lblRentalSum.ForeColor = System.Drawing.Color.Black
+        Me.lblRentalSum.Location = New System.Drawing.Point(160, 20)
+        Me.lblRentalSum.Margin = New System.Windows.Forms.Padding(0, 0, 0, 1)
+        Me.lblRentalSum.Name = "lblRentalSum"
+        Me.lblRentalSum.Size = New System.Drawing.Size(110, 19)
+        Me.lblRentalSum.TabIndex = 5
+        Me.lblRentalSum.Text = "99,999,999,999"
+        Me.lblRentalSum.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'lblRentalSum_Title
+        '
+        Me.lblRentalSum_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblRentalSum_Title.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.lblRentalSum_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblRentalSum_Title.Location = New System.Drawing.Point(160, 1)
+        Me.lblRentalSum_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 0)
+        Me.lblRentalSum_Title.Name = "lblRentalSum_Title"
+        Me.lblRentalSum_Title.Size = New System.Drawing.Size(110, 19)
+        Me.lblRentalSum_Title.TabIndex = 4
+        Me.lblRentalSum_Title.Text = "レンタル計"
+        Me.lblRentalSum_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'lblMode
+        '
+        Me.lblMode.BackColor = System.Drawing.Color.MediumSeaGreen
+        Me.lblMode.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.lblMode.ForeColor = System.Drawing.Color.White
+        Me.lblMode.Location = New System.Drawing.Point(456, 15)
+        Me.lblMode.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblMode.Name = "lblMode"
+        Me.lblMode.Size = New System.Drawing.Size(80, 19)
+        Me.lblMode.TabIndex = 3
+        Me.lblMode.Text = "新規伝票"
+        Me.lblMode.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'mnuSpd
+        '
+        Me.mnuSpd.Font = New System.Drawing.Font("メイリオ", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.mnuSpd.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuRowIns, Me.mnuRowUp, Me.mnuRowDown, Me.ToolStripSeparator1, Me.mnuHint})
+        Me.mnuSpd.Name = "ContextMenuStrip1"
+        Me.mnuSpd.Size = New System.Drawing.Size(149, 98)
+        '
+        'mnuRowIns
+        '
+        Me.mnuRowIns.Name = "mnuRowIns"
+        Me.mnuRowIns.Size = New System.Drawing.Size(148, 22)
+        Me.mnuRowIns.Text = "行の挿入"
+        Me.mnuRowIns.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'mnuRowUp
+        '
+        Me.mnuRowUp.Name = "mnuRowUp"
+        Me.mnuRowUp.Size = New System.Drawing.Size(148, 22)
+        Me.mnuRowUp.Text = "行を上に移動"
+        Me.mnuRowUp.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'mnuRowDown
+        '
+        Me.mnuRowDown.Name = "mnuRowDown"
+        Me.mnuRowDown.Size = New System.Drawing.Size(148, 22)
+        Me.mnuRowDown.Text = "行を下に移動"
+        Me.mnuRowDown.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'ToolStripSeparator1
+        '
+        Me.ToolStripSeparator1.Name = "ToolStripSeparator1"
+        Me.ToolStripSeparator1.Size = New System.Drawing.Size(145, 6)
+        '
+        'mnuHint
+        '
+        Me.mnuHint.Name = "mnuHint"
+        Me.mnuHint.Size = New System.Drawing.Size(148, 22)
+        Me.mnuHint.Text = "入力ヒント"
+        Me.mnuHint.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'lblDenpyoInfo
+        '
+        Me.lblDenpyoInfo.BackColor = System.Drawing.Color.Transparent
+        Me.lblDenpyoInfo.ForeColor = System.Drawing.Color.Black
+        Me.lblDenpyoInfo.Location = New System.Drawing.Point(789, 3)
+        Me.lblDenpyoInfo.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblDenpyoInfo.Name = "lblDenpyoInfo"
+        Me.lblDenpyoInfo.Size = New System.Drawing.Size(295, 37)
+        Me.lblDenpyoInfo.TabIndex = 59
+        Me.lblDenpyoInfo.Text = "登録日時:9999/99/99 99:99:99" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "入力担当者："
+        Me.lblDenpyoInfo.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'txtGotantouCd
+        '
+        Me.txtGotantouCd.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.[Default]
+        Me.txtGotantouCd.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.[Default]
+        Me.txtGotantouCd.AllowSpace = GrapeCity.Win.Editors.AllowSpace.NotAllow
+        Me.txtGotantouCd.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtGotantouCd.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtGotantouCd.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtGotantouCd.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.AutoFormatting
+        Me.txtGotantouCd.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtGotantouCd.Format = "Aa9"
+        Me.txtGotantouCd.HighlightText = True
+        Me.txtGotantouCd.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtGotantouCd.Location = New System.Drawing.Point(545, 1)
+        Me.txtGotantouCd.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.txtGotantouCd.MaxLength = 4
+        Me.txtGotantouCd.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Character
+        Me.txtGotantouCd.Name = "txtGotantouCd"
+        Me.txtGotantouCd.SideButtons.AddRange(New GrapeCity.Win.Editors.SideButtonBase() {Me.DropDownButton4})
+        Me.txtGotantouCd.Size = New System.Drawing.Size(55, 19)
+        Me.txtGotantouCd.TabIndex = 10
+        Me.txtGotantouCd.Text = "XXXX"
+        '
+        'DropDownButton4
+        '
+        Me.DropDownButton4.Name = "DropDownButton4"
+        '
+        'lblGotantouTel
+        '
+        Me.lblGotantouTel.AutoSize = True
+        Me.lblGotantouTel.ForeColor = System.Drawing.Color.Black
+        Me.lblGotantouTel.Location = New System.Drawing.Point(798, 4)
+        Me.lblGotantouTel.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblGotantouTel.Name = "lblGotantouTel"
+        Me.lblGotantouTel.Size = New System.Drawing.Size(91, 13)
+        Me.lblGotantouTel.TabIndex = 11
+        Me.lblGotantouTel.Text = "000-000-0000"
+        Me.lblGotantouTel.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'FRM_D06_001
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(7.0!, 13.0!)
+        Me.ClientSize = New System.Drawing.Size(1582, 602)
+        Me.Controls.Add(Me.pnlSetumei)
+        Me.MinimumSize = New System.Drawing.Size(500, 560)
+        Me.Name = "FRM_D06_001"
+        Me.Text = C_GAMEN_NAME
+        Me.Controls.SetChildIndex(Me.pnlTitle, 0)
+        Me.Controls.SetChildIndex(Me.pnlFoot, 0)
+        Me.Controls.SetChildIndex(Me.pnlSetumei, 0)
+        Me.Controls.SetChildIndex(Me.pnl1, 0)
+        Me.pnlFoot.ResumeLayout(False)
+        Me.pnlTitle.ResumeLayout(False)
+        Me.pnlTitle.PerformLayout()
+        Me.pnl1.ResumeLayout(False)
+        Me.grpKey.ResumeLayout(False)
+        Me.pnlKey.ResumeLayout(False)
+        Me.pnlKey.PerformLayout()
+        CType(Me.cboSimeType, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtMitNo, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.cboTaxProcFl, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtJyuNo, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtTokskCd, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtTokskNm2, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtTokskNm1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtGenbaNm2, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtGenbaNm1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtGenbaCd, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.grpHd.ResumeLayout(False)
+        Me.pnlHd.ResumeLayout(False)
+        Me.pnlHdLine_10.ResumeLayout(False)
+        Me.pnlHdLine_10.PerformLayout()
+        Me.Panel2.ResumeLayout(False)
+        Me.pnlSimeYmdFirst.ResumeLayout(False)
+        Me.pnlSimeYmdFirst.PerformLayout()
+        CType(Me.txtSimeYmd, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.Panel1.ResumeLayout(False)
+        Me.Panel1.PerformLayout()
+        CType(Me.txtTekiCd, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtTekiNm, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.pnlHdLine_7.ResumeLayout(False)
+        CType(Me.txtKenmei, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtTokskTno, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.pnlHdLine_6.ResumeLayout(False)
+        Me.pnlHdLine_6.PerformLayout()
+        CType(Me.txtGotantou, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtTanCd, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.pnlHdLine_4.ResumeLayout(False)
+        CType(Me.txtUnsoTanCd, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtDenYmd, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtStartYmd, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtHaitYmd, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtHaitTime, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.pnlHdLine_2.ResumeLayout(False)
+        CType(Me.txtAdr1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtAdr2, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtPostNo, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.pnlHdLine_1.ResumeLayout(False)
+        CType(Me.txtTelNo, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.pnlSetumei.ResumeLayout(False)
+        Me.pnlSokuden.ResumeLayout(False)
+        Me.pnlSokuden.PerformLayout()
+        Me.grpBd.ResumeLayout(False)
+        Me.pnlBd_Spd.ResumeLayout(False)
+        CType(Me.cboEditor_IdleKbn, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.cboEditor_KanriNo, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.cboEditor_Kazei, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.cboEditor_HenkKbn, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.cboEditor_HaitKbn, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtEditorStr_Cd, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.cboEditor_Tani, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.cboEditor_Hinsyu, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.cboEditor_Denku, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtEditorYmd, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtEditorNum, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtEditorStr_Nm, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.spd1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.spd1_Main, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.pnlBd_Total.ResumeLayout(False)
+        CType(Me.txtZeiSum, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.mnuSpd.ResumeLayout(False)
+        CType(Me.txtGotantouCd, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+
+    End Sub
+End Class

@@ -1,0 +1,202 @@
+Imports FarPoint.Win.Spread
+
+Partial Public Class FRM_D11_001
+    Inherits FRM_COM01_001
+
+    ''--------------------------------------------------------------------
+    ''<Summary>
+    ''セルの状態（一行ごと）
+    ''</Summary>
+    ''--------------------------------------------------------------------
+    Private Function SpdSetCellState_OneLine_Seibi(PI_FirstRow As Integer,
+                                           PI_tSpdHideFld As FRM_D11_001.typSpdHideFld,
+                                           ByRef PO_sErrMsg As String) As Integer
+
+        ' Sets which cells of one maintenance line can be edited and which amounts are shown.
+        ' Returns 0 on success or -255 with PO_sErrMsg set.
+        Dim iRtn As Integer
+        ' The result stays -255 unless every step finishes, and only then becomes 0. PO_sErrMsg is
+        ' written only on failure.
+        iRtn = -255
+
+        Try
+
+            With Me.m_SpdInfo
+
+                ' Each grid line spans several sheet rows. Dan is the row offset within the line
+                ' and Retu is the column, so with PI_FirstRow 10 and Dan 1 the cell is on sheet
+                ' row 11.
+                Dim sPrevWrkBmn As String = SpdComm.GetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(3).Dan, .Fld(3).Retu)
+                Dim decWrkSu As Decimal = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(7).Dan, .Fld(7).Retu)
+                Dim dwNISU As Integer = SpdComm.GetCellValue_Integer(Me.spd1_Main, PI_FirstRow + .Fld(14).Dan, .Fld(14).Retu)
+                Dim sKOMK_CD As String = SpdComm.GetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(12).Dan, .Fld(12).Retu)
+
+                sKOMK_CD.Replace("/", "")
+
+                '先頭行--------------------------------------------------
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(2).Dan, .Fld(2).Retu, False)
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(1).Dan, .Fld(1).Retu, False)
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(3).Dan, .Fld(3).Retu, False)
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(4).Dan, .Fld(4).Retu, True And (Not Me.m_bGenkaOnlyEdit))
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(5).Dan, .Fld(5).Retu, False)
+                '倉庫利用許可区分
+                If gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
+                    ' In the maintenance variant this cell is always locked when warehouse use is
+                    ' allowed. When it is not allowed, the cell is not touched here and keeps
+                    ' whatever state it already had.
+                    SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(6).Dan, .Fld(6).Retu, False)
+                End If
+                ' A line whose DENKU_CD is "590" always keeps this cell locked, even when
+                ' cost-only editing is off.
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(8).Dan, .Fld(8).Retu, (PI_tSpdHideFld.DENKU_CD <> "590") AndAlso (Not Me.m_bGenkaOnlyEdit))
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(7).Dan, .Fld(7).Retu, False)
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(9).Dan, .Fld(9).Retu, False)
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(13).Dan, .Fld(13).Retu, False)
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, False)
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(14).Dan, .Fld(14).Retu, False)
+                ' Amount cells can be edited only while amounts are shown. This does not depend on
+                ' the cost-only flag, so in cost-only mode these are the only cells this setup can
+                ' leave editable.
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu, g_Settei.Hyoji_ItemValue(8))
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu, g_Settei.Hyoji_ItemValue(8))
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(18).Dan, .Fld(18).Retu, (Not Me.m_bGenkaOnlyEdit))
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(19).Dan, .Fld(19).Retu, (Not Me.m_bGenkaOnlyEdit))
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(20).Dan, .Fld(20).Retu, False)
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(21).Dan, .Fld(21).Retu, False)
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(22).Dan, .Fld(22).Retu, False)
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(23).Dan, .Fld(23).Retu, False)
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(25).Dan, .Fld(25).Retu, (Not Me.m_bGenkaOnlyEdit))
+
+                Me.spd1_Main.Cells(PI_FirstRow + .Fld(29).Dan, .Fld(29).Retu).Locked = Me.m_bGenkaOnlyEdit
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(29).Dan, .Fld(29).Retu, (Not Me.m_bGenkaOnlyEdit))
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(30).Dan, .Fld(30).Retu, (Not Me.m_bGenkaOnlyEdit))
+                ' Editable only when display setting 11 shows the cell and cost-only editing is
+                ' off, so a hidden cell can never be edited.
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(24).Dan, .Fld(24).Retu, (Not Me.m_bGenkaOnlyEdit) AndAlso (g_Settei.Hyoji_ItemValue(11)))
+                If g_Settei.Hyoji_ItemValue(11) = True Then
+                    Me.spd1_Main.Cells(PI_FirstRow + .Fld(24).Dan, .Fld(24).Retu).ForeColor = Color.Black
+                Else
+                    ' A transparent fore colour hides the value on screen but leaves it in the
+                    ' cell, so it is still read and saved.
+                    Me.spd1_Main.Cells(PI_FirstRow + .Fld(24).Dan, .Fld(24).Retu).ForeColor = Color.Transparent
+                End If
+
+                Dim bDispKin As Boolean
+                bDispKin = g_Settei.Hyoji_ItemValue(8)
+                ' The cell type must be CurrencyCellType, or the cast throws, the method returns
+                ' -255 and the lines below are skipped. Red negatives are turned off while amounts
+                ' are hidden, so a hidden negative amount does not show up in red.
+                CType(Me.spd1_Main.Cells(PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu).CellType, FarPoint.Win.Spread.CellType.CurrencyCellType).NegativeRed = bDispKin
+                Me.spd1_Main.Cells(PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu).ForeColor = If(bDispKin = True, Color.Black, Color.Transparent)
+                CType(Me.spd1_Main.Cells(PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu).CellType, FarPoint.Win.Spread.CellType.CurrencyCellType).NegativeRed = bDispKin
+                Me.spd1_Main.Cells(PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu).ForeColor = If(bDispKin = True, Color.Black, Color.Transparent)
+                ' These two amount cells are always locked, but they are still hidden or shown
+                ' together with the other amounts.
+                Me.spd1_Main.Cells(PI_FirstRow + .Fld(20).Dan, .Fld(20).Retu).ForeColor = If(bDispKin = True, Color.Black, Color.Transparent)
+                Me.spd1_Main.Cells(PI_FirstRow + .Fld(21).Dan, .Fld(21).Retu).ForeColor = If(bDispKin = True, Color.Black, Color.Transparent)
+
+            End With
+
+            iRtn = 0
+
+        Catch ex As Exception
+            ' Frame 0 is this method, so the message names this class and this function.
+            Dim sf As StackFrame = New StackTrace().GetFrame(0)
+            PO_sErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod().ReflectedType.ToString() & vbCrLf & sf.GetMethod().Name
+        End Try
+
+        Return iRtn
+
+    End Function
+
+    ''--------------------------------------------------------------------
+    ''<Summary>
+    ''セルの状態（一行ごと）
+    ''</Summary>
+    ''--------------------------------------------------------------------
+    Private Function SpdSetCellState_OneLine_Hanbai(PI_FirstRow As Integer,
+                                           PI_tSpdHideFld As FRM_D11_001.typSpdHideFld,
+                                           ByRef PO_sErrMsg As String) As Integer
+
+        ' Same as the maintenance variant, except for the warehouse cell, Fld(9) and Fld(24).
+        ' Returns 0 on success or -255 with PO_sErrMsg set.
+        Dim iRtn As Integer
+        iRtn = -255
+
+        Try
+
+            With Me.m_SpdInfo
+
+                Dim sPrevWrkBmn As String = SpdComm.GetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(3).Dan, .Fld(3).Retu)
+                Dim decWrkSu As Decimal = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(7).Dan, .Fld(7).Retu)
+                Dim dwNISU As Integer = SpdComm.GetCellValue_Integer(Me.spd1_Main, PI_FirstRow + .Fld(14).Dan, .Fld(14).Retu)
+                Dim sKOMK_CD As String = SpdComm.GetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(12).Dan, .Fld(12).Retu)
+
+                sKOMK_CD.Replace("/", "")
+
+                '先頭行--------------------------------------------------
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(2).Dan, .Fld(2).Retu, False)
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(1).Dan, .Fld(1).Retu, False)
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(3).Dan, .Fld(3).Retu, False)
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(4).Dan, .Fld(4).Retu, True And (Not Me.m_bGenkaOnlyEdit))
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(5).Dan, .Fld(5).Retu, False)
+                '倉庫利用許可区分
+                If gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
+                    ' In the sales variant this cell is editable only when the product needs
+                    ' stock, cost-only editing is off and the product category is below 101. A
+                    ' category of 101 or more always stays locked.
+                    SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(6).Dan, .Fld(6).Retu, (PI_tSpdHideFld.Hin_ZAIKO_YOUHI = FKDef.genmZaikoYouhi.Need) AndAlso (Not Me.m_bGenkaOnlyEdit) AndAlso (PI_tSpdHideFld.HIN_SYU_BNR < 101))
+                End If
+                ' A line whose DENKU_CD is "590" always keeps this cell locked, even when
+                ' cost-only editing is off.
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(8).Dan, .Fld(8).Retu, (PI_tSpdHideFld.DENKU_CD <> "590") AndAlso (Not Me.m_bGenkaOnlyEdit))
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(7).Dan, .Fld(7).Retu, False)
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(9).Dan, .Fld(9).Retu, (Not Me.m_bGenkaOnlyEdit))
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(13).Dan, .Fld(13).Retu, False)
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, False)
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(14).Dan, .Fld(14).Retu, False)
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu, g_Settei.Hyoji_ItemValue(8))
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu, g_Settei.Hyoji_ItemValue(8))
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(18).Dan, .Fld(18).Retu, (Not Me.m_bGenkaOnlyEdit))
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(19).Dan, .Fld(19).Retu, (Not Me.m_bGenkaOnlyEdit))
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(20).Dan, .Fld(20).Retu, False)
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(21).Dan, .Fld(21).Retu, False)
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(22).Dan, .Fld(22).Retu, False)
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(23).Dan, .Fld(23).Retu, False)
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(25).Dan, .Fld(25).Retu, (Not Me.m_bGenkaOnlyEdit))
+
+                Me.spd1_Main.Cells(PI_FirstRow + .Fld(29).Dan, .Fld(29).Retu).Locked = Me.m_bGenkaOnlyEdit
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(29).Dan, .Fld(29).Retu, (Not Me.m_bGenkaOnlyEdit))
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(30).Dan, .Fld(30).Retu, (Not Me.m_bGenkaOnlyEdit))
+                ' In the sales variant this cell is never editable. Only its visibility follows
+                ' display setting 11, unlike the maintenance variant.
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(24).Dan, .Fld(24).Retu, False)
+                If g_Settei.Hyoji_ItemValue(11) = True Then
+                    Me.spd1_Main.Cells(PI_FirstRow + .Fld(24).Dan, .Fld(24).Retu).ForeColor = Color.Black
+                Else
+                    Me.spd1_Main.Cells(PI_FirstRow + .Fld(24).Dan, .Fld(24).Retu).ForeColor = Color.Transparent
+                End If
+
+                Dim bDispKin As Boolean
+                bDispKin = g_Settei.Hyoji_ItemValue(8)
+                CType(Me.spd1_Main.Cells(PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu).CellType, FarPoint.Win.Spread.CellType.CurrencyCellType).NegativeRed = bDispKin
+                Me.spd1_Main.Cells(PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu).ForeColor = If(bDispKin = True, Color.Black, Color.Transparent)
+                CType(Me.spd1_Main.Cells(PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu).CellType, FarPoint.Win.Spread.CellType.CurrencyCellType).NegativeRed = bDispKin
+                Me.spd1_Main.Cells(PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu).ForeColor = If(bDispKin = True, Color.Black, Color.Transparent)
+                Me.spd1_Main.Cells(PI_FirstRow + .Fld(20).Dan, .Fld(20).Retu).ForeColor = If(bDispKin = True, Color.Black, Color.Transparent)
+                Me.spd1_Main.Cells(PI_FirstRow + .Fld(21).Dan, .Fld(21).Retu).ForeColor = If(bDispKin = True, Color.Black, Color.Transparent)
+
+            End With
+
+            iRtn = 0
+
+        Catch ex As Exception
+            Dim sf As StackFrame = New StackTrace().GetFrame(0)
+            PO_sErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod().ReflectedType.ToString() & vbCrLf & sf.GetMethod().Name
+        End Try
+
+        Return iRtn
+
+    End Function
+
+End Class

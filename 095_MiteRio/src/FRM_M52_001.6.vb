@@ -1,0 +1,494 @@
+Option Strict On
+Option Explicit On
+Option Infer Off
+
+
+Imports MiteRio.LornefenControls
+
+Partial Public Class FRM_M52_001
+    Inherits MiteRio.FRM_COM01_001
+
+
+#Region "変数"
+
+#End Region
+
+#Region "関数"
+    ''' <summary>
+    ''' スプレッドに行を追加します
+    ''' </summary>
+    ''' <returns>0以外=失敗</returns>
+    Private Function SpdAddRow() As Integer
+        Dim strMsg As String = ""   '例外発生時のエラーメッセージ
+        ' Stays -255 unless a step reaches the success assignment, so an exception or a failed
+        ' cell lock both return non-zero.
+        Dim intRtn As Integer = -255
+
+        Dim hin As New CLS_M52_Hin.gtypHin
+        Try
+            ' Without add permission the method returns 0 (success) and adds no row, so callers
+            ' cannot tell this case from a real add.
+            If Not m_kengenAdd Then
+                intRtn = 0
+                Exit Try
+            End If
+
+            ' Rows are always added to the active sheet, not to a fixed sheet index.
+            Dim sheet As FarPoint.Win.Spread.SheetView = spdMaster.ActiveSheet
+
+            '行追加
+            sheet.AddRows(sheet.RowCount, 1)
+
+            'データ表示
+            Dim intNewRow As Integer = sheet.RowCount - 1
+
+            'スタイル
+            sheet.Cells(intNewRow, 2).StyleName = C_STYLENAME_DELCHK '削除チェックボックス
+
+            '文字列（最終列まで）
+            sheet.Cells(intNewRow, 3, intNewRow, sheet.ColumnCount - 1).StyleName = C_STYLENAME_TEXT '文字列
+
+            'その他
+            sheet.Cells(intNewRow, 26).StyleName = C_STYLENAME_TEXT_MULTILINE
+            ' These per-column styles must come after the text style range that runs from column 3
+            ' to the last column, or that range would overwrite them.
+            sheet.Cells(intNewRow, 24).StyleName = C_STYLENAME_JUR
+            sheet.Cells(intNewRow, 50).StyleName = C_STYLENAME_INTEGER
+            sheet.Cells(intNewRow, 53).StyleName = C_STYLENAME_INTEGER
+            sheet.Cells(intNewRow, 61).StyleName = C_STYLENAME_DELCHK
+            sheet.Cells(intNewRow, 62).StyleName = C_STYLENAME_TEXT_RIGHT
+            sheet.Cells(intNewRow, 63).StyleName = C_STYLENAME_TEXT_RIGHT
+            sheet.Cells(intNewRow, 65).StyleName = C_STYLENAME_DELCHK
+            sheet.Cells(intNewRow, 66).StyleName = C_STYLENAME_TEXT_RIGHT
+            sheet.Cells(intNewRow, 67).StyleName = C_STYLENAME_TEXT_RIGHT
+            ' This range covers rows 0 to the last row, so every existing row is restyled as a
+            ' price cell, not only the new one. It matches the price columns zeroed below (69 to
+            ' 99 and 100 to 102).
+            sheet.Cells(0, 69, sheet.RowCount - 1, 102).StyleName = C_STYLENAME_TANKA
+            sheet.Cells(intNewRow, 128).StyleName = C_STYLENAME_INTEGER
+
+            '初期データ
+            Dim strData As String
+
+            '商品分類コード１
+            strData = m_DefaultHinBnrCd1
+            ' The code goes into both the grid and txtHinBnrCd1 so that the text box's code check
+            ' can resolve the category name.
+            sheet.Cells(intNewRow, 4).Text = strData
+            txtHinBnrCd1.Text = strData
+            ' Must run before the name is copied on the next line, because CdCheck is what fills
+            ' lblHinBnrNm1.
+            txtHinBnrCd1.CdCheck() '変更イベント呼び出し（名称を取得して表示する）
+            sheet.Cells(intNewRow, 5).Text = lblHinBnrNm1.Text
+
+            '事業所ｺｰﾄﾞ,名
+            sheet.Cells(intNewRow, 29).Text = CType(cboItiranJigyou.SelectedItem.Tag, String)
+            sheet.Cells(intNewRow, 30).Text = cboItiranJigyou.SelectedItem.Text
+
+            '在庫要否コード,名
+            strData = CStr(1)
+            sheet.Cells(intNewRow, 14).Text = strData
+            ' Each code column n has its display name in column n+1, taken from the matching value
+            ' list. This pattern repeats for every code/name pair below.
+            sheet.Cells(intNewRow, 15).Text = MstDef.GetValListNm(m_listZaikoYouhi, strData)
+
+            '単位重量
+            sheet.Cells(intNewRow, 24).Value = 0
+
+            '金額計算区分,名
+            strData = CStr(2)
+            ' Columns 36/37 are overwritten later from hin, so this value only stands until
+            ' hin.Initialize runs.
+            sheet.Cells(intNewRow, 36).Text = strData
+            sheet.Cells(intNewRow, 37).Text = MstDef.GetValListNm(m_listKngHsuFl, strData)
+
+            '掛率使用要否
+            strData = CStr(1)
+            sheet.Cells(intNewRow, 38).Text = strData
+            sheet.Cells(intNewRow, 39).Text = MstDef.GetValListNm(m_listKakerituYouhi, strData)
+
+            '販売原価計算法
+            strData = CStr(0)
+            ' Columns 40/41 are overwritten later from hin.
+            sheet.Cells(intNewRow, 40).Text = strData
+            sheet.Cells(intNewRow, 41).Text = MstDef.GetValListNm(m_listGenkaHou, strData)
+
+
+            '棚卸評価法
+            strData = CStr(3)
+            ' Columns 42/43 are overwritten later from hin.
+            sheet.Cells(intNewRow, 42).Text = strData
+            sheet.Cells(intNewRow, 43).Text = MstDef.GetValListNm(m_listTanaHou, strData)
+
+            '課税区分売上
+            strData = FK01.gunyKAZEI_URI_CD
+            sheet.Cells(intNewRow, 44).Text = strData
+            sheet.Cells(intNewRow, 45).Text = MstDef.GetValListNm(m_listKazeiUri, strData)
+
+            '課税区分仕入
+            strData = FK01.gunyKAZEI_SIR_CD
+            sheet.Cells(intNewRow, 46).Text = strData
+            sheet.Cells(intNewRow, 47).Text = MstDef.GetValListNm(m_listKazeiSir, strData)
+
+            'W レンタル品フラグ
+            strData = CStr(0)
+            sheet.Cells(intNewRow, 48).Text = strData
+            sheet.Cells(intNewRow, 49).Text = MstDef.GetValListNm(m_listJisyaTasyaFl, strData)
+
+            '保証日数
+            sheet.Cells(intNewRow, 50).Value = 0
+
+            '遊休有効区分
+            strData = CStr(0)
+            sheet.Cells(intNewRow, 51).Text = strData
+            sheet.Cells(intNewRow, 52).Text = MstDef.GetValListNm(m_listIdleValidKbn, strData)
+
+            '標準整備日数
+            sheet.Cells(intNewRow, 53).Value = 0
+
+            '標準単価(69～99)
+            For intCol As Integer = 69 To 99
+                ' Numeric zero, not text, so the price style set above formats these cells.
+                sheet.Cells(intNewRow, intCol).Value = 0
+            Next
+
+            '滅失・全損単価、滅失・全損原単価、在庫単価
+            sheet.Cells(intNewRow, 100).Value = 0
+            sheet.Cells(intNewRow, 101).Value = 0
+            sheet.Cells(intNewRow, 102).Value = 0
+
+            '単品管理
+            strData = "0"
+            sheet.Cells(intNewRow, 16).Text = strData
+            sheet.Cells(intNewRow, 17).Text = MstDef.GetValListNm(m_listTanpinFl, strData)
+            ' The combo is filled from the same list used for the name lookup, so its choices line
+            ' up with the codes written to the grid.
+            SetComboItem(m_listTanpinFl, cboTanpinFl)
+
+            '機材タイプ
+            strData = CStr(0) '"0"
+            sheet.Cells(intNewRow, 12).Text = strData
+            sheet.Cells(intNewRow, 13).Text = MstDef.GetValListNm(m_listKizaiFl, strData)
+            SetComboItem(m_listKizaiFl, cboKizaiFl)
+
+            '伝票印字
+            strData = CStr(1)
+            sheet.Cells(intNewRow, 27).Text = strData
+            sheet.Cells(intNewRow, 28).Text = MstDef.GetValListNm(m_listNouhinPrinFl, strData)
+            SetComboItem(m_listNouhinPrinFl, cboNouhinPrinFl)
+
+            '諸経費区分
+            sheet.Cells(intNewRow, 61).Value = False
+
+            '補助科目
+            sheet.Cells(intNewRow, 65).Value = False
+
+            'フラグ
+            strData = CStr(1) '"1"
+            sheet.Cells(intNewRow, 103).Text = strData
+            sheet.Cells(intNewRow, 104).Text = MstDef.GetValListNm(m_listSiyoKbn, strData)
+
+            '単位関連のみ入力
+            hin.Initialize(True)
+            ' Values from hin win over the constants written earlier for columns 14/15, 36/37,
+            ' 40/41 and 42/43, because these assignments come later.
+            sheet.Cells(intNewRow, 11).Text = hin.TANI_NM '単位
+            sheet.Cells(intNewRow, 36).Text = CStr(hin.KNG_HSU_FL) '金額計算区分,名
+            sheet.Cells(intNewRow, 37).Text = MstDef.GetValListNm(m_listKngHsuFl, hin.KNG_HSU_FL)
+            sheet.Cells(intNewRow, 42).Text = CStr(hin.TANA_HOU) '棚卸評価法,名
+            sheet.Cells(intNewRow, 43).Text = MstDef.GetValListNm(m_listTanaHou, hin.TANA_HOU)
+            sheet.Cells(intNewRow, 40).Text = CStr(hin.GENKA_HOU) '販売原価計算法,名
+            sheet.Cells(intNewRow, 41).Text = MstDef.GetValListNm(m_listGenkaHou, hin.GENKA_HOU)
+            sheet.Cells(intNewRow, 9).Text = hin.HIN_SYU_CD '商品種別,名
+            sheet.Cells(intNewRow, 10).Text = MstDef.GetValListNm(m_listHinSyu, hin.HIN_SYU_CD)
+            sheet.Cells(intNewRow, 14).Text = CStr(hin.ZAIKO_YOUHI) '在庫要否,名
+            sheet.Cells(intNewRow, 15).Text = MstDef.GetValListNm(m_listZaikoYouhi, hin.ZAIKO_YOUHI)
+
+            'セルロック（クリア後に実施）
+            If SetSpdCellLock(intNewRow, intNewRow, strMsg) < 0 Then
+                Exit Try
+            End If
+
+            intRtn = 0
+        Catch ex As Exception
+            ' Frame 0 is SpdAddRow itself, not the throwing call, so the message names this class
+            ' and method.
+            Dim st As StackFrame = New StackTrace().GetFrame(0)
+            strMsg = ex.Message + vbCrLf + vbCrLf + st.GetMethod().ReflectedType.ToString + vbCrLf + st.GetMethod().Name
+        Finally
+            ' Runs on every exit path, so an error from SetSpdCellLock or from the Catch block is
+            ' shown exactly once here.
+            If strMsg <> "" Then
+                System.Windows.Forms.MessageBox.Show(strMsg, "商品登録", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            End If
+        End Try
+
+        Return intRtn
+    End Function
+
+    ''' <summary>
+    ''' 説明文表示
+    ''' </summary>
+    Private Sub ShowSetumei(ByVal PI_Row As Integer, ByVal PI_Col As Integer)
+
+        ' The column numbers here must match the layout that SpdAddRow fills. Case order does not
+        ' matter because no two cases overlap, which is why 76 to 81 can follow 99.
+        Select Case PI_Col
+
+            Case 2              '削除チェックボックス
+                lblSetumei.Text = "【削除】この行を削除する場合はチェックをつけてください"
+
+            Case 3              '商品ｺｰﾄﾞ
+                lblSetumei.Text = "【ｺｰﾄﾞ】新規登録時のみ半角英数字記号" & txtCd.MaxLength & "文字まで指定できます。登録後の変更はできません"
+
+            Case 6, 7, 8        '商品名、カナ、略名
+                Select Case PI_Col
+                    Case 6
+                        ' MaxLength counts half-width characters, and a full-width character
+                        ' counts as two. For example, MaxLength 40 is shown as full-width 20 and
+                        ' half-width 40.
+                        lblSetumei.Text = "【品名】必須入力です。全角" & txtNm1.MaxLength / 2 & "文字、半角" & txtNm1.MaxLength & "文字まで指定できます"
+                    Case 7
+                        lblSetumei.Text = "【カナ】全角" & txtKm.MaxLength / 2 & "文字、半角" & txtKm.MaxLength & "文字まで指定できます"
+                    Case 8
+                        lblSetumei.Text = "【略名】全角" & txtRm.MaxLength / 2 & "文字、半角" & txtRm.MaxLength & "文字まで指定できます"
+                End Select
+
+            Case 10           '商品種別コード
+                lblSetumei.Text = "【商品種別】伝票の入力時に初期設定される商品種別を設定します"
+
+            ' The code column and the name column of each pair share one help text.
+            Case 103, 104       '使用区分、使用区分名
+                lblSetumei.Text = "【使用区分】「使用しない」にすると伝票入力時や検索時に表示されません"
+
+            Case 4, 5           '商品分類１コード、名
+                lblSetumei.Text = "【" & FK01.gstrHIN_BNR1 & "】必須入力です。帳票によっては商品分類ごとに出力・集計できます"
+
+            Case 18, 19         '商品分類２コード、名
+                lblSetumei.Text = "【" & FK01.gstrHIN_BNR2 & "】帳票によっては商品分類ごとに出力・集計できます"
+
+            Case 20, 21         '商品分類３コード、名
+                lblSetumei.Text = "【" & FK01.gstrHIN_BNR3 & "】帳票によっては商品分類ごとに出力・集計できます"
+
+            Case 22, 23         '整備分類コード、名
+                lblSetumei.Text = "【整備分類】この商品の整備分類です。検収入力や整備売上入力で整備内容に整備単価登録されている内容が初期表示されます"
+
+            Case 25             '画像パス
+                lblSetumei.Text = "【画像パス】この商品の画像ファイルのパスを指定してください"
+
+            Case 26             '商品説明(コメント)
+                lblSetumei.Text = "【コメント】この商品のメモを入力します"
+
+            Case 13             '機材タイプ
+                lblSetumei.Text = "【機材タイプ】リストから選択してください。「車両」商品は自動車貸渡入力で指定できます"
+
+            Case 15             '在庫要否
+                lblSetumei.Text = "【在庫管理要否】この商品を在庫管理する場合は「必要」を選択してください"
+
+            Case 16, 17         '単品管理フラグ
+                lblSetumei.Text = "【単品管理】この商品を単品管理するかどうかを指定してください。在庫管理が必要な商品のみ単品管理できます。伝票で使用済みまたは単品登録されている場合は変更できません"
+
+            Case 27, 28         '伝票印字
+                lblSetumei.Text = "【伝票印刷】この商品を出荷案内書や納品書に印刷するかどうかを指定してください"
+
+            Case 11            '単位
+                lblSetumei.Text = "【単位】全角" & txtTaniNm.MaxLength / 2 & "文字、半角" & txtTaniNm.MaxLength & "文字まで指定できます"
+
+            Case 24             '単位重量
+                lblSetumei.Text = "【単位重量】商品１つあたりの重量です"
+
+            ' Columns 31 to 35 are five single-character product class fields that share one text.
+            Case 31 To 35       '商品区分
+                lblSetumei.Text = "【商品区分】半角1文字を指定できます。検索に利用できます"
+
+            Case 30             '事業所
+                lblSetumei.Text = "【事業所】事業所を指定すると検索の絞込みに利用できます。帳票によっては事業所ごとに出力・集計されます"
+
+            Case 37             '金額内部区分
+                lblSetumei.Text = "【金額端数区分】金額の端数処理方法をリストから選択してください"
+
+            Case 39             '掛率利用フラグ
+                lblSetumei.Text = "【掛率使用要否】得意先マスタ、仕入先マスタの単価掛率を使用するかしないかを選択してください"
+
+            Case 41             '原価内部区分
+                lblSetumei.Text = "【販売原価計算法】売上原価の計算方法をリストから選択してください"
+
+            Case 43             '棚卸評価法
+                lblSetumei.Text = "【棚卸評価法】在庫金額の計算方法をリストから選択してください。単品管理する商品は「在庫単価」を選択してください。単品管理する商品は帳簿在庫一覧表では単品マスタの在庫金額が単価に採用されます"
+
+            Case 45             '課税区分売上
+                lblSetumei.Text = "【課税区分売上】商品の売上時の税率を設定している課税区分を設定します"
+
+            Case 47             '課税区分仕入
+                lblSetumei.Text = "【課税区分仕入】商品の仕入時の税率を設定している課税区分を設定します"
+
+            Case 49       'Wレンタル品フラグ
+                lblSetumei.Text = "【Ｗレンタル】商品をＷレンタル品として使用するかを設定して下さい。"
+
+            Case 50      '保証日数
+                lblSetumei.Text = "【保証日数】保証日数を設定します。0～99で設定してください。（月極日割の場合は0～27または30が有効となります。）"
+
+            Case 52      '遊休有効区分
+                lblSetumei.Text = "【遊休有効区分】商品別に現場マスタで設定している遊休期間を有効/無効に設定することができます。"
+
+            Case 53      '標準整備日数
+                lblSetumei.Text = "【標準整備日数】返却後、整備にかかる日数を設定します。商品予定表で利用されます。0～99で設定してください。"
+
+            Case 54, 55           '得意先１コード、名
+                lblSetumei.Text = "【得意先】この商品の主得意先です。検索に利用できます"
+
+            Case 56, 57           '仕入先コード、名
+                lblSetumei.Text = "【仕入先】この商品の主仕入先です。検索に利用できます"
+
+            Case 58
+                lblSetumei.Text = "【備考】全角" & txtBikou.MaxLength / 2 & "文字、半角" & txtBikou.MaxLength & "文字まで指定できます"
+
+            Case 59
+                lblSetumei.Text = "【備考】全角" & txtBikou2.MaxLength / 2 & "文字、半角" & txtBikou2.MaxLength & "文字まで指定できます"
+
+            Case 60
+                lblSetumei.Text = "【備考】全角" & txtBikou3.MaxLength / 2 & "文字、半角" & txtBikou3.MaxLength & "文字まで指定できます"
+
+            Case 61             '諸経費区分
+                lblSetumei.Text = "【諸経費区分】未払金管理を行う場合に発注伝票、仕入伝票で伝区が「諸経費」の場合に使用できる商品を登録します。ONにすると借方科目を指定できます。伝票で使用された後は変更できません"
+
+            Case 62, 63, 64     '借方科目
+                lblSetumei.Text = "【借方科目】諸経費区分がONの場合に会計ソフトの科目を指定します"
+
+            Case 65             '補助科目使用
+                lblSetumei.Text = "【補助科目使用】諸経費区分がONの場合に使用できます。ONにすると借方科目の補助科目を指定できるようになります"
+
+            Case 66, 67, 68     '借方補助科目
+                lblSetumei.Text = "【補助科目】補助科目「使用する」ONの場合に会計ソフトの補助科目を指定します"
+
+            Case 69
+                lblSetumei.Text = "【[販売] 標準原価単価】受注伝票・売上伝票で種別=販売の場合、得意先で販売原価計算法に標準原価を選択していると原単価に初期設定されます。発注伝票・仕入伝票で種別=販売の場合、仕入で販売単価種類に標準原価を選択していると単価に初期設定されます"
+
+            Case 70
+                lblSetumei.Text = "【[販売] 標準売上単価】受注伝票・売上伝票で種別=販売の場合、得意先や仕入先で販売単価種類に標準売上単価を指定しているとこの単価が初期設定されます"
+
+            Case 71
+                lblSetumei.Text = "【[販売] 売上単価１】受注伝票・売上伝票で種別=販売の場合、得意先で販売単価種類に売上単価１を指定しているとこの単価が初期設定されます"
+
+            Case 72
+                lblSetumei.Text = "【[販売] 売上単価２】受注伝票・売上伝票で種別=販売の場合、得意先で販売単価種類に売上単価２を指定しているとこの単価が初期設定されます"
+
+            Case 73
+                lblSetumei.Text = "【[販売] 売上単価３】受注伝票・売上伝票で種別=販売の場合、得意先で販売単価種類に売上単価３を指定しているとこの単価が初期設定されます"
+
+            Case 74
+                lblSetumei.Text = "【[販売] 売上単価４】受注伝票・売上伝票で種別=販売の場合、得意先で販売単価種類に売上単価４を指定しているとこの単価が初期設定されます"
+
+            Case 75
+                lblSetumei.Text = "【[販売] 標準仕入単価】発注伝票・仕入伝票で種別=販売の場合、仕入先で販売単価種類に標準仕入単価を指定しているとこの単価が初期設定されます"
+
+            Case 82
+                lblSetumei.Text = "【[ﾚﾝﾀﾙ_一括] 標準原価単価】種別=一括のとき、販売原価計算法で標準原価を選択していると原単価に初期設定されます。在庫一覧表などで棚卸評価法=標準原価の商品にこの単価が採用されます"
+
+            Case 83
+                lblSetumei.Text = "【[ﾚﾝﾀﾙ_一括] 標準売上単価】種別=一括のとき、得意先マスタ、仕入先マスタで単価種類に標準売上単価を指定している場合この単価が初期設定されます"
+
+            Case 84
+                lblSetumei.Text = "【[ﾚﾝﾀﾙ_一括] 売上単価１】種別=一括のとき、得意先マスタで単価種類に売上単価１を指定している場合この単価が初期設定されます"
+
+            Case 85
+                lblSetumei.Text = "【[ﾚﾝﾀﾙ_一括] 売上単価２】種別=一括のとき、得意先マスタで単価種類に売上単価２を指定している場合この単価が初期設定されます"
+
+            Case 86
+                lblSetumei.Text = "【[ﾚﾝﾀﾙ_一括] 売上単価３】種別=一括のとき、得意先マスタで単価種類に売上単価３を指定している場合この単価が初期設定されます"
+
+            Case 87
+                lblSetumei.Text = "【[ﾚﾝﾀﾙ_一括] 売上単価４】種別=一括のとき、得意先マスタで単価種類に売上単価４を指定している場合この単価が初期設定されます"
+
+            Case 88
+                lblSetumei.Text = "【[ﾚﾝﾀﾙ_日] 標準原価単価】日極の種別で、販売原価計算法で標準原価を選択していると原単価に初期設定されます。在庫一覧表などで棚卸評価法=標準原価の商品にこの単価が採用されます"
+
+            Case 89
+                lblSetumei.Text = "【[ﾚﾝﾀﾙ_日] 標準売上単価】日極の種別で、得意先マスタ、仕入先マスタで単価種類に標準売上単価を指定している場合この単価が初期設定されます"
+
+            Case 90
+                lblSetumei.Text = "【[ﾚﾝﾀﾙ_日] 売上単価１】日極の種別で、得意先マスタで単価種類に売上単価１を指定している場合この単価が初期設定されます"
+
+            Case 91
+                lblSetumei.Text = "【[ﾚﾝﾀﾙ_日] 売上単価２】日極の種別で、得意先マスタで単価種類に売上単価２を指定している場合この単価が初期設定されます"
+
+            Case 92
+                lblSetumei.Text = "【[ﾚﾝﾀﾙ_日] 売上単価３】日極の種別で、得意先マスタで単価種類に売上単価３を指定している場合この単価が初期設定されます"
+
+            Case 93
+                lblSetumei.Text = "【[ﾚﾝﾀﾙ_日] 売上単価４】日極の種別で、得意先マスタで単価種類に売上単価４を指定している場合この単価が初期設定されます"
+
+            Case 94
+                lblSetumei.Text = "【[ﾚﾝﾀﾙ_月] 標準原価単価】月極の種別で、販売原価計算法で標準原価を選択していると原単価に初期設定されます。在庫一覧表などで棚卸評価法=標準原価の商品にこの単価が採用されます"
+
+            Case 95
+                lblSetumei.Text = "【[ﾚﾝﾀﾙ_月] 標準売上単価】月極の種別で、得意先マスタ、仕入先マスタで単価種類に標準売上単価を指定している場合この単価が初期設定されます"
+
+            Case 96
+                lblSetumei.Text = "【[ﾚﾝﾀﾙ_月] 売上単価１】月極の種別で、得意先マスタで単価種類に売上単価１を指定している場合この単価が初期設定されます"
+
+            Case 97
+                lblSetumei.Text = "【[ﾚﾝﾀﾙ_月] 売上単価２】月極の種別で、得意先マスタで単価種類に売上単価２を指定している場合この単価が初期設定されます"
+
+            Case 98
+                lblSetumei.Text = "【[ﾚﾝﾀﾙ_月] 売上単価３】月極の種別で、得意先マスタで単価種類に売上単価３を指定している場合この単価が初期設定されます"
+
+            Case 99
+                lblSetumei.Text = "【[ﾚﾝﾀﾙ_月] 売上単価４】月極の種別で、得意先マスタで単価種類に売上単価４を指定している場合この単価が初期設定されます"
+
+            Case 76
+                lblSetumei.Text = "【[基本] 標準原価単価】レンタル系の種別で、基本料の原単価に初期設定されます。"
+
+            Case 77
+                lblSetumei.Text = "【[基本] 標準売上単価】レンタル系の種別で、得意先マスタで単価種類に標準売上単価を指定している場合この単価が基本料単価に初期設定されます"
+
+            Case 78
+                lblSetumei.Text = "【[基本] 売上単価１】レンタル系の種別で、得意先マスタで単価種類に売上単価１を指定している場合この単価が基本料単価に初期設定されます"
+
+            Case 79
+                lblSetumei.Text = "【[基本] 売上単価２】レンタル系の種別で、得意先マスタで単価種類に売上単価２を指定している場合この単価が基本料単価に初期設定されます"
+
+            Case 80
+                lblSetumei.Text = "【[基本] 売上単価３】レンタル系の種別で、得意先マスタで単価種類に売上単価３を指定している場合この単価が基本料単価に初期設定されます"
+
+            Case 81
+                lblSetumei.Text = "【[基本] 売上単価４】レンタル系の種別で、得意先マスタで単価種類に売上単価４を指定している場合この単価が基本料単価に初期設定されます"
+
+            Case 100
+                lblSetumei.Text = "【滅失・全損単価】受注入力または売上入力で種別=滅失・全損の場合にこの単価が初期設定されます"
+
+            Case 101
+                lblSetumei.Text = "【滅失・全損原単価】受注入力、売上入力、検収入力で種別=滅失・全損の場合にこの原単価が初期設定されます"
+
+            Case 102
+                lblSetumei.Text = "【在庫単価】在庫一覧表などで棚卸評価法＝在庫単価の商品に採用される単価です"
+
+            ' Ten accessory code columns (105 to 114), paired with the ten quantity columns 115 to
+            ' 124.
+            Case 105 To 114
+                lblSetumei.Text = "【付属品　商品ｺｰﾄﾞ】この商品を指定した時に同時に表示されます。（見積入力、受注入力、売上入力）"
+
+            Case 115 To 124
+                lblSetumei.Text = "【付属品　付属数ﾞ】この商品１つあたりの付属品数を指定します。付属品の数量として表示されます。（見積入力、受注入力、売上入力）"
+
+            Case 125
+                lblSetumei.Text = "【登録日時】登録日時です"
+            Case 126
+                lblSetumei.Text = "【更新日時】最終更新日時です"
+            Case 127
+                lblSetumei.Text = "【登録担当者】このデータを登録した担当者のコードです"
+            Case 128
+                lblSetumei.Text = "【更新回数】更新された回数です"
+
+            ' Clears the label so that text from a previously focused column does not stay
+            ' visible.
+            Case Else
+                lblSetumei.Text = ""
+
+        End Select
+
+    End Sub
+
+#End Region
+
+End Class
