@@ -307,7 +307,7 @@ Partial Public Class frmSysMenu
         Return intRtn
     End Function
 
-    Private Sub menuItemKaisya_Click(sender As Object, e As EventArgs) Handles menuItemKaisya.Click
+    Private Sub menuItemKaisya_Click(sender As Object, e As EventArgs) Handles menuItemKaisya.Click, 処理会社CToolStripMenuItem.Click
 
         Dim strMsg As String = ""
         Dim intRtn As Integer
@@ -606,6 +606,28 @@ Partial Public Class frmSysMenu
         Dim strMsg As String = ""
         Try
             System.Diagnostics.Process.Start("..\Manual\S_mokuji(kasetsu).htm")
+        Catch ex As Exception
+            Dim st As New StackTrace()
+            Dim sf As StackFrame = st.GetFrame(0)
+            strMsg = ex.Message _
+                                & vbCrLf & vbCrLf & sf.GetMethod.ReflectedType.ToString _
+                                & vbCrLf & sf.GetMethod.Name
+        Finally
+            If strMsg <> "" Then
+                MessageBox.Show(strMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            End If
+        End Try
+    End Sub
+
+    Private Sub ToolStripMenuItem_FAQ_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripMenuItem_FAQ.Click
+        Dim strMsg As String = ""
+        Dim strVerNo As String = ""
+        Dim strUserId As String = ""
+        Try
+            ' The FAQ address is built from the FAQ version and user ID of the running settings (C15).
+            If FK01.FK01_GetUnyoInfoOne("", "", "FAQ_VerNo", strVerNo, strMsg) < 0 Then Exit Try
+            If FK01.FK01_GetUnyoInfoOne("", "", "FAQ_UserId", strUserId, strMsg) < 0 Then Exit Try
+            System.Diagnostics.Process.Start(GetFAQ_Url(strVerNo.Trim, strUserId.Trim))
         Catch ex As Exception
             Dim st As New StackTrace()
             Dim sf As StackFrame = st.GetFrame(0)

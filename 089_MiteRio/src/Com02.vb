@@ -7,7 +7,7 @@ Imports VBReport7 = AdvanceSoftware.VBReport7
 ''' Report-output helpers: turns report library error numbers into user messages, and finds the
 ''' current name of a saved printer whose name carries a redirection marker.
 ''' </summary>
-Module Com02
+Public Module Com02
 
     '**********************************************************************************
     '   プロシージャ名  ：Excel出力時の例外処理

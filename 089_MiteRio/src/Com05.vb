@@ -5,7 +5,7 @@ Option Explicit On
 ''' Settings-file, path and delimited-text helpers. Results are return codes: 0 success, 15 not
 ''' found or no data, -50 bad argument, -255 unexpected exception. Detail text goes to m_errCom05.
 ''' </summary>
-Module Com05
+Public Module Com05
 
     ''' <summary>
     ''' Last error text, shared by every function in this module. Com05_IniGet, Com05_IniSet and

@@ -12,7 +12,7 @@ Imports FarPoint.Win.Spread.CellType
 ''' combo with the same rows. The result is 0 when loaded, 15 when the query reports no data, and
 ''' -255 on a read error or exception, with the text in PO_ErrMsg.
 ''' </summary>
-Module FK04
+Public Module FK04
 
     ''' <summary>
     ''' Caption of the message boxes this module shows itself.

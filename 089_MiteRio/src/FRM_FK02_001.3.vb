@@ -562,7 +562,7 @@ Partial Public Class FRM_FK02_001
     '備考      : 
     '---------------------------------------------------------------------------
     Private Sub btnSearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs _
-                                , Optional ByVal PI_SesrchTop As Boolean = True)
+                                , Optional ByVal PI_SesrchTop As Boolean = True) Handles btnSearch.Click
         Dim ErrMsg As String = ""
 
         Try

@@ -1686,7 +1686,7 @@ Public Class FRM_LU43_001
         ' Single-key reports make the second range read-only and take it out of tab order. Two-key
         ' reports open it and label it with the second key.
         Select Case cboTyohyo.SelectedIndex
-            Case MDL_LU43_001.enmTyohyo.Tokusho
+            Case MDL_LU43_001.enmTyohyo.Toksk
                 lblTitle.Text = "得意先"
                 Me.txtTitleCdFr.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Toksk
                 Me.txtTitleCdFr.ReadOnly = False
@@ -1701,7 +1701,7 @@ Public Class FRM_LU43_001
                 Me.txtTitleCdTo2.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Toksk
                 Me.txtTitleCdTo2.ReadOnly = True
                 Me.txtTitleCdTo2.TabStop = False
-            Case MDL_LU43_001.enmTyohyo.Bunrui1
+            Case MDL_LU43_001.enmTyohyo.HinBnr
                 lblTitle.Text = FK01.gstrHIN_BNR1
                 Me.txtTitleCdFr.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr1
                 Me.txtTitleCdFr.ReadOnly = False
@@ -1746,7 +1746,7 @@ Public Class FRM_LU43_001
                 Me.txtTitleCdTo2.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Tanto
                 Me.txtTitleCdTo2.ReadOnly = True
                 Me.txtTitleCdTo2.TabStop = False
-            Case MDL_LU43_001.enmTyohyo.Tokusho_Hin
+            Case MDL_LU43_001.enmTyohyo.TokHin
                 lblTitle.Text = "得意先"
                 Me.txtTitleCdFr.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Toksk
                 Me.txtTitleCdFr.ReadOnly = False
@@ -1761,7 +1761,7 @@ Public Class FRM_LU43_001
                 Me.txtTitleCdTo2.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Hin
                 Me.txtTitleCdTo2.ReadOnly = False
                 Me.txtTitleCdTo2.TabStop = True
-            Case MDL_LU43_001.enmTyohyo.Bunrui1_Hin
+            Case MDL_LU43_001.enmTyohyo.HinBnrHin
                 lblTitle.Text = FK01.gstrHIN_BNR1
                 Me.txtTitleCdFr.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr1
                 Me.txtTitleCdFr.ReadOnly = False
@@ -1776,7 +1776,7 @@ Public Class FRM_LU43_001
                 Me.txtTitleCdTo2.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Hin
                 Me.txtTitleCdTo2.ReadOnly = False
                 Me.txtTitleCdTo2.TabStop = True
-            Case MDL_LU43_001.enmTyohyo.Tanto_Tokusho
+            Case MDL_LU43_001.enmTyohyo.TanToksk
                 lblTitle.Text = "担当者"
                 Me.txtTitleCdFr.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Tanto
                 Me.txtTitleCdFr.ReadOnly = False
@@ -1791,7 +1791,7 @@ Public Class FRM_LU43_001
                 Me.txtTitleCdTo2.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Toksk
                 Me.txtTitleCdTo2.ReadOnly = False
                 Me.txtTitleCdTo2.TabStop = True
-            Case MDL_LU43_001.enmTyohyo.Tanto_Bunrui1
+            Case MDL_LU43_001.enmTyohyo.TanHinBnr
                 lblTitle.Text = "担当者"
                 Me.txtTitleCdFr.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Tanto
                 Me.txtTitleCdFr.ReadOnly = False
@@ -1806,7 +1806,7 @@ Public Class FRM_LU43_001
                 Me.txtTitleCdTo2.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr1
                 Me.txtTitleCdTo2.ReadOnly = False
                 Me.txtTitleCdTo2.TabStop = True
-            Case MDL_LU43_001.enmTyohyo.Tanto_Hin
+            Case MDL_LU43_001.enmTyohyo.TanHin
                 lblTitle.Text = "担当者"
                 Me.txtTitleCdFr.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Tanto
                 Me.txtTitleCdFr.ReadOnly = False

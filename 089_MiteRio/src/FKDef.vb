@@ -1,0 +1,823 @@
+''' <summary>
+''' Shared enumerations and records. Values follow the code's comments where it states them
+''' (KYOKA: 0 なし 1 あり; SIME_TYPE: 0 末 1 X 2 都度 3 繰越専用; 端数: 0 切捨 1 切上 2 四捨五入).
+''' Several spellings that the parts use for one value stand as members of equal value.
+''' </summary>
+Public Class FKDef
+
+    Public Structure typSaiban
+        Public DATA_NO As Integer
+        Public SAIBANHOU As genmSaibanHou
+        Public DEN_NO As Integer
+        Public MIN_NO As Integer
+        Public MAX_NO As Integer
+    End Structure
+
+    ''' <summary>Tax total of one tax code and rate.</summary>
+    Public Structure gtypTotalByZeirit
+        Public KAZEI_CD As String
+        Public ZEIRIT As Decimal
+        Public KIN As Decimal
+        Public ZEI As Decimal
+        Public IKKATUZEI As Decimal
+    End Structure
+
+    Public Enum genmAkakuroTenkiKbn
+        Ari = 1
+    End Enum
+
+    Public Enum genmCarKeiFl
+        None = 0
+        Null = 0
+        Normal = 1
+        Kei = 2
+        Local = 3
+    End Enum
+
+    Public Enum genmCarSyuFl
+        None = 0
+        Null = 0
+        Normal = 1
+        Truck = 2
+        Bus = 3
+        Jyojyo = 4
+        Maikuro = 5
+        Micro = 5
+        Bike = 6
+        Motersai = 6
+        Special = 7
+        SpecialCar = 7
+    End Enum
+
+    Public Enum genmCheck3Type
+        NoCheck = 0
+        None = 0
+        Warning = 1
+    End Enum
+
+    Public Enum genmColM01
+        iDTL2_SKYMD = 0
+        iGNK_KAN_TOT = 1
+        iGNK_TNK = 2
+        iHIN_SYU_BNR = 3
+        iHTN_SU = 4
+        iIRISU = 5
+        iKEISU = 6
+        iKHN_GNK_TNK = 7
+        iKHN_KIN = 8
+        iKHN_KOKK = 9
+        iKIN_JYU = 10
+        iMIT_HMMI_CD = 11
+        iMIT_KHN_TNK = 12
+        iMIT_SU = 13
+        iMIT_TNK = 14
+        iSYO_KIGO = 15
+    End Enum
+
+    Public Enum genmFbFl
+        Sinai = 0
+        Suru = 1
+    End Enum
+
+    Public Enum genmFbKozaSyu
+        Atukari = 0
+    End Enum
+
+    Public Enum genmFbTesuryoFl
+        Syuugaku = 0
+    End Enum
+
+    Public Enum genmFindGenkaHou
+        All = -1
+    End Enum
+
+    Public Enum genmFindIdleValidKbn
+        All = -1
+        Valid = 0
+        InValid = 1
+    End Enum
+
+    Public Enum genmFindJisyaTasyaFl
+        All = -1
+        Jisya = 0
+        Tasya = 1
+    End Enum
+
+    Public Enum genmFindKakerituYouhi
+        All = -1
+    End Enum
+
+    Public Enum genmFindKizaiFl
+        All = -1
+        Sonota = 0
+        Car = 1
+    End Enum
+
+    Public Enum genmFindSyokeihiKbn
+        All = -1
+    End Enum
+
+    Public Enum genmFindTanaHou
+        All = -1
+    End Enum
+
+    Public Enum genmFindTapinFl
+        All = -1
+        NotNeed = 0
+        Need = 1
+    End Enum
+
+    Public Enum genmFindZaikoYouhi
+        All = -1
+        NotNeed = 0
+        Need = 1
+    End Enum
+
+    Public Enum genmFuriHouFl
+        Fs = 0
+    End Enum
+
+    Public Enum genmGenkaHou
+        LastSir = 0
+        MstNothing = 1
+        SoukoMovingAvg = 2
+        StandardCost = 3
+    End Enum
+
+    Public Enum genmGenKakeFl
+        Kake = 0
+        Cash = 1
+        Genka = 1
+        Genkin = 1
+        None = 2
+    End Enum
+
+    Public Enum genmGM_In_Out_Flg
+        Kihon = 0
+        Man = 1
+    End Enum
+
+    Public Enum genmGyoSyuFl
+        Body = 0
+        Meisai = 0
+        NmlLine = 0
+        Normal = 0
+        NormalLine = 0
+        NrmLine = 0
+        tuujyou = 0
+        KihonLine = 1
+        RentalKihon = 1
+        GyouNomi = 2
+        RentalOneDen = 3
+    End Enum
+
+    Public Enum genmGyousyuType
+        kihon = 0
+        normal = 1
+    End Enum
+
+    Public Enum genmHaibunHouFl
+        Over = 0
+        Ritu = 1
+    End Enum
+
+    Public Enum genmHaihenFl
+        Haihai = 0
+        Haitatu = 1
+        Henpin = 2
+        UriHaitatu = 3
+        UriHenkyaku = 4
+    End Enum
+
+    Public Enum genmHikitoriPrnFl
+        None = 0
+        Normal = 1
+        Common = 2
+    End Enum
+
+    Public Enum genmHINSYU
+        Touroku = 0
+        Tourokuzumi = 1
+    End Enum
+
+    Public Enum genmHinSyuBnr
+        Hanbai = 0
+        Hanbai_HimituKaisya = 1
+        KihonKst = 2
+        KotenKstWithoutKyuyo = 3
+        Kusa = 4
+        Messon = 5
+        None = 6
+        OTHER = 7
+        Rent_Higime = 8
+        Rent_HigimeIkkatu = 9
+        Rent_Ikkatu = 10
+        Rent_Itigetsu = 11
+        Rent_Khk = 12
+        Rent_KiHiwariTuki = 13
+        Rent_Kihon = 14
+        Rent_KihonRoyaltyTuki = 15
+        Rent_Man = 16
+        Rent_Messon_Tnkset = 17
+        Rent_Normal = 18
+        Rent_Pls1 = 19
+        Rent_Tukigime = 20
+        Rent_TukigimeHiwari = 21
+        Rent_TukigimeHiwariNew = 22
+        Rent_TukigimeIkkatu = 23
+        Rent_TukigimeOnly = 24
+        Rental = 25
+        Sale_Mono = 26
+        SystemUse = 27
+        SystemUse_Jokyaku = 28
+        SystemUse_KaisiZai = 29
+        Syukka = 30
+        Uriage_Zeikomi = 31
+    End Enum
+
+    Public Enum genmHinSyuSiyo
+        SiyoOn = 1
+    End Enum
+
+    Public Enum genmHinSyuUtiwakeFl
+        Rental = 0
+        Kihon = 1
+        Hanbai = 2
+        Seibi = 3
+        Untin = 4
+        Nenryo = 5
+        Sonota = 6
+    End Enum
+
+    Public Enum genmHinUtiFl
+        Rental = 0
+        Kihon = 1
+        Hanbai = 2
+        Seibi = 3
+        Untin = 4
+        Nenryo = 5
+    End Enum
+
+    Public Enum genmHiwariTnkHou
+        Hsu30 = 0
+    End Enum
+
+    Public Enum genmHoshoTourokusaki
+        Souko = 0
+    End Enum
+
+    Public Enum genmHOSYO_TOUROKUSAKI
+        Toksk = 0
+    End Enum
+
+    Public Enum genmHosyoSeqFl
+        inValid = 0
+        Mukou = 0
+        Nyu = 1
+        Syu = 2
+        Nyusyu = 3
+        Situgen = 4
+    End Enum
+
+    Public Enum genmHoSyoTouroku
+        FkHonsya = 0
+    End Enum
+
+    Public Enum genmHosyoTourokusaki
+        Bumon = 0
+    End Enum
+
+    Public Enum genmHtuState
+        Mitumori = 0
+    End Enum
+
+    Public Enum genmIdleValidFl
+        Valid = 0
+    End Enum
+
+    Public Enum genmIdleValidKbn
+        Valid = 0
+        InValid = 1
+    End Enum
+
+    Public Enum genmInpTanKbn
+        Login = 0
+    End Enum
+
+    Public Enum genmJisyaTasyaFl
+        Jisya = 0
+        Tasya = 1
+    End Enum
+
+    Public Enum genmJyuRelayFl
+        Nasi = 0
+        Ari = 1
+    End Enum
+
+    Public Enum genmJyuState
+        Jutyu = 0
+    End Enum
+
+    Public Enum genmJyuSumiFl
+        Taisyogai = 0
+        JyutyuZumi = 1
+        MitumoriZan = 2
+    End Enum
+
+    Public Enum genmKaikeiSoft
+        Nashi = 0
+        Non = 0
+        Yayoi = 1
+        Bugyo_i = 3
+        Daijin = 4
+    End Enum
+
+    Public Enum genmKaisyuSyuFl
+        Nasi = 0
+        Furikomi = 1
+        Genkin = 2
+        KogitteFl = 3
+        Koufuri = 4
+        Kuchibari = 5
+        Tegata = 6
+    End Enum
+
+    Public Enum genmKakerituYouhi
+        NotNeed = 0
+        Need = 1
+    End Enum
+
+    Public Enum genmKB_HAIHEN
+        Haisya = 0
+        Henpin = 1
+    End Enum
+
+    Public Enum genmKeijoFl
+        Mi = 0
+        Keijo = 1
+        Sumi = 1
+        Zumi = 1
+    End Enum
+
+    Public Enum genmKeizoku_Fl
+        Syukka = 0
+    End Enum
+
+    Public Enum genmKensyuPrnFl
+        None = 0
+        Normal = 1
+        Common = 2
+    End Enum
+
+    Public Enum genmKidoSts
+        PG_Hyoji = 0
+        PG_Kidou = 1
+    End Enum
+
+    Public Enum genmKizaiFl
+        Sonota = 0
+        Car = 1
+    End Enum
+
+    Public Enum genmKngFugo
+        Minus = 0
+        Plus = 1
+    End Enum
+
+    Public Enum genmKngHsuFl
+        Down = 0
+        Kirisute = 0
+        Kiriage = 1
+        Sisyagonyu = 2
+        UpDown = 2
+        iKKS = 3
+        KngHsuFlNoFl = 4
+        Nasi = 5
+        None = 6
+        Nyuji = 7
+        Tikan = 8
+        KNG_HSU_FL_Maru2 = 12
+    End Enum
+
+    Public Enum genmKnskInitJigyou
+        Nasi = 0
+        LoginJigyou = 1
+    End Enum
+
+    Public Enum genmKnskInitUriHin
+        TanJigyou = 0
+        Toksk = 1
+    End Enum
+
+    Public Enum genmKozaSyu
+        Futu = 0
+        Toza = 1
+    End Enum
+
+    Public Enum genmKyokaKbn
+        Nashi = 0
+        Ari = 1
+    End Enum
+
+    Public Enum genmLogKbn
+        CurRec = 0
+        CURRENT = 0
+        Insert = 1
+        Update = 2
+        Delete = 3
+        Sakujyo = 3
+    End Enum
+
+    Public Enum genmLossFl
+        Normal = 0
+    End Enum
+
+    Public Enum genmMeisaiBun
+        Uriage = 0
+    End Enum
+
+    Public Enum genmMiharaiOption
+        Ari = 1
+    End Enum
+
+    Public Enum genmMisyuj0Jun
+        HinBnrCd1 = 0
+        HinCd = 1
+        HinKm = 2
+        TrkYmd = 3
+    End Enum
+
+    Public Enum genmMitLossFl
+        Taisyogai = 0
+        NotSittyu = 1
+        Sittyu = 2
+    End Enum
+
+    Public Enum genmMitState
+        GenteiMitumori = 0
+        KariMitumori = 1
+        Mitumori = 2
+        Sittyu = 3
+        SokuHou = 4
+    End Enum
+
+    Public Enum genmNewCd
+        PadLeft = 0
+        Trim = 1
+    End Enum
+
+    Public Enum genmNhnPrnFl
+        None = 0
+        Normal = 1
+        Common = 2
+    End Enum
+
+    Public Enum genmNhnSeqPrnFl
+        None = 0
+        Normal = 1
+        Common = 2
+    End Enum
+
+    Public Enum genmNohinPrintFL
+        eisei = 0
+        fuyou = 1
+    End Enum
+
+    Public Enum genmNoYes
+        No = 0
+    End Enum
+
+    Public Enum genmNyuImportFl
+        none = 0
+    End Enum
+
+    Public Enum genmNyuukaFl
+        Mi = 0
+        Itibu = 1
+        All = 2
+    End Enum
+
+    Public Enum genmOyaFl
+        Ko = 0
+        Oya = 1
+    End Enum
+
+    Public Enum genmRentMeisType
+        Mihen = 0
+    End Enum
+
+    Public Enum genmRentSyukeiFl
+        Syukei = 0
+    End Enum
+
+    Public Enum genmRirekiKbn
+        No = 0
+        Yes = 1
+    End Enum
+
+    Public Enum genmSaibanHou
+        EikyuRenban = 0
+        Nyuryoku = 1
+    End Enum
+
+    Public Enum genmSeibiFl
+        Normal = 0
+        Hanbai = 1
+        Unchin = 2
+    End Enum
+
+    Public Enum genmSekPrnFl
+        None = 0
+        Normal = 1
+    End Enum
+
+    Public Enum genmSetOyakoFl
+        Nasi = 0
+        Ko = 1
+    End Enum
+
+    Public Enum genmSex
+        Man = 1
+        Woman = 2
+    End Enum
+
+    Public Enum genmSHADEN_SYU_FL
+        KOMI = 0
+    End Enum
+
+    Public Enum genmShukkaKbn
+        Chumon = 0
+        Juryohin = 1
+        Nouhinhikae = 2
+        NouhinSei = 3
+        Syukkashiji = 4
+    End Enum
+
+    Public Enum genmSihaKyoka
+        No = 0
+    End Enum
+
+    Public Enum genmSimeiYmdFl
+        NoInput = 0
+        Input = 1
+    End Enum
+
+    Public Enum genmSimeType
+        genmSimeTuki = 0
+        Getu = 0
+        Month = 0
+        SIMEBI = 0
+        Tuki = 0
+        Tukigime = 0
+        IkkatsuSime = 1
+        Tudo = 2
+        MUSime = 3
+        NotSettle = 3
+    End Enum
+
+    Public Enum genmSimeYmdFl
+        Sitei = 0
+        Uri = 1
+        UriKijun = 1
+    End Enum
+
+    Public Enum genmSimeYmdOnFl
+        Off = 0
+    End Enum
+
+    Public Enum genmSirhinTankaKbn
+        SirHin = 0
+    End Enum
+
+    Public Enum genmSirskTkaSyurui
+        HyojunGenka = 0
+        HyojunSir = 1
+        HyojunUri = 2
+    End Enum
+
+    Public Enum genmSiyoKbn
+        SiyoOff = 0
+        Siyou_Siyousi = 0
+        Siyousi = 0
+        SiyoOn = 1
+        Siyou_SiyouSaki = 1
+    End Enum
+
+    Public Enum genmSoukoKbn
+        Jisya = 0
+    End Enum
+
+    Public Enum genmSurFugo
+        Minus = 0
+        Plus = 1
+    End Enum
+
+    Public Enum genmSY_Sumi_Flg
+        Syuryo = 0
+    End Enum
+
+    Public Enum genmSyukeiHou
+        DenYmd = 0
+        SeqSime = 1
+    End Enum
+
+    Public Enum genmSyukkaFl
+        Mi = 0
+        Itibu = 1
+        All = 2
+    End Enum
+
+    Public Enum genmSyukkaUriYmd
+        SyukkaYmd = 0
+        StartYmd = 1
+        HaitYmd = 2
+    End Enum
+
+    Public Enum genmSyuURIYMD
+        Start = 0
+    End Enum
+
+    Public Enum genmTakoFl
+        Atukari = 0
+    End Enum
+
+    Public Enum genmTanaHou
+        Kousin = 0
+        LastSir = 1
+        Tuujou = 2
+        ZaikoTnk = 3
+    End Enum
+
+    Public Enum genmTankaFugo
+        Minus = 0
+        Plus = 1
+    End Enum
+
+    Public Enum genmTankaKbn
+        Fuyou = 0
+    End Enum
+
+    Public Enum genmTankaUpdFl
+        NoUpdate = 0
+    End Enum
+
+    Public Enum genmTaxGenbaBetu
+        chkOff = 0
+        chkOn = 1
+        Genba = 2
+        Tokusaki = 3
+    End Enum
+
+    Public Enum genmTaxHasuFl
+        Hasuokime = 0
+        Ari = 1
+    End Enum
+
+    Public Enum genmTaxHsuFl
+        Down = 0
+        Kirisute = 0
+        Kiriage = 1
+        Sisyagonyu = 2
+        UpDown = 2
+    End Enum
+
+    Public Enum genmTaxProc
+        KomiTanka = 0
+        TaxOn = 1
+    End Enum
+
+    Public Enum genmTaxProcFl
+        Nasi = 0
+        DenBetu = 1
+        DenKomi = 2
+        DenMi = 3
+        DenNuki = 4
+        Denpyou = 5
+        DenShiire = 6
+        DenSoto = 7
+        DenUri = 8
+        DenUti = 9
+        Every_Denpyo = 10
+        Every_seikyu = 11
+        Gaisai = 12
+        Gaku = 13
+        Hikaz = 14
+        Ikkatu = 15
+        Keisan_Sinai = 16
+        MeisaiSoto = 17
+        Mikeisan = 18
+        NoZei = 19
+        Seikyu = 20
+        SeiqSoto = 21
+        Seqsk = 22
+        Soto = 23
+        SotoUkeKeisanFix = 24
+        SotoUkeToriShori = 25
+        Touzitu = 26
+    End Enum
+
+    Public Enum genmTaxProcFlag
+        Dennbi = 0
+        Seikyuu = 1
+    End Enum
+
+    Public Enum genmTekiyou
+        DataNo = 0
+    End Enum
+
+    Public Enum genmTensoFl
+        Mi = 0
+        Sumi = 1
+        Zumi = 1
+        Henko = 2
+        Kaiten = 3
+        SaisiJisseki = 4
+    End Enum
+
+    Public Enum genmTesuryoFl
+        Mi = 0
+        Haishin = 1
+    End Enum
+
+    Public Enum genmTesuuryoFl
+        Sakihou = 0
+        Touhou = 1
+    End Enum
+
+    Public Enum genmTHhinSyuBnr
+        Haikibutsu = 0
+    End Enum
+
+    Public Enum genmTokhinTankaKbn
+        TokHin = 0
+    End Enum
+
+    Public Enum genmTokskSyubetu
+        Normal = 0
+        Jisya = 1
+    End Enum
+
+    Public Enum genmTokskTkaSyurui
+        HyojunUri = 0
+        Normal = 0
+        Uriage_Tanka_1 = 1
+        UriTka1 = 1
+        Uriage_Tanka_2 = 2
+        UriTka2 = 2
+        Uriage_Tanka_3 = 3
+        UriTka3 = 3
+        Uriage_Tanka_4 = 4
+        UriTka4 = 4
+        Uriage_Genkatanka = 5
+        UriGenTka = 5
+        Sityou_Tanka = 6
+    End Enum
+
+    Public Enum genmTORIKAKARI
+        AtMasrter = 0
+    End Enum
+
+    Public Enum genmUseZeiDenpyu
+        Yes = 1
+    End Enum
+
+    Public Enum genmWebReportOption
+        Ari = 1
+    End Enum
+
+    Public Enum genmYaku
+        OtherJigyoOK = 1
+    End Enum
+
+    Public Enum genmYuukyukbn
+        NoInput = 0
+        Input = 1
+    End Enum
+
+    Public Enum genmZaikoKjn
+        HaitYmd = 1
+    End Enum
+
+    Public Enum genmZaikoYouhi
+        NotNeed = 0
+        Need = 1
+    End Enum
+
+    Public Enum genmZeibun
+        Uri = 0
+    End Enum
+
+    Public Enum genmZeidenFl
+        Denpyou = 0
+        NrmLine = 1
+        ZeideenAri = 2
+    End Enum
+
+    Public Enum genmZeiSansyutu
+        Denpyo = 0
+        Denpyou = 0
+        Gyou = 1
+        Hanasu = 2
+    End Enum
+
+End Class

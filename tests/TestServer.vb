@@ -1,0 +1,46 @@
+Imports System.IO
+Imports System.Net
+Imports System.Net.Sockets
+Imports NUnit.Framework
+
+''' <summary>
+''' Starts the SQL Server stand-in on a free loopback port with a fresh database for the whole run,
+''' points bin/FkHanbai.udl at it and logs FK01 in as the company and user of db/init.sql.
+''' </summary>
+<SetUpFixture>
+Public Class TestServer
+    Public Shared Port As Integer
+    Private Shared m_proc As Process
+    Private Shared m_udl As String
+    Private Shared m_udlText As String
+
+    <OneTimeSetUp>
+    Public Sub StartServer()
+        Dim bin As String = AppDomain.CurrentDomain.BaseDirectory
+        Dim l As New TcpListener(IPAddress.Loopback, 0)
+        l.Start() : Port = CType(l.LocalEndpoint, IPEndPoint).Port : l.Stop()
+        Dim psi As New ProcessStartInfo("dotnet", String.Format("""{0}"" --port {1} --db ""{2}"" --init",
+            Path.Combine(bin, "SqlServer", "SqlServer.dll"), Port, Path.Combine(Path.GetTempPath(), "MiteRioTest" & Port & ".db")))
+        psi.UseShellExecute = False : psi.RedirectStandardOutput = True
+        m_proc = Process.Start(psi)
+        Dim line As String = m_proc.StandardOutput.ReadLine()
+        Assert.That(line, Does.StartWith("listening"), "SQL Server stand-in did not start")
+        m_udl = Path.Combine(bin, "FkHanbai.udl")
+        m_udlText = File.ReadAllText(m_udl)
+        File.WriteAllText(m_udl, m_udlText.Replace("127.0.0.1,14330", "127.0.0.1," & Port))
+        Login()
+    End Sub
+
+    ''' <summary>FK01_Initialize as a program started with "company user" runs it.</summary>
+    Public Shared Sub Login(Optional ByVal pgId As String = "LU43")
+        Dim msg As String = ""
+        gstrPgID = pgId
+        Assert.That(FK01.FK01_Initialize(False, msg, {"test", "0001", "0001"}), [Is].EqualTo(0), msg)
+    End Sub
+
+    <OneTimeTearDown>
+    Public Sub StopServer()
+        If m_udlText IsNot Nothing Then File.WriteAllText(m_udl, m_udlText)
+        If m_proc IsNot Nothing AndAlso Not m_proc.HasExited Then m_proc.Kill()
+    End Sub
+End Class
