@@ -5,14 +5,12 @@ Imports NUnit.Framework
 
 ''' <summary>
 ''' Starts the SQL Server stand-in on a free loopback port with a fresh database for the whole run,
-''' points bin/FkHanbai.udl at it and logs FK01 in as the company and user of db/init.sql.
+''' points the run's FkHanbai.udl at it and logs FK01 in as the company and user of db/init.sql.
 ''' </summary>
 <SetUpFixture>
 Public Class TestServer
     Public Shared Port As Integer
     Private Shared m_proc As Process
-    Private Shared m_udl As String
-    Private Shared m_udlText As String
 
     <OneTimeSetUp>
     Public Sub StartServer()
@@ -25,9 +23,8 @@ Public Class TestServer
         m_proc = Process.Start(psi)
         Dim line As String = m_proc.StandardOutput.ReadLine()
         Assert.That(line, Does.StartWith("listening"), "SQL Server stand-in did not start")
-        m_udl = Path.Combine(bin, "FkHanbai.udl")
-        m_udlText = File.ReadAllText(m_udl)
-        File.WriteAllText(m_udl, m_udlText.Replace("127.0.0.1,14330", "127.0.0.1," & Port))
+        Dim udl As String = Path.Combine(bin, "FkHanbai.udl")
+        File.WriteAllText(udl, File.ReadAllText(udl).Replace("127.0.0.1,14330", "127.0.0.1," & Port))
         Login()
     End Sub
 
@@ -40,7 +37,6 @@ Public Class TestServer
 
     <OneTimeTearDown>
     Public Sub StopServer()
-        If m_udlText IsNot Nothing Then File.WriteAllText(m_udl, m_udlText)
         If m_proc IsNot Nothing AndAlso Not m_proc.HasExited Then m_proc.Kill()
     End Sub
 End Class

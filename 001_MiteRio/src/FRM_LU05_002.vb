@@ -188,7 +188,7 @@ Public Class FRM_LU05_002
 
             ' In Fixed mode the sales staff code is locked, but SetJoken still writes its loaded
             ' value back.
-            If MDL_LU05_Main.m_Joken.SyoriType = MDL_LU05_001.PRGID.Fixed Then
+            If MDL_LU05_Main.m_Joken.SyoriType = MDL_LU05_001.enmSeibiUriType.Sumi Then
                 txtSeibiUriTanCd.Enabled = False
             End If
             Return 0

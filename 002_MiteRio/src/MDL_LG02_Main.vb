@@ -10,7 +10,7 @@ Module MDL_LG02_Main
     'ユーザー設定項目キー
     Public Const C_UNYO_KEY_SET_TIME_FROM_DENPYO As String = "SET_TIME_FROM_DENPYO"
 
-    Public m_frmSyori As ProgressForm = Nothing   '処理中ダイアログ
+    Public m_frmSyori As FRM_COM09_001 = Nothing   '処理中ダイアログ
 
     ''' <summary>
     ''' Being a module field, the mutex is held for the whole life of the process.

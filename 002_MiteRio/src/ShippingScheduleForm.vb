@@ -9,7 +9,7 @@ Imports FarPoint.Win.Spread.Model
 ''' ShipmentDataModule.m_allData, and the grid shows one header row per date.
 ''' </summary>
 Public Class ShippingScheduleForm
-    Inherits BaseScheduleForm
+    Inherits FRM_COM01_001
 
 #Region "定数の定義"
     ''' <summary>
@@ -404,7 +404,7 @@ Public Class ShippingScheduleForm
 
             ''表示処理----------------------------------------------------------------------------------
             ''進捗状況表示準備
-            MDL_LG02_Main.m_frmSyori = New ProgressForm(Me, True, _
+            MDL_LG02_Main.m_frmSyori = New FRM_COM09_001(Me, True, _
                             {"データ取得中", "データ表示中"})
             MDL_LG02_Main.m_frmSyori.SetBarValue(1, 0, 0)
 
@@ -1225,7 +1225,7 @@ FncExit:
                 GoTo FncExit
             End If
             ''処理中POPUP(非モーダル)表示
-            MDL_LG02_Main.m_frmSyori = New ProgressForm(Me, True, _
+            MDL_LG02_Main.m_frmSyori = New FRM_COM09_001(Me, True, _
                     {m_DocNm & " データ出力中"})
             MDL_LG02_Main.m_frmSyori.SetBarValue(1, 0, 0)
 

@@ -14,7 +14,7 @@ Module MDL_LZ15_Main
     Public m_Joken As RentalSalesQueries.Joken                 '条件格納
 
     Public m_JokenInzi As ProductHistoryForm.JokenInzi     '条件引数　格納
-    Public m_frmSyori As CommonProcessForm
+    Public m_frmSyori As FRM_COM09_001
 
     Sub Main()
 

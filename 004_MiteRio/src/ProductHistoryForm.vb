@@ -181,7 +181,7 @@ Public Class ProductHistoryForm
             pnl1.Dock = DockStyle.Fill
 
             'ウィンドウサイズ、位置を復元する
-            If Com05.Com05_IniGet(SystemCore.gstrMyPgIniFullPath, Me.Name, "WindowState", strWorkVal) = 0 And strWorkVal <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strWorkVal) = 0 And strWorkVal <> "" Then
                 ' A saved maximized state skips the stored size and position. A minimized state
                 ' restores neither, so the form opens at its designer size and position. A
                 ' non-numeric stored value throws in CInt and ends construction through the Catch.
@@ -189,16 +189,16 @@ Public Class ProductHistoryForm
                     Me.WindowState = Windows.Forms.FormWindowState.Maximized
                 Else
                     If strWorkVal <> CStr(CInt(Windows.Forms.FormWindowState.Minimized)) Then
-                        If Com05.Com05_IniGet(SystemCore.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strWorkVal) = 0 And strWorkVal <> "" Then
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strWorkVal) = 0 And strWorkVal <> "" Then
                             Me.Width = CInt(strWorkVal)
                         End If
-                        If Com05.Com05_IniGet(SystemCore.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strWorkVal) = 0 And strWorkVal <> "" Then
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strWorkVal) = 0 And strWorkVal <> "" Then
                             Me.Height = CInt(strWorkVal)
                         End If
-                        If Com05.Com05_IniGet(SystemCore.gstrMyPgIniFullPath, Me.Name, "GamenTop", strWorkVal) = 0 And strWorkVal <> "" Then
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strWorkVal) = 0 And strWorkVal <> "" Then
                             Me.Top = CInt(strWorkVal)
                         End If
-                        If Com05.Com05_IniGet(SystemCore.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strWorkVal) = 0 And strWorkVal <> "" Then
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strWorkVal) = 0 And strWorkVal <> "" Then
                             Me.Left = CInt(strWorkVal)
                         End If
                     End If
@@ -206,14 +206,14 @@ Public Class ProductHistoryForm
             End If
 
             '印刷プレビュー有無を復元する
-            If Com05.Com05_IniGet(SystemCore.gstrMyPgIniFullPath, Me.Name, "Preview", strWorkVal) = 0 And strWorkVal = "0" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", strWorkVal) = 0 And strWorkVal = "0" Then
                 chkPreview.Checked = False
             Else
                 chkPreview.Checked = True
             End If
 
             'エクセルデザインファイル名を設定します。
-            m_ExcelTemplateNm = "FkHb_ListFmt" & SystemCore.gstrPgID & "_" & SystemCore.gstrPgNm & ".xlsx"
+            m_ExcelTemplateNm = "FkHb_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
 
             MDL_LZ15_Main.m_Joken.Initialize()
 
@@ -234,15 +234,15 @@ Public Class ProductHistoryForm
 
             ' A failed permission read leaves strErrMsg set, so Finally shows it and marks the
             ' form Abort.
-            If SystemCore.FK01_GetKengen(C_JYUINP_PGID, SystemCore.gstrInpMan, m_nKyokaKbn_JyuInp, strErrMsg) <> 0 Then
+            If FK01.FK01_GetKengen(C_JYUINP_PGID, FK01.gstrInpMan, m_nKyokaKbn_JyuInp, strErrMsg) <> 0 Then
                 Exit Sub
             End If
-            Com05.Com05_PathBuild(SystemCore.gstrExeDirNm, C_JYUINP_EXENAME, m_exePath_JyuInp)
+            Com05.Com05_PathBuild(FK01.gstrExeDirNm, C_JYUINP_EXENAME, m_exePath_JyuInp)
 
-            If SystemCore.FK01_GetKengen(C_URIINP_PGID, SystemCore.gstrInpMan, m_nKyokaKbn_UriInp, strErrMsg) <> 0 Then
+            If FK01.FK01_GetKengen(C_URIINP_PGID, FK01.gstrInpMan, m_nKyokaKbn_UriInp, strErrMsg) <> 0 Then
                 Exit Sub
             End If
-            Com05.Com05_PathBuild(SystemCore.gstrExeDirNm, C_URIINP_EXENAME, m_exePath_UriInp)
+            Com05.Com05_PathBuild(FK01.gstrExeDirNm, C_URIINP_EXENAME, m_exePath_UriInp)
 
 
             ' 商品
@@ -251,7 +251,7 @@ Public Class ProductHistoryForm
             ' 規格№
             cboKanriNo.Items.Clear()        ' ｺﾝﾎﾞｸﾘﾝ
             cboKanriNo.Text = ""
-            lblKanriNoTitle.Text = SystemCore.gstrKIKAKU_TITLE
+            lblKanriNoTitle.Text = FK01.gstrKIKAKU_TITLE
 
             ' Future months cannot be entered. The default period covers twelve months, from
             ' eleven months back through the current month.
@@ -288,7 +288,7 @@ Public Class ProductHistoryForm
         Try
 
             ' 起動中画面更新
-            If SystemCore.FK01_UpdateActivePG(SystemCore.gstrPgID, Me.Handle, strErrMsg) < 0 Then
+            If FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, strErrMsg) < 0 Then
                 Exit Sub
             End If
 
@@ -313,19 +313,19 @@ Public Class ProductHistoryForm
     Private Sub ProductHistoryForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         ' Window state and size are saved even when minimized; on the next start, New skips
         ' restoring the size and position for a minimized state.
-        Call SystemCore.FK01_WriteOpeLog("終了", "")
+        Call FK01.FK01_WriteOpeLog("終了", "")
 
         'ウィンドウサイズ、位置を記録する
-        Call Com05.Com05_IniSet(SystemCore.gstrMyPgIniFullPath, Me.Name, "WindowState", CInt(Me.WindowState))
-        Call Com05.Com05_IniSet(SystemCore.gstrMyPgIniFullPath, Me.Name, "GamenWidth", Me.Width)
-        Call Com05.Com05_IniSet(SystemCore.gstrMyPgIniFullPath, Me.Name, "GamenHeight", Me.Height)
-        Call Com05.Com05_IniSet(SystemCore.gstrMyPgIniFullPath, Me.Name, "GamenTop", Me.Top)
-        Call Com05.Com05_IniSet(SystemCore.gstrMyPgIniFullPath, Me.Name, "GamenLeft", Me.Left)
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CInt(Me.WindowState))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", Me.Width)
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", Me.Height)
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", Me.Top)
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", Me.Left)
 
         If chkPreview.Checked Then
-            Call Com05.Com05_IniSet(SystemCore.gstrMyPgIniFullPath, Me.Name, "Preview", "1")
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", "1")
         Else
-            Call Com05.Com05_IniSet(SystemCore.gstrMyPgIniFullPath, Me.Name, "Preview", "0")
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", "0")
         End If
 
         'フッタ部の入力項目をＩＮＩファイルに書き込む
@@ -469,12 +469,12 @@ ExitFunction:
                                             -99999999999999.0, 99999999999999.0, _
                                     True, strErrMsg, True, True, True, _
                                     FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, LeadingZero.UseRegional) <> 0 Then Exit Function
-            If SpdComm.AddNamedStyle_Currency(spdMain, C_STYLENAME_TANKA, SystemCore.gKetaTANKA_SYOSU_DISP, _
+            If SpdComm.AddNamedStyle_Currency(spdMain, C_STYLENAME_TANKA, FK01.gKetaTANKA_SYOSU_DISP, _
                                             -99999999999999.0, 99999999999999.0, _
                                 True, strErrMsg, True, True, True, _
                                 FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, LeadingZero.UseRegional) <> 0 Then Exit Function
             '9#,##9.000
-            If SpdComm.AddNamedStyle_Currency(spdMain, C_STYLENAME_SUR, SystemCore.gKetaSUR_SYOSU_DISP, _
+            If SpdComm.AddNamedStyle_Currency(spdMain, C_STYLENAME_SUR, FK01.gKetaSUR_SYOSU_DISP, _
                                             -99999999999999.0, 99999999999999.0, _
                                 True, strErrMsg, True, True, True, _
                                 FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, LeadingZero.UseRegional) <> 0 Then Exit Function
@@ -512,14 +512,14 @@ ExitFunction:
             Select Case dataType
                 Case "4"
                     ' Either edit or view-only permission is enough to open the program.
-                    If Not (SystemCore.FK01_Kengen_CanEdit(m_nKyokaKbn_JyuInp) Or SystemCore.FK01_Kengen_CanSyokai(m_nKyokaKbn_JyuInp)) Then
+                    If Not (FK01.FK01_Kengen_CanEdit(m_nKyokaKbn_JyuInp) Or FK01.FK01_Kengen_CanSyokai(m_nKyokaKbn_JyuInp)) Then
                         Exit Sub
                     End If
                     strPGId = C_JYUINP_PGID
                     strPGNm = "受注入力"
                     strExePath = m_exePath_JyuInp
                 Case "5"
-                    If Not (SystemCore.FK01_Kengen_CanEdit(m_nKyokaKbn_UriInp) Or SystemCore.FK01_Kengen_CanSyokai(m_nKyokaKbn_UriInp)) Then
+                    If Not (FK01.FK01_Kengen_CanEdit(m_nKyokaKbn_UriInp) Or FK01.FK01_Kengen_CanSyokai(m_nKyokaKbn_UriInp)) Then
                         Exit Sub
                     End If
                     strPGId = C_URIINP_PGID
@@ -540,11 +540,11 @@ ExitFunction:
 
             ' The arguments are space-separated: company code, operator, terminal, terminal name,
             ' 0, 即時修正 and the data number.
-            Dim strCmd As String = SystemCore.gstrKaiCd & " " & SystemCore.gstrInpMan & " " & SystemCore.gstrTanmatu & " " & SystemCore.gstrTanmatuName _
+            Dim strCmd As String = FK01.gstrKaiCd & " " & FK01.gstrInpMan & " " & FK01.gstrTanmatu & " " & FK01.gstrTanmatuName _
                                     & " 0 即時修正 " & sr
 
             ' 起動中画面チェック
-            intResult = SystemCore.FK01_FncCheckHyojiPG(strPGId, h, strErrMsg)
+            intResult = FK01.FK01_FncCheckHyojiPG(strPGId, h, strErrMsg)
             ' A result of 15 means the program is already displayed on this terminal.
             If intResult < 0 Then
                 Exit Sub
@@ -557,7 +557,7 @@ ExitFunction:
             ' 起動中画面の登録
             Dim strEntryTimeStmp As String = ""
             Dim strEntryTanmatu As String = ""
-            intResult = SystemCore.FK01_FncEntry_PGID(strPGId, strEntryTimeStmp, strEntryTanmatu, strErrMsg, False)
+            intResult = FK01.FK01_FncEntry_PGID(strPGId, strEntryTimeStmp, strEntryTanmatu, strErrMsg, False)
             If intResult <> 0 Then
                 ' A positive result means another terminal has the program registered, and the
                 ' message names that terminal. A negative result keeps the message from
@@ -643,11 +643,11 @@ ExitFunction:
             sqlStr = sqlStr & "   HWND <> 0 AND "
             ' Single quotes are doubled so the values stay inside their SQL string literals.
             sqlStr = sqlStr & "   PG_ID = '" & Replace(PI_PgId, "'", "''") & "' AND "
-            sqlStr = sqlStr & "   TANID = '" & Replace(SystemCore.gstrTanmatu, "'", "''") & "' AND "
-            sqlStr = sqlStr & "   KAISYA_CD = '" & Replace(SystemCore.gstrKaiCd, "'", "''") & "' "
+            sqlStr = sqlStr & "   TANID = '" & Replace(FK01.gstrTanmatu, "'", "''") & "' AND "
+            sqlStr = sqlStr & "   KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
             ds = New DataSet
-            objReader = SystemCore.gcnnMain.ExecuteAdapter(sqlStr, ds, "")
+            objReader = FK01.gcnnMain.ExecuteAdapter(sqlStr, ds, "")
             If objReader < 0 Then
                 PO_ErrMsg = "起動PGテーブルの読み込みに失敗しました。"
                 Exit Function
@@ -817,8 +817,8 @@ Exit_ReadPgHandle:
                     Exit Function
                 End If
                 lngRow = .RowCount - 1
-                .Cells(lngRow, 0, .RowCount - 1, .ColumnCount - 1).BackColor = SystemCore.gcolorGokeiBack
-                .Cells(lngRow, 0, .RowCount - 1, .ColumnCount - 1).ForeColor = SystemCore.gcolorGokeiFore
+                .Cells(lngRow, 0, .RowCount - 1, .ColumnCount - 1).BackColor = FK01.gcolorGokeiBack
+                .Cells(lngRow, 0, .RowCount - 1, .ColumnCount - 1).ForeColor = FK01.gcolorGokeiFore
 
                 ' The label spans three columns, from the customer column through the all-accepted
                 ' column.
@@ -917,7 +917,7 @@ Exit_ReadPgHandle:
         PrintData = -255
         Try
             Dim rpt As AdvanceSoftware.VBReport.CellReport = XlsxReport1
-            rpt.FileName = SystemCore.gstrXlsDirNm & "\" & m_ExcelTemplateNm
+            rpt.FileName = FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm
 
             '印刷開始（帳票ファイルの指定）
             rpt.Report.Start(AdvanceSoftware.VBReport.ReportMode.Print, C_XLS_SHEET_NM)  '印刷
@@ -954,9 +954,9 @@ Exit_ReadPgHandle:
                     ' 最初のシートの場合
                     If cntRow = 1 Then
                         '会社コード
-                        rpt.Cell("**会社コード", 0, 0).Value = SystemCore.gstrKaiCd
+                        rpt.Cell("**会社コード", 0, 0).Value = FK01.gstrKaiCd
                         '会社略名
-                        rpt.Cell("**会社略名", 0, 0).Value = SystemCore.gstrKaiRyk
+                        rpt.Cell("**会社略名", 0, 0).Value = FK01.gstrKaiRyk
                         '条件
                         rpt.Cell("**条件", 0, 0).Value = m_prtJoken
                         ' 日付
@@ -1039,9 +1039,9 @@ Exit_ReadPgHandle:
             xlsRpt.Cell("**最終検収日", 0, intRow).Value = PI_nowSht.Cells(PI_spdRow, 2).Text
             xlsRpt.Cell("**返却済", 0, intRow).Value = PI_nowSht.Cells(PI_spdRow, 3).Text
             xlsRpt.Cell("**商品種別", 0, intRow).Value = PI_nowSht.Cells(PI_spdRow, 4).Text
-            xlsRpt.Cell("**単価", 0, intRow).Attr.Format = SystemCore.gstrFmtTankaSyosuDisp
+            xlsRpt.Cell("**単価", 0, intRow).Attr.Format = FK01.gstrFmtTankaSyosuDisp
             xlsRpt.Cell("**単価", 0, intRow).Value = PI_nowSht.Cells(PI_spdRow, 5).Value
-            xlsRpt.Cell("**数量", 0, intRow).Attr.Format = SystemCore.gstrFmtSurSyosuDisp
+            xlsRpt.Cell("**数量", 0, intRow).Attr.Format = FK01.gstrFmtSurSyosuDisp
             xlsRpt.Cell("**数量", 0, intRow).Value = PI_nowSht.Cells(PI_spdRow, 6).Value
             xlsRpt.Cell("**金額", 0, intRow).Attr.Format = "#,##0"
             xlsRpt.Cell("**金額", 0, intRow).Value = PI_nowSht.Cells(PI_spdRow, 7).Value
@@ -1106,9 +1106,9 @@ Exit_ReadPgHandle:
             xlsRpt.Page.Repeat(1, m_Design_PageRow)
 
             '会社コード
-            xlsRpt.Cell("**会社コード", 0, 0).Value = SystemCore.gstrKaiCd
+            xlsRpt.Cell("**会社コード", 0, 0).Value = FK01.gstrKaiCd
             '会社略名
-            xlsRpt.Cell("**会社略名", 0, 0).Value = SystemCore.gstrKaiRyk
+            xlsRpt.Cell("**会社略名", 0, 0).Value = FK01.gstrKaiRyk
             '条件
             xlsRpt.Cell("**条件", 0, 0).Value = m_prtJoken
             ' 日付
@@ -1351,8 +1351,8 @@ Exit_FncErrCheck:
                 Exit Sub
             End If
 
-            Call SystemCore.FK01_WriteOpeLog("集計", "商品コード: " & txtHinCd.Text & ", 期間: " & txtKikanFr.Text & " ～ " & txtKikanTo.Text _
-                                                 & ", " & SystemCore.gstrKIKAKU_TITLE & ":" & cboKanriNo.Text)
+            Call FK01.FK01_WriteOpeLog("集計", "商品コード: " & txtHinCd.Text & ", 期間: " & txtKikanFr.Text & " ～ " & txtKikanTo.Text _
+                                                 & ", " & FK01.gstrKIKAKU_TITLE & ":" & cboKanriNo.Text)
 
             ' データグリッドを非表示にしてクリアする
             spdMain.Visible = False
@@ -1366,7 +1366,7 @@ Exit_FncErrCheck:
             Next
 
             'プログレスバーの表示
-            MDL_LZ15_Main.m_frmSyori = New CommonProcessForm(Me, True, "データ取得中", "データ表示中")
+            MDL_LZ15_Main.m_frmSyori = New FRM_COM09_001(Me, True, "データ取得中", "データ表示中")
 
             MDL_LZ15_Main.m_frmSyori.SetBarValue(1, 0, 0)
 
@@ -1404,7 +1404,7 @@ Exit_FncErrCheck:
             End If
 
             'トップ画面に戻す
-            Call SystemCore.FK01_FncToTopGamen(Me.Handle, strErrMsg)
+            Call FK01.FK01_FncToTopGamen(Me.Handle, strErrMsg)
 
             'プログレスバーを閉じる
             MDL_LZ15_Main.m_frmSyori.Close()
@@ -1422,7 +1422,7 @@ Exit_FncErrCheck:
             Try
                 'トップ画面に戻す
                 If Not MDL_LZ15_Main.m_frmSyori Is Nothing Then
-                    Call SystemCore.FK01_FncToTopGamen(Me.Handle, "")
+                    Call FK01.FK01_FncToTopGamen(Me.Handle, "")
 
                     'プログレスバーを閉じる
                     MDL_LZ15_Main.m_frmSyori.Close()
@@ -1529,15 +1529,15 @@ Exit_FncErrCheck:
             Me.Enabled = False
             Me.Cursor = Cursors.WaitCursor
 
-            Call SystemCore.FK01_WriteOpeLog("印刷", "商品コード: " & txtHinCd.Text & ", 期間: " & txtKikanFr.Text & " ～ " & txtKikanTo.Text _
-                                                & ", " & SystemCore.gstrKIKAKU_TITLE & ":" & cboKanriNo.Text)
+            Call FK01.FK01_WriteOpeLog("印刷", "商品コード: " & txtHinCd.Text & ", 期間: " & txtKikanFr.Text & " ～ " & txtKikanTo.Text _
+                                                & ", " & FK01.gstrKIKAKU_TITLE & ":" & cboKanriNo.Text)
 
 
             '前回設定したプリンタの存在チェック
             Dim prevsetPrinter As String = ""
             Dim prevexDefaultExist As Boolean = False
             Dim prevdefaultPrinter As String = ""
-            Call Com05.Com05_IniGet(SystemCore.gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", prevsetPrinter)
+            Call Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", prevsetPrinter)
             Dim selectedPrinterNm As String = ""
             selectedPrinterNm = Com02.Com02_CheckWanPrinter(prevsetPrinter, prevdefaultPrinter, prevexDefaultExist)
 
@@ -1555,7 +1555,7 @@ Exit_FncErrCheck:
             End If
 
             'プリンタをデフォルトに設定（印刷終了時にデフォルトに再設定してください）
-            Call SystemCore.FK01_SetDefaultPrinter(selectedPrinterNm)
+            Call FK01.FK01_SetDefaultPrinter(selectedPrinterNm)
 
             '印刷処理
             If PrintCommon(False, strErrMsg) < 0 Then
@@ -1564,7 +1564,7 @@ Exit_FncErrCheck:
 
             'プリントプレビューフォームを作成する
             Dim PrevFrm As FRM_COM01_Preview
-            PrevFrm = New FRM_COM01_Preview(C_XLS_SHEET_NM, SystemCore.gstrMyTmpDirNm & "\" & "商品履歴", selectedPrinterNm, True)
+            PrevFrm = New FRM_COM01_Preview(C_XLS_SHEET_NM, FK01.gstrMyTmpDirNm & "\" & "商品履歴", selectedPrinterNm, True)
 
             'プレビューにRPTファイルをセットする
             PrevFrm.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM))
@@ -1584,12 +1584,12 @@ Exit_FncErrCheck:
         Finally
             'デフォルトのプリンタに戻す  
 
-            Call SystemCore.FK01_SetDefaultPrinter(SystemCore.gstrDefaultPrinterNm)
+            Call FK01.FK01_SetDefaultPrinter(FK01.gstrDefaultPrinterNm)
 
             Try
                 'トップ画面に戻す
                 If Not MDL_LZ15_Main.m_frmSyori Is Nothing Then
-                    Call SystemCore.FK01_FncToTopGamen(Me.Handle, "")
+                    Call FK01.FK01_FncToTopGamen(Me.Handle, "")
 
                     'プログレスバーを閉じる
                     MDL_LZ15_Main.m_frmSyori.Close()
@@ -1620,8 +1620,8 @@ Exit_FncErrCheck:
                 Exit Sub
             End If
 
-            Call SystemCore.FK01_WriteOpeLog("エクセル", "商品コード: " & txtHinCd.Text & ", 期間: " & txtKikanFr.Text & " ～ " & txtKikanTo.Text _
-                                                 & ", " & SystemCore.gstrKIKAKU_TITLE & ":" & cboKanriNo.Text)
+            Call FK01.FK01_WriteOpeLog("エクセル", "商品コード: " & txtHinCd.Text & ", 期間: " & txtKikanFr.Text & " ～ " & txtKikanTo.Text _
+                                                 & ", " & FK01.gstrKIKAKU_TITLE & ":" & cboKanriNo.Text)
 
             Me.Enabled = False
             Me.Cursor = Cursors.WaitCursor
@@ -1640,7 +1640,7 @@ Exit_FncErrCheck:
             Try
                 'トップ画面に戻す
                 If Not MDL_LZ15_Main.m_frmSyori Is Nothing Then
-                    Call SystemCore.FK01_FncToTopGamen(Me.Handle, "")
+                    Call FK01.FK01_FncToTopGamen(Me.Handle, "")
 
                     'プログレスバーを閉じる()
                     MDL_LZ15_Main.m_frmSyori.Close()
@@ -1668,14 +1668,14 @@ Exit_FncErrCheck:
         Try
             PO_ErrMsg = ""
             ' デザインファイルの有無チェック
-            If Com05.Com05_CheckFileExist(SystemCore.gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> 0 Then
+            If Com05.Com05_CheckFileExist(FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> 0 Then
                 PO_ErrMsg = "デザインファイルがありません" & vbCrLf & _
-                                "(" & SystemCore.gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
+                                "(" & FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
                 Return intRetCode
             End If
 
             ' プログレスバー
-            MDL_LZ15_Main.m_frmSyori = New CommonProcessForm(Me, True, "データ出力中")
+            MDL_LZ15_Main.m_frmSyori = New FRM_COM09_001(Me, True, "データ出力中")
             MDL_LZ15_Main.m_frmSyori.SetBarValue(1, 0, 0)
 
             ' 印刷条件を設定
@@ -1698,7 +1698,7 @@ Exit_FncErrCheck:
             End If
 
             'プログレスバーを閉じる()
-            Call SystemCore.FK01_FncToTopGamen(Me.Handle, PO_ErrMsg)       'トップ画面に戻す
+            Call FK01.FK01_FncToTopGamen(Me.Handle, PO_ErrMsg)       'トップ画面に戻す
             MDL_LZ15_Main.m_frmSyori.Close()
             MDL_LZ15_Main.m_frmSyori = Nothing
             intRetCode = 0
@@ -1828,7 +1828,7 @@ Exit_SubChangeMode:
             MDL_LZ15_Main.m_Joken.Initialize()
 
             '商品コード
-            MDL_LZ15_Main.m_Joken.HinCd = Trim(txtHinCd.Text)
+            MDL_LZ15_Main.m_Joken.ProductCode = Trim(txtHinCd.Text)
             '管理№
             MDL_LZ15_Main.m_Joken.KanriNo = Trim(cboKanriNo.Text)
             '期間 From .To  

@@ -21,7 +21,7 @@ Public Class FRM_LG04_001
     ''' table lookup.
     ''' </summary>
     Private Const C_JYU_PGID As String = "D06"                              '受注入力PGID
-    Private Const C_JYU_EXENAME As String = "SeldaFen_D06.exe"
+    Private Const C_JYU_EXENAME As String = "FkHb_D06.exe"
 
     Private Const C_XLS_SHEET_NM As String = "仕入先別貸出一覧表"
 

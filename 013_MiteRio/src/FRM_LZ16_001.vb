@@ -442,7 +442,7 @@ Partial Public Class FRM_LZ16_001
                     End If
 
                     'コピーして作成
-                    If m_Joken.Tyohyo <> TyohyoSyu.Syohin Then
+                    If m_Joken.Tyohyo <> TyohyoSyu.Hin Then
                         ' In category mode the sheet is named after the group name in the table's
                         ' first row, made unique by CheckSameSheetNm. In product mode a
                         ' placeholder name is used, then replaced with the report title once the
@@ -461,7 +461,7 @@ Partial Public Class FRM_LZ16_001
                     ' earlier result sheet was removed before the search.
                     Dim sv2 As FarPoint.Win.Spread.SheetView = spdMain.Sheets(nKaiSu)
 
-                    If m_Joken.Tyohyo = TyohyoSyu.Syohin Then
+                    If m_Joken.Tyohyo = TyohyoSyu.Hin Then
                         sv2.SheetName = C_XLS_SHEET_NM
                     End If
 
@@ -531,7 +531,7 @@ Partial Public Class FRM_LZ16_001
                     Next
 
                     '合計金額表示
-                    If m_Joken.Tyohyo = TyohyoSyu.Syohin Or ii <> m_ds.Tables.Count - 1 Then
+                    If m_Joken.Tyohyo = TyohyoSyu.Hin Or ii <> m_ds.Tables.Count - 1 Then
                         sv2.FrozenTrailingRowCount = 1
 
                         With sv2.Cells(sv2.RowCount - 1, 0, sv2.RowCount - 1, sv2.ColumnCount - 1)
@@ -904,7 +904,7 @@ Partial Public Class FRM_LZ16_001
                         xls.Cell("**回収率", 0, i).Value = CDec(dt.Rows(ii2)("KAISYU_RITU")).ToString("#,##0.0") & "%"
 
 
-                        If m_Joken.Tyohyo = TyohyoSyu.Syohin Then
+                        If m_Joken.Tyohyo = TyohyoSyu.Hin Then
                             If ii2 = dt.Rows.Count - 1 Then
                                 ' r is computed before m_xlsOutRowCount is advanced, so it
                                 ' addresses the row just written. The minus one matches the row

@@ -423,7 +423,7 @@ Partial Public Class FRM_LZ11_001
                 .Visible = False
                 .SheetName = C_XLS_SHEET_NM
 
-                If m_Joken.HinJun = HinSort.HinCd Then
+                If m_Joken.HinJun = HinNarabi.Cd Then
                     ' The code column's caption follows the sort order: code or kana.
                     .ColumnHeader.Cells(0, 3).Text = "商品コード"
                 Else
@@ -875,7 +875,7 @@ Partial Public Class FRM_LZ11_001
 
                             .Cell("**グループコード", 0, 0).Value = dtbCrnt.Rows(0).Item("GROUP_CD")
                             .Cell("**グループ略名", 0, 0).Value = dtbCrnt.Rows(0).Item("GROUP_NM")
-                            If m_Joken.HinJun = HinSort.HinCd Then
+                            If m_Joken.HinJun = HinNarabi.Cd Then
 
                                 .Cell("**商品コードタイトル", 0, 0).Value = "商品コード"
                             Else
@@ -1026,7 +1026,7 @@ Partial Public Class FRM_LZ11_001
 
                 .Cell("**グループコード", 0, 0).Value = PI_GroupCd
                 .Cell("**グループ略名", 0, 0).Value = PI_GroupRm
-                If m_Joken.HinJun = HinSort.HinCd Then
+                If m_Joken.HinJun = HinNarabi.Cd Then
                     .Cell("**商品コードタイトル", 0, 0).Value = "商品コード"
                 Else
                     .Cell("**商品コードタイトル", 0, 0).Value = "商品カナ"

@@ -48,17 +48,17 @@ Partial Class FRM_LU20_002
         Me.Label1 = New System.Windows.Forms.Label()
         Me.lblTudoSitei = New System.Windows.Forms.Label()
         Me.GcShortcut1 = New GrapeCity.Win.Editors.GcShortcut(Me.components)
-        Me.cboPrinter = New FKKCM.Controls.Ctl_GcColorCombo(Me.components)
-        Me.chkJogai_All0 = New FKKCM.Controls.Ctl_ColorCheck()
-        Me.txtTanCd = New FKKCM.Controls.Ctl_GcCdBox(Me.components)
-        Me.txtTokskBnrCd = New FKKCM.Controls.Ctl_GcCdBox(Me.components)
-        Me.txtTokskKbn1 = New FKKCM.Controls.Ctl_GcColorText(Me.components)
-        Me.txtTokskKbn5 = New FKKCM.Controls.Ctl_GcColorText(Me.components)
-        Me.txtTokskKbn2 = New FKKCM.Controls.Ctl_GcColorText(Me.components)
-        Me.txtTokskKbn3 = New FKKCM.Controls.Ctl_GcColorText(Me.components)
-        Me.txtTokskKbn4 = New FKKCM.Controls.Ctl_GcColorText(Me.components)
-        Me.txtSimeYmdTo = New FKKCM.Controls.Ctl_GcColorDate(Me.components)
-        Me.txtSimeYmdFr = New FKKCM.Controls.Ctl_GcColorDate(Me.components)
+        Me.cboPrinter = New Ctl_GcColorCombo(Me.components)
+        Me.chkJogai_All0 = New Ctl_ColorCheck()
+        Me.txtTanCd = New Ctl_GcCdBox(Me.components)
+        Me.txtTokskBnrCd = New Ctl_GcCdBox(Me.components)
+        Me.txtTokskKbn1 = New Ctl_GcColorText(Me.components)
+        Me.txtTokskKbn5 = New Ctl_GcColorText(Me.components)
+        Me.txtTokskKbn2 = New Ctl_GcColorText(Me.components)
+        Me.txtTokskKbn3 = New Ctl_GcColorText(Me.components)
+        Me.txtTokskKbn4 = New Ctl_GcColorText(Me.components)
+        Me.txtSimeYmdTo = New Ctl_GcColorDate(Me.components)
+        Me.txtSimeYmdFr = New Ctl_GcColorDate(Me.components)
         Me.pnlPrinter.SuspendLayout()
         Me.pnlKotei.SuspendLayout()
         Me.pnlTudo.SuspendLayout()
@@ -383,7 +383,7 @@ Partial Class FRM_LU20_002
         Me.txtTanCd.orgNeedZaikoYou = False
         Me.txtTanCd.orgNotNeedZaikoYou = False
         Me.txtTanCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
-        Me.txtTanCd.orgTargetMaster = FKKCM.Controls.Ctl_GcCdBox.CdBoxMstType.Tanto
+        Me.txtTanCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Tanto
         Me.txtTanCd.orgTokskCdText = Nothing
         Me.txtTanCd.Size = New System.Drawing.Size(55, 19)
         Me.txtTanCd.TabIndex = 3
@@ -419,7 +419,7 @@ Partial Class FRM_LU20_002
         Me.txtTokskBnrCd.orgNeedZaikoYou = False
         Me.txtTokskBnrCd.orgNotNeedZaikoYou = False
         Me.txtTokskBnrCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
-        Me.txtTokskBnrCd.orgTargetMaster = FKKCM.Controls.Ctl_GcCdBox.CdBoxMstType.TokskBnr
+        Me.txtTokskBnrCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.TokskBnr
         Me.txtTokskBnrCd.orgTokskCdText = Nothing
         Me.txtTokskBnrCd.Size = New System.Drawing.Size(55, 19)
         Me.txtTokskBnrCd.TabIndex = 2
@@ -591,7 +591,7 @@ Partial Class FRM_LU20_002
 
     End Sub
     Friend WithEvents pnlPrinter As System.Windows.Forms.Panel
-    Friend WithEvents cboPrinter As FKKCM.Controls.Ctl_GcColorCombo
+    Friend WithEvents cboPrinter As Ctl_GcColorCombo
     Friend WithEvents btnCancel As System.Windows.Forms.Button
     Friend WithEvents btnOk As System.Windows.Forms.Button
     Friend WithEvents lblNoUsed14 As System.Windows.Forms.Label
@@ -602,27 +602,27 @@ Partial Class FRM_LU20_002
     Friend WithEvents lblTudoSitei As System.Windows.Forms.Label
     Friend WithEvents lblTanCd_Title As System.Windows.Forms.Label
     Friend WithEvents lblTanRm As System.Windows.Forms.Label
-    Friend WithEvents txtTanCd As FKKCM.Controls.Ctl_GcCdBox
+    Friend WithEvents txtTanCd As Ctl_GcCdBox
     Friend WithEvents lblTokskBnrTitle As System.Windows.Forms.Label
     Friend WithEvents txtTokskBnrNm As System.Windows.Forms.Label
-    Friend WithEvents txtTokskBnrCd As FKKCM.Controls.Ctl_GcCdBox
-    Friend WithEvents txtTokskKbn1 As FKKCM.Controls.Ctl_GcColorText
-    Friend WithEvents txtTokskKbn2 As FKKCM.Controls.Ctl_GcColorText
-    Friend WithEvents txtTokskKbn3 As FKKCM.Controls.Ctl_GcColorText
+    Friend WithEvents txtTokskBnrCd As Ctl_GcCdBox
+    Friend WithEvents txtTokskKbn1 As Ctl_GcColorText
+    Friend WithEvents txtTokskKbn2 As Ctl_GcColorText
+    Friend WithEvents txtTokskKbn3 As Ctl_GcColorText
     Friend WithEvents lblTokskKbnNm5 As System.Windows.Forms.Label
-    Friend WithEvents txtTokskKbn4 As FKKCM.Controls.Ctl_GcColorText
+    Friend WithEvents txtTokskKbn4 As Ctl_GcColorText
     Friend WithEvents lblTokskKbnNm4 As System.Windows.Forms.Label
-    Friend WithEvents txtTokskKbn5 As FKKCM.Controls.Ctl_GcColorText
+    Friend WithEvents txtTokskKbn5 As Ctl_GcColorText
     Friend WithEvents lblTokskKbnNm3 As System.Windows.Forms.Label
     Friend WithEvents lblTokskKbnNm2 As System.Windows.Forms.Label
     Friend WithEvents lblTokskKbnNm1 As System.Windows.Forms.Label
     Friend WithEvents Label39 As System.Windows.Forms.Label
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents Label5 As System.Windows.Forms.Label
-    Friend WithEvents txtSimeYmdTo As FKKCM.Controls.Ctl_GcColorDate
-    Friend WithEvents txtSimeYmdFr As FKKCM.Controls.Ctl_GcColorDate
+    Friend WithEvents txtSimeYmdTo As Ctl_GcColorDate
+    Friend WithEvents txtSimeYmdFr As Ctl_GcColorDate
     Friend WithEvents GcShortcut1 As GrapeCity.Win.Editors.GcShortcut
     Friend WithEvents grpToksk As System.Windows.Forms.GroupBox
-    Friend WithEvents chkJogai_All0 As FKKCM.Controls.Ctl_ColorCheck
+    Friend WithEvents chkJogai_All0 As Ctl_ColorCheck
     Friend WithEvents Label2 As Label
 End Class

@@ -74,7 +74,6 @@ Partial Public Class FRM_LG05_001
     ''' The program ID and the executable name refer to the same screen, so change them together.
     ''' </summary>
     Private Const C_JYU_PGID As String = "D06"                '受入詳細
-    Private Const C_JYU_EXENAME As String = "SeldaFen_D06.exe"    '受入詳細
 
     '< 共通宣言エリア >---------------------------------------------------------------------------------
 

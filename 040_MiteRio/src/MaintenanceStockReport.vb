@@ -656,7 +656,7 @@ Module MaintenanceStockReport
         End If
         '***********************************************************************************
         '在庫用品
-        sbSql.AppendLine(" M52.ZAIKO_YOUHI = " & enmZaikoYouhiKbn.Zaiko & " AND ")
+        sbSql.AppendLine(" M52.ZAIKO_YOUHI = " & genmZaikoYouhi.Need & " AND ")
         sbSql.AppendLine(" M52.KAISYA_CD = '" & gstrKaiCd & "'")    '自社コード
         sbSql.AppendLine("ORDER BY ")
         ' This item order is the row order inside each warehouse table.
@@ -690,20 +690,20 @@ Module MaintenanceStockReport
             Dim sbWk As New System.Text.StringBuilder
             sbWk.Length = 0
             If m_Joken.SoukoKbn_Jisya = True Then   '倉庫区分（自社在庫）
-                sbWk.AppendLine(" M50.SOUKO_KBN = " & enmSoukoKbn.Jisya & " ")   '自社在庫
+                sbWk.AppendLine(" M50.SOUKO_KBN = " & genmSoukoKbn.Jisya & " ")   '自社在庫
             End If
             If m_Joken.SoukoKbn_ZaikoNotNeed = True Then   '倉庫区分（自社在庫なし）
                 If sbWk.Length <> 0 Then sbWk.Append(" OR ")
-                sbWk.AppendLine(" M50.SOUKO_KBN = " & enmSoukoKbn.ZaikoNotNeed & " ")   '自社在庫なし
+                sbWk.AppendLine(" M50.SOUKO_KBN = " & genmSoukoKbn.ZaikoNotNeed & " ")   '自社在庫なし
             End If
             If m_Joken.SoukoKbn_Azuke = True Then       '倉庫区分（委託在庫預け）
                 If sbWk.Length <> 0 Then sbWk.Append(" OR ")
-                sbWk.AppendLine(" M50.SOUKO_KBN = " & enmSoukoKbn.Azuke & " ")   '委託在庫預け
+                sbWk.AppendLine(" M50.SOUKO_KBN = " & genmSoukoKbn.Azuke & " ")   '委託在庫預け
             End If
             '倉庫区分（委託在庫預り）
             If m_Joken.SoukoKbn_Azukari = True Then
                 If sbWk.Length <> 0 Then sbWk.Append(" OR ")
-                sbWk.AppendLine(" M50.SOUKO_KBN = " & enmSoukoKbn.Azukari & " ")
+                sbWk.AppendLine(" M50.SOUKO_KBN = " & genmSoukoKbn.Azukari & " ")
             End If
             ' The parentheses keep the ORs apart from the surrounding ANDs. Example: Jisya and
             ' Azuke checked give "( SOUKO_KBN = Jisya OR SOUKO_KBN = Azuke ) AND".
@@ -910,7 +910,7 @@ Module MaintenanceStockReport
         If m_Joken.ItemKind5 <> "" Then    '品名区分記録５がある場合
             sbSql.AppendLine(" HN.HIN_KBN5 = '" & EscapeSqlText(m_Joken.ItemKind5) & "' AND")
         End If
-        sbSql.AppendLine(" HN.ZAIKO_YOUHI = " & enmZaikoYouhiKbn.Zaiko & " AND ")  '在庫計対象
+        sbSql.AppendLine(" HN.ZAIKO_YOUHI = " & genmZaikoYouhi.Need & " AND ")  '在庫計対象
         '***********************************************************************************
         sbSql.AppendLine(" KH.KENSYU_YMD <> '' AND")      '空白を省く
         sbSql.AppendLine(" KH.KENSYU_YMD >= '" & EscapeSqlText(m_Joken.KikanFr) & "' AND")       '日付選択範囲（自）

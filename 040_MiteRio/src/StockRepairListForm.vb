@@ -147,7 +147,7 @@ Public Class StockRepairListForm
             'システムオプションを取得する（整備品の商品コード）
             Dim SEBI_HIN_CD As String = gstrSEIBI_HIN_CD
             Dim Tanpin_flg As Boolean = False
-            Dim SEIBIHIN_CD_HIN As FK02.gtypFK02_SearchCondHin = Nothing
+            Dim SEIBIHIN_CD_HIN As FK02.gtypSearchCondHin = Nothing
 
             FK02.FK02_Search_Hin(SEBI_HIN_CD, Tanpin_flg, SEIBIHIN_CD_HIN, FK02.FK02Siyokbn.SiyoAll)
 
@@ -577,7 +577,7 @@ Public Class StockRepairListForm
             If m_ds.Tables.Count = 0 Then
                 wrk = "集計結果は０件でした。"
                 Exit Sub
-            ElseIf m_Joken.Tyohyo = ReportKind.KensyuNo_Hin AndAlso m_ds.Tables(0).Rows.Count <= 1 Then '倉庫商品合計データ以外なし
+            ElseIf m_Joken.ReportKind = ReportKind.KensyuHin AndAlso m_ds.Tables(0).Rows.Count <= 1 Then '倉庫商品合計データ以外なし
                 wrk = "集計結果は０件でした。"
                 Exit Sub
             End If
@@ -729,7 +729,7 @@ SecondIF:
         Dim Ret As Integer = -255
         Try
             '条件設定
-            m_Joken.Tyohyo = CType(Me.cboTyohyoSyu.SelectedIndex, ReportKind)
+            m_Joken.ReportKind = CType(Me.cboTyohyoSyu.SelectedIndex, ReportKind)
             ' Later actions work from the criteria copied here, not from the screen: the ledger
             ' launch, the print condition dates and the output mode. Edits made after a search do
             ' not affect them until the next search.
@@ -738,10 +738,10 @@ SecondIF:
             m_Joken.SoukoCd = Trim(Me.txtSoukoCd.Text)
             m_Joken.KensyuNoFr = Trim(Me.txtKensyuNo_Fr.Text)
             m_Joken.KensyuNoTo = Trim(Me.txtKensyuNo_To.Text)
-            m_Joken.HinCdFr = Trim(Me.txtHinCdFr.Text)
-            m_Joken.HinCdTo = Trim(Me.txtHinCdTo.Text)
-            m_Joken.HinBnrCd1 = Trim(Me.txtHinBnrCd1.Text)
-            m_Joken.HinBnrCd2 = Trim(Me.txtHinBnrCd2.Text)
+            m_Joken.ItemCodeFrom = Trim(Me.txtHinCdFr.Text)
+            m_Joken.ItemCodeTo = Trim(Me.txtHinCdTo.Text)
+            m_Joken.ItemBannerCode1 = Trim(Me.txtHinBnrCd1.Text)
+            m_Joken.ItemBannerCode2 = Trim(Me.txtHinBnrCd2.Text)
 
             ' Uses the Tag, not SelectedIndex, so skipped empty titles do not shift the item
             ' chosen.
@@ -749,7 +749,7 @@ SecondIF:
 
             m_ds = New DataSet
 
-            If m_Joken.Tyohyo = ReportKind.KensyuNo_Hin Then
+            If m_Joken.ReportKind = ReportKind.KensyuHin Then
                 '在庫データ取得(検収No.,商品別）
                 If GetData_Itiran_KensyuHin(m_ds, wrk) < 0 Then GoTo LABEL_RTN
             Else
@@ -826,7 +826,7 @@ LABEL_RTN:
                         GoTo LABEL_RTN
                     End If
 
-                    If m_Joken.Tyohyo = ReportKind.KensyuNo_Hin Then
+                    If m_Joken.ReportKind = ReportKind.KensyuHin Then
                         ' Sheet names must be unique in the control. CheckSameSheetNm adjusts the
                         ' name, and a blank table name falls back to the report title.
                         newSheet.SheetName = CheckSameSheetNm(Me.spdMain, C_XLS_SHEET_NM, False, 0)
@@ -844,7 +844,7 @@ LABEL_RTN:
                     With newSheet
 
                         'ヘッダー調整
-                        If m_Joken.Tyohyo = ReportKind.SoukoHin Then
+                        If m_Joken.ReportKind = ReportKind.SoukoHin Then
                             .Columns(enmCol.KensyuNo).Visible = False
                             .Columns(enmCol.ZenMiseibi).Visible = True
                         Else
@@ -858,7 +858,7 @@ LABEL_RTN:
                         .ColumnHeader.Cells(0, enmCol.ZenMiseibi).Text = m_SeibiJpnNm(CType(m_Joken.hyojiSeibi, Integer))
                         If CType(m_Joken.hyojiSeibi, enmHyojiSeibi) = enmHyojiSeibi.Unfinished Then
                             .Columns(enmCol.KensyuHik).Visible = True
-                            If m_Joken.Tyohyo = ReportKind.KensyuNo_Hin Then
+                            If m_Joken.ReportKind = ReportKind.KensyuHin Then
                                 .ColumnHeader.Cells(1, enmCol.ZenMiseibi).Text = ""
                                 .ColumnHeader.Cells(1, enmCol.KensyuHik).Text = "検収引取数" & vbCrLf & "(滅失除く)" & vbCrLf & "①"
                                 ' KonMiseibi - 2 is column 6 (KensyuSeibiSumi) and KonMiseibi - 1
@@ -925,7 +925,7 @@ LABEL_RTN:
                             ' In a receipt-number report, rows with receipt number 0 are shaded
                             ' light blue. The last row is then recoloured as the warehouse total
                             ' after the loop, which overrides this shading.
-                            If m_Joken.Tyohyo = ReportKind.KensyuNo_Hin AndAlso CDec(m_ds.Tables(i).Rows(CurRow)("KENSYU_NO")) = 0 Then
+                            If m_Joken.ReportKind = ReportKind.KensyuHin AndAlso CDec(m_ds.Tables(i).Rows(CurRow)("KENSYU_NO")) = 0 Then
                                 .Cells(spdRowIdx, enmCol.SoukoCd, spdRowIdx, .ColumnCount - 1).BackColor = gcolorLightBlue
                                 .Cells(spdRowIdx, enmCol.SoukoCd, spdRowIdx, .ColumnCount - 1).ForeColor = gcolorGokeiFore
                             End If
@@ -933,7 +933,7 @@ LABEL_RTN:
                             spdRowIdx += 1
 
                         Next
-                        If m_Joken.Tyohyo = ReportKind.KensyuNo_Hin Then
+                        If m_Joken.ReportKind = ReportKind.KensyuHin Then
                             '倉庫計行の色付け
                             .FrozenTrailingRowCount = 1
                             ' The trailing row stays frozen so the warehouse total remains visible
@@ -1180,7 +1180,7 @@ LABEL_RTN:
 
             ' m_prtJoken is shared with printing and is rebuilt on every use.
             m_prtJoken.Length = 0
-            If m_Joken.Tyohyo = ReportKind.KensyuNo_Hin Then
+            If m_Joken.ReportKind = ReportKind.KensyuHin Then
                 ' One condition per line for the Excel header.
                 m_prtJoken.AppendLine(" 帳票種別: 検収No,商品別 ")
             Else
@@ -1256,7 +1256,7 @@ LABEL_RTN:
             m_prtJoken.Length = 0
             ' The print condition goes on one line here; the Excel export builds it with line
             ' breaks.
-            If m_Joken.Tyohyo = ReportKind.KensyuNo_Hin Then
+            If m_Joken.ReportKind = ReportKind.KensyuHin Then
                 m_prtJoken.Append(" 帳票種別: 検収No,商品別 ")
             Else
                 m_prtJoken.Append(" 帳票種別: 倉庫別商品別 ")
@@ -1273,7 +1273,7 @@ LABEL_RTN:
             ' item. A warehouse report gets 7 and 6. The bold and border ranges in PrintData and
             ' PrintKeisen span columns 1 to m_Design_Cols, so the count must match the chosen
             ' template sheet.
-            If m_Joken.Tyohyo = ReportKind.KensyuNo_Hin Then
+            If m_Joken.ReportKind = ReportKind.KensyuHin Then
                 If CType(m_Joken.hyojiSeibi, enmHyojiSeibi) = enmHyojiSeibi.Unfinished Then
                     m_Design_ShtNm = C_XLS_SHEET_NM_KenHin
                     m_Design_Cols = C_DSN_COLS_2
@@ -1292,7 +1292,7 @@ LABEL_RTN:
             End If
 
             ' A receipt-number report has one more column than its base count.
-            If m_Joken.Tyohyo = ReportKind.KensyuNo_Hin Then
+            If m_Joken.ReportKind = ReportKind.KensyuHin Then
                 m_Design_Cols += 1
             End If
 
@@ -1433,7 +1433,7 @@ LABEL_RTN:
                             ' In a receipt-number report, the last row of each table is the
                             ' warehouse total and is printed bold. Rows with receipt number 0 are
                             ' printed bold only when the KensyuKei ini flag is on.
-                            If m_Joken.Tyohyo = ReportKind.KensyuNo_Hin Then
+                            If m_Joken.ReportKind = ReportKind.KensyuHin Then
                                 If j = dt.Rows.Count - 1 Then
                                     '倉庫計行の色付け
                                     Dim x1 As Integer = m_Design_StartRow + m_xlsOutRowCount - 1
@@ -1763,7 +1763,7 @@ LABEL_NEXT:
         ' Compares the combo index directly with ReportKind, so the item order must match the
         ' enum. The receipt range is made read-only for the warehouse report, but its text is kept
         ' and GetSeibiData still copies it into the criteria.
-        If Me.cboTyohyoSyu.SelectedIndex = ReportKind.KensyuNo_Hin Then
+        If Me.cboTyohyoSyu.SelectedIndex = ReportKind.KensyuHin Then
             Me.txtKensyuNo_Fr.ReadOnly = False
             Me.txtKensyuNo_To.ReadOnly = False
         Else

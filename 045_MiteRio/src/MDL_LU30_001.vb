@@ -2,7 +2,6 @@ Option Strict Off
 Option Explicit On
 
 Imports System.Data.SqlClient
-Imports System.Text.StringBuilder
 
 ''' <summary>
 ''' Builds the accounts-receivable balance list. FncMakeWkTbl_1 fills the first work table,

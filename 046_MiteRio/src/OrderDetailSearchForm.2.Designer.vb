@@ -5,7 +5,7 @@ Partial Class OrderDetailSearchForm
     Friend WithEvents btnSelect As Button
     Friend WithEvents btnCancel As Button
     Friend WithEvents pnlTitle As Panel
-    Friend WithEvents mainPanel As Panel
+    Friend WithEvents pnl1 As Panel
     Friend WithEvents Ani_ProgressRev1 As Ani_ProgressRev
     Friend WithEvents grpJoken1 As GroupBox
     Friend WithEvents pnlJoken1 As Panel
@@ -14,6 +14,7 @@ Partial Class OrderDetailSearchForm
     Friend WithEvents Label1 As Label
     Friend WithEvents txtTokskCd As Ctl_GcCdBox
     Friend WithEvents lblTokskRm As Label
+    Friend WithEvents lblHinRm As Label
     Friend WithEvents Label2 As Label
     Friend WithEvents Label3 As Label
     Friend WithEvents orderNoText As Ctl_GcColorText
@@ -26,7 +27,7 @@ Partial Class OrderDetailSearchForm
     Friend WithEvents pnlSortField As Panel
     Friend WithEvents pnlSortOrder As Panel
     Friend WithEvents btnSyousai As Button
-    Friend WithEvents resultGroup As GroupBox
+    Friend WithEvents grpKekka As GroupBox
     Friend WithEvents ResultSpread As FarPoint.Win.Spread.FpSpread
     Friend WithEvents spd1_Main As FarPoint.Win.Spread.SheetView
     Friend WithEvents pnlJoken2Line_3 As Panel

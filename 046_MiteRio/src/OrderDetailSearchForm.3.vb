@@ -289,7 +289,7 @@ Partial Public Class OrderDetailSearchForm
         End If
     End Sub
 
-    Private Sub spd1_CellDoubleClick(ByVal sender As Object, ByVal e As CellClickEventArgs) Handles spd1.CellDoubleClick
+    Private Sub spd1_CellDoubleClick(ByVal sender As Object, ByVal e As CellClickEventArgs) Handles ResultSpread.CellDoubleClick
         If btnSelect.Enabled Then
             SelectData()
         End If
@@ -299,7 +299,7 @@ Partial Public Class OrderDetailSearchForm
     ''' A visible column dragged below 5 is pushed back to 5 so it cannot vanish. This is the same
     ''' floor RestoreColWidth applies.
     ''' </summary>
-    Private Sub spd1_ColumnWidthChanged(ByVal sender As Object, ByVal e As ColumnWidthChangedEventArgs) Handles spd1.ColumnWidthChanged
+    Private Sub spd1_ColumnWidthChanged(ByVal sender As Object, ByVal e As ColumnWidthChangedEventArgs) Handles ResultSpread.ColumnWidthChanged
         With spd1_Main
             For Each ext As ColumnWidthChangeExtents In e.ColumnList
                 For i As Integer = ext.FirstColumn To ext.LastColumn
@@ -313,7 +313,7 @@ Partial Public Class OrderDetailSearchForm
         End With
     End Sub
 
-    Private Sub spd1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles spd1.KeyDown
+    Private Sub spd1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ResultSpread.KeyDown
         If e.KeyCode = Keys.Enter AndAlso btnSelect.Enabled Then
             e.Handled = True
             SelectData()

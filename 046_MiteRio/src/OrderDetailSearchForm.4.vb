@@ -311,7 +311,7 @@ Partial Class OrderDetailSearchForm
         Try
             ' Cleared first so nothing from an earlier pick survives. With no selection, the
             ' method returns without setting IsSelected or closing.
-            m_SansyoInfo.SelData.Clear()
+            OrderDetailSearch.m_SansyoInfo.SelData.Clear()
 
             Dim cr() As FarPoint.Win.Spread.Model.CellRange
             cr = spd1_Main.GetSelections()
@@ -330,12 +330,12 @@ Partial Class OrderDetailSearchForm
                     'm_SansyoInfo.SelData に設定
                     Dim typSel As New OrderDetailRow
                     SetToStruct(_dataSet.Tables(0).Rows(ixD), typSel)
-                    m_SansyoInfo.SelData.Add(typSel)
+                    OrderDetailSearch.m_SansyoInfo.SelData.Add(typSel)
                 Next
             Next
 
             'フォームクローズ
-            m_SansyoInfo.IsSelected = True
+            OrderDetailSearch.m_SansyoInfo.IsSelected = True
             Me.Close()
 
         Catch ex As Exception

@@ -85,13 +85,7 @@ Partial Public Class FRM_LU31_001
     '=========================================================
     '起動プログラムID 設定
     Private Const C_URIINP_PGID As String = "D11" '売上入力プログラムID
-    ''' <summary>
-    ''' Each program ID is paired with the executable started for it, so the ID and the file name
-    ''' must change together.
-    ''' </summary>
-    Private Const C_URIINP_EXENAME As String = "SeldaFen_D11.exe"
     Private Const C_NYKINP_PGID As String = "D71" '入金入力プログラムID
-    Private Const C_NYKINP_EXENAME As String = "SeldaFen_D71.exe"
 
     ''' <summary>
     ''' With two rows per line starting at row 9, 26 lines take 52 rows (rows 9 to 60) of the 61-row

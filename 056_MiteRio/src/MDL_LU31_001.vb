@@ -1,9 +1,4 @@
 Module MDL_LU31_001
-    ''' <summary>
-    ''' Holds the search conditions read by every SQL builder here. It must be filled before
-    ''' GetData_S or GetZandaka_S is called.
-    ''' </summary>
-    Public m_Joken As Joken
 
     Public Structure Joken
         Dim KikanFr As String

@@ -28,18 +28,14 @@ Module MDL_Main
         End Try
     End Sub
 
-    ''' <summary>0: the program holds a window handle in C14_ACTIVE_PG on this terminal, 15: not yet, -255: error.</summary>
+    ''' <summary>0: the program shows its window on this terminal (C14_ACTIVE_PG), 15: not yet, -255: error.</summary>
     Public Function ReadPgHandle(ByVal PI_PgId As String, ByRef PO_ErrMsg As String) As Integer
-        PO_ErrMsg = ""
-        Dim ds As New DataSet
-        Select Case gcnnMain.ExecuteAdapterPrm("SELECT HWND FROM C14_ACTIVE_PG WHERE HWND <> 0 AND PG_ID = @PG_ID AND TANID = @TANID AND KAISYA_CD = @KAISYA_CD", ds,
-                                               "@PG_ID", Trim(PI_PgId), "@TANID", gstrTanmatu, "@KAISYA_CD", gstrKaiCd)
-            Case Com01Def.Com01Err.Ok
+        Select Case FK01.FK01_FncCheckHyojiPG(Trim(PI_PgId), Nothing, PO_ErrMsg)
+            Case FK01.FK01_Err.ERR_RECORDData
                 Return 0
-            Case Com01Def.Com01Err.Inv
+            Case 0
                 Return 15
         End Select
-        PO_ErrMsg = "起動PGテーブルの読み込みに失敗しました。"
         Return -255
     End Function
 End Module

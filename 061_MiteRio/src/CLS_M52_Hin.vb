@@ -7,6 +7,7 @@ Imports FKCom.MST
 ''' </summary>
 Public Class CLS_M52_Hin
     Private Const C_CLASS_NAME As String = "CLS_M52_Hin"
+    Private Const C_CNTER_ERR As Integer = -1
 
     ''' <summary>
     ''' All reads and writes go through m_Com01, and transactions begun here are begun on it.
@@ -123,6 +124,18 @@ Public Class CLS_M52_Hin
     ''' Every column read here must be non-NULL, because DBNull does not convert to String, Integer
     ''' or Decimal. FncMakeSqlRead wraps the joined names in IsNull, but not the M52_HIN columns.
     ''' </summary>
+    ''' <summary>付属品の商品コードと数量(1～10)を書く。0:正常、-255:異常</summary>
+    Private Function FncKousinAccessory(ByRef PI_Struct As gtypHin, ByRef PO_ErrMsg As String) As Integer
+        Dim prm As New List(Of Object) From {"@KAISYA_CD", gstrKaiCd, "@HIN_CD", PI_Struct.CD}, sets As New List(Of String)
+        For i As Integer = 1 To 10
+            sets.Add("HIN_CD_ACCESSORY_" & i & " = @A" & i & ", SUR_ACCESSORY_" & i & " = @S" & i)
+            prm.AddRange({"@A" & i, GetType(gtypHin).GetField("HIN_CD_ACCESSORY_" & i).GetValue(PI_Struct), "@S" & i, GetType(gtypHin).GetField("SUR_ACCESSORY_" & i).GetValue(PI_Struct)})
+        Next
+        If m_Com01.RunSqlPrm("UPDATE M52_HIN SET " & String.Join(", ", sets) & " WHERE KAISYA_CD = @KAISYA_CD AND HIN_CD = @HIN_CD", 0, prm.ToArray) = Com01Def.Com01Err.Ok Then Return 0
+        PO_ErrMsg = "商品マスタの更新に失敗しました。(商品マスタ　商品コード[" & PI_Struct.CD & "])"
+        Return -255
+    End Function
+
     Private Sub SetToStruct(ByRef PI_DataRow As DataRow, ByRef PO_Struct As gtypHin)
         PO_Struct.Initialize()
 
@@ -222,6 +235,12 @@ Public Class CLS_M52_Hin
             PO_Struct.YAYOI_KARI_KMK = .Item("YAYOI_KARI_KMK")
             PO_Struct.YAYOI_KARI_HJO_FL = .Item("YAYOI_KARI_HJO_FL")
             PO_Struct.YAYOI_KARI_HJO = .Item("YAYOI_KARI_HJO")
+            Dim acc As ValueType = PO_Struct
+            For i As Integer = 1 To 10
+                GetType(gtypHin).GetField("HIN_CD_ACCESSORY_" & i).SetValue(acc, CStr(.Item("HIN_CD_ACCESSORY_" & i)))
+                GetType(gtypHin).GetField("SUR_ACCESSORY_" & i).SetValue(acc, CDec(.Item("SUR_ACCESSORY_" & i)))
+            Next
+            PO_Struct = CType(acc, gtypHin)
             PO_Struct.SIYO_KBN = .Item("SIYO_KBN")
             ' The invariant culture fixes the text as yyyy/MM/dd HH:mm:ss on any machine, so it
             ' can be written back as a literal. Fractions of a second are dropped.
@@ -936,6 +955,8 @@ Public Class CLS_M52_Hin
                 Exit Try
             End If
 
+            If FncKousinAccessory(PI_Struct, PO_ErrMsg) < 0 Then Exit Try
+
             ' Logged after the INSERT because the log copies the new row. NEW_CNTER 0 matches the
             ' starting counter.
             intReturn = FncInsertRireki(PI_Struct.CD, MstDef.defLogFl.Add, 0, PO_ErrMsg)
@@ -1162,6 +1183,8 @@ Public Class CLS_M52_Hin
                 PO_ErrMsg += "(商品マスタ　商品コード[" & PI_Struct.CD & "])"
                 Exit Try
             End If
+
+            If FncKousinAccessory(PI_Struct, PO_ErrMsg) < 0 Then Exit Try
 
             'データ更新後に履歴を追加
             intReturn = FncInsertRireki(PI_Struct.CD, MstDef.defLogFl.UpdAfter, PI_Struct.CNTER + 1, PO_ErrMsg)
@@ -2533,6 +2556,8 @@ Public Class CLS_M52_Hin
         Public YAYOI_KARI_KMK As String
         Public YAYOI_KARI_HJO_FL As Integer
         Public YAYOI_KARI_HJO As String
+        Public HIN_CD_ACCESSORY_1, HIN_CD_ACCESSORY_2, HIN_CD_ACCESSORY_3, HIN_CD_ACCESSORY_4, HIN_CD_ACCESSORY_5, HIN_CD_ACCESSORY_6, HIN_CD_ACCESSORY_7, HIN_CD_ACCESSORY_8, HIN_CD_ACCESSORY_9, HIN_CD_ACCESSORY_10 As String
+        Public SUR_ACCESSORY_1, SUR_ACCESSORY_2, SUR_ACCESSORY_3, SUR_ACCESSORY_4, SUR_ACCESSORY_5, SUR_ACCESSORY_6, SUR_ACCESSORY_7, SUR_ACCESSORY_8, SUR_ACCESSORY_9, SUR_ACCESSORY_10 As Decimal
         Public SIYO_KBN As FKDef.genmSiyoKbn
         Public TRK_YMD As String
         Public MNT_YMD As String
@@ -2644,6 +2669,8 @@ Public Class CLS_M52_Hin
             YAYOI_KARI_KMK = ""
             YAYOI_KARI_HJO_FL = 0
             YAYOI_KARI_HJO = ""
+            HIN_CD_ACCESSORY_1 = "" : HIN_CD_ACCESSORY_2 = "" : HIN_CD_ACCESSORY_3 = "" : HIN_CD_ACCESSORY_4 = "" : HIN_CD_ACCESSORY_5 = "" : HIN_CD_ACCESSORY_6 = "" : HIN_CD_ACCESSORY_7 = "" : HIN_CD_ACCESSORY_8 = "" : HIN_CD_ACCESSORY_9 = "" : HIN_CD_ACCESSORY_10 = ""
+            SUR_ACCESSORY_1 = 0 : SUR_ACCESSORY_2 = 0 : SUR_ACCESSORY_3 = 0 : SUR_ACCESSORY_4 = 0 : SUR_ACCESSORY_5 = 0 : SUR_ACCESSORY_6 = 0 : SUR_ACCESSORY_7 = 0 : SUR_ACCESSORY_8 = 0 : SUR_ACCESSORY_9 = 0 : SUR_ACCESSORY_10 = 0
             SIYO_KBN = FKDef.genmSiyoKbn.SiyoOn
             TRK_YMD = ""
             MNT_YMD = ""

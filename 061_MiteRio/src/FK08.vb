@@ -514,7 +514,7 @@ Public Module FK08
             PO_SourceTable = FK08GetUriTnk_SorceTable.None
 
             '商品マスタの検索
-            WW_RcHin = FK02.FK02_Search_Hin(PI_HinCd, False, New FK02.gtypFK02_SearchCondHin(), FK02.FK02Siyokbn.SiyoAll)
+            WW_RcHin = FK02.FK02_Search_Hin(PI_HinCd, False, New FK02.gtypSearchCondHin(), FK02.FK02Siyokbn.SiyoAll)
             ' The rate is dropped only when the product is found and marked NotNeed. If the search
             ' fails, the caller's rate stays in effect, but it only matters on the master path
             ' below.
@@ -550,7 +550,7 @@ Public Module FK08
                 ' than searching again.
                 If WW_FindInMst = False Then
                     '商品マスタの検索
-                    WW_RcHin = FK02.FK02_Search_Hin(PI_HinCd, False, New FK02.gtypFK02_SearchCondHin(), FK02.FK02Siyokbn.SiyoAll)
+                    WW_RcHin = FK02.FK02_Search_Hin(PI_HinCd, False, New FK02.gtypSearchCondHin(), FK02.FK02Siyokbn.SiyoAll)
                 End If
 
                 If WW_RcHin = 0 Then
@@ -690,7 +690,7 @@ Jump:
             If WW_IsFindTnk = False Then
 
                 '商品マスタの検索
-                WW_RcHin = FK02.FK02_Search_Hin(PI_HinCd, False, New FK02.gtypFK02_SearchCondHin(), FK02.FK02Siyokbn.SiyoAll)
+                WW_RcHin = FK02.FK02_Search_Hin(PI_HinCd, False, New FK02.gtypSearchCondHin(), FK02.FK02Siyokbn.SiyoAll)
                 If WW_RcHin = 0 Then
 
                     ' The rates apply only when the product is marked Need. GetUriTnk_Hanbai
@@ -853,7 +853,7 @@ Jump2:
             End With
 
             '商品マスタの検索
-            WW_Rc = FK02.FK02_Search_Hin(PI_HinCd, False, New FK02.gtypFK02_SearchCondHin(), FK02.FK02Siyokbn.SiyoAll)
+            WW_Rc = FK02.FK02_Search_Hin(PI_HinCd, False, New FK02.gtypSearchCondHin(), FK02.FK02Siyokbn.SiyoAll)
             If WW_Rc = 0 Then
 
                 ' The flag is copied to every master row. Rows keep the unadjusted master price,
@@ -1091,7 +1091,7 @@ Jump1:
             End With
 
             '商品マスタの検索
-            WW_Rc = FK02.FK02_Search_Hin(PI_HinCd, False, New FK02.gtypFK02_SearchCondHin(), FK02.FK02Siyokbn.SiyoAll)
+            WW_Rc = FK02.FK02_Search_Hin(PI_HinCd, False, New FK02.gtypSearchCondHin(), FK02.FK02Siyokbn.SiyoAll)
             If WW_Rc = 0 Then
 
                 ' Unlike the rows, TKA_KAKE_RATE is set whether or not the product needs a rate.
@@ -1554,7 +1554,7 @@ Jump2:
             End With
 
             '商品マスタの検索
-            WW_Rc = FK02.FK02_Search_Hin(PI_HinCd, False, New FK02.gtypFK02_SearchCondHin(), FK02.FK02Siyokbn.SiyoAll)
+            WW_Rc = FK02.FK02_Search_Hin(PI_HinCd, False, New FK02.gtypSearchCondHin(), FK02.FK02Siyokbn.SiyoAll)
             If WW_Rc = 0 Then
 
                 ' This flag is set for the product, but the rows below take their flag from
@@ -1807,7 +1807,7 @@ Jump:
 
             If IsNothing(PI_KakerituYouhi) Then
                 '商品マスタの検索
-                WW_RcHin = FK02.FK02_Search_Hin(PI_HinCd, False, New FK02.gtypFK02_SearchCondHin(), FK02.FK02Siyokbn.SiyoAll)
+                WW_RcHin = FK02.FK02_Search_Hin(PI_HinCd, False, New FK02.gtypSearchCondHin(), FK02.FK02Siyokbn.SiyoAll)
                 If WW_RcHin = 0 AndAlso FK02.gusrFK02_Hin.KAKERITU_YOUHI = genmKakerituYouhi.NotNeed Then
                     WW_UseTkaKakeRate = False
                 End If
@@ -1842,7 +1842,7 @@ Jump:
                 '仕入単価(標準売上単価)取得
                 If WW_FindInMst = False Then
                     '商品マスタの検索
-                    WW_RcHin = FK02.FK02_Search_Hin(PI_HinCd, False, New FK02.gtypFK02_SearchCondHin(), FK02.FK02Siyokbn.SiyoAll)
+                    WW_RcHin = FK02.FK02_Search_Hin(PI_HinCd, False, New FK02.gtypSearchCondHin(), FK02.FK02Siyokbn.SiyoAll)
                 End If
 
                 If WW_RcHin = 0 Then

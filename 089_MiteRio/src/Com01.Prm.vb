@@ -10,7 +10,7 @@ Partial Public Class Com01
         End Try
     End Function
 
-    Friend Function RunSqlPrm(ByVal PI_SqlStr As String, ByRef PO_UpLine As Integer, ParamArray PI_Prm() As Object) As Com01Def.Com01Err
+    Public Function RunSqlPrm(ByVal PI_SqlStr As String, ByRef PO_UpLine As Integer, ParamArray PI_Prm() As Object) As Com01Def.Com01Err
         If Not SetPrm(PI_Prm) Then Return Com01Def.Com01Err.ChkErr
         Try
             Return Me.RunSql(PI_SqlStr, PO_UpLine)

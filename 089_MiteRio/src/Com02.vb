@@ -20,7 +20,7 @@ Public Module Com02
     '　　　　　　　　　　xlsReport : Excel出力オブジェクト
     '　　　　　　　　　　e : reportCreatign時の例外オブジェクト
     '**********************************************************************************
-    Public Sub Com02_JudgeVBReportError(ByRef PI_xlsReport As XlsxReport, ByRef PI_e As VBReport7.ReportErrorEventArgs)
+    Public Sub Com02_JudgeVBReportError(ByVal PI_xlsReport As XlsxReport, ByVal PI_e As VBReport7.ReportErrorEventArgs)
         Dim strMsg As String = ""
 
         Select Case PI_e.ErrorNo

@@ -7,6 +7,10 @@ Public Module Com06
 #End Region
 
 #Region "　日付"
+    Public Enum Com06JogaiZeiSyutuHou
+        IkkatuZeikomiSyutu = 0
+    End Enum
+
     ''' <summary>
     ''' Input layouts for the DATESTR_TYPE overload of Com06_ToDate. YMD is yyyymmdd with optional
     ''' slashes, SLASH_YMD is yyyy/mm/dd, and ALL adds a time part.
@@ -1717,5 +1721,15 @@ Public Module Com06
     End Function
 
 #End Region
+
+    ''' <summary>コードに使える文字(a～z、A～Z、0～9、+ - $ % \ , .)だけか</summary>
+    Public Function Com06_IsCdVal(ByVal PI_Str As String) As Boolean
+        Return System.Text.RegularExpressions.Regex.IsMatch(PI_Str, "^[a-zA-Z0-9+\-$%\\,.]*$")
+    End Function
+
+    ''' <summary>全銀協の文字(0～9、A～Z、半角カナ、空白、( ) . - / \ , 「 」)だけか</summary>
+    Public Function Com06_IsZenginString(ByVal PI_Str As String) As Boolean
+        Return System.Text.RegularExpressions.Regex.IsMatch(PI_Str, "^[0-9A-Z\uFF66\uFF71-\uFF9F ().\-/\\,\uFF62\uFF63]*$")
+    End Function
 
 End Module

@@ -389,4 +389,29 @@ R_Exit:
         COM08_ShowOpenFileDialog = ReturnVal
 
     End Function
+
+    ''EXCEL直接出力: 条件と一覧の表示内容をTMPの<PI_SheetNm>.xlsxに書く
+    Public Sub SetExceDirectOut(ByVal PI_Form As Form, ByVal PI_SheetNm As String, ByVal PI_Spd As FarPoint.Win.Spread.FpSpread, ByVal PI_Joken As System.Text.StringBuilder, ByRef PO_ErrMsg As String)
+        Try
+            Using pkg As New OfficeOpenXml.ExcelPackage
+                Dim ws = pkg.Workbook.Worksheets.Add(PI_SheetNm)
+                Dim r As Integer = 1, c As Integer = 0
+                ws.Cells(r, 1).Value = PI_SheetNm
+                For Each s As String In PI_Joken.ToString.Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
+                    r += 1 : ws.Cells(r, 1).Value = s
+                Next
+                With PI_Spd.ActiveSheet
+                    For i As Integer = -1 To .RowCount - 1
+                        r += 1 : c = 0
+                        For j As Integer = 0 To .ColumnCount - 1
+                            If .Columns(j).Visible Then c += 1 : ws.Cells(r, c).Value = If(i < 0, .ColumnHeader.Cells(.ColumnHeader.RowCount - 1, j).Text, .Cells(i, j).Text)
+                        Next
+                    Next
+                End With
+                pkg.SaveAs(New IO.FileInfo(IO.Path.Combine(FK01.gstrMyTmpDirNm, PI_SheetNm & ".xlsx")))
+            End Using
+        Catch ex As Exception
+            PO_ErrMsg = ex.Message
+        End Try
+    End Sub
 End Module

@@ -28,7 +28,7 @@ Public Module CtlDef
     'ここを変えるとユーザーコントロールも自動で変わる
     Public Sub SetShortcuts(ByRef PI_Form As Form, _
                          ByRef PI_GcShortCut As GrapeCity.Win.Editors.GcShortcut, _
-                         ByVal PI_JogaiControlNm() As String, _
+                         Optional ByVal PI_JogaiControlNm() As String = Nothing, _
                          Optional ByVal PI_SetEnterKey As Boolean = True)
         For Each L_Control As Control In PI_Form.Controls
             Select Case True

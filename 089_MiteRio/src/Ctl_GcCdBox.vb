@@ -285,6 +285,9 @@ Public Class Ctl_GcCdBox
         End Set
     End Property
 
+    Public Property orgNeedHinSyokeihiFl As Short
+    Public Property orgNotNeedZaikoYou As Boolean
+
     Protected m_TanpinFl As genmFindTapinFl
     ''' <summary>
     ''' Item boxes only; this is written into the search conditions before every item search.

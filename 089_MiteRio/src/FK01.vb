@@ -150,6 +150,8 @@ Public Module FK01
     Public gstrDirNm As String = ""
     Public gstrRegDirNm As String = ""
     Public gstrMyRegDirNm As String = ""
+    Public Const gint_RTN_OK As Integer = 0
+    Public Const gint_RTN_NOT_HIT As Integer = 15
     Public gstrXlsDirNm As String = ""
     Public gstrImgDirNm As String = ""
     Public gstrMyTmpDirNm As String = ""

@@ -2009,6 +2009,12 @@ Public Module FK02
     ''' <param name="PI_ShowDisp">検索ダイアログを開く場合はTrue</param>
     ''' <param name="PI_SiyoKbnCond">対象とする使用区分</param>
     ''' <remarks>単純なDB検索をする場合、検索ダイアログを開くかどうか選択できます</remarks>
+    Public Function FK02_Search_Hin(ByVal PI_HinCd As String, ByVal PI_ShowDisp As Boolean, ByVal PI_Cond As gtypSearchCondHin,
+                                    Optional ByVal PI_SiyoKbnCond As FK02Siyokbn = FK02Siyokbn.SiyoAll) As Integer
+        gusrFK02_SearchCondHin = PI_Cond
+        Return FK02_Search_Hin(PI_HinCd, PI_ShowDisp, PI_SiyoKbnCond)
+    End Function
+
     Public Function FK02_Search_Hin(ByVal PI_HinCd As String, _
                                             ByVal PI_ShowDisp As Boolean, _
                                             Optional ByVal PI_SiyoKbnCond As FK02Siyokbn = FK02Siyokbn.SiyoAll) As _

@@ -917,7 +917,7 @@ Public Module FK04
     ''' </summary>
     Function FK04_GetComboSelectIndex(ByRef PO_CboBox As Object, _
                                        ByVal PI_Value As String, _
-                                       ByVal PI_SelectOn As Boolean, _
+                                       Optional ByVal PI_SelectOn As Boolean = True, _
                                        Optional ByVal PI_DefaultIndex As Integer = -1, _
                                        Optional ByVal PI_TagOrText As Integer = 0) As Integer
 

@@ -20,6 +20,26 @@ Public Class FKDef
         Public KIN As Decimal
         Public ZEI As Decimal
         Public IKKATUZEI As Decimal
+        Public KAZEI_RM As String
+        Public ZEIOFF As Decimal
+        Public HasuuZei As Decimal
+        Public Sub Initialize()
+            KAZEI_CD = "" : KAZEI_RM = "" : ZEIRIT = 0 : KIN = 0 : ZEIOFF = 0 : ZEI = 0 : IKKATUZEI = 0 : HasuuZei = 0
+        End Sub
+    End Structure
+
+    ''' <summary>Tax total of one tax code and rate of a purchase slip, with its credit (Kake) and expense (Syokeihi) parts.</summary>
+    Public Structure gtypTotalByZeirit_Sir
+        Public KAZEI_CD, KAZEI_RM As String
+        Public ZEIRIT, KIN, ZEIOFF, ZEI, IKKATUZEI, HasuuZei As Decimal
+        Public Kake_KIN, Kake_ZEIOFF, Kake_ZEI, Kake_IKKATUZEI, Kake_HasuuZei As Decimal
+        Public Syokeihi_KIN, Syokeihi_ZEIOFF, Syokeihi_ZEI, Syokeihi_IKKATUZEI, Syokeihi_HasuuZei As Decimal
+        Public Kake_LineCnt, Syokeihi_LineCnt As Integer
+        Public Sub Initialize()
+            KAZEI_CD = "" : KAZEI_RM = "" : ZEIRIT = 0 : KIN = 0 : ZEIOFF = 0 : ZEI = 0 : IKKATUZEI = 0 : HasuuZei = 0
+            Kake_KIN = 0 : Kake_ZEIOFF = 0 : Kake_ZEI = 0 : Kake_IKKATUZEI = 0 : Kake_HasuuZei = 0 : Kake_LineCnt = 0
+            Syokeihi_KIN = 0 : Syokeihi_ZEIOFF = 0 : Syokeihi_ZEI = 0 : Syokeihi_IKKATUZEI = 0 : Syokeihi_HasuuZei = 0 : Syokeihi_LineCnt = 0
+        End Sub
     End Structure
 
     Public Enum genmAkakuroTenkiKbn
@@ -256,6 +276,14 @@ Public Class FKDef
         Seibi = 3
         Untin = 4
         Nenryo = 5
+    End Enum
+
+    Public Const APL_OK As Integer = 0
+    Public Const APL_INFO As Integer = 1
+    Public Const APL_ERR As Integer = -255
+
+    Public Enum gunyHIWARI_TNK_HSU_HOU_enm
+        SITEI_SYOSU_HASU_TASU = 1
     End Enum
 
     Public Enum genmHiwariTnkHou
@@ -604,7 +632,10 @@ Public Class FKDef
     End Enum
 
     Public Enum genmSoukoKbn
-        Jisya = 0
+        ZaikoNotNeed = 0
+        Jisya = 1
+        Azuke = 2
+        Azukari = 3
     End Enum
 
     Public Enum genmSurFugo

@@ -53,6 +53,8 @@ namespace AdvanceSoftware.VBReport7
         public void Clear() { Document = null; }
         public void PrintOut() => SaveAs(SaveFileName, xlsVersion.V2003);
         public void SaveAs(string path, xlsVersion version) => (Document ?? throw new InvalidOperationException("ドキュメントがありません")).Save(path);
+        // The on-screen preview has no renderer here: showing a document saves it where the code's output path points.
+        protected override void OnHandleCreated(EventArgs e) { base.OnHandleCreated(e); if (Document != null) PrintOut(); }
     }
 }
 

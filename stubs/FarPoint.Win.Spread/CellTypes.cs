@@ -118,7 +118,6 @@ namespace FarPoint.Win.Spread.CellType
     [Serializable] public class CheckBoxCellType : BaseCellType
     {
         public bool ThreeState { get; set; }
-        internal override string Format(object v) { return Convert.ToString(v); }
         internal override object Parse(string t) { return bool.TryParse(t, out var b) ? (object)b : t; }
     }
 
@@ -129,6 +128,5 @@ namespace FarPoint.Win.Spread.CellType
         public Color ButtonColor2 { get; set; }
         public Color TextColor { get; set; } = SystemColors.ControlText;
         public bool UseVisualStyleBackColor { get; set; }
-        internal override string Format(object v) { return v == null ? Text : Convert.ToString(v); }
     }
 }

@@ -47,8 +47,14 @@ namespace FarPoint.Win.Spread
     public class LeftChangeEventArgs : EventArgs { }
     public class ColumnWidthChangedEventArgs : EventArgs
     {
-        public ColumnWidthChangedEventArgs(int column) { ColumnList = new[] { column }; }
-        public int[] ColumnList { get; }
+        public ColumnWidthChangedEventArgs(int column) { ColumnList = new[] { new ColumnWidthChangeExtents(column) }; }
+        public ColumnWidthChangeExtents[] ColumnList { get; }
+    }
+    public class ColumnWidthChangeExtents
+    {
+        public ColumnWidthChangeExtents(int column) { FirstColumn = LastColumn = column; }
+        public int FirstColumn { get; }
+        public int LastColumn { get; }
     }
     public class RowHeightChangedEventArgs : EventArgs { }
     public class TextTipFetchEventArgs : EventArgs
@@ -120,7 +126,6 @@ namespace FarPoint.Win.Spread
     {
         internal FpSpread o;
         internal SpreadView(FpSpread o) { this.o = o; }
-        public InputMap GetInputMap(InputMapMode m) { return o.GetInputMap(m); }
         public InputMap GetInputMap(InputMapMode m, OperationMode om) { return o.GetInputMap(m, om); }
         internal SheetView sheet;
         public SpreadView GetSpreadView(SheetView s, int rowViewport, int columnViewport) { return new SpreadView(o) { sheet = s }; }
@@ -279,8 +284,9 @@ namespace FarPoint.Win.Spread
             if (selected) { back = Or(s.SelectionBackColor, SystemColors.Highlight); fore = Or(s.SelectionForeColor, SystemColors.HighlightText); }
             var text = cell.Text;
             if (ct is TextCellType tc && tc.PasswordChar != '\0') text = new string(tc.PasswordChar, text.Length);
+            if (ct is NumberCellType nc && nc.NegativeRed && text.StartsWith("-")) fore = Color.Red;
             if (ct is CheckBoxCellType) text = Equals(cell.Value, true) || "True".Equals(Convert.ToString(cell.Value), StringComparison.OrdinalIgnoreCase) || "1".Equals(Convert.ToString(cell.Value)) ? "[x]" : "[ ]";
-            else if (ct is ButtonCellType b) back = Or(b.ButtonColor, SystemColors.Control);
+            else if (ct is ButtonCellType b) { back = Or(b.ButtonColor, SystemColors.Control); fore = Or(b.TextColor, fore); if (cell.Value == null) text = b.Text; }
             var ha = cell.HorizontalAlignment;
             if (ha == CellHorizontalAlignment.General) ha = ct is NumberCellType || cell.Value is decimal || cell.Value is int || cell.Value is double || cell.Value is long ? CellHorizontalAlignment.Right : CellHorizontalAlignment.Left;
             DrawText(g, pen, text, rc, back, fore, cell.Font, ct is CheckBoxCellType || ct is ButtonCellType ? CellHorizontalAlignment.Center : ha);
@@ -329,8 +335,8 @@ namespace FarPoint.Win.Spread
             if (HitTest(e.Location, out int r, out int c, out bool ch, out bool rh))
             {
                 var s = S;
-                if (ch && c >= 0 && Math.Abs(e.X - ColX(c) - s.Columns.Get(c).Width) <= 3 && s.Columns.Get(c).Resizable) { dragCol = c; return; }
-                if (rh && r >= 0 && !ch && Math.Abs(e.Y - RowY(r) - s.Rows.Get(r).Height) <= 3 && s.Rows.Get(r).Resizable) { dragRow = r; return; }
+                for (int k = c; ch && k >= Math.Max(0, c - 1); k--) if (Math.Abs(e.X - ColX(k) - s.Columns.Get(k).Width) <= 3 && s.Columns.Get(k).Resizable) { dragCol = k; return; }
+                for (int k = r; rh && !ch && k >= Math.Max(0, r - 1); k--) if (Math.Abs(e.Y - RowY(k) - s.Rows.Get(k).Height) <= 3 && s.Rows.Get(k).Resizable) { dragRow = k; return; }
                 var a = new CellClickEventArgs(r, c, e.X, e.Y, e.Button, rh);
                 CellClick?.Invoke(this, a);
                 if (a.Cancel) { base.OnMouseDown(e); return; }
@@ -432,6 +438,7 @@ namespace FarPoint.Win.Spread
             editor.Bounds = Rectangle.Inflate(CellRect(ed, ec), -1, -1);
             editor.MaxLength = ct is TextCellType t ? t.MaxLength : 32767;
             editor.PasswordChar = ct is TextCellType tp ? tp.PasswordChar : '\0';
+            editor.CharacterCasing = ct is TextCellType tc ? tc.CharacterCasing : CharacterCasing.Normal;
             editor.Text = first ?? s.Cells.Get(ed, ec).Text;
             editor.Visible = true; editor.Focus(); editor.SelectionStart = editor.Text.Length;
         }

@@ -159,7 +159,7 @@ namespace FarPoint.Win.Spread
     [Serializable] public class Columns : Lines<Column> { internal Columns(Area a) : base(a, false) { } }
 
     // The data of one cell.
-    [Serializable] public class CellData : StyleBase { }
+    [Serializable] class CellData : StyleBase { }
 
     // A cell or a block of cells: setting applies to each, reading takes the first.
     [Serializable] public class Cell : StyleBase

@@ -17,8 +17,10 @@ namespace GrapeCity.Win.Editors
     }
     public class DropDownOpeningEventArgs : CancelEventArgs { }
 
-    public class EditBase : TextBox
+    public class EditBase : TextBox, ISupportInitialize
     {
+        public void BeginInit() { }
+        public void EndInit() { }
         public EditBase() { SideButtons = new SideButtonCollection(this); }
         public EditBase(IContainer container) : this() { container?.Add(this); }
 
@@ -56,6 +58,7 @@ namespace GrapeCity.Win.Editors
             set { if (value && !DroppedDown) OpenDropDown(); else if (!value && popup != null) popup.Close(); }
         }
         public void SwitchDropDown() => DroppedDown = !DroppedDown;
+        public virtual void ShortcutClear() { if (!ReadOnly) Text = ""; }
 
         internal void OpenDropDown()
         {
@@ -107,50 +110,11 @@ namespace GrapeCity.Win.Editors
             }
             base.OnKeyPress(e);
         }
-        internal virtual char FilterChar(char c) => c == ' ' && (AllowSpace == AllowSpace.None || AllowSpace == AllowSpace.Wide) || c == '\u3000' && (AllowSpace == AllowSpace.None || AllowSpace == AllowSpace.Narrow) ? '\0' : c;
-        int TextLengthOf(string s) => MaxLengthUnit == LengthUnit.Byte || MaxLengthUnit == LengthUnit.ByteCount ? s.Sum(ch => ch <= 0x7F || ch >= 0xFF61 && ch <= 0xFF9F ? 1 : 2) : s.Length;
-
-        internal bool RaiseTextChanging(string result)
-        {
-            var e = new TextChangingEventArgs(result);
-            TextChanging?.Invoke(this, e);
-            return !e.Cancel;
-        }
-        protected override void WndProc(ref Message m)
-        {
-            const int WM_PASTE = 0x302;
-            if (m.Msg == WM_PASTE && !ReadOnly && Clipboard.ContainsText())
-            {
-                var clip = Clipboard.GetText();
-                if (AcceptsCrLf != CrLfMode.NoControl || !Multiline) clip = clip.Replace("\r", "").Replace("\n", "");
-                var result = Text.Remove(SelectionStart, SelectionLength).Insert(SelectionStart, clip);
-                if (clip.Any(ch => FilterChar(ch) == '\0') || !RaiseTextChanging(result)) return;
-            }
-            base.WndProc(ref m);
-        }
-        protected override void OnEnter(EventArgs e)
-        {
-            base.OnEnter(e);
-            if (HighlightText != HighlightText.None) BeginInvoke((Action)SelectAll);
-        }
-        protected override void OnEnabledChanged(EventArgs e)
-        {
-            base.OnEnabledChanged(e);
-            foreach (var b in SideButtons) b.Sync();
-        }
-    }
-
-    public class GcTextBox : EditBase
-    {
-        public GcTextBox() { }
-        public GcTextBox(IContainer container) : base(container) { }
         public string Format { get; set; } = "";
-        public int MaxLineCount { get; set; }
-        public Line GridLine { get; set; }
-
-        internal override char FilterChar(char c)
+        internal virtual char FilterChar(char c)
         {
-            c = base.FilterChar(c);
+            bool none = AllowSpace == AllowSpace.None || AllowSpace == AllowSpace.Disable || AllowSpace == AllowSpace.Disabled || AllowSpace == AllowSpace.No || AllowSpace == AllowSpace.NotAllow;
+            c = c == ' ' && (none || AllowSpace == AllowSpace.Wide) || c == '\u3000' && (none || AllowSpace == AllowSpace.Narrow) ? '\0' : c;
             if (c == '\0' || string.IsNullOrEmpty(Format) || c == ' ' || c == '\u3000') return c;
             if (Accepts(c)) return c;
             var other = char.IsUpper(c) ? char.ToLowerInvariant(c) : char.ToUpperInvariant(c);
@@ -178,6 +142,45 @@ namespace GrapeCity.Win.Editors
                 }
             return false;
         }
+
+        int TextLengthOf(string s) => MaxLengthUnit == LengthUnit.Byte || MaxLengthUnit == LengthUnit.ByteCount ? s.Sum(ch => ch <= 0x7F || ch >= 0xFF61 && ch <= 0xFF9F ? 1 : 2) : s.Length;
+
+        internal bool RaiseTextChanging(string result)
+        {
+            var e = new TextChangingEventArgs(result);
+            TextChanging?.Invoke(this, e);
+            return !e.Cancel;
+        }
+        protected override void WndProc(ref Message m)
+        {
+            const int WM_PASTE = 0x302;
+            if (m.Msg == WM_PASTE && !ReadOnly && Clipboard.ContainsText())
+            {
+                var clip = Clipboard.GetText();
+                if (AcceptsCrLf != CrLfMode.NoControl || !Multiline) clip = clip.Replace("\r", "").Replace("\n", "");
+                var result = Text.Remove(SelectionStart, SelectionLength).Insert(SelectionStart, clip);
+                if (clip.Any(ch => FilterChar(ch) == '\0') || !RaiseTextChanging(result)) return;
+            }
+            base.WndProc(ref m);
+        }
+        protected override void OnEnter(EventArgs e)
+        {
+            base.OnEnter(e);
+            if (HighlightText != HighlightText.None) { if (IsHandleCreated) BeginInvoke((Action)SelectAll); else SelectAll(); }
+        }
+        protected override void OnEnabledChanged(EventArgs e)
+        {
+            base.OnEnabledChanged(e);
+            foreach (var b in SideButtons) b.Sync();
+        }
+    }
+
+    public class GcTextBox : EditBase
+    {
+        public GcTextBox() { }
+        public GcTextBox(IContainer container) : base(container) { }
+        public int MaxLineCount { get; set; }
+        public Line GridLine { get; set; }
     }
 
     public abstract class FieldsEditorControl : EditBase
@@ -187,25 +190,25 @@ namespace GrapeCity.Win.Editors
         public char PromptChar { get; set; } = '_';
         public string DisplayText => FormatValue(true);
         internal bool syncing;
-        object entryValue;
+        object entered;
 
         internal abstract object BoxedValue { get; set; }
         internal abstract string FormatValue(bool display);
         internal abstract object ParseText(string text);
-        internal object EntryValue => entryValue;
+        internal object EntryValue => entered;
         internal void ShowValue(bool display) { syncing = true; base.Text = FormatValue(display); syncing = false; }
 
         protected override void OnTextChanged(EventArgs e)
         {
-            if (!syncing) SetParsed(ParseText(Text));
+            if (!syncing) SetParsed(ParseText(base.Text));
             base.OnTextChanged(e);
         }
         internal virtual void SetParsed(object v) => BoxedValueNoText(v);
         internal abstract void BoxedValueNoText(object v);
         public override string Text { get => base.Text; set { base.Text = value; if (!Focused) ShowValue(true); } }
-        protected override void OnEnter(EventArgs e) { entryValue = BoxedValue; ShowValue(false); base.OnEnter(e); }
+        protected override void OnEnter(EventArgs e) { entered = BoxedValue; ShowValue(false); base.OnEnter(e); }
         protected override void OnLeave(EventArgs e) { base.OnLeave(e); ShowValue(true); }
-        public void ShortcutClear() { if (!ReadOnly) BoxedValue = null; }
+        public override void ShortcutClear() { if (!ReadOnly) BoxedValue = null; }
     }
 
     public class GcNumber : FieldsEditorControl
@@ -218,11 +221,11 @@ namespace GrapeCity.Win.Editors
         public AlternateText AlternateText { get; } = new AlternateText();
         public decimal MinValue { get; set; } = decimal.MinValue;
         public decimal MaxValue { get; set; } = decimal.MaxValue;
-        decimal? value;
+        decimal? current;
         public event EventHandler ValueChanged;
         public decimal? Value
         {
-            get => value;
+            get => current;
             set { SetValue(value); ShowValue(!Focused); }
         }
         void SetValue(decimal? v)
@@ -230,24 +233,24 @@ namespace GrapeCity.Win.Editors
             if (v.HasValue && ValueSign == ValueSignControl.Positive) v = Math.Abs(v.Value);
             if (v.HasValue && ValueSign == ValueSignControl.Negative) v = -Math.Abs(v.Value);
             if (v.HasValue) v = Math.Min(MaxValue, Math.Max(MinValue, v.Value));
-            if (v == value) return;
-            value = v;
+            if (v == current) return;
+            current = v;
             ValueChanged?.Invoke(this, EventArgs.Empty);
         }
         internal override object BoxedValue { get => Value; set => Value = value == null ? (decimal?)null : Convert.ToDecimal(value); }
         internal override void BoxedValueNoText(object v) => SetValue((decimal?)v);
         internal override string FormatValue(bool display) =>
-            value == null ? (display ? AlternateText.DisplayNull : AlternateText.Null).Text ?? ""
-            : value == 0 && (display ? AlternateText.DisplayZero : AlternateText.Zero).Text != null ? (display ? AlternateText.DisplayZero : AlternateText.Zero).Text
-            : display && DisplayFields.Count > 0 ? DisplayFields.Render(value.Value) : Fields.Render(value.Value);
+            current == null ? (display ? AlternateText.DisplayNull : AlternateText.Null).Text ?? ""
+            : current == 0 && (display ? AlternateText.DisplayZero : AlternateText.Zero).Text != null ? (display ? AlternateText.DisplayZero : AlternateText.Zero).Text
+            : display && DisplayFields.Count > 0 ? DisplayFields.Render(current.Value) : Fields.Render(current.Value);
         internal override object ParseText(string text)
         {
             var t = new string(text.Where(ch => char.IsDigit(ch) || ch == '.' || ch == '-').ToArray());
             return decimal.TryParse(t, NumberStyles.Number, CultureInfo.InvariantCulture, out var d) ? d : (decimal?)null;
         }
         internal override char FilterChar(char c) => char.IsDigit(c) || c == '.' && Fields.DecimalPart.MaxDigits > 0 || c == '-' && ValueSign != ValueSignControl.Positive ? c : c >= '\uFF10' && c <= '\uFF19' ? (char)(c - 0xFEE0) : '\0';
-        internal override void DoSpin(int step) => Value = (value ?? 0) + step * Spin.Increment;
-        public void SwitchSign() { if (!ReadOnly && value.HasValue) Value = -value; }
+        internal override void DoSpin(int step) => Value = (current ?? 0) + step * Spin.Increment;
+        public void SwitchSign() { if (!ReadOnly && current.HasValue) Value = -current; }
         public void SetZero() { if (!ReadOnly) Value = 0; }
     }
 
@@ -258,23 +261,25 @@ namespace GrapeCity.Win.Editors
         public DateTimeFieldCollection Fields { get; } = new DateTimeFieldCollection();
         public DateTimeDisplayFieldCollection DisplayFields { get; } = new DateTimeDisplayFieldCollection();
         public DropDownCalendar DropDownCalendar { get; } = new DropDownCalendar();
-        DateTime? value;
+        DateTime? current;
+        // The code reads Text in the input (Fields) format whether or not the box has focus.
+        public override string Text { get => current == null ? base.Text : FormatValue(false); set => base.Text = value; }
         public event EventHandler ValueChanged;
         public DateTime? Value
         {
-            get => value;
+            get => current;
             set { SetValue(value); ShowValue(!Focused); }
         }
         void SetValue(DateTime? v)
         {
-            if (v == value) return;
-            value = v;
+            if (v == current) return;
+            current = v;
             ValueChanged?.Invoke(this, EventArgs.Empty);
         }
         internal override object BoxedValue { get => Value; set => Value = value == null ? (DateTime?)null : Convert.ToDateTime(value); }
         internal override void BoxedValueNoText(object v) => SetValue((DateTime?)v);
         internal override string FormatValue(bool display) =>
-            value == null ? "" : display && DisplayFields.Count > 0 ? DisplayFields.Render(value.Value) : Fields.Count > 0 ? Fields.Render(value.Value) : value.Value.ToString("yyyy/MM/dd");
+            current == null ? "" : display && DisplayFields.Count > 0 ? DisplayFields.Render(current.Value) : Fields.Count > 0 ? Fields.Render(current.Value) : current.Value.ToString("yyyy/MM/dd");
         internal override object ParseText(string text)
         {
             if (string.IsNullOrWhiteSpace(text)) return null;
@@ -285,21 +290,21 @@ namespace GrapeCity.Win.Editors
             if (digits.Length == 8 && DateTime.TryParseExact(digits, "yyyyMMdd", CultureInfo.InvariantCulture, DateTimeStyles.None, out d)) return d;
             return null;
         }
-        internal override void SetParsed(object v) { if (v != null || string.IsNullOrWhiteSpace(Text)) SetValue((DateTime?)v); }
+        internal override void SetParsed(object v) { if (v != null || string.IsNullOrWhiteSpace(base.Text)) SetValue((DateTime?)v); }
         protected override void OnLeave(EventArgs e)
         {
             var v = (DateTime?)ParseText(Text);
-            if (v != value) SetValue(v);
+            if (v != current) SetValue(v);
             base.OnLeave(e);
         }
         internal override Control CreateDropDownContent()
         {
             var cal = new MonthCalendar { MaxSelectionCount = 1 };
-            if (value.HasValue) cal.SetDate(value.Value);
-            cal.DateSelected += (s, e) => { Value = e.Start.Date + (value?.TimeOfDay ?? TimeSpan.Zero); CloseDropDown(); };
+            if (current.HasValue) cal.SetDate(current.Value);
+            cal.DateSelected += (s, e) => { Value = e.Start.Date + (current?.TimeOfDay ?? TimeSpan.Zero); CloseDropDown(); };
             return cal;
         }
-        internal override void DoSpin(int step) => Value = (value ?? DateTime.Today).AddDays(step);
+        internal override void DoSpin(int step) => Value = (current ?? DateTime.Today).AddDays(step);
         public void SetNow() { if (!ReadOnly) Value = DateTime.Now; }
     }
 
@@ -389,6 +394,6 @@ namespace GrapeCity.Win.Editors
             int i = Text.Length == 0 ? -1 : Items.FindIndex(it => it.Text.StartsWith(Text));
             if (i >= 0 && !ReadOnly) SelectedIndex = i;
         }
-        public void ShortcutClear() { if (!ReadOnly) SelectedIndex = -1; }
+        public override void ShortcutClear() { if (!ReadOnly) SelectedIndex = -1; }
     }
 }

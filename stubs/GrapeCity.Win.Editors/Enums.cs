@@ -1,9 +1,9 @@
 // Stands in for GrapeCity InputMan (GrapeCity.Win.Editors): the option enums the forms set.
 namespace GrapeCity.Win.Editors
 {
-    public enum CrLfMode { NoControl, Default, Add, Cut, Disable, Enable, Insert, Replace, None, Reject, Both_To_Environment, ForMultiLineControlOnly }
-    public enum TabCharMode { NoControl, Default, Cut, Disable, Enable, Insert, Replace, None, Reject, Focus, Control }
-    public enum FlatStyleEx { Standard, Single, Static, Flat, Popup, System, None, Dull, Office2003, UltraFlat, WithBorderColor, Custom }
+    public enum CrLfMode { NoControl, Default, Add, False, Cut, Disable, Enable, Insert, Replace, None, Reject, Both_To_Environment, ForMultiLineControlOnly }
+    public enum TabCharMode { NoControl, Default, False, Cut, Disable, Enable, Insert, Replace, None, Reject, Focus, Control }
+    public enum FlatStyleEx { Standard, Single, Static, Flat, Popup, None, Dull, Office2003, UltraFlat, WithBorderColor, Custom }
     public enum EllipsisMode { None, EllipsisEnd, EndEllipsis, All, Always, Auto, AutoFormatting, Char, Character, Data, Hide, Normal, OutsideRight }
     public enum LengthUnit { Char, Byte, ByteCount, Character, Element }
     public enum AllowSpace { None, Default, Narrow, Wide, Both, Disable, Disabled, Inherit, No, NotAllow }

@@ -37,7 +37,8 @@ namespace GrapeCity.Win.Editors.Fields
     }
     public class DateHourField : DateField
     {
-        internal override string Render(DateTime d) => d.ToString("HH");
+        public bool MidnightAs24 { get; set; }
+        internal override string Render(DateTime d) => MidnightAs24 && d.Hour == 0 ? "24" : d.ToString("HH");
         internal override string Pattern => "HH";
     }
     public class DateMinuteField : DateField
@@ -67,7 +68,7 @@ namespace GrapeCity.Win.Editors.Fields
     public class DateYearDisplayField : DateDisplayField
     {
         public DateYearDisplayField() { }
-        public DateYearDisplayField(bool showLeadingZero, YearDigitType digits) { ShowLeadingZero = showLeadingZero; }
+        public DateYearDisplayField(bool showLeadingZero, YearDigitType digits = YearDigitType.Full) { ShowLeadingZero = showLeadingZero; }
         internal override string Render(DateTime d) => Num(d.Year, 4);
     }
     public class DateEraYearDisplayField : DateDisplayField
@@ -77,7 +78,7 @@ namespace GrapeCity.Win.Editors.Fields
     public class DateMonthDisplayField : DateDisplayField
     {
         public DateMonthDisplayField() { }
-        public DateMonthDisplayField(bool showLeadingZero, MonthPattern pattern) { ShowLeadingZero = showLeadingZero; }
+        public DateMonthDisplayField(bool showLeadingZero, MonthPattern pattern = MonthPattern.Number) { ShowLeadingZero = showLeadingZero; }
         internal override string Render(DateTime d) => Num(d.Month, 2);
     }
     public class DateDayDisplayField : DateDisplayField
@@ -88,7 +89,8 @@ namespace GrapeCity.Win.Editors.Fields
     }
     public class DateHourDisplayField : DateDisplayField
     {
-        internal override string Render(DateTime d) => Num(d.Hour, 2);
+        public bool MidnightAs24 { get; set; }
+        internal override string Render(DateTime d) => Num(MidnightAs24 && d.Hour == 0 ? 24 : d.Hour, 2);
     }
     public class DateMinuteDisplayField : DateDisplayField
     {
@@ -109,13 +111,18 @@ namespace GrapeCity.Win.Editors.Fields
     public class DateTimeFieldCollection : Collection<DateField>
     {
         public void AddRange(DateField[] fields) { foreach (var f in fields) Add(f); }
+        public void AddRange(string pattern) { foreach (var t in Tokens(pattern)) Add(t == "yyyy" ? new DateYearField() : t == "MM" ? new DateMonthField() : t == "dd" ? new DateDayField() : t == "HH" ? new DateHourField() : t == "mm" ? new DateMinuteField() : t == "ss" ? (DateField)new DateSecondField() : new DateLiteralField { Text = t }); }
+        internal static string[] Tokens(string p) => System.Text.RegularExpressions.Regex.Matches(p, "yyyy|MM|dd|HH|mm|ss|[^yMdHms]+").Cast<System.Text.RegularExpressions.Match>().Select(m => m.Value).ToArray();
         internal string Render(DateTime d) => string.Concat(this.Select(f => f.Render(d)));
         internal string Pattern => this.All(f => f.Pattern != null) ? string.Concat(this.Select(f => f.Pattern)) : null;
     }
-    public class DateTimeDisplayFieldCollection : Collection<DateDisplayField>
+    public class DateTimeDisplayFieldCollection : System.Collections.CollectionBase
     {
+        public DateDisplayField this[int index] => (DateDisplayField)List[index];
+        public int Add(DateDisplayField field) => List.Add(field);
         public void AddRange(DateDisplayField[] fields) { foreach (var f in fields) Add(f); }
-        internal string Render(DateTime d) => string.Concat(this.Select(f => f.Render(d)));
+        public void AddRange(string pattern) { foreach (var t in DateTimeFieldCollection.Tokens(pattern)) Add(t == "yyyy" ? new DateYearDisplayField() : t == "MM" ? new DateMonthDisplayField { ShowLeadingZero = true } : t == "dd" ? new DateDayDisplayField { ShowLeadingZero = true } : t == "HH" ? new DateHourDisplayField { ShowLeadingZero = true } : t == "mm" ? new DateMinuteDisplayField { ShowLeadingZero = true } : t == "ss" ? (DateDisplayField)new DateSecondDisplayField { ShowLeadingZero = true } : new DateLiteralDisplayField(t)); }
+        internal string Render(DateTime d) => string.Concat(InnerList.Cast<DateDisplayField>().Select(f => f.Render(d)));
     }
 
     public class NumberIntegerPartField
@@ -123,6 +130,7 @@ namespace GrapeCity.Win.Editors.Fields
         public int MaxDigits { get; set; } = 9;
         public int MinDigits { get; set; } = 1;
         public char GroupSeparator { get; set; }
+        public int[] GroupSizes { get; set; } = { 3 };
     }
     public class NumberDecimalPartField
     {
@@ -138,7 +146,7 @@ namespace GrapeCity.Win.Editors.Fields
             var s = Math.Abs(v).ToString("F" + DecimalPart.MaxDigits, CultureInfo.InvariantCulture);
             var parts = s.Split('.');
             var ip = parts[0].PadLeft(IntegerPart.MinDigits, '0');
-            if (IntegerPart.GroupSeparator != '\0') ip = Group(ip, IntegerPart.GroupSeparator, 3);
+            if (IntegerPart.GroupSeparator != '\0') ip = Group(ip, IntegerPart.GroupSeparator, IntegerPart.GroupSizes?.FirstOrDefault() ?? 3);
             var dp = parts.Length > 1 ? parts[1].TrimEnd('0').PadRight(DecimalPart.MinDigits, '0') : "";
             return (v < 0 ? "-" : "") + ip + (dp.Length > 0 ? "." + dp : "");
         }
@@ -171,7 +179,7 @@ namespace GrapeCity.Win.Editors.Fields
         internal override string Render(decimal v, int decimals)
         {
             var ip = Math.Truncate(Math.Abs(decimal.Round(v, decimals, MidpointRounding.AwayFromZero))).ToString(CultureInfo.InvariantCulture).PadLeft(MinDigits, '0');
-            return GroupSeparator == '\0' ? ip : NumberFields.Group(ip, GroupSeparator, GroupSizes != null && GroupSizes.Length > 0 ? GroupSizes[0] : 3);
+            return GroupSeparator == '\0' ? ip : NumberFields.Group(ip, GroupSeparator, GroupSizes?.FirstOrDefault() ?? 3);
         }
     }
     public class NumberDecimalSeparatorDisplayField : NumberDisplayField

@@ -12,15 +12,15 @@ namespace GrapeCity.Win.Editors
     public class SideButtonBase : Component
     {
         public string Name { get; set; }
-        bool enabled = true;
-        public bool Enabled { get => enabled; set { enabled = value; Sync(); } }
-        ButtonVisibility visible = ButtonVisibility.ShowAlways;
-        public ButtonVisibility Visible { get => visible; set { visible = value; Sync(); } }
+        bool on = true;
+        public bool Enabled { get => on; set { on = value; Sync(); } }
+        ButtonVisibility shown = ButtonVisibility.ShowAlways;
+        public ButtonVisibility Visible { get => shown; set { shown = value; Sync(); } }
         internal EditBase Owner;
         internal Button View;
         internal virtual string Caption => "";
         internal virtual void Click(int step) { }
-        internal void Sync() { if (View != null) { View.Enabled = enabled && Owner.Enabled; View.Visible = visible != ButtonVisibility.NotShown; } }
+        internal void Sync() { if (View != null) { View.Enabled = on && Owner.Enabled; View.Visible = shown != ButtonVisibility.NotShown; } }
     }
     public class DropDownButton : SideButtonBase
     {
@@ -74,8 +74,7 @@ namespace GrapeCity.Win.Editors
     public class SubItem
     {
         public SubItem() { }
-        public SubItem(object value) { Value = value; }
-        public SubItem(object value, string format, ContentAlignment alignment, bool multiline, bool enabled) { Value = value; }
+        public SubItem(object value, string format = null, ContentAlignment alignment = ContentAlignment.MiddleLeft, bool multiline = false, bool enabled = true) { Value = value; }
         public object Value { get; set; }
     }
     public class ListItem
@@ -85,7 +84,7 @@ namespace GrapeCity.Win.Editors
         public List<SubItem> SubItems { get; } = new List<SubItem>();
         public object Tag { get; set; }
         public bool Visible { get; set; } = true;
-        public string Text => Convert.ToString(SubItems.FirstOrDefault()?.Value);
+        public string Text { get => Convert.ToString(SubItems.FirstOrDefault()?.Value); set { if (SubItems.Count == 0) SubItems.Add(new SubItem(value)); else SubItems[0].Value = value; } }
     }
     public class ListItemCollection : Collection<ListItem>
     {

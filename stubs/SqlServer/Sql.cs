@@ -32,7 +32,7 @@ static class TSql
                 int e = s.IndexOf(c == '[' ? ']' : '"', i + 1); i = e < 0 ? s.Length : e + 1;
                 t.Add("\"" + s[(st + 1)..(i - 1)] + "\""); continue;
             }
-            else if (char.IsDigit(c) || c == '.' && char.IsDigit(n)) while (i < s.Length && (char.IsLetterOrDigit(s[i]) || s[i] == '.')) i++;
+            else if (char.IsDigit(c) || c == '.' && char.IsDigit(n)) while (i < s.Length && (char.IsDigit(s[i]) || s[i] == '.')) i++;
             else if (char.IsLetter(c) || c is '_' or '@' or '#') while (i < s.Length && (char.IsLetterOrDigit(s[i]) || s[i] is '_' or '@' or '#' or '$')) i++;
             else i += c is '<' or '>' or '!' && n is '=' or '>' or '<' || c == '|' && n == '|' ? 2 : 1;
             t.Add(s[st..Math.Min(i, s.Length)]);
@@ -122,7 +122,7 @@ static class TSql
             }
         }
         for (int i = 0; i + 1 < t.Count; i++)
-            if (t[i] == "(" && Is(t[i + 1], "SELECT") && (i > 0 && Compound(t[i - 1]) || Close(t, i) + 1 < t.Count && Compound(t[Close(t, i) + 1])))
+            if (t[i] == "(" && Is(t[i + 1], "SELECT") && (i == 0 || i > 0 && Compound(t[i - 1]) || Close(t, i) + 1 < t.Count && Compound(t[Close(t, i) + 1])))
             { t.InsertRange(i, ["SELECT", "*", "FROM"]); i += 3; }
         Top(t);
         for (int i = 1; i + 1 < t.Count; i++)

@@ -1,0 +1,42 @@
+''' <summary>
+''' 得意先分類マスタ(M31_TOKSK_BNR)のクラス
+''' </summary>
+Public Class CLS_M31_TokskBnr
+
+    Public m_Com01 As Com01
+
+    Private Const C_MAP As String = "CD=TOKSK_BNR_CD,NM=TOKSK_BNR_NM"
+    Private Const C_SQL As String = "SELECT * FROM M31_TOKSK_BNR WHERE KAISYA_CD = @KAISYA_CD"
+
+    Public Sub New(ByRef PI_Com01 As Com01)
+        If PI_Com01 Is Nothing Then Throw New Exception("CLS_M31_TokskBnr初期化エラー  PI_Com01がNothingです")
+        m_Com01 = PI_Com01
+    End Sub
+
+    ''' <summary>全件をコード順に読む。0:正常、15:データ無し、-255:異常</summary>
+    Public Function GetTokskBnr(ByRef PO_DataList As List(Of MstDef.gtypBnr), ByRef PO_ErrMsg As String) As Integer
+        Return MstRead(m_Com01, C_SQL & " ORDER BY TOKSK_BNR_CD", C_MAP, PO_DataList, PO_ErrMsg, "得意先分類マスタ")
+    End Function
+
+    ''' <summary>1件を読む。0:正常、15:データ無し、-255:異常</summary>
+    Public Function GetOneTokskBnr(ByVal PI_Cd As String, ByRef PO_Data As MstDef.gtypBnr, ByRef PO_ErrMsg As String) As Integer
+        Dim lst As New List(Of MstDef.gtypBnr)
+        PO_Data.Initialize()
+        Dim rtn As Integer = MstRead(m_Com01, C_SQL & " AND TOKSK_BNR_CD = @CD", C_MAP, lst, PO_ErrMsg, "得意先分類マスタ", "@CD", PI_Cd)
+        If rtn = 0 Then PO_Data = lst(0)
+        Return rtn
+    End Function
+
+    Public Function FncInsert(ByRef PI_Struct As MstDef.gtypBnr, ByRef PI_CanCommit As Boolean, ByRef PO_ErrMsg As String) As Integer
+        Return MstWrite(m_Com01, "M31_TOKSK_BNR", C_MAP, 1, PI_Struct, True, PI_CanCommit, PO_ErrMsg, "得意先分類マスタ")
+    End Function
+
+    Public Function FncUpdate(ByRef PI_Struct As MstDef.gtypBnr, ByRef PI_CanCommit As Boolean, ByRef PO_ErrMsg As String) As Integer
+        Return MstWrite(m_Com01, "M31_TOKSK_BNR", C_MAP, 1, PI_Struct, False, PI_CanCommit, PO_ErrMsg, "得意先分類マスタ")
+    End Function
+
+    Public Function FncDelete(ByVal PI_Cd As String, ByRef PI_CanCommit As Boolean, ByRef PO_ErrMsg As String) As Integer
+        Return MstDelete(m_Com01, "M31_TOKSK_BNR", "TOKSK_BNR_CD", PI_Cd, PI_CanCommit, PO_ErrMsg, "得意先分類マスタ")
+    End Function
+
+End Class
