@@ -22,6 +22,8 @@ Public Class ReportTests
         Application.DoEvents()
         Ui.Find(Of Ctl_GcColorDate)(frm, "txtKikanFr").Text = "20261201"
         Ui.Find(Of Ctl_GcColorDate)(frm, "txtKikanTo").Text = "20261231"
+        Ui.Find(Of Ctl_GcCdBox)(frm, "txtTitleCdFr").Text = "T43"
+        Ui.Find(Of Ctl_GcCdBox)(frm, "txtTitleCdTo").Text = "T43"
         Return frm
     End Function
 

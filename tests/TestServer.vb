@@ -24,7 +24,7 @@ Public Class TestServer
         Dim line As String = m_proc.StandardOutput.ReadLine()
         Assert.That(line, Does.StartWith("listening"), "SQL Server stand-in did not start")
         Dim udl As String = Path.Combine(bin, "FkHanbai.udl")
-        File.WriteAllText(udl, File.ReadAllText(udl).Replace("127.0.0.1,14330", "127.0.0.1," & Port))
+        File.WriteAllText(udl, Text.RegularExpressions.Regex.Replace(File.ReadAllText(udl), "127\.0\.0\.1,\d+", "127.0.0.1," & Port))
         Login()
     End Sub
 

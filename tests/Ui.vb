@@ -34,7 +34,12 @@ Public Class Ui
     End Function
 
     Public Shared Sub Click(ByVal frm As Control, ByVal name As String)
-        Find(Of Button)(frm, name).PerformClick()
+        Click(Find(Of Control)(frm, name))
+    End Sub
+
+    ''' <summary>Raises the control's Click as a mouse click would, also on a tab page not in front.</summary>
+    Public Shared Sub Click(ByVal ctl As Control)
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, {EventArgs.Empty})
         Application.DoEvents()
     End Sub
 

@@ -54,9 +54,9 @@ Public Class FRM_LU05_001
 
     '権限プログラムＩＤ・実行ファイル名
     Private Const C_KENINP_PGID As String = "D53"              '検収入力
-    Private Const C_KENINP_EXENAME As String = "SeldaFen_D53.exe"
+    Private Const C_KENINP_EXENAME As String = "FkHb_D53.exe"
     Private Const C_SEUINP_PGID As String = "D57"              '整備・売上入力
-    Private Const C_SEUINP_EXENAME As String = "SeldaFen_D57.exe"
+    Private Const C_SEUINP_EXENAME As String = "FkHb_D57.exe"
 
     Private Const C_XLS_SHEET_NM_MI As String = "整備売上確認表_未処理"
     Private Const C_XLS_SHEET_NM_SUMI As String = "整備売上確認表_処理済"

@@ -37,15 +37,15 @@ Module MDL_Main
 
                 '*** 業務共通モジュールの初期化 ***
                 '相違　2016/08/27 要求No.GB-127
-                CommonFunctions.gstrPgID = MDL_Main.C_PG_ID
+                FK01.gstrPgID = MDL_Main.C_PG_ID
 
                 ' On failure, Finally still shows sErrMsg and releases the mutex, but
                 ' FK01_Finalize is skipped.
-                If CommonFunctions.FK01_Initialize(True, sErrMsg) <> 0 Then
+                If FK01.FK01_Initialize(True, sErrMsg) <> 0 Then
                     Exit Sub
                 End If
                 'ログ書込：起動
-                CommonFunctions.FK01_WriteOpeLog("起動", "")
+                FK01.FK01_WriteOpeLog("起動", "")
 
                 'フォーム表示
                 Dim frm As New MaintenanceHistoryForm()
@@ -56,7 +56,7 @@ Module MDL_Main
                     frm.Dispose()
                 End If
                 '*** 業務共通モジュールの終了 ***
-                CommonFunctions.FK01_Finalize()
+                FK01.FK01_Finalize()
             End If
 
         Catch ex As Exception

@@ -1,5 +1,5 @@
 Partial Class MaintenanceHistoryForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' RaiseEvent is allowed only inside the declaring class, so this public wrapper lets other

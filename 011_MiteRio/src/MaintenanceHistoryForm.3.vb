@@ -6,9 +6,9 @@ Imports GrapeCity.Win.Editors.Fields
 Imports FarPoint.Win.Spread
 
 Partial Public Class MaintenanceHistoryForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 #Region "定数定義"
-    Private m_SpdRowBakcColor_Upper As System.Drawing.Color = CommonFunctions.gcolorLightBlue          '上段の背景色
+    Private m_SpdRowBakcColor_Upper As System.Drawing.Color = FK01.gcolorLightBlue          '上段の背景色
     Private m_SpdRowBakcColor_Lower As System.Drawing.Color = System.Drawing.Color.White     '下段の背景色
 
     ''' <summary>
@@ -83,7 +83,7 @@ ExitPath:
                 '【共通処理】
                 '-----------------------------------------------------------------------------------
                 '操作ログ出力関連の情報更新
-                If CommonFunctions.FK01_UpdateActivePG(CommonFunctions.gstrPgID, .Handle, strErrMsg) < 0 Then GoTo ExitPath
+                If FK01.FK01_UpdateActivePG(FK01.gstrPgID, .Handle, strErrMsg) < 0 Then GoTo ExitPath
 
                 'ショートカットキー割当
                 If SetShortcutsAll(strErrMsg) <> 0 Then GoTo ExitPath
@@ -100,7 +100,7 @@ ExitPath:
                 '-----------------------------------------------------------------------------------
                 '初期画面サイズ設定
                 '-----------------------------------------------------------------------------------
-                If IniFileAccess.Com05_IniGet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "WindowState", strWork) = 0 AndAlso IsNumeric(strWork) Then
+                If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strWork) = 0 AndAlso IsNumeric(strWork) Then
                     ' The saved value is the FormWindowState number written in FormClosing: 0
                     ' Normal falls to Case Else and restores the saved bounds, 2 Maximized
                     ' maximizes, and 1 Minimized keeps the designer position so the form never
@@ -114,10 +114,10 @@ ExitPath:
                         Case Else
                             'メォームを「最小化」で起動
                             '本当に最小化してしまうと意味不明なため"自前の最小化動作"とする
-                            If IniFileAccess.Com05_IniGet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strWork) = 0 AndAlso IsNumeric(strWork) Then Me.Left = CInt(strWork)
-                            If IniFileAccess.Com05_IniGet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "GamenTop", strWork) = 0 AndAlso IsNumeric(strWork) Then Me.Top = CInt(strWork)
-                            If IniFileAccess.Com05_IniGet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strWork) = 0 AndAlso IsNumeric(strWork) Then Me.Width = CInt(strWork)
-                            If IniFileAccess.Com05_IniGet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strWork) = 0 AndAlso IsNumeric(strWork) Then Me.Height = CInt(strWork)
+                            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strWork) = 0 AndAlso IsNumeric(strWork) Then Me.Left = CInt(strWork)
+                            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strWork) = 0 AndAlso IsNumeric(strWork) Then Me.Top = CInt(strWork)
+                            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strWork) = 0 AndAlso IsNumeric(strWork) Then Me.Width = CInt(strWork)
+                            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strWork) = 0 AndAlso IsNumeric(strWork) Then Me.Height = CInt(strWork)
                     End Select
                 End If
 
@@ -246,22 +246,22 @@ ExitPath:
         Try
             With Me
                 '操作ログ出力
-                Call CommonFunctions.FK01_WriteOpeLog("終了", "")
+                Call FK01.FK01_WriteOpeLog("終了", "")
 
                 ' The search window session is closed before the window settings are saved.
                 Call SeibiLookup.EndSansyo()
 
                 'ウィンドウ状態・位置をiniに保存
-                Call IniFileAccess.Com05_IniSet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "WindowState", .WindowState)
-                Call IniFileAccess.Com05_IniSet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "GamenLeft", .Left)
-                Call IniFileAccess.Com05_IniSet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "GamenTop", .Top)
-                Call IniFileAccess.Com05_IniSet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "GamenWidth", .Width)
-                Call IniFileAccess.Com05_IniSet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "GamenHeight", .Height)
+                Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", .WindowState)
+                Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", .Left)
+                Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", .Top)
+                Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", .Width)
+                Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", .Height)
 
                 ' The calling window is brought back to the front only when a caller handle was
                 ' recorded.
                 If Me.m_Yobidasimoto_Handle <> 0 Then
-                    Call CommonFunctions.FK01_FncToTopGamenEx(CType(m_Yobidasimoto_Handle, IntPtr), "")
+                    Call FK01.FK01_FncToTopGamenEx(CType(m_Yobidasimoto_Handle, IntPtr), "")
                 End If
             End With
 
@@ -290,7 +290,7 @@ ExitPath:
 
     Private Sub NrmCtl_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs)
         ' While a dropdown is open, Enter is left to the dropdown to pick an item.
-        If ControlDefinitions.GetCustomControlIsDroppedDown(sender) = False Then
+        If CtlDef.GetCustomControlIsDroppedDown(sender) = False Then
             '★要注意
             'ショートカットキー(WithEvents GcShortcut1)が設定されているフォームの場合、
             'KeyPreviewプロパティ有効化(True)のフォーム上でこのKeyDownイベントでキーの取込を行うと、
@@ -337,7 +337,7 @@ ExitPath:
                 If Trim(Me.txtDenNo.Text) = "" Then
                     '施工前検索機能の呼出は１度だけに限定
                     iRet = SeibiLookup.ShowSansyo(Me, lstKensakuResult, False, False, SeibiLookup.genmFK03SebInitialCond_LogData.Include)
-                    Call CommonFunctions.FK01_FncToTopGamen(Me.Handle, "")
+                    Call FK01.FK01_FncToTopGamen(Me.Handle, "")
                     If iRet = 0 Then
                         ' Item(0) relies on a zero return always coming with at least one entry in
                         ' the list.
@@ -367,7 +367,7 @@ ExitPath:
 
                     '施工前検索機能の呼出は１度だけに限定
                     iRet = SeibiLookup.ShowSansyo(Me, lstKensakuResult, False, False, SeibiLookup.genmFK03SebInitialCond_LogData.Include)
-                    Call CommonFunctions.FK01_FncToTopGamen(Me.Handle, "")
+                    Call FK01.FK01_FncToTopGamen(Me.Handle, "")
                     If iRet = 0 Then
                         ' Same handling as the Enter path: a zero return with the first entry
                         ' fills the number and shows the history at once.
@@ -497,8 +497,8 @@ ExitPath:
 #Region "初期処理関連"
     Private Sub SetNrmCtlProperty()
         '子コントロールがﾄﾞﾗｯｸﾞ&ﾄﾞﾛｯﾌﾟ可能か否かの初期化
-        MyBase.InitChildCtrlAllowDrop(Me.grpKey)
-        MyBase.InitChildCtrlAllowDrop(Me.grpHd)
+        Me.InitChildCtrlAllowDrop(Me.grpKey)
+        Me.InitChildCtrlAllowDrop(Me.grpHd)
 
     End Sub
 
@@ -527,11 +527,11 @@ ExitPath:
 
             If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_INTEGER, 0, -999999999, 999999999, False, PO_ErrMsg, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.No) <> 0 Then GoTo ExitPath
 
-            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_SUR, CommonFunctions.gKetaSUR_SYOSU_DISP, -9999999, 9999999, True, PO_ErrMsg, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.No) <> 0 Then GoTo ExitPath
+            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_SUR, FK01.gKetaSUR_SYOSU_DISP, -9999999, 9999999, True, PO_ErrMsg, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.No) <> 0 Then GoTo ExitPath
 
-            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_JUR, CommonFunctions.gKetaJUR_SYOSU_DISP, -9999999, 9999999, True, PO_ErrMsg, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.No) <> 0 Then GoTo ExitPath
+            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_JUR, FK01.gKetaJUR_SYOSU_DISP, -9999999, 9999999, True, PO_ErrMsg, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.No) <> 0 Then GoTo ExitPath
 
-            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_TANKA, CommonFunctions.gKetaTANKA_SYOSU_DISP, -999999999, 999999999, True, PO_ErrMsg, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.No) <> 0 Then GoTo ExitPath
+            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_TANKA, FK01.gKetaTANKA_SYOSU_DISP, -999999999, 999999999, True, PO_ErrMsg, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.No) <> 0 Then GoTo ExitPath
 
             RtnCd = 0
 
@@ -736,7 +736,7 @@ ExitPath:
             '' Carouselで強制フォーカスを移動しないコントロールを指定
             lstCaroucelKey.Clear()
 
-            Call ControlDefinitions.SetShortcuts(Me, Me.GcShortcut1, lstCaroucelKey.ToArray, False)
+            Call CtlDef.SetShortcuts(Me, Me.GcShortcut1, lstCaroucelKey.ToArray, False)
 
             RtnCd = 0
 

@@ -7,7 +7,7 @@ Imports MiteRio.FKDef
 Imports MiteRio.Com06
 
 Partial Public Class MaintenanceHistoryForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
     '''=========================================================
     '''<summary>スプレット初期化</summary>

@@ -5,7 +5,7 @@ Imports GrapeCity.Win.Editors
 Imports System.Runtime.InteropServices
 
 Partial Public Class MaintenanceHistoryForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' '[整備完了履歴]データ呼び込み
@@ -48,19 +48,19 @@ Partial Public Class MaintenanceHistoryForm
             WW_Sql &= "   HL.KENSYU_DATA_NO = D53.KENSYU_DATA_NO) "
             WW_Sql &= " LEFT JOIN M50_SOUKO AS SO ON "
             WW_Sql &= "   SO.SOUKO_CD = HL.SOUKO_CD AND "
-            WW_Sql &= "   SO.KAISYA_CD = '" & CommonFunctions.gstrKaiCd & "' "
+            WW_Sql &= "   SO.KAISYA_CD = '" & FK01.gstrKaiCd & "' "
             WW_Sql &= " LEFT JOIN M50_SOUKO AS SO_K ON "
             WW_Sql &= "   SO_K.SOUKO_CD = D53.SOUKO_CD AND "
-            WW_Sql &= "   SO_K.KAISYA_CD = '" & CommonFunctions.gstrKaiCd & "' "
+            WW_Sql &= "   SO_K.KAISYA_CD = '" & FK01.gstrKaiCd & "' "
             WW_Sql &= " LEFT JOIN M29_TANTO AS TN ON "
             WW_Sql &= "   TN.TAN_CD = HL.TAN_CD AND "
-            WW_Sql &= "   TN.KAISYA_CD = '" & CommonFunctions.gstrKaiCd & "' "
+            WW_Sql &= "   TN.KAISYA_CD = '" & FK01.gstrKaiCd & "' "
             WW_Sql &= " LEFT JOIN M20_JIGYOUSYO AS JG ON "
             WW_Sql &= "   JG.JIGYOU_CD = HL.JIGYOU_CD AND "
-            WW_Sql &= "   JG.KAISYA_CD = '" & CommonFunctions.gstrKaiCd & "' "
+            WW_Sql &= "   JG.KAISYA_CD = '" & FK01.gstrKaiCd & "' "
             WW_Sql &= " LEFT JOIN M29_TANTO AS TN2 ON "
             WW_Sql &= "   TN2.TAN_CD = HL.INPMAN AND "
-            WW_Sql &= "   TN2.KAISYA_CD = '" & CommonFunctions.gstrKaiCd & "' "
+            WW_Sql &= "   TN2.KAISYA_CD = '" & FK01.gstrKaiCd & "' "
             WW_Sql &= "WHERE "
             WW_Sql &= " HL.SEIBI_DATA_NO = " & PI_DataNo & " AND "
             ' Only rows whose LOG_FL is 4 are returned when PI_DelOnly is set; otherwise every
@@ -68,14 +68,14 @@ Partial Public Class MaintenanceHistoryForm
             If PI_DelOnly = True Then
                 WW_Sql &= " HL.LOG_FL = " & 4 & " AND "
             End If
-            WW_Sql &= " HL.KAISYA_CD = '" & CommonFunctions.gstrKaiCd & "' "
+            WW_Sql &= " HL.KAISYA_CD = '" & FK01.gstrKaiCd & "' "
             WW_Sql &= "ORDER BY "
             ' Versions are appended in ascending MNT_YMD order, so m_Rireki lists each record's
             ' history from first to last save.
             WW_Sql &= " HL.MNT_YMD "
 
             WW_Ds = New DataSet()
-            WW_Result = CommonFunctions.gcnnMain.ExecuteAdapter(WW_Sql, WW_Ds, "")
+            WW_Result = FK01.gcnnMain.ExecuteAdapter(WW_Sql, WW_Ds, "")
             If WW_Result <> 0 Then
                 If WW_Result = Com01Def.Com01Err.Inv Then
                     WW_Ret = 15
@@ -146,7 +146,7 @@ Partial Public Class MaintenanceHistoryForm
             WW_Sql &= " DR56_SEIBI_BD_LOG AS BL "
             WW_Sql &= " LEFT JOIN M52_HIN AS HN ON "
             WW_Sql &= "   HN.HIN_CD = BL.HIN_CD AND "
-            WW_Sql &= "   HN.KAISYA_CD = '" & CommonFunctions.gstrKaiCd & "'"
+            WW_Sql &= "   HN.KAISYA_CD = '" & FK01.gstrKaiCd & "'"
             WW_Sql &= "WHERE "
             ' Body lines are matched on the header's MNT_YMD as well, so each history version gets
             ' only the lines logged with it.
@@ -159,7 +159,7 @@ Partial Public Class MaintenanceHistoryForm
             WW_Sql &= " BL.HIN_CD "
 
             WW_Ds = New DataSet()
-            WW_Result = CommonFunctions.gcnnMain.ExecuteAdapter(WW_Sql, WW_Ds, "")
+            WW_Result = FK01.gcnnMain.ExecuteAdapter(WW_Sql, WW_Ds, "")
             If WW_Result <> 0 Then
                 If WW_Result = Com01Def.Com01Err.Inv Then
                     WW_Ret = 15
@@ -239,25 +239,25 @@ Partial Public Class MaintenanceHistoryForm
             WW_Sql &= "   H.KENSYU_DATA_NO = D53.KENSYU_DATA_NO) "
             WW_Sql &= " LEFT JOIN M50_SOUKO AS SO ON "
             WW_Sql &= "   SO.SOUKO_CD = H.SOUKO_CD AND "
-            WW_Sql &= "   SO.KAISYA_CD = '" & CommonFunctions.gstrKaiCd & "'"
+            WW_Sql &= "   SO.KAISYA_CD = '" & FK01.gstrKaiCd & "'"
             WW_Sql &= " LEFT JOIN M50_SOUKO AS SO_K ON "
             WW_Sql &= "   SO_K.SOUKO_CD = D53.SOUKO_CD AND "
-            WW_Sql &= "   SO_K.KAISYA_CD = '" & CommonFunctions.gstrKaiCd & "' "
+            WW_Sql &= "   SO_K.KAISYA_CD = '" & FK01.gstrKaiCd & "' "
             WW_Sql &= " LEFT JOIN M29_TANTO AS TN ON "
             WW_Sql &= "   TN.TAN_CD = H.TAN_CD AND "
-            WW_Sql &= "   TN.KAISYA_CD = '" & CommonFunctions.gstrKaiCd & "'"
+            WW_Sql &= "   TN.KAISYA_CD = '" & FK01.gstrKaiCd & "'"
             WW_Sql &= " LEFT JOIN M20_JIGYOUSYO AS JG ON "
             WW_Sql &= "   JG.JIGYOU_CD = H.JIGYOU_CD AND "
-            WW_Sql &= "   JG.KAISYA_CD = '" & CommonFunctions.gstrKaiCd & "'"
+            WW_Sql &= "   JG.KAISYA_CD = '" & FK01.gstrKaiCd & "'"
             WW_Sql &= " LEFT JOIN M29_TANTO AS TN2 ON "
             WW_Sql &= "   TN2.TAN_CD = H.INPMAN AND "
-            WW_Sql &= "   TN2.KAISYA_CD = '" & CommonFunctions.gstrKaiCd & "'"
+            WW_Sql &= "   TN2.KAISYA_CD = '" & FK01.gstrKaiCd & "'"
             WW_Sql &= "WHERE "
             WW_Sql &= " H.SEIBI_DATA_NO = " & PI_DataNo & " AND "
-            WW_Sql &= " H.KAISYA_CD = '" & CommonFunctions.gstrKaiCd & "' "
+            WW_Sql &= " H.KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
             WW_Ds = New DataSet()
-            WW_Result = CommonFunctions.gcnnMain.ExecuteAdapter(WW_Sql, WW_Ds, "")
+            WW_Result = FK01.gcnnMain.ExecuteAdapter(WW_Sql, WW_Ds, "")
             If WW_Result <> 0 Then
                 If WW_Result = Com01Def.Com01Err.Inv Then
                     WW_Ret = 15
@@ -321,7 +321,7 @@ Partial Public Class MaintenanceHistoryForm
             WW_Sql &= " D56_SEIBI_BD AS B "
             WW_Sql &= " LEFT JOIN M52_HIN AS HN ON "
             WW_Sql &= "   HN.HIN_CD = B.HIN_CD AND "
-            WW_Sql &= "   HN.KAISYA_CD = '" & CommonFunctions.gstrKaiCd & "' "
+            WW_Sql &= "   HN.KAISYA_CD = '" & FK01.gstrKaiCd & "' "
             WW_Sql &= "WHERE "
             ' The current record's lines are not filtered by MNT_YMD; every line under the data
             ' number is returned.
@@ -331,7 +331,7 @@ Partial Public Class MaintenanceHistoryForm
             WW_Sql &= " B.HIN_CD "
 
             WW_Ds = New DataSet()
-            WW_Result = CommonFunctions.gcnnMain.ExecuteAdapter(WW_Sql, WW_Ds, "")
+            WW_Result = FK01.gcnnMain.ExecuteAdapter(WW_Sql, WW_Ds, "")
             If WW_Result <> 0 Then
                 If WW_Result = Com01Def.Com01Err.Inv Then
                     WW_Ret = 15

@@ -1,5 +1,5 @@
 Partial Public Class MaintenanceHistoryForm
-    Inherits MiteRio.BaseEntryForm
+    Inherits MiteRio.FRM_COM01_001
 
     Friend WithEvents lblJigyouRm As System.Windows.Forms.Label
     Friend WithEvents lblInpManRm As System.Windows.Forms.Label
@@ -7,6 +7,13 @@ Partial Public Class MaintenanceHistoryForm
     Friend WithEvents lblDenYmd As System.Windows.Forms.Label
     Friend WithEvents lblMntPgId As System.Windows.Forms.Label
     Friend WithEvents lblMntPcNm As System.Windows.Forms.Label
+    Friend WithEvents grpHd As System.Windows.Forms.GroupBox
+    Friend WithEvents pnlHd As System.Windows.Forms.Panel
+    Friend WithEvents grpBd As System.Windows.Forms.GroupBox
+    Friend WithEvents pnlBd_Spd As System.Windows.Forms.Panel
+    Friend WithEvents spd1 As FarPoint.Win.Spread.FpSpread
+    Friend WithEvents lblGokeiKin As System.Windows.Forms.Label
+    Friend WithEvents pnlRireki As System.Windows.Forms.Panel
 
     '--- Ｍｙ構造体 ---
     Private Structure HistoryRecord

@@ -8,7 +8,7 @@ Imports OfficeOpenXml
 
 
 Partial Public Class AuxClassificationForm
-    Inherits MiteRio.BaseForm
+    Inherits MiteRio.FRM_COM01_001
 
     ' ■□■□ Membars ■□■□ *******************************************************************************
 

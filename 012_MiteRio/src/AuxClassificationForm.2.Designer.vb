@@ -1,5 +1,5 @@
 Partial Class AuxClassificationForm
-    Inherits MiteRio.BaseForm
+    Inherits MiteRio.FRM_COM01_001
 
     Friend WithEvents spdMaster_Sheet1 As FarPoint.Win.Spread.SheetView
     Friend WithEvents spdMaster As FarPoint.Win.Spread.FpSpread

@@ -2,7 +2,7 @@ Imports FarPoint.Win.Spread
 Imports GrapeCity.Win.Editors
 
 Partial Public Class AuxClassificationForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
 #Region "コントロール"
 

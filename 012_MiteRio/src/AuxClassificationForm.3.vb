@@ -2,7 +2,7 @@ Imports MiteRio.BillingDetailCategoryStore
 Imports FarPoint.Win.Spread
 
 Partial Public Class AuxClassificationForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
 #Region "定数"
     ' スプレッドのセルにセットするスタイル名

@@ -4,7 +4,7 @@ Imports System.IO
 Imports System.Runtime.InteropServices
 
 Partial Public Class AuxClassificationForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     '***メンバー変数　注釈
     '****************************************************

@@ -6,7 +6,7 @@ Imports FarPoint.Win.Spread
 '処理名  ：補助分類登録
 '*******************************************************************************
 Partial Public Class AuxClassificationForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     'スプレッドのタイトル列位置（０ベース）
 

@@ -2,7 +2,7 @@ Imports FarPoint.Win.Spread
 Imports EBrdf
 
 Partial Public Class AuxClassificationForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
 #Region "内部変数"
 #End Region

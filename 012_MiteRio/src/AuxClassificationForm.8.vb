@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On
 
 Partial Public Class AuxClassificationForm
-    Inherits MiteRio.BaseForm
+    Inherits MiteRio.FRM_COM01_001
 
 #Region "クラス変数"
 

@@ -5,7 +5,7 @@ Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
 
 Partial Public Class AuxClassificationForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     '----------------------------------------------------------
     '　機能：補助分類登録(partial Private 定義部)

@@ -1,5 +1,5 @@
 Partial Public Class AuxClassificationForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     'メモ: 以下のプロシージャは Windows フォーム デザイナで必要です。
     'Windows フォーム デザイナを使用して変更できます。  

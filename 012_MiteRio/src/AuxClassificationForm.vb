@@ -4,7 +4,7 @@ Imports FarPoint.Win.Spread.Model
 
 <Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Public Class AuxClassificationForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     Private Const C_WIDTH_NM_BNR As Integer = 95 '//新区分名
     Private Const C_WIDTH_NM_TANI As Integer = 55 '//新単位名

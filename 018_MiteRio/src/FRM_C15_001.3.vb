@@ -415,7 +415,7 @@ Partial Public Class FRM_C15_001
                     Dim wkSeibiCode As String
 
                     Dim wkSeibiChk As Boolean
-                    Dim wkHinOut As New FK02.gtypFK02_SearchCondHin
+                    Dim wkHinOut As New FK02.gtypSearchCondHin
 
                     wkSeibiCode = Trim(m_curEditor.Text)
                     wkSeibiChk = False

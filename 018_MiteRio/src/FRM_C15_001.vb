@@ -78,5 +78,8 @@ Partial Public Class FRM_C15_001
     Private cnnBugyo As Com01
 
     Private m_chkKaikeiSoft As Boolean
+    Private m_kengenUpd As Boolean
+    Private m_clsKazei As CLS_M01_Kazei
+    Private m_listZeiSansyutu, m_listKazeiUriCd, m_listHikazeiUriCd, m_listKazeiSirCd, m_listHikazeiSirCd, m_listInpTanKbn, m_listTokhinTankaKbn, m_listSirhinTankaKbn, m_listSuruSinai, m_listSyosuKeta, m_listCheck3Type, m_listFbNyukinFormat, m_listFbNyukinSearch, m_listGenkaHou, m_listHiwariTnkHasuHou, m_listHosyoSeqKbnIni, m_listHosyoTourokusaki, m_listKnskInitJigyou, m_listKnskInitSirHin, m_listKnskInitUriHin, m_listSiyouSuruSinai, m_listSyukkaUriYmd, m_listTanaHou, m_listTanaSurKbn, m_listZaikoKjn As New List(Of MstDef.gtypValList)
 
 End Class

@@ -689,9 +689,10 @@ Module MDL_DL13_001
             '事業所
             .Cell("**事業所名", 0, 0).Value = m_tanRec.JIGYOU_NM.Trim
 
-            .Cell("**印字文字１", 0, 0).Value = m_tanRec.PRINT_MOJI1.Trim
-            .Cell("**印字文字２", 0, 0).Value = m_tanRec.PRINT_MOJI2.Trim
-            .Cell("**印字文字３", 0, 0).Value = m_tanRec.PRINT_MOJI3.Trim
+            Call FK02_Search_Jigyou(m_tanRec.JIGYOU_CD, False)
+            .Cell("**印字文字１", 0, 0).Value = gusrFK02_Jigyou.PRINT_MOJI1.Trim
+            .Cell("**印字文字２", 0, 0).Value = gusrFK02_Jigyou.PRINT_MOJI2.Trim
+            .Cell("**印字文字３", 0, 0).Value = gusrFK02_Jigyou.PRINT_MOJI3.Trim
 
 
             'ヘッダー部

@@ -24,7 +24,7 @@ Module MDL_Main
 
     Public g_sMemo As String = ""
 
-    Public g_SeibiHin As ProductMaster.gtypHin_Rec = Nothing
+    Public g_SeibiHin As FK02.gtypHin_Rec = Nothing
 
 #End Region
 
@@ -59,12 +59,12 @@ Module MDL_Main
                 Application.SetCompatibleTextRenderingDefault(False)
 
                 'グローバル変数初期処理(必須です）
-                AppSession.gstrPgID = ProgramId              ''プログラムID設定
+                FK01.gstrPgID = ProgramId              ''プログラムID設定
 
                 ' Exit Sub still runs Finally, which shows strMsg and releases the mutex.
-                If AppSession.FK01_Initialize(True, strMsg) <> 0 Then Exit Sub
+                If FK01.FK01_Initialize(True, strMsg) <> 0 Then Exit Sub
 
-                AppSession.FK01_WriteOpeLog("起動", "")        ''起動ログ出力
+                FK01.FK01_WriteOpeLog("起動", "")        ''起動ログ出力
 
                 Dim f As New MaintenanceSalesForm
 
@@ -77,7 +77,7 @@ Module MDL_Main
                 End If
 
                 'ログイン後の事後処理（必須です）
-                AppSession.FK01_Finalize()
+                FK01.FK01_Finalize()
 
             End If
 

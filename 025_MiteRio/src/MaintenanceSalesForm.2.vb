@@ -7,7 +7,7 @@ Imports FarPoint.Win.Spread.CellType
 
 Partial Public Class MaintenanceSalesForm
 
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '非同期処理完了後に走るイベントを起動する
     Public Sub RaiseEvent_AfterBgwKick()
@@ -24,7 +24,7 @@ Partial Public Class MaintenanceSalesForm
     Private m_curCol As Integer = -1
     Private m_SpdMouseDownFlg As Boolean = False
 
-    Private m_SpdRowBakcColor_Upper As System.Drawing.Color = AppSession.gcolorLightBlue         '奇数行背景色
+    Private m_SpdRowBakcColor_Upper As System.Drawing.Color = FK01.gcolorLightBlue         '奇数行背景色
     Private m_SpdRowBakcColor_Lower As System.Drawing.Color = System.Drawing.Color.White   '偶数行背景色
 
     Private m_bAutoDenpyoBox As Boolean = False     '返還時に登録時表示する伝票の判定
@@ -77,7 +77,7 @@ Partial Public Class MaintenanceSalesForm
 
             'マスタークラスの初期化
             m_clsToksk = New CLS_M32_Toksk(gcnnMain)
-            _productTypeData = New ItemCategory(gcnnMain)
+            _productTypeData = New CLS_M62_HinSyu(gcnnMain)
 
         Catch ex As Exception
             ' GetFrame(0) of a new StackTrace is the current method, not where the exception was
@@ -115,7 +115,7 @@ Partial Public Class MaintenanceSalesForm
 
             ' A negative return stops the load with no message unless the callee filled
             ' strErrInfo.
-            intRtn = FK01_UpdateActivePG(AppSession.gstrPgID, Me.Handle, strErrInfo)
+            intRtn = FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, strErrInfo)
             If intRtn < 0 Then
                 Exit Sub
             End If
@@ -179,7 +179,7 @@ Partial Public Class MaintenanceSalesForm
                 End If
             End If
 
-            m_typHinsyu_Seibi = New ItemCategory.ItemCategoryInfo
+            m_typHinsyu_Seibi = New CLS_M62_HinSyu.gtypHinSyu
             ' All three item categories must load or the screen cannot be used. Return 15 is
             ' replaced by a message naming the missing category; other codes keep the callee's
             ' error text.
@@ -191,7 +191,7 @@ Partial Public Class MaintenanceSalesForm
                 Exit Sub
             End If
 
-            m_typHinsyu_Messon = New ItemCategory.ItemCategoryInfo
+            m_typHinsyu_Messon = New CLS_M62_HinSyu.gtypHinSyu
             intRtn = _productTypeData.GetOneHinSyu("051", m_typHinsyu_Messon, strErrInfo)
             If intRtn <> 0 Then
                 If intRtn = 15 Then
@@ -200,7 +200,7 @@ Partial Public Class MaintenanceSalesForm
                 Exit Sub
             End If
 
-            m_typHinsyu_Zenson = New ItemCategory.ItemCategoryInfo
+            m_typHinsyu_Zenson = New CLS_M62_HinSyu.gtypHinSyu
             intRtn = _productTypeData.GetOneHinSyu("052", m_typHinsyu_Zenson, strErrInfo)
             If intRtn <> 0 Then
                 If intRtn = 15 Then
@@ -365,7 +365,7 @@ Partial Public Class MaintenanceSalesForm
     Private Sub NrmCtl_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles btnMemo.KeyDown
 
         ' ドロップダウン検索
-        If ControlDefinitions.GetCustomControlIsDroppedDown(sender) = False Then
+        If CtlDef.GetCustomControlIsDroppedDown(sender) = False Then
 
             Select Case e.KeyCode
                 Case Keys.Enter
@@ -396,7 +396,7 @@ Partial Public Class MaintenanceSalesForm
 
     Private Sub txtDenNo_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtDenNo.KeyDown
 
-        Dim lst As New List(Of SeibiSalesSource.SeibiSalesRecord)
+        Dim lst As New List(Of FK03SEU.gtypFK03Seu)
 
         Select Case e.KeyCode
 
@@ -421,7 +421,7 @@ CHECK2: '↓F4、SPACEの場合は、参照ボタンと同じ処理
 
         ' lst(0) is read only when the return is 0, so a 0 return must come with at least one
         ' record.
-        Dim nSansyoRet As Integer = SeibiSalesSource.ShowSansyo(Me, lst, False, False, SeibiSalesSource.genmFK03SeuInitialCond_LogData.Include)
+        Dim nSansyoRet As Integer = FK03SEU.ShowSansyo(Me, lst, False, False, FK03SEU.genmFK03SeuInitialCond_LogData.Include)
         ' Brings this screen back to the front after the search window closes.
         Call FK01_FncToTopGamen(Me.Handle, "")
 
@@ -457,7 +457,7 @@ CHECK3: '↓ENTERキーの場合、伝票番号をチェックする
 
         '空の場合、伝票選択画面表示
         If Trim(txtDenNo.Text) = "" Then
-            Dim nRet As Integer = SeibiSalesSource.ShowSansyo(Me, lst, False, False, SeibiSalesSource.genmFK03SeuInitialCond_LogData.Include)
+            Dim nRet As Integer = FK03SEU.ShowSansyo(Me, lst, False, False, FK03SEU.genmFK03SeuInitialCond_LogData.Include)
             Call FK01_FncToTopGamen(Me.Handle, "")
 
             Select Case nRet
@@ -493,7 +493,7 @@ CHECK3: '↓ENTERキーの場合、伝票番号をチェックする
 
         Dim strErrInfo As String = ""
 
-        Dim lst As New List(Of SeibiSalesSource.SeibiSalesRecord)
+        Dim lst As New List(Of FK03SEU.gtypFK03Seu)
 
         Dim nRtn As Integer
 
@@ -507,7 +507,7 @@ CHECK3: '↓ENTERキーの場合、伝票番号をチェックする
 
             ' Return 15 means the number is not registered. It clears the fields silently, and
             ' every other nonzero code shows its message.
-            nRtn = SeibiSalesSource.GetDenpyoLstWithLog(txtDenNo.Text, lst, strErrInfo)
+            nRtn = FK03SEU.GetDenpyoLstWithLog(txtDenNo.Text, lst, strErrInfo)
 
             If nRtn = 0 Then
                 Dim nCursol As Integer = 0
@@ -622,18 +622,18 @@ CHECK3: '↓ENTERキーの場合、伝票番号をチェックする
 
     Private Sub txtEditor_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
         ' ドロップダウン検索
-        If ControlDefinitions.GetCustomControlIsDroppedDown(sender) = False Then
+        If CtlDef.GetCustomControlIsDroppedDown(sender) = False Then
             ' Keys already handled by the editor do not reach the list key handling.
             If e.Handled = True Then Exit Sub
             FncItiranKeyDown(sender, e)
         End If
     End Sub
 
-    Private Sub spd1_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles spd1.GotFocus
+    Private Sub spd1_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles Spread.GotFocus
         ShowSetumei(CType(sender, Control).Name, -1, -1)
     End Sub
 
-    Private Sub spd1_EnterCell(ByVal sender As Object, ByVal e As EnterCellEventArgs) Handles spd1.EnterCell
+    Private Sub spd1_EnterCell(ByVal sender As Object, ByVal e As EnterCellEventArgs) Handles Spread.EnterCell
         ' The flag is reset on every cell change, so it reflects only a press made after entering
         ' the current cell.
         m_SpdMouseDownFlg = False
@@ -641,16 +641,16 @@ CHECK3: '↓ENTERキーの場合、伝票番号をチェックする
         ShowEditor(e.Row, e.Column, True, False)
     End Sub
 
-    Private Sub spd1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles spd1.KeyDown
+    Private Sub spd1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Spread.KeyDown
         FncItiranKeyDown(sender, e)
     End Sub
 
-    Private Sub spd1_LeaveCell(ByVal sender As Object, ByVal e As LeaveCellEventArgs) Handles spd1.LeaveCell
+    Private Sub spd1_LeaveCell(ByVal sender As Object, ByVal e As LeaveCellEventArgs) Handles Spread.LeaveCell
         m_SpdMouseDownFlg = False
         HideEditor(True)
     End Sub
 
-    Private Sub spd1_LeftChange(ByVal sender As Object, ByVal e As LeftChangeEventArgs) Handles spd1.LeftChange
+    Private Sub spd1_LeftChange(ByVal sender As Object, ByVal e As LeftChangeEventArgs) Handles Spread.LeftChange
         If m_curEditor IsNot Nothing Then
             If m_curCol >= spd1_Main.FrozenColumnCount Then 'FrozenColumnCountとの比較は０はじまり
                 ' Only a scrollable column moves when the sheet scrolls sideways, so the editor
@@ -660,11 +660,11 @@ CHECK3: '↓ENTERキーの場合、伝票番号をチェックする
         End If
     End Sub
 
-    Private Sub spd1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles spd1.MouseDown
+    Private Sub spd1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Spread.MouseDown
         m_SpdMouseDownFlg = True
     End Sub
 
-    Private Sub spd1_TopChange(ByVal sender As Object, ByVal e As TopChangeEventArgs) Handles spd1.TopChange
+    Private Sub spd1_TopChange(ByVal sender As Object, ByVal e As TopChangeEventArgs) Handles Spread.TopChange
         If m_curEditor IsNot Nothing Then
             ' The same rule applies to rows: an editor over a frozen row does not move on vertical
             ' scrolling.

@@ -3,7 +3,7 @@ Option Explicit On
 Imports FarPoint.Win.Spread
 
 Partial Public Class MaintenanceSalesForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------
     '   クラス内定数定義
@@ -63,9 +63,9 @@ Partial Public Class MaintenanceSalesForm
 
             ' The decimal places for these three styles are read from AppSession when this runs. A
             ' later change to those settings does not reach styles already added.
-            If SpdComm.AddNamedStyle_Currency(Spread, C_STYLENAME_SUR, AppSession.gKetaSUR_SYOSU_DISP, -9999999.0, 9999999.0, True, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, CellType.LeadingZero.Yes) <> 0 Then Exit Try
-            If SpdComm.AddNamedStyle_Currency(Spread, C_STYLENAME_JUR, AppSession.gKetaJUR_SYOSU_DISP, -9999999.0, 9999999.0, True, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, CellType.LeadingZero.Yes) <> 0 Then Exit Try
-            If SpdComm.AddNamedStyle_Currency(Spread, C_STYLENAME_TANKA, AppSession.gKetaTANKA_SYOSU_DISP, -999999999.0, 999999999.0, True, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, CellType.LeadingZero.Yes) <> 0 Then Exit Try
+            If SpdComm.AddNamedStyle_Currency(Spread, C_STYLENAME_SUR, FK01.gKetaSUR_SYOSU_DISP, -9999999.0, 9999999.0, True, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, CellType.LeadingZero.Yes) <> 0 Then Exit Try
+            If SpdComm.AddNamedStyle_Currency(Spread, C_STYLENAME_JUR, FK01.gKetaJUR_SYOSU_DISP, -9999999.0, 9999999.0, True, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, CellType.LeadingZero.Yes) <> 0 Then Exit Try
+            If SpdComm.AddNamedStyle_Currency(Spread, C_STYLENAME_TANKA, FK01.gKetaTANKA_SYOSU_DISP, -999999999.0, 999999999.0, True, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, CellType.LeadingZero.Yes) <> 0 Then Exit Try
 
             SpdMakeNamedStyle = 0
         Catch ex As Exception
@@ -292,7 +292,7 @@ Partial Public Class MaintenanceSalesForm
             listIgnore.Clear()
 
             ' Because the list is empty, no control in the form is excluded.
-            ControlDefinitions.SetShortcuts(Me, Me.GcShortcut1, listIgnore.ToArray, False)
+            CtlDef.SetShortcuts(Me, Me.GcShortcut1, listIgnore.ToArray, False)
 
             SetShortcutsAll = 0
         Catch ex As Exception
@@ -324,20 +324,20 @@ Partial Public Class MaintenanceSalesForm
             PO_ErrMsg = ""
 
             'AppSessionで取得した製品コードをもとに製品情報を取得
-            If Not AppSession.gstrSEIBI_HIN_CD = "" Then
+            If Not FK01.gstrSEIBI_HIN_CD = "" Then
                 ' Both are cleared before the search, so a failed search leaves g_SeibiHin cleared
                 ' rather than holding the previous product.
                 MDL_Main.g_SeibiHin.Initialize()
-                ProductMaster.gusrFK02_Hin.Initialize()
+                FK02.gusrFK02_Hin.Initialize()
 
-                Dim typSearchCond As ProductMaster.gtypFK02_SearchCondHin = Nothing
-                If ProductMaster.FK02_Search_Hin(AppSession.gstrSEIBI_HIN_CD, False, typSearchCond, ProductMaster.ProductUsageType.SiyoAll) <> 0 Then Exit Try
+                Dim typSearchCond As FK02.gtypSearchCondHin = Nothing
+                If FK02.FK02_Search_Hin(FK01.gstrSEIBI_HIN_CD, False, typSearchCond, FK02.FK02Siyokbn.SiyoAll) <> 0 Then Exit Try
 
-                MDL_Main.g_SeibiHin = ProductMaster.gusrFK02_Hin
+                MDL_Main.g_SeibiHin = FK02.gusrFK02_Hin
             End If
             ' This runs even without a product code. The header cell is addressed by the fixed
             ' index 4, so moving columns in ColumnId does not move this title.
-            spd1_Main.ColumnHeader.Cells(0, 4).Value = AppSession.gstrKIKAKU_TITLE
+            spd1_Main.ColumnHeader.Cells(0, 4).Value = FK01.gstrKIKAKU_TITLE
 
             DispSetting_By_DenpyoKinou = 0
         Catch ex As Exception

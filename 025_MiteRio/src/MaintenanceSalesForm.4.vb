@@ -1,7 +1,7 @@
 Imports GrapeCity.Win.Editors
 
 Partial Public Class MaintenanceSalesForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "InputManコントロール関連 :スプレッド直接編集に関する処理 (SpdPgPutubuss.frmから移植)"
 
@@ -184,7 +184,7 @@ Partial Public Class MaintenanceSalesForm
         Try
             ' While a dropdown is open, the key is left to its list: nothing moves and False is
             ' returned.
-            If ControlDefinitions.GetCustomControlIsDroppedDown(sender) Then Exit Try
+            If CtlDef.GetCustomControlIsDroppedDown(sender) Then Exit Try
 
             With e
                 Select Case .KeyCode
@@ -720,7 +720,7 @@ Partial Public Class MaintenanceSalesForm
 
             ' 得意先マスタを取得
             m_Toksk.Initialize(False)
-            nRes = m_clsToksk.GetOneToksk(m_Rireki(m_nRirekiPos).TOKSK_CD, PO_ErrMsg, MasterDefs.defFindSiyoKbn.All)
+            nRes = m_clsToksk.GetOneToksk(m_Rireki(m_nRirekiPos).TOKSK_CD, PO_ErrMsg, MstDef.defFindSiyoKbn.All)
 
             ' Only 0 copies the found customer into m_Toksk. 15 still passes, leaving m_Toksk as
             ' just initialized. Any other code fails the check.

@@ -2,7 +2,7 @@ Imports FarPoint.Win.Spread
 Imports FarPoint.Win
 
 Partial Public Class MaintenanceSalesForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     'データNo
     '得意先マスタ用クラス
@@ -53,7 +53,7 @@ Partial Public Class MaintenanceSalesForm
             m_Toksk.Initialize(False)
             ' Index 0 requires at least one entry already in m_Rireki. On the history path, entry
             ' 0 is the row with the earliest MNT_YMD, because the log query is ordered by MNT_YMD.
-            nRet = m_clsToksk.GetOneToksk(m_Rireki(m_nRirekiPos).TOKSK_CD, PO_ErrMsg, MasterDefs.defFindSiyoKbn.All)
+            nRet = m_clsToksk.GetOneToksk(m_Rireki(m_nRirekiPos).TOKSK_CD, PO_ErrMsg, MstDef.defFindSiyoKbn.All)
             If nRet = 0 Then
                 m_Toksk = m_clsToksk.myData
             ElseIf nRet = 15 Then
@@ -80,7 +80,7 @@ ErrCheckQD_Exit:
     Private Function Read_DR57_SEIBIURI_HD_LOG(ByVal PI_DataNo As Integer, ByRef PO_ErrMsg As String, _
                                                Optional ByVal PI_DelOnly As Boolean = False) As Integer
         Dim nRtn As Integer = -255
-        Dim nComRtn As CommonDefs.Com01Err
+        Dim nComRtn As Com01Def.Com01Err
 
         Dim strSQL As New System.Text.StringBuilder
         Dim ds As DataSet = Nothing
@@ -116,7 +116,7 @@ ErrCheckQD_Exit:
             ' The company filter is in the join condition, not in WHERE, so the log row is kept
             ' when no inspection header matches. The ISNULL columns then hold their '' or 0
             ' defaults.
-            strSQL.AppendLine("   D53.KAISYA_CD = '" & AppSession.gstrKaiCd & "'")
+            strSQL.AppendLine("   D53.KAISYA_CD = '" & FK01.gstrKaiCd & "'")
             strSQL.AppendLine(" LEFT JOIN M50_SOUKO AS M50 ON ")
             ' The warehouse is joined on the inspection header's company code. When there is no
             ' inspection header, the warehouse name stays ''.
@@ -125,16 +125,16 @@ ErrCheckQD_Exit:
             strSQL.AppendLine(" LEFT JOIN M33_GENBA AS M33 ON ")
             strSQL.AppendLine("   M33.TOKSK_CD = D53.TOKSK_CD AND ")
             strSQL.AppendLine("   M33.GENBA_CD = D53.GENBA_CD AND ")
-            strSQL.AppendLine("   M33.KAISYA_CD = '" & AppSession.gstrKaiCd & "'")
+            strSQL.AppendLine("   M33.KAISYA_CD = '" & FK01.gstrKaiCd & "'")
             strSQL.AppendLine(" LEFT JOIN M29_TANTO AS TN ON ")
             strSQL.AppendLine("   TN.TAN_CD = SHL.TAN_CD AND ")
-            strSQL.AppendLine("   TN.KAISYA_CD = '" & AppSession.gstrKaiCd & "'")
+            strSQL.AppendLine("   TN.KAISYA_CD = '" & FK01.gstrKaiCd & "'")
             strSQL.AppendLine(" LEFT JOIN M20_JIGYOUSYO AS JG ON ")
             strSQL.AppendLine("   JG.JIGYOU_CD = SHL.JIGYOU_CD AND ")
-            strSQL.AppendLine("   JG.KAISYA_CD = '" & AppSession.gstrKaiCd & "'")
+            strSQL.AppendLine("   JG.KAISYA_CD = '" & FK01.gstrKaiCd & "'")
             strSQL.AppendLine(" LEFT JOIN M29_TANTO AS TN2 ON ")
             strSQL.AppendLine("   TN2.TAN_CD = SHL.INPMAN AND ")
-            strSQL.AppendLine("   TN2.KAISYA_CD = '" & AppSession.gstrKaiCd & "'")
+            strSQL.AppendLine("   TN2.KAISYA_CD = '" & FK01.gstrKaiCd & "'")
 
             strSQL.AppendLine("WHERE ")
             ' Every WHERE condition ends in " AND " except the company condition, which has to
@@ -144,7 +144,7 @@ ErrCheckQD_Exit:
                 'ログフラグが「削除」のデータを取得
                 strSQL.AppendLine(" SHL.LOG_FL = " & CStr(4) & " AND ")
             End If
-            strSQL.AppendLine(" SHL.KAISYA_CD = '" & AppSession.gstrKaiCd & "' ")
+            strSQL.AppendLine(" SHL.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
             strSQL.AppendLine("ORDER BY ")
             ' Ascending MNT_YMD gives the order in which the history versions are added to
@@ -153,11 +153,11 @@ ErrCheckQD_Exit:
 
             ds = New DataSet()
 
-            nComRtn = AppSession.gcnnMain.ExecuteAdapter(strSQL.ToString, ds, "")
-            If nComRtn <> CommonDefs.Com01Err.Suc Then
+            nComRtn = FK01.gcnnMain.ExecuteAdapter(strSQL.ToString, ds, "")
+            If nComRtn <> Com01Def.Com01Err.Suc Then
                 ' Inv is returned as 15 (not found) without a message. Any other failure leaves
                 ' -255 and sets the message.
-                If nComRtn = CommonDefs.Com01Err.Inv Then
+                If nComRtn = Com01Def.Com01Err.Inv Then
                     nRtn = 15
                 Else
                     PO_ErrMsg = "整備売上履歴データヘッダの読み込みに失敗しました。"
@@ -205,7 +205,7 @@ ErrCheckQD_Exit:
     ''' </summary>
     Private Function Read_DR58_SEIBIURI_BD_LOG(ByRef PO_OneHd As HistoryEntry, ByRef PO_ErrMsg As String) As Integer
         Dim nRtn As Integer = -255
-        Dim nComRtn As CommonDefs.Com01Err
+        Dim nComRtn As Com01Def.Com01Err
 
         Dim strSQL As New System.Text.StringBuilder
         Dim ds As DataSet = Nothing
@@ -241,22 +241,22 @@ ErrCheckQD_Exit:
             strSQL.AppendLine(" LEFT JOIN D54_KENSYU_BD AS D54 ON ")
             strSQL.AppendLine("   SBL.KENSYU_DATA_NO = D54.KENSYU_DATA_NO AND ")
             strSQL.AppendLine("   SBL.KENSYU_MEI_SEQ = D54.KENSYU_MEI_SEQ AND ")
-            strSQL.AppendLine("   D54.KAISYA_CD = '" & AppSession.gstrKaiCd & "'")
+            strSQL.AppendLine("   D54.KAISYA_CD = '" & FK01.gstrKaiCd & "'")
             strSQL.AppendLine(" LEFT JOIN M42_SIRSK AS SR ON ")
             strSQL.AppendLine("   SR.SIRSK_CD = D54.SIRSK_CD AND ")
-            strSQL.AppendLine("   SR.KAISYA_CD = '" & AppSession.gstrKaiCd & "'")
+            strSQL.AppendLine("   SR.KAISYA_CD = '" & FK01.gstrKaiCd & "'")
             strSQL.AppendLine(" LEFT JOIN M52_HIN AS M52 ON ")
             strSQL.AppendLine("   M52.HIN_CD = D54.HIN_CD AND ")
-            strSQL.AppendLine("   M52.KAISYA_CD = '" & AppSession.gstrKaiCd & "'")
+            strSQL.AppendLine("   M52.KAISYA_CD = '" & FK01.gstrKaiCd & "'")
             strSQL.AppendLine(" LEFT JOIN M72_SEIBI_BNR AS M72 ON ")
             strSQL.AppendLine("   M52.SEIBI_BNR_CD = M72.SEIBI_BNR_CD AND ")
-            strSQL.AppendLine("   M72.KAISYA_CD = '" & AppSession.gstrKaiCd & "'")
+            strSQL.AppendLine("   M72.KAISYA_CD = '" & FK01.gstrKaiCd & "'")
             strSQL.AppendLine(" LEFT JOIN M42_SIRSK AS M42_ME ON ")
             strSQL.AppendLine("   M42_ME.SIRSK_CD = SBL.MESSON_SIRSK_CD AND ")
-            strSQL.AppendLine("   M42_ME.KAISYA_CD = '" & AppSession.gstrKaiCd & "'")
+            strSQL.AppendLine("   M42_ME.KAISYA_CD = '" & FK01.gstrKaiCd & "'")
             strSQL.AppendLine(" LEFT JOIN M42_SIRSK AS M42_ZE ON ")
             strSQL.AppendLine("   M42_ZE.SIRSK_CD = SBL.ZENSON_SIRSK_CD AND ")
-            strSQL.AppendLine("   M42_ZE.KAISYA_CD = '" & AppSession.gstrKaiCd & "'")
+            strSQL.AppendLine("   M42_ZE.KAISYA_CD = '" & FK01.gstrKaiCd & "'")
             strSQL.AppendLine(" LEFT JOIN ( ")
             strSQL.AppendLine(" SELECT ")
             strSQL.AppendLine("  SEIBIURI_DATA_NO, ")
@@ -266,7 +266,7 @@ ErrCheckQD_Exit:
             strSQL.AppendLine(" FROM ")
             strSQL.AppendLine("  DR58_SEIBIURI_BD_SEIBI_LOG ")
             strSQL.AppendLine(" WHERE ")
-            strSQL.AppendLine("  KAISYA_CD = '" & AppSession.gstrKaiCd & "' ")
+            strSQL.AppendLine("  KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             strSQL.AppendLine(" GROUP BY ")
             strSQL.AppendLine("  SEIBIURI_DATA_NO, SEIBIURI_MEI_SEQ, MNT_YMD ")
             strSQL.AppendLine(" ) AS SBS ON ")
@@ -286,9 +286,9 @@ ErrCheckQD_Exit:
 
             ds = New DataSet()
 
-            nComRtn = AppSession.gcnnMain.ExecuteAdapter(strSQL.ToString, ds, "")
-            If nComRtn <> CommonDefs.Com01Err.Suc Then
-                If nComRtn = CommonDefs.Com01Err.Inv Then
+            nComRtn = FK01.gcnnMain.ExecuteAdapter(strSQL.ToString, ds, "")
+            If nComRtn <> Com01Def.Com01Err.Suc Then
+                If nComRtn = Com01Def.Com01Err.Inv Then
                     nRtn = 15
                 Else
                     PO_ErrMsg = "整備売上履歴データボディの読み込みに失敗しました。"
@@ -365,7 +365,7 @@ ErrCheckQD_Exit:
                                                ByVal PI_MNT_YMD As String, _
                                                ByRef PO_ErrMsg As String) As Integer
         Dim nRtn As Integer = -255
-        Dim nComRtn As CommonDefs.Com01Err
+        Dim nComRtn As Com01Def.Com01Err
 
         Dim strSQL As New System.Text.StringBuilder
         Dim ds As DataSet = Nothing
@@ -384,22 +384,22 @@ ErrCheckQD_Exit:
             strSQL.AppendLine(" DR58_SEIBIURI_BD_SEIBI_LOG AS SBSL ")
             strSQL.AppendLine(" LEFT JOIN M42_SIRSK AS SR ON ")
             strSQL.AppendLine("   SR.SIRSK_CD = SBSL.SIRSK_CD AND ")
-            strSQL.AppendLine("   SR.KAISYA_CD = '" & AppSession.gstrKaiCd & "'")
+            strSQL.AppendLine("   SR.KAISYA_CD = '" & FK01.gstrKaiCd & "'")
 
             strSQL.AppendLine("WHERE ")
             strSQL.AppendLine(" SBSL.SEIBIURI_DATA_NO = " & CStr(PO_OneBd.SEIBIURI_DATA_NO) & " AND ")
             strSQL.AppendLine(" SBSL.SEIBIURI_MEI_SEQ = " & CStr(PO_OneBd.SEIBIURI_MEI_SEQ) & " AND ")
             strSQL.AppendLine(" SBSL.MNT_YMD = '" & PI_MNT_YMD & "' AND ")
-            strSQL.AppendLine(" SBSL.KAISYA_CD = '" & AppSession.gstrKaiCd & "' ")
+            strSQL.AppendLine(" SBSL.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
             strSQL.AppendLine("ORDER BY ")
             strSQL.AppendLine(" SBSL.SEIBIURI_MEI_SEQ, SBSL.SEIBIURI_LINE_NO ")
 
             ds = New DataSet()
 
-            nComRtn = AppSession.gcnnMain.ExecuteAdapter(strSQL.ToString, ds, "")
-            If nComRtn <> CommonDefs.Com01Err.Suc Then
-                If nComRtn = CommonDefs.Com01Err.Inv Then
+            nComRtn = FK01.gcnnMain.ExecuteAdapter(strSQL.ToString, ds, "")
+            If nComRtn <> Com01Def.Com01Err.Suc Then
+                If nComRtn = Com01Def.Com01Err.Inv Then
                     nRtn = 15
                 Else
                     PO_ErrMsg = "整備売上履歴ボディ(整備詳細) の読み込みに失敗しました。"
@@ -461,7 +461,7 @@ ErrCheckQD_Exit:
     ''' </summary>
     Private Function Read_D57_SEIBIURI_HD(ByVal PI_DataNo As Integer, ByRef PO_ErrMsg As String) As Integer
         Dim nRtn As Integer = -255
-        Dim nComRtn As CommonDefs.Com01Err
+        Dim nComRtn As Com01Def.Com01Err
 
         Dim strSQL As New System.Text.StringBuilder
         Dim ds As DataSet = Nothing
@@ -497,33 +497,33 @@ ErrCheckQD_Exit:
             strSQL.AppendLine(" D57_SEIBIURI_HD AS SH ")
             strSQL.AppendLine(" LEFT JOIN D53_KENSYU_HD AS D53 ON ")
             strSQL.AppendLine("   D53.KENSYU_DATA_NO = SH.KENSYU_DATA_NO AND ")
-            strSQL.AppendLine("   D53.KAISYA_CD = '" & AppSession.gstrKaiCd & "'")
+            strSQL.AppendLine("   D53.KAISYA_CD = '" & FK01.gstrKaiCd & "'")
             strSQL.AppendLine(" LEFT JOIN M50_SOUKO AS M50 ON ")
             strSQL.AppendLine("  (D53.KAISYA_CD = M50.KAISYA_CD AND ")
             strSQL.AppendLine("   D53.SOUKO_CD = M50.SOUKO_CD) ")
             strSQL.AppendLine(" LEFT JOIN M33_GENBA AS M33 ON ")
             strSQL.AppendLine("   M33.TOKSK_CD = D53.TOKSK_CD AND ")
             strSQL.AppendLine("   M33.GENBA_CD = D53.GENBA_CD AND ")
-            strSQL.AppendLine("   M33.KAISYA_CD = '" & AppSession.gstrKaiCd & "'")
+            strSQL.AppendLine("   M33.KAISYA_CD = '" & FK01.gstrKaiCd & "'")
             strSQL.AppendLine(" LEFT JOIN M29_TANTO AS TN ON ")
             strSQL.AppendLine("   TN.TAN_CD = SH.TAN_CD AND ")
-            strSQL.AppendLine("   TN.KAISYA_CD = '" & AppSession.gstrKaiCd & "'")
+            strSQL.AppendLine("   TN.KAISYA_CD = '" & FK01.gstrKaiCd & "'")
             strSQL.AppendLine(" LEFT JOIN M20_JIGYOUSYO AS JG ON ")
             strSQL.AppendLine("   JG.JIGYOU_CD = SH.JIGYOU_CD AND ")
-            strSQL.AppendLine("   JG.KAISYA_CD = '" & AppSession.gstrKaiCd & "'")
+            strSQL.AppendLine("   JG.KAISYA_CD = '" & FK01.gstrKaiCd & "'")
             strSQL.AppendLine(" LEFT JOIN M29_TANTO AS TN2 ON ")
             strSQL.AppendLine("   TN2.TAN_CD = SH.INPMAN AND ")
-            strSQL.AppendLine("   TN2.KAISYA_CD = '" & AppSession.gstrKaiCd & "'")
+            strSQL.AppendLine("   TN2.KAISYA_CD = '" & FK01.gstrKaiCd & "'")
 
             strSQL.AppendLine("WHERE ")
             strSQL.AppendLine(" SH.SEIBIURI_DATA_NO = " & CStr(PI_DataNo) & " AND ")
-            strSQL.AppendLine(" SH.KAISYA_CD = '" & AppSession.gstrKaiCd & "' ")
+            strSQL.AppendLine(" SH.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
             ds = New DataSet()
 
-            nComRtn = AppSession.gcnnMain.ExecuteAdapter(strSQL.ToString, ds, "")
-            If nComRtn <> CommonDefs.Com01Err.Suc Then
-                If nComRtn = CommonDefs.Com01Err.Inv Then
+            nComRtn = FK01.gcnnMain.ExecuteAdapter(strSQL.ToString, ds, "")
+            If nComRtn <> Com01Def.Com01Err.Suc Then
+                If nComRtn = Com01Def.Com01Err.Inv Then
                     nRtn = 15
                 Else
                     PO_ErrMsg = "整備売上データヘッダの読み込みに失敗しました。"

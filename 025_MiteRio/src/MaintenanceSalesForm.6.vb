@@ -8,7 +8,7 @@ Imports FarPoint.Win.Spread.CellType
 
 
 Partial Public Class MaintenanceSalesForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 
 #Region "メンバー変数"
@@ -27,7 +27,7 @@ Partial Public Class MaintenanceSalesForm
     Private Function Read_D58_SEIBIURI_BD(ByRef PO_OneHd As HistoryEntry, ByRef PO_ErrMsg As String) As Integer
 
         Dim RtnVal As Integer = -255   'SQL実行結果
-        Dim Com01Err As CommonDefs.Com01Err
+        Dim Com01Err As Com01Def.Com01Err
         Dim A_strSQL As New System.Text.StringBuilder   'SQL文
         Dim A_dsData As DataSet = Nothing
         Dim A_OneD58_Bd As ItemDetail
@@ -114,10 +114,10 @@ Partial Public Class MaintenanceSalesForm
             A_dsData = New DataSet
             Com01Err = gcnnMain.ExecuteAdapter(A_strSQL.ToString, A_dsData, "")
             'データがない場合
-            If Com01Err <> CommonDefs.Com01Err.Suc Then
+            If Com01Err <> Com01Def.Com01Err.Suc Then
                 ' Inv returns 15 with an empty message. Any other failure keeps -255 and sets
                 ' PO_ErrMsg, so callers can tell the two apart.
-                If Com01Err = CommonDefs.Com01Err.Inv Then
+                If Com01Err = Com01Def.Com01Err.Inv Then
                     RtnVal = 15
                 Else
                     PO_ErrMsg = "整備売上データボディの読み込みに失敗しました。"
@@ -219,7 +219,7 @@ Partial Public Class MaintenanceSalesForm
     Private Function Read_D58_SEIBIURI_BD_SEIBI(ByRef PO_OneBd As ItemDetail, ByRef PO_ErrMsg As String) As Integer
 
         Dim RtnVal As Integer = -255     'SQL実行結果
-        Dim Com01Err As CommonDefs.Com01Err
+        Dim Com01Err As Com01Def.Com01Err
         Dim A_strSQL As New System.Text.StringBuilder   'SQL文
         Dim A_dsData As DataSet = Nothing
         Dim A_OneD52Bd_Seibi As typBd_Seibi = Nothing
@@ -254,8 +254,8 @@ Partial Public Class MaintenanceSalesForm
             A_dsData = New DataSet
             Com01Err = gcnnMain.ExecuteAdapter(A_strSQL.ToString, A_dsData, "")
             'データがない場合
-            If Com01Err <> CommonDefs.Com01Err.Suc Then
-                If Com01Err = CommonDefs.Com01Err.Inv Then
+            If Com01Err <> Com01Def.Com01Err.Suc Then
+                If Com01Err = Com01Def.Com01Err.Inv Then
                     RtnVal = 15
                 Else
                     PO_ErrMsg = "整備売上ボディ(整備詳細)  の読み込みに失敗しました。"
@@ -352,7 +352,7 @@ Partial Public Class MaintenanceSalesForm
         PO_Struct.JIGYOU_RM = CStr(PI_dr.Item("JIGYOU_RM")).Trim
         PO_Struct.MEMO = CStr(PI_dr.Item("MEMO")).Trim
         ' CType to the enum accepts any stored integer, including values with no defined member.
-        PO_Struct.LOG_FL = CType(PI_dr.Item("LOG_FL"), AppDefinitions.genmLogKbn)
+        PO_Struct.LOG_FL = CType(PI_dr.Item("LOG_FL"), FKDef.genmLogKbn)
         PO_Struct.MNT_PG_ID = CStr(PI_dr.Item("MNT_PG_ID")).Trim
         PO_Struct.MNT_PC_NM = CStr(PI_dr.Item("MNT_PC_NM")).Trim
         ' The invariant format info keeps "/" and ":" literal whatever the machine culture is. The

@@ -4,7 +4,7 @@ Option Infer On
 Imports FarPoint.Win.Spread
 
 Partial Public Class MaintenanceSalesForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' Returns 0 when every compared field matches, 50 at the first difference, and -255 with
@@ -119,14 +119,14 @@ Partial Public Class MaintenanceSalesForm
     ''' Returns 0 only when the lookup dialog returns 0. PO_SelIdx is set to 0 first so that a
     ''' cancel or an error never passes on a stale index.
     ''' </summary>
-    Private Function ShowSansyoForDenNo(ByVal PI_DataLst As List(Of SeibiSalesSource.SeibiSalesRecord), ByRef PO_SelIdx As Integer) As Integer
+    Private Function ShowSansyoForDenNo(ByVal PI_DataLst As List(Of FK03SEU.gtypFK03Seu), ByRef PO_SelIdx As Integer) As Integer
 
         Dim Ret As Integer = -255
         Dim sErr As String = ""
 
-        Dim Styles As SansyoDialog.gtypFK05ColStyles = New SansyoDialog.gtypFK05ColStyles
-        Dim DspData As List(Of SansyoDialog.gtypFK05Data) = New List(Of SansyoDialog.gtypFK05Data)
-        Dim OneData As SansyoDialog.gtypFK05Data = New SansyoDialog.gtypFK05Data
+        Dim Styles As FK05.gtypFK05ColStyles = New FK05.gtypFK05ColStyles
+        Dim DspData As List(Of FK05.gtypFK05Data) = New List(Of FK05.gtypFK05Data)
+        Dim OneData As FK05.gtypFK05Data = New FK05.gtypFK05Data
 
         Try
 
@@ -178,7 +178,7 @@ Partial Public Class MaintenanceSalesForm
                     OneData.Fld_0 = PI_DataLst(D).SEIBIURI_DATA_NO
                     ' Only deleted slips get the filled mark, so deleted and live slips can be
                     ' told apart in the list.
-                    If PI_DataLst(D).LOG_FL = AppDefinitions.genmLogKbn.Delete Then
+                    If PI_DataLst(D).LOG_FL = FKDef.genmLogKbn.Delete Then
                         OneData.Fld_1 = "■"
                     Else
                         OneData.Fld_1 = "□"
@@ -188,7 +188,7 @@ Partial Public Class MaintenanceSalesForm
                     ' Only an 8-character date is reformatted with slashes; any other length is
                     ' shown as stored.
                     If OneData.Fld_3.Length = 8 Then
-                        OneData.Fld_3 = DateFormatter.ToYMDFormat(OneData.Fld_3, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD)
+                        OneData.Fld_3 = Com06.ToYMDFormat(OneData.Fld_3, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
                     End If
                     OneData.Fld_4 = PI_DataLst(D).TOKSK_NM1
                     OneData.Fld_5 = PI_DataLst(D).GENBA_NM1
@@ -199,7 +199,7 @@ Partial Public Class MaintenanceSalesForm
             End With
 
             '-- 照会ForEx呼び出し
-            If SansyoDialog.ShowSansyo(Me, "伝票No", Styles, DspData, PO_SelIdx) <> 0 Then Exit Try
+            If FK05.ShowSansyo(Me, "伝票No", Styles, DspData, PO_SelIdx) <> 0 Then Exit Try
 
             Ret = 0
 
@@ -239,13 +239,13 @@ Partial Public Class MaintenanceSalesForm
                 lblGenbaCd.Text = .GENBA_CD
                 lblGenbaNm1.Text = .GENBA_NM1
                 lblGenbaNm2.Text = .GENBA_NM2
-                lblUriYmd.Text = DateFormatter.Com06_DayFmt(.URI_YMD)
+                lblUriYmd.Text = Com06.Com06_DayFmt(.URI_YMD)
                 lblTanCd.Text = .TAN_CD
                 lblTanRm.Text = .TAN_RM
                 BusinessNameLabel.Text = .JIGYOU_RM
-                lblHenkYmd.Text = DateFormatter.Com06_DayFmt(.HENK_YMD)
-                lblLeaseEndYmd.Text = DateFormatter.ToYMDFormat(.LEASE_END_YMD, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD)
-                lblKensyuYmd.Text = DateFormatter.ToYMDFormat(.KENSYU_YMD, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD)
+                lblHenkYmd.Text = Com06.Com06_DayFmt(.HENK_YMD)
+                lblLeaseEndYmd.Text = Com06.ToYMDFormat(.LEASE_END_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
+                lblKensyuYmd.Text = Com06.ToYMDFormat(.KENSYU_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
                 lblSoukoCd.Text = .SOUKO_CD
                 lblSoukoRm.Text = .SOUKO_RM
                 '***** メモ表示 *****'
@@ -268,13 +268,13 @@ Partial Public Class MaintenanceSalesForm
             MaintenanceDateLabel.Text = m_Rireki(m_nRirekiPos).MNT_YMD
             With lblLogFl
                 Select Case m_Rireki(m_nRirekiPos).LOG_FL
-                    Case AppDefinitions.genmLogKbn.Insert
+                    Case FKDef.genmLogKbn.Insert
                         .Text = "新規" : .ForeColor = Color.Green
-                    Case AppDefinitions.genmLogKbn.Update
+                    Case FKDef.genmLogKbn.Update
                         .Text = "修正後" : .ForeColor = Color.Blue
-                    Case AppDefinitions.genmLogKbn.Delete
+                    Case FKDef.genmLogKbn.Delete
                         .Text = "削除前" : .ForeColor = Color.Red
-                    Case AppDefinitions.genmLogKbn.CurRec
+                    Case FKDef.genmLogKbn.CurRec
                         .Text = "現在" : .ForeColor = Color.Black
                     Case Else
                         .Text = "(不明)" : .ForeColor = Color.Black

@@ -1,7 +1,7 @@
 Imports MiteRio.SpdComm
 
 Partial Public Class MaintenanceSalesForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '===============================================================================
     '   内　部　変　数

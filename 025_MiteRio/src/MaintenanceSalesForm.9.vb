@@ -10,7 +10,7 @@ Imports CATHFCommon
 
 Partial Public Class MaintenanceSalesForm
 
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "定数宣言 Module内で定義"
 
@@ -157,24 +157,24 @@ Partial Public Class MaintenanceSalesForm
     End Enum
 
     Private Enum ColumnId As Integer
-        Col1 = 0
-        Col2
-        Col3
-        Col4
-        Col5
-        Col6
-        Col7
-        Col8
-        Col9
-        Col10
-        Col11
+        TypeCheck = 0
+        Denpy_NO
+        Uriage_No
+        DATE_HEN1
+        NO
+        Hin_Cd
+        Hnnm
+        Irsu
+        Unit_CD
+        TANKA
+        Roots
         Count_Dsp
         ''' <summary>
-        ''' SpdHideFldLstIdx takes the value of Count_Dsp, placing the hidden-field column right
-        ''' after the visible ones: Col1 to Col11 are 0 to 10, SpdHideFldLstIdx is 11 and Count_All
+        ''' RowNO takes the value of Count_Dsp, placing the hidden-field column right
+        ''' after the visible ones: TypeCheck to Roots are 0 to 10, RowNO is 11 and Count_All
         ''' is 12. Adding a visible column shifts both.
         ''' </summary>
-        SpdHideFldLstIdx = Count_Dsp
+        RowNO = Count_Dsp
         Count_All
     End Enum
 
@@ -242,7 +242,7 @@ Partial Public Class MaintenanceSalesForm
         Dim KENSYU_YMD As String
         Dim LEASE_END_YMD As String
         Dim MEMO As String
-        Dim LOG_FL As AppDefinitions.genmLogKbn
+        Dim LOG_FL As FKDef.genmLogKbn
         Dim MNT_PG_ID As String
         Dim MNT_PC_NM As String
         Dim MNT_YMD As String

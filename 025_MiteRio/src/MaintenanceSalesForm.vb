@@ -5,7 +5,7 @@ Imports FarPoint.Win
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class MaintenanceSalesForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
     '---------------------------------------------------------------------------------------------------
     '   Styleの定数定義
     '---------------------------------------------------------------------------------------------------
@@ -45,7 +45,7 @@ Partial Public Class MaintenanceSalesForm
     ''' <summary>得意先</summary>
     Private m_clsToksk As CLS_M32_Toksk
     ''' <summary>品種</summary>
-    Private _productTypeData As ItemCategory
+    Private _productTypeData As CLS_M62_HinSyu
 
     ''' <summary>現在の呼び出し位置にある通し番号</summary>
     Private m_nRirekiPos As Integer
@@ -58,11 +58,11 @@ Partial Public Class MaintenanceSalesForm
     Private m_fntUnBold As Font
 
     ''' <summary>整備品種</summary>
-    Private m_typHinsyu_Seibi As ItemCategory.ItemCategoryInfo
+    Private m_typHinsyu_Seibi As CLS_M62_HinSyu.gtypHinSyu
     ''' <summary>メッソン品種</summary>
-    Private m_typHinsyu_Messon As ItemCategory.ItemCategoryInfo
+    Private m_typHinsyu_Messon As CLS_M62_HinSyu.gtypHinSyu
     ''' <summary>前掃品種</summary>
-    Private m_typHinsyu_Zenson As ItemCategory.ItemCategoryInfo
+    Private m_typHinsyu_Zenson As CLS_M62_HinSyu.gtypHinSyu
 
     ''' <summary>終端(非同期処理の終了をデリゲートで分離)</summary>
     Private Event AfterBgwKick As AfterBgwKickEventHandler

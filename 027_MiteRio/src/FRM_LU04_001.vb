@@ -73,7 +73,7 @@ Partial Public Class FRM_LU04_001
     ''' Together with the ID above, this names the entry program started from the program directory.
     ''' The ID is also used for the permission lookup and the running check.
     ''' </summary>
-    Private Const C_KENINP_EXENAME As String = "SeldaFen_D53.exe"
+    Private Const C_KENINP_EXENAME As String = "FkHb_D53.exe"
 
     ' エクセル出力関連
     Private Const C_XLS_SHEET_NM As String = "検収一覧表"

@@ -1,6 +1,6 @@
 Imports System.Text
 
-Module MDL_FK26_SEIQ
+Public Module MDL_FK26_SEIQ
 
     Public Const C_JYU_NO As String = "9999999999"      'システム的にありえない受注番号
 

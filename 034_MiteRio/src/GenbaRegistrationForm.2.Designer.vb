@@ -1,5 +1,5 @@
 Partial Class GenbaRegistrationForm
-    Inherits MiteRio.ClientFormBase
+    Inherits MiteRio.FRM_COM01_001
 
     Friend WithEvents pnlItiran As System.Windows.Forms.Panel
     Friend WithEvents detailPanel As System.Windows.Forms.Panel

@@ -1,7 +1,7 @@
 Imports GrapeCity.Win.Editors
 
 Partial Public Class GenbaRegistrationForm
-    Inherits ClientFormBase
+    Inherits FRM_COM01_001
 
 #Region "SubCangeMode"
 

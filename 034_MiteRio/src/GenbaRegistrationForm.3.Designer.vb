@@ -1,5 +1,5 @@
 Partial Class GenbaRegistrationForm
-    Inherits MiteRio.ClientFormBase
+    Inherits MiteRio.FRM_COM01_001
 
     Friend WithEvents txtNm1 As Ctl_GcColorText
     Friend WithEvents txtRm As Ctl_GcColorText

@@ -4,7 +4,7 @@ Imports GrapeCity.Win.Editors
 Imports FarPoint.Win.Spread
 
 Partial Public Class GenbaRegistrationForm
-    Inherits ClientFormBase
+    Inherits FRM_COM01_001
 
 #Region "定数定義"
     ' 削除チェックボックス用スタイル

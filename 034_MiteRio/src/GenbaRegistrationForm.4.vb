@@ -2,7 +2,7 @@ Imports GrapeCity.Win.Editors
 Imports FarPoint.Win.Spread
 
 Partial Public Class GenbaRegistrationForm
-    Inherits ClientFormBase
+    Inherits FRM_COM01_001
 
     'スタイル名
 

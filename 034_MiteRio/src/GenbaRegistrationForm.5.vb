@@ -1,7 +1,7 @@
 Option Explicit On
 
 Partial Public Class GenbaRegistrationForm
-    Inherits MiteRio.ClientFormBase
+    Inherits MiteRio.FRM_COM01_001
 
     'グリッド処理用変数　2013/5/10 ADD START
 
@@ -356,7 +356,7 @@ RtnErr:
             Else
                 If lblMode.Text = "修正" Then
                     ' Only a change to a usage other than Siyo triggers the leftover record check.
-                    If CInt(Me.UsageCombo.SelectedItem.Tag) <> MstDef.defSiyoKbn.Siyo Then
+                    If CInt(Me.UsageCombo.SelectedItem.Tag) <> FKDef.genmSiyoKbn.SiyoOn Then
                         '使用中から廃止区分への移行なら残存データ（見積・受入・出荷）チェック
                         '過去に１度でも会社コード・得意先コード・現場コードが入力された処理が
                         '　行われていないか。過去になければOK
@@ -672,7 +672,7 @@ RtnErr:
         txtCd.Text = ""                                       '現場ブロック
         txtCd.ReadOnly = False                               '現場ブロックの読取専用を解除
         ' A new site starts with usage set to Siyo.
-        UsageCombo.SelectedIndex = MstDef.GetValListIdx(m_listSiyoKbn, MstDef.defSiyoKbn.Siyo) '使用区分初期値は「使用」
+        UsageCombo.SelectedIndex = MstDef.GetValListIdx(m_listSiyoKbn, FKDef.genmSiyoKbn.SiyoOn) '使用区分初期値は「使用」
         ModifiedDateLabel.Text = ""                                       '登録担当者・事業所ブロック更新日付
         lblInpman.Text = ""                                           '登録担当者・事業所ブロック登録担当者
         lblCnter.Text = "0回"                                   '登録担当者・事業所ブロック更新カウンター

@@ -5,7 +5,7 @@ Imports FarPoint.Win.Spread.CellType
 Imports MiteRio.WinUtil
 
 Partial Public Class GenbaRegistrationForm
-    Inherits ClientFormBase
+    Inherits FRM_COM01_001
 
     '■初期表示サイズの保存
 

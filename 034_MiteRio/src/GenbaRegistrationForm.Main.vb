@@ -1,5 +1,5 @@
 Partial Public Class GenbaRegistrationForm
-    Inherits MiteRio.ClientFormBase
+    Inherits MiteRio.FRM_COM01_001
 
     Private m_SpdMouseDownFlg As Boolean = False
 

@@ -10,7 +10,7 @@ Imports MiteRio.CLS_M33_Genba
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class GenbaRegistrationForm
-    Inherits ClientFormBase
+    Inherits FRM_COM01_001
 
     'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
     <System.Diagnostics.DebuggerNonUserCode()> _

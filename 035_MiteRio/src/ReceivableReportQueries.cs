@@ -1,20 +1,12 @@
-using System;
+﻿using System;
 using System.Text;
-using FarPoint.Win.Spread.CellTypeJ;
-using FarPoint.Win.SpreadJ;
 using System.Windows.Forms;
 using System.Data.Common;
 using System.Data.SqlClient;
-using VBReport.Viewer.Win.Preview;
-using VBReport.Document;
-using VBReport.Common.Const;
-using VBReport.Document.Format;
-using VBReport.Shared;
 using System.Runtime.CompilerServices;
-using VBReport.Document.Convert;
-using VBReport.Common;
 using Microsoft.VisualBasic.CompilerServices;
 using MiteRio;
+namespace MiteRio;
 
 static partial class ReceivableReportQueries
 {
@@ -365,6 +357,7 @@ static partial class ReceivableReportQueries
     {
         Yotei
         , Jisseki
+        , Zenkai
 
     }
 

@@ -1,6 +1,6 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class FRM_LG03_001
-    Inherits FKCOMMON.FRM_COM01_001
+    Inherits FRM_COM01_001
 
     'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
     <System.Diagnostics.DebuggerNonUserCode()> _
@@ -24,24 +24,24 @@ Partial Class FRM_LG03_001
         Dim SheetSkin2 As FarPoint.Win.Spread.SheetSkin = New FarPoint.Win.Spread.SheetSkin("FKCommonSkin", System.Drawing.SystemColors.AppWorkspace, System.Drawing.Color.White, System.Drawing.Color.Black, System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer)), FarPoint.Win.Spread.GridLines.Vertical, System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer)), System.Drawing.Color.Empty, System.Drawing.Color.Black, System.Drawing.Color.Empty, System.Drawing.Color.FromArgb(CType(CType(204, Byte), Integer), CType(CType(51, Byte), Integer), CType(CType(51, Byte), Integer)), System.Drawing.Color.White, System.Drawing.Color.Empty, System.Drawing.Color.Empty, False, False, False, False, False, True, False, True, "HeaderDefault", "HeaderDefault", "HeaderDefault", "DataAreaDefault", "HeaderDefault")
         Dim SheetSkin1 As FarPoint.Win.Spread.SheetSkin = New FarPoint.Win.Spread.SheetSkin("FKLineSkin", System.Drawing.SystemColors.AppWorkspace, System.Drawing.Color.White, System.Drawing.Color.Black, System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer)), FarPoint.Win.Spread.GridLines.Vertical, System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer)), System.Drawing.Color.Empty, System.Drawing.Color.Black, System.Drawing.Color.Empty, System.Drawing.Color.FromArgb(CType(CType(204, Byte), Integer), CType(CType(51, Byte), Integer), CType(CType(51, Byte), Integer)), System.Drawing.Color.White, System.Drawing.Color.Empty, System.Drawing.Color.Empty, False, False, False, False, False, True, False, True, "HeaderDefault", "HeaderDefault", "HeaderDefault", "DataAreaDefault", "HeaderDefault")
         Me.Panel1 = New System.Windows.Forms.Panel
-        Me.chkKihonKin = New FKCOMMON.Ctl_ColorCheck
-        Me.chkHihyoji = New FKCOMMON.Ctl_ColorCheck
-        Me.cboJigyou = New FKCOMMON.Ctl_GcColorCombo(Me.components)
+        Me.chkKihonKin = New Ctl_ColorCheck
+        Me.chkHihyoji = New Ctl_ColorCheck
+        Me.cboJigyou = New Ctl_GcColorCombo(Me.components)
         Me.Label7 = New System.Windows.Forms.Label
         Me.Label71 = New System.Windows.Forms.Label
-        Me.txtJyuNoFr = New FKCOMMON.Ctl_GcColorText(Me.components)
+        Me.txtJyuNoFr = New Ctl_GcColorText(Me.components)
         Me.DropDownButton11 = New GrapeCity.Win.Editors.DropDownButton
-        Me.txtJyuNoTo = New FKCOMMON.Ctl_GcColorText(Me.components)
+        Me.txtJyuNoTo = New Ctl_GcColorText(Me.components)
         Me.DropDownButton12 = New GrapeCity.Win.Editors.DropDownButton
         Me.lblHinNm = New System.Windows.Forms.Label
         Me.Label5 = New System.Windows.Forms.Label
         Me.lblHinBnrNm2 = New System.Windows.Forms.Label
         Me.lblHinBnrNm1 = New System.Windows.Forms.Label
-        Me.txtKikanTo = New FKCOMMON.Ctl_GcColorDate(Me.components)
-        Me.txtKikanFr = New FKCOMMON.Ctl_GcColorDate(Me.components)
-        Me.txtHinCd = New FKCOMMON.Ctl_GcCdBox(Me.components)
-        Me.txtHinBnrCd2 = New FKCOMMON.Ctl_GcCdBox(Me.components)
-        Me.txtHinBnrCd1 = New FKCOMMON.Ctl_GcCdBox(Me.components)
+        Me.txtKikanTo = New Ctl_GcColorDate(Me.components)
+        Me.txtKikanFr = New Ctl_GcColorDate(Me.components)
+        Me.txtHinCd = New Ctl_GcCdBox(Me.components)
+        Me.txtHinBnrCd2 = New Ctl_GcCdBox(Me.components)
+        Me.txtHinBnrCd1 = New Ctl_GcCdBox(Me.components)
         Me.btnSyosai = New System.Windows.Forms.Button
         Me.btnSearch = New System.Windows.Forms.Button
         Me.Label2 = New System.Windows.Forms.Label
@@ -359,11 +359,11 @@ Partial Class FRM_LG03_001
         Me.txtHinCd.orgLabelNm2 = Nothing
         Me.txtHinCd.orgLabelRm = Me.lblHinNm
         Me.txtHinCd.orgNeedKeyDownSansyo = True
-        Me.txtHinCd.orgNeedTanpinFl = AppDefinitions.genmFindTapinFl.Need
+        Me.txtHinCd.orgNeedTanpinFl = FKDef.genmFindTapinFl.Need
         Me.txtHinCd.orgNeedValidCheck = True
         Me.txtHinCd.orgNeedZaikoYou = True
         Me.txtHinCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
-        Me.txtHinCd.orgTargetMaster = FKCOMMON.Ctl_GcCdBox.CdBoxMstType.Hin
+        Me.txtHinCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Hin
         Me.txtHinCd.orgTokskCdText = Nothing
         Me.txtHinCd.Size = New System.Drawing.Size(126, 19)
         Me.txtHinCd.TabIndex = 5
@@ -393,11 +393,11 @@ Partial Class FRM_LG03_001
         Me.txtHinBnrCd2.orgLabelNm2 = Nothing
         Me.txtHinBnrCd2.orgLabelRm = Me.lblHinBnrNm2
         Me.txtHinBnrCd2.orgNeedKeyDownSansyo = True
-        Me.txtHinBnrCd2.orgNeedTanpinFl = AppDefinitions.genmFindTapinFl.All
+        Me.txtHinBnrCd2.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
         Me.txtHinBnrCd2.orgNeedValidCheck = True
         Me.txtHinBnrCd2.orgNeedZaikoYou = False
         Me.txtHinBnrCd2.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
-        Me.txtHinBnrCd2.orgTargetMaster = FKCOMMON.Ctl_GcCdBox.CdBoxMstType.HinBnr2
+        Me.txtHinBnrCd2.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr2
         Me.txtHinBnrCd2.orgTokskCdText = Nothing
         Me.txtHinBnrCd2.Size = New System.Drawing.Size(57, 19)
         Me.txtHinBnrCd2.TabIndex = 4
@@ -427,11 +427,11 @@ Partial Class FRM_LG03_001
         Me.txtHinBnrCd1.orgLabelNm2 = Nothing
         Me.txtHinBnrCd1.orgLabelRm = Me.lblHinBnrNm1
         Me.txtHinBnrCd1.orgNeedKeyDownSansyo = True
-        Me.txtHinBnrCd1.orgNeedTanpinFl = AppDefinitions.genmFindTapinFl.All
+        Me.txtHinBnrCd1.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
         Me.txtHinBnrCd1.orgNeedValidCheck = True
         Me.txtHinBnrCd1.orgNeedZaikoYou = False
         Me.txtHinBnrCd1.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
-        Me.txtHinBnrCd1.orgTargetMaster = FKCOMMON.Ctl_GcCdBox.CdBoxMstType.HinBnr1
+        Me.txtHinBnrCd1.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr1
         Me.txtHinBnrCd1.orgTokskCdText = Nothing
         Me.txtHinBnrCd1.Size = New System.Drawing.Size(57, 19)
         Me.txtHinBnrCd1.TabIndex = 3
@@ -892,33 +892,33 @@ Partial Class FRM_LG03_001
     Friend WithEvents btnSearch As System.Windows.Forms.Button
     Friend WithEvents lblHinBnr1Title As System.Windows.Forms.Label
     Friend WithEvents lblHinBnrNm1 As System.Windows.Forms.Label
-    Friend WithEvents txtHinBnrCd1 As FKCOMMON.Ctl_GcCdBox
-    Friend WithEvents txtKikanFr As FKCOMMON.Ctl_GcColorDate
+    Friend WithEvents txtHinBnrCd1 As Ctl_GcCdBox
+    Friend WithEvents txtKikanFr As Ctl_GcColorDate
     Friend WithEvents XlsxReport1 As AdvanceSoftware.VBReport.CellReport
     Friend WithEvents GcShortcut1 As GrapeCity.Win.Editors.GcShortcut
     Friend WithEvents pnl2 As System.Windows.Forms.Panel
     Friend WithEvents Label5 As System.Windows.Forms.Label
-    Friend WithEvents txtKikanTo As FKCOMMON.Ctl_GcColorDate
+    Friend WithEvents txtKikanTo As Ctl_GcColorDate
     Friend WithEvents pnlDenpyo As System.Windows.Forms.Panel
     Friend WithEvents lblHin As System.Windows.Forms.Label
     Friend WithEvents spdDenpyo As FarPoint.Win.Spread.FpSpread
     Friend WithEvents spdDenpyo_Sheet1 As FarPoint.Win.Spread.SheetView
     Friend WithEvents Splitter1 As System.Windows.Forms.Splitter
     Friend WithEvents lblHinNm As System.Windows.Forms.Label
-    Friend WithEvents txtHinCd As FKCOMMON.Ctl_GcCdBox
+    Friend WithEvents txtHinCd As Ctl_GcCdBox
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents Label7 As System.Windows.Forms.Label
     Friend WithEvents Label71 As System.Windows.Forms.Label
-    Friend WithEvents txtJyuNoFr As FKCOMMON.Ctl_GcColorText
+    Friend WithEvents txtJyuNoFr As Ctl_GcColorText
     Friend WithEvents DropDownButton11 As GrapeCity.Win.Editors.DropDownButton
-    Friend WithEvents txtJyuNoTo As FKCOMMON.Ctl_GcColorText
+    Friend WithEvents txtJyuNoTo As Ctl_GcColorText
     Friend WithEvents DropDownButton12 As GrapeCity.Win.Editors.DropDownButton
-    Friend WithEvents cboJigyou As FKCOMMON.Ctl_GcColorCombo
+    Friend WithEvents cboJigyou As Ctl_GcColorCombo
     Friend WithEvents Label3 As System.Windows.Forms.Label
     Friend WithEvents lblHinBnrNm2 As System.Windows.Forms.Label
-    Friend WithEvents txtHinBnrCd2 As FKCOMMON.Ctl_GcCdBox
+    Friend WithEvents txtHinBnrCd2 As Ctl_GcCdBox
     Friend WithEvents lblHinBnr2Title As System.Windows.Forms.Label
-    Friend WithEvents chkKihonKin As FKCOMMON.Ctl_ColorCheck
-    Friend WithEvents chkHihyoji As FKCOMMON.Ctl_ColorCheck
+    Friend WithEvents chkKihonKin As Ctl_ColorCheck
+    Friend WithEvents chkHihyoji As Ctl_ColorCheck
 
 End Class

@@ -19,7 +19,7 @@ Imports MiteRio.ShipmentReportData
 Imports MiteRio.MDL_LG03_Main
 
 Public Class FRM_LG03_001
-    Inherits FKCOMMON.FRM_COM01_001
+    Inherits FRM_COM01_001
 
 #Region "定数"
     Const C_STYLENAME_TEXT As String = "styText"
@@ -215,10 +215,10 @@ Public Class FRM_LG03_001
             lblHinNm.Text = ""
 
             '商品分類を初期化
-            Me.lblHinBnr1Title.Text = AppGlobals.gstrHIN_BNR1
+            Me.lblHinBnr1Title.Text = gstrHIN_BNR1
             Me.txtHinBnrCd1.Text = ""
             Me.lblHinBnrNm1.Text = ""
-            Me.lblHinBnr2Title.Text = AppGlobals.gstrHIN_BNR2
+            Me.lblHinBnr2Title.Text = gstrHIN_BNR2
             Me.txtHinBnrCd2.Text = ""
             Me.lblHinBnrNm2.Text = ""
 
@@ -1447,7 +1447,7 @@ ProcEnd:
             v_rpt.Cell("**会社コード", 0, 0).Value = gstrKaiCd
             v_rpt.Cell("**会社略名", 0, 0).Value = gstrKaiRyk
             v_rpt.Cell("**条件", 0, 0).Value = "期間：" & Com06_DayFmt(m_Joken.KikanFr) & "～" & Com06_DayFmt(m_Joken.KikanTo) & _
-                        " " & AppGlobals.gstrHIN_BNR1 & "：" & txtHinBnrCd1.Text & " " & lblHinBnrNm1.Text & AppGlobals.gstrHIN_BNR2 & "：" & txtHinBnrCd2.Text & " " & lblHinBnrNm2.Text & "商品コード：" & m_Joken.HinCd & "受注No：" & m_Joken.JyuNoFr & "～" & m_Joken.JyuNoTo & " "
+                        " " & gstrHIN_BNR1 & "：" & txtHinBnrCd1.Text & " " & lblHinBnrNm1.Text & gstrHIN_BNR2 & "：" & txtHinBnrCd2.Text & " " & lblHinBnrNm2.Text & "商品コード：" & m_Joken.HinCd & "受注No：" & m_Joken.JyuNoFr & "～" & m_Joken.JyuNoTo & " "
 
             'スプレッド（期間）をエクセルにコピーする
             Dim colFrom As Integer      '期間の最終列
@@ -1617,7 +1617,7 @@ ProcEnd:
     End Function
 
     Private Sub XlsxReport1_Error(sender As Object, e As AdvanceSoftware.VBReport.ReportErrorEventArgs) Handles XlsxReport1.Error
-        Call FKCOMMON.Com02.Com02_JudgeVBReportError(Me.XlsxReport1, e)
+        Call Com02.Com02_JudgeVBReportError(Me.XlsxReport1, e)
     End Sub
 
 #End Region
@@ -1875,9 +1875,9 @@ ProcEnd:
 
                     ' Closes any lookup still open before opening a new one. Only the first
                     ' returned order number is used.
-                    Call EndSansyo()
+                    Call FK03Jyu.EndSansyo()
 
-                    If ShowSansyo(Me, ListSet_SansyoRet, genmFK03InitialCond_SyukkaFl.Any, False, False, genmFK03JyuInitialCond_LogData.OutOfUse) = 0 Then
+                    If FK03Jyu.ShowSansyo(Me, ListSet_SansyoRet, genmFK03InitialCond_SyukkaFl.Any, False, False, genmFK03JyuInitialCond_LogData.OutOfUse) = 0 Then
                         '受注番号をセット
                         ctlTxtJyuNo.Text = CStr(ListSet_SansyoRet(0).JYU_NO)
                     End If

@@ -71,7 +71,7 @@ Public Class RentalConfirmationForm
         Try
             ' The operation is logged before anything is saved, so it is recorded even when
             ' saving fails.
-            Call AppGlobals.FK01_WriteOpeLog("設定", "詳細設定の保存")
+            Call FK01_WriteOpeLog("設定", "詳細設定の保存")
 
             '設定を退避
             If SetJoken(Msg) < 0 Then
@@ -82,11 +82,11 @@ Public Class RentalConfirmationForm
             ' SetJoken must run first, because these calls save the module values, not the
             ' swatches. ToArgb is saved as signed decimal text, e.g. opaque RGB(153,221,187)
             ' becomes "-6693445".
-            Call AppGlobals.FK01_WriteUnyoInfo("LG03", "", "ColorMitumori", MDL_LG03_Main.m_colorMitumori.ToArgb.ToString, Msg, True, True, "", "", "", "")
-            Call AppGlobals.FK01_WriteUnyoInfo("LG03", "", "ColorJyuYoyaku", MDL_LG03_Main.m_colorJyuYoyaku.ToArgb.ToString, Msg, True, True, "", "", "", "")
-            Call AppGlobals.FK01_WriteUnyoInfo("LG03", "", "ColorJyuZan", MDL_LG03_Main.m_colorJyuZan.ToArgb.ToString, Msg, True, True, "", "", "", "")
-            Call AppGlobals.FK01_WriteUnyoInfo("LG03", "", "ColorJyuSumi", MDL_LG03_Main.m_colorJyuSumi.ToArgb.ToString, Msg, True, True, "", "", "", "")
-            Call AppGlobals.FK01_WriteUnyoInfo("LG03", "", "ColorHenSumi", MDL_LG03_Main.m_colorHenSumi.ToArgb.ToString, Msg, True, True, "", "", "", "")
+            Call FK01_WriteUnyoInfo("LG03", "", "ColorMitumori", MDL_LG03_Main.m_colorMitumori.ToArgb.ToString, Msg, True, True, "", "", "", "")
+            Call FK01_WriteUnyoInfo("LG03", "", "ColorJyuYoyaku", MDL_LG03_Main.m_colorJyuYoyaku.ToArgb.ToString, Msg, True, True, "", "", "", "")
+            Call FK01_WriteUnyoInfo("LG03", "", "ColorJyuZan", MDL_LG03_Main.m_colorJyuZan.ToArgb.ToString, Msg, True, True, "", "", "", "")
+            Call FK01_WriteUnyoInfo("LG03", "", "ColorJyuSumi", MDL_LG03_Main.m_colorJyuSumi.ToArgb.ToString, Msg, True, True, "", "", "", "")
+            Call FK01_WriteUnyoInfo("LG03", "", "ColorHenSumi", MDL_LG03_Main.m_colorHenSumi.ToArgb.ToString, Msg, True, True, "", "", "", "")
 
             Me.DialogResult = Windows.Forms.DialogResult.OK
             Me.Close()
@@ -123,7 +123,7 @@ Public Class RentalConfirmationForm
 
         Try
 
-            Dim Joken As MDL_LG03_Main.STR_JOKEN = MDL_LG03_Main.m_Joken
+            Dim Joken As ShipmentReportData.Joken = MDL_LG03_Main.m_Joken
 
             rtn = 0
 
@@ -151,7 +151,7 @@ Public Class RentalConfirmationForm
 
         Try
 
-            Dim Joken As MDL_LG03_Main.STR_JOKEN = MDL_LG03_Main.m_Joken
+            Dim Joken As ShipmentReportData.Joken = MDL_LG03_Main.m_Joken
 
             'moduleへ設定
             MDL_LG03_Main.m_colorMitumori = Me.lblColorMitumori.BackColor

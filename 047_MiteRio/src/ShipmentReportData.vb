@@ -45,7 +45,7 @@ Module ShipmentReportData
             HinBnrCd2 = ""
             ' The business code filter starts as gstrInpJigyou only when the setting is TanJigyou.
             ' Otherwise it starts empty and does not filter.
-            If gunyKNSK_INIT_URI_HIN = AppDefinitions.genmKnskInitUriHin.TanJigyou Then
+            If gunyKNSK_INIT_URI_HIN = FKDef.genmKnskInitUriHin.TanJigyou Then
                 JigyoCd_Hin = gstrInpJigyou
             Else
                 JigyoCd_Hin = ""
@@ -62,12 +62,12 @@ Module ShipmentReportData
         ''' </summary>
         Public Sub SetKikanFr(PI_ymd As String)
             KikanFr = PI_ymd
-            dateKikanFr = CommonDateHelper.Com06_ToDate(KikanFr, False)
+            dateKikanFr = Com06_ToDate(KikanFr, False)
         End Sub
 
         Public Sub SetKikanTo(PI_ymd As String)
             KikanTo = PI_ymd
-            dateKikanTo = CommonDateHelper.Com06_ToDate(KikanTo, False)
+            dateKikanTo = Com06_ToDate(KikanTo, False)
         End Sub
 
     End Structure

@@ -20,11 +20,11 @@ Public Class FRM_LZ04_002
             CtlDef.SetShortcuts(Me, GcShortcut1, Nothing, True)
 
             '品区分名称の表示
-            lblHinKbnNm1.Text = GlobalSettings.gstrHIN_KBN1
-            lblHinKbnNm2.Text = GlobalSettings.gstrHIN_KBN2
-            lblHinKbnNm3.Text = GlobalSettings.gstrHIN_KBN3
-            lblHinKbnNm4.Text = GlobalSettings.gstrHIN_KBN4
-            lblHinKbnNm5.Text = GlobalSettings.gstrHIN_KBN5
+            lblHinKbnNm1.Text = gstrHIN_KBN1
+            lblHinKbnNm2.Text = gstrHIN_KBN2
+            lblHinKbnNm3.Text = gstrHIN_KBN3
+            lblHinKbnNm4.Text = gstrHIN_KBN4
+            lblHinKbnNm5.Text = gstrHIN_KBN5
 
             '画面項目の初期化
             If InitControl(strErrMsg) < 0 Then
@@ -40,7 +40,7 @@ Public Class FRM_LZ04_002
             Dim wkLastPrn As String = ""    '2021/02/10
 
             '前回のプリンター名の読込
-            If Com05.Com05_IniGet(GlobalSettings.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", wkPrn) = 0 And wkPrn <> "" Then
+            If Com05.Com05_IniGet(gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", wkPrn) = 0 And wkPrn <> "" Then
                 ' The saved name is used only when the INI read returns 0 and gives a non-empty
                 ' value.
                 wkLastPrn = Trim(wkPrn)
@@ -148,7 +148,7 @@ Public Class FRM_LZ04_002
             End If
 
             '選択したプリンタ名
-            Com05.Com05_IniSet(GlobalSettings.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", cboPrinter.SelectedItem.Text)
+            Com05.Com05_IniSet(gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", cboPrinter.SelectedItem.Text)
 
             ' OK is set only after the conditions and the printer name are stored. Cancel closes
             ' without touching m_Joken.

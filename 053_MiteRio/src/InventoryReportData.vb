@@ -42,8 +42,8 @@ Module InventoryReportData
 
             SoukoCd = ""
             ' The default warehouse is the one registered for the business unit in gstrInpJigyou.
-            BusinessLookup.FK02_Search_Jigyou(gstrInpJigyou, False)
-            SoukoCd = BusinessLookup.gusrFK02_Jigyou.SOUKO_CD
+            FK02.FK02_Search_Jigyou(gstrInpJigyou, False)
+            SoukoCd = FK02.gusrFK02_Jigyou.SOUKO_CD
 
             KensyuNoFr = ""
             KensyuNoTo = ""
@@ -227,19 +227,19 @@ Module InventoryReportData
             sqlwk.Length = 0
 
             If m_Joken.SoukoKbn_Jisya Then
-                sqlwk.AppendLine(" M50.SOUKO_KBN = " & CInt(FKCommon.en_Soukotype.Jisya) & " ")
+                sqlwk.AppendLine(" M50.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Jisya) & " ")
             End If
             If m_Joken.SoukoKbn_ZaikoNotNeed Then
                 If sqlwk.Length <> 0 Then sqlwk.Append(" OR ")
-                sqlwk.AppendLine(" M50.SOUKO_KBN = " & CInt(FKCommon.en_Soukotype.ZaikoNotNeed) & " ")
+                sqlwk.AppendLine(" M50.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.ZaikoNotNeed) & " ")
             End If
             If m_Joken.SoukoKbn_Azuke Then
                 If sqlwk.Length <> 0 Then sqlwk.Append(" OR ")
-                sqlwk.AppendLine(" M50.SOUKO_KBN = " & CInt(FKCommon.en_Soukotype.Azuke) & " ")
+                sqlwk.AppendLine(" M50.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Azuke) & " ")
             End If
             If m_Joken.SoukoKbn_Azukari Then
                 If sqlwk.Length <> 0 Then sqlwk.Append(" OR ")
-                sqlwk.AppendLine(" M50.SOUKO_KBN = " & CInt(FKCommon.en_Soukotype.Azukari) & " ")
+                sqlwk.AppendLine(" M50.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Azukari) & " ")
             End If
 
             If sqlwk.Length <> 0 Then
@@ -621,19 +621,19 @@ Module InventoryReportData
             sqlwk.Length = 0
 
             If m_Joken.SoukoKbn_Jisya Then
-                sqlwk.AppendLine(" M50.SOUKO_KBN = " & CInt(FKCommon.en_Soukotype.Jisya) & " ")
+                sqlwk.AppendLine(" M50.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Jisya) & " ")
             End If
             If m_Joken.SoukoKbn_ZaikoNotNeed Then
                 If sqlwk.Length <> 0 Then sqlwk.Append(" OR ")
-                sqlwk.AppendLine(" M50.SOUKO_KBN = " & CInt(FKCommon.en_Soukotype.ZaikoNotNeed) & " ")
+                sqlwk.AppendLine(" M50.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.ZaikoNotNeed) & " ")
             End If
             If m_Joken.SoukoKbn_Azuke Then
                 If sqlwk.Length <> 0 Then sqlwk.Append(" OR ")
-                sqlwk.AppendLine(" M50.SOUKO_KBN = " & CInt(FKCommon.en_Soukotype.Azuke) & " ")
+                sqlwk.AppendLine(" M50.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Azuke) & " ")
             End If
             If m_Joken.SoukoKbn_Azukari Then
                 If sqlwk.Length <> 0 Then sqlwk.Append(" OR ")
-                sqlwk.AppendLine(" M50.SOUKO_KBN = " & CInt(FKCommon.en_Soukotype.Azukari) & " ")
+                sqlwk.AppendLine(" M50.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Azukari) & " ")
             End If
 
             If sqlwk.Length <> 0 Then
@@ -739,19 +739,19 @@ Module InventoryReportData
             sqlwk.Length = 0
 
             If m_Joken.SoukoKbn_Jisya Then
-                sqlwk.AppendLine(" M50.SOUKO_KBN = " & CInt(FKCommon.en_Soukotype.Jisya) & " ")
+                sqlwk.AppendLine(" M50.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Jisya) & " ")
             End If
             If m_Joken.SoukoKbn_ZaikoNotNeed Then
                 If sqlwk.Length <> 0 Then sqlwk.Append(" OR ")
-                sqlwk.AppendLine(" M50.SOUKO_KBN = " & CInt(FKCommon.en_Soukotype.ZaikoNotNeed) & " ")
+                sqlwk.AppendLine(" M50.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.ZaikoNotNeed) & " ")
             End If
             If m_Joken.SoukoKbn_Azuke Then
                 If sqlwk.Length <> 0 Then sqlwk.Append(" OR ")
-                sqlwk.AppendLine(" M50.SOUKO_KBN = " & CInt(FKCommon.en_Soukotype.Azuke) & " ")
+                sqlwk.AppendLine(" M50.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Azuke) & " ")
             End If
             If m_Joken.SoukoKbn_Azukari Then
                 If sqlwk.Length <> 0 Then sqlwk.Append(" OR ")
-                sqlwk.AppendLine(" M50.SOUKO_KBN = " & CInt(FKCommon.en_Soukotype.Azukari) & " ")
+                sqlwk.AppendLine(" M50.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Azukari) & " ")
             End If
 
             If sqlwk.Length <> 0 Then

@@ -278,7 +278,7 @@ Partial Class MaintenanceLedgerForm
         Me.txtHinBnrCd2.orgNeedTanpinFl = MiteRio.FKDef.genmFindTapinFl.All
         Me.txtHinBnrCd2.orgNeedValidCheck = True
         Me.txtHinBnrCd2.orgNeedZaikoYou = False
-        Me.txtHinBnrCd2.orgSiyoFlg = BusinessLookup.FK02Siyokbn.SiyoAll
+        Me.txtHinBnrCd2.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinBnrCd2.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.HinBnr2
         Me.txtHinBnrCd2.orgTokskCdText = Nothing
         Me.txtHinBnrCd2.Size = New System.Drawing.Size(54, 19)
@@ -314,7 +314,7 @@ Partial Class MaintenanceLedgerForm
         Me.txtHinBnrCd1.orgNeedTanpinFl = MiteRio.FKDef.genmFindTapinFl.All
         Me.txtHinBnrCd1.orgNeedValidCheck = True
         Me.txtHinBnrCd1.orgNeedZaikoYou = False
-        Me.txtHinBnrCd1.orgSiyoFlg = BusinessLookup.FK02Siyokbn.SiyoAll
+        Me.txtHinBnrCd1.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinBnrCd1.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.HinBnr1
         Me.txtHinBnrCd1.orgTokskCdText = Nothing
         Me.txtHinBnrCd1.Size = New System.Drawing.Size(54, 19)
@@ -387,7 +387,7 @@ Partial Class MaintenanceLedgerForm
         Me.txtSoukoCd.orgNeedTanpinFl = MiteRio.FKDef.genmFindTapinFl.All
         Me.txtSoukoCd.orgNeedValidCheck = True
         Me.txtSoukoCd.orgNeedZaikoYou = False
-        Me.txtSoukoCd.orgSiyoFlg = BusinessLookup.FK02Siyokbn.SiyoAll
+        Me.txtSoukoCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtSoukoCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Souko
         Me.txtSoukoCd.orgTokskCdText = Nothing
         Me.txtSoukoCd.Size = New System.Drawing.Size(54, 19)
@@ -423,7 +423,7 @@ Partial Class MaintenanceLedgerForm
         Me.txtHinCdTo.orgNeedTanpinFl = MiteRio.FKDef.genmFindTapinFl.All
         Me.txtHinCdTo.orgNeedValidCheck = True
         Me.txtHinCdTo.orgNeedZaikoYou = True
-        Me.txtHinCdTo.orgSiyoFlg = BusinessLookup.FK02Siyokbn.SiyoAll
+        Me.txtHinCdTo.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinCdTo.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Hin
         Me.txtHinCdTo.orgTokskCdText = Nothing
         Me.txtHinCdTo.Size = New System.Drawing.Size(126, 19)
@@ -459,7 +459,7 @@ Partial Class MaintenanceLedgerForm
         Me.txtHinCdFr.orgNeedTanpinFl = MiteRio.FKDef.genmFindTapinFl.All
         Me.txtHinCdFr.orgNeedValidCheck = True
         Me.txtHinCdFr.orgNeedZaikoYou = True
-        Me.txtHinCdFr.orgSiyoFlg = BusinessLookup.FK02Siyokbn.SiyoAll
+        Me.txtHinCdFr.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinCdFr.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Hin
         Me.txtHinCdFr.orgTokskCdText = Nothing
         Me.txtHinCdFr.Size = New System.Drawing.Size(126, 19)

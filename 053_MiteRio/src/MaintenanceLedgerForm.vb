@@ -133,33 +133,33 @@ Public Class MaintenanceLedgerForm
             pnl1.Dock = DockStyle.Fill
 
             'フォームサイズ(直前の状態に戻す)
-            If Com05_IniGet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "WindowState", strWork) = 0 And strWork <> "" Then
+            If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "WindowState", strWork) = 0 And strWork <> "" Then
                 If strWork = CStr(FormWindowState.Maximized) Then
                     Me.WindowState = FormWindowState.Maximized
                 ElseIf strWork <> CStr(FormWindowState.Minimized) Then
-                    If Com05_IniGet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strWork) = 0 And strWork <> "" Then
+                    If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", strWork) = 0 And strWork <> "" Then
                         Me.Width = CInt(strWork)
                     End If
-                    If Com05_IniGet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strWork) = 0 And strWork <> "" Then
+                    If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", strWork) = 0 And strWork <> "" Then
                         Me.Height = CInt(strWork)
                     End If
-                    If Com05_IniGet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "GamenTop", strWork) = 0 And strWork <> "" Then
+                    If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenTop", strWork) = 0 And strWork <> "" Then
                         Me.Top = CInt(strWork)
                     End If
-                    If Com05_IniGet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strWork) = 0 And strWork <> "" Then
+                    If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", strWork) = 0 And strWork <> "" Then
                         Me.Left = CInt(strWork)
                     End If
                 End If
             End If
             '印刷プレビュー
-            If Com05_IniGet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "Preview", strWork) = 0 And strWork = "0" Then
+            If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "Preview", strWork) = 0 And strWork = "0" Then
                 chkPreview.Checked = False
             Else
                 chkPreview.Checked = True
             End If
 
             ' PrintCommon checks that this file exists in gstrXlsDirNm before printing.
-            Me.m_ExcelTemplateNm = "FkHb_ListFmt" & GlobalSettings.gstrPgID & "_" & GlobalSettings.gstrPgNm & ".xlsx"
+            Me.m_ExcelTemplateNm = "FkHb_ListFmt" & gstrPgID & "_" & gstrPgNm & ".xlsx"
 
             ' Initialize runs first, so ReadIni only overwrites the flags it reads.
             m_Joken.Initialize()
@@ -167,12 +167,12 @@ Public Class MaintenanceLedgerForm
             '-----------------------------------------
             '各種集計条件の初期値設定
             ReadIni()
-            Dim seibiHinCd As String = GlobalSettings.gstrSEIBI_HIN_CD
+            Dim seibiHinCd As String = gstrSEIBI_HIN_CD
             ' Must run before SetSpdDefine below, which labels the SeibiSur column with m_SeibiRm.
-            ' The short name is read from the shared BusinessLookup.gusrFK02_Hin result, so no
+            ' The short name is read from the shared FK02.gusrFK02_Hin result, so no
             ' other product lookup may run in between.
-            BusinessLookup.FK02_Search_Hin(seibiHinCd, False, Nothing, BusinessLookup.FK02Siyokbn.SiyoAll)
-            m_SeibiRm = BusinessLookup.gusrFK02_Hin.HIN_RM
+            FK02.FK02_Search_Hin(seibiHinCd, False, Nothing, FK02.FK02Siyokbn.SiyoAll)
+            m_SeibiRm = FK02.gusrFK02_Hin.HIN_RM
 
             '-----------------------------------------
             pnl1.SendToBack()
@@ -187,12 +187,12 @@ Public Class MaintenanceLedgerForm
             If FK01_GetKengen(C_KENINP_PGID, gstrInpMan, m_nKyokaKbn_KenInp, strMsg) <> 0 Then
                 Exit Sub
             End If
-            Call Com05_PathBuild(GlobalSettings.gstrExeDirNm, C_KENINP_EXENAME, m_exePath_KenInp)
+            Call Com05_PathBuild(gstrExeDirNm, C_KENINP_EXENAME, m_exePath_KenInp)
 
             If FK01_GetKengen(C_SEBINP_PGID, gstrInpMan, m_nKyokaKbn_SebInp, strMsg) <> 0 Then
                 Exit Sub
             End If
-            Call Com05_PathBuild(GlobalSettings.gstrExeDirNm, C_SEBINP_EXENAME, m_exePath_SebInp)
+            Call Com05_PathBuild(gstrExeDirNm, C_SEBINP_EXENAME, m_exePath_SebInp)
             '
             lblHinBnr1_Title.Text = gstrHIN_BNR1
             lblHinBnr2_Title.Text = gstrHIN_BNR2
@@ -239,7 +239,7 @@ Public Class MaintenanceLedgerForm
 
         Try
             '起動中PG状態に反映
-            If FK01_UpdateActivePG(GlobalSettings.gstrPgID, Me.Handle, strMsg) < 0 Then
+            If FK01_UpdateActivePG(gstrPgID, Me.Handle, strMsg) < 0 Then
                 Exit Sub
             End If
 
@@ -249,17 +249,17 @@ Public Class MaintenanceLedgerForm
             ' More than six parameters means the screen was opened with a preset filter. Index 3
             ' fills both ends of the product range and index 6 both ends of the 検収No range, so one
             ' product and one 検収No are matched. The search then runs at once.
-            If GlobalSettings.gstrAddParam.Length > 6 Then
-                txtSoukoCd.Text = GlobalSettings.gstrAddParam(2)
+            If gstrAddParam.Length > 6 Then
+                txtSoukoCd.Text = gstrAddParam(2)
                 txtSoukoCd.CdCheck()
-                txtHinCdFr.Text = GlobalSettings.gstrAddParam(3)
+                txtHinCdFr.Text = gstrAddParam(3)
                 txtHinCdFr.CdCheck()
-                txtHinCdTo.Text = GlobalSettings.gstrAddParam(3)
+                txtHinCdTo.Text = gstrAddParam(3)
                 txtHinCdTo.CdCheck()
-                txtKikanFr.Text = GlobalSettings.gstrAddParam(4)
-                txtKikanTo.Text = GlobalSettings.gstrAddParam(5)
-                Me.txtKensyuNo_Fr.Text = GlobalSettings.gstrAddParam(6)
-                Me.txtKensyuNo_To.Text = GlobalSettings.gstrAddParam(6)
+                txtKikanFr.Text = gstrAddParam(4)
+                txtKikanTo.Text = gstrAddParam(5)
+                Me.txtKensyuNo_Fr.Text = gstrAddParam(6)
+                Me.txtKensyuNo_To.Text = gstrAddParam(6)
 
                 Call SubChangeMode(MyMode.Init)
                 Me.btnSearch_Click(Nothing, Nothing)
@@ -296,17 +296,17 @@ Public Class MaintenanceLedgerForm
         FK01_WriteOpeLog("終了", "")
 
         'フォームサイズ
-        Call Com05_IniSet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(CInt(Me.WindowState)))
-        Call Com05_IniSet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
-        Call Com05_IniSet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
-        Call Com05_IniSet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
-        Call Com05_IniSet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
+        Call Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(CInt(Me.WindowState)))
+        Call Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
+        Call Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
+        Call Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
+        Call Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
 
         '印刷プレビュー
         If chkPreview.Checked = True Then
-            Call Com05_IniSet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "Preview", "1")
+            Call Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "Preview", "1")
         Else
-            Call Com05_IniSet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "Preview", "0")
+            Call Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "Preview", "0")
         End If
 
         ' Saves the m_Joken flags so ReadIni reads them back at the next start.
@@ -367,7 +367,7 @@ Public Class MaintenanceLedgerForm
             If SpdComm.AddNamedStyle_Text(spdMain, C_STYLENAME_TEXT_RIGHT, strMsg, 255, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, "") <> 0 Then GoTo PROC_EXIT
 
             ' Quantity style: decimals from gKetaSUR_SYOSU_DISP, range -9999999 to 9999999.
-            If SpdComm.AddNamedStyle_Currency(spdMain, C_STYLENAME_SUR, GlobalSettings.gKetaSUR_SYOSU_DISP, -9999999.0, 9999999.0, True, strMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.Yes) <> 0 Then GoTo PROC_EXIT
+            If SpdComm.AddNamedStyle_Currency(spdMain, C_STYLENAME_SUR, gKetaSUR_SYOSU_DISP, -9999999.0, 9999999.0, True, strMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.Yes) <> 0 Then GoTo PROC_EXIT
 
             '数量以外の数値項目を右詰にする
             If SpdComm.AddNamedStyle_Currency(spdMain, C_STYLENAME_INTEGER, 0, -99999999999999.0, 99999999999999.0, True, strMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.Yes) <> 0 Then GoTo PROC_EXIT
@@ -577,12 +577,12 @@ PROC_EXIT:
             strSQL = strSQL & "   HWND <> 0 AND "
             ' Single quotes are doubled so each value stays inside its SQL literal.
             strSQL = strSQL & "   PG_ID = '" & Replace(PI_PgId, "'", "''") & "' AND "
-            strSQL = strSQL & "   TANID = '" & Replace(GlobalSettings.gstrTanmatu, "'", "''") & "' AND "
-            strSQL = strSQL & "   KAISYA_CD = '" & Replace(GlobalSettings.gstrKaiCd, "'", "''") & "' "
+            strSQL = strSQL & "   TANID = '" & Replace(gstrTanmatu, "'", "''") & "' AND "
+            strSQL = strSQL & "   KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' "
             'DataSetオブジェクトの生成
 
             objDs = New DataSet
-            Dim ret As Com01Def.Com01Err = GlobalSettings.gcnnMain.ExecuteAdapter(strSQL, objDs, "")
+            Dim ret As Com01Def.Com01Err = gcnnMain.ExecuteAdapter(strSQL, objDs, "")
             If ret < 0 Then
                 PO_ErrMsg = "起動PGテーブルの読み込みに失敗しました。"
                 GoTo PROC_EXIT
@@ -873,11 +873,11 @@ PROC_EXIT:
                 m_Joken.SoukoCd = Trim(txtSoukoCd.Text)
                 m_Joken.KensyuNoFr = Trim(txtKensyuNo_Fr.Text)
                 m_Joken.KensyuNoTo = Trim(txtKensyuNo_To.Text)
-                m_Joken.HinCdFr = Trim(txtHinCdFr.Text)
-                m_Joken.HinCdTo = Trim(txtHinCdTo.Text)
+                m_Joken.ItemCodeFrom = Trim(txtHinCdFr.Text)
+                m_Joken.ItemCodeTo = Trim(txtHinCdTo.Text)
                 '
-                m_Joken.HinBnrCd1 = Trim(txtHinBnrCd1.Text)
-                m_Joken.HinBnrCd2 = Trim(txtHinBnrCd2.Text)
+                m_Joken.ItemClassCode1 = Trim(txtHinBnrCd1.Text)
+                m_Joken.ItemClassCode2 = Trim(txtHinBnrCd2.Text)
 
             End With
 
@@ -958,7 +958,7 @@ PROC_EXIT:
                     Dim MotoSheetIdx As Integer = 0
 
                     ' The label is set on the template before copying, so each copy inherits it.
-                    spdMain.Sheets(MotoSheetIdx).Columns(CInt(enmCol.Kikaku)).Label = GlobalSettings.gstrKIKAKU_TITLE
+                    spdMain.Sheets(MotoSheetIdx).Columns(CInt(enmCol.Kikaku)).Label = gstrKIKAKU_TITLE
 
                     nSheetIdx = nSheetIdx + 1
 
@@ -1224,7 +1224,7 @@ PROC_EXIT:
             Dim strID As String = ""
 
             'プリンターの選択
-            Com05_IniGet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", strPrintNm)
+            Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", strPrintNm)
             Dim strPrinter As String = ""
             ' An empty result falls back to strID. A missing printer stops the run only when
             ' preview is off.
@@ -1492,11 +1492,11 @@ PROC_EXIT:
                         ' resets it to 0 on each new page.
                         nRow = Me.m_xlsOutRowCount
                         ' Quantity formats are set on every record, continuation lines included.
-                        xlsRpt.Cell("**未整備数", 0, nRow).Attr.Format = GlobalSettings.gstrFmtSurSyosuDisp
-                        xlsRpt.Cell("**整備詳細数", 0, nRow).Attr.Format = GlobalSettings.gstrFmtSurSyosuDisp
-                        xlsRpt.Cell("**社内整備１数", 0, nRow).Attr.Format = GlobalSettings.gstrFmtSurSyosuDisp
-                        xlsRpt.Cell("**社内整備２数", 0, nRow).Attr.Format = GlobalSettings.gstrFmtSurSyosuDisp
-                        xlsRpt.Cell("**社内整備３数", 0, nRow).Attr.Format = GlobalSettings.gstrFmtSurSyosuDisp
+                        xlsRpt.Cell("**未整備数", 0, nRow).Attr.Format = gstrFmtSurSyosuDisp
+                        xlsRpt.Cell("**整備詳細数", 0, nRow).Attr.Format = gstrFmtSurSyosuDisp
+                        xlsRpt.Cell("**社内整備１数", 0, nRow).Attr.Format = gstrFmtSurSyosuDisp
+                        xlsRpt.Cell("**社内整備２数", 0, nRow).Attr.Format = gstrFmtSurSyosuDisp
+                        xlsRpt.Cell("**社内整備３数", 0, nRow).Attr.Format = gstrFmtSurSyosuDisp
 
                         If CDec(.Item("SYOSAI_LINE_NO")) > 1 Then
                             '詳細の行
@@ -1729,13 +1729,13 @@ PROC_EXIT:
             'Init.iniから読込み
 
             '発生0を除くか
-            If Com05_IniGet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "Jogai_Hassei0", strWork) = 0 And strWork = "1" Then
+            If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "Jogai_Hassei0", strWork) = 0 And strWork = "1" Then
                 m_Joken.Jogai_Hassei0 = True
             Else
                 m_Joken.Jogai_Hassei0 = False
             End If
             '適正数0を除くか
-            If Com05_IniGet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "Jogai_All0", strWork) = 0 And strWork = "1" Then
+            If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "Jogai_All0", strWork) = 0 And strWork = "1" Then
                 m_Joken.Jogai_All0 = True
             Else
                 m_Joken.Jogai_All0 = False
@@ -1743,13 +1743,13 @@ PROC_EXIT:
 
             '倉庫選択
             '区分 自社
-            If Com05_IniGet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "SoukoKbn_Jisya", strWork) = 0 And strWork = "0" Then
+            If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "SoukoKbn_Jisya", strWork) = 0 And strWork = "0" Then
                 m_Joken.SoukoKbn_Jisya = False
             Else
                 m_Joken.SoukoKbn_Jisya = True
             End If
             '在庫商品を除く
-            If Com05_IniGet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "SoukoKbn_ZaikoNotNeed", strWork) = 0 And strWork = "01" Then
+            If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "SoukoKbn_ZaikoNotNeed", strWork) = 0 And strWork = "01" Then
                 ' False only when the stored value is exactly "01"; a missing key or any other
                 ' value gives True.
                 m_Joken.SoukoKbn_ZaikoNotNeed = False
@@ -1757,19 +1757,19 @@ PROC_EXIT:
                 m_Joken.SoukoKbn_ZaikoNotNeed = True
             End If
             '区分 預け中
-            If Com05_IniGet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "SoukoKbn_Azuke", strWork) = 0 And strWork = "0" Then
+            If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "SoukoKbn_Azuke", strWork) = 0 And strWork = "0" Then
                 m_Joken.SoukoKbn_Azuke = False
             Else
                 m_Joken.SoukoKbn_Azuke = True
             End If
             '区分 預り中
-            If Com05_IniGet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "SoukoKbn_Azukari", strWork) = 0 And strWork = "0" Then
+            If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "SoukoKbn_Azukari", strWork) = 0 And strWork = "0" Then
                 m_Joken.SoukoKbn_Azukari = False
             Else
                 m_Joken.SoukoKbn_Azukari = True
             End If
             '在庫有
-            If Com05_IniGet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "ZaikoYou_All", strWork) = 0 And strWork = "1" Then
+            If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "ZaikoYou_All", strWork) = 0 And strWork = "1" Then
                 m_Joken.ZaikoYou_All = True
             Else
                 m_Joken.ZaikoYou_All = False
@@ -1803,47 +1803,47 @@ PROC_EXIT:
             '発生0を除くか
             If m_Joken.Jogai_Hassei0 = True Then
                 ' Values are written as "1" or "0".
-                Com05_IniSet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "Jogai_Hassei0", "1")
+                Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "Jogai_Hassei0", "1")
             Else
-                Com05_IniSet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "Jogai_Hassei0", "0")
+                Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "Jogai_Hassei0", "0")
             End If
             '適正数0を除くか
             If m_Joken.Jogai_All0 = True Then
-                Com05_IniSet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "Jogai_All0", "1")
+                Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "Jogai_All0", "1")
             Else
-                Com05_IniSet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "Jogai_All0", "0")
+                Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "Jogai_All0", "0")
             End If
 
             '倉庫選択
             '区分 自社
             If m_Joken.SoukoKbn_Jisya Then
-                Com05_IniSet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "SoukoKbn_Jisya", "1")
+                Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "SoukoKbn_Jisya", "1")
             Else
-                Com05_IniSet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "SoukoKbn_Jisya", "0")
+                Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "SoukoKbn_Jisya", "0")
             End If
             '在庫商品を除く
             If m_Joken.SoukoKbn_ZaikoNotNeed Then
-                Com05_IniSet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "SoukoKbn_ZaikoNotNeed", "1")
+                Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "SoukoKbn_ZaikoNotNeed", "1")
             Else
-                Com05_IniSet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "SoukoKbn_ZaikoNotNeed", "0")
+                Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "SoukoKbn_ZaikoNotNeed", "0")
             End If
             '区分 預け中
             If m_Joken.SoukoKbn_Azuke Then
-                Com05_IniSet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "SoukoKbn_Azuke", "1")
+                Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "SoukoKbn_Azuke", "1")
             Else
-                Com05_IniSet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "SoukoKbn_Azuke", "0")
+                Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "SoukoKbn_Azuke", "0")
             End If
             '区分 預り中
             If m_Joken.SoukoKbn_Azukari Then
-                Com05_IniSet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "SoukoKbn_Azukari", "1")
+                Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "SoukoKbn_Azukari", "1")
             Else
-                Com05_IniSet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "SoukoKbn_Azukari", "0")
+                Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "SoukoKbn_Azukari", "0")
             End If
             '在庫有
             If m_Joken.ZaikoYou_All Then
-                Com05_IniSet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "ZaikoYou_All", "1")
+                Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "ZaikoYou_All", "1")
             Else
-                Com05_IniSet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "ZaikoYou_All", "0")
+                Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "ZaikoYou_All", "0")
             End If
 
             nRet = 0

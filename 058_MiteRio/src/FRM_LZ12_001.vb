@@ -62,22 +62,16 @@ Partial Public Class FRM_LZ12_001
     ''' Each program ID is paired with the executable whose name carries the same code, here and in
     ''' the pairs below, so change both members of a pair together.
     ''' </summary>
-    Private Const C_JYUINP_EXENAME As String = "SeldaFen_D06.exe"
 
     Private Const C_URIINP_PGID As String = "D11"
-    Private Const C_URIINP_EXENAME As String = "SeldaFen_D11.exe"
 
     Private Const C_SIRINP_PGID As String = "D31"
-    Private Const C_SIRINP_EXENAME As String = "SeldaFen_D31.exe"
 
     Private Const C_NSKINP_PGID As String = "D41"
-    Private Const C_NSKINP_EXENAME As String = "SeldaFen_D41.exe"
 
     Private Const C_KENINP_PGID As String = "D53"
-    Private Const C_KENINP_EXENAME As String = "SeldaFen_D53.exe"
 
     Private Const C_SEBINP_PGID As String = "D55"
-    Private Const C_SEBINP_EXENAME As String = "SeldaFen_D55.exe"
 
     Private Const C_XLS_SHEET_NM_EIGYO As String = "商品台帳_営業在庫"
     Private Const C_XLS_SHEET_NM_TYOBO As String = "商品台帳_帳簿在庫"

@@ -2816,7 +2816,7 @@ namespace MiteRio
         private static void XlsxReport1_Error(object sender, ReportErrorEventArgs e)
 		{
 			CellReport rpt = m_XlsxReport1;
-			Com02.Com02_JudgeVBReportError(ref rpt, ref e);
+			Com02.Com02_JudgeVBReportError(rpt, e);
 			m_XlsxReport1 = rpt;
 		}
 

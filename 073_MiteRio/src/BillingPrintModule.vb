@@ -8,11 +8,11 @@ Module BillingPrintModule
         ''' <summary>対象年月</summary>
         Public SimeYmd As String
         ''' <summary>発行区分</summary>
-        Public HakkoKbn As BillingDataModule.enmFk26HakkoKbn
+        Public HakkoKbn As MDL_FK26_SEIQ.enmFk26HakkoKbn
         ''' <summary>発行日付</summary>
         Public HakkoYmd As String
         ''' <summary>並び順</summary>
-        Public Sort As BillingDataModule.enmFk26Sort
+        Public Sort As MDL_FK26_SEIQ.enmFk26Sort
         ''' <summary>前回締切後の売上のみチェック</summary>
         Public onlyPreSime As Boolean
         ''' <summary>WR連携済のみチェック</summary>
@@ -41,7 +41,7 @@ Module BillingPrintModule
         ''' <summary>附帯を請求に含める/含めない</summary>
         Public FuyoFukumu As Boolean
         ''' <summary>除外を請求に含める/含めない</summary>
-        Public Jogai As BillingDataModule.enmFk26Jogai
+        Public Jogai As MDL_FK26_SEIQ.enmFk26Jogai
         ''' <summary>数量0印字処理</summary>
         Public SurInjiDecZero As enmInjiDecimalZero
         ''' <summary>単価0印字処理</summary>
@@ -793,7 +793,7 @@ Err_Exit:
                 ' A value that does not parse keeps Jogai as it was, None after Initialize; a
                 ' parsed number is not checked against the enum members.
                 n = Integer.Parse(tmp)
-                m_Joken.Jogai = CType(n, BillingDataModule.enmFk26Jogai)
+                m_Joken.Jogai = CType(n, MDL_FK26_SEIQ.enmFk26Jogai)
             Catch ex As Exception
             End Try
             tmp = ""

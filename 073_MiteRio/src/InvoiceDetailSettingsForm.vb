@@ -248,13 +248,13 @@ Public Class InvoiceDetailSettingsForm
                 chkFuyoFukumu.Checked = .FuyoFukumu                       '請求書種類が「不要」の請求先を含む
                 ' Any value other than the four listed, including None, selects "全て出力".
                 Select Case .Jogai
-                    Case BillingDataModule.enmFk26Jogai.Uri_Nyk_Seq_Zero  '売上・入金・請求額が全て０円
+                    Case MDL_FK26_SEIQ.enmFk26Jogai.Uri_Nyk_Seq_Zero  '売上・入金・請求額が全て０円
                         radJogai_Uri_Nyu_Sei_Zero.Checked = True
-                    Case BillingDataModule.enmFk26Jogai.Uri_Seq_Zero     '売上・請求額が全て０円
+                    Case MDL_FK26_SEIQ.enmFk26Jogai.Uri_Seq_Zero     '売上・請求額が全て０円
                         radJogai_Uri_Sei_Zero.Checked = True
-                    Case BillingDataModule.enmFk26Jogai.Uri_Zero         '売上額が０円
+                    Case MDL_FK26_SEIQ.enmFk26Jogai.Uri_Zero         '売上額が０円
                         radJogai_Uri_Zero.Checked = True
-                    Case BillingDataModule.enmFk26Jogai.Seq_Zero         '請求額が０円
+                    Case MDL_FK26_SEIQ.enmFk26Jogai.Seq_Zero         '請求額が０円
                         radJogai_Sei_Zero.Checked = True
                     Case Else  '除外なし
                         radJogai_None.Checked = True
@@ -331,15 +331,15 @@ Public Class InvoiceDetailSettingsForm
                 ' stored, which matches what InitControl shows for unknown values.
                 Select Case True
                     Case radJogai_Uri_Nyu_Sei_Zero.Checked
-                        .Jogai = BillingDataModule.enmFk26Jogai.Uri_Nyk_Seq_Zero '売上・入金・請求額が全て０円
+                        .Jogai = MDL_FK26_SEIQ.enmFk26Jogai.Uri_Nyk_Seq_Zero '売上・入金・請求額が全て０円
                     Case radJogai_Uri_Sei_Zero.Checked
-                        .Jogai = BillingDataModule.enmFk26Jogai.Uri_Seq_Zero     '売上・請求額が全て０円
+                        .Jogai = MDL_FK26_SEIQ.enmFk26Jogai.Uri_Seq_Zero     '売上・請求額が全て０円
                     Case radJogai_Uri_Zero.Checked
-                        .Jogai = BillingDataModule.enmFk26Jogai.Uri_Zero         '売上額が０円
+                        .Jogai = MDL_FK26_SEIQ.enmFk26Jogai.Uri_Zero         '売上額が０円
                     Case radJogai_Sei_Zero.Checked
-                        .Jogai = BillingDataModule.enmFk26Jogai.Seq_Zero         '請求額が０円
+                        .Jogai = MDL_FK26_SEIQ.enmFk26Jogai.Seq_Zero         '請求額が０円
                     Case Else
-                        .Jogai = BillingDataModule.enmFk26Jogai.None         '除外なし
+                        .Jogai = MDL_FK26_SEIQ.enmFk26Jogai.None         '除外なし
                 End Select
                 Select Case True         '数量印字少数部0時
                     Case radSurDecInjiZero.Checked

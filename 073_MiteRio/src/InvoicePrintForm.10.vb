@@ -1,5 +1,5 @@
 Partial Public Class InvoicePrintForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
     ''' <summary>Form動作モード設定</summary>
     Private Enum MyMode

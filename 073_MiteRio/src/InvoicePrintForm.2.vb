@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 Partial Public Class InvoicePrintForm
-    Inherits MiteRio.CommonBaseForm
+    Inherits FRM_COM01_001
 
 #Region "定数定義"
 

@@ -4,7 +4,7 @@ Imports Microsoft.VisualBasic
 Imports FarPoint.Win.Spread
 
 Partial Public Class InvoicePrintForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
     '------------------------------------------------------------------------------------------------
     '   定数定義
@@ -210,7 +210,7 @@ Partial Public Class InvoicePrintForm
 
             '   プログレスバー表示
             If m_frmSyori IsNot Nothing Then
-                m_frmSyori = New ProgressForm(Me, True, New String() {"データ取得中", "データ表示中"})
+                m_frmSyori = New FRM_COM09_001(Me, True, New String() {"データ取得中", "データ表示中"})
                 m_frmSyori.SetBarValue(1, 0, 0)
             End If
 

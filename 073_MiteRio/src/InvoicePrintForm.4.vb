@@ -4,7 +4,7 @@ Imports MiteRio.BillingPrintModule
 Imports MiteRio.MDL_DL18_Main
 
 Partial Public Class InvoicePrintForm
-    Inherits MiteRio.CommonBaseForm
+    Inherits FRM_COM01_001
 
     '*****************************************************************************
     '**  機能 : 郵便請求書発行
@@ -88,7 +88,7 @@ Partial Public Class InvoicePrintForm
             m_dtPrintOn.Columns.Add("Sumi", Type.GetType("System.Int32"))
 
             'プログレスバー表示
-            m_frmSyori = New ProgressForm(Me, True, New String() {"データ取得中"})
+            m_frmSyori = New FRM_COM09_001(Me, True, New String() {"データ取得中"})
 
             If CheckSimeGoKousin(WW_MsgID) < 0 Then
                 Exit Sub
@@ -307,7 +307,7 @@ Partial Public Class InvoicePrintForm
 
 
             'プログレスバー表示
-            m_frmSyori = New ProgressForm(Me, True, New String() {"データ取得中"})
+            m_frmSyori = New FRM_COM09_001(Me, True, New String() {"データ取得中"})
 
 
             If CheckSimeGoKousin(WW_MsgID) < 0 Then
@@ -484,7 +484,7 @@ Partial Public Class InvoicePrintForm
 
 
             'プログレスバー表示
-            m_frmSyori = New ProgressForm(Me, True, New String() {"データ取得中"})
+            m_frmSyori = New FRM_COM09_001(Me, True, New String() {"データ取得中"})
 
 
             If CheckSimeGoKousin(WW_MsgID) < 0 Then

@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Runtime.InteropServices
 
 Partial Public Class InvoicePrintForm
-    Inherits MiteRio.CommonBaseForm
+    Inherits FRM_COM01_001
 
     '------------------------------------------------------------------------------------------------
     '  WebReportアップロード処理メイン
@@ -31,7 +31,7 @@ Partial Public Class InvoicePrintForm
 
         Try
             PO_ErrMsg = ""
-            m_frmSyori = New ProgressForm(Me, True, {"データ出力中"})
+            m_frmSyori = New FRM_COM09_001(Me, True, {"データ出力中"})
             m_frmSyori.SetBarValue(m_dtPrintOn.Rows.Count, 0, 0)
 
             intRtn = ConnectToWebReportDB(PO_ErrMsg)
@@ -455,7 +455,7 @@ CheckZenkaiPritner_END:
 
         Try
             PO_ErrMsg = ""
-            m_frmSyori = New ProgressForm(Me, True, {"データ出力中"})
+            m_frmSyori = New FRM_COM09_001(Me, True, {"データ出力中"})
             m_frmSyori.SetBarValue(m_dtPrintOn.Rows.Count, 0, 0)
 
             With XlsxReport1

@@ -5,7 +5,7 @@ Imports AdvanceSoftware.VBReport
 Imports BillingDataModule
 
 Partial Public Class InvoicePrintForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
 #Region "【請求書】クラス定数"
 

@@ -1,7 +1,7 @@
 Imports AdvanceSoftware.VBReport
 
 Partial Public Class InvoicePrintForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' タイトル：明細印字処理     (呼出し元:Print_MeisaiRent)
@@ -12,7 +12,7 @@ Partial Public Class InvoicePrintForm
     ''' <remarks> </remarks>
     Private Function Print_MeisaiUriLease(ByRef PI_dr As DataRow _
                                          , ByRef PI_isRentSyukei As Boolean _
-                                         , ByRef PI_HinKasiInfo As BillingDataModule.typFk26HinKasiInfo _
+                                         , ByRef PI_HinKasiInfo As MDL_FK26_SEIQ.typFk26HinKasiInfo _
                                          ) As Integer
         ' Writes one detail line at row cy and counts it. Returns 0 on success or skip, and -255
         ' on any failure. Errors are shown in a message box, not thrown.
@@ -73,7 +73,7 @@ Partial Public Class InvoicePrintForm
                     Dim stHenkumi As Boolean = False
 
                     ' Any message the callee leaves in sErrMsg is shown by the Finally block.
-                    If BillingDataModule.GetData_HenkyakuZumi(PI_dr, stHenkumi, sErrMsg) < 0 Then
+                    If MDL_FK26_SEIQ.GetData_HenkyakuZumi(PI_dr, stHenkumi, sErrMsg) < 0 Then
                         Return intRtn
                     End If
 

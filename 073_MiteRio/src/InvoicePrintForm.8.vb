@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On
 
 Partial Public Class InvoicePrintForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
 #Region "<クラス内定数定義>"
 #End Region

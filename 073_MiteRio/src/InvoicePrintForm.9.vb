@@ -1,7 +1,7 @@
 Imports Definitions
 
 Partial Public Class InvoicePrintForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
     '-------------------------------------------------------------------
 

@@ -6,7 +6,7 @@ Imports GrapeCity.Win.Editors
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class InvoicePrintForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
     'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
     <System.Diagnostics.DebuggerNonUserCode()> _

@@ -9,7 +9,7 @@ Module MDL_DL18_Main
     Public Const C_DOCUMENT_TITLE_HIKAE As String = "請求書 控"                '控のドキュメントタイトル
 
     Public m_Joken As BillingPrintModule.Joken = New BillingPrintModule.Joken   '画面パラメータ
-    Public m_frmSyori As ProgressForm = Nothing
+    Public m_frmSyori As FRM_COM09_001 = Nothing
 
     'iniファイル入力用KeyName(請求書,控)
     Public m_iniKeyInsatuOn As String() = {"ZenkaiInsatuOn_Sei", "ZenkaiInsatuOn_Hikae"}

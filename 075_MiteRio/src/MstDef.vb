@@ -3,6 +3,13 @@
 ''' classes.
 ''' </summary>
 Public Module MstDef
+    ''' <summary>Column names of M32_TOKSK read by name.</summary>
+    Public Enum tblToksk
+        EIG_TNT_CD
+        EIG_TNT_NM
+        SIRSK_RM
+        SOUSAI_SIRSK_CD
+    End Enum
 #Region "<ストラクチャー定義 gtypMstErrCheck>"
     '*-------------------------------------------------------------------------------
     '*　名　称：マスタ登録・更新時のエラーチェック用ストラクチャー

@@ -48,7 +48,7 @@ Module MDL_F16_URI
             strSQL.AppendLine(" B.KAISYA_CD ='" & gstrKaiCd & "' ")
             strSQL.AppendLine(" AND ((H.DEN_NO <> " & 999999999 & " AND B.LINE_NO = 1) OR ")
             strSQL.AppendLine("      (H.DEN_NO = " & 999999999 & " AND B.LINE_NO = " & gunyTAX_LAST_LINE_NO & ")) ")
-            strSQL.AppendLine(" AND B.GYO_SYU_FL = " & eGYO_SYU.Shohin & " ")
+            strSQL.AppendLine(" AND B.GYO_SYU_FL = " & genmGyoSyuFl.Normal & " ")
             strSQL.AppendLine(" AND B.DATA_NO = H.DATA_NO ")
 
             strSQL.AppendLine(" LEFT JOIN   ")
@@ -86,7 +86,7 @@ Module MDL_F16_URI
             strSQL.AppendLine("WHERE ")
             strSQL.AppendLine(" H.KAISYA_CD ='" & gstrKaiCd & "' ")
             ' When tax slips are not in use, slip 999999999 is left out of the list.
-            If gunyUSE_ZEIDENPYU = eUSE_ZEIDENPYU.NON Then
+            If gunyUSE_ZEIDENPYU = genmUseZeiDenpyu.No Then
                 strSQL.AppendLine("AND H.DEN_NO <> " & 999999999 & " ")
             End If
 
@@ -111,7 +111,7 @@ Module MDL_F16_URI
                     strSQL.AppendLine(" AND  H.DEN_NO <= " & Val(.DenNoTo))
                 End If
                 If .SimeYmd.Trim <> "" Then
-                    strSQL.AppendLine(" AND  H.SIME_YMD = '" & SqlStr(CommonDateUtil.Com06_DDto99(.SimeYmd)) & "' ")
+                    strSQL.AppendLine(" AND  H.SIME_YMD = '" & SqlStr(Com06.Com06_DDto99(.SimeYmd)) & "' ")
                 End If
                 If .JigyouCd.Trim <> "" Then
                     strSQL.AppendLine(" AND  H.JIGYOU_CD = '" & SqlStr(.JigyouCd) & "' ")
@@ -129,10 +129,10 @@ Module MDL_F16_URI
                 If .ChgYmdFr.Trim <> "" Then
                     ' Change dates are widened to whole days, e.g. the range 2/1 to 2/3 runs from
                     ' 00:00:00 on 2/1 to 23:59:59 on 2/3.
-                    strSQL.AppendLine(" AND H.CHG_YMD >= '" & SqlStr(CommonDateUtil.Com06_DayFmt(.ChgYmdFr)) & " 00:00:00' ")
+                    strSQL.AppendLine(" AND H.CHG_YMD >= '" & SqlStr(Com06.Com06_DayFmt(.ChgYmdFr)) & " 00:00:00' ")
                 End If
                 If .ChgYmdTo.Trim <> "" Then
-                    strSQL.AppendLine(" AND H.CHG_YMD <= '" & SqlStr(CommonDateUtil.Com06_DayFmt(.ChgYmdTo)) & " 23:59:59' ")
+                    strSQL.AppendLine(" AND H.CHG_YMD <= '" & SqlStr(Com06.Com06_DayFmt(.ChgYmdTo)) & " 23:59:59' ")
                 End If
                 ' Only the value 1 filters; any other value shows imported and non-imported slips.
                 If .ImportFl = 1 Then

@@ -43,32 +43,32 @@ Module PaymentReader
             l_sbSQL.AppendLine("FROM  ")
             l_sbSQL.AppendLine(" D71_NYUKN_HD AS H ")
             l_sbSQL.AppendLine(" LEFT JOIN D72_NYUKN_BD AS B ON  ")
-            l_sbSQL.AppendLine(" B.KAISYA_CD ='" & AppGlobals.gstrKaiCd & "' ")
+            l_sbSQL.AppendLine(" B.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
             l_sbSQL.AppendLine(" AND B.LINE_NO = 1 ")
             l_sbSQL.AppendLine(" AND B.DATA_NO = H.DATA_NO ")
 
             ' The customer master is matched on H.SEQSK_CD, while the partner filter below tests
             ' H.TOKSK_CD.
             l_sbSQL.AppendLine(" LEFT JOIN M32_TOKSK AS M32 ON ")
-            l_sbSQL.AppendLine(" M32.KAISYA_CD ='" & AppGlobals.gstrKaiCd & "' ")
+            l_sbSQL.AppendLine(" M32.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
             l_sbSQL.AppendLine(" AND M32.TOKSK_CD = H.SEQSK_CD ")
 
             l_sbSQL.AppendLine(" LEFT JOIN M20_JIGYOUSYO AS M20 ON ")
-            l_sbSQL.AppendLine(" M20.KAISYA_CD ='" & AppGlobals.gstrKaiCd & "' ")
+            l_sbSQL.AppendLine(" M20.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
             l_sbSQL.AppendLine(" AND M20.JIGYOU_CD = H.JIGYOU_CD ")
             l_sbSQL.AppendLine(" LEFT JOIN M29_TANTO AS M29 ON ")
-            l_sbSQL.AppendLine(" M29.KAISYA_CD ='" & AppGlobals.gstrKaiCd & "' ")
+            l_sbSQL.AppendLine(" M29.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
             l_sbSQL.AppendLine(" AND M29.TAN_CD = H.TAN_CD ")
             l_sbSQL.AppendLine(" LEFT JOIN M29_TANTO AS M29_INP ON ")
-            l_sbSQL.AppendLine(" M29_INP.KAISYA_CD ='" & AppGlobals.gstrKaiCd & "' ")
+            l_sbSQL.AppendLine(" M29_INP.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
             l_sbSQL.AppendLine(" AND M29_INP.TAN_CD = H.INPMAN ")
 
             l_sbSQL.AppendLine(" LEFT JOIN C06_DENKU AS C06 ON ")
-            l_sbSQL.AppendLine(" C06.KAISYA_CD ='" & AppGlobals.gstrKaiCd & "' ")
+            l_sbSQL.AppendLine(" C06.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
             l_sbSQL.AppendLine(" AND C06.DENKU_CD = B.DENKU_CD ")
 
             l_sbSQL.AppendLine("WHERE ")
-            l_sbSQL.AppendLine(" H.KAISYA_CD ='" & AppGlobals.gstrKaiCd & "' ")
+            l_sbSQL.AppendLine(" H.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
 
             With m_Joken
                 If .SakiCd.Trim <> "" Then
@@ -92,7 +92,7 @@ Module PaymentReader
 
                 If .SimeYmd.Trim <> "" Then
                     ' The closing date is an exact match after Com06_DDto99, not a range.
-                    l_sbSQL.AppendLine(" AND  H.SIME_YMD = '" & EscSql(CommonDateUtil.Com06_DDto99(.SimeYmd)) & "' ")
+                    l_sbSQL.AppendLine(" AND  H.SIME_YMD = '" & EscSql(Com06.Com06_DDto99(.SimeYmd)) & "' ")
                 End If
 
 
@@ -113,10 +113,10 @@ Module PaymentReader
                 If .ChgYmdFr.Trim <> "" Then
                     ' The From bound starts at 00:00:00 and the To bound ends at 23:59:59, so the
                     ' whole To day is included.
-                    l_sbSQL.AppendLine(" AND H.CHG_YMD >= '" & EscSql(CommonDateUtil.Com06_DayFmt(.ChgYmdFr)) & " 00:00:00' ")
+                    l_sbSQL.AppendLine(" AND H.CHG_YMD >= '" & EscSql(Com06.Com06_DayFmt(.ChgYmdFr)) & " 00:00:00' ")
                 End If
                 If .ChgYmdTo.Trim <> "" Then
-                    l_sbSQL.AppendLine(" AND H.CHG_YMD <= '" & EscSql(CommonDateUtil.Com06_DayFmt(.ChgYmdTo)) & " 23:59:59' ")
+                    l_sbSQL.AppendLine(" AND H.CHG_YMD <= '" & EscSql(Com06.Com06_DayFmt(.ChgYmdTo)) & " 23:59:59' ")
                 End If
             End With
             ' Newest slip number first; DATA_NO orders rows that share a number.
@@ -127,7 +127,7 @@ Module PaymentReader
 
             ' A negative return means failure. ret stays -255 and m_tblShow keeps the previous
             ' table.
-            If AppGlobals.gcnnMain.ExecuteAdapter(l_sbSQL.ToString, PO_ds, "NYK_DATA") < 0 Then
+            If FK01.gcnnMain.ExecuteAdapter(l_sbSQL.ToString, PO_ds, "NYK_DATA") < 0 Then
                 PO_ErrMsg = "入金データの読み込みに失敗しました"
                 GoTo Exit_Function
             End If

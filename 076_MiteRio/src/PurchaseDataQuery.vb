@@ -55,7 +55,7 @@ Module PurchaseDataQuery
 
             ' Under this setting, slips numbered 999999999 are left out of the result
             ' entirely.
-            If gunyUSE_ZEIDENPYU = C_UNYOU_USE_ZEIDENPYU_NOTUSE Then
+            If gunyUSE_ZEIDENPYU = genmUseZeiDenpyu.No Then
                 strSQL.AppendLine("AND H.DEN_NO <> " & 999999999 & " ")
             End If
 

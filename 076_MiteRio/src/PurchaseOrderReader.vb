@@ -47,14 +47,14 @@ Module PurchaseOrderReader
             l_sbSQL.AppendLine("FROM  ")
             l_sbSQL.AppendLine(" D21_HTU_HD AS H ")
             l_sbSQL.AppendLine(" LEFT JOIN D22_HTU_BD AS B ON  ")
-            l_sbSQL.AppendLine(" B.KAISYA_CD ='" & AppGlobals.gstrKaiCd & "' ")
+            l_sbSQL.AppendLine(" B.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
             l_sbSQL.AppendLine(" AND B.LINE_NO = 1 ")
             l_sbSQL.AppendLine(" AND B.HDATA_NO = H.HDATA_NO ")
 
             l_sbSQL.AppendLine(" LEFT JOIN  ( ")
             l_sbSQL.AppendLine("  SELECT HDATA_NO, 1 AS NYUKA FROM D23_HTU_NYUUKA ")
             l_sbSQL.AppendLine("  WHERE  ")
-            l_sbSQL.AppendLine("   KAISYA_CD ='" & AppGlobals.gstrKaiCd & "' ")
+            l_sbSQL.AppendLine("   KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
             ' The receipt subquery takes the same slip number range as the outer WHERE. Headers
             ' outside the range are dropped below in any case.
             With m_Joken
@@ -72,20 +72,20 @@ Module PurchaseOrderReader
             l_sbSQL.AppendLine(" ) AS D23 ON D23.HDATA_NO = H.HDATA_NO ")
 
             l_sbSQL.AppendLine(" LEFT JOIN M42_SIRSK AS M42 ON ")
-            l_sbSQL.AppendLine(" M42.KAISYA_CD ='" & AppGlobals.gstrKaiCd & "' ")
+            l_sbSQL.AppendLine(" M42.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
             l_sbSQL.AppendLine(" AND M42.SIRSK_CD = H.SIRSK_CD ")
 
             l_sbSQL.AppendLine(" LEFT JOIN M20_JIGYOUSYO AS M20 ON ")
-            l_sbSQL.AppendLine(" M20.KAISYA_CD ='" & AppGlobals.gstrKaiCd & "' ")
+            l_sbSQL.AppendLine(" M20.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
             l_sbSQL.AppendLine(" AND M20.JIGYOU_CD = H.JIGYOU_CD ")
             l_sbSQL.AppendLine(" LEFT JOIN M29_TANTO AS M29 ON ")
-            l_sbSQL.AppendLine(" M29.KAISYA_CD ='" & AppGlobals.gstrKaiCd & "' ")
+            l_sbSQL.AppendLine(" M29.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
             l_sbSQL.AppendLine(" AND M29.TAN_CD = H.TAN_CD ")
             l_sbSQL.AppendLine(" LEFT JOIN M29_TANTO AS M29_INP ON ")
-            l_sbSQL.AppendLine(" M29_INP.KAISYA_CD ='" & AppGlobals.gstrKaiCd & "' ")
+            l_sbSQL.AppendLine(" M29_INP.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
             l_sbSQL.AppendLine(" AND M29_INP.TAN_CD = H.INPMAN ")
             l_sbSQL.AppendLine("WHERE ")
-            l_sbSQL.AppendLine(" H.KAISYA_CD ='" & AppGlobals.gstrKaiCd & "' ")
+            l_sbSQL.AppendLine(" H.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
 
             With m_Joken
                 ' For purchase orders the partner code is matched against the supplier code
@@ -123,11 +123,11 @@ Module PurchaseOrderReader
                 If .ChgYmdFr.Trim <> "" Then
                     ' The From bound starts at 00:00:00 and the To bound ends at 23:59:59, so the
                     ' whole To day is included.
-                    l_sbSQL.AppendLine(" AND H.CHG_YMD >= '" & EscSql(CommonDateUtil.Com06_DayFmt(.ChgYmdFr)) & " 00:00:00' ")
+                    l_sbSQL.AppendLine(" AND H.CHG_YMD >= '" & EscSql(Com06.Com06_DayFmt(.ChgYmdFr)) & " 00:00:00' ")
                 End If
 
                 If .ChgYmdTo.Trim <> "" Then
-                    l_sbSQL.AppendLine(" AND H.CHG_YMD <= '" & EscSql(CommonDateUtil.Com06_DayFmt(.ChgYmdTo)) & " 23:59:59' ")
+                    l_sbSQL.AppendLine(" AND H.CHG_YMD <= '" & EscSql(Com06.Com06_DayFmt(.ChgYmdTo)) & " 23:59:59' ")
                 End If
 
             End With
@@ -140,7 +140,7 @@ Module PurchaseOrderReader
 
             ' A negative return means failure. ret stays -255 and m_tblShow keeps the previous
             ' table.
-            If AppGlobals.gcnnMain.ExecuteAdapter(l_sbSQL.ToString, PO_ds, "HTU_DATA") < 0 Then
+            If FK01.gcnnMain.ExecuteAdapter(l_sbSQL.ToString, PO_ds, "HTU_DATA") < 0 Then
                 PO_ErrMsg = "発注データの読み込みに失敗しました"
                 GoTo Exit_Function
             End If

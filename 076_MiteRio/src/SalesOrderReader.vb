@@ -51,7 +51,7 @@ Module SalesOrderReader
             l_sbSQL.AppendLine("FROM  ")
             l_sbSQL.AppendLine(" D06_JYU_HD AS H ")
             l_sbSQL.AppendLine(" LEFT JOIN D07_JYU_BD AS B ON  ")
-            l_sbSQL.AppendLine(" B.KAISYA_CD ='" & AppGlobals.gstrKaiCd & "' ")
+            l_sbSQL.AppendLine(" B.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
             l_sbSQL.AppendLine(" AND B.LINE_NO = 1 ")
             l_sbSQL.AppendLine(" AND B.GYO_SYU_FL = " & 0 & " ")
             l_sbSQL.AppendLine(" AND B.JDATA_NO = H.JDATA_NO ")
@@ -68,7 +68,7 @@ Module SalesOrderReader
             ' MDATA_NO 0 is left out of the grouping, so unlinked headers are never counted
             ' together.
             l_sbSQL.AppendLine(" D06.MDATA_NO <> 0 AND ")
-            l_sbSQL.AppendLine(" D06.KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' ")
+            l_sbSQL.AppendLine(" D06.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             l_sbSQL.AppendLine("GROUP BY ")
             l_sbSQL.AppendLine(" D06.KAISYA_CD, D06.MDATA_NO ")
             l_sbSQL.AppendLine()
@@ -83,7 +83,7 @@ Module SalesOrderReader
             l_sbSQL.AppendLine("    (CASE WHEN SUM(D08_1.HEN_SUMI_SUR) > 0 THEN 1 ELSE 0 END) AS HENK ")
             l_sbSQL.AppendLine(" FROM D08_SYUKKA AS D08_1")
             l_sbSQL.AppendLine("  WHERE  ")
-            l_sbSQL.AppendLine("   D08_1.KAISYA_CD ='" & AppGlobals.gstrKaiCd & "' ")
+            l_sbSQL.AppendLine("   D08_1.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
             ' The shipment subquery takes the partner and slip number filters, matched on its own
             ' TOKSK_CD and JYU_NO. The outer WHERE repeats them on the header.
             With m_Joken
@@ -104,27 +104,27 @@ Module SalesOrderReader
 
             ' With no customer master row, TORI_SIYO_KBN defaults to 1.
             l_sbSQL.AppendLine(" LEFT JOIN M32_TOKSK AS M32 ON ")
-            l_sbSQL.AppendLine(" M32.KAISYA_CD ='" & AppGlobals.gstrKaiCd & "' ")
+            l_sbSQL.AppendLine(" M32.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
             l_sbSQL.AppendLine(" AND M32.TOKSK_CD = H.TOKSK_CD ")
 
             ' The site master is keyed by customer and site together. A missing row defaults
             ' GENBA_SIYO_KBN to 1.
             l_sbSQL.AppendLine(" LEFT JOIN M33_GENBA AS M33 ON ")
-            l_sbSQL.AppendLine(" M33.KAISYA_CD ='" & AppGlobals.gstrKaiCd & "' ")
+            l_sbSQL.AppendLine(" M33.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
             l_sbSQL.AppendLine(" AND M33.TOKSK_CD = H.TOKSK_CD ")
             l_sbSQL.AppendLine(" AND M33.GENBA_CD = H.GENBA_CD ")
 
             l_sbSQL.AppendLine(" LEFT JOIN M20_JIGYOUSYO AS M20 ON ")
-            l_sbSQL.AppendLine(" M20.KAISYA_CD ='" & AppGlobals.gstrKaiCd & "' ")
+            l_sbSQL.AppendLine(" M20.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
             l_sbSQL.AppendLine(" AND M20.JIGYOU_CD = H.JIGYOU_CD ")
             l_sbSQL.AppendLine(" LEFT JOIN M29_TANTO AS M29 ON ")
-            l_sbSQL.AppendLine(" M29.KAISYA_CD ='" & AppGlobals.gstrKaiCd & "' ")
+            l_sbSQL.AppendLine(" M29.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
             l_sbSQL.AppendLine(" AND M29.TAN_CD = H.TAN_CD ")
             l_sbSQL.AppendLine(" LEFT JOIN M29_TANTO AS M29_INP ON ")
-            l_sbSQL.AppendLine(" M29_INP.KAISYA_CD ='" & AppGlobals.gstrKaiCd & "' ")
+            l_sbSQL.AppendLine(" M29_INP.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
             l_sbSQL.AppendLine(" AND M29_INP.TAN_CD = H.INPMAN ")
             l_sbSQL.AppendLine("WHERE ")
-            l_sbSQL.AppendLine(" H.KAISYA_CD ='" & AppGlobals.gstrKaiCd & "' ")
+            l_sbSQL.AppendLine(" H.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
 
             With m_Joken
                 If .SakiCd.Trim <> "" Then
@@ -161,11 +161,11 @@ Module SalesOrderReader
                 If .ChgYmdFr.Trim <> "" Then
                     ' The From bound starts at 00:00:00 and the To bound ends at 23:59:59, so the
                     ' whole To day is included.
-                    l_sbSQL.AppendLine(" AND H.CHG_YMD >= '" & EscSql(CommonDateUtil.Com06_DayFmt(.ChgYmdFr)) & " 00:00:00' ")
+                    l_sbSQL.AppendLine(" AND H.CHG_YMD >= '" & EscSql(Com06.Com06_DayFmt(.ChgYmdFr)) & " 00:00:00' ")
                 End If
 
                 If .ChgYmdTo.Trim <> "" Then
-                    l_sbSQL.AppendLine(" AND H.CHG_YMD <= '" & EscSql(CommonDateUtil.Com06_DayFmt(.ChgYmdTo)) & " 23:59:59' ")
+                    l_sbSQL.AppendLine(" AND H.CHG_YMD <= '" & EscSql(Com06.Com06_DayFmt(.ChgYmdTo)) & " 23:59:59' ")
                 End If
 
                 ' Only ImportFl = 1 adds a condition, and it keeps imported headers alone. Any
@@ -185,7 +185,7 @@ Module SalesOrderReader
 
             ' A negative return means failure. ret stays -255 and m_tblShow keeps the previous
             ' table.
-            If AppGlobals.gcnnMain.ExecuteAdapter(l_sbSQL.ToString, PO_ds, "JYU_DATA") < 0 Then
+            If FK01.gcnnMain.ExecuteAdapter(l_sbSQL.ToString, PO_ds, "JYU_DATA") < 0 Then
                 PO_ErrMsg = "受注データの読み込みに失敗しました"
                 GoTo Exit_Function
             End If

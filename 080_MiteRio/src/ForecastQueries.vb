@@ -48,11 +48,11 @@ Module ForecastQueries
         ''' </summary>
         Public Sub SetKikanFr(ByVal PI_ymd As String)
             KikanFr = PI_ymd
-            dateKikanFr = DayFormatter.Com06_ToDate(KikanFr, False)
+            dateKikanFr = Com06.Com06_ToDate(KikanFr, False)
         End Sub
         Public Sub SetKikanTo(ByVal PI_ymd As String)
             KikanTo = PI_ymd
-            dateKikanTo = DayFormatter.Com06_ToDate(KikanTo, False)
+            dateKikanTo = Com06.Com06_ToDate(KikanTo, False)
         End Sub
     End Structure
 
@@ -745,12 +745,12 @@ Module ForecastQueries
             StrSQL.AppendLine("  HN.HIN_CD = B.HIN_CD AND HN.KAISYA_CD = '" & gstrKaiCd & "' ")
             ' Conditions on B in this WHERE drop headers that have no matching line.
             StrSQL.AppendLine("WHERE ")
-            StrSQL.AppendLine(" B.GYO_SYU_FL = " & CInt(FK07.GYO_SYU_FL.JYUTYU) & " AND ")
+            StrSQL.AppendLine(" B.GYO_SYU_FL = " & CInt(FKDef.genmGyoSyuFl.Normal) & " AND ")
             ' Lines with no planned return date are kept; they add to outgoing on HAIT_YMD but to
             ' no incoming day.
             StrSQL.AppendLine(" ((B.HENK_YMD = '') OR ")
             StrSQL.AppendLine("  (B.HENK_YMD <> '' AND B.HENK_YMD >= '" & MDL_LG07_Main.m_Joken.KikanFr & "')) AND ")
-            StrSQL.AppendLine(" B.SYUKKA_FL <> " & CInt(FK07.SYUKKA_FL.KANRY) & " AND ")
+            StrSQL.AppendLine(" B.SYUKKA_FL <> " & CInt(FKDef.genmSyukkaFl.All) & " AND ")
             StrSQL.AppendLine(" (B.DENKU_CD = '410' OR ")
             StrSQL.AppendLine("  B.DENKU_CD = '420') AND ")
             If MDL_LG07_Main.m_Joken.ProductCode <> "" Then
@@ -812,7 +812,7 @@ Module ForecastQueries
             ' 返却遅 marks a line that is not returned and whose planned return date is already
             ' before the period. HENK_YMD_Okure keeps that planned date for display, because
             ' HENK_YMD itself is blanked for these lines.
-            StrSQL.AppendLine("  WHEN (HEN_SUMI_FL = " & CInt(FK07.HENSUMI_FL.MISYORI) & " AND IsNull(JB.HENK_YMD, '') <> '' AND IsNull(JB.HENK_YMD, '') < '" & MDL_LG07_Main.m_Joken.KikanFr & "') THEN '返却遅' ")
+            StrSQL.AppendLine("  WHEN (HEN_SUMI_FL = " & CInt(FKDef.genmHenSumiFl.Mi) & " AND IsNull(JB.HENK_YMD, '') <> '' AND IsNull(JB.HENK_YMD, '') < '" & MDL_LG07_Main.m_Joken.KikanFr & "') THEN '返却遅' ")
             StrSQL.AppendLine("  ELSE '出荷済' ")
             StrSQL.AppendLine("  END ) AS DATA_SYU, ")
             If MDL_LG07_Main.m_Joken.SoukoCd.Count <> 0 Then
@@ -827,7 +827,7 @@ Module ForecastQueries
             StrSQL.AppendLine(" SYUKKA.HAIT_YMD, ")
             StrSQL.AppendLine(" IsNull(JH.HAIT_TIME, '') AS HAIT_TIME, ")
             StrSQL.AppendLine(" (CASE  ")
-            StrSQL.AppendLine("  WHEN HEN_SUMI_FL = " & CInt(FK07.HENSUMI_FL.SUMI) & " THEN HEN_SUMI_YMD ")
+            StrSQL.AppendLine("  WHEN HEN_SUMI_FL = " & CInt(FKDef.genmHenSumiFl.Sumi) & " THEN HEN_SUMI_YMD ")
             ' When the line is not marked returned and the planned return is before KikanFr or
             ' empty, HENK_YMD and SEIBI_YMD become ''. Such a shipment then adds nothing to
             ' InShipment, seibiOut or seibiIn on any day.
@@ -837,12 +837,12 @@ Module ForecastQueries
             StrSQL.AppendLine(" (CASE  ")
             ' The end of maintenance is always the return date plus SEIBI_NISSU here, whether or
             ' not Hyoji_SeibiChu is set.
-            StrSQL.AppendLine("  WHEN HEN_SUMI_FL = " & CInt(FK07.HENSUMI_FL.SUMI) & " THEN CONVERT(varchar, DATEADD( day, IsNull(HN.SEIBI_NISSU, 0), CONVERT(datetime, HEN_SUMI_YMD, 112)), 112)  ")
+            StrSQL.AppendLine("  WHEN HEN_SUMI_FL = " & CInt(FKDef.genmHenSumiFl.Sumi) & " THEN CONVERT(varchar, DATEADD( day, IsNull(HN.SEIBI_NISSU, 0), CONVERT(datetime, HEN_SUMI_YMD, 112)), 112)  ")
             StrSQL.AppendLine("  WHEN IsNull(JB.HENK_YMD, '') < '" & MDL_LG07_Main.m_Joken.KikanFr & "' THEN '' ")
             StrSQL.AppendLine("  ELSE CONVERT(varchar, DATEADD( day, IsNull(HN.SEIBI_NISSU, 0), CONVERT(datetime, JB.HENK_YMD, 112)), 112) ")
             StrSQL.AppendLine("  END ) AS SEIBI_YMD, ")
             StrSQL.AppendLine(" (CASE  ")
-            StrSQL.AppendLine("  WHEN (HEN_SUMI_FL = " & CInt(FK07.HENSUMI_FL.MISYORI) & " AND IsNull(JB.HENK_YMD, '') <> '' AND IsNull(JB.HENK_YMD, '') < '" & MDL_LG07_Main.m_Joken.KikanFr & "') THEN JB.HENK_YMD ")
+            StrSQL.AppendLine("  WHEN (HEN_SUMI_FL = " & CInt(FKDef.genmHenSumiFl.Mi) & " AND IsNull(JB.HENK_YMD, '') <> '' AND IsNull(JB.HENK_YMD, '') < '" & MDL_LG07_Main.m_Joken.KikanFr & "') THEN JB.HENK_YMD ")
             StrSQL.AppendLine("  ELSE '' ")
             StrSQL.AppendLine("  END ) AS HENK_YMD_Okure, ")
             StrSQL.AppendLine(" SYUKKA.HIN_SYU_CD, ")
@@ -858,7 +858,7 @@ Module ForecastQueries
             StrSQL.AppendLine(" D08_SYUKKA AS SYUKKA ")
             StrSQL.AppendLine(" INNER JOIN D07_JYU_BD AS JB ON ")
             StrSQL.AppendLine("  JB.JDATA_NO = SYUKKA.JDATA_NO AND JB.JMEI_SEQ = SYUKKA.JMEI_SEQ AND ")
-            StrSQL.AppendLine("  JB.GYO_SYU_FL = " & CInt(FK07.GYO_SYU_FL.JYUTYU) & " AND JB.KAISYA_CD = '" & gstrKaiCd & "' ")
+            StrSQL.AppendLine("  JB.GYO_SYU_FL = " & CInt(FKDef.genmGyoSyuFl.Normal) & " AND JB.KAISYA_CD = '" & gstrKaiCd & "' ")
             StrSQL.AppendLine(" INNER JOIN D06_JYU_HD AS JH ON ")
             StrSQL.AppendLine("  JH.JDATA_NO = JB.JDATA_NO AND JH.KAISYA_CD = '" & gstrKaiCd & "' ")
             StrSQL.AppendLine(" LEFT JOIN M32_TOKSK AS TK ON ")
@@ -880,7 +880,7 @@ Module ForecastQueries
             StrSQL.AppendLine("WHERE ")
             StrSQL.AppendLine(" (SYUKKA.HAIT_YMD <= '" & MDL_LG07_Main.m_Joken.KikanTo & "') AND ")
             StrSQL.AppendLine(" HNS.HIN_SYU_BNR >= 101 AND ")
-            StrSQL.AppendLine(" (NOT (SYUKKA.HEN_SUMI_FL = " & CInt(FK07.HENSUMI_FL.SUMI) & " AND ")
+            StrSQL.AppendLine(" (NOT (SYUKKA.HEN_SUMI_FL = " & CInt(FKDef.genmHenSumiFl.Sumi) & " AND ")
             ' Shipments that were fully returned more than 100 days before the first day are
             ' dropped. For example, with KikanFr 20240401 the cutoff is 20231223. Unreturned
             ' shipments are kept however old they are.
@@ -965,7 +965,7 @@ Module ForecastQueries
             StrSQL.AppendLine("  TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & gstrKaiCd & "' ")
             StrSQL.AppendLine("WHERE ")
             StrSQL.AppendLine(" ('" & MDL_LG07_Main.m_Joken.KikanFr & "' <= H.HAIT_YMD ) AND ")
-            StrSQL.AppendLine(" B.GYO_SYU_FL = " & CInt(FK07.GYO_SYU_FL.JYUTYU) & " AND ")
+            StrSQL.AppendLine(" B.GYO_SYU_FL = " & CInt(FKDef.genmGyoSyuFl.Normal) & " AND ")
             StrSQL.AppendLine(" HNS.HIN_SYU_BNR < 101 AND ")
             StrSQL.AppendLine(" HNS.HIN_SYU_BNR <> 51 AND ")
             StrSQL.AppendLine(" '" & gunyZAIKO_KAISI_YMD & "' <= H.HAIT_YMD AND ")
@@ -1620,11 +1620,11 @@ Module ForecastQueries
             ' An empty table is not added, so a warehouse where every product is filtered out
             ' yields no list.
             If dtToukiZen.Rows.Count > 0 Then
-                FK02_Search_Souko(PI_SoukoCd, False, UseStatusCodes.FK02Siyokbn.SiyoAll, True)
+                FK02_Search_Souko(PI_SoukoCd, False, FK02.FK02Siyokbn.SiyoAll, True)
 
-                ' The table is named after UseStatusCodes.gusrFK02_Souko.SOUKO_RM as it stands
+                ' The table is named after FK02.gusrFK02_Souko.SOUKO_RM as it stands
                 ' after the FK02_Search_Souko call for this warehouse code.
-                dtToukiZen.TableName = UseStatusCodes.gusrFK02_Souko.SOUKO_RM
+                dtToukiZen.TableName = FK02.gusrFK02_Souko.SOUKO_RM
                 m_dtYoteiItiran.Add(dtToukiZen)
             End If
 
@@ -1644,7 +1644,7 @@ Module ForecastQueries
     ''' gives 4, and earlier dates give negative numbers that the callers skip.
     ''' </summary>
     Public Function RetKikanIdx(ByVal PI_toYmd As String) As Long
-        Return DateDiff(DateInterval.Day, MDL_LG07_Main.m_Joken.dateKikanFr, DayFormatter.Com06_ToDate(PI_toYmd, DayFormatter.DATESTR_TYPE.YMD))
+        Return DateDiff(DateInterval.Day, MDL_LG07_Main.m_Joken.dateKikanFr, Com06.Com06_ToDate(PI_toYmd, Com06.DATESTR_TYPE.YMD))
     End Function
 
     ''' <summary>
@@ -2079,8 +2079,8 @@ Module ForecastQueries
             StrSQL.AppendLine("  NYUUKA.HDATA_NO = B.HDATA_NO AND NYUUKA.HMEI_SEQ = B.HMEI_SEQ ")
             StrSQL.AppendLine("WHERE ")
             StrSQL.AppendLine(" ('" & MDL_LG07_Main.m_Joken.KikanFr & "' <= B.NOUKI_YMD AND B.NOUKI_YMD <= '" & MDL_LG07_Main.m_Joken.KikanTo & "') AND ")
-            StrSQL.AppendLine(" B.NYUUKA_FL <> " & CInt(FK07.NYUKKA_FL.KANRY) & " AND ")
-            StrSQL.AppendLine(" H.HTU_STATE = " & CInt(FK07.HTU_STATE.SIHARAI_MISYORI) & " AND")
+            StrSQL.AppendLine(" B.NYUUKA_FL <> " & CInt(FKDef.genmNyuukaFl.All) & " AND ")
+            StrSQL.AppendLine(" H.HTU_STATE = " & CInt(FKDef.genmHtuState.SiharaiMisyori) & " AND")
             StrSQL.AppendLine(" (B.DENKU_CD = '010' OR ")
             StrSQL.AppendLine("  B.DENKU_CD = '020') AND ")
             If MDL_LG07_Main.m_Joken.ProductCode <> "" Then

@@ -13,7 +13,7 @@ Module MDL_LG07_Main
     ' マルチスレッド対策　2015/06/24 E N D-------------------------------------------------
 
     Public m_Joken As New ForecastQueries.Joken
-    Public m_frmSyori As ProgressForm = Nothing
+    Public m_frmSyori As FRM_COM09_001 = Nothing
 
     Public Const C_STATUS_JYUZAN As String = "受注残"
     Public Const C_STATUS_SYUKKA As String = "出荷済"
@@ -86,16 +86,16 @@ Module MDL_LG07_Main
             Application.EnableVisualStyles()
             ' This must run before the first window is created.
             Application.SetCompatibleTextRenderingDefault(False)
-            AppContext.gstrPgID = C_PG_ID
+            gstrPgID = C_PG_ID
 
             '共通機能クラス初期化
-            If AppContext.FK01_Initialize(True, strMsg) <> 0 Then
+            If FK01_Initialize(True, strMsg) <> 0 Then
                 ' On failure, skip the log and the window; the message set by FK01_Initialize is
                 ' shown in Finally.
                 Exit Try
             End If
 
-            AppContext.FK01_WriteOpeLog("起動", "") ' ログ書き込み
+            FK01_WriteOpeLog("起動", "") ' ログ書き込み
 
             Using frmLG07 As ProductScheduleForm = New ProductScheduleForm
                 ' The form's constructor can set Abort to cancel startup before any window
@@ -107,7 +107,7 @@ Module MDL_LG07_Main
 
             End Using
 
-            AppContext.FK01_Finalize()
+            FK01_Finalize()
 
         Catch oExcept As System.Exception
             Dim LoStFrame As New System.Diagnostics.StackTrace

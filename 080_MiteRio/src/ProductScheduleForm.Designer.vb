@@ -1,6 +1,6 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class ProductScheduleForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     'Form overrides dispose to clean up the component list.
     <System.Diagnostics.DebuggerNonUserCode()> _
@@ -185,10 +185,10 @@ Partial Class ProductScheduleForm
         Me.txtSoukoCd4.orgLabelNm2 = Nothing
         Me.txtSoukoCd4.orgLabelRm = Me.lblSoukoRm4
         Me.txtSoukoCd4.orgNeedKeyDownSansyo = True
-        Me.txtSoukoCd4.orgNeedTanpinFl = FkDefinitions.genmFindTapinFl.All
+        Me.txtSoukoCd4.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
         Me.txtSoukoCd4.orgNeedValidCheck = True
         Me.txtSoukoCd4.orgNeedZaikoYou = False
-        Me.txtSoukoCd4.orgSiyoFlg = UseStatusCodes.FK02Siyokbn.SiyoAll
+        Me.txtSoukoCd4.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtSoukoCd4.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Souko
         Me.txtSoukoCd4.orgTokskCdText = Nothing
         Me.txtSoukoCd4.Size = New System.Drawing.Size(55, 19)
@@ -228,10 +228,10 @@ Partial Class ProductScheduleForm
         Me.txtSoukoCd3.orgLabelNm2 = Nothing
         Me.txtSoukoCd3.orgLabelRm = Me.lblSoukoRm3
         Me.txtSoukoCd3.orgNeedKeyDownSansyo = True
-        Me.txtSoukoCd3.orgNeedTanpinFl = FkDefinitions.genmFindTapinFl.All
+        Me.txtSoukoCd3.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
         Me.txtSoukoCd3.orgNeedValidCheck = True
         Me.txtSoukoCd3.orgNeedZaikoYou = False
-        Me.txtSoukoCd3.orgSiyoFlg = UseStatusCodes.FK02Siyokbn.SiyoAll
+        Me.txtSoukoCd3.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtSoukoCd3.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Souko
         Me.txtSoukoCd3.orgTokskCdText = Nothing
         Me.txtSoukoCd3.Size = New System.Drawing.Size(55, 19)
@@ -271,10 +271,10 @@ Partial Class ProductScheduleForm
         Me.txtSoukoCd2.orgLabelNm2 = Nothing
         Me.txtSoukoCd2.orgLabelRm = Me.lblSoukoRm2
         Me.txtSoukoCd2.orgNeedKeyDownSansyo = True
-        Me.txtSoukoCd2.orgNeedTanpinFl = FkDefinitions.genmFindTapinFl.All
+        Me.txtSoukoCd2.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
         Me.txtSoukoCd2.orgNeedValidCheck = True
         Me.txtSoukoCd2.orgNeedZaikoYou = False
-        Me.txtSoukoCd2.orgSiyoFlg = UseStatusCodes.FK02Siyokbn.SiyoAll
+        Me.txtSoukoCd2.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtSoukoCd2.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Souko
         Me.txtSoukoCd2.orgTokskCdText = Nothing
         Me.txtSoukoCd2.Size = New System.Drawing.Size(55, 19)
@@ -305,10 +305,10 @@ Partial Class ProductScheduleForm
         Me.txtHinBnrCd3.orgLabelNm2 = Nothing
         Me.txtHinBnrCd3.orgLabelRm = Nothing
         Me.txtHinBnrCd3.orgNeedKeyDownSansyo = True
-        Me.txtHinBnrCd3.orgNeedTanpinFl = FkDefinitions.genmFindTapinFl.All
+        Me.txtHinBnrCd3.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
         Me.txtHinBnrCd3.orgNeedValidCheck = True
         Me.txtHinBnrCd3.orgNeedZaikoYou = False
-        Me.txtHinBnrCd3.orgSiyoFlg = UseStatusCodes.FK02Siyokbn.SiyoAll
+        Me.txtHinBnrCd3.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinBnrCd3.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.HinBnr3
         Me.txtHinBnrCd3.orgTokskCdText = Nothing
         Me.txtHinBnrCd3.Size = New System.Drawing.Size(55, 19)
@@ -339,10 +339,10 @@ Partial Class ProductScheduleForm
         Me.txtHinBnrCd1.orgLabelNm2 = Nothing
         Me.txtHinBnrCd1.orgLabelRm = Nothing
         Me.txtHinBnrCd1.orgNeedKeyDownSansyo = True
-        Me.txtHinBnrCd1.orgNeedTanpinFl = FkDefinitions.genmFindTapinFl.All
+        Me.txtHinBnrCd1.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
         Me.txtHinBnrCd1.orgNeedValidCheck = True
         Me.txtHinBnrCd1.orgNeedZaikoYou = False
-        Me.txtHinBnrCd1.orgSiyoFlg = UseStatusCodes.FK02Siyokbn.SiyoAll
+        Me.txtHinBnrCd1.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinBnrCd1.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.HinBnr1
         Me.txtHinBnrCd1.orgTokskCdText = Nothing
         Me.txtHinBnrCd1.Size = New System.Drawing.Size(55, 19)
@@ -373,10 +373,10 @@ Partial Class ProductScheduleForm
         Me.txtHinBnrCd2.orgLabelNm2 = Nothing
         Me.txtHinBnrCd2.orgLabelRm = Nothing
         Me.txtHinBnrCd2.orgNeedKeyDownSansyo = True
-        Me.txtHinBnrCd2.orgNeedTanpinFl = FkDefinitions.genmFindTapinFl.All
+        Me.txtHinBnrCd2.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
         Me.txtHinBnrCd2.orgNeedValidCheck = True
         Me.txtHinBnrCd2.orgNeedZaikoYou = False
-        Me.txtHinBnrCd2.orgSiyoFlg = UseStatusCodes.FK02Siyokbn.SiyoAll
+        Me.txtHinBnrCd2.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinBnrCd2.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.HinBnr2
         Me.txtHinBnrCd2.orgTokskCdText = Nothing
         Me.txtHinBnrCd2.Size = New System.Drawing.Size(55, 19)
@@ -516,10 +516,10 @@ Partial Class ProductScheduleForm
         Me.txtSoukoCd1.orgLabelNm2 = Nothing
         Me.txtSoukoCd1.orgLabelRm = Me.lblSoukoRm1
         Me.txtSoukoCd1.orgNeedKeyDownSansyo = True
-        Me.txtSoukoCd1.orgNeedTanpinFl = FkDefinitions.genmFindTapinFl.All
+        Me.txtSoukoCd1.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
         Me.txtSoukoCd1.orgNeedValidCheck = True
         Me.txtSoukoCd1.orgNeedZaikoYou = False
-        Me.txtSoukoCd1.orgSiyoFlg = UseStatusCodes.FK02Siyokbn.SiyoAll
+        Me.txtSoukoCd1.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtSoukoCd1.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Souko
         Me.txtSoukoCd1.orgTokskCdText = Nothing
         Me.txtSoukoCd1.Size = New System.Drawing.Size(55, 19)
@@ -550,10 +550,10 @@ Partial Class ProductScheduleForm
         Me.txtHinCd.orgLabelNm2 = Nothing
         Me.txtHinCd.orgLabelRm = Me.ProductShortNameLabel
         Me.txtHinCd.orgNeedKeyDownSansyo = True
-        Me.txtHinCd.orgNeedTanpinFl = FkDefinitions.genmFindTapinFl.All
+        Me.txtHinCd.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
         Me.txtHinCd.orgNeedValidCheck = True
         Me.txtHinCd.orgNeedZaikoYou = False
-        Me.txtHinCd.orgSiyoFlg = UseStatusCodes.FK02Siyokbn.SiyoAll
+        Me.txtHinCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Hin
         Me.txtHinCd.orgTokskCdText = Nothing
         Me.txtHinCd.Size = New System.Drawing.Size(126, 19)

@@ -8,7 +8,7 @@ Imports AdvanceSoftware.VBReport.OutputDevices
 
 '================================================================================
 Public Class ProductScheduleForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
 
 #Region " フィールド "
@@ -635,7 +635,7 @@ Public Class ProductScheduleForm
         Try
             m_Joken.SetKikanFr(txtKikanFr.Text)
             m_Joken.SetKikanTo(txtKikanTo.Text)
-            m_Joken.HinCd = Trim(txtHinCd.Text)
+            m_Joken.ProductCode = Trim(txtHinCd.Text)
             m_Joken.SoukoCd.Clear()
             ' Empty boxes are skipped, so the list keeps box order without gaps: codes in
             ' boxes 1 and 3 become entries 0 and 1.
@@ -644,15 +644,15 @@ Public Class ProductScheduleForm
             If txtSoukoCd3.Text <> "" Then m_Joken.SoukoCd.Add(txtSoukoCd3.Text)
             If txtSoukoCd4.Text <> "" Then m_Joken.SoukoCd.Add(txtSoukoCd4.Text)
 
-            m_Joken.HinBnrCd1 = Trim(txtHinBnrCd1.Text)
-            m_Joken.HinBnrCd2 = Trim(txtHinBnrCd2.Text)
-            m_Joken.HinBnrCd3 = Trim(txtHinBnrCd3.Text)
+            m_Joken.ProductClass1 = Trim(txtHinBnrCd1.Text)
+            m_Joken.ProductClass2 = Trim(txtHinBnrCd2.Text)
+            m_Joken.ProductClass3 = Trim(txtHinBnrCd3.Text)
             m_Joken.HinNm_Like = Trim(txtHinmei.Text)
 
             ' Only the product code, the first category and the name count as narrowing here;
             ' categories 2 and 3 alone still trigger the question. Answering No returns -255
             ' with no message.
-            If m_Joken.HinCd.Trim() = "" AndAlso m_Joken.HinBnrCd1.Trim() = "" AndAlso m_Joken.HinNm_Like.Trim() = "" Then
+            If m_Joken.ProductCode.Trim() = "" AndAlso m_Joken.ProductClass1.Trim() = "" AndAlso m_Joken.HinNm_Like.Trim() = "" Then
                 If MessageBox.Show("商品、" & gstrHIN_BNR1 & "、品名のいずれも指定しない場合、" & _
                                    "表示に時間がかかることがありますが、よろしいですか？", _
                                    C_XLS_SHEET_NM, MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> Windows.Forms.DialogResult.Yes Then
@@ -661,7 +661,7 @@ Public Class ProductScheduleForm
             End If
 
             '処理中メッセージの表示
-            m_frmSyori = New ProgressForm(Me, True, {"データ取得中", "データ編集中", "データ表示中"})
+            m_frmSyori = New FRM_COM09_001(Me, True, {"データ取得中", "データ編集中", "データ表示中"})
             m_frmSyori.SetBarValue(1, 0, 0)
 
             If GetData(strMsg) < 0 Then Exit Try
@@ -1077,7 +1077,7 @@ Public Class ProductScheduleForm
             nFncRtn = FK01_FncCheckHyojiPG(pgid, hwndExe, strMsg)
 
             If nFncRtn < 0 Then Exit Sub
-            If nFncRtn = CommonErrorDefs.Com01Err.Inv Then
+            If nFncRtn = Com01Def.Com01Err.Inv Then
                 MessageBox.Show(pgnm & "は表示中です。先に閉じてください", C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Exit Sub
             End If
@@ -1119,7 +1119,7 @@ Public Class ProductScheduleForm
                 Select Case nFncRtn
                     Case 0      '起動した子プロのハンドル取れた場合
                         Exit Do
-                    Case CommonErrorDefs.Com01Err.Inv      '起動した子プロハンドル取れていない場合
+                    Case Com01Def.Com01Err.Inv      '起動した子プロハンドル取れていない場合
                         ixWaitCnt += 1
                         If ixWaitCnt <= 50 Then     '５秒を越して待たない
                             Continue Do                 ' 0.1秒待ってから再実行
@@ -1199,19 +1199,19 @@ Public Class ProductScheduleForm
             '======================================================================
             'テーブルの読込
             '======================================================================
-            Dim errid As CommonErrorDefs.Com01Err
+            Dim errid As Com01Def.Com01Err
             errid = gcnnMain.ExecuteAdapter(strSQL, dstRead, "")
             If errid < 0 Then
                 PO_ErrMsg = "起動PGテーブルの読み込みに失敗しました。"
                 Exit Try
-            ElseIf errid = CommonErrorDefs.Com01Err.Inv Then
+            ElseIf errid = Com01Def.Com01Err.Inv Then
                 ' Inv is passed on as "no row yet", which the polling loop in the double-click
                 ' handler retries.
-                nFncRtn = CommonErrorDefs.Com01Err.Inv
+                nFncRtn = Com01Def.Com01Err.Inv
                 Exit Try
             End If
 
-            nFncRtn = CommonErrorDefs.Com01Err.Suc
+            nFncRtn = Com01Def.Com01Err.Suc
 
         Catch ex As Exception
             '例外処理
@@ -1388,7 +1388,7 @@ Public Class ProductScheduleForm
 
 
             '処理中メッセージの表示
-            m_frmSyori = New ProgressForm(Me, True, {"データ出力中"})
+            m_frmSyori = New FRM_COM09_001(Me, True, {"データ出力中"})
             m_frmSyori.SetBarValue(1, 0, 0)
 
             m_Design_ShtNm = C_XLS_SHEET_NM

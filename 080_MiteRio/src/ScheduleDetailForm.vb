@@ -14,7 +14,7 @@ Public Class ScheduleDetailForm
         Try
 
             ' ショートカットキーの設定
-            Call ControlUtil.SetShortcuts(Me, GcShortcut1, Nothing, True)
+            Call CtlDef.SetShortcuts(Me, GcShortcut1, Nothing, True)
 
             ' 項目デフォルト値  ************
             If Me.InitControl(wMsg) < 0 Then
@@ -52,7 +52,7 @@ Public Class ScheduleDetailForm
     Private Sub ScheduleDetailForm_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         ' KeyPreview is on, so the form sees keys first. While a dropdown is open, Esc and F5 are
         ' left to that control.
-        If ControlUtil.GetCustomControlIsDroppedDown(Me.ActiveControl) = False AndAlso Me.Enabled Then
+        If CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) = False AndAlso Me.Enabled Then
             ' ドロップダウンが閉じられていて、画面が有効な時
 
             Select Case e.KeyCode
@@ -84,7 +84,7 @@ Public Class ScheduleDetailForm
         Dim wMsg As String = ""
         Try
             ' The log entry is written before SetJoken, so it is recorded even when saving fails.
-            AppContext.FK01_WriteOpeLog("設定", "詳細設定の保存")
+            FK01_WriteOpeLog("設定", "詳細設定の保存")
 
             If Me.SetJoken(wMsg) < 0 Then
                 Exit Sub

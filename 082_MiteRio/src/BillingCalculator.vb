@@ -28,9 +28,9 @@ Module BillingCalculator
 '　戻値　：True  = 金額編集
 '        ：False = 何もしない
 '*********************************************************************
-    Public Function Sir_AutoCalc_Kin(ByVal PI_DenkuCd As String, ByVal PI_HinSyuBnr As BillingDefinitions.genmHinSyuBnr,
+    Public Function Sir_AutoCalc_Kin(ByVal PI_DenkuCd As String, ByVal PI_HinSyuBnr As FKDef.genmHinSyuBnr,
                                      ByVal PI_Sur As Decimal, ByVal PI_Tanka As Decimal, ByVal PI_Tukisu As Decimal, ByVal PI_Nissu As Decimal,
-                                     ByVal PI_KngHsuFl As BillingDefinitions.genmKngHsuFl, ByRef PO_Kin As Decimal, Optional ByVal PI_TukiOnlyTukiAnbun As Boolean = False, Optional ByRef PO_ErrMsg As String = "エラー表示する") As Integer
+                                     ByVal PI_KngHsuFl As FKDef.genmKngHsuFl, ByRef PO_Kin As Decimal, Optional ByVal PI_TukiOnlyTukiAnbun As Boolean = False, Optional ByRef PO_ErrMsg As String = "エラー表示する") As Integer
         Const FUNCTION_NAME As String = "金額 自動計算処理"
         ' Stays -255 on overflow or any other exception. It becomes 0 only when the amount
         ' passes the range check, so slip code "190" also returns 0 with an amount of 0.
@@ -59,10 +59,10 @@ Module BillingCalculator
                 Case "110", "120"
                     ' 1.伝票区分"110","120"
                     Select Case PI_HinSyuBnr
-                        Case BillingDefinitions.genmHinSyuBnr.Rent_HigimeIkkatu, BillingDefinitions.genmHinSyuBnr.Rent_Higime
+                        Case FKDef.genmHinSyuBnr.Rent_HigimeIkkatu, FKDef.genmHinSyuBnr.Rent_Higime
                             ' 2-1.品種分類判定
-                            Kin = CalcUtil.COM07_RoundDecimal(PI_Sur * PI_Nissu * PI_Tanka, 0, PI_KngHsuFl, True)
-                        Case BillingDefinitions.genmHinSyuBnr.Rent_TukigimeOnly
+                            Kin = Com07.COM07_RoundDecimal(PI_Sur * PI_Nissu * PI_Tanka, 0, PI_KngHsuFl, True)
+                        Case FKDef.genmHinSyuBnr.Rent_TukigimeOnly
                             ' 2-2.品種分類判定
                             If (PI_TukiOnlyTukiAnbun) Then
                                 ' Days are prorated only when no months are given and days are
@@ -70,42 +70,42 @@ Module BillingCalculator
                                 ' ignored.
                                 If (PI_Tukisu = 0 And PI_Nissu <> 0) Then
                                     ' 数量×月数×単価
-                                    If (BillingSettings.gunyHIWARI_TNK_HSU_HOU = 0) Then    ' 日割単価端数処理方法=月
+                                    If (FK01.gunyHIWARI_TNK_HSU_HOU = 0) Then    ' 日割単価端数処理方法=月
                                         ' The daily price is the monthly price divided by 30,
                                         ' rounded to the display decimals first. For example,
                                         ' 1000 / 30 at 2 decimals gives 33.33, so quantity 2
                                         ' for 10 days gives 666.6 before the final rounding.
-                                        Dim Hiwari_Tanka As Decimal = CalcUtil.COM07_RoundDecimal(PI_Tanka / 30, BillingSettings.gKetaTANKA_SYOSU_DISP, PI_KngHsuFl, False)
-                                        Kin = CalcUtil.COM07_RoundDecimal(PI_Sur * PI_Nissu * Hiwari_Tanka, 0, PI_KngHsuFl, True)
+                                        Dim Hiwari_Tanka As Decimal = Com07.COM07_RoundDecimal(PI_Tanka / 30, FK01.gKetaTANKA_SYOSU_DISP, PI_KngHsuFl, False)
+                                        Kin = Com07.COM07_RoundDecimal(PI_Sur * PI_Nissu * Hiwari_Tanka, 0, PI_KngHsuFl, True)
                                     Else
                                         ' This path does not round the daily price first. For
                                         ' 2 x 10 x 1000 / 30 the value before the final
                                         ' rounding is 666.666..., so the two settings can give
                                         ' different yen amounts.
-                                        Kin = CalcUtil.COM07_RoundDecimal(PI_Sur * PI_Nissu * PI_Tanka / 30, 0, PI_KngHsuFl, True)
+                                        Kin = Com07.COM07_RoundDecimal(PI_Sur * PI_Nissu * PI_Tanka / 30, 0, PI_KngHsuFl, True)
                                     End If
                                 Else
                                     ' 通常
-                                    Kin = CalcUtil.COM07_RoundDecimal(PI_Sur * PI_Tukisu * PI_Tanka, 0, PI_KngHsuFl, True)
+                                    Kin = Com07.COM07_RoundDecimal(PI_Sur * PI_Tukisu * PI_Tanka, 0, PI_KngHsuFl, True)
                                 End If
                             Else
                                 ' 通常
-                                Kin = CalcUtil.COM07_RoundDecimal(PI_Sur * PI_Tukisu * PI_Tanka, 0, PI_KngHsuFl, True)
+                                Kin = Com07.COM07_RoundDecimal(PI_Sur * PI_Tukisu * PI_Tanka, 0, PI_KngHsuFl, True)
                             End If
-                        Case BillingDefinitions.genmHinSyuBnr.Rent_TukigimeHiwariNew
+                        Case FKDef.genmHinSyuBnr.Rent_TukigimeHiwariNew
                             ' 2-3.品種分類判定
-                            If (BillingSettings.gunyHIWARI_TNK_HSU_HOU = 0) Then    ' 日割単価端数処理方法=月 の時は単価の少数を丸めてから計算
-                                Dim Hiwari_Tanka As Decimal = CalcUtil.COM07_RoundDecimal(PI_Tanka / 30, BillingSettings.gKetaTANKA_SYOSU_DISP, PI_KngHsuFl, False)
+                            If (FK01.gunyHIWARI_TNK_HSU_HOU = 0) Then    ' 日割単価端数処理方法=月 の時は単価の少数を丸めてから計算
+                                Dim Hiwari_Tanka As Decimal = Com07.COM07_RoundDecimal(PI_Tanka / 30, FK01.gKetaTANKA_SYOSU_DISP, PI_KngHsuFl, False)
                                 ' Whole months at the monthly price plus leftover days at the
                                 ' daily price are added together and rounded once, not per
                                 ' part.
-                                Kin = CalcUtil.COM07_RoundDecimal((PI_Sur * PI_Tukisu * PI_Tanka) + (PI_Sur * PI_Nissu * Hiwari_Tanka), 0, PI_KngHsuFl, True)
+                                Kin = Com07.COM07_RoundDecimal((PI_Sur * PI_Tukisu * PI_Tanka) + (PI_Sur * PI_Nissu * Hiwari_Tanka), 0, PI_KngHsuFl, True)
                             Else
-                                Kin = CalcUtil.COM07_RoundDecimal((PI_Sur * PI_Tukisu * PI_Tanka) + (PI_Sur * PI_Nissu * PI_Tanka / 30), 0, PI_KngHsuFl, True)
+                                Kin = Com07.COM07_RoundDecimal((PI_Sur * PI_Tukisu * PI_Tanka) + (PI_Sur * PI_Nissu * PI_Tanka / 30), 0, PI_KngHsuFl, True)
                             End If
                         Case Else
                             ' 2-4.品種分類
-                            Kin = CalcUtil.COM07_RoundDecimal(PI_Sur * PI_Tanka, 0, PI_KngHsuFl, True)
+                            Kin = Com07.COM07_RoundDecimal(PI_Sur * PI_Tanka, 0, PI_KngHsuFl, True)
                     End Select
                 ' For these slip codes, a day count of zero means the days factor is left out
                 ' instead of making the amount zero.
@@ -113,17 +113,17 @@ Module BillingCalculator
                     ' 3.伝票区分"112","122"
                     If (PI_Nissu = 0) Then
                         ' 通常
-                        Kin = CalcUtil.COM07_RoundDecimal(PI_Sur * PI_Tanka, 0, PI_KngHsuFl, True)
+                        Kin = Com07.COM07_RoundDecimal(PI_Sur * PI_Tanka, 0, PI_KngHsuFl, True)
                     Else
                         ' 客日あり
-                        Kin = CalcUtil.COM07_RoundDecimal(PI_Sur * PI_Nissu * PI_Tanka, 0, PI_KngHsuFl, True)
+                        Kin = Com07.COM07_RoundDecimal(PI_Sur * PI_Nissu * PI_Tanka, 0, PI_KngHsuFl, True)
                     End If
                 ' No calculation is done here, so the amount stays 0.
                 Case "190"
                     ' 4
                 Case Else
                     ' 5.それ以外
-                    Kin = CalcUtil.COM07_RoundDecimal(PI_Sur * PI_Tanka, 0, PI_KngHsuFl, True)
+                    Kin = Com07.COM07_RoundDecimal(PI_Sur * PI_Tanka, 0, PI_KngHsuFl, True)
             End Select
 
             '-----------------------------------------------------------------------
@@ -179,7 +179,7 @@ Module BillingCalculator
     '        ：必要に応じてさらに追加
     '　機能　：行別消費税自動計算
     '*********************************************************************
-    Public Sub Sir_AutoCalc_LineZei(ByVal PI_Kin As Decimal, ByVal PI_TaxProcFl As BillingDefinitions.genmTaxProcFl, ByVal PI_TaxHsuFl As BillingDefinitions.genmTaxHsuFl,
+    Public Sub Sir_AutoCalc_LineZei(ByVal PI_Kin As Decimal, ByVal PI_TaxProcFl As FKDef.genmTaxProcFl, ByVal PI_TaxHsuFl As FKDef.genmTaxHsuFl,
                                     ByVal PI_Zeirit As Integer, ByRef PO_Zeioff As Decimal, ByRef PO_Zei As Decimal)
         Const FUNCTION_NAME As String = "行別消費税 自動計算処理"
         Dim bOverFl As Boolean = False
@@ -193,12 +193,12 @@ Module BillingCalculator
             '-----------------------------------------------------------------------
             Select Case PI_TaxProcFl
                 ' Both of these tax types are calculated as tax added on top of the amount.
-                Case BillingDefinitions.genmTaxProcFl.Soto, BillingDefinitions.genmTaxProcFl.Hikaz
+                Case FKDef.genmTaxProcFl.Soto, FKDef.genmTaxProcFl.Hikaz
                     ' 外税額がある
-                    Call CalcUtil.COM07_CalcZeiOff(PI_Kin, PI_Zeirit, CalcUtil.TaxKind.Soto, PI_TaxHsuFl, Zeioff, Zei)
-                Case BillingDefinitions.genmTaxProcFl.DenUti
+                    Call Com07.COM07_CalcZeiOff(PI_Kin, PI_Zeirit, Com07.Com07_Zeikbn.Soto, PI_TaxHsuFl, Zeioff, Zei)
+                Case FKDef.genmTaxProcFl.DenUti
                     ' 内税額のみ
-                    Call CalcUtil.COM07_CalcZeiOff(PI_Kin, PI_Zeirit, CalcUtil.TaxKind.Uti, PI_TaxHsuFl, Zeioff, Zei)
+                    Call Com07.COM07_CalcZeiOff(PI_Kin, PI_Zeirit, Com07.Com07_Zeikbn.Uti, PI_TaxHsuFl, Zeioff, Zei)
                 ' Any other tax type is treated as tax-free. The whole amount is passed back
                 ' in PO_Zeioff and the tax is 0.
                 Case Else
@@ -266,8 +266,8 @@ Module BillingCalculator
     '　戻値　：True  = 基本料編集
     '　　　　：False = 何もしない
     '*********************************************************************
-    Public Function Sir_AutoCalc_KihonKin(ByVal PI_DenkuCd As String, ByVal PI_HinSyuBnr As BillingDefinitions.genmHinSyuBnr,
-                                          ByVal PI_Sur As Decimal, ByVal PI_KihonTanka As Decimal, ByVal PI_KngHsuFl As BillingDefinitions.genmKngHsuFl, ByRef PO_KihonKin As Decimal, Optional ByRef PO_ErrMsg As String = "エラー表示する") As Integer
+    Public Function Sir_AutoCalc_KihonKin(ByVal PI_DenkuCd As String, ByVal PI_HinSyuBnr As FKDef.genmHinSyuBnr,
+                                          ByVal PI_Sur As Decimal, ByVal PI_KihonTanka As Decimal, ByVal PI_KngHsuFl As FKDef.genmKngHsuFl, ByRef PO_KihonKin As Decimal, Optional ByRef PO_ErrMsg As String = "エラー表示する") As Integer
         Const FUNCTION_NAME As String = "基本料 自動計算処理"
         Dim RtnCode As Integer = -255 '戻り値
         Dim bMsgOut As Boolean
@@ -289,7 +289,7 @@ Module BillingCalculator
                     ' Only classification values of 101 or above get a basic fee. Lower values
                     ' leave the fee at 0 and still return 0.
                     If PI_HinSyuBnr >= 101 Then
-                        KihonKin = CalcUtil.COM07_RoundDecimal(PI_Sur * PI_KihonTanka, 0, PI_KngHsuFl, True)
+                        KihonKin = Com07.COM07_RoundDecimal(PI_Sur * PI_KihonTanka, 0, PI_KngHsuFl, True)
                     End If
                 ' All other slip codes have no basic fee. They return 0 with a fee of 0.
                 Case Else

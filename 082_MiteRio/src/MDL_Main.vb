@@ -93,14 +93,14 @@ Module MDL_Main
                 Application.SetCompatibleTextRenderingDefault(False)
 
                 'イニシャライズ処理
-                BillingSettings.gstrPgID = C_PG_ID                                  'PgID取得
+                FK01.gstrPgID = C_PG_ID                                  'PgID取得
                 ' A nonzero result stops startup. Exit Sub still runs Finally, which shows any
                 ' text in strErrMsg and releases the mutex, but FK01_Finalize is skipped.
-                If BillingSettings.FK01_Initialize(True, strErrMsg) <> 0 Then
+                If FK01.FK01_Initialize(True, strErrMsg) <> 0 Then
                     Exit Sub
                 End If
 
-                BillingSettings.FK01_WriteOpeLog("起動", "")
+                FK01.FK01_WriteOpeLog("起動", "")
 
                 Dim frmWk As New FRM_LS10_001
                 ' A form left at Abort after construction is disposed without being shown.
@@ -111,7 +111,7 @@ Module MDL_Main
                 End If
 
                 '終了処理
-                BillingSettings.FK01_Finalize()
+                FK01.FK01_Finalize()
 
             End If
 

@@ -66,7 +66,7 @@ Module PurchaseSlipBuilder
             End If
             ' The day after the previous closing is the first billable day and is the lower bound
             ' for rental periods.
-            Dim DtPre As Date = Com06_ToDate(m_PreSimeYmd)
+            Dim DtPre As Date = Com06_ToDate(m_PreSimeYmd, False)
             Dim DtPre2 As Date = DtPre.AddDays(1)
             m_PreSimeYmd_NextDay = DtPre2.ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo)
             '-- 仕入処理対象の取引先データ取得
@@ -86,11 +86,11 @@ Module PurchaseSlipBuilder
                 End If
                 m_SirskCd_CSV = m_SirskCd_CSV & "'" + CType(dr("SIRSK_CD"), String).Trim & "'"
             Next
-            'BillingSettings.gunyZEI_CD で検索する HIN_CD　5：軽減税率対象品　４:消費税.  1;課税　2：非課税
-            Dim sql2 As String = BillingSettings.gunyZEI_CD
+            'FK01.gunyZEI_CD で検索する HIN_CD　5：軽減税率対象品　４:消費税.  1;課税　2：非課税
+            Dim sql2 As String = FK01.gunyZEI_CD
             Dim blnFlag As Boolean = False
-            Dim szCnd As FK02.gtypFK02_SearchCondHin
-            szCnd = New FK02.gtypFK02_SearchCondHin
+            Dim szCnd As FK02.gtypSearchCondHin
+            szCnd = New FK02.gtypSearchCondHin
             lngRtn = FK02.FK02_Search_Hin(sql2, blnFlag, szCnd, FK02.FK02Siyokbn.SiyoAll)
 
             ' Only RTN_OK stores the item type code. A positive non-OK return is not treated as an
@@ -395,13 +395,13 @@ PROC_EXIT:
             ' The join is on payee code, so one flagged payee can bring in several suppliers.
             sql.AppendLine("LEFT JOIN M42_SIRSK AS M42 ON ")
             sql.AppendLine(" M42.SIHSK_CD = WS10.SIHSK_CD AND ")
-            sql.AppendLine(" M42.KAISYA_CD = '" + BillingSettings.gstrKaiCd + "'")
+            sql.AppendLine(" M42.KAISYA_CD = '" + FK01.gstrKaiCd + "'")
             sql.AppendLine("WHERE ")
             sql.AppendLine(" WS10.DATA_FL = 1 AND ")
-            sql.AppendLine(" WS10.TANID = '" + BillingSettings.gstrTanmatu + "' AND")
-            sql.AppendLine(" WS10.KAISYA_CD = '" + BillingSettings.gstrKaiCd + "'")
+            sql.AppendLine(" WS10.TANID = '" + FK01.gstrTanmatu + "' AND")
+            sql.AppendLine(" WS10.KAISYA_CD = '" + FK01.gstrKaiCd + "'")
 
-            If BillingSettings.gcnnMain.ExecuteAdapter(sql.ToString(), PO_ds, "TaisyoSirsk") < RTN_OK Then
+            If FK01.gcnnMain.ExecuteAdapter(sql.ToString(), PO_ds, "TaisyoSirsk") < RTN_OK Then
                 PO_ErrMsg = "対象の仕入先コードの取得に失敗しました"
                 GoTo PROC_EXIT
             End If
@@ -415,11 +415,11 @@ PROC_EXIT:
             sql.AppendLine(" M29_TANTO AS M29 ")
             sql.AppendLine(" LEFT JOIN M28_BUKA AS M28 ON ")
             sql.AppendLine("   M28.BUKA_CD = M29.BUKA_CD AND ")
-            sql.AppendLine("   M28.KAISYA_CD = '" + BillingSettings.gstrKaiCd + "'")
+            sql.AppendLine("   M28.KAISYA_CD = '" + FK01.gstrKaiCd + "'")
             sql.AppendLine("WHERE")
-            sql.AppendLine(" M29.KAISYA_CD = '" + BillingSettings.gstrKaiCd + "'")
+            sql.AppendLine(" M29.KAISYA_CD = '" + FK01.gstrKaiCd + "'")
 
-            If BillingSettings.gcnnMain.ExecuteAdapter(sql.ToString(), PO_ds, "Tanto") < RTN_OK Then
+            If FK01.gcnnMain.ExecuteAdapter(sql.ToString(), PO_ds, "Tanto") < RTN_OK Then
                 PO_ErrMsg = "担当者マスタの取得に失敗しました"
                 GoTo PROC_EXIT
             End If
@@ -471,39 +471,39 @@ PROC_EXIT:
             sql.AppendLine(" D08_SYUKKA AS D08 ")
             sql.AppendLine("LEFT JOIN D06_JYU_HD AS D06 ON ")
             sql.AppendLine(" D06.JDATA_NO = D08.JDATA_NO AND ")
-            sql.AppendLine(" D06.KAISYA_CD = '" + BillingSettings.gstrKaiCd + "'")
+            sql.AppendLine(" D06.KAISYA_CD = '" + FK01.gstrKaiCd + "'")
             ' D07 is joined twice: the one-slip rental line supplies GENTANKA and TANI_NM, and the
             ' base line supplies KIHON_GENTANKA.
             sql.AppendLine("LEFT JOIN D07_JYU_BD AS D07 ON ")
-            sql.AppendLine(" D07.GYO_SYU_FL = " + CType(BillingDefinitions.genmGyoSyuFl.RentalOneDen, String) + " AND ")
+            sql.AppendLine(" D07.GYO_SYU_FL = " + CType(FKDef.genmGyoSyuFl.RentalOneDen, String) + " AND ")
             sql.AppendLine(" D07.JDATA_NO = D08.JDATA_NO AND ")
             sql.AppendLine(" D07.JMEI_SEQ = D08.JMEI_SEQ AND ")
-            sql.AppendLine(" D07.KAISYA_CD = '" + BillingSettings.gstrKaiCd + "'")
+            sql.AppendLine(" D07.KAISYA_CD = '" + FK01.gstrKaiCd + "'")
             sql.AppendLine("LEFT JOIN D07_JYU_BD AS D07_Kihon ON ")
-            sql.AppendLine(" D07_Kihon.GYO_SYU_FL = " + CType(BillingDefinitions.genmGyoSyuFl.RentalKihon, String) + " AND ")
+            sql.AppendLine(" D07_Kihon.GYO_SYU_FL = " + CType(FKDef.genmGyoSyuFl.RentalKihon, String) + " AND ")
             sql.AppendLine(" D07_Kihon.JDATA_NO = D08.JDATA_NO AND ")
             sql.AppendLine(" D07_Kihon.JMEI_SEQ = D08.JMEI_SEQ AND ")
-            sql.AppendLine(" D07_Kihon.KAISYA_CD = '" + BillingSettings.gstrKaiCd + "'")
+            sql.AppendLine(" D07_Kihon.KAISYA_CD = '" + FK01.gstrKaiCd + "'")
             sql.AppendLine("LEFT JOIN M62_HIN_SYU AS M62 ON ")
             sql.AppendLine(" M62.HIN_SYU_CD = D08.HIN_SYU_CD AND ")
-            sql.AppendLine(" M62.KAISYA_CD = '" + BillingSettings.gstrKaiCd + "'")
+            sql.AppendLine(" M62.KAISYA_CD = '" + FK01.gstrKaiCd + "'")
             sql.AppendLine("LEFT JOIN M52_HIN AS M52 ON ")
             sql.AppendLine(" M52.HIN_CD = D08.HIN_CD AND ")
-            sql.AppendLine(" M52.KAISYA_CD = '" + BillingSettings.gstrKaiCd + "'")
+            sql.AppendLine(" M52.KAISYA_CD = '" + FK01.gstrKaiCd + "'")
             sql.AppendLine("WHERE ")
             ' The >= Rent_Ikkatu test separates rental kinds. ReadHanbai_D12_URI_BD uses <, so
             ' each kind is read by exactly one of the two.
-            sql.AppendLine(" M62.HIN_SYU_BNR >= " + CType(BillingDefinitions.genmHinSyuBnr.Rent_Ikkatu, String) + " AND ")
+            sql.AppendLine(" M62.HIN_SYU_BNR >= " + CType(FKDef.genmHinSyuBnr.Rent_Ikkatu, String) + " AND ")
             ' Keeps shipments that started by this closing and are either not fully returned or
             ' were returned after the previous closing.
             sql.AppendLine(" (D08.HEN_SUMI_YMD = '' OR D08.HEN_SUMI_YMD > '" + m_PreSimeYmd + "') AND ")
             sql.AppendLine(" D08.START_YMD <= '" + m_KonSimeYmd + "' AND ")
             sql.AppendLine(" D08.SIRSK_CD IN (" + m_SirskCd_CSV + ") AND ")
-            sql.AppendLine(" D08.KAISYA_CD = '" + BillingSettings.gstrKaiCd + "'")
+            sql.AppendLine(" D08.KAISYA_CD = '" + FK01.gstrKaiCd + "'")
             ' This order sets the order of slips in the list and of lines within a slip.
             sql.AppendLine(" ORDER BY D08.SIRSK_CD, D06.TOKSK_CD, D06.GENBA_CD, D08.JDATA_NO, D08.JMEI_SEQ ")
 
-            If BillingSettings.gcnnMain.ExecuteAdapter(sql.ToString(), PO_ds, "Syukka") < RTN_OK Then
+            If FK01.gcnnMain.ExecuteAdapter(sql.ToString(), PO_ds, "Syukka") < RTN_OK Then
                 PO_ErrMsg = "貸出中データの取得に失敗しました"
                 GoTo PROC_EXIT
             End If
@@ -564,7 +564,7 @@ PROC_EXIT:
                 sql.AppendLine(" LEFT JOIN D54_KENSYU_BD AS D54 ON ")
                 sql.AppendLine("  D54.KENSYU_DATA_NO = D13.KENSYU_DATA_NO ")
                 sql.AppendLine("  AND D54.KENSYU_MEI_SEQ = D13.KENSYU_MEI_SEQ ")
-                sql.AppendLine("  AND D54.KAISYA_CD = '" + BillingSettings.gstrKaiCd + "'")
+                sql.AppendLine("  AND D54.KAISYA_CD = '" + FK01.gstrKaiCd + "'")
                 sql.AppendLine("WHERE ")
                 sql.AppendLine("D13.SYUKKA_DATA_NO IN (" + strSyukkaDataNo + ") ")
 
@@ -583,9 +583,9 @@ PROC_EXIT:
 
                 End If
 
-                sql.AppendLine(" AND D13.KAISYA_CD = '" + BillingSettings.gstrKaiCd + "'")
+                sql.AppendLine(" AND D13.KAISYA_CD = '" + FK01.gstrKaiCd + "'")
 
-                If BillingSettings.gcnnMain.ExecuteAdapter(sql.ToString(), PO_ds, tablename) < RTN_OK Then
+                If FK01.gcnnMain.ExecuteAdapter(sql.ToString(), PO_ds, tablename) < RTN_OK Then
                     PO_ErrMsg = "返却データの取得に失敗しました"
                     GoTo PROC_EXIT
                 End If
@@ -637,13 +637,13 @@ PROC_EXIT:
             sql.AppendLine(" D12_URI_BD AS D12 ")
             sql.AppendLine("LEFT JOIN D11_URI_HD AS D11 ON ")
             sql.AppendLine(" D11.DATA_NO = D12.DATA_NO AND ")
-            sql.AppendLine(" D11.KAISYA_CD = '" + BillingSettings.gstrKaiCd + "'")
+            sql.AppendLine(" D11.KAISYA_CD = '" + FK01.gstrKaiCd + "'")
             sql.AppendLine("LEFT JOIN M62_HIN_SYU AS M62 ON ")
             sql.AppendLine(" M62.HIN_SYU_CD = D12.HIN_SYU_CD AND ")
-            sql.AppendLine(" M62.KAISYA_CD = '" + BillingSettings.gstrKaiCd + "'")
+            sql.AppendLine(" M62.KAISYA_CD = '" + FK01.gstrKaiCd + "'")
             sql.AppendLine("LEFT JOIN M52_HIN AS M52 ON ")
             sql.AppendLine(" M52.HIN_CD = D12.HIN_CD AND ")
-            sql.AppendLine(" M52.KAISYA_CD = '" + BillingSettings.gstrKaiCd + "'")
+            sql.AppendLine(" M52.KAISYA_CD = '" + FK01.gstrKaiCd + "'")
             sql.AppendLine("WHERE ")
             sql.AppendLine(" D12.SIRSK_CD IN (" + m_SirskCd_CSV + ") ")
             sql.AppendLine(" AND (")
@@ -651,12 +651,12 @@ PROC_EXIT:
             ' current-period returns.
             sql.AppendLine("  '" + m_PreSimeYmd + "' < D11.DEN_YMD ")
             sql.AppendLine("  AND  D11.DEN_YMD <= '" + m_KonSimeYmd + "') ")
-            sql.AppendLine(" AND M62.HIN_SYU_BNR < " + CType(BillingDefinitions.genmHinSyuBnr.Rent_Ikkatu, String))
-            sql.AppendLine(" AND D12.GYO_SYU_FL = " + CType(BillingDefinitions.genmGyoSyuFl.GyouNomi, String))
-            sql.AppendLine(" AND D12.KAISYA_CD = '" + BillingSettings.gstrKaiCd + "'")
+            sql.AppendLine(" AND M62.HIN_SYU_BNR < " + CType(FKDef.genmHinSyuBnr.Rent_Ikkatu, String))
+            sql.AppendLine(" AND D12.GYO_SYU_FL = " + CType(FKDef.genmGyoSyuFl.GyouNomi, String))
+            sql.AppendLine(" AND D12.KAISYA_CD = '" + FK01.gstrKaiCd + "'")
             sql.AppendLine(" ORDER BY D12.SIRSK_CD, D11.DEN_YMD, D12.DATA_NO, D12.LINE_NO ")
 
-            If BillingSettings.gcnnMain.ExecuteAdapter(sql.ToString(), PO_ds, "UriHanbai") < RTN_OK Then
+            If FK01.gcnnMain.ExecuteAdapter(sql.ToString(), PO_ds, "UriHanbai") < RTN_OK Then
                 PO_ErrMsg = "売上データの取得に失敗しました"
                 GoTo PROC_EXIT
             End If
@@ -700,15 +700,15 @@ PROC_EXIT:
             sql.AppendLine(" D32_SIR_BD AS D32 ")
             sql.AppendLine("LEFT JOIN D31_SIR_HD AS D31 ON ")
             sql.AppendLine(" D31.DATA_NO = D32.DATA_NO AND ")
-            sql.AppendLine(" D31.KAISYA_CD = '" + BillingSettings.gstrKaiCd + "'")
+            sql.AppendLine(" D31.KAISYA_CD = '" + FK01.gstrKaiCd + "'")
             sql.AppendLine("WHERE ")
             sql.AppendLine(" D32.SIME_YMD_AUTO = '" + m_KonSimeYmd + "' AND ")
-            sql.AppendLine(" D32.GYO_SYU_FL = " + CType(BillingDefinitions.genmGyoSyuFl.GyouNomi, String) + " AND ")
+            sql.AppendLine(" D32.GYO_SYU_FL = " + CType(FKDef.genmGyoSyuFl.GyouNomi, String) + " AND ")
             sql.AppendLine(" D31.SIRSK_CD IN (" + m_SirskCd_CSV + ") AND ")
-            sql.AppendLine(" D32.KAISYA_CD = '" + BillingSettings.gstrKaiCd + "'")
+            sql.AppendLine(" D32.KAISYA_CD = '" + FK01.gstrKaiCd + "'")
             sql.AppendLine(" ORDER BY D31.DATA_NO ")
 
-            If BillingSettings.gcnnMain.ExecuteAdapter(sql.ToString(), PO_ds, "Sir") < RTN_OK Then
+            If FK01.gcnnMain.ExecuteAdapter(sql.ToString(), PO_ds, "Sir") < RTN_OK Then
                 PO_ErrMsg = "仕入データの取得に失敗しました"
                 GoTo PROC_EXIT
             End If
@@ -756,7 +756,7 @@ PROC_EXIT:
             ' day 01, so AddMonths never has to clamp a day past month end. Example: a closing on
             ' the 20th gives the 20th of the previous month.
             simeNissu = SimeKonGetsu.Substring(6, 2)
-            sysdt = Com06_ToDate(SimeKonGetsu.Substring(0, 6) + "01")
+            sysdt = Com06_ToDate(SimeKonGetsu.Substring(0, 6) + "01", False)
             PO_PreSimeYmd = sysdt.AddMonths(-1).ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo)
             PO_PreSimeYmd = PO_PreSimeYmd.Substring(0, 6) + simeNissu
 
@@ -1000,36 +1000,36 @@ PROC_EXIT:
             drSirsk = PI_ds.Tables("TaisyoSirsk").Select("SIRSK_CD = '" + PO_OneHd.SIRSK_CD + "'")
             drTanto = PI_ds.Tables("Tanto").Select("TAN_CD = '" + PO_OneHd.TAN_CD + "'")
 
-            PO_OneHd.KAISYA_CD = BillingSettings.gstrKaiCd
+            PO_OneHd.KAISYA_CD = FK01.gstrKaiCd
             PO_OneHd.DATA_NO = 0
             ' The slip date is this closing date, and the line tax rates are looked up by it.
             PO_OneHd.DEN_YMD = m_KonSimeYmd
             PO_OneHd.HAIT_YMD = PO_OneHd.DEN_YMD
             ' These calls must follow the DEN_YMD assignment, since both read it.
-            BillingSettings.FK01_CalcKessanYmd(PO_OneHd.DEN_YMD, PO_OneHd.SETL_YMD)
-            BillingSettings.FK01_CalcMonSimYmd(PO_OneHd.DEN_YMD, PO_OneHd.MON_SIMYMD)
+            FK01.FK01_CalcKessanYmd(PO_OneHd.DEN_YMD, PO_OneHd.SETL_YMD)
+            FK01.FK01_CalcMonSimYmd(PO_OneHd.DEN_YMD, PO_OneHd.MON_SIMYMD)
             PO_OneHd.DEN_NO = 0
             ' If the supplier or staff code is absent from the loaded tables, the (0) index throws
             ' and the method returns the error.
             PO_OneHd.SIHSK_CD = CType(drSirsk(0)("SIHSK_CD"), String).Trim()
             PO_OneHd.SIRSK_NM1 = CType(drSirsk(0)("SIRSK_NM1"), String).Trim()
             PO_OneHd.SIRSK_NM2 = CType(drSirsk(0)("SIRSK_NM2"), String).Trim()
-            PO_OneHd.GENKAKE_FL = CType(drSirsk(0)("GENKAKE_FL"), BillingDefinitions.genmGenKakeFl)
+            PO_OneHd.GENKAKE_FL = CType(drSirsk(0)("GENKAKE_FL"), FKDef.genmGenKakeFl)
             ' A supplier tax value of 2 is stored as DenSoto; any other value is cast as it is.
             If CType(drSirsk(0)("TAX_PROC_FL"), Integer) = 2 Then
-                PO_OneHd.TAX_PROC_FL = BillingDefinitions.genmTaxProcFl.DenSoto
+                PO_OneHd.TAX_PROC_FL = FKDef.genmTaxProcFl.DenSoto
             Else
-                PO_OneHd.TAX_PROC_FL = CType(drSirsk(0)("TAX_PROC_FL"), BillingDefinitions.genmTaxProcFl)
+                PO_OneHd.TAX_PROC_FL = CType(drSirsk(0)("TAX_PROC_FL"), FKDef.genmTaxProcFl)
             End If
             PO_OneHd.BUKA_CD = CType(drTanto(0)("BUKA_CD"), String).Trim()
             PO_OneHd.JIGYOU_CD = CType(drTanto(0)("JIGYOU_CD"), String).Trim()
             PO_OneHd.SIME_YMD = Com06_DDto99(m_KonSimeYmd)
-            PO_OneHd.KEIJO_FL = BillingDefinitions.genmKeijoFl.Sumi
+            PO_OneHd.KEIJO_FL = FKDef.genmKeijoFl.Sumi
             PO_OneHd.SIME_SAKUSEI_FL = 1
-            PO_OneHd.KNG_HSU_FL = CType(drSirsk(0)("KNG_HSU_FL"), BillingDefinitions.genmKngHsuFl)
-            PO_OneHd.TAX_HSU_FL = CType(drSirsk(0)("TAX_HSU_FL"), BillingDefinitions.genmTaxHsuFl)
+            PO_OneHd.KNG_HSU_FL = CType(drSirsk(0)("KNG_HSU_FL"), FKDef.genmKngHsuFl)
+            PO_OneHd.TAX_HSU_FL = CType(drSirsk(0)("TAX_HSU_FL"), FKDef.genmTaxHsuFl)
 
-            PO_OneHd.INPMAN = BillingSettings.gstrInpMan
+            PO_OneHd.INPMAN = FK01.gstrInpMan
 
             PO_OneHd.KousinSiji = CLS_D31_Sir.enmKouSiji.Add
 
@@ -1085,7 +1085,7 @@ PROC_EXIT:
             sirbd.HIN_NM1 = CType(PI_drSyukka("HIN_NM1"), String)
             sirbd.KIKAKU = CType(PI_drSyukka("KIKAKU"), String)
             sirbd.HIN_SYU_CD = CType(PI_drSyukka("HIN_SYU_CD"), String)
-            sirbd.HIN_SYU_BNR = CType(PI_drSyukka("HIN_SYU_BNR"), BillingDefinitions.genmHinSyuBnr)
+            sirbd.HIN_SYU_BNR = CType(PI_drSyukka("HIN_SYU_BNR"), FKDef.genmHinSyuBnr)
             ' HN_KAZEI_SIRCD is never null because both reads fall back to 'Q2' in SQL. The rate
             ' is looked up for the header's DEN_YMD, which is the closing date, not the shipment
             ' or sales date.
@@ -1107,8 +1107,8 @@ PROC_EXIT:
             'を取得する（貸出中基本及び貸出中明細の単価は同一とする）
             '長期物の場合、当月貸与品分が翌月以降に別データとして作成される仕様に対応し、当月単価を貸与品単価と
             'する。
-            If sirbd.HIN_SYU_BNR = BillingDefinitions.genmHinSyuBnr.Rent_Ikkatu OrElse _
-                sirbd.HIN_SYU_BNR = BillingDefinitions.genmHinSyuBnr.Rent_HigimeIkkatu Then
+            If sirbd.HIN_SYU_BNR = FKDef.genmHinSyuBnr.Rent_Ikkatu OrElse _
+                sirbd.HIN_SYU_BNR = FKDef.genmHinSyuBnr.Rent_HigimeIkkatu Then
 
                 ' For the two lump-sum kinds, the unit price is set only when the rental started
                 ' in this period, meaning after the previous closing and up to this closing.
@@ -1155,7 +1155,7 @@ PROC_EXIT:
             Dim decNobeNissu As Decimal
             ' Month-fixed rentals bill one month and no days. Every other rental kind bills by
             ' days with zero months.
-            If sirbd.HIN_SYU_BNR = BillingDefinitions.genmHinSyuBnr.Rent_TukigimeOnly Then
+            If sirbd.HIN_SYU_BNR = FKDef.genmHinSyuBnr.Rent_TukigimeOnly Then
                 '-- 月決めの場合
                 sirbd.TUKISU = 1
                 sirbd.NISSU = 0
@@ -1174,7 +1174,7 @@ PROC_EXIT:
                     ' 0～-1の場合に貸出期間入力ともに前月中の月の期間ととる
                     Dim Kikan_From2 As Date
                     Dim Kikan_From As String
-                    Kikan_From2 = Com06_ToDate(sirbd.KIKAN_TO)
+                    Kikan_From2 = Com06_ToDate(sirbd.KIKAN_TO, False)
                     Kikan_From2 = Kikan_From2.AddDays(1)
                     Kikan_From = Kikan_From2.ToString("yyyyMMdd")
                     sirbd.KIKAN_FROM = Kikan_From
@@ -1204,7 +1204,7 @@ PROC_EXIT:
             sirbd.BIKOU = "開始日=" + Com06_DayFmt(CType(PI_drSyukka("START_YMD"), String).Trim)
             sirbd.BIKOU += " " + REIrems
 
-            sirbd.INPMAN = BillingSettings.gstrInpMan
+            sirbd.INPMAN = FK01.gstrInpMan
 
             sirbd.KousinSiji = CLS_D31_Sir.enmKouSiji.Add
 
@@ -1484,7 +1484,7 @@ PROC_EXIT:
                 ' A header whose line count equals gunyTAX_LAST_LINE_NO - 1 is not matched, so the
                 ' next row opens a new slip. A match needs all four codes equal after trimming,
                 ' and the first match in list order wins.
-                If PI_listSirHd(i).Bd.Count <> BillingSettings.gunyTAX_LAST_LINE_NO - 1 Then
+                If PI_listSirHd(i).Bd.Count <> FK01.gunyTAX_LAST_LINE_NO - 1 Then
 
                     If PI_listSirHd(i).SIRSK_CD.Trim = CType(PI_dr("SIRSK_CD"), String).Trim Then
                         If PI_listSirHd(i).TOKSK_CD.Trim = CType(PI_dr("TOKSK_CD"), String).Trim Then
@@ -1544,32 +1544,32 @@ PROC_EXIT:
             drSirsk = PI_ds.Tables("TaisyoSirsk").Select("SIRSK_CD = '" + PO_OneHd.SIRSK_CD + "'")
             drTanto = PI_ds.Tables("Tanto").Select("TAN_CD = '" + PO_OneHd.TAN_CD + "'")
 
-            PO_OneHd.KAISYA_CD = BillingSettings.gstrKaiCd
+            PO_OneHd.KAISYA_CD = FK01.gstrKaiCd
             PO_OneHd.DATA_NO = 0
             PO_OneHd.DEN_YMD = m_KonSimeYmd
             PO_OneHd.HAIT_YMD = PO_OneHd.DEN_YMD
-            BillingSettings.FK01_CalcKessanYmd(PO_OneHd.DEN_YMD, PO_OneHd.SETL_YMD)
-            BillingSettings.FK01_CalcMonSimYmd(PO_OneHd.DEN_YMD, PO_OneHd.MON_SIMYMD)
+            FK01.FK01_CalcKessanYmd(PO_OneHd.DEN_YMD, PO_OneHd.SETL_YMD)
+            FK01.FK01_CalcMonSimYmd(PO_OneHd.DEN_YMD, PO_OneHd.MON_SIMYMD)
             PO_OneHd.DEN_NO = 0
             PO_OneHd.SIHSK_CD = CType(drSirsk(0)("SIHSK_CD"), String).Trim()
             PO_OneHd.SIRSK_NM1 = CType(drSirsk(0)("SIRSK_NM1"), String).Trim()
             PO_OneHd.SIRSK_NM2 = CType(drSirsk(0)("SIRSK_NM2"), String).Trim()
-            PO_OneHd.GENKAKE_FL = CType(drSirsk(0)("GENKAKE_FL"), BillingDefinitions.genmGenKakeFl)
+            PO_OneHd.GENKAKE_FL = CType(drSirsk(0)("GENKAKE_FL"), FKDef.genmGenKakeFl)
             ' Same mapping as the rental header: 2 becomes DenSoto, and any other value is cast
             ' directly.
             If CType(drSirsk(0)("TAX_PROC_FL"), Integer) = 2 Then
-                PO_OneHd.TAX_PROC_FL = BillingDefinitions.genmTaxProcFl.DenSoto
+                PO_OneHd.TAX_PROC_FL = FKDef.genmTaxProcFl.DenSoto
             Else
-                PO_OneHd.TAX_PROC_FL = CType(drSirsk(0)("TAX_PROC_FL"), BillingDefinitions.genmTaxProcFl)
+                PO_OneHd.TAX_PROC_FL = CType(drSirsk(0)("TAX_PROC_FL"), FKDef.genmTaxProcFl)
             End If
             PO_OneHd.BUKA_CD = CType(drTanto(0)("BUKA_CD"), String).Trim()
             PO_OneHd.JIGYOU_CD = CType(drTanto(0)("JIGYOU_CD"), String).Trim()
             PO_OneHd.SIME_YMD = Com06_DDto99(m_KonSimeYmd)
-            PO_OneHd.KEIJO_FL = BillingDefinitions.genmKeijoFl.Sumi
+            PO_OneHd.KEIJO_FL = FKDef.genmKeijoFl.Sumi
             PO_OneHd.SIME_SAKUSEI_FL = 1
-            PO_OneHd.KNG_HSU_FL = CType(drSirsk(0)("KNG_HSU_FL"), BillingDefinitions.genmKngHsuFl)
-            PO_OneHd.TAX_HSU_FL = CType(drSirsk(0)("TAX_HSU_FL"), BillingDefinitions.genmTaxHsuFl)
-            PO_OneHd.INPMAN = BillingSettings.gstrInpMan
+            PO_OneHd.KNG_HSU_FL = CType(drSirsk(0)("KNG_HSU_FL"), FKDef.genmKngHsuFl)
+            PO_OneHd.TAX_HSU_FL = CType(drSirsk(0)("TAX_HSU_FL"), FKDef.genmTaxHsuFl)
+            PO_OneHd.INPMAN = FK01.gstrInpMan
             PO_OneHd.KousinSiji = CLS_D31_Sir.enmKouSiji.Add
 
             lngFncRtn = RTN_OK
@@ -1616,7 +1616,7 @@ PROC_EXIT:
             sirbd.HIN_NM1 = CType(PI_drUri("HIN_NM1"), String)
             sirbd.KIKAKU = CType(PI_drUri("KIKAKU"), String)
             sirbd.HIN_SYU_CD = CType(PI_drUri("HIN_SYU_CD"), String)
-            sirbd.HIN_SYU_BNR = CType(PI_drUri("HIN_SYU_BNR"), BillingDefinitions.genmHinSyuBnr)
+            sirbd.HIN_SYU_BNR = CType(PI_drUri("HIN_SYU_BNR"), FKDef.genmHinSyuBnr)
             sirbd.KAZEI_CD = CType(PI_drUri("HN_KAZEI_SIRCD"), String)
             '税率取得
             sirbd.ZEIRIT = MDL_FK14.FK14_GetZeirit(m_KazeiAll, sirbd.KAZEI_CD, PO_OneHd.DEN_YMD)
@@ -1646,7 +1646,7 @@ PROC_EXIT:
 
             '-- 備考作成
             sirbd.BIKOU = "売上日＝" + Com06_DayFmt(CType(PI_drUri("DEN_YMD"), String))
-            sirbd.INPMAN = BillingSettings.gstrInpMan
+            sirbd.INPMAN = FK01.gstrInpMan
 
             sirbd.KousinSiji = CLS_D31_Sir.enmKouSiji.Add
 

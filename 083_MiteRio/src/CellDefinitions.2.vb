@@ -490,7 +490,7 @@ Partial Module CellDefinitions
             pStr.AppendLine(" NOT DN.ZEIDEN_FL = " & 1 & " AND ")
         Else '税込使用
             '税抜使用(B.での控除込も線を引く必要がある）
-            If jk.ZeiSyutuHou = AppDefinitions.genmZeiSansyutu.Gyou Then
+            If jk.ZeiSyutuHou = FKDef.genmZeiSansyutu.Gyou Then
                 ' With tax-inclusive amounts and per-row tax calculation, only tax slip rows whose
                 ' ZEIOFF and ZEI are both zero are dropped.
                 pStr.AppendLine(" NOT (DN.ZEIDEN_FL = " & 1 & " AND B.ZEIOFF = 0 AND B.ZEI = 0 ) AND ")

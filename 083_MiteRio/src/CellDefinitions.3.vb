@@ -24,10 +24,10 @@ Partial Module CellDefinitions
         ' Only flag-1 rows are matched here, so they never form result rows of their own. A flag-0
         ' line without one keeps zero KIHON_ amounts through IsNull. Two flag-1 rows for the same
         ' DATA_NO and MEI_SEQ would repeat the flag-0 row and double it in any sum.
-        BldSQL.AppendLine("  Kihon.DATA_NO = Normal.DATA_NO And Kihon.MEI_SEQ = Normal.MEI_SEQ AND Kihon.KAISYA_CD = '" & AppGlobals.gstrKaiCd & "'")
+        BldSQL.AppendLine("  Kihon.DATA_NO = Normal.DATA_NO And Kihon.MEI_SEQ = Normal.MEI_SEQ AND Kihon.KAISYA_CD = '" & FK01.gstrKaiCd & "'")
         ' The outer query must alias the header as H. Flag-0 rows are filtered by company only in
         ' this ON clause.
-        BldSQL.AppendLine(") AS B ON " & " B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' ")
+        BldSQL.AppendLine(") AS B ON " & " B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
         BldSQL.AppendLine("")
 
         MakeJoinTblSQL_Bd = BldSQL.ToString()
@@ -43,7 +43,7 @@ Partial Module CellDefinitions
         Dim BldSQL As New StringBuilder
 
         BldSQL.AppendLine("")
-        BldSQL.AppendLine("INNER JOIN D12_URI_BD AS B ON " & " B.DATA_NO = H.DATA_NO And B.KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' ")
+        BldSQL.AppendLine("INNER JOIN D12_URI_BD AS B ON " & " B.DATA_NO = H.DATA_NO And B.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
         BldSQL.AppendLine("")
 
         MakeJoinTblSQL_Bd_Zei = BldSQL.ToString()
@@ -66,10 +66,10 @@ Partial Module CellDefinitions
             ' terminals' rows for the company are untouched. The delete and the insert run as
             ' separate statements, so a failed insert leaves this terminal with no work rows.
             udtSQL.AppendLine("DELETE FROM WLU01_URI_MIKESI WHERE")
-            udtSQL.AppendLine(" TANID = '" & AppGlobals.gstrTanmatu & "' AND ")
-            udtSQL.AppendLine(" KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' ")
+            udtSQL.AppendLine(" TANID = '" & FK01.gstrTanmatu & "' AND ")
+            udtSQL.AppendLine(" KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
-            If AppGlobals.gcnnMain.RunSql(udtSQL.ToString, 0) < 0 Then
+            If FK01.gcnnMain.RunSql(udtSQL.ToString, 0) < 0 Then
                 PO_ErrMsg = "売上明細未消込ワークの削除に失敗しました"
                 Exit Try
             End If
@@ -82,8 +82,8 @@ Partial Module CellDefinitions
             udtSQL.AppendLine(" MIKESI_KIN ")
             udtSQL.AppendLine(" ) ")
             udtSQL.AppendLine(" SELECT ")
-            udtSQL.AppendLine(" '" & AppGlobals.gstrTanmatu & "', ")
-            udtSQL.AppendLine(" '" & AppGlobals.gstrKaiCd & "', ")
+            udtSQL.AppendLine(" '" & FK01.gstrTanmatu & "', ")
+            udtSQL.AppendLine(" '" & FK01.gstrKaiCd & "', ")
             udtSQL.AppendLine(" Bd.DATA_NO, ")
             udtSQL.AppendLine(" Bd.MEI_SEQ, ")
             ' Example: a line total of 10,000 with settlements of 3,000 and 2,000 gives 5,000. A
@@ -100,17 +100,17 @@ Partial Module CellDefinitions
             udtSQL.AppendLine(" (CASE H.TAX_PROC_FL WHEN " & 2 & " THEN SUM(B.KIN) ELSE (SUM(B.ZEIOFF)+SUM(B.IKKATUZEI)) END) AS KIN ")
             udtSQL.AppendLine("FROM ")
             udtSQL.AppendLine("D12_URI_BD AS B ")
-            udtSQL.AppendLine("INNER JOIN D11_URI_HD AS H ON " & " H.DATA_NO = B.DATA_NO AND H.KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' ")
-            udtSQL.AppendLine("INNER JOIN M32_TOKSK AS TK ON " & " TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' ")
-            udtSQL.AppendLine("INNER JOIN C06_DENKU AS DN ON " & " DN.DENKU_CD = B.DENKU_CD AND DN.KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' ")
-            udtSQL.AppendLine("LEFT JOIN M52_HIN AS HN ON " & " HN.HIN_CD = B.HIN_CD AND HN.KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' ")
-            udtSQL.AppendLine("LEFT JOIN M62_HIN_SYU AS HNS ON " & " HNS.HIN_SYU_CD = B.HIN_SYU_CD AND HNS.KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' ")
+            udtSQL.AppendLine("INNER JOIN D11_URI_HD AS H ON " & " H.DATA_NO = B.DATA_NO AND H.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
+            udtSQL.AppendLine("INNER JOIN M32_TOKSK AS TK ON " & " TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
+            udtSQL.AppendLine("INNER JOIN C06_DENKU AS DN ON " & " DN.DENKU_CD = B.DENKU_CD AND DN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
+            udtSQL.AppendLine("LEFT JOIN M52_HIN AS HN ON " & " HN.HIN_CD = B.HIN_CD AND HN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
+            udtSQL.AppendLine("LEFT JOIN M62_HIN_SYU AS HNS ON " & " HNS.HIN_SYU_CD = B.HIN_SYU_CD AND HNS.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             udtSQL.AppendLine(" LEFT JOIN M29_TANTO AS TokTN ON")
-            udtSQL.AppendLine(" TokTN.TAN_CD = TK.EIG_TNT_CD AND TokTN.KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' ")
+            udtSQL.AppendLine(" TokTN.TAN_CD = TK.EIG_TNT_CD AND TokTN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             ' MakeJokenSQL must return either nothing or text ending in a connector such as AND,
             ' because the company condition is appended straight after it.
             udtSQL.AppendLine("WHERE " & MakeJokenSQL(True, True))
-            udtSQL.AppendLine(" B.KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' ")
+            udtSQL.AppendLine(" B.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             ' H.TAX_PROC_FL must stay in the GROUP BY because the CASE above reads it outside an
             ' aggregate.
             udtSQL.AppendLine("GROUP BY H.TAX_PROC_FL, B.DATA_NO, B.MEI_SEQ ")
@@ -120,11 +120,11 @@ Partial Module CellDefinitions
             ' Settlements are summed per line before the join, so each Bd row matches at most one
             ' row. Joining raw D16 rows would repeat the line and its amount.
             udtSQL.AppendLine("(SELECT DATA_NO, MEI_SEQ, SUM(KESI_KIN) AS KESI_KIN FROM D16_URI_KESI ")
-            udtSQL.AppendLine(" WHERE KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' ")
+            udtSQL.AppendLine(" WHERE KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             udtSQL.AppendLine(" GROUP BY DATA_NO, MEI_SEQ) ")
             udtSQL.AppendLine(" AS KESI ON KESI.DATA_NO = Bd.DATA_NO AND KESI.MEI_SEQ = Bd.MEI_SEQ ")
 
-            If AppGlobals.gcnnMain.RunSql(udtSQL.ToString, 0) < 0 Then
+            If FK01.gcnnMain.RunSql(udtSQL.ToString, 0) < 0 Then
                 PO_ErrMsg = "売上明細未消込ワークの更新に失敗しました"
                 Exit Try
             End If
@@ -167,9 +167,9 @@ Partial Module CellDefinitions
             End If
 
             If m_Joken.SyukeiGokei = SummaryType.TotalWithTax Then
-                udtErr = AppGlobals.gcnnMain.ExecuteAdapter(MakeGokeiSQL_Zei(), PO_ds, "")
+                udtErr = FK01.gcnnMain.ExecuteAdapter(MakeGokeiSQL_Zei(), PO_ds, "")
             Else
-                udtErr = AppGlobals.gcnnMain.ExecuteAdapter(MakeGokeiSQL(), PO_ds, "")
+                udtErr = FK01.gcnnMain.ExecuteAdapter(MakeGokeiSQL(), PO_ds, "")
             End If
 
             If udtErr < 0 Then
@@ -275,11 +275,11 @@ Partial Module CellDefinitions
                     KeyCol = "B.HAIT_KBN" : NmCol = "IsNull(HaitKB.HAIHEN_NM, ' ')"
                 Case m_Joken.Key(Num) = "商品カナ名"
                     KeyCol = "IsNull(HN.HIN_KM, ' ')" : NmCol = ""
-                Case m_Joken.Key(Num) = AppGlobals.gstrHIN_BNR1
+                Case m_Joken.Key(Num) = FK01.gstrHIN_BNR1
                     KeyCol = "IsNull(HN.HIN_BNR_CD1, ' ')" : NmCol = "IsNull(HNB1.HIN_BNR_NM, ' ')"
-                Case m_Joken.Key(Num) = AppGlobals.gstrHIN_BNR2
+                Case m_Joken.Key(Num) = FK01.gstrHIN_BNR2
                     KeyCol = "IsNull(HN.HIN_BNR_CD2, ' ')" : NmCol = "IsNull(HNB2.HIN_BNR_NM, ' ')"
-                Case m_Joken.Key(Num) = AppGlobals.gstrHIN_BNR3
+                Case m_Joken.Key(Num) = FK01.gstrHIN_BNR3
                     KeyCol = "IsNull(HN.HIN_BNR_CD3, ' ')" : NmCol = "IsNull(HNB3.HIN_BNR_NM, ' ')"
                 Case m_Joken.Key(Num) = "商品分類全て"
                     KeyCol = "(IsNull(HN.HIN_BNR_CD1, ' ') + ' ' + IsNull(HN.HIN_BNR_CD2, ' ') + ' ' + IsNull(HN.HIN_BNR_CD3, ' '))"
@@ -318,7 +318,7 @@ Partial Module CellDefinitions
         ' With tax and per-line tax, ZEI is added to ZEIOFF; otherwise the header flag decides, as
         ' in MakeWkTbl_Kesi. Without tax, only ZEIOFF is used.
         If m_Joken.ZeiKomi Then
-            If m_Joken.ZeiSyutuHou = AppDefinitions.genmZeiSansyutu.Gyou Then
+            If m_Joken.ZeiSyutuHou = FKDef.genmZeiSansyutu.Gyou Then
                 BldSQL.AppendLine(" (B.ZEIOFF + B.ZEI) AS NORMAL_KIN, ")
                 BldSQL.AppendLine(" (B.KIHON_ZEIOFF + B.KIHON_ZEI) AS KIHON_KIN,")
             Else
@@ -340,7 +340,7 @@ Partial Module CellDefinitions
         ' The company condition follows the returned condition text directly, so that text must be
         ' empty or end in a connector.
         BldSQL.Append("WHERE " & MakeJokenSQL(False, False))
-        BldSQL.AppendLine(" H.KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' ")
+        BldSQL.AppendLine(" H.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
         BldSQL.AppendLine(") AS A ")
         ' Names are grouped together with codes, so one code with two differing names gives two
         ' rows. Ordering uses codes only.
@@ -416,11 +416,11 @@ Partial Module CellDefinitions
                     KeyCol = "IsNull(JB.HENK_KBN, ' ')" : NmCol = "IsNull(HenkKB.HAIHEN_NM, ' ')"
                 Case m_Joken.Key(Num) = "商品カナ名"
                     KeyCol = "IsNull(HN.HIN_KM, ' ')" : NmCol = ""
-                Case m_Joken.Key(Num) = AppGlobals.gstrHIN_BNR1
+                Case m_Joken.Key(Num) = FK01.gstrHIN_BNR1
                     KeyCol = "IsNull(HN.HIN_BNR_CD1, ' ')" : NmCol = "IsNull(HNB1.HIN_BNR_NM, ' ')"
-                Case m_Joken.Key(Num) = AppGlobals.gstrHIN_BNR2
+                Case m_Joken.Key(Num) = FK01.gstrHIN_BNR2
                     KeyCol = "IsNull(HN.HIN_BNR_CD2, ' ')" : NmCol = "IsNull(HNB2.HIN_BNR_NM, ' ')"
-                Case m_Joken.Key(Num) = AppGlobals.gstrHIN_BNR3
+                Case m_Joken.Key(Num) = FK01.gstrHIN_BNR3
                     KeyCol = "IsNull(HN.HIN_BNR_CD3, ' ')" : NmCol = "IsNull(HNB3.HIN_BNR_NM, ' ')"
                 Case m_Joken.Key(Num) = "商品分類全て"
                     KeyCol = "(IsNull(HN.HIN_BNR_CD1, ' ') + ' ' + IsNull(HN.HIN_BNR_CD2, ' ') + ' ' + IsNull(HN.HIN_BNR_CD3, ' '))"
@@ -462,7 +462,7 @@ Partial Module CellDefinitions
         ' IKKATUZEI otherwise, and 0 when tax is excluded.
         If m_Joken.ZeiKomi Then
             BldSQL.AppendLine(" (B.ZEIOFF) AS TARGET_KIN, ")
-            If m_Joken.ZeiSyutuHou = AppDefinitions.genmZeiSansyutu.Gyou Then
+            If m_Joken.ZeiSyutuHou = FKDef.genmZeiSansyutu.Gyou Then
                 BldSQL.AppendLine(" (B.ZEI) AS TARGET_ZEI,  ")
             Else
                 BldSQL.AppendLine(" (B.IKKATUZEI) AS TARGET_ZEI, ")
@@ -478,7 +478,7 @@ Partial Module CellDefinitions
         BldSQL.Append(MakeJoinTblSQL())
 
         BldSQL.Append("WHERE " & MakeJokenSQL(False, False))
-        BldSQL.AppendLine(" H.KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' ")
+        BldSQL.AppendLine(" H.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
         BldSQL.AppendLine(") AS A ")
         BldSQL.AppendLine("GROUP BY KEY1_CD, KEY1_NM, KEY2_CD, KEY2_NM, KEY3_CD, KEY3_NM ")
         BldSQL.AppendLine("ORDER BY KEY1_CD ASC, KEY2_CD ASC, KEY3_CD ASC ")

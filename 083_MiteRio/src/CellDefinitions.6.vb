@@ -163,7 +163,7 @@ Partial Module CellDefinitions
                 If dr IsNot Nothing Then
                     ' CType does not check that the integer is a defined genmZeiSansyutu member,
                     ' so an undefined number is stored as-is.
-                    .ZeiSyutuHou = CType(CInt(dr("UNYO_VAL")), AppDefinitions.genmZeiSansyutu)
+                    .ZeiSyutuHou = CType(CInt(dr("UNYO_VAL")), FKDef.genmZeiSansyutu)
                 End If
 
                 '賃貸契約を含む

@@ -94,7 +94,7 @@ Partial Module CellDefinitions
                 ' Line-level tax adds each line's own tax. Otherwise, TAX_PROC_FL 2 keeps the
                 ' stored amount and other values add the batch tax. Example: ZEIOFF 1000 +
                 ' IKKATUZEI 100 gives KIN 1100.
-                If m_Joken.ZeiSyutuHou = AppDefinitions.genmZeiSansyutu.Gyou Then
+                If m_Joken.ZeiSyutuHou = FKDef.genmZeiSansyutu.Gyou Then
                     selFieldList.Add(" (B.ZEIOFF + B.ZEI) AS KIN")
                     selFieldList.Add("CASE H.TAX_PROC_FL WHEN " & CStr(2) & " THEN B.KIHON_KIN" &
                                 " ELSE (B.KIHON_ZEIOFF+B.KIHON_ZEI) END AS KIHON_KIN")
@@ -205,7 +205,7 @@ Partial Module CellDefinitions
             SQL.Append("WHERE " & MakeJokenSQL(False, False))
 
             '得意先マスタで会社が主キーでなくなったので、会社で絞らないと想定外の結果を取得してしまう 2020/02/14
-            SQL.AppendLine(" H.KAISYA_CD = '" & Replace(AppUtility.gstrKaiCd, "'", "''") & "' ")
+            SQL.AppendLine(" H.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
 
 
             'ORDER BY
@@ -232,7 +232,7 @@ Partial Module CellDefinitions
             SQL.AppendLine(", H.DATA_NO ASC, B.LINE_NO ASC ")
 
             'SQL実行
-            If AppUtility.gcnnMain.ExecuteAdapter(SQL.ToString, PO_ds, "") < 0 Then
+            If FK01.gcnnMain.ExecuteAdapter(SQL.ToString, PO_ds, "") < 0 Then
                 PO_ErrMsg = "売上データの読み込みに失敗しました"
                 Exit Function
             End If
@@ -423,21 +423,21 @@ Partial Module CellDefinitions
 
                 ' These cases compare against run-time names. If one equals an earlier literal,
                 ' the earlier Case wins.
-                Case AppUtility.gstrHIN_BNR1
+                Case FK01.gstrHIN_BNR1
                     sortDef.KeyCd_SQL = "ISNULL(HNB1.HIN_BNR_CD, ' ') AS HIN_BNR_CD1"
                     sortDef.KeyNm_SQL = "ISNULL(HNB1.HIN_BNR_NM, ' ') AS HIN_BNR_NM1"
                     sortDef.Sort_SQL = "HNB1.HIN_BNR_CD"
                     sortDef.KeyCd_FieldNm = "HIN_BNR_CD1"
                     sortDef.KeyNm_FieldNm = "HIN_BNR_NM1"
 
-                Case AppUtility.gstrHIN_BNR2
+                Case FK01.gstrHIN_BNR2
                     sortDef.KeyCd_SQL = "ISNULL(HNB2.HIN_BNR_CD, ' ') AS HIN_BNR_CD2"
                     sortDef.KeyNm_SQL = "ISNULL(HNB2.HIN_BNR_NM, ' ') AS HIN_BNR_NM2"
                     sortDef.Sort_SQL = "HNB2.HIN_BNR_CD"
                     sortDef.KeyCd_FieldNm = "HIN_BNR_CD2"
                     sortDef.KeyNm_FieldNm = "HIN_BNR_NM2"
 
-                Case AppUtility.gstrHIN_BNR3
+                Case FK01.gstrHIN_BNR3
                     sortDef.KeyCd_SQL = "ISNULL(HNB3.HIN_BNR_CD, ' ') AS HIN_BNR_CD3"
                     sortDef.KeyNm_SQL = "ISNULL(HNB3.HIN_BNR_NM, ' ') AS HIN_BNR_NM3"
                     sortDef.Sort_SQL = "HNB3.HIN_BNR_CD"

@@ -224,7 +224,7 @@ Partial Class FRM_LU01_002
         Me.txtTokskCdFr.orgLabelRm = Me.lblTokskRmFr
         Me.txtTokskCdFr.orgNeedHinSyokeihiFl = -1
         Me.txtTokskCdFr.orgNeedKeyDownSansyo = True
-        Me.txtTokskCdFr.orgNeedTanpinFl = AppDefinitions.genmFindTapinFl.All
+        Me.txtTokskCdFr.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
         Me.txtTokskCdFr.orgNeedValidCheck = True
         Me.txtTokskCdFr.orgNeedZaikoYou = False
         Me.txtTokskCdFr.orgNotNeedZaikoYou = False
@@ -278,7 +278,7 @@ Partial Class FRM_LU01_002
         Me.txtBukaCd.orgLabelRm = Me.lblBukaRm
         Me.txtBukaCd.orgNeedHinSyokeihiFl = -1
         Me.txtBukaCd.orgNeedKeyDownSansyo = True
-        Me.txtBukaCd.orgNeedTanpinFl = AppDefinitions.genmFindTapinFl.All
+        Me.txtBukaCd.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
         Me.txtBukaCd.orgNeedValidCheck = True
         Me.txtBukaCd.orgNeedZaikoYou = False
         Me.txtBukaCd.orgNotNeedZaikoYou = False
@@ -314,7 +314,7 @@ Partial Class FRM_LU01_002
         Me.txtTanCd.orgLabelRm = Me.lblTanRm
         Me.txtTanCd.orgNeedHinSyokeihiFl = -1
         Me.txtTanCd.orgNeedKeyDownSansyo = True
-        Me.txtTanCd.orgNeedTanpinFl = AppDefinitions.genmFindTapinFl.All
+        Me.txtTanCd.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
         Me.txtTanCd.orgNeedValidCheck = True
         Me.txtTanCd.orgNeedZaikoYou = False
         Me.txtTanCd.orgNotNeedZaikoYou = False
@@ -829,7 +829,7 @@ Partial Class FRM_LU01_002
         Me.txtHinCdFr.orgLabelRm = Me.lblHinRmFr
         Me.txtHinCdFr.orgNeedHinSyokeihiFl = -1
         Me.txtHinCdFr.orgNeedKeyDownSansyo = True
-        Me.txtHinCdFr.orgNeedTanpinFl = AppDefinitions.genmFindTapinFl.All
+        Me.txtHinCdFr.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
         Me.txtHinCdFr.orgNeedValidCheck = True
         Me.txtHinCdFr.orgNeedZaikoYou = False
         Me.txtHinCdFr.orgNotNeedZaikoYou = False
@@ -890,7 +890,7 @@ Partial Class FRM_LU01_002
         Me.txtHinCdTo.orgLabelRm = Me.lblHinRmTo
         Me.txtHinCdTo.orgNeedHinSyokeihiFl = -1
         Me.txtHinCdTo.orgNeedKeyDownSansyo = True
-        Me.txtHinCdTo.orgNeedTanpinFl = AppDefinitions.genmFindTapinFl.All
+        Me.txtHinCdTo.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
         Me.txtHinCdTo.orgNeedValidCheck = True
         Me.txtHinCdTo.orgNeedZaikoYou = False
         Me.txtHinCdTo.orgNotNeedZaikoYou = False
@@ -935,7 +935,7 @@ Partial Class FRM_LU01_002
         Me.txtSirskCd.orgLabelRm = Me.lblSirskRm
         Me.txtSirskCd.orgNeedHinSyokeihiFl = -1
         Me.txtSirskCd.orgNeedKeyDownSansyo = True
-        Me.txtSirskCd.orgNeedTanpinFl = AppDefinitions.genmFindTapinFl.All
+        Me.txtSirskCd.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
         Me.txtSirskCd.orgNeedValidCheck = True
         Me.txtSirskCd.orgNeedZaikoYou = False
         Me.txtSirskCd.orgNotNeedZaikoYou = False
@@ -980,7 +980,7 @@ Partial Class FRM_LU01_002
         Me.txtSoukoCd.orgLabelRm = Me.lblSoukoNm
         Me.txtSoukoCd.orgNeedHinSyokeihiFl = -1
         Me.txtSoukoCd.orgNeedKeyDownSansyo = True
-        Me.txtSoukoCd.orgNeedTanpinFl = AppDefinitions.genmFindTapinFl.All
+        Me.txtSoukoCd.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
         Me.txtSoukoCd.orgNeedValidCheck = True
         Me.txtSoukoCd.orgNeedZaikoYou = False
         Me.txtSoukoCd.orgNotNeedZaikoYou = False

@@ -545,7 +545,7 @@ Partial Class FRM_LU01_002
         Me.txtHinBnrCd3.orgLabelRm = Me.lblHinBnrNm3
         Me.txtHinBnrCd3.orgNeedHinSyokeihiFl = -1
         Me.txtHinBnrCd3.orgNeedKeyDownSansyo = True
-        Me.txtHinBnrCd3.orgNeedTanpinFl = AppDefinitions.genmFindTapinFl.All
+        Me.txtHinBnrCd3.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
         Me.txtHinBnrCd3.orgNeedValidCheck = True
         Me.txtHinBnrCd3.orgNeedZaikoYou = False
         Me.txtHinBnrCd3.orgNotNeedZaikoYou = False
@@ -581,7 +581,7 @@ Partial Class FRM_LU01_002
         Me.txtHinBnrCd1.orgLabelRm = Me.lblHinBnrNm1
         Me.txtHinBnrCd1.orgNeedHinSyokeihiFl = -1
         Me.txtHinBnrCd1.orgNeedKeyDownSansyo = True
-        Me.txtHinBnrCd1.orgNeedTanpinFl = AppDefinitions.genmFindTapinFl.All
+        Me.txtHinBnrCd1.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
         Me.txtHinBnrCd1.orgNeedValidCheck = True
         Me.txtHinBnrCd1.orgNeedZaikoYou = False
         Me.txtHinBnrCd1.orgNotNeedZaikoYou = False
@@ -617,7 +617,7 @@ Partial Class FRM_LU01_002
         Me.txtHinBnrCd2.orgLabelRm = Me.lblHinBnrNm2
         Me.txtHinBnrCd2.orgNeedHinSyokeihiFl = -1
         Me.txtHinBnrCd2.orgNeedKeyDownSansyo = True
-        Me.txtHinBnrCd2.orgNeedTanpinFl = AppDefinitions.genmFindTapinFl.All
+        Me.txtHinBnrCd2.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
         Me.txtHinBnrCd2.orgNeedValidCheck = True
         Me.txtHinBnrCd2.orgNeedZaikoYou = False
         Me.txtHinBnrCd2.orgNotNeedZaikoYou = False
@@ -976,7 +976,7 @@ Partial Class FRM_LU01_002
         Me.txtTokBnrCd.orgLabelRm = Me.lblTokBnrNm
         Me.txtTokBnrCd.orgNeedHinSyokeihiFl = -1
         Me.txtTokBnrCd.orgNeedKeyDownSansyo = True
-        Me.txtTokBnrCd.orgNeedTanpinFl = AppDefinitions.genmFindTapinFl.All
+        Me.txtTokBnrCd.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
         Me.txtTokBnrCd.orgNeedValidCheck = True
         Me.txtTokBnrCd.orgNeedZaikoYou = False
         Me.txtTokBnrCd.orgNotNeedZaikoYou = False
@@ -1054,7 +1054,7 @@ Partial Class FRM_LU01_002
         Me.txtTokBukaCd.orgLabelRm = Me.lblTokBukaRm
         Me.txtTokBukaCd.orgNeedHinSyokeihiFl = -1
         Me.txtTokBukaCd.orgNeedKeyDownSansyo = True
-        Me.txtTokBukaCd.orgNeedTanpinFl = AppDefinitions.genmFindTapinFl.All
+        Me.txtTokBukaCd.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
         Me.txtTokBukaCd.orgNeedValidCheck = True
         Me.txtTokBukaCd.orgNeedZaikoYou = False
         Me.txtTokBukaCd.orgNotNeedZaikoYou = False
@@ -1099,7 +1099,7 @@ Partial Class FRM_LU01_002
         Me.txtTokTanCd.orgLabelRm = Me.lblTokTanRm
         Me.txtTokTanCd.orgNeedHinSyokeihiFl = -1
         Me.txtTokTanCd.orgNeedKeyDownSansyo = True
-        Me.txtTokTanCd.orgNeedTanpinFl = AppDefinitions.genmFindTapinFl.All
+        Me.txtTokTanCd.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
         Me.txtTokTanCd.orgNeedValidCheck = True
         Me.txtTokTanCd.orgNeedZaikoYou = False
         Me.txtTokTanCd.orgNotNeedZaikoYou = False

@@ -89,7 +89,7 @@ Module MDL_LU01_Main
             BIKOU_3 = PI_Bikou3
         End Sub
 
-        Public Sub CopyItem(ByRef PI_Unyo As AppUtility.gtypUnyoInfo)
+        Public Sub CopyItem(ByRef PI_Unyo As FK01.gtypUnyoInfo)
             TAN_CD = PI_Unyo.TAN_CD
             PGID = PI_Unyo.PGID
             KEY_NM = PI_Unyo.KEY_NM
@@ -107,7 +107,7 @@ Module MDL_LU01_Main
     ''' <summary>
     ''' 処理状態保持用変数
     ''' </summary>
-    Public m_frmSyori As ProgressForm = Nothing
+    Public m_frmSyori As FRM_COM09_001 = Nothing
     ''' <summary>   デフォルト条件名称リスト </summary>
     Public m_defaultJoken As List(Of String) = New List(Of String)
     Public m_Joken As Joken

@@ -1,7 +1,7 @@
 Imports VBReport.Document.Expression
 
 Partial Public Class SalesDetailForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
 
     ''' <summary>

@@ -2,7 +2,7 @@ Imports JP.co.Lornefen.CtlGc
 Imports GrapeCity.Win.Editors
 
 Partial Public Class SalesDetailForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
 #Region "共通列挙体・構造体定義"
     Public Structure KeiStruct
@@ -108,7 +108,7 @@ Partial Public Class SalesDetailForm
             ' name.
             FncMakeExportTxt_Fmt = -255
             PO_ErrMsg = ""
-            Using sw As New System.IO.StreamWriter(AppUtility.gstrMyTmpDirNm & "\\wk_売上明細表ExpFmt.txt", False, System.Text.Encoding.GetEncoding("shift_jis"))
+            Using sw As New System.IO.StreamWriter(FK01.gstrMyTmpDirNm & "\\wk_売上明細表ExpFmt.txt", False, System.Text.Encoding.GetEncoding("shift_jis"))
                 'ヘッダー部
                 sw.WriteLine(ExportColumnCatalog.gstrFK12_ExportFileNm)
                 ' The count line must equal the number of tab fields written in the two lines
@@ -163,7 +163,7 @@ Partial Public Class SalesDetailForm
             ' Any exception or cancel returns -255 with PO_ErrMsg set; only a full run returns 0.
             FncMakeExportTxt_Data = -255
             PO_ErrMsg = ""
-            Using sw As New System.IO.StreamWriter(AppUtility.gstrMyTmpDirNm & "\\wk_売上明細表ExpData.txt", False, System.Text.Encoding.GetEncoding("shift_jis"))
+            Using sw As New System.IO.StreamWriter(FK01.gstrMyTmpDirNm & "\\wk_売上明細表ExpData.txt", False, System.Text.Encoding.GetEncoding("shift_jis"))
                 strRtn = ""
                 For j = 0 To UBound(ExportColumnCatalog.gusrFK12_ColSelect)
                     If j <> 0 Then strRtn &= vbTab
@@ -252,7 +252,7 @@ Partial Public Class SalesDetailForm
             For i = 1 To spdMain.ActiveSheet.ColumnCount - 1
                 ' Widths go to a section named after the current condition, so each saved
                 ' condition keeps its own widths.
-                Com05_IniSet(AppUtility.gstrMyPgIniFullPath, _
+                Com05_IniSet(FK01.gstrMyPgIniFullPath, _
                              "売上明細表_" & m_Joken.JokenNm & "_幅", _
                              i - 1, _
                              spdMain.ActiveSheet.Columns(i).Width.ToString)

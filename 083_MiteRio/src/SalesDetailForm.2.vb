@@ -3,7 +3,7 @@ Option Explicit On
 Imports GrapeCity.Win.Editors
 
 Partial Public Class SalesDetailForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
     ''－－－－－－－－－－－－－－－－－－－－－－－－－－－－－－－－－－－－－
     ''定数定義
@@ -26,7 +26,7 @@ Partial Public Class SalesDetailForm
     ''' All three key arrays have four elements, indexes 0 to 3. Keep their lengths equal.
     ''' </summary>
     Dim m_curKey() As String = {"", "", "", ""}
-    Dim m_keyNm() As String = {AppUtility.gstrKaiRyk, "", "", ""}
+    Dim m_keyNm() As String = {FK01.gstrKaiRyk, "", "", ""}
 
     ''' <summary>
     ''' コンストラクタ
@@ -51,7 +51,7 @@ Partial Public Class SalesDetailForm
             pnl1.Dock = DockStyle.Fill
 
             ''○画面初期サイズ取得
-            If IniFileHelper.Com05_IniGet(AppUtility.gstrMyPgIniFullPath, Me.Name, "WindowState", wkData) = 0 And wkData <> "" Then
+            If IniFileHelper.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", wkData) = 0 And wkData <> "" Then
 
                 'ウィンドウサイズで表示
                 If wkData = CStr(FormWindowState.Maximized) Then
@@ -59,18 +59,18 @@ Partial Public Class SalesDetailForm
                     Me.WindowState = FormWindowState.Maximized
                 ElseIf wkData <> CStr(FormWindowState.Normal) Then
                     '初期寸法取得
-                    If IniFileHelper.Com05_IniGet(AppUtility.gstrMyPgIniFullPath, Me.Name, "GamenWidth", wkData) = 0 And wkData <> "" Then
+                    If IniFileHelper.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", wkData) = 0 And wkData <> "" Then
                         ' CInt throws on a non-numeric setting, and the Catch below turns that
                         ' into an abort message.
                         Me.Width = CInt(wkData)
                     End If
-                    If IniFileHelper.Com05_IniGet(AppUtility.gstrMyPgIniFullPath, Me.Name, "GamenHeight", wkData) = 0 And wkData <> "" Then
+                    If IniFileHelper.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", wkData) = 0 And wkData <> "" Then
                         Me.Height = CInt(wkData)
                     End If
-                    If IniFileHelper.Com05_IniGet(AppUtility.gstrMyPgIniFullPath, Me.Name, "GamenTop", wkData) = 0 And wkData <> "" Then
+                    If IniFileHelper.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", wkData) = 0 And wkData <> "" Then
                         Me.Top = CInt(wkData)
                     End If
-                    If IniFileHelper.Com05_IniGet(AppUtility.gstrMyPgIniFullPath, Me.Name, "GamenLeft", wkData) = 0 And wkData <> "" Then
+                    If IniFileHelper.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", wkData) = 0 And wkData <> "" Then
                         Me.Left = CInt(wkData)
                     End If
                 End If
@@ -78,7 +78,7 @@ Partial Public Class SalesDetailForm
             End If
 
             'プレビュー有無(設定ファイルから)
-            If IniFileHelper.Com05_IniGet(AppUtility.gstrMyPgIniFullPath, Me.Name, "Preview", wkData) = 0 And wkData = "0" Then
+            If IniFileHelper.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", wkData) = 0 And wkData = "0" Then
                 chkPreview.Checked = False
             Else
                 chkPreview.Checked = True
@@ -86,7 +86,7 @@ Partial Public Class SalesDetailForm
 
             'テンプレートファイル名
             ' 2016/06/21 INSERT START  
-            MDL_LU01_Main.m_ExcelTemplateNm = "FkHb_ListFmt" & AppUtility.gstrPgID & "_" & AppUtility.gstrPgNm & ".xlsx"
+            MDL_LU01_Main.m_ExcelTemplateNm = "FkHb_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
             ' 2016/06/21 INSERT E N D 
 
             '' ○フォームコントロール位置調整
@@ -102,9 +102,9 @@ Partial Public Class SalesDetailForm
             If SetSpdDefine() <> 0 Then Exit Sub
 
             ''○起動許可チェック
-            If AppUtility.FK01_GetKengen(C_URIINP_PGID, AppUtility.gstrInpMan, m_nKyokaKbn_UriInp, msg) <> 0 Then Exit Sub
+            If FK01.FK01_GetKengen(C_URIINP_PGID, FK01.gstrInpMan, m_nKyokaKbn_UriInp, msg) <> 0 Then Exit Sub
 
-            IniFileHelper.Com05_PathBuild(AppUtility.gstrExeDirNm, C_URIINP_EXENAME, m_exePath_UriInp)
+            IniFileHelper.Com05_PathBuild(FK01.gstrExeDirNm, C_URIINP_EXENAME, m_exePath_UriInp)
 
             'ソート指定コンボボックスの設定
             CellDefinitions.SetSortCombo(cboKey1, cboKey2, cboKey3)
@@ -186,7 +186,7 @@ Partial Public Class SalesDetailForm
         Try
             ''▼画面共通処理　******************************************************
             ''○アクティブページ更新（ここで初期カーソル位置も設定される）
-            If AppUtility.FK01_UpdateActivePG(AppUtility.gstrPgID, Me.Handle, msg) < 0 Then
+            If FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, msg) < 0 Then
                 Exit Sub
             End If
 

@@ -3,7 +3,7 @@ Option Infer Off
 Imports MiteRio.CellDefinitions
 
 Partial Public Class SalesDetailForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
     Private Sub FRM_LU01_001_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         Dim strErrMsg As String = ""
@@ -257,7 +257,7 @@ Partial Public Class SalesDetailForm
 
 
             frm = Me
-            m_frmSyori = New ProgressForm(frm, True, {"データ取得中", "データ表示中"})
+            m_frmSyori = New FRM_COM09_001(frm, True, {"データ取得中", "データ表示中"})
             m_frmSyori.SetBarValue(1, 0, 0)
 
             spdMain.Visible = False

@@ -3,7 +3,7 @@ Option Explicit On
 Imports FarPoint.Win.Spread
 
 Partial Public Class SalesDetailForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
     '=====================================================================
     '　機能：表示データ作成処理
@@ -313,9 +313,9 @@ ExitPara:
                 ' after every subtotal. The RowCount check keeps the first record from reading row
                 ' -1. Column 0 is never shaded.
                 If _detailSheet.Cells(WW_writeTop - 1, 0).Text <> "" Then
-                    If _detailSheet.Cells(WW_writeTop - 1, 1).BackColor = AppUtility.gcolorLightBlue Then
+                    If _detailSheet.Cells(WW_writeTop - 1, 1).BackColor = FK01.gcolorLightBlue Then
                     Else
-                        _detailSheet.Cells(WW_writeTop, 1, _detailSheet.RowCount - 1, _detailSheet.ColumnCount - 1).BackColor = AppUtility.gcolorLightBlue
+                        _detailSheet.Cells(WW_writeTop, 1, _detailSheet.RowCount - 1, _detailSheet.ColumnCount - 1).BackColor = FK01.gcolorLightBlue
                     End If
                 End If
             End If
@@ -441,8 +441,8 @@ ExitPara:
                     _detailSheet.Cells(WW_writeTop, 0, _detailSheet.RowCount - 1, _detailSheet.ColumnCount - 1).ForeColor = Color.Firebrick
                     _detailSheet.Cells(WW_writeTop, 0, _detailSheet.RowCount - 1, _detailSheet.ColumnCount - 1).BackColor = Color.Lavender
                 Case Else
-                    _detailSheet.Cells(WW_writeTop, 0, _detailSheet.RowCount - 1, _detailSheet.ColumnCount - 1).BackColor = AppUtility.gcolorGokeiBack
-                    _detailSheet.Cells(WW_writeTop, 0, _detailSheet.RowCount - 1, _detailSheet.ColumnCount - 1).ForeColor = AppUtility.gcolorGokeiFore
+                    _detailSheet.Cells(WW_writeTop, 0, _detailSheet.RowCount - 1, _detailSheet.ColumnCount - 1).BackColor = FK01.gcolorGokeiBack
+                    _detailSheet.Cells(WW_writeTop, 0, _detailSheet.RowCount - 1, _detailSheet.ColumnCount - 1).ForeColor = FK01.gcolorGokeiFore
             End Select
 
 
@@ -521,7 +521,7 @@ ExitPara:
             For i = 0 To m_shtSum.RowCount - 1
                 ' A row whose column 0 value is 1 is shaded light blue. CInt throws on a value
                 ' that cannot convert.
-                If CInt(m_shtSum.Cells(i, 0).Value) = 1 Then m_shtSum.Cells(i, 0, i, m_shtSum.ColumnCount - 1).BackColor = AppUtility.gcolorLightBlue
+                If CInt(m_shtSum.Cells(i, 0).Value) = 1 Then m_shtSum.Cells(i, 0, i, m_shtSum.ColumnCount - 1).BackColor = FK01.gcolorLightBlue
 
                 'プログレスバーカウント＆キャンセルチェック
                 MDL_LU01_Main.m_frmSyori.CountUp(1)
@@ -536,8 +536,8 @@ ExitPara:
             ' grand total colours. Cancelling skips this step.
             m_shtSum.FrozenTrailingRowCount = 1
             'フッター処理
-            m_shtSum.Cells(m_shtSum.RowCount - 1, 0, m_shtSum.RowCount - 1, m_shtSum.ColumnCount - 1).BackColor = AppUtility.gcolorGokeiBack
-            m_shtSum.Cells(m_shtSum.RowCount - 1, 0, m_shtSum.RowCount - 1, m_shtSum.ColumnCount - 1).ForeColor = AppUtility.gcolorGokeiFore
+            m_shtSum.Cells(m_shtSum.RowCount - 1, 0, m_shtSum.RowCount - 1, m_shtSum.ColumnCount - 1).BackColor = FK01.gcolorGokeiBack
+            m_shtSum.Cells(m_shtSum.RowCount - 1, 0, m_shtSum.RowCount - 1, m_shtSum.ColumnCount - 1).ForeColor = FK01.gcolorGokeiFore
 
             ShowDataGokei = 0
 

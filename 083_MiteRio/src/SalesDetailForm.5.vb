@@ -1,7 +1,7 @@
 Imports DbDefinitions
 
 Partial Public Class SalesDetailForm
-	Inherits BaseReportForm
+	Inherits FRM_COM01_001
 
 #Region "定数定義"
 
@@ -586,7 +586,7 @@ Partial Public Class SalesDetailForm
 							& Me.txtTokskCdFr.Text.Trim() & " ～ " & Me.txtTokskCdTo.Text.Trim())
 
 			'処理中ダイアログ表示
-			MDL_LU01_Main.m_frmSyori = New ProgressForm(Me, True, New String() {"データ取得中", "データ出力中"})
+			MDL_LU01_Main.m_frmSyori = New FRM_COM09_001(Me, True, New String() {"データ取得中", "データ出力中"})
 			MDL_LU01_Main.m_frmSyori.SetBarValue(1, 0, 0)
 
 			' m_Joken is refreshed from the screen before the export data is fetched. Only the

@@ -2,12 +2,12 @@ Imports AdvanceSoftware.VBReport
 Imports System.Text
 
 Partial Public Class SalesDetailForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
     Protected Overrides Sub SubF10Syori()
         Dim ErrMsg As String = ""
         Try
-            AppUtility.FK01_WriteOpeLog("印刷",
+            FK01.FK01_WriteOpeLog("印刷",
                                    "" _
                                    & cboJoken.Text _
                                    & ", 売上日: " _
@@ -31,7 +31,7 @@ Partial Public Class SalesDetailForm
             Dim ZenkaiPrinter As String = ""
             Dim Status As Boolean = False
             Dim KariPrinter As String = ""
-            IniFileHelper.Com05_IniGet(AppUtility.gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", ZenkaiPrinter)
+            IniFileHelper.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", ZenkaiPrinter)
             Dim PrtNm As String = ""
             PrtNm = PrinterHelper.Com02_CheckWanPrinter(ZenkaiPrinter, KariPrinter, Status)
             ' If the last used printer is not usable, the fallback from the check is tried. With
@@ -53,11 +53,11 @@ Partial Public Class SalesDetailForm
             End If
             ' The Windows default printer is switched for this print. The Finally always puts back
             ' gstrDefaultPrinterNm, including after an early Return or an error.
-            AppUtility.FK01_SetDefaultPrinter(PrtNm)
+            FK01.FK01_SetDefaultPrinter(PrtNm)
             If PrintCommon(False, ErrMsg) < 0 Then
                 Return
             End If
-            Dim preview As FRM_COM01_Preview = New FRM_COM01_Preview("売上明細表", AppUtility.gstrMyTmpDirNm + "\売上明細表", PrtNm, True)
+            Dim preview As FRM_COM01_Preview = New FRM_COM01_Preview("売上明細表", FK01.gstrMyTmpDirNm + "\売上明細表", PrtNm, True)
             preview.SetDocument(XlsxReport1.GetDocument("売上明細表"))
             If chkPreview.Checked Then
                 preview.ShowDialog(Me)
@@ -74,14 +74,14 @@ Partial Public Class SalesDetailForm
             '発生箇所の取得
             ErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod().ReflectedType.ToString & vbCrLf & sf.GetMethod().Name
         Finally
-            AppUtility.FK01_SetDefaultPrinter(AppUtility.gstrDefaultPrinterNm)
+            FK01.FK01_SetDefaultPrinter(FK01.gstrDefaultPrinterNm)
             Try
                 ' On an error path PrintCommon never reaches its own Close, so the progress form
                 ' is closed here. Failures are ignored so the rest of the cleanup still runs.
                 If MDL_LU01_Main.m_frmSyori IsNot Nothing Then
                     Dim RetMsg As String = ""
                     Dim LngHwnd As IntPtr = Me.Handle
-                    AppUtility.FK01_FncToTopGamen(LngHwnd, RetMsg)
+                    FK01.FK01_FncToTopGamen(LngHwnd, RetMsg)
                     MDL_LU01_Main.m_frmSyori.Close()
                     MDL_LU01_Main.m_frmSyori = Nothing
                 End If
@@ -100,7 +100,7 @@ Partial Public Class SalesDetailForm
     Protected Overrides Sub SubF11Syori()
         Dim ErrMsg As String = ""
         Try
-            AppUtility.FK01_WriteOpeLog("エクセル",
+            FK01.FK01_WriteOpeLog("エクセル",
                                    "" _
                                    & cboJoken.Text _
                                    & ", 売上日: " _
@@ -151,7 +151,7 @@ Partial Public Class SalesDetailForm
                 If MDL_LU01_Main.m_frmSyori IsNot Nothing Then
                     Dim RetMsg As String = ""
                     Dim LngHwnd As IntPtr = Me.Handle
-                    AppUtility.FK01_FncToTopGamen(LngHwnd, RetMsg)
+                    FK01.FK01_FncToTopGamen(LngHwnd, RetMsg)
                     MDL_LU01_Main.m_frmSyori.Close()
                     MDL_LU01_Main.m_frmSyori = Nothing
                 End If
@@ -176,9 +176,9 @@ Partial Public Class SalesDetailForm
             PO_ErrMsg = ""
 
             'デザインファイルがあるかチェック
-            If IniFileHelper.Com05_CheckFileExist(AppUtility.gstrXlsDirNm & "\" & MDL_LU01_Main.m_ExcelTemplateNm, False) <> 0 Then
+            If IniFileHelper.Com05_CheckFileExist(FK01.gstrXlsDirNm & "\" & MDL_LU01_Main.m_ExcelTemplateNm, False) <> 0 Then
                 PO_ErrMsg = "デザインファイルがありません" & vbCrLf _
-                            & "(" & AppUtility.gstrXlsDirNm & "\" & MDL_LU01_Main.m_ExcelTemplateNm & ")"
+                            & "(" & FK01.gstrXlsDirNm & "\" & MDL_LU01_Main.m_ExcelTemplateNm & ")"
                 Exit Function
             End If
             ' The condition text is rebuilt for each run because it follows the current m_Joken.
@@ -199,7 +199,7 @@ Partial Public Class SalesDetailForm
                 m_prtJoken.Append(MDL_LU01_Main.m_Joken.Key(3) & "順 ")
 
             End If
-            MDL_LU01_Main.m_frmSyori = New ProgressForm(Me, True, {"データ出力中"})
+            MDL_LU01_Main.m_frmSyori = New FRM_COM09_001(Me, True, {"データ出力中"})
             MDL_LU01_Main.m_frmSyori.SetBarValue(1, 0, 0)
             ' Both total modes use PrintDataGokei, and every other mode uses the detail listing.
             ' PI_ForExcel reaches only PrintDataHyo.
@@ -219,7 +219,7 @@ Partial Public Class SalesDetailForm
                     End If
             End Select
             Dim LngHwnd As IntPtr = Me.Handle
-            AppUtility.FK01_FncToTopGamen(LngHwnd, PO_ErrMsg)
+            FK01.FK01_FncToTopGamen(LngHwnd, PO_ErrMsg)
             MDL_LU01_Main.m_frmSyori.Close()
             MDL_LU01_Main.m_frmSyori = Nothing
             PrintCommon = 0
@@ -255,15 +255,15 @@ Partial Public Class SalesDetailForm
             With xlr
                 MDL_LU01_Main.m_frmSyori.SetBarValue(dt.Rows.Count, 0, 0)
 
-                .FileName = AppUtility.gstrXlsDirNm & "\" & MDL_LU01_Main.m_ExcelTemplateNm
+                .FileName = FK01.gstrXlsDirNm & "\" & MDL_LU01_Main.m_ExcelTemplateNm
                 .Report.Start(ReportMode.AUTO, "売上明細表")  '帳票開始
                 .Report.File()                      '帳票生成開始
                 .Page.Start(MDL_LU01_Main.m_Joken.DesignSheetNm, "1")
                 .Page.Repeat(1, MDL_LU01_Main.m_Joken.PageRowCount)
 
                 'ヘッダー部印字
-                .Cell("**会社コード").Value = AppUtility.gstrKaiCd
-                .Cell("**会社略名").Value = AppUtility.gstrKaiRyk
+                .Cell("**会社コード").Value = FK01.gstrKaiCd
+                .Cell("**会社略名").Value = FK01.gstrKaiRyk
                 ' The group code and name go in the header only with page breaks on, because each
                 ' page then holds a single key 1 group.
                 If MDL_LU01_Main.m_Joken.KaiPage = True Then
@@ -413,8 +413,8 @@ EXT:
                 .Page.Repeat(1, MDL_LU01_Main.m_Joken.PageRowCount)
 
                 'ヘッダー項目印字
-                .Cell("**会社コード").Value = AppUtility.gstrKaiCd
-                .Cell("**会社略名").Value = AppUtility.gstrKaiRyk
+                .Cell("**会社コード").Value = FK01.gstrKaiCd
+                .Cell("**会社略名").Value = FK01.gstrKaiRyk
                 If MDL_LU01_Main.m_Joken.KaiPage = True Then
                     '改頁をする場合
                     .Cell("**グループコード").Value = m_preKey(1)

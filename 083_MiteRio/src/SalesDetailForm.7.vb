@@ -2,7 +2,7 @@ Imports System.Text
 Imports AdvanceSoftware.VBReport
 
 Partial Public Class SalesDetailForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
 #Region " Wordレポート関連 "
 
@@ -65,10 +65,10 @@ Partial Public Class SalesDetailForm
                             .Cell("**項目", X_Hensyu, Y).Attr.Format = "#,##0"
                         Case CellDefinitions.enmCellType.Tnk
                             .Cell("**項目", X_Hensyu, Y).Attr.HorizontalAlignment = AdvanceSoftware.VBReport.HorizontalAlignment.xlHRight
-                            .Cell("**項目", X_Hensyu, Y).Attr.Format = AppUtility.gstrFmtTankaSyosuDisp
+                            .Cell("**項目", X_Hensyu, Y).Attr.Format = FK01.gstrFmtTankaSyosuDisp
                         Case CellDefinitions.enmCellType.Sur
                             .Cell("**項目", X_Hensyu, Y).Attr.HorizontalAlignment = AdvanceSoftware.VBReport.HorizontalAlignment.xlHRight
-                            .Cell("**項目", X_Hensyu, Y).Attr.Format = AppUtility.gstrFmtSurSyosuDisp
+                            .Cell("**項目", X_Hensyu, Y).Attr.Format = FK01.gstrFmtSurSyosuDisp
                     End Select
 
                     '20141027追加　複数印字で想定桁数を超すとレイアウトが崩れてしまうので複数行印字する場合はEck折り返し設定
@@ -221,7 +221,7 @@ Exit_Proc:
                         Select Case c.fieldNm
                             Case "SUR"
                                 .Cell("**項目", X, Y).Attr.HorizontalAlignment = AdvanceSoftware.VBReport.HorizontalAlignment.xlHRight
-                                .Cell("**項目", X, Y).Attr.Format = AppUtility.gstrFmtSurSyosuDisp
+                                .Cell("**項目", X, Y).Attr.Format = FK01.gstrFmtSurSyosuDisp
                                 .Cell("**項目", X, Y).Value = _subtotalGroups(PI_KeyNo).Sur
                             Case "GENKA"
                                 .Cell("**項目", X, Y).Attr.HorizontalAlignment = AdvanceSoftware.VBReport.HorizontalAlignment.xlHRight
@@ -380,7 +380,7 @@ Exit_Proc:
             With XlsxReport1
                 MDL_LU01_Main.m_frmSyori.SetBarValue(Table_data.Rows.Count, 0, 0)
 
-                .FileName = AppUtility.gstrXlsDirNm & "\" & MDL_LU01_Main.m_ExcelTemplateNm
+                .FileName = FK01.gstrXlsDirNm & "\" & MDL_LU01_Main.m_ExcelTemplateNm
 
                 'エクセルの初期化
                 .Report.Start(ReportMode.Speed, "売上明細表")
@@ -392,8 +392,8 @@ Exit_Proc:
                 m_xlsOutRowCount = 0
 
                 '会社コードと略名および出力条件を印字
-                .Cell("**会社コード", 0, 0).Value = AppUtility.gstrKaiCd
-                .Cell("**会社略名", 0, 0).Value = AppUtility.gstrKaiRyk
+                .Cell("**会社コード", 0, 0).Value = FK01.gstrKaiCd
+                .Cell("**会社略名", 0, 0).Value = FK01.gstrKaiRyk
                 .Cell("**条件", 0, 0).Value = m_prtJoken.ToString
                 '並べ替えキー
                 .Cell("**並べ替え１タイトル", 0, 0).Value = MDL_LU01_Main.m_Joken.Key(1)
@@ -511,8 +511,8 @@ Exit_Proc:
                 .Page.Next(True)
                 .Page.Repeat(1, m_Joken.PageRowCount)
                 '会社コードと略名および出力条件を印字
-                .Cell("**会社コード", 0, 0).Value = AppUtility.gstrKaiCd
-                .Cell("**会社略名", 0, 0).Value = AppUtility.gstrKaiRyk
+                .Cell("**会社コード", 0, 0).Value = FK01.gstrKaiCd
+                .Cell("**会社略名", 0, 0).Value = FK01.gstrKaiRyk
                 .Cell("**条件", 0, 0).Value = m_prtJoken.ToString
                 '並べ替えキー
                 .Cell("**並べ替え１タイトル", 0, 0).Value = MDL_LU01_Main.m_Joken.Key(1)

@@ -6,7 +6,7 @@ Imports System.Drawing.Printing
 Imports AdvanceSoftware
 
 Partial Public Class SalesDetailForm
-	Inherits BaseReportForm
+	Inherits FRM_COM01_001
 
     ''' <summary>
 	''' 出力行数を超えた場合の改行処理

@@ -1,7 +1,7 @@
 Option Strict On
 
 Partial Public Class SalesDetailForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
     '20210119 ADD START
     '----------------------------------------------

@@ -1,5 +1,5 @@
 Partial Class SalesDetailForm
-	Inherits BaseReportForm
+	Inherits FRM_COM01_001
 	'メモ: 以下のプロシージャは Windows フォーム デザイナで必要です。
 	'Windows フォーム デザイナを使用して変更できます。  
 	'コード エディターを使って変更しないでください。
@@ -242,7 +242,7 @@ Partial Class SalesDetailForm
 		Me.txtTanCd.orgLabelRm = Me.lblTanRm
 		Me.txtTanCd.orgNeedHinSyokeihiFl = -1
 		Me.txtTanCd.orgNeedKeyDownSansyo = True
-		Me.txtTanCd.orgNeedTanpinFl = AppDefinitions.genmFindTapinFl.All
+		Me.txtTanCd.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
 		Me.txtTanCd.orgNeedValidCheck = True
 		Me.txtTanCd.orgNeedZaikoYou = False
 		Me.txtTanCd.orgNotNeedZaikoYou = False
@@ -340,7 +340,7 @@ Partial Class SalesDetailForm
 		Me.txtTokskCdTo.orgLabelRm = Me.lblTokskRmTo
 		Me.txtTokskCdTo.orgNeedHinSyokeihiFl = -1
 		Me.txtTokskCdTo.orgNeedKeyDownSansyo = True
-		Me.txtTokskCdTo.orgNeedTanpinFl = AppDefinitions.genmFindTapinFl.All
+		Me.txtTokskCdTo.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
 		Me.txtTokskCdTo.orgNeedValidCheck = True
 		Me.txtTokskCdTo.orgNeedZaikoYou = False
 		Me.txtTokskCdTo.orgNotNeedZaikoYou = False
@@ -436,7 +436,7 @@ Partial Class SalesDetailForm
 		Me.txtHinCdTo.orgLabelRm = Nothing
 		Me.txtHinCdTo.orgNeedHinSyokeihiFl = -1
 		Me.txtHinCdTo.orgNeedKeyDownSansyo = True
-		Me.txtHinCdTo.orgNeedTanpinFl = AppDefinitions.genmFindTapinFl.All
+		Me.txtHinCdTo.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
 		Me.txtHinCdTo.orgNeedValidCheck = True
 		Me.txtHinCdTo.orgNeedZaikoYou = False
 		Me.txtHinCdTo.orgNotNeedZaikoYou = False
@@ -482,7 +482,7 @@ Partial Class SalesDetailForm
 		Me.txtHinCdFr.orgLabelRm = Nothing
 		Me.txtHinCdFr.orgNeedHinSyokeihiFl = -1
 		Me.txtHinCdFr.orgNeedKeyDownSansyo = True
-		Me.txtHinCdFr.orgNeedTanpinFl = AppDefinitions.genmFindTapinFl.All
+		Me.txtHinCdFr.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
 		Me.txtHinCdFr.orgNeedValidCheck = True
 		Me.txtHinCdFr.orgNeedZaikoYou = False
 		Me.txtHinCdFr.orgNotNeedZaikoYou = False
@@ -528,7 +528,7 @@ Partial Class SalesDetailForm
 		Me.txtTokskCdFr.orgLabelRm = Me.lblTokskRmFr
 		Me.txtTokskCdFr.orgNeedHinSyokeihiFl = -1
 		Me.txtTokskCdFr.orgNeedKeyDownSansyo = True
-		Me.txtTokskCdFr.orgNeedTanpinFl = AppDefinitions.genmFindTapinFl.All
+		Me.txtTokskCdFr.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
 		Me.txtTokskCdFr.orgNeedValidCheck = True
 		Me.txtTokskCdFr.orgNeedZaikoYou = False
 		Me.txtTokskCdFr.orgNotNeedZaikoYou = False

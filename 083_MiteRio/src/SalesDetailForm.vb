@@ -11,7 +11,7 @@ Imports AdvanceSoftware.VBReport
 ''' <summary>"売上明細表"フォーム</summary>
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Public Class SalesDetailForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
     'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
     <System.Diagnostics.DebuggerNonUserCode()>

@@ -2441,7 +2441,7 @@ Exit_Function:
                         .Hanbai = True
                         ' The office filter is preset to the login office only when configured
                         ' to start that way.
-                        If gunyKNSK_INIT_JIGYOU = AppDefinitions.genmKnskInitJigyou.LoginJigyou Then
+                        If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
                             .JigyouCd = gstrInpJigyou
                         End If
                         .AddHyoji(1, MakeCellDef("得意先略名"))
@@ -2469,7 +2469,7 @@ Exit_Function:
                         .LineCount = 1
                         .Rental = True
                         .Hanbai = True
-                        If gunyKNSK_INIT_JIGYOU = AppDefinitions.genmKnskInitJigyou.LoginJigyou Then
+                        If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
                             .JigyouCd = gstrInpJigyou
                         End If
                         .AddHyoji(1, MakeCellDef("商品ｺｰﾄﾞ"))
@@ -2497,7 +2497,7 @@ Exit_Function:
                         .LineCount = 1
                         .Rental = True
                         .Hanbai = True
-                        If gunyKNSK_INIT_JIGYOU = AppDefinitions.genmKnskInitJigyou.LoginJigyou Then
+                        If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
                             .JigyouCd = gstrInpJigyou
                         End If
                         .AddHyoji(1, MakeCellDef("担当者名"))
@@ -2528,7 +2528,7 @@ Exit_Function:
                         .LineCount = 2
                         .Rental = True
                         .Hanbai = True
-                        If gunyKNSK_INIT_JIGYOU = AppDefinitions.genmKnskInitJigyou.LoginJigyou Then
+                        If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
                             .JigyouCd = gstrInpJigyou
                         End If
                         .AddHyoji(1, MakeCellDef("見積No"))
@@ -2568,7 +2568,7 @@ Exit_Function:
                         .Key(1) = "見積No"
                         .Key(2) = ""
                         .Key(3) = ""
-                        If gunyKNSK_INIT_JIGYOU = AppDefinitions.genmKnskInitJigyou.LoginJigyou Then
+                        If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
                             .JigyouCd = gstrInpJigyou
                         End If
                         .SyukeiGokei = True

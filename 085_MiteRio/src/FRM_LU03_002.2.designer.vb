@@ -252,7 +252,7 @@ Partial Class FRM_LU03_002
         Me.txtHinCdFr.orgLabelRm = Me.lblHinRmFr
         Me.txtHinCdFr.orgNeedHinSyokeihiFl = -1
         Me.txtHinCdFr.orgNeedKeyDownSansyo = True
-        Me.txtHinCdFr.orgNeedTanpinFl = AppDefinitions.genmFindTapinFl.All
+        Me.txtHinCdFr.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
         Me.txtHinCdFr.orgNeedValidCheck = True
         Me.txtHinCdFr.orgNeedZaikoYou = False
         Me.txtHinCdFr.orgNotNeedZaikoYou = False
@@ -351,7 +351,7 @@ Partial Class FRM_LU03_002
         Me.txtHinCdTo.orgLabelRm = Me.lblHinRmTo
         Me.txtHinCdTo.orgNeedHinSyokeihiFl = -1
         Me.txtHinCdTo.orgNeedKeyDownSansyo = True
-        Me.txtHinCdTo.orgNeedTanpinFl = AppDefinitions.genmFindTapinFl.All
+        Me.txtHinCdTo.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
         Me.txtHinCdTo.orgNeedValidCheck = True
         Me.txtHinCdTo.orgNeedZaikoYou = False
         Me.txtHinCdTo.orgNotNeedZaikoYou = False
@@ -412,7 +412,7 @@ Partial Class FRM_LU03_002
         Me.txtSirskCd.orgLabelRm = Me.lblSirskRm
         Me.txtSirskCd.orgNeedHinSyokeihiFl = -1
         Me.txtSirskCd.orgNeedKeyDownSansyo = True
-        Me.txtSirskCd.orgNeedTanpinFl = AppDefinitions.genmFindTapinFl.All
+        Me.txtSirskCd.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
         Me.txtSirskCd.orgNeedValidCheck = True
         Me.txtSirskCd.orgNeedZaikoYou = False
         Me.txtSirskCd.orgNotNeedZaikoYou = False
@@ -457,7 +457,7 @@ Partial Class FRM_LU03_002
         Me.txtSoukoCd.orgLabelRm = Me.lblSoukoNm
         Me.txtSoukoCd.orgNeedHinSyokeihiFl = -1
         Me.txtSoukoCd.orgNeedKeyDownSansyo = True
-        Me.txtSoukoCd.orgNeedTanpinFl = AppDefinitions.genmFindTapinFl.All
+        Me.txtSoukoCd.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
         Me.txtSoukoCd.orgNeedValidCheck = True
         Me.txtSoukoCd.orgNeedZaikoYou = False
         Me.txtSoukoCd.orgNotNeedZaikoYou = False
@@ -952,7 +952,7 @@ Partial Class FRM_LU03_002
         Me.txtHinBnrCd3.orgLabelRm = Me.lblHinBnrNm3
         Me.txtHinBnrCd3.orgNeedHinSyokeihiFl = -1
         Me.txtHinBnrCd3.orgNeedKeyDownSansyo = True
-        Me.txtHinBnrCd3.orgNeedTanpinFl = AppDefinitions.genmFindTapinFl.All
+        Me.txtHinBnrCd3.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
         Me.txtHinBnrCd3.orgNeedValidCheck = True
         Me.txtHinBnrCd3.orgNeedZaikoYou = False
         Me.txtHinBnrCd3.orgNotNeedZaikoYou = False
@@ -988,7 +988,7 @@ Partial Class FRM_LU03_002
         Me.txtHinBnrCd1.orgLabelRm = Me.lblHinBnrNm1
         Me.txtHinBnrCd1.orgNeedHinSyokeihiFl = -1
         Me.txtHinBnrCd1.orgNeedKeyDownSansyo = True
-        Me.txtHinBnrCd1.orgNeedTanpinFl = AppDefinitions.genmFindTapinFl.All
+        Me.txtHinBnrCd1.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
         Me.txtHinBnrCd1.orgNeedValidCheck = True
         Me.txtHinBnrCd1.orgNeedZaikoYou = False
         Me.txtHinBnrCd1.orgNotNeedZaikoYou = False
@@ -1024,7 +1024,7 @@ Partial Class FRM_LU03_002
         Me.txtHinBnrCd2.orgLabelRm = Me.lblHinBnrNm2
         Me.txtHinBnrCd2.orgNeedHinSyokeihiFl = -1
         Me.txtHinBnrCd2.orgNeedKeyDownSansyo = True
-        Me.txtHinBnrCd2.orgNeedTanpinFl = AppDefinitions.genmFindTapinFl.All
+        Me.txtHinBnrCd2.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
         Me.txtHinBnrCd2.orgNeedValidCheck = True
         Me.txtHinBnrCd2.orgNeedZaikoYou = False
         Me.txtHinBnrCd2.orgNotNeedZaikoYou = False

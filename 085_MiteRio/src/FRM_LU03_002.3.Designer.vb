@@ -309,7 +309,7 @@ Partial Class FRM_LU03_002
         Me.txtTokBnrCd.orgLabelRm = Me.lblTokBnrNm
         Me.txtTokBnrCd.orgNeedHinSyokeihiFl = -1
         Me.txtTokBnrCd.orgNeedKeyDownSansyo = True
-        Me.txtTokBnrCd.orgNeedTanpinFl = AppDefinitions.genmFindTapinFl.All
+        Me.txtTokBnrCd.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
         Me.txtTokBnrCd.orgNeedValidCheck = True
         Me.txtTokBnrCd.orgNeedZaikoYou = False
         Me.txtTokBnrCd.orgNotNeedZaikoYou = False
@@ -387,7 +387,7 @@ Partial Class FRM_LU03_002
         Me.txtTokBukaCd.orgLabelRm = Me.lblTokBukaRm
         Me.txtTokBukaCd.orgNeedHinSyokeihiFl = -1
         Me.txtTokBukaCd.orgNeedKeyDownSansyo = True
-        Me.txtTokBukaCd.orgNeedTanpinFl = AppDefinitions.genmFindTapinFl.All
+        Me.txtTokBukaCd.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
         Me.txtTokBukaCd.orgNeedValidCheck = True
         Me.txtTokBukaCd.orgNeedZaikoYou = False
         Me.txtTokBukaCd.orgNotNeedZaikoYou = False
@@ -432,7 +432,7 @@ Partial Class FRM_LU03_002
         Me.txtTokTanCd.orgLabelRm = Me.lblTokTanRm
         Me.txtTokTanCd.orgNeedHinSyokeihiFl = -1
         Me.txtTokTanCd.orgNeedKeyDownSansyo = True
-        Me.txtTokTanCd.orgNeedTanpinFl = AppDefinitions.genmFindTapinFl.All
+        Me.txtTokTanCd.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
         Me.txtTokTanCd.orgNeedValidCheck = True
         Me.txtTokTanCd.orgNeedZaikoYou = False
         Me.txtTokTanCd.orgNotNeedZaikoYou = False

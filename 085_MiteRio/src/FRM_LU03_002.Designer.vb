@@ -250,7 +250,7 @@ Partial Class FRM_LU03_002
         Me.txtTokskCdTo.orgLabelRm = Me.lblTokskRmTo
         Me.txtTokskCdTo.orgNeedHinSyokeihiFl = -1
         Me.txtTokskCdTo.orgNeedKeyDownSansyo = True
-        Me.txtTokskCdTo.orgNeedTanpinFl = AppDefinitions.genmFindTapinFl.All
+        Me.txtTokskCdTo.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
         Me.txtTokskCdTo.orgNeedValidCheck = True
         Me.txtTokskCdTo.orgNeedZaikoYou = False
         Me.txtTokskCdTo.orgNotNeedZaikoYou = False
@@ -497,7 +497,7 @@ Partial Class FRM_LU03_002
         Me.txtInpman.orgLabelRm = Me.lblInpmanRm
         Me.txtInpman.orgNeedHinSyokeihiFl = -1
         Me.txtInpman.orgNeedKeyDownSansyo = True
-        Me.txtInpman.orgNeedTanpinFl = AppDefinitions.genmFindTapinFl.All
+        Me.txtInpman.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
         Me.txtInpman.orgNeedValidCheck = True
         Me.txtInpman.orgNeedZaikoYou = False
         Me.txtInpman.orgNotNeedZaikoYou = False
@@ -822,7 +822,7 @@ Partial Class FRM_LU03_002
         Me.txtTokskCdFr.orgLabelRm = Me.lblTokskRmFr
         Me.txtTokskCdFr.orgNeedHinSyokeihiFl = -1
         Me.txtTokskCdFr.orgNeedKeyDownSansyo = True
-        Me.txtTokskCdFr.orgNeedTanpinFl = AppDefinitions.genmFindTapinFl.All
+        Me.txtTokskCdFr.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
         Me.txtTokskCdFr.orgNeedValidCheck = True
         Me.txtTokskCdFr.orgNeedZaikoYou = False
         Me.txtTokskCdFr.orgNotNeedZaikoYou = False
@@ -876,7 +876,7 @@ Partial Class FRM_LU03_002
         Me.txtBukaCd.orgLabelRm = Me.lblBukaRm
         Me.txtBukaCd.orgNeedHinSyokeihiFl = -1
         Me.txtBukaCd.orgNeedKeyDownSansyo = True
-        Me.txtBukaCd.orgNeedTanpinFl = AppDefinitions.genmFindTapinFl.All
+        Me.txtBukaCd.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
         Me.txtBukaCd.orgNeedValidCheck = True
         Me.txtBukaCd.orgNeedZaikoYou = False
         Me.txtBukaCd.orgNotNeedZaikoYou = False
@@ -912,7 +912,7 @@ Partial Class FRM_LU03_002
         Me.txtTanCd.orgLabelRm = Me.lblTanRm
         Me.txtTanCd.orgNeedHinSyokeihiFl = -1
         Me.txtTanCd.orgNeedKeyDownSansyo = True
-        Me.txtTanCd.orgNeedTanpinFl = AppDefinitions.genmFindTapinFl.All
+        Me.txtTanCd.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
         Me.txtTanCd.orgNeedValidCheck = True
         Me.txtTanCd.orgNeedZaikoYou = False
         Me.txtTanCd.orgNotNeedZaikoYou = False

@@ -124,7 +124,7 @@ Module MDL_LU03_Main
             BIKOU_3 = PI_Bikou3
         End Sub
 
-        Public Sub CopyItem(ByRef PI_Unyo As AppGlobals.gtypUnyoInfo)
+        Public Sub CopyItem(ByRef PI_Unyo As FK01.gtypUnyoInfo)
             TAN_CD = PI_Unyo.TAN_CD
             PGID = PI_Unyo.PGID
             KEY_NM = PI_Unyo.KEY_NM
@@ -187,13 +187,13 @@ Module MDL_LU03_Main
             Application.EnableVisualStyles()
             Application.SetCompatibleTextRenderingDefault(False)
 
-            AppGlobals.gstrPgID = MDL_LU03_Main.C_PG_ID
+            FK01.gstrPgID = MDL_LU03_Main.C_PG_ID
 
             'アセンブリ名.メソッド名()
-            If (AppGlobals.FK01_Initialize(True, strErrMsg) <> 0) Then Exit Sub
+            If (FK01.FK01_Initialize(True, strErrMsg) <> 0) Then Exit Sub
 
             '起動ログ出力
-            AppGlobals.FK01_WriteOpeLog("起動", "")
+            FK01.FK01_WriteOpeLog("起動", "")
 
             Using frmWk As New FRM_LU03_001()
                 ' Abort set while the form is being constructed means it is never shown.
@@ -218,7 +218,7 @@ Module MDL_LU03_Main
                 MessageBox.Show(strErrMsg, MDL_LU03_Main.C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
 
-            Call AppGlobals.FK01_Finalize()
+            Call FK01.FK01_Finalize()
 
             If blnMutexStatus = True Then
                 'Mutex解放 ※Mutexを取得したスレッド（プロセス）ではない場合、解放に失敗する

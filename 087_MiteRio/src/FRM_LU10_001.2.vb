@@ -76,7 +76,7 @@ Partial Public Class FRM_LU10_001
                 .DataAutoSizeColumns = False
                 ' Columns are fixed by the colIdx enum. Auto generation and auto sizing are off so
                 ' data binding cannot add, retype or resize them.
-                .ColumnCount = CInt(colIdx.MaxColumn)
+                .ColumnCount = CInt(colIdx.ColCnt)
 
                 ' Starts unbound with no rows until the first search.
                 .DataSource = Nothing
@@ -541,7 +541,7 @@ ExitProc:
         Try
 
             With spd1_Main
-                For nColIdx As Integer = 0 To CInt(colIdx.MaxColumn - 1)
+                For nColIdx As Integer = 0 To CInt(colIdx.ColCnt - 1)
                     With .Columns(nColIdx)
                         If .Visible Then
                             ' Keys are built from the colIdx member name, so renaming an enum
@@ -574,7 +574,7 @@ ExitProc:
     Private Sub SaveColWidth()
 
         With spd1_Main
-            For nColIdx As Integer = 0 To CInt(colIdx.MaxColumn - 1)
+            For nColIdx As Integer = 0 To CInt(colIdx.ColCnt - 1)
                 Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "ColWidth_" & CType(nColIdx, colIdx).ToString, CStr(.Columns(nColIdx).Width))
             Next
         End With

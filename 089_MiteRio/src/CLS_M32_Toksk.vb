@@ -95,6 +95,10 @@ Public Class CLS_M32_Toksk
         Return MstWrite(m_Com01, "M32_TOKSK", C_MAP, 1, PI_Struct, False, PI_CanCommit, PO_ErrMsg, C_TBL_NM)
     End Function
 
+    Public Function FncDelete(ByVal PI_Cd As String, ByRef PI_CanCommit As Boolean, ByRef PO_ErrMsg As String) As Integer
+        Return MstDelete(m_Com01, "M32_TOKSK", PI_CanCommit, PO_ErrMsg, C_TBL_NM, "TOKSK_CD", PI_Cd)
+    End Function
+
     ''' <summary>登録前チェック。エラーの項目を返す(無ければ0件)</summary>
     Public Function FncErrCheck(ByRef PI_Struct As gtypToksk, ByRef PO_ErrMsg As String) As List(Of MstDef.gtypMstErrCheck)
         Dim lst As New List(Of MstDef.gtypMstErrCheck), e As New MstDef.gtypMstErrCheck

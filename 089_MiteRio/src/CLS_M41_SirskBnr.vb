@@ -18,6 +18,19 @@ Public Class CLS_M41_SirskBnr
         Return MstRead(m_Com01, C_SQL & " ORDER BY SIRSK_BNR_CD", C_MAP, PO_DataList, PO_ErrMsg, "仕入先分類マスタ")
     End Function
 
+    ''' <summary>全件(入力者略名付き)をコード順にPO_Dsに読む。0:正常、15:データ無し、-255:異常</summary>
+    Public Function GetSirskBnr(ByRef PO_Ds As DataSet, ByVal PI_TableNm As String, ByRef PO_ErrMsg As String) As Integer
+        PO_ErrMsg = ""
+        Select Case m_Com01.ExecuteAdapterPrm("SELECT B.*, ISNULL(TNT.TAN_RM, '') AS INPMAN_RM FROM M41_SIRSK_BNR AS B LEFT JOIN M29_TANTO AS TNT ON TNT.KAISYA_CD = B.KAISYA_CD AND TNT.TAN_CD = B.INPMAN WHERE B.KAISYA_CD = @KAISYA_CD ORDER BY B.SIRSK_BNR_CD", PO_Ds, "@KAISYA_CD", FK01.gstrKaiCd)
+            Case Is < Com01Def.Com01Err.Ok
+                PO_ErrMsg = "仕入先分類マスタの読み込みに失敗しました。"
+                Return -255
+            Case Com01Def.Com01Err.Inv
+                Return 15
+        End Select
+        Return 0
+    End Function
+
     ''' <summary>1件を読む。0:正常、15:データ無し、-255:異常</summary>
     Public Function GetOneSirskBnr(ByVal PI_Cd As String, ByRef PO_Data As MstDef.gtypBnr, ByRef PO_ErrMsg As String) As Integer
         Dim lst As New List(Of MstDef.gtypBnr)
@@ -36,7 +49,7 @@ Public Class CLS_M41_SirskBnr
     End Function
 
     Public Function FncDelete(ByVal PI_Cd As String, ByRef PI_CanCommit As Boolean, ByRef PO_ErrMsg As String) As Integer
-        Return MstDelete(m_Com01, "M41_SIRSK_BNR", "SIRSK_BNR_CD", PI_Cd, PI_CanCommit, PO_ErrMsg, "仕入先分類マスタ")
+        Return MstDelete(m_Com01, "M41_SIRSK_BNR", PI_CanCommit, PO_ErrMsg, "仕入先分類マスタ", "SIRSK_BNR_CD", PI_Cd)
     End Function
 
 End Class

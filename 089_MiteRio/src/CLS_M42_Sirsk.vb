@@ -10,6 +10,16 @@ Public Class CLS_M42_Sirsk
     Public m_Com01 As Com01
     ''' <summary>GetOneSirskで読んだ仕入先と、その支払先(親)</summary>
     Public myData, OyaData As gtypSirsk
+    ''' <summary>GetSirskの検索条件</summary>
+    Public m_Joken As gtypSearch
+
+    Public Structure gtypSearch
+        Dim JigyouCd, Cd_Like, Km_Like, Nm_Like As String
+
+        Public Sub Initialize()
+            JigyouCd = "" : Cd_Like = "" : Km_Like = "" : Nm_Like = ""
+        End Sub
+    End Structure
 
     Public Structure gtypSirsk
         Dim CD, NM1, NM2, RM, KM, KEISYO_NM, POST_NO, ADR1 As String
@@ -42,11 +52,15 @@ Public Class CLS_M42_Sirsk
     Public Sub New(ByRef PI_Com01 As Com01)
         If PI_Com01 Is Nothing Then Throw New Exception("CLS_M42_Sirsk初期化エラー  PI_Com01がNothingです")
         m_Com01 = PI_Com01
+        m_Joken.Initialize()
     End Sub
 
-    ''' <summary>全仕入先をコード順に読む。0:正常、15:データ無し、-255:異常</summary>
+    ''' <summary>m_Joken に合う仕入先をコード順に読む。0:正常、15:データ無し、-255:異常</summary>
     Public Function GetSirsk(ByRef PO_DataList As List(Of gtypSirsk), ByRef PO_ErrMsg As String) As Integer
-        Return MstRead(m_Com01, C_SQL & " ORDER BY SIRSK_CD", C_MAP & ",TRK_YMD,MNT_YMD,INPMAN,CNTER", PO_DataList, PO_ErrMsg, C_TBL_NM)
+        With m_Joken
+            Return MstRead(m_Com01, C_SQL & " AND (@JIGYOU = '' OR JIGYOU_CD = @JIGYOU) AND SIRSK_CD LIKE @CDL AND SIRSK_KM LIKE @KML AND (SIRSK_NM1 LIKE @NML OR SIRSK_NM2 LIKE @NML) ORDER BY SIRSK_CD",
+                           C_MAP & ",TRK_YMD,MNT_YMD,INPMAN,CNTER", PO_DataList, PO_ErrMsg, C_TBL_NM, "@JIGYOU", .JigyouCd, "@CDL", "%" & .Cd_Like & "%", "@KML", "%" & .Km_Like & "%", "@NML", "%" & .Nm_Like & "%")
+        End With
     End Function
 
     ''' <summary>仕入先1件をmyDataに、その支払先をOyaDataに読む。0:正常、15:データ無し、-255:異常</summary>
@@ -75,6 +89,10 @@ Public Class CLS_M42_Sirsk
 
     Public Function FncUpdate(ByRef PI_Struct As gtypSirsk, ByRef PI_CanCommit As Boolean, ByRef PO_ErrMsg As String) As Integer
         Return MstWrite(m_Com01, "M42_SIRSK", C_MAP, 1, PI_Struct, False, PI_CanCommit, PO_ErrMsg, C_TBL_NM)
+    End Function
+
+    Public Function FncDelete(ByVal PI_Cd As String, ByRef PI_CanCommit As Boolean, ByRef PO_ErrMsg As String) As Integer
+        Return MstDelete(m_Com01, "M42_SIRSK", PI_CanCommit, PO_ErrMsg, C_TBL_NM, "SIRSK_CD", PI_Cd)
     End Function
 
     ''' <summary>登録前チェック。エラーの項目を返す(無ければ0件)</summary>

@@ -35,7 +35,7 @@ Public Class CLS_M71_SeibiTnk
             PO_ErrMsg = "トランザクションの開始に失敗しました。"
             Return -255
         End If
-        rtn = MstDelete(m_Com01, "M71_SEIBI_TANKA", "SEIBI_BNR_CD", PI_SeibiBnrCd, False, PO_ErrMsg, C_TBL_NM)
+        rtn = MstDelete(m_Com01, "M71_SEIBI_TANKA", False, PO_ErrMsg, C_TBL_NM, "SEIBI_BNR_CD", PI_SeibiBnrCd)
         If rtn = -150 Then rtn = 0
         For i As Integer = 0 To PI_List.Count - 1
             If rtn <> 0 Then Exit For

@@ -1,7 +1,7 @@
 ''' <summary>Parameterised calls for FK01's own SQL: PI_Prm holds name/value pairs ("@KAISYA_CD", value, ...).</summary>
 Partial Public Class Com01
 
-    Friend Function ExecuteAdapterPrm(ByVal PI_SqlStr As String, ByRef PO_Ds As DataSet, ParamArray PI_Prm() As Object) As Com01Def.Com01Err
+    Public Function ExecuteAdapterPrm(ByVal PI_SqlStr As String, ByRef PO_Ds As DataSet, ParamArray PI_Prm() As Object) As Com01Def.Com01Err
         If Not SetPrm(PI_Prm) Then Return Com01Def.Com01Err.ChkErr
         Try
             Return Me.ExecuteAdapter(PI_SqlStr, PO_Ds, "")

@@ -38,7 +38,7 @@ Public Class Com01Def
 
     Public Enum genmDBServerFl
         Local = 0
-        Self = 0
+        Self = 2
         Cloud = 1
     End Enum
 

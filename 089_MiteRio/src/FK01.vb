@@ -397,6 +397,13 @@ Public Module FK01
         Return 0
     End Function
 
+    ''' <summary>Customer FAQ search address: the FAQ_URL running setting with {0} the FAQ version and {1} the user ID.</summary>
+    Public Function GetFAQ_Url(ByVal PI_VerNo As String, ByVal PI_UserId As String) As String
+        Dim strUrl As String = ""
+        FK01_GetUnyoInfoOne("", "", "FAQ_URL", strUrl, "")
+        Return String.Format(strUrl, PI_VerNo, PI_UserId)
+    End Function
+
     Public Function FK01_GetUnyoInfoOne(ByVal PI_PgId As String, ByVal PI_TanCd As String, ByVal PI_Key As String, ByRef PO_Val As String, ByRef PO_ErrMsg As String,
                                         Optional ByVal PI_Dummy1 As String = "", Optional ByVal PI_Dummy2 As String = "", Optional ByVal PI_Dummy3 As String = "") As Integer
         Dim lst As New List(Of gtypUnyoInfo)
@@ -409,15 +416,15 @@ Public Module FK01
     Public Function FK01_WriteUnyoInfo(ByRef PI_PgId As String, ByRef PI_TanCd As String, ByRef PI_Key As String, ByRef PI_Val As String, Optional ByRef PO_ErrMsg As String = "",
                                        Optional ByVal PI_HenkoOk As Boolean = True, Optional ByVal PI_HyojiOk As Boolean = True,
                                        Optional ByVal PI_KeyNm As String = "", Optional ByVal PI_Bikou1 As String = "",
-                                       Optional ByVal PI_Bikou2 As String = "", Optional ByVal PI_Bikou3 As String = "") As Integer
+                                       Optional ByVal PI_Bikou2 As String = "", Optional ByVal PI_KaisyaCd As String = "") As Integer
         Dim u As New gtypUnyoInfo
-        u.SetItem(PI_TanCd, PI_PgId, PI_Key, PI_KeyNm, PI_Val, PI_HenkoOk, PI_HyojiOk, PI_Bikou1, PI_Bikou2, PI_Bikou3)
-        Return FK01_WriteUnyoInfo(u, PO_ErrMsg)
+        u.SetItem(PI_TanCd, PI_PgId, PI_Key, PI_KeyNm, PI_Val, PI_HenkoOk, PI_HyojiOk, PI_Bikou1, PI_Bikou2, "")
+        Return FK01_WriteUnyoInfo(u, PO_ErrMsg, PI_KaisyaCd)
     End Function
 
-    Public Function FK01_WriteUnyoInfo(ByVal PI_Unyo As gtypUnyoInfo, ByRef PO_ErrMsg As String) As Integer
+    Public Function FK01_WriteUnyoInfo(ByVal PI_Unyo As gtypUnyoInfo, ByRef PO_ErrMsg As String, Optional ByVal PI_KaisyaCd As String = "") As Integer
         Dim cnt As Integer = 0
-        Dim prm() As Object = {"@KAISYA_CD", gstrKaiCd, "@PG_ID", If(PI_Unyo.PGID, ""), "@TAN_CD", If(PI_Unyo.TAN_CD, ""), "@UNYO_KEY", If(PI_Unyo.UNYO_KEY, ""),
+        Dim prm() As Object = {"@KAISYA_CD", If(PI_KaisyaCd = "", gstrKaiCd, PI_KaisyaCd), "@PG_ID", If(PI_Unyo.PGID, ""), "@TAN_CD", If(PI_Unyo.TAN_CD, ""), "@UNYO_KEY", If(PI_Unyo.UNYO_KEY, ""),
                                "@KEY_NM", If(PI_Unyo.KEY_NM, ""), "@UNYO_VAL", If(PI_Unyo.UNYO_VAL, ""), "@HENKO_OK", If(PI_Unyo.HENKO_OK, 1, 0), "@HYOJI_OK", If(PI_Unyo.HYOJI_OK, 1, 0),
                                "@BIKOU_1", If(PI_Unyo.BIKOU_1, ""), "@BIKOU_2", If(PI_Unyo.BIKOU_2, ""), "@BIKOU_3", If(PI_Unyo.BIKOU_3, ""),
                                "@MNT_YMD", gcnnMain.GetSvrTime(False), "@INPMAN", gstrInpMan}
@@ -536,15 +543,17 @@ Public Module FK01
     ''' <summary>Returns 15 with its window handle when PI_PgId is shown on this terminal, 0 when not.</summary>
     Public Function FK01_FncCheckHyojiPG(ByVal PI_PgId As String, ByRef PO_Hwnd As IntPtr, ByRef PO_ErrMsg As String) As Integer
         Dim ds As New DataSet
-        Dim rc As Com01Def.Com01Err = gcnnMain.ExecuteAdapterPrm("SELECT HWND FROM C14_ACTIVE_PG WHERE HWND <> 0 AND KAISYA_CD = @KAISYA_CD AND PG_ID = @PG_ID AND TANID = @TANID",
-                                                               ds, "@KAISYA_CD", gstrKaiCd, "@PG_ID", PI_PgId, "@TANID", gstrTanmatu)
+        ' An empty ID asks for any other program of this terminal: shown (15) before merely started (PG_Kidou).
+        Dim rc As Com01Def.Com01Err = gcnnMain.ExecuteAdapterPrm("SELECT HWND FROM C14_ACTIVE_PG WHERE KAISYA_CD = @KAISYA_CD AND TANID = @TANID AND " &
+                                                               If(PI_PgId = "", "PG_ID <> @SELF ORDER BY HWND DESC", "HWND <> 0 AND PG_ID = @PG_ID"),
+                                                               ds, "@KAISYA_CD", gstrKaiCd, "@PG_ID", PI_PgId, "@TANID", gstrTanmatu, "@SELF", gstrPgID)
         If rc < 0 Then
             PO_ErrMsg = "起動プログラムの確認に失敗しました。" & vbNewLine & gcnnMain.ErrorMessage
             Return FUNCTION_ERROR
         End If
         If rc = Com01Def.Com01Err.Inv Then Return 0
         PO_Hwnd = New IntPtr(CLng(ds.Tables(0).Rows(0)("HWND")))
-        Return FK01_Err.ERR_RECORDData
+        Return If(PO_Hwnd = IntPtr.Zero, FKDef.genmKidoSts.PG_Kidou, FK01_Err.ERR_RECORDData)
     End Function
 
     Private Declare Function SetForegroundWindow Lib "user32" (ByVal hWnd As IntPtr) As Boolean

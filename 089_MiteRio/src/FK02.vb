@@ -122,6 +122,7 @@ Public Module FK02
         Public KNG_HSU_FL As genmKngHsuFl
         Public TAX_HSU_FL As genmTaxHsuFl       ' 税転嫁方式
         Public TAX_PROC_FL As genmTaxProcFl       ' 税計算区分
+        Public TAX_GENBA_BETU As genmTaxGenbaBetu
         Public NHN_PRN_FL As genmNhnPrnFl
         Public NHNSEQ_PRN_FL As genmNhnSeqPrnFl
         Public HIKITORI_PRN_FL As genmHikitoriPrnFl       ' 引取表紙印刷
@@ -185,6 +186,12 @@ Public Module FK02
 
     ''' <summary>請求先コードの検索結果を参照します</summary>
     Public gusrFK02_Seqsk As gtypToksk_Rec
+
+    Public Function FK02_Read_SeiqMeiBnr(ByVal PI_NoFr As String, ByVal PI_NoTo As String) As DataTable
+        Dim ds As New DataSet
+        gcnnMain.ExecuteAdapterPrm("SELECT * FROM M38_SEIQ_MEI_BNR WHERE KAISYA_CD = @KAI AND (@FR = '' OR SEIQ_MEI_BNR_NO >= @FR) AND (@TO = '' OR SEIQ_MEI_BNR_NO <= @TO) ORDER BY SEIQ_MEI_BNR_NO", ds, "@KAI", gstrKaiCd, "@FR", PI_NoFr, "@TO", PI_NoTo)
+        Return If(ds.Tables.Count > 0, ds.Tables(0), New DataTable)
+    End Function
 
     ''' <summary>現場コードの検索結果を参照します</summary>
     Public gusrFK02_Genba As gtypGenba_Rec
@@ -1425,6 +1432,7 @@ Public Module FK02
         PO_TokskRec.KNG_HSU_FL = PI_dtRow.Item("KNG_HSU_FL")    ' 金額端数処理
         PO_TokskRec.TAX_HSU_FL = PI_dtRow.Item("TAX_HSU_FL")    ' 消費税端数処理
         PO_TokskRec.TAX_PROC_FL = PI_dtRow.Item("TAX_PROC_FL")    ' 税計算区分
+        PO_TokskRec.TAX_GENBA_BETU = PI_dtRow.Item("TAX_GENBA_BETU")
         PO_TokskRec.NHN_PRN_FL = PI_dtRow.Item("NHN_PRN_FL")    ' 納品書単位印刷区分
         PO_TokskRec.NHNSEQ_PRN_FL = PI_dtRow.Item("NHNSEQ_PRN_FL")    ' 納品書請求単位印刷区分
         PO_TokskRec.HIKITORI_PRN_FL = PI_dtRow.Item("HIKITORI_PRN_FL")    ' 引取表紙印刷

@@ -34,6 +34,8 @@ Public Module FK07
     Public Structure gtypFK07Kazei
         Public KAZEI As String
         Public KAZEI_RM As String
+        Public SIYO_KBN As Integer
+        Public MinSEKOU As String
     End Structure
 
     ''' <summary>伝区 (C06_DENKU) of one slip kind. PI_SiyoKbn 1: in use only, -1: all. PI_Where: extra condition on alias C06.</summary>
@@ -94,15 +96,17 @@ Public Module FK07
         Return rtn
     End Function
 
-    ''' <summary>課税区分 (M01_KAZEI_HD) of one tax side (ZEIBUN).</summary>
+    ''' <summary>課税区分 (M01_KAZEI_HD) of one tax side (ZEIBUN); MinSEKOU is the first enforcement date of its rates (M01_KAZEI_BD).</summary>
     Public Function FK07_SetKazeiLst(ByVal PI_Zeibun As Integer, ByRef PO_Lst() As gtypFK07Kazei, ByVal PI_Cbo As Ctl_GcColorCombo, ByRef PO_ErrMsg As String,
                                      ByVal PI_FirstBlank As Boolean) As Integer
         Dim dt As DataTable = Nothing
-        Dim rtn As Integer = Read("SELECT KAZEI, KAZEI_RM FROM M01_KAZEI_HD WHERE ZEIBUN = @CD AND @KAISYA_CD = @KAISYA_CD ORDER BY KAZEI",
+        Dim rtn As Integer = Read("SELECT KAZEI, KAZEI_RM, SIYO_KBN, ISNULL((SELECT MIN(B.SEKOU_YMD) FROM M01_KAZEI_BD AS B WHERE B.KAZEI = H.KAZEI), '') AS MinSEKOU " &
+                                  "FROM M01_KAZEI_HD AS H WHERE ZEIBUN = @CD AND @KAISYA_CD = @KAISYA_CD ORDER BY KAZEI",
                                   PI_Zeibun, "課税区分マスタ", PI_Cbo, PI_FirstBlank, "KAZEI_RM", "KAZEI", dt, PO_ErrMsg)
         ReDim PO_Lst(If(dt Is Nothing, 0, dt.Rows.Count) - 1)
         For i As Integer = 0 To PO_Lst.Length - 1
-            PO_Lst(i) = New gtypFK07Kazei With {.KAZEI = dt.Rows(i)("KAZEI").ToString.Trim, .KAZEI_RM = dt.Rows(i)("KAZEI_RM").ToString}
+            Dim r As DataRow = dt.Rows(i)
+            PO_Lst(i) = New gtypFK07Kazei With {.KAZEI = r("KAZEI").ToString.Trim, .KAZEI_RM = r("KAZEI_RM").ToString, .SIYO_KBN = CInt(r("SIYO_KBN")), .MinSEKOU = r("MinSEKOU").ToString}
         Next
         Return rtn
     End Function

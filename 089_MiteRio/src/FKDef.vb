@@ -315,8 +315,14 @@ Public Class FKDef
         Bumon = 0
     End Enum
 
+    Public Enum genmHenSumiFl
+        Mi = 0
+        Sumi = 1
+    End Enum
+
     Public Enum genmHtuState
         Mitumori = 0
+        SiharaiMisyori = 0
     End Enum
 
     Public Enum genmIdleValidFl
@@ -398,8 +404,8 @@ Public Class FKDef
     End Enum
 
     Public Enum genmKidoSts
-        PG_Hyoji = 0
-        PG_Kidou = 1
+        PG_Hyoji = 15
+        PG_Kidou = 16
     End Enum
 
     Public Enum genmKizaiFl
@@ -809,6 +815,7 @@ Public Class FKDef
     End Enum
 
     Public Enum genmUseZeiDenpyu
+        No = 0
         Yes = 1
     End Enum
 

@@ -253,7 +253,7 @@ Public Class FRM_COM09_001
     ''' <param name="Max">バー（メーター）の最大値を指定</param>
     ''' <param name="Min">バー（メーター）の最小値を指定</param>
     ''' <param name="Value">バー（メーター）の値を指定</param>
-    Public Sub SetBarValue(ByVal Max As Integer, ByVal Min As Integer, ByVal Value As Integer)
+    Public Sub SetBarValue(ByVal Max As Integer, Optional ByVal Min As Integer = 0, Optional ByVal Value As Integer = 0)
 
         With Me.ProgressBar1
             ' Value must lie between Minimum and Maximum, or ProgressBar throws
@@ -274,7 +274,7 @@ Public Class FRM_COM09_001
     ''' </summary>
     ''' <param name="PI_StepNo">現在の進行ステップ番号。</param>
     ''' <remarks>進捗バーは1ずつカウントアップ</remarks>
-    Public Sub CountUp(ByVal PI_StepNo As Integer)
+    Public Sub CountUp(Optional ByVal PI_StepNo As Integer = 0)
 
         Dim WK_Cnt As Integer
 

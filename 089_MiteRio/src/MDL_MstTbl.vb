@@ -113,17 +113,22 @@ Friend Module MDL_MstTbl
         Return -255
     End Function
 
-    ''' <summary>Deletes the row whose key column PI_Col holds PI_Cd: 0 done, -150 gone, -255 failed.</summary>
-    Friend Function MstDelete(ByVal PI_Com01 As Com01, ByVal PI_Tbl As String, ByVal PI_Col As String, ByVal PI_Cd As String, ByVal PI_CanCommit As Boolean, ByRef PO_ErrMsg As String, ByVal PI_TblNm As String) As Integer
-        Dim n As Integer, rtn As Integer = -255
+    ''' <summary>Deletes the row with the given key values (column, value, ...): 0 done, -150 gone, -255 failed.</summary>
+    Friend Function MstDelete(ByVal PI_Com01 As Com01, ByVal PI_Tbl As String, ByVal PI_CanCommit As Boolean, ByRef PO_ErrMsg As String, ByVal PI_TblNm As String, ParamArray PI_Key() As Object) As Integer
+        Dim n As Integer, rtn As Integer = -255, sql As String = "DELETE FROM " & PI_Tbl & " WHERE KAISYA_CD = @KAISYA_CD", prm As New List(Of Object) From {"@KAISYA_CD", FK01.gstrKaiCd}
+        For i As Integer = 0 To PI_Key.Length - 1 Step 2
+            sql &= " AND " & CStr(PI_Key(i)) & " = @K" & i
+            prm.AddRange({"@K" & i, PI_Key(i + 1)})
+        Next
+        Dim key As String = "(" & PI_TblNm & "[" & String.Join("、", PI_Key.Where(Function(k, i) i Mod 2 = 1)) & "])"
         If PI_CanCommit AndAlso PI_Com01.BeginTrans() <> Com01Def.Com01Err.Ok Then
             PO_ErrMsg = "トランザクションの開始に失敗しました。"
             Return -255
         End If
-        If PI_Com01.RunSqlPrm("DELETE FROM " & PI_Tbl & " WHERE KAISYA_CD = @KAISYA_CD AND " & PI_Col & " = @CD", n, "@KAISYA_CD", FK01.gstrKaiCd, "@CD", PI_Cd) <> Com01Def.Com01Err.Ok Then
-            PO_ErrMsg = PI_TblNm & "の削除に失敗しました。(" & PI_TblNm & "[" & PI_Cd & "])"
+        If PI_Com01.RunSqlPrm(sql, n, prm.ToArray) <> Com01Def.Com01Err.Ok Then
+            PO_ErrMsg = PI_TblNm & "の削除に失敗しました。" & key
         ElseIf n = 0 Then
-            PO_ErrMsg = "他の端末または他の処理により削除されています。(" & PI_TblNm & "[" & PI_Cd & "])" : rtn = -150
+            PO_ErrMsg = "他の端末または他の処理により削除されています。" & key : rtn = -150
         Else
             PO_ErrMsg = "" : rtn = 0
         End If

@@ -475,7 +475,7 @@ Public Class SalesBreakdownForm
             '// メッセージの表示状態をリセット
             m_frmSyori = New FRM_COM09_001(Me, True, {"ワーク１作成中", "ワーク２作成中", "データ取得中", "データ表示中"})
 
-            m_frmSyori.SetBarValue(1)
+            m_frmSyori.SetBarValue(1, 0, 0)
 
             If GetZanItiranData() < 0 Then Exit Sub
             ' A missing table and a table of one row or fewer are both reported as no results, so
@@ -488,7 +488,7 @@ Public Class SalesBreakdownForm
             ' Always true here because the check above guarantees at least two rows.
             If m_ds.Tables("AllData").Rows.Count <> 0 Then
                 '// 一覧の表示
-                m_frmSyori.SetBarValue(1)
+                m_frmSyori.SetBarValue(1, 0, 0)
 
                 If ShowData() < 0 Then Exit Sub
 
@@ -624,7 +624,7 @@ Public Class SalesBreakdownForm
             m_Joken.TokskCdFr = Me.txtTokskCdFr.Text
             m_Joken.TokskCdTo = Me.txtTokskCdTo.Text
 
-            m_frmSyori.SetBarValue(1)
+            m_frmSyori.SetBarValue(1, 0, 0)
 
             ' データアダプタのFill
             If m_ds IsNot Nothing Then
@@ -1116,7 +1116,7 @@ Public Class SalesBreakdownForm
 
             '// 処理開始
             m_frmSyori = New FRM_COM09_001(Me, True, {"データ出力中"})
-            m_frmSyori.SetBarValue(1)
+            m_frmSyori.SetBarValue(1, 0, 0)
 
 
             '印刷条件設定
@@ -1176,7 +1176,7 @@ Public Class SalesBreakdownForm
             rpt = XlsxReport1
 
             ' Progress maximum is the record count; CountUp(0) advances once per record.
-            m_frmSyori.SetBarValue(dTable.Rows.Count)
+            m_frmSyori.SetBarValue(dTable.Rows.Count, 0, 0)
 
             '// エクセルテンプレートの指定
             rpt.FileName = gstrXlsDirNm & "\" & Me.m_ExcelTemplateNm

@@ -321,7 +321,7 @@ Public Class FRM_LZ13_001
                 .SheetName = C_XLS_SHEET_NM
                 ' The header text changes on the template before copying, because sheets copied
                 ' earlier keep their old text.
-                If CInt(m_Joken.HinJun) = CInt(HinJunSyu.HinCode) Then
+                If CInt(m_Joken.HinJun) = CInt(HinNarabi.Cd) Then
                     .ColumnHeader.Cells(0, enmCol.HinCd).Text = "商品コード"
                 Else
                     .ColumnHeader.Cells(0, enmCol.HinCd).Text = "商品カナ"
@@ -359,7 +359,7 @@ Public Class FRM_LZ13_001
                         Exit Try
                     End If
 
-                    If CInt(m_Joken.Tyohyo) <> CInt(TyohyoSyu.HinMei) Then
+                    If CInt(m_Joken.Tyohyo) <> CInt(TyohyoSyu.Hin) Then
                         ' Each sheet is named after the group in its first row. The product-order
                         ' report has no grouping and uses a full-width space instead.
                         wspdsheet.SheetName = SpdComm.CheckSameSheetNm(spdMain, CStr(m_ds.Tables(wintIdx).Rows(0)("GROUP_NM")), False, 0)
@@ -420,7 +420,7 @@ Public Class FRM_LZ13_001
                             ' When grouped by warehouse or category, the last table ends with two
                             ' total rows; every other table ends with one. PrintData bolds exactly
                             ' the same rows, so a change to this rule must be made in both places.
-                            If (CInt(m_Joken.Tyohyo) <> CInt(TyohyoSyu.HinMei)) And (wintIdx = m_ds.Tables.Count - 1) Then
+                            If (CInt(m_Joken.Tyohyo) <> CInt(TyohyoSyu.Hin)) And (wintIdx = m_ds.Tables.Count - 1) Then
                                 '個数行が2行目に表示されて集計行のフォントを変える
                                 '商品コード毎集計で2行目に表示される集計
                                 spdMain.Sheets(wintFncRtn).FrozenTrailingRowCount = 2
@@ -681,7 +681,7 @@ Public Class FRM_LZ13_001
                         Xls1.Cell("**グループコード").Value = dt.Rows(0).Item("GROUP_CD")
                         Xls1.Cell("**グループ略名").Value = dt.Rows(0).Item("GROUP_NM")
 
-                        If CInt(m_Joken.HinJun) = CInt(HinJunSyu.HinCode) Then
+                        If CInt(m_Joken.HinJun) = CInt(HinNarabi.Cd) Then
                             Xls1.Cell("**商品コードタイトル").Value = "商品コード"
                         Else
                             Xls1.Cell("**商品コードタイトル").Value = "商品カナ"
@@ -735,7 +735,7 @@ Public Class FRM_LZ13_001
                         Xls1.Cell("**未整備残数", 0, intRowStart).Value = dt.Rows(nrow).Item("SUR_MISEIBI")
                         Xls1.Cell("**貸出可能数", 0, intRowStart).Value = CDec(dt.Rows(nrow).Item("SUR_ZAN_KON")) - CDec(dt.Rows(nrow).Item("SUR_MISEIBI"))
 
-                        If CInt(m_Joken.Tyohyo) = CInt(TyohyoSyu.HinMei) Then
+                        If CInt(m_Joken.Tyohyo) = CInt(TyohyoSyu.Hin) Then
                             If nrow = dt.Rows.Count - 1 Then
                                 'Vb-reportの設定(集計)
                                 With Xls1.Pos(1, m_Design_StartRow + m_xlsOutRowCount - 1, m_Design_Cols, m_Design_StartRow + m_xlsOutRowCount - 1 + (m_Design_Rows - 1))
@@ -833,7 +833,7 @@ Public Class FRM_LZ13_001
                 .Cell("**グループコード").Value = PI_GroupCd
                 .Cell("**グループ略名").Value = PI_GroupRm
 
-                If CInt(m_Joken.HinJun) = CInt(HinJunSyu.HinCode) Then
+                If CInt(m_Joken.HinJun) = CInt(HinNarabi.Cd) Then
                     .Cell("**商品コードタイトル").Value = "商品コード"
                 Else
                     .Cell("**商品コードタイトル").Value = "商品カナ"

@@ -567,13 +567,13 @@ Public Class FRM_LZ31_001
 
 
             ' 検索情報をセット
-            m_Joken.Tyohyo = CType(Me.cboTyohyo.SelectedIndex, StocktakeQueries.ReportKind)
+            m_Joken.ReportType = CType(Me.cboTyohyo.SelectedIndex, StocktakeQueries.ReportKind)
             m_Joken.TanaYmd = Trim(Me.txtTanaYmd.Text)
             m_Joken.SoukoCd = Trim(Me.txtSoukoCd.Text)
             m_Joken.SoukoRm = Trim(Me.lblSoukoNm.Text)
-            m_Joken.HinBnr1 = Trim(Me.txtHinBnrCd1.Text)
-            m_Joken.HinCdFr = Trim(Me.txtHinCdFr.Text)
-            m_Joken.HinCdTo = Trim(Me.txtHinCdTo.Text)
+            m_Joken.ProductGroupCode1 = Trim(Me.txtHinBnrCd1.Text)
+            m_Joken.ProductCodeFrom = Trim(Me.txtHinCdFr.Text)
+            m_Joken.ProductCodeTo = Trim(Me.txtHinCdTo.Text)
 
             m_Joken.Jogai_All0 = Me.chkJogai_All0.Checked
             m_Joken.Jogai_Tyobo0 = Me.chkJogai_Tyobo0.Checked
@@ -638,7 +638,7 @@ Public Class FRM_LZ31_001
                 .Visible = False
 
                 ' 列の非表示
-                If m_Joken.Tyohyo = 0 Then
+                If m_Joken.ReportType = 0 Then
                     ' チェックリストでは
                     .Columns(enmCol.JittiSur).Visible = False
                     .Columns(enmCol.SaiSur).Visible = False
@@ -676,7 +676,7 @@ Public Class FRM_LZ31_001
                     End If
 
                     ' 棚卸前リストか棚卸リストか
-                    If Me.m_Joken.Tyohyo = 0 Then
+                    If m_Joken.ReportType = 0 Then
                         nSheet.SheetName = SpdComm.CheckSameSheetNm(Me.spdMain, C_XLS_SHEET_NM_TANAMAE, False, 0)
                     Else
                         nSheet.SheetName = SpdComm.CheckSameSheetNm(Me.spdMain, C_XLS_SHEET_NM_TANA, False, 0)
@@ -722,7 +722,7 @@ Public Class FRM_LZ31_001
                             .Cells(rowIdx, enmCol.KasiSur).Value = CDec(dt.Rows(j).Item("TYOBO_SUR")) - CDec(dt.Rows(j).Item("EIGYO_SUR"))
                             .Cells(rowIdx, enmCol.EigyoSur).Value = dt.Rows(j).Item("EIGYO_SUR")
 
-                            If m_Joken.Tyohyo = StocktakeQueries.ReportKind.TanaList Then ' 棚卸リスト
+                            If m_Joken.ReportType = StocktakeQueries.ReportKind.TanaList Then ' 棚卸リスト
                                 .Cells(rowIdx, enmCol.JittiSur).Value = dt.Rows(j).Item("JITTI_SUR")
                                 ' The sign of SAI_SUR is flipped for display. For example, a
                                 ' stored -2 shows as 2.
@@ -1006,7 +1006,7 @@ Public Class FRM_LZ31_001
     ''' </summary>
     Protected Function PrintCommon(ByVal PI_ForExcel As Boolean, ByRef PO_ErrMsg As String) As Integer
         ' On failure the progress window is left open here; the callers' Finally blocks close
-        ' it. Printing uses m_ds and m_Joken.Tyohyo from the last search.
+        ' it. Printing uses m_ds and m_Joken.ReportType from the last search.
         Dim rtn As Integer = -255
 
         Try
@@ -1035,7 +1035,7 @@ Public Class FRM_LZ31_001
             ' a page has 44 rows. The after-count list is 10 columns wide and the before-count
             ' list 9.
             m_Design_StartRow = C_DSN_START_ROW
-            If m_Joken.Tyohyo = 0 Then
+            If m_Joken.ReportType = 0 Then
                 m_Design_ShtNm = C_XLS_SHEET_NM_TANAMAE
                 m_Design_Cols = C_DSN_COLS_TANAMAE
             Else
@@ -1152,7 +1152,7 @@ Public Class FRM_LZ31_001
                             ' screen.
                             .Cell("**貸出中数量", 0, rowIdx).Value = CDec(dt.Rows(j).Item("TYOBO_SUR")) - CDec(dt.Rows(j).Item("EIGYO_SUR"))
                             .Cell("**営業在庫数量", 0, rowIdx).Value = dt.Rows(j).Item("EIGYO_SUR")
-                            If m_Joken.Tyohyo = StocktakeQueries.ReportKind.TanaList Then ' 棚卸リスト
+                            If m_Joken.ReportType = StocktakeQueries.ReportKind.TanaList Then ' 棚卸リスト
                                 .Cell("**実地棚卸数量", 0, rowIdx).Value = dt.Rows(j).Item("JITTI_SUR")
                                 .Cell("**差異数量", 0, rowIdx).Value = CInt(dt.Rows(j).Item("SAI_SUR")) * -1
                                 .Cell("**備考", 0, rowIdx).Value = dt.Rows(j).Item("BIKOU")

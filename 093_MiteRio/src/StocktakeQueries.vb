@@ -12,6 +12,11 @@ Module StocktakeQueries
         TanaList
     End Enum
 
+    Public Enum cENUM_CHECKMK
+        FuMark
+        OnMark
+    End Enum
+
     Public Enum Mark
         MarkAll
         MarkOn
@@ -281,8 +286,8 @@ PROC_EXIT:
         lodaTxt.AppendLine("  M57.HIN_CD = M52.HIN_CD AND M57.KAISYA_CD = '" & SqlEscape(gstrKaiCd) & "'")
         '
         lodaTxt.AppendLine("WHERE ")
-        lodaTxt.AppendLine(" M52.ZAIKO_YOUHI = " & cENUM_ZAIKO.Zaiko_Tai & " AND ")   'M52_HIN
-        lodaTxt.AppendLine(" M52.SIYO_KBN = " & cENUM_SIYO_KBN.Siyou & " AND")      'M52_HIN
+        lodaTxt.AppendLine(" M52.ZAIKO_YOUHI = " & genmZaikoYouhi.Need & " AND ")   'M52_HIN
+        lodaTxt.AppendLine(" M52.SIYO_KBN = " & genmSiyoKbn.SiyoOn & " AND")      'M52_HIN
         ' This test on M57 sits in WHERE, so a TANPIN_FL = 1 product with no M57 row is dropped.
         lodaTxt.AppendLine(" (M52.TANPIN_FL = 0 OR (M52.TANPIN_FL = 1 AND M57.JOKYAKU_YMD = '')) AND")  'M52_HIN
 
@@ -347,10 +352,10 @@ PROC_EXIT:
         '
         lodaTxt.AppendLine("WHERE ")
         lodaTxt.AppendLine(" R31.SOUKO_CD = '" & SqlEscape(m_Joken.SoukoCd) & "' AND")
-        lodaTxt.AppendLine(" M52.ZAIKO_YOUHI = " & cENUM_ZAIKO.Zaiko_Tai & " AND ")   'M52_HIN
+        lodaTxt.AppendLine(" M52.ZAIKO_YOUHI = " & genmZaikoYouhi.Need & " AND ")   'M52_HIN
         ' Book stock only counts rows whose HIN_SYU_BNR is below 91.
         lodaTxt.AppendLine(" R31.HIN_SYU_BNR < " & 91 & " AND ")          '小口除外
-        lodaTxt.AppendLine(" M52.SIYO_KBN = " & cENUM_SIYO_KBN.Siyou & " AND")      'M52_HIN
+        lodaTxt.AppendLine(" M52.SIYO_KBN = " & genmSiyoKbn.SiyoOn & " AND")      'M52_HIN
         If m_Joken.ProductGroupCode1 <> "" Then
             lodaTxt.AppendLine(" M52.HIN_BNR_CD1 = '" & SqlEscape(m_Joken.ProductGroupCode1) & "' AND")
         End If
@@ -424,12 +429,12 @@ PROC_EXIT:
             '
             lodaTxt.AppendLine("WHERE ")
             lodaTxt.AppendLine(" R31.SOUKO_CD = '" & SqlEscape(m_Joken.SoukoCd) & "' AND")
-            lodaTxt.AppendLine(" M52.ZAIKO_YOUHI = " & cENUM_ZAIKO.Zaiko_Tai & " AND ")   'M52_HIN
+            lodaTxt.AppendLine(" M52.ZAIKO_YOUHI = " & genmZaikoYouhi.Need & " AND ")   'M52_HIN
             ' Slips with DENKU_CD E12 and E13 never count toward sales stock.
             lodaTxt.AppendLine(" R31.DENKU_CD <> 'E12' AND ")
             lodaTxt.AppendLine(" R31.DENKU_CD <> 'E13' AND ")
             '
-            lodaTxt.AppendLine(" M52.SIYO_KBN = " & cENUM_SIYO_KBN.Siyou & " AND")      'M52_HIN
+            lodaTxt.AppendLine(" M52.SIYO_KBN = " & genmSiyoKbn.SiyoOn & " AND")      'M52_HIN
             If m_Joken.ProductGroupCode1 <> "" Then
                 lodaTxt.AppendLine(" M52.HIN_BNR_CD1 = '" & SqlEscape(m_Joken.ProductGroupCode1) & "' AND")
             End If

@@ -116,6 +116,7 @@ namespace FarPoint.Win.Spread
         public int Add(SheetView s) { s.owner = o; return List.Add(s); }
         public void AddRange(SheetView[] a) { foreach (var s in a) Add(s); }
         internal int IndexOf(SheetView s) { return List.IndexOf(s); }
+        public new int Count { get => base.Count; set { while (base.Count > value) RemoveAt(base.Count - 1); while (base.Count < value) Add(new SheetView()); } }
         protected override void OnClearComplete() { o.ActiveSheetIndex = 0; }
         protected override void OnRemoveComplete(int i, object v) { if (o.ActiveSheetIndex >= Count) o.ActiveSheetIndex = Math.Max(0, Count - 1); }
         protected override void OnInsertComplete(int i, object v) { o.Invalidate(); }
@@ -150,7 +151,7 @@ namespace FarPoint.Win.Spread
         public void BeginInit() { }
         public void EndInit() { }
         public SheetViewCollection Sheets { get; }
-        public int ActiveSheetIndex { get => ai; set { ai = value; top = left = 0; Invalidate(); } }
+        public int ActiveSheetIndex { get => ai; set { if (value < 0 || value >= Sheets.Count && Sheets.Count > 0) return; ai = value; top = left = 0; Invalidate(); } }
         public SheetView ActiveSheet { get => ai < Sheets.Count ? Sheets[ai] : null; set { var i = Sheets.IndexOf(value); if (i >= 0) ActiveSheetIndex = i; } }
         public NamedStyleCollection NamedStyles { get; set; } = new NamedStyleCollection();
         public SolidFocusIndicatorRenderer FocusRenderer { get; set; }

@@ -50,6 +50,7 @@ namespace GrapeCity.Win.Editors
 
         public event EventHandler<TextChangingEventArgs> TextChanging;
         public event EventHandler<DropDownOpeningEventArgs> DropDownOpening;
+        public event EventHandler DropDownClosed;
 
         ToolStripDropDown popup;
         public bool DroppedDown
@@ -68,7 +69,7 @@ namespace GrapeCity.Win.Editors
             if (content == null) return;
             popup = new ToolStripDropDown { AutoClose = true, Padding = Padding.Empty };
             popup.Items.Add(new ToolStripControlHost(content) { Margin = Padding.Empty, Padding = Padding.Empty });
-            popup.Closed += (s, a) => content.Dispose();
+            popup.Closed += (s, a) => { content.Dispose(); DropDownClosed?.Invoke(this, EventArgs.Empty); };
             popup.Show(this, new Point(0, Height));
         }
         internal virtual Control CreateDropDownContent() => null;

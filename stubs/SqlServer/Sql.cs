@@ -124,6 +124,13 @@ static class TSql
         for (int i = 0; i + 1 < t.Count; i++)
             if (t[i] == "(" && Is(t[i + 1], "SELECT") && (i == 0 || i > 0 && Compound(t[i - 1]) || Close(t, i) + 1 < t.Count && Compound(t[Close(t, i) + 1])))
             { t.InsertRange(i, ["SELECT", "*", "FROM"]); i += 3; }
+        // SQL Server takes a bare ORDER BY name for the select column of that name, also when it is written alias.NAME.
+        int ob = -1, fr = Find(t, 0, t.Count, x => Is(x, "FROM"));
+        for (int i = 0, d = 0; i + 1 < t.Count; i++) { d += t[i] == "(" ? 1 : t[i] == ")" ? -1 : 0; if (d == 0 && Is(t[i], "ORDER") && Is(t[i + 1], "BY")) ob = i + 2; }
+        for (int i = ob; ob > 0 && fr > 0 && Find(t, 0, t.Count, Compound) < 0 && i < t.Count; i++)
+            if (IsWord(t[i]) && !Kw.Contains(t[i]) && t[i - 1] != "." && (i + 1 == t.Count || t[i + 1] != "." && t[i + 1] != "(") && !Enumerable.Range(1, fr).Any(j => Is(t[j - 1], "AS") && Is(t[j], t[i])))
+                for (int j = 2; j < fr; j++)
+                    if (t[j - 1] == "." && Is(t[j], t[i]) && (t[j + 1] == "," || j + 1 == fr) && t.Take(j).Count(x => x == "(") == t.Take(j).Count(x => x == ")")) { t.InsertRange(i, [t[j - 2], "."]); i += 2; break; }
         Top(t);
         for (int i = 1; i + 1 < t.Count; i++)
         {

@@ -1,7 +1,6 @@
 using System;
 using System.Threading;
 using System.Windows.Forms;
-using VBReport.Common.Const;
 using Microsoft.VisualBasic;
 using Microsoft.VisualBasic.CompilerServices;
 
@@ -50,7 +49,7 @@ namespace MiteRio
                 // The mutex name is the executable's full path with backslashes removed. Only
                 // copies started from the same path block each other, and a different install
                 // folder gives a different name.
-                strMutexNm = Strings.Replace(My.MyProject.Application.Info.DirectoryPath + My.MyProject.Application.Info.AssemblyName + ".exe", @"\", "", 1, -1, CompareMethod.Binary);
+                strMutexNm = Strings.Replace(Application.ExecutablePath, @"\", "", 1, -1, CompareMethod.Binary);
                 m_mutex = new Mutex(false, strMutexNm);
 
                 // A zero timeout tests the mutex without waiting. Only the copy that gets it sets

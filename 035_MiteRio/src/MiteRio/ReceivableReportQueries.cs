@@ -1,4 +1,4 @@
-using System;
+﻿using System;
 using System.Linq;
 using System.Text;
 using System.Windows.Forms;
@@ -291,6 +291,21 @@ namespace MiteRio
 
 		}
 
+
+		// 回収予定の抽出条件（末尾は AND、値は @YM @JIG @BUKA @TAN @GRP @FR @TO）を m_JokenSql に作る
+		public static int SubMakeJokenSql0(ref string PO_ErrMsg)
+		{
+			m_JokenSql.Length = 0;
+			var j = MDL_LU19_Main.m_Joken;
+			if (j.YoteiTuki != "") m_JokenSql.AppendLine(" TK.KAISYU_YMD >= @YM + '01' AND TK.KAISYU_YMD <= @YM + '99' AND");
+			if (j.JigyouCd != "") m_JokenSql.AppendLine(" TK2.JIGYOU_CD = @JIG AND");
+			if (j.BukaCd != "") m_JokenSql.AppendLine(" BK.BUKA_CD = @BUKA AND");
+			if (j.TanCd != "") m_JokenSql.AppendLine(" TK2.EIG_TNT_CD = @TAN AND");
+			if (j.NyukinGrpKbn != "") m_JokenSql.AppendLine(" TK2.NYUKIN_GRP_KBN = @GRP AND");
+			if (j.SeqskCdFr != "") m_JokenSql.AppendLine(" TK.SEQSK_CD >= @FR AND");
+			if (j.SeqskCdTo != "") m_JokenSql.AppendLine(" TK.SEQSK_CD <= @TO AND");
+			return 0;
+		}
 
 		//機　能： ＳＱＬ文　条件生成
 		//

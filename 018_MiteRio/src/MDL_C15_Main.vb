@@ -1,0 +1,19 @@
+Module MDL_C15_Main
+    Public Const C_MSGBOX_TITLE As String = "運用設定"
+    Public Const C_PG_ID As String = "C15"
+    Public m_unyoData As DataSet
+    Public gcnnWebReportOp As Com01
+
+    Sub Main()
+        Dim strMsg As String = ""
+        Application.EnableVisualStyles()
+        gstrPgID = C_PG_ID
+        If FK01.FK01_Initialize(True, strMsg) = 0 Then
+            FK01.FK01_WriteOpeLog("起動", "")
+            Application.Run(New FRM_C15_001)
+            FK01.FK01_Finalize()
+        ElseIf strMsg <> "" Then
+            MessageBox.Show(strMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+        End If
+    End Sub
+End Module

@@ -1,0 +1,23 @@
+Public Class FRM_F02_001
+
+    Protected Overrides Sub SubF5Syori()
+        Dim ds As New DataSet, msg As String = ""
+        m_Joken.Initialize()
+        m_Joken.SoukoCd = txtSoukoCd.Text.Trim
+        m_Joken.HinCd = txtHinCd.Text.Trim
+        m_Joken.Jogai_Zero = chkJogaiZero.Checked
+        Select Case ReadZaikoData(ds, msg)
+            Case 0 : dgvZaiko.DataSource = ds.Tables(ds.Tables.Count - 1)
+            Case 15 : dgvZaiko.DataSource = Nothing : MessageBox.Show("該当データがありません。", C_MSGBOX_TITLE)
+            Case Else : MessageBox.Show(msg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+        End Select
+    End Sub
+
+    Protected Overrides Sub SubF10Syori()
+        Dim dt As DataTable = TryCast(dgvZaiko.DataSource, DataTable), msg As String = ""
+        If dt Is Nothing Then Exit Sub
+        dgvZaiko.EndEdit()
+        If Write_R31_SOUKO_HIN(dt, msg) < 0 Then MessageBox.Show(msg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Warning) Else SubF5Syori()
+    End Sub
+
+End Class

@@ -1,0 +1,20 @@
+Module MDL_LZ12_Main
+    Public Const C_MSGBOX_TITLE As String = "商品台帳"
+    Public Const C_PG_ID As String = "LZ12"
+
+    Public m_Joken As MDL_LZ12_001.Joken
+    Public m_frmSyori As FRM_COM09_001
+
+    Sub Main()
+        Dim strMsg As String = ""
+        Application.EnableVisualStyles()
+        gstrPgID = C_PG_ID
+        If FK01.FK01_Initialize(True, strMsg) = 0 Then
+            FK01.FK01_WriteOpeLog("起動", "")
+            Application.Run(New FRM_LZ12_001)
+            FK01.FK01_Finalize()
+        ElseIf strMsg <> "" Then
+            MessageBox.Show(strMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+        End If
+    End Sub
+End Module

@@ -1,0 +1,24 @@
+Module MDL_M62_Main
+    Public Const C_MSGBOX_TITLE As String = "商品種別登録"
+    Public Const C_PG_ID As String = "M62"
+
+    Public m_kengenHyj, m_kengenAdd, m_kengenEdt, m_kengenDel As Boolean
+    Public m_canUseYayoi, m_canUseBugyo_i, m_canUseDaijin As Boolean
+    Public m_listHinSyuBnr As New List(Of MstDef.gtypValList)
+    Public m_listUtiwakeFl As New List(Of MstDef.gtypValList)
+    Public m_listHinSyuSiyo As New List(Of MstDef.gtypValList)
+    Public m_listSeiqMeiBnr As New List(Of MstDef.gtypValList)
+
+    Sub Main()
+        Dim strMsg As String = ""
+        Application.EnableVisualStyles()
+        gstrPgID = C_PG_ID
+        If FK01.FK01_Initialize(True, strMsg) = 0 Then
+            FK01.FK01_WriteOpeLog("起動", "")
+            Application.Run(New FRM_M62_001)
+            FK01.FK01_Finalize()
+        ElseIf strMsg <> "" Then
+            MessageBox.Show(strMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+        End If
+    End Sub
+End Module
