@@ -6,8 +6,6 @@ using System.Data;
 using System.Text;
 using FarPoint.Win;
 using FarPoint.Win.Spread;
-using Lornefen;
-using Lornefen.HB;
 using Microsoft.VisualBasic.CompilerServices;
 
 namespace MiteRio
@@ -96,7 +94,7 @@ namespace MiteRio
                 SB.AppendLine(" SBL.KAISYA_CD = '" + EscSqlStr(P_OneHd.KAISYA_CD) + "' ");
                 SB.AppendLine("ORDER BY ");
                 // The loop below depends on this order. Rows of one MEI_SEQ must be adjacent, and
-                // GYO_SYU_FL ordering puts the KihonLine row first within a sequence.
+                // GYO_SYU_FL ordering puts the normal row (0) before its KihonLine row (1) within a sequence.
                 SB.AppendLine(" SBL.LINE_NO, SBL.MEI_SEQ, SBL.GYO_SYU_FL ");
 
                 ds = new DataSet();
@@ -141,9 +139,9 @@ namespace MiteRio
                         // The sequence is recorded before the flag check. If the check fails, the
                         // method returns -255 and the lines added so far stay in P_OneHd.Bd.
                         MEI_SEQ = Conversions.ToInteger(R["MEI_SEQ"]);
-                        // The first row of each sequence must be the KihonLine row, because it
+                        // The first row of each sequence must be the normal row, because it
                         // supplies the line's own fields through SetToStructBd.
-                        if (Conversions.ToInteger(R["GYO_SYU_FL"]) != Conversions.ToInteger(FKDef.genmGyoSyuFl.KihonLine))
+                        if (Conversions.ToInteger(R["GYO_SYU_FL"]) != Conversions.ToInteger(FKDef.genmGyoSyuFl.Normal))
                         {
                             // 行種類フラグが通常行ではない
                             PO_ErrMsg = "システムエラーです。" + "\r\n" + "\r\n" + "行種類フラグが「0：通常行」のレコードがありません。" + "\r\n" + "（仕入データボディ　仕入データNo[" + Conversions.ToString(Conversions.ToInteger(R["DATA_NO"])) + "]　仕入明細SEQ[" + Conversions.ToString(Conversions.ToInteger(R["MEI_SEQ"])) + "]）";
@@ -420,7 +418,7 @@ namespace MiteRio
                 SB.AppendLine(" SB.KAISYA_CD = '" + EscSqlStr(P_OneHd.KAISYA_CD) + "' ");
                 SB.AppendLine("ORDER BY ");
                 // Same order as the history read. The grouping loop needs each MEI_SEQ's rows
-                // adjacent with the KihonLine row first.
+                // adjacent with the normal row first.
                 SB.AppendLine(" SB.LINE_NO, SB.MEI_SEQ, SB.GYO_SYU_FL ");
 
                 ds = new DataSet();
@@ -460,7 +458,7 @@ namespace MiteRio
                         // The sequence is taken before the flag check. On failure, the lines
                         // already in P_OneHd.Bd stay and -255 is returned.
                         MEI_SEQ = Conversions.ToInteger(R["MEI_SEQ"]);
-                        if (Conversions.ToInteger(R["GYO_SYU_FL"]) != Conversions.ToInteger(FKDef.genmGyoSyuFl.KihonLine))
+                        if (Conversions.ToInteger(R["GYO_SYU_FL"]) != Conversions.ToInteger(FKDef.genmGyoSyuFl.Normal))
                         {
                             // 行種類フラグが通常行ではない
                             PO_ErrMsg = "システムエラーです。" + "\r\n" + "\r\n" + "行種類フラグが「0：通常行」のレコードがありません。" + "\r\n" + "（仕入データボディ　仕入データNo[" + Conversions.ToString(Conversions.ToInteger(R["DATA_NO"])) + "]　仕入明細SEQ[" + Conversions.ToString(Conversions.ToInteger(R["MEI_SEQ"])) + "]）";

@@ -3,7 +3,7 @@ Imports VB = Microsoft.VisualBasic
 Imports FarPoint.Win.Spread
 
 Partial Public Class CarRentalEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     Private Sub LoadRecordForMode(ByVal PI_Mode As MyMode)
 
@@ -89,7 +89,7 @@ Partial Public Class CarRentalEntryForm
                 Me.txtUntenAdr.Text = .UNTE_ADR : Me.txtUntenAdr.Modified = False
                 ' Any value other than Man, including an unset one, selects Woman.
                 Select Case .UNTE_SEX
-                    Case FormDefinitions.genmSex.Man
+                    Case FKDef.genmSex.Man
                         Me.radSex_Man.Checked = True
                     Case Else
                         Me.radSex_Woman.Checked = True
@@ -109,7 +109,7 @@ Partial Public Class CarRentalEntryForm
                 ' filled only after txtKasiKikanFrYmd is set and before the stored number is put
                 ' into cboKanriNo. With a blank vehicle code the list is not refilled.
                 If Me.txtKasiHinCd.Text.Trim() <> "" Then
-                    Call KanriNoComboLoader.FK04_SetCombo_KanriNo(Me.txtKasiHinCd.Text.Trim(), Me.txtKasiKikanFrYmd.Text, Me.cboKanriNo, Nothing)
+                    Call FK04.FK04_SetCombo_KanriNo(Me.txtKasiHinCd.Text.Trim(), Me.txtKasiKikanFrYmd.Text, Me.cboKanriNo, Nothing)
                 End If
                 Me.cboKanriNo.Text = .KASI_KANRI_NO : Me.cboKanriNo.Modified = False
                 Me.lblCarLicenseNo.Text = .M57_CAR_LISENCE_NO
@@ -174,7 +174,7 @@ Partial Public Class CarRentalEntryForm
             End With
             ' The log is built from the control texts after they are filled, so it records what is
             ' displayed.
-            Call MenuHelper.FK01_WriteOpeLog("表示", "伝票番号: " & Me.txtDataNo.Text.Trim() _
+            Call FK01.FK01_WriteOpeLog("表示", "伝票番号: " & Me.txtDataNo.Text.Trim() _
                                         & ", 受注No・行No: " & Me.OrderNoText.Text.Trim() & "・" & Me.lblLineNo.Text.Trim() _
                                         & ", 貸渡期間: " & Me.txtKasiKikanFrYmd.Text.Trim() & "～" _
                                                          & Me.txtKasiKikanToYmd.Text.Trim() _
@@ -199,7 +199,7 @@ Partial Public Class CarRentalEntryForm
                     ctlFocus.Focus()
                 Else
                     ' With no usable target, focus goes to the next control in pnlMain.
-                    Call FocusNavigator.SetFocusToNextControl(Me, Me.pnlMain, True, True, True)
+                    Call Com09.SetFocusToNextControl(Me, Me.pnlMain, True, True, True)
                 End If
                 ctlFocus = Nothing
             Catch ex As Exception
@@ -281,7 +281,7 @@ Partial Public Class CarRentalEntryForm
                 If Not ctlFocus Is Nothing AndAlso ctlFocus.Enabled = True Then
                     ctlFocus.Focus()
                 Else
-                    Call FocusNavigator.SetFocusToNextControl(Me, Me.pnlMain, True, True, True)
+                    Call Com09.SetFocusToNextControl(Me, Me.pnlMain, True, True, True)
                 End If
                 ctlFocus = Nothing
             Catch ex As Exception
@@ -480,7 +480,7 @@ Partial Public Class CarRentalEntryForm
             '----------------------------
             '操作履歴情報出力
             '----------------------------
-            Call MenuHelper.FK01_WriteOpeLog("追加", "受注No・行No: " & Me.OrderNoText.Text.Trim() & "・" & Me.lblLineNo.Text.Trim() _
+            Call FK01.FK01_WriteOpeLog("追加", "受注No・行No: " & Me.OrderNoText.Text.Trim() & "・" & Me.lblLineNo.Text.Trim() _
                                                & ", 貸渡期間: " & Me.txtKasiKikanFrYmd.Text.Trim() & "～" _
                                                                 & Me.txtKasiKikanToYmd.Text.Trim() _
                                                & ", 貸渡車両: " & Me.txtKasiHinCd.Text.Trim()
@@ -503,7 +503,7 @@ Partial Public Class CarRentalEntryForm
                 Call .Initialize()
                 .TaskType = bgKousinType.DataInsert
                 ' The maintenance date is taken from the server time, not the local clock.
-                .MntYmd = MenuHelper.gcnnMain.GetSvrTime(False)
+                .MntYmd = FK01.gcnnMain.GetSvrTime(False)
 
                 .PrintFl = m_bPrintFl
 
@@ -557,7 +557,7 @@ Partial Public Class CarRentalEntryForm
             Me.Enabled = False
             '操作履歴情報出力
             '----------------------------
-            Call MenuHelper.FK01_WriteOpeLog("修正", "伝票番号: " & Me.txtDataNo.Text.Trim() _
+            Call FK01.FK01_WriteOpeLog("修正", "伝票番号: " & Me.txtDataNo.Text.Trim() _
                                                & ", 受注No・行No: " & Me.OrderNoText.Text.Trim() & "・" & Me.lblLineNo.Text.Trim() _
                                                & ", 貸渡期間: " & Me.txtKasiKikanFrYmd.Text.Trim() & "～" _
                                                                 & Me.txtKasiKikanToYmd.Text.Trim() _
@@ -595,7 +595,7 @@ Partial Public Class CarRentalEntryForm
                 ' set up.
                 Call .Initialize()
                 .TaskType = bgKousinType.DataUpdate
-                .MntYmd = MenuHelper.gcnnMain.GetSvrTime(False)
+                .MntYmd = FK01.gcnnMain.GetSvrTime(False)
 
                 .PrintFl = m_bPrintFl
 

@@ -2,7 +2,7 @@ Imports GrapeCity.Win.Editors
 Imports FarPoint.Win.Spread
 
 Partial Public Class CarRentalEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' 伝票削除
@@ -30,7 +30,7 @@ Partial Public Class CarRentalEntryForm
             End If
 
             '操作ログ
-            MenuHelper.FK01_WriteOpeLog("削除", "伝票番号: " & txtDataNo.Text.Trim() &
+            FK01.FK01_WriteOpeLog("削除", "伝票番号: " & txtDataNo.Text.Trim() &
                                         ", 受注No・行No: " & OrderNoText.Text.Trim() & "・" & lblLineNo.Text.Trim() &
                                         ", 貸渡期間: " & txtKasiKikanFrYmd.Text.Trim() & "～" & txtKasiKikanToYmd.Text.Trim() &
                                         ", 貸渡車両: " & txtKasiHinCd.Text.Trim())
@@ -41,7 +41,7 @@ Partial Public Class CarRentalEntryForm
                 .TaskType = bgKousinType.DataDelete
                 ' The maintenance time comes from the server connection rather than the local
                 ' clock.
-                .MntYmd = MenuHelper.gcnnMain.GetSvrTime(False)
+                .MntYmd = FK01.gcnnMain.GetSvrTime(False)
             End With
             bgwKousin.RunWorkerAsync()
             ' This flag is set only after RunWorkerAsync returns, so if starting the worker
@@ -82,7 +82,7 @@ Partial Public Class CarRentalEntryForm
             PO_ErrMsg = ""
 
             With m_CarNew
-                .KAISYA_CD = MenuHelper.gstrKaiCd
+                .KAISYA_CD = FK01.gstrKaiCd
                 ' CInt throws on non-numeric slip numbers, which becomes the error return.
                 .DATA_NO = CInt(txtDataNo.Text)
                 .JDATA_NO = m_TargetJyu.JDATA_NO
@@ -102,9 +102,9 @@ Partial Public Class CarRentalEntryForm
                 ' checked, stores Woman.
                 Select Case True
                     Case radSex_Man.Checked
-                        .UNTE_SEX = FormDefinitions.genmSex.Man
+                        .UNTE_SEX = FKDef.genmSex.Man
                     Case Else
-                        .UNTE_SEX = FormDefinitions.genmSex.Woman
+                        .UNTE_SEX = FKDef.genmSex.Woman
                 End Select
                 .UNTE_NENGO = cboUntenNengo.Text
                 .UNTE_DATE_OF_BIRTH = txtUntenBirthDay.Text
@@ -197,7 +197,7 @@ Partial Public Class CarRentalEntryForm
                 .KIN_SASI_KIN = txtKinSasiKin.Value.Value
                 .RYOSYU_YMD = txtRyosyuYmd.Text
 
-                .INPMAN = MenuHelper.gstrInpMan
+                .INPMAN = FK01.gstrInpMan
 
                 '更新指示
                 Select Case m_Mode
@@ -442,13 +442,13 @@ Partial Public Class CarRentalEntryForm
             ' an error.
             Do
                 'PG起動チェック
-                iRet = MenuHelper.FK01_FncCheckHyojiPG(PI_TargetPgId, hWnd, PO_ErrMsg)
+                iRet = FK01.FK01_FncCheckHyojiPG(PI_TargetPgId, hWnd, PO_ErrMsg)
                 If iRet = 0 Then
                     '0:起動されていない
                     Exit Do
                 ElseIf iRet = 15 Then
                     '15:起動中
-                    If MenuHelper.FK01_FncToTopGamen(hWnd, PO_ErrMsg) < 0 Then
+                    If FK01.FK01_FncToTopGamen(hWnd, PO_ErrMsg) < 0 Then
                         Exit Try
                     End If
                     If MessageBox.Show(PI_TargetPgNm + "画面は表示中です。" + PI_TargetPgNm + "画面を閉じてからOKボタンをクリックしてください。" + vbCrLf + PI_SyoriNm + "をしない場合は「キャンセル」をクリックしてください", C_GAMEN_NAME, MessageBoxButtons.OKCancel, MessageBoxIcon.Exclamation) = Windows.Forms.DialogResult.Cancel Then
@@ -485,7 +485,7 @@ Partial Public Class CarRentalEntryForm
         '   RETURN      O   0:正常終了、0以外：エラー
         Dim iRtn As Integer = -255
 
-        Dim iRet As DatabaseDefs.Com01Err
+        Dim iRet As Com01Def.Com01Err
         Dim strSQL As String
         Dim ds As DataSet = Nothing
 
@@ -506,13 +506,13 @@ Partial Public Class CarRentalEntryForm
             strSQL = strSQL & " HWND <> 0 AND "
             ' Single quotes are doubled so each value stays inside its SQL string literal.
             strSQL = strSQL & " PG_ID = '" & Replace(PI_PgId, "'", "''") & "' AND "
-            strSQL = strSQL & " TANID = '" & Replace(MenuHelper.gstrTanmatu, "'", "''") & "' AND "
-            strSQL = strSQL & " KAISYA_CD = '" & Replace(MenuHelper.gstrKaiCd, "'", "''") & "' "
+            strSQL = strSQL & " TANID = '" & Replace(FK01.gstrTanmatu, "'", "''") & "' AND "
+            strSQL = strSQL & " KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
             ds = New DataSet
-            iRet = MenuHelper.gcnnMain.ExecuteAdapter(strSQL, ds, "")
-            If iRet <> DatabaseDefs.Com01Err.Suc Then
-                If iRet = DatabaseDefs.Com01Err.Inv Then
+            iRet = FK01.gcnnMain.ExecuteAdapter(strSQL, ds, "")
+            If iRet <> Com01Def.Com01Err.Suc Then
+                If iRet = Com01Def.Com01Err.Inv Then
                     ' A Com01Err.Inv result is reported as 15, the same code CheckHyojiPG treats
                     ' as "already running".
                     iRtn = 15   '15:起動中
@@ -596,7 +596,7 @@ Partial Public Class CarRentalEntryForm
             '常に実行
 
             '再表示
-            Call MenuHelper.FK01_FncToTopGamenEx(Me.Handle, "")
+            Call FK01.FK01_FncToTopGamenEx(Me.Handle, "")
             ' Runs in every case and is the point where the form disabled before the save, delete
             ' or confirmation is enabled again.
             MyBase.Show()
@@ -686,7 +686,7 @@ Partial Public Class CarRentalEntryForm
             Me.Enabled = False
 
             '起動ファイル名称取得
-            Call Com05.Com05_PathBuild(MenuHelper.gstrExeDirNm, PI_MstExeName, sExeMstFileNm)
+            Call Com05.Com05_PathBuild(FK01.gstrExeDirNm, PI_MstExeName, sExeMstFileNm)
 
             '起動パラメータ編集
             '     1)会社コード
@@ -695,10 +695,10 @@ Partial Public Class CarRentalEntryForm
             '     4)端末名称
             '     5)メニュー呼出フラグ
             '     6)メニューから受け取ったパラメータ値
-            sExeMstParam = MenuHelper.gstrKaiCd & " " &
-                                MenuHelper.gstrInpMan & " " &
-                                MenuHelper.gstrTanmatu & " " &
-                                MenuHelper.gstrTanmatuName & " " &
+            sExeMstParam = FK01.gstrKaiCd & " " &
+                                FK01.gstrInpMan & " " &
+                                FK01.gstrTanmatu & " " &
+                                FK01.gstrTanmatuName & " " &
                                 0 & " " &
                                 PI_Cd.Trim()
 
@@ -709,11 +709,11 @@ Partial Public Class CarRentalEntryForm
             If iRtn <> 0 Then Exit Sub
 
             'トップビュー表示
-            iRtn = MenuHelper.FK01_FncToTopGamen(Me.Handle, sErrMsg)
+            iRtn = FK01.FK01_FncToTopGamen(Me.Handle, sErrMsg)
             If iRtn < 0 Then Exit Sub
 
             '起動 - エントリー
-            iRtn = MenuHelper.FK01_FncEntry_PGID(PI_MstPgId, sMstTantoCd, sMstTantoNm, sErrMsg, False)
+            iRtn = FK01.FK01_FncEntry_PGID(PI_MstPgId, sMstTantoCd, sMstTantoNm, sErrMsg, False)
             Select Case iRtn
                 Case 0
                 ' A positive result means another terminal holds the entry. sMstTantoNm then names
@@ -749,7 +749,7 @@ Partial Public Class CarRentalEntryForm
         Finally
             If bTaskStart = False Then
                 'トップビュー表示
-                iRtn = MenuHelper.FK01_FncToTopGamen(Me.Handle, "")
+                iRtn = FK01.FK01_FncToTopGamen(Me.Handle, "")
 
                 '自画面使用可
                 Me.Enabled = True
@@ -762,7 +762,7 @@ Partial Public Class CarRentalEntryForm
                 '起動アプリ起動失敗時
                 If bEntryFl = True And bKickFl = False Then
                     '起動中解除 - PGID
-                    iRtn = MenuHelper.FK01_FncClear_PGID(PI_MstPgId, sErrMsg)
+                    iRtn = FK01.FK01_FncClear_PGID(PI_MstPgId, sErrMsg)
                     ' A clear failure is shown as its own dialog, after the launch error has
                     ' already been shown.
                     If iRtn <> 0 Then

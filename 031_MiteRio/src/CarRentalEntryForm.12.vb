@@ -3,7 +3,7 @@ Imports System.Windows.Forms.DataGridView
 Imports GrapeCity.Win.Editors
 Imports GrapeCity.Win.Editors.Fields
 Partial Public Class CarRentalEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "コントロール定義"
 #End Region
@@ -240,7 +240,7 @@ Partial Public Class CarRentalEntryForm
 
         Try
             '共通処理
-            MenuHelper.FK01_SetTitleMenu(titleMenu)
+            FK01.FK01_SetTitleMenu(titleMenu)
 
             'その他メニュー>設定
             Dim otherMenu = New ToolStripMenuItem
@@ -295,7 +295,7 @@ Partial Public Class CarRentalEntryForm
                 'カーソル変更
                 Me.Cursor = Cursors.WaitCursor
                 'タグに指定されたPGを起動する
-                MenuHelper.FK01_OpenPg(CType(itemTmp.Tag, String))
+                FK01.FK01_OpenPg(CType(itemTmp.Tag, String))
                 ' Blocks the UI thread for one second before the cursor is reset.
                 Threading.Thread.Sleep(1000)
                 'カーソルを戻す(Me.Enableで戻ってしまうので、1秒止めてあります)
@@ -379,19 +379,19 @@ Partial Public Class CarRentalEntryForm
 
             '--車種
             Select Case CType(tmpRow("CAR_SYU_FL"), Integer)
-                Case FormDefinitions.genmCarSyuFl.Normal
+                Case FKDef.genmCarSyuFl.Normal
                     '乗用車
                     lblCarSyuFlNm.Text = "乗用車"
-                Case FormDefinitions.genmCarSyuFl.Bus
+                Case FKDef.genmCarSyuFl.Bus
                     'マイクロバス
                     lblCarSyuFlNm.Text = "マイクロバス"
-                Case FormDefinitions.genmCarSyuFl.Truck
+                Case FKDef.genmCarSyuFl.Truck
                     'トラック
                     lblCarSyuFlNm.Text = "トラック"
-                Case FormDefinitions.genmCarSyuFl.SpecialCar
+                Case FKDef.genmCarSyuFl.SpecialCar
                     '特殊用途車
                     lblCarSyuFlNm.Text = "特殊用途車"
-                Case FormDefinitions.genmCarSyuFl.Bike
+                Case FKDef.genmCarSyuFl.Bike
                     '二輪車
                     lblCarSyuFlNm.Text = "二輪車"
                 ' An unknown type code blanks the type label but still fills the other labels.
@@ -484,7 +484,7 @@ Partial Public Class CarRentalEntryForm
 
     Private Structure typSaiban
         Dim DATA_NO As Integer
-        Dim SAIBANHOU As FormDefinitions.genmSaibanHou
+        Dim SAIBANHOU As FKDef.genmSaibanHou
         Dim DEN_NO As Integer
         Dim MIN_NO As Integer
         Dim MAX_NO As Integer

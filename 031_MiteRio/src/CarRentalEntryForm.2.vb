@@ -6,7 +6,7 @@ Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
 
 Partial Public Class CarRentalEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "Windows フォーム デザイナで生成されたコード "
 
@@ -60,7 +60,7 @@ Partial Public Class CarRentalEntryForm
         Dim msg As String = ""
         Try
             'EXCEL帳票出力に必要な情報（要クラス化）
-            m_ExcelTemplateNm = "FkHb_ListFmt" + MenuHelper.gstrPgID + "_" + MenuHelper.gstrPgNm + ".xlsx"
+            m_ExcelTemplateNm = "FkHb_ListFmt" + FK01.gstrPgID + "_" + FK01.gstrPgNm + ".xlsx"
             Me.Text = lblFrmTitle.Text                                          'タイトル
             lblSetumei.Text = ""                                                '説明
             Call SetNrmCtlProperty()                                            '通常コントロールに対するイベント設定
@@ -80,9 +80,9 @@ Partial Public Class CarRentalEntryForm
                 .Delete = FK01_Kengen_CanDelete(-1)
             End With
             '車両マスタhit
-            carSlipClass = New CarRentalRepository(MenuHelper.gcnnMain)
+            carSlipClass = New CarRentalRepository(FK01.gcnnMain)
             '得意先マスタhit
-            m_clsJyu = New CLS_D06_Jyu(MenuHelper.gcnnMain)
+            m_clsJyu = New CLS_D06_Jyu(FK01.gcnnMain)
 
             titleMenu.Visible = True
             SetMyTitleMenu()
@@ -120,7 +120,7 @@ Partial Public Class CarRentalEntryForm
             Dim sInsatu As String
 
             'アクティブ画面PGを更新（自PGID、自画面ハンドル）
-            nRet = MenuHelper.FK01_UpdateActivePG(gstrPgID, Me.Handle, sMsg)
+            nRet = FK01.FK01_UpdateActivePG(gstrPgID, Me.Handle, sMsg)
             If nRet < 0 Then
                 Exit Sub
             End If
@@ -147,14 +147,14 @@ Partial Public Class CarRentalEntryForm
                 .Initialize()
                 ' The server time taken at startup is the date passed to the numbering lookup
                 ' below.
-                .StartUpSysYmd = MenuHelper.gcnnMain.GetSvrTime(True)
+                .StartUpSysYmd = FK01.gcnnMain.GetSvrTime(True)
             End With
 
             ' 権限情報初期化
             m_GamenKyoka.Initialize()
 
             ' 本システム起動時の事業所情報を取得
-            If gunyKNSK_INIT_JIGYOU = FormDefinitions.genmKnskInitJigyou.LoginJigyou Then
+            If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
                 m_sKnskInitJigyouCd = gstrInpJigyou         '入力事業所
             End If
 
@@ -233,7 +233,7 @@ Partial Public Class CarRentalEntryForm
 
             '起動する各画面のモード決定
             ' 品名マスタ参照画面を起動させるかどうか決定するための権限を取得
-            nRet = MenuHelper.FK01_GetKengen(C_HINMST_PGID, gstrInpMan, m_nKyokaKbn_HinMst, sMsg)
+            nRet = FK01.FK01_GetKengen(C_HINMST_PGID, gstrInpMan, m_nKyokaKbn_HinMst, sMsg)
             ' Both master rights are read before the mode is chosen. A failure leaves the screen
             ' in InitErr.
             If nRet <> 0 Then
@@ -241,7 +241,7 @@ Partial Public Class CarRentalEntryForm
             End If
 
             ' 単品マスタ参照画面を起動させるかどうか決定するための権限を取得
-            nRet = MenuHelper.FK01_GetKengen(C_TANPIN_PGID, gstrInpMan, m_nKyokaKbn_Tanpin, sMsg)
+            nRet = FK01.FK01_GetKengen(C_TANPIN_PGID, gstrInpMan, m_nKyokaKbn_Tanpin, sMsg)
             If nRet <> 0 Then
                 Exit Sub
             End If

@@ -1,5 +1,5 @@
 Partial Class CarRentalEntryForm
-    Inherits MiteRio.CommonFormBase
+    Inherits MiteRio.FRM_COM01_001
 
     '''<summary>
     '''デザイナー サポートに必要なメソッドです。

@@ -10,7 +10,7 @@ Imports GrapeCity.Win.Interop.Excel
 Imports System.Windows.Forms
 
 Partial Public Class CarRentalEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "定数宣言"
 
@@ -41,9 +41,9 @@ Partial Public Class CarRentalEntryForm
         ' old values, and the calling screen is not brought forward, but the close itself still
         ' goes ahead.
         Try
-            MenuHelper.FK01_WriteOpeLog("終了", "")
+            FK01.FK01_WriteOpeLog("終了", "")
 
-            FK03JyuMei2.EndSansyo()
+            OrderDetailSearch.EndSansyo()
 
             FK03Car.EndSansyo()
 
@@ -52,27 +52,27 @@ Partial Public Class CarRentalEntryForm
                 ' m_chkInsatuOn and m_iniKeyInsatuOn must both hold indexes 0 to 2, paired by
                 ' index. Each option is stored as "1" or "0".
                 If m_chkInsatuOn(i).Checked Then
-                    Call Com05.Com05_IniSet(MenuHelper.gstrMyPgIniFullPath, Me.Name, m_iniKeyInsatuOn(i), "1")
+                    Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, m_iniKeyInsatuOn(i), "1")
                 Else
-                    Call Com05.Com05_IniSet(MenuHelper.gstrMyPgIniFullPath, Me.Name, m_iniKeyInsatuOn(i), "0")
+                    Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, m_iniKeyInsatuOn(i), "0")
                 End If
             Next
             If chkInziRyosyuYmd.Checked Then
-                Call Com05.Com05_IniSet(MenuHelper.gstrMyPgIniFullPath, Me.Name, "InziRyosyuYmd", "1")
+                Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "InziRyosyuYmd", "1")
             Else
-                Call Com05.Com05_IniSet(MenuHelper.gstrMyPgIniFullPath, Me.Name, "InziRyosyuYmd", "0")
+                Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "InziRyosyuYmd", "0")
             End If
             ' Window state and bounds are saved exactly as they are at closing. Nothing here
             ' adjusts them for a minimized or maximized window.
-            Call Com05.Com05_IniSet(MenuHelper.gstrMyPgIniFullPath, Me.Name, "WindowState", Me.WindowState)
-            Call Com05.Com05_IniSet(MenuHelper.gstrMyPgIniFullPath, Me.Name, "GamenLeft", Me.Left)
-            Call Com05.Com05_IniSet(MenuHelper.gstrMyPgIniFullPath, Me.Name, "GamenTop", Me.Top)
-            Call Com05.Com05_IniSet(MenuHelper.gstrMyPgIniFullPath, Me.Name, "GamenWidth", Me.Width)
-            Call Com05.Com05_IniSet(MenuHelper.gstrMyPgIniFullPath, Me.Name, "GamenHeight", Me.Height)
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", Me.WindowState)
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", Me.Left)
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", Me.Top)
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", Me.Width)
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", Me.Height)
 
             ' The caller is brought back to the front only when a handle was recorded.
             If m_Yobidasimoto_Handle <> 0 Then
-                MenuHelper.FK01_FncToTopGamenEx(CType(m_Yobidasimoto_Handle, IntPtr), "")
+                FK01.FK01_FncToTopGamenEx(CType(m_Yobidasimoto_Handle, IntPtr), "")
             End If
         Catch ex As Exception
             '' 終了処理では何もしない
@@ -217,7 +217,7 @@ Partial Public Class CarRentalEntryForm
     , txtRyosyuYmd.KeyDown, txtSiyoInYmd.KeyDown, txtSiyoOutYmd.KeyDown, cboKanriNo.KeyDown
 
         ' While a drop-down list is open, Enter belongs to the list and must not move focus.
-        If ControlDefaults.GetCustomControlIsDroppedDown(sender) Then
+        If CtlDef.GetCustomControlIsDroppedDown(sender) Then
             Exit Sub
         End If
 
@@ -326,7 +326,7 @@ Partial Public Class CarRentalEntryForm
                     ' A return of 0 means a slip was picked, and only the first entry of dtCar is
                     ' used.
                     retInt = FK03Car.ShowSansyo(Me, dtCar, False, False)
-                    MenuHelper.FK01_FncToTopGamen(Me.Handle, "")
+                    FK01.FK01_FncToTopGamen(Me.Handle, "")
                     If retInt = 0 Then
                         txtDataNo.Text = dtCar(0).DATA_NO
                         ' Cleared so that Validating does not look the number up again.
@@ -369,7 +369,7 @@ Partial Public Class CarRentalEntryForm
                             ' 元に戻したときは伝番BOXを表示
                             e.Handled = True
                             retInt = FK03Car.ShowSansyo(Me, dtCar, False, False)
-                            MenuHelper.FK01_FncToTopGamen(Me.Handle, "")
+                            FK01.FK01_FncToTopGamen(Me.Handle, "")
                             If retInt = 0 Then
                                 With dtCar(0)
                                     txtDataNo.Text = .DATA_NO
@@ -451,7 +451,7 @@ Partial Public Class CarRentalEntryForm
 #End Region
 #Region "受注番号イベント"
     Private Sub txtJyuNo_KeyDown(sender As Object, e As KeyEventArgs) Handles OrderNoText.KeyDown
-        Dim dtJyuMei2 As New gtypFK03JyuMei2
+        Dim dtJyuMei2 As New List(Of OrderDetailRow)
         Dim retInt As Integer
 
         Select Case e.KeyCode
@@ -460,14 +460,14 @@ Partial Public Class CarRentalEntryForm
 
                 ' The lookup starts from the current order number text. A return of 0 means a line
                 ' was picked.
-                retInt = FK03JyuMei2.ShowSansyo(Me, 7, 4, dtJyuMei2, "", Trim(OrderNoText.Text), True)
-                MenuHelper.FK01_FncToTopGamen(Me.Handle, "")
+                retInt = OrderDetailSearch.ShowSansyo(Me, 7, 4, dtJyuMei2, "", Trim(OrderNoText.Text))
+                FK01.FK01_FncToTopGamen(Me.Handle, "")
                 If retInt = 0 Then
-                    OrderNoText.Text = dtJyuMei2.JYU_NO
+                    OrderNoText.Text = dtJyuMei2(0).OrderNo
                     ' Cleared so that Validating keeps the picked number instead of wiping it.
                     OrderNoText.Modified = False
 
-                    lblLineNo.Text = CStr(dtJyuMei2.LINE_NO)
+                    lblLineNo.Text = CStr(dtJyuMei2(0).LINE_NO)
 
 
                     With m_TargetJyu
@@ -475,17 +475,17 @@ Partial Public Class CarRentalEntryForm
                         ' over.
                         .Initialize()
 
-                        .JDATA_NO = dtJyuMei2.JDATA_NO
+                        .JDATA_NO = dtJyuMei2(0).JDATA_NO
 
-                        .JYU_NO = dtJyuMei2.JYU_NO
-                        .JMEI_SEQ = dtJyuMei2.JMEI_SEQ
-                        .LINE_NO = dtJyuMei2.LINE_NO
-                        .START_YMD = dtJyuMei2.START_YMD
-                        .TOKSK_CD = dtJyuMei2.TOKSK_CD
-                        .HIN_CD = dtJyuMei2.HIN_CD
-                        .KIKAKU = dtJyuMei2.KIKAKU
+                        .JYU_NO = dtJyuMei2(0).OrderNo
+                        .JMEI_SEQ = dtJyuMei2(0).JMEI_SEQ
+                        .LINE_NO = dtJyuMei2(0).LINE_NO
+                        .START_YMD = dtJyuMei2(0).START_YMD
+                        .TOKSK_CD = dtJyuMei2(0).TOKSK_CD
+                        .HIN_CD = dtJyuMei2(0).ProductCode
+                        .KIKAKU = dtJyuMei2(0).Spec
 
-                        .HENK_YMD = dtJyuMei2.HENK_YMD
+                        .HENK_YMD = dtJyuMei2(0).HENK_YMD
 
                     End With
 
@@ -539,7 +539,7 @@ Partial Public Class CarRentalEntryForm
 
     Private Sub txtKasiHinCd_KeyDown(sender As Object, e As KeyEventArgs) Handles txtKasiHinCd.KeyDown
         Dim wMsg As String = ""
-        Dim dtHin As New gtypFK02_SearchCondHin
+        Dim dtHin As New gtypSearchCondHin
 
         Try
 
@@ -569,7 +569,7 @@ Partial Public Class CarRentalEntryForm
                             ' A product whose KIZAI_FL is not Car is refused and its code emptied.
                             ' When the code differed, the management number was already cleared
                             ' above.
-                            If gusrFK02_Hin.KIZAI_FL <> FormDefinitions.genmKizaiFl.Car Then
+                            If gusrFK02_Hin.KIZAI_FL <> FKDef.genmKizaiFl.Car Then
                                 MessageBox.Show("機材タイプ＝車両の商品を指定してください", C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                                 txtKasiHinCd.Text = ""
                                 Exit Sub
@@ -613,9 +613,9 @@ Partial Public Class CarRentalEntryForm
 
     End Sub
 
-    Private Sub txtKasiHinCd_Validating(sender As Object, e As ComponentModel.CancelEventArgs) Handles txtKasiHinCd.Validating
+    Private Sub txtKasiHinCd_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles txtKasiHinCd.Validating
 
-        Dim dtHin As New gtypFK02_SearchCondHin
+        Dim dtHin As New gtypSearchCondHin
 
         If txtKasiHinCd.Modified Then
             If txtKasiHinCd.Text <> "" Then

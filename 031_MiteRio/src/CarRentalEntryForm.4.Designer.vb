@@ -1,5 +1,5 @@
 Partial Public Class CarRentalEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '''<summary>
     '''デザイン サポートに必要なメソッドです。コード エディターで変更しないでください。

@@ -1,5 +1,5 @@
 Partial Public Class CarRentalEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '定数
 
@@ -288,8 +288,8 @@ Partial Public Class CarRentalEntryForm
 
             ' With no item code on the order, only the rental period is copied.
             If m_TargetJyu.HIN_CD <> "" Then
-                Dim gusrSearchCondHin As FK02.gtypFK02_SearchCondHin
-                gusrSearchCondHin = New FK02.gtypFK02_SearchCondHin()
+                Dim gusrSearchCondHin As FK02.gtypSearchCondHin
+                gusrSearchCondHin = New FK02.gtypSearchCondHin()
                 If (FK02.FK02_Search_Hin(m_TargetJyu.HIN_CD, False, gusrSearchCondHin, FK02.FK02Siyokbn.SiyoOn) = 0) Then
                     With FK02.gusrFK02_Hin
                         If (txtKasiHinCd.Text <> .HIN_CD) Then
@@ -301,7 +301,7 @@ Partial Public Class CarRentalEntryForm
                         ' The list is reloaded only when it holds no row for this item code.
                         If cboKanriNo.Items.Count = 0 OrElse
                             (CType(cboKanriNo.DataSource, DataTable)).Select("HIN_CD ='" & Replace(.HIN_CD, "'", "''") & "'", "").Length = 0 Then
-                            KanriNoComboLoader.FK04_SetCombo_KanriNo(.HIN_CD, txtKasiKikanFrYmd.Text, cboKanriNo, Nothing)
+                            FK04.FK04_SetCombo_KanriNo(.HIN_CD, txtKasiKikanFrYmd.Text, cboKanriNo, Nothing)
                         End If
 
 
@@ -366,8 +366,8 @@ Partial Public Class CarRentalEntryForm
             Me.Enabled = False
             Me.Cursor = Cursors.WaitCursor
 
-            If Com05.Com05_CheckFileExist(MenuHelper.gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> 0 Then
-                strErrMsg = "デザインファイルがありません" & vbCrLf & "(" & MenuHelper.gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
+            If Com05.Com05_CheckFileExist(FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> 0 Then
+                strErrMsg = "デザインファイルがありません" & vbCrLf & "(" & FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
                 Exit Try
             End If
 
@@ -392,12 +392,12 @@ Partial Public Class CarRentalEntryForm
                 If strPrinterNm(i) = "" Then GoTo NEXT_i
 
                 '操作ログの出力
-                MenuHelper.FK01_WriteOpeLog("プレビュー", "伝票番号: " & txtDataNo.Text.Trim() & ", " & strDocNm(i))
+                FK01.FK01_WriteOpeLog("プレビュー", "伝票番号: " & txtDataNo.Text.Trim() & ", " & strDocNm(i))
 
                 m_nowDocNm = strDocNm(i)
 
                 '規定のプリンタを印刷設定のものに変更
-                MenuHelper.FK01_SetDefaultPrinter(strPrinterNm(i))
+                FK01.FK01_SetDefaultPrinter(strPrinterNm(i))
 
                 'エクセル印刷処理
                 If PrintData(strErrMsg) < 0 Then
@@ -407,7 +407,7 @@ Partial Public Class CarRentalEntryForm
                 End If
 
                 ' プレビューの表示
-                Dim frm As New FRM_COM01_Preview(m_nowDocNm, MenuHelper.gstrMyTmpDirNm & "\" & m_nowDocNm, strPrinterNm(i), True)
+                Dim frm As New FRM_COM01_Preview(m_nowDocNm, FK01.gstrMyTmpDirNm & "\" & m_nowDocNm, strPrinterNm(i), True)
                 ' The report document is fetched by the same sheet name that was just printed, so
                 ' strDocNm must match the template's sheet names.
                 frm.SetDocument(XlsxReport1.GetDocument(m_nowDocNm))
@@ -424,7 +424,7 @@ NEXT_i:
         Finally
             ' Runs on every exit path, including errors, so the user's default printer is never
             ' left changed.
-            MenuHelper.FK01_SetDefaultPrinter(MenuHelper.gstrDefaultPrinterNm)
+            FK01.FK01_SetDefaultPrinter(FK01.gstrDefaultPrinterNm)
 
             Me.Enabled = True
             Me.Cursor = Cursors.Default
@@ -458,7 +458,7 @@ NEXT_i:
                     Dim blnChgPrinterFlg As Boolean = False
                     ' The printer name is read per form (Me.Name) and per document key from the
                     ' program ini file.
-                    Com05.Com05_IniGet(MenuHelper.gstrMyPgIniFullPath, Me.Name, MDL_Main.m_iniKeyPrinterNm(i), strPrinterNm)
+                    Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, MDL_Main.m_iniKeyPrinterNm(i), strPrinterNm)
 
                     Dim intCheckWanPrinterRtn As String = ""
                     intCheckWanPrinterRtn = Com02.Com02_CheckWanPrinter(strPrinterNm, strPrinterNmExcel, blnChgPrinterFlg)

@@ -1,5 +1,5 @@
 Partial Class CarRentalEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     Friend WithEvents Ani_ProgressRev1 As Ani_ProgressRev
     Friend WithEvents pnlSetumei As System.Windows.Forms.Panel

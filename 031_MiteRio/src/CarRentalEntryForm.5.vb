@@ -1,7 +1,7 @@
 Imports AdvanceSoftware.VBReport8
 
 Partial Public Class CarRentalEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' 帳票印刷処理
@@ -19,7 +19,7 @@ Partial Public Class CarRentalEntryForm
             PO_ErrMsg = ""
             With Me.XlsxReport1
 
-                .FileName = MenuHelper.gstrXlsDirNm & "\" & m_ExcelTemplateNm
+                .FileName = FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm
                 ' The report is started and the template file opened before the page is started.
                 ' All Cell writes must fall between Page.Start and Page.End.
                 .Report.Start(m_nowDocNm)
@@ -126,32 +126,32 @@ Partial Public Class CarRentalEntryForm
                     ' places. Zero uses ToEffectiveDigit_Zero, Space uses ToEffectiveDigit, and
                     ' any other value uses the Zero form with trailing zeros stripped.
                     Case enmInjiDecimalZero.Zero
-                        .Cell("**基本料金_単価").Value = ToCurrency(Com06.ToEffectiveDigit_Zero(m_CarNew.KIN_KIHON_TANKA, MenuHelper.gKetaTANKA_SYOSU_DISP))
+                        .Cell("**基本料金_単価").Value = ToCurrency(Com06.ToEffectiveDigit_Zero(m_CarNew.KIN_KIHON_TANKA, FK01.gKetaTANKA_SYOSU_DISP))
                         '超過料金_時間_単価
-                        .Cell("**超過料金_時間_単価").Value = ToCurrency(Com06.ToEffectiveDigit_Zero(m_CarNew.KIN_OVER_TANKA, MenuHelper.gKetaTANKA_SYOSU_DISP))
+                        .Cell("**超過料金_時間_単価").Value = ToCurrency(Com06.ToEffectiveDigit_Zero(m_CarNew.KIN_OVER_TANKA, FK01.gKetaTANKA_SYOSU_DISP))
                         '超過料金_Km_単価
-                        .Cell("**超過料金_Km_単価").Value = ToCurrency(Com06.ToEffectiveDigit_Zero(m_CarNew.KIN_OVERKM_TANKA, MenuHelper.gKetaTANKA_SYOSU_DISP))
+                        .Cell("**超過料金_Km_単価").Value = ToCurrency(Com06.ToEffectiveDigit_Zero(m_CarNew.KIN_OVERKM_TANKA, FK01.gKetaTANKA_SYOSU_DISP))
                         '燃料代金_単価
-                        .Cell("**燃料代金_単価").Value = ToCurrency(Com06.ToEffectiveDigit_Zero(m_CarNew.KIN_GAS_TANKA, MenuHelper.gKetaTANKA_SYOSU_DISP))
+                        .Cell("**燃料代金_単価").Value = ToCurrency(Com06.ToEffectiveDigit_Zero(m_CarNew.KIN_GAS_TANKA, FK01.gKetaTANKA_SYOSU_DISP))
                     Case enmInjiDecimalZero.Space
-                        .Cell("**基本料金_単価").Value = ToCurrency(Com06.ToEffectiveDigit(m_CarNew.KIN_KIHON_TANKA, MenuHelper.gKetaTANKA_SYOSU_DISP))
+                        .Cell("**基本料金_単価").Value = ToCurrency(Com06.ToEffectiveDigit(m_CarNew.KIN_KIHON_TANKA, FK01.gKetaTANKA_SYOSU_DISP))
                         '超過料金_時間_単価
-                        .Cell("**超過料金_時間_単価").Value = ToCurrency(Com06.ToEffectiveDigit(m_CarNew.KIN_OVER_TANKA, MenuHelper.gKetaTANKA_SYOSU_DISP))
+                        .Cell("**超過料金_時間_単価").Value = ToCurrency(Com06.ToEffectiveDigit(m_CarNew.KIN_OVER_TANKA, FK01.gKetaTANKA_SYOSU_DISP))
                         '超過料金_Km_単価
-                        .Cell("**超過料金_Km_単価").Value = ToCurrency(Com06.ToEffectiveDigit(m_CarNew.KIN_OVERKM_TANKA, MenuHelper.gKetaTANKA_SYOSU_DISP))
+                        .Cell("**超過料金_Km_単価").Value = ToCurrency(Com06.ToEffectiveDigit(m_CarNew.KIN_OVERKM_TANKA, FK01.gKetaTANKA_SYOSU_DISP))
                         '燃料代金_単価
-                        .Cell("**燃料代金_単価").Value = ToCurrency(Com06.ToEffectiveDigit(m_CarNew.KIN_GAS_TANKA, MenuHelper.gKetaTANKA_SYOSU_DISP))
+                        .Cell("**燃料代金_単価").Value = ToCurrency(Com06.ToEffectiveDigit(m_CarNew.KIN_GAS_TANKA, FK01.gKetaTANKA_SYOSU_DISP))
                     ' Trailing zeros are trimmed first and then a trailing point, so "1,500.50"
                     ' prints as "1,500.5" and "1,500.00" prints as "1,500".
                     Case Else
                         '基本料金_単価
-                        .Cell("**基本料金_単価").Value = ToCurrency(Com06.ToEffectiveDigit_Zero(m_CarNew.KIN_KIHON_TANKA, MenuHelper.gKetaTANKA_SYOSU_DISP)).TrimEnd("0"c).TrimEnd("."c)
+                        .Cell("**基本料金_単価").Value = ToCurrency(Com06.ToEffectiveDigit_Zero(m_CarNew.KIN_KIHON_TANKA, FK01.gKetaTANKA_SYOSU_DISP)).TrimEnd("0"c).TrimEnd("."c)
                         '超過料金_時間_単価
-                        .Cell("**超過料金_時間_単価").Value = ToCurrency(Com06.ToEffectiveDigit_Zero(m_CarNew.KIN_OVER_TANKA, MenuHelper.gKetaTANKA_SYOSU_DISP)).TrimEnd("0"c).TrimEnd("."c)
+                        .Cell("**超過料金_時間_単価").Value = ToCurrency(Com06.ToEffectiveDigit_Zero(m_CarNew.KIN_OVER_TANKA, FK01.gKetaTANKA_SYOSU_DISP)).TrimEnd("0"c).TrimEnd("."c)
                         '超過料金_Km_単価
-                        .Cell("**超過料金_Km_単価").Value = ToCurrency(Com06.ToEffectiveDigit_Zero(m_CarNew.KIN_OVERKM_TANKA, MenuHelper.gKetaTANKA_SYOSU_DISP)).TrimEnd("0"c).TrimEnd("."c)
+                        .Cell("**超過料金_Km_単価").Value = ToCurrency(Com06.ToEffectiveDigit_Zero(m_CarNew.KIN_OVERKM_TANKA, FK01.gKetaTANKA_SYOSU_DISP)).TrimEnd("0"c).TrimEnd("."c)
                         '燃料代金_単価
-                        .Cell("**燃料代金_単価").Value = ToCurrency(Com06.ToEffectiveDigit_Zero(m_CarNew.KIN_GAS_TANKA, MenuHelper.gKetaTANKA_SYOSU_DISP)).TrimEnd("0"c).TrimEnd("."c)
+                        .Cell("**燃料代金_単価").Value = ToCurrency(Com06.ToEffectiveDigit_Zero(m_CarNew.KIN_GAS_TANKA, FK01.gKetaTANKA_SYOSU_DISP)).TrimEnd("0"c).TrimEnd("."c)
                 End Select
 
                 '基本料金_時間

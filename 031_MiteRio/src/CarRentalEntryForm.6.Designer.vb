@@ -1,5 +1,5 @@
 Partial Class CarRentalEntryForm
-    Inherits MiteRio.CommonFormBase
+    Inherits MiteRio.FRM_COM01_001
 
     Friend WithEvents radSex_Man As Ctl_ColorRadio
     Friend WithEvents lblSex_Title As System.Windows.Forms.Label

@@ -11,7 +11,7 @@ Imports GrapeCity.Win.Editors
 Imports GrapeCity.Win.Editors.Fields
 
 Partial Public Class CarRentalEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "自動計算処理"
 

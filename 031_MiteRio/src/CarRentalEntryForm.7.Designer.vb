@@ -1,5 +1,5 @@
 Partial Class CarRentalEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     Friend WithEvents lblKasiNinTanCdIn_Title As System.Windows.Forms.Label
     Friend WithEvents lblKasiNinTanCdOut_Title As System.Windows.Forms.Label

@@ -1,5 +1,5 @@
 Partial Public Class CarRentalEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region " 定数 / 構造体 / 変数 "
 
@@ -19,7 +19,7 @@ Partial Public Class CarRentalEntryForm
             g_List.Clear()
 
             'ボタンの作成
-            Call ControlDefaults.SetShortcuts(Me, GcShortcut1, g_List.ToArray, False)
+            Call CtlDef.SetShortcuts(Me, GcShortcut1, g_List.ToArray, False)
 
             SetShortcutsAll = 0
 
@@ -276,7 +276,7 @@ Partial Public Class CarRentalEntryForm
                 .BackColor = Color.Transparent
             Else
                 .Enabled = False
-                .BackColor = ControlDefaults.lockedBackColor
+                .BackColor = CtlDef.lockedBackColor
             End If
 
         End With

@@ -1,5 +1,5 @@
 Partial Class CarRentalEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     Friend WithEvents txtKinHokenKin As Ctl_GcColorNum
     Friend WithEvents lblNoUsed27 As System.Windows.Forms.Label

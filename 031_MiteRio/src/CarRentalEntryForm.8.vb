@@ -4,7 +4,7 @@ Option Explicit On
 Imports GrapeCity.Win.Editors
 
 Partial Public Class CarRentalEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '--------------------------------------------------------------------------------
     '   Function/Sub Procedures
@@ -64,9 +64,9 @@ Partial Public Class CarRentalEntryForm
             Case txtKasiHinCd.Name
                 lblSetumei.Text = "【貸渡車両】商品コードを入力します。商品マスタからの参照入力、手入力のどちらでも入力できます。受注から貸渡反映ボタン押下で該当する受注データの商品コードが設定されます"
             Case cboKanriNo.Name
-                ' The title comes from MenuHelper.gstrKIKAKU_TITLE at each call, so both places in
+                ' The title comes from FK01.gstrKIKAKU_TITLE at each call, so both places in
                 ' the text follow its current value.
-                lblSetumei.Text = "【" & MenuHelper.gstrKIKAKU_TITLE & "】リストから選択、手入力のどちらでも入力できます。受注から貸渡反映ボタン押下で該当する受注データの" & MenuHelper.gstrKIKAKU_TITLE & "が設定されます"
+                lblSetumei.Text = "【" & FK01.gstrKIKAKU_TITLE & "】リストから選択、手入力のどちらでも入力できます。受注から貸渡反映ボタン押下で該当する受注データの" & FK01.gstrKIKAKU_TITLE & "が設定されます"
             Case cboKasiMiseNmOut.Name
                 lblSetumei.Text = "【貸渡事務所】貸渡事務所を入力します。設定画面で追加した事務所を選択、手入力のどちらでも入力できます"
             Case cboKasiMiseNmIn.Name
@@ -192,7 +192,7 @@ Partial Public Class CarRentalEntryForm
         Try
 
             '年号
-            Select Case KanriNoComboLoader.FK04_SetCombo_Nengo(False, RtnMsg, cboUntenNengo, cboUntenLicenceLimitNengo)
+            Select Case FK04.FK04_SetCombo_Nengo(False, RtnMsg, cboUntenNengo, cboUntenLicenceLimitNengo)
                 ' A negative result stops the remaining lists from loading. Exit Sub still runs
                 ' Finally, so any message left in RtnMsg is shown.
                 Case Is < 0
@@ -271,7 +271,7 @@ Partial Public Class CarRentalEntryForm
             With m_Saiban
                 ' Unlike the list loaders, any non-zero result aborts here, positive or negative,
                 ' so the mode and the fields stay as they were.
-                Select Case MenuHelper.FK01_GetSaiban(False, "K", m_KjnDate.StartUpSysYmd, .SAIBANHOU, .DATA_NO, .DEN_NO, RtnMsg, 0, 0)
+                Select Case FK01.FK01_GetSaiban(False, "K", m_KjnDate.StartUpSysYmd, .SAIBANHOU, .DATA_NO, .DEN_NO, RtnMsg, 0, 0)
                     Case Is <> 0
                         Exit Sub
                     Case Else
@@ -302,7 +302,7 @@ Partial Public Class CarRentalEntryForm
                 If Not LW_Cntrl Is Nothing AndAlso LW_Cntrl.Enabled = True Then
                     LW_Cntrl.Focus()
                 Else
-                    Call FocusNavigator.SetFocusToNextControl(Me, pnlKey, True, True, True)
+                    Call Com09.SetFocusToNextControl(Me, pnlKey, True, True, True)
                 End If
                 LW_Cntrl = Nothing
             Catch ex As Exception
@@ -348,7 +348,7 @@ Partial Public Class CarRentalEntryForm
                 If Not LW_Cntrl Is Nothing AndAlso LW_Cntrl.Enabled = True Then
                     LW_Cntrl.Focus()
                 Else
-                    Call FocusNavigator.SetFocusToNextControl(Me, pnlKey, True, True, True)
+                    Call Com09.SetFocusToNextControl(Me, pnlKey, True, True, True)
                 End If
                 LW_Cntrl = Nothing
             Catch ex As Exception

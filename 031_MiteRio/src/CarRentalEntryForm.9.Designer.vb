@@ -1,5 +1,5 @@
 Partial Class CarRentalEntryForm
-    Inherits MiteRio.CommonFormBase
+    Inherits MiteRio.FRM_COM01_001
 
     Friend WithEvents txtKinOverTanka As MiteRio.Ctl_GcColorNum
     Friend WithEvents lblNoUsed13 As System.Windows.Forms.Label

@@ -7,7 +7,7 @@ Imports VBReport8.Viewer
 
 ''' <summary>自動車貸渡入力</summary>
 Partial Public Class CarRentalEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '顧客検索対象項目
 
@@ -304,7 +304,7 @@ Partial Public Class CarRentalEntryForm
                     ctl.Focus()
                 Else
                     'フォーカス移動
-                    Call FocusNavigator.SetFocusToNextControl(Me, Me.pnlMain, True, True, True)
+                    Call Com09.SetFocusToNextControl(Me, Me.pnlMain, True, True, True)
                 End If
                 ' The reference is dropped once focus has been handled.
                 ctl = Nothing

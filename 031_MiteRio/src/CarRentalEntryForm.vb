@@ -10,7 +10,7 @@ Imports MDL_FK14
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class CarRentalEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     'Windows フォーム デザイナーで必要です。
     Private components As System.ComponentModel.IContainer
@@ -100,7 +100,7 @@ Partial Public Class CarRentalEntryForm
     ''' <summary>
     ''' New orders start in the received-order state unless something else sets it.
     ''' </summary>
-    Private Const C_JYU_STATE_DEF As FormDefinitions.genmJyuState = FormDefinitions.genmJyuState.Jutyu
+    Private Const C_JYU_STATE_DEF As FKDef.genmJyuState = FKDef.genmJyuState.Jutyu
 
     '入荷区分初期値
     Private Const C_MIT_NOUNYUKIGEN_CD_DEF As String = "001"                     '入荷区分初期値 納入期限
@@ -174,7 +174,7 @@ Partial Public Class CarRentalEntryForm
     Private m_clsJyu As CLS_D06_Jyu                                             ' 受注操作用
     Private m_CarOld As CarRentalRepository.CarRentalRecord                     ' 退避用
     Private m_CarNew As CarRentalRepository.CarRentalRecord                     ' 退避用
-    Private m_KazeiAll() As MDL_FK14.TaxCategoryInfo                            ' 課税区分マスタ退避用
+    Private m_KazeiAll() As gtypFK14Kazei                            ' 課税区分マスタ退避用
     Private m_Saiban As typSaiban
 
     Private m_Tanto As gtypTanto_Rec

@@ -1,9 +1,9 @@
 Public Class CarRentalRepository
     Private Const C_CLASS_NAME As String = "CLS_D17_Car"
-    Private m_Com01 As DatabaseSession
+    Private m_Com01 As Com01
     Public m_Joken As gtypSearch
 
-    Public Sub New(ByRef PI_Com01 As DatabaseSession)
+    Public Sub New(ByRef PI_Com01 As Com01)
         If PI_Com01 Is Nothing Then
             Throw New Exception("CLS_D17_Car初期化エラー  PI_Com01がNothingです")
         End If
@@ -22,7 +22,7 @@ Public Class CarRentalRepository
 
         GetOneDenpyo = -255
 
-        Dim wkCom01Err As DatabaseDefs.Com01Err
+        Dim wkCom01Err As Com01Def.Com01Err
         Dim wkSql As String
         Dim wkDs As System.Data.DataSet = Nothing
 
@@ -44,8 +44,8 @@ Public Class CarRentalRepository
 
             wkCom01Err = m_Com01.ExecuteAdapter(wkSql, wkDs, "")
 
-            If wkCom01Err <> DatabaseDefs.Com01Err.Ok Then
-                If wkCom01Err = DatabaseDefs.Com01Err.Inv Then
+            If wkCom01Err <> Com01Def.Com01Err.Ok Then
+                If wkCom01Err = Com01Def.Com01Err.Inv Then
                     Return 15      'The specified table does not have indexes. ※存在しないテーブルを指定した場合のエラーコード
                 Else
                     PO_ErrMsg = "自動車貸渡データの読み込みに失敗しました。"
@@ -85,7 +85,7 @@ Public Class CarRentalRepository
 
         GetDenpyoLst = -255
 
-        Dim wkCom01Err As DatabaseDefs.Com01Err
+        Dim wkCom01Err As Com01Def.Com01Err
         Dim wkSql As String
         Dim wkDs As System.Data.DataSet = Nothing
         Dim wkStruct As New CarRentalRecord
@@ -108,8 +108,8 @@ Public Class CarRentalRepository
 
             wkCom01Err = m_Com01.ExecuteAdapter(wkSql, wkDs, "")
 
-            If wkCom01Err <> DatabaseDefs.Com01Err.Ok Then
-                If wkCom01Err = DatabaseDefs.Com01Err.Inv Then
+            If wkCom01Err <> Com01Def.Com01Err.Ok Then
+                If wkCom01Err = Com01Def.Com01Err.Inv Then
                     Return 15      'The specified table does not have indexes. ※存在しないテーブルを指定した場合のエラーコード
                 Else
                     PO_ErrMsg = "自動車貸渡データの読み込みに失敗しました。"
@@ -559,7 +559,7 @@ Public Class CarRentalRepository
             PO_SaiWrnMsg = ""
 
             If PI_CanCommit = True Then
-                If m_Com01.BeginTrans <> DatabaseDefs.Com01Err.Ok Then
+                If m_Com01.BeginTrans <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Function
                 End If
@@ -628,7 +628,7 @@ Public Class CarRentalRepository
             PO_ErrMsg = ""
 
             If PI_CanCommit = True Then
-                If m_Com01.BeginTrans <> DatabaseDefs.Com01Err.Ok Then
+                If m_Com01.BeginTrans <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Function
                 End If
@@ -692,7 +692,7 @@ Public Class CarRentalRepository
             PO_ErrMsg = ""
 
             If PI_CanCommit = True Then
-                If m_Com01.BeginTrans <> DatabaseDefs.Com01Err.Ok Then
+                If m_Com01.BeginTrans <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Function
                 End If
@@ -749,7 +749,7 @@ Public Class CarRentalRepository
 
         Lock_D17_CAR_RENT = -255
 
-        Dim wkCom01Err As DatabaseDefs.Com01Err
+        Dim wkCom01Err As Com01Def.Com01Err
         Dim wkSql As String
         Dim wkds As System.Data.DataSet = Nothing
 
@@ -768,12 +768,12 @@ Public Class CarRentalRepository
 
             Select Case wkCom01Err
 
-                Case DatabaseDefs.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため更新できません。" & vbNewLine &
                                 "(自動車貸渡データ　データNo[" & PI_DataNo & "])"
                     Exit Function
 
-                Case DatabaseDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     'CNTERのチェック
                     If PI_OldCnter <> -1 AndAlso CInt(wkds.Tables(0).Rows(0)("CNTER")) <> PI_OldCnter Then
                         PO_ErrMsg = "対象の自動車貸渡データに対して他端末もしくは自端末により更新処理が行われています。" & vbNewLine &
@@ -783,7 +783,7 @@ Public Class CarRentalRepository
                     End If
                     Return 0
 
-                Case DatabaseDefs.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     PO_ErrMsg = "対象の自動車貸渡データは他端末もしくは自端末により削除されています。" & vbNewLine &
                         "(自動車貸渡データ　データNo[" & PI_DataNo & "])"
                     Return -150
@@ -820,7 +820,7 @@ Public Class CarRentalRepository
 
         Insert_D17_CAR_RENT = -255
 
-        Dim wkCom01Err As DatabaseDefs.Com01Err
+        Dim wkCom01Err As Com01Def.Com01Err
         Dim strSQL As New System.Text.StringBuilder
 
         Try
@@ -1004,17 +1004,17 @@ Public Class CarRentalRepository
             wkCom01Err = m_Com01.RunSql(strSQL.ToString, 0)
 
             Select Case wkCom01Err
-                Case DatabaseDefs.Com01Err.PrKeyErr
+                Case Com01Def.Com01Err.PrKeyErr
                     PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbNewLine &
                                 "(自動車貸渡データ　データNo[" & PI_Struct.DATA_NO & "])"
                     Exit Function
 
-                Case DatabaseDefs.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbNewLine &
                                 "(自動車貸渡データ　データNo[" & PI_Struct.DATA_NO & "])"
                     Exit Function
 
-                Case DatabaseDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     '処理なし
 
                 Case Else
@@ -1042,7 +1042,7 @@ Public Class CarRentalRepository
 
         Dim wkInt As Integer
         Update_D17_CAR_RENT = -255
-        Dim wkCom01Err As DatabaseDefs.Com01Err
+        Dim wkCom01Err As Com01Def.Com01Err
 
         Dim strSQL As New System.Text.StringBuilder
 
@@ -1148,12 +1148,12 @@ Public Class CarRentalRepository
 
             Select Case wkCom01Err
 
-                Case DatabaseDefs.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbNewLine &
                                 "(自動車貸渡データ　データNo[" & PI_Struct.DATA_NO & "])"
                     Exit Function
 
-                Case DatabaseDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     If wkInt = 0 Then
                         PO_ErrMsg = "更新データがありませんでした。" & vbNewLine &
                            "(自動車貸渡データ　データNo[" & PI_Struct.DATA_NO & "])"
@@ -1187,7 +1187,7 @@ Public Class CarRentalRepository
 
         Delete_D17_CAR_RENT = -255
 
-        Dim wkCom01Err As DatabaseDefs.Com01Err
+        Dim wkCom01Err As Com01Def.Com01Err
         Dim wkSql As String
 
         Try
@@ -1205,12 +1205,12 @@ Public Class CarRentalRepository
 
             Select Case wkCom01Err
 
-                Case DatabaseDefs.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbNewLine &
                                 "(自動車貸渡データ　データNo[" & PI_DataNo & "])"
                     Exit Function
 
-                Case DatabaseDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     '処理なし
 
                 Case Else
@@ -1276,7 +1276,7 @@ Public Class CarRentalRepository
         Dim UNTE_NAME As String
         Dim UNTE_TEL As String
         Dim UNTE_ADR As String
-        Dim UNTE_SEX As AppDefs.genmSex
+        Dim UNTE_SEX As FKDef.genmSex
         Dim UNTE_NENGO As String
         Dim UNTE_DATE_OF_BIRTH As String
         Dim UNTE_LICENSE_NO As String
@@ -1382,7 +1382,7 @@ Public Class CarRentalRepository
             UNTE_NAME = ""
             UNTE_TEL = ""
             UNTE_ADR = ""
-            UNTE_SEX = AppDefs.genmSex.Man
+            UNTE_SEX = FKDef.genmSex.Man
             UNTE_NENGO = ""
             UNTE_DATE_OF_BIRTH = ""
             UNTE_LICENSE_NO = ""
@@ -1489,7 +1489,7 @@ Public Class CarRentalRepository
     ''' <remarks></remarks>
     Private Structure typSaiban
         Public DATA_NO As Integer
-        Public SAIBANHOU As AppDefs.genmSaibanHou
+        Public SAIBANHOU As FKDef.genmSaibanHou
         Public DEN_NO As Integer
         Public MIN_NO As Integer
         Public MAX_NO As Integer

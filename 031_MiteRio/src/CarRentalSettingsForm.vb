@@ -403,7 +403,7 @@ Public Class CarRentalSettingsForm
             End If
 
             'Ope ログ
-            MenuHelper.FK01_WriteOpeLog("設定", "追加, " & strMsgTitle & ", " & Trim(txtFocus.Text))
+            FK01.FK01_WriteOpeLog("設定", "追加, " & strMsgTitle & ", " & Trim(txtFocus.Text))
 
             ' Finally re-enables the form and restores the cursor, even after Exit Sub or an
             ' exception.
@@ -494,7 +494,7 @@ Public Class CarRentalSettingsForm
             Me.Cursor = Cursors.WaitCursor
 
             'Ope ログ
-            MenuHelper.FK01_WriteOpeLog("設定", "削除, " & strMsgTitle & ", " & Trim(cboFocus.Text))
+            FK01.FK01_WriteOpeLog("設定", "削除, " & strMsgTitle & ", " & Trim(cboFocus.Text))
 
             ''削除実行
             If UnyoSettings.DeleteUnyoFromDB(strUnyoSyu, strMsgTitle, Trim(cboFocus.Text), strErrMsg) < 0 Then

@@ -67,16 +67,16 @@ Module MDL_Main
                 Application.SetCompatibleTextRenderingDefault(False)
 
                 'ログファイルへの書込みの際にはこの変数に設定されたPG_IDを使用します。
-                AppGlobals.gstrPgID = C_PG_ID
+                FK01.gstrPgID = C_PG_ID
 
                 ' Exit Sub still passes through Finally, which shows the message and releases the
                 ' mutex; FK01_Finalize is skipped.
-                If (AppGlobals.FK01_Initialize(True, strExceptionMsg) <> 0) Then
+                If (FK01.FK01_Initialize(True, strExceptionMsg) <> 0) Then
                     Exit Sub
                 End If
 
                 'ログ出力
-                AppGlobals.FK01_WriteOpeLog("起動", "")
+                FK01.FK01_WriteOpeLog("起動", "")
 
                 'メイン画面の起動
                 Dim frm_D17_001 As New CarRentalEntryForm
@@ -92,7 +92,7 @@ Module MDL_Main
 
 
                 'データベース接続を閉じる
-                Call AppGlobals.FK01_Finalize()
+                Call FK01.FK01_Finalize()
 
             End If
 

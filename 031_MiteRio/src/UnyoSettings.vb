@@ -2,7 +2,7 @@ Imports System.Text
 
 ''' <summary>
 ''' Reads and writes C15_UNYO rows for program C_PG_ID and the current company code
-''' AppGlobals.gstrKaiCd. The functions return 0 on success, 15 when no row matches and -255 on any
+''' FK01.gstrKaiCd. The functions return 0 on success, 15 when no row matches and -255 on any
 ''' other failure, with the reason in PO_ErrMsg.
 ''' </summary>
 Public Module UnyoSettings
@@ -38,7 +38,7 @@ Public Module UnyoSettings
 
         '十変数宣言
         Dim intRtn As Integer = -255                    ' 戻値
-        Dim usrErr As DatabaseDefs.Com01Err             ' ユーザー定義エラー
+        Dim usrErr As Com01Def.Com01Err             ' ユーザー定義エラー
 
         Dim SelDs As DataSet = Nothing
         Dim SelSql As New System.Text.StringBuilder
@@ -57,7 +57,7 @@ Public Module UnyoSettings
             SelSql.AppendLine(" UNYO_KEY LIKE '" & Replace(PI_UnyoKey, "'", "''") & "%' AND ")
             SelSql.AppendLine(" UNYO_VAL = '" & Replace(PI_UnyoVal, "'", "''") & "' AND ")
             SelSql.AppendLine(" PG_ID = '" & C_PG_ID & "' AND ")
-            SelSql.AppendLine(" KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' ")
+            SelSql.AppendLine(" KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
             SelSql.AppendLine("ORDER BY KEY_NM ")
 
             'DataSet作成
@@ -65,11 +65,11 @@ Public Module UnyoSettings
 
             ' A negative result is a query failure. Com01Err.Inv is the no-rows case and is
             ' reported as 15, which SaveUserUnyo takes as the signal to issue a new number.
-            usrErr = AppGlobals.gcnnMain.ExecuteAdapter(SelSql.ToString, SelDs, "")
+            usrErr = FK01.gcnnMain.ExecuteAdapter(SelSql.ToString, SelDs, "")
             If usrErr < 0 Then
                 PO_ErrMsg = PI_KeyNm & "の存在チェックに失敗しました"
                 Exit Try
-            ElseIf usrErr = DatabaseDefs.Com01Err.Inv Then
+            ElseIf usrErr = Com01Def.Com01Err.Inv Then
                 intRtn = 15     '該当データなし
                 Exit Try
             Else
@@ -144,11 +144,11 @@ Public Module UnyoSettings
             ' another KEY_NM are not checked.
             SelSql.AppendLine(" KEY_NM = '" & Replace(PI_KeyNm, "'", "''") & "' AND ")
             SelSql.AppendLine(" PG_ID = '" & C_PG_ID & "' AND ")
-            SelSql.AppendLine(" KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' ")
+            SelSql.AppendLine(" KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
             SelSql.AppendLine("ORDER BY KEY_NM ")
 
 
-            If AppGlobals.gcnnMain.ExecuteAdapter(SelSql.ToString, SelDs, "") < 0 Then
+            If FK01.gcnnMain.ExecuteAdapter(SelSql.ToString, SelDs, "") < 0 Then
                 'データの取得に失敗した時
                 PO_ErrMsg = "運用設定マスタから項目名取得に失敗しました。"
                 Exit Try
@@ -240,7 +240,7 @@ Public Module UnyoSettings
             TmpUnyoKey = PI_UnyoKey & intUnyoNo
 
             '---------------------------------------------------------------------
-            If AppGlobals.gcnnMain.BeginTrans <> 0 Then
+            If FK01.gcnnMain.BeginTrans <> 0 Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Try
             End If
@@ -250,9 +250,9 @@ Public Module UnyoSettings
             SqlBuf.AppendLine("SELECT * FROM C15_UNYO WITH (UPDLOCK) WHERE ")
             SqlBuf.AppendLine(" TAN_CD = '' AND ")
             SqlBuf.AppendLine(" PG_ID = '" & C_PG_ID & "' AND ")
-            SqlBuf.AppendLine(" KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' ")
+            SqlBuf.AppendLine(" KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
             SelDs = New DataSet
-            If AppGlobals.gcnnMain.ExecuteAdapter(SqlBuf.ToString, SelDs, "") < 0 Then
+            If FK01.gcnnMain.ExecuteAdapter(SqlBuf.ToString, SelDs, "") < 0 Then
                 PO_ErrMsg = "運用設定マスタのロックに失敗しました。"
                 Exit Try
             End If
@@ -273,23 +273,23 @@ Public Module UnyoSettings
             SqlBuf.AppendLine(" MNT_YMD, ")
             SqlBuf.AppendLine(" INPMAN ")
             SqlBuf.AppendLine(") VALUES ( ")
-            SqlBuf.AppendLine("'" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "', '" & C_PG_ID & "', ")
+            SqlBuf.AppendLine("'" & Replace(FK01.gstrKaiCd, "'", "''") & "', '" & C_PG_ID & "', ")
             SqlBuf.AppendLine("'" & Replace(TmpUnyoKey, "'", "''") & "', ")
             SqlBuf.AppendLine("'" & Replace(PI_KeyNm, "'", "''") & "', ")
             SqlBuf.AppendLine("'" & Replace(PI_UnyoVal, "'", "''") & "', ")
             SqlBuf.AppendLine("'" & Replace(PI_Bikou, "'", "''") & "', ")
-            SqlBuf.AppendLine("'" & AppGlobals.gcnnMain.GetSvrTime(False) & "', ")
-            SqlBuf.AppendLine("'" & AppGlobals.gcnnMain.GetSvrTime(False) & "', ")
-            SqlBuf.AppendLine("'" & Replace(AppGlobals.gstrInpMan, "'", "''") & "' ")
+            SqlBuf.AppendLine("'" & FK01.gcnnMain.GetSvrTime(False) & "', ")
+            SqlBuf.AppendLine("'" & FK01.gcnnMain.GetSvrTime(False) & "', ")
+            SqlBuf.AppendLine("'" & Replace(FK01.gstrInpMan, "'", "''") & "' ")
             SqlBuf.AppendLine(")")
-            If AppGlobals.gcnnMain.RunSql(SqlBuf.ToString, 0) <> 0 Then
+            If FK01.gcnnMain.RunSql(SqlBuf.ToString, 0) <> 0 Then
                 PO_ErrMsg = "運用設定マスタの追加に失敗しました。"
                 Exit Try
             End If
 
             '-------------------------------------------------------------------------------
             'コミット
-            AppGlobals.gcnnMain.Commit()
+            FK01.gcnnMain.Commit()
 
             ' Cleared after Commit so Finally does not roll back. If Commit throws, blnTrans stays
             ' True and intRtn stays -255, so the rollback runs.
@@ -308,7 +308,7 @@ Public Module UnyoSettings
             ' Runs for every exit after BeginTrans that did not reach intRtn = 0, including
             ' exceptions.
             If intRtn <> 0 And blnTrans Then
-                AppGlobals.gcnnMain.RollBack()
+                FK01.gcnnMain.RollBack()
                 blnTrans = False
             End If
 
@@ -347,7 +347,7 @@ Public Module UnyoSettings
                 Exit Try
             End If
 
-            If AppGlobals.gcnnMain.BeginTrans <> 0 Then
+            If FK01.gcnnMain.BeginTrans <> 0 Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Try
             End If
@@ -359,15 +359,15 @@ Public Module UnyoSettings
             ' is no TAN_CD condition, so every row with that key is removed.
             SqlBuf.AppendLine(" UNYO_KEY = '" & Replace(PI_UnyoKey & intUnyoNo, "'", "''") & "' AND ")
             SqlBuf.AppendLine(" PG_ID = '" & C_PG_ID & "' AND ")
-            SqlBuf.AppendLine(" KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' ")
+            SqlBuf.AppendLine(" KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
 
-            If AppGlobals.gcnnMain.RunSql(SqlBuf.ToString, 0) <> 0 Then
+            If FK01.gcnnMain.RunSql(SqlBuf.ToString, 0) <> 0 Then
                 PO_ErrMsg = PI_KeyNm & "の項目削除に失敗しました。"
                 Exit Try
             End If
 
             'コミット
-            AppGlobals.gcnnMain.Commit()
+            FK01.gcnnMain.Commit()
 
             blnTrans = False
 
@@ -384,7 +384,7 @@ Public Module UnyoSettings
             ' As in SaveUserUnyo, rolls back any path that began the transaction but did not reach
             ' intRtn = 0.
             If intRtn <> 0 And blnTrans Then
-                AppGlobals.gcnnMain.RollBack()
+                FK01.gcnnMain.RollBack()
                 blnTrans = False
             End If
         End Try
@@ -406,7 +406,7 @@ Public Module UnyoSettings
                                   ParamArray PO_CboBox() As Object) As Integer
 
         Dim intRtn As Integer = -255         ' 戻値
-        Dim usrErr As DatabaseDefs.Com01Err  ' ユーザー定義エラー
+        Dim usrErr As Com01Def.Com01Err  ' ユーザー定義エラー
         Dim SelDs As DataSet = Nothing
         Dim SqlBuf As New System.Text.StringBuilder
         Dim intRow As Integer
@@ -436,7 +436,7 @@ Public Module UnyoSettings
             SqlBuf.AppendLine("SELECT * FROM C15_UNYO WHERE ")
             SqlBuf.AppendLine(" UNYO_KEY LIKE '" & Replace(PI_UnyoKey, "'", "''") & "%' AND ")
             SqlBuf.AppendLine(" PG_ID = '" & C_PG_ID & "' AND ")
-            SqlBuf.AppendLine(" KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' ")
+            SqlBuf.AppendLine(" KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
             ' UNYO_KEY is text, so the list follows text order: "OPT10" sorts before "OPT2".
             SqlBuf.AppendLine("ORDER BY UNYO_KEY ")
 
@@ -444,11 +444,11 @@ Public Module UnyoSettings
             'DataSet作成
             SelDs = New DataSet
 
-            usrErr = AppGlobals.gcnnMain.ExecuteAdapter(SqlBuf.ToString, SelDs, "")
+            usrErr = FK01.gcnnMain.ExecuteAdapter(SqlBuf.ToString, SelDs, "")
             If usrErr < 0 Then
                 PO_ErrMsg = "運用設定マスタから" & PI_KeyNm & "の取得に失敗しました。"
                 Exit Try
-            ElseIf usrErr = DatabaseDefs.Com01Err.Inv Then
+            ElseIf usrErr = Com01Def.Com01Err.Inv Then
                 intRtn = 15     '該当データなし
                 Exit Try
             Else
@@ -511,7 +511,7 @@ Public Module UnyoSettings
 
             ' A missing or non-numeric TANKA_INJI_DEC_ZERO makes CInt throw. The inner Catch then
             ' keeps the current value, which is Space unless it was set earlier.
-            AppGlobals.FK01_GetUnyoInfoOne(C_PG_ID, _
+            FK01.FK01_GetUnyoInfoOne(C_PG_ID, _
                                      "", _
                                      "TANKA_INJI_DEC_ZERO", _
                                      TmpVal, _
@@ -549,7 +549,7 @@ Public Module UnyoSettings
 
             ' Saves the setting as integer text, so Space is saved as "2", the form ReadUnyo_Kyoyu
             ' reads back. Errors are swallowed, so a failed save is not reported.
-            AppGlobals.FK01_WriteUnyoInfo(C_PG_ID, _
+            FK01.FK01_WriteUnyoInfo(C_PG_ID, _
                                     "", _
                                     "TANKA_INJI_DEC_ZERO", _
                                     CInt(m_TankaInjiDecZero).ToString, _

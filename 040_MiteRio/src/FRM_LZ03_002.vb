@@ -1,6 +1,7 @@
 Public Class FRM_LZ03_002
+    Inherits FRM_COM01_Settei
 
-    Private Sub btnOk_Click(sender As Object, e As EventArgs) Handles btnOk.Click
-        Me.DialogResult = DialogResult.OK
+    Public Sub New()
+        MyBase.New("整備一覧表　詳細設定")
     End Sub
 End Class

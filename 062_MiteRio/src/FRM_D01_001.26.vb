@@ -10,7 +10,6 @@ Imports GrapeCity.Win.Editors
 Partial Public Class FRM_D01_001
     Inherits FRM_COM01_001
 
-    Private Const C_YOTEILST_EXENAME As String = "SeldaFen_LG01.exe"
 
 
 

@@ -239,7 +239,6 @@ Partial Public Class FRM_D01_001
     End Enum
 
 
-    Public Delegate Sub AfterBgwKickEventHandler(ByRef sender As Object)
 
     Private Enum bgKickResult As Integer
         Ok = 0

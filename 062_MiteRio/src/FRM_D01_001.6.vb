@@ -5,7 +5,6 @@ Partial Public Class FRM_D01_001
 	Inherits FRM_COM01_001
 
     '*記述はじめ
-    Private Const C_HINMST_EXENAME As String = "SeldaFen_M52.exe"
     '*記述おわり
 
     '*移送元 ベース１KEYDOWN

@@ -17,7 +17,6 @@ Partial Public Class FRM_D06_001
     '----------------------------------------------------------------------
     'プログラム制御
     'DLL関数
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Int32)
     '----------------------------------------------------------------------
     '　変数宣言
     '----------------------------------------------------------------------
@@ -937,7 +936,7 @@ exit_proc:
                 '-----------------------------------
                 '    プレビュー表示 WAITで起動
                 '-----------------------------------
-                MDL_DL10_001.PrintJikko_DL10(Me, m_JyuNew.JDATA_NO, False, strErrMsg)
+                DeliveryDocumentPrinter.PrintJikko_DL10(Me, m_JyuNew.JDATA_NO, False, strErrMsg)
             End If
 
         Catch ex As Exception

@@ -18,7 +18,7 @@ Partial Public Class FRM_D06_001
             m_OnPrint_SyukkaList = True
 
             '納品出荷システムの、納品請求書を印字する
-            MDL_DL10_001.PrintJikko_DL10(Nothing, m_JyuNew.JDATA_NO, False, strMsg)
+            DeliveryDocumentPrinter.PrintJikko_DL10(Nothing, m_JyuNew.JDATA_NO, False, strMsg)
 
         Catch ex As Exception
             ' Frame 0 is this method, so the message names the class and method where the error

@@ -27,24 +27,18 @@ Partial Public Class FRM_D06_001
 
     '各マスタのPGID
     Private Const C_TOKMST_PGID As String = "M32"
-    ''' <summary>
-    ''' The file name repeats the PGID above it. When either one changes, check the other.
-    ''' </summary>
-    Private Const C_TOKMST_EXENAME As String = "SeldaFen_M32.exe"
 
     Private Const C_GENBAMST_PGID As String = "M33"
-    Private Const C_GENBAMST_EXENAME As String = "SeldaFen_M33.exe"
 
     Private Const C_HINMST_PGID As String = "M52"
-    Private Const C_HINMST_EXENAME As String = "SeldaFen_M52.exe"
 
     '機材リストのPGID
     Private Const C_KIZAILST_PGID As String = "LG03"
-    Private Const C_KIZAILST_EXENAME As String = "SeldaFen_LG03.exe"
+    Private Const C_KIZAILST_EXENAME As String = "FkHb_LG03.exe"
 
     '予定リストのPGID
     Private Const C_YOTEILST_PGID As String = "LG01"
-    Private Const C_YOTEILST_EXENAME As String = "SeldaFen_LG01.exe"
+    Private Const C_YOTEILST_EXENAME As String = "FkHb_LG01.exe"
 
     '出荷リストのPGID（出荷処理からのみ利用）
     Private Const C_SYULST_PGID As String = "DL10"
@@ -58,7 +52,7 @@ Partial Public Class FRM_D06_001
     Private Const C_MITDSP_PGID As String = "D01S"
 
     '見積参照のプログラムパス
-    Private Const C_MITSP_EXENAME As String = "SeldaFen_D01S.exe"
+    Private Const C_MITSP_EXENAME As String = "FkHb_D01S.exe"
 
     'スタイル
     Private Const C_STYLENAME_CHK As String = "styChk"

@@ -64,24 +64,16 @@ Partial Public Class FRM_D11_001
     Private Const C_HENK_KBN_DEF As String = "1000"
     ''' <summary>得意先マスタ：プログラムID</summary>
     Private Const C_TOKMST_PGID As String = "M32"
-    ''' <summary>得意先マスタ：実行モジュール名</summary>
-    Private Const C_TOKMST_EXENAME As String = "SeldaFen_M32.exe"
     ''' <summary>現場マスタ：プログラムID</summary>
     Private Const C_GENBAMST_PGID As String = "M33"
-    ''' <summary>現場マスタ：実行モジュール名</summary>
-    Private Const C_GENBAMST_EXENAME As String = "SeldaFen_M33.exe"
     ''' <summary>品名マスタ：プログラムID</summary>
     Private Const C_HINMST_PGID As String = "M52"
     ''' <summary>品名マスタ：実行モジュール名</summary>
-    Private Const C_HINMST_EXENAME As String = "SeldaFen_M52.exe"
+    Private Const C_HINMST_EXENAME As String = "FkHb_M52.exe"
     ''' <summary>機材運賃抽出一覧：プログラムID</summary>
     Private Const C_KIZAILST_PGID As String = "LG03"
-    ''' <summary>機材運賃抽出一覧：実行モジュール名</summary>
-    Private Const C_KIZAILST_EXENAME As String = "SeldaFen_LG03.exe"
     ''' <summary>予定一覧表：プログラムID</summary>
     Private Const C_YOTEILST_PGID As String = "LG01"
-    ''' <summary>予定一覧表：実行モジュール名</summary>
-    Private Const C_YOTEILST_EXENAME As String = "SeldaFen_LG01.exe"
     ''' <summary>納品一覧表：プログラムID</summary>
     Private Const C_NHNLST_PGID As String = "DL11"
     ''' <summary>受渡一覧表</summary>

@@ -72,19 +72,19 @@ Public Class DeliveryNoteForm
                         ' Size and position are applied only for a normal state, so bounds that
                         ' FormClosing saved while maximized are never reapplied.
                         If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", strWkTmp) = 0 And strWkTmp <> "" Then
-                            Me.Width = VB.CInt(strWkTmp)
+                            Me.Width = CInt(strWkTmp)
                         End If
 
                         If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", strWkTmp) = 0 And strWkTmp <> "" Then
-                            Me.Height = VB.CInt(strWkTmp)
+                            Me.Height = CInt(strWkTmp)
                         End If
 
                         If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenTop", strWkTmp) = 0 And strWkTmp <> "" Then
-                            Me.Top = VB.CInt(strWkTmp)
+                            Me.Top = CInt(strWkTmp)
                         End If
 
                         If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", strWkTmp) = 0 And strWkTmp <> "" Then
-                            Me.Left = VB.CInt(strWkTmp)
+                            Me.Left = CInt(strWkTmp)
                         End If
 
                     End If
@@ -150,7 +150,7 @@ Public Class DeliveryNoteForm
             Call FK04_SetCombo_Jigyou(True, strMsg, Me.cboJigyou) '事業所コンボ設定
             ' Reads m_Joken.JigyouCd, so m_Joken.Initialize and ReadIni_DL10 must run before this
             ' line.
-            Call FK04_GetComboSelectIndex(Me.cboJigyou, m_Joken.JigyouCd, True, -1, 0)
+            Call FK04_GetComboSelectIndex(Me.cboJigyou, m_Joken.BusinessCode, True, -1, 0)
             ' The upload key F7 and the WebReport filter box exist only with the WebReport option.
             ' Without it the box stays unchecked, so the search never applies that filter.
             If gunyWEB_REPORT_OPTION = genmWebReportOption.Ari Then
@@ -596,15 +596,15 @@ Public Class DeliveryNoteForm
             m_Joken.GenbaNm_Like = Me.txtGenbaNm.Text.Trim
 
             '追加条件設定
-            m_Joken.ChgYmdFr = Me.txtChgYmdFr.Text.Trim
-            m_Joken.ChgYmdTo = Me.txtChgYmdTo.Text.Trim
+            m_Joken.ChangeDateFrom = Me.txtChgYmdFr.Text.Trim
+            m_Joken.ChangeDateTo = Me.txtChgYmdTo.Text.Trim
             m_Joken.WRRenkeiOnly = chkWRRenkei.Checked
 
-            m_Joken.JyuNoFr = Me.txtJyuNoFr.Text.Trim
-            m_Joken.JyuNoTo = Me.txtJyuNoTo.Text.Trim
+            m_Joken.OrderNoFrom = Me.txtJyuNoFr.Text.Trim
+            m_Joken.OrderNoTo = Me.txtJyuNoTo.Text.Trim
             ' Reads the Tag of the selected office item. With nothing selected, SelectedItem is
             ' Nothing and the exception path reports it.
-            m_Joken.JigyouCd = CType(cboJigyou.SelectedItem.Tag, String).Trim()
+            m_Joken.BusinessCode = CType(cboJigyou.SelectedItem.Tag, String).Trim()
 
             If m_frmSyori IsNot Nothing Then
                 m_frmSyori.SetBarValue(1, 0, 0)
@@ -839,7 +839,7 @@ Public Class DeliveryNoteForm
             End If
 
             ' WebReport対象が全て未選択の場合はエラー
-            If Not m_Joken.WrNouhinSei And Not m_Joken.WrNouhinHikae And Not m_Joken.WrSyukka And Not m_Joken.WrJuryo Then
+            If Not m_Joken.WrNouhinSei And Not m_Joken.WrNouhinHikae And Not m_Joken.WrShippingEnabled And Not m_Joken.WrJuryo Then
                 strMsg = "詳細設定の「WebReport対象」のチェックのいずれかをONにしてください"
                 Exit Try
             End If
@@ -1102,8 +1102,8 @@ Public Class DeliveryNoteForm
                 ' Space and F4 both open the order lookup; only the first order picked is used.
                 Case Keys.Space, Keys.F4
                     e.Handled = True
-                    Call EndSansyo() '参照画面が出ていれば閉じる
-                    If ShowSansyo(Me, arySelectJyu, genmFK03InitialCond_SyukkaFl.Any, False, False, FK03Jyu.genmFK03JyuInitialCond_LogData.OutOfUse) = 0 Then
+                    Call FK03Jyu.EndSansyo() '参照画面が出ていれば閉じる
+                    If FK03Jyu.ShowSansyo(Me, arySelectJyu, genmFK03InitialCond_SyukkaFl.Any, False, False, FK03Jyu.genmFK03JyuInitialCond_LogData.OutOfUse) = 0 Then
                         myControl.Text = arySelectJyu(0).JYU_NO ' 選択された受注No
                     End If
             End Select

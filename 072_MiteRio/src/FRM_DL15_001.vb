@@ -72,21 +72,21 @@ Public Class FRM_DL15_001
 
             ' Width, height and position are restored only for the Normal state. A saved Maximized
             ' state skips them, and a saved Minimized state restores nothing.
-            If Com.Common.Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "WindowState", strGamenInfo) = 0 And strGamenInfo <> "" Then
+            If Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "WindowState", strGamenInfo) = 0 And strGamenInfo <> "" Then
                 'ini情報がすべてそろっているとき
                 If strGamenInfo = CStr(FormWindowState.Maximized) Then
                     Me.WindowState = FormWindowState.Maximized
                 ElseIf strGamenInfo <> CStr(FormWindowState.Minimized) Then
-                    If Com.Common.Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", strGamenInfo) = 0 And strGamenInfo <> "" Then
+                    If Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", strGamenInfo) = 0 And strGamenInfo <> "" Then
                         Me.Width = CInt(strGamenInfo)
                     End If
-                    If Com.Common.Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", strGamenInfo) = 0 And strGamenInfo <> "" Then
+                    If Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", strGamenInfo) = 0 And strGamenInfo <> "" Then
                         Me.Height = CInt(strGamenInfo)
                     End If
-                    If Com.Common.Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenTop", strGamenInfo) = 0 And strGamenInfo <> "" Then
+                    If Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenTop", strGamenInfo) = 0 And strGamenInfo <> "" Then
                         Me.Top = CInt(strGamenInfo)
                     End If
-                    If Com.Common.Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", strGamenInfo) = 0 And strGamenInfo <> "" Then
+                    If Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", strGamenInfo) = 0 And strGamenInfo <> "" Then
                         Me.Left = CInt(strGamenInfo)
                     End If
                 End If
@@ -95,17 +95,17 @@ Public Class FRM_DL15_001
             '印刷プレビューチェックON
             Me.chkPreview.Checked = True
             ' Preview stays on unless the ini value is exactly "0".
-            Call Com.Common.Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "Preview", strGamenInfo)
+            Call Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "Preview", strGamenInfo)
             If strGamenInfo = "0" Then
                 Me.chkPreview.Checked = False
             End If
 
             'エクセル様式設定
-            m_ExcelTemplateNm = "FkHb_ListFmt" & gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
-            m_chkInsatuOn(0) = m_chkInsatuSei
-            m_chkInsatuOn(1) = m_chkInsatuHikae
+            MDL_DL15_001.m_ExcelTemplateNm = "FkHb_ListFmt" & gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
+            MDL_DL15_001.m_chkInsatuOn(0) = m_chkInsatuSei
+            MDL_DL15_001.m_chkInsatuOn(1) = m_chkInsatuHikae
 
-            m_Joken.Initialize()
+            MDL_DL15_001.m_Joken.Initialize()
             Call ReadIni_DL15()
 
             ' On failure strErrMsg is set, so Finally shows it and marks the form Abort for the
@@ -143,7 +143,7 @@ Public Class FRM_DL15_001
             listCtl(0) = Me.cboJigyou
             FK04_SetCombo_Jigyou(True, strErrMsg, listCtl)
             ' This reselects the office saved in the ini conditions, if there is one.
-            FK04_GetComboSelectIndex(CObj(Me.cboJigyou), m_Joken.JigyouCd, True, -1, 0)
+            FK04_GetComboSelectIndex(CObj(Me.cboJigyou), MDL_DL15_001.m_Joken.JigyouCd, True, -1, 0)
 
             If gunyWEB_REPORT_OPTION = FKDef.genmWebReportOption.Ari Then
                 Me.chkWRRenkei.Visible = True
@@ -215,16 +215,16 @@ Public Class FRM_DL15_001
         Call FK01_WriteOpeLog("終了", "")
 
         '設定保存
-        Call Com.Common.Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
-        Call Com.Common.Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
-        Call Com.Common.Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
-        Call Com.Common.Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
-        Call Com.Common.Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
+        Call Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
+        Call Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
+        Call Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
+        Call Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
+        Call Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
         '印刷プレビュー
         If Me.chkPreview.Checked Then
-            Call Com.Common.Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "Preview", "1")
+            Call Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "Preview", "1")
         Else
-            Call Com.Common.Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "Preview", "0")
+            Call Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "Preview", "0")
         End If
 
         Call WriteIni_DL15()
@@ -376,11 +376,11 @@ Public Class FRM_DL15_001
 
             Me.spdBody.Visible = False
 
-            If m_frmSyori IsNot Nothing Then
+            If MDL_DL15_001.m_frmSyori IsNot Nothing Then
                 ' The form is created with the two stage labels used by the CountUp(0) and
                 ' CountUp(1) calls.
-                m_frmSyori = New FRM_COM09_001(Me, True, {"データ取得中", "データ表示中"})
-                m_frmSyori.SetBarValue(1, 0, 0)
+                MDL_DL15_001.m_frmSyori = New FRM_COM09_001(Me, True, {"データ取得中", "データ表示中"})
+                MDL_DL15_001.m_frmSyori.SetBarValue(1, 0, 0)
             End If
 
             rtn = ReadData()
@@ -392,8 +392,8 @@ Public Class FRM_DL15_001
                 '連携対象のみ表示がチェックされている場合
                 If Me.chkWRRenkei.Checked Then
                     '検索結果のデータテーブルをコピーし、データテーブルを空にする
-                    Dim dtFindData As DataTable = m_dtDenpyo.Copy()
-                    m_dtDenpyo.Clear()
+                    Dim dtFindData As DataTable = MDL_DL15_001.m_dtDenpyo.Copy()
+                    MDL_DL15_001.m_dtDenpyo.Clear()
 
                     rtn = ConnectToWebReportDB(strErrMsg)
                     If rtn <> 0 Then Exit Try
@@ -409,14 +409,14 @@ Public Class FRM_DL15_001
                             If rtn < 0 Then
                                 Exit Try
                             Else
-                                m_dtDenpyo.ImportRow(dtFindData.Rows(i))
+                                MDL_DL15_001.m_dtDenpyo.ImportRow(dtFindData.Rows(i))
                             End If
                         End If
                     Next
                 End If
             End If
 
-            If m_dtDenpyo.Rows.Count < 1 Then
+            If MDL_DL15_001.m_dtDenpyo.Rows.Count < 1 Then
                 strErrMsg = "集計結果は０件でした。"
 
                 Select Case True
@@ -430,12 +430,12 @@ Public Class FRM_DL15_001
                 End Select
 
                 Exit Try
-            ElseIf m_dtDenpyo.Rows.Count <> 0 Then
+            ElseIf MDL_DL15_001.m_dtDenpyo.Rows.Count <> 0 Then
                 ' For example, 1234 rows shows as "1,234 件".
-                Me.lblDataCnt.Text = m_dtDenpyo.Rows.Count.ToString("#,##0 件")
+                Me.lblDataCnt.Text = MDL_DL15_001.m_dtDenpyo.Rows.Count.ToString("#,##0 件")
 
-                If m_frmSyori IsNot Nothing Then
-                    m_frmSyori.SetBarValue(m_dtDenpyo.Rows.Count, 0, 0)
+                If MDL_DL15_001.m_frmSyori IsNot Nothing Then
+                    MDL_DL15_001.m_frmSyori.SetBarValue(MDL_DL15_001.m_dtDenpyo.Rows.Count, 0, 0)
                 End If
 
                 rtn = ShowData()
@@ -456,16 +456,16 @@ Public Class FRM_DL15_001
             End If
 
             ' The progress form is closed before the grid is handed to the user.
-            If m_frmSyori IsNot Nothing Then
+            If MDL_DL15_001.m_frmSyori IsNot Nothing Then
                 '処理中フォームが表示されたままになるので念のため閉じる
                 FK01_FncToTopGamen(Me.Handle, strErrMsg)
-                m_frmSyori.Close()
-                m_frmSyori = Nothing
+                MDL_DL15_001.m_frmSyori.Close()
+                MDL_DL15_001.m_frmSyori = Nothing
             End If
 
             ' For "not issued", or when SokudenDataNo is set, every row is selected. Otherwise
             ' only the first row is selected.
-            If rdoHakkoYet.Checked OrElse m_Joken.SokudenDataNo <> 0 Then
+            If rdoHakkoYet.Checked OrElse MDL_DL15_001.m_Joken.SokudenDataNo <> 0 Then
                 '未発行の場合は全選択に変更 20210427 
                 Call btnAllChoose_Click(Nothing, Nothing)
             Else
@@ -485,11 +485,11 @@ Public Class FRM_DL15_001
             ' Errors while closing the progress form are ignored so the form is always re-enabled
             ' below.
             Try
-                If m_frmSyori IsNot Nothing Then
+                If MDL_DL15_001.m_frmSyori IsNot Nothing Then
                     '処理中フォームが表示されたままになるので念のため閉じる
                     FK01_FncToTopGamen(Me.Handle, "")
-                    m_frmSyori.Close()
-                    m_frmSyori = Nothing
+                    MDL_DL15_001.m_frmSyori.Close()
+                    MDL_DL15_001.m_frmSyori = Nothing
                 End If
             Catch ex As Exception
 
@@ -587,42 +587,42 @@ Public Class FRM_DL15_001
         Try
             Select Case True
                 Case Me.rdoHakkoAll.Checked
-                    m_Joken.HakkoKbn = enmHakkoKbn.All
+                    MDL_DL15_001.m_Joken.HakkoKbn = enmHakkoKbn.All
                 Case Me.rdoHakkoYet.Checked
-                    m_Joken.HakkoKbn = enmHakkoKbn.Yet
+                    MDL_DL15_001.m_Joken.HakkoKbn = enmHakkoKbn.Yet
                 Case Me.rdoHakkoAlready.Checked
-                    m_Joken.HakkoKbn = enmHakkoKbn.Already
+                    MDL_DL15_001.m_Joken.HakkoKbn = enmHakkoKbn.Already
             End Select
 
-            m_Joken.DenYmdFr = Me.txtDenYmdFr.Text.Trim
-            m_Joken.DenYmdTo = Me.txtDenYmdTo.Text.Trim
+            MDL_DL15_001.m_Joken.DenYmdFr = Me.txtDenYmdFr.Text.Trim
+            MDL_DL15_001.m_Joken.DenYmdTo = Me.txtDenYmdTo.Text.Trim
             Call Me.txtTokskCd.CdCheck()            '20210423  得意先日本語検索の修正
-            m_Joken.TokskCd = Me.txtTokskCd.Text.Trim
-            m_Joken.GenbaNm_Like = Me.txtGenbaNm.Text.Trim
+            MDL_DL15_001.m_Joken.TokskCd = Me.txtTokskCd.Text.Trim
+            MDL_DL15_001.m_Joken.GenbaNm_Like = Me.txtGenbaNm.Text.Trim
 
-            m_Joken.ChgYmdFr = Me.txtChgYmdFr.Text.Trim
-            m_Joken.ChgYmdTo = Me.txtChgYmdTo.Text.Trim
-            m_Joken.WRRenkeiOnly = Me.chkWRRenkei.Checked
+            MDL_DL15_001.m_Joken.ChgYmdFr = Me.txtChgYmdFr.Text.Trim
+            MDL_DL15_001.m_Joken.ChgYmdTo = Me.txtChgYmdTo.Text.Trim
+            MDL_DL15_001.m_Joken.WRRenkeiOnly = Me.chkWRRenkei.Checked
 
-            m_Joken.DenNoFr = Me.txtDenNoFr.Text.Trim
-            m_Joken.DenNoTo = Me.txtDenNoTo.Text.Trim
+            MDL_DL15_001.m_Joken.DenNoFr = Me.txtDenNoFr.Text.Trim
+            MDL_DL15_001.m_Joken.DenNoTo = Me.txtDenNoTo.Text.Trim
             ' A selected office item is required here, and its Tag holds the code.
-            m_Joken.JigyouCd = CStr(Me.cboJigyou.SelectedItem.Tag).Trim
+            MDL_DL15_001.m_Joken.JigyouCd = CStr(Me.cboJigyou.SelectedItem.Tag).Trim
 
-            If m_frmSyori IsNot Nothing Then
-                m_frmSyori.SetBarValue(1, 0, 0)
+            If MDL_DL15_001.m_frmSyori IsNot Nothing Then
+                MDL_DL15_001.m_frmSyori.SetBarValue(1, 0, 0)
             End If
 
             ' Jumping to EXIT_TRY skips rtn = 0, so the caller gets -255. Finally runs first and
             ' shows the message.
-            If GetData_Denpyo(strErrMsg) < 0 Then GoTo EXIT_TRY
+            If MDL_DL15_001.GetData_Denpyo(strErrMsg) < 0 Then GoTo EXIT_TRY
 
-            If m_frmSyori IsNot Nothing Then
-                m_frmSyori.CountUp(0)
+            If MDL_DL15_001.m_frmSyori IsNot Nothing Then
+                MDL_DL15_001.m_frmSyori.CountUp(0)
                 System.Windows.Forms.Application.DoEvents()
                 ' DoEvents lets the progress form's Cancel click be seen. A cancel returns -255
                 ' with a message.
-                If m_frmSyori.CancelClicked Then
+                If MDL_DL15_001.m_frmSyori.CancelClicked Then
                     strErrMsg = "処理を中止しました。"
                     GoTo EXIT_TRY
                 End If
@@ -656,17 +656,17 @@ EXIT_TRY:
 
             With Me.spdBody_Sheet1
 
-                .RowCount = m_dtDenpyo.Rows.Count
+                .RowCount = MDL_DL15_001.m_dtDenpyo.Rows.Count
                 'セルスタイルは行数設定した後でないと適用できない為ここで設定
                 .Cells(0, 0, .RowCount - 1, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT
                 .Cells(0, enmCol.DenNo, .RowCount - 1, enmCol.DenNo).StyleName = C_STYLENAME_TEXT_RIGHT
 
                 Dim row As DataRow
-                For i As Integer = 0 To m_dtDenpyo.Rows.Count - 1
-                    row = m_dtDenpyo.Rows(i)
+                For i As Integer = 0 To MDL_DL15_001.m_dtDenpyo.Rows.Count - 1
+                    row = MDL_DL15_001.m_dtDenpyo.Rows(i)
 
-                    .Cells(i, enmCol.DenYmd).Text = Com.Common.Com06.Com06_DayFmt(row.Item("KENSYU_YMD").ToString)
-                    .Cells(i, enmCol.LeaseEndYmd).Text = Com.Common.Com06.Com06_DayFmt(row.Item("LEASE_END_YMD").ToString)
+                    .Cells(i, enmCol.DenYmd).Text = Com06.Com06_DayFmt(row.Item("KENSYU_YMD").ToString)
+                    .Cells(i, enmCol.LeaseEndYmd).Text = Com06.Com06_DayFmt(row.Item("LEASE_END_YMD").ToString)
                     .Cells(i, enmCol.DenNo).Text = row.Item("KENSYU_NO").ToString
                     ' The first name part is trimmed and joined to the second part with one space.
                     ' The second part keeps its own padding.
@@ -675,12 +675,12 @@ EXIT_TRY:
                     .Cells(i, enmCol.TanNm).Text = row.Item("TAN_RM").ToString
                     .Cells(i, enmCol.InpmanRm).Text = row.Item("INPMAN_RM").ToString
 
-                    If m_frmSyori IsNot Nothing Then
-                        m_frmSyori.CountUp(1)
+                    If MDL_DL15_001.m_frmSyori IsNot Nothing Then
+                        MDL_DL15_001.m_frmSyori.CountUp(1)
                         System.Windows.Forms.Application.DoEvents()
                         ' The cancel is checked once per row. Rows already filled stay in the
                         ' grid.
-                        If m_frmSyori.CancelClicked Then
+                        If MDL_DL15_001.m_frmSyori.CancelClicked Then
                             strErrMsg = "処理を中止しました。"
                             GoTo EXIT_TRY
                         End If
@@ -817,8 +817,8 @@ EXIT_TRY:
             Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
 
             'エクセルテンプレートファイルの存在チェック
-            If Com.Common.Com05.Com05_CheckFileExist(gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> 0 Then
-                strErrMsg = "デザインファイルがありません" & vbCrLf & "(" & gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
+            If Com05.Com05_CheckFileExist(gstrXlsDirNm & "\" & MDL_DL15_001.m_ExcelTemplateNm, False) <> 0 Then
+                strErrMsg = "デザインファイルがありません" & vbCrLf & "(" & gstrXlsDirNm & "\" & MDL_DL15_001.m_ExcelTemplateNm & ")"
                 GoTo EXIT_TRY
             End If
 
@@ -835,14 +835,14 @@ EXIT_TRY:
             End If
 
             ' Clone copies the columns only, so m_dtPrintOn starts empty with the same schema.
-            m_dtPrintOn = m_dtDenpyo.Clone()
+            MDL_DL15_001.m_dtPrintOn = MDL_DL15_001.m_dtDenpyo.Clone()
             For i As Int32 = 0 To listSelectedRange.Length - 1
                 For j As Int32 = 0 To listSelectedRange(i).RowCount - 1
                     ' This relies on grid row i being m_dtDenpyo row i, as ShowData fills them one
                     ' to one. Rows are added in the order the ranges were selected, not in grid
                     ' order.
                     Dim targetRowIndex As Int32 = listSelectedRange(i).Row + j
-                    m_dtPrintOn.ImportRow(m_dtDenpyo.Rows.Item(targetRowIndex))
+                    MDL_DL15_001.m_dtPrintOn.ImportRow(MDL_DL15_001.m_dtDenpyo.Rows.Item(targetRowIndex))
                 Next
             Next
 
@@ -853,8 +853,8 @@ EXIT_TRY:
             If GetData_Meisai_SeibiUri(strErrMsg) < 0 Then Exit Try
 
             ' This assumes the detail queries returned at least one row.
-            Call FK01.FK01_WriteOpeLog("ｱｯﾌﾟﾛｰﾄﾞ", "1行目の検収No: " & CStr(m_dtMeisai.Rows(0).Item("KENSYU_NO")).Trim &
-                                       ", " & "指定伝票件数: " & CStr(m_dtPrintOn.Rows.Count))
+            Call FK01.FK01_WriteOpeLog("ｱｯﾌﾟﾛｰﾄﾞ", "1行目の検収No: " & CStr(MDL_DL15_001.m_dtMeisai.Rows(0).Item("KENSYU_NO")).Trim &
+                                       ", " & "指定伝票件数: " & CStr(MDL_DL15_001.m_dtPrintOn.Rows.Count))
 
             ' Only the original form is set as the target, so the copy form is never uploaded.
             m_nowDocNm = nowDoc(0)  '対象帳票を先頭に設定する
@@ -872,11 +872,11 @@ EXIT_TRY:
                                 vbCrLf + objStackFrame.GetMethod().Name
         Finally
             Try
-                If m_frmSyori IsNot Nothing Then
+                If MDL_DL15_001.m_frmSyori IsNot Nothing Then
                     '処理中フォームが表示されたままになるので念のため閉じる
                     FK01_FncToTopGamen(Me.Handle, "")
-                    m_frmSyori.Close()
-                    m_frmSyori = Nothing
+                    MDL_DL15_001.m_frmSyori.Close()
+                    MDL_DL15_001.m_frmSyori = Nothing
                 End If
             Catch ex As Exception
             End Try
@@ -913,7 +913,7 @@ EXIT_TRY:
             End If
 
             ' At least one of the two outputs, original or copy, must be checked.
-            If Not m_chkInsatuOn(0).Checked AndAlso Not m_chkInsatuOn(1).Checked Then
+            If Not MDL_DL15_001.m_chkInsatuOn(0).Checked AndAlso Not MDL_DL15_001.m_chkInsatuOn(1).Checked Then
                 strErrMsg = "出力チェックのいずれかをONにしてください"
                 GoTo EXIT_TRY
             End If
@@ -923,13 +923,13 @@ EXIT_TRY:
             Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
 
             ' Clone copies the columns only, so m_dtPrintOn starts empty with the same schema.
-            m_dtPrintOn = m_dtDenpyo.Clone()
+            MDL_DL15_001.m_dtPrintOn = MDL_DL15_001.m_dtDenpyo.Clone()
             For i As Int32 = 0 To listSelectedRange.Length - 1
                 For j As Int32 = 0 To listSelectedRange(i).RowCount - 1
                     ' This relies on the same one-to-one row mapping as the upload. Rows follow
                     ' the order of the selection ranges.
                     Dim targetRowIndex As Int32 = listSelectedRange(i).Row + j
-                    m_dtPrintOn.ImportRow(m_dtDenpyo.Rows.Item(targetRowIndex))
+                    MDL_DL15_001.m_dtPrintOn.ImportRow(MDL_DL15_001.m_dtDenpyo.Rows.Item(targetRowIndex))
                 Next
             Next
 
@@ -938,8 +938,8 @@ EXIT_TRY:
 
             ' The log is written only after printing succeeds. The customer code of the first
             ' selected row is logged in lower case.
-            Call FK01_WriteOpeLog("発行", "1行目の得意先コード: " & CStr(m_dtPrintOn.Rows(0).Item("TOKSK_CD")).ToLowerInvariant &
-                                  ", " & "指定伝票件数: " & CStr(m_dtPrintOn.Rows.Count))
+            Call FK01_WriteOpeLog("発行", "1行目の得意先コード: " & CStr(MDL_DL15_001.m_dtPrintOn.Rows(0).Item("TOKSK_CD")).ToLowerInvariant &
+                                  ", " & "指定伝票件数: " & CStr(MDL_DL15_001.m_dtPrintOn.Rows.Count))
 
         Catch ex As Exception
             Dim objStackFrame As StackFrame = New StackTrace().GetFrame(0)
@@ -949,11 +949,11 @@ EXIT_TRY:
             ' jump to EXIT_TRY, because Finally still runs.
             Call FK01_SetDefaultPrinter(gstrDefaultPrinterNm)
             Try
-                If m_frmSyori IsNot Nothing Then
+                If MDL_DL15_001.m_frmSyori IsNot Nothing Then
                   '処理中フォームが表示されたままになるので念のため閉じる
                     FK01_FncToTopGamen(Me.Handle, "")
-                    m_frmSyori.Close()
-                    m_frmSyori = Nothing
+                    MDL_DL15_001.m_frmSyori.Close()
+                    MDL_DL15_001.m_frmSyori = Nothing
                 End If
             Catch ex As Exception
               '無視する ： タイミングによって既に閉じている事象も有り得る。

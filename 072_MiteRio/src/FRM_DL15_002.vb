@@ -129,13 +129,13 @@ Public Class FRM_DL15_002
             For idx = 0 To 1
                 Com05_IniSet(gstrMyPgIniFullPath,
                         Replace(Me.Name, "002", "001"),
-                        m_iniKeyPrinterNm(idx),
+                        MDL_DL15_001.m_iniKeyPrinterNm(idx),
                         Me.cboPrinter.SelectedItem.Text)
             Next
 
 
             '共有設定保存
-            WriteUnyo_Kyoyu()
+            MDL_DL15_001.WriteUnyo_Kyoyu()
 
             ' DialogResult is set before Close, so the caller sees OK and not Cancel.
             Me.DialogResult = Windows.Forms.DialogResult.OK
@@ -240,7 +240,7 @@ Public Class FRM_DL15_002
                 'Iniファイルにプリンター名が登録されている場合
                 If Com05_IniGet(gstrMyPgIniFullPath,
                            Replace(Me.Name, "002", "001"),
-                           m_iniKeyPrinterNm(idx),
+                           MDL_DL15_001.m_iniKeyPrinterNm(idx),
                            sValue) = 0 And sValue <> "" Then
 
                     ' The ini value is used only when the read returns 0 and the text is not
@@ -306,7 +306,7 @@ Public Class FRM_DL15_002
 
         Try
 
-            With m_Joken
+            With MDL_DL15_001.m_Joken
 
                 '数量印字（小数点全ゼロの場合）
                 Select Case .SurInjiDecZero
@@ -392,7 +392,7 @@ Public Class FRM_DL15_002
         Try
 
             ' Codes and the name pattern are trimmed, so blank input is saved as an empty string.
-            With m_Joken
+            With MDL_DL15_001.m_Joken
 
                 '数量印字（小数点全ゼロの場合）
                 Select Case True

@@ -76,7 +76,7 @@ Module BillingPrintModule
             WRRenkeiOnly = False
             ' The office defaults to the login office only when gunyKNSK_INIT_JIGYOU selects
             ' LoginJigyou; otherwise it starts empty.
-            If gunyKNSK_INIT_JIGYOU = Definitions.genmKnskInitJigyou.LoginJigyou Then
+            If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
                 JigyouCd = gstrInpJigyou 'ログイン事業所
             Else
                 JigyouCd = "" '初期値が無い項目

@@ -220,7 +220,7 @@ Partial Class InvoiceDetailSettingsForm
         Me.txtTokskBnr.orgLabelNm2 = Nothing
         Me.txtTokskBnr.orgLabelRm = Me.lblTokskBnrNm
         Me.txtTokskBnr.orgNeedKeyDownSansyo = True
-        Me.txtTokskBnr.orgNeedTanpinFl = Definitions.genmFindTapinFl.All
+        Me.txtTokskBnr.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
         Me.txtTokskBnr.orgNeedValidCheck = True
         Me.txtTokskBnr.orgNeedZaikoYou = False
         Me.txtTokskBnr.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
@@ -263,7 +263,7 @@ Partial Class InvoiceDetailSettingsForm
         Me.txtTanCd.orgLabelNm2 = Nothing
         Me.txtTanCd.orgLabelRm = Me.lblTikuNm
         Me.txtTanCd.orgNeedKeyDownSansyo = True
-        Me.txtTanCd.orgNeedTanpinFl = Definitions.genmFindTapinFl.All
+        Me.txtTanCd.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
         Me.txtTanCd.orgNeedValidCheck = True
         Me.txtTanCd.orgNeedZaikoYou = False
         Me.txtTanCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoOn

@@ -106,7 +106,7 @@ Public Class InvoiceDetailSettingsForm
                 ' The ini section is this form's Name with "002" replaced by "001", so
                 ' "FRM_DL18_002" reads and writes section "FRM_DL18_001". Renaming the form
                 ' changes the section, and InitPrinter must use the same derivation.
-                Call Com05_IniSet(AppFileHelper.gstrMyPgIniFullPath,
+                Call Com05_IniSet(FK01.gstrMyPgIniFullPath,
                     Replace(Me.Name, "002", "001"),
                     MDL_DL18_Main.m_iniKeyPrinterNm(index), m_cboPrinter(index).SelectedItem.Text)
             Next
@@ -174,7 +174,7 @@ Public Class InvoiceDetailSettingsForm
             For index = 0 To 1
                 Dim strName As String = ""
                 ' strName stays empty when the read fails or the value is blank.
-                If Com05_IniGet(AppFileHelper.gstrMyPgIniFullPath,
+                If Com05_IniGet(FK01.gstrMyPgIniFullPath,
                             Replace(Me.Name, "002", "001"),
                             MDL_DL18_Main.m_iniKeyPrinterNm(index), strPrinterFromIni) = 0 _
                     And strPrinterFromIni <> "" Then

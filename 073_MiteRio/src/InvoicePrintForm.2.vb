@@ -124,7 +124,7 @@ Partial Public Class InvoicePrintForm
             '事業所
             FK04_SetCombo_Jigyou(True, msg, Me.OfficeCombo)
             '他事業所照会不可 又は 初期値事業所＝ログイン事業所の場合、常に初期値事業所を設定する
-            If gstrInpYaku <> Definitions.genmYaku.OtherJigyoOK Or gunyKNSK_INIT_JIGYOU = Definitions.genmKnskInitJigyou.LoginJigyou Then
+            If gstrInpYaku <> FKDef.genmYaku.OtherJigyoOK Or gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
                 FK04_GetComboSelectIndex(CObj(Me.OfficeCombo), gstrInpJigyou, True, -1, 0)
             End If
 
@@ -162,7 +162,7 @@ Partial Public Class InvoicePrintForm
 
             ' F7 becomes the upload button only with the web-report option. The link checkbox
             ' always starts unchecked.
-            If gunyWEB_REPORT_OPTION = Definitions.genmWebReportOption.Ari Then
+            If gunyWEB_REPORT_OPTION = FKDef.genmWebReportOption.Ari Then
                 Me.chkWRRenkei.Visible = True
                 Me.chkWRRenkei.Enabled = True
                 Me.chkWRRenkei.Checked = False

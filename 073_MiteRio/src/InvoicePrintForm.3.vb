@@ -67,7 +67,7 @@ Partial Public Class InvoicePrintForm
                     SyoriBtnChg(SyoriBtnIdxCom.F5, SyoriBtnState.OutOfUse)
                     SyoriBtnChg(SyoriBtnIdxCom.F6, SyoriBtnState.CanUse)
                     ' F7 is offered only when the web report option is in use.
-                    If gunyWEB_REPORT_OPTION = Definitions.genmWebReportOption.Ari Then
+                    If gunyWEB_REPORT_OPTION = FKDef.genmWebReportOption.Ari Then
                         'WEB_REPORT使う
                         SyoriBtnChg(SyoriBtnIdxCom.F7, SyoriBtnState.CanUse)
                     Else
@@ -222,7 +222,7 @@ Partial Public Class InvoicePrintForm
             End If
 
             'WEB_REPORT使う場合、WEBユーザーがいない請求先を除外する
-            If gunyWEB_REPORT_OPTION = Definitions.genmWebReportOption.Ari AndAlso Me.chkWRRenkei.Checked Then
+            If gunyWEB_REPORT_OPTION = FKDef.genmWebReportOption.Ari AndAlso Me.chkWRRenkei.Checked Then
                 ' The rows are copied first because the shared table is cleared and then rebuilt
                 ' in place from this copy. If the connection below fails, the search ends with the
                 ' table empty.
@@ -588,11 +588,11 @@ Partial Public Class InvoicePrintForm
                     .Cells(i, 9).Value = CDec(row("KONZAN"))
 
                     '   請求締日
-                    .Cells(i, 10).Text = DateUtil.Com06_DayFmt(CStr(row("SEIQ_SIM_YMD")))
+                    .Cells(i, 10).Text = Com06.Com06_DayFmt(CStr(row("SEIQ_SIM_YMD")))
                     ' This is a text comparison, so both values must be digit strings of the same
                     ' width. Rows whose closing date sorts before the value derived from the
                     ' chosen closing date are shown in orange-red.
-                    If CStr(row("SEIQ_SIM_YMD")) < DateUtil.Com06_DDto99(m_Joken.SimeYmd) Then
+                    If CStr(row("SEIQ_SIM_YMD")) < Com06.Com06_DDto99(m_Joken.SimeYmd) Then
                         .Rows(i).ForeColor = Color.OrangeRed
                     End If
 

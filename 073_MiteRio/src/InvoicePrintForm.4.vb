@@ -50,16 +50,16 @@ Partial Public Class InvoicePrintForm
 
             ' The template is checked before any temp files or data are touched, so a missing
             ' template leaves nothing half done.
-            If CommonUtility.Com05_CheckFileExist(AppFileHelper.gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> 0 Then
+            If Com05.Com05_CheckFileExist(FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> 0 Then
                 WW_MsgID = "デザインファイルがありません" & vbCrLf & _
-                            "(" & AppFileHelper.gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
+                            "(" & FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
                 Exit Sub
             End If
 
 
             ' WRUploadTempファイルに請求書（正）、請求書（控）を入れる
 
-            WW_DocDirNm = AppFileHelper.gstrMyTmpDirNm & "\WRUploadTemp"
+            WW_DocDirNm = FK01.gstrMyTmpDirNm & "\WRUploadTemp"
             ' Old files are removed on every run so the folder holds only this run's output before
             ' the upload.
             If Directory.Exists(WW_DocDirNm) Then
@@ -100,13 +100,13 @@ Partial Public Class InvoicePrintForm
             End If
 
             ' Rows(0) is always present here, because an empty selection returns earlier.
-            AppFileHelper.FK01_WriteOpeLog("ｱｯﾌﾟﾛｰﾄﾞ", "締切日: " & Me.txtSimeDate.Text & ", 1行目の請求先コード: " & CStr(m_dtPrintOn.Rows(0)("SEQSK_CD")) & ", 指定伝票件数: " & m_dtPrintOn.Rows.Count)
+            FK01.FK01_WriteOpeLog("ｱｯﾌﾟﾛｰﾄﾞ", "締切日: " & Me.txtSimeDate.Text & ", 1行目の請求先コード: " & CStr(m_dtPrintOn.Rows(0)("SEQSK_CD")) & ", 指定伝票件数: " & m_dtPrintOn.Rows.Count)
 
             '画面右上の処理中がされる対応 2021/02/14------ START
             Try
                 ' Closing the progress form is wrapped so that a failure there cannot stop the
                 ' output that follows.
-                AppFileHelper.FK01_FncToTopGamen(Me.Handle, "")
+                FK01.FK01_FncToTopGamen(Me.Handle, "")
 
                 m_frmSyori.Close() 'Dispose
                 m_frmSyori = Nothing
@@ -144,7 +144,7 @@ Partial Public Class InvoicePrintForm
         Finally
             '画面右上の処理中がされる対応 2021/02/07------ START
             Try
-                AppFileHelper.FK01_FncToTopGamen(Me.Handle, "")
+                FK01.FK01_FncToTopGamen(Me.Handle, "")
 
                 If Not m_frmSyori Is Nothing Then
                     m_frmSyori.Close()
@@ -230,7 +230,7 @@ Partial Public Class InvoicePrintForm
             '画面右上の処理中がされる対応 2021/02/07------ START
 
             Try
-                AppFileHelper.FK01_FncToTopGamen(Me.Handle, "")
+                FK01.FK01_FncToTopGamen(Me.Handle, "")
 
                 If Not m_frmSyori Is Nothing Then
                     m_frmSyori.Close()
@@ -281,9 +281,9 @@ Partial Public Class InvoicePrintForm
             Me.Enabled = False
             Me.Cursor = Cursors.WaitCursor
 
-            If CommonUtility.Com05_CheckFileExist(AppFileHelper.gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> 0 Then
+            If Com05.Com05_CheckFileExist(FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> 0 Then
                 WW_MsgID = "デザインファイルがありません" & vbCrLf & _
-                            "(" & AppFileHelper.gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
+                            "(" & FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
                 Exit Sub
             End If
 
@@ -319,11 +319,11 @@ Partial Public Class InvoicePrintForm
                 Exit Sub
             End If
 
-            AppFileHelper.FK01_WriteOpeLog("発行", "締切日: " & Me.txtSimeDate.Text & ", 1行目の請求先コード: " & CStr(m_dtPrintOn.Rows(0)("SEQSK_CD")).Trim & ", 指定請求先件数: " & m_dtPrintOn.Rows.Count)
+            FK01.FK01_WriteOpeLog("発行", "締切日: " & Me.txtSimeDate.Text & ", 1行目の請求先コード: " & CStr(m_dtPrintOn.Rows(0)("SEQSK_CD")).Trim & ", 指定請求先件数: " & m_dtPrintOn.Rows.Count)
 
             '画面右上の処理中がされる対応 2021/02/14------ START
             Try
-                AppFileHelper.FK01_FncToTopGamen(Me.Handle, "")
+                FK01.FK01_FncToTopGamen(Me.Handle, "")
 
                 m_frmSyori.Close() 'Dispose
                 m_frmSyori = Nothing
@@ -348,7 +348,7 @@ Partial Public Class InvoicePrintForm
 
                     'プリンター選択
                     '★修正　2011/05/19 Start
-                    AppFileHelper.FK01_SetDefaultPrinter(WW_PrinterNm(iii)) '印刷前にプリンタを設定する
+                    FK01.FK01_SetDefaultPrinter(WW_PrinterNm(iii)) '印刷前にプリンタを設定する
 
                     '------------------------------------------
                     '　印刷処理
@@ -358,7 +358,7 @@ Partial Public Class InvoicePrintForm
                     End If
 
                     'プレビュー
-                    Dim prevFrm As New FRM_COM01_Preview(m_nowDocNm, AppFileHelper.gstrMyTmpDirNm + "\" + m_nowDocNm, WW_PrinterNm(iii), False)
+                    Dim prevFrm As New FRM_COM01_Preview(m_nowDocNm, FK01.gstrMyTmpDirNm + "\" + m_nowDocNm, WW_PrinterNm(iii), False)
                     ' The document is fetched by the same name that was set in m_nowDocNm before
                     ' PrintData.
                     prevFrm.SetDocument(XlsxReport1.GetDocument(m_nowDocNm))
@@ -393,11 +393,11 @@ Partial Public Class InvoicePrintForm
 
         Finally
             '★修正　2011/06/23 Start
-            AppFileHelper.FK01_SetDefaultPrinter(AppFileHelper.gstrDefaultPrinterNm)
+            FK01.FK01_SetDefaultPrinter(FK01.gstrDefaultPrinterNm)
             '★修正　2011/06/23 End
             '画面右上の処理中がされる対応 2021/02/07------ START
             Try
-                AppFileHelper.FK01_FncToTopGamen(Me.Handle, "")
+                FK01.FK01_FncToTopGamen(Me.Handle, "")
 
                 If Not m_frmSyori Is Nothing Then
                     m_frmSyori.Close()
@@ -444,9 +444,9 @@ Partial Public Class InvoicePrintForm
             Me.Enabled = False
             Me.Cursor = Cursors.WaitCursor
 
-            If CommonUtility.Com05_CheckFileExist(AppFileHelper.gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> 0 Then
+            If Com05.Com05_CheckFileExist(FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> 0 Then
                 WW_MsgID = "デザインファイルがありません" & vbCrLf & _
-                            "(" & AppFileHelper.gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
+                            "(" & FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
                 Exit Sub
             End If
 
@@ -456,7 +456,7 @@ Partial Public Class InvoicePrintForm
             Dim cvPath As String = ""
             ' The last saved folder is reused only when the ini read returns 0 and the value is
             ' not empty. Otherwise the dialog opens at the desktop root.
-            If CommonUtility.Com05_IniGet(AppFileHelper.gstrMyPgIniFullPath, Me.Name, "PDFPath", cvPath) = 0 And cvPath <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "PDFPath", cvPath) = 0 And cvPath <> "" Then
                 FolderBrowser.SelectedPath = cvPath
             Else
                 FolderBrowser.SelectedPath = ""
@@ -470,7 +470,7 @@ Partial Public Class InvoicePrintForm
 
             ' The folder is stored under this form's name as soon as the dialog returns OK, even
             ' if generation fails afterwards.
-            CommonUtility.Com05_IniSet(AppFileHelper.gstrMyPgIniFullPath, Me.Name, "PDFPath", FolderBrowser.SelectedPath)
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "PDFPath", FolderBrowser.SelectedPath)
 
             m_dtPrintOn = gdtFK26_Seqsk.Clone
             For i As Integer = 0 To WW_SpRange.Length - 1
@@ -496,11 +496,11 @@ Partial Public Class InvoicePrintForm
                 Exit Sub
             End If
 
-            AppFileHelper.FK01_WriteOpeLog("PDF発行", "締切日: " & Me.txtSimeDate.Text & ", 1行目の請求先コード: " & CStr(m_dtPrintOn.Rows(0)("SEQSK_CD")) & ", 指定伝票件数: " & m_dtPrintOn.Rows.Count)
+            FK01.FK01_WriteOpeLog("PDF発行", "締切日: " & Me.txtSimeDate.Text & ", 1行目の請求先コード: " & CStr(m_dtPrintOn.Rows(0)("SEQSK_CD")) & ", 指定伝票件数: " & m_dtPrintOn.Rows.Count)
 
             '画面右上の処理中がされる対応 2021/02/14------ START
             Try
-                AppFileHelper.FK01_FncToTopGamen(Me.Handle, "")
+                FK01.FK01_FncToTopGamen(Me.Handle, "")
 
                 m_frmSyori.Close() 'Dispose
                 m_frmSyori = Nothing
@@ -551,7 +551,7 @@ Partial Public Class InvoicePrintForm
         Finally
             '画面右上の処理中がされる対応 2021/02/07------ START
             Try
-                AppFileHelper.FK01_FncToTopGamen(Me.Handle, "")
+                FK01.FK01_FncToTopGamen(Me.Handle, "")
 
                 If Not m_frmSyori Is Nothing Then
                     m_frmSyori.Close()

@@ -174,7 +174,7 @@ Partial Public Class InvoicePrintForm
                             strZenkaiNmKm <> CStr(_seqskRow("NYUKIN_GRP_KBN")).Trim Then
 
                             Dim seqsyoSetDr() As DataRow = m_dtPrintOn.Select("Sumi = 0 AND " &
-                                                                            "NYUKIN_GRP_KBN ='" & DateUtil.Com06_ForSql(CStr(_seqskRow("NYUKIN_GRP_KBN")).Trim, False) & "'",
+                                                                            "NYUKIN_GRP_KBN ='" & Com06.Com06_ForSql(CStr(_seqskRow("NYUKIN_GRP_KBN")).Trim, False) & "'",
                                                                             "SEQSK_CD ASC")
                             If seqsyoSetDr.Length > 1 Then
                                 If m_Joken.chkGokeiSeiqsyo Then
@@ -402,7 +402,7 @@ UPLOAD_WR_DENPYO_END:
                 If m_chkInsatuOn(i).Checked Then
                     Dim intErr As Boolean = False
                     '印刷プリンタ取得
-                    CommonUtility.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, m_iniKeyPrinterNm(i), strPrinterNm)
+                    Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, m_iniKeyPrinterNm(i), strPrinterNm)
                     strRtnPrinterNm = Com02_CheckWanPrinter(strPrinterNm, strWanPrinterNm, intErr)
 
                     '同じならOK
@@ -503,7 +503,7 @@ CheckZenkaiPritner_END:
                             strZenkaiNmKm <> CStr(_seqskRow("NYUKIN_GRP_KBN")).Trim Then
 
                         Dim seqsyoSetDr() As DataRow = m_dtPrintOn.Select("Sumi = 0 AND " &
-                                                                            "NYUKIN_GRP_KBN ='" & DateUtil.Com06_ForSql(CStr(_seqskRow("NYUKIN_GRP_KBN")).Trim, False) & "'",
+                                                                            "NYUKIN_GRP_KBN ='" & Com06.Com06_ForSql(CStr(_seqskRow("NYUKIN_GRP_KBN")).Trim, False) & "'",
                                                                             "SEQSK_CD ASC")
                         If seqsyoSetDr.Length > 1 Then
                             If Print_GokeiSeq(CStr(_seqskRow("NYUKIN_GRP_KBN")).Trim, seqsyoSetDr) < 0 Then

@@ -229,8 +229,8 @@ bye:
                         ' Only in this mode is the billing-time tax from SeqZei added per site.
                         ' For example, sales tax 0 plus SeqZei tax 1,000 gives the site 1,000 tax.
                         ' In other modes the site totals hold sales rows only.
-                        If m_SeiqNow.tokskTaxProcFl = Definitions.genmTaxProcFl.Seqsk AndAlso
-                           m_SeiqNow.tokskTaxGenbaBetu = Definitions.genmTaxGenbaBetu.chkOn Then     '現場毎有りの場合のみ請求時消費税は現場別にセット
+                        If m_SeiqNow.tokskTaxProcFl = FKDef.genmTaxProcFl.Seqsk AndAlso
+                           m_SeiqNow.tokskTaxGenbaBetu = FKDef.genmTaxGenbaBetu.chkOn Then     '現場毎有りの場合のみ請求時消費税は現場別にセット
 
                             '前受入金データより集計
                             Dim drsZei() As DataRow = m_dsFK26_Seqsyo.Tables("SeqZei").Select("SEQSK_CD = '" & m_SeiqNow.SeqskCd &
@@ -653,7 +653,7 @@ bye:
             PO_ErrMsg = ""
 
             '消費税取引先指定の場合、減額データ(2)で計上されたの消費税を出力する。
-            If m_SeiqNow.tokskTaxProcFl = Definitions.genmTaxProcFl.Seqsk Then
+            If m_SeiqNow.tokskTaxProcFl = FKDef.genmTaxProcFl.Seqsk Then
                 ' In per-customer tax mode only DENKU_CD 991 rows are summed. If there are none,
                 ' no row is printed and the method still returns 0.
                 drUriZei = m_dsFK26_Seqsyo.Tables("SeqZei").Select("SEQSK_CD = '" & m_SeiqNow.SeqskCd & "' AND DENKU_CD = '991'")
@@ -682,11 +682,11 @@ bye:
 
                 ' Other tax modes instead print a grand total row from the customer sums built in
                 ' SetTokskGenbaInfo.
-                If m_SeiqNow.tokskTaxProcFl <> Definitions.genmTaxProcFl.Seqsk Then
+                If m_SeiqNow.tokskTaxProcFl <> FKDef.genmTaxProcFl.Seqsk Then
                     .Cell("**現場内訳", 0, m_SeiqNow.cy).Value = "合  計"                                      '現場名
-                    .Cell("**現場税抜", 0, m_SeiqNow.cy).Value = DateUtil.ToCurrency(m_SeiqNow.seqskKeiNuki.ToString)    '現場計（税抜）
-                    .Cell("**現場消費税", 0, m_SeiqNow.cy).Value = DateUtil.ToCurrency(m_SeiqNow.seqskKeiZei.ToString)  '消費税計
-                    .Cell("**現場合計", 0, m_SeiqNow.cy).Value = DateUtil.ToCurrency((m_SeiqNow.seqskKeiNuki + m_SeiqNow.seqskKeiZei).ToString)    '現場計（税込）
+                    .Cell("**現場税抜", 0, m_SeiqNow.cy).Value = Com06.ToCurrency(m_SeiqNow.seqskKeiNuki.ToString)    '現場計（税抜）
+                    .Cell("**現場消費税", 0, m_SeiqNow.cy).Value = Com06.ToCurrency(m_SeiqNow.seqskKeiZei.ToString)  '消費税計
+                    .Cell("**現場合計", 0, m_SeiqNow.cy).Value = Com06.ToCurrency((m_SeiqNow.seqskKeiNuki + m_SeiqNow.seqskKeiZei).ToString)    '現場計（税込）
                 Else
                     Dim curIkkatuZei As Decimal : curIkkatuZei = 0
                     For i As Integer = 0 To drUriZei.Length - 1
@@ -694,11 +694,11 @@ bye:
                     Next
                     '摘要=請求時消費税
                     .Cell("**現場内訳", 0, m_SeiqNow.cy).Value = "請求時消費税"
-                    .Cell("**現場消費税", 0, m_SeiqNow.cy).Value = DateUtil.ToCurrency(curIkkatuZei)              '消費税計
+                    .Cell("**現場消費税", 0, m_SeiqNow.cy).Value = Com06.ToCurrency(curIkkatuZei)              '消費税計
                     ' This row leaves the tax-excluded cell empty, and the total adds only the
                     ' billing-time tax to the tax-excluded sum. For example, 100,000 and 10,000
                     ' print 110,000.
-                    .Cell("**現場合計", 0, m_SeiqNow.cy).Value = DateUtil.ToCurrency(m_SeiqNow.seqskKeiNuki + curIkkatuZei)    '現場計（税込）
+                    .Cell("**現場合計", 0, m_SeiqNow.cy).Value = Com06.ToCurrency(m_SeiqNow.seqskKeiNuki + curIkkatuZei)    '現場計（税込）
                 End If
 
             End With

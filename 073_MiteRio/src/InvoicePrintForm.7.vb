@@ -44,7 +44,7 @@ Partial Public Class InvoicePrintForm
                 '明細・日付
                 '--伝区のR/Cコードに応じて処理振り分け--
 
-                .Cell("**日付", 0, m_SeiqNow.cy).Value = DateUtil.ToYMDFormat(PI_dr.Item("SORT_YMD").ToString, DateUtil.FORMAT_DATE_TYPE.DOT_MD)
+                .Cell("**日付", 0, m_SeiqNow.cy).Value = Com06.ToYMDFormat(PI_dr.Item("SORT_YMD").ToString, Com06.FORMAT_DATE_TYPE.DOT_MD)
 
                 ' For aggregated rental lines with an empty HinNm, the item name cell stays blank.
                 If PI_isRentSyukei Then
@@ -114,8 +114,8 @@ Partial Public Class InvoicePrintForm
                 '請求期間から印刷を行う
                 '保証期間の判断
                 Dim boolPrintHosyou As Boolean = False
-                Select Case CType(PI_dr.Item("HOSYO_SEIQ_FL"), Definitions.genmHosyoSeqFl)
-                    Case Definitions.genmHosyoSeqFl.Syu
+                Select Case CType(PI_dr.Item("HOSYO_SEIQ_FL"), FKDef.genmHosyoSeqFl)
+                    Case FKDef.genmHosyoSeqFl.Syu
                         ' Prints the guarantee note only when guarantee days are nonzero and both
                         ' period ends are blank. In that case the billing period is not printed.
                         If CType(PI_dr.Item("HOSYO_TEKIYOU_NISSU"), Decimal) <> 0 _
@@ -130,28 +130,28 @@ Partial Public Class InvoicePrintForm
                 Else
                     ' KIKAN_FROM alone decides whether the period is printed.
                     If PI_dr.Item("KIKAN_FROM").ToString.Trim <> "" Then
-                        .Cell("**請求期間", 0, m_SeiqNow.cy).Value = DateUtil.ToYMDFormat(PI_dr.Item("KIKAN_FROM").ToString, DateUtil.FORMAT_DATE_TYPE.SLASH_MD) &
+                        .Cell("**請求期間", 0, m_SeiqNow.cy).Value = Com06.ToYMDFormat(PI_dr.Item("KIKAN_FROM").ToString, Com06.FORMAT_DATE_TYPE.SLASH_MD) &
                             "～" &
-                            DateUtil.ToYMDFormat(PI_dr.Item("KIKAN_TO").ToString, DateUtil.FORMAT_DATE_TYPE.SLASH_MD)
+                            Com06.ToYMDFormat(PI_dr.Item("KIKAN_TO").ToString, Com06.FORMAT_DATE_TYPE.SLASH_MD)
                     End If
                 End If
 
-                Select Case CType(PI_dr.Item("HIN_SYU_BNR"), Definitions.genmHinSyuBnr)
+                Select Case CType(PI_dr.Item("HIN_SYU_BNR"), FKDef.genmHinSyuBnr)
 
-                    Case Definitions.genmHinSyuBnr.Rent_Ikkatu
+                    Case FKDef.genmHinSyuBnr.Rent_Ikkatu
                         '一括請求は、月、日数くり返し不可の為
                         If CInt(PI_dr.Item("NISSU")) <> 0 Then
                             ' A zero day count leaves the cell blank.
                             .Cell(("**請求日数"), 0, m_SeiqNow.cy).Value = CInt(PI_dr.Item("NISSU"))
                         End If
                         '月レンタル
-                    Case Definitions.genmHinSyuBnr.Rent_TukigimeHiwariNew
+                    Case FKDef.genmHinSyuBnr.Rent_TukigimeHiwariNew
                         '保証のみの請求の場合
                         If CType(PI_dr.Item("TUKISU"), Decimal) = 1 AndAlso CType(PI_dr.Item("HOSYO_NISSU"), Decimal) <> 0 Then
                             ' Guarantee-only billing: TUKISU is 1 and HOSYO_NISSU is nonzero. Flag
                             ' values other than Syu and Nyu print nothing here.
-                            Select Case CType(PI_dr.Item("HOSYO_SEIQ_FL"), Definitions.genmHosyoSeqFl)
-                                Case Definitions.genmHosyoSeqFl.Syu
+                            Select Case CType(PI_dr.Item("HOSYO_SEIQ_FL"), FKDef.genmHosyoSeqFl)
+                                Case FKDef.genmHosyoSeqFl.Syu
                                     ' Exactly 30 guarantee days prints as one guarantee month.
                                     If CType(PI_dr.Item("HOSYO_NISSU"), Decimal) = 30 Then
                                         .Cell(("**請求日数"), 0, m_SeiqNow.cy).Value = "保証 1月"
@@ -159,7 +159,7 @@ Partial Public Class InvoicePrintForm
                                         ' In this branch TUKISU is 1, so this always prints "1ヶ月".
                                         .Cell(("**請求日数"), 0, m_SeiqNow.cy).Value = CType(PI_dr.Item("TUKISU"), Integer) & "ヶ月"
                                     End If
-                                Case Definitions.genmHosyoSeqFl.Nyu
+                                Case FKDef.genmHosyoSeqFl.Nyu
                                     If CType(PI_dr.Item("HOSYO_NISSU"), Decimal) = 30 Then
                                         .Cell(("**請求日数"), 0, m_SeiqNow.cy).Value = "保証 1月"
                                     Else
@@ -172,8 +172,8 @@ Partial Public Class InvoicePrintForm
                                 '月のレンタルのある場合
                                 .Cell(("**請求日数"), 0, m_SeiqNow.cy).Value = CType(PI_dr.Item("TUKISU"), Integer) & "ヶ月"
                             Else
-                                Select Case CType(PI_dr.Item("HOSYO_SEIQ_FL"), Definitions.genmHosyoSeqFl)
-                                    Case Definitions.genmHosyoSeqFl.Syu
+                                Select Case CType(PI_dr.Item("HOSYO_SEIQ_FL"), FKDef.genmHosyoSeqFl)
+                                    Case FKDef.genmHosyoSeqFl.Syu
                                         ' The Syu case checks HAIT_YMD and the Nyu case checks
                                         ' HENK_YMD. The guarantee prefix is added only when that
                                         ' date is set and NISSU equals HOSYO_NISSU.
@@ -182,7 +182,7 @@ Partial Public Class InvoicePrintForm
                                         Else
                                             .Cell(("**請求日数"), 0, m_SeiqNow.cy).Value = CType(PI_dr.Item("NISSU"), String)
                                         End If
-                                    Case Definitions.genmHosyoSeqFl.Nyu
+                                    Case FKDef.genmHosyoSeqFl.Nyu
                                         If CStr(PI_dr.Item("HENK_YMD")).Trim <> "" AndAlso CType(PI_dr.Item("NISSU"), Decimal) = CType(PI_dr.Item("HOSYO_NISSU"), Decimal) Then
                                             .Cell(("**請求日数"), 0, m_SeiqNow.cy).Value = "保証 " & CType(PI_dr.Item("NISSU"), String)
                                         Else
@@ -197,21 +197,21 @@ Partial Public Class InvoicePrintForm
                         End If
 
                     ' This kind leaves the days/months cell empty.
-                    Case Definitions.genmHinSyuBnr.Rent_TukigimeOnly
+                    Case FKDef.genmHinSyuBnr.Rent_TukigimeOnly
 
                     Case Else
                         If CType(PI_dr.Item("TUKISU"), Decimal) > 0 Then
                             '月のレンタルのある場合
                             .Cell(("**請求日数"), 0, m_SeiqNow.cy).Value = CType(PI_dr.Item("TUKISU"), Integer) & "ヶ月"
                         Else
-                            Select Case CType(PI_dr.Item("HOSYO_SEIQ_FL"), Definitions.genmHosyoSeqFl)
-                                Case Definitions.genmHosyoSeqFl.Syu
+                            Select Case CType(PI_dr.Item("HOSYO_SEIQ_FL"), FKDef.genmHosyoSeqFl)
+                                Case FKDef.genmHosyoSeqFl.Syu
                                     If CStr(PI_dr.Item("HAIT_YMD")).Trim <> "" AndAlso CType(PI_dr.Item("NISSU"), Decimal) = CType(PI_dr.Item("HOSYO_NISSU"), Decimal) Then
                                         .Cell(("**請求日数"), 0, m_SeiqNow.cy).Value = "保証 " & CType(PI_dr.Item("NISSU"), String)
                                     Else
                                         .Cell(("**請求日数"), 0, m_SeiqNow.cy).Value = CType(PI_dr.Item("NISSU"), String)
                                     End If
-                                Case Definitions.genmHosyoSeqFl.Nyu
+                                Case FKDef.genmHosyoSeqFl.Nyu
                                     If CStr(PI_dr.Item("HENK_YMD")).Trim <> "" AndAlso CType(PI_dr.Item("NISSU"), Decimal) = CType(PI_dr.Item("HOSYO_NISSU"), Decimal) Then
                                         .Cell(("**請求日数"), 0, m_SeiqNow.cy).Value = "保証 " & CType(PI_dr.Item("NISSU"), String)
                                     Else
@@ -231,18 +231,18 @@ Partial Public Class InvoicePrintForm
                 If CDec(PI_dr.Item("SUR")) <> 0 Then
                     Select Case MDL_DL18_Main.m_Joken.SurInjiDecZero
                         Case BillingPrintModule.enmInjiDecimalZero.Zero                       '-印字したい
-                            .Cell(("**明細_数量"), 0, m_SeiqNow.cy).Value = DateUtil.ToCurrency(DateUtil.ToEffectiveDigit_Zero(PI_dr.Item("SUR").ToString, AppFileHelper.gKetaSUR_SYOSU_DISP))
+                            .Cell(("**明細_数量"), 0, m_SeiqNow.cy).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(PI_dr.Item("SUR").ToString, FK01.gKetaSUR_SYOSU_DISP))
                         Case BillingPrintModule.enmInjiDecimalZero.Space
-                            .Cell(("**明細_数量"), 0, m_SeiqNow.cy).Value = DateUtil.ToCurrency(DateUtil.ToEffectiveDigit(PI_dr.Item("SUR").ToString, AppFileHelper.gKetaSUR_SYOSU_DISP))
+                            .Cell(("**明細_数量"), 0, m_SeiqNow.cy).Value = Com06.ToCurrency(Com06.ToEffectiveDigit(PI_dr.Item("SUR").ToString, FK01.gKetaSUR_SYOSU_DISP))
                         Case Else
                             ' With zero decimal places there is no fraction to trim. TrimEnd("0")
                             ' would cut integer zeros, turning "100" into "1".
-                            If AppFileHelper.gKetaSUR_SYOSU_DISP = 0 Then
-                                .Cell(("**明細_数量"), 0, m_SeiqNow.cy).Value = DateUtil.ToCurrency(DateUtil.ToEffectiveDigit_Zero(PI_dr.Item("SUR").ToString, AppFileHelper.gKetaSUR_SYOSU_DISP))
+                            If FK01.gKetaSUR_SYOSU_DISP = 0 Then
+                                .Cell(("**明細_数量"), 0, m_SeiqNow.cy).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(PI_dr.Item("SUR").ToString, FK01.gKetaSUR_SYOSU_DISP))
                             Else
                                 ' Drops trailing fraction zeros and then a bare dot: "1,000.50"
                                 ' becomes "1,000.5", and "2.00" becomes "2".
-                                .Cell(("**明細_数量"), 0, m_SeiqNow.cy).Value = DateUtil.ToCurrency(DateUtil.ToEffectiveDigit_Zero(PI_dr.Item("SUR").ToString, AppFileHelper.gKetaSUR_SYOSU_DISP)).TrimEnd("0"c).TrimEnd("."c)
+                                .Cell(("**明細_数量"), 0, m_SeiqNow.cy).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(PI_dr.Item("SUR").ToString, FK01.gKetaSUR_SYOSU_DISP)).TrimEnd("0"c).TrimEnd("."c)
                             End If
                     End Select
                 End If
@@ -256,16 +256,16 @@ Partial Public Class InvoicePrintForm
                 If CDec(PI_dr.Item("TANKA")) <> 0 Then
                     Select Case MDL_DL18_Main.m_Joken.TankaInjiDecZero
                         Case BillingPrintModule.enmInjiDecimalZero.Zero
-                            .Cell(("**明細_単価"), 0, m_SeiqNow.cy).Value = DateUtil.ToCurrency(DateUtil.ToEffectiveDigit_Zero(PI_dr.Item("TANKA").ToString, AppFileHelper.gKetaTANKA_SYOSU_DISP))
+                            .Cell(("**明細_単価"), 0, m_SeiqNow.cy).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(PI_dr.Item("TANKA").ToString, FK01.gKetaTANKA_SYOSU_DISP))
                         Case BillingPrintModule.enmInjiDecimalZero.Space
-                            .Cell(("**明細_単価"), 0, m_SeiqNow.cy).Value = DateUtil.ToCurrency(DateUtil.ToEffectiveDigit(PI_dr.Item("TANKA").ToString, AppFileHelper.gKetaTANKA_SYOSU_DISP))
+                            .Cell(("**明細_単価"), 0, m_SeiqNow.cy).Value = Com06.ToCurrency(Com06.ToEffectiveDigit(PI_dr.Item("TANKA").ToString, FK01.gKetaTANKA_SYOSU_DISP))
                         Case Else
                             ' Same guard as for quantity. Without it, "100" would be trimmed to
                             ' "1".
-                            If AppFileHelper.gKetaTANKA_SYOSU_DISP = 0 Then
-                                .Cell(("**明細_単価"), 0, m_SeiqNow.cy).Value = DateUtil.ToCurrency(DateUtil.ToEffectiveDigit_Zero(PI_dr.Item("TANKA").ToString, AppFileHelper.gKetaTANKA_SYOSU_DISP))
+                            If FK01.gKetaTANKA_SYOSU_DISP = 0 Then
+                                .Cell(("**明細_単価"), 0, m_SeiqNow.cy).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(PI_dr.Item("TANKA").ToString, FK01.gKetaTANKA_SYOSU_DISP))
                             Else
-                                .Cell(("**明細_単価"), 0, m_SeiqNow.cy).Value = DateUtil.ToCurrency(DateUtil.ToEffectiveDigit_Zero(PI_dr.Item("TANKA").ToString, AppFileHelper.gKetaTANKA_SYOSU_DISP)).TrimEnd("0"c).TrimEnd("."c)
+                                .Cell(("**明細_単価"), 0, m_SeiqNow.cy).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(PI_dr.Item("TANKA").ToString, FK01.gKetaTANKA_SYOSU_DISP)).TrimEnd("0"c).TrimEnd("."c)
                             End If
                     End Select
                 End If
@@ -273,7 +273,7 @@ Partial Public Class InvoicePrintForm
                 '明細・金額
                 If CStr(PI_dr.Item("DENKU_CD")) <> "590" Then
                     ' Lines with DENKU_CD "590" print no amount. The other cells are still filled.
-                    .Cell(("**明細_金額"), 0, m_SeiqNow.cy).Value = DateUtil.ToCurrency(PI_dr.Item("KIN").ToString)
+                    .Cell(("**明細_金額"), 0, m_SeiqNow.cy).Value = Com06.ToCurrency(PI_dr.Item("KIN").ToString)
                 End If
                 '明細・備考
                 .Cell(("**明細_備考"), 0, m_SeiqNow.cy).Value = PI_dr.Item("BIKOU").ToString
@@ -345,22 +345,22 @@ Partial Public Class InvoicePrintForm
                 If CDec(PI_dr.Item("KihonTanka")) <> 0 Then
                     Select Case MDL_DL18_Main.m_Joken.TankaInjiDecZero
                         Case BillingPrintModule.enmInjiDecimalZero.Zero
-                            .Cell(("**明細_基本料単価"), 0, intRow).Value = DateUtil.ToCurrency(DateUtil.ToEffectiveDigit_Zero(PI_dr.Item("KihonTanka").ToString, AppFileHelper.gKetaTANKA_SYOSU_DISP))
+                            .Cell(("**明細_基本料単価"), 0, intRow).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(PI_dr.Item("KihonTanka").ToString, FK01.gKetaTANKA_SYOSU_DISP))
                         Case BillingPrintModule.enmInjiDecimalZero.Space
-                            .Cell(("**明細_基本料単価"), 0, intRow).Value = DateUtil.ToCurrency(DateUtil.ToEffectiveDigit(PI_dr.Item("KihonTanka").ToString, AppFileHelper.gKetaTANKA_SYOSU_DISP))
+                            .Cell(("**明細_基本料単価"), 0, intRow).Value = Com06.ToCurrency(Com06.ToEffectiveDigit(PI_dr.Item("KihonTanka").ToString, FK01.gKetaTANKA_SYOSU_DISP))
                         Case Else
                             ' Same guard as in the detail lines: trimming zeros is skipped when no
                             ' decimals are shown, so integer zeros survive.
-                            If AppFileHelper.gKetaTANKA_SYOSU_DISP = 0 Then
-                                .Cell(("**明細_基本料単価"), 0, intRow).Value = DateUtil.ToCurrency(DateUtil.ToEffectiveDigit_Zero(PI_dr.Item("KihonTanka").ToString, AppFileHelper.gKetaTANKA_SYOSU_DISP))
+                            If FK01.gKetaTANKA_SYOSU_DISP = 0 Then
+                                .Cell(("**明細_基本料単価"), 0, intRow).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(PI_dr.Item("KihonTanka").ToString, FK01.gKetaTANKA_SYOSU_DISP))
                             Else
-                                .Cell(("**明細_基本料単価"), 0, intRow).Value = DateUtil.ToCurrency(DateUtil.ToEffectiveDigit_Zero(PI_dr.Item("KihonTanka").ToString, AppFileHelper.gKetaTANKA_SYOSU_DISP)).TrimEnd("0"c).TrimEnd("."c)
+                                .Cell(("**明細_基本料単価"), 0, intRow).Value = Com06.ToCurrency(Com06.ToEffectiveDigit_Zero(PI_dr.Item("KihonTanka").ToString, FK01.gKetaTANKA_SYOSU_DISP)).TrimEnd("0"c).TrimEnd("."c)
                             End If
                     End Select
                 End If
 
                 '基本料金額
-                .Cell(("**明細_基本料金額"), 0, intRow).Value = DateUtil.ToCurrency(PI_dr.Item("KihonKin").ToString)
+                .Cell(("**明細_基本料金額"), 0, intRow).Value = Com06.ToCurrency(PI_dr.Item("KihonKin").ToString)
             End With
 
             ' An exception skips this line, so the function returns -255 after the message box.

@@ -394,7 +394,7 @@ Partial Public Class InvoicePrintForm
     ''' <param name="sender">このイベントを発生させたオブジェクト。</param>
     ''' <param name="e">イベント データを格納している オブジェクト。</param>
     Private Sub XlsxReport1_Error(sender As Object, e As AdvanceSoftware.VBReport.ReportErrorEventArgs) Handles XlsxReport1.Error
-        PrinterHelper.Com02_JudgeVBReportError(XlsxReport1, e)
+        Com02.Com02_JudgeVBReportError(XlsxReport1, e)
     End Sub
 
     '-------------------------------------------------------------------------------
@@ -408,14 +408,14 @@ Partial Public Class InvoicePrintForm
 
             ' Only "1" selects the kana sort; a missing key or any other value falls back to code
             ' order.
-            If CommonUtility.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "SortKana", wkValue) = 0 AndAlso wkValue = "1" Then
+            If Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "SortKana", wkValue) = 0 AndAlso wkValue = "1" Then
                 m_Joken.Sort = enmFk26Sort.SeqskKm
             Else
                 m_Joken.Sort = enmFk26Sort.SeqskCd
             End If
 
             ' Only an explicit "0" turns the name printing off; a missing key leaves it on.
-            If CommonUtility.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "Inji_JisyaTantoNm", wkValue) = 0 AndAlso wkValue = "0" Then
+            If Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "Inji_JisyaTantoNm", wkValue) = 0 AndAlso wkValue = "0" Then
                 m_Joken.injiTokskTanNm = False
             Else
                 m_Joken.injiTokskTanNm = True
@@ -423,7 +423,7 @@ Partial Public Class InvoicePrintForm
 
             '印刷するチェックボックス
             For i As Integer = 0 To 1
-                CommonUtility.Com05_IniGet(gstrMyPgIniFullPath, Me.Name,
+                Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name,
                                       m_iniKeyInsatuOn(i), wkValue)
                 If wkValue.Trim = "0" Then
                     m_chkInsatuOn(i).Checked = False
@@ -458,21 +458,21 @@ Partial Public Class InvoicePrintForm
 
         Try
 
-            CommonUtility.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "JigyoCd", m_Joken.Sort)
+            Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "JigyoCd", m_Joken.Sort)
 
             If m_Joken.injiTokskTanNm = True Then
-                CommonUtility.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "Inji_JisyaTantoNm", "1")
+                Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "Inji_JisyaTantoNm", "1")
             Else
-                CommonUtility.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "Inji_JisyaTantoNm", "0")
+                Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "Inji_JisyaTantoNm", "0")
             End If
 
             ' Stores "1" or "0", the values ReadIni tests for.
             For i As Integer = 0 To 1
 
                 If m_chkInsatuOn(i).Checked Then
-                    CommonUtility.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, m_iniKeyInsatuOn(i), "1")
+                    Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, m_iniKeyInsatuOn(i), "1")
                 Else
-                    CommonUtility.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, m_iniKeyInsatuOn(i), "0")
+                    Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, m_iniKeyInsatuOn(i), "0")
                 End If
             Next
 
@@ -515,7 +515,7 @@ Partial Public Class InvoicePrintForm
         Dim wkMsg As String = ""
         Try
 
-            AppFileHelper.FK01_SetTitleMenu(titleMenu)
+            FK01.FK01_SetTitleMenu(titleMenu)
 
             'メニュー項目のクリックイベント追加
 
@@ -556,7 +556,7 @@ Partial Public Class InvoicePrintForm
             ' Items without a Tag, such as menu headers, open nothing.
             If Not (tsmi.Tag Is Nothing) Then
                 Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
-                AppFileHelper.FK01_OpenPg(tsmi.Tag)
+                FK01.FK01_OpenPg(tsmi.Tag)
                 ' Keeps the wait cursor up for a second while the other program starts. The UI
                 ' thread is blocked for that time.
                 System.Threading.Thread.Sleep(1000)

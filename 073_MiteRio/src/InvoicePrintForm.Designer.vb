@@ -253,7 +253,7 @@ Partial Class InvoicePrintForm
         Me.BillingCodeToBox.orgLabelRm = Me.lblSeqskRmTo
         Me.BillingCodeToBox.orgNeedHinSyokeihiFl = -1
         Me.BillingCodeToBox.orgNeedKeyDownSansyo = True
-        Me.BillingCodeToBox.orgNeedTanpinFl = Definitions.genmFindTapinFl.All
+        Me.BillingCodeToBox.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
         Me.BillingCodeToBox.orgNeedValidCheck = True
         Me.BillingCodeToBox.orgNeedZaikoYou = False
         Me.BillingCodeToBox.orgNotNeedZaikoYou = False
@@ -292,7 +292,7 @@ Partial Class InvoicePrintForm
         Me.BillingCodeFromBox.orgLabelRm = Me.lblSeqskRmFr
         Me.BillingCodeFromBox.orgNeedHinSyokeihiFl = -1
         Me.BillingCodeFromBox.orgNeedKeyDownSansyo = True
-        Me.BillingCodeFromBox.orgNeedTanpinFl = Definitions.genmFindTapinFl.All
+        Me.BillingCodeFromBox.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
         Me.BillingCodeFromBox.orgNeedValidCheck = True
         Me.BillingCodeFromBox.orgNeedZaikoYou = False
         Me.BillingCodeFromBox.orgNotNeedZaikoYou = False

@@ -56,17 +56,17 @@ Module MDL_DL18_Main
             'テキストレンダリングをデフォルトに戻す	
             Application.SetCompatibleTextRenderingDefault(False)
 
-            AppFileHelper.gstrPgID = C_PG_ID
+            FK01.gstrPgID = C_PG_ID
 
             '初期処理
-            If AppFileHelper.FK01_Initialize(True, msg) <> 0 Then
+            If FK01.FK01_Initialize(True, msg) <> 0 Then
                 ' Exit Sub still runs Finally, so any message left in msg by FK01_Initialize is
                 ' shown and the mutex is released.
                 Exit Sub
             End If
 
             '起動ログ
-            AppFileHelper.FK01_WriteOpeLog("起動", "")
+            FK01.FK01_WriteOpeLog("起動", "")
 
             Using frmOpe As InvoicePrintForm = New InvoicePrintForm
                 ' If the form's constructor sets Abort, the window is skipped but FK01_Finalize
@@ -76,7 +76,7 @@ Module MDL_DL18_Main
                 End If
             End Using
 
-            AppFileHelper.FK01_Finalize()
+            FK01.FK01_Finalize()
 
         Catch ex As Exception
 

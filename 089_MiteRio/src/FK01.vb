@@ -415,10 +415,10 @@ Public Module FK01
     ''' <summary>Writes one C15_UNYO row (update, or insert when missing).</summary>
     Public Function FK01_WriteUnyoInfo(ByRef PI_PgId As String, ByRef PI_TanCd As String, ByRef PI_Key As String, ByRef PI_Val As String, Optional ByRef PO_ErrMsg As String = "",
                                        Optional ByVal PI_HenkoOk As Boolean = True, Optional ByVal PI_HyojiOk As Boolean = True,
-                                       Optional ByVal PI_KeyNm As String = "", Optional ByVal PI_Bikou1 As String = "",
-                                       Optional ByVal PI_Bikou2 As String = "", Optional ByVal PI_KaisyaCd As String = "") As Integer
+                                       Optional ByVal PI_Bikou1 As String = "", Optional ByVal PI_Bikou2 As String = "",
+                                       Optional ByVal PI_Bikou3 As String = "", Optional ByVal PI_KaisyaCd As String = "") As Integer
         Dim u As New gtypUnyoInfo
-        u.SetItem(PI_TanCd, PI_PgId, PI_Key, PI_KeyNm, PI_Val, PI_HenkoOk, PI_HyojiOk, PI_Bikou1, PI_Bikou2, "")
+        u.SetItem(PI_TanCd, PI_PgId, PI_Key, "", PI_Val, PI_HenkoOk, PI_HyojiOk, PI_Bikou1, PI_Bikou2, PI_Bikou3)
         Return FK01_WriteUnyoInfo(u, PO_ErrMsg, PI_KaisyaCd)
     End Function
 

@@ -281,6 +281,12 @@ Public Class FKDef
     Public Const APL_OK As Integer = 0
     Public Const APL_INFO As Integer = 1
     Public Const APL_ERR As Integer = -255
+    Public Const FK_SUCCESS_Normal As Integer = 0
+    Public Const genmChoboNashi As Integer = 15
+    Public Const genmDenMishou As Integer = 999999999
+    Public Const genmRM_HINSYU_RENTAL As Integer = 101
+    Public Const genmsubbi As Integer = 1
+    Public Const genmNormal As Integer = 0
 
     Public Enum gunyHIWARI_TNK_HSU_HOU_enm
         SITEI_SYOSU_HASU_TASU = 1

@@ -375,7 +375,7 @@ Partial Class FRM_COM01_001
     Public WithEvents lblF6 As Label
     Public WithEvents lblFrmTitle As Label
     Public WithEvents pnl1 As Panel
-    Friend WithEvents titleMenu As MenuStrip
+    Protected Friend WithEvents titleMenu As MenuStrip
     Friend WithEvents メニューバーToolStripMenuItem As ToolStripMenuItem
     Friend WithEvents picFormLogo As PictureBox
 End Class

@@ -19,6 +19,18 @@ Public Module MDL_FK30_WebReport
     Public m_PgTableInfo As gtypPgTableInfo
     Public gcnnWReport As New Com01
 
+    ''' <summary>The program's row of the program master into m_PgTableInfo.</summary>
+    Public Function GetC12Program(ByVal PI_PgId As String, ByRef PO_ErrMsg As String) As Integer
+        Dim ds As New DataSet
+        If gcnnMain.ExecuteAdapterPrm("SELECT PG_ID, PG_NM FROM C12_PROGRAM WHERE KAISYA_CD = @K AND PG_ID = @P", ds, "@K", gstrKaiCd, "@P", PI_PgId) <> Com01Err.Ok OrElse ds.Tables(0).Rows.Count = 0 Then
+            PO_ErrMsg = "プログラムマスタに[" & PI_PgId & "]がありません。" & gcnnMain.ErrorMessage
+            Return -1
+        End If
+        m_PgTableInfo.PG_ID = ds.Tables(0).Rows(0)("PG_ID").ToString.Trim
+        m_PgTableInfo.PG_NM = ds.Tables(0).Rows(0)("PG_NM").ToString.Trim
+        Return 0
+    End Function
+
     Public Function ConnectToWebReportDB(ByRef PO_ErrMsg As String) As Integer
         Dim udl As String = IO.Path.Combine(gstrExeDirNm, "WebReport.udl")
         gcnnWReport = New Com01

@@ -1,6 +1,7 @@
 Public Class FRM_LU53_002
+    Inherits FRM_COM01_Settei
 
-    Private Sub btnOk_Click(sender As Object, e As EventArgs) Handles btnOk.Click
-        Me.DialogResult = DialogResult.OK
+    Public Sub New()
+        MyBase.New("売上内訳表　詳細設定")
     End Sub
 End Class

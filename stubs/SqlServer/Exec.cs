@@ -93,10 +93,17 @@ partial class Session
             if (rc != raw.SQLITE_DONE) throw Fail(sql);
             if (n == 0) { Done(w, tok, more | (dml ? 0x10 : 0), dml ? 0xC3 : 0, dml ? raw.sqlite3_changes(db) : 0); return; }
             var kinds = new (K k, int scale)[n];
+            List<(string name, string type)> types = null;
             w.U8(0x81).U16(n);
             for (int c = 0; c < n; c++)
             {
-                kinds[c] = Kind(raw.sqlite3_column_decltype(st, c).utf8_to_string(), rows.Select(r => r[c]));
+                string decl = raw.sqlite3_column_decltype(st, c).utf8_to_string();
+                if (decl == null)
+                {
+                    try { types ??= TSql.Types(t, Probe) ?? []; } catch (Exception) { types = []; }
+                    if (types.Count == n) decl = types[c].type;
+                }
+                kinds[c] = Kind(decl, rows.Select(r => r[c]));
                 if (tds72) w.I32(0); else w.U16(0);
                 w.U16(1);
                 switch (kinds[c].k)
@@ -121,6 +128,13 @@ partial class Session
             }
             Done(w, tok, more | 0x10, 0xC1, rows.Count);
         }
+    }
+
+    // SQLite's names and declared types of the columns of a SELECT written in T-SQL; null when SQLite cannot prepare it.
+    List<(string, string)> Probe(List<string> t)
+    {
+        int rc = raw.sqlite3_prepare_v2(cn.Handle, TSql.Expressions(t), out sqlite3_stmt st);
+        using (st) return rc != raw.SQLITE_OK ? null : Enumerable.Range(0, raw.sqlite3_column_count(st)).Select(c => (raw.sqlite3_column_name(st, c).utf8_to_string(), raw.sqlite3_column_decltype(st, c).utf8_to_string())).ToList();
     }
 
     void Raw(string sql)

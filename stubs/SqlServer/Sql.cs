@@ -192,6 +192,140 @@ static class TSql
         }
     }
 
+    // The names and T-SQL types SQL Server gives a SELECT's columns, from their expressions (null where unknown); probe answers SQLite's names and declared types of a SELECT's columns.
+    public static List<(string name, string type)> Types(List<string> t, Func<List<string>, List<(string, string)>> probe)
+    {
+        int s = 1, e;
+        List<(string name, string type)> r;
+        if (t[0] == "(") { e = Close(t, 0) + 1; r = Types(t.GetRange(1, e - 2), probe); }
+        else
+        {
+            if (!Is(t[0], "SELECT")) return null;
+            if (Is(t[s], "DISTINCT") || Is(t[s], "ALL")) s++;
+            if (Is(t[s], "TOP")) for (s = (t[s + 1] == "(" ? Close(t, s + 1) : s + 1) + 1; Is(t[s], "PERCENT") || Is(t[s], "WITH") || Is(t[s], "TIES"); s++) ;
+            e = Find(t, s, t.Count, x => Is(x, "FROM") || Is(x, "INTO") || Is(x, "WHERE") || Is(x, "ORDER") || Compound(x));
+            if (e < 0) e = t.Count;
+            int fe = e < t.Count && Is(t[e], "FROM") ? Find(t, e, t.Count, x => Is(x, "WHERE") || Is(x, "GROUP") || Is(x, "HAVING") || Is(x, "ORDER") || Compound(x)) : e;
+            var src = t.GetRange(e, (fe < 0 ? t.Count : fe) - e);
+            r = [];
+            foreach (var x in Args(t, s, e)) r.AddRange(Item(x, src, probe));
+        }
+        int c = Find(t, e, t.Count, x => Is(x, "UNION") || Is(x, "EXCEPT") || Is(x, "INTERSECT"));
+        var more = c < 0 ? null : Types(t.Skip(c + (Is(t[c + 1], "ALL") ? 2 : 1)).ToList(), probe);
+        return more?.Count == r.Count ? r.Select((a, i) => (a.name, Wider(a.type, more[i].type))).ToList() : r;
+    }
+
+    static List<List<string>> Args(List<string> t, int from, int to)
+    {
+        var r = new List<List<string>>();
+        for (int s = from, c; s <= to; s = c + 1) { c = Find(t, s, to, x => x == ","); if (c < 0) c = to; r.Add(t.GetRange(s, c - s)); }
+        return r;
+    }
+
+    // A FROM list's sources in order: alias (else name) and the tokens of a derived table.
+    static List<(string alias, List<string> sub)> Sources(List<string> t)
+    {
+        var r = new List<(string, List<string>)>();
+        for (int i = 0, d = 0; i + 1 < t.Count; i++)
+        {
+            if (d == 0 && (Is(t[i], "FROM") || Is(t[i], "JOIN") || t[i] == ","))
+            {
+                int p = i + 1; List<string> sub = null;
+                if (t[p] == "(") { int e = Close(t, p); sub = t.GetRange(p + 1, e - p - 1); p = e; }
+                else while (p + 2 < t.Count && t[p + 1] == ".") p += 2;
+                if (p + 2 < t.Count && Is(t[p + 1], "AS")) p++;
+                r.Add(((p + 1 < t.Count && IsWord(t[p + 1]) && !Kw.Contains(t[p + 1]) ? t[p + 1] : t[p]).Trim('"'), sub));
+            }
+            if (t[i] == "(") d++; else if (t[i] == ")") d--;
+        }
+        return r;
+    }
+
+    static List<(string, string)> Item(List<string> x, List<string> src, Func<List<string>, List<(string, string)>> probe)
+    {
+        string name = x[^1];
+        if (x.Count > 2 && Is(x[^2], "AS")) x = x.Take(x.Count - 2).ToList();
+        else if (x.Count > 1 && (IsWord(x[^1]) && !Kw.Contains(x[^1]) || x[^1][0] == '\'') && OperandEnd(x[^2])) x = x.Take(x.Count - 1).ToList();
+        else if (!IsWord(name)) name = "";
+        if (x[^1] != "*" || x.Count > 1 && x[^2] != ".") return [(name.Trim('"', '\''), Ex(x, src, probe))];
+        var r = new List<(string, string)>();
+        foreach (var (alias, sub) in Sources(src))
+            if (x.Count == 1 || Is(alias, x[^3].Trim('"'))) r.AddRange((sub == null ? probe(["SELECT", alias, ".", "*", .. src]) : Types(sub, probe)) ?? throw new InvalidOperationException());
+        return r;
+    }
+
+    // An expression's T-SQL type as SQL Server derives it from literals, column types, functions and operators.
+    static string Ex(List<string> x, List<string> src, Func<List<string>, List<(string, string)>> probe)
+    {
+        if (x.Count == 0) return null;
+        if (Is(x[0], "DISTINCT") || Is(x[0], "ALL")) return Ex(x.Skip(1).ToList(), src, probe);
+        if (x[0] == "(" && Close(x, 0) == x.Count - 1) return Is(x[1], "SELECT") ? Types(x.GetRange(1, x.Count - 2), probe)?[0].type : Ex(x.GetRange(1, x.Count - 2), src, probe);
+        var ops = new List<int>();
+        for (int i = 0; i < x.Count; i++)
+            if (x[i] == "(" || Is(x[i], "CASE")) i = Close(x, i);
+            else if (i > 0 && x[i] is "+" or "-" or "*" or "/" or "%" && OperandEnd(x[i - 1])) ops.Add(i);
+        if (ops.Count > 0)
+        {
+            string r = Ex(x.GetRange(0, ops[0]), src, probe);
+            for (int k = 0; k < ops.Count; k++) { int a = ops[k] + 1, b = k + 1 < ops.Count ? ops[k + 1] : x.Count; r = Wider(r, Ex(x.GetRange(a, b - a), src, probe), x[ops[k]]); }
+            return r;
+        }
+        if (x[0] is "-" or "+") return Ex(x.Skip(1).ToList(), src, probe);
+        string u = x[0].ToUpperInvariant();
+        if (x.Count == 1 && (char.IsDigit(u[0]) || u[0] == '.')) return u.Contains('.') ? $"decimal(38,{u.Length - u.IndexOf('.') - 1})" : long.Parse(u) > int.MaxValue ? "decimal(38,0)" : "int";
+        if (x.Count == 1 && u[0] == '\'') return "nvarchar";
+        if (u == "CASE")
+        {
+            string r = null;
+            for (int i = 1, s = -1; i < x.Count; i++)
+            {
+                if (x[i] == "(" || Is(x[i], "CASE")) { i = Close(x, i); continue; }
+                if ((Is(x[i], "WHEN") || Is(x[i], "ELSE") || Is(x[i], "END")) && s > 0) { r = Wider(r, Ex(x.GetRange(s, i - s), src, probe)); s = -1; }
+                if (Is(x[i], "THEN") || Is(x[i], "ELSE")) s = i + 1;
+            }
+            return r;
+        }
+        if (Call(x, 0) && Close(x, 1) == x.Count - 1)
+        {
+            var a = Args(x, 2, x.Count - 1);
+            switch (u)
+            {
+                case "COUNT": case "LEN": case "CHARINDEX": case "DATEDIFF": case "DATEPART": case "YEAR": case "MONTH": case "DAY": return "int";
+                case "GETDATE": case "DATEADD": return "datetime";
+                case "LEFT": case "RIGHT": case "SUBSTRING": case "LTRIM": case "RTRIM": case "UPPER": case "LOWER": case "REPLACE": case "SPACE": case "STR": return "nvarchar";
+                case "SUM": case "AVG": case "MIN": case "MAX": case "ABS": case "ROUND": case "FLOOR": case "CEILING": return Ex(a[0], src, probe);
+                case "ISNULL": return Ex(a[0], src, probe) ?? Ex(a[1], src, probe);
+                case "COALESCE": return a.Select(y => Ex(y, src, probe)).Aggregate((p, q) => Wider(p, q));
+                case "CONVERT": return string.Concat(a[0]);
+                case "CAST": return string.Concat(a[0].SkipWhile(y => !Is(y, "AS")).Skip(1));
+            }
+        }
+        if (!x.All(y => y == "." || IsWord(y) && !Kw.Contains(y))) return null;
+        if (probe(["SELECT", .. x, .. src]) is [(_, string d)] && d != null) return d;
+        foreach (var (alias, sub) in Sources(src))
+            if (sub != null && (x.Count == 1 || Is(alias, x[^3].Trim('"'))))
+                foreach (var (n, ty) in Types(sub, probe) ?? []) if (Is(n, x[^1].Trim('"'))) return ty;
+        return null;
+    }
+
+    static int Rank(string t)
+    {
+        t = t.ToUpperInvariant();
+        return t.Contains("DATE") || t.Contains("TIME") ? 6 : t.Contains("FLOA") || t.Contains("REAL") ? 5 : t.Contains("DEC") || t.Contains("NUM") || t.Contains("MONEY") ? 4 : t.Contains("BIGINT") ? 3 : t.Contains("INT") ? 2 : t.Contains("BIT") ? 1 : 0;
+    }
+
+    static int Scale(string t) => int.TryParse(t.Split(',').ElementAtOrDefault(1)?.TrimEnd(')', ' '), out int s) ? s : t.ToUpperInvariant().Contains("MONEY") ? 4 : 0;
+
+    // The type of a combination (operator, CASE, UNION) by SQL Server's type precedence.
+    static string Wider(string a, string b, string op = "+")
+    {
+        if (a == null || b == null) return a ?? b;
+        int ra = Rank(a), rb = Rank(b);
+        if (ra == 4 && rb is >= 2 and <= 4 || rb == 4 && ra is 2 or 3)
+            return $"decimal(38,{(op == "*" ? Scale(a) + Scale(b) : op == "/" ? Math.Max(6, Scale(a)) : Math.Max(Scale(a), Scale(b)))})";
+        return ra >= rb ? a : b;
+    }
+
     // The table and alias in a FROM list that an UPDATE or DELETE names as its target.
     static (string table, string alias) Target(List<string> t, int from, int end, string name)
     {
