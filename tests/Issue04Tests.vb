@@ -46,6 +46,7 @@ Public Class Issue04Tests
         Dim msg As String = ""
         Assert.That(FK01_WriteUnyoInfo("", "", "LOGSAVE_MONTH", "3", msg), [Is].EqualTo(0), msg)
         Assert.That(gcnnMain.RunSql("INSERT INTO C16_OPERATION_LOG (OPE_DATE, TAN_CD, OPE_KBN, KAISYA_CD) VALUES ('2000/01/01 00:00:00', '0001', 'x', '0001')"), [Is].EqualTo(Com01Err.Ok))
+        gcnnMain.RunSql("DELETE FROM C14_ACTIVE_PG") ' programs other tests left registered
         Using ui As New Ui, frm As New frmSysMenu
             frm.Show()
             frm.Close()

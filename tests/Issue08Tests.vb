@@ -30,7 +30,7 @@ Public Class Issue08Tests
 
     ''' <summary>With no printer installed the code skips each copy at F10, so the print module's own PrintData renders the listed rows; returns the document's cells.</summary>
     Private Shared Function Rendered(ByVal frm As Form, ByVal modName As String, ByVal doc As String, ByVal template As String, ParamArray ByVal reads() As String) As String
-        Dim t As Type = frm.GetType.Assembly.GetType("MiteRio." & modName)
+        Dim t As Type = If(frm.GetType.Assembly.GetType("MiteRio." & modName), GetType(FK01).Assembly.GetType("MiteRio." & modName))
         Dim f = Function(n As String) t.GetField(n, Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public)
         f("m_dtPrintOn").SetValue(Nothing, f("m_dtDenpyo").GetValue(Nothing))
         f("m_nowDocNm").SetValue(Nothing, doc)

@@ -85,8 +85,7 @@ Public Class Issue09Tests
                 Ui.Click(dlg, "btnOk")
                 Assert.That(dlg.DialogResult, [Is].EqualTo(DialogResult.OK))
             End Using
-            Dim joken As Object = GetType(FRM_DL11_001).Assembly.GetType("MiteRio.MDL_DL11_001").GetField("m_Joken").GetValue(Nothing)
-            Assert.That(joken.SortTokskCd, [Is].True)
+            Assert.That(MDL_DL11_001.m_Joken.SortTokskCd, [Is].True)
         End Using
     End Sub
 

@@ -246,6 +246,7 @@ Public Class Issue14Tests
             Dim ds As New DataSet
             gcnnMain.ExecuteAdapter("SELECT PG_ID FROM C14_ACTIVE_PG WHERE PG_ID = 'D11'", ds)
             Assert.That(ds.Tables(0).Rows.Count, [Is].EqualTo(1), String.Join(";", ui.Messages))
+            gcnnMain.RunSql("DELETE FROM C14_ACTIVE_PG WHERE PG_ID = 'D11'")
         End Using
     End Sub
 

@@ -37,8 +37,8 @@ Public Class Issue17Tests
         Dim d As String = Today.ToString("yyyyMMdd")
         For Each s As String In {
             "INSERT INTO M50_SOUKO (KAISYA_CD, SOUKO_CD, SOUKO_NM, SOUKO_RM, SOUKO_KBN, SIYO_KBN) VALUES ('0001', 'S17', N'一七倉庫', N'一七倉庫', 1, 1)",
-            "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, HIN_KM, ZAIKO_YOUHI, SIYO_KBN, HIN_KBN1) VALUES ('0001', 'H17', N'一七足場', N'一七足場', 'ｲﾁﾅﾅ', 1, 1, 'K1')",
-            "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, HIN_KM, ZAIKO_YOUHI, SIYO_KBN, HIN_KBN1) VALUES ('0001', 'H18', N'一八足場', N'一八足場', 'ｲﾁﾊﾁ', 1, 1, 'K2')",
+            "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, HIN_KM, ZAIKO_YOUHI, SIYO_KBN, HIN_KBN1, JIGYOU_CD) VALUES ('0001', 'H17', N'一七足場', N'一七足場', 'ｲﾁﾅﾅ', 1, 1, 'K1', '01')",
+            "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, HIN_KM, ZAIKO_YOUHI, SIYO_KBN, HIN_KBN1, JIGYOU_CD) VALUES ('0001', 'H18', N'一八足場', N'一八足場', 'ｲﾁﾊﾁ', 1, 1, 'K2', '01')",
             "INSERT INTO R31_SOUKO_HIN (KAISYA_CD, DATA_NO, MEI_SEQ, DENKU_CD, DEN_BNR_CD, DEN_YMD, INOUT_YMD, HIN_CD, HIN_SYU_BNR, SOUKO_CD, SUR) VALUES ('0001', 1701, 1, '010', '1', '" & d & "', '" & d & "', 'H17', 1, 'S17', 40)",
             "INSERT INTO R31_SOUKO_HIN (KAISYA_CD, DATA_NO, MEI_SEQ, DENKU_CD, DEN_BNR_CD, DEN_YMD, INOUT_YMD, HIN_CD, HIN_SYU_BNR, SOUKO_CD, SUR) VALUES ('0001', 1702, 1, '010', '1', '" & d & "', '" & d & "', 'H18', 1, 'S17', 7)",
             "INSERT INTO R31_SOUKO_HIN (KAISYA_CD, DATA_NO, MEI_SEQ, DENKU_CD, DEN_BNR_CD, DEN_YMD, INOUT_YMD, HIN_CD, HIN_SYU_BNR, SOUKO_CD, SUR) VALUES ('0001', 1703, 1, '010', 'D', '" & d & "', '" & d & "', 'H17', 62, 'S17', 3)",
@@ -51,7 +51,7 @@ Public Class Issue17Tests
             "INSERT INTO D54_KENSYU_BD (KAISYA_CD, KENSYU_DATA_NO, KENSYU_MEI_SEQ, HIN_CD, SUR) VALUES ('0001', 1701, 1, 'H17', 5)",
             "INSERT INTO D53_KENSYU_HD (KAISYA_CD, KENSYU_DATA_NO, KENSYU_NO, SOUKO_CD, KENSYU_YMD) VALUES ('0001', 1702, 1702, 'S17', '" & d & "')",
             "INSERT INTO D54_KENSYU_BD (KAISYA_CD, KENSYU_DATA_NO, KENSYU_MEI_SEQ, HIN_CD, SUR) VALUES ('0001', 1702, 1, 'H18', 4)",
-            "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, ZAIKO_YOUHI, SIYO_KBN, TANPIN_FL) VALUES ('0001', 'H19', N'一九発電機', N'一九発電機', 1, 1, 1)",
+            "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, ZAIKO_YOUHI, SIYO_KBN, TANPIN_FL, JIGYOU_CD) VALUES ('0001', 'H19', N'一九発電機', N'一九発電機', 1, 1, 1, '01')",
             "INSERT INTO M57_TANPIN (KAISYA_CD, HIN_CD, KANRI_NO, SOUKO_CD_NOW, SYUTOKU_KIN) VALUES ('0001', 'H19', 'K1901', 'S17', 90000)",
             "INSERT INTO D06_JYU_HD (KAISYA_CD, JDATA_NO, JYU_NO, TOKSK_CD, HAIT_YMD) VALUES ('0001', 1790, 1790, 'T17', '" & d & "')",
             "INSERT INTO D07_JYU_BD (KAISYA_CD, JDATA_NO, JMEI_SEQ, HIN_CD, KIKAKU, DENKU_CD, HIN_SYU_CD, SOUKO_CD) VALUES ('0001', 1790, 1, 'H19', 'K1901', '410', 'R17', 'S17')",
@@ -313,8 +313,8 @@ Public Class Issue17Tests
             Assert.That(Book(frm, "商品台帳.xlsx"), Does.Contain("開始入").And.Contains("一七足場"))
             Assert.That(Printed(ui, frm, "商品台帳"), Does.Contain("開始入").And.Contains("一七足場"))
             ui.Messages.Clear()
-            DoubleClick(frm, Row(Sheet(frm), "1705"))
-            Assert.That(String.Join(";", ui.Messages), Does.Contain("Cannot find the specified file"))
+            Assert.That(Started(Sub() DoubleClick(frm, Row(Sheet(frm), "1705")), "D11"), [Is].True, String.Join(";", ui.Messages))
+            gcnnMain.RunSql("DELETE FROM C14_ACTIVE_PG WHERE PG_ID = 'D11'")
         End Using
     End Sub
 

@@ -188,13 +188,13 @@ Partial Public Class FRM_DR11_001
     Private Sub btnMemo_Click(sender As Object, e As EventArgs) _
      Handles btnMemo.Click
         Dim ErrMessage As String = ""
-        Dim frmM As FRM_DR11_002 = Nothing
+        Dim frmM As MemoForm = Nothing
 
         Try
 
             ' The dialog is modal. It is disposed right after it closes, and frmM is set to
             ' Nothing so Finally does not dispose it again.
-            frmM = New FRM_DR11_002
+            frmM = New MemoForm
             Call frmM.ShowDialog(Me)
             Call frmM.Dispose() : frmM = Nothing
             '黄色（入力可能）背景項目に戻す
@@ -382,19 +382,19 @@ Partial Public Class FRM_DR11_001
                         .CanEditAsNewRow = False
 
                         Select Case ndx
-                            Case fldId.txtTokskCd            '得意先コード
+                            Case fldId.DENKU_RM            '伝区
                                 .Retu = 0
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
 
-                            Case fldId.lblTokskNm            '得意先名称
+                            Case fldId.HIN_CD            '品コード
 
                                 .Retu = 1
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
-                            Case fldId.lblTokskNm2            '得意先名称2
+                            Case fldId.HIN_NM1            '品名
                                 .Retu = 1
                                 .Dan = 1
                                 .ColSpan = 2
@@ -402,36 +402,36 @@ Partial Public Class FRM_DR11_001
                                 .ValueAsNewRow = ""
 
 
-                            Case fldId.txtHinmei
+                            Case fldId.KIKAKU
                                 .Retu = 2
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
-                            Case fldId.lblSoukoNm            '倉庫名称
+                            Case fldId.SOUKO_RM            '倉庫名称
                                 .Retu = 3
                                 .Dan = 0
                                 .ColSpan = 2
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
-                            Case fldId.lblTanto                  '担当
+                            Case fldId.SUR                  '数量
                                 .Retu = 3
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_SUR
                                 .ValueAsNewRow = Decimal.Zero
 
-                            Case fldId.txtKojyoSyain                '工場担当者コード
+                            Case fldId.TANI_NM                '単位
                                 .Retu = 4
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
 
 
-                            Case fldId.txtAutoKbn
+                            Case fldId.HIN_SYU_RM
                                 .Retu = 5
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
-                            Case fldId.txtHenpinSyatiNo
+                            Case fldId.KIKAN_FROM
                                 .Retu = 6
                                 .Dan = 0
                                 .ColSpan = 2
@@ -439,120 +439,120 @@ Partial Public Class FRM_DR11_001
                                 .ValueAsNewRow = ""
                             ' The new-row value "～" is fixed text, so this cell shows the tilde
                             ' even in blank rows.
-                            Case fldId.Label8
+                            Case fldId.Kikan_Between
                                 .Retu = 8
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_TEXT_MID
                                 .ValueAsNewRow = "～"
-                            Case fldId.txtHenpinDenNo
+                            Case fldId.KIKAN_TO
                                 .Retu = 7
                                 .Dan = 1
                                 .ColSpan = 2
                                 .CellStyleNm = C_STYLENAME_YMD
                                 .ValueAsNewRow = ""
-                            Case fldId.txtSirCd
+                            Case fldId.HAIT_KBN_NM
                                 .Retu = 9
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
 
 
-                            Case fldId.txtIraiBaraSu
+                            Case fldId.TUKISU
                                 .Retu = 10
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = Decimal.Zero
-                            Case fldId.txtIraiSuuriyou
+                            Case fldId.NISSU
                                 .Retu = 10
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = Decimal.Zero
-                            Case fldId.txtIraiTanka
-                                .Retu = 11    '入荷単価
+                            Case fldId.GENTANKA
+                                .Retu = 11    '原単価
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_TANKA
                                 .ValueAsNewRow = Decimal.Zero
-                            Case fldId.txtIraiKin
-                                .Retu = 12    '入荷金額
+                            Case fldId.GENKA
+                                .Retu = 12    '原価
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_KIN
                                 .ValueAsNewRow = Decimal.Zero
 
-                            Case fldId.txtSyuturyokuSuResult
+                            Case fldId.TANKA
                                 .Retu = 11
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_TANKA
                                 .ValueAsNewRow = Decimal.Zero
-                            Case fldId.txtSyuturyokuKinResult
-                                .Retu = 12    '実績金額
+                            Case fldId.KIN
+                                .Retu = 12    '金額
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_KIN
                                 .ValueAsNewRow = Decimal.Zero
 
-                            Case fldId.txtSyuturyokuSu
+                            Case fldId.KIHON_GENTANKA
                                 .Retu = 13
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_TANKA
                                 .ValueAsNewRow = Decimal.Zero
-                            Case fldId.txtSyuturyokuKin
+                            Case fldId.KIHON_GENKA
                                 .Retu = 14
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_KIN
                                 .ValueAsNewRow = Decimal.Zero
 
-                            Case fldId.txtSyuturyokuTanka
+                            Case fldId.KIHON_TANKA
                                 .Retu = 13
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_TANKA
                                 .ValueAsNewRow = Decimal.Zero
-                            Case fldId.txtSyuturyokuKin2
-                                .Retu = 14    '出力金額
+                            Case fldId.KIHON_KIN
+                                .Retu = 14    '金額(基本行)
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_KIN
                                 .ValueAsNewRow = Decimal.Zero
 
 
-                            Case fldId.lblTougetuHenpinZaiko
+                            Case fldId.SIRSK_RM
                                 .Retu = 15
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
 
 
-                            Case fldId.txtTougetuHenpinZaiko
+                            Case fldId.BIKOU
                                 .Retu = 15
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
 
 
-                            Case fldId.txtTougetuSanshouKanseirituu
+                            Case fldId.IDLE_NISSU
                                 .Retu = 16
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = ""
 
 
-                            Case fldId.txtKeijyouDenNo
+                            Case fldId.KensyuHinCd
                                 .Retu = 17
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
-                            Case fldId.txtKeijyouHenpinNo
-                                .Retu = 17    '計上返品No
+                            Case fldId.KensyuHinNm
+                                .Retu = 17    '検収用品名称
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
 
 
-                            Case fldId.chkZaikoKanriFlg
+                            Case fldId.CHECK_MK
 
                                 .Retu = 18
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_CHK
                                 .ValueAsNewRow = False
 
-                            Case fldId.txtNhnSet
+                            Case fldId.KAZEI_RM
 
                                 .Retu = 19
                                 .Dan = 0
@@ -569,7 +569,7 @@ Partial Public Class FRM_DR11_001
                         End Select
 
                         ' ColCnt_Dsp ends as the largest Retu + ColSpan over the shown fields. For
-                        ' example, lblSoukoNm at Retu 3 with ColSpan 2 raises it to at least 5.
+                        ' example, SOUKO_RM at Retu 3 with ColSpan 2 raises it to at least 5.
                         ' ColCnt_All is kept equal here and only grows later for hidden fields.
                         If .Retu + .ColSpan > m_SpdInfo.ColCnt_Dsp Then
                             m_SpdInfo.ColCnt_Dsp = .Retu + .ColSpan
@@ -603,7 +603,7 @@ Partial Public Class FRM_DR11_001
                         .CanEditAsNewRow = False
 
                         Select Case ndx
-                            Case fldId.txtNhnIdxColNm
+                            Case fldId.Dummy
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = 0
                             Case Else
@@ -671,14 +671,14 @@ Exit_Try:
 
             ' This reads the Dan/Retu set by SetSpdInfo, so it must run after that, once the
             ' column header cells exist.
-            With Me.m_SpdInfo.Fld(fldId.txtHinmei)
+            With Me.m_SpdInfo.Fld(fldId.KIKAKU)
                 spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = FK01.gstrKIKAKU_TITLE
             End With
 
             ' When warehouse use is not enabled, the warehouse column is marked invalid and
             ' hidden, and its header text is blanked.
             If FK01.gunyUSE_SOUKO <> FKDef.genmKyokaKbn.Ari Then
-                With Me.m_SpdInfo.Fld(fldId.lblSoukoNm)
+                With Me.m_SpdInfo.Fld(fldId.SOUKO_RM)
                     .IsYuko = False
                     .IsDisp = False
                     spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""

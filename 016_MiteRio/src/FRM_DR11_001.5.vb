@@ -168,7 +168,7 @@ Partial Public Class FRM_DR11_001
                 ' always the last entry. It is compared only with the entry just before it.
                 ' Dropping it without this check would leave the matching log copy and the current
                 ' copy as duplicates, or leave a single entry and nothing to compare.
-                If m_Rireki(m_Rireki.Count - 1).LOG_FL = DR11_URI_HD_LOG.LogFlDef.D11 Then
+                If m_Rireki(m_Rireki.Count - 1).LOG_FL = genmLogKbn.CurRec Then
                     ' 50 means the two differ and both are kept. 0 means they are the same and the
                     ' current copy is removed. Any other result is a failure, and its message is
                     ' left in PO_ErrMsg.

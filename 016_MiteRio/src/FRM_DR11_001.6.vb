@@ -73,7 +73,7 @@ Partial Public Class FRM_DR11_001
             sSql.AppendLine("   HS.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "'")
 
             sSql.AppendLine(" LEFT JOIN M37_HAIHEN AS HAIHEN_1 ON ")
-            sSql.AppendLine("   HAIHEN_1.HAIHEN_FL = " + CStr(Com07.Haihen_FL.HaitKbn) + " AND ")
+            sSql.AppendLine("   HAIHEN_1.HAIHEN_FL = " + CStr(genmKB_HAIHEN.Haisya) + " AND ")
             sSql.AppendLine("   HAIHEN_1.HAIHEN_CD = UB.HAIT_KBN AND ")
             sSql.AppendLine("   HAIHEN_1.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "'")
 

@@ -2,6 +2,7 @@ Module MDL_Main
     Public Const C_MSGBOX_TITLE As String = "売上更新履歴照会"
     Public Const C_PG_ID As String = "DR11"
 
+    Public Const NO_ERROR As Integer = 0
     Public g_sMemo As String = ""
 
     Sub Main()

@@ -261,7 +261,7 @@ Partial Public Class FRM_M32_001
                 Call FK01.FK01_FncToTopGamenEx(hwnd, strBuf)
             Else
                 ' Any other result redisplays the panel that m_curTaisyo says was active.
-                If m_curTaisyo = enmTaisyo.TokuiItiran Then
+                If m_curTaisyo = enmTaisyo.Itiran Then
                     '一覧画面
                     Call ShowItiranPanel(False)
                 Else

@@ -113,60 +113,60 @@ Partial Public Class FRM_M32_001
             Else
                 With spdMaster.ActiveSheet
                     i_typToksk = objToksk.OyaData
-                    .Cells(PI_SpdRowNo, SPc_nyuukngrpkbn).Value = i_typToksk.NYUKIN_GRP_KBN
-                    .Cells(PI_SpdRowNo, SPc_kaisyucdtudo).Value = i_typToksk.KAISYU_CD_TUDO
-                    .Cells(PI_SpdRowNo, SPc_kaisyucd1).Text = i_typToksk.KAISYU_CD1
-                    .Cells(PI_SpdRowNo, SPc_chuketkaisyucd).Text = i_typToksk.CHUKET_KAISYU_CD
-                    .Cells(PI_SpdRowNo, SPc_honketkaisyucd).Text = i_typToksk.HONKET_KAISYU_CD
-                    .Cells(PI_SpdRowNo, SPc_simetype).Value = i_typToksk.SIME_TYPE
-                    .Cells(PI_SpdRowNo, SPc_simeymd1).Value = i_typToksk.SIME_YMD1
-                    .Cells(PI_SpdRowNo, SPc_chuketmd).Text = i_typToksk.CHUKET_MD
-                    .Cells(PI_SpdRowNo, SPc_honketmd).Text = i_typToksk.HONKET_MD
-                    .Cells(PI_SpdRowNo, SPc_sekprnfl).Value = i_typToksk.SEK_PRN_FL
+                    .Cells(PI_SpdRowNo, enmCol.NyukinGrpKbn).Value = i_typToksk.NYUKIN_GRP_KBN
+                    .Cells(PI_SpdRowNo, enmCol.KaisyuCdTudo).Value = i_typToksk.KAISYU_CD_TUDO
+                    .Cells(PI_SpdRowNo, enmCol.KaisyuCd1).Text = i_typToksk.KAISYU_CD1
+                    .Cells(PI_SpdRowNo, enmCol.ChuketKaisyuCd).Text = i_typToksk.CHUKET_KAISYU_CD
+                    .Cells(PI_SpdRowNo, enmCol.HonketKaisyuCd).Text = i_typToksk.HONKET_KAISYU_CD
+                    .Cells(PI_SpdRowNo, enmCol.SimeType).Value = i_typToksk.SIME_TYPE
+                    .Cells(PI_SpdRowNo, enmCol.SimeYmd1).Value = i_typToksk.SIME_YMD1
+                    .Cells(PI_SpdRowNo, enmCol.ChuketMd).Text = i_typToksk.CHUKET_MD
+                    .Cells(PI_SpdRowNo, enmCol.HonketMd).Text = i_typToksk.HONKET_MD
+                    .Cells(PI_SpdRowNo, enmCol.SekPrnFl).Value = i_typToksk.SEK_PRN_FL
                     ' Each code column has a name column beside it, filled from the matching value
                     ' list so the row shows both.
-                    .Cells(PI_SpdRowNo, SPc_sekprnflnm).Text = MstDef.GetValListNm(m_listSekPrnFl, i_typToksk.SEK_PRN_FL)
-                    .Cells(PI_SpdRowNo, SPc_knghsufl).Value = i_typToksk.KNG_HSU_FL
-                    .Cells(PI_SpdRowNo, SPc_knghsuflnm).Text = MstDef.GetValListNm(m_listKngHsuFl, i_typToksk.KNG_HSU_FL)
-                    .Cells(PI_SpdRowNo, SPc_taxprocfl).Value = i_typToksk.TAX_PROC_FL
-                    .Cells(PI_SpdRowNo, SPc_taxprocflnm).Text = MstDef.GetValListNm(m_listTaxProcFl, i_typToksk.TAX_PROC_FL)
-                    .Cells(PI_SpdRowNo, SPc_taxgenbabetu).Value = i_typToksk.TAX_GENBA_BETU
-                    .Cells(PI_SpdRowNo, SPc_taxgenbabetunm).Text = MstDef.GetValListNm(m_listTaxGenbaBetu, i_typToksk.TAX_GENBA_BETU)
-                    .Cells(PI_SpdRowNo, SPc_taxhsufl).Value = i_typToksk.TAX_HSU_FL
-                    .Cells(PI_SpdRowNo, SPc_taxhsuflnm).Text = MstDef.GetValListNm(m_listTaxHsuFl, i_typToksk.TAX_HSU_FL)
-                    .Cells(PI_SpdRowNo, SPc_genkakefl).Value = i_typToksk.GENKAKE_FL
-                    .Cells(PI_SpdRowNo, SPc_genkakeflnm).Text = MstDef.GetValListNm(m_listGenkakeFl, i_typToksk.GENKAKE_FL)
-                    .Cells(PI_SpdRowNo, SPc_tokssyubetu).Value = i_typToksk.TOKSK_SYUBETU
-                    .Cells(PI_SpdRowNo, SPc_tokssyubetunm).Text = MstDef.GetValListNm(m_listTokskSyubetu, i_typToksk.TOKSK_SYUBETU)
-                    .Cells(PI_SpdRowNo, SPc_tesuuryofl).Text = CStr(i_typToksk.TESUURYO_FL)
-                    .Cells(PI_SpdRowNo, SPc_tesuuryoflnm).Text = MstDef.GetValListNm(m_listTesuuryoFl, i_typToksk.TESUURYO_FL)
-                    .Cells(PI_SpdRowNo, SPc_tegatasite).Value = i_typToksk.TEGATA_SITE
-                    .Cells(PI_SpdRowNo, SPc_kozacd).Text = Trim(i_typToksk.KOZA_CD)
-                    .Cells(PI_SpdRowNo, SPc_kozanm).Text = Trim(i_typToksk.KOZA_NM)
-                    .Cells(PI_SpdRowNo, SPc_sousaisirskcd).Text = Trim(i_typToksk.SOUSAI_SIRSK_CD)
-                    .Cells(PI_SpdRowNo, SPc_sousaisirskrm).Text = Trim(i_typToksk.SOUSAI_SIRSK_RM)
-                    .Cells(PI_SpdRowNo, SPc_yayoihjo).Text = i_typToksk.YAYOI_HJO
-                    .Cells(PI_SpdRowNo, SPc_bugyotorisk).Text = Trim(i_typToksk.BUGYO_TORISK)
+                    .Cells(PI_SpdRowNo, enmCol.SekPrnFlNm).Text = MstDef.GetValListNm(m_listSekPrnFl, i_typToksk.SEK_PRN_FL)
+                    .Cells(PI_SpdRowNo, enmCol.KngHsuFl).Value = i_typToksk.KNG_HSU_FL
+                    .Cells(PI_SpdRowNo, enmCol.KngHsuFlNm).Text = MstDef.GetValListNm(m_listKngHsuFl, i_typToksk.KNG_HSU_FL)
+                    .Cells(PI_SpdRowNo, enmCol.TaxProcFl).Value = i_typToksk.TAX_PROC_FL
+                    .Cells(PI_SpdRowNo, enmCol.TaxProcFlNm).Text = MstDef.GetValListNm(m_listTaxProcFl, i_typToksk.TAX_PROC_FL)
+                    .Cells(PI_SpdRowNo, enmCol.TaxGenbaBetu).Value = i_typToksk.TAX_GENBA_BETU
+                    .Cells(PI_SpdRowNo, enmCol.TaxGenbaBetuNm).Text = MstDef.GetValListNm(m_listTaxGenbaBetu, i_typToksk.TAX_GENBA_BETU)
+                    .Cells(PI_SpdRowNo, enmCol.TaxHsuFl).Value = i_typToksk.TAX_HSU_FL
+                    .Cells(PI_SpdRowNo, enmCol.TaxHsuFlNm).Text = MstDef.GetValListNm(m_listTaxHsuFl, i_typToksk.TAX_HSU_FL)
+                    .Cells(PI_SpdRowNo, enmCol.GenkakeFl).Value = i_typToksk.GENKAKE_FL
+                    .Cells(PI_SpdRowNo, enmCol.GenkakeFlNm).Text = MstDef.GetValListNm(m_listGenkakeFl, i_typToksk.GENKAKE_FL)
+                    .Cells(PI_SpdRowNo, enmCol.TokskSyubetu).Value = i_typToksk.TOKSK_SYUBETU
+                    .Cells(PI_SpdRowNo, enmCol.TokskSyubetuNm).Text = MstDef.GetValListNm(m_listTokskSyubetu, i_typToksk.TOKSK_SYUBETU)
+                    .Cells(PI_SpdRowNo, enmCol.TesuuryoFl).Text = CStr(i_typToksk.TESUURYO_FL)
+                    .Cells(PI_SpdRowNo, enmCol.TesuuryoFlNm).Text = MstDef.GetValListNm(m_listTesuuryoFl, i_typToksk.TESUURYO_FL)
+                    .Cells(PI_SpdRowNo, enmCol.TegataSite).Value = i_typToksk.TEGATA_SITE
+                    .Cells(PI_SpdRowNo, enmCol.KozaCd).Text = Trim(i_typToksk.KOZA_CD)
+                    .Cells(PI_SpdRowNo, enmCol.KozaNm).Text = Trim(i_typToksk.KOZA_NM)
+                    .Cells(PI_SpdRowNo, enmCol.SousaiSirskCd).Text = Trim(i_typToksk.SOUSAI_SIRSK_CD)
+                    .Cells(PI_SpdRowNo, enmCol.SousaiSirskRm).Text = Trim(i_typToksk.SOUSAI_SIRSK_RM)
+                    .Cells(PI_SpdRowNo, enmCol.YayoiHjo).Text = i_typToksk.YAYOI_HJO
+                    .Cells(PI_SpdRowNo, enmCol.BugyoTorisk).Text = Trim(i_typToksk.BUGYO_TORISK)
                     ' As on the screen path, the planned-receipt cells are reset rather than
                     ' copied from the parent.
-                    .Cells(PI_SpdRowNo, SPc_ysntday).Text = ""
-                    .Cells(PI_SpdRowNo, SPc_ysntgak).Value = 0
-                    .Cells(PI_SpdRowNo, SPc_ysnrday).Text = ""
-                    .Cells(PI_SpdRowNo, SPc_ysnrgak).Value = 0
+                    .Cells(PI_SpdRowNo, enmCol.Ysn_t_day).Text = ""
+                    .Cells(PI_SpdRowNo, enmCol.Ysn_t_gak).Value = 0
+                    .Cells(PI_SpdRowNo, enmCol.Ysn_r_day).Text = ""
+                    .Cells(PI_SpdRowNo, enmCol.Ysn_r_gak).Value = 0
                     '自動引落し関連
-                    .Cells(PI_SpdRowNo, SPc_iraininnm).Text = i_typToksk.IRAININ_NM.Trim()
+                    .Cells(PI_SpdRowNo, enmCol.IraininNm).Text = i_typToksk.IRAININ_NM.Trim()
                     ' The spreadsheet cell receives a Boolean. Only a stored value of 1 gives
                     ' True.
-                    .Cells(PI_SpdRowNo, SPc_jidohikiyouhi).Value = (i_typToksk.JIDO_HIKI_YOUHI = 1)
-                    .Cells(PI_SpdRowNo, SPc_JidoHikiKozaFl).Value = i_typToksk.JIDO_HIKI_KOZA_FL
-                    .Cells(PI_SpdRowNo, SPc_jidobankcd).Text = i_typToksk.JIDO_BANK_CD
-                    .Cells(PI_SpdRowNo, SPc_jidobanknm).Text = i_typToksk.JIDO_BANK_NM
-                    .Cells(PI_SpdRowNo, SPc_JidoSitenCd).Text = i_typToksk.JIDO_SITEN_CD
-                    .Cells(PI_SpdRowNo, SPc_JidoSitenNm).Text = i_typToksk.JIDO_SITEN_NM
-                    .Cells(PI_SpdRowNo, SPc_JidoKozaSyu).Value = i_typToksk.JIDO_KOZA_SYU
-                    .Cells(PI_SpdRowNo, SPc_JidoKozaSyuNm).Text = MstDef.GetValListNm(m_listJidoKozaSyu, i_typToksk.JIDO_KOZA_SYU)
-                    .Cells(PI_SpdRowNo, SPc_JidoKozaNo).Text = i_typToksk.JIDO_KOZA_NO.Trim()
-                    .Cells(PI_SpdRowNo, SPc_JidoMeigi).Text = i_typToksk.JIDO_MEIGI.Trim()
+                    .Cells(PI_SpdRowNo, enmCol.JidoHikiYouhi).Value = (i_typToksk.JIDO_HIKI_YOUHI = 1)
+                    .Cells(PI_SpdRowNo, enmCol.JidoHikiKozaFl).Value = i_typToksk.JIDO_HIKI_KOZA_FL
+                    .Cells(PI_SpdRowNo, enmCol.JidoBankCd).Text = i_typToksk.JIDO_BANK_CD
+                    .Cells(PI_SpdRowNo, enmCol.JidoBankNm).Text = i_typToksk.JIDO_BANK_NM
+                    .Cells(PI_SpdRowNo, enmCol.JidoSitenCd).Text = i_typToksk.JIDO_SITEN_CD
+                    .Cells(PI_SpdRowNo, enmCol.JidoSitenNm).Text = i_typToksk.JIDO_SITEN_NM
+                    .Cells(PI_SpdRowNo, enmCol.JidoKozaSyu).Value = i_typToksk.JIDO_KOZA_SYU
+                    .Cells(PI_SpdRowNo, enmCol.JidoKozaSyuNm).Text = MstDef.GetValListNm(m_listJidoKozaSyu, i_typToksk.JIDO_KOZA_SYU)
+                    .Cells(PI_SpdRowNo, enmCol.JidoKozaNo).Text = i_typToksk.JIDO_KOZA_NO.Trim()
+                    .Cells(PI_SpdRowNo, enmCol.JidoMeigi).Text = i_typToksk.JIDO_MEIGI.Trim()
                 End With
 
             End If
@@ -417,9 +417,9 @@ Partial Public Class FRM_M32_001
         With spdMaster.ActiveSheet
 
             ' CInt of an empty cell gives 0.
-            If CInt(.Cells(PI_Row, SPc_simetype).Value) = FKDef.genmSimeType.genmSimeTuki Then
+            If CInt(.Cells(PI_Row, enmCol.SimeType).Value) = FKDef.genmSimeType.genmSimeTuki Then
                 CreateSimeTypeString = "月締 "
-                CreateSimeTypeString = CreateSimeTypeString & String.Format(.Cells(PI_Row, SPc_simeymd1).Text) & "日締め"
+                CreateSimeTypeString = CreateSimeTypeString & String.Format(.Cells(PI_Row, enmCol.SimeYmd1).Text) & "日締め"
             Else
                 ' The trailing space matches the monthly text, which also ends its prefix with a
                 ' space.
@@ -446,25 +446,25 @@ Partial Public Class FRM_M32_001
 
             With spdMaster.ActiveSheet
                 '締　タイプ専用画面 
-                frm.m_SIME_TYPE = CInt(.Cells(m_curRow, SPc_simetype).Value)
+                frm.m_SIME_TYPE = CInt(.Cells(m_curRow, enmCol.SimeType).Value)
                 '締　日(1)
-                frm.m_SIME_YMD1 = CInt(.Cells(m_curRow, SPc_simeymd1).Value)
+                frm.m_SIME_YMD1 = CInt(.Cells(m_curRow, enmCol.SimeYmd1).Value)
                 '　　（2)
-                frm.m_CHUKET_MD = .Cells(m_curRow, SPc_chuketmd).Text
+                frm.m_CHUKET_MD = .Cells(m_curRow, enmCol.ChuketMd).Text
                 '　　（3)
-                frm.m_HONKET_MD = .Cells(m_curRow, SPc_honketmd).Text
+                frm.m_HONKET_MD = .Cells(m_curRow, enmCol.HonketMd).Text
             End With
 
             If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
                 With spdMaster.ActiveSheet
                     '締　タイプ専用画面 
-                    .Cells(m_curRow, SPc_simetype).Value = frm.m_SIME_TYPE
+                    .Cells(m_curRow, enmCol.SimeType).Value = frm.m_SIME_TYPE
                     '締　日(1)
-                    .Cells(m_curRow, SPc_simeymd1).Text = frm.m_SIME_YMD1
+                    .Cells(m_curRow, enmCol.SimeYmd1).Text = frm.m_SIME_YMD1
                     '　　（2)
-                    .Cells(m_curRow, SPc_chuketmd).Text = frm.m_CHUKET_MD
+                    .Cells(m_curRow, enmCol.ChuketMd).Text = frm.m_CHUKET_MD
                     '　　（3)
-                    .Cells(m_curRow, SPc_honketmd).Text = frm.m_HONKET_MD
+                    .Cells(m_curRow, enmCol.HonketMd).Text = frm.m_HONKET_MD
 
                     'リストの更新のため、一度クリアしてから追加する
                     cboItiranCombo.Items.RemoveAt(0)
@@ -477,7 +477,7 @@ Partial Public Class FRM_M32_001
 
                     ' This reads the combo text after index 0 is selected, so the name column gets
                     ' the string just built by CreateSimeTypeString.
-                    .Cells(m_curRow, SPc_simejyokenNm).Text = cboItiranCombo.Text
+                    .Cells(m_curRow, enmCol.SimeTypeNm).Text = cboItiranCombo.Text
                     ' The change flag and row-header colour mark the row as edited before the mode
                     ' switch.
                     .Cells(m_curRow, m_chgCol).Value = "1"
@@ -517,9 +517,9 @@ Partial Public Class FRM_M32_001
     '        なし
     '----------------------------------------------------------------------------
     Private Sub SetCurrentName(ByVal PI_Row As Integer)
-        lblCurrentName.Text = spdMaster.ActiveSheet.Cells(PI_Row, SPc_Cd).Text & " " _
-                            & spdMaster.ActiveSheet.Cells(PI_Row, SPc_Lrm).Text & " " _
-                            & spdMaster.ActiveSheet.Cells(PI_Row, SPc_Rrm).Text
+        lblCurrentName.Text = spdMaster.ActiveSheet.Cells(PI_Row, enmCol.Cd).Text & " " _
+                            & spdMaster.ActiveSheet.Cells(PI_Row, enmCol.Nm1).Text & " " _
+                            & spdMaster.ActiveSheet.Cells(PI_Row, enmCol.Nm2).Text
     End Sub
     '↑↑↑2014.09.17 ADD 修正(ID:426)--------------------------
 

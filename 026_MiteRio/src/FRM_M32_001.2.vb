@@ -28,10 +28,10 @@ Partial Public Class FRM_M32_001
             pnl1.Visible = False
             pnlKobetu.Visible = False
 
-            m_kengenHyj = FKCom.FK01.FK01_Kengen_CanSyokai(-1)
-            m_kengenAdd = FKCom.FK01.FK01_Kengen_CanAdd(-1)
-            m_kengenEdt = FKCom.FK01.FK01_Kengen_CanEdit(-1)
-            m_kengenDel = FKCom.FK01.FK01_Kengen_CanDelete(-1)
+            m_kengenHyj = FK01.FK01_Kengen_CanSyokai(-1)
+            m_kengenAdd = FK01.FK01_Kengen_CanAdd(-1)
+            m_kengenEdt = FK01.FK01_Kengen_CanEdit(-1)
+            m_kengenDel = FK01.FK01_Kengen_CanDelete(-1)
             m_canUseYayoi = False
             m_canUseBugyo_i = False
             If gunyKAIKEI_SOFT = FKDef.genmKaikeiSoft.Yayoi Then

@@ -719,7 +719,7 @@ public partial class FRM_DR06_001 : FRM_COM01_001
                     label3.Text = "削除前";
                     label3.ForeColor = Color.Red;
                     break;
-                case FKDef.genmLogKbn.Current:
+                case FKDef.genmLogKbn.CURRENT:
                     label3.Text = "現在";
                     label3.ForeColor = Color.Black;
                     break;

@@ -472,7 +472,7 @@ namespace MiteRio
             txtKnskJyuNo.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             txtKnskJyuNo.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup;
             txtKnskJyuNo.Format = "Aa9";
-            txtKnskJyuNo.HighlightText = true;
+            txtKnskJyuNo.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
             txtKnskJyuNo.ImeMode = System.Windows.Forms.ImeMode.Disable;
             txtKnskJyuNo.Location = new System.Drawing.Point(91, 1);
             txtKnskJyuNo.Margin = new System.Windows.Forms.Padding(0, 1, 0, 1);

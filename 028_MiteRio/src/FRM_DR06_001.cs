@@ -186,7 +186,7 @@ namespace MiteRio {
 				withBlock1.Initialize(false);
 				string arg = m_Rireki[m_nRirekiPos].TOKSK_CD;
 				MstDef.defFindSiyoKbn findKbn = MstDef.defFindSiyoKbn.All;
-				var switchExpr1 = m_clsToksk.GetOneToksk(arg, ref PO_ErrMsg, ref findKbn);
+				var switchExpr1 = m_clsToksk.GetOneToksk(arg, ref PO_ErrMsg, findKbn);
 				switch (switchExpr1)
 				{
 					case 0:
@@ -273,7 +273,7 @@ namespace MiteRio {
 				withBlock.Initialize(false);
 				string arg = m_Rireki[m_nRirekiPos].TOKSK_CD;
 				MstDef.defFindSiyoKbn findKbn = MstDef.defFindSiyoKbn.All;
-				var switchExpr1 = m_clsToksk.GetOneToksk(arg, ref PO_ErrMsg, ref findKbn);
+				var switchExpr1 = m_clsToksk.GetOneToksk(arg, ref PO_ErrMsg, findKbn);
 				switch (switchExpr1)
 				{
 					case 0:

@@ -575,7 +575,7 @@ namespace MiteRio
             txtItiranNm.DropDown.AllowDrop = false;
             txtItiranNm.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             txtItiranNm.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup;
-            txtItiranNm.HighlightText = true;
+            txtItiranNm.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
             txtItiranNm.ImeMode = ImeMode.Hiragana;
             txtItiranNm.Location = new System.Drawing.Point(407, 63);
             txtItiranNm.MaxLength = 20;
@@ -595,7 +595,7 @@ namespace MiteRio
             txtItiranRm.DropDown.AllowDrop = false;
             txtItiranRm.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             txtItiranRm.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup;
-            txtItiranRm.HighlightText = true;
+            txtItiranRm.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
             txtItiranRm.ImeMode = ImeMode.Hiragana;
             txtItiranRm.Location = new System.Drawing.Point(489, 62);
             txtItiranRm.MaxLength = 10;
@@ -615,7 +615,7 @@ namespace MiteRio
             txtItiranYayoiBmn.DropDown.AllowDrop = false;
             txtItiranYayoiBmn.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             txtItiranYayoiBmn.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup;
-            txtItiranYayoiBmn.HighlightText = true;
+            txtItiranYayoiBmn.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
             txtItiranYayoiBmn.ImeMode = ImeMode.Hiragana;
             txtItiranYayoiBmn.Location = new System.Drawing.Point(310, 49);
             txtItiranYayoiBmn.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte;
@@ -703,7 +703,7 @@ namespace MiteRio
             txtItiranCd.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             txtItiranCd.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup;
             txtItiranCd.Format = "Aa9";
-            txtItiranCd.HighlightText = true;
+            txtItiranCd.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
             txtItiranCd.ImeMode = ImeMode.Off;
             txtItiranCd.Location = new System.Drawing.Point(352, 61);
             txtItiranCd.MaxLength = 2;
@@ -723,7 +723,7 @@ namespace MiteRio
             txtItiranMstCd.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             txtItiranMstCd.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup;
             txtItiranMstCd.Format = "Aa9#";
-            txtItiranMstCd.HighlightText = true;
+            txtItiranMstCd.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
             txtItiranMstCd.ImeMode = ImeMode.Disable;
             txtItiranMstCd.Location = new System.Drawing.Point(245, 49);
             txtItiranMstCd.MaxLength = 14;
@@ -818,7 +818,7 @@ namespace MiteRio
             txtDummy.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft;
             txtDummy.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             txtDummy.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup;
-            txtDummy.HighlightText = true;
+            txtDummy.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
             txtDummy.Location = new System.Drawing.Point(598, 49);
             txtDummy.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte;
             txtDummy.Name = "txtDummy";
@@ -838,7 +838,7 @@ namespace MiteRio
             txtItiranTanPass.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             txtItiranTanPass.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup;
             txtItiranTanPass.Format = "Aa9";
-            txtItiranTanPass.HighlightText = true;
+            txtItiranTanPass.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
             txtItiranTanPass.ImeMode = ImeMode.Disable;
             txtItiranTanPass.Location = new System.Drawing.Point(489, 41);
             txtItiranTanPass.MaxLength = 20;
@@ -858,7 +858,7 @@ namespace MiteRio
             txtItiranBugyoBmn_i.DropDown.AllowDrop = false;
             txtItiranBugyoBmn_i.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             txtItiranBugyoBmn_i.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup;
-            txtItiranBugyoBmn_i.HighlightText = true;
+            txtItiranBugyoBmn_i.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
             txtItiranBugyoBmn_i.ImeMode = ImeMode.Off;
             txtItiranBugyoBmn_i.Location = new System.Drawing.Point(407, 36);
             txtItiranBugyoBmn_i.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte;
@@ -877,7 +877,7 @@ namespace MiteRio
             txtItiranStr.DropDown.AllowDrop = false;
             txtItiranStr.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             txtItiranStr.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup;
-            txtItiranStr.HighlightText = true;
+            txtItiranStr.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
             txtItiranStr.ImeMode = ImeMode.Hiragana;
             txtItiranStr.Location = new System.Drawing.Point(672, 66);
             txtItiranStr.MaxLength = 10;
@@ -898,7 +898,7 @@ namespace MiteRio
             txtItiranDaijinBmn.DropDown.AllowDrop = false;
             txtItiranDaijinBmn.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd;
             txtItiranDaijinBmn.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup;
-            txtItiranDaijinBmn.HighlightText = true;
+            txtItiranDaijinBmn.HighlightText = GrapeCity.Win.Editors.HighlightText.All;
             txtItiranDaijinBmn.ImeMode = ImeMode.Off;
             txtItiranDaijinBmn.Location = new System.Drawing.Point(672, 39);
             txtItiranDaijinBmn.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte;

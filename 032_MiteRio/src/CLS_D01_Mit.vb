@@ -244,6 +244,7 @@ Public Class CLS_D01_Mit
         Public HIN_SYU_BNR As genmHinSyuBnr
         Public KAZEI_RM As String
         Public SIRSK_RM As String
+        Public SET_OYAKO_FL As Integer
 
         Public Hin_HIN_NM As String
         Public Hin_JIGYOU_CD As String

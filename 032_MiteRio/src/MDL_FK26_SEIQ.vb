@@ -956,7 +956,7 @@ Public Module MDL_FK26_SEIQ
 
             ' 請求書（売上）
 
-            intRtn = GetData_Seiqsyo_Uriage(PI_SeqskCd, PO_ErrMsg)
+            intRtn = GetData_Seiqsyo_Uriage(PI_SeqskCd, False, PO_ErrMsg)
 
             ' The loaders run in this order and stop at the first failure. Tables already loaded
             ' stay in m_dsFK26_Seqsyo, and the result is -255.
@@ -1007,9 +1007,10 @@ Public Module MDL_FK26_SEIQ
     '//  【備考】：
     '//
     '//========================================================================
-    Public Function GetData_Seiqsyo_Uriage(ByVal PI_CSV_SeqskCd As String, ByRef PO_ErrMsg As String) As Integer
+    Public Function GetData_Seiqsyo_Uriage(ByVal PI_CSV_SeqskCd As String, ByVal PI_SY As Boolean, ByRef PO_ErrMsg As String) As Integer
 
         Dim strSQL As New StringBuilder
+        Dim tblNm As String = If(PI_SY, "SeqUriage_SY", "SeqUriage")
 
         GetData_Seiqsyo_Uriage = -255
 
@@ -1083,6 +1084,8 @@ Public Module MDL_FK26_SEIQ
             strSQL.AppendLine(" IsNull(HN_Kensyu.HIN_NM, '') AS Kensyu_HIN_NM, ")
             strSQL.AppendLine(" IsNull(INS.OUTHIN_CD, '') AS OUTHIN_CD, ")
             strSQL.AppendLine(" IsNull(INS.HIN_NM, '') AS OUTHIN_NM1 ")
+            ' The summary table holds each normal line with its basic-fee lines (GYO_SYU_FL = 1) summed beside it.
+            If PI_SY Then strSQL.AppendLine(", IsNull(BK.KIN, 0) AS KihonKin, IsNull(BK.TANKA, 0) AS KihonTanka, IsNull(BK.ZEIOFF, 0) AS KihonZeioff, IsNull(BK.IKKATUZEI, 0) AS kihonIkkatuZei ")
             strSQL.AppendLine("FROM ")
             strSQL.AppendLine(" D11_URI_HD AS H ")
             strSQL.AppendLine(" INNER JOIN D12_URI_BD AS B ON B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & gstrKaiCd & "' ")
@@ -1114,7 +1117,9 @@ Public Module MDL_FK26_SEIQ
             strSQL.AppendLine(" LEFT JOIN M52_HIN AS HN_Kensyu ON " & _
                           "HN_Kensyu.HIN_CD = KensyuB.HIN_CD AND " & _
                           "HN_Kensyu.KAISYA_CD = '" & gstrKaiCd & "' ") '7.09.05
+            If PI_SY Then strSQL.AppendLine(" LEFT JOIN (SELECT KAISYA_CD, DATA_NO, MEI_SEQ, SUM(KIN) AS KIN, MAX(TANKA) AS TANKA, SUM(ZEIOFF) AS ZEIOFF, SUM(IKKATUZEI) AS IKKATUZEI FROM D12_URI_BD WHERE GYO_SYU_FL = 1 GROUP BY KAISYA_CD, DATA_NO, MEI_SEQ) AS BK ON BK.KAISYA_CD = B.KAISYA_CD AND BK.DATA_NO = B.DATA_NO AND BK.MEI_SEQ = B.MEI_SEQ ")
             strSQL.AppendLine("WHERE ")
+            If PI_SY Then strSQL.AppendLine(" B.GYO_SYU_FL = 0 AND ")
             strSQL.AppendLine(" (H.SEQSK_CD IN ('" & ToSqlInList(PI_CSV_SeqskCd) & "')) AND  ")
             '⑧ＷＲ連係した請求先 
             '得意先マスタのＷＲ連係フラグが'-'でもマイナスクエリーは未対応でプラスクエリーごり
@@ -1153,20 +1158,20 @@ Public Module MDL_FK26_SEIQ
                 ' Tables.Remove throws when the table is absent, as on the first call. It runs
                 ' first so the new fill does not keep rows from an earlier call next to the new
                 ' ones.
-                m_dsFK26_Seqsyo.Tables.Remove("SeqUriage")
+                m_dsFK26_Seqsyo.Tables.Remove(tblNm)
             Catch ex As Exception
                 ' 該当するデータがない場合の例外を握りつぶす。
             End Try
 
             ' テーブルを作成します。
             Dim intRtn As Integer
-            intRtn = gcnnMain.ExecuteAdapter(strSQL.ToString, m_dsFK26_Seqsyo, "SeqUriage")
+            intRtn = gcnnMain.ExecuteAdapter(strSQL.ToString, m_dsFK26_Seqsyo, tblNm)
 
             If intRtn < 0 Then
                 PO_ErrMsg = "売上データの読み込みに失敗しました"
                 Exit Try
             End If
-            With m_dsFK26_Seqsyo.Tables("SeqUriage")
+            With m_dsFK26_Seqsyo.Tables(tblNm)
                 ' The Select filters in MakeHinKasiList compare strings in this table with case
                 ' sensitivity.
                 .CaseSensitive = True

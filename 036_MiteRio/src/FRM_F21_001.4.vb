@@ -35,7 +35,7 @@ Partial Public Class FRM_F21_001
             nAnswer = gcnnMain.ExecuteAdapter(strSQL, tmpDs, "")
 
             Select Case nAnswer
-                Case Brivano.Com01.Com01Def.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     With tmpDs.Tables(0).Rows(0)
                         g_nOutKbn = CType(CInt(.Item("OUTKBN")), genmOutKbn)
 
@@ -161,7 +161,7 @@ Partial Public Class FRM_F21_001
                     End With
                     Read_C33_KOUSIN = 0
 
-                Case Brivano.Com01.Com01Def.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     g_nOutKbn = genmOutKbn.Mi
                     radOutKbn_Mi.Checked = True
 

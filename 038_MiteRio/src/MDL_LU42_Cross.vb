@@ -198,7 +198,7 @@ Module MDL_LU42_Cross
             mSql.AppendLine("ORDER BY TATEYOKO.SYUKEI_CD1 " & m_joken.SortType(0) & ", TATEYOKO.SYUKEI_CD2 " & m_joken.SortType(1))
 
             '実行
-            If gcnnMain.ExecuteAdapter(mSql.ToString, PO_ds, C_KEI_TBL_MEISAI) < 0 Then
+            If ExecuteJoken(mSql.ToString, PO_ds, C_KEI_TBL_MEISAI) < 0 Then
                 PO_ErrMsg = "データの読み込みに失敗しました"
                 Exit Function
             Else
@@ -252,7 +252,7 @@ Module MDL_LU42_Cross
             mSql = mSql.Replace("ORDER BY TATEYOKO.SYUKEI_CD1 " & m_joken.SortType(0) & ", TATEYOKO.SYUKEI_CD2 " & m_joken.SortType(1), _
                                 "ORDER BY TATEYOKO.SYUKEI_CD1 " & m_joken.SortType(0))
 
-            If gcnnMain.ExecuteAdapter(mSql, PO_ds, C_KEI_TBL_SYUKEI1) < 0 Then
+            If ExecuteJoken(mSql, PO_ds, C_KEI_TBL_SYUKEI1) < 0 Then
                 PO_ErrMsg = "集計項目１合計の読み込みに失敗しました"
                 Exit Function
             Else
@@ -275,7 +275,7 @@ Module MDL_LU42_Cross
             mSql = mSql.Replace("ORDER BY TATEYOKO.SYUKEI_CD1 " & m_joken.SortType(0) & ", TATEYOKO.SYUKEI_CD2 " & m_joken.SortType(1), _
                                 "ORDER BY TATEYOKO.SYUKEI_CD2 " & m_joken.SortType(1))
 
-            If gcnnMain.ExecuteAdapter(mSql, PO_ds, C_KEI_TBL_SYUKEI2) < 0 Then
+            If ExecuteJoken(mSql, PO_ds, C_KEI_TBL_SYUKEI2) < 0 Then
                 PO_ErrMsg = "集計項目２合計の読み込みに失敗しました"
                 Exit Function
             Else
@@ -301,7 +301,7 @@ Module MDL_LU42_Cross
             mSql = mSql.Replace("GROUP BY TATEYOKO.SYUKEI_CD1, TATEYOKO.SYUKEI_NM1, TATEYOKO.SYUKEI_CD2, TATEYOKO.SYUKEI_NM2 ", "")
             mSql = mSql.Replace("ORDER BY TATEYOKO.SYUKEI_CD1 " & m_joken.SortType(0) & ", TATEYOKO.SYUKEI_CD2 " & m_joken.SortType(1), "")
 
-            If gcnnMain.ExecuteAdapter(mSql, PO_ds, C_KEI_TBL_KAISYA) < 0 Then
+            If ExecuteJoken(mSql, PO_ds, C_KEI_TBL_KAISYA) < 0 Then
                 PO_ErrMsg = "会社合計の読み込みに失敗しました"
                 Exit Function
             Else

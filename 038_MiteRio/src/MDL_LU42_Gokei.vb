@@ -163,7 +163,7 @@ Module MDL_LU42_Gokei
             sbSQL.Append("ORDER BY " & sbOrder.ToString)
 
             '-- データセット取得
-            If gcnnMain.ExecuteAdapter(sbSQL.ToString, PO_ds, "") < 0 Then
+            If ExecuteJoken(sbSQL.ToString, PO_ds, "") < 0 Then
                 PO_ErrMsg = "データの読み込みに失敗しました"
                 Exit Try
             End If

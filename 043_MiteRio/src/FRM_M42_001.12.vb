@@ -170,7 +170,7 @@ Partial Public Class FRM_M42_001
                         txtSihskCd.Text = Trim(.SIHSK_CD)                           '支払先コード
                         lblSihskRm.Text = Trim(.SIHSK_RM)                           '支払先名
                         '締め情報
-                        If .SIME_TYPE = FKDef.genSimeType.TUKI Then                 '締め区分
+                        If .SIME_TYPE = FKDef.genmSimeType.TUKI Then                 '締め区分
                             radSimeTuki.Checked = True
                         Else
                             radSimeTudo.Checked = True
@@ -443,7 +443,7 @@ Partial Public Class FRM_M42_001
             If CType(e.Result, Integer) = -255 Then
                 Call FK01_FncToTopGamenEx(Me.Handle, msg)
             Else
-                If m_curTaisyo = MyTaisyo.Itiran Then
+                If m_curTaisyo = enmTaisyo.Itiran Then
                     Call ShowItiranPanel()
                 Else
                     Call ShowKobetuPanel("")

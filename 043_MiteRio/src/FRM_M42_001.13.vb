@@ -170,17 +170,17 @@ Partial Public Class FRM_M42_001
             Else
                 Dim shtMaster As SheetView = spdMaster.ActiveSheet
                 With clsSirsk.OyaData
-                    shtMaster.Cells(PI_SpdRowNo, CInt(sprMaster.genmSIME_TYPE)).Value = .SIME_TYPE
-                    shtMaster.Cells(PI_SpdRowNo, CInt(sprMaster.genmKAISYU_CD_TUDO)).Value = .KAISYU_CD_TUDO
-                    shtMaster.Cells(PI_SpdRowNo, CInt(sprMaster.genmKAISYU_NM_TUDO)).Text = .KAISYU_NM_TUDO
-                    shtMaster.Cells(PI_SpdRowNo, CInt(sprMaster.genmSIME_YMD1)).Value = .SIME_YMD1
-                    shtMaster.Cells(PI_SpdRowNo, CInt(sprMaster.genmKAISYU_CD1)).Text = .KAISYU_CD1
-                    shtMaster.Cells(PI_SpdRowNo, CInt(sprMaster.genmKAISYU_NM1)).Text = .KAISYU_NM1
-                    shtMaster.Cells(PI_SpdRowNo, CInt(sprMaster.genmSIRSK_SYUBETU)).Value = .SIRSK_SYUBETU
-                    shtMaster.Cells(PI_SpdRowNo, CInt(sprMaster.genmSIRSK_SYUBETU_NM)).Text = MstDef.GetValListNm(m_listSirskSyubetu, .SIRSK_SYUBETU)
+                    shtMaster.Cells(PI_SpdRowNo, CInt(enmCol.SimeType)).Value = .SIME_TYPE
+                    shtMaster.Cells(PI_SpdRowNo, CInt(enmCol.KaisyuCdTudo)).Value = .KAISYU_CD_TUDO
+                    shtMaster.Cells(PI_SpdRowNo, CInt(enmCol.KaisyuNmTudo)).Text = .KAISYU_NM_TUDO
+                    shtMaster.Cells(PI_SpdRowNo, CInt(enmCol.SimeYmd1)).Value = .SIME_YMD1
+                    shtMaster.Cells(PI_SpdRowNo, CInt(enmCol.KaisyuCd1)).Text = .KAISYU_CD1
+                    shtMaster.Cells(PI_SpdRowNo, CInt(enmCol.KaisyuNm1)).Text = .KAISYU_NM1
+                    shtMaster.Cells(PI_SpdRowNo, CInt(enmCol.SirskSyubetu)).Value = .SIRSK_SYUBETU
+                    shtMaster.Cells(PI_SpdRowNo, CInt(enmCol.SirskSyubetuNm)).Text = MstDef.GetValListNm(m_listSirskSyubetu, .SIRSK_SYUBETU)
 
-                    shtMaster.Cells(PI_SpdRowNo, CInt(sprMaster.genmFB_KOZA_SYU)).Value = .FB_KOZA_SYU
-                    shtMaster.Cells(PI_SpdRowNo, CInt(sprMaster.genmFB_KOZA_SYU_NM)).Text = MstDef.GetValListNm(m_listFbKozaSyu, .FB_KOZA_SYU)
+                    shtMaster.Cells(PI_SpdRowNo, CInt(enmCol.FbKozaSyu)).Value = .FB_KOZA_SYU
+                    shtMaster.Cells(PI_SpdRowNo, CInt(enmCol.FbKozaSyuNm)).Text = MstDef.GetValListNm(m_listFbKozaSyu, .FB_KOZA_SYU)
                 End With
 
             End If
@@ -414,14 +414,14 @@ Partial Public Class FRM_M42_001
     Private Function CreateSimeTypeString(ByVal PI_Row As Integer) As String
         Dim rtn As String
         With spdMaster.ActiveSheet
-            If CInt(.Cells(PI_Row, CInt(sprMaster.genmSIME_TYPE)).Value) = genmSimeType.Tuki Then
+            If CInt(.Cells(PI_Row, CInt(enmCol.SimeType)).Value) = genmSimeType.Tuki Then
                 rtn = "月締 "
-                rtn = rtn & String.Format("{0, 2}", .Cells(PI_Row, CInt(sprMaster.genmSIME_YMD1)).Text) & _
+                rtn = rtn & String.Format("{0, 2}", .Cells(PI_Row, CInt(enmCol.SimeYmd1)).Text) & _
                                     "日締め" & _
-                                    " 支払方法:" & .Cells(PI_Row, CInt(sprMaster.genmKAISYU_CD1)).Text
+                                    " 支払方法:" & .Cells(PI_Row, CInt(enmCol.KaisyuCd1)).Text
             Else
                 rtn = "都度支払" & _
-                                    " 支払方法:" & .Cells(PI_Row, CInt(sprMaster.genmKAISYU_CD_TUDO)).Text
+                                    " 支払方法:" & .Cells(PI_Row, CInt(enmCol.KaisyuCdTudo)).Text
             End If
         End With
         Return rtn
@@ -438,22 +438,22 @@ Partial Public Class FRM_M42_001
 
         Try
             With spdMaster.ActiveSheet
-                objGamen.m_SIME_TYPE = CType(CInt(.Cells(m_curRow, CInt(sprMaster.genmSIME_TYPE)).Value), genmSimeType)
-                objGamen.m_KAISYU_CD_TUDO = .Cells(m_curRow, CInt(sprMaster.genmKAISYU_CD_TUDO)).Text
-                objGamen.m_KAISYU_NM_TUDO = .Cells(m_curRow, CInt(sprMaster.genmKAISYU_NM_TUDO)).Text
-                objGamen.m_SIME_YMD1 = CInt(.Cells(m_curRow, CInt(sprMaster.genmSIME_YMD1)).Value)
-                objGamen.m_KAISYU_CD1 = .Cells(m_curRow, CInt(sprMaster.genmKAISYU_CD1)).Text
-                objGamen.m_KAISYU_NM1 = .Cells(m_curRow, CInt(sprMaster.genmKAISYU_NM1)).Text
+                objGamen.m_SIME_TYPE = CType(CInt(.Cells(m_curRow, CInt(enmCol.SimeType)).Value), genmSimeType)
+                objGamen.m_KAISYU_CD_TUDO = .Cells(m_curRow, CInt(enmCol.KaisyuCdTudo)).Text
+                objGamen.m_KAISYU_NM_TUDO = .Cells(m_curRow, CInt(enmCol.KaisyuNmTudo)).Text
+                objGamen.m_SIME_YMD1 = CInt(.Cells(m_curRow, CInt(enmCol.SimeYmd1)).Value)
+                objGamen.m_KAISYU_CD1 = .Cells(m_curRow, CInt(enmCol.KaisyuCd1)).Text
+                objGamen.m_KAISYU_NM1 = .Cells(m_curRow, CInt(enmCol.KaisyuNm1)).Text
             End With
             If objGamen.ShowDialog = Windows.Forms.DialogResult.OK Then
 
                 With spdMaster.ActiveSheet
-                    .Cells(m_curRow, CInt(sprMaster.genmSIME_TYPE)).Value = objGamen.m_SIME_TYPE
-                    .Cells(m_curRow, CInt(sprMaster.genmKAISYU_CD_TUDO)).Text = objGamen.m_KAISYU_CD_TUDO
-                    .Cells(m_curRow, CInt(sprMaster.genmKAISYU_NM_TUDO)).Text = objGamen.m_KAISYU_NM_TUDO
-                    .Cells(m_curRow, CInt(sprMaster.genmSIME_YMD1)).Text = CStr(objGamen.m_SIME_YMD1)
-                    .Cells(m_curRow, CInt(sprMaster.genmKAISYU_CD1)).Text = objGamen.m_KAISYU_CD1
-                    .Cells(m_curRow, CInt(sprMaster.genmKAISYU_NM1)).Text = objGamen.m_KAISYU_NM1
+                    .Cells(m_curRow, CInt(enmCol.SimeType)).Value = objGamen.m_SIME_TYPE
+                    .Cells(m_curRow, CInt(enmCol.KaisyuCdTudo)).Text = objGamen.m_KAISYU_CD_TUDO
+                    .Cells(m_curRow, CInt(enmCol.KaisyuNmTudo)).Text = objGamen.m_KAISYU_NM_TUDO
+                    .Cells(m_curRow, CInt(enmCol.SimeYmd1)).Text = CStr(objGamen.m_SIME_YMD1)
+                    .Cells(m_curRow, CInt(enmCol.KaisyuCd1)).Text = objGamen.m_KAISYU_CD1
+                    .Cells(m_curRow, CInt(enmCol.KaisyuNm1)).Text = objGamen.m_KAISYU_NM1
                     ' Item 0 holds the summary of the current setting. It is removed and
                     ' reinserted so the new text stays first.
                     cboItiranCombo.Items.RemoveAt(0)
@@ -466,7 +466,7 @@ Partial Public Class FRM_M42_001
                     cboItiranCombo.Items(cboItiranCombo.Items.Count - 1).Tag = "0"
                     cboItiranCombo.SelectedIndex = 0
                     ' Taken after index 0 is selected, so the cell receives the new summary text.
-                    .Cells(m_curRow, CInt(sprMaster.genmSIME_TYPE_NM)).Text = cboItiranCombo.Text
+                    .Cells(m_curRow, CInt(enmCol.SimeTypeNm)).Text = cboItiranCombo.Text
                     ' "1" in the change flag column marks this row for saving, and the row header
                     ' colour shows it.
                     .Cells(m_curRow, m_chgCol).Value = "1"
@@ -497,9 +497,9 @@ Partial Public Class FRM_M42_001
 
 
     Private Sub SetCurrentName(ByVal PI_Row As Integer)
-        lblCurrentName.Text = spdMaster.ActiveSheet.Cells(PI_Row, CInt(sprMaster.genmSIRSK_CD)).Text &
-                            " " & spdMaster.ActiveSheet.Cells(PI_Row, CInt(sprMaster.genmSIRSK_NM)).Text &
-                            " " & spdMaster.ActiveSheet.Cells(PI_Row, CInt(sprMaster.genmSIRSK_KN)).Text
+        lblCurrentName.Text = spdMaster.ActiveSheet.Cells(PI_Row, CInt(enmCol.Cd)).Text &
+                            " " & spdMaster.ActiveSheet.Cells(PI_Row, CInt(enmCol.Nm1)).Text &
+                            " " & spdMaster.ActiveSheet.Cells(PI_Row, CInt(enmCol.Km)).Text
     End Sub
 
 

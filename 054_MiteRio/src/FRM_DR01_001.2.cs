@@ -246,7 +246,7 @@ namespace MiteRio
                     {
                         // Percent rounded to a whole number; e.g. amount 1,000 and cost 667 give
                         // margin 333 and rate 33.3, shown as 33.
-                        P_OneHd.ArariRit = Conversions.ToInteger(Com07.COM07_RoundDecimal(Convert.ToDouble(P_OneHd.ArariGak * 100m / P_OneHd.KIN_Sum), 0));           // 粗利Ｒ
+                        P_OneHd.ArariRit = Conversions.ToInteger(Com07.COM07_RoundDecimal(Convert.ToDouble(P_OneHd.ArariGak * 100m / P_OneHd.KIN_Sum), 0, Com07.Com07_RoundKbn.UpDown));           // 粗利Ｒ
                     }
                     // Tax shown on the slip is the summed line tax only for DenNuki and DenSoto;
                     // every other mode shows 0.
@@ -603,7 +603,7 @@ namespace MiteRio
                     {
                         // Rounded whole-number percent; e.g. margin 250 over amount 1,000 gives
                         // 25.
-                        P_OneHd.ArariRit = Conversions.ToInteger(Com07.COM07_RoundDecimal(Convert.ToDouble(P_OneHd.ArariGak * 100m / P_OneHd.KIN_Sum), 0));           // 粗利Ｒ
+                        P_OneHd.ArariRit = Conversions.ToInteger(Com07.COM07_RoundDecimal(Convert.ToDouble(P_OneHd.ArariGak * 100m / P_OneHd.KIN_Sum), 0, Com07.Com07_RoundKbn.UpDown));           // 粗利Ｒ
                     }
                     switch (P_OneHd.TAX_PROC_FL)            // 消費税額
                     {

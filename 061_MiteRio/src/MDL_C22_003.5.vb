@@ -99,12 +99,12 @@ Partial Module MDL_C22_003
 
                 '-内部項目
                 '取引先計算方法区分・消費税計算方法区分
-                PO_HdStruct.M32_KNG_HSU_FL = g_TokskLst(CInt(PI_ImpData.Item("TokskLstIdx"))).TokskMst.KNG_HSU_FL
+                PO_HdStruct.M32_KNG_HSU_FL = CType(g_TokskLst(CInt(PI_ImpData.Item("TokskLstIdx"))).TokskMst.KNG_HSU_FL, genmKngHsuFl)
                 ' Both rounding flags come from the customer master entry at TokskLstIdx, not from
                 ' the import row. The detail methods pass M32_KNG_HSU_FL to the amount calculation
                 ' and M32_TAX_HSU_FL to the tax calculation, so this header must be filled before
                 ' any detail line is built.
-                PO_HdStruct.M32_TAX_HSU_FL = g_TokskLst(CInt(PI_ImpData.Item("TokskLstIdx"))).TokskMst.TAX_HSU_FL
+                PO_HdStruct.M32_TAX_HSU_FL = CType(g_TokskLst(CInt(PI_ImpData.Item("TokskLstIdx"))).TokskMst.TAX_HSU_FL, genmTaxHsuFl)
                 PO_HdStruct.M32_CNTER = -1
                 PO_HdStruct.KousinSiji = CLS_D06_Jyu.enmKouSiji.Add
             End If
@@ -150,7 +150,7 @@ Partial Module MDL_C22_003
             ' stays 0 and is passed as 0 to the amount and cost calculations. It reads the header
             ' START_YMD, so the header must be built first.
             If PO_ImpData("HENK_YMD").ToString.Trim <> "" Then
-                FK21.CalcNobeNissu(PO_HdStruct.START_YMD, PO_ImpData("HENK_YMD").ToString.Trim, NobeNissu)
+                Com06_CalcNobeNissu(PO_HdStruct.START_YMD, PO_ImpData("HENK_YMD").ToString.Trim, NobeNissu)
             End If
 
             PO_BdStruct.Initialize()
@@ -205,7 +205,7 @@ Partial Module MDL_C22_003
             ' HIN_SYU_BNR and the customer's SIME_YMD1. So the classification lookup above and the
             ' header START_YMD must already be set. The amount and cost calculations below read
             ' both values, so this call must stay before them.
-            FK21.CalcYoteiNissu(PO_BdStruct.HIN_SYU_BNR, PO_HdStruct.START_YMD, PO_BdStruct.HENK_YMD _
+            Com06_CalcYoteiNissu(PO_BdStruct.HIN_SYU_BNR, PO_HdStruct.START_YMD, PO_BdStruct.HENK_YMD _
                                 , PO_BdStruct.TUKISU, PO_BdStruct.NISSU, Nothing _
                                 , g_TokskLst(CType(PO_ImpData("TokskLstIdx"), Integer)).TokskMst.SIME_YMD1)
             PO_BdStruct.HAIT_KBN = PO_ImpData("HAIT_KBN").ToString()   '搬入区分

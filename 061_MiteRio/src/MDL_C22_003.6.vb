@@ -75,7 +75,7 @@ Partial Module MDL_C22_003
             PO_BdStruct.GENKA = 0   '原価
             PO_BdStruct.INPMAN = gstrInpMan '入力者:ログインIDを設定
             '更新指示(新規追加)
-            PO_BdStruct.KousinSiji = enmKouSiji.Add
+            PO_BdStruct.KousinSiji = CLS_D06_Jyu.enmKouSiji.Add
 
             SetJyuBdStructForAdd_Tekiyou = 0
 

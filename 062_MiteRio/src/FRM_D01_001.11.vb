@@ -31,7 +31,7 @@ Partial Public Class FRM_D01_001
             Dim DenKu_Code As String = ""
             Dim Hinsyu_Code As String = ""
 
-            ' Maps the sheet cell to its logical column (E_Col) in i_Col.
+            ' Maps the sheet cell to its logical column (fldId) in i_Col.
             SpdComm2.GetSpdFldIdx(m_SpdInfo, m_curRow, m_curCol, i_Col, 0)
             b_Enabled = SpdComm.GetCellState_Editable(spd1_Main, m_curRow, m_curCol)
 
@@ -41,27 +41,27 @@ Partial Public Class FRM_D01_001
             i_Row = m_curRow - (m_curRow Mod m_SpdInfo.DanSuu)
 
             '電区分を取得
-            With m_SpdInfo.Fld(E_Col.DEN_KBN_CD)
+            With m_SpdInfo.Fld(fldId.DENKU_CD)
                 DenKu_Code = SpdComm.GetCellValue_String(spd1_Main, i_Row + .Dan, .Retu)
             End With
 
             '品種を取得
-            With m_SpdInfo.Fld(E_Col.HIN_SYU_CD)
+            With m_SpdInfo.Fld(fldId.HIN_SYU_CD)
                 Hinsyu_Code = SpdComm.GetCellValue_String(spd1_Main, i_Row + .Dan, .Retu)
             End With
 
 
             ' Columns not listed here, and locked cells in most columns, get no editor.
             Select Case i_Col
-                Case E_Col.DEN_KBN
+                Case fldId.DENKU_RM
                     '---- 伝区分
                     If b_Enabled Then
                         m_curEditor = cboEditor_Denku
                     End If
 
-                Case E_Col.HAITHEN_CD
+                Case fldId.HIN_CD
                     '---- 配変コード
-                    If m_SpdInfo.Fld(E_Col.HAITHEN_CD).IsYuko AndAlso m_SpdInfo.Fld(E_Col.HAITHEN_CD).IsDisp Then
+                    If m_SpdInfo.Fld(fldId.HIN_CD).IsYuko AndAlso m_SpdInfo.Fld(fldId.HIN_CD).IsDisp Then
                         With Me.txtEditorStr_Cd
                             .MaxLength = 14
                             .ContentAlignment = ContentAlignment.MiddleLeft
@@ -79,7 +79,7 @@ Partial Public Class FRM_D01_001
                         m_curEditor = txtEditorStr_Cd
                     End If
 
-                Case E_Col.HAITHEN_NAME
+                Case fldId.HIN_NM1
                     '---- 配変項目 名称
                     If b_Enabled Then
                         With Me.txtEditorStr_Nm
@@ -100,7 +100,7 @@ Partial Public Class FRM_D01_001
                         m_curEditor = txtEditorStr_Nm
                     End If
 
-                Case E_Col.KANRI_NO
+                Case fldId.KIKAKU
                     '管理NO
                     If b_Enabled Then
                         With Me.cboEditor_KanriNo
@@ -113,7 +113,7 @@ Partial Public Class FRM_D01_001
                             .ReadOnly = False
                         End With
                         '管理NOコンボセット
-                        Dim strHaiHenCode As String = SpdComm.GetCellValue_String(spd1_Main, i_Row + m_SpdInfo.Fld(E_Col.HAITHEN_CD).Dan, m_SpdInfo.Fld(E_Col.HAITHEN_CD).Retu)
+                        Dim strHaiHenCode As String = SpdComm.GetCellValue_String(spd1_Main, i_Row + m_SpdInfo.Fld(fldId.HIN_CD).Dan, m_SpdInfo.Fld(fldId.HIN_CD).Retu)
                         ' The list is rebuilt on every entry from this record's HAITHEN_CD and the
                         ' header date, so it must be set before EditorUpdateFromCell assigns the
                         ' cell text.
@@ -121,9 +121,9 @@ Partial Public Class FRM_D01_001
                         m_curEditor = cboEditor_KanriNo
                     End If
 
-                Case E_Col.HAITHEN_SUB_NAME
+                Case fldId.SOUKO_RM
                     '---- 配変項目 名称(摘要)
-                    If m_SpdInfo.Fld(E_Col.HAITHEN_SUB_NAME).IsYuko AndAlso m_SpdInfo.Fld(E_Col.HAITHEN_SUB_NAME).IsDisp Then
+                    If m_SpdInfo.Fld(fldId.SOUKO_RM).IsYuko AndAlso m_SpdInfo.Fld(fldId.SOUKO_RM).IsDisp Then
                         With Me.txtEditorStr_Nm
                             .MaxLength = 10
                             .ContentAlignment = ContentAlignment.MiddleLeft
@@ -137,7 +137,7 @@ Partial Public Class FRM_D01_001
                         m_curEditor = txtEditorStr_Nm
                     End If
 
-                Case E_Col.SURYO
+                Case fldId.SUR
                     'マイナス入力OK
                     If b_Enabled Then
                         With Me.txtEditorNum
@@ -153,13 +153,13 @@ Partial Public Class FRM_D01_001
                         m_curEditor = txtEditorNum
                     End If
 
-                Case E_Col.TANI_NAME
+                Case fldId.TANI_NM
                     '---- 数量単位
                     If b_Enabled Then
                         m_curEditor = cboEditor_Tani
                     End If
 
-                Case E_Col.HIN_SYU_NAME
+                Case fldId.HIN_SYU_RM
                     '---- 品種
                     If b_Enabled Then
 
@@ -169,7 +169,7 @@ Partial Public Class FRM_D01_001
                         Next
 
                         ''電区分を取得
-                        With m_SpdInfo.Fld(E_Col.DEN_KBN_CD)
+                        With m_SpdInfo.Fld(fldId.DENKU_CD)
                             DenKu_Code = SpdComm.GetCellValue_String(spd1_Main, i_Row + .Dan, .Retu)
                         End With
 
@@ -210,19 +210,19 @@ Partial Public Class FRM_D01_001
                         m_curEditor = cboEditor_Hinsyu
                     End If
 
-                Case E_Col.TIKU_YMD
+                Case fldId.HENK_YMD
                     '---- 契約日
                     If b_Enabled Then
                         m_curEditor = txtEditorYmd
                     End If
 
-                Case E_Col.HAI_KBN
+                Case fldId.HAIT_KBN_NM
                     '---- 配送区分
                     If b_Enabled Then
                         m_curEditor = cboEditor_HaitKbn
                     End If
 
-                Case E_Col.KEIRYUKYORI, E_Col.LEAVETIME
+                Case fldId.TUKISU, fldId.NISSU
                     '---- 計狂距離 滞留時間
                     If b_Enabled Then
                         With Me.txtEditorNum
@@ -237,11 +237,11 @@ Partial Public Class FRM_D01_001
                         m_curEditor = txtEditorNum
                     End If
 
-                Case E_Col.KOTEI_SURYO
+                Case fldId.HOSYO_NISSU
                     '---- 工程数量
                     If b_Enabled Then
                         '110:仕事  111:社内移動
-                        Dim KotKin_Cd As Integer = SpdComm.GetCellValue_Integer(spd1_Main, i_Row + m_SpdInfo.Fld(E_Col.KOTEI_KIN_CD).Dan, m_SpdInfo.Fld(E_Col.KOTEI_KIN_CD).Retu)
+                        Dim KotKin_Cd As Integer = SpdComm.GetCellValue_Integer(spd1_Main, i_Row + m_SpdInfo.Fld(fldId.HIN_SYU_BNR).Dan, m_SpdInfo.Fld(fldId.HIN_SYU_BNR).Retu)
                         With Me.txtEditorNum
                             .MinValue = 0
                             ' Code 111 allows up to 99, and every other code, 110 included, up to
@@ -259,7 +259,7 @@ Partial Public Class FRM_D01_001
                         m_curEditor = txtEditorNum
                     End If
 
-                Case E_Col.KOTEI_TANKA, E_Col.IN_TANK
+                Case fldId.GENTANKA, fldId.KIHON_GENTANKA
                     '---- 工程単価（合算)
                     '---- 荷物単価
                     If b_Enabled Then
@@ -276,7 +276,7 @@ Partial Public Class FRM_D01_001
                         m_curEditor = txtEditorNum
                     End If
 
-                Case E_Col.KOTEI_KIN_GK, E_Col.IN_KING
+                Case fldId.GENKA, fldId.KIHON_GENKA
                     '---- 工程金額（合算）
                     '---- 荷物金額
                     If b_Enabled Then
@@ -292,7 +292,7 @@ Partial Public Class FRM_D01_001
                         m_curEditor = txtEditorNum
                     End If
 
-                Case E_Col.SIRNE_TANKA
+                Case fldId.TANKA
                     '---- 仕入売単価
                     If b_Enabled Then
                         With Me.txtEditorNum
@@ -308,7 +308,7 @@ Partial Public Class FRM_D01_001
                         m_curEditor = txtEditorNum
                     End If
 
-                Case E_Col.KEI_TANKA
+                Case fldId.KIHON_TANKA
                     '---- 単価
                     If b_Enabled Then
                         With Me.txtEditorNum
@@ -322,7 +322,7 @@ Partial Public Class FRM_D01_001
                         m_curEditor = txtEditorNum
                     End If
 
-                Case E_Col.SIRNE_KING, E_Col.KEI_KINGAKU
+                Case fldId.KIN, fldId.KIHON_KIN
                     '---- 仕入売金額
                     '---- 計金額
                     If b_Enabled Then
@@ -337,7 +337,7 @@ Partial Public Class FRM_D01_001
                         m_curEditor = txtEditorNum
                     End If
 
-                Case E_Col.HIN_CD
+                Case fldId.SIRSK_RM
                     '---- 品コード
                     If b_Enabled Then
                         With Me.txtEditorStr_Cd
@@ -357,7 +357,7 @@ Partial Public Class FRM_D01_001
                         m_curEditor = txtEditorStr_Cd
                     End If
 
-                Case E_Col.HIN_NAME
+                Case fldId.BIKOU
                     '---- 品名
                     If b_Enabled Then
                         With Me.txtEditorStr_Nm
@@ -372,7 +372,7 @@ Partial Public Class FRM_D01_001
                         m_curEditor = txtEditorStr_Nm
                     End If
 
-                Case E_Col.KAZEI_KBN
+                Case fldId.KAZEI_RM
                     '---- 課税区分
                     If b_Enabled Then
                         m_curEditor = cboEditor_Kazei
@@ -434,7 +434,7 @@ Partial Public Class FRM_D01_001
 
             '電区分を取得
             Dim DenKuCode As String
-            With m_SpdInfo.Fld(E_Col.DEN_KBN_CD)
+            With m_SpdInfo.Fld(fldId.DENKU_CD)
                 DenKuCode = SpdComm.GetCellValue_String(spd1_Main, i_Row + .Dan, .Retu)
             End With
 
@@ -446,10 +446,10 @@ Partial Public Class FRM_D01_001
             If TypeOf m_curEditor Is Ctl_GcColorText Then
 
                 With CType(m_curEditor, Ctl_GcColorText)
-                    If i_Col = E_Col.HIN_CD Then
+                    If i_Col = fldId.SIRSK_RM Then
                         ' For the product code the editor is loaded from the record's HIN_SUB_NAME
                         ' field, not from the selected cell.
-                        .Text = SpdComm.GetCellValue_String(spd1_Main, i_Row + m_SpdInfo.Fld(E_Col.HIN_SUB_NAME).Dan, m_SpdInfo.Fld(E_Col.HIN_SUB_NAME).Retu)
+                        .Text = SpdComm.GetCellValue_String(spd1_Main, i_Row + m_SpdInfo.Fld(fldId.SIRSK_CD).Dan, m_SpdInfo.Fld(fldId.SIRSK_CD).Retu)
 
                     Else
                         .Text = SpdComm.GetCellValue_String(spd1_Main, m_curRow, m_curCol)
@@ -461,7 +461,7 @@ Partial Public Class FRM_D01_001
                 Dim ValSignMst As GrapeCity.Win.Editors.ValueSignControl = GrapeCity.Win.Editors.ValueSignControl.Both
 
                 Select Case i_Col
-                    Case E_Col.SURYO    '数量
+                    Case fldId.SUR    '数量
 
                         '符号がマイナスであればマイナス小数入力を行う ※XML符号に従い通常はマイナスだが強制的にプラスの場合は無し
                         If CInt(m_DenkuMit(DenKuIdx).SUR_FUGO) = -1 AndAlso cellVal <= 0 Then
@@ -469,14 +469,14 @@ Partial Public Class FRM_D01_001
                         Else
                             ValSignMst = GrapeCity.Win.Editors.ValueSignControl.Both
                         End If
-                    Case E_Col.KEIRYUKYORI, E_Col.LEAVETIME, E_Col.KOTEI_SURYO
+                    Case fldId.TUKISU, fldId.NISSU, fldId.HOSYO_NISSU
                         '---- 計狂距離
                         '---- 滞留時間
                         '---- 工程数量
 
                         ValSignMst = GrapeCity.Win.Editors.ValueSignControl.Positive '正のみ入力
 
-                    Case E_Col.KOTEI_TANKA, E_Col.SIRNE_TANKA, E_Col.IN_TANK, E_Col.KEI_TANKA
+                    Case fldId.GENTANKA, fldId.TANKA, fldId.KIHON_GENTANKA, fldId.KIHON_TANKA
                         '---- 工程単価（合算)
                         '---- 仕入売単価
                         '---- 荷物単価
@@ -489,7 +489,7 @@ Partial Public Class FRM_D01_001
                             ValSignMst = GrapeCity.Win.Editors.ValueSignControl.Both
                         End If
 
-                    Case E_Col.KOTEI_KIN_GK, E_Col.SIRNE_KING, E_Col.IN_KING, E_Col.KEI_KINGAKU
+                    Case fldId.GENKA, fldId.KIN, fldId.KIHON_GENKA, fldId.KIHON_KIN
                         '---- 工程金額（合算）
                         '---- 仕入売金額
                         '---- 荷物金額
@@ -544,8 +544,8 @@ Partial Public Class FRM_D01_001
                 Select Case i_Col
                     ' These columns never get a combo editor in SetEditor, so nothing is loaded
                     ' here.
-                    Case E_Col.HAITHEN_SUB_NAME, E_Col.SURYO, E_Col.TIKU_YMD
-                    Case E_Col.DEN_KBN
+                    Case fldId.SOUKO_RM, fldId.SUR, fldId.HENK_YMD
+                    Case fldId.DENKU_RM
                         ' The combo is selected by its position in the master array, so the combo
                         ' items must be in the same order as m_DenkuMit. The same holds for the
                         ' Hinsyu, HaitKbn and Kazei combos below.
@@ -554,18 +554,18 @@ Partial Public Class FRM_D01_001
                             .SelectedIndex = ix
                             .Modified = False
                         End With
-                    Case E_Col.KANRI_NO
+                    Case fldId.KIKAKU
                         With CType(m_curEditor, MiteRio.Ctl_GcColorCombo)
                             .Text = SpdComm.GetCellValue_String(spd1_Main, m_curRow, m_curCol)
                             .Modified = False
                         End With
-                    Case E_Col.TANI_NAME
+                    Case fldId.TANI_NM
                         With CType(m_curEditor, MiteRio.Ctl_GcColorCombo)
                             .Text = SpdComm.GetCellValue_String(spd1_Main, m_curRow, m_curCol)
                             .Modified = False
                         End With
-                    Case E_Col.HIN_SYU_NAME
-                        With m_SpdInfo.Fld(E_Col.HIN_SYU_CD)
+                    Case fldId.HIN_SYU_RM
+                        With m_SpdInfo.Fld(fldId.HIN_SYU_CD)
                             str = SpdComm.GetCellValue_String(spd1_Main, i_Row + .Dan, .Retu)
                         End With
                         ix = FK07.FK07_GetHinsyuIdx(m_Hinsyu, str, 0)
@@ -574,9 +574,9 @@ Partial Public Class FRM_D01_001
                             .SelectedIndex = ix
                             .Modified = False
                         End With
-                    Case E_Col.HAI_KBN
+                    Case fldId.HAIT_KBN_NM
                         Dim Haikbn As String = ""
-                        With m_SpdInfo.Fld(E_Col.HAI_KBN_CD)
+                        With m_SpdInfo.Fld(fldId.HAIT_KBN_CD)
                             Haikbn = SpdComm.GetCellValue_String(spd1_Main, i_Row + .Dan, .Retu)
                         End With
                         ix = FK07.FK07_GetHaiHenIdx(m_HaitKbn, Haikbn, 0)
@@ -586,9 +586,9 @@ Partial Public Class FRM_D01_001
                             .Modified = False
                         End With
 
-                    Case E_Col.KAZEI_KBN
+                    Case fldId.KAZEI_RM
                         Dim kzk As String
-                        With m_SpdInfo.Fld(E_Col.KAZEI_KBN_CD)
+                        With m_SpdInfo.Fld(fldId.KAZEI_CD)
                             kzk = SpdComm.GetCellValue_String(spd1_Main, i_Row + .Dan, .Retu)
                         End With
 

@@ -309,61 +309,61 @@ Partial Public Class FRM_D01_001
                 'スプレッド
                 SpdComm2.GetSpdFldIdx(m_SpdInfo, PI_Row, PI_Col, intItemNo, intNO)
                 Select Case intItemNo
-                    Case SpdCLMN.DEL
+                    Case fldId.DelChk
                         lblSetumei.Text = "【行削除】この行を削除する場合はチェックをつけて下さい"
 
-                    Case SpdCLMN.SHIKKYAKU_FL
+                    Case fldId.LOSS_FL
                         lblSetumei.Text = "【失注】この行を失注扱いにする場合はチェックをつけて下さい"
 
                     'No3452 2018.10.30 START 伝票区分の説明文変更
-                    Case SpdCLMN.DENKBN_NM
+                    Case fldId.DENKU_RM
                         lblSetumei.Text = "【伝区】リストから選択して下さい"
                     'No3452 2018.10.30 End
 
-                    Case SpdCLMN.JYU_ZUMI_FL
+                    Case fldId.JYU_SUMI_FL
                         lblSetumei.Text = "【受注済】受注リレーされると自動的にONになります"
 
                     'No3675 2018.11.15 START 設定によって項目名を変更
-                    Case SpdCLMN.SYOHIN_CD
+                    Case fldId.HIN_CD
                         lblSetumei.Text = "【商品コード】摘要以外の伝区で必須入力です。入力することで他の項目を入力できるようになります"
                     'No3675 2018.11.15 END
 
-                    Case SpdCLMN.SYOHIN_NM
+                    Case fldId.HIN_NM1
                         lblSetumei.Text = "【品名】商品コード入力時にマスタの品名が自動設定されます"
 
-                    Case SpdCLMN.KIKAKU
+                    Case fldId.KIKAKU
                         lblSetumei.Text = "【" & FK01.gstrKIKAKU_TITLE & "】単品管理する商品のみ入力できます。単品管理する商品の場合、出荷時は指定必須です"
 
-                    Case SpdCLMN.SOUKO_CD
+                    Case fldId.SOUKO_RM
                         ' When warehouse use is not allowed, the line stays blank for this column.
                         If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                             lblSetumei.Text = "【倉庫】商品コード入力時に担当者の所属する事業所の倉庫が自動設定されます。F3=貸出機材確認表(単品管理する商品)/商品予定表(単品管理しない商品)、F4(space)=倉庫参照画面"
                         End If
 
-                    Case SpdCLMN.SURYO
+                    Case fldId.SUR
                         lblSetumei.Text = "【見積数量】入力すると原価および金額が自動的に再計算されます"
 
-                    Case SpdCLMN.UNIT_CD
+                    Case fldId.TANI_NM
                         lblSetumei.Text = "【単位】商品コード入力時にマスタの単位が自動設定されます"
 
-                    Case SpdCLMN.SYOHIN_TYPE
+                    Case fldId.HIN_SYU_RM
                         lblSetumei.Text = "【商品種別】商品コード入力時にマスタの商品種別が自動設定されます"
 
-                    Case SpdCLMN.HENKYAKU_YMD
+                    Case fldId.HENK_YMD
                         lblSetumei.Text = "【返却予定日】貸出期間の返却予定日です"
 
                     'No3452 2018.10.30 START 配送区分名への条件分岐削除、説明文変更
-                    Case SpdCLMN.HAISO_KBN_NM
+                    Case fldId.HAIT_KBN_NM
                         lblSetumei.Text = "【配達区分】リストから選択して下さい"
                     'No3452 2018.10.30 End
 
-                    Case SpdCLMN.KASI_MON
+                    Case fldId.TUKISU
                         lblSetumei.Text = "【月数】貸出期間の月数が自動表示されます"
 
-                    Case SpdCLMN.KASI_DAY
+                    Case fldId.NISSU
                         lblSetumei.Text = "【日数】貸出期間の日数が自動表示されます"
 
-                    Case SpdCLMN.HOSYO_DAY
+                    Case fldId.HOSYO_NISSU
                         'No3675 2018.11.15 START 設定によって項目名を変更
                         If FK01.gunyHOSYO_TOUROKUSAKI = FKDef.genmHOSYO_TOUROKUSAKI.Toksk Then
                             lblSetumei.Text = "【保証日数】保証日数を設定します。月極日割は0～27または30（30の場合は30日ではなく１ヶ月分を請求）、日極は0～99の範囲を指定できます。" & _
@@ -374,31 +374,31 @@ Partial Public Class FRM_D01_001
                                   "新規入力時の初期値は商品マスタの保証日数が表示されます。"
 
                         End If
-                    Case SpdCLMN.MITUTEI
+                    Case fldId.GENTANKA
                         lblSetumei.Text = "【見積原単価】商品コード入力時にマスタの原価計算法に応じて自動設定されます"
 
-                    Case SpdCLMN.MIT_KIN
+                    Case fldId.GENKA
                         lblSetumei.Text = "【見積原価】自動的に計算されますので基本的には入力不要です"
 
-                    Case SpdCLMN.MIT_UNIT
+                    Case fldId.TANKA
                         lblSetumei.Text = "【見積単価】商品コード入力時に運用設定や得意先の単価種類などに応じて自動設定されます。F3=売上単価履歴画面、F4(space)=売上単価計算画面"
 
-                    Case SpdCLMN.MIT_SYU
+                    Case fldId.KIN
                         lblSetumei.Text = "【見積金額】自動的に計算されますので基本的には入力不要です"
 
-                    Case SpdCLMN.KIHON_TANKA, SpdCLMN.KIHON_SURYO, SpdCLMN.KIHON_RATE, SpdCLMN.KIHON_KIN
+                    Case fldId.KIHON_GENTANKA, fldId.KIHON_GENKA, fldId.KIHON_TANKA, fldId.KIHON_KIN
                         lblSetumei.Text = "【基本料原単価～基本料金額】基本料に関する各種金額を入力します"
 
-                    Case SpdCLMN.SIIRE_SAKI_CD
+                    Case fldId.SIRSK_RM
                         lblSetumei.Text = "【仕入先】この明細の商品の仕入先ｺｰﾄﾞを入力します（カーソルが離れると仕入先略名が表示されます）"
 
-                    Case SpdCLMN.BIKOU
+                    Case fldId.BIKOU
                         lblSetumei.Text = "【備考】この明細に関するコメント等を入力します"
 
-                    Case SpdCLMN.CKM
+                    Case fldId.CHECK_MK
                         lblSetumei.Text = "【チェックマーク】付箋代わりとして利用します"
 
-                    Case SpdCLMN.ZEI_KBN
+                    Case fldId.KAZEI_RM
                         lblSetumei.Text = "【課税区分】商品コード入力時にマスタの売上用課税区分が自動設定されます"
 
                         '010 2018.08.02 追加ここから
@@ -409,21 +409,21 @@ Partial Public Class FRM_D01_001
                 ' This second pass must follow the first. It blanks the text already set when the
                 ' column's display setting is off.
                 Select Case intItemNo
-                    Case SpdCLMN.HENKYAKU_YMD
+                    Case fldId.HENK_YMD
                         lblSetumei.Text = IIf(g_Settei.Hyoji_ItemValue(d_Hyoji.HD_HEN_YOTEI_YMD) = True, lblSetumei.Text, "")
 
                     ' MITUTEI and MIT_KIN are hidden by the same base-fee display setting as the
                     ' two base-fee columns.
-                    Case SpdCLMN.MITUTEI, SpdCLMN.MIT_KIN, SpdCLMN.KIHON_TANKA, SpdCLMN.KIHON_SURYO
+                    Case fldId.GENTANKA, fldId.GENKA, fldId.KIHON_GENTANKA, fldId.KIHON_GENKA
                         '基本料関連の項目を表示切り替え
                         lblSetumei.Text = IIf(g_Settei.Hyoji_ItemValue(d_Hyoji.HD_KIHON_TANKA) = True, lblSetumei.Text, "")
 
-                    Case SpdCLMN.SIIRE_SAKI_CD
+                    Case fldId.SIRSK_RM
                         lblSetumei.Text = IIf(g_Settei.Hyoji_ItemValue(d_Hyoji.HD_SIIRE_SAKI) = True, lblSetumei.Text, "")
 
                     ' These columns are listed but keep their text whatever the display settings
                     ' are.
-                    Case SpdCLMN.MIT_UNIT, SpdCLMN.MIT_SYU, SpdCLMN.KIHON_RATE, SpdCLMN.KIHON_KIN
+                    Case fldId.TANKA, fldId.KIN, fldId.KIHON_TANKA, fldId.KIHON_KIN
 
                 End Select
         End Select

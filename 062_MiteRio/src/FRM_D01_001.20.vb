@@ -50,30 +50,30 @@ Partial Public Class FRM_D01_001
                 '①スプレッド読込
                 LW_Row = PI_FirstRow
                 '品名CD
-                LW_HinmeiCD = SpdComm.GetCellValue_String(spd1_Main, LW_Row + .Fld(FKDef.genmColM01.iMIT_HMMI_CD).Dan, .Fld(FKDef.genmColM01.iMIT_HMMI_CD).Retu)
+                LW_HinmeiCD = SpdComm.GetCellValue_String(spd1_Main, LW_Row + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
                 Call FK07.FK07_GetDenkuIdx(m_DenkuMit, LW_HinmeiCD)
                 '符号
-                LW_SyoKigo = SpdComm.GetCellValue_String(spd1_Main, LW_Row + .Fld(FKDef.genmColM01.iSYO_KIGO).Dan, .Fld(FKDef.genmColM01.iSYO_KIGO).Retu)
+                LW_SyoKigo = SpdComm.GetCellValue_String(spd1_Main, LW_Row + .Fld(fldId.HIN_SYU_CD).Dan, .Fld(fldId.HIN_SYU_CD).Retu)
                 '入数
-                LW_Irisu = SpdComm.GetCellValue_Decimal(spd1_Main, LW_Row + .Fld(FKDef.genmColM01.iIRISU).Dan, .Fld(FKDef.genmColM01.iIRISU).Retu)
+                LW_Irisu = SpdComm.GetCellValue_Decimal(spd1_Main, LW_Row + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)
                 '品種分類
-                LW_HinSyuBnr = CType(SpdComm.GetCellValue_Integer(spd1_Main, LW_Row + .Fld(FKDef.genmColM01.iHIN_SYU_BNR).Dan, .Fld(FKDef.genmColM01.iHIN_SYU_BNR).Retu), FKDef.genmHinSyuBnr)
+                LW_HinSyuBnr = CType(SpdComm.GetCellValue_Integer(spd1_Main, LW_Row + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu), FKDef.genmHinSyuBnr)
                 '見積日
-                LW_NjmYmd = SpdComm.GetCellValue_Date(spd1_Main, LW_Row + .Fld(FKDef.genmColM01.iDTL2_SKYMD).Dan, .Fld(FKDef.genmColM01.iDTL2_SKYMD).Retu)
+                LW_NjmYmd = SpdComm.GetCellValue_Date(spd1_Main, LW_Row + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu)
                 '日当り入数
-                LW_NyknSu = SpdComm.GetCellValue_Decimal(spd1_Main, LW_Row + .Fld(FKDef.genmColM01.iHTN_SU).Dan, .Fld(FKDef.genmColM01.iHTN_SU).Retu)
+                LW_NyknSu = SpdComm.GetCellValue_Decimal(spd1_Main, LW_Row + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu)
                 '見積数量
-                LW_Suryou = SpdComm.GetCellValue_Decimal(spd1_Main, LW_Row + .Fld(FKDef.genmColM01.iMIT_SU).Dan, .Fld(FKDef.genmColM01.iMIT_SU).Retu)
+                LW_Suryou = SpdComm.GetCellValue_Decimal(spd1_Main, LW_Row + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu)
                 '係数
-                LW_Keisu = SpdComm.GetCellValue_Decimal(spd1_Main, LW_Row + .Fld(FKDef.genmColM01.iKEISU).Dan, .Fld(FKDef.genmColM01.iKEISU).Retu)
+                LW_Keisu = SpdComm.GetCellValue_Decimal(spd1_Main, LW_Row + .Fld(fldId.HOSYO_NISSU).Dan, .Fld(fldId.HOSYO_NISSU).Retu)
                 '原価単価
-                LW_GenkaTnk = SpdComm.GetCellValue_Decimal(spd1_Main, LW_Row + .Fld(FKDef.genmColM01.iGNK_TNK).Dan, .Fld(FKDef.genmColM01.iGNK_TNK).Retu)
+                LW_GenkaTnk = SpdComm.GetCellValue_Decimal(spd1_Main, LW_Row + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu)
                 '見積単価
-                LW_JyuTnk = SpdComm.GetCellValue_Decimal(spd1_Main, LW_Row + .Fld(FKDef.genmColM01.iMIT_TNK).Dan, .Fld(FKDef.genmColM01.iMIT_TNK).Retu)
+                LW_JyuTnk = SpdComm.GetCellValue_Decimal(spd1_Main, LW_Row + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu)
                 '基本原価単価
-                LW_KihonGenkaTnk = SpdComm.GetCellValue_Decimal(spd1_Main, LW_Row + .Fld(FKDef.genmColM01.iKHN_GNK_TNK).Dan, .Fld(FKDef.genmColM01.iKHN_GNK_TNK).Retu)
+                LW_KihonGenkaTnk = SpdComm.GetCellValue_Decimal(spd1_Main, LW_Row + .Fld(fldId.KIHON_GENTANKA).Dan, .Fld(fldId.KIHON_GENTANKA).Retu)
                 '基本単価
-                LW_KihonTnk = SpdComm.GetCellValue_Decimal(spd1_Main, LW_Row + .Fld(FKDef.genmColM01.iMIT_KHN_TNK).Dan, .Fld(FKDef.genmColM01.iMIT_KHN_TNK).Retu)
+                LW_KihonTnk = SpdComm.GetCellValue_Decimal(spd1_Main, LW_Row + .Fld(fldId.KIHON_TANKA).Dan, .Fld(fldId.KIHON_TANKA).Retu)
                 'n日
                 LW_NobeNissu = 0
                 ' The day count is reset to 0 for every row and must be computed before the cost
@@ -88,22 +88,22 @@ Partial Public Class FRM_D01_001
                 Call FK22.FK22_AutoCalc_Genka(LW_HinmeiCD, LW_HinSyuBnr, LW_Irisu, LW_GenkaTnk, LW_NyknSu, LW_Suryou, LW_NobeNissu, LW_Keisu, L_Genka)
                 ' LW_Recalc is not reset between writes. Each write receives it, and its value
                 ' after the write decides whether the dependent handler runs for this row.
-                SpdComm.SetCellValue_Decimal(spd1_Main, LW_Row + .Fld(FKDef.genmColM01.iGNK_KAN_TOT).Dan, .Fld(FKDef.genmColM01.iGNK_KAN_TOT).Retu, L_Genka, LW_Recalc)
+                SpdComm.SetCellValue_Decimal(spd1_Main, LW_Row + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, L_Genka, LW_Recalc)
                 If LW_Recalc Then Call SpdInput_On_Genka(LW_Row, False)
 
                 '-------------------------------------------------------------
-                Call FK22.FK22_AutoCalc_Kin_Jyu(LW_HinmeiCD, LW_HinSyuBnr, LW_Irisu, LW_JyuTnk, LW_NyknSu, LW_Suryou, LW_NobeNissu, LW_Keisu, m_Toksk.KNG_HSU_FL, L_Kin)
-                SpdComm.SetCellValue_Decimal(spd1_Main, LW_Row + .Fld(FKDef.genmColM01.iKIN_JYU).Dan, .Fld(FKDef.genmColM01.iKIN_JYU).Retu, L_Kin, LW_Recalc)
+                Call FK22.FK22_AutoCalc_Kin_Jyu(LW_HinmeiCD, LW_HinSyuBnr, LW_Irisu, LW_JyuTnk, LW_NyknSu, LW_Suryou, LW_NobeNissu, LW_Keisu, CType(m_Toksk.KNG_HSU_FL, genmKngHsuFl), L_Kin)
+                SpdComm.SetCellValue_Decimal(spd1_Main, LW_Row + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, L_Kin, LW_Recalc)
                 If LW_Recalc Then Call SpdInput_On_Kin(LW_Row, False)
 
                 '-------------------------------------------------------------
                 Call FK22.FK22_AutoCalc_KihonKin(LW_HinmeiCD, LW_HinSyuBnr, LW_Irisu, LW_KihonGenkaTnk, FKDef.genmKngHsuFl.iKKS, L_KihonGenka)
-                SpdComm.SetCellValue_Decimal(spd1_Main, LW_Row + .Fld(FKDef.genmColM01.iKHN_KIN).Dan, .Fld(FKDef.genmColM01.iKHN_KIN).Retu, L_KihonGenka, LW_Recalc)
+                SpdComm.SetCellValue_Decimal(spd1_Main, LW_Row + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu, L_KihonGenka, LW_Recalc)
                 If LW_Recalc Then Call SpdInput_On_KihonGenka(LW_Row, False)
 
                 '-------------------------------------------------------------
-                Call FK22.FK22_AutoCalc_KihonKin(LW_HinmeiCD, LW_HinSyuBnr, LW_Irisu, LW_KihonTnk, m_Toksk.KNG_HSU_FL, L_KihonKin)
-                SpdComm.SetCellValue_Decimal(spd1_Main, LW_Row + .Fld(FKDef.genmColM01.iKHN_KOKK).Dan, .Fld(FKDef.genmColM01.iKHN_KOKK).Retu, L_KihonKin, LW_Recalc)
+                Call FK22.FK22_AutoCalc_KihonKin(LW_HinmeiCD, LW_HinSyuBnr, LW_Irisu, LW_KihonTnk, CType(m_Toksk.KNG_HSU_FL, genmKngHsuFl), L_KihonKin)
+                SpdComm.SetCellValue_Decimal(spd1_Main, LW_Row + .Fld(fldId.KIHON_KIN).Dan, .Fld(fldId.KIHON_KIN).Retu, L_KihonKin, LW_Recalc)
                 If LW_Recalc Then Call SpdInput_On_KihonKin(LW_Row, False)
 
 '-------------------------------------------------------------

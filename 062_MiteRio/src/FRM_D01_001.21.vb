@@ -129,7 +129,7 @@ Partial Public Class FRM_D01_001
 
                 ' The source of guarantee days depends on a global setting: either the customer
                 ' master or the line's own Fld(53).
-                If FK01.gunyHOSYO_TOUROKUSAKI = FK01.enmHOSYO_TOUROKUSAKI.TOKUI Then
+                If FK01.gunyHOSYO_TOUROKUSAKI = FKDef.genmHOSYO_TOUROKUSAKI.Toksk Then
                     '得意先を参照する場合
                     HOSYO_NISSU = m_Toksk.HOSYO_NISSU
                 Else

@@ -317,8 +317,8 @@ Partial Public Class FRM_D01_001
             '確認メッセージを出す
             '------------------------------
             If (m_MitOld.DENHA_FL = 1 AndAlso
-                m_MitOld.MIT_STATE <> enmMitStateFl.Non AndAlso
-                m_Target.MIT_STATE = enmMitStateFl.Non) Then
+                m_MitOld.MIT_STATE <> genmMitState.Sittyu AndAlso
+                m_Target.MIT_STATE = genmMitState.Sittyu) Then
                 strMsg2 = strMsg2 & "伝票発行済みのデータを失注に変更しようとしています。" & vbCrLf
             End If
 
@@ -415,7 +415,7 @@ Partial Public Class FRM_D01_001
             '確認メッセージを出す
             '------------------------------
             If (m_MitOld.DENHA_FL = 1 AndAlso
-                m_MitOld.MIT_STATE <> enmMitStateFl.Non) Then
+                m_MitOld.MIT_STATE <> genmMitState.Sittyu) Then
                 strMsg2 = strMsg2 & "伝票発行済みですので、通常は削除すべきではありません。" & vbCrLf
             End If
 
@@ -522,7 +522,7 @@ Partial Public Class FRM_D01_001
                 .MEMO = m_Target.MEMO
                 ' The slip-issued flag follows the target state: Non gives 1, any other state
                 ' gives 0.
-                If m_Target.MIT_STATE = enmMitStateFl.Non Then
+                If m_Target.MIT_STATE = genmMitState.Sittyu Then
                     .DENHA_FL = 1
                 Else
                     .DENHA_FL = 0

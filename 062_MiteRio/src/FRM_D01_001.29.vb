@@ -39,7 +39,7 @@ Partial Public Class FRM_D01_001
             End If
 
             Select Case m_BgKousin.Result
-                Case bgKousinResult.Success
+                Case bgKousinResult.Ok
                 Case Else
                     If m_BgKousin.ErrMsg = "" Then
                         m_BgKousin.ErrMsg = "バックグラウンド処理でエラーが発生しました。"
@@ -385,10 +385,10 @@ Partial Public Class FRM_D01_001
         Dim WlogErrMsg As String = ""
         Try
             Select Case m_BgKousin.Result
-                Case bgKousinResult.Success, bgKousinResult.SaiExpand
+                Case bgKousinResult.Ok, bgKousinResult.SaiExpand
                     'SaiExpand・・・変則。失敗ではないが、なお書きメッセージがある。
 
-                    If (m_BgKousin.TaskType = bgKousinType.DataInsert) AndAlso (m_bCopyAddExMode) AndAlso (m_BgKousin.Result = bgKousinResult.Success) Then
+                    If (m_BgKousin.TaskType = bgKousinType.DataInsert) AndAlso (m_bCopyAddExMode) AndAlso (m_BgKousin.Result = bgKousinResult.Ok) Then
                         If MessageBox.Show("複写元の伝票を削除しますか？" & vbCrLf & vbCrLf &
                                            "（｢はい｣を押した場合は、複写元の伝票を削除モードで自動表示" & vbCrLf &
                                            "　しますので、そこで[更新]ボタンを押せば削除されます。）",
@@ -407,7 +407,7 @@ Partial Public Class FRM_D01_001
                             SubChangeMode(MyMode.Add_1)     '登録用初期設定
 
                             '登録成功した場合
-                            If m_BgKousin.Result = bgKousinResult.Success Then
+                            If m_BgKousin.Result = bgKousinResult.Ok Then
 
                                 ' 伝票日付は引き継ぐ
                                 m_KjnDate.DefaultDenYmd = m_MitNew.DEN_YMD
@@ -417,7 +417,7 @@ Partial Public Class FRM_D01_001
                             '入力方式が入力のときは、先頭項目に戻る
                             If m_Saiban.SAIBANHOU <> FKDef.genmSaibanHou.Nyuryoku Then
 
-                                If m_BgKousin.Result = bgKousinResult.Success Then
+                                If m_BgKousin.Result = bgKousinResult.Ok Then
                                     ' Pre-fills the next quote number, for example saved number
                                     ' 1234 shows 1235. Modified is cleared so the text does not
                                     ' count as a user edit.
@@ -488,7 +488,7 @@ Partial Public Class FRM_D01_001
             End If
 
             '更新が実行されていた場合
-            If m_bAutoDenpyoBox AndAlso m_BgKousin.Result = bgKousinResult.Success Then
+            If m_bAutoDenpyoBox AndAlso m_BgKousin.Result = bgKousinResult.Ok Then
                 '常に自動表示 or f4_Mode時
                 If m_Mode = MyMode.Edit_1 OrElse m_Mode = MyMode.Delete_1 Then
                     Call txtMitNo_KeyDown(Me.txtMitNo, New System.Windows.Forms.KeyEventArgs(Keys.F4))

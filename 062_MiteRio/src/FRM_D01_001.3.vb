@@ -166,7 +166,7 @@ Partial Public Class FRM_D01_001
             End If
 
             '税コード"9"の品種を取得(スポット用)
-            Dim typHinSearchCond As New FK02.gtypFK02_SearchCondHin
+            Dim typHinSearchCond As New FK02.gtypSearchCondHin
             ' msg is not passed, so a negative result exits with no message shown unless something
             ' else filled msg, but the form still goes to InitErr.
             wkIntRet = FK02_Search_Hin(FK01.gunyZEI_CD, False, typHinSearchCond, FK02.FK02Siyokbn.SiyoAll)

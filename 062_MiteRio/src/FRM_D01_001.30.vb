@@ -49,7 +49,7 @@ Partial Public Class FRM_D01_001
                         ' edited.
                         Me.HideEditor(True)
 
-                        spd1.ActiveSheet.SetActiveCell(m_curRow, m_SpdInfo.Fld(E_SPD_COL.SPD_COL_00_TOKSK_CD).Retu)
+                        spd1.ActiveSheet.SetActiveCell(m_curRow, m_SpdInfo.Fld(fldId.DelChk).Retu)
 
                         Dim frmD01_005 As New FRM_D01_005
                         If frmD01_005.ShowDialog() = DialogResult.OK Then
@@ -179,22 +179,22 @@ Partial Public Class FRM_D01_001
                             myCtrl = lblNounyuKigen_Title
 
                         Case 9 '税計算
-                            Dim myColInfo As SpdComm2.gtypSpdFldInfo = m_SpdInfo.Fld(E_SPD_COL.SPD_COL_11_ZeiCalc_Hdr)
+                            Dim myColInfo As SpdComm2.gtypSpdFldInfo = m_SpdInfo.Fld(fldId.HENK_YMD)
                             ' The header text is hidden by a transparent colour instead of hiding
                             ' the column, so the column keeps its width and cells.
                             spd1_Main.ColumnHeader.Cells(myColInfo.Dan, myColInfo.Retu).ForeColor = If(flag = True, Color.Black, Color.Transparent)
                         Case 10 '賃料バックマージン
-                            spd1_Main.Columns(m_SpdInfo.Fld(E_SPD_COL.SPD_COL_12_TinryuBackHI).Retu).Visible = flag
+                            spd1_Main.Columns(m_SpdInfo.Fld(fldId.HAIT_KBN_NM).Retu).Visible = flag
                         Case 11 '値引バックマージン
-                            spd1_Main.Columns(m_SpdInfo.Fld(E_SPD_COL.SPD_COL_13_NebikiBackHI).Retu).Visible = flag
+                            spd1_Main.Columns(m_SpdInfo.Fld(fldId.TUKISU).Retu).Visible = flag
                         Case 12 'サービス提供
-                            spd1_Main.Columns(m_SpdInfo.Fld(E_SPD_COL.SPD_COL_15_ServTeikyo).Retu).Visible = flag
+                            spd1_Main.Columns(m_SpdInfo.Fld(fldId.HOSYO_NISSU).Retu).Visible = flag
                         Case 13 '掛け率
                             Dim lstColInfo As New List(Of SpdComm2.gtypSpdFldInfo)
-                            lstColInfo.Add(m_SpdInfo.Fld(E_SPD_COL.SPD_COL_16_KakeRate_Hdr))
-                            lstColInfo.Add(m_SpdInfo.Fld(E_SPD_COL.SPD_COL_17_KakeRateRent_Hdr))
-                            lstColInfo.Add(m_SpdInfo.Fld(E_SPD_COL.SPD_COL_20_KakeRateKihon_Hdr))
-                            lstColInfo.Add(m_SpdInfo.Fld(E_SPD_COL.SPD_COL_21_KakeRateKihonHDR_Hdr))
+                            lstColInfo.Add(m_SpdInfo.Fld(fldId.GENTANKA))
+                            lstColInfo.Add(m_SpdInfo.Fld(fldId.GENKA))
+                            lstColInfo.Add(m_SpdInfo.Fld(fldId.KIHON_GENTANKA))
+                            lstColInfo.Add(m_SpdInfo.Fld(fldId.KIHON_GENKA))
                             For j = 0 To lstColInfo.Count - 1
                                 Dim myColInfo As SpdComm2.gtypSpdFldInfo = lstColInfo(j)
                                 spd1_Main.ColumnHeader.Cells(myColInfo.Dan, myColInfo.Retu).ForeColor = If(flag = True, Color.Black, Color.Transparent)
@@ -202,14 +202,14 @@ Partial Public Class FRM_D01_001
                             If flag = True Then
                             End If
                         Case 14 '定額明細行を自動追加
-                            spd1_Main.Columns(m_SpdInfo.Fld(E_SPD_COL.SPD_COL_22_Teigaku_YouSyou).Retu).Visible = flag
+                            spd1_Main.Columns(m_SpdInfo.Fld(fldId.KIHON_TANKA).Retu).Visible = flag
                         Case 15 '機器情報
-                            spd1_Main.Columns(m_SpdInfo.Fld(E_SPD_COL.SPD_COL_23_Kiki_Syurui).Retu).Visible = flag
+                            spd1_Main.Columns(m_SpdInfo.Fld(fldId.KIHON_KIN).Retu).Visible = flag
                         Case 16 '有線・無線加算
-                            Dim myColInfo As SpdComm2.gtypSpdFldInfo = m_SpdInfo.Fld(E_SPD_COL.SPD_COL_24_KashanWaySen)
+                            Dim myColInfo As SpdComm2.gtypSpdFldInfo = m_SpdInfo.Fld(fldId.SIRSK_RM)
                             spd1_Main.ColumnHeader.Cells(myColInfo.Dan, myColInfo.Retu).ForeColor = If(flag = True, Color.Black, Color.Transparent)
                         Case 17 '内消費税額
-                            spd1_Main.Columns(m_SpdInfo.Fld(E_SPD_COL.SPD_COL_26_TaxAppKbn).Retu).Visible = flag
+                            spd1_Main.Columns(m_SpdInfo.Fld(fldId.CHECK_MK).Retu).Visible = flag
                     End Select
 
                     ' The parent panel is only ever switched on here. Hiding every control in a
@@ -300,7 +300,7 @@ Partial Public Class FRM_D01_001
         Try
             Call Me.HideEditor(True)
 
-            spd1.ActiveSheet.SetActiveCell(m_curRow, m_SpdInfo.Fld(E_SPD_COL.SPD_COL_00_TOKSK_CD).Retu)
+            spd1.ActiveSheet.SetActiveCell(m_curRow, m_SpdInfo.Fld(fldId.DelChk).Retu)
 
             ' Font sets the font for the whole form. The size is read back from the new Font, so
             ' the stored value is what the form uses.
@@ -616,17 +616,17 @@ Partial Public Class FRM_D01_001
         PI_fk08Arg.Initialize()
         PI_fk08Arg.TOKSK_CD = m_Toksk.CD
         PI_fk08Arg.TOKSK_RM = m_Toksk.RM
-        PI_fk08Arg.TKA_SYURUI = m_Toksk.TKA_SYURUI
-        PI_fk08Arg.TKA_KAKE_RATE = m_Toksk.TKA_KAKE_RATE
-        PI_fk08Arg.TKA_SYURUI_RENT = m_Toksk.TKA_SYURUI_RENT
-        PI_fk08Arg.TKA_KAKE_RATE_RENT = m_Toksk.TKA_KAKE_RATE_RENT
-        PI_fk08Arg.TKA_SYURUI_KIHON = m_Toksk.TKA_SYURUI_KIHON
-        PI_fk08Arg.TKA_KAKE_RATE_KIHON = m_Toksk.TKA_KAKE_RATE_KIHON
-        PI_fk08Arg.TAX_HSU_FL = m_Toksk.TAX_HSU_FL
-        PI_fk08Arg.KNG_HSU_FL = m_Toksk.KNG_HSU_FL
+        PI_fk08Arg.TKA_SYURUI = CType(m_Toksk.TKA_SYURUI, genmTokskTkaSyurui)
+        PI_fk08Arg.TKA_KAKE_RATE = CInt(m_Toksk.TKA_KAKE_RATE)
+        PI_fk08Arg.TKA_SYURUI_RENT = CType(m_Toksk.TKA_SYURUI_RENT, genmTokskTkaSyurui)
+        PI_fk08Arg.TKA_KAKE_RATE_RENT = CInt(m_Toksk.TKA_KAKE_RATE_RENT)
+        PI_fk08Arg.TKA_SYURUI_KIHON = CType(m_Toksk.TKA_SYURUI_KIHON, genmTokskTkaSyurui)
+        PI_fk08Arg.TKA_KAKE_RATE_KIHON = CInt(m_Toksk.TKA_KAKE_RATE_KIHON)
+        PI_fk08Arg.TAX_HSU_FL = CType(m_Toksk.TAX_HSU_FL, genmTaxHsuFl)
+        PI_fk08Arg.KNG_HSU_FL = CType(m_Toksk.KNG_HSU_FL, genmKngHsuFl)
         ' TOKHIN_TANKA_KBN comes from a global setting; every other field comes from the current
         ' customer in m_Toksk.
-        PI_fk08Arg.TOKHIN_TANKA_KBN = gunyTOKHIN_TANKA_KBN
+        PI_fk08Arg.TOKHIN_TANKA_KBN = CType(gunyTOKHIN_TANKA_KBN, genmTokhinTankaKbn)
     End Sub
 #End Region
 

@@ -250,6 +250,8 @@ Partial Public Class FRM_D01_001
         KickKizaiLst
         KickYoteiLst
         Mst_NoWait
+        Self_TopPG_Send
+        Self_TopPG_Recv
     End Enum
 
     Private Structure typBgKickInfo
@@ -281,6 +283,7 @@ Partial Public Class FRM_D01_001
         Ok = 0
         Warikomi
         Err
+        SaiExpand
     End Enum
 
     Private Enum bgKousinType As Integer

@@ -77,7 +77,7 @@ Partial Public Class FRM_D01_001
                 If txtMitNo.ReadOnly = True Then Return
                 e.Handled = True
 
-                nRtn = ShowSansyo(Me, lt_arAskm, genmFK03MitStateBit.Any, genmFK03InitialCond_JyuRelayFl.Any, False, False, genmFK03MitInitialCond_LogData.OutOfUse)
+                nRtn = FK03Mit.ShowSansyo(Me, lt_arAskm, genmFK03MitStateBit.Any, genmFK03InitialCond_JyuRelayFl.Any, False, False, genmFK03MitInitialCond_LogData.OutOfUse)
                 FK01_FncToTopGamen(Me.Handle, "")
 
                 If nRtn = RTN_OK Then
@@ -126,7 +126,7 @@ Partial Public Class FRM_D01_001
                 If m_Mode = MyMode.Edit_1 OrElse m_Mode = MyMode.Delete_1 Then
                 Else
                     e.Handled = True
-                    Call FKCommon.Com09.SetFocusToNextControl(Me, CType(sender, Control), (Not e.Shift), CType(sender, Control).TabStop, True)
+                    Call Com09.SetFocusToNextControl(Me, CType(sender, Control), (Not e.Shift), CType(sender, Control).TabStop, True)
                     Exit Select
                 End If
                 e.Handled = True
@@ -137,7 +137,7 @@ Partial Public Class FRM_D01_001
                 ' Blank here means either nothing was typed or the lookup failed and cleared the
                 ' box.
                 If Trim(txtMitNo.Text) = "" Then
-                    nRtn = ShowSansyo(Me, lt_arAskm, genmFK03MitStateBit.Any, genmFK03InitialCond_JyuRelayFl.Any, False, False, genmFK03MitInitialCond_LogData.OutOfUse)
+                    nRtn = FK03Mit.ShowSansyo(Me, lt_arAskm, genmFK03MitStateBit.Any, genmFK03InitialCond_JyuRelayFl.Any, False, False, genmFK03MitInitialCond_LogData.OutOfUse)
                     FK01_FncToTopGamen(Me.Handle, "")
 
                     If nRtn = RTN_OK Then
@@ -363,9 +363,9 @@ Partial Public Class FRM_D01_001
                             txtTokskCd.Modified = False		'2014/03/06
                             txtTokskNm1.Text = .NM1.Trim()
                             txtTokskNm2.Text = .NM2.Trim()
-                            Call SetSelectedIndex_CboTaxProcFl(.TAX_PROC_FL)
+                            Call SetSelectedIndex_CboTaxProcFl(CType(.TAX_PROC_FL, genmTaxProcFl))
                         End With
-                        m_Target.TAX_PROC_FL = m_Toksk.TAX_PROC_FL
+                        m_Target.TAX_PROC_FL = CType(m_Toksk.TAX_PROC_FL, genmTaxProcFl)
                     End If
                 End If
 
@@ -393,9 +393,9 @@ Partial Public Class FRM_D01_001
                                 txtTokskCd.Modified = False		'2014/03/06
                                 txtTokskNm1.Text = .NM1.Trim()
                                 txtTokskNm2.Text = .NM2.Trim()
-                                Call SetSelectedIndex_CboTaxProcFl(.TAX_PROC_FL)
+                                Call SetSelectedIndex_CboTaxProcFl(CType(.TAX_PROC_FL, genmTaxProcFl))
                             End With
-                            m_Target.TAX_PROC_FL = m_Toksk.TAX_PROC_FL
+                            m_Target.TAX_PROC_FL = CType(m_Toksk.TAX_PROC_FL, genmTaxProcFl)
                         End If
                     End If
                 End If
@@ -411,7 +411,7 @@ Partial Public Class FRM_D01_001
         If e.Handled Then Return
 
         e.Handled = True
-        Call FKCommon.Com09.SetFocusToNextControl(Me, CType(sender, Control), (Not e.Shift), CType(sender, Control).TabStop, True)
+        Call Com09.SetFocusToNextControl(Me, CType(sender, Control), (Not e.Shift), CType(sender, Control).TabStop, True)
 
     End Sub
 
@@ -448,12 +448,12 @@ Partial Public Class FRM_D01_001
                     txtTokskCd.Text = .CD
                     txtTokskNm1.Text = .NM1.Trim()
                     txtTokskNm2.Text = .NM2.Trim()
-                    Call SetSelectedIndex_CboTaxProcFl(.TAX_PROC_FL)
+                    Call SetSelectedIndex_CboTaxProcFl(CType(.TAX_PROC_FL, genmTaxProcFl))
                 End With
                 ' Only the success path sets m_Target.TAX_PROC_FL here. On a miss, the combo reset
                 ' can update it through cboTaxProcFl_SelectedIndexChanged if the selection
                 ' changes.
-                m_Target.TAX_PROC_FL = m_Toksk.TAX_PROC_FL
+                m_Target.TAX_PROC_FL = CType(m_Toksk.TAX_PROC_FL, genmTaxProcFl)
             Else
                 txtTokskCd.Text = ""
                 txtTokskNm1.Text = ""
@@ -501,7 +501,7 @@ Partial Public Class FRM_D01_001
                     SubModeAdd_2()
                 Else
                     e.Handled = True
-                    Call FKCommon.Com09.SetFocusToNextControl(Me, CType(sender, Control), (Not e.Shift), CType(sender, Control).TabStop, True)
+                    Call Com09.SetFocusToNextControl(Me, CType(sender, Control), (Not e.Shift), CType(sender, Control).TabStop, True)
                 End If
             Case Else
         End Select
@@ -837,7 +837,7 @@ GetSaikenInfo_END:
         Select Case e.KeyCode
             Case Keys.Enter
                 e.Handled = True
-                Call FKCommon.Com09.SetFocusToNextControl(Me, CType(sender, Control), (Not e.Shift), CType(sender, Control).TabStop, True)
+                Call Com09.SetFocusToNextControl(Me, CType(sender, Control), (Not e.Shift), CType(sender, Control).TabStop, True)
                 Return
             Case Keys.Space, Keys.F4
                 If txtTanCd.ReadOnly = True Then Return
@@ -939,7 +939,7 @@ GetSaikenInfo_END:
         Select Case e.KeyCode
             Case Keys.Enter
                 e.Handled = True
-                Call FKCommon.Com09.SetFocusToNextControl(Me, CType(sender, Control), (Not e.Shift), CType(sender, Control).TabStop, True)
+                Call Com09.SetFocusToNextControl(Me, CType(sender, Control), (Not e.Shift), CType(sender, Control).TabStop, True)
                 Return
             Case Keys.Space, Keys.F4
                 If txtNounyuKigenCd.ReadOnly = True Then Return
@@ -1024,7 +1024,7 @@ GetSaikenInfo_END:
         Select Case e.KeyCode
             Case Keys.Enter
                 e.Handled = True
-                Call FKCommon.Com09.SetFocusToNextControl(Me, CType(sender, Control), (Not e.Shift), CType(sender, Control).TabStop, True)
+                Call Com09.SetFocusToNextControl(Me, CType(sender, Control), (Not e.Shift), CType(sender, Control).TabStop, True)
                 Return
             Case Keys.Space, Keys.F4
                 If txtTorihikiCd.ReadOnly = True Then Return
@@ -1106,7 +1106,7 @@ GetSaikenInfo_END:
         Select Case e.KeyCode
             Case Keys.Enter
                 e.Handled = True
-                Call FKCommon.Com09.SetFocusToNextControl(Me, CType(sender, Control), (Not e.Shift), CType(sender, Control).TabStop, True)
+                Call Com09.SetFocusToNextControl(Me, CType(sender, Control), (Not e.Shift), CType(sender, Control).TabStop, True)
                 Return
             Case Keys.Space, Keys.F4
                 If txtYukoKigenCd.ReadOnly = True Then Return

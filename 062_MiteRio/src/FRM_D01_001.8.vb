@@ -169,7 +169,7 @@ Partial Public Class FRM_D01_001
                         ' take those columns on row 1. ShohinCode2 spans columns 3 and 4 on row 1
                         ' while ShohinNm takes column 4 on row 0.
                         Select Case i
-                            Case fldId.DelCheck
+                            Case fldId.DelChk
                                 .Retu = 0
                                 .Dan = 0
                                 .RowSpan = 2
@@ -177,7 +177,7 @@ Partial Public Class FRM_D01_001
                                 .CellStyleNm = C_STYLENAME_CHK
                                 .ValueAsNewRow = False
 
-                            Case fldId.InsCheck
+                            Case fldId.LOSS_FL
                                 .Retu = 1
                                 .Dan = 0
                                 .RowSpan = 2
@@ -185,159 +185,159 @@ Partial Public Class FRM_D01_001
                                 .CellStyleNm = C_STYLENAME_CHK
                                 .ValueAsNewRow = False
                                 .CanEditAsNewRow = True
-                            Case fldId.ID
+                            Case fldId.DENKU_RM
                                 .Retu = 2
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
                                 .CanEditAsNewRow = True
-                            Case fldId.SystemKanri
+                            Case fldId.JYU_SUMI_FL
                                 .Retu = 2
                                 .Dan = 1
                                 .IsSkip = True
                                 .CellStyleNm = C_STYLENAME_CHK
                                 .ValueAsNewRow = False
                                 .CanEditAsNewRow = True
-                            Case fldId.ShohinCode
+                            Case fldId.HIN_CD
                                 .Retu = 3
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
                                 .CanEditAsNewRow = True
-                            Case fldId.ShohinCode2
+                            Case fldId.HIN_NM1
                                 .Retu = 3
                                 .Dan = 1
                                 .ColSpan = 2
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
 
-                            Case fldId.ShohinNm
+                            Case fldId.KIKAKU
                                 .Retu = 4
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
-                            Case fldId.KikakuType
+                            Case fldId.SOUKO_RM
                                 .Retu = 5
                                 .Dan = 0
                                 .ColSpan = 2
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
-                            Case fldId.Irisu
+                            Case fldId.SUR
                                 .Retu = 5
                                 .Dan = 1
 
                                 .CellStyleNm = C_STYLENAME_SUR
                                 .ValueAsNewRow = 0D
 
-                            Case fldId.Unit
+                            Case fldId.TANI_NM
                                 .Retu = 6
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
 
-                            Case fldId.Tubunrui
+                            Case fldId.HIN_SYU_RM
                                 .Retu = 7
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
 
-                            Case fldId.Teiban
+                            Case fldId.HENK_YMD
                                 .Retu = 7
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_YMD
                                 .ValueAsNewRow = ""
 
-                            Case fldId.TaniRyaku
+                            Case fldId.HAIT_KBN_NM
                                 .Retu = 8
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
 
-                            Case fldId.Zeigaku
+                            Case fldId.TUKISU
                                 .Retu = 9
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = 0D
 
-                            Case fldId.Zei_Num
+                            Case fldId.NISSU
                                 .Retu = 9
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = 0D
 
-                            Case fldId.Zei_Den
+                            Case fldId.HOSYO_NISSU
                                 .Retu = 10
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = 0D
 
-                            Case fldId.ShireTanka
+                            Case fldId.GENTANKA
                                 .Retu = 11
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_GEN_TANKA
                                 .ValueAsNewRow = 0D
 
-                            Case fldId.Shiren
+                            Case fldId.GENKA
                                 .Retu = 12
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_GENKA
                                 .ValueAsNewRow = 0D
 
-                            Case fldId.Haiten
+                            Case fldId.TANKA
                                 .Retu = 11
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_TANKA
                                 .ValueAsNewRow = 0D
 
-                            Case fldId.BaikaHaiten
+                            Case fldId.KIN
                                 .Retu = 12
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_KIN
                                 .ValueAsNewRow = 0D
 
-                            Case fldId.BaikaTanka
+                            Case fldId.KIHON_GENTANKA
                                 .Retu = 13
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_GEN_TANKA
                                 .ValueAsNewRow = 0D
 
-                            Case fldId.BaikaKin
+                            Case fldId.KIHON_GENKA
                                 .Retu = 14
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_GENKA
                                 .ValueAsNewRow = 0D
 
-                            Case fldId.BaikaTanka_Hai
+                            Case fldId.KIHON_TANKA
                                 .Retu = 13
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_TANKA
                                 .ValueAsNewRow = 0D
 
-                            Case fldId.BaikaKin_Hai
+                            Case fldId.KIHON_KIN
                                 .Retu = 14
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_KIN
                                 .ValueAsNewRow = 0D
 
-                            Case fldId.JanCode
+                            Case fldId.SIRSK_RM
                                 .Retu = 15
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
-                            Case fldId.JanCode2
+                            Case fldId.BIKOU
                                 .Retu = 15
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
                                 .CanEditAsNewRow = True
-                            Case fldId.HanKanTaisho
+                            Case fldId.CHECK_MK
                                 .Retu = 16
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_CHK
                                 .ValueAsNewRow = False
                                 .CanEditAsNewRow = True
 
-                            Case fldId.YuukouKikan
+                            Case fldId.KAZEI_RM
                                 .Retu = 16
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_TEXT
@@ -397,100 +397,100 @@ Partial Public Class FRM_D01_001
                         .CanEditAsNewRow = False
 
                         Select Case i
-                            Case fldId.KANRI1
+                            Case fldId.MMEI_SEQ
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = 0
-                            Case fldId.KANRI2
+                            Case fldId.DENKU_CD
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
-                            Case fldId.KANRI3
+                            Case fldId.SOUKO_CD
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
-                            Case fldId.KANRI4
+                            Case fldId.KAZEI_CD
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
-                            Case fldId.KANRI5
+                            Case fldId.ZEIRIT
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = 0
-                            Case fldId.KANRI6
+                            Case fldId.ZEIOFF
                                 .CellStyleNm = C_STYLENAME_KIN
                                 .ValueAsNewRow = 0D
-                            Case fldId.KANRI7
+                            Case fldId.ZEI
                                 .CellStyleNm = C_STYLENAME_KIN
                                 .ValueAsNewRow = 0D
-                            Case fldId.KANRI8
+                            Case fldId.KIHON_ZEIOFF
                                 .CellStyleNm = C_STYLENAME_KIN
                                 .ValueAsNewRow = 0D
-                            Case fldId.KANRI9
+                            Case fldId.KIHON_ZEI
                                 .CellStyleNm = C_STYLENAME_KIN
                                 .ValueAsNewRow = 0D
-                            Case fldId.KANRI10
+                            Case fldId.HIN_SYU_CD
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
-                            Case fldId.KANRI11
+                            Case fldId.HIN_SYU_BNR
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = 0
-                            Case fldId.KANRI12
+                            Case fldId.HAIT_KBN_CD
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
-                            Case fldId.KANRI13
+                            Case fldId.SIRSK_CD
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
-                            Case fldId.KANRI14
+                            Case fldId.SET_OYAKO_FL
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = genmSetOyakoFl.Nasi
-                            Case fldId.KANRI15
+                            Case fldId.Hin_HIN_NM
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
-                            Case fldId.KANRI16
+                            Case fldId.Hin_JIGYOU_CD
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
-                            Case fldId.KANRI17
+                            Case fldId.Hin_JISYA_TASYA_FL
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = ""
-                            Case fldId.HosoShire
+                            Case fldId.Hin_TANI_JUR
                                 .CellStyleNm = C_STYLENAME_JUR
                                 .ValueAsNewRow = 0D
-                            Case fldId.HosoBaika1
+                            Case fldId.Hin_HGEN_TNK_NUKI_RENT
                                 .CellStyleNm = C_STYLENAME_TANKA
                                 .ValueAsNewRow = 0D
-                            Case fldId.HosoBaikaU
+                            Case fldId.Hin_HGEN_TNK_NUKI_HI
                                 .CellStyleNm = C_STYLENAME_TANKA
                                 .ValueAsNewRow = 0D
-                            Case fldId.HosoBaikaC
+                            Case fldId.Hin_HGEN_TNK_NUKI_TUKI
                                 .CellStyleNm = C_STYLENAME_TANKA
                                 .ValueAsNewRow = 0D
-                            Case fldId.HosoBaikaP
+                            Case fldId.Hin_HURI_TNK_NUKI_KIHON
                                 .CellStyleNm = C_STYLENAME_TANKA
                                 .ValueAsNewRow = 0D
-                            Case fldId.HosoBaikaE
+                            Case fldId.Hin_HGEN_TNK_NUKI_KIHON
                                 .CellStyleNm = C_STYLENAME_TANKA
                                 .ValueAsNewRow = 0D
-                            Case fldId.HosoBaikaM
+                            Case fldId.Hin_MESSON_TNK_NUKI
                                 .CellStyleNm = C_STYLENAME_TANKA
                                 .ValueAsNewRow = 0D
-                            Case fldId.HosoBaikaMP
+                            Case fldId.Hin_MESSON_GEN_TNK_NUKI
                                 .CellStyleNm = C_STYLENAME_TANKA
                                 .ValueAsNewRow = 0D
-                            Case fldId.TanaCode
+                            Case fldId.Hin_HOSYO_NISSU
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = 0
-                            Case fldId.ZaikoYouhi
+                            Case fldId.Hin_ZAIKO_YOUHI
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = genmZaikoYouhi.NotNeed
-                            Case fldId.GenkaHou
+                            Case fldId.Hin_TANPIN_FL
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = 0
-                            Case fldId.GenkaHou2
+                            Case fldId.Hin_GENKA_HOU
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = genmGenkaHou.StandardCost
-                            Case fldId.GenkaHou2_Hai
+                            Case fldId.GenTnk_Standard
                                 .CellStyleNm = C_STYLENAME_TANKA
                                 .ValueAsNewRow = 0D
-                            Case fldId.GenkaHou2_Net
+                            Case fldId.GenTnk_LastSir
                                 .CellStyleNm = C_STYLENAME_TANKA
                                 .ValueAsNewRow = 0D
-                            Case fldId.GenkaHou2_Hai_Net
+                            Case fldId.GenTnk_SoukoAvg
                                 .CellStyleNm = C_STYLENAME_TANKA
                                 .ValueAsNewRow = 0D
                             Case Else
@@ -563,7 +563,7 @@ Partial Public Class FRM_D01_001
 
             '企画項目名称を設定
             '項目名称を設定します。
-            With m_SpdInfo.Fld(fldId.ShohinNm)
+            With m_SpdInfo.Fld(fldId.KIKAKU)
                 ' Header cells are addressed by row Dan and column Retu, the position the field
                 ' takes in the two-row layout. The ShohinNm column shows the caption held in
                 ' gstrKIKAKU_TITLE.
@@ -573,14 +573,14 @@ Partial Public Class FRM_D01_001
             '倉庫機能を使用しない場合
 
             If gunyUSE_SOUKO <> genmKyokaKbn.Ari Then
-                With m_SpdInfo.Fld(fldId.KikakuType)
+                With m_SpdInfo.Fld(fldId.SOUKO_RM)
                     .IsYuko = False
                     .IsDisp = False
                     .IsSkip = True
 
                     spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""
                 End With
-                m_SpdInfo.Fld(fldId.KANRI3).IsYuko = False
+                m_SpdInfo.Fld(fldId.SOUKO_CD).IsYuko = False
             End If
 
             DispSetting_By_DenpyoKinou = 0

@@ -50,7 +50,7 @@ Partial Public Class FRM_D01_001
             ' the record's first row; .Dan then adds the row offset inside the record. With DanSuu
             ' 2 and m_curRow 7, the record starts at 6.
             wintStartRow = m_curRow - (m_curRow Mod m_SpdInfo.DanSuu)
-            ' The editor's Tag must hold the numeric E_SPD1_COL index of the field it edits; any
+            ' The editor's Tag must hold the numeric fldId index of the field it edits; any
             ' other Tag is reported and nothing is written.
             If IsNumeric(m_curEditor.Tag) = True Then
                 wintSpdFldIdx = m_curEditor.Tag
@@ -110,26 +110,26 @@ Partial Public Class FRM_D01_001
             ' Nothing is written to the grid when the editor reports no change.
             If wblnModified = False Then Exit Try
 
-            With m_SpdInfo.Fld(FK01.E_SPD1_COL.DENKU)
+            With m_SpdInfo.Fld(fldId.DENKU_CD)
                 wstrDentukuCode = SpdComm.GetCellValue_String(spd1_Main, wintStartRow + .Dan, .Retu)
             End With
             FK07.FK07_GetDenkuIdx(m_DenkuMit, wstrDentukuCode)
 
             Select Case wintSpdFldIdx
-                Case FK01.E_SPD1_COL.DENKU_MEI      '伝区名表示
-                    With m_SpdInfo.Fld(FK01.E_SPD1_COL.DENKU)
+                Case fldId.DENKU_RM      '伝区名表示
+                    With m_SpdInfo.Fld(fldId.DENKU_CD)
                         ' The combo's Tag is the division code and goes to DENKU. The name is
                         ' written only when the code write reported a change.
                         SpdComm.SetCellValue_String(spd1_Main, wintStartRow + .Dan, .Retu, wstrTag, wblnRetValue)
                     End With
                     If wblnRetValue = True Then
-                        With m_SpdInfo.Fld(FK01.E_SPD1_COL.DENKU_MEI)
+                        With m_SpdInfo.Fld(fldId.DENKU_RM)
                             SpdComm.SetCellValue_String(spd1_Main, wintStartRow + .Dan, .Retu, wstrText, False)
                         End With
                         SpdInput_On_Denku(wintStartRow, True, True)
                     End If
 
-                Case FK01.E_SPD1_COL.HIN_CD
+                Case fldId.HIN_CD
                     If wstrStrValue = "" Then
                         m_MeisaiInput_Hin.Initialize()
                     ElseIf wstrStrValue <> m_MeisaiInput_Hin.HIN_CD Then
@@ -147,7 +147,7 @@ Partial Public Class FRM_D01_001
                     End If
 
                     'Spreadへ入力値を反映する
-                    With m_SpdInfo.Fld(FK01.E_SPD1_COL.HIN_CD)
+                    With m_SpdInfo.Fld(fldId.HIN_CD)
                         SpdComm.SetCellValue_String(spd1_Main, wintStartRow + .Dan, .Retu, wstrStrValue, wblnRetValue)
                     End With
 
@@ -165,7 +165,7 @@ Partial Public Class FRM_D01_001
                                 Dim wHin_Cd As String = m_MeisaiInput_Hin.HinCd_AccessoryList.Item(wIntAcc)
                                 Dim wSur As Decimal = m_MeisaiInput_Hin.Sur_AccessoryList.Item(wIntAcc)
 
-                                Dim wTmpGtyp As FK02.gtypFK02_SearchCondHin
+                                Dim wTmpGtyp As FK02.gtypSearchCondHin
                                 Dim wAccHin As FK02.gtypHin_Rec
 
                                 ' An empty search condition is passed, so the accessory is looked
@@ -177,7 +177,7 @@ Partial Public Class FRM_D01_001
                                     ' later write in this branch targets that record and not the
                                     ' one being edited.
                                     wintStartRow = wintStartRow + m_SpdInfo.DanSuu
-                                    With m_SpdInfo.Fld(FK01.E_SPD1_COL.HIN_CD)
+                                    With m_SpdInfo.Fld(fldId.HIN_CD)
                                         ' wblnRetValue is reused here, so the update-button check
                                         ' at the end sees the result of the last accessory write.
                                         SpdComm.SetCellValue_String(spd1_Main, wintStartRow + .Dan, .Retu, wHin_Cd, wblnRetValue)
@@ -187,13 +187,13 @@ Partial Public Class FRM_D01_001
 
                                     '付属品の数量が0以外の場合のみ数量を設定する
                                     If wSur <> 0 Then
-                                        With m_SpdInfo.Fld(FK01.E_SPD1_COL.SUU)
+                                        With m_SpdInfo.Fld(fldId.SUR)
                                             SpdComm.SetCellValue_Decimal(spd1_Main, wintStartRow + .Dan, .Retu, wSur, wblnRetValue)
                                         End With
                                         SpdInput_On_Sur(wintStartRow, True)
                                     End If
                                     '数量入力区分を2（通常）にする
-                                    With m_SpdInfo.Fld(FK01.E_SPD1_COL.SUURYO_NYURYOKU_KBN)
+                                    With m_SpdInfo.Fld(fldId.SET_OYAKO_FL)
                                         ' The quantity input division is set to 2 for every
                                         ' accessory that is found, including those whose quantity
                                         ' was left unset because it was 0.
@@ -210,7 +210,7 @@ Partial Public Class FRM_D01_001
                         Application.DoEvents()
                     End If
 
-                Case FK01.E_SPD1_COL.KANRI_NO
+                Case fldId.KIKAKU
                     ' Rows.Find needs a primary key on the combo's DataTable. Without one it
                     ' throws, and the Catch below reports it. A value not in the table clears both
                     ' the combo and the cell.
@@ -226,8 +226,8 @@ Partial Public Class FRM_D01_001
                         End With
                     End If
 
-                Case FK01.E_SPD1_COL.SOUKO_CD
-                    With m_SpdInfo.Fld(FK01.E_SPD1_COL.SOUKO_CODE)
+                Case fldId.SOUKO_RM
+                    With m_SpdInfo.Fld(fldId.SOUKO_CD)
                         ' The cached m_MeisaiInput_Souko is written, not the editor's text, so
                         ' that record must already hold the warehouse chosen for this row. The
                         ' code goes to SOUKO_CODE and the name to SOUKO_CD.
@@ -235,28 +235,28 @@ Partial Public Class FRM_D01_001
                     End With
 
                     If wblnRetValue = True Then
-                        With m_SpdInfo.Fld(FK01.E_SPD1_COL.SOUKO_CD)
+                        With m_SpdInfo.Fld(fldId.SOUKO_RM)
                             SpdComm.SetCellValue_String(spd1_Main, wintStartRow + .Dan, .Retu, m_MeisaiInput_Souko.SOUKO_RM, False)
                         End With
                         SpdInput_On_Souko(wintStartRow, True, True)
                     End If
 
-                Case FK01.E_SPD1_COL.SUU
-                    With m_SpdInfo.Fld(FK01.E_SPD1_COL.SUU)
+                Case fldId.SUR
+                    With m_SpdInfo.Fld(fldId.SUR)
                         SpdComm.SetCellValue_Decimal(spd1_Main, wintStartRow + .Dan, .Retu, wdecValue, wblnRetValue)
                     End With
                     If wblnRetValue = True Then
                         SpdInput_On_Sur(wintStartRow, True)
                     End If
 
-                Case FK01.E_SPD1_COL.TANI
+                Case fldId.TANI_NM
                     wstrStrValue = Com06.Com06_StrCut(wstrStrValue, 4, "L", False).Trim
-                    With m_SpdInfo.Fld(FK01.E_SPD1_COL.TANI)
+                    With m_SpdInfo.Fld(fldId.TANI_NM)
                         SpdComm.SetCellValue_String(spd1_Main, wintStartRow + .Dan, .Retu, wstrStrValue, wblnRetValue)
                     End With
 
-                Case FK01.E_SPD1_COL.HINSYU_MEI
-                    With m_SpdInfo.Fld(FK01.E_SPD1_COL.HIN_SYU)
+                Case fldId.HIN_SYU_RM
+                    With m_SpdInfo.Fld(fldId.HIN_SYU_CD)
                         ' SelectedIndex is used directly as the index into m_Hinsyu, so the combo
                         ' items must be in the same order as the array. For non-list combos
                         ' wintIndex stays 0.
@@ -264,7 +264,7 @@ Partial Public Class FRM_D01_001
                     End With
                     If wblnRetValue = True Then
                         Dim wblnRet As Boolean
-                        With m_SpdInfo.Fld(FK01.E_SPD1_COL.HINSYU_MEI)
+                        With m_SpdInfo.Fld(fldId.HIN_SYU_RM)
                             SpdComm.SetCellValue_String(spd1_Main, wintStartRow + .Dan, .Retu, m_Hinsyu(wintIndex).HIN_SYU_RM, False)
                         End With
                         'Add 2011/08/26 FK02マスタ連携変更対応 start
@@ -272,7 +272,7 @@ Partial Public Class FRM_D01_001
                         ' A separate flag is used so that SpdInput_On_HinSyu runs only when the
                         ' registration division itself changed. wblnRetValue keeps the result of
                         ' the kind-code write.
-                        With m_SpdInfo.Fld(FK01.E_SPD1_COL.TOUROKU_KBN)
+                        With m_SpdInfo.Fld(fldId.HIN_SYU_BNR)
                             SpdComm.SetCellValue_Integer(spd1_Main, wintStartRow + .Dan, .Retu, m_Hinsyu(wintIndex).HIN_SYU_BNR, wblnRet)
                         End With
                         If wblnRet = True Then
@@ -282,8 +282,8 @@ Partial Public Class FRM_D01_001
 
                     End If
 
-                Case FK01.E_SPD1_COL.HENYMD
-                    With m_SpdInfo.Fld(FK01.E_SPD1_COL.HENYMD)
+                Case fldId.HENK_YMD
+                    With m_SpdInfo.Fld(fldId.HENK_YMD)
                         SpdComm.SetCellValue_Date(spd1_Main, wintStartRow + .Dan, .Retu, wstrStrValue, wblnRetValue)
                     End With
                     If wblnRetValue = True Then
@@ -296,7 +296,7 @@ Partial Public Class FRM_D01_001
                             ' Yes and appears on every changed date.
                             For i As Integer = wintStartRow + m_SpdInfo.DanSuu To spd1_Main.RowCount - m_SpdInfo.DanSuu Step m_SpdInfo.DanSuu
                                 '返却予定日が入力可能かで判断する。
-                                With m_SpdInfo.Fld(FK01.E_SPD1_COL.HENYMD)
+                                With m_SpdInfo.Fld(fldId.HENK_YMD)
                                     ' Only records whose return date cell is editable are
                                     ' overwritten; the others keep their own date.
                                     If SpdComm.GetCellState_Editable(spd1_Main, i + .Dan, .Retu) = True Then
@@ -309,36 +309,36 @@ Partial Public Class FRM_D01_001
                         End If
                     End If
 
-                Case FK01.E_SPD1_COL.HAIHEN_KBN
-                    With m_SpdInfo.Fld(FK01.E_SPD1_COL.HAIHEN_CODE)
+                Case fldId.HAIT_KBN_NM
+                    With m_SpdInfo.Fld(fldId.HAIT_KBN_CD)
                         ' As with kinds, the combo index must match the order of m_HaitKbn.
                         SpdComm.SetCellValue_String(spd1_Main, wintStartRow + .Dan, .Retu, m_HaitKbn(wintIndex).HAIHEN_CD, wblnRetValue)
                     End With
                     If wblnRetValue = True Then
-                        With m_SpdInfo.Fld(FK01.E_SPD1_COL.HAIHEN_KBN)
+                        With m_SpdInfo.Fld(fldId.HAIT_KBN_NM)
                             SpdComm.SetCellValue_String(spd1_Main, wintStartRow + .Dan, .Retu, m_HaitKbn(wintIndex).HAIHEN_NM, False)
                         End With
                     End If
 
-                Case FK01.E_SPD1_COL.TUKI_DATE
-                    With m_SpdInfo.Fld(FK01.E_SPD1_COL.TUKI_DATE)
+                Case fldId.TUKISU
+                    With m_SpdInfo.Fld(fldId.TUKISU)
                         SpdComm.SetCellValue_Decimal(spd1_Main, wintStartRow + .Dan, .Retu, wdecValue, wblnRetValue)
                     End With
                     If wblnRetValue = True Then
                         SpdInput_On_Tukisu_Nissu(wintStartRow, True)
                     End If
 
-                Case FK01.E_SPD1_COL.NISU
-                    With m_SpdInfo.Fld(FK01.E_SPD1_COL.NISU)
+                Case fldId.NISSU
+                    With m_SpdInfo.Fld(fldId.NISSU)
                         SpdComm.SetCellValue_Decimal(spd1_Main, wintStartRow + .Dan, .Retu, wdecValue, wblnRetValue)
                     End With
                     If wblnRetValue = True Then
                         SpdInput_On_Tukisu_Nissu(wintStartRow, True)
                     End If
 
-                Case FK01.E_SPD1_COL.HOSYO_NISU
+                Case fldId.HOSYO_NISSU
                     Dim wintNyuryokuKbn As Integer
-                    With m_SpdInfo.Fld(FK01.E_SPD1_COL.TOUROKU_KBN)
+                    With m_SpdInfo.Fld(fldId.HIN_SYU_BNR)
                         wintNyuryokuKbn = SpdComm.GetCellValue_Integer(spd1_Main, wintStartRow + .Dan, .Retu)
                     End With
                     ' The limit depends on the record's registration division: 111 allows up to
@@ -348,14 +348,14 @@ Partial Public Class FRM_D01_001
                     If wintNyuryokuKbn = 111 Then
                         '登録区分が111の場合、0〜99の間で可能
                         If wdecValue <= 99 Then
-                            With m_SpdInfo.Fld(FK01.E_SPD1_COL.HOSYO_NISU)
+                            With m_SpdInfo.Fld(fldId.HOSYO_NISSU)
                                 SpdComm.SetCellValue_Decimal(spd1_Main, wintStartRow + .Dan, .Retu, wdecValue, wblnRetValue)
                             End With
                         End If
                     Else
                         '0〜27の間で可能（ただし、30を許容)
                         If wdecValue <= 27 OrElse wdecValue = 30 Then
-                            With m_SpdInfo.Fld(FK01.E_SPD1_COL.HOSYO_NISU)
+                            With m_SpdInfo.Fld(fldId.HOSYO_NISSU)
                                 SpdComm.SetCellValue_Decimal(spd1_Main, wintStartRow + .Dan, .Retu, wdecValue, wblnRetValue)
                             End With
                         End If
@@ -370,14 +370,14 @@ Partial Public Class FRM_D01_001
                                 For i As Integer = wintStartRow + m_SpdInfo.DanSuu To spd1_Main.RowCount - m_SpdInfo.DanSuu Step m_SpdInfo.DanSuu
                                     '保証日数が入力可能かで判断する。
                                     Dim wblnEditable As Boolean
-                                    With m_SpdInfo.Fld(FK01.E_SPD1_COL.HOSYO_NISU)
+                                    With m_SpdInfo.Fld(fldId.HOSYO_NISSU)
                                         wblnEditable = SpdComm.GetCellState_Editable(spd1_Main, i + .Dan, .Retu)
                                     End With
 
                                     If wblnEditable = True Then
 
                                         Dim wintNyur As Integer
-                                        With m_SpdInfo.Fld(FK01.E_SPD1_COL.TOUROKU_KBN)
+                                        With m_SpdInfo.Fld(fldId.HIN_SYU_BNR)
                                             wintNyur = SpdComm.GetCellValue_Integer(spd1_Main, i + .Dan, .Retu)
                                         End With
                                         ' Each target record is checked against its own
@@ -387,14 +387,14 @@ Partial Public Class FRM_D01_001
                                         If wintNyur = 111 Then
                                             '登録区分が111の場合、0〜99の間で可能
                                             If wdecValue <= 99 Then
-                                                With m_SpdInfo.Fld(FK01.E_SPD1_COL.HOSYO_NISU)
+                                                With m_SpdInfo.Fld(fldId.HOSYO_NISSU)
                                                     SpdComm.SetCellValue_Decimal(spd1_Main, i + .Dan, .Retu, wdecValue, wblnRetValue)
                                                 End With
                                             End If
                                         Else
                                             '0〜27の間で可能（ただし、30を許容)
                                             If wdecValue <= 27 OrElse wdecValue = 30 Then
-                                                With m_SpdInfo.Fld(FK01.E_SPD1_COL.HOSYO_NISU)
+                                                With m_SpdInfo.Fld(fldId.HOSYO_NISSU)
                                                     SpdComm.SetCellValue_Decimal(spd1_Main, i + .Dan, .Retu, wdecValue, wblnRetValue)
                                                 End With
                                             End If
@@ -409,64 +409,64 @@ Partial Public Class FRM_D01_001
                     End If
 
 
-                Case FK01.E_SPD1_COL.GEN_TANKA
-                    With m_SpdInfo.Fld(FK01.E_SPD1_COL.GEN_TANKA)
+                Case fldId.GENTANKA
+                    With m_SpdInfo.Fld(fldId.GENTANKA)
                         SpdComm.SetCellValue_Decimal(spd1_Main, wintStartRow + .Dan, .Retu, wdecValue, wblnRetValue)
                     End With
                     If wblnRetValue = True Then
                         SpdInput_On_GenTanka(wintStartRow, True)
                     End If
 
-                Case FK01.E_SPD1_COL.GENKA
-                    With m_SpdInfo.Fld(FK01.E_SPD1_COL.GENKA)
+                Case fldId.GENKA
+                    With m_SpdInfo.Fld(fldId.GENKA)
                         SpdComm.SetCellValue_Decimal(spd1_Main, wintStartRow + .Dan, .Retu, wdecValue, wblnRetValue)
                     End With
                     If wblnRetValue = True Then
                         SpdInput_On_Genka(wintStartRow, True)
                     End If
 
-                Case FK01.E_SPD1_COL.TANKA
-                    With m_SpdInfo.Fld(FK01.E_SPD1_COL.TANKA)
+                Case fldId.TANKA
+                    With m_SpdInfo.Fld(fldId.TANKA)
                         SpdComm.SetCellValue_Decimal(spd1_Main, wintStartRow + .Dan, .Retu, wdecValue, wblnRetValue)
                     End With
                     If wblnRetValue = True Then
                         SpdInput_On_Tanka(wintStartRow, True)
                     End If
 
-                Case FK01.E_SPD1_COL.KIN
-                    With m_SpdInfo.Fld(FK01.E_SPD1_COL.KIN)
+                Case fldId.KIN
+                    With m_SpdInfo.Fld(fldId.KIN)
                         SpdComm.SetCellValue_Decimal(spd1_Main, wintStartRow + .Dan, .Retu, wdecValue, wblnRetValue)
                     End With
                     If wblnRetValue = True Then
                         SpdInput_On_Kin(wintStartRow, True)
                     End If
                 'Add 2011/08/26 FK02マスタ連携変更対応 start
-                Case FK01.E_SPD1_COL.ORG_GEN_TANKA
-                    With m_SpdInfo.Fld(FK01.E_SPD1_COL.ORG_GEN_TANKA)
+                Case fldId.KIHON_GENTANKA
+                    With m_SpdInfo.Fld(fldId.KIHON_GENTANKA)
                         SpdComm.SetCellValue_Decimal(spd1_Main, wintStartRow + .Dan, .Retu, wdecValue, wblnRetValue)
                     End With
                     If wblnRetValue = True Then
                         SpdInput_On_KihonGenTanka(wintStartRow, True)
                     End If
 
-                Case FK01.E_SPD1_COL.ORG_GENKA
-                    With m_SpdInfo.Fld(FK01.E_SPD1_COL.ORG_GENKA)
+                Case fldId.KIHON_GENKA
+                    With m_SpdInfo.Fld(fldId.KIHON_GENKA)
                         SpdComm.SetCellValue_Decimal(spd1_Main, wintStartRow + .Dan, .Retu, wdecValue, wblnRetValue)
                     End With
                     If wblnRetValue = True Then
                         SpdInput_On_KihonGenka(wintStartRow, True)
                     End If
 
-                Case FK01.E_SPD1_COL.ORG_TANKA
-                    With m_SpdInfo.Fld(FK01.E_SPD1_COL.ORG_TANKA)
+                Case fldId.KIHON_TANKA
+                    With m_SpdInfo.Fld(fldId.KIHON_TANKA)
                         SpdComm.SetCellValue_Decimal(spd1_Main, wintStartRow + .Dan, .Retu, wdecValue, wblnRetValue)
                     End With
                     If wblnRetValue = True Then
                         SpdInput_On_KihonTanka(wintStartRow, True)
                     End If
 
-                Case FK01.E_SPD1_COL.ORG_KIN
-                    With m_SpdInfo.Fld(FK01.E_SPD1_COL.ORG_KIN)
+                Case fldId.KIHON_KIN
+                    With m_SpdInfo.Fld(fldId.KIHON_KIN)
                         SpdComm.SetCellValue_Decimal(spd1_Main, wintStartRow + .Dan, .Retu, wdecValue, wblnRetValue)
                     End With
                     If wblnRetValue = True Then
@@ -474,7 +474,7 @@ Partial Public Class FRM_D01_001
                     End If
                 'Add 2011/08/26 FK02マスタ連携変更対応 end
 
-                Case FK01.E_SPD1_COL.SIRE_SAKI
+                Case fldId.SIRSK_RM
                     If wstrStrValue = "" Then
                         m_MeisaiInput_Sirsk.Initialize()
                     ElseIf wstrStrValue <> m_MeisaiInput_Sirsk.SIRSK_CD Then
@@ -493,7 +493,7 @@ Partial Public Class FRM_D01_001
 
                         End If
                     End If
-                    With m_SpdInfo.Fld(FK01.E_SPD1_COL.SIRE_CD)
+                    With m_SpdInfo.Fld(fldId.SIRSK_CD)
                         ' The cached supplier record is written, not the typed text, so a search
                         ' miss writes the code from the reinitialized record. The name goes to the
                         ' SIRE_SAKI column.
@@ -501,25 +501,25 @@ Partial Public Class FRM_D01_001
                     End With
                     If wblnRetValue = True Then
 
-                        With m_SpdInfo.Fld(FK01.E_SPD1_COL.SIRE_SAKI)
+                        With m_SpdInfo.Fld(fldId.SIRSK_RM)
                             SpdComm.SetCellValue_String(spd1_Main, wintStartRow + .Dan, .Retu, m_MeisaiInput_Sirsk.SIRSK_RM, False)
                         End With
 
                     End If
 
-                Case FK01.E_SPD1_COL.KAZEI_KBN
-                    With m_SpdInfo.Fld(FK01.E_SPD1_COL.ZEI_KBN)
+                Case fldId.KAZEI_RM
+                    With m_SpdInfo.Fld(fldId.KAZEI_CD)
                         SpdComm.SetCellValue_String(spd1_Main, wintStartRow + .Dan, .Retu, wstrTag, wblnRetValue)
                     End With
                     If wblnRetValue = True Then
-                        With m_SpdInfo.Fld(FK01.E_SPD1_COL.KAZEI_KBN)
+                        With m_SpdInfo.Fld(fldId.KAZEI_RM)
                             SpdComm.SetCellValue_String(spd1_Main, wintStartRow + .Dan, .Retu, wstrText, False)
                         End With
                         SpdInput_On_Kazei(wintStartRow, True)
                     End If
 
-                Case FK01.E_SPD1_COL.SYONIN _
-                , FK01.E_SPD1_COL.NOUKI_KAITOBI
+                Case fldId.HIN_NM1 _
+                , fldId.BIKOU
                     With m_SpdInfo.Fld(wintSpdFldIdx)
                         SpdComm.SetCellValue_String(spd1_Main, wintStartRow + .Dan, .Retu, wstrStrValue, wblnRetValue)
                     End With
@@ -567,7 +567,7 @@ Partial Public Class FRM_D01_001
 
         Dim retuList As New List(Of Integer)
 
-        retuList.Add(m_SpdInfo.Fld(FK01.E_SPD1_COL.SUU).Retu)               '数量
+        retuList.Add(m_SpdInfo.Fld(fldId.SUR).Retu)               '数量
         For wIntag = 0 To retuList.Count - 1
             ' -1 fits every listed column; any other index fits only that column when it is
             ' listed.
@@ -584,8 +584,8 @@ Partial Public Class FRM_D01_001
 
         retuList.Clear()
 
-        retuList.Add(m_SpdInfo.Fld(FK01.E_SPD1_COL.TANKA).Retu)                 '単価
-        retuList.Add(m_SpdInfo.Fld(FK01.E_SPD1_COL.ORG_TANKA).Retu)             '【社内】単価
+        retuList.Add(m_SpdInfo.Fld(fldId.TANKA).Retu)                 '単価
+        retuList.Add(m_SpdInfo.Fld(fldId.KIHON_TANKA).Retu)             '【社内】単価
         For wIntag = 0 To retuList.Count - 1
             If retuList(wIntag) = PI_RetuIdx OrElse PI_RetuIdx = -1 Then
 

@@ -54,7 +54,7 @@ Partial Public Class FRM_D06_001
             End With
 
             ' The product code is read here because it feeds the management-number list.
-            With m_SpdInfo.Fld(gFld_MainForm.C_HIN_CD)
+            With m_SpdInfo.Fld(fldId.HIN_CD)
                 strHinCd = SpdComm.GetCellValue_String(spd1_Main, m_curRow + (0 - (m_curRow Mod m_SpdInfo.DanSuu)) + .Dan, .Retu)
             End With
 
@@ -72,17 +72,17 @@ Partial Public Class FRM_D06_001
             '-------------------------------------------------------------------
             Select Case lngFld_Index
 
-                Case gFld_MainForm.C_DENK_KBN
+                Case fldId.DENKU_RM
                     If (Editerble = True) Then
                         m_curEditor = cboEditor_Denku
                     End If
 
-                Case gFld_MainForm.C_HIN_CD
+                Case fldId.HIN_CD
                     ' The product code gets an editor whenever the field is valid and displayed,
                     ' even on a non-editable cell. There it is read-only with no side button, so
                     ' the code is shown but cannot be changed.
-                    If (m_SpdInfo.Fld(gFld_MainForm.C_HIN_CD).IsYuko = True AndAlso _
-                        m_SpdInfo.Fld(gFld_MainForm.C_HIN_CD).IsDisp = True) Then
+                    If (m_SpdInfo.Fld(fldId.HIN_CD).IsYuko = True AndAlso _
+                        m_SpdInfo.Fld(fldId.HIN_CD).IsDisp = True) Then
                         With txtEditorStr_Cd
                             .MaxLength = 14
                             .ContentAlignment = ContentAlignment.MiddleLeft
@@ -101,7 +101,7 @@ Partial Public Class FRM_D06_001
                         m_curEditor = txtEditorStr_Cd
                     End If
 
-                Case gFld_MainForm.C_HIN_NM
+                Case fldId.HIN_NM1
                     If (Editerble = True) Then
                         '品名は文字を入力出来るようにする。2015/09/08
                         With txtEditorStr_Nm
@@ -123,7 +123,7 @@ Partial Public Class FRM_D06_001
                         m_curEditor = txtEditorStr_Nm
                     End If
 
-                Case gFld_MainForm.C_KANRI_NO
+                Case fldId.KIKAKU
                     If (Editerble = True) Then
                         With cboEditor_KanriNo
                             .MaxLength = 20
@@ -141,9 +141,9 @@ Partial Public Class FRM_D06_001
                         m_curEditor = cboEditor_KanriNo
                     End If
 
-                Case gFld_MainForm.C_HIN_SYU
-                    If (m_SpdInfo.Fld(gFld_MainForm.C_HIN_SYU).IsYuko = True AndAlso _
-                        m_SpdInfo.Fld(gFld_MainForm.C_HIN_SYU).IsDisp = True) Then
+                Case fldId.SOUKO_RM
+                    If (m_SpdInfo.Fld(fldId.SOUKO_RM).IsYuko = True AndAlso _
+                        m_SpdInfo.Fld(fldId.SOUKO_RM).IsDisp = True) Then
                         ' txtEditorStr_Nm is shared by the product-name, product-kind and
                         ' customer-name fields. Every property a case relies on must be set in
                         ' that case, since values from the previous field stay on the control.
@@ -162,7 +162,7 @@ Partial Public Class FRM_D06_001
                         m_curEditor = txtEditorStr_Nm
                     End If
 
-                Case gFld_MainForm.C_SUR
+                Case fldId.SUR
                     If (Editerble = True) Then
                         With txtEditorNum
                             ' Quantity allows up to 7 integer digits, matching the ±9999999 range,
@@ -177,12 +177,12 @@ Partial Public Class FRM_D06_001
                         m_curEditor = txtEditorNum
                     End If
 
-                Case gFld_MainForm.C_TANI
+                Case fldId.TANI_NM
                     If (Editerble = True) Then
                         m_curEditor = cboEditor_Tani
                     End If
 
-                Case gFld_MainForm.C_HIN_SYU_CD
+                Case fldId.HIN_SYU_RM
                     If (Editerble = True) Then
 
                         ' Every item is made visible before filtering, so items hidden for an
@@ -257,18 +257,18 @@ Partial Public Class FRM_D06_001
                         m_curEditor = cboEditor_Hinsyu
                     End If
 
-                Case gFld_MainForm.C_HAI_YMD
+                Case fldId.HENK_YMD
                     If (Editerble = True) Then
                         m_curEditor = txtEditorYmd
 
                     End If
 
-                Case gFld_MainForm.C_HAI_KBN
+                Case fldId.HAIT_KBN_NM
                     If (Editerble = True) Then
                         m_curEditor = cboEditor_HaitKbn
                     End If
 
-                Case gFld_MainForm.C_KASI_KNT, gFld_MainForm.C_SREZ_KNT
+                Case fldId.TUKISU, fldId.NISSU
                     If (Editerble = True) Then
                         With txtEditorNum
                             ' Counts run from 0 to 9999, with four whole digits and no decimals.
@@ -282,12 +282,12 @@ Partial Public Class FRM_D06_001
                         m_curEditor = txtEditorNum
                     End If
 
-                Case gFld_MainForm.C_IDL_KBN
+                Case fldId.IDLE_VALID_FL_NM
                     If (Editerble = True) Then
                         m_curEditor = cboEditor_IdleKbn
                     End If
 
-                Case gFld_MainForm.C_IDLECOUNT
+                Case fldId.HOSYO_NISSU
                     If (Editerble = True) Then
                         With m_SpdInfo.Fld(41)
                             HinSyuBnr = SpdComm.GetCellValue_Integer(spd1_Main, m_curRow + (0 - (m_curRow Mod m_SpdInfo.DanSuu)) + .Dan, .Retu)
@@ -310,7 +310,7 @@ Partial Public Class FRM_D06_001
                     End If
 
 
-                Case gFld_MainForm.C_TANK, gFld_MainForm.C_TAISEKI_SEIKYU_TANKA
+                Case fldId.TANKA, fldId.KIHON_TANKA
                     If (Editerble = True) Then
                         With txtEditorNum
                             ' Unit prices allow 9 integer digits, matching ±999999999, with
@@ -325,7 +325,7 @@ Partial Public Class FRM_D06_001
                         m_curEditor = txtEditorNum
                     End If
 
-                Case gFld_MainForm.C_KING, gFld_MainForm.C_TAISEKI_SEIKYUGAKU
+                Case fldId.KIN, fldId.KIHON_KIN
                     If (Editerble = True) Then
                         With txtEditorNum
                             ' Amounts allow 11 whole digits, matching ±99999999999, with no
@@ -340,7 +340,7 @@ Partial Public Class FRM_D06_001
                         m_curEditor = txtEditorNum
                     End If
 
-                Case gFld_MainForm.C_JYTYU_TANK
+                Case fldId.GENTANKA
                     If (Editerble = True) Then
                         With txtEditorNum
                             .MinValue = -999999999
@@ -355,7 +355,7 @@ Partial Public Class FRM_D06_001
                         m_curEditor = txtEditorNum
                     End If
 
-                Case gFld_MainForm.C_JYTYU_TANK_ZEIKOMI
+                Case fldId.KIHON_GENTANKA
                     If (Editerble = True) Then
                         With txtEditorNum
                             .MinValue = -999999999
@@ -368,7 +368,7 @@ Partial Public Class FRM_D06_001
                         m_curEditor = txtEditorNum
                     End If
 
-                Case gFld_MainForm.C_JYTYU_KING, gFld_MainForm.C_JYTYU_KING_ZEIKOMI
+                Case fldId.GENKA, fldId.KIHON_GENKA
                     If (Editerble = True) Then
                         With txtEditorNum
                             .MinValue = -99999999999
@@ -382,7 +382,7 @@ Partial Public Class FRM_D06_001
                     End If
 
 
-                Case gFld_MainForm.C_CUST_CD
+                Case fldId.SIRSK_RM
                     If (Editerble = True) Then
                         With txtEditorStr_Cd
                             .MaxLength = 14
@@ -401,7 +401,7 @@ Partial Public Class FRM_D06_001
                         m_curEditor = txtEditorStr_Cd
                     End If
 
-                Case gFld_MainForm.C_CUST_NM
+                Case fldId.BIKOU
                     If (Editerble = True) Then
                         '得意先
                         With txtEditorStr_Nm
@@ -416,7 +416,7 @@ Partial Public Class FRM_D06_001
                         m_curEditor = txtEditorStr_Nm
                     End If
 
-                Case gFld_MainForm.C_KAZEI
+                Case fldId.KAZEI_RM
                     If (Editerble = True) Then
                         m_curEditor = cboEditor_Kazei
                     End If
@@ -508,7 +508,7 @@ Partial Public Class FRM_D06_001
 
                 Case TypeOf m_curEditor Is Ctl_GcColorText
                     With DirectCast(m_curEditor, Ctl_GcColorText)
-                        If lngFld_Index = gFld_MainForm.C_CUST_CD Then
+                        If lngFld_Index = fldId.SIRSK_RM Then
                             '得意先CDは必ず管理先を表示
                             .Text = SpdComm.GetCellValue_String(spd1_Main, lngFld_Row + m_SpdInfo.Fld(44).Dan, m_SpdInfo.Fld(44).Retu)
                         Else
@@ -523,7 +523,7 @@ Partial Public Class FRM_D06_001
                     decVal = SpdComm.GetCellValue_Decimal(spd1_Main, m_curRow, m_curCol)
 
                     Select Case lngFld_Index
-                        Case gFld_MainForm.C_SUR
+                        Case fldId.SUR
                             ' Negative is chosen only when the slip kind's quantity sign is -1 and
                             ' the cell holds zero or less. A positive value already in the cell
                             ' keeps Normal, so it is not forced to change sign.
@@ -533,25 +533,25 @@ Partial Public Class FRM_D06_001
                                 RangeNo = ValueSignControl.Normal
                             End If
                         ' Counts are held non-negative whatever the slip kind.
-                        Case gFld_MainForm.C_KASI_KNT, _
-                             gFld_MainForm.C_SREZ_KNT, _
-                             gFld_MainForm.C_IDLECOUNT
+                        Case fldId.TUKISU, _
+                             fldId.NISSU, _
+                             fldId.HOSYO_NISSU
                             RangeNo = ValueSignControl.Positive
 
-                        Case gFld_MainForm.C_TANK, _
-                             gFld_MainForm.C_JYTYU_TANK, _
-                             gFld_MainForm.C_JYTYU_TANK_ZEIKOMI, _
-                             gFld_MainForm.C_TAISEKI_SEIKYU_TANKA
+                        Case fldId.TANKA, _
+                             fldId.GENTANKA, _
+                             fldId.KIHON_GENTANKA, _
+                             fldId.KIHON_TANKA
                             If m_DenkuJyuAll(intDenkuIdx).TANKA_FUGO = -1 AndAlso decVal <= 0 Then
                                 RangeNo = ValueSignControl.Negative
                             Else
                                 RangeNo = ValueSignControl.Normal
                             End If
 
-                        Case gFld_MainForm.C_KING, _
-                             gFld_MainForm.C_JYTYU_KING, _
-                             gFld_MainForm.C_JYTYU_KING_ZEIKOMI, _
-                             gFld_MainForm.C_TAISEKI_SEIKYUGAKU
+                        Case fldId.KIN, _
+                             fldId.GENKA, _
+                             fldId.KIHON_GENKA, _
+                             fldId.KIHON_KIN
                             ' The amount sign is the product of the quantity and unit price signs:
                             ' -1 × 1 gives -1 (negative), and -1 × -1 gives 1 (normal). When
                             ' either sign is 0, the product is 0 and KNG_FUGO is used instead.
@@ -588,7 +588,7 @@ Partial Public Class FRM_D06_001
 
                 Case TypeOf m_curEditor Is Ctl_GcColorCombo
                     Select Case lngFld_Index
-                        Case gFld_MainForm.C_DENK_KBN
+                        Case fldId.DENKU_RM
                             ' The slip-kind index into m_DenkuJyuAll is used directly as
                             ' SelectedIndex, so the combo items must be in the same order as
                             ' m_DenkuJyuAll.
@@ -598,19 +598,19 @@ Partial Public Class FRM_D06_001
                                 .Modified = False
                             End With
 
-                        Case gFld_MainForm.C_KANRI_NO
+                        Case fldId.KIKAKU
                             With DirectCast(m_curEditor, Ctl_GcColorCombo)
                                 .Text = SpdComm.GetCellValue_String(spd1_Main, m_curRow, m_curCol)
                                 .Modified = False
                             End With
 
-                        Case gFld_MainForm.C_TANI  '単位
+                        Case fldId.TANI_NM  '単位
                             With DirectCast(m_curEditor, Ctl_GcColorCombo)
                                 .Text = SpdComm.GetCellValue_String(spd1_Main, m_curRow, m_curCol)
                                 .Modified = False
                             End With
 
-                        Case gFld_MainForm.C_HIN_SYU_CD  '品種
+                        Case fldId.HIN_SYU_RM  '品種
                             With m_SpdInfo.Fld(40)
                                 strHinSyuCd = SpdComm.GetCellValue_String(spd1_Main, lngFld_Row + .Dan, .Retu)
                             End With
@@ -622,7 +622,7 @@ Partial Public Class FRM_D06_001
                                 .Modified = False
                             End With
 
-                        Case gFld_MainForm.C_HAI_KBN  '廃区分
+                        Case fldId.HAIT_KBN_NM  '廃区分
                             Dim strHaiKbn As String = ""
                             With m_SpdInfo.Fld(42)
                                 strHaiKbn = SpdComm.GetCellValue_String(spd1_Main, lngFld_Row + .Dan, .Retu)
@@ -635,7 +635,7 @@ Partial Public Class FRM_D06_001
                                 .Modified = False
                             End With
 
-                        Case gFld_MainForm.C_IDL_KBN  'アイドル区分
+                        Case fldId.IDLE_VALID_FL_NM  'アイドル区分
                             With m_SpdInfo.Fld(43)
                                 ' The stored value itself becomes SelectedIndex, so each item's
                                 ' position must equal the value it stands for.
@@ -646,7 +646,7 @@ Partial Public Class FRM_D06_001
                                 .Modified = False
                             End With
 
-                        Case gFld_MainForm.C_KAZEI    '課税区分
+                        Case fldId.KAZEI_RM    '課税区分
                             With m_SpdInfo.Fld(34)
                                 strKazeiKbn = SpdComm.GetCellValue_String(spd1_Main, lngFld_Row + .Dan, .Retu)
                             End With

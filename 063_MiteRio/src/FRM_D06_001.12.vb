@@ -169,7 +169,7 @@ Partial Public Class FRM_D06_001
             FK07.FK07_GetDenkuIdx(m_DenkuJyuAll, wDenkuGrpKey)
 
             Select Case wItemIdx
-                Case FRM_D06_001.e_D06_Retu.Denku_Kbn
+                Case fldId.DENKU_RM
                     SpdComm.SetCellValue_String(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(32).Dan, m_SpdInfo.Fld(32).Retu, wStrData, wChangeFlg)
                     If wChangeFlg = True Then
                         SpdComm.SetCellValue_String(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(1).Dan, m_SpdInfo.Fld(1).Retu, wStrDisp, False)
@@ -177,7 +177,7 @@ Partial Public Class FRM_D06_001
                         SpdInput_On_Denku(wDanTopCtlRow, True, True)
                     End If
 
-                Case FRM_D06_001.e_D06_Retu.Hacyu_Kbn
+                Case fldId.SOUKO_RM
                     ' The warehouse code comes from m_MeisaiInput_Souko, not from the editor
                     ' value.
                     SpdComm.SetCellValue_String(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(33).Dan, m_SpdInfo.Fld(33).Retu, m_MeisaiInput_Souko.SOUKO_CD, wChangeFlg)
@@ -187,7 +187,7 @@ Partial Public Class FRM_D06_001
                         SpdInput_On_Souko(wDanTopCtlRow, True, True)
                     End If
 
-                Case FRM_D06_001.e_D06_Retu.HIN_CD
+                Case fldId.HIN_CD
                     If wStr = "" Then
                         '商品マスタ初期化
                         m_MeisaiInput_Hin.Initialize()
@@ -235,10 +235,10 @@ Partial Public Class FRM_D06_001
                                     ' wChangeFlg is reused by these writes, so the update-button
                                     ' check after the Select sees the result of the last accessory
                                     ' write, not of the item code itself.
-                                    SpdComm.SetCellValue_String(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(e_D06_Retu.HIN_CD).Dan, m_SpdInfo.Fld(e_D06_Retu.HIN_CD).Retu, wTempHin, wChangeFlg)
+                                    SpdComm.SetCellValue_String(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(fldId.HIN_CD).Dan, m_SpdInfo.Fld(fldId.HIN_CD).Retu, wTempHin, wChangeFlg)
                                     SpdInput_On_HinCd_Input(wDanTopCtlRow, m_MeisaiInput_Hin_, True, True)
                                     If wTempSur <> 0 Then
-                                        SpdComm.SetCellValue_Decimal(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(e_D06_Retu.Sur).Dan, m_SpdInfo.Fld(e_D06_Retu.Sur).Retu, wTempSur, wChangeFlg)
+                                        SpdComm.SetCellValue_Decimal(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(fldId.SUR).Dan, m_SpdInfo.Fld(fldId.SUR).Retu, wTempSur, wChangeFlg)
                                         SpdInput_On_Sur(wDanTopCtlRow, True)
                                     End If
                                     SpdComm.SetCellValue_Integer(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(45).Dan, m_SpdInfo.Fld(45).Retu, 2, wChangeFlg)
@@ -250,7 +250,7 @@ Partial Public Class FRM_D06_001
                         Application.DoEvents()
                     End If
 
-                Case FRM_D06_001.e_D06_Retu.KanriNo
+                Case fldId.KIKAKU
                     ' Rows.Find searches the DataTable's primary key. A value that is not in the
                     ' list clears both the combo and the cell instead of being stored.
                     If CType(cboEditor_KanriNo.DataSource, DataTable).Rows.Find(wStr) Is Nothing Then
@@ -261,18 +261,18 @@ Partial Public Class FRM_D06_001
                         SpdComm.SetCellValue_String(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(wItemIdx).Dan, m_SpdInfo.Fld(wItemIdx).Retu, wStr, wChangeFlg)
                     End If
 
-                Case FRM_D06_001.e_D06_Retu.Sur
+                Case fldId.SUR
                     ' 更新先が違うため、個別対応
                     SpdComm.SetCellValue_Decimal(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(wItemIdx).Dan, m_SpdInfo.Fld(wItemIdx).Retu, wNum, wChangeFlg)
                     If wChangeFlg = True Then
                         SpdInput_On_Sur(wDanTopCtlRow, True)
                     End If
 
-                Case FRM_D06_001.e_D06_Retu.SOKO_RM
+                Case fldId.TANI_NM
                     wStr = Com06.Com06_StrCut(wStr, 4, "L", False).Trim
                     SpdComm.SetCellValue_String(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(wItemIdx).Dan, m_SpdInfo.Fld(wItemIdx).Retu, wStr, wChangeFlg)
 
-                Case FRM_D06_001.e_D06_Retu.Sf_Mei
+                Case fldId.HIN_SYU_RM
                     ' wCom_idx indexes m_Hinsyu directly, so the combo items must be in the same
                     ' order as that array.
                     SpdComm.SetCellValue_String(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(40).Dan, m_SpdInfo.Fld(40).Retu, m_Hinsyu(wCom_idx).HIN_SYU_CD, wChangeFlg)
@@ -288,7 +288,7 @@ Partial Public Class FRM_D06_001
                         End If
                     End If
 
-                Case FRM_D06_001.e_D06_Retu.Henk_Ymd
+                Case fldId.HENK_YMD
                     SpdComm.SetCellValue_Date(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(10).Dan, m_SpdInfo.Fld(10).Retu, wStr, wChangeFlg)
                     If wChangeFlg = True Then
                         SpdInput_On_HenkYmd(wDanTopCtlRow, True)
@@ -305,7 +305,7 @@ Partial Public Class FRM_D06_001
                         End If
                     End If
 
-                Case FRM_D06_001.e_D06_Retu.HAIHEN_CD
+                Case fldId.HAIT_KBN_NM
                     ' wCom_idx indexes m_HaitKbn directly, so the combo items must be in the same
                     ' order as that array.
                     SpdComm.SetCellValue_String(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(42).Dan, m_SpdInfo.Fld(42).Retu, m_HaitKbn(wCom_idx).HAIHEN_CD, wChangeFlg)
@@ -313,7 +313,7 @@ Partial Public Class FRM_D06_001
                         SpdComm.SetCellValue_String(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(11).Dan, m_SpdInfo.Fld(11).Retu, m_HaitKbn(wCom_idx).HAIHEN_NM, False)
                     End If
 
-                Case FRM_D06_001.e_D06_Retu.Siyo_Kbn
+                Case fldId.IDLE_VALID_FL_NM
                     ' The combo index itself is stored as the code. The name shown is read from
                     ' cboEditor_IdleKbn at that index, so the order of its items defines the
                     ' codes.
@@ -322,19 +322,19 @@ Partial Public Class FRM_D06_001
                         SpdComm.SetCellValue_String(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(14).Dan, m_SpdInfo.Fld(14).Retu, cboEditor_IdleKbn.Items.Item(wCom_idx).Text, False)
                     End If
 
-                Case FRM_D06_001.e_D06_Retu.KasiBi_Tukisu
+                Case fldId.TUKISU
                     SpdComm.SetCellValue_Decimal(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(12).Dan, m_SpdInfo.Fld(12).Retu, wNum, wChangeFlg)
                     If wChangeFlg = True Then
                         SpdInput_On_Tukisu_Nissu(wDanTopCtlRow, True)
                     End If
 
-                Case FRM_D06_001.e_D06_Retu.KasiBi_Nissu
+                Case fldId.NISSU
                     SpdComm.SetCellValue_Decimal(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(13).Dan, m_SpdInfo.Fld(13).Retu, wNum, wChangeFlg)
                     If wChangeFlg = True Then
                         SpdInput_On_Tukisu_Nissu(wDanTopCtlRow, True)
                     End If
 
-                Case FRM_D06_001.e_D06_Retu.Hosyo_Nissu
+                Case fldId.HOSYO_NISSU
                     Dim wVal As Integer = SpdComm.GetCellValue_Integer(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(41).Dan, m_SpdInfo.Fld(41).Retu)
                     ' Field 41 holds HIN_SYU_BNR from the item-type master. When it is 111, up to
                     ' 99 days are accepted; otherwise only up to 27, or exactly 30. A value
@@ -358,7 +358,7 @@ Partial Public Class FRM_D06_001
                         If FK01.gunyHOSYO_TOUROKUSAKI = 0 Then
                             If MessageBox.Show("同じ日数をここより下の保証日数に全て設定しますか？", C_GAMEN_NAME, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
                                 For i As Integer = wDanTopCtlRow + m_SpdInfo.DanSuu To spd1_Main.RowCount - m_SpdInfo.DanSuu Step m_SpdInfo.DanSuu
-                                    If SpdComm.GetCellState_Editable(spd1_Main, i + m_SpdInfo.Fld(FRM_D06_001.e_D06_Retu.Hosyo_Nissu).Dan, m_SpdInfo.Fld(FRM_D06_001.e_D06_Retu.Hosyo_Nissu).Retu) = True Then
+                                    If SpdComm.GetCellState_Editable(spd1_Main, i + m_SpdInfo.Fld(fldId.HOSYO_NISSU).Dan, m_SpdInfo.Fld(fldId.HOSYO_NISSU).Retu) = True Then
                                         wVal = SpdComm.GetCellValue_Integer(spd1_Main, i + m_SpdInfo.Fld(41).Dan, m_SpdInfo.Fld(41).Retu)
                                         If wVal = 111 Then
                                             ' Each lower row is checked against its own field 41
@@ -382,56 +382,56 @@ Partial Public Class FRM_D06_001
                         End If
                     End If
 
-                Case FRM_D06_001.e_D06_Retu.Gen_Tanka
+                Case fldId.GENTANKA
                     SpdComm.SetCellValue_Decimal(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(16).Dan, m_SpdInfo.Fld(16).Retu, wNum, wChangeFlg)
                     If wChangeFlg = True Then
                         SpdInput_On_GenTanka(wDanTopCtlRow, True)
                     End If
 
 
-                Case FRM_D06_001.e_D06_Retu.Genka
+                Case fldId.GENKA
                     SpdComm.SetCellValue_Decimal(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(17).Dan, m_SpdInfo.Fld(17).Retu, wNum, wChangeFlg)
                     If wChangeFlg = True Then
                         SpdInput_On_Genka(wDanTopCtlRow, True)
                     End If
 
-                Case FRM_D06_001.e_D06_Retu.Tanka
+                Case fldId.TANKA
                     SpdComm.SetCellValue_Decimal(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(18).Dan, m_SpdInfo.Fld(18).Retu, wNum, wChangeFlg)
                     If wChangeFlg = True Then
                         SpdInput_On_Tanka(wDanTopCtlRow, True)
                     End If
 
-                Case FRM_D06_001.e_D06_Retu.Kin
+                Case fldId.KIN
                     SpdComm.SetCellValue_Decimal(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(19).Dan, m_SpdInfo.Fld(19).Retu, wNum, wChangeFlg)
                     If wChangeFlg = True Then
                         SpdInput_On_Kin(wDanTopCtlRow, True)
                     End If
 
-                Case FRM_D06_001.e_D06_Retu.K_Gen_Tanka
+                Case fldId.KIHON_GENTANKA
                     SpdComm.SetCellValue_Decimal(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(20).Dan, m_SpdInfo.Fld(20).Retu, wNum, wChangeFlg)
                     If wChangeFlg = True Then
                         SpdInput_On_KihonGenTanka(wDanTopCtlRow, True)
                     End If
 
-                Case FRM_D06_001.e_D06_Retu.K_Genka
+                Case fldId.KIHON_GENKA
                     SpdComm.SetCellValue_Decimal(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(21).Dan, m_SpdInfo.Fld(21).Retu, wNum, wChangeFlg)
                     If wChangeFlg = True Then
                         SpdInput_On_KihonGenka(wDanTopCtlRow, True)
                     End If
 
-                Case FRM_D06_001.e_D06_Retu.K_Tanka
+                Case fldId.KIHON_TANKA
                     SpdComm.SetCellValue_Decimal(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(22).Dan, m_SpdInfo.Fld(22).Retu, wNum, wChangeFlg)
                     If wChangeFlg = True Then
                         SpdInput_On_KihonTanka(wDanTopCtlRow, True)
                     End If
 
-                Case FRM_D06_001.e_D06_Retu.K_Kin
+                Case fldId.KIHON_KIN
                     SpdComm.SetCellValue_Decimal(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(23).Dan, m_SpdInfo.Fld(23).Retu, wNum, wChangeFlg)
                     If wChangeFlg = True Then
                         SpdInput_On_KihonKin(wDanTopCtlRow, True)
                     End If
 
-                Case FRM_D06_001.e_D06_Retu.siresaki_Cd
+                Case fldId.SIRSK_RM
                     If wStr = "" Then
                         '仕入先マスタ初期化
                         m_MeisaiInput_Sirsk.Initialize()
@@ -463,7 +463,7 @@ Partial Public Class FRM_D06_001
                         SpdComm.SetCellValue_String(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(24).Dan, m_SpdInfo.Fld(24).Retu, m_MeisaiInput_Sirsk.SIRSK_RM, False)
                     End If
 
-                Case FRM_D06_001.e_D06_Retu.Kazei_Kbn
+                Case fldId.KAZEI_RM
                     SpdComm.SetCellValue_String(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(34).Dan, m_SpdInfo.Fld(34).Retu, wStrData, wChangeFlg)
                     If wChangeFlg = True Then
                         SpdComm.SetCellValue_String(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(27).Dan, m_SpdInfo.Fld(27).Retu, wStrDisp, False)
@@ -471,7 +471,7 @@ Partial Public Class FRM_D06_001
                         SpdInput_On_Kazei(wDanTopCtlRow, True)
                     End If
                 ' Both purpose fields are stored as typed, with no master lookup.
-                Case FRM_D06_001.e_D06_Retu.Pro_Purpose_Cd, FRM_D06_001.e_D06_Retu.Pro_Purpose_Name
+                Case fldId.HIN_NM1, fldId.BIKOU
                     SpdComm.SetCellValue_String(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(wItemIdx).Dan, m_SpdInfo.Fld(wItemIdx).Retu, wStr, wChangeFlg)
                 ' The Tag is numeric but has no handler here, so nothing is written and the same
                 ' message is shown.
@@ -515,7 +515,7 @@ Partial Public Class FRM_D06_001
         Dim wItemIdx As Integer
 
         With m_SpdInfo
-            wRets.Add(.Fld(e_D06_Retu.Sur).Retu)
+            wRets.Add(.Fld(fldId.SUR).Retu)
         End With
 
         For i As Integer = 0 To wRets.Count - 1
@@ -534,8 +534,8 @@ Partial Public Class FRM_D06_001
 
         wRets.Clear()
         With m_SpdInfo
-            wRets.Add(.Fld(e_D06_Retu.Tanka).Retu)
-            wRets.Add(.Fld(e_D06_Retu.K_Tanka).Retu)
+            wRets.Add(.Fld(fldId.TANKA).Retu)
+            wRets.Add(.Fld(fldId.KIHON_TANKA).Retu)
         End With
 
         For i As Integer = 0 To wRets.Count - 1

@@ -408,7 +408,7 @@ Partial Public Class FRM_D06_001
                                         ' Classes below 101 take cost from the costing method.
                                         ' Classes 101 and above take it from the Rent_ standard
                                         ' prices, unless the quotation cost is kept.
-                                        Case Is < 101
+                                        Case Is < CType(101, genmHinSyuBnr)
 
                                             Select Case Denku.Hin_GENKA_HOU
                                                 Case FKDef.genmGenkaHou.LastSir
@@ -484,7 +484,7 @@ Partial Public Class FRM_D06_001
                             lngNobeNissu = 0
                             ' The elapsed days run from the header START_YMD to the line's return
                             ' date and feed the cost amount calculation.
-                            Com06_CalcNobeNissu(PO_JyuData.START_YMD, Denku.HENK_YMD, lngNobeNissu, 0, 0)
+                            Com06_CalcNobeNissu(PO_JyuData.START_YMD, Denku.HENK_YMD, lngNobeNissu)
                             FK22_AutoCalc_Genka(Denku.DENKU_CD _
                                                 , Denku.HIN_SYU_BNR _
                                                 , Denku.SUR _
@@ -511,7 +511,7 @@ Partial Public Class FRM_D06_001
                             '----------------------------------------------------------------------
                             Call FK22_AutoCalc_LineZei(Denku.KIN _
                                                         , m_Target.TAX_PROC_FL _
-                                                        , g_Toksk.TAX_HSU_FL _
+                                                        , CType(g_Toksk.TAX_HSU_FL, genmTaxHsuFl) _
                                                         , Denku.ZEIRIT _
                                                         , Denku.ZEIOFF _
                                                         , Denku.ZEI _
@@ -560,7 +560,7 @@ Partial Public Class FRM_D06_001
 
                             Call FK22_AutoCalc_LineZei(Denku.KihonLine.KIN _
                                                         , m_Target.TAX_PROC_FL _
-                                                        , g_Toksk.TAX_HSU_FL _
+                                                        , CType(g_Toksk.TAX_HSU_FL, genmTaxHsuFl) _
                                                         , Denku.KihonLine.ZEIRIT _
                                                         , Denku.KihonLine.ZEIOFF _
                                                         , Denku.KihonLine.ZEI _
@@ -609,7 +609,7 @@ Partial Public Class FRM_D06_001
             End With
 
             '伝票の消費税の計算
-            Call FK22_CalcDenpyoZei(m_Target.TAX_PROC_FL, g_Toksk.TAX_HSU_FL, g_TotalByZeirit, False)
+            Call FK22_CalcDenpyoZei(m_Target.TAX_PROC_FL, CType(g_Toksk.TAX_HSU_FL, genmTaxHsuFl), g_TotalByZeirit, False)
 
             rtn = 0
 
@@ -699,7 +699,7 @@ EndProc:
                             m_JyuNew.TAX_PROC_FL = FKDef.genmTaxProcFl.DenUti Then
                             Call FK22_AutoCalc_LineZei(Denku.KIN _
                                                        , m_Target.TAX_PROC_FL _
-                                                       , g_Toksk.TAX_HSU_FL _
+                                                       , CType(g_Toksk.TAX_HSU_FL, genmTaxHsuFl) _
                                                        , Denku.ZEIRIT _
                                                        , Denku.ZEIOFF _
                                                        , Denku.ZEI _
@@ -753,7 +753,7 @@ EndProc:
 
                 '伝票の消費税の計算
                 If m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.DenUti Then
-                    Call FK22_CalcDenpyoZei(m_Target.TAX_PROC_FL, g_Toksk.TAX_HSU_FL, g_TotalByZeirit, False)
+                    Call FK22_CalcDenpyoZei(m_Target.TAX_PROC_FL, CType(g_Toksk.TAX_HSU_FL, genmTaxHsuFl), g_TotalByZeirit, False)
                 End If
 
             End With
@@ -811,10 +811,10 @@ EndProc:
                 .M32_TAN_CD = g_Toksk.EIG_TNT_CD.Trim
 
                 '単価・金額端数処理区分	
-                .M32_KNG_HSU_FL = g_Toksk.KNG_HSU_FL
+                .M32_KNG_HSU_FL = CType(g_Toksk.KNG_HSU_FL, genmKngHsuFl)
 
                 '消費税計算方法区分	
-                .M32_TAX_HSU_FL = g_Toksk.TAX_HSU_FL
+                .M32_TAX_HSU_FL = CType(g_Toksk.TAX_HSU_FL, genmTaxHsuFl)
 
                 '入力担当者
                 If gunyINP_TAN_KBN <> FKDef.genmInpTanKbn.Login Then
@@ -862,7 +862,7 @@ EndProc:
 
                 '現掛区分が変わる場合は、伝区を置き換える
                 If .GENKAKE_FL <> g_Toksk.GENKAKE_FL Then
-                    .GENKAKE_FL = g_Toksk.GENKAKE_FL
+                    .GENKAKE_FL = CType(g_Toksk.GENKAKE_FL, genmGenKakeFl)
                     m_Target.GENKAKE_FL = m_JyuNew.GENKAKE_FL
                     If ReplaceDenku_ForGenkakeFlChanging(PO_ErrMsg) <> 0 Then
                         GoTo EndProc

@@ -190,7 +190,7 @@ Partial Public Class FRM_D06_001
             End If
 
             'ZEI_CDの品種CDを取得
-            Dim udtHinCond As FK02.gtypFK02_SearchCondHin = Nothing
+            Dim udtHinCond As FK02.gtypSearchCondHin = Nothing
             lngRet = FK02_Search_Hin(gunyZEI_CD, False, udtHinCond, FK02.FK02Siyokbn.SiyoAll)
             ' Zero means ZEI_CD exists and its kind code is kept. A positive result (not found)
             ' continues and leaves g_sHinSyuCd_Zei as it was. Only a negative result aborts.
@@ -509,7 +509,7 @@ Partial Public Class FRM_D06_001
             FK01_WriteOpeLog("終了", "")
 
             '照会中なら閉じる
-            EndSansyo()
+            FK03Jyu.EndSansyo()
 
             'ウィンドウ状態を保存
             Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(CInt(Me.WindowState)))

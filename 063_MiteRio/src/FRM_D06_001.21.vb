@@ -27,14 +27,14 @@ Partial Public Class FRM_D06_001
             '追加
             Call AddNewRow(m_SpdInfo, spd1_Main, PI_RowPos, SpdComm2.cellBorderType.Meisai_Top, "*")
             ' 2014.03.22
-            With m_SpdInfo.Fld(conFK07_DTL_Retu.DENPYOU_KBN)
+            With m_SpdInfo.Fld(fldId.DENKU_CD)
                 ' This assumes m_DenkuJyuAll is loaded and m_nInitDenkuIdx is within its range.
                 ' Otherwise the exception is caught and shown as a message.
                 Call SetCellValue_String(spd1_Main, PI_RowPos + .Dan, .Retu, _
                     m_DenkuJyuAll(m_nInitDenkuIdx).DENKU_CD, False)
             End With
             '伝区名 2014.04.06
-            With m_SpdInfo.Fld(conFK07_DTL_Retu.KBN_NAME)
+            With m_SpdInfo.Fld(fldId.DENKU_RM)
                 Call SetCellValue_String(spd1_Main, PI_RowPos + .Dan, .Retu, _
                     m_DenkuJyuAll(m_nInitDenkuIdx).DENKU_RM, False)
             End With
@@ -46,26 +46,26 @@ Partial Public Class FRM_D06_001
                 ' at 0 to 6 are unlocked and the block starting at 8 stays locked.
                 If PI_RowPos < (spd1_Main.RowCount - m_SpdInfo.DanSuu) Then
                     '行削除可能かつ最終明細行以外は編集ロックOFF
-                    With m_SpdInfo.Fld(conFK07_DTL_Retu.DEL_CHK)
+                    With m_SpdInfo.Fld(fldId.DelChk)
                         spd1_Main.Cells(PI_RowPos + .Dan, .Retu).Locked = False
                         Call SetCellState_Editable(spd1_Main, PI_RowPos + .Dan, .Retu, True)
                     End With
                 Else
                     '最終明細行なので、ロック状態
-                    With m_SpdInfo.Fld(conFK07_DTL_Retu.DEL_CHK)
+                    With m_SpdInfo.Fld(fldId.DelChk)
                         spd1_Main.Cells(PI_RowPos + .Dan, .Retu).Locked = True
                         Call SetCellState_Editable(spd1_Main, PI_RowPos + .Dan, .Retu, False)
                     End With
                 End If
             Else
-                With m_SpdInfo.Fld(conFK07_DTL_Retu.DEL_CHK)
+                With m_SpdInfo.Fld(fldId.DelChk)
                     spd1_Main.Cells(PI_RowPos + .Dan, .Retu).Locked = True
                     Call SetCellState_Editable(spd1_Main, PI_RowPos + .Dan, .Retu, False)
                 End With
             End If
 
             'ユーザー編集ロック要否
-            With m_SpdInfo.Fld(conFK07_DTL_Retu.USER_EDIT_LOCKED)
+            With m_SpdInfo.Fld(fldId.CHECK_MK)
                 ' The Locked flag here follows whatever editable state the cell already has, so it
                 ' must come after the other cell states are set.
                 If GetCellState_Editable(spd1_Main, PI_RowPos + .Dan, .Retu) Then
@@ -106,7 +106,7 @@ Partial Public Class FRM_D06_001
         Try
             With m_SpdInfo
 
-                If GetCellValue_Boolean(spd1_Main, PI_FirstRow + .Fld(conFK07_DTL_Retu.DEL_CHK).Dan, .Fld(conFK07_DTL_Retu.DEL_CHK).Retu) Then
+                If GetCellValue_Boolean(spd1_Main, PI_FirstRow + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu) Then
                     ' チェックON
                     '２．行全体ロック
                     '　チェックボックス列から拡張項目の最終列まで
@@ -115,20 +115,20 @@ Partial Public Class FRM_D06_001
                         ' The loop starts one column right of the delete box, so the box stays
                         ' editable and can be unticked. The rows cover all DanSuu lines of the
                         ' block, including the total line.
-                        For jj As Integer = .Fld(conFK07_DTL_Retu.DEL_CHK).Retu + 1 To .ColCnt_Dsp - 1
+                        For jj As Integer = .Fld(fldId.DelChk).Retu + 1 To .ColCnt_Dsp - 1
                             Call SetCellState_Editable(spd1_Main, nRow, jj, False)
                         Next
                     Next
 
                     ' This explicitly locks the user-edit cell as well.
-                    spd1_Main.Cells(PI_FirstRow + m_SpdInfo.Fld(conFK07_DTL_Retu.USER_EDIT_LOCKED).Dan, m_SpdInfo.Fld(conFK07_DTL_Retu.USER_EDIT_LOCKED).Retu).Locked = True      '②
+                    spd1_Main.Cells(PI_FirstRow + m_SpdInfo.Fld(fldId.CHECK_MK).Dan, m_SpdInfo.Fld(fldId.CHECK_MK).Retu).Locked = True      '②
 
                     '' 2012.01.30 集計行の背景色もグレーにする
-                    spd1_Main.Cells(PI_FirstRow, .Fld(conFK07_DTL_Retu.DEL_CHK).Retu + 1, PI_FirstRow + .DanSuu - 1, .ColCnt_Dsp - 1).BackColor = spdDeathRowBackColor
+                    spd1_Main.Cells(PI_FirstRow, .Fld(fldId.DelChk).Retu + 1, PI_FirstRow + .DanSuu - 1, .ColCnt_Dsp - 1).BackColor = spdDeathRowBackColor
 
                 Else
                     '３．行編集ロック解除
-                    spd1_Main.Cells(PI_FirstRow, .Fld(conFK07_DTL_Retu.DEL_CHK).Retu + 1, PI_FirstRow + .DanSuu - 1, .ColCnt_Dsp - 1).BackColor = CtlDef.lockedBackColor
+                    spd1_Main.Cells(PI_FirstRow, .Fld(fldId.DelChk).Retu + 1, PI_FirstRow + .DanSuu - 1, .ColCnt_Dsp - 1).BackColor = CtlDef.lockedBackColor
 
                     ' Unticking resets the colour first, then reapplies the row's normal per-cell
                     ' state instead of unlocking every cell.

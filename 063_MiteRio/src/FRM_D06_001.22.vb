@@ -322,7 +322,7 @@ Partial Public Class FRM_D06_001
             Dim WW_NOBESU As Decimal = 0
             ' For rows cleared by the 412, 413 and Case Else branches, WW_SyoriYmd is the emptied
             ' value here, not the date read from the row.
-            Com06.Com06_CalcNobeNissu(txtStartYmd.Text, WW_SyoriYmd, WW_NOBESU, 0, 0)
+            Com06.Com06_CalcNobeNissu(txtStartYmd.Text, WW_SyoriYmd, WW_NOBESU)
 
             '原価
             FK22.FK22_AutoCalc_Genka(WW_DenkuCD, I_HinSyuBnr, WW_Suryo, WW_Kihon_Tanka, WW_Tanka, WW_GenkaSuryo, WW_NOBESU, WW_Genkatanka, WW_Genka, "エラー表示する")

@@ -78,7 +78,7 @@ Partial Public Class FRM_D06_001
             ' The elapsed-period quantity comes from the start-date box and this row's
             ' common-setting date. It must be computed before both cost calculations below, which
             ' take it as input.
-            Com06.Com06_CalcNobeNissu(Me.txtStartYmd.Text, dteKyotuSet, decNobesyuSuryo, 0, 0)
+            Com06.Com06_CalcNobeNissu(Me.txtStartYmd.Text, dteKyotuSet, decNobesyuSuryo)
 
 
             With Me.m_SpdInfo

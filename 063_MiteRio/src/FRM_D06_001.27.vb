@@ -32,11 +32,11 @@ Partial Public Class FRM_D06_001
             With m_SpdInfo
 
                 '賃料期間_日数
-                KIKAN_NISSU_OLD = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.KIKAN_NISSU_OLD).Dan, .Fld(enumBodyCol.KIKAN_NISSU_OLD).Retu)
+                KIKAN_NISSU_OLD = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu)
                 '品種区分
-                HINSYU_BNR = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.HINSYU_BNR).Dan, .Fld(enumBodyCol.HINSYU_BNR).Retu)
+                HINSYU_BNR = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu)
                 '伝票日付（変更前）
-                DENP_YMD_OLD = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.DENP_YMD).Dan, .Fld(enumBodyCol.DENP_YMD).Retu)
+                DENP_YMD_OLD = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu)
 
                 ' Both the header start date and the line's pre-change slip date are needed. If
                 ' either is blank, the counts are zeroed instead.
@@ -55,8 +55,8 @@ Partial Public Class FRM_D06_001
                         ' the change, not the newly entered one.
                         Com06.Com06_CalcYoteiNissu(HINSYU_BNR, txtStartYmd.Text, DENP_YMD_OLD, WKKIKAN_NISSU, WKKISYU_DAI, 0, MDL_Main.g_Toksk.SIME_YMD1)
 
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.KIKAN_NISSU).Dan, .Fld(enumBodyCol.KIKAN_NISSU).Retu, WKKIKAN_NISSU, bln_ChgNissu)
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.KISYU_DAI).Dan, .Fld(enumBodyCol.KISYU_DAI).Retu, WKKISYU_DAI, bln_ChgGetuDai)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, WKKIKAN_NISSU, bln_ChgNissu)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu, WKKISYU_DAI, bln_ChgGetuDai)
 
                         '日数・月数があれば、日数月数連動計算処理へ（計算しない場合もある）
                         If bln_ChgNissu Or bln_ChgGetuDai Then
@@ -69,8 +69,8 @@ Partial Public Class FRM_D06_001
                 Else
                     '開始年月日、伝票日付の何れかが未設定なら、日数・月数をクリアする
 
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.KIKAN_NISSU).Dan, .Fld(enumBodyCol.KIKAN_NISSU).Retu, 0, bln_ChgNissu)
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.KISYU_DAI).Dan, .Fld(enumBodyCol.KISYU_DAI).Retu, 0, bln_ChgGetuDai)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, 0, bln_ChgNissu)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu, 0, bln_ChgGetuDai)
 
                     If bln_ChgNissu Or bln_ChgGetuDai Then
                         ' Amounts are recalculated only if zeroing changed one of the two cells.
@@ -139,31 +139,31 @@ Partial Public Class FRM_D06_001
             With m_SpdInfo
 
                 '相手先コード
-                ZAIKO_FL = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.ZAIKO_FL).Dan, .Fld(enumBodyCol.ZAIKO_FL).Retu)
+                ZAIKO_FL = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_ZAIKO_YOUHI).Dan, .Fld(fldId.Hin_ZAIKO_YOUHI).Retu)
 
                 '品種区分
-                HINSYU_BNR = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.HINSYU_BNR).Dan, .Fld(enumBodyCol.HINSYU_BNR).Retu)
+                HINSYU_BNR = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu)
 
                 '数量
-                SURYO = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.SURYO).Dan, .Fld(enumBodyCol.SURYO).Retu)
+                SURYO = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)
 
                 '伝票日付
-                DENP_YMD = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.DENP_YMD).Dan, .Fld(enumBodyCol.DENP_YMD).Retu)
+                DENP_YMD = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu)
 
                 '賃料_期間_日数
-                WKKIKAN_NISSU = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.KIKAN_NISSU).Dan, .Fld(enumBodyCol.KIKAN_NISSU).Retu)
+                WKKIKAN_NISSU = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu)
 
                 '賃料_起算_月数
-                WKKISYU_DAI = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.KISYU_DAI).Dan, .Fld(enumBodyCol.KISYU_DAI).Retu)
+                WKKISYU_DAI = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu)
 
                 '賃貸原価_期間_至
-                GENKA_KIKAN_MIN = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.GENKA_KIKAN_MIN).Dan, .Fld(enumBodyCol.GENKA_KIKAN_MIN).Retu)
+                GENKA_KIKAN_MIN = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HOSYO_NISSU).Dan, .Fld(fldId.Hin_HOSYO_NISSU).Retu)
 
                 '賃貸原価_単価
-                GENKA_TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.GENKA_TANKA).Dan, .Fld(enumBodyCol.GENKA_TANKA).Retu)
+                GENKA_TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu)
 
                 '売上単価
-                WKTANKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.TANKA).Dan, .Fld(enumBodyCol.TANKA).Retu)
+                WKTANKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu)
 
                 If HINSYU_BNR = genmHinSyuBnr.Rent_TukigimeHiwariNew Then
                     ' Only Rent_TukigimeHiwariNew rows whose GENKA_KIKAN_MIN is exactly 30 are
@@ -173,10 +173,10 @@ Partial Public Class FRM_D06_001
                         Dim emENUM_KAHI_GENKA As genmIdleValidKbn = genmIdleValidKbn.InValid
                         ' This write shares bln_ChgKin with the cost and sales amount writes
                         ' below. The cascades at those writes are decided by the same variable.
-                        SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.GENKA_KISYUDAI_HENKO_FL).Dan, .Fld(enumBodyCol.GENKA_KISYUDAI_HENKO_FL).Retu, emENUM_KAHI_GENKA, bln_ChgKin)
+                        SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.IDLE_VALID_FL).Dan, .Fld(fldId.IDLE_VALID_FL).Retu, emENUM_KAHI_GENKA, bln_ChgKin)
                         ' The combo items are indexed by the genmIdleValidKbn value, so their
                         ' order must match the enum for the shown name to match the stored flag.
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.GENKA_KISYUDAI_HENKO_NM).Dan, .Fld(enumBodyCol.GENKA_KISYUDAI_HENKO_NM).Retu, cboEditor_IdleKbn.Items(emENUM_KAHI_GENKA).Text, False)
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.IDLE_VALID_FL_NM).Dan, .Fld(fldId.IDLE_VALID_FL_NM).Retu, cboEditor_IdleKbn.Items(emENUM_KAHI_GENKA).Text, False)
                     End If
                 End If
 
@@ -187,13 +187,13 @@ Partial Public Class FRM_D06_001
                 '伝票日付が賃貸起算月数内なら、月数を再計算（今は日数にいれている）
                 '日数の妥当性
 
-                Com06.Com06_CalcNobeNissu(txtStartYmd.Text, DENP_YMD, WKTOUKISU, 0, 0)
+                Com06.Com06_CalcNobeNissu(txtStartYmd.Text, DENP_YMD, WKTOUKISU)
 
                 '賃貸原価の計算
                 Call FK22.FK22_AutoCalc_Genka(ZAIKO_FL, HINSYU_BNR, SURYO, GENKA_TANKA, WKKIKAN_NISSU, WKKISYU_DAI, WKTOUKISU, GENKA_KIKAN_MIN, GENKA_KINGAKU, "エラー表示する")
 
                 'セルに結果をセット
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.GENKA_KINGAKU).Dan, .Fld(enumBodyCol.GENKA_KINGAKU).Retu, GENKA_KINGAKU, bln_ChgKin)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, GENKA_KINGAKU, bln_ChgKin)
 
                 '金額計算
                 If bln_ChgKin Then
@@ -216,7 +216,7 @@ Partial Public Class FRM_D06_001
                                                    WKKINGAKU, "エラー表示する")
 
                 'セルに結果をセット
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.KINGAKU).Dan, .Fld(enumBodyCol.KINGAKU).Retu, WKKINGAKU, bln_ChgKin)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, WKKINGAKU, bln_ChgKin)
 
                 '金額計算
                 If bln_ChgKin Then
@@ -291,39 +291,39 @@ Partial Public Class FRM_D06_001
             With m_SpdInfo
 
                 '相手先コード
-                ZAIKO_FL = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.ZAIKO_FL).Dan, .Fld(enumBodyCol.ZAIKO_FL).Retu)
+                ZAIKO_FL = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_ZAIKO_YOUHI).Dan, .Fld(fldId.Hin_ZAIKO_YOUHI).Retu)
 
                 '品種区分
-                HINSYU_BNR = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.HINSYU_BNR).Dan, .Fld(enumBodyCol.HINSYU_BNR).Retu)
+                HINSYU_BNR = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu)
 
                 '数量
-                SURYO = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.SURYO).Dan, .Fld(enumBodyCol.SURYO).Retu)
+                SURYO = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)
 
                 '伝票日付
-                DENP_YMD = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.DENP_YMD).Dan, .Fld(enumBodyCol.DENP_YMD).Retu)
+                DENP_YMD = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu)
 
                 '賃料_期間_日数
-                WKKIKAN_NISSU = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.KIKAN_NISSU).Dan, .Fld(enumBodyCol.KIKAN_NISSU).Retu)
+                WKKIKAN_NISSU = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu)
 
                 '賃料_起算_月数
-                WKKISYU_DAI = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.KISYU_DAI).Dan, .Fld(enumBodyCol.KISYU_DAI).Retu)
+                WKKISYU_DAI = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu)
 
                 '賃貸原価_期間_至
-                GENKA_KIKAN_MIN = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.GENKA_KIKAN_MIN).Dan, .Fld(enumBodyCol.GENKA_KIKAN_MIN).Retu)
+                GENKA_KIKAN_MIN = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HOSYO_NISSU).Dan, .Fld(fldId.Hin_HOSYO_NISSU).Retu)
 
                 '賃貸原価_単価
-                GENKA_TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.GENKA_TANKA).Dan, .Fld(enumBodyCol.GENKA_TANKA).Retu)
+                GENKA_TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu)
 
                 WKTOUKISU = 0
 
                 '伝票日付が賃貸起算月数内なら、月数を再計算（今は日数にいれている）
-                Call Com06.Com06_CalcNobeNissu(txtStartYmd.Text, DENP_YMD, WKTOUKISU, 0, 0)
+                Call Com06.Com06_CalcNobeNissu(txtStartYmd.Text, DENP_YMD, WKTOUKISU)
 
                 '賃貸原価の計算
                 Call FK22.FK22_AutoCalc_Genka(ZAIKO_FL, HINSYU_BNR, SURYO, GENKA_TANKA, WKKIKAN_NISSU, WKKISYU_DAI, WKTOUKISU, GENKA_KIKAN_MIN, WKKINGAKU, "エラー表示する")
 
                 'セルに結果をセット
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.GENKA_KINGAKU).Dan, .Fld(enumBodyCol.GENKA_KINGAKU).Retu, WKKINGAKU, bln_ChgKin)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, WKKINGAKU, bln_ChgKin)
 
                 '金額計算
                 If bln_ChgKin Then
@@ -384,40 +384,40 @@ Partial Public Class FRM_D06_001
             With m_SpdInfo
 
                 '相手先コード
-                ZAIKO_FL = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.ZAIKO_FL).Dan, .Fld(enumBodyCol.ZAIKO_FL).Retu)
+                ZAIKO_FL = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_ZAIKO_YOUHI).Dan, .Fld(fldId.Hin_ZAIKO_YOUHI).Retu)
 
                 '品種区分
-                HINSYU_BNR = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.HINSYU_BNR).Dan, .Fld(enumBodyCol.HINSYU_BNR).Retu)
+                HINSYU_BNR = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu)
 
                 '数量
-                SURYO = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.SURYO).Dan, .Fld(enumBodyCol.SURYO).Retu)
+                SURYO = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)
 
                 '伝票日付
-                DENP_YMD = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.DENP_YMD).Dan, .Fld(enumBodyCol.DENP_YMD).Retu)
+                DENP_YMD = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu)
 
                 '賃料_期間_日数
-                WKKIKAN_NISSU = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.KIKAN_NISSU).Dan, .Fld(enumBodyCol.KIKAN_NISSU).Retu)
+                WKKIKAN_NISSU = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu)
 
                 '賃料_起算_月数
-                WKKISYU_DAI = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.KISYU_DAI).Dan, .Fld(enumBodyCol.KISYU_DAI).Retu)
+                WKKISYU_DAI = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu)
 
                 '賃貸原価_期間_至
-                GENKA_KIKAN_MIN = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.GENKA_KIKAN_MIN).Dan, .Fld(enumBodyCol.GENKA_KIKAN_MIN).Retu)
+                GENKA_KIKAN_MIN = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HOSYO_NISSU).Dan, .Fld(fldId.Hin_HOSYO_NISSU).Retu)
 
                 '売上単価
-                TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.TANKA).Dan, .Fld(enumBodyCol.TANKA).Retu)
+                TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu)
 
                 WKTOUKISU = 0
 
                 '伝票日付が賃貸起算月数内なら、月数を再計算（今は日数にいれている）
-                Call Com06.Com06_CalcNobeNissu(txtStartYmd.Text, DENP_YMD, WKTOUKISU, 0, 0)
+                Call Com06.Com06_CalcNobeNissu(txtStartYmd.Text, DENP_YMD, WKTOUKISU)
 
                 '売上金額の計算
                 Call FK22.FK22_AutoCalc_Kin_Jyu(ZAIKO_FL, HINSYU_BNR, SURYO,
                                            TANKA, WKKIKAN_NISSU, WKKISYU_DAI, WKTOUKISU, GENKA_KIKAN_MIN, g_Toksk.KNG_HSU_FL, WKKINGAKU, "エラー表示する")
 
                 'セルに結果をセット
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.KINGAKU).Dan, .Fld(enumBodyCol.KINGAKU).Retu, WKKINGAKU, bln_ChgKin)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, WKKINGAKU, bln_ChgKin)
 
                 '金額計算
                 If bln_ChgKin Then
@@ -508,16 +508,16 @@ Partial Public Class FRM_D06_001
             With m_SpdInfo
 
                 '相手先コード
-                Dim ZAIKO_FL As String = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.ZAIKO_FL).Dan, .Fld(enumBodyCol.ZAIKO_FL).Retu)
+                Dim ZAIKO_FL As String = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_ZAIKO_YOUHI).Dan, .Fld(fldId.Hin_ZAIKO_YOUHI).Retu)
 
                 '品種区分
-                Dim HINSYU_BNR As Integer = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.HINSYU_BNR).Dan, .Fld(enumBodyCol.HINSYU_BNR).Retu)
+                Dim HINSYU_BNR As Integer = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu)
 
                 '金額
-                KINGAKU = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.KINGAKU).Dan, .Fld(enumBodyCol.KINGAKU).Retu)
+                KINGAKU = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu)
 
                 '明細課税区分
-                ZEI_KBN = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.MEISAI_KAZEI_KBN).Dan, .Fld(enumBodyCol.MEISAI_KAZEI_KBN).Retu)
+                ZEI_KBN = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.KAZEI_CD).Dan, .Fld(fldId.KAZEI_CD).Retu)
 
                 ' The line tax uses the KINGAKU just read from the grid, m_Target.TAX_PROC_FL,
                 ' g_Toksk.TAX_HSU_FL and the line's MEISAI_KAZEI_KBN. SYA_ZEI and HIKAZEI_KIN are
@@ -531,10 +531,10 @@ Partial Public Class FRM_D06_001
 
                 '消費税
 
-                Call SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.SYA_ZEI).Dan, .Fld(enumBodyCol.SYA_ZEI).Retu, SYA_ZEI, False)
+                Call SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.ZEI).Dan, .Fld(fldId.ZEI).Retu, SYA_ZEI, False)
 
                 'セルに結果をセット
-                Call SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.HIKAZEI_KIN).Dan, .Fld(enumBodyCol.HIKAZEI_KIN).Retu, HIKAZEI_KIN, False)
+                Call SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.ZEIOFF).Dan, .Fld(fldId.ZEIOFF).Retu, HIKAZEI_KIN, False)
 
                 '合計値を再表示する（自動計算がある場合）
                 If PI_RefreshTotal Then
@@ -583,17 +583,17 @@ Partial Public Class FRM_D06_001
             With m_SpdInfo
 
                 '賃料_相手先コード
-                Dim ZAIKO_FL As String = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.ZAIKO_FL).Dan, .Fld(enumBodyCol.ZAIKO_FL).Retu)
+                Dim ZAIKO_FL As String = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_ZAIKO_YOUHI).Dan, .Fld(fldId.Hin_ZAIKO_YOUHI).Retu)
 
 
                 '賃料_品種区分
-                Dim HINSYU_BNR As genmHinSyuBnr = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.HINSYU_BNR).Dan, .Fld(enumBodyCol.HINSYU_BNR).Retu)
+                Dim HINSYU_BNR As genmHinSyuBnr = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu)
 
                 '金額_数量
-                Dim SURYO As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.SURYO).Dan, .Fld(enumBodyCol.SURYO).Retu)
+                Dim SURYO As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)
 
                 '売上原価_基本売上原価単価
-                Dim KIH_GENKA_TANKA As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.KIH_GENKA_TANKA).Dan, .Fld(enumBodyCol.KIH_GENKA_TANKA).Retu)
+                Dim KIH_GENKA_TANKA As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENTANKA).Dan, .Fld(fldId.KIHON_GENTANKA).Retu)
 
                 '基本売上原価_基本売上金額
                 Dim KIHON_GENKA_KIN As Decimal
@@ -604,7 +604,7 @@ Partial Public Class FRM_D06_001
                                          SURYO, KIH_GENKA_TANKA, genmKngHsuFl.KngHsuFlNoFl, KIHON_GENKA_KIN, "エラー表示する")
 
                 'セルに結果をセット
-                Call SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.KIHON_GENKA_KIN).Dan, .Fld(enumBodyCol.KIHON_GENKA_KIN).Retu, KIHON_GENKA_KIN, bln_ChgKin)
+                Call SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu, KIHON_GENKA_KIN, bln_ChgKin)
 
                 '金額計算
                 If bln_ChgKin Then
@@ -656,16 +656,16 @@ Partial Public Class FRM_D06_001
             With m_SpdInfo
 
                 '相手先コード
-                ZAIKO_FL = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.ZAIKO_FL).Dan, .Fld(enumBodyCol.ZAIKO_FL).Retu)
+                ZAIKO_FL = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_ZAIKO_YOUHI).Dan, .Fld(fldId.Hin_ZAIKO_YOUHI).Retu)
 
                 '品種区分
-                HINSYU_BNR = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.HINSYU_BNR).Dan, .Fld(enumBodyCol.HINSYU_BNR).Retu)
+                HINSYU_BNR = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu)
 
                 '数量
-                SURYO = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.SURYO).Dan, .Fld(enumBodyCol.SURYO).Retu)
+                SURYO = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)
 
                 '売上原価_基本売上単価
-                KIH_TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.KIH_TANKA).Dan, .Fld(enumBodyCol.KIH_TANKA).Retu)
+                KIH_TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_TANKA).Dan, .Fld(fldId.KIHON_TANKA).Retu)
 
                 '基本売上金額の計算
                 Call FK22.FK22_AutoCalc_KihonKin(ZAIKO_FL, HINSYU_BNR,
@@ -673,7 +673,7 @@ Partial Public Class FRM_D06_001
 
 
                 'セルに結果をセット
-                Call SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(enumBodyCol.KIHON_KIN).Dan, .Fld(enumBodyCol.KIHON_KIN).Retu, KIHON_KIN, bln_ChgKin)
+                Call SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_KIN).Dan, .Fld(fldId.KIHON_KIN).Retu, KIHON_KIN, bln_ChgKin)
 
                 '金額計算
                 If bln_ChgKin Then

@@ -446,8 +446,8 @@ Exit_KeyDown:
                 e.Handled = True
                 ' The final flag is True only when the quotation-view permission allows both use
                 ' and viewing. And evaluates both calls.
-                nRes = FK03Mit.ShowSansyo(Me, aryParam, FK03Mit.genmFK03MitStateBit.NotUsed Or _
-                                                FK03Mit.genmFK03MitStateBit.CancelNotUsed, FK03Mit.genmFK03InitialCond_JyuRelayFl.Nasi, False, _
+                nRes = FK03Mit.ShowSansyo(Me, aryParam, FK03Mit.genmFK03MitStateBit.Mit Or _
+                                                FK03Mit.genmFK03MitStateBit.Lock, FK03Mit.genmFK03InitialCond_JyuRelayFl.Nasi, False, _
                                                 (FK01.FK01_Kengen_CanUse(m_nKyokaKbn_MitDsp) And FK01.FK01_Kengen_CanSyokai(m_nKyokaKbn_MitDsp)), _
                                                 FK03Mit.genmFK03MitInitialCond_LogData.OutOfUse)
                 'ウィンドウをアクティブにする

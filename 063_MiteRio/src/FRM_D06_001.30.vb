@@ -95,7 +95,7 @@ Partial Public Class FRM_D06_001
                 ' out trailing add rows. Each must carry one of the codes below or the call fails.
                 For introw = 0 To intRowCount - .DanSuu + 1 Step .DanSuu
 
-                    strTmp = SpdComm.GetCellValue_String(spd1_Main, introw + .Fld(FK05.SpdFld.Denku).Dan, .Fld(FK05.SpdFld.Denku).Retu)
+                    strTmp = SpdComm.GetCellValue_String(spd1_Main, introw + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
 
                     ' Each pair maps to its 42x code for cash and its 41x code otherwise. 490 is
                     ' kept as it is.
@@ -144,10 +144,10 @@ Partial Public Class FRM_D06_001
                         Return rtn
                     End If
 
-                    With .Fld(FK05.SpdFld.Denku)
+                    With .Fld(fldId.DENKU_CD)
                         SpdComm.SetCellValue_String(spd1_Main, introw + .Dan, .Retu, strTmp, False)
                     End With
-                    With .Fld(FK05.SpdFld.DenkuNM)
+                    With .Fld(fldId.DENKU_RM)
                         SpdComm.SetCellValue_String(spd1_Main, introw + .Dan, .Retu, m_DenkuJyuAll(intIdx).DENKU_RM, False)
                     End With
 
@@ -214,28 +214,28 @@ Partial Public Class FRM_D06_001
                         '自由行は無視
 
                     Else
-                        strDenku = SpdComm.GetCellValue_String(spd1_Main, row + .Fld(FK05.SpdFld.Denku).Dan, .Fld(FK05.SpdFld.Denku).Retu)
+                        strDenku = SpdComm.GetCellValue_String(spd1_Main, row + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
 
-                        intMeisaiKbn = SpdComm.GetCellValue_Integer(spd1_Main, row + .Fld(FK05.SpdFld.Meisai_Kbn).Dan, .Fld(FK05.SpdFld.Meisai_Kbn).Retu)
+                        intMeisaiKbn = SpdComm.GetCellValue_Integer(spd1_Main, row + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu)
 
-                        lastWK_GENKA = SpdComm.GetCellValue_Decimal(spd1_Main, row + .Fld(FK05.SpdFld.GENKA_KIN_LAST).Dan, .Fld(FK05.SpdFld.GENKA_KIN_LAST).Retu)
-                        lastWK_KIN = SpdComm.GetCellValue_Decimal(spd1_Main, row + .Fld(FK05.SpdFld.KIN_LAST).Dan, .Fld(FK05.SpdFld.KIN_LAST).Retu)
+                        lastWK_GENKA = SpdComm.GetCellValue_Decimal(spd1_Main, row + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu)
+                        lastWK_KIN = SpdComm.GetCellValue_Decimal(spd1_Main, row + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu)
 
-                        strZeirituKbn = SpdComm.GetCellValue_String(spd1_Main, row + .Fld(FK05.SpdFld.ZEI_RTU_KBN).Dan, .Fld(FK05.SpdFld.ZEI_RTU_KBN).Retu)
-                        strHatYmd = SpdComm.GetCellValue_String(spd1_Main, row + .Fld(FK05.SpdFld.ZEI_RTU_HAT_YMD).Dan, .Fld(FK05.SpdFld.ZEI_RTU_HAT_YMD).Retu)
-                        intZeiritu = SpdComm.GetCellValue_Integer(spd1_Main, row + .Fld(FK05.SpdFld.ZEI_RTU).Dan, .Fld(FK05.SpdFld.ZEI_RTU).Retu)
+                        strZeirituKbn = SpdComm.GetCellValue_String(spd1_Main, row + .Fld(fldId.KAZEI_CD).Dan, .Fld(fldId.KAZEI_CD).Retu)
+                        strHatYmd = SpdComm.GetCellValue_String(spd1_Main, row + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu)
+                        intZeiritu = SpdComm.GetCellValue_Integer(spd1_Main, row + .Fld(fldId.ZEIRIT).Dan, .Fld(fldId.ZEIRIT).Retu)
 
-                        lastWK_ZEIKOMI_KIN = SpdComm.GetCellValue_Decimal(spd1_Main, row + .Fld(FK05.SpdFld.ZEIKOMI_KIN_LAST).Dan, .Fld(FK05.SpdFld.ZEIKOMI_KIN_LAST).Retu)
-                        lastWK_ZEIKOMI_ZEI = SpdComm.GetCellValue_Decimal(spd1_Main, row + .Fld(FK05.SpdFld.ZEIKOMI_ZEI_LAST).Dan, .Fld(FK05.SpdFld.ZEIKOMI_ZEI_LAST).Retu)
+                        lastWK_ZEIKOMI_KIN = SpdComm.GetCellValue_Decimal(spd1_Main, row + .Fld(fldId.ZEIOFF).Dan, .Fld(fldId.ZEIOFF).Retu)
+                        lastWK_ZEIKOMI_ZEI = SpdComm.GetCellValue_Decimal(spd1_Main, row + .Fld(fldId.ZEI).Dan, .Fld(fldId.ZEI).Retu)
 
-                        curWK_GENKA = SpdComm.GetCellValue_Decimal(spd1_Main, row + .Fld(FK05.SpdFld.GENKA_KIN).Dan, .Fld(FK05.SpdFld.GENKA_KIN).Retu)
-                        curWK_KIN = SpdComm.GetCellValue_Decimal(spd1_Main, row + .Fld(FK05.SpdFld.KIN).Dan, .Fld(FK05.SpdFld.KIN).Retu)
+                        curWK_GENKA = SpdComm.GetCellValue_Decimal(spd1_Main, row + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu)
+                        curWK_KIN = SpdComm.GetCellValue_Decimal(spd1_Main, row + .Fld(fldId.KIHON_KIN).Dan, .Fld(fldId.KIHON_KIN).Retu)
 
-                        curWK_ZEIKOMI_KIN = SpdComm.GetCellValue_Decimal(spd1_Main, row + .Fld(FK05.SpdFld.ZEIKOMI_KIN).Dan, .Fld(FK05.SpdFld.ZEIKOMI_KIN).Retu)
-                        curWK_ZEIKOMI_ZEI = SpdComm.GetCellValue_Decimal(spd1_Main, row + .Fld(FK05.SpdFld.ZEIKOMI_ZEI).Dan, .Fld(FK05.SpdFld.ZEIKOMI_ZEI).Retu)
+                        curWK_ZEIKOMI_KIN = SpdComm.GetCellValue_Decimal(spd1_Main, row + .Fld(fldId.KIHON_ZEIOFF).Dan, .Fld(fldId.KIHON_ZEIOFF).Retu)
+                        curWK_ZEIKOMI_ZEI = SpdComm.GetCellValue_Decimal(spd1_Main, row + .Fld(fldId.KIHON_ZEI).Dan, .Fld(fldId.KIHON_ZEI).Retu)
 
-                        curMstTanka = SpdComm.GetCellValue_Decimal(spd1_Main, row + .Fld(FK05.SpdFld.MST_TANKA).Dan, .Fld(FK05.SpdFld.MST_TANKA).Retu)
-                        curSURY = SpdComm.GetCellValue_Decimal(spd1_Main, row + .Fld(FK05.SpdFld.SURYO).Dan, .Fld(FK05.SpdFld.SURYO).Retu)
+                        curMstTanka = SpdComm.GetCellValue_Decimal(spd1_Main, row + .Fld(fldId.Hin_TANI_JUR).Dan, .Fld(fldId.Hin_TANI_JUR).Retu)
+                        curSURY = SpdComm.GetCellValue_Decimal(spd1_Main, row + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)
 
                         With m_BdTotal
                             .LineCnt += 1
@@ -406,40 +406,40 @@ Partial Public Class FRM_D06_001
         ' Last and current quantity, unit price, cost and amount are zeroed, along with KIN_KIHON
         ' and KIN_OTHER.
         With m_SpdInfo
-            With .Fld(FK05.SpdFld.SURYO_LAST)
+            With .Fld(fldId.SUR)
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, 0, False)
             End With
-            With .Fld(FK05.SpdFld.KIN_KIHON)
+            With .Fld(fldId.KIHON_KIN)
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, 0, False)
             End With
-            With .Fld(FK05.SpdFld.KIN_OTHER)
+            With .Fld(fldId.KIN)
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, 0, False)
             End With
-            With .Fld(FK05.SpdFld.SURYO)
+            With .Fld(fldId.SUR)
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, 0, False)
             End With
-            With .Fld(FK05.SpdFld.GENKA_TANKA_LAST)
+            With .Fld(fldId.GENTANKA)
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, 0, False)
             End With
-            With .Fld(FK05.SpdFld.GENKA_KIN_LAST)
+            With .Fld(fldId.GENKA)
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, 0, False)
             End With
-            With .Fld(FK05.SpdFld.TANKA_LAST)
+            With .Fld(fldId.TANKA)
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, 0, False)
             End With
-            With .Fld(FK05.SpdFld.KIN_LAST)
+            With .Fld(fldId.KIN)
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, 0, False)
             End With
-            With .Fld(FK05.SpdFld.GENKA_TANKA)
+            With .Fld(fldId.KIHON_GENTANKA)
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, 0, False)
             End With
-            With .Fld(FK05.SpdFld.GENKA_KIN)
+            With .Fld(fldId.KIHON_GENKA)
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, 0, False)
             End With
-            With .Fld(FK05.SpdFld.TANKA)
+            With .Fld(fldId.KIHON_TANKA)
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, 0, False)
             End With
-            With .Fld(FK05.SpdFld.KIN)
+            With .Fld(fldId.KIHON_KIN)
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, 0, False)
             End With
         End With

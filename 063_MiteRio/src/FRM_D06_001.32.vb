@@ -54,7 +54,7 @@ Partial Public Class FRM_D06_001
 
                     ' JMEI_SEQ 0 marks a row not yet saved. Any other value must match a line in
                     ' m_JyuOld.
-                    Idx = SpdComm.GetCellValue_Integer(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.JMEI_SEQ).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.JMEI_SEQ).Retu)
+                    Idx = SpdComm.GetCellValue_Integer(spd1_Main, R + .Fld(fldId.JMEI_SEQ).Dan, .Fld(fldId.JMEI_SEQ).Retu)
                     If Idx = 0 Then
                         ' A new row starts from Initialize, so any field not read below keeps its
                         ' initialized value.
@@ -80,11 +80,11 @@ Partial Public Class FRM_D06_001
                         D06_Jyu_Bd = m_JyuOld.Bd(FoundIdx)
                     End If
 
-                    D06_Jyu_Bd.DelChk = SpdComm.GetCellValue_Boolean(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.DEL_CHK).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.DEL_CHK).Retu)
+                    D06_Jyu_Bd.DelChk = SpdComm.GetCellValue_Boolean(spd1_Main, R + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu)
 
                     ' The line number comes from the row header rather than a data cell, and is
                     ' read from R, the first row of the block.
-                    Dim CEL As Cell = spd1_Main.RowHeader.Cells(R, D06_Jyu_Work.enmSpd_RCol.Line)
+                    Dim CEL As Cell = spd1_Main.RowHeader.Cells(R, 0)
                     ' A blank or non-numeric header gives LINE_NO 0.
                     If IsNumeric(CEL.Value) Then
                         D06_Jyu_Bd.LINE_NO = CEL.Value
@@ -93,82 +93,82 @@ Partial Public Class FRM_D06_001
                     End If
                     CEL = Nothing
 
-                    D06_Jyu_Bd.MDATA_NO = SpdComm.GetCellValue_Integer(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.MDATA_NO).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.MDATA_NO).Retu)
-                    D06_Jyu_Bd.MIT_NO = SpdComm.GetCellValue_String(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.Mit_No).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.Mit_No).Retu)
-                    D06_Jyu_Bd.MMEI_SEQ_for_JyuSumiFlUpd = SpdComm.GetCellValue_Integer(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.JMEI_SEQ_for_JyuSumiFlUpd).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.JMEI_SEQ_for_JyuSumiFlUpd).Retu)
-                    D06_Jyu_Bd.DENKU_CD = SpdComm.GetCellValue_String(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.DENKU_CD).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.DENKU_CD).Retu)
-                    D06_Jyu_Bd.DENKU_RM = SpdComm.GetCellValue_String(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.DENKU_RM).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.DENKU_RM).Retu)
-                    D06_Jyu_Bd.SYUKKA_FL = SpdComm.GetCellValue_Integer(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.SYUKKA_FL).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.SYUKKA_FL).Retu)
+                    D06_Jyu_Bd.MDATA_NO = SpdComm.GetCellValue_Integer(spd1_Main, R + .Fld(fldId.MDATA_NO).Dan, .Fld(fldId.MDATA_NO).Retu)
+                    D06_Jyu_Bd.MIT_NO = SpdComm.GetCellValue_String(spd1_Main, R + .Fld(fldId.Mit_No).Dan, .Fld(fldId.Mit_No).Retu)
+                    D06_Jyu_Bd.MMEI_SEQ_for_JyuSumiFlUpd = SpdComm.GetCellValue_Integer(spd1_Main, R + .Fld(fldId.MMEI_SEQ_for_JyuSumiFlUpd).Dan, .Fld(fldId.MMEI_SEQ_for_JyuSumiFlUpd).Retu)
+                    D06_Jyu_Bd.DENKU_CD = SpdComm.GetCellValue_String(spd1_Main, R + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
+                    D06_Jyu_Bd.DENKU_RM = SpdComm.GetCellValue_String(spd1_Main, R + .Fld(fldId.DENKU_RM).Dan, .Fld(fldId.DENKU_RM).Retu)
+                    D06_Jyu_Bd.SYUKKA_FL = SpdComm.GetCellValue_Integer(spd1_Main, R + .Fld(fldId.SYUKKA_FL).Dan, .Fld(fldId.SYUKKA_FL).Retu)
                     If D06_Jyu_Bd.SYUKKA_FL = genmSyukkaFl.All Then SyukkaAllExist = True
-                    D06_Jyu_Bd.HIN_CD = SpdComm.GetCellValue_String(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.HIN_CD).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.HIN_CD).Retu)
-                    D06_Jyu_Bd.HIN_NM1 = SpdComm.GetCellValue_String(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.HIN_NM).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.HIN_NM).Retu)
-                    D06_Jyu_Bd.KIKAKU = SpdComm.GetCellValue_String(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.KIKAKU).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.KIKAKU).Retu)
+                    D06_Jyu_Bd.HIN_CD = SpdComm.GetCellValue_String(spd1_Main, R + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
+                    D06_Jyu_Bd.HIN_NM1 = SpdComm.GetCellValue_String(spd1_Main, R + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu)
+                    D06_Jyu_Bd.KIKAKU = SpdComm.GetCellValue_String(spd1_Main, R + .Fld(fldId.KIKAKU).Dan, .Fld(fldId.KIKAKU).Retu)
                     ' Warehouse columns are read only when warehouse use is enabled. Otherwise
                     ' SOUKO_CD and SOUKO_RM keep their saved or initialized values.
                     If FK01.gunyUSE_SOUKO = genmKyokaKbn.Ari Then
-                        D06_Jyu_Bd.SOUKO_CD = SpdComm.GetCellValue_String(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.SOUKO_CD).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.SOUKO_CD).Retu)
-                        D06_Jyu_Bd.SOUKO_RM = SpdComm.GetCellValue_String(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.SOUKO_RM).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.SOUKO_RM).Retu)
+                        D06_Jyu_Bd.SOUKO_CD = SpdComm.GetCellValue_String(spd1_Main, R + .Fld(fldId.SOUKO_CD).Dan, .Fld(fldId.SOUKO_CD).Retu)
+                        D06_Jyu_Bd.SOUKO_RM = SpdComm.GetCellValue_String(spd1_Main, R + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu)
                     End If
-                    D06_Jyu_Bd.SUR = SpdComm.GetCellValue_Decimal(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.SUR).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.SUR).Retu)
-                    D06_Jyu_Bd.TANI_NM = SpdComm.GetCellValue_String(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.TANI_NM).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.TANI_NM).Retu)
+                    D06_Jyu_Bd.SUR = SpdComm.GetCellValue_Decimal(spd1_Main, R + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)
+                    D06_Jyu_Bd.TANI_NM = SpdComm.GetCellValue_String(spd1_Main, R + .Fld(fldId.TANI_NM).Dan, .Fld(fldId.TANI_NM).Retu)
 
-                    D06_Jyu_Bd.HIN_SYU_CD = SpdComm.GetCellValue_String(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.HIN_SYU_CD).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.HIN_SYU_CD).Retu)
-                    D06_Jyu_Bd.HIN_SYU_RM = SpdComm.GetCellValue_String(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.HIN_SYU_RM).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.HIN_SYU_RM).Retu)
-                    D06_Jyu_Bd.HIN_SYU_BNR = SpdComm.GetCellValue_Integer(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.HIN_SYU_BNR).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.HIN_SYU_BNR).Retu)
-                    D06_Jyu_Bd.HENK_YMD = SpdComm.GetCellValue_Date(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.HENK_YMD).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.HENK_YMD).Retu)
-                    D06_Jyu_Bd.HAIT_KBN = SpdComm.GetCellValue_String(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.HAIT_KBN).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.HAIT_KBN).Retu)
+                    D06_Jyu_Bd.HIN_SYU_CD = SpdComm.GetCellValue_String(spd1_Main, R + .Fld(fldId.HIN_SYU_CD).Dan, .Fld(fldId.HIN_SYU_CD).Retu)
+                    D06_Jyu_Bd.HIN_SYU_RM = SpdComm.GetCellValue_String(spd1_Main, R + .Fld(fldId.HIN_SYU_RM).Dan, .Fld(fldId.HIN_SYU_RM).Retu)
+                    D06_Jyu_Bd.HIN_SYU_BNR = SpdComm.GetCellValue_Integer(spd1_Main, R + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu)
+                    D06_Jyu_Bd.HENK_YMD = SpdComm.GetCellValue_Date(spd1_Main, R + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu)
+                    D06_Jyu_Bd.HAIT_KBN = SpdComm.GetCellValue_String(spd1_Main, R + .Fld(fldId.HAIT_KBN_CD).Dan, .Fld(fldId.HAIT_KBN_CD).Retu)
 
-                    D06_Jyu_Bd.TUKISU = SpdComm.GetCellValue_Decimal(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.TUKISU).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.TUKISU).Retu)
-                    D06_Jyu_Bd.NISSU = SpdComm.GetCellValue_Decimal(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.NISSU).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.NISSU).Retu)
+                    D06_Jyu_Bd.TUKISU = SpdComm.GetCellValue_Decimal(spd1_Main, R + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu)
+                    D06_Jyu_Bd.NISSU = SpdComm.GetCellValue_Decimal(spd1_Main, R + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu)
 
-                    D06_Jyu_Bd.IDLE_VALID_FL = SpdComm.GetCellValue_Integer(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.IDLE_VALID_FL).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.IDLE_VALID_FL).Retu)
+                    D06_Jyu_Bd.IDLE_VALID_FL = SpdComm.GetCellValue_Integer(spd1_Main, R + .Fld(fldId.IDLE_VALID_FL).Dan, .Fld(fldId.IDLE_VALID_FL).Retu)
 
-                    D06_Jyu_Bd.HOSYO_NISSU = SpdComm.GetCellValue_Integer(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.HOSYO_NISSU).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.HOSYO_NISSU).Retu)
+                    D06_Jyu_Bd.HOSYO_NISSU = SpdComm.GetCellValue_Integer(spd1_Main, R + .Fld(fldId.HOSYO_NISSU).Dan, .Fld(fldId.HOSYO_NISSU).Retu)
 
-                    D06_Jyu_Bd.GENTANKA = SpdComm.GetCellValue_Decimal(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.GENTANKA).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.GENTANKA).Retu)
-                    D06_Jyu_Bd.GENKA = SpdComm.GetCellValue_Decimal(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.GENKA).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.GENKA).Retu)
-                    D06_Jyu_Bd.TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.TANKA).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.TANKA).Retu)
-                    D06_Jyu_Bd.KIN = SpdComm.GetCellValue_Decimal(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.KIN).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.KIN).Retu)
+                    D06_Jyu_Bd.GENTANKA = SpdComm.GetCellValue_Decimal(spd1_Main, R + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu)
+                    D06_Jyu_Bd.GENKA = SpdComm.GetCellValue_Decimal(spd1_Main, R + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu)
+                    D06_Jyu_Bd.TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, R + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu)
+                    D06_Jyu_Bd.KIN = SpdComm.GetCellValue_Decimal(spd1_Main, R + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu)
 
 
-                    D06_Jyu_Bd.SIRSK_CD = SpdComm.GetCellValue_String(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.SIRSK_CD).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.SIRSK_CD).Retu)
-                    D06_Jyu_Bd.SIRSK_RM = SpdComm.GetCellValue_String(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.SIRSK_RM).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.SIRSK_RM).Retu)
+                    D06_Jyu_Bd.SIRSK_CD = SpdComm.GetCellValue_String(spd1_Main, R + .Fld(fldId.SIRSK_CD).Dan, .Fld(fldId.SIRSK_CD).Retu)
+                    D06_Jyu_Bd.SIRSK_RM = SpdComm.GetCellValue_String(spd1_Main, R + .Fld(fldId.SIRSK_RM).Dan, .Fld(fldId.SIRSK_RM).Retu)
 
-                    D06_Jyu_Bd.SET_OYAKO_FL = SpdComm.GetCellValue_Integer(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.SET_OYAKO_FL).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.SET_OYAKO_FL).Retu)
-                    D06_Jyu_Bd.BIKOU = SpdComm.GetCellValue_String(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.BIKOU).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.BIKOU).Retu)
+                    D06_Jyu_Bd.SET_OYAKO_FL = SpdComm.GetCellValue_Integer(spd1_Main, R + .Fld(fldId.SET_OYAKO_FL).Dan, .Fld(fldId.SET_OYAKO_FL).Retu)
+                    D06_Jyu_Bd.BIKOU = SpdComm.GetCellValue_String(spd1_Main, R + .Fld(fldId.BIKOU).Dan, .Fld(fldId.BIKOU).Retu)
 
                     ' The grid holds a check box, and CHECK_MK is stored as 1 or 0.
-                    If SpdComm.GetCellValue_Boolean(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.CHECK_MK).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.CHECK_MK).Retu) Then
+                    If SpdComm.GetCellValue_Boolean(spd1_Main, R + .Fld(fldId.CHECK_MK).Dan, .Fld(fldId.CHECK_MK).Retu) Then
                         D06_Jyu_Bd.CHECK_MK = 1
                     Else
                         D06_Jyu_Bd.CHECK_MK = 0
                     End If
 
-                    D06_Jyu_Bd.KAZEI_CD = SpdComm.GetCellValue_String(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.KAZEI_CD).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.KAZEI_CD).Retu)
-                    D06_Jyu_Bd.KAZEI_RM = SpdComm.GetCellValue_String(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.KAZEI_RM).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.KAZEI_RM).Retu)
-                    D06_Jyu_Bd.ZEIRIT = SpdComm.GetCellValue_Integer(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.ZEIRIT).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.ZEIRIT).Retu)
-                    D06_Jyu_Bd.ZEIOFF = SpdComm.GetCellValue_Decimal(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.ZEIOFF).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.ZEIOFF).Retu)
-                    D06_Jyu_Bd.ZEI = SpdComm.GetCellValue_Decimal(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.ZEI).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.ZEI).Retu)
+                    D06_Jyu_Bd.KAZEI_CD = SpdComm.GetCellValue_String(spd1_Main, R + .Fld(fldId.KAZEI_CD).Dan, .Fld(fldId.KAZEI_CD).Retu)
+                    D06_Jyu_Bd.KAZEI_RM = SpdComm.GetCellValue_String(spd1_Main, R + .Fld(fldId.KAZEI_RM).Dan, .Fld(fldId.KAZEI_RM).Retu)
+                    D06_Jyu_Bd.ZEIRIT = SpdComm.GetCellValue_Integer(spd1_Main, R + .Fld(fldId.ZEIRIT).Dan, .Fld(fldId.ZEIRIT).Retu)
+                    D06_Jyu_Bd.ZEIOFF = SpdComm.GetCellValue_Decimal(spd1_Main, R + .Fld(fldId.ZEIOFF).Dan, .Fld(fldId.ZEIOFF).Retu)
+                    D06_Jyu_Bd.ZEI = SpdComm.GetCellValue_Decimal(spd1_Main, R + .Fld(fldId.ZEI).Dan, .Fld(fldId.ZEI).Retu)
                     ' Lump-sum tax is always reset to 0 for the main line, and the basic-charge
                     ' line gets the same treatment below.
                     D06_Jyu_Bd.IKKATUZEI = 0
 
-                    D06_Jyu_Bd.SyukkaCnt = SpdComm.GetCellValue_Integer(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.SyukkaCnt).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.SyukkaCnt).Retu)
+                    D06_Jyu_Bd.SyukkaCnt = SpdComm.GetCellValue_Integer(spd1_Main, R + .Fld(fldId.SyukkaCnt).Dan, .Fld(fldId.SyukkaCnt).Retu)
 
-                    D06_Jyu_Bd.Hin_HIN_NM = SpdComm.GetCellValue_String(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.Hin_HIN_NM).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.Hin_HIN_NM).Retu)
-                    D06_Jyu_Bd.Hin_JIGYOU_CD = SpdComm.GetCellValue_String(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.Hin_JIGYOU_CD).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.Hin_JIGYOU_CD).Retu)
-                    D06_Jyu_Bd.Hin_JISYA_TASYA_FL = SpdComm.GetCellValue_Integer(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.Hin_JISYA_TASYA_FL).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.Hin_JISYA_TASYA_FL).Retu)
-                    D06_Jyu_Bd.Hin_TANI_JUR = SpdComm.GetCellValue_Decimal(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.Hin_TANI_JUR).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.Hin_TANI_JUR).Retu)
-                    D06_Jyu_Bd.Hin_HGEN_TNK_NUKI_RENT = SpdComm.GetCellValue_Decimal(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.Hin_HGEN_TNK_NUKI_RENT).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.Hin_HGEN_TNK_NUKI_RENT).Retu)
-                    D06_Jyu_Bd.Hin_HGEN_TNK_NUKI_HI = SpdComm.GetCellValue_Decimal(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.Hin_HGEN_TNK_NUKI_HI).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.Hin_HGEN_TNK_NUKI_HI).Retu)
-                    D06_Jyu_Bd.Hin_HGEN_TNK_NUKI_TUKI = SpdComm.GetCellValue_Decimal(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.Hin_HGEN_TNK_NUKI_TUKI).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.Hin_HGEN_TNK_NUKI_TUKI).Retu)
-                    D06_Jyu_Bd.Hin_HURI_TNK_NUKI_KIHON = SpdComm.GetCellValue_Decimal(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.Hin_HURI_TNK_NUKI_KIHON).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.Hin_HURI_TNK_NUKI_KIHON).Retu)
-                    D06_Jyu_Bd.Hin_HGEN_TNK_NUKI_KIHON = SpdComm.GetCellValue_Decimal(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.Hin_HGEN_TNK_NUKI_KIHON).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.Hin_HGEN_TNK_NUKI_KIHON).Retu)
-                    D06_Jyu_Bd.Hin_MESSON_TNK_NUKI = SpdComm.GetCellValue_Decimal(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.Hin_MESSON_TNK_NUKI).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.Hin_MESSON_TNK_NUKI).Retu)
-                    D06_Jyu_Bd.Hin_MESSON_GEN_TNK_NUKI = SpdComm.GetCellValue_Decimal(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.Hin_MESSON_GEN_TNK_NUKI).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.Hin_MESSON_GEN_TNK_NUKI).Retu)
-                    D06_Jyu_Bd.Hin_ZAIKO_YOUHI = SpdComm.GetCellValue_Integer(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.Hin_ZAIKO_YOUHI).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.Hin_ZAIKO_YOUHI).Retu)
-                    D06_Jyu_Bd.Hin_TANPIN_FL = SpdComm.GetCellValue_Boolean(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.Hin_TANPIN_FL).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.Hin_TANPIN_FL).Retu)
-                    D06_Jyu_Bd.Hin_GENKA_HOU = SpdComm.GetCellValue_Integer(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.Hin_GENKA_HOU).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.Hin_GENKA_HOU).Retu)
+                    D06_Jyu_Bd.Hin_HIN_NM = SpdComm.GetCellValue_String(spd1_Main, R + .Fld(fldId.Hin_HIN_NM).Dan, .Fld(fldId.Hin_HIN_NM).Retu)
+                    D06_Jyu_Bd.Hin_JIGYOU_CD = SpdComm.GetCellValue_String(spd1_Main, R + .Fld(fldId.Hin_JIGYOU_CD).Dan, .Fld(fldId.Hin_JIGYOU_CD).Retu)
+                    D06_Jyu_Bd.Hin_JISYA_TASYA_FL = SpdComm.GetCellValue_Integer(spd1_Main, R + .Fld(fldId.Hin_JISYA_TASYA_FL).Dan, .Fld(fldId.Hin_JISYA_TASYA_FL).Retu)
+                    D06_Jyu_Bd.Hin_TANI_JUR = SpdComm.GetCellValue_Decimal(spd1_Main, R + .Fld(fldId.Hin_TANI_JUR).Dan, .Fld(fldId.Hin_TANI_JUR).Retu)
+                    D06_Jyu_Bd.Hin_HGEN_TNK_NUKI_RENT = SpdComm.GetCellValue_Decimal(spd1_Main, R + .Fld(fldId.Hin_HGEN_TNK_NUKI_RENT).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI_RENT).Retu)
+                    D06_Jyu_Bd.Hin_HGEN_TNK_NUKI_HI = SpdComm.GetCellValue_Decimal(spd1_Main, R + .Fld(fldId.Hin_HGEN_TNK_NUKI_HI).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI_HI).Retu)
+                    D06_Jyu_Bd.Hin_HGEN_TNK_NUKI_TUKI = SpdComm.GetCellValue_Decimal(spd1_Main, R + .Fld(fldId.Hin_HGEN_TNK_NUKI_TUKI).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI_TUKI).Retu)
+                    D06_Jyu_Bd.Hin_HURI_TNK_NUKI_KIHON = SpdComm.GetCellValue_Decimal(spd1_Main, R + .Fld(fldId.Hin_HURI_TNK_NUKI_KIHON).Dan, .Fld(fldId.Hin_HURI_TNK_NUKI_KIHON).Retu)
+                    D06_Jyu_Bd.Hin_HGEN_TNK_NUKI_KIHON = SpdComm.GetCellValue_Decimal(spd1_Main, R + .Fld(fldId.Hin_HGEN_TNK_NUKI_KIHON).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI_KIHON).Retu)
+                    D06_Jyu_Bd.Hin_MESSON_TNK_NUKI = SpdComm.GetCellValue_Decimal(spd1_Main, R + .Fld(fldId.Hin_MESSON_TNK_NUKI).Dan, .Fld(fldId.Hin_MESSON_TNK_NUKI).Retu)
+                    D06_Jyu_Bd.Hin_MESSON_GEN_TNK_NUKI = SpdComm.GetCellValue_Decimal(spd1_Main, R + .Fld(fldId.Hin_MESSON_GEN_TNK_NUKI).Dan, .Fld(fldId.Hin_MESSON_GEN_TNK_NUKI).Retu)
+                    D06_Jyu_Bd.Hin_ZAIKO_YOUHI = SpdComm.GetCellValue_Integer(spd1_Main, R + .Fld(fldId.Hin_ZAIKO_YOUHI).Dan, .Fld(fldId.Hin_ZAIKO_YOUHI).Retu)
+                    D06_Jyu_Bd.Hin_TANPIN_FL = SpdComm.GetCellValue_Boolean(spd1_Main, R + .Fld(fldId.Hin_TANPIN_FL).Dan, .Fld(fldId.Hin_TANPIN_FL).Retu)
+                    D06_Jyu_Bd.Hin_GENKA_HOU = SpdComm.GetCellValue_Integer(spd1_Main, R + .Fld(fldId.Hin_GENKA_HOU).Dan, .Fld(fldId.Hin_GENKA_HOU).Retu)
 
 
                     D06_Jyu_Bd.INPMAN = FK01.gstrInpMan
@@ -228,13 +228,13 @@ Partial Public Class FRM_D06_001
                                 D06_Jyu_Bd.KihonLine.ZEIRIT = D06_Jyu_Bd.ZEIRIT
                                 ' .Fld here refers to m_SpdInfo again, because the inner With
                                 ' m_MeisaiExist has ended.
-                                D06_Jyu_Bd.KihonLine.TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.KH_TANKA).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.KH_TANKA).Retu)
-                                D06_Jyu_Bd.KihonLine.KIN = SpdComm.GetCellValue_Decimal(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.KH_KIN).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.KH_KIN).Retu)
-                                D06_Jyu_Bd.KihonLine.ZEIOFF = SpdComm.GetCellValue_Decimal(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.KH_ZEIOFF).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.KH_ZEIOFF).Retu)
-                                D06_Jyu_Bd.KihonLine.ZEI = SpdComm.GetCellValue_Decimal(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.KH_ZEI).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.KH_ZEI).Retu)
+                                D06_Jyu_Bd.KihonLine.TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, R + .Fld(fldId.KIHON_TANKA).Dan, .Fld(fldId.KIHON_TANKA).Retu)
+                                D06_Jyu_Bd.KihonLine.KIN = SpdComm.GetCellValue_Decimal(spd1_Main, R + .Fld(fldId.KIHON_KIN).Dan, .Fld(fldId.KIHON_KIN).Retu)
+                                D06_Jyu_Bd.KihonLine.ZEIOFF = SpdComm.GetCellValue_Decimal(spd1_Main, R + .Fld(fldId.KIHON_ZEIOFF).Dan, .Fld(fldId.KIHON_ZEIOFF).Retu)
+                                D06_Jyu_Bd.KihonLine.ZEI = SpdComm.GetCellValue_Decimal(spd1_Main, R + .Fld(fldId.KIHON_ZEI).Dan, .Fld(fldId.KIHON_ZEI).Retu)
                                 D06_Jyu_Bd.KihonLine.IKKATUZEI = 0
-                                D06_Jyu_Bd.KihonLine.GENTANKA = SpdComm.GetCellValue_Decimal(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.KH_GENTANKA).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.KH_GENTANKA).Retu)
-                                D06_Jyu_Bd.KihonLine.GENKA = SpdComm.GetCellValue_Decimal(spd1_Main, R + .Fld(D06_Jyu_Work.enmSpd_Col.KH_GENKA).Dan, .Fld(D06_Jyu_Work.enmSpd_Col.KH_GENKA).Retu)
+                                D06_Jyu_Bd.KihonLine.GENTANKA = SpdComm.GetCellValue_Decimal(spd1_Main, R + .Fld(fldId.KIHON_GENTANKA).Dan, .Fld(fldId.KIHON_GENTANKA).Retu)
+                                D06_Jyu_Bd.KihonLine.GENKA = SpdComm.GetCellValue_Decimal(spd1_Main, R + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu)
                                 D06_Jyu_Bd.KihonLine.CNTER = -1
                                 ' ExistLine comes from the saved line or from Initialize, and it
                                 ' alone decides between update and add.

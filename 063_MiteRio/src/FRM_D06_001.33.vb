@@ -238,9 +238,9 @@ NewSaiban_YES:
 
             Sts = GetTokskStruct(Me.txtTokskCd.Text, MstDef.defFindSiyoKbn.All)       ' 対象得意先情報取得
             ' For statuses other than OK and NOTHING, no message is set here.
-            If Sts <> MyResults.OK Then
+            If Sts <> Com01Err.Ok Then
                 PO_FocusCtl = Me.txtTokskCd
-                If Sts = MyResults.NOTHING Then
+                If Sts = Com01Err.Inv Then
                     '「得意先情報が存在しません。」
                     PO_ErrMsg = "入力された得意先コードは存在しません。"
                 End If
@@ -563,7 +563,7 @@ NewSaiban_YES:
                     End Select
 
                     '商品コードマスタに実在するかどうか
-                    Dim condHin As New FK02.gtypFK02_SearchCondHin
+                    Dim condHin As New FK02.gtypSearchCondHin
                     If m_JyuNew.Bd(cntSpd).HIN_CD.Trim <> "" Then
                         Sts = FK02.FK02_Search_Hin(m_JyuNew.Bd(cntSpd).HIN_CD, False, condHin, FK02.FK02Siyokbn.SiyoAll)
                         ' For nonzero statuses other than 15, no message is set here.

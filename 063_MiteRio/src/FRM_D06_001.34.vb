@@ -47,7 +47,7 @@ Partial Public Class FRM_D06_001
                                     GoTo ZaikoCheckSkip
                             End Select
 
-                            With m_SpdInfo.Fld(FRM_D06_001.ColPos.SOUKO_CD)
+                            With m_SpdInfo.Fld(fldId.SOUKO_CD)
                                 PO_ErrRow = zPtr1 + .Dan
                                 PO_ErrCol = .Retu
                             End With
@@ -80,7 +80,7 @@ ZaikoCheckSkip:
                             Case -5
                                 PO_ErrMsg = "同じ管理番号が指定されています。"
                                 If gunyCHECK_ZAIKO = FKDef.genmCheck3Type.Warning Then
-                                    With m_SpdInfo.Fld(FRM_D06_001.ColPos.KIKAKU)
+                                    With m_SpdInfo.Fld(fldId.KIKAKU)
                                         PO_ErrRow = zPtr1 + .Dan
                                         PO_ErrCol = .Retu
                                     End With
@@ -108,7 +108,7 @@ ZaikoCheckSkip:
                                         GoTo END_PROC
                                     End If
                                 Else
-                                    With m_SpdInfo.Fld(FRM_D06_001.ColPos.KIKAKU)
+                                    With m_SpdInfo.Fld(fldId.KIKAKU)
                                         PO_ErrRow = zPtr1 + .Dan
                                         PO_ErrCol = .Retu
                                     End With
@@ -116,7 +116,7 @@ ZaikoCheckSkip:
                                 End If
                             Case 100, 200, 300
                                 If gunyCHECK_ZAIKO = FKDef.genmCheck3Type.Warning Then
-                                    With m_SpdInfo.Fld(FRM_D06_001.ColPos.HIN_CD)
+                                    With m_SpdInfo.Fld(fldId.HIN_CD)
                                         PO_ErrRow = zPtr1 + .Dan
                                         PO_ErrCol = .Retu
                                     End With
@@ -137,7 +137,7 @@ ZaikoCheckSkip:
                                         GoTo END_PROC
                                     End If
                                 Else
-                                    With m_SpdInfo.Fld(FRM_D06_001.ColPos.HIN_CD)
+                                    With m_SpdInfo.Fld(fldId.HIN_CD)
                                         PO_ErrRow = zPtr1 + .Dan
                                         PO_ErrCol = .Retu
                                     End With
@@ -146,7 +146,7 @@ ZaikoCheckSkip:
                             ' Any other code, -255 included, is a hard error on the item cell even
                             ' in warning mode, and it keeps the message ZaikoCheck set.
                             Case Else
-                                With m_SpdInfo.Fld(FRM_D06_001.ColPos.HIN_CD)
+                                With m_SpdInfo.Fld(fldId.HIN_CD)
                                     PO_ErrRow = zPtr1 + .Dan
                                     PO_ErrCol = .Retu
                                 End With

@@ -687,10 +687,10 @@ exit_proc:
     '---------------------------------------------------------
     'メニュー起動Wait付無し汎用プロシージャ(起動完了を待たない)
     '---------------------------------------------------------
-    Private Sub KickMstExe_NoWait(ByVal PI_MstPgName As String, _
+    Private Function KickMstExe_NoWait(ByVal PI_MstPgName As String, _
                                   ByVal PI_MstPgId As String, _
                                   ByVal PI_MstExeName As String, _
-                                  ByVal PI_Cd As String)
+                                  ByVal PI_Cd As String) As Boolean
 
         Dim strErrMsg As String = ""
         Dim strMyPgId As String = ""
@@ -728,13 +728,13 @@ exit_proc:
 
             '重複起動チェック
             If CheckHyojiPG(PI_MstPgId, PI_MstPgName, "", strErrMsg) <> 0 Then
-                Exit Sub
+                Exit Function
             End If
 
 
             '画面を表の位置にする
             If FK01.FK01_FncToTopGamen(Me.Handle, strErrMsg) < 0 Then
-                Exit Sub
+                Exit Function
             End If
 
             '自ＰＧＩＤ書換え
@@ -751,7 +751,7 @@ exit_proc:
                     strErrMsg = "他の端末で 『" & strHyojiPgid & "』 が起動されているため、" & ControlChars.CrLf _
                               & "この端末で 『" & PI_MstPgName & "』 を起動することはできません。"
                 End If
-                Exit Sub
+                Exit Function
             End If
             ' From here the registration exists, and if the exe then fails to start, the Finally
             ' clears it. bEXEfin is set only after a successful start, so a running exe keeps its
@@ -761,7 +761,7 @@ exit_proc:
             'EXE起動
             If Process.Start(strExeFullPath, strMstCmdLine) Is Nothing Then
                 strErrMsg = "『" & PI_MstPgName & "』の起動に失敗しました。"
-                Exit Sub
+                Exit Function
             End If
             bEXEfin = True
 
@@ -801,7 +801,8 @@ exit_proc:
             End If
         End Try
 
-    End Sub
+        Return bExeOk
+    End Function
 
     '------------------------------------------------
     '　Exeの起動完了を待つ(待った後後続の処理を行わない)

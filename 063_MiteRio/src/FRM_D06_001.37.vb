@@ -549,6 +549,8 @@ StepBtnUnuse:
         Ok
         Warikomi
         Err
+        NoProgress
+        Success = Ok
     End Enum
 
     Private Enum bgKousinType
@@ -567,11 +569,13 @@ StepBtnUnuse:
         KickYoteiLst
         Mst_NoWait
         Sokuden
+        Mst_Wait
     End Enum
 
     Private Enum bgKickResult
         Ok
         Err
+        Success = Ok
     End Enum
 
     Private Structure typBgKousinInfo

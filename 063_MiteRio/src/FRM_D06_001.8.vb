@@ -65,35 +65,35 @@ Partial Public Class FRM_D06_001
 
                     Select Case CType(lngIndex, fldId)
 
-                        Case fldId.Sel
+                        Case fldId.DelChk
                             .Retu = 0
                             .Dan = 0
-                            ' Sel spans both rows of the record, so nothing else may be placed at
+                            ' DelChk spans both rows of the record, so nothing else may be placed at
                             ' Retu 0.
                             .RowSpan = 2
                             .IsSkip = True      '他の行も見る関係で、行追加時にSkipフラグ判定を行うとエラーになるため、Skipとする
                             .CellStyleNm = C_STYLENAME_CHK
                             .ValueAsNewRow = False
 
-                        Case fldId.DenNo
+                        Case fldId.DENKU_RM
                             .Retu = 1
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                            ' Only DenNo, Tyumon, BIKOU and TourokuFl set CanEditAsNewRow; every
+                            ' Only DENKU_RM, HIN_CD, BIKOU and CHECK_MK set CanEditAsNewRow; every
                             ' other displayed field stays False.
                             .CanEditAsNewRow = True
 
 
-                        Case fldId.mikk
+                        Case fldId.SYUKKA_RM
                             .Retu = 1
                             .Dan = 1
                             .IsSkip = True      '他の行も見る関係で、行追加時にSkipフラグ判定を行うとエラーになるため、Skipとする
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = "未納"
 
-                        Case fldId.Tyumon
+                        Case fldId.HIN_CD
                             .Retu = 2
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
@@ -101,136 +101,134 @@ Partial Public Class FRM_D06_001
 
                             .CanEditAsNewRow = True
 
-                        Case fldId.Keiyaku
+                        Case fldId.HIN_NM1
                             .Retu = 2
                             .Dan = 1
-                            ' Keiyaku spans columns 2 and 3 on the lower row, so SireNm at Retu 3
+                            ' HIN_NM1 spans columns 2 and 3 on the lower row, so KIKAKU at Retu 3
                             ' is only on the upper row.
                             .ColSpan = 2
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.SireNm
+                        Case fldId.KIKAKU
                             .Retu = 3
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.SoukoMei
+                        Case fldId.SOUKO_RM
                             .Retu = 4
                             .Dan = 0
-                            ' SoukoMei spans columns 4 and 5 on the upper row, so UkeWork at Retu
+                            ' SOUKO_RM spans columns 4 and 5 on the upper row, so TANI_NM at Retu
                             ' 5 is only placed on the lower row.
                             .ColSpan = 2
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.SireNmJyus
+                        Case fldId.SUR
                             .Retu = 4
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_SUR
                             .ValueAsNewRow = 0D
 
-                        Case fldId.UkeWork
+                        Case fldId.TANI_NM
                             .Retu = 5
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.ZrSyain
+                        Case fldId.HIN_SYU_RM
                             .Retu = 6
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.SyainNm
+                        Case fldId.HENK_YMD
                             .Retu = 6
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_YMD
                             .ValueAsNewRow = ""
 
-                        Case fldId.BikoHed
+                        Case fldId.HAIT_KBN_NM
                             .Retu = 7
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.SEQ_OLD
+                        Case fldId.TUKISU
                             .Retu = 8
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = 0D
 
-                        Case fldId.SEQ_NEW
+                        Case fldId.NISSU
                             .Retu = 8
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = 0D
 
-                        Case fldId.DATE_OLD
+                        Case fldId.IDLE_VALID_FL_NM
                             .Retu = 9
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.DATE_NEW
+                        Case fldId.HOSYO_NISSU
                             .Retu = 9
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = 0D
 
-                        ' Old prices use columns 10 and 11 and new prices use 12 and 13. In each
-                        ' pair, row 0 holds the _GEN value with the GEN/GENKA styles and row 1
-                        ' holds the _HEN value with the TANKA/KIN styles.
-                        Case fldId.TANKA_OLD_GEN
+                        ' Columns 10-11: the line's cost (row 0) and sale (row 1) price and amount; 12-13 the same for the base fee.
+                        Case fldId.GENTANKA
                             .Retu = 10
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_GEN_TANKA
                             .ValueAsNewRow = 0D
 
-                        Case fldId.GENKA_HENDOUGAKU_OLD_GEN
+                        Case fldId.GENKA
                             .Retu = 11
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_GENKA
                             .ValueAsNewRow = 0D
 
-                        Case fldId.TANKA_OLD_HEN
+                        Case fldId.TANKA
                             .Retu = 10
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TANKA
                             .ValueAsNewRow = 0D
 
-                        Case fldId.GENKA_HENDOUGAKU_OLD_HEN
+                        Case fldId.KIN
                             .Retu = 11
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_KIN
                             .ValueAsNewRow = 0D
 
-                        Case fldId.TANKA_NEW_GEN
+                        Case fldId.KIHON_GENTANKA
                             .Retu = 12
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_GEN_TANKA
                             .ValueAsNewRow = 0D
 
-                        Case fldId.GENKA_HENDOUGAKU_NEW_GEN
+                        Case fldId.KIHON_GENKA
                             .Retu = 13
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_GENKA
                             .ValueAsNewRow = 0D
 
-                        Case fldId.TANKA_NEW_HEN
+                        Case fldId.KIHON_TANKA
                             .Retu = 12
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TANKA
                             .ValueAsNewRow = 0D
 
-                        Case fldId.GENKA_HENDOUGAKU_NEW_HEN
+                        Case fldId.KIHON_KIN
                             .Retu = 13
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_KIN
                             .ValueAsNewRow = 0D
 
-                        Case fldId.BUHIN
+                        Case fldId.SIRSK_RM
                             .Retu = 14
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
@@ -244,7 +242,7 @@ Partial Public Class FRM_D06_001
 
                             .CanEditAsNewRow = True
 
-                        Case fldId.TourokuFl
+                        Case fldId.CHECK_MK
                             .Retu = 15
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_CHK
@@ -252,7 +250,7 @@ Partial Public Class FRM_D06_001
 
                             .CanEditAsNewRow = True
 
-                        Case fldId.UPDYmd
+                        Case fldId.KAZEI_RM
                             .Retu = 15
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
@@ -307,178 +305,178 @@ Partial Public Class FRM_D06_001
 
                     Select Case CType(lngIndex, fldId)
 
-                        Case fldId.Den_Pkey
+                        Case fldId.JMEI_SEQ
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = 0
 
-                        Case fldId.Den_Number
+                        Case fldId.MDATA_NO
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = 0
 
-                        Case fldId.Den_Mod
+                        Case fldId.MIT_NO
 
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.SiiresakiCd
+                        Case fldId.MMEI_SEQ_for_JyuSumiFlUpd
 
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = 0
 
-                        Case fldId.SiiresakiMei
+                        Case fldId.DENKU_CD
 
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.SoukoNo
+                        Case fldId.SOUKO_CD
 
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.ShohinCd
+                        Case fldId.KAZEI_CD
 
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.ShohinNo
+                        Case fldId.ZEIRIT
 
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = 0
 
-                        Case fldId.Kingaku
+                        Case fldId.ZEIOFF
 
                             .CellStyleNm = C_STYLENAME_KIN
                             .ValueAsNewRow = 0D
 
-                        Case fldId.GenkaKingaku
+                        Case fldId.ZEI
 
                             .CellStyleNm = C_STYLENAME_KIN
                             .ValueAsNewRow = 0D
 
-                        Case fldId.ArariKingaku
+                        Case fldId.KIHON_ZEIOFF
 
                             .CellStyleNm = C_STYLENAME_KIN
                             .ValueAsNewRow = 0D
 
-                        Case fldId.ZeiKingaku
+                        Case fldId.KIHON_ZEI
 
                             .CellStyleNm = C_STYLENAME_KIN
                             .ValueAsNewRow = 0D
 
-                        Case fldId.ShohinNm
+                        Case fldId.HIN_SYU_CD
 
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.SetHin_No
+                        Case fldId.HIN_SYU_BNR
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = 0
 
-                        Case fldId.ColNo
+                        Case fldId.HAIT_KBN_CD
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.GyoNo
+                        Case fldId.IDLE_VALID_FL
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = 0
 
-                        Case fldId.TaniNm
+                        Case fldId.SIRSK_CD
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.SetOyakoFl
+                        Case fldId.SET_OYAKO_FL
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = genmSetOyakoFl.Nasi
 
-                        Case fldId.SyukkaFl
+                        Case fldId.SYUKKA_FL
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = genmSyukkaFl.Mi
 
-                        Case fldId.Suryo
+                        Case fldId.SyukkaCnt
                             .CellStyleNm = C_STYLENAME_SUR
                             .ValueAsNewRow = 0
 
-                        Case fldId.genm_SetOyakoFl
+                        Case fldId.Hin_HIN_NM
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.genm_SyukkaFl
+                        Case fldId.Hin_JIGYOU_CD
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.Den_Finish
+                        Case fldId.Hin_JISYA_TASYA_FL
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = ""
 
-                        Case fldId.Juryo
+                        Case fldId.Hin_TANI_JUR
                             .CellStyleNm = C_STYLENAME_JUR
                             .ValueAsNewRow = 0D
 
-                        Case fldId.Tanka
+                        Case fldId.Hin_HGEN_TNK_NUKI_RENT
                             .CellStyleNm = C_STYLENAME_TANKA
                             .ValueAsNewRow = 0D
 
-                        Case fldId.GenTanka
+                        Case fldId.Hin_HGEN_TNK_NUKI_HI
                             .CellStyleNm = C_STYLENAME_TANKA
                             .ValueAsNewRow = 0D
 
-                        Case fldId.HyojunGenka
+                        Case fldId.Hin_HGEN_TNK_NUKI_TUKI
                             .CellStyleNm = C_STYLENAME_TANKA
                             .ValueAsNewRow = 0D
 
-                        Case fldId.SireTanka
+                        Case fldId.Hin_HURI_TNK_NUKI_KIHON
                             .CellStyleNm = C_STYLENAME_TANKA
                             .ValueAsNewRow = 0D
 
-                        Case fldId.HeikinTanka
+                        Case fldId.Hin_HGEN_TNK_NUKI_KIHON
                             .CellStyleNm = C_STYLENAME_TANKA
                             .ValueAsNewRow = 0D
 
-                        Case fldId.SaishuSireTanka
+                        Case fldId.Hin_MESSON_TNK_NUKI
                             .CellStyleNm = C_STYLENAME_TANKA
                             .ValueAsNewRow = 0D
 
-                        Case fldId.UriTanka
+                        Case fldId.Hin_MESSON_GEN_TNK_NUKI
                             .CellStyleNm = C_STYLENAME_TANKA
                             .ValueAsNewRow = 0D
 
-                        Case fldId.TankaKisetsuHenkou
+                        Case fldId.Hin_HOSYO_NISSU
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = 0
 
-                        Case fldId.ZaikoYouhi
+                        Case fldId.Hin_ZAIKO_YOUHI
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = genmZaikoYouhi.NotNeed
 
-                        Case fldId.AutoGenkaKeisanHouhou
+                        Case fldId.Hin_TANPIN_FL
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = 0
 
-                        Case fldId.GenkaKeisanHouhou
+                        Case fldId.Hin_GENKA_HOU
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = genmGenkaHou.StandardCost
 
-                        Case fldId.DENPYO_TANKA_EDIT_GEN
+                        Case fldId.GenTnk_Standard
                             .CellStyleNm = C_STYLENAME_TANKA
                             .ValueAsNewRow = 0D
 
-                        Case fldId.DENPYO_TANKA_EDIT_HEN
+                        Case fldId.GenTnk_LastSir
                             .CellStyleNm = C_STYLENAME_TANKA
                             .ValueAsNewRow = 0D
 
-                        Case fldId.DENPYO_TEKIYOU_EDIT
+                        Case fldId.GenTnk_SoukoAvg
                             .CellStyleNm = C_STYLENAME_TANKA
                             .ValueAsNewRow = 0D
 
-                        Case fldId.Sire_Finish
+                        Case fldId.RENT_ZUMI_KIKAN_FROM
                             .CellStyleNm = C_STYLENAME_TANKA
                             .ValueAsNewRow = ""
 
-                        Case fldId.Syain_Finish
+                        Case fldId.RENT_ZUMI_KIKAN_TO
                             .CellStyleNm = C_STYLENAME_TANKA
                             .ValueAsNewRow = ""
 
-                        Case fldId.VIEW1_Fin
+                        Case fldId.HenkSur
                             .CellStyleNm = C_STYLENAME_TANKA
                             .ValueAsNewRow = 0D
 
@@ -563,9 +561,9 @@ Partial Public Class FRM_D06_001
         Try
             PO_ErrMsg = ""
 
-            With m_SpdInfo.Fld(fldId.SireNm)
+            With m_SpdInfo.Fld(fldId.KIKAKU)
                 ' The header cell is found through the field's own Dan/Retu, so the title follows
-                ' SireNm if its position changes. With the current values this is header row 0,
+                ' KIKAKU if its position changes. With the current values this is header row 0,
                 ' column 3.
                 spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = gstrKIKAKU_TITLE
             End With
@@ -574,7 +572,7 @@ Partial Public Class FRM_D06_001
             ' because SetSpdInfo calls Initialize and sets IsDisp/IsSkip again, which would undo
             ' it.
             If gunyUSE_SOUKO <> genmKyokaKbn.Ari Then
-                With m_SpdInfo.Fld(fldId.SoukoMei)
+                With m_SpdInfo.Fld(fldId.SOUKO_RM)
                     .IsYuko = False
                     .IsDisp = False
                     .IsSkip = True
@@ -583,9 +581,9 @@ Partial Public Class FRM_D06_001
                     spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""
                 End With
 
-                ' SoukoNo is the hidden data field that goes with the warehouse. It is also marked
+                ' SOUKO_CD is the hidden data field that goes with the warehouse. It is also marked
                 ' not in use so that neither of the two warehouse fields is active.
-                m_SpdInfo.Fld(fldId.SoukoNo).IsYuko = False
+                m_SpdInfo.Fld(fldId.SOUKO_CD).IsYuko = False
 
             End If
 

@@ -73,7 +73,7 @@ Partial Public Class FRM_D06_001 : Inherits FRM_COM01_001
                 ' Tax is recomputed only after the lines and header have passed the checks above
                 ' and been read into m_JyuNew. A non-zero result aborts with the message the tax
                 ' routine left in ErrMsg.
-                If .SetBdList_DenpyoZei(m_JyuNew.TAX_PROC_FL, g_Toksk.TAX_HSU_FL, m_JyuNew.GENKAKE_FL, True, g_TotalByZeirit, m_JyuNew, m_JyuOld, ErrMsg) <> 0 Then Exit Sub
+                If .SetBdList_DenpyoZei(m_JyuNew.TAX_PROC_FL, CType(g_Toksk.TAX_HSU_FL, genmTaxHsuFl), m_JyuNew.GENKAKE_FL, True, g_TotalByZeirit, m_JyuNew, m_JyuOld, ErrMsg) <> 0 Then Exit Sub
             End With
 
             '反映始まり
@@ -123,7 +123,7 @@ Partial Public Class FRM_D06_001 : Inherits FRM_COM01_001
                         End If
                     End If
                 ElseIf m_MeisaiExist.Hanbai Then
-                    If gunySYUKKA_URI_YMD = FK01.genmSyukkaUriYmd.SyukkaYmd Then
+                    If gunySYUKKA_URI_YMD = genmSyukkaUriYmd.SyukkaYmd Then
                         '入力可能年月日制御
                         If Trim(gunyINP_MIN_YMD) <> "" Then
                             If gunyINP_MIN_YMD > Me.txtStartYmd.Text Then
@@ -164,7 +164,7 @@ Partial Public Class FRM_D06_001 : Inherits FRM_COM01_001
 
                 '請求確定済みチェック
                 If Trim(g_Toksk.SEIQ_KAKUTEI_YMD) <> "" Then
-                    If m_JyuNew.SIME_TYPE = FKCom.genmSimeType.IkkatsuSime Then
+                    If m_JyuNew.SIME_TYPE = genmSimeType.IkkatsuSime Then
                         Dim SeiqKakuteiYmd As String = Com06_99toDD(g_Toksk.SEIQ_KAKUTEI_YMD)
                         Dim ChkSimeYmd As String = SimeYmd
                         Dim SimeYmdStr As String = Com06.ToYMDFormat(SimeYmd, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
@@ -181,7 +181,7 @@ Partial Public Class FRM_D06_001 : Inherits FRM_COM01_001
 
                 '請求締切済みチェック
                 If SkipSimeChk = False AndAlso Trim(g_Toksk.SEIQ_SIM_YMD) <> "" Then
-                    If m_JyuNew.SIME_TYPE = FKCom.genmSimeType.IkkatsuSime Then
+                    If m_JyuNew.SIME_TYPE = genmSimeType.IkkatsuSime Then
                         Dim SeiqSimeYmd As String = Com06_99toDD(g_Toksk.SEIQ_SIM_YMD)
                         Dim ChkSimeYmd As String = SimeYmd
                         Dim SimeYmdStr As String = Com06.ToYMDFormat(SimeYmd, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
@@ -335,7 +335,7 @@ Partial Public Class FRM_D06_001 : Inherits FRM_COM01_001
             '消費税の再計算
             '------------------------------------------------------------------------
             With g_clsJyu
-                rtn = .SetBdList_DenpyoZei(m_JyuNew.TAX_PROC_FL, g_Toksk.TAX_HSU_FL, m_JyuNew.GENKAKE_FL, True, g_TotalByZeirit, m_JyuNew, m_JyuOld, ErrMsg)
+                rtn = .SetBdList_DenpyoZei(m_JyuNew.TAX_PROC_FL, CType(g_Toksk.TAX_HSU_FL, genmTaxHsuFl), m_JyuNew.GENKAKE_FL, True, g_TotalByZeirit, m_JyuNew, m_JyuOld, ErrMsg)
                 If rtn <> 0 Then
                     Exit Sub
                 End If
@@ -441,7 +441,7 @@ Partial Public Class FRM_D06_001 : Inherits FRM_COM01_001
                         End If
                     End If
                 ElseIf m_MeisaiExist.Hanbai Then
-                    If gunySYUKKA_URI_YMD = FK01.genmSyukkaUriYmd.SyukkaYmd Then
+                    If gunySYUKKA_URI_YMD = genmSyukkaUriYmd.SyukkaYmd Then
                         '入力可能年月日制御
                         If Trim(gunyINP_MIN_YMD) <> "" Then
                             If gunyINP_MIN_YMD > txtStartYmd.Text Then
@@ -475,7 +475,7 @@ Partial Public Class FRM_D06_001 : Inherits FRM_COM01_001
 
                 '請求締切済みチェック（出荷日が請求締日＋1～配達日まで）
                 If Trim(g_Toksk.SEIQ_KAKUTEI_YMD) <> "" Then
-                    If m_JyuNew.SIME_TYPE = FKCom.genmSimeType.IkkatsuSime Then
+                    If m_JyuNew.SIME_TYPE = genmSimeType.IkkatsuSime Then
                         Dim SeiqKakuteiYmd As String = Com06_99toDD(g_Toksk.SEIQ_KAKUTEI_YMD)
                         ' Both closing dates are tested. A failure on the rental date focuses the
                         ' start date. A failure on the sales date focuses the start or delivery
@@ -495,7 +495,7 @@ Partial Public Class FRM_D06_001 : Inherits FRM_COM01_001
                             ' ErrMsg is appended to, not replaced, so text left by the stock check
                             ' comes first.
                             ErrMsg = ErrMsg & SimeYmdStr & "の請求確定済みのため、出荷できません。"
-                            If gunySYUKKA_URI_YMD = FK01.genmSyukkaUriYmd.SyukkaYmd Then
+                            If gunySYUKKA_URI_YMD = genmSyukkaUriYmd.SyukkaYmd Then
                                 ErrCtl = Me.txtStartYmd
                             Else
                                 ErrCtl = Me.txtHaitYmd
@@ -508,7 +508,7 @@ Partial Public Class FRM_D06_001 : Inherits FRM_COM01_001
                 End If
                 '請求締切済みチェック（出荷日の請求締日＝一括レンタル締日または、配達日の請求締日＝売上伝票締日）
                 If SkipSimeChk = False AndAlso Trim(g_Toksk.SEIQ_SIM_YMD) <> "" Then
-                    If m_JyuNew.SIME_TYPE = FKCom.genmSimeType.IkkatsuSime Then
+                    If m_JyuNew.SIME_TYPE = genmSimeType.IkkatsuSime Then
                         Dim SimeChk As Boolean = False
                         Dim SeiqSimeYmd As String = Com06_99toDD(g_Toksk.SEIQ_SIM_YMD)
                         Dim SimeYmd As String = SimeYmd_Rentadate

@@ -118,7 +118,7 @@ Partial Public Class FRM_D11_001
                 If Not ctlFocus Is Nothing AndAlso ctlFocus.Enabled Then
                     ctlFocus.Focus()
                 Else
-                    SetFocusToNextControl(Me, pnlHd)
+                    SetFocusToNextControl(Me, pnlHd, True, True, True)
                 End If
                 ctlFocus = Nothing
             Catch ex As Exception
@@ -259,7 +259,7 @@ Partial Public Class FRM_D11_001
                 If Not ctlFocus Is Nothing AndAlso ctlFocus.Enabled Then
                     ctlFocus.Focus()
                 Else
-                    SetFocusToNextControl(Me, pnlHd)
+                    SetFocusToNextControl(Me, pnlHd, True, True, True)
                 End If
                 ctlFocus = Nothing
             Catch ex As Exception
@@ -333,7 +333,7 @@ Partial Public Class FRM_D11_001
 
                 ' Loads the new customer. It must succeed before the header fields for a changed
                 ' customer are replaced below.
-                ret = GetTokskStruct(g_CopySetting.New_TOKSK_CD)
+                ret = GetTokskStruct(g_CopySetting.New_TOKSK_CD, "")
                 If ret <> 0 Then
                     ' Only return code 15 gets a message here. Any other nonzero code exits with
                     ' whatever strErrMsg holds, possibly empty, and then only the closing message
@@ -495,7 +495,7 @@ Partial Public Class FRM_D11_001
                 If Not ctlFocus Is Nothing AndAlso ctlFocus.Enabled Then
                     ctlFocus.Focus()
                 Else
-                    SetFocusToNextControl(Me, pnlHd)
+                    SetFocusToNextControl(Me, pnlHd, True, True, True)
                 End If
                 ctlFocus = Nothing
             Catch ex As Exception
@@ -570,7 +570,7 @@ Partial Public Class FRM_D11_001
             ' 担当者/事業所
             '+-----+----+----+----+----+----+----+----+----+----+----+----+
             '+-----+----+----+----+----+----+----+----+----+----+----+----+
-            If FK02.FK02_Search_Tanto(PI_HdNew.TAN_CD) < 0 Then
+            If FK02.FK02_Search_Tanto(PI_HdNew.TAN_CD, False) < 0 Then
                 Exit Function
             Else
                 '+-----+----+----+----+----+----+----+----+----+----+----+----+
@@ -743,7 +743,7 @@ Partial Public Class FRM_D11_001
                 If Not ctlFocus Is Nothing AndAlso ctlFocus.Enabled Then
                     ctlFocus.Focus()
                 Else
-                    SetFocusToNextControl(Me, pnlHd)
+                    SetFocusToNextControl(Me, pnlHd, True, True, True)
                 End If
                 ctlFocus = Nothing
             Catch ex As Exception

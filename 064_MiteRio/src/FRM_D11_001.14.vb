@@ -511,7 +511,7 @@ Partial Public Class FRM_D11_001
 
                 ' The line tax must be set before it is added to g_TotalByZeirit below, because
                 ' the totals are built from ZEIOFF and ZEI.
-                Call FK22.FK22_AutoCalc_LineZei(uri_new_bd_row.KIN, m_Target.TAX_PROC_FL, m_Toksk.TAX_HSU_FL,
+                Call FK22.FK22_AutoCalc_LineZei(uri_new_bd_row.KIN, m_Target.TAX_PROC_FL, CType(m_Toksk.TAX_HSU_FL, genmTaxHsuFl),
                                     uri_new_bd_row.ZEIRIT, uri_new_bd_row.ZEIOFF, uri_new_bd_row.ZEI, "エラー表示する")  '消費税・外税額を設定
 
                 '⑧ 発生した消費税率区分別金額計上額を更新
@@ -551,7 +551,7 @@ Partial Public Class FRM_D11_001
             ' have been added.
             If m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.DenUti Then
                 '⑨ 伝票計上時に伝票毎の消費税を計算
-                Call FK22.FK22_CalcDenpyoZei(m_Target.TAX_PROC_FL, m_Toksk.TAX_HSU_FL, g_TotalByZeirit, False)
+                Call FK22.FK22_CalcDenpyoZei(m_Target.TAX_PROC_FL, CType(m_Toksk.TAX_HSU_FL, genmTaxHsuFl), g_TotalByZeirit, False)
             End If
 
             rtn = PROC_OK
@@ -587,8 +587,8 @@ Partial Public Class FRM_D11_001
                 .TOKSK_RM = m_Toksk.RM.Trim
                 .M32_CNTER = m_Toksk.CNTER
                 .M32_TAN_CD = m_Toksk.EIG_TNT_CD.Trim
-                .M32_KNG_HSU_FL = m_Toksk.KNG_HSU_FL
-                .M32_TAX_HSU_FL = m_Toksk.TAX_HSU_FL
+                .M32_KNG_HSU_FL = CType(m_Toksk.KNG_HSU_FL, genmKngHsuFl)
+                .M32_TAX_HSU_FL = CType(m_Toksk.TAX_HSU_FL, genmTaxHsuFl)
 
                 '締日計算
                 If FK01.FK01_CalcSimeYmd(.DEN_YMD, CType(cboSimeType.SelectedItem.Tag, FKDef.genmSimeType), m_SimeYmdChkArgs.SIME_YMD, m_SimeYmdChkArgs.KET_MD, SimeYmd) = PROC_OK Then
@@ -621,7 +621,7 @@ Partial Public Class FRM_D11_001
                 End If
 
                 If .GENKAKE_FL <> m_Toksk.GENKAKE_FL Then
-                    .GENKAKE_FL = m_Toksk.GENKAKE_FL
+                    .GENKAKE_FL = CType(m_Toksk.GENKAKE_FL, genmGenKakeFl)
                     ' m_Target.GENKAKE_FL must be set first, because
                     ' ReplaceDenku_ForGenkakeFlChanging reads the cash/credit setting from
                     ' m_Target.

@@ -285,7 +285,7 @@ Partial Public Class FRM_D11_001
                         End If
                         ' The day count comes from the previous record's hidden values read at the
                         ' top. For the first record both inputs are "".
-                        FK21.CalcNobeNissu(L_UriDt_HIDE_NISSU, L_UriDt_GENTANKA_HIDE_TEKIYOU_KS_YMD, L_NISSU)
+                        Com06_CalcNobeNissu(L_UriDt_HIDE_NISSU, L_UriDt_GENTANKA_HIDE_TEKIYOU_KS_YMD, L_NISSU)
                         L_NOBE_NISSU = L_NISSU
                         SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FRM_D11_001.iCol_RENTAL_NISSUU).Dan, .Fld(FRM_D11_001.iCol_RENTAL_NISSUU).Retu, L_NOBE_NISSU)
                     Case "513", "523"

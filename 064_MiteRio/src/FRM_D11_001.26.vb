@@ -6,7 +6,7 @@ Imports FKBase.FKDef
 Imports GrapeCity.Win.Editors
 
 Partial Public Class FRM_D11_001
-    Inherits FKBase.FRM_COM01_001
+    Inherits FRM_COM01_001
 
     Private Const C_KIZAILST_EXENAME As String = "FkHb_LG03.exe"
     Private Const C_YOTEILST_EXENAME As String = "FkHb_LG01.exe"

@@ -89,8 +89,8 @@ Partial Public Class FRM_D11_001
                     Case Is < strSIME_YMD_New
 
                     Case strSIME_YMD_New
-                        If m_Seqsk.SEIQ_FL = CLS_M17_Seiq.enmSEIQ_FL.Setu Then
-                            If m_Seqsk.SEK_PRN_FL = FK01.genmSEK_PRN_FL.Pri Then
+                        If m_Seqsk.SEIQ_FL = enmSeiqFl.Sumi Then
+                            If m_Seqsk.SEK_PRN_FL = genmSekPrnFl.None Then
                                 strWarningMsg &= strSimeYMD_New_Seiq_Disp & "の請求締切済みです。" & vbNewLine &
                                             "（[はい]を押下した場合は、再度" & strSimeYMD_New_Seiq_Disp & "の請求締切処理を行って下さい。）" & vbNewLine & vbNewLine
                             Else
@@ -98,7 +98,7 @@ Partial Public Class FRM_D11_001
                                             "（[はい]を押下した場合は、再度" & strSimeYMD_New_Seiq_Disp & "の請求締切処理及び請求書発行を行って下さい。）" & vbNewLine & vbNewLine
                             End If
                         Else
-                            If m_Seqsk.SEK_PRN_FL = FK01.genmSEK_PRN_FL.Pri Then
+                            If m_Seqsk.SEK_PRN_FL = genmSekPrnFl.None Then
                                 strWarningMsg &= strSimeYMD_New_Seiq_Disp & "の請求締切済みです。" & vbNewLine &
                                             "（[はい]を押下した場合は、再度" & strSimeYMD_New_Seiq_Disp & "の請求締切処理を行って下さい。）" & vbNewLine & vbNewLine
                             Else
@@ -108,7 +108,7 @@ Partial Public Class FRM_D11_001
                         End If
 
                     Case Else
-                        If m_Seqsk.SEK_PRN_FL = FK01.genmSEK_PRN_FL.Pri Then
+                        If m_Seqsk.SEK_PRN_FL = genmSekPrnFl.None Then
                             strWarningMsg &= strSimeYMD_New_Seiq_Disp & "の請求締切済みです。" & vbNewLine &
                                         "（[はい]を押下した場合は、再度" & strSimeYMD_New_Seiq_Disp & "の請求締切処理を行って下さい。）" & vbNewLine & vbNewLine
                         Else
@@ -256,8 +256,8 @@ Partial Public Class FRM_D11_001
                                 Case Is < strSIME_YMD
 
                                 Case strSIME_YMD
-                                    If m_Seqsk.SEIQ_FL = CLS_M17_Seiq.enmSEIQ_FL.Setu Then
-                                        If m_Seqsk.SEK_PRN_FL = FK01.genmSEK_PRN_FL.Pri Then
+                                    If m_Seqsk.SEIQ_FL = enmSeiqFl.Sumi Then
+                                        If m_Seqsk.SEK_PRN_FL = genmSekPrnFl.None Then
                                             strWarningMsg &= strSimeYMD_Seiq_Disp & "の請求締切済みです。" & vbNewLine &
                                                         "（[はい]を押下した場合は、再度" & strSimeYMD_Seiq_Disp & "の請求締切処理を行って下さい。）" & vbNewLine
                                         Else
@@ -265,7 +265,7 @@ Partial Public Class FRM_D11_001
                                                         "（[はい]を押下した場合は、再度" & strSimeYMD_Seiq_Disp & "の請求締切処理及び請求書発行を行って下さい。）" & vbNewLine
                                         End If
                                     Else
-                                        If m_Seqsk.SEK_PRN_FL = FK01.genmSEK_PRN_FL.Pri Then
+                                        If m_Seqsk.SEK_PRN_FL = genmSekPrnFl.None Then
                                             strWarningMsg &= strSimeYMD_Seiq_Disp & "の請求締切済みです。" & vbNewLine &
                                                         "（[はい]を押下した場合は、再度" & strSimeYMD_Seiq_Disp & "の請求締切処理を行って下さい。）" & vbNewLine
                                         Else
@@ -275,7 +275,7 @@ Partial Public Class FRM_D11_001
                                     End If
 
                                 Case Else
-                                    If m_Seqsk.SEK_PRN_FL = FK01.genmSEK_PRN_FL.Pri Then
+                                    If m_Seqsk.SEK_PRN_FL = genmSekPrnFl.None Then
                                         strWarningMsg &= strSimeYMD_Seiq_Disp & "の請求締切済みです。" & vbNewLine &
                                                     "（[はい]を押下した場合は、再度" & strSimeYMD_Seiq_Disp & "の請求締切処理を行って下さい。）" & vbNewLine
                                     Else
@@ -291,8 +291,8 @@ Partial Public Class FRM_D11_001
                                     Case Is < strSIME_YMD_New
 
                                     Case strSIME_YMD_New
-                                        If m_Seqsk.SEIQ_FL = CLS_M17_Seiq.enmSEIQ_FL.Setu Then
-                                            If m_Seqsk.SEK_PRN_FL = FK01.genmSEK_PRN_FL.Pri Then
+                                        If m_Seqsk.SEIQ_FL = enmSeiqFl.Sumi Then
+                                            If m_Seqsk.SEK_PRN_FL = genmSekPrnFl.None Then
                                                 strWarningMsg &= strSimeYMD_New_Seiq_Disp & "の請求締切済みです。" & vbNewLine &
                                                             "（[はい]を押下した場合は、再度" & strSimeYMD_New_Seiq_Disp & "の請求締切処理を行って下さい。）" & vbNewLine
                                             Else
@@ -300,7 +300,7 @@ Partial Public Class FRM_D11_001
                                                             "（[はい]を押下した場合は、再度" & strSimeYMD_New_Seiq_Disp & "の請求締切処理及び請求書発行を行って下さい。）" & vbNewLine
                                             End If
                                         Else
-                                            If m_Seqsk.SEK_PRN_FL = FK01.genmSEK_PRN_FL.Pri Then
+                                            If m_Seqsk.SEK_PRN_FL = genmSekPrnFl.None Then
                                                 strWarningMsg &= strSimeYMD_New_Seiq_Disp & "の請求締切済みです。" & vbNewLine &
                                                             "（[はい]を押下した場合は、再度" & strSimeYMD_New_Seiq_Disp & "の請求締切処理を行って下さい。）" & vbNewLine
                                             Else
@@ -310,7 +310,7 @@ Partial Public Class FRM_D11_001
                                         End If
 
                                     Case Else
-                                        If m_Seqsk.SEK_PRN_FL = FK01.genmSEK_PRN_FL.Pri Then
+                                        If m_Seqsk.SEK_PRN_FL = genmSekPrnFl.None Then
                                             strWarningMsg &= strSimeYMD_New_Seiq_Disp & "の請求締切済みです。" & vbNewLine &
                                                         "（[はい]を押下した場合は、再度" & strSimeYMD_New_Seiq_Disp & "の請求締切処理を行って下さい。）" & vbNewLine
                                         Else
@@ -464,8 +464,8 @@ Partial Public Class FRM_D11_001
                     Case Is < strSIME_YMD
 
                     Case strSIME_YMD
-                        If m_Seqsk.SEIQ_FL = CLS_M17_Seiq.enmSEIQ_FL.Setu Then
-                            If m_Seqsk.SEK_PRN_FL = FK01.genmSEK_PRN_FL.Pri Then
+                        If m_Seqsk.SEIQ_FL = enmSeiqFl.Sumi Then
+                            If m_Seqsk.SEK_PRN_FL = genmSekPrnFl.None Then
                                 strWarningMsg &= strSimeYMD_Seiq_Disp & "の請求締切済みです。" & vbNewLine &
                                             "（[はい]を押下した場合は、再度" & strSimeYMD_Seiq_Disp & "の請求締切処理を行って下さい。）" & vbNewLine
                             Else
@@ -473,7 +473,7 @@ Partial Public Class FRM_D11_001
                                             "（[はい]を押下した場合は、再度" & strSimeYMD_Seiq_Disp & "の請求締切処理及び請求書発行を行って下さい。）" & vbNewLine
                             End If
                         Else
-                            If m_Seqsk.SEK_PRN_FL = FK01.genmSEK_PRN_FL.Pri Then
+                            If m_Seqsk.SEK_PRN_FL = genmSekPrnFl.None Then
                                 strWarningMsg &= strSimeYMD_Seiq_Disp & "の請求締切済みです。" & vbNewLine &
                                             "（[はい]を押下した場合は、再度" & strSimeYMD_Seiq_Disp & "の請求締切処理を行って下さい。）" & vbNewLine
                             Else
@@ -483,7 +483,7 @@ Partial Public Class FRM_D11_001
                         End If
 
                     Case Else
-                        If m_Seqsk.SEK_PRN_FL = FK01.genmSEK_PRN_FL.Pri Then
+                        If m_Seqsk.SEK_PRN_FL = genmSekPrnFl.None Then
                             strWarningMsg &= strSimeYMD_Seiq_Disp & "の請求締切済みです。" & vbNewLine &
                                         "（[はい]を押下した場合は、再度" & strSimeYMD_Seiq_Disp & "の請求締切処理を行って下さい。）" & vbNewLine
                         Else
@@ -608,8 +608,8 @@ Partial Public Class FRM_D11_001
                     Case Is < strSIME_YMD
 
                     Case strSIME_YMD
-                        If m_Seqsk.SEIQ_FL = CLS_M17_Seiq.enmSEIQ_FL.Setu Then
-                            If m_Seqsk.SEK_PRN_FL = FK01.genmSEK_PRN_FL.Pri Then
+                        If m_Seqsk.SEIQ_FL = enmSeiqFl.Sumi Then
+                            If m_Seqsk.SEK_PRN_FL = genmSekPrnFl.None Then
                                 strWarningMsg &= strSimeYMD_Seiq_Disp & "の請求締切済みです。" & vbNewLine &
                                             "（[はい]を押下した場合は、再度" & strSimeYMD_Seiq_Disp & "の請求締切処理を行って下さい。）" & vbNewLine & vbNewLine
                             Else
@@ -617,7 +617,7 @@ Partial Public Class FRM_D11_001
                                             "（[はい]を押下した場合は、再度" & strSimeYMD_Seiq_Disp & "の請求締切処理及び請求書発行を行って下さい。）" & vbNewLine & vbNewLine
                             End If
                         Else
-                            If m_Seqsk.SEK_PRN_FL = FK01.genmSEK_PRN_FL.Pri Then
+                            If m_Seqsk.SEK_PRN_FL = genmSekPrnFl.None Then
                                 strWarningMsg &= strSimeYMD_Seiq_Disp & "の請求締切済みです。" & vbNewLine &
                                             "（[はい]を押下した場合は、再度" & strSimeYMD_Seiq_Disp & "の請求締切処理を行って下さい。）" & vbNewLine & vbNewLine
                             Else
@@ -627,7 +627,7 @@ Partial Public Class FRM_D11_001
                         End If
 
                     Case Else
-                        If m_Seqsk.SEK_PRN_FL = FK01.genmSEK_PRN_FL.Pri Then
+                        If m_Seqsk.SEK_PRN_FL = genmSekPrnFl.None Then
                             strWarningMsg &= strSimeYMD_Seiq_Disp & "の請求締切済みです。" & vbNewLine &
                                         "（[はい]を押下した場合は、再度" & strSimeYMD_Seiq_Disp & "の請求締切処理を行って下さい。）" & vbNewLine & vbNewLine
                         Else

@@ -69,10 +69,10 @@ Partial Public Class FRM_D11_001
                         '締処理以降の伝票（未締）
                     Case Is = strWkSimeYmd
                         '最新の請求締切の日付と同じ日付の伝票削除での注意メッセージ 
-                        If m_Seqsk.SEIQ_FL = FKDef.enmSeiqFl.Sumi Then
+                        If m_Seqsk.SEIQ_FL = enmSeiqFl.Sumi Then
                             ' Only the warning wording depends on the closing and print flags;
                             ' after Yes the deletion proceeds in every case.
-                            If m_Seqsk.SEK_PRN_FL = FKDef.enmSekPrnFl.Mi Then
+                            If m_Seqsk.SEK_PRN_FL = genmSekPrnFl.None Then
                                 strAddMsg &= strDispWkSimeYmd & "の請求締切済みです。" + vbNewLine + _
                                                          "（[はい]を押下した場合は、再度" & strDispWkSimeYmd & _
                                                          "の請求締切処理を行って下さい。）" + vbNewLine + vbNewLine
@@ -82,7 +82,7 @@ Partial Public Class FRM_D11_001
                                                          "の請求締切処理及び請求書発行を行って下さい。）" + vbNewLine + vbNewLine
                             End If
                         Else
-                            If m_Seqsk.SEK_PRN_FL = FKDef.enmSekPrnFl.Mi Then
+                            If m_Seqsk.SEK_PRN_FL = genmSekPrnFl.None Then
                                 strAddMsg &= strDispWkSimeYmd & "の請求締切済みです。" + vbNewLine + _
                                                          "（[はい]を押下した場合は、再度" & strDispWkSimeYmd & _
                                                          "の請求締切処理を行って下さい。）" + vbNewLine + vbNewLine
@@ -94,7 +94,7 @@ Partial Public Class FRM_D11_001
                         End If
                     Case Else
                         '過去の伝票の削除（最新の請求締切より前の伝票の削除）
-                        If m_Seqsk.SEK_PRN_FL = FKDef.enmSekPrnFl.Mi Then
+                        If m_Seqsk.SEK_PRN_FL = genmSekPrnFl.None Then
                             strAddMsg &= strDispWkSimeYmd & "の請求締切済みです。" + vbNewLine + _
                                                      "（[はい]を押下した場合は、再度" & strDispWkSimeYmd & _
                                                      "の請求締切処理を行って下さい。）" + vbNewLine + vbNewLine

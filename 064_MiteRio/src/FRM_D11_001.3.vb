@@ -74,7 +74,7 @@ Partial Public Class FRM_D11_001
             If ret < 0 Then Exit Try
 
             '排ボックスリスト作成
-            ret = FK07_SetHaiHenLst(FKCom.C_HAI, m_HaitKbn, cboEditor_HaitKbn, sMsg, True)
+            ret = FK07_SetHaiHenLst(genmHaihenFl.Haihai, m_HaitKbn, cboEditor_HaitKbn, sMsg, True)
             If ret < 0 Then Exit Try
 
             '単位マスタ情報リスト作成
@@ -82,7 +82,7 @@ Partial Public Class FRM_D11_001
             If ret < 0 Then Exit Try
 
             '課税売上マスタ情報リスト作成
-            ret = FK07_SetKazeiLst(FKCom.C_ZEIBN_URI, m_KazeiUri, cboEditor_Kazei, sMsg, False)
+            ret = FK07_SetKazeiLst(genmZeibun.Uri, m_KazeiUri, cboEditor_Kazei, sMsg, False)
             If ret < 0 Then Exit Try
 
             '締処理用日付情報を消去
@@ -137,11 +137,11 @@ Partial Public Class FRM_D11_001
 
             '画面の表示サイズの変更をする。
             ret = ShrinkHeaderPanel(sMsg)
-            If ret <> FKCom.C_NORMAL Then Exit Try
+            If ret <> C_NORMAL Then Exit Try
 
             'スプレッドを初期化する。
             ret = SpdInitialize(sMsg)
-            If ret <> FKCom.C_NORMAL Then Exit Try
+            If ret <> C_NORMAL Then Exit Try
 
             '画面最大化ONならwindow状態を元に戻す
             ret = Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "WindowState", sCheckNumeric)

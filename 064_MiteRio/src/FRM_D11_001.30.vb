@@ -318,7 +318,7 @@ Partial Public Class FRM_D11_001
                             With m_UriNew.Bd(index)
                                 Dim TmpHinCd As String = .HIN_CD
                                 Dim TmpOptAria As Boolean = False  '2012/11/16 オプションにすることで廃止データの取込対応(FK02_Search_Hinにてレイアウト設定をしても、リテールマスタ中の商品に廃止が発生するとエラーとなっていた)
-                                Dim TmpStr As New FK02.gtypFK02_SearchCondHin
+                                Dim TmpStr As New FK02.gtypSearchCondHin
                                 ' The search result in FK02.gusrFK02_Hin is read right after.
                                 ' Return 15 means the item was removed from another terminal.
                                 ' Other non-zero results only move focus, with whatever message is

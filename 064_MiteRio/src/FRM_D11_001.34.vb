@@ -106,6 +106,9 @@ Partial Public Class FRM_D11_001
         KickKizaiLst
         KickYoteiLst
         Mst_NoWait
+        ID_Get_Mibunrui
+        Kick
+        Normal
     End Enum
     Private Enum bgKickResult
         Ok = 0

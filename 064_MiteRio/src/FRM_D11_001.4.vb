@@ -261,7 +261,7 @@ Partial Public Class FRM_D11_001
                 ' Shift+Enter moves backward.
                 If e.Handled = False Then
                     e.Handled = True
-                    SetFocusToNextControl(Me, sender, Not e.Shift, CType(sender, Control).TabStop)
+                    SetFocusToNextControl(Me, sender, Not e.Shift, CType(sender, Control).TabStop, True)
                 End If
 
         End Select
@@ -392,7 +392,7 @@ Partial Public Class FRM_D11_001
                     '***ADD 2009/02/26 --------------------------------------------------END
 
                     txtGenbaCd_Validating(sender, Nothing)
-                    SetFocusToNextControl(Me, sender, Not e.Shift, CType(sender, Control).TabStop)
+                    SetFocusToNextControl(Me, sender, Not e.Shift, CType(sender, Control).TabStop, True)
                 End If
         End Select
     End Sub
@@ -490,7 +490,7 @@ Partial Public Class FRM_D11_001
                     Else
 
                         e.Handled = True
-                        SetFocusToNextControl(Me, sender, Not e.Shift, CType(sender, Control).TabStop)
+                        SetFocusToNextControl(Me, sender, Not e.Shift, CType(sender, Control).TabStop, True)
                     End If
             End Select
         End If
@@ -512,7 +512,7 @@ Partial Public Class FRM_D11_001
         If CtlDef.GetCustomControlIsDroppedDown(sender) = False Then
             If e.KeyCode = Keys.Enter Then
                 e.Handled = True
-                SetFocusToNextControl(Me, sender, Not e.Shift, CType(sender, Control).TabStop)
+                SetFocusToNextControl(Me, sender, Not e.Shift, CType(sender, Control).TabStop, True)
             End If
         End If
     End Sub

@@ -592,7 +592,7 @@ Partial Public Class FRM_D11_001
                                 ' Prefix taken from the editor text when the key was pressed,
                                 ' before any lookup changed it.
                                 FK02.gusrFK02_HinCdTop = wHinCdTop '商品コードの頭から検索する F4 頭が同一なら 過去の商品を選択
-                                Dim intRet As Integer = FK02.FK02_SearchMulti_Hin(FK02.gusrFK02_SearchCondHin, FK02.FK02Siyokbn.SiyoOn)
+                                Dim intRet As Integer = FK02.FK02_SearchMulti_Hin(FK02.FK02Siyokbn.SiyoOn)
                                 If intRet = 0 Then
                                     spd1.SuspendLayout()
                                     ' The list is walked from last to first. Each entry is written
@@ -668,7 +668,7 @@ Partial Public Class FRM_D11_001
 
                                 Dim sHinCd As String = txtEditorStr_Cd.Text
                                 Dim childUsrKensSeq As Boolean = False
-                                Dim udtKensakuJoken As New FK02.gtypFK02_SearchCondHin
+                                Dim udtKensakuJoken As New FK02.gtypSearchCondHin
                                 Dim intRet As Integer = FK02.FK02_Search_Hin(sHinCd, childUsrKensSeq, udtKensakuJoken, FK02.FK02Siyokbn.SiyoOn)
                                 If intRet = 0 Then
                                     m_MeisaiInput_Hin = FK02.gusrFK02_Hin
@@ -713,7 +713,7 @@ Partial Public Class FRM_D11_001
 
                                     FK02.gusrFK02_HinCdTop = wHinCdTop '商品コードの頭から検索する enter 頭が同一なら 過去の商品を選択
 
-                                    Dim intRet As Integer = FK02.FK02_SearchMulti_Hin(FK02.gusrFK02_SearchCondHin, FK02.FK02Siyokbn.SiyoOn)
+                                    Dim intRet As Integer = FK02.FK02_SearchMulti_Hin(FK02.FK02Siyokbn.SiyoOn)
                                     If intRet = 0 Then
                                         spd1.SuspendLayout()
                                         For indx As Integer = FK02.gusrFK02Multi_Hin.Count - 1 To 0 Step -1

@@ -131,7 +131,7 @@ Partial Public Class FRM_D11_001
                         End Select
 
                     Next i
-                Case Com.Com01Def.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     Return 0
                 Case Else
                     ' エラー

@@ -1,6 +1,6 @@
 Imports System.Text
 
-Module MDL_DL11_001
+Public Module MDL_DL11_001
 
     Private Const INI_SECTION As String = "FRM_DL11_001"
     Public Const C_DOCUMENT_TITLE_NOUHIN_SEI As String = "納品請求書（正）"            '納品請求書用

@@ -255,7 +255,7 @@ namespace MiteRio
                         foreach (GrapeCity.Win.Editors.ListItem Lit in cboEditor_Hinsyu.Items)
                         {
                             long Idx = FK07.FK07_GetHinsyuIdx(ref m_Hinsyu, Conversions.ToString(Lit.Tag), 0);
-                            if (m_Hinsyu[Idx].SIYO_KBN == FKDef.genmHinSyuSiyo.SiyoOn)
+                            if ((FKDef.genmHinSyuSiyo)m_Hinsyu[Idx].SIYO_KBN == FKDef.genmHinSyuSiyo.SiyoOn)
                             {
                                 Lit.Visible = true;
                             }

@@ -3,25 +3,25 @@ Public Class FRM_DL01_001
     Public Sub New()
         InitializeComponent()
         Me.Text = lblFrmTitle.Text
-        m_chkInsatuOn(0) = Me.chkInsatuSei
-        m_chkInsatuOn(1) = Me.chkInsatuHikae
-        m_Joken.Initialize()
+        MDL_DL01_001.m_chkInsatuOn(0) = Me.chkInsatuSei
+        MDL_DL01_001.m_chkInsatuOn(1) = Me.chkInsatuHikae
+        MDL_DL01_001.m_Joken.Initialize()
         ReadIni_DL01()
     End Sub
 
     Private Sub btnSearch_Click(sender As Object, e As EventArgs) Handles btnSearch.Click
         Dim strMsg As String = ""
-        m_Joken.MitNoFr = txtMitNoFr.Text.Trim
-        m_Joken.MitNoTo = txtMitNoTo.Text.Trim
-        If GetData_Denpyo(strMsg) < 0 Then
+        MDL_DL01_001.m_Joken.MitNoFr = txtMitNoFr.Text.Trim
+        MDL_DL01_001.m_Joken.MitNoTo = txtMitNoTo.Text.Trim
+        If MDL_DL01_001.GetData_Denpyo(strMsg) < 0 Then
             MessageBox.Show(strMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Exit Sub
         End If
-        spdBody_Sheet1.RowCount = m_dtDenpyo.Rows.Count
-        For i As Integer = 0 To m_dtDenpyo.Rows.Count - 1
-            spdBody_Sheet1.Cells(i, 0).Value = CStr(m_dtDenpyo.Rows(i)("MIT_NO")).Trim
-            spdBody_Sheet1.Cells(i, 1).Value = CStr(m_dtDenpyo.Rows(i)("TOKSK_NM1")).Trim
-            spdBody_Sheet1.Cells(i, 2).Value = CStr(m_dtDenpyo.Rows(i)("GENBA_NM1")).Trim
+        spdBody_Sheet1.RowCount = MDL_DL01_001.m_dtDenpyo.Rows.Count
+        For i As Integer = 0 To MDL_DL01_001.m_dtDenpyo.Rows.Count - 1
+            spdBody_Sheet1.Cells(i, 0).Value = CStr(MDL_DL01_001.m_dtDenpyo.Rows(i)("MIT_NO")).Trim
+            spdBody_Sheet1.Cells(i, 1).Value = CStr(MDL_DL01_001.m_dtDenpyo.Rows(i)("TOKSK_NM1")).Trim
+            spdBody_Sheet1.Cells(i, 2).Value = CStr(MDL_DL01_001.m_dtDenpyo.Rows(i)("GENBA_NM1")).Trim
         Next
     End Sub
 
@@ -34,13 +34,13 @@ Public Class FRM_DL01_001
         Dim rng() As FarPoint.Win.Spread.Model.CellRange = spdBody_Sheet1.GetSelections()
         If rng.Length = 0 Then
             strMsg = "出力対象データが選択されていません　一覧から出力したいデータを選択してください"
-        ElseIf Not m_chkInsatuOn(0).Checked AndAlso Not m_chkInsatuOn(1).Checked Then
+        ElseIf Not MDL_DL01_001.m_chkInsatuOn(0).Checked AndAlso Not MDL_DL01_001.m_chkInsatuOn(1).Checked Then
             strMsg = "出力チェックのいずれかをONにしてください"
         Else
-            m_dtPrintOn = m_dtDenpyo.Clone()
+            MDL_DL01_001.m_dtPrintOn = MDL_DL01_001.m_dtDenpyo.Clone()
             For Each r In rng
                 For j As Integer = 0 To r.RowCount - 1
-                    m_dtPrintOn.ImportRow(m_dtDenpyo.Rows(r.Row + j))
+                    MDL_DL01_001.m_dtPrintOn.ImportRow(MDL_DL01_001.m_dtDenpyo.Rows(r.Row + j))
                 Next
             Next
             PrintJikko_DL01(Me, 0, chkPreview.Checked, strMsg)

@@ -10,7 +10,7 @@ Imports AdvanceSoftware
 ''' All state is module-level. Only one print or upload can run at a time, and each step reads what
 ''' earlier steps left in these fields.
 ''' </summary>
-Module MDL_DL01_001
+Public Module MDL_DL01_001
     ''見積書印刷処理
     'INIファイルのセクション名
     Private Const INI_SECTION As String = "FRM_DL01_001"

@@ -120,12 +120,12 @@ Public Class FRM_DL11_001
             m_ExcelTemplateNm = "FkHb_ListFmt" & gstrPgID & "_" & gstrPgNm & ".xlsx"
 
             '印刷対象チェックボックスを設定
-            m_chkInsatuOn(0) = chkInsatuSei
+            MDL_DL11_001.m_chkInsatuOn(0) = chkInsatuSei
             ' Index 0 is the original (正) and index 1 is the copy (控).
-            m_chkInsatuOn(1) = chkInsatuHikae
+            MDL_DL11_001.m_chkInsatuOn(1) = chkInsatuHikae
 
             '条件クリア
-            m_Joken.Initialize()
+            MDL_DL11_001.m_Joken.Initialize()
             'INI内容→変数に展開
             Call ReadIni_DL11()
 
@@ -171,7 +171,7 @@ Public Class FRM_DL11_001
             ' The selection uses m_Joken.JigyouCd restored by ReadIni_DL11, so the INI must be
             ' read before this.
             Call FK04_SetCombo_Jigyou(True, msg, cboJigyou)
-            FK04_GetComboSelectIndex(cboJigyou, m_Joken.JigyouCd, True, -1, 0)
+            FK04_GetComboSelectIndex(cboJigyou, MDL_DL11_001.m_Joken.JigyouCd, True, -1, 0)
 
             ' WebReport連携のチェック状態を反映
             If gunyWEB_REPORT_OPTION = genmWebReportOption.Ari Then
@@ -420,9 +420,9 @@ Public Class FRM_DL11_001
             'グリッド部非表示
             spdBody.Visible = False
 
-            If m_frmSyori IsNot Nothing Then
-                m_frmSyori = New FRM_COM09_001(Me, True, "データ取得中", "データ表示中")
-                m_frmSyori.SetBarValue(1, 0, 0)
+            If MDL_DL11_001.m_frmSyori IsNot Nothing Then
+                MDL_DL11_001.m_frmSyori = New FRM_COM09_001(Me, True, "データ取得中", "データ表示中")
+                MDL_DL11_001.m_frmSyori.SetBarValue(1, 0, 0)
             End If
 
             If ReadData() < 0 Then
@@ -433,8 +433,8 @@ Public Class FRM_DL11_001
             If gunyWEB_REPORT_OPTION = genmWebReportOption.Ari AndAlso chkWRRenkei.Checked Then
                 ' The fetched rows are copied and the table is emptied, so only rows that pass
                 ' GetWRUser are imported back.
-                Dim dt As DataTable = m_dtDenpyo.Copy
-                m_dtDenpyo.Clear()
+                Dim dt As DataTable = MDL_DL11_001.m_dtDenpyo.Copy
+                MDL_DL11_001.m_dtDenpyo.Clear()
 
                 ret = ConnectToWebReportDB(msg)
                 If ret <> 0 Then
@@ -450,12 +450,12 @@ Public Class FRM_DL11_001
                     ElseIf ret < 0 Then
                         Exit Sub
                     End If
-                    m_dtDenpyo.ImportRow(dt.Rows(i))
+                    MDL_DL11_001.m_dtDenpyo.ImportRow(dt.Rows(i))
                 Next
             End If
 
             'データなし
-            If m_dtDenpyo.Rows.Count < 1 Then
+            If MDL_DL11_001.m_dtDenpyo.Rows.Count < 1 Then
                 msg = "集計結果は０件でした。"
                 Select Case True
                     Case rdoHakkoAlready.Checked : Me.ActiveControl = rdoHakkoAlready
@@ -466,10 +466,10 @@ Public Class FRM_DL11_001
             End If
 
             ' This is reached only with at least one row, which ShowData needs.
-            If m_dtDenpyo.Rows.Count Then
-                lblDataCnt.Text = m_dtDenpyo.Rows.Count.ToString("#,##0 件")
-                If m_frmSyori IsNot Nothing Then
-                    m_frmSyori.SetBarValue(m_dtDenpyo.Rows.Count, 0, 0)
+            If MDL_DL11_001.m_dtDenpyo.Rows.Count Then
+                lblDataCnt.Text = MDL_DL11_001.m_dtDenpyo.Rows.Count.ToString("#,##0 件")
+                If MDL_DL11_001.m_frmSyori IsNot Nothing Then
+                    MDL_DL11_001.m_frmSyori.SetBarValue(MDL_DL11_001.m_dtDenpyo.Rows.Count, 0, 0)
                 End If
 
                 If ShowData() < 0 Then
@@ -489,14 +489,14 @@ Public Class FRM_DL11_001
 
             End If
 
-            If m_frmSyori IsNot Nothing Then
+            If MDL_DL11_001.m_frmSyori IsNot Nothing Then
                 If m_sokuden = False Then
                     'メニューが一番上に来た時にフォーカスがセットされている
                     'コントロールにフォーカスをセット
                     Call FK01_FncToTopGamen(Me.Handle, msg)
                 End If
-                m_frmSyori.Close()
-                m_frmSyori = Nothing
+                MDL_DL11_001.m_frmSyori.Close()
+                MDL_DL11_001.m_frmSyori = Nothing
             End If
 
             ' In 未発行 mode every row is selected, so F10 prints all unissued slips at once.
@@ -522,14 +522,14 @@ Public Class FRM_DL11_001
             msg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod.ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
         Finally
             Try
-                If m_frmSyori IsNot Nothing Then
+                If MDL_DL11_001.m_frmSyori IsNot Nothing Then
                     If m_sokuden = False Then
                         'メニューが一番上に来た時にフォーカスがセットされている
                         'コントロールにフォーカスをセット
                         Call FK01_FncToTopGamen(Me.Handle, "")
                     End If
-                    m_frmSyori.Close()
-                    m_frmSyori = Nothing
+                    MDL_DL11_001.m_frmSyori.Close()
+                    MDL_DL11_001.m_frmSyori = Nothing
                 End If
             Catch ex As Exception
             End Try
@@ -622,40 +622,40 @@ Public Class FRM_DL11_001
 
         Try
             '条件をグローバル構造体に転送
-            m_Joken.HaitYmdFr = txtHaitYmdFr.Text.Trim          ' 配達日からの設定
-            m_Joken.HaitYmdTo = txtHaitYmdTo.Text.Trim          ' 配達日までの設定
+            MDL_DL11_001.m_Joken.HaitYmdFr = txtHaitYmdFr.Text.Trim          ' 配達日からの設定
+            MDL_DL11_001.m_Joken.HaitYmdTo = txtHaitYmdTo.Text.Trim          ' 配達日までの設定
             txtTokskCd.CdCheck()
-            m_Joken.TokskCd = txtTokskCd.Text.Trim              ' 得意先ｺｰﾄﾞの設定
-            m_Joken.GenbaNm_Like = txtGenbaNm.Text.Trim         ' 現場名
-            m_Joken.ChgYmdFr = txtChgYmdFr.Text.Trim            ' 更新日FROM
-            m_Joken.ChgYmdTo = txtChgYmdTo.Text.Trim            ' 更新日TO
-            m_Joken.WRRenkeiOnly = chkWRRenkei.Checked          ' WebReport連携のみ抽出
-            m_Joken.DenNoFr = txtDenNoFr.Text.Trim              ' 伝票FROM
-            m_Joken.DenNoTo = txtDenNoTo.Text.Trim              ' 伝票TO
+            MDL_DL11_001.m_Joken.TokskCd = txtTokskCd.Text.Trim              ' 得意先ｺｰﾄﾞの設定
+            MDL_DL11_001.m_Joken.GenbaNm_Like = txtGenbaNm.Text.Trim         ' 現場名
+            MDL_DL11_001.m_Joken.ChgYmdFr = txtChgYmdFr.Text.Trim            ' 更新日FROM
+            MDL_DL11_001.m_Joken.ChgYmdTo = txtChgYmdTo.Text.Trim            ' 更新日TO
+            MDL_DL11_001.m_Joken.WRRenkeiOnly = chkWRRenkei.Checked          ' WebReport連携のみ抽出
+            MDL_DL11_001.m_Joken.DenNoFr = txtDenNoFr.Text.Trim              ' 伝票FROM
+            MDL_DL11_001.m_Joken.DenNoTo = txtDenNoTo.Text.Trim              ' 伝票TO
             ' This pads to width 9 exactly as the Validated handlers do, so "123" becomes "
             ' 123". Slip and inspection numbers are only trimmed.
-            m_Joken.JyuNoFr = String.Format("{0, " & CStr(9) & "}", txtJyuNoFr.Text.Trim)          ' 受注FROM
-            m_Joken.JyuNoTo = String.Format("{0, " & CStr(9) & "}", txtJyuNoTo.Text.Trim)          ' 受注TO
-            m_Joken.KensyuNoFr = txtKensyuNoFr.Text.Trim        ' 検収FROM
-            m_Joken.KensyuNoTo = txtKensyuNoTo.Text.Trim        ' 検収TO
+            MDL_DL11_001.m_Joken.JyuNoFr = String.Format("{0, " & CStr(9) & "}", txtJyuNoFr.Text.Trim)          ' 受注FROM
+            MDL_DL11_001.m_Joken.JyuNoTo = String.Format("{0, " & CStr(9) & "}", txtJyuNoTo.Text.Trim)          ' 受注TO
+            MDL_DL11_001.m_Joken.KensyuNoFr = txtKensyuNoFr.Text.Trim        ' 検収FROM
+            MDL_DL11_001.m_Joken.KensyuNoTo = txtKensyuNoTo.Text.Trim        ' 検収TO
             ' This raises when nothing is selected, and the catch reports it.
-            m_Joken.JigyouCd = CStr(cboJigyou.SelectedItem.Tag).Trim ' 事業所
+            MDL_DL11_001.m_Joken.JigyouCd = CStr(cboJigyou.SelectedItem.Tag).Trim ' 事業所
 
-            If m_frmSyori IsNot Nothing Then
-                m_frmSyori.SetBarValue(1, 0, 0)
+            If MDL_DL11_001.m_frmSyori IsNot Nothing Then
+                MDL_DL11_001.m_frmSyori.SetBarValue(1, 0, 0)
             End If
 
             'データの読込み
-            If GetData_Denpyo(msg) < 0 Then
+            If MDL_DL11_001.GetData_Denpyo(msg) < 0 Then
                 Exit Try
             End If
 
-            If m_frmSyori IsNot Nothing Then
-                m_frmSyori.CountUp(0)                       '状態表示更新
+            If MDL_DL11_001.m_frmSyori IsNot Nothing Then
+                MDL_DL11_001.m_frmSyori.CountUp(0)                       '状態表示更新
                 Application.DoEvents()                      'イベント処理
 
                 ' Cancel leaves ReadData at -255, so the search stops after the message.
-                If m_frmSyori.CancelClicked = True Then     '中止の場合
+                If MDL_DL11_001.m_frmSyori.CancelClicked = True Then     '中止の場合
                     msg = "処理を中止しました。"
                     Exit Try
                 End If
@@ -688,7 +688,7 @@ Public Class FRM_DL11_001
 
                 ' ShowData is called only with one or more rows. With zero rows, the style
                 ' range below would end at row -1.
-                .RowCount = m_dtDenpyo.Rows.Count
+                .RowCount = MDL_DL11_001.m_dtDenpyo.Rows.Count
                 With .Cells(0, 0, .RowCount - 1, .ColumnCount - 1)
                     .StyleName = C_STYLENAME_TEXT
                 End With
@@ -697,8 +697,8 @@ Public Class FRM_DL11_001
                 .Cells(0, enmCol.KensyuNo, .RowCount - 1, enmCol.KensyuNo).StyleName = C_STYLENAME_TEXT_RIGHT
 
                 Dim dr As DataRow
-                For i As Integer = 0 To m_dtDenpyo.Rows.Count - 1
-                    dr = m_dtDenpyo.Rows(i)
+                For i As Integer = 0 To MDL_DL11_001.m_dtDenpyo.Rows.Count - 1
+                    dr = MDL_DL11_001.m_dtDenpyo.Rows(i)
                     .Cells(i, enmCol.DenYmd).Text = Com06_DayFmt(dr("DEN_YMD").ToString)                            '売上日
                     ' A slip number of zero is left blank. A DBNull value makes CInt raise,
                     ' and the catch reports it.
@@ -719,12 +719,12 @@ Public Class FRM_DL11_001
                     .Cells(i, enmCol.TanNm).Text = dr("TAN_RM").ToString                                            '営業担当者名
                     .Cells(i, enmCol.InpmanRm).Text = dr("INPMAN_RM").ToString                                      '入力担当者名
 
-                    If m_frmSyori IsNot Nothing Then
+                    If MDL_DL11_001.m_frmSyori IsNot Nothing Then
                         ' Counter 1 counts detail rows, while ReadData uses counter 0.
-                        m_frmSyori.CountUp(1)               '状態表示更新    1:明細件数分集計
+                        MDL_DL11_001.m_frmSyori.CountUp(1)               '状態表示更新    1:明細件数分集計
                         Application.DoEvents()              'イベント処理
 
-                        If m_frmSyori.CancelClicked = True Then     '中止の場合
+                        If MDL_DL11_001.m_frmSyori.CancelClicked = True Then     '中止の場合
                             msg = "処理を中止しました。"
                             Exit Try
                         End If
@@ -879,7 +879,7 @@ Public Class FRM_DL11_001
             End If
 
             '毎回新規印刷状態にする
-            m_dtPrintOn = m_dtDenpyo.Clone
+            MDL_DL11_001.m_dtPrintOn = MDL_DL11_001.m_dtDenpyo.Clone
 
             ' Grid row k is taken as row k of m_dtDenpyo. This holds only because ShowData
             ' fills grid row i from table row i in the same order. Sorting or filtering the
@@ -888,17 +888,17 @@ Public Class FRM_DL11_001
             For i As Integer = 0 To selection.Length - 1
                 For j As Integer = 0 To selection(i).RowCount - 1
                     Dim k As Integer = selection(i).Row + j
-                    m_dtPrintOn.ImportRow(m_dtDenpyo.Rows(k))
+                    MDL_DL11_001.m_dtPrintOn.ImportRow(MDL_DL11_001.m_dtDenpyo.Rows(k))
                 Next
             Next
 
             'データの読込み
-            If GetData_Meisai(msg) < 0 Then
+            If MDL_DL11_001.GetData_Meisai(msg) < 0 Then
                 Exit Sub
             End If
 
             ' An empty detail table makes Rows(0) raise, and the catch reports it.
-            FK01_WriteOpeLog("ｱｯﾌﾟﾛｰﾄﾞ", "1行目の売上No: " + CStr(m_dtMeisai.Rows(0)("DEN_NO")).Trim & ", 指定伝票件数: " & CStr(m_dtPrintOn.Rows.Count))
+            FK01_WriteOpeLog("ｱｯﾌﾟﾛｰﾄﾞ", "1行目の売上No: " + CStr(MDL_DL11_001.m_dtMeisai.Rows(0)("DEN_NO")).Trim & ", 指定伝票件数: " & CStr(MDL_DL11_001.m_dtPrintOn.Rows.Count))
 
             iSeqCount = 0
 
@@ -917,14 +917,14 @@ Public Class FRM_DL11_001
             msg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod.ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
         Finally
             Try
-                If m_frmSyori IsNot Nothing Then
+                If MDL_DL11_001.m_frmSyori IsNot Nothing Then
                     If m_sokuden = False Then
                         'メニューが一番上に来た時にフォーカスがセットされている
                         'コントロールにフォーカスをセット
                         Call FK01_FncToTopGamen(Me.Handle, "")
                     End If
-                    m_frmSyori.Close()
-                    m_frmSyori = Nothing
+                    MDL_DL11_001.m_frmSyori.Close()
+                    MDL_DL11_001.m_frmSyori = Nothing
                 End If
             Catch ex As Exception
             End Try
@@ -960,17 +960,17 @@ Public Class FRM_DL11_001
                 Exit Sub
             End If
             '毎回新規印刷状態にする
-            m_dtPrintOn = m_dtDenpyo.Clone
+            MDL_DL11_001.m_dtPrintOn = MDL_DL11_001.m_dtDenpyo.Clone
 
             For i As Integer = 0 To selection.Length - 1
                 For j As Integer = 0 To selection(i).RowCount - 1
                     Dim k As Integer = selection(i).Row + j
-                    m_dtPrintOn.ImportRow(m_dtDenpyo.Rows(k))
+                    MDL_DL11_001.m_dtPrintOn.ImportRow(MDL_DL11_001.m_dtDenpyo.Rows(k))
                 Next
             Next
 
             Dim frm As FRM_FK31_001 = New FRM_FK31_001(FRM_FK31_001.genmFK31_target.Nouhin)
-            frm.m_FK31_dt = m_dtPrintOn
+            frm.m_FK31_dt = MDL_DL11_001.m_dtPrintOn
             frm.ShowDialog(Me)
 
 
@@ -980,14 +980,14 @@ Public Class FRM_DL11_001
             msg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod.ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
         Finally
             Try
-                If m_frmSyori IsNot Nothing Then
+                If MDL_DL11_001.m_frmSyori IsNot Nothing Then
                     If m_sokuden = False Then
                         'メニューが一番上に来た時にフォーカスがセットされている
                         'コントロールにフォーカスをセット
                         Call FK01_FncToTopGamen(Me.Handle, "")
                     End If
-                    m_frmSyori.Close()
-                    m_frmSyori = Nothing
+                    MDL_DL11_001.m_frmSyori.Close()
+                    MDL_DL11_001.m_frmSyori = Nothing
                 End If
             Catch ex As Exception
             End Try
@@ -1025,18 +1025,18 @@ Public Class FRM_DL11_001
             Me.Cursor = Cursors.WaitCursor  'カーソルを砂時計
 
             '毎回新規印刷状態にする
-            m_dtPrintOn = m_dtDenpyo.Clone
+            MDL_DL11_001.m_dtPrintOn = MDL_DL11_001.m_dtDenpyo.Clone
 
             For i As Integer = 0 To selection.Length - 1
                 For j As Integer = 0 To selection(i).RowCount - 1
                     Dim k As Integer = selection(i).Row + j
-                    m_dtPrintOn.ImportRow(m_dtDenpyo.Rows(k))
+                    MDL_DL11_001.m_dtPrintOn.ImportRow(MDL_DL11_001.m_dtDenpyo.Rows(k))
                 Next
             Next
 
             ' This assumes at least one selected row. Selection ranges always have one or more
             ' rows.
-            FK01_WriteOpeLog("発行", "1行目の売上No: " + CStr(CInt(m_dtPrintOn.Rows(0)("DEN_NO"))) & ", 指定伝票件数: " & CStr(m_dtPrintOn.Rows.Count))
+            FK01_WriteOpeLog("発行", "1行目の売上No: " + CStr(CInt(MDL_DL11_001.m_dtPrintOn.Rows(0)("DEN_NO"))) & ", 指定伝票件数: " & CStr(MDL_DL11_001.m_dtPrintOn.Rows.Count))
 
             ' chkPreview decides whether a preview is shown before printing.
             If PrintJikko_DL11(Me, 0, 0, chkPreview.Checked, msg) < 0 Then
@@ -1052,14 +1052,14 @@ Public Class FRM_DL11_001
             FK01_SetDefaultPrinter(FK01.gstrDefaultPrinterNm)
 
             Try
-                If m_frmSyori IsNot Nothing Then
+                If MDL_DL11_001.m_frmSyori IsNot Nothing Then
                     If m_sokuden = False Then
                         'メニューが一番上に来た時にフォーカスがセットされている
                         'コントロールにフォーカスをセット
                         Call FK01_FncToTopGamen(Me.Handle, "")
                     End If
-                    m_frmSyori.Close()
-                    m_frmSyori = Nothing
+                    MDL_DL11_001.m_frmSyori.Close()
+                    MDL_DL11_001.m_frmSyori = Nothing
                 End If
             Catch ex As Exception
             End Try

@@ -587,11 +587,11 @@ Public Class FRM_DL15_001
         Try
             Select Case True
                 Case Me.rdoHakkoAll.Checked
-                    MDL_DL15_001.m_Joken.HakkoKbn = enmHakkoKbn.All
+                    MDL_DL15_001.m_Joken.HakkoKbn = MDL_DL15_001.enmHakkoKbn.All
                 Case Me.rdoHakkoYet.Checked
-                    MDL_DL15_001.m_Joken.HakkoKbn = enmHakkoKbn.Yet
+                    MDL_DL15_001.m_Joken.HakkoKbn = MDL_DL15_001.enmHakkoKbn.Yet
                 Case Me.rdoHakkoAlready.Checked
-                    MDL_DL15_001.m_Joken.HakkoKbn = enmHakkoKbn.Already
+                    MDL_DL15_001.m_Joken.HakkoKbn = MDL_DL15_001.enmHakkoKbn.Already
             End Select
 
             MDL_DL15_001.m_Joken.DenYmdFr = Me.txtDenYmdFr.Text.Trim

@@ -310,9 +310,9 @@ Public Class FRM_DL15_002
 
                 '数量印字（小数点全ゼロの場合）
                 Select Case .SurInjiDecZero
-                    Case enmInjiDecimalZero.Zero
+                    Case MDL_DL15_001.enmInjiDecimalZero.Zero
                         radSurDecInjiZero.Checked = True
-                    Case enmInjiDecimalZero.Space
+                    Case MDL_DL15_001.enmInjiDecimalZero.Space
                         radSurDecInjiSpace.Checked = True
                     ' Any value other than Zero or Space shows as the right-aligned option, and
                     ' SetJoken then saves it as Nasi.
@@ -322,9 +322,9 @@ Public Class FRM_DL15_002
 
                 '単価印字（小数点全ゼロの場合）
                 Select Case .TankaInjiDecZero
-                    Case enmInjiDecimalZero.Zero
+                    Case MDL_DL15_001.enmInjiDecimalZero.Zero
                         radTankaDecInjiZero.Checked = True
-                    Case enmInjiDecimalZero.Space
+                    Case MDL_DL15_001.enmInjiDecimalZero.Space
                         radTankaDecInjiSpace.Checked = True
                     Case Else
                         radTankaDecInjiNasi.Checked = True
@@ -397,21 +397,21 @@ Public Class FRM_DL15_002
                 '数量印字（小数点全ゼロの場合）
                 Select Case True
                     Case radSurDecInjiZero.Checked
-                        .SurInjiDecZero = enmInjiDecimalZero.Zero
+                        .SurInjiDecZero = MDL_DL15_001.enmInjiDecimalZero.Zero
                     Case radSurDecInjiSpace.Checked
-                        .SurInjiDecZero = enmInjiDecimalZero.Space
+                        .SurInjiDecZero = MDL_DL15_001.enmInjiDecimalZero.Space
                     Case Else
-                        .SurInjiDecZero = enmInjiDecimalZero.Nasi
+                        .SurInjiDecZero = MDL_DL15_001.enmInjiDecimalZero.Nasi
                 End Select
 
                 '単価印字（小数点全ゼロの場合）
                 Select Case True
                     Case radTankaDecInjiZero.Checked
-                        .TankaInjiDecZero = enmInjiDecimalZero.Zero
+                        .TankaInjiDecZero = MDL_DL15_001.enmInjiDecimalZero.Zero
                     Case radTankaDecInjiSpace.Checked
-                        .TankaInjiDecZero = enmInjiDecimalZero.Space
+                        .TankaInjiDecZero = MDL_DL15_001.enmInjiDecimalZero.Space
                     Case Else
-                        .TankaInjiDecZero = enmInjiDecimalZero.Nasi
+                        .TankaInjiDecZero = MDL_DL15_001.enmInjiDecimalZero.Nasi
                 End Select
 
                 '即伝検収報告書(正)

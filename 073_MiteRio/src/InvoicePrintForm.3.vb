@@ -439,7 +439,7 @@ Partial Public Class InvoicePrintForm
             End Select
 
             m_Joken.HakkoYmd = Me.txtHakkoYmd.Text.Replace("/", "")     '発行日
-            m_Joken.Sort = If(chkSortKana.Checked, enmFk26Sort.Kana, enmFk26Sort.Code)
+            m_Joken.Sort = If(chkSortKana.Checked, enmFk26Sort.SeqskKm, enmFk26Sort.SeqskCd)
             m_Joken.SeqskCdFr = Me.BillingCodeFromBox.Text.Trim      '請求先コード FROM
             ' The search covers only the single code typed in the From box. The To box's text is
             ' never read here, so the range is From to From.
@@ -543,7 +543,7 @@ Partial Public Class InvoicePrintForm
                 .Cells(0, 10, .RowCount - 1, 10).StyleName = C_STYLENAME_TEXT_CENTER      '   請求締日
 
                 '順番表示
-                If m_Joken.Sort = enmFk26Sort.Code Then
+                If m_Joken.Sort = enmFk26Sort.SeqskCd Then
                     .Columns(1).Visible = False
                     .Columns(0).Visible = True
                 Else
@@ -704,7 +704,7 @@ Partial Public Class InvoicePrintForm
             Dim rowSEIQ As DataRow = gdtFK26_Seqsk.Rows(W_ROW)
 
             'フォームのインスタンスを作成する
-            Dim objFrmFK26_SEIQ As New BillingDetailForm(rowSEIQ)
+            Dim objFrmFK26_SEIQ As New FRM_FK26_SEIQ(rowSEIQ)
             '全面を表示する
             objFrmFK26_SEIQ.Show()
         Catch ex As Exception

@@ -468,7 +468,7 @@ CheckZenkaiPritner_END:
                 End If
                 .Pdf.EmbedFonts = New String() {"メイリオ", "ＭＳ 明朝", "ＭＳ Ｐゴシック"}
                 Dim seqsyoKanriDr() As DataRow
-                If m_Joken.Sort = Com07_SortKbn.SeqCd Then
+                If m_Joken.Sort = enmFk26Sort.SeqskCd Then
                     ' The sort order decides which rows are adjacent, and the group test below
                     ' compares each row only with the one before it.
                     seqsyoKanriDr = m_dtPrintOn.Select("", "SEQSK_CD ASC")

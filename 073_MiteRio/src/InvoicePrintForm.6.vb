@@ -2,7 +2,7 @@ Option Explicit On
 Option Strict On
 
 Imports AdvanceSoftware.VBReport
-Imports BillingDataModule
+Imports MiteRio.MDL_FK26_SEIQ
 
 Partial Public Class InvoicePrintForm
     Inherits FRM_COM01_001
@@ -412,7 +412,7 @@ Bye:
                         ' default value when nothing matches.
                         If i = 0 OrElse Not CStr(PI_drUriMei(i - 1).Item("HIN_SUM_KEY")).Trim = CStr(drUri.Item("HIN_SUM_KEY")).Trim Then
                             Dim targetHinSumKey As String : targetHinSumKey = CStr(drUri.Item("HIN_SUM_KEY")).Trim
-                            typKasiInfo = PI_HinKasiList.Find(Function(p As typFk26HinKasiInfo) p.HinSum Like targetHinSumKey & "*")
+                            typKasiInfo = PI_HinKasiList.Find(Function(p As typFk26HinKasiInfo) p.HinSumKey Like targetHinSumKey & "*")
                         End If
 
                     End If

@@ -366,7 +366,7 @@ Partial Public Class InvoicePrintForm
 
         Try
             '現場毎税区分構成（出力する消費税率毎に消費税額を集計するために消費税率の配列を作成）
-            If m_SeiqNow.tokskTaxProcFl = CL_KBN_TKS_TAX_DFL.KBN_TKS_TAX_DFL_MNY0_UNT0 AndAlso _
+            If m_SeiqNow.tokskTaxProcFl = genmTaxProcFl.Seqsk AndAlso _
                     m_SeiqNow.tokskTaxGenbaBetu = FKDef.genmTaxGenbaBetu.chkOn Then
 
                 ' Both sales rows and tax rows for this invoice party, customer and site feed the
@@ -397,7 +397,7 @@ Partial Public Class InvoicePrintForm
                     End If
                 End If
 
-                If m_SeiqNow.tokskTaxProcFl = CL_KBN_TKS_TAX_DFL.KBN_TKS_TAX_DFL_MNY0_UNT0 AndAlso _
+                If m_SeiqNow.tokskTaxProcFl = genmTaxProcFl.Seqsk AndAlso _
                         m_SeiqNow.tokskTaxGenbaBetu = FKDef.genmTaxGenbaBetu.chkOn Then
 
                     ' Sorted by tax class code and then by rate. Each entry gets its own total row

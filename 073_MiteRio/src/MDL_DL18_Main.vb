@@ -17,7 +17,7 @@ Module MDL_DL18_Main
     Public Const C_DOCUMENT_TITLE_SEI As String = "請求書"                      '正のドキュメントタイトル
 
     Public Const C_URIINP_PGID As String = "D11"
-    Public Const C_URIINP_EXENAME As String = "SeldaFen_D11.exe"
+    Public Const C_URIINP_EXENAME As String = "FkHb_D11.exe"
     Public m_nKyokaKbn_UriInp As Integer
     Public m_exePath_UriInp As String
 

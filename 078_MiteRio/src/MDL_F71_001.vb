@@ -737,7 +737,7 @@ Public Module MDL_F71_001
             l_bolNendoHenko = PI_JyuDen.M32_KNG_HSU_FL
 
             Dim l_bd As CLS_D11_Uri.gtypUriBd
-            Dim l_typSearchHin As New FK02.gtypFK02_SearchCondHin
+            Dim l_typSearchHin As New FK02.gtypSearchCondHin
             FK02.FK02_Search_Hin(PI_JyuMei.HIN_CD, False, l_typSearchHin, FK02.FK02Siyokbn.SiyoAll)
             l_bd = New CLS_D11_Uri.gtypUriBd
             l_bd.Initialize()

@@ -1,6 +1,7 @@
-Module MDL_F71_Main
+Module MDL_Main
     Public Const C_MSGBOX_TITLE As String = "会社決算処理"
     Public Const C_PG_ID As String = "F71"
+    Public m_frmSyori As FRM_COM09_001
 
     Sub Main()
         Dim strMsg As String = ""

@@ -5,6 +5,13 @@ Module MDL_LG01_Main
     Public m_Joken As RentalForecastModule.Joken
     Public m_frmSyori As FRM_COM09_001
 
+    Public m_colorJyuZan As Color = Color.Blue
+    Public m_colorSyukkaOkure As Color = Color.DarkOrange
+    Public m_colorSyukka As Color = Color.MediumVioletRed
+    Public m_colorOkure As Color = Color.Red
+    Public m_colorRental As Color = Color.FromArgb(255, 219, 237)
+    Public m_colorSeibi As Color = Color.FromArgb(181, 209, 245)
+
     Sub Main()
         Dim strMsg As String = ""
         Application.EnableVisualStyles()

@@ -146,7 +146,7 @@ Partial Module CellDefinitions
     ''' </summary>
     Public Function GetGokeiData(ByRef PO_ds As DataSet, ByRef PO_ErrMsg As String) As Integer
 
-        Dim udtErr As DbDefinitions.Com01Err
+        Dim udtErr As Com01Def.Com01Err
         Dim IntRc As Integer
 
         GetGokeiData = -255

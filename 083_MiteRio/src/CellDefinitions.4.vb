@@ -62,7 +62,7 @@ Partial Module CellDefinitions
                         If wDrCf("KEY" & wIntA & "_CD").ToString.Trim = "" Then
                             wDrCf("KEY" & wIntA & "_CD") = " "
                         Else
-                            wDrCf("KEY" & wIntA & "_CD") = DateFormatHelper.Com06_DayFmt(DateFormatHelper.Com06_99toDD(wDrCf("KEY" & wIntA & "_CD").ToString))
+                            wDrCf("KEY" & wIntA & "_CD") = Com06.Com06_DayFmt(Com06.Com06_99toDD(wDrCf("KEY" & wIntA & "_CD").ToString))
                         End If
 
                     ElseIf m_Joken.Key(wIntA) = "売上年月" Then
@@ -252,7 +252,7 @@ Partial Module CellDefinitions
                         If wDrCf("KEY" & wIntA & "_CD").ToString.Trim = "" Then
                             wDrCf("KEY" & wIntA & "_CD") = " "
                         Else
-                            wDrCf("KEY" & wIntA & "_CD") = DateFormatHelper.Com06_DayFmt(DateFormatHelper.Com06_99toDD(wDrCf("KEY" & wIntA & "_CD").ToString))
+                            wDrCf("KEY" & wIntA & "_CD") = Com06.Com06_DayFmt(Com06.Com06_99toDD(wDrCf("KEY" & wIntA & "_CD").ToString))
                         End If
 
                     ElseIf m_Joken.Key(wIntA) = "売上年月" Then
@@ -378,8 +378,8 @@ Partial Module CellDefinitions
         If PI_Zeioff = 0 Then
             CalcArariRituStr = ""
         Else
-            CalcArariRituStr = CStr(RoundingHelper.COM07_RoundDecimal( _
-                                                CDbl(((PI_Zeioff - PI_Genka) / PI_Zeioff) * 100), 0, RoundingHelper.Com07_RoundKbn.Down, False)) _
+            CalcArariRituStr = CStr(Com07.COM07_RoundDecimal( _
+                                                CDbl(((PI_Zeioff - PI_Genka) / PI_Zeioff) * 100), 0, Com07.Com07_RoundKbn.Down, False)) _
                                                             & "%"
         End If
 

@@ -21,7 +21,7 @@ Partial Module CellDefinitions
         SaveUserJoken = -255
 
         Dim sql As New StringBuilder()
-        Dim ret As DbDefinitions.Com01Err
+        Dim ret As Com01Def.Com01Err
         Dim iReCnt As Integer
         Dim iRet As Integer
 
@@ -481,7 +481,7 @@ Partial Module CellDefinitions
                 ' Only a successful update with a row count other than one leads to an INSERT. An
                 ' update that fails goes to the ElseIf branch and reports the update message
                 ' instead.
-                If ret = DbDefinitions.Com01Err.Ok And iReCnt <> 1 Then
+                If ret = Com01Def.Com01Err.Ok And iReCnt <> 1 Then
                     sql.Length = 0
                     sql.AppendLine("INSERT INTO C15_UNYO ")
                     sql.AppendLine("(")
@@ -504,11 +504,11 @@ Partial Module CellDefinitions
                     sql.AppendLine("'" & gstrInpMan & "' ")
                     sql.AppendLine(")")
                     ret = gcnnMain.RunSql(sql.ToString, 0)
-                    If ret <> DbDefinitions.Com01Err.Ok Then
+                    If ret <> Com01Def.Com01Err.Ok Then
                         PO_ErrMsg = "運用設定マスタの追加に失敗しました。"
                         Exit Try
                     End If
-                ElseIf ret <> DbDefinitions.Com01Err.Ok Then
+                ElseIf ret <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "運用設定マスタの更新に失敗しました。"
                     Exit Try
                 End If

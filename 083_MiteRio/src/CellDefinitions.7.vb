@@ -34,15 +34,15 @@ Partial Module CellDefinitions
                     ' fieldNm is the name the value is read back under.
                     .fieldSQL = "(CASE H.GENKAKE_FL "
                     ' The enum value goes into the SQL as an integer literal, so renumbering
-                    ' Keta_GenkakeFl changes which rows show 現金. Every other value, including
+                    ' enmJokenTorihiki changes which rows show 現金. Every other value, including
                     ' NULL, shows 掛.
-                    .fieldSQL += "WHEN " & CInt(Keta_GenkakeFl.Genkin) & " THEN '現金' "
+                    .fieldSQL += "WHEN " & CInt(enmJokenTorihiki.Cash) & " THEN '現金' "
                     .fieldSQL += "ELSE '掛' END) AS  GENKAKE_NM"
                     .fieldNm = "GENKAKE_NM"
                     .cellWidth = 80
                 Case "締切形式"
                     .fieldSQL = "(CASE H.SIME_TYPE "
-                    .fieldSQL += " WHEN " & CInt(Keta_SimeType.Todo) & " THEN '都度' "
+                    .fieldSQL += " WHEN " & CInt(genmSimeType.Tudo) & " THEN '都度' "
                     .fieldSQL += " ELSE '月締' END) AS SIME_TYPE_NM"
                     .fieldNm = "SIME_TYPE_NM"
                     .cellWidth = 100

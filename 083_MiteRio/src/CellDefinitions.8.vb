@@ -619,9 +619,9 @@ Partial Module CellDefinitions
             WW_Col = ""
             ' Columns come from the export catalog in its array order, and each SqlColNm is copied
             ' into the SELECT list as written.
-            For I = 0 To VB.UBound(ExportColumnCatalog.gusrFK12_ColSelect)
+            For I = 0 To VB.UBound(FK12.gusrFK12_ColSelect)
                 If WW_Col <> "" Then WW_Col &= ", "
-                WW_Col &= ExportColumnCatalog.gusrFK12_ColSelect(I).SqlColNm
+                WW_Col &= FK12.gusrFK12_ColSelect(I).SqlColNm
             Next
 
             ' The unsettled-amount work table is built only when a selected column refers to
@@ -658,7 +658,7 @@ Partial Module CellDefinitions
                               " JH.JDATA_NO = B.JDATA_NO AND " &
                               "JH.KAISYA_CD = '" & WW_KaiCd & "' ")
             WW_SQL.AppendLine("LEFT JOIN D07_JYU_BD AS JB ON " &
-                              " JB.GYO_SYU_FL = " & MOJI_SHUBETSU.SHOHIN & "AND " &
+                              " JB.GYO_SYU_FL = " & genmGyoSyuFl.Meisai & "AND " &
                               " JB.JDATA_NO = B.JDATA_NO AND JB.JMEI_SEQ = B.JMEI_SEQ AND " &
                               "JB.KAISYA_CD = '" & WW_KaiCd & "' ")
             ' INNER JOIN: a sales header whose customer has no M32_TOKSK row for this company is
@@ -672,7 +672,7 @@ Partial Module CellDefinitions
                               "GE.GENBA_CD = H.GENBA_CD AND " &
                               "GE.KAISYA_CD = '" & WW_KaiCd & "' ")
             WW_SQL.AppendLine("LEFT JOIN M37_HAIHEN AS HaitKB ON " &
-                              " HaitKB.HAIHEN_FL =  " & MOJI_SHUBETSU.SHOHIN & " AND " &
+                              " HaitKB.HAIHEN_FL =  " & genmKB_HAIHEN.Haisya & " AND " &
                               " HaitKB.HAIHEN_CD = B.HAIT_KBN AND " &
                               "HaitKB.KAISYA_CD = '" & WW_KaiCd & "' ")
             ' The same rule applies to C06_DENKU: a detail line whose DENKU_CD has no master row

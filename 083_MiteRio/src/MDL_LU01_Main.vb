@@ -1,4 +1,4 @@
-Option Strict Off
+﻿Option Strict Off
 Option Explicit On
 
 Imports VBReport.Document
@@ -40,6 +40,21 @@ Module MDL_LU01_Main
     Public Const MC_DSN_GOU_PAGEROW As Integer = 58
 
     Private m_mutex As Threading.Mutex
+
+    Public Enum Keta_TaxProcFl
+        Seikyu = 0
+        Denpyo = 1
+    End Enum
+
+    Public Enum Keta_HosyoSeiqFl
+        SYUKO = 0
+        NYUKO = 1
+    End Enum
+
+    ''' <summary>既定の条件名か</summary>
+    Public Function CheckIsDefaultJoken(ByVal PI_JokenNm As String, ByVal PI_Default As List(Of String)) As Boolean
+        Return PI_Default.Contains(PI_JokenNm)
+    End Function
 
 
     Public Structure typKinouInfo

@@ -110,31 +110,31 @@ Partial Public Class SalesDetailForm
             PO_ErrMsg = ""
             Using sw As New System.IO.StreamWriter(FK01.gstrMyTmpDirNm & "\\wk_売上明細表ExpFmt.txt", False, System.Text.Encoding.GetEncoding("shift_jis"))
                 'ヘッダー部
-                sw.WriteLine(ExportColumnCatalog.gstrFK12_ExportFileNm)
+                sw.WriteLine(FK12.gstrFK12_ExportFileNm)
                 ' The count line must equal the number of tab fields written in the two lines
                 ' below.
-                sw.WriteLine(UBound(ExportColumnCatalog.gusrFK12_ColSelect) + 1)   '項目数
+                sw.WriteLine(UBound(FK12.gusrFK12_ColSelect) + 1)   '項目数
                 Dim strSlcCol As String = ""     '選択項目情報
                 Dim strKs As String = ""        '小数点位置情報
-                For r = 0 To UBound(ExportColumnCatalog.gusrFK12_ColSelect)
+                For r = 0 To UBound(FK12.gusrFK12_ColSelect)
                     If r <> 0 Then
                         strSlcCol &= vbTab
                         strKs &= vbTab
                     End If
-                    Select Case ExportColumnCatalog.gusrFK12_ColSelect(r).XlsDataType
-                        Case ExportColumnCatalog.enmExpExcelFormat.xlGeneral
-                            strSlcCol &= ExportColumnCatalog.enmExpExcelFormat.xlGeneral
+                    Select Case FK12.gusrFK12_ColSelect(r).XlsDataType
+                        Case FK12.enmExpExcelFormat.xlGeneral
+                            strSlcCol &= FK12.enmExpExcelFormat.xlGeneral
                         Case Else
                             ' Every type other than xlGeneral is written as 2, so the format file
                             ' keeps only two kinds.
                             strSlcCol &= 2
                     End Select
-                    If ExportColumnCatalog.gusrFK12_ColSelect(r).SyosuKeta = 0 Then
+                    If FK12.gusrFK12_ColSelect(r).SyosuKeta = 0 Then
                         ' Zero decimal places are written as an empty field, so a field is never
                         ' "0".
                         strKs &= ""
                     Else
-                        strKs &= ExportColumnCatalog.gusrFK12_ColSelect(r).SyosuKeta
+                        strKs &= FK12.gusrFK12_ColSelect(r).SyosuKeta
                     End If
                 Next
 
@@ -165,9 +165,9 @@ Partial Public Class SalesDetailForm
             PO_ErrMsg = ""
             Using sw As New System.IO.StreamWriter(FK01.gstrMyTmpDirNm & "\\wk_売上明細表ExpData.txt", False, System.Text.Encoding.GetEncoding("shift_jis"))
                 strRtn = ""
-                For j = 0 To UBound(ExportColumnCatalog.gusrFK12_ColSelect)
+                For j = 0 To UBound(FK12.gusrFK12_ColSelect)
                     If j <> 0 Then strRtn &= vbTab
-                    strRtn &= ExportColumnCatalog.gusrFK12_ColSelect(j).JpnColNm
+                    strRtn &= FK12.gusrFK12_ColSelect(j).JpnColNm
                 Next
                 sw.WriteLine(strRtn)
 
@@ -176,21 +176,21 @@ Partial Public Class SalesDetailForm
                 '*** データ出力処理 ***
                 For i = 0 To dt.Rows.Count - 1
                     strRtn = ""
-                    For j = 0 To UBound(ExportColumnCatalog.gusrFK12_ColSelect)
+                    For j = 0 To UBound(FK12.gusrFK12_ColSelect)
                         If j <> 0 Then strRtn &= vbTab
                         ' Selected column j is read from table column j + 2, so the query must put
                         ' the first selected column third and keep the selection order.
                         _DtCol = j + 2
                         '数値・数値文字の場合のみフォーマットを適用する
-                        If ExportColumnCatalog.gusrFK12_ColSelect(j).XlsDataType = ExportColumnCatalog.enmExpExcelFormat.xlGeneral And ExportColumnCatalog.gusrFK12_ColSelect(j).FormatStr <> "" Then
+                        If FK12.gusrFK12_ColSelect(j).XlsDataType = FK12.enmExpExcelFormat.xlGeneral And FK12.gusrFK12_ColSelect(j).FormatStr <> "" Then
                             If dt.Rows(i).IsNull(_DtCol) = False Then
-                                strRtn &= Format(dt.Rows(i).Item(_DtCol), ExportColumnCatalog.gusrFK12_ColSelect(j).FormatStr)
+                                strRtn &= Format(dt.Rows(i).Item(_DtCol), FK12.gusrFK12_ColSelect(j).FormatStr)
                             Else
                                 ' A null numeric value is written as a formatted zero, not as a
                                 ' blank field.
-                                strRtn &= Format(0, ExportColumnCatalog.gusrFK12_ColSelect(j).FormatStr)
+                                strRtn &= Format(0, FK12.gusrFK12_ColSelect(j).FormatStr)
                             End If
-                        ElseIf ExportColumnCatalog.gusrFK12_ColSelect(j).SaveColNm = "SIME_YMD" Then
+                        ElseIf FK12.gusrFK12_ColSelect(j).SaveColNm = "SIME_YMD" Then
                             '締日 99
                             strRtn &= Com06_99toDD(dt.Rows(i).Item(_DtCol))
                         Else
@@ -198,8 +198,8 @@ Partial Public Class SalesDetailForm
                                 ' Line breaks become spaces so each record stays on one output
                                 ' line.
                                 Dim str As String = Replace(dt.Rows(i).Item(_DtCol), vbNewLine, " ")
-                                Select Case ExportColumnCatalog.gusrFK12_ColSelect(j).XlsDataType
-                                    Case ExportColumnCatalog.enmExpExcelFormat.xl99ToDD
+                                Select Case FK12.gusrFK12_ColSelect(j).XlsDataType
+                                    Case FK12.enmExpExcelFormat.xl99ToDD
                                         strRtn &= Com06_DayFmt(Com06_99toDD(str))
                                     ' Data types 3 and 4 pass through the day formatter without
                                     ' the 99 conversion.

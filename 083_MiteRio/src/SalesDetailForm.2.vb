@@ -51,7 +51,7 @@ Partial Public Class SalesDetailForm
             pnl1.Dock = DockStyle.Fill
 
             ''○画面初期サイズ取得
-            If IniFileHelper.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", wkData) = 0 And wkData <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", wkData) = 0 And wkData <> "" Then
 
                 'ウィンドウサイズで表示
                 If wkData = CStr(FormWindowState.Maximized) Then
@@ -59,18 +59,18 @@ Partial Public Class SalesDetailForm
                     Me.WindowState = FormWindowState.Maximized
                 ElseIf wkData <> CStr(FormWindowState.Normal) Then
                     '初期寸法取得
-                    If IniFileHelper.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", wkData) = 0 And wkData <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", wkData) = 0 And wkData <> "" Then
                         ' CInt throws on a non-numeric setting, and the Catch below turns that
                         ' into an abort message.
                         Me.Width = CInt(wkData)
                     End If
-                    If IniFileHelper.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", wkData) = 0 And wkData <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", wkData) = 0 And wkData <> "" Then
                         Me.Height = CInt(wkData)
                     End If
-                    If IniFileHelper.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", wkData) = 0 And wkData <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", wkData) = 0 And wkData <> "" Then
                         Me.Top = CInt(wkData)
                     End If
-                    If IniFileHelper.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", wkData) = 0 And wkData <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", wkData) = 0 And wkData <> "" Then
                         Me.Left = CInt(wkData)
                     End If
                 End If
@@ -78,7 +78,7 @@ Partial Public Class SalesDetailForm
             End If
 
             'プレビュー有無(設定ファイルから)
-            If IniFileHelper.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", wkData) = 0 And wkData = "0" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", wkData) = 0 And wkData = "0" Then
                 chkPreview.Checked = False
             Else
                 chkPreview.Checked = True
@@ -104,7 +104,7 @@ Partial Public Class SalesDetailForm
             ''○起動許可チェック
             If FK01.FK01_GetKengen(C_URIINP_PGID, FK01.gstrInpMan, m_nKyokaKbn_UriInp, msg) <> 0 Then Exit Sub
 
-            IniFileHelper.Com05_PathBuild(FK01.gstrExeDirNm, C_URIINP_EXENAME, m_exePath_UriInp)
+            Com05.Com05_PathBuild(FK01.gstrExeDirNm, C_URIINP_EXENAME, m_exePath_UriInp)
 
             'ソート指定コンボボックスの設定
             CellDefinitions.SetSortCombo(cboKey1, cboKey2, cboKey3)
@@ -131,7 +131,7 @@ Partial Public Class SalesDetailForm
             ' calendar is. The result is yyyyMM01, the first day of the current month.
             txtDenYmdFr.Text = Now.ToString("yyyyMM", Globalization.DateTimeFormatInfo.InvariantInfo) & "01"
             ' The day part 99 is left for Com06_99toDD to resolve.
-            txtDenYmdTo.Text = DateFormatHelper.Com06_99toDD(Now.ToString("yyyyMM", Globalization.DateTimeFormatInfo.InvariantInfo) & "99")
+            txtDenYmdTo.Text = Com06.Com06_99toDD(Now.ToString("yyyyMM", Globalization.DateTimeFormatInfo.InvariantInfo) & "99")
 
             txtHinCdTo.Text = MDL_LU01_Main.m_Joken.HinCdTo
             txtHinCdTo.CdCheck()

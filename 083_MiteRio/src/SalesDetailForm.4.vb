@@ -256,7 +256,7 @@ ExitPara:
                     Select Case WW_cell.format
                         Case CellDefinitions.enmOutFormat.day
                             _detailSheet.Cells(WW_row, WW_col).Text = _
-                                DateFormatHelper.Com06_DayFmt(DateFormatHelper.Com06_99toDD(CStr(PI_row(WW_cell.fieldNm))))
+                                Com06.Com06_DayFmt(Com06.Com06_99toDD(CStr(PI_row(WW_cell.fieldNm))))
 
                         Case CellDefinitions.enmOutFormat.ym
                             ' The value needs at least six characters: the first four are taken as
@@ -272,7 +272,7 @@ ExitPara:
                                     _detailSheet.Cells(WW_row, WW_col).Value = ""
                                 Else
                                     _detailSheet.Cells(WW_row, WW_col).Value =
-                                    DateFormatHelper.Com06_DayFmt(CStr(PI_row("KIKAN_FROM"))) & "～" & DateFormatHelper.Com06_DayFmt(CStr(PI_row("KIKAN_TO")))
+                                    Com06.Com06_DayFmt(CStr(PI_row("KIKAN_FROM"))) & "～" & Com06.Com06_DayFmt(CStr(PI_row("KIKAN_TO")))
                                 End If
                             Else
                                 _detailSheet.Cells(WW_row, WW_col).Value = PI_row(WW_cell.fieldNm)

@@ -667,7 +667,7 @@ Partial Public Class SalesDetailForm
 
 			Dim strParam As String() = New String() {strTempFile, strDataFile}
 
-			intRtn = ExcelOutputHelper.COM08_RunMacro(gstrXlsDirNm, "\FkHb_ListFmtMeisai.xlsm", "gSubMeisai_Exoprt", ExportColumnCatalog.gstrFK12_ExportFileNm, strMsg, strParam)
+			intRtn = Com08.COM08_RunMacro(gstrXlsDirNm, "\FkHb_ListFmtMeisai.xlsm", "gSubMeisai_Exoprt", FK12.gstrFK12_ExportFileNm, strMsg, strParam)
 
 		Catch ex As Exception
 			Dim sf As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)

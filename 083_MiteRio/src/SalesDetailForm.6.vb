@@ -31,9 +31,9 @@ Partial Public Class SalesDetailForm
             Dim ZenkaiPrinter As String = ""
             Dim Status As Boolean = False
             Dim KariPrinter As String = ""
-            IniFileHelper.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", ZenkaiPrinter)
+            Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", ZenkaiPrinter)
             Dim PrtNm As String = ""
-            PrtNm = PrinterHelper.Com02_CheckWanPrinter(ZenkaiPrinter, KariPrinter, Status)
+            PrtNm = Com02.Com02_CheckWanPrinter(ZenkaiPrinter, KariPrinter, Status)
             ' If the last used printer is not usable, the fallback from the check is tried. With
             ' preview on, printing continues even with no printer, since only the preview is
             ' shown.
@@ -123,8 +123,8 @@ Partial Public Class SalesDetailForm
             m_prtJoken.Length = 0
             ' The Excel condition uses separate lines and joins keys with 、, while printing puts
             ' everything on one line.
-            m_prtJoken.AppendLine("売上日: " & DateFormatHelper.Com06_DayFmt(MDL_LU01_Main.m_Joken.DenYmdFr) _
-                                      & "～" & DateFormatHelper.Com06_DayFmt(MDL_LU01_Main.m_Joken.DenYmdTo) & " ")
+            m_prtJoken.AppendLine("売上日: " & Com06.Com06_DayFmt(MDL_LU01_Main.m_Joken.DenYmdFr) _
+                                      & "～" & Com06.Com06_DayFmt(MDL_LU01_Main.m_Joken.DenYmdTo) & " ")
             Dim strTmp As String = ""
             If Trim(MDL_LU01_Main.m_Joken.Key(1)) <> "" Then
                 strTmp = (MDL_LU01_Main.m_Joken.Key(1))
@@ -136,7 +136,7 @@ Partial Public Class SalesDetailForm
                 strTmp = strTmp & "、" & MDL_LU01_Main.m_Joken.Key(3)
             End If
             m_prtJoken.AppendLine(strTmp & "順")
-            ExcelOutputHelper.SetExceDirectOut(Me,
+            Com08.SetExceDirectOut(Me,
                                    MDL_LU01_Main.m_Joken.JokenNm,
                                    spdMain,
                                    m_prtJoken,
@@ -176,18 +176,18 @@ Partial Public Class SalesDetailForm
             PO_ErrMsg = ""
 
             'デザインファイルがあるかチェック
-            If IniFileHelper.Com05_CheckFileExist(FK01.gstrXlsDirNm & "\" & MDL_LU01_Main.m_ExcelTemplateNm, False) <> 0 Then
+            If Com05.Com05_CheckFileExist(FK01.gstrXlsDirNm & "\" & MDL_LU01_Main.m_ExcelTemplateNm, False) <> 0 Then
                 PO_ErrMsg = "デザインファイルがありません" & vbCrLf _
                             & "(" & FK01.gstrXlsDirNm & "\" & MDL_LU01_Main.m_ExcelTemplateNm & ")"
                 Exit Function
             End If
             ' The condition text is rebuilt for each run because it follows the current m_Joken.
             m_prtJoken.Length = 0
-            m_prtJoken.Append("売上日: " & DateFormatHelper.Com06_DayFmt(MDL_LU01_Main.m_Joken.DenYmdFr) _
-                                         & "～" & DateFormatHelper.Com06_DayFmt(MDL_LU01_Main.m_Joken.DenYmdTo) & " ")
+            m_prtJoken.Append("売上日: " & Com06.Com06_DayFmt(MDL_LU01_Main.m_Joken.DenYmdFr) _
+                                         & "～" & Com06.Com06_DayFmt(MDL_LU01_Main.m_Joken.DenYmdTo) & " ")
 
-            m_prtJoken.Append("請求締日: " & DateFormatHelper.Com06_DayFmt(MDL_LU01_Main.m_Joken.SimeYmdFr) _
-                                         & "～" & DateFormatHelper.Com06_DayFmt(MDL_LU01_Main.m_Joken.SimeYmdTo) & " ")
+            m_prtJoken.Append("請求締日: " & Com06.Com06_DayFmt(MDL_LU01_Main.m_Joken.SimeYmdFr) _
+                                         & "～" & Com06.Com06_DayFmt(MDL_LU01_Main.m_Joken.SimeYmdTo) & " ")
 
             If Trim(MDL_LU01_Main.m_Joken.Key(1)) <> "" Then
                 m_prtJoken.Append(MDL_LU01_Main.m_Joken.Key(1) & "順 ")

@@ -81,7 +81,7 @@ Partial Public Class SalesDetailForm
 
                         Select Case cell.format
                             Case CellDefinitions.enmOutFormat.day      '年月日
-                                .Cell("**項目", X_Hensyu, Y).Value = DateFormatHelper.Com06_DayFmt(DateFormatHelper.Com06_99toDD(CStr(PI_row(cell.fieldNm))))
+                                .Cell("**項目", X_Hensyu, Y).Value = Com06.Com06_DayFmt(Com06.Com06_99toDD(CStr(PI_row(cell.fieldNm))))
                             Case CellDefinitions.enmOutFormat.ym       '年月
                                 ' The value must have at least six characters in yyyyMM form;
                                 ' anything shorter throws, and the row fails. For example,
@@ -96,7 +96,7 @@ Partial Public Class SalesDetailForm
                                         'FROMがブランクなら積集合なので全てのレコードがブランク
                                         .Cell("**項目", X_Hensyu, Y).Value = ""
                                     Else
-                                        .Cell("**項目", X_Hensyu, Y).Value = DateFormatHelper.Com06_DayFmt(CStr(PI_row("KIKAN_FROM"))) & "～" & DateFormatHelper.Com06_DayFmt(CStr(PI_row("KIKAN_TO")))
+                                        .Cell("**項目", X_Hensyu, Y).Value = Com06.Com06_DayFmt(CStr(PI_row("KIKAN_FROM"))) & "～" & Com06.Com06_DayFmt(CStr(PI_row("KIKAN_TO")))
                                     End If
                                 ElseIf cell.cellType = CellDefinitions.enmCellType.LeftTxt OrElse cell.cellType = CellDefinitions.enmCellType.RightTxt OrElse cell.cellType = CellDefinitions.enmCellType.CenterTxt Then
                                     If Not (CStr(PI_row(cell.fieldNm)) = "") Then

@@ -509,8 +509,8 @@ Exit_Function:
             If .InpmanCd <> "" Then sql.AppendLine(" H.INPMAN = '" & EscapeSql(.InpmanCd) & "' AND ")
             ' Update date bounds cover whole days, from 00:00:00 on the start day to 23:59:59
             ' on the end day.
-            If .ChgYmdFr <> "" Then sql.AppendLine(" H.CHG_YMD >= '" & DateFormatter.Com06_DayFmt(.ChgYmdFr) & " 00:00:00' AND ")
-            If .ChgYmdTo <> "" Then sql.AppendLine(" H.CHG_YMD <= '" & DateFormatter.Com06_DayFmt(.ChgYmdTo) & " 23:59:59' AND ")
+            If .ChgYmdFr <> "" Then sql.AppendLine(" H.CHG_YMD >= '" & Com06.Com06_DayFmt(.ChgYmdFr) & " 00:00:00' AND ")
+            If .ChgYmdTo <> "" Then sql.AppendLine(" H.CHG_YMD <= '" & Com06.Com06_DayFmt(.ChgYmdTo) & " 23:59:59' AND ")
             If .DenkuCd <> "" Then sql.AppendLine(" B.DENKU_CD = '" & EscapeSql(.DenkuCd) & "' AND ")
             If .SoukoCd <> "" Then sql.AppendLine(" B.SOUKO_CD = '" & EscapeSql(.SoukoCd) & "' AND ")
             If .HinCdFr <> "" Then sql.AppendLine(" B.HIN_CD >= '" & EscapeSql(.HinCdFr) & "' AND ")
@@ -943,7 +943,7 @@ Exit_Function:
                             newRow("KEY" & CStr(i) & "_CD") = " "
                         Else
                             newRow("KEY" & CStr(i) & "_CD") = _
-                                 DateFormatter.Com06_DayFmt(DateFormatter.Com06_99toDD(newRow("KEY" & CStr(i) & "_CD").ToString))
+                                 Com06.Com06_DayFmt(Com06.Com06_99toDD(newRow("KEY" & CStr(i) & "_CD").ToString))
                         End If
 
                     End If
@@ -1072,7 +1072,7 @@ Exit_Function:
             ' The quotient is computed in Decimal and converted to Double only for the
             ' rounding helper.
             CalcArariRituStr = _
-            CStr(RoundingHelper.COM07_RoundDecimal(CDbl(((PI_Zeioff - PI_Genka) / PI_Zeioff) * 100), 0, RoundingHelper.Com07_RoundKbn.Down, False)) & "%"
+            CStr(Com07.COM07_RoundDecimal(CDbl(((PI_Zeioff - PI_Genka) / PI_Zeioff) * 100), 0, Com07.Com07_RoundKbn.Down, False)) & "%"
         End If
     End Function
 
@@ -1087,7 +1087,7 @@ Exit_Function:
         Dim iSts As Integer
         Dim sql As New System.Text.StringBuilder
         Dim lockSql As New System.Text.StringBuilder
-        Dim dErr As DbDefinitions.Com01Err
+        Dim dErr As Com01Def.Com01Err
         Dim ds As DataSet = Nothing
         Dim keyList As New List(Of String)
         Dim keyNmList As New List(Of String)
@@ -1582,7 +1582,7 @@ Exit_Function:
 
                 dErr = gcnnMain.RunSql(sql.ToString, iUpdCnt)
 
-                If dErr = DbDefinitions.Com01Err.Ok And Not (iUpdCnt = 1) Then
+                If dErr = Com01Def.Com01Err.Ok And Not (iUpdCnt = 1) Then
                     'データが更新されていない場合はinsert実行
                     sql.Length = 0
                     sql.AppendLine("INSERT INTO C15_UNYO ")

@@ -755,10 +755,10 @@ Module MDL_LU06_001
                     ' Zan keeps every line that is not fully shipped, and Sumi keeps fully and
                     ' partly shipped lines. A line with SYUKKA_FL = BuOrTi_BuOrKa therefore
                     ' matches both.
-                    sb.AppendLine(" B.SYUKKA_FL <> " & enmSyukka.Syukka & " AND ")
+                    sb.AppendLine(" B.SYUKKA_FL <> " & genmSyukkaFl.All & " AND ")
                 Case enmJokenNouhin.Sumi
-                    sb.AppendLine(" (B.SYUKKA_FL = " & enmSyukka.Syukka & " OR ")
-                    sb.AppendLine(" B.SYUKKA_FL = " & enmSyukka.BuOrTi_BuOrKa & ") AND ")
+                    sb.AppendLine(" (B.SYUKKA_FL = " & genmSyukkaFl.All & " OR ")
+                    sb.AppendLine(" B.SYUKKA_FL = " & genmSyukkaFl.Itibu & ") AND ")
             End Select
 
             '受注No
@@ -836,10 +836,10 @@ Module MDL_LU06_001
             If Not (.YuukouCheck And .MukouCheck) Then
                 Dim lst As New List(Of String)
                 If .YuukouCheck Then
-                    lst.Add("B.IDLE_VALID_FL = " & enmIdleValid.Yuukou)
+                    lst.Add("B.IDLE_VALID_FL = " & genmIdleValidKbn.Valid)
                 End If
                 If .MukouCheck Then
-                    lst.Add("B.IDLE_VALID_FL = " & enmIdleValid.Mukou)
+                    lst.Add("B.IDLE_VALID_FL = " & genmIdleValidKbn.InValid)
                 End If
                 If lst.Count = 1 Then
                     sb.AppendLine(lst(0) & " AND ")
@@ -1141,7 +1141,7 @@ Module MDL_LU06_001
         sb.AppendLine("LEFT JOIN M29_TANTO AS USTN ON USTN.TAN_CD = H.UNSO_TAN_CD AND USTN.KAISYA_CD = '" & gstrKaiCd & "' ")
         sb.AppendLine("LEFT JOIN M20_JIGYOUSYO AS JG ON JG.JIGYOU_CD = H.JIGYOU_CD AND JG.KAISYA_CD = '" & gstrKaiCd & "' ")
         sb.AppendLine("LEFT JOIN M37_HAIHEN AS HaitKB ON " & _
-                                                " HaitKB.HAIHEN_FL =  " & enmHaihen.HaitKbn & " AND " & _
+                                                " HaitKB.HAIHEN_FL =  " & genmKB_HAIHEN.Haisya & " AND " & _
                                                 " HaitKB.HAIHEN_CD = B.HAIT_KBN AND HaitKB.KAISYA_CD = '" & gstrKaiCd & "' ")
         sb.AppendLine("LEFT JOIN M01_KAZEI_HD AS KZ ON " & _
                                                 " KZ.KAZEI = B.KAZEI_CD ")
@@ -1173,7 +1173,7 @@ Module MDL_LU06_001
         ' D08 rows are matched per order line, and only detail rows (GYO_SYU_FL Meisai) take part.
         If m_Joken.NeedJoinD08 Then
             sb.AppendLine("LEFT JOIN D08_SYUKKA AS D08 ON " & _
-                                    "B.GYO_SYU_FL = " & enmGyoSyuFl.Meisai & " AND " & _
+                                    "B.GYO_SYU_FL = " & genmGyoSyuFl.Meisai & " AND " & _
                                     " D08.JDATA_NO = B.JDATA_NO AND D08.JMEI_SEQ = B.JMEI_SEQ AND " & _
                                     "D08.KAISYA_CD = '" & gstrKaiCd & "' ")
         End If
@@ -1197,9 +1197,9 @@ Module MDL_LU06_001
         sb.AppendLine("  IsNull(Kihon.GENKA, 0) AS KIHON_GENKA, ")
         sb.AppendLine("  Normal.* ")
         sb.AppendLine(" FROM ")
-        sb.AppendLine("  (SELECT * FROM D07_JYU_BD WHERE GYO_SYU_FL = " & enmGyoSyuFl.Meisai & ") AS Normal ")
+        sb.AppendLine("  (SELECT * FROM D07_JYU_BD WHERE GYO_SYU_FL = " & genmGyoSyuFl.Meisai & ") AS Normal ")
         sb.AppendLine(" LEFT JOIN ")
-        sb.AppendLine("  (SELECT * FROM D07_JYU_BD WHERE GYO_SYU_FL = " & enmGyoSyuFl.Kihon_Ryo & ") AS Kihon ON ")
+        sb.AppendLine("  (SELECT * FROM D07_JYU_BD WHERE GYO_SYU_FL = " & genmGyoSyuFl.KihonLine & ") AS Kihon ON ")
         sb.AppendLine("  Kihon.JDATA_NO = Normal.JDATA_NO And Kihon.JMEI_SEQ = Normal.JMEI_SEQ AND Kihon.KAISYA_CD = '" & gstrKaiCd & "'")
         ' The company is checked on B here and on the basic-charge row inside, so both halves
         ' belong to the same company.
@@ -2863,7 +2863,7 @@ Module MDL_LU06_001
                 MakeCellDef.format = enmOutFormat.day
             Case "締切形式"
                 MakeCellDef.fieldSQL = "(CASE H.SIME_TYPE "
-                MakeCellDef.fieldSQL &= " WHEN " & enmSimeType.Tudo & " THEN '都度' "
+                MakeCellDef.fieldSQL &= " WHEN " & genmSimeType.Tudo & " THEN '都度' "
                 MakeCellDef.fieldSQL &= " ELSE '月締' END) AS SIME_TYPE_NM"
                 MakeCellDef.fieldNm = "SIME_TYPE_NM"
                 MakeCellDef.cellWidth = 100
@@ -2995,8 +2995,8 @@ Module MDL_LU06_001
                 MakeCellDef.cellWidth = 54
             Case "出荷"
                 MakeCellDef.fieldSQL = "(CASE B.SYUKKA_FL "
-                MakeCellDef.fieldSQL &= "WHEN " & enmSyukka.Misyukka & " THEN '未出荷' "
-                MakeCellDef.fieldSQL &= "WHEN " & enmSyukka.BuOrTi_BuOrKa & " THEN '一部' "
+                MakeCellDef.fieldSQL &= "WHEN " & genmSyukkaFl.Mi & " THEN '未出荷' "
+                MakeCellDef.fieldSQL &= "WHEN " & genmSyukkaFl.Itibu & " THEN '一部' "
                 MakeCellDef.fieldSQL &= "ELSE '全出荷' END) AS  SYUKKA_FL"
                 MakeCellDef.fieldNm = "SYUKKA_FL"
                 MakeCellDef.cellWidth = 54
@@ -3188,7 +3188,7 @@ Module MDL_LU06_001
                 MakeCellDef.cellWidth = 120
             Case "遊休有効区分"
                 MakeCellDef.fieldSQL = " (CASE B.IDLE_VALID_FL "
-                MakeCellDef.fieldSQL &= "WHEN " & enmIdleValid.Yuukou & " THEN '有効'"
+                MakeCellDef.fieldSQL &= "WHEN " & genmIdleValidKbn.Valid & " THEN '有効'"
                 MakeCellDef.fieldSQL &= "ELSE '無効'END) AS IDLE_VALID_NM" '20221011
                 MakeCellDef.fieldNm = "IDLE_VALID_NM"
                 MakeCellDef.cellWidth = 130
@@ -3575,7 +3575,7 @@ Module MDL_LU06_001
                                                     "GE.GENBA_CD = H.GENBA_CD AND GE.KAISYA_CD = '" & gstrKaiCd & "' ")
 
             selectList.AppendLine("LEFT JOIN M37_HAIHEN AS HaitKB ON " & _
-                                                    " HaitKB.HAIHEN_FL =  " & enmHaihen.HaitKbn & " AND " & _
+                                                    " HaitKB.HAIHEN_FL =  " & genmKB_HAIHEN.Haisya & " AND " & _
                                                     " HaitKB.HAIHEN_CD = B.HAIT_KBN AND HaitKB.KAISYA_CD = '" & gstrKaiCd & "' ")
             selectList.AppendLine("INNER JOIN C06_DENKU AS DN ON " & _
                                         " DN.DENKU_CD = B.DENKU_CD AND DN.KAISYA_CD = '" & gstrKaiCd & "' ")

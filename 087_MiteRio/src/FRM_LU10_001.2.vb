@@ -129,7 +129,7 @@ ExitProc:
             iRtn = FK23Uri.Initialize(m_clsUri, m_clsKaisyu, strPrm1)
             If iRtn <> 0 Then GoTo exitProc
 
-            Dim key As FK02.gtypFK02_SearchCondHin
+            Dim key As FK02.gtypSearchCondHin
             ' A return of 0 means found. A positive return leaves m_sHinSyuCd_Zei empty and
             ' loading continues. Only a negative return aborts.
             iRtn = FK02.FK02_Search_Hin(FK01.gunyZEI_CD, False, key, FK02.FK02Siyokbn.SiyoAll)

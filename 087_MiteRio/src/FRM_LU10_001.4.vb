@@ -471,8 +471,8 @@ Partial Public Class FRM_LU10_001
                     .SEQSK_CD = m_Result(i).SEQSK_CD
                     .SEQSK_RM = m_Result(i).SEQSK_RM
                     .KON_SIME_YMD = txtSimeYmd.Text
-                    .ST_SEZN_YMD = m_Result(i).ST_SEZN_YMD_Max
-                    .ST_SEZN_KIN = m_Result(i).ST_SEZN_KIN_Sum
+                    .ST_SEZN_YMD = m_Result(i).ST_SEZN_YMD
+                    .ST_SEZN_KIN = m_Result(i).ST_SEZN_KIN
                 End With
 
             Else

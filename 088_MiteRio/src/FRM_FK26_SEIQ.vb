@@ -1,5 +1,5 @@
 ''' <summary>
-''' Detail dialog for one billing customer at the closing date in MDL_LU11_Main.m_Joken.SimeYmd. The
+''' Detail dialog for one billing customer at the closing date in gusrFK26_Joken.SimeYmd. The
 ''' constructor loads the data, and rows are built into a DataTable before they are copied to spd1.
 ''' </summary>
 Public Class FRM_FK26_SEIQ
@@ -70,6 +70,7 @@ Public Class FRM_FK26_SEIQ
     Private m_seqskDr As DataRow                                                    ' 請求先データロウ
     Dim m_dtSeiqMeiBnr As DataTable = Nothing
     Private m_seqskInfo As FK02.gtypToksk_Rec = Nothing
+    Private m_frmSyori As FRM_COM09_001
 #End Region
 
 
@@ -128,7 +129,7 @@ Public Class FRM_FK26_SEIQ
             '-----------------------------------------------------------------------
             ' 請求書データ取得
             '-----------------------------------------------------------------------
-            If MDL_FK26_SEIQ.FK26_GetData_Meisai(CStr(Me.m_seqskDr("SEQSK_CD")), MDL_LU11_Main.m_Joken.SimeYmd, strErr) < 0 Then
+            If MDL_FK26_SEIQ.FK26_GetData_Meisai(CStr(Me.m_seqskDr("SEQSK_CD")), gusrFK26_Joken.SimeYmd, strErr) < 0 Then
                 ' Exit Sub still runs Finally, so a message set by FK26_GetData_Meisai is shown
                 ' and the result becomes Abort. The grid is never filled.
                 Exit Sub
@@ -222,7 +223,7 @@ Public Class FRM_FK26_SEIQ
             '-----------------------------------------------------------------------
             ' 取得されたデータセットをもとに画面編集
             '-----------------------------------------------------------------------
-            lblSimeYmd.Text = Com06.Com06_DayFmt(MDL_LU11_Main.m_Joken.SimeYmd)
+            lblSimeYmd.Text = Com06.Com06_DayFmt(gusrFK26_Joken.SimeYmd)
             lblTokskRm.Text = CStr(Me.m_seqskDr("TOKSK_RM")).Trim()
             lblSeqskCd.Text = CStr(Me.m_seqskDr("SEQSK_CD")).Trim
             lblSeqskNm1.Text = CStr(Me.m_seqskDr("SEQSK_NM1"))
@@ -379,10 +380,10 @@ Public Class FRM_FK26_SEIQ
                     ' Each row advances the progress form by one. DoEvents lets its cancel button
                     ' be seen. Cancelling leaves the remaining rows empty, shows the stop message,
                     ' and ShowData returns -255.
-                    If MDL_LU11_Main.m_frmSyori IsNot Nothing Then
-                        MDL_LU11_Main.m_frmSyori.CountUp(1)
+                    If m_frmSyori IsNot Nothing Then
+                        m_frmSyori.CountUp(1)
                         Application.DoEvents()
-                        If MDL_LU11_Main.m_frmSyori.CancelClicked = True Then
+                        If m_frmSyori.CancelClicked = True Then
                             strErr = "処理を中止しました。"
                             Exit Try
                         End If

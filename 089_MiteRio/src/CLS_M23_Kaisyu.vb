@@ -32,4 +32,13 @@ Public Class CLS_M23_Kaisyu
             "KAISYU_CD,KAISYU_SYU_FL_1,KAISYU_SYU_FL_2,KAISYU_MON_1,KAISYU_MON_2,KAISYU_DAY_1,KAISYU_DAY_2,KIJUN_KIN,HAIBUN_HOU_FL,HAIBUN_RITU", PO_DataList, PO_ErrMsg, "回収方法マスタ", "@CD", PI_Cd)
     End Function
 
+    ''' <summary>回収方法を1件読む。0:正常、15:データ無し、-255:異常</summary>
+    Public Function GetOneKaisyu(ByVal PI_Cd As String, ByVal PI_Kin As Decimal, ByRef PO_Rec As gtypKaisyu, ByRef PO_ErrMsg As String) As Integer
+        Dim lst As New List(Of gtypKaisyu)
+        Dim iRtn As Integer = GetKaisyu(lst, PO_ErrMsg, PI_Cd, PI_Kin)
+        If iRtn = 0 AndAlso lst.Count = 0 Then iRtn = 15
+        If iRtn = 0 Then PO_Rec = lst(0)
+        Return iRtn
+    End Function
+
 End Class

@@ -28,7 +28,7 @@ Public Class Com01Def
         Ok = 0
         ' the other names the parts use for Ok
         Nml = 0 : Nrm = 0 : NoErr = 0 : None = 0 : Suc = 0 : Succ = 0 : Success = 0 : SuccessRet = 0
-        Inv = 1
+        Inv = 15
         Err = -1
         ArgErr = -2
         ChkErr = -3

@@ -73,7 +73,7 @@ Public Module Com06
     Public Function Com06_StrCut(ByVal PI_Str As String, _
                                      ByVal PI_LenB As Integer, _
                                      ByVal PI_LR As String, _
-                                     ByVal PI_AddBlanks As Boolean) As String
+                                     Optional ByVal PI_AddBlanks As Boolean = False) As String
 
         Dim iLoop As Integer            'ループカウンタ
         Dim iStrLen As Integer          '元の文字列のバイト数
@@ -928,6 +928,12 @@ Public Module Com06
                 MessageBox.Show(sErrMsg, C_MODULE_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
+    End Sub
+
+    ''' <summary>延べ日数と、月極・日割の月数・日数</summary>
+    Public Sub Com06_CalcNobeNissu(ByVal PI_StartYmd As String, ByVal PI_EndYmd As String, ByRef PO_NobeNissu As Decimal, ByRef PO_Tukisu As Decimal, ByRef PO_Nissu As Decimal)
+        Com06_CalcNobeNissu(PI_StartYmd, PI_EndYmd, PO_NobeNissu)
+        Com06_CalcNissu_TukigimeKotei(PI_StartYmd, PI_EndYmd, PO_Tukisu, PO_Nissu)
     End Sub
 #End Region
 

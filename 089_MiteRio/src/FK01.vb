@@ -260,7 +260,7 @@ Public Module FK01
             gstrInpMan = args(2)
             gstrTanmatu = If(args.Length > 3, args(3), Environment.MachineName)
             gstrTanmatuName = If(args.Length > 4, args(4), gstrTanmatu)
-            gstrAddParam = args.Skip(5).ToArray()
+            gstrAddParam = args.Skip(4).ToArray()
 
             gstrExeDirNm = AppDomain.CurrentDomain.BaseDirectory
             gstrDirNm = gstrExeDirNm

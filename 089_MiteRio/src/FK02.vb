@@ -193,6 +193,13 @@ Public Module FK02
         Return If(ds.Tables.Count > 0, ds.Tables(0), New DataTable)
     End Function
 
+    Public Function FK02_Read_HinSyu(ByVal PI_HinSyuCd As String, ByVal PI_SiyoKbnCond As FK02Siyokbn) As DataTable
+        Dim ds As New DataSet
+        gcnnMain.ExecuteAdapterPrm("SELECT * FROM M62_HIN_SYU WHERE KAISYA_CD = @KAI AND (@CD = '' OR HIN_SYU_CD = @CD) AND (@SIYO = 0 OR (@SIYO = 1 AND SIYO_KBN = 1) OR (@SIYO = 2 AND SIYO_KBN = 0) OR (@SIYO = 3 AND SIYO_KBN IN (1, 2))) ORDER BY JUNJO, HIN_SYU_CD",
+                                   ds, "@KAI", gstrKaiCd, "@CD", PI_HinSyuCd, "@SIYO", CInt(PI_SiyoKbnCond))
+        Return If(ds.Tables.Count > 0, ds.Tables(0), New DataTable)
+    End Function
+
     ''' <summary>現場コードの検索結果を参照します</summary>
     Public gusrFK02_Genba As gtypGenba_Rec
 
@@ -337,6 +344,7 @@ Public Module FK02
         Public ZaikoYou As genmFindZaikoYouhi
         Public TanpinFl As genmFindTapinFl
         Public JisyaTasyaFl As genmFindJisyaTasyaFl
+        Public SyokeihiCheckOn, SyokeihiLockOn As Integer, Hyoji_SiteiSirsk As Boolean
 
         ''' <summary>
         ''' All conditions set to All, which adds no ZAIKO_YOUHI or TANPIN_FL filter to the
@@ -458,6 +466,7 @@ Public Module FK02
         Public M09_HIN_NM As String  ' 客先商品名
         Public M10_HIN_NM As String  ' 仕入先商品名
         Public KANRI_NO As String    ' 管理番号
+        Public SYOKEIHI_FL As Integer, HinCd_AccessoryList As List(Of String), Sur_AccessoryList As List(Of Decimal)
 
         ''' <summary>
         ''' KANRI_NO is reset here because SetHinRec reads it only when the row carries that
@@ -544,6 +553,7 @@ Public Module FK02
             M09_HIN_NM = ""
             M10_HIN_NM = ""
             KANRI_NO = ""
+            SYOKEIHI_FL = 0 : HinCd_AccessoryList = New List(Of String) : Sur_AccessoryList = New List(Of Decimal)
         End Sub
     End Structure
 
@@ -2358,8 +2368,19 @@ Public Module FK02
         If PI_dtRow.Table.Columns.Contains("KANRI_NO") Then
             PO_HinRec.KANRI_NO = CStr(PI_dtRow.Item("KANRI_NO")).Trim()
         End If
+        If PI_dtRow.Table.Columns.Contains("SYOKEIHI_FL") Then PO_HinRec.SYOKEIHI_FL = CInt(PI_dtRow.Item("SYOKEIHI_FL"))
+        For i As Integer = 1 To If(PI_dtRow.Table.Columns.Contains("HIN_CD_ACCESSORY_1"), 10, 0)
+            If CStr(PI_dtRow.Item("HIN_CD_ACCESSORY_" & i)).Trim() = "" Then Continue For
+            PO_HinRec.HinCd_AccessoryList.Add(CStr(PI_dtRow.Item("HIN_CD_ACCESSORY_" & i)).Trim())
+            PO_HinRec.Sur_AccessoryList.Add(CDec(PI_dtRow.Item("SUR_ACCESSORY_" & i)))
+        Next
 
     End Sub
+
+    Public Function FK02_SearchMulti_Hin(ByVal PI_Cond As gtypSearchCondHin, Optional ByVal PI_SiyoKbnCond As FK02Siyokbn = FK02Siyokbn.SiyoAll) As Integer
+        gusrFK02_SearchCondHin = PI_Cond
+        Return FK02_SearchMulti_Hin(PI_SiyoKbnCond)
+    End Function
 
     ''' <summary>複数の商品コードを検索します  </summary>
     ''' <remarks>リストに格納する</remarks>

@@ -158,18 +158,18 @@ Public Class FKDef
     End Enum
 
     Public Enum genmGenkaHou
-        LastSir = 0
-        MstNothing = 1
+        MstNothing = 0
+        StandardCost = 0
+        LastSir = 1
         SoukoMovingAvg = 2
-        StandardCost = 3
     End Enum
 
     Public Enum genmGenKakeFl
-        Kake = 0
-        Cash = 1
-        Genka = 1
-        Genkin = 1
-        None = 2
+        None = 0
+        Kake = 1
+        Cash = 2
+        Genka = 2
+        Genkin = 2
     End Enum
 
     Public Enum genmGM_In_Out_Flg
@@ -287,6 +287,7 @@ Public Class FKDef
     Public Const genmRM_HINSYU_RENTAL As Integer = 101
     Public Const genmsubbi As Integer = 1
     Public Const genmNormal As Integer = 0
+    Public Const SIME_YMD_FLAG_ON As Integer = 1
 
     Public Enum gunyHIWARI_TNK_HSU_HOU_enm
         SITEI_SYOSU_HASU_TASU = 1
@@ -766,6 +767,7 @@ Public Class FKDef
 
     Public Enum genmTekiyou
         DataNo = 0
+        TekiNm = 1
     End Enum
 
     Public Enum genmTensoFl
@@ -848,7 +850,7 @@ Public Class FKDef
     End Enum
 
     Public Enum genmZeibun
-        Uri = 0
+        Uri = 1
     End Enum
 
     Public Enum genmZeidenFl

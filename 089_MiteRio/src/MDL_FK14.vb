@@ -1,6 +1,6 @@
 ''' <summary>Tax rates by tax code and enforcement date (M01_KAZEI_BD), read once and looked up per slip date.</summary>
 Public Module MDL_FK14
-    Public Const RTN_CODE_NO_Item As Integer = 1
+    Public Const RTN_CODE_NO_Item As Integer = 15
 
     Public Structure gtypFK14Kazei
         Public KAZEI As String

@@ -614,7 +614,7 @@ Public Module SpdComm
                            , ByVal PI_Row As Integer _
                            , ByVal PI_Col As Integer _
                            , ByVal PI_Value As String _
-                           , ByRef PO_IsUpd As Boolean)
+                           , Optional ByRef PO_IsUpd As Boolean = False)
 
         '初期化
         PO_IsUpd = False
@@ -645,7 +645,7 @@ Public Module SpdComm
                            , ByVal PI_Row As Integer _
                            , ByVal PI_Col As Integer _
                            , ByVal PI_yyyyMMdd As String _
-                           , ByRef PO_IsUpd As Boolean)
+                           , Optional ByRef PO_IsUpd As Boolean = False)
 
         Dim wPI_Val As String = ""
 
@@ -687,7 +687,7 @@ Public Module SpdComm
                        , ByVal PI_Row As Integer _
                        , ByVal PI_Col As Integer _
                        , ByVal PI_Value As Integer _
-                       , ByRef PO_IsUpd As Boolean)
+                       , Optional ByRef PO_IsUpd As Boolean = False)
 
         '初期化
         PO_IsUpd = False
@@ -719,7 +719,7 @@ Public Module SpdComm
                        , ByVal PI_Row As Integer _
                        , ByVal PI_Col As Integer _
                        , ByVal PI_Value As Decimal _
-                       , ByRef PO_IsUpd As Boolean)
+                       , Optional ByRef PO_IsUpd As Boolean = False)
 
         '初期化
         PO_IsUpd = False
@@ -751,7 +751,7 @@ Public Module SpdComm
         , ByVal PI_Row As Integer _
         , ByVal PI_Col As Integer _
         , ByVal PI_Value As Boolean _
-        , ByRef PO_IsUpd As Boolean)
+        , Optional ByRef PO_IsUpd As Boolean = False)
 
         '初期化
         PO_IsUpd = False

@@ -22,13 +22,13 @@ Public Module SpdComm2
     Public Structure gtypSpdFldInfo
         Public Nm As String
         Public Dan, Retu, RowSpan, ColSpan As Integer
-        Public IsDisp, IsSkip, CanEditAsNewRow As Boolean
+        Public IsDisp, IsSkip, CanEditAsNewRow, IsYuko As Boolean
         Public CellStyleNm As String
         Public ValueAsNewRow As Object
 
         Public Sub Initialize()
             Nm = "" : Dan = 0 : Retu = 0 : RowSpan = 1 : ColSpan = 1
-            IsDisp = True : IsSkip = False : CanEditAsNewRow = True
+            IsDisp = True : IsSkip = False : CanEditAsNewRow = True : IsYuko = True
             CellStyleNm = "" : ValueAsNewRow = Nothing
         End Sub
     End Structure

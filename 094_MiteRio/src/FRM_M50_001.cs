@@ -431,9 +431,9 @@ namespace MiteRio
 				int num = MDL_M50_Main.m_clsSouko.GetSouko(ref listSouko, ref strMsg);
 				if (num >= 0)
 				{
-					// 15 is treated as "no warehouse with this code". The form switches to add
+					// Inv is "no warehouse with this code". The form switches to add
 					// mode only if the user has add permission.
-					if (num == 15)
+					if (num == (int)Com01Def.Com01Err.Inv)
 					{
 						if (!MDL_M50_Main.m_kengenAdd)
 						{

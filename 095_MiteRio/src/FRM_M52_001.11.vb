@@ -68,7 +68,7 @@ Partial Public Class FRM_M52_001
 
                             ' Rows with no instruction get no log entry and are not added to the
                             ' list.
-                            If typHin.KousinSiji = MstDef.defKousin.None Then
+                            If typHin.KousinSiji = MstDef.defKousin.Skip Then
                                 Continue For
                             End If
 

@@ -121,6 +121,7 @@ namespace GrapeCity.Win.Editors.Fields
         public DateDisplayField this[int index] => (DateDisplayField)List[index];
         public int Add(DateDisplayField field) => List.Add(field);
         public void AddRange(DateDisplayField[] fields) { foreach (var f in fields) Add(f); }
+        public void AddRange(string[] patterns) { foreach (var p in patterns) AddRange(p); }
         public void AddRange(string pattern) { foreach (var t in DateTimeFieldCollection.Tokens(pattern)) Add(t == "yyyy" ? new DateYearDisplayField() : t == "MM" ? new DateMonthDisplayField { ShowLeadingZero = true } : t == "dd" ? new DateDayDisplayField { ShowLeadingZero = true } : t == "HH" ? new DateHourDisplayField { ShowLeadingZero = true } : t == "mm" ? new DateMinuteDisplayField { ShowLeadingZero = true } : t == "ss" ? (DateDisplayField)new DateSecondDisplayField { ShowLeadingZero = true } : new DateLiteralDisplayField(t)); }
         internal string Render(DateTime d) => string.Concat(InnerList.Cast<DateDisplayField>().Select(f => f.Render(d)));
     }

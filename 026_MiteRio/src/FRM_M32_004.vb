@@ -1,0 +1,2 @@
+Public Class FRM_M32_004
+End Class

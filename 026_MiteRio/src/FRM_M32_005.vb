@@ -1,0 +1,2 @@
+Public Class FRM_M32_005
+End Class

@@ -1,0 +1,29 @@
+using System;
+using System.Windows.Forms;
+
+namespace MiteRio
+{
+    static class MDL_Main
+    {
+        public const string C_MSGBOX_TITLE = "受注更新履歴照会";
+        public const string C_PG_ID = "DR06";
+        public static string g_sMemo = "";
+
+        [STAThread]
+        public static void Main()
+        {
+            string strErrMsg = "";
+            Application.EnableVisualStyles();
+            Application.SetCompatibleTextRenderingDefault(false);
+            FK01.gstrPgID = C_PG_ID;
+            if (FK01.FK01_Initialize(true, ref strErrMsg) != 0)
+            {
+                if (strErrMsg != "") MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+                return;
+            }
+            FK01.FK01_WriteOpeLog("起動", "");
+            Application.Run(new FRM_DR06_001());
+            FK01.FK01_Finalize();
+        }
+    }
+}
