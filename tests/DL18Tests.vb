@@ -4,12 +4,6 @@ Imports OfficeOpenXml
 ''' <summary>The invoice issue DL18 through its own forms: T18 has a closed sale of 5,000 + 500 tax, T19 was closed with no sales.</summary>
 <TestFixture>
 Public Class DL18Tests
-    Private Shared Sub Sql(ParamArray ByVal lines() As String)
-        For Each s As String In lines
-            Assert.That(gcnnMain.RunSql(s), [Is].EqualTo(Com01Err.Ok), gcnnMain.ErrorMessage)
-        Next
-    End Sub
-
     <OneTimeSetUp>
     Public Sub Data()
         TestServer.Login("DL18")

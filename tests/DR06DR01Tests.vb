@@ -3,12 +3,6 @@ Imports NUnit.Framework
 ''' <summary>The C# history inquiries DR06 (orders) and DR01 (estimates) through their own forms.</summary>
 <TestFixture>
 Public Class DR06DR01Tests
-    Private Shared Sub Sql(ParamArray ByVal lines() As String)
-        For Each s As String In lines
-            Assert.That(gcnnMain.RunSql(s), [Is].EqualTo(Com01Err.Ok), gcnnMain.ErrorMessage)
-        Next
-    End Sub
-
     Private Shared Function Shown(Of T As Form)(ByVal pgId As String) As T
         TestServer.Login(pgId)
         Dim frm As T = Activator.CreateInstance(Of T)()
@@ -39,9 +33,9 @@ Public Class DR06DR01Tests
             "INSERT INTO DR07_JYU_BD_LOG (KAISYA_CD, JDATA_NO, JMEI_SEQ, LINE_NO, GYO_SYU_FL, HIN_CD, KIN, MNT_YMD) VALUES ('0001', 60601, 1, 1, 0, 'H06A', 100, '2026/12/01 09:00:00'), ('0001', 60601, 1, 1, 1, '', 10, '2026/12/01 09:00:00')",
             "INSERT INTO D06_JYU_HD (KAISYA_CD, JDATA_NO, JYU_NO, DEN_YMD, KENMEI, MNT_YMD) VALUES ('0001', 60601, 'J0601', '20200102', N'今の件名', '2026/12/02 09:00:00')",
             "INSERT INTO D07_JYU_BD (KAISYA_CD, JDATA_NO, JMEI_SEQ, LINE_NO, GYO_SYU_FL, HIN_CD, KIN) VALUES ('0001', 60601, 1, 1, 0, 'H06B', 200)",
-            "INSERT INTO DR01_MIT_HD_LOG (KAISYA_CD, MDATA_NO, MIT_NO, DEN_YMD, TOKSK_NM1, MIT_STATE, LOG_FL, MNT_YMD) VALUES ('0001', 60101, 'M0101', '20200101', N'旧建設', 1, 1, '2026/12/01 09:00:00')",
+            "INSERT INTO DR01_MIT_HD_LOG (KAISYA_CD, MDATA_NO, MIT_NO, DEN_YMD, TOKSK_NM1, MIT_STATE, LOG_FL, MNT_YMD) VALUES ('0001', 60101, 'M0101', '20200101', N'旧建設', 10, 1, '2026/12/01 09:00:00')",
             "INSERT INTO DR02_MIT_BD_LOG (KAISYA_CD, MDATA_NO, MMEI_SEQ, LINE_NO, GYO_SYU_FL, HIN_CD, KIN, MNT_YMD) VALUES ('0001', 60101, 1, 1, 0, 'H01A', 100, '2026/12/01 09:00:00'), ('0001', 60101, 1, 1, 1, '', 10, '2026/12/01 09:00:00')",
-            "INSERT INTO D01_MIT_HD (KAISYA_CD, MDATA_NO, MIT_NO, DEN_YMD, TOKSK_NM1, MIT_STATE, MNT_YMD) VALUES ('0001', 60101, 'M0101', '20200102', N'新建設', 2, '2026/12/02 09:00:00')",
+            "INSERT INTO D01_MIT_HD (KAISYA_CD, MDATA_NO, MIT_NO, DEN_YMD, TOKSK_NM1, MIT_STATE, MNT_YMD) VALUES ('0001', 60101, 'M0101', '20200102', N'新建設', 1, '2026/12/02 09:00:00')",
             "INSERT INTO D02_MIT_BD (KAISYA_CD, MDATA_NO, MMEI_SEQ, LINE_NO, GYO_SYU_FL, HIN_CD, KIN) VALUES ('0001', 60101, 1, 1, 0, 'H01B', 200)")
     End Sub
 

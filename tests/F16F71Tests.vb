@@ -3,12 +3,6 @@ Imports NUnit.Framework
 ''' <summary>Batch slip deletion F16 and company fiscal closing F71 through their own forms.</summary>
 <TestFixture>
 Public Class F16F71Tests
-    Private Shared Sub Sql(ParamArray ByVal lines() As String)
-        For Each s As String In lines
-            Assert.That(gcnnMain.RunSql(s), [Is].EqualTo(Com01Err.Ok), gcnnMain.ErrorMessage)
-        Next
-    End Sub
-
     Private Shared Function Val(ByVal sql As String) As String
         Dim ds As New DataSet
         Assert.That(gcnnMain.ExecuteAdapter(sql, ds), [Is].EqualTo(Com01Err.Ok), sql)

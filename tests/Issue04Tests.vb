@@ -65,11 +65,11 @@ Public Class Issue04Tests
             Ui.Click(Launcher(frm, "LU43"))
             Dim ds As New DataSet
             Dim limit As Date = Now.AddSeconds(60)
-            Do
+            Do ' the menu's own worker uses the connection until the program has shown its window
                 Application.DoEvents()
                 Threading.Thread.Sleep(100)
-                ds = New DataSet
-            Loop Until Now > limit OrElse gcnnMain.ExecuteAdapter("SELECT HWND FROM C14_ACTIVE_PG WHERE KAISYA_CD = '0001' AND PG_ID = 'LU43' AND HWND <> 0", ds) = Com01Err.Ok
+            Loop Until Now > limit OrElse frm.Enabled
+            gcnnMain.ExecuteAdapter("SELECT HWND FROM C14_ACTIVE_PG WHERE KAISYA_CD = '0001' AND PG_ID = 'LU43' AND HWND <> 0", ds)
             For Each p As Process In Process.GetProcessesByName("FkHb_LU43")
                 p.Kill()
             Next

@@ -3,12 +3,6 @@ Imports NUnit.Framework
 ''' <summary>Data deletion C30 through its form, and the shared transaction classes its job rests on.</summary>
 <TestFixture>
 Public Class Issue07Tests
-    Private Shared Sub Sql(ParamArray ByVal lines() As String)
-        For Each s As String In lines
-            Assert.That(gcnnMain.RunSql(s), [Is].EqualTo(Com01Err.Ok), gcnnMain.ErrorMessage)
-        Next
-    End Sub
-
     Private Shared Function Scalar(ByVal sql As String) As Object
         Dim ds As New DataSet
         Assert.That(gcnnMain.ExecuteAdapter(sql, ds), [Is].LessThanOrEqualTo(Com01Err.Inv), gcnnMain.ErrorMessage)
@@ -85,7 +79,7 @@ Public Class Issue07Tests
         Assert.That(FK07.FK07_SetDenkuLst("Q", lst, Nothing, msg, -1, "", False), [Is].EqualTo(0), msg)
         Assert.That(lst(FK07.FK07_GetDenkuIdx(lst, "Q11")).KNG_FUGO, [Is].EqualTo(-1))
         Assert.That(FK07.FK07_GetDenkuIdx(lst, "Q99"), [Is].EqualTo(-1))
-        Assert.That(FK07.FK07_SetDenkuLst("Z", lst, Nothing, msg, 1, ""), [Is].EqualTo(1))
+        Assert.That(FK07.FK07_SetDenkuLst("Z", lst, Nothing, msg, 1, ""), [Is].EqualTo(15))
     End Sub
 
     <Test>

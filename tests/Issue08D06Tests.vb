@@ -124,7 +124,7 @@ Public Class Issue08D06Tests
         Assert.That(lst.Single.SYUKKA_SUR, [Is].EqualTo(2D))
         Assert.That(cls.Update_D06_JYU_HD_SyukkaAllFl(gstrKaiCd, no, gcnnMain.GetSvrTime(False), msg), [Is].EqualTo(0), msg)
         Assert.That(Value("SELECT SYUKKA_ALL_FL FROM D06_JYU_HD WHERE JDATA_NO = " & no), [Is].EqualTo(0))
-        Assert.That(gcnnMain.RunSql("UPDATE D07_JYU_BD SET SYUKKA_FL = 2 WHERE JDATA_NO = " & no), [Is].EqualTo(Com01Err.Ok))
+        Assert.That(gcnnMain.RunSql("UPDATE D07_JYU_BD SET SYUKKA_FL = 1 WHERE JDATA_NO = " & no), [Is].EqualTo(Com01Err.Ok))
         Assert.That(cls.Update_D06_JYU_HD_SyukkaAllFl(gstrKaiCd, no, gcnnMain.GetSvrTime(False), msg), [Is].EqualTo(0), msg)
         Assert.That(Value("SELECT SYUKKA_ALL_FL FROM D06_JYU_HD WHERE JDATA_NO = " & no), [Is].EqualTo(1))
         Dim got As New CLS_D06_Jyu.gtypJyuHd
@@ -139,7 +139,7 @@ Public Class Issue08D06Tests
         Dim no As Integer = Insert(cls, hd)
         For Each s As String In {"INSERT INTO D08_SYUKKA (KAISYA_CD, SYUKKA_DATA_NO, JDATA_NO, JMEI_SEQ, SYUKKA_SUR) VALUES ('0001', " & no & ", " & no & ", 1, 3)",
                                  "INSERT INTO R31_SOUKO_HIN (KAISYA_CD, DEN_BNR_CD, DATA_NO, SYUKKA_DATA_NO, HIN_CD, SUR) VALUES ('0001', '5', " & no & ", " & no & ", 'H06', -3)",
-                                 "UPDATE D07_JYU_BD SET SYUKKA_FL = 2 WHERE JDATA_NO = " & no, "UPDATE D06_JYU_HD SET SYUKKA_ALL_FL = 1 WHERE JDATA_NO = " & no}
+                                 "UPDATE D07_JYU_BD SET SYUKKA_FL = 1 WHERE JDATA_NO = " & no, "UPDATE D06_JYU_HD SET SYUKKA_ALL_FL = 1 WHERE JDATA_NO = " & no}
             Assert.That(gcnnMain.RunSql(s), [Is].EqualTo(Com01Err.Ok), gcnnMain.ErrorMessage)
         Next
         Assert.That(cls.GetOneDenpyo(no, got, msg), [Is].EqualTo(0), msg)

@@ -4,12 +4,6 @@ Imports OfficeOpenXml
 ''' <summary>The estimate print DL01 and the delivery note DL10 through their own forms.</summary>
 <TestFixture>
 Public Class Issue08Tests
-    Private Shared Sub Sql(ParamArray ByVal lines() As String)
-        For Each s As String In lines
-            Assert.That(gcnnMain.RunSql(s), [Is].EqualTo(Com01Err.Ok), gcnnMain.ErrorMessage)
-        Next
-    End Sub
-
     Private Shared Function Value(ByVal query As String) As Object
         Dim ds As New DataSet
         Assert.That(gcnnMain.ExecuteAdapter(query, ds), [Is].EqualTo(Com01Err.Ok), gcnnMain.ErrorMessage)
@@ -53,7 +47,7 @@ Public Class Issue08Tests
         TestServer.Login("DL01")
         Sql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, SEQSK_CD, TOKSK_NM1, TOKSK_RM, NHN_PRN_FL) VALUES ('0001', 'T08', 'T08', N'〇八商事', N'〇八', 1)",
             "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, NOUHIN_PRIN_FL) VALUES ('0001', 'T08H', N'〇八足場', 1)",
-            "INSERT INTO D01_MIT_HD (KAISYA_CD, MDATA_NO, MIT_NO, DEN_YMD, TOKSK_CD, TOKSK_NM1, GENBA_NM1, JIGYOU_CD, DENHA_FL, MIT_STATE) VALUES ('0001', 80801, '    80801', '20261201', 'T08', N'〇八商事', N'〇八現場', '" & gstrInpJigyou & "', 0, 2)",
+            "INSERT INTO D01_MIT_HD (KAISYA_CD, MDATA_NO, MIT_NO, DEN_YMD, TOKSK_CD, TOKSK_NM1, GENBA_NM1, JIGYOU_CD, DENHA_FL, MIT_STATE) VALUES ('0001', 80801, '    80801', '20261201', 'T08', N'〇八商事', N'〇八現場', '" & gstrInpJigyou & "', 0, 1)",
             "INSERT INTO D02_MIT_BD (KAISYA_CD, MDATA_NO, MIT_NO, LINE_NO, HIN_CD, HIN_NM1, SUR, TANKA, KIN, LOSS_FL) VALUES ('0001', 80801, '    80801', 1, 'T08H', N'〇八足場', 2, 150, 300, 0)",
             "INSERT INTO D06_JYU_HD (KAISYA_CD, JDATA_NO, JYU_NO, TOKSK_CD, TOKSK_NM1, GENBA_NM1, JIGYOU_CD, DENHA_FL) VALUES ('0001', 80802, '    80802', 'T08', N'〇八商事', N'〇八現場', '" & gstrInpJigyou & "', 0)",
             "INSERT INTO D07_JYU_BD (KAISYA_CD, JDATA_NO, JMEI_SEQ, LINE_NO, GYO_SYU_FL, HIN_CD, HIN_NM1, SUR, TANKA) VALUES ('0001', 80802, 1, 1, 0, 'T08H', N'〇八足場', 3, 100)",

@@ -3,12 +3,6 @@ Imports NUnit.Framework
 ''' <summary>The inspection report DL15 through its own form.</summary>
 <TestFixture>
 Public Class Issue10Tests
-    Private Shared Sub Sql(ParamArray ByVal lines() As String)
-        For Each s As String In lines
-            Assert.That(gcnnMain.RunSql(s), [Is].EqualTo(Com01Err.Ok), gcnnMain.ErrorMessage)
-        Next
-    End Sub
-
     Private Shared Function DL15(ByVal ui As Ui) As FRM_DL15_001
         TestServer.Login("DL15")
         Dim frm As New FRM_DL15_001

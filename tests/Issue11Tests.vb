@@ -3,12 +3,6 @@ Imports NUnit.Framework
 ''' <summary>The C# update-history inquiries DR21, DR31 and DR41 and the collection report LU19 through their own forms.</summary>
 <TestFixture>
 Public Class Issue11Tests
-    Private Shared Sub Sql(ParamArray ByVal lines() As String)
-        For Each s As String In lines
-            Assert.That(gcnnMain.RunSql(s), [Is].EqualTo(Com01Err.Ok), gcnnMain.ErrorMessage)
-        Next
-    End Sub
-
     Private Shared Function Shown(Of T As Form)(ByVal pgId As String) As T
         TestServer.Login(pgId)
         Dim frm As T = Activator.CreateInstance(Of T)()

@@ -3,12 +3,6 @@ Imports NUnit.Framework
 ''' <summary>The change-history inquiries MR32, MR42, MR52 and DR55 through their own forms.</summary>
 <TestFixture>
 Public Class Issue12Tests
-    Private Shared Sub Sql(ParamArray ByVal lines() As String)
-        For Each s As String In lines
-            Assert.That(gcnnMain.RunSql(s), [Is].EqualTo(Com01Err.Ok), gcnnMain.ErrorMessage)
-        Next
-    End Sub
-
     Private Shared Function Shown(Of T As Form)(ByVal pgId As String) As T
         TestServer.Login(pgId)
         Dim frm As T = Activator.CreateInstance(Of T)()

@@ -4,12 +4,6 @@ Imports OfficeOpenXml
 ''' <summary>The sales and receivable reports LU05, LU71, LU22, LU20, LU04, LU30, LU31 through their own forms.</summary>
 <TestFixture>
 Public Class Issue14Tests
-    Private Shared Sub Sql(ParamArray ByVal lines() As String)
-        For Each s As String In lines
-            Assert.That(gcnnMain.RunSql(s), [Is].EqualTo(Com01Err.Ok), gcnnMain.ErrorMessage)
-        Next
-    End Sub
-
     Private Shared Function Shown(Of T As Form)(ByVal pgId As String) As T
         TestServer.Login(pgId)
         Dim frm As T = Activator.CreateInstance(Of T)()

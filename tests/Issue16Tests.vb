@@ -4,12 +4,6 @@ Imports OfficeOpenXml
 ''' <summary>The list reports LG02, LZ15, LG04, LG06, LZ16, LZ11, LG05, LZ03 through their own forms.</summary>
 <TestFixture>
 Public Class Issue16Tests
-    Private Shared Sub Sql(ParamArray ByVal lines() As String)
-        For Each s As String In lines
-            Assert.That(gcnnMain.RunSql(s), [Is].EqualTo(Com01Err.Ok), gcnnMain.ErrorMessage)
-        Next
-    End Sub
-
     ''' <summary>Logs in as the program, shows its form and sets the date boxes and texts given as name, value pairs.</summary>
     Private Shared Function Shown(Of T As Form)(ByVal pgId As String, ParamArray ByVal inputs() As Object) As T
         TestServer.Login(pgId)

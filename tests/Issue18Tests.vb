@@ -3,12 +3,6 @@ Imports NUnit.Framework
 ''' <summary>Purchase orders DL21, pickup slip DL13, opening stock F02 and company creation C01 through their own forms.</summary>
 <TestFixture>
 Public Class Issue18Tests
-    Private Shared Sub Sql(ParamArray ByVal lines() As String)
-        For Each s As String In lines
-            Assert.That(gcnnMain.RunSql(s), [Is].EqualTo(Com01Err.Ok), gcnnMain.ErrorMessage)
-        Next
-    End Sub
-
     Private Shared Function Val(ByVal sql As String) As String
         Dim ds As New DataSet
         Assert.That(gcnnMain.ExecuteAdapter(sql, ds), [Is].EqualTo(Com01Err.Ok), sql)

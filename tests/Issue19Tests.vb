@@ -3,12 +3,6 @@ Imports NUnit.Framework
 ''' <summary>Code change F70 and payment closing LS10 through their own forms.</summary>
 <TestFixture>
 Public Class Issue19Tests
-    Private Shared Sub Sql(ParamArray ByVal lines() As String)
-        For Each s As String In lines
-            Assert.That(gcnnMain.RunSql(s), [Is].EqualTo(Com01Err.Ok), gcnnMain.ErrorMessage)
-        Next
-    End Sub
-
     Private Shared Function Val(ByVal sql As String) As String
         Dim ds As New DataSet
         Assert.That(gcnnMain.ExecuteAdapter(sql, ds), [Is].EqualTo(Com01Err.Ok), sql)

@@ -28,7 +28,7 @@ Public Class LG01DR11Tests
             "INSERT INTO R31_SOUKO_HIN (KAISYA_CD, DATA_NO, MEI_SEQ, DENKU_CD, INOUT_YMD, HIN_CD, SOUKO_CD, SUR) VALUES ('0001', 7901, 1, '010', '" & Ymd(-9) & "', 'H79', 'S79', 20)",
             "INSERT INTO D06_JYU_HD (KAISYA_CD, JDATA_NO, JYU_NO, TOKSK_CD, HAIT_YMD) VALUES ('0001', 7901, '7901', 'T79', '" & Ymd(2) & "'), ('0001', 7902, '7902', 'T79', '" & Ymd(-3) & "')",
             "INSERT INTO D07_JYU_BD (KAISYA_CD, JDATA_NO, JMEI_SEQ, HIN_CD, DENKU_CD, HIN_SYU_CD, SOUKO_CD, SUR, HENK_YMD, SYUKKA_FL) VALUES ('0001', 7901, 1, 'H79', '410', 'R79', 'S79', 3, '" & Ymd(5) & "', 0), " &
-                "('0001', 7902, 1, 'H79', '410', 'R79', 'S79', 4, '" & Ymd(3) & "', 2)",
+                "('0001', 7902, 1, 'H79', '410', 'R79', 'S79', 4, '" & Ymd(3) & "', 1)",
             "INSERT INTO D08_SYUKKA (KAISYA_CD, SYUKKA_DATA_NO, JDATA_NO, JMEI_SEQ, JYU_NO, TOKSK_CD, HAIT_YMD, HIN_CD, HIN_SYU_CD, SOUKO_CD, SYUKKA_SUR) VALUES ('0001', 7902, 7902, 1, '7902', 'T79', '" & Ymd(-3) & "', 'H79', 'R79', 'S79', 4)",
             "INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, TOKSK_CD, TOKSK_NM1, MEMO, MNT_YMD) VALUES ('0001', 1601, 1601, '20261210', 'T79', N'一六建設', N'今のメモ', '2026-12-10 09:00:00')",
             "INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, HIN_CD, HIN_NM1, SUR) VALUES ('0001', 1601, 1, 1, 'H79', N'七九足場', 5)",

@@ -3,12 +3,6 @@ Imports NUnit.Framework
 ''' <summary>The customer master M32 through its own form.</summary>
 <TestFixture>
 Public Class M32Tests
-    Private Shared Sub Sql(ParamArray ByVal lines() As String)
-        For Each s As String In lines
-            Assert.That(gcnnMain.RunSql(s), [Is].EqualTo(Com01Err.Ok), gcnnMain.ErrorMessage)
-        Next
-    End Sub
-
     Private Shared Function Val(ByVal sql As String) As String
         Dim ds As New DataSet
         If gcnnMain.ExecuteAdapter(sql, ds) <> Com01Err.Ok Then Return Nothing

@@ -40,3 +40,12 @@ Public Class TestServer
         If m_proc IsNot Nothing AndAlso Not m_proc.HasExited Then m_proc.Kill()
     End Sub
 End Class
+
+''' <summary>Runs each statement against the stand-in and asserts it succeeds.</summary>
+Public Module Db
+    Public Sub Sql(ParamArray ByVal lines() As String)
+        For Each s As String In lines
+            Assert.That(gcnnMain.RunSql(s), [Is].EqualTo(Com01Err.Ok), gcnnMain.ErrorMessage)
+        Next
+    End Sub
+End Module

@@ -115,7 +115,7 @@ Partial Public Class FRM_D01_001
 
             With g_Settei
                 ' Position i has a fixed meaning in the Select Case below (0 is the address, 17
-                ' the included tax), so Hyoji_ItemName must keep that order. Positions above 17
+                ' the check mark), so Hyoji_ItemName must keep that order. Positions above 17
                 ' are only saved.
                 For i = 0 To .Hyoji_ItemName.Count - 1
                     Dim flag As Boolean = .Hyoji_ItemValue(i)
@@ -178,18 +178,18 @@ Partial Public Class FRM_D01_001
 
                             myCtrl = lblNounyuKigen_Title
 
-                        Case 9 '税計算
+                        Case 9 '返却予定日
                             Dim myColInfo As SpdComm2.gtypSpdFldInfo = m_SpdInfo.Fld(fldId.HENK_YMD)
                             ' The header text is hidden by a transparent colour instead of hiding
                             ' the column, so the column keeps its width and cells.
                             spd1_Main.ColumnHeader.Cells(myColInfo.Dan, myColInfo.Retu).ForeColor = If(flag = True, Color.Black, Color.Transparent)
-                        Case 10 '賃料バックマージン
+                        Case 10 '配達区分
                             spd1_Main.Columns(m_SpdInfo.Fld(fldId.HAIT_KBN_NM).Retu).Visible = flag
-                        Case 11 '値引バックマージン
+                        Case 11 '月数
                             spd1_Main.Columns(m_SpdInfo.Fld(fldId.TUKISU).Retu).Visible = flag
-                        Case 12 'サービス提供
+                        Case 12 '保証日数
                             spd1_Main.Columns(m_SpdInfo.Fld(fldId.HOSYO_NISSU).Retu).Visible = flag
-                        Case 13 '掛け率
+                        Case 13 '原価
                             Dim lstColInfo As New List(Of SpdComm2.gtypSpdFldInfo)
                             lstColInfo.Add(m_SpdInfo.Fld(fldId.GENTANKA))
                             lstColInfo.Add(m_SpdInfo.Fld(fldId.GENKA))
@@ -201,14 +201,14 @@ Partial Public Class FRM_D01_001
                             Next
                             If flag = True Then
                             End If
-                        Case 14 '定額明細行を自動追加
+                        Case 14 '基本料単価
                             spd1_Main.Columns(m_SpdInfo.Fld(fldId.KIHON_TANKA).Retu).Visible = flag
-                        Case 15 '機器情報
+                        Case 15 '基本料金額
                             spd1_Main.Columns(m_SpdInfo.Fld(fldId.KIHON_KIN).Retu).Visible = flag
-                        Case 16 '有線・無線加算
+                        Case 16 '仕入先
                             Dim myColInfo As SpdComm2.gtypSpdFldInfo = m_SpdInfo.Fld(fldId.SIRSK_RM)
                             spd1_Main.ColumnHeader.Cells(myColInfo.Dan, myColInfo.Retu).ForeColor = If(flag = True, Color.Black, Color.Transparent)
-                        Case 17 '内消費税額
+                        Case 17 'チェック
                             spd1_Main.Columns(m_SpdInfo.Fld(fldId.CHECK_MK).Retu).Visible = flag
                     End Select
 

@@ -164,10 +164,10 @@ Partial Public Class FRM_D01_001
                         .CanEditAsNewRow = False
 
                         ' Each Retu and Dan pair in this Select belongs to a single field.
-                        ' DelCheck and InsCheck have RowSpan 2, so row 1 of columns 0 and 1 holds
-                        ' no field. KikakuType spans columns 5 and 6 on row 0 while Irisu and Unit
-                        ' take those columns on row 1. ShohinCode2 spans columns 3 and 4 on row 1
-                        ' while ShohinNm takes column 4 on row 0.
+                        ' DelChk and LOSS_FL have RowSpan 2, so row 1 of columns 0 and 1 holds
+                        ' no field. SOUKO_RM spans columns 5 and 6 on row 0 while SUR and TANI_NM
+                        ' take those columns on row 1. HIN_NM1 spans columns 3 and 4 on row 1
+                        ' while KIKAKU takes column 4 on row 0.
                         Select Case i
                             Case fldId.DelChk
                                 .Retu = 0
@@ -352,7 +352,7 @@ Partial Public Class FRM_D01_001
                                 Exit Function
                         End Select
                         ' The column counts grow to the rightmost column any field reaches,
-                        ' ColSpan included; ShohinCode2 at Retu 3 with ColSpan 2 reaches 5. Both
+                        ' ColSpan included; HIN_NM1 at Retu 3 with ColSpan 2 reaches 5. Both
                         ' counts move together here, so after this loop ColCnt_All equals
                         ' ColCnt_Dsp, and only the hidden fields below push ColCnt_All further.
                         If .Retu + .ColSpan > m_SpdInfo.ColCnt_Dsp Then
@@ -565,7 +565,7 @@ Partial Public Class FRM_D01_001
             '項目名称を設定します。
             With m_SpdInfo.Fld(fldId.KIKAKU)
                 ' Header cells are addressed by row Dan and column Retu, the position the field
-                ' takes in the two-row layout. The ShohinNm column shows the caption held in
+                ' takes in the two-row layout. The KIKAKU column shows the caption held in
                 ' gstrKIKAKU_TITLE.
                 spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = gstrKIKAKU_TITLE
             End With

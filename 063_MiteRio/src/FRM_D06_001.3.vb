@@ -315,7 +315,7 @@ Exit_KeyDown:
 
                             ' Newest slip date first, with the higher data number breaking ties.
                             ' With one match, index 0 is used.
-                            .OrderBy = "D06.DEN_YMD DESC, D06.JDATA_NO DESC"
+                            .OrderBy = "H.DEN_YMD DESC, H.JDATA_NO DESC"
                         End With
                         nRes = g_clsJyu.GetDenpyoLst(aryParam, strEteMsg, True)
                         '---変更 20110815 抽出条件クラスへ移行

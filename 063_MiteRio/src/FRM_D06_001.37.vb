@@ -419,7 +419,7 @@ StepBtnUnuse:
                 ' match; they come back newest slip date first.
                 .JyuNo_Fr = strTgtJyuNo
                 .JyuNo_To = strTgtJyuNo
-                .OrderBy = "D06.DEN_YMD DESC, D06.JDATA_NO DESC"
+                .OrderBy = "H.DEN_YMD DESC, H.JDATA_NO DESC"
             End With
 
             '(5)データの取得

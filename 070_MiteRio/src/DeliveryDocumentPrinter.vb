@@ -12,7 +12,7 @@ Imports AdvanceSoftware.VBReport
 ''' WebReport. All state lives in module fields, so a run depends on the order in which
 ''' PrintJikko_DL10, SokudenSyori, GetData and the print routines fill them.
 ''' </summary>
-Module DeliveryDocumentPrinter
+Public Module DeliveryDocumentPrinter
 
     '------------------------------------------
     '共通変数定義

@@ -100,17 +100,17 @@ Public Class DeliveryNoteForm
             End If
 
             '定数設定
-            m_ExcelTemplateNm = "FkHb_ListFmt" & gstrPgID & "_" & gstrPgNm & ".xlsx"
+            DeliveryDocumentPrinter.m_ExcelTemplateNm = "FkHb_ListFmt" & gstrPgID & "_" & gstrPgNm & ".xlsx"
             ' The check boxes are indexed by genmShukkaKbn so SubF10Syori can test each output
             ' kind through m_chkInsatuOn.
-            m_chkInsatuOn(genmShukkaKbn.NouhinSei) = Me.chkInsatuNouhinSei
-            m_chkInsatuOn(genmShukkaKbn.Nouhinhikae) = Me.chkInsatuNouhinHikae
-            m_chkInsatuOn(genmShukkaKbn.Syukkashiji) = Me.chkInsatuSyukka
-            m_chkInsatuOn(genmShukkaKbn.Juryohin) = Me.chkInsatuJuryo
-            m_chkInsatuOn(genmShukkaKbn.Chumon) = Me.chkInsatuChumon
+            DeliveryDocumentPrinter.m_chkInsatuOn(genmShukkaKbn.NouhinSei) = Me.chkInsatuNouhinSei
+            DeliveryDocumentPrinter.m_chkInsatuOn(genmShukkaKbn.Nouhinhikae) = Me.chkInsatuNouhinHikae
+            DeliveryDocumentPrinter.m_chkInsatuOn(genmShukkaKbn.Syukkashiji) = Me.chkInsatuSyukka
+            DeliveryDocumentPrinter.m_chkInsatuOn(genmShukkaKbn.Juryohin) = Me.chkInsatuJuryo
+            DeliveryDocumentPrinter.m_chkInsatuOn(genmShukkaKbn.Chumon) = Me.chkInsatuChumon
 
             '条件初期化
-            m_Joken.Initialize()
+            DeliveryDocumentPrinter.m_Joken.Initialize()
 
             'iniファイルから前回発行条件を読出し
             Call ReadIni_DL10()
@@ -150,7 +150,7 @@ Public Class DeliveryNoteForm
             Call FK04_SetCombo_Jigyou(True, strMsg, Me.cboJigyou) '事業所コンボ設定
             ' Reads m_Joken.JigyouCd, so m_Joken.Initialize and ReadIni_DL10 must run before this
             ' line.
-            Call FK04_GetComboSelectIndex(Me.cboJigyou, m_Joken.BusinessCode, True, -1, 0)
+            Call FK04_GetComboSelectIndex(Me.cboJigyou, DeliveryDocumentPrinter.m_Joken.BusinessCode, True, -1, 0)
             ' The upload key F7 and the WebReport filter box exist only with the WebReport option.
             ' Without it the box stays unchecked, so the search never applies that filter.
             If gunyWEB_REPORT_OPTION = genmWebReportOption.Ari Then
@@ -400,9 +400,9 @@ Public Class DeliveryNoteForm
 
             Me.spdBody.Visible = False                                  '一覧はクリア時非表示
 
-            If m_frmSyori IsNot Nothing Then
-                m_frmSyori = New FRM_COM09_001(Me, True, New String() {"データ取得中", "データ表示中"})
-                m_frmSyori.SetBarValue(1, 0, 0)
+            If DeliveryDocumentPrinter.m_frmSyori IsNot Nothing Then
+                DeliveryDocumentPrinter.m_frmSyori = New FRM_COM09_001(Me, True, New String() {"データ取得中", "データ表示中"})
+                DeliveryDocumentPrinter.m_frmSyori.SetBarValue(1, 0, 0)
             End If
 
             'データ取得
@@ -414,11 +414,11 @@ Public Class DeliveryNoteForm
             If gunyWEB_REPORT_OPTION = genmWebReportOption.Ari AndAlso chkWRRenkei.Checked Then
                 ' The copy keeps the full result while m_dtDenpyo is rebuilt below from only the
                 ' rows that pass.
-                Dim dtWK As DataTable = m_dtDenpyo.Copy()
+                Dim dtWK As DataTable = DeliveryDocumentPrinter.m_dtDenpyo.Copy()
                 Dim intRtn As Integer
                 ' The table is emptied before connecting. If the connection or a lookup fails, the
                 ' list holds only the rows imported so far and the search stops there.
-                m_dtDenpyo.Clear()
+                DeliveryDocumentPrinter.m_dtDenpyo.Clear()
                 intRtn = ConnectToWebReportDB(strMsg)
                 If intRtn <> 0 Then
                     Exit Try
@@ -433,12 +433,12 @@ Public Class DeliveryNoteForm
                     If intRtn < 0 Then
                         Exit Try
                     End If
-                    m_dtDenpyo.ImportRow(dtWK.Rows(intIdx))
+                    DeliveryDocumentPrinter.m_dtDenpyo.ImportRow(dtWK.Rows(intIdx))
                 Next
             End If
 
             '取得データ件数チェック
-            If m_dtDenpyo.Rows.Count < 1 Then
+            If DeliveryDocumentPrinter.m_dtDenpyo.Rows.Count < 1 Then
                 ' On zero results, focus returns to the checked issue-status option so the
                 ' conditions can be changed.
                 strMsg = "集計結果は０件でした。"
@@ -451,12 +451,12 @@ Public Class DeliveryNoteForm
                         Me.ActiveControl = Me.rdoHakkoYet
                 End Select
                 Exit Try
-            ElseIf m_dtDenpyo.Rows.Count <> 0 Then
+            ElseIf DeliveryDocumentPrinter.m_dtDenpyo.Rows.Count <> 0 Then
                 ' Counts data lines before ShowData merges them per order, so the figure can
                 ' exceed the grid rows. Five lines for three orders show "5 件".
-                Me.lblDataCnt.Text = m_dtDenpyo.Rows.Count.ToString("#,##0 件")
-                If m_frmSyori IsNot Nothing Then
-                    m_frmSyori.SetBarValue(m_dtDenpyo.Rows.Count, 0, 0)
+                Me.lblDataCnt.Text = DeliveryDocumentPrinter.m_dtDenpyo.Rows.Count.ToString("#,##0 件")
+                If DeliveryDocumentPrinter.m_frmSyori IsNot Nothing Then
+                    DeliveryDocumentPrinter.m_frmSyori.SetBarValue(DeliveryDocumentPrinter.m_dtDenpyo.Rows.Count, 0, 0)
                 End If
 
                 'データ表示
@@ -474,14 +474,14 @@ Public Class DeliveryNoteForm
                 spdBody.ShowActiveCell(VerticalPosition.Nearest, HorizontalPosition.Nearest)
             End If
 
-            If m_frmSyori IsNot Nothing Then
+            If DeliveryDocumentPrinter.m_frmSyori IsNot Nothing Then
                 Call FK01_FncToTopGamen(Me.Handle, strMsg)
-                m_frmSyori.Close()
-                m_frmSyori = Nothing
+                DeliveryDocumentPrinter.m_frmSyori.Close()
+                DeliveryDocumentPrinter.m_frmSyori = Nothing
             End If
 
             '検索条件が未発行、または測定値連携の場合は全件選択
-            If rdoHakkoYet.Checked OrElse m_Joken.SokudenJDataNo <> 0 Then
+            If rdoHakkoYet.Checked OrElse DeliveryDocumentPrinter.m_Joken.SokudenJDataNo <> 0 Then
                 Me.btnAllChoose_Click(Nothing, Nothing)
             Else
                 ' Row 0, one row, eight columns: the visible columns 0 to 7.
@@ -500,10 +500,10 @@ Public Class DeliveryNoteForm
                      sf.GetMethod().Name
         Finally
             Try
-                If m_frmSyori IsNot Nothing Then
+                If DeliveryDocumentPrinter.m_frmSyori IsNot Nothing Then
                     Call FK01_FncToTopGamen(Me.Handle)
-                    m_frmSyori.Close()
-                    m_frmSyori = Nothing
+                    DeliveryDocumentPrinter.m_frmSyori.Close()
+                    DeliveryDocumentPrinter.m_frmSyori = Nothing
                 End If
             Catch ex As Exception
                 '無視
@@ -580,34 +580,34 @@ Public Class DeliveryNoteForm
 
             Select Case True
                 Case rdoHakkoAll.Checked
-                    m_Joken.HakkoKbn = IssueStatusKind.All
+                    DeliveryDocumentPrinter.m_Joken.HakkoKbn = IssueStatusKind.All
                 Case rdoHakkoYet.Checked
-                    m_Joken.HakkoKbn = IssueStatusKind.Yet
+                    DeliveryDocumentPrinter.m_Joken.HakkoKbn = IssueStatusKind.Yet
                 Case rdoHakkoAlready.Checked
-                    m_Joken.HakkoKbn = IssueStatusKind.Already
+                    DeliveryDocumentPrinter.m_Joken.HakkoKbn = IssueStatusKind.Already
             End Select
 
-            m_Joken.HaitYmdFr = Me.txtHaitYmdFr.Text.Trim
-            m_Joken.HaitYmdTo = Me.txtHaitYmdTo.Text.Trim
+            DeliveryDocumentPrinter.m_Joken.HaitYmdFr = Me.txtHaitYmdFr.Text.Trim
+            DeliveryDocumentPrinter.m_Joken.HaitYmdTo = Me.txtHaitYmdTo.Text.Trim
 
             ' 得意先コードに入力がある場合、得意先CDコントロールの入力チェックを起動
             Me.txtTokskCd.CdCheck()
-            m_Joken.TokskCd = Me.txtTokskCd.Text.Trim
-            m_Joken.GenbaNm_Like = Me.txtGenbaNm.Text.Trim
+            DeliveryDocumentPrinter.m_Joken.TokskCd = Me.txtTokskCd.Text.Trim
+            DeliveryDocumentPrinter.m_Joken.GenbaNm_Like = Me.txtGenbaNm.Text.Trim
 
             '追加条件設定
-            m_Joken.ChangeDateFrom = Me.txtChgYmdFr.Text.Trim
-            m_Joken.ChangeDateTo = Me.txtChgYmdTo.Text.Trim
-            m_Joken.WRRenkeiOnly = chkWRRenkei.Checked
+            DeliveryDocumentPrinter.m_Joken.ChangeDateFrom = Me.txtChgYmdFr.Text.Trim
+            DeliveryDocumentPrinter.m_Joken.ChangeDateTo = Me.txtChgYmdTo.Text.Trim
+            DeliveryDocumentPrinter.m_Joken.WRRenkeiOnly = chkWRRenkei.Checked
 
-            m_Joken.OrderNoFrom = Me.txtJyuNoFr.Text.Trim
-            m_Joken.OrderNoTo = Me.txtJyuNoTo.Text.Trim
+            DeliveryDocumentPrinter.m_Joken.OrderNoFrom = Me.txtJyuNoFr.Text.Trim
+            DeliveryDocumentPrinter.m_Joken.OrderNoTo = Me.txtJyuNoTo.Text.Trim
             ' Reads the Tag of the selected office item. With nothing selected, SelectedItem is
             ' Nothing and the exception path reports it.
-            m_Joken.BusinessCode = CType(cboJigyou.SelectedItem.Tag, String).Trim()
+            DeliveryDocumentPrinter.m_Joken.BusinessCode = CType(cboJigyou.SelectedItem.Tag, String).Trim()
 
-            If m_frmSyori IsNot Nothing Then
-                m_frmSyori.SetBarValue(1, 0, 0)
+            If DeliveryDocumentPrinter.m_frmSyori IsNot Nothing Then
+                DeliveryDocumentPrinter.m_frmSyori.SetBarValue(1, 0, 0)
             End If
 
             'データ取得（SQL発行）
@@ -615,12 +615,12 @@ Public Class DeliveryNoteForm
                 Exit Try
             End If
 
-            If m_frmSyori IsNot Nothing Then
-                m_frmSyori.CountUp(0)
+            If DeliveryDocumentPrinter.m_frmSyori IsNot Nothing Then
+                DeliveryDocumentPrinter.m_frmSyori.CountUp(0)
                 ' DoEvents lets the progress form handle its cancel button; a cancel becomes a
                 ' -255 return with a message.
                 Application.DoEvents()
-                If m_frmSyori.CancelClicked Then
+                If DeliveryDocumentPrinter.m_frmSyori.CancelClicked Then
                     strMsg = "処理を中止しました。"
                     Exit Try
                 End If
@@ -654,7 +654,7 @@ Public Class DeliveryNoteForm
 
                 ' Sized to the number of data lines first and shrunk in the loop below, so the
                 ' styles set on the next two lines cover every row that can remain.
-                .RowCount = m_dtDenpyo.Rows.Count
+                .RowCount = DeliveryDocumentPrinter.m_dtDenpyo.Rows.Count
                 .Cells(0, 0, .RowCount - 1, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT
                 .Cells(0, 1, .RowCount - 1, 1).StyleName = C_STYLENAME_TEXT_RIGHT
 
@@ -662,12 +662,12 @@ Public Class DeliveryNoteForm
                 Dim dataRow As DataRow
                 Dim dataRowBefore As DataRow
 
-                For Idx As Integer = 0 To m_dtDenpyo.Rows.Count - 1
+                For Idx As Integer = 0 To DeliveryDocumentPrinter.m_dtDenpyo.Rows.Count - 1
 
-                    dataRow = m_dtDenpyo.Rows(Idx)
+                    dataRow = DeliveryDocumentPrinter.m_dtDenpyo.Rows(Idx)
                     dataRowBefore = Nothing
                     If Idx <> 0 Then
-                        dataRowBefore = m_dtDenpyo.Rows(Idx - 1)
+                        dataRowBefore = DeliveryDocumentPrinter.m_dtDenpyo.Rows(Idx - 1)
                     End If
 
                     '一行目
@@ -698,10 +698,10 @@ Public Class DeliveryNoteForm
 
                     End If
 
-                    If m_frmSyori IsNot Nothing Then
-                        m_frmSyori.CountUp(1)
+                    If DeliveryDocumentPrinter.m_frmSyori IsNot Nothing Then
+                        DeliveryDocumentPrinter.m_frmSyori.CountUp(1)
                         Application.DoEvents()
-                        If m_frmSyori.CancelClicked Then
+                        If DeliveryDocumentPrinter.m_frmSyori.CancelClicked Then
                             strMsg = "処理を中止しました。"
                             Exit Try
                         End If
@@ -839,7 +839,7 @@ Public Class DeliveryNoteForm
             End If
 
             ' WebReport対象が全て未選択の場合はエラー
-            If Not m_Joken.WrNouhinSei And Not m_Joken.WrNouhinHikae And Not m_Joken.WrShippingEnabled And Not m_Joken.WrJuryo Then
+            If Not DeliveryDocumentPrinter.m_Joken.WrNouhinSei And Not DeliveryDocumentPrinter.m_Joken.WrNouhinHikae And Not DeliveryDocumentPrinter.m_Joken.WrShippingEnabled And Not DeliveryDocumentPrinter.m_Joken.WrJuryo Then
                 strMsg = "詳細設定の「WebReport対象」のチェックのいずれかをONにしてください"
                 Exit Try
             End If
@@ -848,8 +848,8 @@ Public Class DeliveryNoteForm
             Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
 
             'デザインファイル存在チェック
-            If Com05_CheckFileExist(gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> 0 Then
-                strMsg = "デザインファイルがありません" & vbCrLf & "(" & gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
+            If Com05_CheckFileExist(gstrXlsDirNm & "\" & DeliveryDocumentPrinter.m_ExcelTemplateNm, False) <> 0 Then
+                strMsg = "デザインファイルがありません" & vbCrLf & "(" & gstrXlsDirNm & "\" & DeliveryDocumentPrinter.m_ExcelTemplateNm & ")"
                 Exit Try
             End If
 
@@ -868,7 +868,7 @@ Public Class DeliveryNoteForm
             End If
 
             'データテーブル作成(実行列セット＆選択行のみ抽出したデータ)
-            m_dtPrintOn = m_dtDenpyo.Clone()
+            DeliveryDocumentPrinter.m_dtPrintOn = DeliveryDocumentPrinter.m_dtDenpyo.Clone()
             For intRange As Integer = 0 To RngSel.Length - 1
                 For intRow As Integer = 0 To RngSel(intRange).RowCount - 1
                     Dim intJdataNo As Integer = 0
@@ -879,14 +879,14 @@ Public Class DeliveryNoteForm
                     End If
                     ' The grid has one row per order, but output needs every line of that order.
                     ' This pulls all of them in LINE_NO order.
-                    Dim dataRows() As DataRow = m_dtDenpyo.Select("JDATA_NO = " & intJdataNo & "", "LINE_NO ASC ")
+                    Dim dataRows() As DataRow = DeliveryDocumentPrinter.m_dtDenpyo.Select("JDATA_NO = " & intJdataNo & "", "LINE_NO ASC ")
                     For i As Integer = 0 To dataRows.Length - 1
-                        m_dtPrintOn.ImportRow(dataRows(i))
+                        DeliveryDocumentPrinter.m_dtPrintOn.ImportRow(dataRows(i))
                     Next
                 Next
             Next
 
-            FK01_WriteOpeLog("ｱｯﾌﾟﾛｰﾄﾞ", "1行目の受注No: " & CStr(m_dtPrintOn.Rows(0).Item("JYU_NO")).Trim & ", 指定伝票件数: " & m_dtPrintOn.Rows.Count)
+            FK01_WriteOpeLog("ｱｯﾌﾟﾛｰﾄﾞ", "1行目の受注No: " & CStr(DeliveryDocumentPrinter.m_dtPrintOn.Rows(0).Item("JYU_NO")).Trim & ", 指定伝票件数: " & DeliveryDocumentPrinter.m_dtPrintOn.Rows.Count)
 
             'WebReportにエクセル書出しとアップロード
             If Upload_WR_Denpyo_Nohin(strTempDir, intRtn, strMsg) <> 0 Then
@@ -903,10 +903,10 @@ Public Class DeliveryNoteForm
                      sf.GetMethod().Name
         Finally
             Try
-                If m_frmSyori IsNot Nothing Then
+                If DeliveryDocumentPrinter.m_frmSyori IsNot Nothing Then
                     Call FK01_FncToTopGamen(Me.Handle)
-                    m_frmSyori.Close()
-                    m_frmSyori = Nothing
+                    DeliveryDocumentPrinter.m_frmSyori.Close()
+                    DeliveryDocumentPrinter.m_frmSyori = Nothing
                 End If
             Catch ex As Exception
                 '無視
@@ -946,7 +946,7 @@ Public Class DeliveryNoteForm
             End If
 
             '出力チェック未選択チェック
-            If Not m_chkInsatuOn(genmShukkaKbn.NouhinSei).Checked AndAlso Not m_chkInsatuOn(genmShukkaKbn.Nouhinhikae).Checked AndAlso Not m_chkInsatuOn(genmShukkaKbn.Syukkashiji).Checked AndAlso Not m_chkInsatuOn(genmShukkaKbn.Juryohin).Checked AndAlso Not m_chkInsatuOn(genmShukkaKbn.Chumon).Checked Then
+            If Not DeliveryDocumentPrinter.m_chkInsatuOn(genmShukkaKbn.NouhinSei).Checked AndAlso Not DeliveryDocumentPrinter.m_chkInsatuOn(genmShukkaKbn.Nouhinhikae).Checked AndAlso Not DeliveryDocumentPrinter.m_chkInsatuOn(genmShukkaKbn.Syukkashiji).Checked AndAlso Not DeliveryDocumentPrinter.m_chkInsatuOn(genmShukkaKbn.Juryohin).Checked AndAlso Not DeliveryDocumentPrinter.m_chkInsatuOn(genmShukkaKbn.Chumon).Checked Then
                 strMsg = "出力チェックのいずれかをONにしてください"
                 Exit Try
             End If
@@ -955,7 +955,7 @@ Public Class DeliveryNoteForm
             Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
 
             'データテーブル作成(実行列セット＆選択行のみ抽出したデータ)
-            m_dtPrintOn = m_dtDenpyo.Clone()
+            DeliveryDocumentPrinter.m_dtPrintOn = DeliveryDocumentPrinter.m_dtDenpyo.Clone()
             For intRange As Integer = 0 To RngSel.Length - 1
                 For intRow As Integer = 0 To RngSel(intRange).RowCount - 1
                     Dim intJdataNo As Integer = 0
@@ -964,14 +964,14 @@ Public Class DeliveryNoteForm
                     End If
                     ' As in the upload path, every line of each selected order is pulled in
                     ' LINE_NO order.
-                    Dim dataRows() As DataRow = m_dtDenpyo.Select("JDATA_NO = " & intJdataNo & "", "LINE_NO ASC ")
+                    Dim dataRows() As DataRow = DeliveryDocumentPrinter.m_dtDenpyo.Select("JDATA_NO = " & intJdataNo & "", "LINE_NO ASC ")
                     For i As Integer = 0 To dataRows.Length - 1
-                        m_dtPrintOn.ImportRow(dataRows(i))
+                        DeliveryDocumentPrinter.m_dtPrintOn.ImportRow(dataRows(i))
                     Next
                 Next
             Next
 
-            FK01_WriteOpeLog("発行", "1行目の受注No: " & CInt(m_dtPrintOn.Rows(0).Item("JYU_NO")) & ", 指定伝票件数: " & m_dtPrintOn.Rows.Count)
+            FK01_WriteOpeLog("発行", "1行目の受注No: " & CInt(DeliveryDocumentPrinter.m_dtPrintOn.Rows(0).Item("JYU_NO")) & ", 指定伝票件数: " & DeliveryDocumentPrinter.m_dtPrintOn.Rows.Count)
 
             'エクセル書き出し
             PrintJikko_DL10(Me, 0, chkPreview.Checked, strMsg)

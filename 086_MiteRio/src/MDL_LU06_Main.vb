@@ -27,7 +27,6 @@ Module MDL_LU06_Main
 
     Public m_Joken As MDL_LU06_001.Joken
     Public m_frmSyori As FRM_COM09_001
-    Public m_ExcelTemplateNm As String
 
     Sub Main()
         Dim strMsg As String = ""

@@ -104,8 +104,7 @@ Public Class CLS_D11_Uri
         Dim Hin_TANI_JUR As Decimal
         Dim Hin_HGEN_TNK_NUKI, Hin_HGEN_TNK_NUKI_HI, Hin_HGEN_TNK_NUKI_RENT, Hin_HGEN_TNK_NUKI_TUKI, Hin_HURI_TNK_NUKI_KIHON, Hin_MESSON_GEN_TNK_NUKI, Hin_MESSON_TNK_NUKI As Decimal
         Dim GenTnk_Standard, GenTnk_LastSir, GenTnk_SoukoAvg As Decimal
-        Dim JyuHinSyuCd, JyuStartYmd, JyuBikou As String
-        Dim JyuHenkKbn As Integer
+        Dim JyuHinSyuCd, JyuStartYmd, JyuBikou, JyuHenkKbn As String
         Dim JyuSur, JyuTanka, JyuKin, JyuGentanka, JyuGenka, JyuTukisu, JyuNissu As Decimal
         Dim SyukkaCnt_Other As Integer
         Dim SyukkaSur_Other, SyukkaHosyoNissu As Decimal
@@ -116,7 +115,7 @@ Public Class CLS_D11_Uri
             TUKISU = 0 : NISSU = 0 : HOSYO_NISSU = 0 : HOSYO_TEKIYOU_NISSU = 0 : IDLE_NISSU = 0 : IDLE_NOBE_NISSU = 0 : KADOU_NISSU = 0 : KEIZOKU_FL = 0 : SEIBI_FL = 0 : SYUKKA_FL = 0 : SET_OYAKO_FL = 0 : CHECK_MK = 0
             HIN_SYU_BNR = 0 : Hin_ZAIKO_YOUHI = 0 : Hin_TANPIN_FL = False : Hin_GENKA_HOU = 0 : Hin_TANI_JUR = 0 : Hin_HGEN_TNK_NUKI = 0 : Hin_HGEN_TNK_NUKI_HI = 0 : Hin_HGEN_TNK_NUKI_RENT = 0
             Hin_HGEN_TNK_NUKI_TUKI = 0 : Hin_HURI_TNK_NUKI_KIHON = 0 : Hin_MESSON_GEN_TNK_NUKI = 0 : Hin_MESSON_TNK_NUKI = 0 : GenTnk_Standard = 0 : GenTnk_LastSir = 0 : GenTnk_SoukoAvg = 0
-            JyuHenkKbn = 0 : JyuSur = 0 : JyuTanka = 0 : JyuKin = 0 : JyuGentanka = 0 : JyuGenka = 0 : JyuTukisu = 0 : JyuNissu = 0 : SyukkaCnt_Other = 0 : SyukkaSur_Other = 0 : SyukkaHosyoNissu = 0 : SyukkaIdleKbn = 0
+            JyuHenkKbn = "" : JyuSur = 0 : JyuTanka = 0 : JyuKin = 0 : JyuGentanka = 0 : JyuGenka = 0 : JyuTukisu = 0 : JyuNissu = 0 : SyukkaCnt_Other = 0 : SyukkaSur_Other = 0 : SyukkaHosyoNissu = 0 : SyukkaIdleKbn = 0
             DENKU_CD = "" : JYU_NO = "" : SOUKO_CD = "" : SIRSK_CD = "" : HIN_CD = "" : HIN_NM1 = "" : KIKAKU = "" : HIN_SYU_CD = "" : KAZEI_CD = "" : TANI_NM = ""
             KIKAN_FROM = "" : KIKAN_TO = "" : HAIT_KBN = "" : BIKOU = "" : HENK_YMD = "" : TRK_YMD = "" : MNT_YMD = "" : CHG_YMD = "" : INPMAN = ""
             DENKU_RM = "" : SOUKO_RM = "" : SIRSK_RM = "" : HIN_SYU_RM = "" : KAZEI_RM = "" : KensyuHinCd = "" : KensyuHinNm = "" : Hin_JIGYOU_CD = ""

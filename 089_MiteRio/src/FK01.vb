@@ -803,7 +803,7 @@ Public Module FK01
     ''' <summary>Collection date: PI_Mon months after the closing date, on day PI_Day (99 = month end).</summary>
     Public Function FK01_CalcYoteiYmd(ByVal PI_SimeYmd As String, ByVal PI_Mon As Integer, ByVal PI_Day As Integer, ByRef PO_YoteiYmd As String) As Integer
         Dim sime As Date
-        If Not ToDate(PI_SimeYmd, sime) Then Return FUNCTION_ERROR
+        If Not ToDate(Com06_99toDD(PI_SimeYmd), sime) Then Return FUNCTION_ERROR
         PO_YoteiYmd = Ymd(DayOfMonth(sime.AddMonths(PI_Mon), If(PI_Day <= 0, sime.Day, PI_Day)))
         Return 0
     End Function

@@ -148,6 +148,6 @@ Public Module FK07
                 PI_Cbo.AddList(r(PI_TextCol).ToString, r(PI_TagCol).ToString.Trim)
             Next
         End If
-        Return If(PO_Dt.Rows.Count = 0, 1, 0)
+        Return If(PO_Dt.Rows.Count = 0, 15, 0)
     End Function
 End Module

@@ -203,10 +203,10 @@ Public Class FKDef
 
     Public Enum genmHaihenFl
         Haihai = 0
-        Haitatu = 1
-        Henpin = 2
-        UriHaitatu = 3
-        UriHenkyaku = 4
+        Haitatu = 0
+        Henpin = 1
+        UriHaitatu = 0
+        UriHenkyaku = 1
     End Enum
 
     Public Enum genmHikitoriPrnFl
@@ -222,37 +222,37 @@ Public Class FKDef
 
     Public Enum genmHinSyuBnr
         Hanbai = 0
-        Hanbai_HimituKaisya = 1
-        KihonKst = 2
-        KotenKstWithoutKyuyo = 3
-        Kusa = 4
-        Messon = 5
-        None = 6
-        OTHER = 7
-        Rent_Higime = 8
-        Rent_HigimeIkkatu = 9
-        Rent_Ikkatu = 10
-        Rent_Itigetsu = 11
-        Rent_Khk = 12
-        Rent_KiHiwariTuki = 13
-        Rent_Kihon = 14
-        Rent_KihonRoyaltyTuki = 15
-        Rent_Man = 16
-        Rent_Messon_Tnkset = 17
-        Rent_Normal = 18
-        Rent_Pls1 = 19
-        Rent_Tukigime = 20
-        Rent_TukigimeHiwari = 21
-        Rent_TukigimeHiwariNew = 22
-        Rent_TukigimeIkkatu = 23
-        Rent_TukigimeOnly = 24
-        Rental = 25
-        Sale_Mono = 26
-        SystemUse = 27
-        SystemUse_Jokyaku = 28
-        SystemUse_KaisiZai = 29
-        Syukka = 30
-        Uriage_Zeikomi = 31
+        Hanbai_HimituKaisya = 101
+        KihonKst = 61
+        KotenKstWithoutKyuyo = 101
+        Kusa = 101
+        Messon = 51
+        None = 0
+        OTHER = 101
+        Rent_Higime = 111
+        Rent_HigimeIkkatu = 102
+        Rent_Ikkatu = 101
+        Rent_Itigetsu = 101
+        Rent_Khk = 131
+        Rent_KiHiwariTuki = 131
+        Rent_Kihon = 101
+        Rent_KihonRoyaltyTuki = 121
+        Rent_Man = 121
+        Rent_Messon_Tnkset = 61
+        Rent_Normal = 121
+        Rent_Pls1 = 131
+        Rent_Tukigime = 121
+        Rent_TukigimeHiwari = 131
+        Rent_TukigimeHiwariNew = 141
+        Rent_TukigimeIkkatu = 61
+        Rent_TukigimeOnly = 121
+        Rental = 101
+        Sale_Mono = 100
+        SystemUse = 61
+        SystemUse_Jokyaku = 63
+        SystemUse_KaisiZai = 62
+        Syukka = 91
+        Uriage_Zeikomi = 0
     End Enum
 
     Public Enum genmHinSyuSiyo
@@ -465,8 +465,8 @@ Public Class FKDef
         CURRENT = 0
         Insert = 1
         Update = 2
-        Delete = 3
-        Sakujyo = 3
+        Delete = 4
+        Sakujyo = 4
     End Enum
 
     Public Enum genmLossFl
@@ -496,10 +496,10 @@ Public Class FKDef
 
     Public Enum genmMitState
         GenteiMitumori = 0
-        KariMitumori = 1
-        Mitumori = 2
-        Sittyu = 3
-        SokuHou = 4
+        KariMitumori = 10
+        Mitumori = 1
+        Sittyu = 0
+        SokuHou = 0
     End Enum
 
     Public Enum genmNewCd
@@ -610,10 +610,10 @@ Public Class FKDef
         SIMEBI = 0
         Tuki = 0
         Tukigime = 0
-        IkkatsuSime = 1
+        IkkatsuSime = 0
         Tudo = 2
-        MUSime = 3
-        NotSettle = 3
+        MUSime = 2
+        NotSettle = 0
     End Enum
 
     Public Enum genmSimeYmdFl
@@ -667,8 +667,8 @@ Public Class FKDef
 
     Public Enum genmSyukkaFl
         Mi = 0
-        Itibu = 1
-        All = 2
+        Itibu = 2
+        All = 1
     End Enum
 
     Public Enum genmSyukkaUriYmd
@@ -708,8 +708,8 @@ Public Class FKDef
     Public Enum genmTaxGenbaBetu
         chkOff = 0
         chkOn = 1
-        Genba = 2
-        Tokusaki = 3
+        Genba = 1
+        Tokusaki = 0
     End Enum
 
     Public Enum genmTaxHasuFl
@@ -731,33 +731,33 @@ Public Class FKDef
     End Enum
 
     Public Enum genmTaxProcFl
-        Nasi = 0
+        Nasi = 9
         DenBetu = 1
         DenKomi = 2
         DenMi = 3
         DenNuki = 4
-        Denpyou = 5
+        Denpyou = 1
         DenShiire = 6
-        DenSoto = 7
+        DenSoto = 1
         DenUri = 8
-        DenUti = 9
-        Every_Denpyo = 10
-        Every_seikyu = 11
-        Gaisai = 12
+        DenUti = 2
+        Every_Denpyo = 1
+        Every_seikyu = 0
+        Gaisai = 0
         Gaku = 13
         Hikaz = 14
-        Ikkatu = 15
-        Keisan_Sinai = 16
-        MeisaiSoto = 17
-        Mikeisan = 18
+        Ikkatu = 0
+        Keisan_Sinai = 9
+        MeisaiSoto = 3
+        Mikeisan = 0
         NoZei = 19
-        Seikyu = 20
-        SeiqSoto = 21
-        Seqsk = 22
+        Seikyu = 0
+        SeiqSoto = 0
+        Seqsk = 0
         Soto = 23
         SotoUkeKeisanFix = 24
         SotoUkeToriShori = 25
-        Touzitu = 26
+        Touzitu = 9
     End Enum
 
     Public Enum genmTaxProcFlag
@@ -854,9 +854,9 @@ Public Class FKDef
     End Enum
 
     Public Enum genmZeidenFl
-        Denpyou = 0
-        NrmLine = 1
-        ZeideenAri = 2
+        Denpyou = 1
+        NrmLine = 0
+        ZeideenAri = 1
     End Enum
 
     Public Enum genmZeiSansyutu
