@@ -6,12 +6,6 @@ Imports System.Reflection
 Public Class D01Tests
     Private Const NP As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
 
-    Private Shared Sub Sql(ParamArray ByVal lines() As String)
-        For Each s As String In lines
-            Assert.That(gcnnMain.RunSql(s), [Is].EqualTo(Com01Err.Ok), gcnnMain.ErrorMessage & s)
-        Next
-    End Sub
-
     Private Shared Function Val(ByVal sql As String) As String
         Dim ds As New DataSet
         Assert.That(gcnnMain.ExecuteAdapter(sql, ds), [Is].EqualTo(Com01Err.Ok), sql)

@@ -17,16 +17,14 @@ Public Class D11FormTests
     <OneTimeSetUp>
     Public Sub Data()
         TestServer.Login("D11")
-        For Each s As String In {"INSERT INTO M01_KAZEI_HD (KAZEI, KAZEI_RM, ZEIBUN, SIYO_KBN) SELECT 'D6', N'課税10', 1, 1 WHERE NOT EXISTS (SELECT 1 FROM M01_KAZEI_HD WHERE KAZEI = 'D6')",
-                                 "INSERT INTO M01_KAZEI_BD (KAZEI, SEKOU_YMD, ZEIRIT) SELECT 'D6', '20000101', 10 WHERE NOT EXISTS (SELECT 1 FROM M01_KAZEI_BD WHERE KAZEI = 'D6')",
-                                 "INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, DEN_BNR_CD, SIYO_KBN, KNG_FUGO, SUR_FUGO, TANKA_FUGO) SELECT '0001', '510', N'売上', '5', 1, 1, 1, 1 WHERE NOT EXISTS (SELECT 1 FROM C06_DENKU WHERE DENKU_CD = '510')",
-                                 "INSERT INTO M62_HIN_SYU (KAISYA_CD, HIN_SYU_CD, HIN_SYU_RM, HIN_SYU_BNR, SIYO_KBN) SELECT '0001', 'D6', N'販売', 0, 1 WHERE NOT EXISTS (SELECT 1 FROM M62_HIN_SYU WHERE HIN_SYU_CD = 'D6')",
-                                 "INSERT INTO M37_HAIHEN (KAISYA_CD, HAIHEN_FL, HAIHEN_CD, HAIHEN_NM, SIYO_KBN) SELECT '0001', 0, '1000', N'配送', 1 WHERE NOT EXISTS (SELECT 1 FROM M37_HAIHEN WHERE HAIHEN_FL = 0 AND HAIHEN_CD = '1000')",
-                                 "INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, SEQSK_CD, SIME_TYPE, TAX_PROC_FL, KAISYU_CD_TUDO, SIYO_KBN) VALUES ('0001', 'T64', N'十一商事', N'十一', 'T64', 0, 0, '', 1), ('0001', 'T64B', N'十一建設', N'十一B', 'T64B', 0, 0, '', 1), ('0001', 'T64C', N'十一工務店', N'十一C', 'T64C', 2, 1, 'K64', 1)",
-                                 "INSERT INTO M23_KAISYU (KAISYA_CD, KAISYU_CD, KAISYU_NM, LINE_NO, KAISYU_SYU_FL, KAISYU_MON, KAISYU_DAY) VALUES ('0001', 'K64', N'現金', 1, 1, 0, 0)",
-                                 "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_SYU_CD, KAZEI_URICD, URI_TNK1_NUKI, HGEN_TNK_NUKI, SIYO_KBN) VALUES ('0001', 'H64', N'単管', 'D6', 'D6', 500, 300, 1)"}
-            Assert.That(gcnnMain.RunSql(s), [Is].EqualTo(Com01Err.Ok), gcnnMain.ErrorMessage & s)
-        Next
+        Sql("INSERT INTO M01_KAZEI_HD (KAZEI, KAZEI_RM, ZEIBUN, SIYO_KBN) SELECT 'D6', N'課税10', 1, 1 WHERE NOT EXISTS (SELECT 1 FROM M01_KAZEI_HD WHERE KAZEI = 'D6')",
+            "INSERT INTO M01_KAZEI_BD (KAZEI, SEKOU_YMD, ZEIRIT) SELECT 'D6', '20000101', 10 WHERE NOT EXISTS (SELECT 1 FROM M01_KAZEI_BD WHERE KAZEI = 'D6')",
+            "INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, DEN_BNR_CD, SIYO_KBN, KNG_FUGO, SUR_FUGO, TANKA_FUGO) SELECT '0001', '510', N'売上', '5', 1, 1, 1, 1 WHERE NOT EXISTS (SELECT 1 FROM C06_DENKU WHERE DENKU_CD = '510')",
+            "INSERT INTO M62_HIN_SYU (KAISYA_CD, HIN_SYU_CD, HIN_SYU_RM, HIN_SYU_BNR, SIYO_KBN) SELECT '0001', 'D6', N'販売', 0, 1 WHERE NOT EXISTS (SELECT 1 FROM M62_HIN_SYU WHERE HIN_SYU_CD = 'D6')",
+            "INSERT INTO M37_HAIHEN (KAISYA_CD, HAIHEN_FL, HAIHEN_CD, HAIHEN_NM, SIYO_KBN) SELECT '0001', 0, '1000', N'配送', 1 WHERE NOT EXISTS (SELECT 1 FROM M37_HAIHEN WHERE HAIHEN_FL = 0 AND HAIHEN_CD = '1000')",
+            "INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, SEQSK_CD, SIME_TYPE, TAX_PROC_FL, KAISYU_CD_TUDO, SIYO_KBN) VALUES ('0001', 'T64', N'十一商事', N'十一', 'T64', 0, 0, '', 1), ('0001', 'T64B', N'十一建設', N'十一B', 'T64B', 0, 0, '', 1), ('0001', 'T64C', N'十一工務店', N'十一C', 'T64C', 2, 1, 'K64', 1)",
+            "INSERT INTO M23_KAISYU (KAISYA_CD, KAISYU_CD, KAISYU_NM, LINE_NO, KAISYU_SYU_FL, KAISYU_MON, KAISYU_DAY) VALUES ('0001', 'K64', N'現金', 1, 1, 0, 0)",
+            "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_SYU_CD, KAZEI_URICD, URI_TNK1_NUKI, HGEN_TNK_NUKI, SIYO_KBN) VALUES ('0001', 'H64', N'単管', 'D6', 'D6', 500, 300, 1)")
     End Sub
 
     Private Const F As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
@@ -81,12 +79,6 @@ Public Class D11FormTests
         Cell(frm, 0, 1, "510") : Cell(frm, 0, 3, "H64") : Cell(frm, 0, 7, qty) : Cell(frm, 0, 18, tanka)
         F5(ui, frm)
         Return CInt(Val("SELECT MAX(DATA_NO) FROM D11_URI_HD WHERE TOKSK_CD = 'T64'"))
-    End Function
-
-    Private Shared Function Val(ByVal sql As String) As String
-        Dim ds As New DataSet
-        Assert.That(gcnnMain.ExecuteAdapter(sql, ds), [Is].GreaterThanOrEqualTo(Com01Err.Ok), sql)
-        Return If(ds.Tables(0).Rows.Count = 0, "", Convert.ToString(ds.Tables(0).Rows(0)(0)))
     End Function
 
     ''' <summary>F8 (edit), F9 (delete) or the cost-only button on the slip number no, through Enter on the number.</summary>

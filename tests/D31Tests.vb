@@ -7,20 +7,12 @@ Public Class D31Tests
     <OneTimeSetUp>
     Public Sub Data()
         TestServer.Login("D31")
-        For Each s As String In {"INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, DEN_BNR_CD, SIYO_KBN, KAIK_FUGO, KNG_FUGO, SUR_FUGO, TANKA_FUGO) SELECT '0001', '110', N'仕入', '1', 1, 1, 1, 1, 1 WHERE NOT EXISTS (SELECT 1 FROM C06_DENKU WHERE DENKU_CD = '110')",
-                                 "INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_NM1, SIRSK_RM, SIHSK_CD, EIG_TNT_CD, SIME_YMD1, SIYO_KBN) VALUES ('0001', 'S31', N'三一商事', N'三一', 'S31', '0001', 99, 1)",
-                                 "INSERT INTO D21_HTU_HD (KAISYA_CD, HDATA_NO, HTU_NO, DEN_YMD, SIRSK_CD, SIRSK_NM1, TAN_CD, HTU_STATE) VALUES ('0001', 3101, '     3101', '20260101', 'S31', N'三一商事', '0001', 2)",
-                                 "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, TANI_NM, HSIR_TNK_NUKI, SIYO_KBN) VALUES ('0001', 'H31M', N'三一部材', N'本', 250, 1)",
-                                 "INSERT INTO D22_HTU_BD (KAISYA_CD, HDATA_NO, HTU_NO, HMEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1, SUR, TANKA, KIN) VALUES ('0001', 3101, '     3101', 1, 1, '210', 'H31P', N'発注品', 5, 100, 500)"}
-            Assert.That(gcnnMain.RunSql(s), [Is].EqualTo(Com01Err.Ok), gcnnMain.ErrorMessage)
-        Next
+        Sql("INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, DEN_BNR_CD, SIYO_KBN, KAIK_FUGO, KNG_FUGO, SUR_FUGO, TANKA_FUGO) SELECT '0001', '110', N'仕入', '1', 1, 1, 1, 1, 1 WHERE NOT EXISTS (SELECT 1 FROM C06_DENKU WHERE DENKU_CD = '110')",
+            "INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_NM1, SIRSK_RM, SIHSK_CD, EIG_TNT_CD, SIME_YMD1, SIYO_KBN) VALUES ('0001', 'S31', N'三一商事', N'三一', 'S31', '0001', 99, 1)",
+            "INSERT INTO D21_HTU_HD (KAISYA_CD, HDATA_NO, HTU_NO, DEN_YMD, SIRSK_CD, SIRSK_NM1, TAN_CD, HTU_STATE) VALUES ('0001', 3101, '     3101', '20260101', 'S31', N'三一商事', '0001', 2)",
+            "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, TANI_NM, HSIR_TNK_NUKI, SIYO_KBN) VALUES ('0001', 'H31M', N'三一部材', N'本', 250, 1)",
+            "INSERT INTO D22_HTU_BD (KAISYA_CD, HDATA_NO, HTU_NO, HMEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1, SUR, TANKA, KIN) VALUES ('0001', 3101, '     3101', 1, 1, '210', 'H31P', N'発注品', 5, 100, 500)")
     End Sub
-
-    Private Shared Function Val(ByVal sql As String) As String
-        Dim ds As New DataSet
-        If gcnnMain.ExecuteAdapter(sql, ds) <> Com01Err.Ok Then Return ""
-        Return CStr(ds.Tables(0).Rows(0)(0))
-    End Function
 
     Private Shared Sub Key(ByVal frm As Form, ByVal name As String, ByVal text As String)
         Dim c As Control = Ui.Find(Of Control)(frm, name)

@@ -4,12 +4,6 @@ Imports FarPoint.Win.Spread
 ''' <summary>The maintenance/sales entry D57 through its own form.</summary>
 <TestFixture>
 Public Class D57D53Tests
-    Private Shared Function Val(ByVal sql As String) As String
-        Dim ds As New DataSet
-        If gcnnMain.ExecuteAdapter(sql, ds) <> Com01Err.Ok Then Return Nothing
-        Return CStr(ds.Tables(0).Rows(0)(0))
-    End Function
-
     Private Shared Function Shown() As FRM_D57_001
         TestServer.Login("D57")
         Dim frm As New FRM_D57_001

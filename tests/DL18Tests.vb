@@ -26,18 +26,11 @@ Public Class DL18Tests
     End Sub
 
     Private Shared Function Searched(ByVal seqskCd As String, Optional ByVal sime As String = "20261231") As InvoicePrintForm
-        TestServer.Login("DL18")
-        Dim frm As New InvoicePrintForm
-        frm.Show()
-        Application.DoEvents()
+        Dim frm As InvoicePrintForm = Ui.Shown(Of InvoicePrintForm)("DL18")
         Ui.Find(Of Control)(frm, "txtSimeDate").Text = sime
         Ui.Find(Of Control)(frm, "txtSeqskCdFr").Text = seqskCd
         Ui.Click(frm, "btnSearch")
         Return frm
-    End Function
-
-    Private Shared Function Sheet(ByVal frm As Form) As FarPoint.Win.Spread.SheetView
-        Return Ui.Find(Of FarPoint.Win.Spread.FpSpread)(frm, "spdBody").ActiveSheet
     End Function
 
     ''' <summary>Opens the settings dialog, lets the test set it and presses OK (a printer entry to pick, as none is installed).</summary>
@@ -57,9 +50,9 @@ Public Class DL18Tests
     Public Sub DL18_SearchListsTheClosedBilling()
         Using ui As New Ui, frm As InvoicePrintForm = Searched("T18")
             Assert.That(ui.Messages, [Is].Empty)
-            Assert.That(Sheet(frm).RowCount, [Is].EqualTo(1))
-            Assert.That(Sheet(frm).Cells(0, 0).Text.Trim, [Is].EqualTo("T18"))
-            Assert.That(CDec(Sheet(frm).Cells(0, 8).Value), [Is].EqualTo(5500D))
+            Assert.That(Ui.Sheet(frm, "spdBody").RowCount, [Is].EqualTo(1))
+            Assert.That(Ui.Sheet(frm, "spdBody").Cells(0, 0).Text.Trim, [Is].EqualTo("T18"))
+            Assert.That(CDec(Ui.Sheet(frm, "spdBody").Cells(0, 8).Value), [Is].EqualTo(5500D))
         End Using
     End Sub
 
@@ -75,15 +68,7 @@ Public Class DL18Tests
     <Test>
     Public Sub DL18_SelectAllThenCsvWritesTheBilling()
         Using ui As New Ui, frm As InvoicePrintForm = Searched("T18")
-            Ui.Click(frm, "btnAllCancel")
-            Ui.Click(frm, "btnAllChoose")
-            Dim path As String = IO.Path.Combine(gstrMyTmpDirNm, "請求書.csv")
-            IO.File.Delete(path)
-            Using t As New Timer With {.Interval = 100, .Enabled = True}
-                AddHandler t.Tick, Sub() Application.OpenForms.OfType(Of FRM_FK31_001).ToList.ForEach(Sub(f) Ui.Click(f, "btnOk"))
-                Ui.Click(frm, "btnF9")
-            End Using
-            Assert.That(IO.File.ReadAllText(path, System.Text.Encoding.GetEncoding("shift_jis")), Does.Contain("""T18""").And.Contains("一八建設"))
+            Assert.That(Ui.Csv(frm, "請求書.csv"), Does.Contain("""T18""").And.Contains("一八建設"))
         End Using
     End Sub
 
@@ -149,7 +134,7 @@ Public Class DL18Tests
     <Test>
     Public Sub DL18_SettingsExcludingZeroSalesDropTheCustomer()
         Using ui As New Ui, frm As InvoicePrintForm = Searched("T19")
-            Assert.That(Sheet(frm).RowCount, [Is].EqualTo(1))
+            Assert.That(Ui.Sheet(frm, "spdBody").RowCount, [Is].EqualTo(1))
             Try
                 Settings(Sub(dlg) Ui.Find(Of RadioButton)(dlg, "radJogai_Uri_Zero").Checked = True)
                 Ui.Click(frm, "btnSearch")

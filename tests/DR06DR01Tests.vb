@@ -3,14 +3,6 @@ Imports NUnit.Framework
 ''' <summary>The C# history inquiries DR06 (orders) and DR01 (estimates) through their own forms.</summary>
 <TestFixture>
 Public Class DR06DR01Tests
-    Private Shared Function Shown(Of T As Form)(ByVal pgId As String) As T
-        TestServer.Login(pgId)
-        Dim frm As T = Activator.CreateInstance(Of T)()
-        frm.Show()
-        Application.DoEvents()
-        Return frm
-    End Function
-
     Private Shared Function Lbl(ByVal frm As Form, ByVal name As String) As String
         Return frm.Controls.Find(name, True)(0).Text
     End Function
@@ -24,6 +16,14 @@ Public Class DR06DR01Tests
         Dim txt As Control = Ui.Find(Of Control)(frm, box)
         txt.Text = no
         frm.GetType.GetMethod(box & "_KeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {txt, New KeyEventArgs(Keys.Enter)})
+    End Sub
+
+    ''' <summary>From the first of two entries, next, previous and last move the position.</summary>
+    Private Shared Sub NextPreviousLast(ByVal frm As Form)
+        For Each m As String() In {({"btnMoveNext", "2"}), ({"btnMovePrevious", "1"}), ({"btnMoveLast", "2"})}
+            Ui.Click(frm, m(0))
+            Assert.That(Lbl(frm, "lblRirekiPos"), [Is].EqualTo(m(1)))
+        Next
     End Sub
 
     <OneTimeSetUp>
@@ -41,7 +41,7 @@ Public Class DR06DR01Tests
 
     <Test>
     Public Sub DR06_OrderNoShowsItsHistory()
-        Using ui As New Ui, frm As FRM_DR06_001 = Shown(Of FRM_DR06_001)("DR06")
+        Using ui As New Ui, frm As FRM_DR06_001 = Ui.Shown(Of FRM_DR06_001)("DR06")
             Enter(frm, "txtKnskJyuNo", "J0601")
             Assert.That(ui.Messages, [Is].Empty)
             Assert.That(Lbl(frm, "lblRirekiCnt"), [Is].EqualTo("2"))
@@ -54,26 +54,21 @@ Public Class DR06DR01Tests
 
     <Test>
     Public Sub DR06_MovesFirstPreviousNextLast()
-        Using ui As New Ui, frm As FRM_DR06_001 = Shown(Of FRM_DR06_001)("DR06")
+        Using ui As New Ui, frm As FRM_DR06_001 = Ui.Shown(Of FRM_DR06_001)("DR06")
             Enter(frm, "txtKnskJyuNo", "J0601")
             Ui.Click(frm, "btnMoveFirst")
             Assert.That(Lbl(frm, "lblRirekiPos"), [Is].EqualTo("1"))
             Assert.That(Lbl(frm, "lblKenmei"), [Is].EqualTo("最初の件名"))
             Assert.That(Cell(frm, 0, 1), [Is].EqualTo("H06A"))
             Assert.That(Lbl(frm, "lblKihonSum"), [Is].EqualTo("10"))
-            Ui.Click(frm, "btnMoveNext")
-            Assert.That(Lbl(frm, "lblRirekiPos"), [Is].EqualTo("2"))
-            Ui.Click(frm, "btnMovePrevious")
-            Assert.That(Lbl(frm, "lblRirekiPos"), [Is].EqualTo("1"))
-            Ui.Click(frm, "btnMoveLast")
-            Assert.That(Lbl(frm, "lblRirekiPos"), [Is].EqualTo("2"))
+            NextPreviousLast(frm)
             Assert.That(ui.Messages, [Is].Empty)
         End Using
     End Sub
 
     <Test>
     Public Sub DR06_UnknownOrderNoGetsTheCodesMessage()
-        Using ui As New Ui, frm As FRM_DR06_001 = Shown(Of FRM_DR06_001)("DR06")
+        Using ui As New Ui, frm As FRM_DR06_001 = Ui.Shown(Of FRM_DR06_001)("DR06")
             Enter(frm, "txtKnskJyuNo", "NONE")
             Assert.That(ui.Messages, [Is].EqualTo({"入力された受注Noは存在しません。"}))
         End Using
@@ -81,7 +76,7 @@ Public Class DR06DR01Tests
 
     <Test>
     Public Sub DR01_EstimateNoShowsItsHistory()
-        Using ui As New Ui, frm As FRM_DR01_001 = Shown(Of FRM_DR01_001)("DR01")
+        Using ui As New Ui, frm As FRM_DR01_001 = Ui.Shown(Of FRM_DR01_001)("DR01")
             Enter(frm, "txtKnskMitNo", "M0101")
             Assert.That(ui.Messages, [Is].Empty)
             Assert.That(Lbl(frm, "lblRirekiCnt"), [Is].EqualTo("2"))
@@ -93,26 +88,21 @@ Public Class DR06DR01Tests
 
     <Test>
     Public Sub DR01_MovesFirstPreviousNextLast()
-        Using ui As New Ui, frm As FRM_DR01_001 = Shown(Of FRM_DR01_001)("DR01")
+        Using ui As New Ui, frm As FRM_DR01_001 = Ui.Shown(Of FRM_DR01_001)("DR01")
             Enter(frm, "txtKnskMitNo", "M0101")
             Ui.Click(frm, "btnMoveFirst")
             Assert.That(Lbl(frm, "lblRirekiPos"), [Is].EqualTo("1"))
             Assert.That(Lbl(frm, "lblTokskNm1"), [Is].EqualTo("旧建設"))
             Assert.That(Lbl(frm, "lblGokeiKin"), [Is].EqualTo("110"))
             Assert.That(Ui.Find(Of RadioButton)(frm, "radMitState_KariMit").Checked, [Is].True)
-            Ui.Click(frm, "btnMoveNext")
-            Assert.That(Lbl(frm, "lblRirekiPos"), [Is].EqualTo("2"))
-            Ui.Click(frm, "btnMovePrevious")
-            Assert.That(Lbl(frm, "lblRirekiPos"), [Is].EqualTo("1"))
-            Ui.Click(frm, "btnMoveLast")
-            Assert.That(Lbl(frm, "lblRirekiPos"), [Is].EqualTo("2"))
+            NextPreviousLast(frm)
             Assert.That(ui.Messages, [Is].Empty)
         End Using
     End Sub
 
     <Test>
     Public Sub DR01_UnknownEstimateNoGetsTheCodesMessage()
-        Using ui As New Ui, frm As FRM_DR01_001 = Shown(Of FRM_DR01_001)("DR01")
+        Using ui As New Ui, frm As FRM_DR01_001 = Ui.Shown(Of FRM_DR01_001)("DR01")
             Enter(frm, "txtKnskMitNo", "NONE")
             Assert.That(ui.Messages, [Is].EqualTo({"入力された見積Noは存在しません。"}))
         End Using

@@ -3,12 +3,6 @@ Imports NUnit.Framework
 ''' <summary>Batch slip deletion F16 and company fiscal closing F71 through their own forms.</summary>
 <TestFixture>
 Public Class F16F71Tests
-    Private Shared Function Val(ByVal sql As String) As String
-        Dim ds As New DataSet
-        Assert.That(gcnnMain.ExecuteAdapter(sql, ds), [Is].EqualTo(Com01Err.Ok), sql)
-        Return If(ds.Tables(0).Rows.Count = 0, "", CStr(ds.Tables(0).Rows(0)(0)))
-    End Function
-
     ''' <summary>
     ''' F16 and F71 work on company 0016 of their own, as F71 closes a whole company; one login for the
     ''' fixture, since F71's module keeps the slip classes made on the first connection.

@@ -3,12 +3,6 @@ Imports NUnit.Framework
 ''' <summary>The master import F01 through its own form, and the master classes it writes with.</summary>
 <TestFixture>
 Public Class Issue06Tests
-    Private Shared Function Val(ByVal sql As String) As String
-        Dim ds As New DataSet
-        Assert.That(gcnnMain.ExecuteAdapter(sql, ds), [Is].EqualTo(Com01Err.Ok), sql)
-        Return CStr(ds.Tables(0).Rows(0)(0))
-    End Function
-
     ''' <summary>Writes the lines (a header line first) as a Shift_JIS tab file, imports them as master number taisyo with the listed items checked, and returns the messages shown.</summary>
     Private Shared Function Import(ByVal taisyo As Integer, ByVal lines() As String, ParamArray ByVal items() As String) As List(Of String)
         Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "F01_" & taisyo & ".txt")

@@ -12,13 +12,11 @@ Public Class Issue08D06Tests
     <OneTimeSetUp>
     Public Sub Data()
         TestServer.Login("D06")
-        For Each s As String In {"DELETE FROM C03_SAIBANOYA WHERE DEN_BNR_CD = '4'",
-                                 "INSERT INTO C03_SAIBANOYA (KAISYA_CD, DEN_BNR_CD, SAIBANHOU, DATA_NO, DEN_NO, MIN_NO, MAX_NO) VALUES ('0001', '4', 0, 60000, 60000, 1, 999999)",
-                                 "INSERT INTO D01_MIT_HD (KAISYA_CD, MDATA_NO, MIT_NO, TOKSK_CD) VALUES ('0001', 60601, '    60601', 'T06')",
-                                 "INSERT INTO D02_MIT_BD (KAISYA_CD, MDATA_NO, MMEI_SEQ, LINE_NO) VALUES ('0001', 60601, 1, 1)",
-                                 "INSERT INTO D01_MIT_HD (KAISYA_CD, MDATA_NO, MIT_NO, TOKSK_CD) VALUES ('0001', 60602, '    60602', 'T06')"}
-            Assert.That(gcnnMain.RunSql(s), [Is].EqualTo(Com01Err.Ok), gcnnMain.ErrorMessage)
-        Next
+        Sql("DELETE FROM C03_SAIBANOYA WHERE DEN_BNR_CD = '4'",
+            "INSERT INTO C03_SAIBANOYA (KAISYA_CD, DEN_BNR_CD, SAIBANHOU, DATA_NO, DEN_NO, MIN_NO, MAX_NO) VALUES ('0001', '4', 0, 60000, 60000, 1, 999999)",
+            "INSERT INTO D01_MIT_HD (KAISYA_CD, MDATA_NO, MIT_NO, TOKSK_CD) VALUES ('0001', 60601, '    60601', 'T06')",
+            "INSERT INTO D02_MIT_BD (KAISYA_CD, MDATA_NO, MMEI_SEQ, LINE_NO) VALUES ('0001', 60601, 1, 1)",
+            "INSERT INTO D01_MIT_HD (KAISYA_CD, MDATA_NO, MIT_NO, TOKSK_CD) VALUES ('0001', 60602, '    60602', 'T06')")
     End Sub
 
     ''' <summary>init.sql's input-date limits ("0") would refuse every order.</summary>
@@ -137,11 +135,9 @@ Public Class Issue08D06Tests
         Dim cls As New CLS_D06_Jyu(gcnnMain), hd As CLS_D06_Jyu.gtypJyuHd = NewOrder(), got As New CLS_D06_Jyu.gtypJyuHd, msg As String = ""
         hd.MDATA_NO = mDataNo
         Dim no As Integer = Insert(cls, hd)
-        For Each s As String In {"INSERT INTO D08_SYUKKA (KAISYA_CD, SYUKKA_DATA_NO, JDATA_NO, JMEI_SEQ, SYUKKA_SUR) VALUES ('0001', " & no & ", " & no & ", 1, 3)",
-                                 "INSERT INTO R31_SOUKO_HIN (KAISYA_CD, DEN_BNR_CD, DATA_NO, SYUKKA_DATA_NO, HIN_CD, SUR) VALUES ('0001', '5', " & no & ", " & no & ", 'H06', -3)",
-                                 "UPDATE D07_JYU_BD SET SYUKKA_FL = 1 WHERE JDATA_NO = " & no, "UPDATE D06_JYU_HD SET SYUKKA_ALL_FL = 1 WHERE JDATA_NO = " & no}
-            Assert.That(gcnnMain.RunSql(s), [Is].EqualTo(Com01Err.Ok), gcnnMain.ErrorMessage)
-        Next
+        Sql("INSERT INTO D08_SYUKKA (KAISYA_CD, SYUKKA_DATA_NO, JDATA_NO, JMEI_SEQ, SYUKKA_SUR) VALUES ('0001', " & no & ", " & no & ", 1, 3)",
+            "INSERT INTO R31_SOUKO_HIN (KAISYA_CD, DEN_BNR_CD, DATA_NO, SYUKKA_DATA_NO, HIN_CD, SUR) VALUES ('0001', '5', " & no & ", " & no & ", 'H06', -3)",
+            "UPDATE D07_JYU_BD SET SYUKKA_FL = 1 WHERE JDATA_NO = " & no, "UPDATE D06_JYU_HD SET SYUKKA_ALL_FL = 1 WHERE JDATA_NO = " & no)
         Assert.That(cls.GetOneDenpyo(no, got, msg), [Is].EqualTo(0), msg)
         Return got
     End Function

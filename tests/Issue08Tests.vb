@@ -10,18 +10,6 @@ Public Class Issue08Tests
         Return ds.Tables(0).Rows(0)(0)
     End Function
 
-    Private Shared Function Shown(Of T As Form)(ByVal pgId As String) As T
-        TestServer.Login(pgId)
-        Dim frm As T = Activator.CreateInstance(Of T)()
-        frm.Show()
-        Application.DoEvents()
-        Return frm
-    End Function
-
-    Private Shared Function Sheet(ByVal frm As Form) As FarPoint.Win.Spread.SheetView
-        Return Ui.Find(Of FarPoint.Win.Spread.FpSpread)(frm, "spdBody").ActiveSheet
-    End Function
-
     ''' <summary>With no printer installed the code skips each copy at F10, so the print module's own PrintData renders the listed rows; returns the document's cells.</summary>
     Private Shared Function Rendered(ByVal frm As Form, ByVal modName As String, ByVal doc As String, ByVal template As String, ParamArray ByVal reads() As String) As String
         Dim t As Type = If(frm.GetType.Assembly.GetType("MiteRio." & modName), GetType(FK01).Assembly.GetType("MiteRio." & modName))
@@ -55,7 +43,7 @@ Public Class Issue08Tests
     End Sub
 
     Private Shared Function DL01(ByVal mitNo As String) As FRM_DL01_001
-        Dim frm As FRM_DL01_001 = Shown(Of FRM_DL01_001)("DL01")
+        Dim frm As FRM_DL01_001 = Ui.Shown(Of FRM_DL01_001)("DL01")
         Ui.Find(Of Control)(frm, "txtMitNoFr").Text = mitNo
         Ui.Find(Of Control)(frm, "txtMitNoTo").Text = mitNo
         Ui.Click(frm, "btnSearch")
@@ -65,8 +53,8 @@ Public Class Issue08Tests
     <Test>
     Public Sub DL01_SearchListsTheQuoteAndF10PrintsIt()
         Using ui As New Ui, frm As FRM_DL01_001 = DL01("80801")
-            Assert.That(Sheet(frm).RowCount, [Is].EqualTo(1))
-            Assert.That(Sheet(frm).Cells(0, 1).Value, [Is].EqualTo("〇八商事"))
+            Assert.That(Ui.Sheet(frm, "spdBody").RowCount, [Is].EqualTo(1))
+            Assert.That(Ui.Sheet(frm, "spdBody").Cells(0, 1).Value, [Is].EqualTo("〇八商事"))
             Assert.That(Rendered(frm, "MDL_DL01_001", "見積書", "FkHb_ListFmtDL01_見積書.xlsx", "GetData_Meisai"), Does.Contain("〇八足場").And.Contains("80801").And.Contains("300"))
             Assert.That(ui.Messages, [Is].Empty)
         End Using
@@ -75,7 +63,7 @@ Public Class Issue08Tests
     <Test>
     Public Sub DL01_F10WithoutAPrinterGivesTheCodesMessageAndLeavesTheQuoteUnissued()
         Using ui As New Ui, frm As FRM_DL01_001 = DL01("80801")
-            Sheet(frm).AddSelection(0, 0, 1, 1)
+            Ui.Sheet(frm, "spdBody").AddSelection(0, 0, 1, 1)
             Ui.Click(frm, "btnF10")
             Assert.That(ui.Messages, Has.Some.Contains("プリンタードライバがインストールされていません"))
             Assert.That(Value("SELECT DENHA_FL FROM D01_MIT_HD WHERE MDATA_NO = 80801"), [Is].EqualTo(0))
@@ -91,7 +79,7 @@ Public Class Issue08Tests
     End Sub
 
     Private Shared Function DL10() As DeliveryNoteForm
-        Dim frm As DeliveryNoteForm = Shown(Of DeliveryNoteForm)("DL10")
+        Dim frm As DeliveryNoteForm = Ui.Shown(Of DeliveryNoteForm)("DL10")
         Ui.Find(Of Control)(frm, "txtJyuNoFr").Text = "80802"
         Ui.Find(Of Control)(frm, "txtJyuNoTo").Text = "80802"
         Ui.Click(frm, "btnSearch")
@@ -101,7 +89,7 @@ Public Class Issue08Tests
     <Test>
     Public Sub DL10_SearchListsTheShipmentAndF10PrintsTheDeliveryNote()
         Using ui As New Ui, frm As DeliveryNoteForm = DL10()
-            Assert.That(Sheet(frm).RowCount, [Is].EqualTo(1), String.Join(" ", ui.Messages))
+            Assert.That(Ui.Sheet(frm, "spdBody").RowCount, [Is].EqualTo(1), String.Join(" ", ui.Messages))
             Assert.That(Rendered(frm, "DeliveryDocumentPrinter", "納品書", "FkHb_ListFmtDL10_納品書.xlsx"), Does.Contain("〇八足場").And.Contains("80802"))
             Assert.That(ui.Messages, [Is].Empty)
         End Using
@@ -131,7 +119,7 @@ Public Class Issue08Tests
 
     <Test>
     Public Sub DL10_ReversedDeliveryDatesGiveTheCodesMessage()
-        Using ui As New Ui, frm As DeliveryNoteForm = Shown(Of DeliveryNoteForm)("DL10")
+        Using ui As New Ui, frm As DeliveryNoteForm = Ui.Shown(Of DeliveryNoteForm)("DL10")
             Ui.Find(Of Control)(frm, "txtHaitYmdFr").Text = "2026/12/31"
             Ui.Find(Of Control)(frm, "txtHaitYmdTo").Text = "2026/12/01"
             Ui.Click(frm, "btnSearch")

@@ -7,20 +7,14 @@ Public Class Issue09Tests
     Public Sub Data()
         TestServer.Login("DL11")
         Dim chg As String = Now.ToString("yyyy/MM/dd HH:mm:ss")
-        For Each s As String In {
-            "INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, SEQSK_CD, TOKSK_NM1, TOKSK_RM, NHNSEQ_PRN_FL) VALUES ('0001', 'T09A', 'T09A', N'〇九商事', N'〇九', 1), ('0001', 'T09B', 'T09B', N'〇九建設', N'〇九建', 1)",
+        Sql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, SEQSK_CD, TOKSK_NM1, TOKSK_RM, NHNSEQ_PRN_FL) VALUES ('0001', 'T09A', 'T09A', N'〇九商事', N'〇九', 1), ('0001', 'T09B', 'T09B', N'〇九建設', N'〇九建', 1)",
             "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, NOUHIN_PRIN_FL) VALUES ('0001', 'T09H', N'〇九足場', 0)",
             "INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, JDATA_NO, DEN_NO, DEN_YMD, HAIT_YMD, TOKSK_CD, TOKSK_NM1, GENBA_NM1, SIME_TYPE, KEIZOKU_FL, CHG_YMD) VALUES ('0001', 901, 901, 901, '20261201', '20261201', 'T09A', N'〇九商事', N'〇九現場', 2, 0, '" & chg & "'), ('0001', 902, 902, 902, '20261202', '20261202', 'T09B', N'〇九建設', N'〇九二現場', 2, 0, '" & chg & "')",
-            "INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, HIN_CD, HIN_NM1, SUR, TANKA, KIN, ZEIOFF) VALUES ('0001', 901, 1, 1, 'T09H', N'〇九足場', 3, 1000, 3000, 3000), ('0001', 902, 1, 1, 'T09H', N'〇九足場', 2, 500, 1000, 1000)"}
-            Assert.That(gcnnMain.RunSql(s), [Is].EqualTo(Com01Err.Ok), gcnnMain.ErrorMessage)
-        Next
+            "INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, HIN_CD, HIN_NM1, SUR, TANKA, KIN, ZEIOFF) VALUES ('0001', 901, 1, 1, 'T09H', N'〇九足場', 3, 1000, 3000, 3000), ('0001', 902, 1, 1, 'T09H', N'〇九足場', 2, 500, 1000, 1000)")
     End Sub
 
     Private Shared Function Searched(ByVal tokskCd As String) As FRM_DL11_001
-        TestServer.Login("DL11")
-        Dim frm As New FRM_DL11_001
-        frm.Show()
-        Application.DoEvents()
+        Dim frm As FRM_DL11_001 = Ui.Shown(Of FRM_DL11_001)("DL11")
         Ui.Find(Of Ctl_GcColorDate)(frm, "txtHaitYmdFr").Text = "20261201"
         Ui.Find(Of Ctl_GcColorDate)(frm, "txtHaitYmdTo").Text = "20261231"
         Ui.Find(Of Control)(frm, "txtTokskCd").Text = tokskCd
@@ -28,15 +22,11 @@ Public Class Issue09Tests
         Return frm
     End Function
 
-    Private Shared Function Sheet(ByVal frm As Form) As FarPoint.Win.Spread.SheetView
-        Return Ui.Find(Of FarPoint.Win.Spread.FpSpread)(frm, "spdBody").ActiveSheet
-    End Function
-
     <Test>
     Public Sub DL11_SearchListsTheCustomersSlips()
         Using ui As New Ui, frm As FRM_DL11_001 = Searched("T09A")
             Assert.That(ui.Messages, [Is].Empty)
-            Dim sh = Sheet(frm)
+            Dim sh = Ui.Sheet(frm, "spdBody")
             Assert.That(sh.RowCount, [Is].EqualTo(1))
             Assert.That(Enumerable.Range(0, sh.ColumnCount).Select(Function(c) sh.Cells(0, c).Text.Trim), Has.Member("〇九商事"))
         End Using
@@ -54,16 +44,7 @@ Public Class Issue09Tests
     <Test>
     Public Sub DL11_SelectAllThenCsvWritesEverySlip()
         Using ui As New Ui, frm As FRM_DL11_001 = Searched("")
-            Ui.Click(frm, "btnAllCancel")
-            Ui.Click(frm, "btnAllChoose")
-            Dim path As String = IO.Path.Combine(gstrMyTmpDirNm, "納品請求書.csv")
-            IO.File.Delete(path)
-            Using t As New Timer With {.Interval = 100, .Enabled = True}
-                AddHandler t.Tick, Sub() Application.OpenForms.OfType(Of FRM_FK31_001).ToList.ForEach(Sub(f) Ui.Click(f, "btnOk"))
-                Ui.Click(frm, "btnF9")
-            End Using
-            Dim csv As String = IO.File.ReadAllText(path, System.Text.Encoding.GetEncoding("shift_jis"))
-            Assert.That(csv, Does.Contain("""T09A""").And.Contains("""T09B""").And.Contains("〇九商事"))
+            Assert.That(Ui.Csv(frm, "納品請求書.csv"), Does.Contain("""T09A""").And.Contains("""T09B""").And.Contains("〇九商事"))
         End Using
     End Sub
 

@@ -14,10 +14,6 @@ Public Class Issue10Tests
         Return frm
     End Function
 
-    Private Shared Function Sheet(ByVal frm As Form) As FarPoint.Win.Spread.SheetView
-        Return Ui.Find(Of FarPoint.Win.Spread.FpSpread)(frm, "spdBody").ActiveSheet
-    End Function
-
     ''' <summary>The print module MDL_DL15_001 (Friend in FkHb_DL15Print).</summary>
     Private Shared Function Mdl() As Type
         Return GetType(FRM_DL15_001).Assembly.GetReferencedAssemblies().Select(Function(a) Reflection.Assembly.Load(a)).First(Function(a) a.GetName.Name = "FkHb_DL15Print").GetType("MiteRio.MDL_DL15_001")
@@ -35,7 +31,7 @@ Public Class Issue10Tests
     Public Sub DL15_SearchListsTheCustomersSlips()
         Using ui As New Ui, frm As FRM_DL15_001 = DL15(ui)
             Assert.That(ui.Messages, [Is].Empty)
-            Dim sh As FarPoint.Win.Spread.SheetView = Sheet(frm)
+            Dim sh As FarPoint.Win.Spread.SheetView = Ui.Sheet(frm, "spdBody")
             Assert.That(sh.RowCount, [Is].EqualTo(2))
             Assert.That(Ui.Find(Of Label)(frm, "lblDataCnt").Text, [Is].EqualTo("2 件"))
         End Using

@@ -3,14 +3,6 @@ Imports NUnit.Framework
 ''' <summary>The C# update-history inquiries DR21, DR31 and DR41 and the collection report LU19 through their own forms.</summary>
 <TestFixture>
 Public Class Issue11Tests
-    Private Shared Function Shown(Of T As Form)(ByVal pgId As String) As T
-        TestServer.Login(pgId)
-        Dim frm As T = Activator.CreateInstance(Of T)()
-        frm.Show()
-        Application.DoEvents()
-        Return frm
-    End Function
-
     Private Shared Function Lbl(ByVal frm As Form, ByVal name As String) As String
         Return frm.Controls.Find(name, True)(0).Text
     End Function
@@ -40,7 +32,7 @@ Public Class Issue11Tests
 
     <Test>
     Public Sub DR41_SlipNoShowsItsHistoryAndMovesFirstAndLast()
-        Using ui As New Ui, frm As FRM_DR41_001 = Shown(Of FRM_DR41_001)("DR41")
+        Using ui As New Ui, frm As FRM_DR41_001 = Ui.Shown(Of FRM_DR41_001)("DR41")
             Enter(frm, "1101")
             Assert.That(ui.Messages, [Is].Empty)
             Assert.That(Lbl(frm, "lblRirekiCnt"), [Is].EqualTo("2"))
@@ -56,7 +48,7 @@ Public Class Issue11Tests
 
     <Test>
     Public Sub DR41_EmptyOrUnknownSlipNoGetsTheCodesMessage()
-        Using ui As New Ui, frm As FRM_DR41_001 = Shown(Of FRM_DR41_001)("DR41")
+        Using ui As New Ui, frm As FRM_DR41_001 = Ui.Shown(Of FRM_DR41_001)("DR41")
             Enter(frm, "")
             Enter(frm, "999999")
             Assert.That(ui.Messages, [Is].EqualTo({"伝票Noを入力して下さい。", "入力された伝票Noは存在しません。"}))
@@ -65,7 +57,7 @@ Public Class Issue11Tests
 
     <Test>
     Public Sub DR21_SlipNoShowsItsHistoryAndMovesFirstAndLast()
-        Using ui As New Ui, frm As FRM_DR21_001 = Shown(Of FRM_DR21_001)("DR21")
+        Using ui As New Ui, frm As FRM_DR21_001 = Ui.Shown(Of FRM_DR21_001)("DR21")
             Enter(frm, "T1101")
             Assert.That(ui.Messages, [Is].Empty)
             Assert.That(Lbl(frm, "lblRirekiCnt"), [Is].EqualTo("2"))
@@ -82,7 +74,7 @@ Public Class Issue11Tests
 
     <Test>
     Public Sub DR31_SlipNoShowsItsHistoryWithTheBasicLineInTheTotal()
-        Using ui As New Ui, frm As FRM_DR31_001 = Shown(Of FRM_DR31_001)("DR31")
+        Using ui As New Ui, frm As FRM_DR31_001 = Ui.Shown(Of FRM_DR31_001)("DR31")
             Enter(frm, "1101")
             Assert.That(ui.Messages, [Is].Empty)
             Assert.That(Lbl(frm, "lblRirekiCnt"), [Is].EqualTo("2"))
@@ -96,7 +88,7 @@ Public Class Issue11Tests
 
     <Test>
     Public Sub LU19_AggregatesByStaffAndWritesTheWorkbook()
-        Using ui As New Ui, frm As FRM_LU19_001 = Shown(Of FRM_LU19_001)("LU19")
+        Using ui As New Ui, frm As FRM_LU19_001 = Ui.Shown(Of FRM_LU19_001)("LU19")
             Ui.Find(Of TextBox)(frm, "txtYoteiTuki").Text = "202612"
             Ui.Find(Of TextBox)(frm, "txtTanCd").Text = "T11"
             Ui.Find(Of RadioButton)(frm, "radJisseki").Checked = True
@@ -116,7 +108,7 @@ Public Class Issue11Tests
 
     <Test>
     Public Sub LU19_WrongMonthGetsItsMessage()
-        Using ui As New Ui, frm As FRM_LU19_001 = Shown(Of FRM_LU19_001)("LU19")
+        Using ui As New Ui, frm As FRM_LU19_001 = Ui.Shown(Of FRM_LU19_001)("LU19")
             Ui.Find(Of TextBox)(frm, "txtYoteiTuki").Text = "2026"
             Ui.Click(frm, "btnF5")
             Assert.That(ui.Messages, [Is].EqualTo({"予定月を年月(YYYYMM)で入力して下さい。"}))

@@ -3,14 +3,6 @@ Imports NUnit.Framework
 ''' <summary>The change-history inquiries MR32, MR42, MR52 and DR55 through their own forms.</summary>
 <TestFixture>
 Public Class Issue12Tests
-    Private Shared Function Shown(Of T As Form)(ByVal pgId As String) As T
-        TestServer.Login(pgId)
-        Dim frm As T = Activator.CreateInstance(Of T)()
-        frm.Show()
-        Application.DoEvents()
-        Return frm
-    End Function
-
     ''' <summary>The program's own MDL_Main.g_sMemo (each history program has its MDL_Main).</summary>
     Private Shared Function Memo(ByVal frm As Form) As String
         Return CStr(frm.GetType.Assembly.GetType("MiteRio.MDL_Main").GetField("g_sMemo").GetValue(Nothing))
@@ -28,11 +20,20 @@ Public Class Issue12Tests
     End Function
 
     Private Shared Function Row(ByVal frm As Form, ByVal field As String) As String
-        Dim sh As FarPoint.Win.Spread.SheetView = Ui.Find(Of FarPoint.Win.Spread.FpSpread)(frm, "spd1").ActiveSheet
+        Dim sh As FarPoint.Win.Spread.SheetView = Ui.Sheet(frm, "spd1")
         For i As Integer = 0 To sh.RowCount - 1
             If sh.Cells(i, 0).Text = field Then Return sh.Cells(i, 2).Text & "|" & sh.Cells(i, 3).Text
         Next
         Return Nothing
+    End Function
+
+    ''' <summary>Types the slip no into txtDenNo as the user changed it and runs the box's handler.</summary>
+    Private Shared Function DenNo(ByVal frm As Form, ByVal no As String, ByVal handler As String, ByVal e As EventArgs) As Ctl_GcColorText
+        Dim txt As Ctl_GcColorText = Ui.Find(Of Ctl_GcColorText)(frm, "txtDenNo")
+        txt.Text = no
+        txt.Modified = True
+        Ui.Invoke(frm, "txtDenNo_" & handler, txt, e)
+        Return txt
     End Function
 
     <OneTimeSetUp>
@@ -55,7 +56,7 @@ Public Class Issue12Tests
 
     <Test>
     Public Sub MR32_ShowsTheLastChangeAndMovesBackToTheNewEntry()
-        Using ui As New Ui, frm As FRM_MR32_001 = Shown(Of FRM_MR32_001)("MR32")
+        Using ui As New Ui, frm As FRM_MR32_001 = Ui.Shown(Of FRM_MR32_001)("MR32")
             Assert.That(Show(frm, "T12", "TOKSK_NM1"), [Is].EqualTo("旧商事|新商事"))
             Assert.That(Lbl(frm, "lblLogFl"), [Is].EqualTo("変更"))
             Assert.That(Lbl(frm, "lblCounter"), [Is].EqualTo("  2/  2"))
@@ -71,7 +72,7 @@ Public Class Issue12Tests
 
     <Test>
     Public Sub MR32_CodeWithoutHistorySaysSo()
-        Using ui As New Ui, frm As FRM_MR32_001 = Shown(Of FRM_MR32_001)("MR32")
+        Using ui As New Ui, frm As FRM_MR32_001 = Ui.Shown(Of FRM_MR32_001)("MR32")
             Show(frm, "NONE", "TOKSK_NM1")
             Assert.That(ui.Messages, [Is].EqualTo({"変更履歴はありませんでした"}))
         End Using
@@ -79,7 +80,7 @@ Public Class Issue12Tests
 
     <Test>
     Public Sub MR42_ShowsTheDeletionAfterTheNewEntry()
-        Using ui As New Ui, frm As FRM_MR42_001 = Shown(Of FRM_MR42_001)("MR42")
+        Using ui As New Ui, frm As FRM_MR42_001 = Ui.Shown(Of FRM_MR42_001)("MR42")
             Assert.That(Show(frm, "S12", "SIRSK_NM1"), Does.StartWith("一二資材|"))
             Assert.That(Lbl(frm, "lblLogFl"), [Is].EqualTo("削除"))
             Ui.Click(frm, "btnPrev")
@@ -91,7 +92,7 @@ Public Class Issue12Tests
 
     <Test>
     Public Sub MR52_ShowsTheProductChangeBeforeAndAfter()
-        Using ui As New Ui, frm As FRM_MR52_001 = Shown(Of FRM_MR52_001)("MR52")
+        Using ui As New Ui, frm As FRM_MR52_001 = Ui.Shown(Of FRM_MR52_001)("MR52")
             Assert.That(Show(frm, "H12", "HIN_NM"), [Is].EqualTo("足場板|足場板Ｌ"))
             Assert.That(Lbl(frm, "lblCounter"), [Is].EqualTo("  1/  1"))
             Assert.That(ui.Messages, [Is].Empty)
@@ -100,11 +101,8 @@ Public Class Issue12Tests
 
     <Test>
     Public Sub DR55_SlipNoShowsItsHistoryAndMovesFirstAndLast()
-        Using ui As New Ui, frm As MaintenanceHistoryForm = Shown(Of MaintenanceHistoryForm)("DR55")
-            Dim txt As Ctl_GcColorText = Ui.Find(Of Ctl_GcColorText)(frm, "txtDenNo")
-            txt.Text = "1201"
-            txt.Modified = True
-            frm.GetType.GetMethod("txtDenNo_KeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {txt, New KeyEventArgs(Keys.Enter)})
+        Using ui As New Ui, frm As MaintenanceHistoryForm = Ui.Shown(Of MaintenanceHistoryForm)("DR55")
+            DenNo(frm, "1201", "KeyDown", New KeyEventArgs(Keys.Enter))
             Assert.That(ui.Messages, [Is].Empty)
             Assert.That(Lbl(frm, "lblRirekiCnt"), [Is].EqualTo("2"))
             Assert.That(Lbl(frm, "lblTekiNm1"), [Is].EqualTo("今の摘要"))
@@ -120,11 +118,8 @@ Public Class Issue12Tests
 
     <Test>
     Public Sub DR57_SlipNoShowsItsHistoryAndMovesFirstAndLast()
-        Using ui As New Ui, frm As MaintenanceSalesForm = Shown(Of MaintenanceSalesForm)("DR57")
-            Dim txt As Ctl_GcColorText = Ui.Find(Of Ctl_GcColorText)(frm, "txtDenNo")
-            txt.Text = "1202"
-            txt.Modified = True
-            frm.GetType.GetMethod("txtDenNo_KeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {txt, New KeyEventArgs(Keys.Enter)})
+        Using ui As New Ui, frm As MaintenanceSalesForm = Ui.Shown(Of MaintenanceSalesForm)("DR57")
+            DenNo(frm, "1202", "KeyDown", New KeyEventArgs(Keys.Enter))
             Assert.That(ui.Messages, [Is].Empty)
             Assert.That(Lbl(frm, "lblTokskNm1"), [Is].EqualTo("一二建設"))
             Assert.That(Lbl(frm, "lblRirekiCnt"), [Is].EqualTo("2"))
@@ -142,9 +137,9 @@ Public Class Issue12Tests
 
     <Test>
     Public Sub M71_RegistersShowsAndDeletesUnitPrices()
-        Using ui As New Ui, frm As FRM_M71_001 = Shown(Of FRM_M71_001)("M71")
+        Using ui As New Ui, frm As FRM_M71_001 = Ui.Shown(Of FRM_M71_001)("M71")
             Ui.Find(Of ComboBox)(frm, "cmbSeibiBnr").SelectedItem = "B12 足場整備"
-            Dim sh As FarPoint.Win.Spread.SheetView = Ui.Find(Of FarPoint.Win.Spread.FpSpread)(frm, "spd1").ActiveSheet
+            Dim sh As FarPoint.Win.Spread.SheetView = Ui.Sheet(frm, "spd1")
             sh.Cells(0, 0).Text = "ケレン" : sh.Cells(0, 1).Text = "H12" : sh.Cells(0, 3).Text = "150" : sh.Cells(0, 4).Text = "90"
             Ui.Click(frm, "btnF5")
             Dim ds As New DataSet
@@ -163,10 +158,10 @@ Public Class Issue12Tests
 
     <Test>
     Public Sub M71_RegisterWithoutCategoryOrWithBadPriceIsRefused()
-        Using ui As New Ui, frm As FRM_M71_001 = Shown(Of FRM_M71_001)("M71")
+        Using ui As New Ui, frm As FRM_M71_001 = Ui.Shown(Of FRM_M71_001)("M71")
             Ui.Click(frm, "btnF5")
             Ui.Find(Of ComboBox)(frm, "cmbSeibiBnr").SelectedItem = "B12 足場整備"
-            Dim sh As FarPoint.Win.Spread.SheetView = Ui.Find(Of FarPoint.Win.Spread.FpSpread)(frm, "spd1").ActiveSheet
+            Dim sh As FarPoint.Win.Spread.SheetView = Ui.Sheet(frm, "spd1")
             sh.Cells(0, 0).Text = "ケレン" : sh.Cells(0, 3).Text = "abc"
             Ui.Click(frm, "btnF5")
             Assert.That(ui.Messages, [Is].EqualTo({"整備分類を選択して下さい。", "1行目の単価を数値で入力して下さい。"}))
@@ -175,11 +170,8 @@ Public Class Issue12Tests
 
     <Test>
     Public Sub DR55_UnknownSlipNoIsRejected()
-        Using ui As New Ui, frm As MaintenanceHistoryForm = Shown(Of MaintenanceHistoryForm)("DR55")
-            Dim txt As Ctl_GcColorText = Ui.Find(Of Ctl_GcColorText)(frm, "txtDenNo")
-            txt.Text = "9999"
-            txt.Modified = True
-            frm.GetType.GetMethod("txtDenNo_Validating", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {txt, Nothing})
+        Using ui As New Ui, frm As MaintenanceHistoryForm = Ui.Shown(Of MaintenanceHistoryForm)("DR55")
+            Dim txt As Ctl_GcColorText = DenNo(frm, "9999", "Validating", Nothing)
             Assert.That(txt.Text, [Is].Empty)
             Assert.That(ui.Messages, [Is].Empty)
         End Using

@@ -3,41 +3,6 @@ Imports NUnit.Framework
 ''' <summary>The master screens M35, M33 and M62 through their own forms.</summary>
 <TestFixture>
 Public Class Issue13Tests
-    Private Shared Function Val(ByVal sql As String) As String
-        Dim ds As New DataSet
-        If gcnnMain.ExecuteAdapter(sql, ds) <> Com01Err.Ok Then Return Nothing
-        Return CStr(ds.Tables(0).Rows(0)(0))
-    End Function
-
-    ''' <summary>Pumps messages until the form is enabled again (its worker is done).</summary>
-    Private Shared Sub Wait(ByVal frm As Form)
-        Dim t As Date = Now.AddSeconds(20)
-        Do
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop Until frm.Enabled OrElse Now > t
-        Application.DoEvents()
-    End Sub
-
-    Private Shared Function Shown(Of T As Form)(ByVal pgId As String) As T
-        TestServer.Login(pgId)
-        Dim frm As T = Activator.CreateInstance(Of T)()
-        frm.Show()
-        Wait(frm)
-        Return frm
-    End Function
-
-    Private Shared Function Sheet(ByVal frm As Form, ByVal name As String) As FarPoint.Win.Spread.SheetView
-        Return Ui.Find(Of FarPoint.Win.Spread.FpSpread)(frm, name).ActiveSheet
-    End Function
-
-    Private Shared Function RowOf(ByVal sh As FarPoint.Win.Spread.SheetView, ByVal col As Integer, ByVal text As String) As Integer
-        For r As Integer = 0 To sh.RowCount - 1
-            If sh.Cells(r, col).Text.Trim = text Then Return r
-        Next
-        Return -1
-    End Function
-
     <OneTimeSetUp>
     Public Sub Data()
         Sql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, SEQSK_CD, TOKSK_NM1, TOKSK_RM) VALUES ('0001', 'T13', 'T13', N'一三商事', N'一三')",
@@ -47,13 +12,13 @@ Public Class Issue13Tests
 
     <Test>
     Public Sub M62_UpdateWritesTheChangedType()
-        Using ui As New Ui, frm As FRM_M62_001 = Shown(Of FRM_M62_001)("M62")
-            Dim sh = Sheet(frm, "spdMaster"), r As Integer = RowOf(sh, FRM_M62_001.enmCol.Cd, "T13")
+        Using ui As New Ui, frm As FRM_M62_001 = Ui.Shown(Of FRM_M62_001)("M62")
+            Dim sh = Ui.Sheet(frm, "spdMaster"), r As Integer = Ui.RowOf(sh, FRM_M62_001.enmCol.Cd, "T13")
             Assert.That(r, [Is].GreaterThanOrEqualTo(0), String.Join("|", ui.Messages))
             frm.GetType.GetMethod("ShowEditor", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {r, CInt(FRM_M62_001.enmCol.Nm)})
             Ui.Find(Of Control)(frm, "txtItiranNm").Text = "一三改"
             Ui.Click(frm, "btnF5")
-            Wait(frm)
+            Ui.Wait(frm)
             Assert.That(Val("SELECT HIN_SYU_NM FROM M62_HIN_SYU WHERE HIN_SYU_CD = 'T13'"), [Is].EqualTo("一三改"), String.Join("|", ui.Messages))
         End Using
     End Sub
@@ -61,18 +26,18 @@ Public Class Issue13Tests
     <Test>
     Public Sub M35_DisplayThenDeleteAnIdlePeriod()
         Sql("INSERT INTO M35_GENBA_IDLE_KIKAN (KAISYA_CD, TOKSK_CD, GENBA_CD, IDLE_KIKAN_FROM, IDLE_KIKAN_TO) VALUES ('0001', 'T13', 'G13', '20261201', '20261210')")
-        Using ui As New Ui, frm As FRM_M35_001 = Shown(Of FRM_M35_001)("M35")
+        Using ui As New Ui, frm As FRM_M35_001 = Ui.Shown(Of FRM_M35_001)("M35")
             Ui.Find(Of Control)(frm, "txtTokskCd").Text = "T13"
             Ui.Find(Of Control)(frm, "txtGenbaCd").Text = "G13"
             Ui.Click(frm, "btnKakutei")
-            Wait(frm)
-            Dim sh = Sheet(frm, "spdMeisai"), r As Integer = RowOf(sh, FRM_M35_001.enmCol.IdleKikanFr, "2026/12/01")
+            Ui.Wait(frm)
+            Dim sh = Ui.Sheet(frm, "spdMeisai"), r As Integer = Ui.RowOf(sh, FRM_M35_001.enmCol.IdleKikanFr, "2026/12/01")
             Assert.That(r, [Is].GreaterThanOrEqualTo(0), String.Join("|", ui.Messages))
             sh.Cells(r, FRM_M35_001.enmCol.DelBtn).Value = True
             sh.Cells(r, FRM_M35_001.enmCol.HenkoFlg).Value = 1
             ui.Answer = DialogResult.Yes
             Ui.Click(frm, "btnF5")
-            Wait(frm)
+            Ui.Wait(frm)
             Assert.That(Val("SELECT COUNT(*) FROM M35_GENBA_IDLE_KIKAN WHERE TOKSK_CD = 'T13'"), [Is].EqualTo("0"), String.Join("|", ui.Messages))
         End Using
     End Sub

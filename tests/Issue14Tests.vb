@@ -1,47 +1,24 @@
 Imports NUnit.Framework
-Imports OfficeOpenXml
 
 ''' <summary>The sales and receivable reports LU05, LU71, LU22, LU20, LU04, LU30, LU31 through their own forms.</summary>
 <TestFixture>
 Public Class Issue14Tests
-    Private Shared Function Shown(Of T As Form)(ByVal pgId As String) As T
-        TestServer.Login(pgId)
-        Dim frm As T = Activator.CreateInstance(Of T)()
-        frm.Show()
-        Application.DoEvents()
-        Return frm
-    End Function
-
     Private Shared Function Text(ByVal frm As Form, ByVal name As String) As Control
         Return frm.Controls.Find(name, True)(0)
     End Function
 
-    ''' <summary>Clicks the button as a user does: focus moves to it first.</summary>
-    Private Shared Sub Press(ByVal frm As Form, ByVal name As String)
-        frm.ActiveControl = Ui.Find(Of Button)(frm, name)
-        Ui.Click(frm, name)
-    End Sub
+    ''' <summary>Shows the form for customer U14 and, where it has the period boxes, December 2026.</summary>
+    Private Shared Function U14(Of T As Form)(ByVal pgId As String) As T
+        Dim frm As T = Ui.Shown(Of T)(pgId)
+        If frm.Controls.Find("txtKikanTo", True).Any Then Dates(frm, "txtKikanFr", "txtKikanTo", #12/1/2026#, #12/31/2026#)
+        Text(frm, "txtSeqskCdFr").Text = "U14" : Text(frm, "txtSeqskCdTo").Text = "U14"
+        Return frm
+    End Function
 
     Private Shared Sub Dates(ByVal frm As Form, ByVal fr As String, ByVal too As String, ByVal frDate As Date, ByVal toDate As Date)
         Ui.Find(Of Ctl_GcColorDate)(frm, fr).Value = frDate
         Ui.Find(Of Ctl_GcColorDate)(frm, too).Value = toDate
     End Sub
-
-    Private Shared Function Sheet(ByVal frm As Form, Optional ByVal name As String = "spdMain") As FarPoint.Win.Spread.SheetView
-        Return Ui.Find(Of FarPoint.Win.Spread.FpSpread)(frm, name).ActiveSheet
-    End Function
-
-    ''' <summary>Deletes the workbook the key writes, presses it and returns the first sheet's used cells as text.</summary>
-    Private Shared Function Book(ByVal frm As Form, ByVal key As String, ByVal file As String) As String
-        Dim path As String = IO.Path.Combine(gstrMyTmpDirNm, file)
-        IO.File.Delete(path)
-        Ui.Click(frm, key)
-        Assert.That(IO.File.Exists(path), path)
-        Using pkg As New ExcelPackage(New IO.FileInfo(path))
-            Dim ws As ExcelWorksheet = pkg.Workbook.Worksheets(1)
-            Return String.Join("|", ws.Cells(ws.Dimension.Address).Select(Function(c) c.Text))
-        End Using
-    End Function
 
     <OneTimeSetUp>
     Public Sub Data()
@@ -60,20 +37,18 @@ Public Class Issue14Tests
 
     <Test>
     Public Sub LU20_AggregatesTheScheduleAndWritesTheWorkbook()
-        Using ui As New Ui, frm As FRM_LU20_001 = Shown(Of FRM_LU20_001)("LU20")
-            Text(frm, "txtSeqskCdFr").Text = "U14" : Text(frm, "txtSeqskCdTo").Text = "U14"
-            Press(frm, "btnSearch")
+        Using ui As New Ui, frm As FRM_LU20_001 = U14(Of FRM_LU20_001)("LU20")
+            Ui.Press(frm, "btnSearch")
             Assert.That(ui.Messages, [Is].Empty)
-            Assert.That(Sheet(frm).Cells(0, 2).Text, [Is].EqualTo("U14"))
-            Assert.That(CDec(Sheet(frm).Cells(0, 5).Value), [Is].EqualTo(1000D))
-            Assert.That(Book(frm, "btnF11", "回収予定表.xlsx"), Does.Contain("U14|一四|").And.Contains("1000"))
+            Assert.That(Ui.Sheet(frm).Cells(0, 2).Text, [Is].EqualTo("U14"))
+            Assert.That(CDec(Ui.Sheet(frm).Cells(0, 5).Value), [Is].EqualTo(1000D))
+            Assert.That(ui.Book(frm, "btnF11", "回収予定表.xlsx"), Does.Contain("U14|一四|").And.Contains("1000"))
         End Using
     End Sub
 
     <Test>
     Public Sub LU20_SettingsClosingDateRangeNarrowsTheRows()
-        Using ui As New Ui, frm As FRM_LU20_001 = Shown(Of FRM_LU20_001)("LU20")
-            Text(frm, "txtSeqskCdFr").Text = "U14" : Text(frm, "txtSeqskCdTo").Text = "U14"
+        Using ui As New Ui, frm As FRM_LU20_001 = U14(Of FRM_LU20_001)("LU20")
             Using dlg As New FRM_LU20_002
                 Ui.Find(Of Ctl_GcColorCombo)(dlg, "cboPrinter").AddList("PDF", "PDF")
                 Ui.Find(Of Ctl_GcColorCombo)(dlg, "cboPrinter").SelectedIndex = 0
@@ -83,77 +58,59 @@ Public Class Issue14Tests
                 Ui.Click(dlg, "btnOk")
                 Assert.That(dlg.DialogResult, [Is].EqualTo(DialogResult.OK), String.Join(";", ui.Messages))
             End Using
-            Press(frm, "btnSearch")
-            Dim sh = Sheet(frm)
+            Ui.Press(frm, "btnSearch")
+            Dim sh = Ui.Sheet(frm)
             Assert.That(Enumerable.Range(0, sh.RowCount).Count(Function(i) sh.Cells(i, 2).Text = "U14"), [Is].EqualTo(1))
         End Using
     End Sub
 
     <Test>
     Public Sub LU20_ReversedDatesGetTheMessage()
-        Using ui As New Ui, frm As FRM_LU20_001 = Shown(Of FRM_LU20_001)("LU20")
+        Using ui As New Ui, frm As FRM_LU20_001 = Ui.Shown(Of FRM_LU20_001)("LU20")
             Text(frm, "txtYoteiYmdFr").Text = "20261231" : Text(frm, "txtYoteiYmdTo").Text = "20261201"
-            Press(frm, "btnSearch")
+            Ui.Press(frm, "btnSearch")
             Assert.That(ui.Messages, Has.Member("予定日の範囲指定が不正です"))
         End Using
     End Sub
 
     <Test>
     Public Sub LU22_AggregatesBalancesAndIssuesTheLetters()
-        Using ui As New Ui, frm As FRM_LU22_001 = Shown(Of FRM_LU22_001)("LU22")
+        Using ui As New Ui, frm As FRM_LU22_001 = U14(Of FRM_LU22_001)("LU22")
             Text(frm, "txtKikan").Text = "20261231"
-            Text(frm, "txtSeqskCdFr").Text = "U14" : Text(frm, "txtSeqskCdTo").Text = "U14"
-            Press(frm, "btnSearch")
+            Ui.Press(frm, "btnSearch")
             Assert.That(ui.Messages, [Is].Empty)
-            Assert.That(CDec(Sheet(frm).Cells(0, 8).Value), [Is].EqualTo(8100D))
-            Assert.That(Book(frm, "btnF11", "残高確認書.xlsx"), Does.Contain("U14|一四商事").And.Contains("8100"))
+            Assert.That(CDec(Ui.Sheet(frm).Cells(0, 8).Value), [Is].EqualTo(8100D))
+            Assert.That(ui.Book(frm, "btnF11", "残高確認書.xlsx"), Does.Contain("U14|一四商事").And.Contains("8100"))
         End Using
     End Sub
 
     <Test>
     Public Sub LU22_EmptyDateGetsTheMessage()
-        Using ui As New Ui, frm As FRM_LU22_001 = Shown(Of FRM_LU22_001)("LU22")
+        Using ui As New Ui, frm As FRM_LU22_001 = Ui.Shown(Of FRM_LU22_001)("LU22")
             Text(frm, "txtKikan").Text = ""
-            Press(frm, "btnSearch")
+            Ui.Press(frm, "btnSearch")
             Assert.That(ui.Messages, Has.Member("基準日を入力してください"))
         End Using
     End Sub
 
     <Test>
     Public Sub LU30_AggregatesBalancesAndWritesTheWorkbook()
-        Using ui As New Ui, frm As FRM_LU30_001 = Shown(Of FRM_LU30_001)("LU30")
-            Dates(frm, "txtKikanFr", "txtKikanTo", #12/1/2026#, #12/31/2026#)
-            Text(frm, "txtSeqskCdFr").Text = "U14" : Text(frm, "txtSeqskCdTo").Text = "U14"
-            Press(frm, "btnSearch")
+        Using ui As New Ui, frm As FRM_LU30_001 = U14(Of FRM_LU30_001)("LU30")
+            Ui.Press(frm, "btnSearch")
             Assert.That(ui.Messages, [Is].Empty)
-            Assert.That(Book(frm, "btnF11", "売掛残高一覧表.xlsx"), Does.Contain("U14|一四|7,000").And.Contains("7,100"))
+            Assert.That(ui.Book(frm, "btnF11", "売掛残高一覧表.xlsx"), Does.Contain("U14|一四|7,000").And.Contains("7,100"))
         End Using
     End Sub
 
     <Test>
     Public Sub LU31_AggregatesTheLedgerAndWritesTheWorkbook()
-        Using ui As New Ui, frm As FRM_LU31_001 = Shown(Of FRM_LU31_001)("LU31")
-            Dates(frm, "txtKikanFr", "txtKikanTo", #12/1/2026#, #12/31/2026#)
-            Text(frm, "txtSeqskCdFr").Text = "U14" : Text(frm, "txtSeqskCdTo").Text = "U14"
+        Using ui As New Ui, frm As FRM_LU31_001 = U14(Of FRM_LU31_001)("LU31")
             
-            Press(frm, "btnSearch")
+            Ui.Press(frm, "btnSearch")
             Assert.That(ui.Messages, [Is].Empty)
-            Assert.That(Book(frm, "btnF11", "得意先元帳.xlsx"), Does.Contain("7,000").And.Contains("一四"))
+            Assert.That(ui.Book(frm, "btnF11", "得意先元帳.xlsx"), Does.Contain("7,000").And.Contains("一四"))
         End Using
     End Sub
-
-    ''' <summary>F10 with preview: the preview closes and the printed document is saved and read back.</summary>
-    Private Shared Function Printed(ByVal ui As Ui, ByVal frm As Form, ByVal doc As String) As String
-        ui.CloseForms.Add("FRM_COM01_Preview")
-        Ui.Find(Of CheckBox)(frm, "chkPreview").Checked = True
-        Press(frm, "btnF10")
-        Dim rep = CType(frm.GetType.GetProperty("XlsxReport1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(frm), AdvanceSoftware.VBReport7.Xlsx.XlsxReport)
-        Dim path As String = IO.Path.Combine(gstrMyTmpDirNm, "printed.xlsx")
-        Call New AdvanceSoftware.VBReport7.ViewerControl With {.Document = rep.GetDocument(doc)}.SaveAs(path, AdvanceSoftware.VBReport7.xlsVersion.V2003)
-        Using pkg As New ExcelPackage(New IO.FileInfo(path))
-            Return String.Join("|", pkg.Workbook.Worksheets.SelectMany(Function(w) w.Cells(w.Dimension.Address)).Select(Function(c) c.Text))
-        End Using
-    End Function
 
     Private Shared Sub DoubleClick(ByVal frm As Form, ByVal row As Integer)
         frm.GetType.GetMethod("spdMain_CellDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm,
@@ -163,35 +120,29 @@ Public Class Issue14Tests
 
     <Test>
     Public Sub LU30_PrintsTheListFromItsTemplate()
-        Using ui As New Ui, frm As FRM_LU30_001 = Shown(Of FRM_LU30_001)("LU30")
-            Dates(frm, "txtKikanFr", "txtKikanTo", #12/1/2026#, #12/31/2026#)
-            Text(frm, "txtSeqskCdFr").Text = "U14" : Text(frm, "txtSeqskCdTo").Text = "U14"
-            Press(frm, "btnSearch")
-            Assert.That(Printed(ui, frm, "売掛残高一覧表"), Does.Contain("U14|一四|7,100|7,000"))
+        Using ui As New Ui, frm As FRM_LU30_001 = U14(Of FRM_LU30_001)("LU30")
+            Ui.Press(frm, "btnSearch")
+            Assert.That(ui.Printed(frm, "売掛残高一覧表"), Does.Contain("U14|一四|7,100|7,000"))
         End Using
     End Sub
 
     <Test>
     Public Sub LU30_SettingsExcludeZeroBalances()
-        Using ui As New Ui, frm As FRM_LU30_001 = Shown(Of FRM_LU30_001)("LU30")
-            Dates(frm, "txtKikanFr", "txtKikanTo", #12/1/2026#, #12/31/2026#)
-            Text(frm, "txtSeqskCdFr").Text = "U14" : Text(frm, "txtSeqskCdTo").Text = "U14"
+        Using ui As New Ui, frm As FRM_LU30_001 = U14(Of FRM_LU30_001)("LU30")
             Using dlg As New FRM_LU30_002
                 dlg.Show()
                 Text(dlg, "txtTanCd").Text = "9999"
                 Ui.Click(dlg, "btnOk")
             End Using
-            Press(frm, "btnSearch")
+            Ui.Press(frm, "btnSearch")
             Assert.That(ui.Messages, Has.Member("集計結果は０件でした。"))
         End Using
     End Sub
 
     <Test>
     Public Sub LU30_DoubleClickStartsTheLedger()
-        Using ui As New Ui, frm As FRM_LU30_001 = Shown(Of FRM_LU30_001)("LU30")
-            Dates(frm, "txtKikanFr", "txtKikanTo", #12/1/2026#, #12/31/2026#)
-            Text(frm, "txtSeqskCdFr").Text = "U14" : Text(frm, "txtSeqskCdTo").Text = "U14"
-            Press(frm, "btnSearch")
+        Using ui As New Ui, frm As FRM_LU30_001 = U14(Of FRM_LU30_001)("LU30")
+            Ui.Press(frm, "btnSearch")
             Dim before As Integer() = Process.GetProcessesByName("mono").Select(Function(p) p.Id).ToArray()
             DoubleClick(frm, 0)
             Dim ds As New DataSet
@@ -206,11 +157,9 @@ Public Class Issue14Tests
 
     <Test>
     Public Sub LU31_PrintsTheLedgerFromItsTemplate()
-        Using ui As New Ui, frm As FRM_LU31_001 = Shown(Of FRM_LU31_001)("LU31")
-            Dates(frm, "txtKikanFr", "txtKikanTo", #12/1/2026#, #12/31/2026#)
-            Text(frm, "txtSeqskCdFr").Text = "U14" : Text(frm, "txtSeqskCdTo").Text = "U14"
-            Press(frm, "btnSearch")
-            Assert.That(Printed(ui, frm, "得意先元帳"), Does.Contain("【繰越】").And.Contains("U14|一四商事").And.Contains("7,000"))
+        Using ui As New Ui, frm As FRM_LU31_001 = U14(Of FRM_LU31_001)("LU31")
+            Ui.Press(frm, "btnSearch")
+            Assert.That(ui.Printed(frm, "得意先元帳"), Does.Contain("【繰越】").And.Contains("U14|一四商事").And.Contains("7,000"))
         End Using
     End Sub
 
@@ -228,13 +177,11 @@ Public Class Issue14Tests
 
     <Test>
     Public Sub LU31_SettingsSlipsOnlyAndDoubleClickOpensSalesEntry()
-        Using ui As New Ui, frm As FRM_LU31_001 = Shown(Of FRM_LU31_001)("LU31")
-            Dates(frm, "txtKikanFr", "txtKikanTo", #12/1/2026#, #12/31/2026#)
-            Text(frm, "txtSeqskCdFr").Text = "U14" : Text(frm, "txtSeqskCdTo").Text = "U14"
+        Using ui As New Ui, frm As FRM_LU31_001 = U14(Of FRM_LU31_001)("LU31")
             Dim dlg As New FRM_LU31_002
             Settings(dlg, Sub() Ui.Find(Of Ctl_GcColorCombo)(dlg, "cboDenKei").SelectedIndex = 2)
-            Press(frm, "btnSearch")
-            Dim sh = Sheet(frm)
+            Ui.Press(frm, "btnSearch")
+            Dim sh = Ui.Sheet(frm)
             Dim row As Integer = Enumerable.Range(0, sh.RowCount).First(Function(r) Enumerable.Range(0, sh.ColumnCount).Any(Function(c) sh.Cells(r, c).Text = "1,000"))
             DoubleClick(frm, row)
             Dim ds As New DataSet
@@ -246,85 +193,83 @@ Public Class Issue14Tests
 
     <Test>
     Public Sub LU05_ListsInspectionLinesPrintsAndWritesExcel()
-        Using ui As New Ui, frm As FRM_LU05_001 = Shown(Of FRM_LU05_001)("LU05")
+        Using ui As New Ui, frm As FRM_LU05_001 = Ui.Shown(Of FRM_LU05_001)("LU05")
             Dates(frm, "txtHenkYmdFr", "txtHenkYmdTo", #12/1/2026#, #12/31/2026#)
-            Press(frm, "btnSearch")
+            Ui.Press(frm, "btnSearch")
             Assert.That(ui.Messages, [Is].Empty)
-            Assert.That(Book(frm, "btnF11", "整備売上確認表.xlsx"), Does.Contain("14").And.Contains("一四"))
-            Assert.That(Printed(ui, frm, "整備売上確認表"), Does.Contain("一四"))
+            Assert.That(ui.Book(frm, "btnF11", "整備売上確認表.xlsx"), Does.Contain("14").And.Contains("一四"))
+            Assert.That(ui.Printed(frm, "整備売上確認表"), Does.Contain("一四"))
         End Using
     End Sub
 
     <Test>
     Public Sub LU05_SettingsInspectorNarrowsToNothing()
-        Using ui As New Ui, frm As FRM_LU05_001 = Shown(Of FRM_LU05_001)("LU05")
+        Using ui As New Ui, frm As FRM_LU05_001 = Ui.Shown(Of FRM_LU05_001)("LU05")
             Dates(frm, "txtHenkYmdFr", "txtHenkYmdTo", #12/1/2026#, #12/31/2026#)
             Dim dlg As New FRM_LU05_002
             Settings(dlg, Sub() Text(dlg, "txtKensyuTanCd").Text = "0001")
-            Press(frm, "btnSearch")
+            Ui.Press(frm, "btnSearch")
             Assert.That(ui.Messages, Has.Some.StartsWith("集計結果は０件でした。"))
         End Using
     End Sub
 
     <Test>
     Public Sub LU05_ReversedDatesGetTheMessage()
-        Using ui As New Ui, frm As FRM_LU05_001 = Shown(Of FRM_LU05_001)("LU05")
+        Using ui As New Ui, frm As FRM_LU05_001 = Ui.Shown(Of FRM_LU05_001)("LU05")
             Dates(frm, "txtHenkYmdFr", "txtHenkYmdTo", #12/31/2026#, #12/1/2026#)
-            Press(frm, "btnSearch")
+            Ui.Press(frm, "btnSearch")
             Assert.That(ui.Messages, Has.Member("返却日の範囲指定が不正です"))
         End Using
     End Sub
 
     <Test>
     Public Sub LU04_ListsInspectionsPrintsAndWritesExcel()
-        Using ui As New Ui, frm As FRM_LU04_001 = Shown(Of FRM_LU04_001)("LU04")
+        Using ui As New Ui, frm As FRM_LU04_001 = Ui.Shown(Of FRM_LU04_001)("LU04")
             Dates(frm, "txtHenkYmdFr", "txtHenkYmdTo", #12/1/2026#, #12/31/2026#)
-            Press(frm, "btnSearch")
+            Ui.Press(frm, "btnSearch")
             Assert.That(ui.Messages, [Is].Empty)
-            Assert.That(Book(frm, "btnF11", "検収一覧表.xlsx"), Does.Contain("一四足場"))
-            Assert.That(Printed(ui, frm, "検収一覧表"), Does.Contain("一四足場"))
+            Assert.That(ui.Book(frm, "btnF11", "検収一覧表.xlsx"), Does.Contain("一四足場"))
+            Assert.That(ui.Printed(frm, "検収一覧表"), Does.Contain("一四足場"))
         End Using
     End Sub
 
     <Test>
     Public Sub LU04_SettingsStaffNarrowsToNothing()
-        Using ui As New Ui, frm As FRM_LU04_001 = Shown(Of FRM_LU04_001)("LU04")
+        Using ui As New Ui, frm As FRM_LU04_001 = Ui.Shown(Of FRM_LU04_001)("LU04")
             Dates(frm, "txtHenkYmdFr", "txtHenkYmdTo", #12/1/2026#, #12/31/2026#)
             Dim dlg As New FRM_LU04_002
             Settings(dlg, Sub() Text(dlg, "txtTanCd").Text = "0001")
-            Press(frm, "btnSearch")
+            Ui.Press(frm, "btnSearch")
             Assert.That(ui.Messages, Has.Some.StartsWith("集計結果は０件"))
         End Using
     End Sub
 
     <Test>
     Public Sub LU71_ListsSiteProfitAndPrints()
-        Using ui As New Ui, frm As GenbaProfitForm = Shown(Of GenbaProfitForm)("LU71")
+        Using ui As New Ui, frm As GenbaProfitForm = Ui.Shown(Of GenbaProfitForm)("LU71")
             Dates(frm, "txtKikanFr", "txtKikanTo", #12/1/2026#, #12/31/2026#)
-            Press(frm, "btnSearch")
+            Ui.Press(frm, "btnSearch")
             Assert.That(ui.Messages, Has.None.StartsWith("集計結果"))
             Ui.Find(Of Ctl_GcColorCombo)(frm, "cboPrinter").AddList("PDF", "PDF")
             Ui.Find(Of Ctl_GcColorCombo)(frm, "cboPrinter").SelectedIndex = 0
-            Assert.That(Printed(ui, frm, "現場別粗利表"), Does.Contain("一四現場").And.Contains("1,000"))
+            Assert.That(ui.Printed(frm, "現場別粗利表"), Does.Contain("一四現場").And.Contains("1,000"))
         End Using
     End Sub
 
     <Test>
     Public Sub LU20_PrintsTheSchedule()
-        Using ui As New Ui, frm As FRM_LU20_001 = Shown(Of FRM_LU20_001)("LU20")
-            Text(frm, "txtSeqskCdFr").Text = "U14" : Text(frm, "txtSeqskCdTo").Text = "U14"
-            Press(frm, "btnSearch")
-            Assert.That(Printed(ui, frm, "回収予定表"), Does.Contain("一四|20261210").Or.Contains("U14|一四"))
+        Using ui As New Ui, frm As FRM_LU20_001 = U14(Of FRM_LU20_001)("LU20")
+            Ui.Press(frm, "btnSearch")
+            Assert.That(ui.Printed(frm, "回収予定表"), Does.Contain("一四|20261210").Or.Contains("U14|一四"))
         End Using
     End Sub
 
     <Test>
     Public Sub LU22_PrintsOneLetterPerCustomer()
-        Using ui As New Ui, frm As FRM_LU22_001 = Shown(Of FRM_LU22_001)("LU22")
+        Using ui As New Ui, frm As FRM_LU22_001 = U14(Of FRM_LU22_001)("LU22")
             Text(frm, "txtKikan").Text = "20261231"
-            Text(frm, "txtSeqskCdFr").Text = "U14" : Text(frm, "txtSeqskCdTo").Text = "U14"
-            Press(frm, "btnSearch")
-            Assert.That(Printed(ui, frm, "残高確認書"), Does.Contain("一四商事").And.Contains("8100").And.Contains("会社"))
+            Ui.Press(frm, "btnSearch")
+            Assert.That(ui.Printed(frm, "残高確認書"), Does.Contain("一四商事").And.Contains("8100").And.Contains("会社"))
         End Using
     End Sub
 End Class

@@ -1,47 +1,8 @@
 Imports NUnit.Framework
-Imports OfficeOpenXml
 
 ''' <summary>The reports LU53, LU62 and the billing list LU11 through their own forms.</summary>
 <TestFixture>
 Public Class Issue15Tests
-    Private Shared Function Shown(Of T As Form)(ByVal pgId As String) As T
-        TestServer.Login(pgId)
-        Dim frm As T = Activator.CreateInstance(Of T)()
-        frm.Show()
-        Application.DoEvents()
-        Return frm
-    End Function
-
-    Private Shared Function Sheet(ByVal frm As Form, Optional ByVal name As String = "spdMain") As FarPoint.Win.Spread.SheetView
-        Return Ui.Find(Of FarPoint.Win.Spread.FpSpread)(frm, name).ActiveSheet
-    End Function
-
-    Private Shared Function Cells(ByVal path As String) As String
-        Using pkg As New ExcelPackage(New IO.FileInfo(path))
-            Return String.Join("|", pkg.Workbook.Worksheets.SelectMany(Function(w) w.Cells(w.Dimension.Address)).Select(Function(c) c.Text))
-        End Using
-    End Function
-
-    ''' <summary>Deletes the workbook the key writes, presses the key and returns the workbook's cells as text.</summary>
-    Private Shared Function Book(ByVal frm As Form, ByVal key As String, ByVal file As String) As String
-        Dim path As String = IO.Path.Combine(gstrMyTmpDirNm, file)
-        IO.File.Delete(path)
-        Ui.Click(frm, key)
-        Assert.That(IO.File.Exists(path), path)
-        Return Cells(path)
-    End Function
-
-    ''' <summary>F10 with preview: the preview closes and the printed document is saved and read back.</summary>
-    Private Shared Function Printed(ByVal ui As Ui, ByVal frm As Form, ByVal doc As String) As String
-        ui.CloseForms.Add("FRM_COM01_Preview")
-        Ui.Find(Of CheckBox)(frm, "chkPreview").Checked = True
-        Ui.Click(frm, "btnF10")
-        Dim rep = CType(frm.GetType.GetProperty("XlsxReport1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(frm), AdvanceSoftware.VBReport7.Xlsx.XlsxReport)
-        Dim path As String = IO.Path.Combine(gstrMyTmpDirNm, "printed15.xlsx")
-        Call New AdvanceSoftware.VBReport7.ViewerControl With {.Document = rep.GetDocument(doc)}.SaveAs(path, AdvanceSoftware.VBReport7.xlsVersion.V2003)
-        Return Cells(path)
-    End Function
-
     <OneTimeSetUp>
     Public Sub Data()
         TestServer.Login("LU53")
@@ -57,13 +18,11 @@ Public Class Issue15Tests
             q.Add(String.Format("INSERT INTO M62_HIN_SYU (KAISYA_CD, HIN_SYU_CD, HIN_SYU_NM, HIN_SYU_UTIWAKE_FL) VALUES ('0001', 'S{0}', N'種{0}', {0})", i))
             q.Add(String.Format("INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, HIN_CD, HIN_NM1, HIN_SYU_CD, SUR, TANKA, KIN, ZEIOFF, GYO_SYU_FL) VALUES ('0001', 5301, {0}, 'H53', N'五三足場', 'S{0}', 1, {1}, {1}, {1}, 1)", i, If(i = 0, 3000, 10)))
         Next
-        For Each s As String In q
-            Assert.That(gcnnMain.RunSql(s), [Is].EqualTo(Com01Err.Ok), gcnnMain.ErrorMessage)
-        Next
+        Sql(q.ToArray)
     End Sub
 
     Private Shared Function LU53() As SalesBreakdownForm
-        Dim frm As SalesBreakdownForm = Shown(Of SalesBreakdownForm)("LU53")
+        Dim frm As SalesBreakdownForm = Ui.Shown(Of SalesBreakdownForm)("LU53")
         Ui.Find(Of Control)(frm, "txtYm").Text = "202612"
         Ui.Find(Of Control)(frm, "txtTokskCdFr").Text = "T53" : Ui.Find(Of Control)(frm, "txtTokskCdTo").Text = "T53"
         Ui.Click(frm, "btnSearch")
@@ -74,20 +33,20 @@ Public Class Issue15Tests
     Public Sub LU53_AggregatesTheBreakdownAndWritesTheWorkbook()
         Using ui As New Ui, frm As SalesBreakdownForm = LU53()
             Assert.That(ui.Messages, [Is].Empty)
-            Assert.That(Book(frm, "btnF11", "売上内訳表.xlsx"), Does.Contain("T53").And.Contains("3,000"))
+            Assert.That(ui.Book(frm, "btnF11", "売上内訳表.xlsx"), Does.Contain("T53").And.Contains("3,000"))
         End Using
     End Sub
 
     <Test>
     Public Sub LU53_PrintsFromItsTemplate()
         Using ui As New Ui, frm As SalesBreakdownForm = LU53()
-            Assert.That(Printed(ui, frm, "売上内訳表"), Does.Contain("T53|五三|3,000"))
+            Assert.That(ui.Printed(frm, "売上内訳表"), Does.Contain("T53|五三|3,000"))
         End Using
     End Sub
 
     <Test>
     Public Sub LU53_EmptyMonthGetsTheMessage()
-        Using ui As New Ui, frm As SalesBreakdownForm = Shown(Of SalesBreakdownForm)("LU53")
+        Using ui As New Ui, frm As SalesBreakdownForm = Ui.Shown(Of SalesBreakdownForm)("LU53")
             Ui.Find(Of Control)(frm, "txtYm").Text = ""
             Ui.Click(frm, "btnSearch")
             Assert.That(ui.Messages, Has.Member("対象月を指定してください"))
@@ -95,7 +54,7 @@ Public Class Issue15Tests
     End Sub
 
     Private Shared Function LU62(ByVal fr As Date, ByVal too As Date) As FRM_LU62_001
-        Dim frm As FRM_LU62_001 = Shown(Of FRM_LU62_001)("LU62")
+        Dim frm As FRM_LU62_001 = Ui.Shown(Of FRM_LU62_001)("LU62")
         Ui.Find(Of Ctl_GcColorDate)(frm, "txtKikanFr").Value = fr
         Ui.Find(Of Ctl_GcColorDate)(frm, "txtKikanTo").Value = too
         Ui.Find(Of Control)(frm, "txtTokskCd").Text = "T53"
@@ -107,7 +66,7 @@ Public Class Issue15Tests
     Public Sub LU62_AggregatesTheSalesAndWritesTheWorkbook()
         Using ui As New Ui, frm As FRM_LU62_001 = LU62(#12/1/2026#, #12/31/2026#)
             Assert.That(ui.Messages, [Is].Empty)
-            Assert.That(Book(frm, "btnF11", "予定金額確認表.xlsx"), Does.Contain("五三足場").And.Contains("3,000"))
+            Assert.That(ui.Book(frm, "btnF11", "予定金額確認表.xlsx"), Does.Contain("五三足場").And.Contains("3,000"))
         End Using
     End Sub
 
@@ -119,7 +78,7 @@ Public Class Issue15Tests
     End Sub
 
     Private Shared Function LU11(Optional ByVal sime As Date? = #12/31/2026#) As FRM_LU11_001
-        Dim frm As FRM_LU11_001 = Shown(Of FRM_LU11_001)("LU11")
+        Dim frm As FRM_LU11_001 = Ui.Shown(Of FRM_LU11_001)("LU11")
         Ui.Find(Of Ctl_GcColorDate)(frm, "txtSimeDate").Value = sime
         Ui.Find(Of Control)(frm, "txtSeqskCdFr").Text = "T53" : Ui.Find(Of Control)(frm, "txtSeqskCdTo").Text = "T53"
         Ui.Click(frm, "btnSearch")
@@ -130,22 +89,22 @@ Public Class Issue15Tests
     Public Sub LU11_ListsTheBillingAndWritesTheWorkbook()
         Using ui As New Ui, frm As FRM_LU11_001 = LU11()
             Assert.That(ui.Messages, [Is].Empty)
-            Assert.That(Sheet(frm, "spdBody").Cells(0, 0).Text.Trim, [Is].EqualTo("T53"))
-            Assert.That(Book(frm, "btnF11", "請求一覧表.xlsx"), Does.Contain("T53"))
+            Assert.That(Ui.Sheet(frm, "spdBody").Cells(0, 0).Text.Trim, [Is].EqualTo("T53"))
+            Assert.That(ui.Book(frm, "btnF11", "請求一覧表.xlsx"), Does.Contain("T53"))
         End Using
     End Sub
 
     <Test>
     Public Sub LU11_PrintsFromItsTemplate()
         Using ui As New Ui, frm As FRM_LU11_001 = LU11()
-            Assert.That(Printed(ui, frm, "請求一覧表"), Does.Contain("T53|五三商事"), String.Join(";", ui.Messages))
+            Assert.That(ui.Printed(frm, "請求一覧表"), Does.Contain("T53|五三商事"), String.Join(";", ui.Messages))
         End Using
     End Sub
 
     <Test>
     Public Sub LU11_F6OpensTheBillingDetail()
         Using ui As New Ui, frm As FRM_LU11_001 = LU11()
-            Sheet(frm, "spdBody").AddSelection(0, 0, 1, 1)
+            Ui.Sheet(frm, "spdBody").AddSelection(0, 0, 1, 1)
             Ui.Click(frm, "btnF6")
             Dim dlg As Form = Application.OpenForms.Cast(Of Form).First(Function(f) TypeOf f Is FRM_FK26_SEIQ)
             Assert.That(ui.Messages, [Is].Empty)

@@ -1,5 +1,4 @@
 Imports NUnit.Framework
-Imports OfficeOpenXml
 
 ''' <summary>The list reports LG02, LZ15, LG04, LG06, LZ16, LZ11, LG05, LZ03 through their own forms.</summary>
 <TestFixture>
@@ -23,18 +22,6 @@ Public Class Issue16Tests
         Return String.Join("|", From r In Enumerable.Range(0, sh.RowCount) From c In Enumerable.Range(0, sh.ColumnCount) Select sh.Cells(r, c).Text)
     End Function
 
-    ''' <summary>Deletes the workbook, presses the key and returns the first sheet's used cells as text.</summary>
-    Private Shared Function Book(ByVal ui As Ui, ByVal frm As Form, ByVal key As String, ByVal file As String) As String
-        Dim path As String = IO.Path.Combine(gstrMyTmpDirNm, file)
-        IO.File.Delete(path)
-        Ui.Click(frm, key)
-        Assert.That(IO.File.Exists(path), path & " " & String.Join(" / ", ui.Messages))
-        Using pkg As New ExcelPackage(New IO.FileInfo(path))
-            Dim ws As ExcelWorksheet = pkg.Workbook.Worksheets(1)
-            Return String.Join("|", ws.Cells(ws.Dimension.Address).Select(Function(c) c.Text))
-        End Using
-    End Function
-
     <OneTimeSetUp>
     Public Sub Data()
         TestServer.Login("LG05")
@@ -53,10 +40,10 @@ Public Class Issue16Tests
             Ui.Click(frm, "btnSearch")
             Assert.That(ui.Messages, [Is].Empty)
             Assert.That(Grid(frm), Does.Contain("H16").And.Contains("30"))
-            Assert.That(Book(ui, frm, "btnF11", "貸出一覧表.xlsx"), Does.Contain("H16"))
+            Assert.That(ui.Book(frm, "btnF11", "貸出一覧表.xlsx"), Does.Contain("H16"))
             ui.CloseForms.Add("FRM_COM01_Preview")
             Ui.Find(Of CheckBox)(frm, "chkPreview").Checked = True
-            Assert.That(Book(ui, frm, "btnF10", "貸出一覧表.xlsx"), Does.Contain("H16"))
+            Assert.That(ui.Book(frm, "btnF10", "貸出一覧表.xlsx"), Does.Contain("H16"))
         End Using
     End Sub
 
@@ -111,7 +98,7 @@ Public Class Issue16Tests
             Ui.Click(frm, "btnSearch")
             Assert.That(ui.Messages, [Is].Empty)
             Assert.That(Grid(frm), Does.Contain("1601").And.Contains("一六現場"))
-            Assert.That(Book(ui, frm, "btnF11", "商品履歴.xlsx"), Does.Contain("1601"))
+            Assert.That(ui.Book(frm, "btnF11", "商品履歴.xlsx"), Does.Contain("1601"))
         End Using
     End Sub
 
@@ -130,7 +117,7 @@ Public Class Issue16Tests
             Assert.That(ui.Messages, [Is].Empty)
             Assert.That(Grid(frm, "spd1"), Does.Contain("一六現場"))
             ui.CloseForms.Add("FRM_COM01_Preview")
-            Assert.That(Book(ui, frm, "btnF10", "出庫リスト.xlsx"), Does.Contain("足場板"))
+            Assert.That(ui.Book(frm, "btnF10", "出庫リスト.xlsx"), Does.Contain("足場板"))
         End Using
     End Sub
 
@@ -156,7 +143,7 @@ Public Class Issue16Tests
             Ui.Click(frm, "btnSearch")
             Assert.That(ui.Messages, [Is].Empty)
             Assert.That(Grid(frm), Does.Contain("1601").And.Contains("H16"))
-            Assert.That(Book(ui, frm, "btnF11", "仕入先別貸出一覧表.xlsx"), Does.Contain("H16"))
+            Assert.That(ui.Book(frm, "btnF11", "仕入先別貸出一覧表.xlsx"), Does.Contain("H16"))
         End Using
     End Sub
 

@@ -4,23 +4,6 @@ Imports OfficeOpenXml
 ''' <summary>The stock and schedule reports LG03, LZ04, LG08, LZ12, LG07, LZ13, LZ31 through their own forms.</summary>
 <TestFixture>
 Public Class Issue17Tests
-    Private Shared Function Shown(Of T As Form)(ByVal pgId As String) As T
-        TestServer.Login(pgId)
-        Dim frm As T = Activator.CreateInstance(Of T)()
-        frm.Show()
-        Application.DoEvents()
-        Return frm
-    End Function
-
-    Private Shared Sub Press(ByVal frm As Form, ByVal name As String)
-        frm.ActiveControl = Ui.Find(Of Button)(frm, name)
-        Ui.Click(frm, name)
-    End Sub
-
-    Private Shared Function Sheet(ByVal frm As Form, Optional ByVal name As String = "spdMain") As FarPoint.Win.Spread.SheetView
-        Return Ui.Find(Of FarPoint.Win.Spread.FpSpread)(frm, name).ActiveSheet
-    End Function
-
     Private Shared Function Cells(ByVal sh As FarPoint.Win.Spread.SheetView) As String
         Dim s As New Text.StringBuilder
         For r As Integer = 0 To sh.RowCount - 1
@@ -35,8 +18,7 @@ Public Class Issue17Tests
     Public Sub Data()
         TestServer.Login("LZ13")
         Dim d As String = Today.ToString("yyyyMMdd")
-        For Each s As String In {
-            "INSERT INTO M50_SOUKO (KAISYA_CD, SOUKO_CD, SOUKO_NM, SOUKO_RM, SOUKO_KBN, SIYO_KBN) VALUES ('0001', 'S17', N'一七倉庫', N'一七倉庫', 1, 1)",
+        Sql("INSERT INTO M50_SOUKO (KAISYA_CD, SOUKO_CD, SOUKO_NM, SOUKO_RM, SOUKO_KBN, SIYO_KBN) VALUES ('0001', 'S17', N'一七倉庫', N'一七倉庫', 1, 1)",
             "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, HIN_KM, ZAIKO_YOUHI, SIYO_KBN, HIN_KBN1, JIGYOU_CD) VALUES ('0001', 'H17', N'一七足場', N'一七足場', 'ｲﾁﾅﾅ', 1, 1, 'K1', '01')",
             "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, HIN_KM, ZAIKO_YOUHI, SIYO_KBN, HIN_KBN1, JIGYOU_CD) VALUES ('0001', 'H18', N'一八足場', N'一八足場', 'ｲﾁﾊﾁ', 1, 1, 'K2', '01')",
             "INSERT INTO R31_SOUKO_HIN (KAISYA_CD, DATA_NO, MEI_SEQ, DENKU_CD, DEN_BNR_CD, DEN_YMD, INOUT_YMD, HIN_CD, HIN_SYU_BNR, SOUKO_CD, SUR) VALUES ('0001', 1701, 1, '010', '1', '" & d & "', '" & d & "', 'H17', 1, 'S17', 40)",
@@ -59,33 +41,8 @@ Public Class Issue17Tests
             "INSERT INTO M33_GENBA (KAISYA_CD, TOKSK_CD, GENBA_CD, GENBA_NM1, GENBA_RM) VALUES ('0001', 'T17', 'G17', N'一七現場', N'一七現場')",
             "INSERT INTO M62_HIN_SYU (KAISYA_CD, HIN_SYU_CD, HIN_SYU_RM, HIN_SYU_BNR) VALUES ('0001', 'R17', N'レンタル', 101)",
             "INSERT INTO D08_SYUKKA (KAISYA_CD, SYUKKA_DATA_NO, JDATA_NO, TOKSK_CD, GENBA_CD, HIN_CD, HIN_NM1, HIN_SYU_CD, HAIT_YMD, SYUKKA_SUR) VALUES ('0001', 1701, 1701, 'T17', 'G17', 'H17', N'一七足場', 'R17', '" & d & "', 6)",
-            "INSERT INTO D54_KENSYU_BD_SEIBI (KAISYA_CD, KENSYU_DATA_NO, KENSYU_MEI_SEQ, KENSYU_LINE_NO, HIN_NM, SUR) VALUES ('0001', 1701, 1, 1, N'洗浄', 2)"}
-            Assert.That(gcnnMain.RunSql(s), [Is].EqualTo(Com01Err.Ok), gcnnMain.ErrorMessage)
-        Next
+            "INSERT INTO D54_KENSYU_BD_SEIBI (KAISYA_CD, KENSYU_DATA_NO, KENSYU_MEI_SEQ, KENSYU_LINE_NO, HIN_NM, SUR) VALUES ('0001', 1701, 1, 1, N'洗浄', 2)")
     End Sub
-
-    Private Shared Function Book(ByVal frm As Form, ByVal file As String) As String
-        Dim path As String = IO.Path.Combine(gstrMyTmpDirNm, file)
-        IO.File.Delete(path)
-        Press(frm, "btnF11")
-        Using pkg As New ExcelPackage(New IO.FileInfo(path))
-            Dim ws As ExcelWorksheet = pkg.Workbook.Worksheets(1)
-            Return String.Join("|", ws.Cells(ws.Dimension.Address).Select(Function(c) c.Text))
-        End Using
-    End Function
-
-    ''' <summary>F10 with preview: the preview closes and the printed document is saved and read back.</summary>
-    Private Shared Function Printed(ByVal ui As Ui, ByVal frm As Form, ByVal doc As String) As String
-        ui.CloseForms.Add("FRM_COM01_Preview")
-        Ui.Find(Of CheckBox)(frm, "chkPreview").Checked = True
-        Press(frm, "btnF10")
-        Dim rep = CType(frm.GetType.GetProperty("XlsxReport1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(frm), AdvanceSoftware.VBReport7.Xlsx.XlsxReport)
-        Dim path As String = IO.Path.Combine(gstrMyTmpDirNm, "printed17.xlsx")
-        Call New AdvanceSoftware.VBReport7.ViewerControl With {.Document = rep.GetDocument(doc)}.SaveAs(path, AdvanceSoftware.VBReport7.xlsVersion.V2003)
-        Using pkg As New ExcelPackage(New IO.FileInfo(path))
-            Return String.Join("|", pkg.Workbook.Worksheets.SelectMany(Function(w) w.Cells(w.Dimension.Address)).Select(Function(c) c.Text))
-        End Using
-    End Function
 
     ''' <summary>Presses the key and saves under the file name the code's save dialog offers.</summary>
     Private Shared Function Saved(ByVal frm As Form, ByVal key As String, ByVal file As String) As String
@@ -98,7 +55,7 @@ Public Class Issue17Tests
                                    Next
                                End Sub
             t.Start()
-            Press(frm, key)
+            Ui.Press(frm, key)
         End Using
         Using pkg As New ExcelPackage(New IO.FileInfo(path))
             Return String.Join("|", pkg.Workbook.Worksheets.SelectMany(Function(w) w.Cells(w.Dimension.Address)).Select(Function(c) c.Text))
@@ -145,55 +102,55 @@ Public Class Issue17Tests
 
     <Test>
     Public Sub LZ13_SettingsGroupNarrowsTheRows()
-        Using ui As New Ui, frm As FRM_LZ13_001 = Shown(Of FRM_LZ13_001)("LZ13")
+        Using ui As New Ui, frm As FRM_LZ13_001 = Ui.Shown(Of FRM_LZ13_001)("LZ13")
             Settings(New FRM_LZ13_002, Sub() Ui.Find(Of Control)(Application.OpenForms("FRM_LZ13_002"), "txtHinKbn1").Text = "K2")
-            Press(frm, "btnSearch")
-            Assert.That(Cells(Sheet(frm)), Does.Contain("H18").And.Not.Contains("H17"))
+            Ui.Press(frm, "btnSearch")
+            Assert.That(Cells(Ui.Sheet(frm)), Does.Contain("H18").And.Not.Contains("H17"))
             Settings(New FRM_LZ13_002, Sub() Ui.Find(Of Control)(Application.OpenForms("FRM_LZ13_002"), "txtHinKbn1").Text = "")
         End Using
     End Sub
 
     <Test>
     Public Sub LZ13_WritesExcelOpensTheLedgerAndPrints()
-        Using ui As New Ui, frm As FRM_LZ13_001 = Shown(Of FRM_LZ13_001)("LZ13")
-            Press(frm, "btnSearch")
-            Assert.That(Book(frm, "営業在庫一覧表.xlsx"), Does.Contain("H17").And.Contains("一七足場"))
+        Using ui As New Ui, frm As FRM_LZ13_001 = Ui.Shown(Of FRM_LZ13_001)("LZ13")
+            Ui.Press(frm, "btnSearch")
+            Assert.That(ui.Book(frm, "btnF11", "営業在庫一覧表.xlsx"), Does.Contain("H17").And.Contains("一七足場"))
             gcnnMain.RunSql("DELETE FROM C14_ACTIVE_PG WHERE PG_ID = 'LZ12'")
-            Assert.That(Started(Sub() DoubleClick(frm, Row(Sheet(frm), "H17")), "LZ12"), [Is].True)
+            Assert.That(Started(Sub() DoubleClick(frm, Row(Ui.Sheet(frm), "H17")), "LZ12"), [Is].True)
             Assert.That(ui.Messages, [Is].Empty)
-            Assert.That(Printed(ui, frm, "営業在庫一覧表"), Does.Contain("H17").And.Contains("一七足場"))
+            Assert.That(ui.Printed(frm, "営業在庫一覧表"), Does.Contain("H17").And.Contains("一七足場"))
         End Using
     End Sub
 
     <Test>
     Public Sub LZ13_ReversedProductRangeGetsTheMessage()
-        Using ui As New Ui, frm As FRM_LZ13_001 = Shown(Of FRM_LZ13_001)("LZ13")
+        Using ui As New Ui, frm As FRM_LZ13_001 = Ui.Shown(Of FRM_LZ13_001)("LZ13")
             Ui.Find(Of Control)(frm, "txtHinCdFr").Text = "H18" : Ui.Find(Of Control)(frm, "txtHinCdTo").Text = "H17"
-            Press(frm, "btnSearch")
+            Ui.Press(frm, "btnSearch")
             Assert.That(ui.Messages, Has.Member("商品の範囲指定が不正です"))
         End Using
     End Sub
 
     <Test>
     Public Sub LG08_EmptyCustomerGetsTheMessage()
-        Using ui As New Ui, frm As SiteInOutHistoryForm = Shown(Of SiteInOutHistoryForm)("LG08")
-            Press(frm, "btnSearch")
+        Using ui As New Ui, frm As SiteInOutHistoryForm = Ui.Shown(Of SiteInOutHistoryForm)("LG08")
+            Ui.Press(frm, "btnSearch")
             Assert.That(ui.Messages, Has.Member("得意先を指定してください"))
         End Using
     End Sub
 
     <Test>
     Public Sub LZ31_EmptyWarehouseGetsTheMessage()
-        Using ui As New Ui, frm As FRM_LZ31_001 = Shown(Of FRM_LZ31_001)("LZ31")
+        Using ui As New Ui, frm As FRM_LZ31_001 = Ui.Shown(Of FRM_LZ31_001)("LZ31")
             Ui.Find(Of Control)(frm, "txtSoukoCd").Text = ""
-            Press(frm, "btnSearch")
+            Ui.Press(frm, "btnSearch")
             Assert.That(ui.Messages, Has.Member("倉庫を指定してください"))
         End Using
     End Sub
 
     <Test>
     Public Sub LG03_SettingsSaveTheColours()
-        Using ui As New Ui, frm As FRM_LG03_001 = Shown(Of FRM_LG03_001)("LG03")
+        Using ui As New Ui, frm As FRM_LG03_001 = Ui.Shown(Of FRM_LG03_001)("LG03")
             Dim dlg As New RentalConfirmationForm
             Settings(dlg, Sub() Ui.Find(Of Label)(dlg, "lblColorMitumori").BackColor = Color.FromArgb(255, 1, 2, 3))
             Dim ds As New DataSet
@@ -204,34 +161,34 @@ Public Class Issue17Tests
 
     <Test>
     Public Sub LG07_SettingsExcludeAllZeroAndDoubleClickGetsTheCodesMessage()
-        Using ui As New Ui, frm As ProductScheduleForm = Shown(Of ProductScheduleForm)("LG07")
+        Using ui As New Ui, frm As ProductScheduleForm = Ui.Shown(Of ProductScheduleForm)("LG07")
             Ui.Find(Of Control)(frm, "txtHinCd").Text = "H17"
-            Press(frm, "btnSearch")
-            Dim sh = Sheet(frm, "spdItiran")
+            Ui.Press(frm, "btnSearch")
+            Dim sh = Ui.Sheet(frm, "spdItiran")
             frm.GetType.GetMethod("spdMain_CellDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm,
                 {Ui.Find(Of FarPoint.Win.Spread.FpSpread)(frm, "spdItiran"), New FarPoint.Win.Spread.CellClickEventArgs(Row(sh, "H17"), 1, 0, 0, MouseButtons.Left, False)})
             Assert.That(String.Join(";", ui.Messages), Does.Contain("Cannot find the specified file"))
             Ui.Find(Of Control)(frm, "txtHinCd").Text = "H19"
             Dim dlg As New ScheduleDetailForm
             Settings(dlg, Sub() Ui.Find(Of CheckBox)(dlg, "chkJogai_All0").Checked = False)
-            Press(frm, "btnSearch")
-            Assert.That(Cells(Sheet(frm, "spdItiran")), Does.Contain("H19"))
+            Ui.Press(frm, "btnSearch")
+            Assert.That(Cells(Ui.Sheet(frm, "spdItiran")), Does.Contain("H19"))
             dlg = New ScheduleDetailForm
             Settings(dlg, Sub() Ui.Find(Of CheckBox)(dlg, "chkJogai_All0").Checked = True)
-            Press(frm, "btnSearch")
+            Ui.Press(frm, "btnSearch")
             Assert.That(ui.Messages, Has.Member("集計結果は０件でした。"))
         End Using
     End Sub
 
     <Test>
     Public Sub LG03_SearchesAndDoubleClickGetsTheCodesMessage()
-        Using ui As New Ui, frm As FRM_LG03_001 = Shown(Of FRM_LG03_001)("LG03")
-            Press(frm, "btnSearch")
-            Assert.That(ui.Messages, [Is].Empty, Cells(Sheet(frm)))
-            Assert.That(Cells(Sheet(frm)), Does.Contain("H19").And.Contains("K1901"))
+        Using ui As New Ui, frm As FRM_LG03_001 = Ui.Shown(Of FRM_LG03_001)("LG03")
+            Ui.Press(frm, "btnSearch")
+            Assert.That(ui.Messages, [Is].Empty, Cells(Ui.Sheet(frm)))
+            Assert.That(Cells(Ui.Sheet(frm)), Does.Contain("H19").And.Contains("K1901"))
             Assert.That(Saved(frm, "btnF10", "貸出機材確認表.xlsx"), Does.Contain("K1901"))
             frm.GetType.GetMethod("ShowDenpyoData", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {0, 0, 0})
-            Assert.That(Cells(Sheet(frm, "spdDenpyo")), Does.Contain("1790"))
+            Assert.That(Cells(Ui.Sheet(frm, "spdDenpyo")), Does.Contain("1790"))
             frm.GetType.GetMethod("spdDenpyo_CellDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm,
                 {Ui.Find(Of FarPoint.Win.Spread.FpSpread)(frm, "spdDenpyo"), New FarPoint.Win.Spread.CellClickEventArgs(0, 0, 0, 0, MouseButtons.Left, False)})
             Application.DoEvents()
@@ -241,27 +198,27 @@ Public Class Issue17Tests
 
     <Test>
     Public Sub LZ04_Searches()
-        Using ui As New Ui, frm As MaintenanceLedgerForm = Shown(Of MaintenanceLedgerForm)("LZ04")
+        Using ui As New Ui, frm As MaintenanceLedgerForm = Ui.Shown(Of MaintenanceLedgerForm)("LZ04")
             Ui.Find(Of Control)(frm, "txtSoukoCd").Text = "S17"
-            Press(frm, "btnSearch")
-            Assert.That(ui.Messages, [Is].Empty, Cells(Sheet(frm)))
-            Assert.That(Cells(Sheet(frm)), Does.Contain("1701|").And.Contains("|5|").And.Contains("|洗浄|"))
-            Assert.That(Book(frm, "整備台帳.xlsx"), Does.Contain("洗浄"))
-            Assert.That(Printed(ui, frm, "整備台帳"), Does.Contain("洗浄"))
+            Ui.Press(frm, "btnSearch")
+            Assert.That(ui.Messages, [Is].Empty, Cells(Ui.Sheet(frm)))
+            Assert.That(Cells(Ui.Sheet(frm)), Does.Contain("1701|").And.Contains("|5|").And.Contains("|洗浄|"))
+            Assert.That(ui.Book(frm, "btnF11", "整備台帳.xlsx"), Does.Contain("洗浄"))
+            Assert.That(ui.Printed(frm, "整備台帳"), Does.Contain("洗浄"))
             ui.Messages.Clear()
-            DoubleClick(frm, Row(Sheet(frm), "1701"))
-            Assert.That(String.Join(";", ui.Messages), Does.Contain("Cannot find the specified file"))
+            Assert.That(Started(Sub() DoubleClick(frm, Row(Ui.Sheet(frm), "1701")), "D53"), [Is].True, String.Join(";", ui.Messages))
+            gcnnMain.RunSql("DELETE FROM C14_ACTIVE_PG WHERE PG_ID = 'D53'")
         End Using
     End Sub
 
     <Test>
     Public Sub LZ04_SettingsGroupNarrowsTheRows()
-        Using ui As New Ui, frm As MaintenanceLedgerForm = Shown(Of MaintenanceLedgerForm)("LZ04")
+        Using ui As New Ui, frm As MaintenanceLedgerForm = Ui.Shown(Of MaintenanceLedgerForm)("LZ04")
             Ui.Find(Of Control)(frm, "txtSoukoCd").Text = "S17"
             Dim dlg As New FRM_LZ04_002
             Settings(dlg, Sub() Ui.Find(Of Control)(dlg, "txtHinKbn1").Text = "K2")
-            Press(frm, "btnSearch")
-            Assert.That(Cells(Sheet(frm)), Does.Contain("1702").And.Not.Contains("洗浄"))
+            Ui.Press(frm, "btnSearch")
+            Assert.That(Cells(Ui.Sheet(frm)), Does.Contain("1702").And.Not.Contains("洗浄"))
             dlg = New FRM_LZ04_002
             Settings(dlg, Sub() Ui.Find(Of Control)(dlg, "txtHinKbn1").Text = "")
         End Using
@@ -269,11 +226,11 @@ Public Class Issue17Tests
 
     <Test>
     Public Sub LZ12_SettingsGroupNarrowsTheRows()
-        Using ui As New Ui, frm As FRM_LZ12_001 = Shown(Of FRM_LZ12_001)("LZ12")
+        Using ui As New Ui, frm As FRM_LZ12_001 = Ui.Shown(Of FRM_LZ12_001)("LZ12")
             Dim dlg As New FRM_LZ12_002
             Settings(dlg, Sub() Ui.Find(Of Control)(dlg, "txtHinKbn1").Text = "K2")
-            Press(frm, "btnSearch")
-            Assert.That(Cells(Sheet(frm)), Does.Not.Contain("一七足場"))
+            Ui.Press(frm, "btnSearch")
+            Assert.That(Cells(Ui.Sheet(frm)), Does.Not.Contain("一七足場"))
             dlg = New FRM_LZ12_002
             Settings(dlg, Sub() Ui.Find(Of Control)(dlg, "txtHinKbn1").Text = "")
         End Using
@@ -281,12 +238,12 @@ Public Class Issue17Tests
 
     <Test>
     Public Sub LZ31_SettingsGroupNarrowsTheRows()
-        Using ui As New Ui, frm As FRM_LZ31_001 = Shown(Of FRM_LZ31_001)("LZ31")
+        Using ui As New Ui, frm As FRM_LZ31_001 = Ui.Shown(Of FRM_LZ31_001)("LZ31")
             Ui.Find(Of Control)(frm, "txtSoukoCd").Text = "S17"
             Dim dlg As New FRM_LZ31_002
             Settings(dlg, Sub() Ui.Find(Of Control)(dlg, "txtHinKbn1").Text = "K2")
-            Press(frm, "btnSearch")
-            Assert.That(Cells(Sheet(frm)), Does.Contain("H18").And.Not.Contains("H17"))
+            Ui.Press(frm, "btnSearch")
+            Assert.That(Cells(Ui.Sheet(frm)), Does.Contain("H18").And.Not.Contains("H17"))
             dlg = New FRM_LZ31_002
             Settings(dlg, Sub() Ui.Find(Of Control)(dlg, "txtHinKbn1").Text = "")
         End Using
@@ -294,60 +251,60 @@ Public Class Issue17Tests
 
     <Test>
     Public Sub LG08_Searches()
-        Using ui As New Ui, frm As SiteInOutHistoryForm = Shown(Of SiteInOutHistoryForm)("LG08")
+        Using ui As New Ui, frm As SiteInOutHistoryForm = Ui.Shown(Of SiteInOutHistoryForm)("LG08")
             Ui.Find(Of Control)(frm, "txtCd").Text = "T17"
-            Press(frm, "btnSearch")
-            Assert.That(ui.Messages, [Is].Empty, Cells(Sheet(frm)))
-            Assert.That(Cells(Sheet(frm)), Does.Contain("H17").And.Contains("一七足場").And.Contains("|6|"))
-            Assert.That(Book(frm, "現場別入出庫履歴.xlsx"), Does.Contain("一七足場"))
-            Assert.That(Printed(ui, frm, "現場別入出庫履歴"), Does.Contain("H17").And.Contains("一七足場"))
+            Ui.Press(frm, "btnSearch")
+            Assert.That(ui.Messages, [Is].Empty, Cells(Ui.Sheet(frm)))
+            Assert.That(Cells(Ui.Sheet(frm)), Does.Contain("H17").And.Contains("一七足場").And.Contains("|6|"))
+            Assert.That(ui.Book(frm, "btnF11", "現場別入出庫履歴.xlsx"), Does.Contain("一七足場"))
+            Assert.That(ui.Printed(frm, "現場別入出庫履歴"), Does.Contain("H17").And.Contains("一七足場"))
         End Using
     End Sub
 
     <Test>
     Public Sub LZ12_Searches()
-        Using ui As New Ui, frm As FRM_LZ12_001 = Shown(Of FRM_LZ12_001)("LZ12")
-            Press(frm, "btnSearch")
-            Assert.That(ui.Messages, [Is].Empty, Cells(Sheet(frm)))
-            Assert.That(Cells(Sheet(frm)), Does.Contain("|開始入|").And.Contains("|3|3|").And.Contains("一七足場"))
-            Assert.That(Book(frm, "商品台帳.xlsx"), Does.Contain("開始入").And.Contains("一七足場"))
-            Assert.That(Printed(ui, frm, "商品台帳"), Does.Contain("開始入").And.Contains("一七足場"))
+        Using ui As New Ui, frm As FRM_LZ12_001 = Ui.Shown(Of FRM_LZ12_001)("LZ12")
+            Ui.Press(frm, "btnSearch")
+            Assert.That(ui.Messages, [Is].Empty, Cells(Ui.Sheet(frm)))
+            Assert.That(Cells(Ui.Sheet(frm)), Does.Contain("|開始入|").And.Contains("|3|3|").And.Contains("一七足場"))
+            Assert.That(ui.Book(frm, "btnF11", "商品台帳.xlsx"), Does.Contain("開始入").And.Contains("一七足場"))
+            Assert.That(ui.Printed(frm, "商品台帳"), Does.Contain("開始入").And.Contains("一七足場"))
             ui.Messages.Clear()
-            Assert.That(Started(Sub() DoubleClick(frm, Row(Sheet(frm), "1705")), "D11"), [Is].True, String.Join(";", ui.Messages))
+            Assert.That(Started(Sub() DoubleClick(frm, Row(Ui.Sheet(frm), "1705")), "D11"), [Is].True, String.Join(";", ui.Messages))
             gcnnMain.RunSql("DELETE FROM C14_ACTIVE_PG WHERE PG_ID = 'D11'")
         End Using
     End Sub
 
     <Test>
     Public Sub LG07_Searches()
-        Using ui As New Ui, frm As ProductScheduleForm = Shown(Of ProductScheduleForm)("LG07")
+        Using ui As New Ui, frm As ProductScheduleForm = Ui.Shown(Of ProductScheduleForm)("LG07")
             Ui.Find(Of Control)(frm, "txtHinCd").Text = "H17"
-            Press(frm, "btnSearch")
-            Assert.That(ui.Messages, [Is].Empty, Cells(Sheet(frm, "spdItiran")))
-            Assert.That(Cells(Sheet(frm, "spdItiran")), Does.Contain("H17"))
+            Ui.Press(frm, "btnSearch")
+            Assert.That(ui.Messages, [Is].Empty, Cells(Ui.Sheet(frm, "spdItiran")))
+            Assert.That(Cells(Ui.Sheet(frm, "spdItiran")), Does.Contain("H17"))
             Assert.That(Saved(frm, "btnF11", "商品予定一覧表.xlsx"), Does.Contain("H17").And.Contains("一七足場"))
         End Using
     End Sub
 
     <Test>
     Public Sub LZ13_Searches()
-        Using ui As New Ui, frm As FRM_LZ13_001 = Shown(Of FRM_LZ13_001)("LZ13")
-            Press(frm, "btnSearch")
+        Using ui As New Ui, frm As FRM_LZ13_001 = Ui.Shown(Of FRM_LZ13_001)("LZ13")
+            Ui.Press(frm, "btnSearch")
             Assert.That(ui.Messages, [Is].Empty)
-            Assert.That(Cells(Sheet(frm)), Does.Contain("H17"))
+            Assert.That(Cells(Ui.Sheet(frm)), Does.Contain("H17"))
         End Using
     End Sub
 
     <Test>
     Public Sub LZ31_Searches()
-        Using ui As New Ui, frm As FRM_LZ31_001 = Shown(Of FRM_LZ31_001)("LZ31")
+        Using ui As New Ui, frm As FRM_LZ31_001 = Ui.Shown(Of FRM_LZ31_001)("LZ31")
             Ui.Find(Of Control)(frm, "txtSoukoCd").Text = "S17"
-            Press(frm, "btnSearch")
-            Assert.That(ui.Messages, [Is].Empty, Cells(Sheet(frm)))
-            Assert.That(Cells(Sheet(frm)), Does.Contain("H17"))
+            Ui.Press(frm, "btnSearch")
+            Assert.That(ui.Messages, [Is].Empty, Cells(Ui.Sheet(frm)))
+            Assert.That(Cells(Ui.Sheet(frm)), Does.Contain("H17"))
             Dim file As String = If(Ui.Find(Of Ctl_GcColorCombo)(frm, "cboTyohyo").SelectedIndex = 0, "棚卸前リスト.xlsx", "棚卸リスト.xlsx")
-            Assert.That(Book(frm, file), Does.Contain("H17"))
-            Assert.That(Printed(ui, frm, "棚卸リスト"), Does.Contain("H17").And.Contains("一七足場"))
+            Assert.That(ui.Book(frm, "btnF11", file), Does.Contain("H17"))
+            Assert.That(ui.Printed(frm, "棚卸リスト"), Does.Contain("H17").And.Contains("一七足場"))
         End Using
     End Sub
 End Class

@@ -3,12 +3,6 @@ Imports NUnit.Framework
 ''' <summary>Purchase orders DL21, pickup slip DL13, opening stock F02 and company creation C01 through their own forms.</summary>
 <TestFixture>
 Public Class Issue18Tests
-    Private Shared Function Val(ByVal sql As String) As String
-        Dim ds As New DataSet
-        Assert.That(gcnnMain.ExecuteAdapter(sql, ds), [Is].EqualTo(Com01Err.Ok), sql)
-        Return If(ds.Tables(0).Rows.Count = 0, "", CStr(ds.Tables(0).Rows(0)(0)))
-    End Function
-
     <OneTimeSetUp>
     Public Sub Data()
         TestServer.Login("F02")

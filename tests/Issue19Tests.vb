@@ -3,12 +3,6 @@ Imports NUnit.Framework
 ''' <summary>Code change F70 and payment closing LS10 through their own forms.</summary>
 <TestFixture>
 Public Class Issue19Tests
-    Private Shared Function Val(ByVal sql As String) As String
-        Dim ds As New DataSet
-        Assert.That(gcnnMain.ExecuteAdapter(sql, ds), [Is].EqualTo(Com01Err.Ok), sql)
-        Return If(ds.Tables(0).Rows.Count = 0, "", CStr(ds.Tables(0).Rows(0)(0)))
-    End Function
-
     ''' <summary>Types the old and new customer code on F70 and presses F5, answering yes.</summary>
     Private Shared Function ChangeToksk(ByVal oldCd As String, ByVal newCd As String) As List(Of String)
         TestServer.Login("F70")

@@ -6,14 +6,6 @@ Imports OfficeOpenXml
 Public Class LG01DR11Tests
     Private Shared ReadOnly Ymd As Func(Of Integer, String) = Function(n) Today.AddDays(n).ToString("yyyyMMdd")
 
-    Private Shared Function Shown(Of T As Form)(ByVal pgId As String) As T
-        TestServer.Login(pgId)
-        Dim frm As T = Activator.CreateInstance(Of T)()
-        frm.Show()
-        Application.DoEvents()
-        Return frm
-    End Function
-
     Private Shared Function Lbl(ByVal frm As Form, ByVal name As String) As String
         Return frm.Controls.Find(name, True)(0).Text
     End Function
@@ -21,21 +13,18 @@ Public Class LG01DR11Tests
     <OneTimeSetUp>
     Public Sub Data()
         TestServer.Login("LG01")
-        For Each s As String In {
-            "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, ZAIKO_YOUHI, SIYO_KBN) VALUES ('0001', 'H79', N'七九足場', N'七九足場', 1, 1)",
+        Sql("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, ZAIKO_YOUHI, SIYO_KBN) VALUES ('0001', 'H79', N'七九足場', N'七九足場', 1, 1)",
             "INSERT INTO M62_HIN_SYU (KAISYA_CD, HIN_SYU_CD, HIN_SYU_RM, HIN_SYU_BNR) VALUES ('0001', 'R79', N'レンタル', 101)",
             "INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM) VALUES ('0001', 'T79', N'七九商事', N'七九')",
             "INSERT INTO R31_SOUKO_HIN (KAISYA_CD, DATA_NO, MEI_SEQ, DENKU_CD, INOUT_YMD, HIN_CD, SOUKO_CD, SUR) VALUES ('0001', 7901, 1, '010', '" & Ymd(-9) & "', 'H79', 'S79', 20)",
             "INSERT INTO D06_JYU_HD (KAISYA_CD, JDATA_NO, JYU_NO, TOKSK_CD, HAIT_YMD) VALUES ('0001', 7901, '7901', 'T79', '" & Ymd(2) & "'), ('0001', 7902, '7902', 'T79', '" & Ymd(-3) & "')",
             "INSERT INTO D07_JYU_BD (KAISYA_CD, JDATA_NO, JMEI_SEQ, HIN_CD, DENKU_CD, HIN_SYU_CD, SOUKO_CD, SUR, HENK_YMD, SYUKKA_FL) VALUES ('0001', 7901, 1, 'H79', '410', 'R79', 'S79', 3, '" & Ymd(5) & "', 0), " &
-                "('0001', 7902, 1, 'H79', '410', 'R79', 'S79', 4, '" & Ymd(3) & "', 1)",
+            "('0001', 7902, 1, 'H79', '410', 'R79', 'S79', 4, '" & Ymd(3) & "', 1)",
             "INSERT INTO D08_SYUKKA (KAISYA_CD, SYUKKA_DATA_NO, JDATA_NO, JMEI_SEQ, JYU_NO, TOKSK_CD, HAIT_YMD, HIN_CD, HIN_SYU_CD, SOUKO_CD, SYUKKA_SUR) VALUES ('0001', 7902, 7902, 1, '7902', 'T79', '" & Ymd(-3) & "', 'H79', 'R79', 'S79', 4)",
             "INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, TOKSK_CD, TOKSK_NM1, MEMO, MNT_YMD) VALUES ('0001', 1601, 1601, '20261210', 'T79', N'一六建設', N'今のメモ', '2026-12-10 09:00:00')",
             "INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, HIN_CD, HIN_NM1, SUR) VALUES ('0001', 1601, 1, 1, 'H79', N'七九足場', 5)",
             "INSERT INTO DR11_URI_HD_LOG (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, TOKSK_CD, TOKSK_NM1, MEMO, LOG_FL, MNT_YMD) VALUES ('0001', 1601, 1601, '20261201', 'T79', N'一六建設', N'最初のメモ', 1, '2026-12-01 09:00:00')",
-            "INSERT INTO DR12_URI_BD_LOG (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, HIN_CD, HIN_NM1, SUR, MNT_YMD) VALUES ('0001', 1601, 1, 1, 'H79', N'七九足場', 2, '2026-12-01 09:00:00')"}
-            Assert.That(gcnnMain.RunSql(s), [Is].EqualTo(Com01Err.Ok), gcnnMain.ErrorMessage)
-        Next
+            "INSERT INTO DR12_URI_BD_LOG (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, HIN_CD, HIN_NM1, SUR, MNT_YMD) VALUES ('0001', 1601, 1, 1, 'H79', N'七九足場', 2, '2026-12-01 09:00:00')")
     End Sub
 
     ''' <summary>Searches H79: the order and the shipment rows, then the seven totals, the available line last.</summary>
@@ -47,7 +36,7 @@ Public Class LG01DR11Tests
 
     <Test>
     Public Sub LG01_SearchShowsTheOrderLinesPerDayAndTheTotals()
-        Using ui As New Ui, frm As ProductSchedule = Shown(Of ProductSchedule)("LG01")
+        Using ui As New Ui, frm As ProductSchedule = Ui.Shown(Of ProductSchedule)("LG01")
             Dim sh = Searched(frm)
             Assert.That(ui.Messages, [Is].Empty)
             Assert.That(sh.RowCount, [Is].EqualTo(9))
@@ -61,7 +50,7 @@ Public Class LG01DR11Tests
 
     <Test>
     Public Sub LG01_ExcelWritesTheLinesAndTotals()
-        Using ui As New Ui, frm As ProductSchedule = Shown(Of ProductSchedule)("LG01")
+        Using ui As New Ui, frm As ProductSchedule = Ui.Shown(Of ProductSchedule)("LG01")
             Searched(frm)
             Dim path As String = IO.Path.Combine(gstrMyTmpDirNm, "商品予定表.xlsx")
             IO.File.Delete(path)
@@ -83,7 +72,7 @@ Public Class LG01DR11Tests
 
     <Test>
     Public Sub LG01_DoubleClickOnAnOrderStartsOrderEntry()
-        Using ui As New Ui, frm As ProductSchedule = Shown(Of ProductSchedule)("LG01")
+        Using ui As New Ui, frm As ProductSchedule = Ui.Shown(Of ProductSchedule)("LG01")
             Searched(frm)
             frm.GetType.GetMethod("spdMain_CellDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm,
                 {Ui.Find(Of FarPoint.Win.Spread.FpSpread)(frm, "spdMain"), New FarPoint.Win.Spread.CellClickEventArgs(1, 1, 0, 0, MouseButtons.Left, False)})
@@ -93,7 +82,7 @@ Public Class LG01DR11Tests
 
     <Test>
     Public Sub DR11_SlipNoShowsItsHistoryAndMoves()
-        Using ui As New Ui, frm As FRM_DR11_001 = Shown(Of FRM_DR11_001)("DR11")
+        Using ui As New Ui, frm As FRM_DR11_001 = Ui.Shown(Of FRM_DR11_001)("DR11")
             Dim txt As Ctl_GcColorText = Ui.Find(Of Ctl_GcColorText)(frm, "txtDenNo")
             txt.Text = "1601"
             txt.Modified = True

@@ -7,13 +7,10 @@ Public Class LU01Tests
     <OneTimeSetUp>
     Public Sub Data()
         TestServer.Login("LU01")
-        For Each s As String In {
-            "INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM) VALUES ('0001', 'T83', N'八三商事', N'八三')",
+        Sql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM) VALUES ('0001', 'T83', N'八三商事', N'八三')",
             "INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM) VALUES ('0001', 'D83', N'レンタル')",
             "INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, SIME_YMD, TOKSK_CD, SEQSK_CD, GENKAKE_FL) VALUES ('0001', 8301, 8301, '20261205', '20261299', 'T83', 'T83', 1), ('0001', 8302, 8302, '20261206', '20261299', 'T83', 'T83', 2)",
-            "INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1, GYO_SYU_FL, SUR, TANKA, KIN, ZEIOFF) VALUES ('0001', 8301, 1, 1, 'D83', 'H83', N'八三足場', 0, 2, 1500, 3000, 3000), ('0001', 8302, 1, 1, 'D83', 'H83', N'八三足場', 0, 1, 700, 700, 700)"}
-            Assert.That(gcnnMain.RunSql(s), [Is].EqualTo(Com01Err.Ok), gcnnMain.ErrorMessage)
-        Next
+            "INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1, GYO_SYU_FL, SUR, TANKA, KIN, ZEIOFF) VALUES ('0001', 8301, 1, 1, 'D83', 'H83', N'八三足場', 0, 2, 1500, 3000, 3000), ('0001', 8302, 1, 1, 'D83', 'H83', N'八三足場', 0, 1, 700, 700, 700)")
     End Sub
 
     ''' <summary>Opens the form and aggregates with the default condition over the given period.</summary>

@@ -1,5 +1,4 @@
 Imports NUnit.Framework
-Imports OfficeOpenXml
 
 ''' <summary>The estimate and order detail reports LU03 and LU06 through their own forms.</summary>
 <TestFixture>
@@ -7,23 +6,17 @@ Public Class LU03LU06Tests
     <OneTimeSetUp>
     Public Sub Data()
         TestServer.Login("LU03")
-        For Each s As String In {
-            "INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM) VALUES ('0001', 'T36', N'三六商事', N'三六')",
+        Sql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM) VALUES ('0001', 'T36', N'三六商事', N'三六')",
             "INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM) VALUES ('0001', 'D36', N'レンタル')",
             "INSERT INTO D01_MIT_HD (KAISYA_CD, MDATA_NO, MIT_NO, DEN_YMD, TOKSK_CD, MIT_STATE) VALUES ('0001', 3601, 3601, '20261201', 'T36', 1), ('0001', 3602, 3602, '20261202', 'T36', 10)",
             "INSERT INTO D02_MIT_BD (KAISYA_CD, MDATA_NO, MMEI_SEQ, LINE_NO, HIN_CD, HIN_NM1, DENKU_CD, GYO_SYU_FL, SUR, TANKA, KIN, ZEIOFF) VALUES ('0001', 3601, 1, 1, 'H36', N'三六足場', 'D36', 0, 2, 1500, 3000, 3000), ('0001', 3602, 1, 1, 'H36', N'三六足場', 'D36', 0, 1, 700, 700, 700)",
             "INSERT INTO D06_JYU_HD (KAISYA_CD, JDATA_NO, JYU_NO, DEN_YMD, TOKSK_CD, GENKAKE_FL) VALUES ('0001', 3611, 3611, '20261201', 'T36', 1), ('0001', 3612, 3612, '20261202', 'T36', 2)",
-            "INSERT INTO D07_JYU_BD (KAISYA_CD, JDATA_NO, JMEI_SEQ, LINE_NO, HIN_CD, HIN_NM1, DENKU_CD, GYO_SYU_FL, SUR, TANKA, KIN, ZEIOFF) VALUES ('0001', 3611, 1, 1, 'H36', N'三六足場', 'D36', 0, 2, 1500, 3000, 3000), ('0001', 3612, 1, 1, 'H36', N'三六足場', 'D36', 0, 1, 700, 700, 700)"}
-            Assert.That(gcnnMain.RunSql(s), [Is].EqualTo(Com01Err.Ok), gcnnMain.ErrorMessage)
-        Next
+            "INSERT INTO D07_JYU_BD (KAISYA_CD, JDATA_NO, JMEI_SEQ, LINE_NO, HIN_CD, HIN_NM1, DENKU_CD, GYO_SYU_FL, SUR, TANKA, KIN, ZEIOFF) VALUES ('0001', 3611, 1, 1, 'H36', N'三六足場', 'D36', 0, 2, 1500, 3000, 3000), ('0001', 3612, 1, 1, 'H36', N'三六足場', 'D36', 0, 1, 700, 700, 700)")
     End Sub
 
     ''' <summary>Opens the program's form and aggregates December 2026, or the given period.</summary>
     Private Shared Function Searched(Of T As Form)(ByVal pgId As String, Optional ByVal fr As String = "20261201", Optional ByVal too As String = "20261231") As T
-        TestServer.Login(pgId)
-        Dim frm As T = Activator.CreateInstance(Of T)()
-        frm.Show()
-        Application.DoEvents()
+        Dim frm As T = Ui.Shown(Of T)(pgId)
         Ui.Find(Of Control)(frm, "txtDenYmdFr").Text = fr
         Ui.Find(Of Control)(frm, "txtDenYmdTo").Text = too
         Ui.Click(frm, "btnSearch")
@@ -50,30 +43,6 @@ Public Class LU03LU06Tests
         Ui.Click(frm, "btnSearch")
     End Sub
 
-    ''' <summary>F10 with preview: the preview closes and the printed document is saved and read back.</summary>
-    Private Shared Function Printed(ByVal ui As Ui, ByVal frm As Form, ByVal doc As String) As String
-        ui.CloseForms.Add("FRM_COM01_Preview")
-        Ui.Find(Of CheckBox)(frm, "chkPreview").Checked = True
-        Ui.Click(frm, "btnF10")
-        Dim rep = CType(frm.GetType.GetProperty("XlsxReport1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(frm), AdvanceSoftware.VBReport7.Xlsx.XlsxReport)
-        Dim path As String = IO.Path.Combine(gstrMyTmpDirNm, "printed36.xlsx")
-        Call New AdvanceSoftware.VBReport7.ViewerControl With {.Document = rep.GetDocument(doc)}.SaveAs(path, AdvanceSoftware.VBReport7.xlsVersion.V2003)
-        Return Read(path)
-    End Function
-
-    Private Shared Function Book(ByVal frm As Form, ByVal file As String) As String
-        Dim path As String = IO.Path.Combine(gstrMyTmpDirNm, file)
-        IO.File.Delete(path)
-        Ui.Click(frm, "btnF11")
-        Return Read(path)
-    End Function
-
-    Private Shared Function Read(ByVal path As String) As String
-        Using pkg As New ExcelPackage(New IO.FileInfo(path))
-            Return String.Join("|", pkg.Workbook.Worksheets.SelectMany(Function(w) w.Cells(w.Dimension.Address)).Select(Function(c) c.Text))
-        End Using
-    End Function
-
     <Test>
     Public Sub LU03_AggregateListsTheEstimates()
         Using ui As New Ui, frm As FRM_LU03_001 = Searched(Of FRM_LU03_001)("LU03")
@@ -93,14 +62,14 @@ Public Class LU03LU06Tests
     <Test>
     Public Sub LU03_ExcelWritesTheRows()
         Using ui As New Ui, frm As FRM_LU03_001 = Searched(Of FRM_LU03_001)("LU03")
-            Assert.That(Book(frm, "見積明細表.xlsx"), Does.Contain("得意先別見積明細表").And.Contains("3601").And.Contains("三六足場"))
+            Assert.That(ui.Book(frm, "btnF11", "見積明細表.xlsx"), Does.Contain("得意先別見積明細表").And.Contains("3601").And.Contains("三六足場"))
         End Using
     End Sub
 
     <Test>
     Public Sub LU03_PrintsFromItsTemplate()
         Using ui As New Ui, frm As FRM_LU03_001 = Searched(Of FRM_LU03_001)("LU03")
-            Assert.That(Printed(ui, frm, "見積明細表"), Does.Contain("3601").And.Contains("三六足場"))
+            Assert.That(ui.Printed(frm, "見積明細表"), Does.Contain("3601").And.Contains("三六足場"))
         End Using
     End Sub
 
@@ -133,14 +102,14 @@ Public Class LU03LU06Tests
     <Test>
     Public Sub LU06_ExcelWritesTheRows()
         Using ui As New Ui, frm As FRM_LU06_001 = Searched(Of FRM_LU06_001)("LU06")
-            Assert.That(Book(frm, "受注明細表.xlsx"), Does.Contain("得意先別受注明細表").And.Contains("3611").And.Contains("三六足場"))
+            Assert.That(ui.Book(frm, "btnF11", "受注明細表.xlsx"), Does.Contain("得意先別受注明細表").And.Contains("3611").And.Contains("三六足場"))
         End Using
     End Sub
 
     <Test>
     Public Sub LU06_PrintsFromItsTemplate()
         Using ui As New Ui, frm As FRM_LU06_001 = Searched(Of FRM_LU06_001)("LU06")
-            Assert.That(Printed(ui, frm, "受注明細表"), Does.Contain("3611").And.Contains("三六足場"))
+            Assert.That(ui.Printed(frm, "受注明細表"), Does.Contain("3611").And.Contains("三六足場"))
         End Using
     End Sub
 

@@ -7,13 +7,10 @@ Public Class LU42Tests
     <OneTimeSetUp>
     Public Sub Data()
         TestServer.Login("LU42")
-        For Each s As String In {
-            "INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM) VALUES ('0001', 'T421', N'四二商事', N'四二商事'), ('0001', 'T422', N'四二建設', N'四二建設')",
+        Sql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM) VALUES ('0001', 'T421', N'四二商事', N'四二商事'), ('0001', 'T422', N'四二建設', N'四二建設')",
             "INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM) VALUES ('0001', 'D42', N'売上')",
             "INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, TOKSK_CD, KEIJO_FL) VALUES ('0001', 4201, 4201, '20310305', 'T421', 1), ('0001', 4202, 4202, '20310410', 'T421', 1), ('0001', 4203, 4203, '20310320', 'T422', 1)",
-            "INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, HIN_CD, DENKU_CD, SUR, KIN, ZEIOFF, GENKA) VALUES ('0001', 4201, 1, 1, 'H42', 'D42', 2, 3000, 3000, 2000), ('0001', 4202, 1, 1, 'H42', 'D42', 1, 1000, 1000, 400), ('0001', 4203, 1, 1, 'H42', 'D42', 5, 5000, 5000, 4000)"}
-            Assert.That(gcnnMain.RunSql(s), [Is].EqualTo(Com01Err.Ok), gcnnMain.ErrorMessage)
-        Next
+            "INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, HIN_CD, DENKU_CD, SUR, KIN, ZEIOFF, GENKA) VALUES ('0001', 4201, 1, 1, 'H42', 'D42', 2, 3000, 3000, 2000), ('0001', 4202, 1, 1, 'H42', 'D42', 1, 1000, 1000, 400), ('0001', 4203, 1, 1, 'H42', 'D42', 5, 5000, 5000, 4000)")
     End Sub
 
     ''' <summary>Aggregates March–April 2031 by customer (and by month for the cross table) into quantity, amount and margin rate.</summary>

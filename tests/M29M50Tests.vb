@@ -4,43 +4,8 @@ Imports FarPoint.Win.Spread
 ''' <summary>The staff master M29 and the warehouse master M50 through their own forms.</summary>
 <TestFixture>
 Public Class M29M50Tests
-    Private Shared Function Val(ByVal sql As String) As String
-        Dim ds As New DataSet
-        If gcnnMain.ExecuteAdapter(sql, ds) <> Com01Err.Ok Then Return Nothing
-        Return CStr(ds.Tables(0).Rows(0)(0))
-    End Function
-
-    ''' <summary>Pumps messages until the form is enabled again (its worker is done).</summary>
-    Private Shared Sub Wait(ByVal frm As Form)
-        Dim t As Date = Now.AddSeconds(20)
-        Do
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop Until frm.Enabled OrElse Now > t
-        Application.DoEvents()
-    End Sub
-
-    Private Shared Function Shown(Of T As Form)(ByVal pgId As String) As T
-        TestServer.Login(pgId)
-        Dim frm As T = Activator.CreateInstance(Of T)()
-        frm.Show()
-        Wait(frm)
-        Return frm
-    End Function
-
     Private Shared Function Sheet(ByVal frm As Form) As SheetView
         Return Ui.Find(Of FpSpread)(frm, "spdMaster").ActiveSheet
-    End Function
-
-    Private Shared Function RowOf(ByVal sh As SheetView, ByVal col As Integer, ByVal text As String) As Integer
-        For r As Integer = 0 To sh.RowCount - 1
-            If sh.Cells(r, col).Text.Trim = text Then Return r
-        Next
-        Return -1
-    End Function
-
-    Private Shared Function Invoke(ByVal frm As Form, ByVal name As String, ParamArray ByVal args() As Object) As Object
-        Return frm.GetType.GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, args)
     End Function
 
     <OneTimeSetUp>
@@ -53,8 +18,8 @@ Public Class M29M50Tests
 
     <Test>
     Public Sub M29_ListShowsTheStaffWithTheirDepartment()
-        Using ui As New Ui, frm As FRM_M29_001 = Shown(Of FRM_M29_001)("M29")
-            Dim sh = Sheet(frm), r As Integer = RowOf(sh, 4, "T29A")
+        Using ui As New Ui, frm As FRM_M29_001 = Ui.Shown(Of FRM_M29_001)("M29")
+            Dim sh = Sheet(frm), r As Integer = Ui.RowOf(sh, 4, "T29A")
             Assert.That(r, [Is].GreaterThanOrEqualTo(0), String.Join("|", ui.Messages))
             Assert.That(sh.Cells(r, 3).Text & "|" & sh.Cells(r, 5).Text & "|" & sh.Cells(r, 11).Text, [Is].EqualTo("二九|二九太郎|使用する"))
         End Using
@@ -62,7 +27,7 @@ Public Class M29M50Tests
 
     <Test>
     Public Sub M29_F8ThenRegisterWritesANewOffice()
-        Using ui As New Ui, frm As FRM_M29_001 = Shown(Of FRM_M29_001)("M29")
+        Using ui As New Ui, frm As FRM_M29_001 = Ui.Shown(Of FRM_M29_001)("M29")
             Ui.Click(frm, "btnF8")
             Dim sh = Sheet(frm), r As Integer = sh.RowCount - 1
             Assert.That(sh.SheetName, [Is].EqualTo("Jigyo"))
@@ -75,9 +40,9 @@ Public Class M29M50Tests
 
     <Test>
     Public Sub M29_RegisterUpdatesAChangedName()
-        Using ui As New Ui, frm As FRM_M29_001 = Shown(Of FRM_M29_001)("M29")
+        Using ui As New Ui, frm As FRM_M29_001 = Ui.Shown(Of FRM_M29_001)("M29")
             Dim sh = Sheet(frm)
-            sh.Cells(RowOf(sh, 4, "T29U"), 5).Text = "更新後"
+            sh.Cells(Ui.RowOf(sh, 4, "T29U"), 5).Text = "更新後"
             Ui.Click(frm, "btnF5")
             Assert.That(Val("SELECT TAN_NM || CNTER FROM M29_TANTO WHERE TAN_CD = 'T29U'"), [Is].EqualTo("更新後1"), String.Join("|", ui.Messages))
         End Using
@@ -85,9 +50,9 @@ Public Class M29M50Tests
 
     <Test>
     Public Sub M29_RegisterDeletesATickedRow()
-        Using ui As New Ui, frm As FRM_M29_001 = Shown(Of FRM_M29_001)("M29")
+        Using ui As New Ui, frm As FRM_M29_001 = Ui.Shown(Of FRM_M29_001)("M29")
             Dim sh = Sheet(frm)
-            sh.Cells(RowOf(sh, 4, "T29D"), 1).Value = True
+            sh.Cells(Ui.RowOf(sh, 4, "T29D"), 1).Value = True
             Ui.Click(frm, "btnF5")
             Assert.That(Val("SELECT COUNT(*) FROM M29_TANTO WHERE TAN_CD = 'T29D'"), [Is].EqualTo("0"), String.Join("|", ui.Messages))
         End Using
@@ -95,7 +60,7 @@ Public Class M29M50Tests
 
     <Test>
     Public Sub M29_RegisterRequiresAName()
-        Using ui As New Ui, frm As FRM_M29_001 = Shown(Of FRM_M29_001)("M29")
+        Using ui As New Ui, frm As FRM_M29_001 = Ui.Shown(Of FRM_M29_001)("M29")
             Dim sh = Sheet(frm)
             sh.Cells(sh.RowCount - 1, 4).Text = "T29R"
             Ui.Click(frm, "btnF5")
@@ -107,8 +72,8 @@ Public Class M29M50Tests
     <Test>
     Public Sub M29_ExcelWritesTheListedStaff()
         Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "M29Test.xlsx")
-        Using ui As New Ui, frm As FRM_M29_001 = Shown(Of FRM_M29_001)("M29")
-            Assert.That(Invoke(frm, "MakeExcel", path), [Is].EqualTo(""))
+        Using ui As New Ui, frm As FRM_M29_001 = Ui.Shown(Of FRM_M29_001)("M29")
+            Assert.That(Ui.Invoke(frm, "MakeExcel", path), [Is].EqualTo(""))
         End Using
         Using pkg As New OfficeOpenXml.ExcelPackage(New IO.FileInfo(path))
             Dim ws = pkg.Workbook.Worksheets(1)
@@ -119,8 +84,8 @@ Public Class M29M50Tests
 
     <Test>
     Public Sub M50_ListShowsWarehousesWithTheirKind()
-        Using ui As New Ui, frm As FRM_M50_001 = Shown(Of FRM_M50_001)("M50")
-            Dim sh = Sheet(frm), r As Integer = RowOf(sh, 2, "S50A")
+        Using ui As New Ui, frm As FRM_M50_001 = Ui.Shown(Of FRM_M50_001)("M50")
+            Dim sh = Sheet(frm), r As Integer = Ui.RowOf(sh, 2, "S50A")
             Assert.That(r, [Is].GreaterThanOrEqualTo(0), String.Join("|", ui.Messages))
             Assert.That(sh.Cells(r, 3).Text & "|" & sh.Cells(r, 12).Text & "|" & sh.Cells(r, 15).Text, [Is].EqualTo("五十倉庫|自社|使用する"))
         End Using
@@ -128,16 +93,16 @@ Public Class M29M50Tests
 
     ''' <summary>Opens the single-record panel with F8, enters the code and returns the messages after F5.</summary>
     Private Shared Function Kobetu(ByVal cd As String, ByVal nm As String) As List(Of String)
-        Using ui As New Ui, frm As FRM_M50_001 = Shown(Of FRM_M50_001)("M50")
+        Using ui As New Ui, frm As FRM_M50_001 = Ui.Shown(Of FRM_M50_001)("M50")
             Ui.Click(frm, "btnF8")
             Ui.Find(Of Control)(frm, "txtCd").Text = cd
-            Invoke(frm, "txtCd_Validated", frm, EventArgs.Empty)
+            Ui.Invoke(frm, "txtCd_Validated", frm, EventArgs.Empty)
             Dim txt = Ui.Find(Of TextBox)(frm, "txtNm1")
             txt.Text = nm
             txt.Modified = True
             Ui.Find(Of Control)(frm, "txtRm").Text = nm
             Ui.Click(frm, "btnF5")
-            Wait(frm)
+            Ui.Wait(frm)
             Return ui.Messages
         End Using
     End Function
@@ -162,11 +127,11 @@ Public Class M29M50Tests
 
     <Test>
     Public Sub M50_RegisterDeletesATickedWarehouse()
-        Using ui As New Ui, frm As FRM_M50_001 = Shown(Of FRM_M50_001)("M50")
+        Using ui As New Ui, frm As FRM_M50_001 = Ui.Shown(Of FRM_M50_001)("M50")
             Dim sh = Sheet(frm)
-            sh.Cells(RowOf(sh, 2, "S50D"), 1).Value = True
+            sh.Cells(Ui.RowOf(sh, 2, "S50D"), 1).Value = True
             Ui.Click(frm, "btnF5")
-            Wait(frm)
+            Ui.Wait(frm)
             Assert.That(Val("SELECT COUNT(*) FROM M50_SOUKO WHERE SOUKO_CD = 'S50D'"), [Is].EqualTo("0"), String.Join("|", ui.Messages))
         End Using
     End Sub

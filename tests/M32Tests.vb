@@ -3,28 +3,12 @@ Imports NUnit.Framework
 ''' <summary>The customer master M32 through its own form.</summary>
 <TestFixture>
 Public Class M32Tests
-    Private Shared Function Val(ByVal sql As String) As String
-        Dim ds As New DataSet
-        If gcnnMain.ExecuteAdapter(sql, ds) <> Com01Err.Ok Then Return Nothing
-        Return CStr(ds.Tables(0).Rows(0)(0))
-    End Function
-
-    ''' <summary>Pumps messages until the form is enabled again (its worker is done).</summary>
-    Private Shared Sub Wait(ByVal frm As Form)
-        Dim t As Date = Now.AddSeconds(20)
-        Do
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop Until frm.Enabled OrElse Now > t
-        Application.DoEvents()
-    End Sub
-
     ''' <summary>The form opened on one customer (or empty for a new one).</summary>
     Private Shared Function Shown(ByVal cd As String) As FRM_M32_001
         TestServer.Login("M32")
         Dim frm As New FRM_M32_001
         frm.Show()
-        Wait(frm)
+        Ui.Wait(frm)
         If cd <> "" Then frm.GetType.GetMethod("ShowKobetuPanel", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {cd})
         Application.DoEvents()
         Return frm
@@ -39,11 +23,11 @@ Public Class M32Tests
     Public Sub ListShowsTheFoundCustomers()
         Using ui As New Ui, frm As FRM_M32_001 = Shown("")
             Ui.Click(frm, "btnF8")
-            Wait(frm)
+            Ui.Wait(frm)
             Ui.Find(Of RadioButton)(frm, "radSearchCd").Checked = True
             Ui.Find(Of Control)(frm, "txtJoken").Text = "T32"
             Ui.Click(frm, "btnHyoji")
-            Wait(frm)
+            Ui.Wait(frm)
             Dim sh = Ui.Find(Of FarPoint.Win.Spread.FpSpread)(frm, "spdMaster").ActiveSheet
             Dim cds = Enumerable.Range(0, sh.RowCount).Select(Function(r) sh.Cells(r, FRM_M32_001.enmCol.Cd).Text & ":" & sh.Cells(r, FRM_M32_001.enmCol.Nm1).Text)
             Assert.That(String.Join("|", cds), [Is].EqualTo("T32:三二商事|:"), String.Join("|", ui.Messages))
@@ -59,7 +43,7 @@ Public Class M32Tests
             Ui.Find(Of Control)(frm, "txtEigTntCd").Text = "0001"
             ui.Answer = DialogResult.Yes
             Ui.Click(frm, "btnF5")
-            Wait(frm)
+            Ui.Wait(frm)
             Assert.That(Val("SELECT TOKSK_NM1 FROM M32_TOKSK WHERE TOKSK_CD = 'N32'"), [Is].EqualTo("新規商事"), String.Join("|", ui.Messages))
         End Using
     End Sub
@@ -71,7 +55,7 @@ Public Class M32Tests
             Ui.Find(Of Control)(frm, "txtNm1").Text = "更新後"
             ui.Answer = DialogResult.Yes
             Ui.Click(frm, "btnF5")
-            Wait(frm)
+            Ui.Wait(frm)
             Assert.That(Val("SELECT TOKSK_NM1 FROM M32_TOKSK WHERE TOKSK_CD = 'U32'"), [Is].EqualTo("更新後"), String.Join("|", ui.Messages))
         End Using
     End Sub
@@ -82,7 +66,7 @@ Public Class M32Tests
         Using ui As New Ui, frm As FRM_M32_001 = Shown("D32")
             ui.Answer = DialogResult.Yes
             Ui.Click(frm, "btnF9")
-            Wait(frm)
+            Ui.Wait(frm)
             Assert.That(Val("SELECT COUNT(*) FROM M32_TOKSK WHERE TOKSK_CD = 'D32'"), [Is].EqualTo("0"), String.Join("|", ui.Messages))
         End Using
     End Sub
@@ -112,7 +96,7 @@ Public Class M32Tests
         Using ui As New Ui, frm As FRM_M32_001 = Shown("")
             Ui.Find(Of Control)(frm, "txtCd").Text = "E32"
             Ui.Click(frm, "btnF5")
-            Wait(frm)
+            Ui.Wait(frm)
             Assert.That(ui.Messages, Does.Contain("得意先名を入力して下さい。"))
             Assert.That(Val("SELECT COUNT(*) FROM M32_TOKSK WHERE TOKSK_CD = 'E32'"), [Is].EqualTo("0"))
         End Using

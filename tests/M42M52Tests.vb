@@ -4,45 +4,14 @@ Imports FarPoint.Win.Spread
 ''' <summary>The supplier master M42 and the product master M52 through their own forms.</summary>
 <TestFixture>
 Public Class M42M52Tests
-    Private Shared Function Val(ByVal sql As String) As String
-        Dim ds As New DataSet
-        Assert.That(gcnnMain.ExecuteAdapter(sql, ds), [Is].EqualTo(Com01Err.Ok), sql)
-        Return If(ds.Tables(0).Rows.Count = 0, "", CStr(ds.Tables(0).Rows(0)(0)))
-    End Function
-
-    ''' <summary>Pumps messages until the form is enabled again (its worker is done).</summary>
-    Private Shared Sub Wait(ByVal frm As Form)
-        Dim t As Date = Now.AddSeconds(20)
-        Do
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop Until frm.Enabled OrElse Now > t
-        Application.DoEvents()
-    End Sub
-
-    Private Shared Function Shown(Of T As Form)(ByVal pgId As String) As T
-        TestServer.Login(pgId)
-        Dim frm As T = Activator.CreateInstance(Of T)()
-        frm.Show()
-        Wait(frm)
-        Return frm
-    End Function
-
-    Private Shared Function RowOf(ByVal sh As SheetView, ByVal col As Integer, ByVal text As String) As Integer
-        For r As Integer = 0 To sh.RowCount - 1
-            If sh.Cells(r, col).Text.Trim = text Then Return r
-        Next
-        Return -1
-    End Function
-
     ''' <summary>Switches the master form to its list, searches by code and returns the list sheet.</summary>
     Private Shared Function ListOf(ByVal frm As Form, ByVal cd As String) As SheetView
         Ui.Click(frm, "btnF8")
-        Wait(frm)
+        Ui.Wait(frm)
         Ui.Find(Of RadioButton)(frm, "radSearchCd").Checked = True
         Ui.Find(Of Control)(frm, "txtJoken").Text = cd
         Ui.Click(frm, "btnHyoji")
-        Wait(frm)
+        Ui.Wait(frm)
         Return Ui.Find(Of FpSpread)(frm, "spdMaster").ActiveSheet
     End Function
 
@@ -60,96 +29,83 @@ Public Class M42M52Tests
 
     <Test>
     Public Sub M42_SearchListsTheSupplier()
-        Using ui As New Ui, frm As FRM_M42_001 = Shown(Of FRM_M42_001)("M42")
-            Dim sh = ListOf(frm, "S42A"), r As Integer = RowOf(sh, 2, "S42A")
+        Using ui As New Ui, frm As FRM_M42_001 = Ui.Shown(Of FRM_M42_001)("M42")
+            Dim sh = ListOf(frm, "S42A"), r As Integer = Ui.RowOf(sh, 2, "S42A")
             Assert.That(r, [Is].GreaterThanOrEqualTo(0), String.Join("|", ui.Messages))
             Assert.That(sh.Cells(r, 3).Text & "|" & sh.Cells(r, 6).Text, [Is].EqualTo("四二商事|四二"))
         End Using
     End Sub
 
-    Private Shared Function Invoke(ByVal frm As Form, ByVal name As String, ParamArray ByVal args() As Object) As Object
-        Return frm.GetType.GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, args)
-    End Function
-
-    ''' <summary>Enters a code and name on the M42 detail view and returns the messages after F5.</summary>
-    Private Shared Function M42Kobetu(ByVal cd As String, ByVal nm As String) As List(Of String)
-        Using ui As New Ui, frm As FRM_M42_001 = Shown(Of FRM_M42_001)("M42")
+    ''' <summary>Enters a code and name on the master's detail view, lets fill enter the rest and returns the messages after F5.</summary>
+    Private Shared Function Kobetu(Of T As Form)(ByVal pgId As String, ByVal cd As String, ByVal nm As String, ByVal fill As Action(Of Form)) As List(Of String)
+        Using ui As New Ui, frm As T = Ui.Shown(Of T)(pgId)
             ui.Answer = DialogResult.Yes
             Ui.Find(Of Control)(frm, "txtCd").Text = cd
-            Invoke(frm, "txtCd_Validated", frm, EventArgs.Empty)
+            Ui.Invoke(frm, "txtCd_Validated", frm, EventArgs.Empty)
             Dim txt = Ui.Find(Of TextBox)(frm, "txtNm1")
             txt.Text = nm
             txt.Modified = True
             Ui.Find(Of Control)(frm, "txtRm").Text = nm
-            Ui.Find(Of Control)(frm, "txtEigTntCd").Text = "0001"
-            Ui.Find(Of Control)(frm, "txtKaisyuCd1").Text = "K42"
+            fill(frm)
             Ui.Click(frm, "btnF5")
-            Wait(frm)
+            Ui.Wait(frm)
             Return ui.Messages
         End Using
     End Function
 
+    Private Shared Sub M42Fill(ByVal frm As Form)
+        Ui.Find(Of Control)(frm, "txtEigTntCd").Text = "0001"
+        Ui.Find(Of Control)(frm, "txtKaisyuCd1").Text = "K42"
+    End Sub
+
     <Test>
     Public Sub M42_RegisterWritesANewSupplier()
-        Dim msgs = M42Kobetu("S42N", "新仕入先")
+        Dim msgs = Kobetu(Of FRM_M42_001)("M42", "S42N", "新仕入先", AddressOf M42Fill)
         Assert.That(Val("SELECT COUNT(*) FROM M42_SIRSK WHERE SIRSK_CD = 'S42N' AND SIRSK_NM1 = '新仕入先' AND SIRSK_RM = '新仕入先' AND SIHSK_CD = 'S42N'"), [Is].EqualTo("1"), String.Join("|", msgs))
     End Sub
 
     <Test>
     Public Sub M42_RegisterRequiresAName()
-        Dim msgs = M42Kobetu("S42R", "")
+        Dim msgs = Kobetu(Of FRM_M42_001)("M42", "S42R", "", AddressOf M42Fill)
         Assert.That(Val("SELECT COUNT(*) FROM M42_SIRSK WHERE SIRSK_CD = 'S42R'"), [Is].EqualTo("0"))
         Assert.That(msgs, [Is].EqualTo({"仕入先名を入力して下さい。"}))
     End Sub
 
     <Test>
     Public Sub M42_RegisterUpdatesAChangedRow()
-        Using ui As New Ui, frm As FRM_M42_001 = Shown(Of FRM_M42_001)("M42")
+        Using ui As New Ui, frm As FRM_M42_001 = Ui.Shown(Of FRM_M42_001)("M42")
             ui.Answer = DialogResult.Yes
-            Dim sh = ListOf(frm, "S42U"), r As Integer = RowOf(sh, 2, "S42U")
+            Dim sh = ListOf(frm, "S42U"), r As Integer = Ui.RowOf(sh, 2, "S42U")
             sh.Cells(r, 3).Text = "更新後"
             sh.Cells(r, 0).Value = "1"
             Ui.Click(frm, "btnF5")
-            Wait(frm)
+            Ui.Wait(frm)
             Assert.That(Val("SELECT SIRSK_NM1 || CNTER FROM M42_SIRSK WHERE SIRSK_CD = 'S42U'"), [Is].EqualTo("更新後1"), String.Join("|", ui.Messages))
         End Using
     End Sub
 
     <Test>
     Public Sub M42_RegisterDeletesATickedRow()
-        Using ui As New Ui, frm As FRM_M42_001 = Shown(Of FRM_M42_001)("M42")
+        Using ui As New Ui, frm As FRM_M42_001 = Ui.Shown(Of FRM_M42_001)("M42")
             ui.Answer = DialogResult.Yes
             Dim sh = ListOf(frm, "S42D")
-            sh.Cells(RowOf(sh, 2, "S42D"), 1).Value = True
+            sh.Cells(Ui.RowOf(sh, 2, "S42D"), 1).Value = True
             Ui.Click(frm, "btnF5")
-            Wait(frm)
+            Ui.Wait(frm)
             Assert.That(Val("SELECT COUNT(*) FROM M42_SIRSK WHERE SIRSK_CD = 'S42D'"), [Is].EqualTo("0"), String.Join("|", ui.Messages))
         End Using
     End Sub
 
-    ''' <summary>Enters a code and name on the M52 detail view and returns the messages after F5.</summary>
-    Private Shared Function M52Kobetu(ByVal cd As String, ByVal nm As String) As List(Of String)
-        Using ui As New Ui, frm As FRM_M52_001 = Shown(Of FRM_M52_001)("M52")
-            ui.Answer = DialogResult.Yes
-            Ui.Find(Of Control)(frm, "txtCd").Text = cd
-            Invoke(frm, "txtCd_Validated", frm, EventArgs.Empty)
-            Dim txt = Ui.Find(Of TextBox)(frm, "txtNm1")
-            txt.Text = nm
-            txt.Modified = True
-            Ui.Find(Of Control)(frm, "txtRm").Text = nm
-            Ui.Find(Of Control)(frm, "txtHinBnrCd1").Text = "B52"
-            Ui.Find(Of GrapeCity.Win.Editors.GcComboBox)(frm, "cboKazeiUricd").SelectedIndex = 0
-            Ui.Find(Of GrapeCity.Win.Editors.GcComboBox)(frm, "cboKazeiSircd").SelectedIndex = 0
-            Ui.Click(frm, "btnF5")
-            Wait(frm)
-            Return ui.Messages
-        End Using
-    End Function
+    Private Shared Sub M52Fill(ByVal frm As Form)
+        Ui.Find(Of Control)(frm, "txtHinBnrCd1").Text = "B52"
+        Ui.Find(Of GrapeCity.Win.Editors.GcComboBox)(frm, "cboKazeiUricd").SelectedIndex = 0
+        Ui.Find(Of GrapeCity.Win.Editors.GcComboBox)(frm, "cboKazeiSircd").SelectedIndex = 0
+    End Sub
 
     <Test>
     Public Sub M52_SearchListsTheProduct()
-        Using ui As New Ui, frm As FRM_M52_001 = Shown(Of FRM_M52_001)("M52")
-            Dim sh = ListOf(frm, "H52A"), r As Integer = RowOf(sh, 3, "H52A")
+        Using ui As New Ui, frm As FRM_M52_001 = Ui.Shown(Of FRM_M52_001)("M52")
+            Dim sh = ListOf(frm, "H52A"), r As Integer = Ui.RowOf(sh, 3, "H52A")
             Assert.That(r, [Is].GreaterThanOrEqualTo(0), String.Join("|", ui.Messages))
             Assert.That(sh.Cells(r, 6).Text & "|" & sh.Cells(r, 8).Text, [Is].EqualTo("五二足場|五二"))
         End Using
@@ -157,26 +113,26 @@ Public Class M42M52Tests
 
     <Test>
     Public Sub M52_RegisterWritesANewProduct()
-        Dim msgs = M52Kobetu("H52N", "新商品")
+        Dim msgs = Kobetu(Of FRM_M52_001)("M52", "H52N", "新商品", AddressOf M52Fill)
         Assert.That(Val("SELECT COUNT(*) FROM M52_HIN WHERE HIN_CD = 'H52N' AND HIN_NM = '新商品' AND HIN_RM = '新商品' AND HIN_BNR_CD1 = 'B52'"), [Is].EqualTo("1"), String.Join("|", msgs))
     End Sub
 
     <Test>
     Public Sub M52_RegisterRequiresAName()
-        Dim msgs = M52Kobetu("H52R", "")
+        Dim msgs = Kobetu(Of FRM_M52_001)("M52", "H52R", "", AddressOf M52Fill)
         Assert.That(Val("SELECT COUNT(*) FROM M52_HIN WHERE HIN_CD = 'H52R'"), [Is].EqualTo("0"))
         Assert.That(msgs, [Is].EqualTo({"品名を入力して下さい。"}))
     End Sub
 
     <Test>
     Public Sub M52_RegisterUpdatesAChangedRow()
-        Using ui As New Ui, frm As FRM_M52_001 = Shown(Of FRM_M52_001)("M52")
+        Using ui As New Ui, frm As FRM_M52_001 = Ui.Shown(Of FRM_M52_001)("M52")
             ui.Answer = DialogResult.Yes
-            Dim sh = ListOf(frm, "H52U"), r As Integer = RowOf(sh, 3, "H52U")
+            Dim sh = ListOf(frm, "H52U"), r As Integer = Ui.RowOf(sh, 3, "H52U")
             sh.Cells(r, 6).Text = "更新後"
             sh.Cells(r, 0).Value = "1"
             Ui.Click(frm, "btnF5")
-            Wait(frm)
+            Ui.Wait(frm)
             Assert.That(Val("SELECT HIN_NM || CNTER FROM M52_HIN WHERE HIN_CD = 'H52U'"), [Is].EqualTo("更新後1"), String.Join("|", ui.Messages))
         End Using
     End Sub
@@ -184,23 +140,23 @@ Public Class M42M52Tests
     <Test>
     Public Sub M52_TextOutputWritesTheProducts()
         Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "M52Test.txt"), cols As New List(Of MstDef.gtypMstListKoumoku)
-        Using ui As New Ui, main As FRM_M52_001 = Shown(Of FRM_M52_001)("M52"), frm As New FRM_M52_002
+        Using ui As New Ui, main As FRM_M52_001 = Ui.Shown(Of FRM_M52_001)("M52"), frm As New FRM_M52_002
             frm.Show()
             Application.DoEvents()
-            Invoke(frm, "CreateKoumokuList", cols)
-            Assert.That(Invoke(frm, "MakeTxt", cols, path, True, ",", "", ""), [Is].EqualTo(0), String.Join("|", ui.Messages))
+            Ui.Invoke(frm, "CreateKoumokuList", cols)
+            Assert.That(Ui.Invoke(frm, "MakeTxt", cols, path, True, ",", "", ""), [Is].EqualTo(0), String.Join("|", ui.Messages))
         End Using
         Assert.That(IO.File.ReadAllLines(path, Text.Encoding.GetEncoding("shift_jis")), Has.Some.Contains("H52A,").And.Some.Contains("五二足場"))
     End Sub
 
     <Test>
     Public Sub M52_RegisterDeletesATickedRow()
-        Using ui As New Ui, frm As FRM_M52_001 = Shown(Of FRM_M52_001)("M52")
+        Using ui As New Ui, frm As FRM_M52_001 = Ui.Shown(Of FRM_M52_001)("M52")
             ui.Answer = DialogResult.Yes
             Dim sh = ListOf(frm, "H52D")
-            sh.Cells(RowOf(sh, 3, "H52D"), 2).Value = True
+            sh.Cells(Ui.RowOf(sh, 3, "H52D"), 2).Value = True
             Ui.Click(frm, "btnF5")
-            Wait(frm)
+            Ui.Wait(frm)
             Assert.That(Val("SELECT COUNT(*) FROM M52_HIN WHERE HIN_CD = 'H52D'"), [Is].EqualTo("0"), String.Join("|", ui.Messages))
         End Using
     End Sub

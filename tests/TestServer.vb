@@ -45,7 +45,14 @@ End Class
 Public Module Db
     Public Sub Sql(ParamArray ByVal lines() As String)
         For Each s As String In lines
-            Assert.That(gcnnMain.RunSql(s), [Is].EqualTo(Com01Err.Ok), gcnnMain.ErrorMessage)
+            Assert.That(gcnnMain.RunSql(s), [Is].EqualTo(Com01Err.Ok), gcnnMain.ErrorMessage & s)
         Next
     End Sub
+
+    ''' <summary>The first column of the query's first row as text; "" when there is no row.</summary>
+    Public Function Val(ByVal sql As String) As String
+        Dim ds As New DataSet
+        Assert.That(gcnnMain.ExecuteAdapter(sql, ds), [Is].EqualTo(Com01Err.Ok).Or.EqualTo(Com01Err.Inv), sql)
+        Return If(ds.Tables(0).Rows.Count = 0, "", Convert.ToString(ds.Tables(0).Rows(0)(0)))
+    End Function
 End Module

@@ -1,4 +1,5 @@
 Imports System.Reflection
+Imports NUnit.Framework
 
 ''' <summary>
 ''' Drives forms as a user would: clicks a named control and answers the modal message boxes and
@@ -42,6 +43,86 @@ Public Class Ui
         GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, {EventArgs.Empty})
         Application.DoEvents()
     End Sub
+
+    ''' <summary>Logs in as the program, shows a new T and waits until it is ready.</summary>
+    Public Shared Function Shown(Of T As Form)(ByVal pgId As String) As T
+        TestServer.Login(pgId)
+        Dim frm As T = Activator.CreateInstance(Of T)()
+        frm.Show()
+        Wait(frm)
+        Return frm
+    End Function
+
+    ''' <summary>Pumps messages until the form is enabled again (its worker is done).</summary>
+    Public Shared Sub Wait(ByVal frm As Form)
+        Dim t As Date = Now.AddSeconds(20)
+        Do
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop Until frm.Enabled OrElse Now > t
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Clicks the button as a user does: focus moves to it first.</summary>
+    Public Shared Sub Press(ByVal frm As Form, ByVal name As String)
+        frm.ActiveControl = Find(Of Button)(frm, name)
+        Click(frm, name)
+    End Sub
+
+    Public Shared Function Sheet(ByVal frm As Form, Optional ByVal name As String = "spdMain") As FarPoint.Win.Spread.SheetView
+        Return Find(Of FarPoint.Win.Spread.FpSpread)(frm, name).ActiveSheet
+    End Function
+
+    Public Shared Function RowOf(ByVal sh As FarPoint.Win.Spread.SheetView, ByVal col As Integer, ByVal text As String) As Integer
+        For r As Integer = 0 To sh.RowCount - 1
+            If sh.Cells(r, col).Text.Trim = text Then Return r
+        Next
+        Return -1
+    End Function
+
+    ''' <summary>Calls the form's non-public method.</summary>
+    Public Shared Function Invoke(ByVal frm As Form, ByVal name As String, ParamArray ByVal args() As Object) As Object
+        Return frm.GetType.GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, args)
+    End Function
+
+    ''' <summary>Deletes the workbook the key writes, presses the key and returns the workbook's cells as text.</summary>
+    Public Function Book(ByVal frm As Form, ByVal key As String, ByVal file As String) As String
+        Dim path As String = IO.Path.Combine(gstrMyTmpDirNm, file)
+        IO.File.Delete(path)
+        Press(frm, key)
+        Assert.That(IO.File.Exists(path), path & " " & String.Join(" / ", Messages))
+        Return Cells(path)
+    End Function
+
+    ''' <summary>F10 with preview: the preview closes and the printed document is saved and read back.</summary>
+    Public Function Printed(ByVal frm As Form, ByVal doc As String) As String
+        CloseForms.Add("FRM_COM01_Preview")
+        Find(Of CheckBox)(frm, "chkPreview").Checked = True
+        Press(frm, "btnF10")
+        Dim rep = CType(frm.GetType.GetProperty("XlsxReport1", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm), AdvanceSoftware.VBReport7.Xlsx.XlsxReport)
+        Dim path As String = IO.Path.Combine(gstrMyTmpDirNm, "printed.xlsx")
+        Call New AdvanceSoftware.VBReport7.ViewerControl With {.Document = rep.GetDocument(doc)}.SaveAs(path, AdvanceSoftware.VBReport7.xlsVersion.V2003)
+        Return Cells(path)
+    End Function
+
+    ''' <summary>Selects every row, presses F9, confirms the CSV dialog and returns the file it wrote.</summary>
+    Public Shared Function Csv(ByVal frm As Form, ByVal file As String) As String
+        Dim path As String = IO.Path.Combine(gstrMyTmpDirNm, file)
+        IO.File.Delete(path)
+        Click(frm, "btnAllCancel")
+        Click(frm, "btnAllChoose")
+        Using t As New Timer With {.Interval = 100, .Enabled = True}
+            AddHandler t.Tick, Sub() Application.OpenForms.OfType(Of FRM_FK31_001).ToList.ForEach(Sub(f) Click(f, "btnOk"))
+            Click(frm, "btnF9")
+        End Using
+        Return IO.File.ReadAllText(path, Text.Encoding.GetEncoding("shift_jis"))
+    End Function
+
+    Private Shared Function Cells(ByVal path As String) As String
+        Using pkg As New OfficeOpenXml.ExcelPackage(New IO.FileInfo(path))
+            Return String.Join("|", pkg.Workbook.Worksheets.SelectMany(Function(w) w.Cells(w.Dimension.Address)).Select(Function(c) c.Text))
+        End Using
+    End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
         m_timer.Dispose()

@@ -21,7 +21,7 @@ Partial Public Class AuxClassificationForm
     ''' <param name="PI_FileNm">出力するファイル名</param>
     ''' <param name="PO_ErrMsg">エラーメッセージ（out）</param>
     ''' <returns>0：成功、-255:エラー</returns>
-    Private Function MakeExcel_Direct(ByRef PI_OutList As List(Of MasterDefinitions.gtypMstListKoumoku), ByRef PI_FileNm As String, ByRef PO_ErrMsg As String) As Integer
+    Private Function MakeExcel_Direct(ByRef PI_OutList As List(Of MstDef.gtypMstListKoumoku), ByRef PI_FileNm As String, ByRef PO_ErrMsg As String) As Integer
 
         Dim dsList As DataSet = Nothing
         Dim intRet As Integer
@@ -44,7 +44,7 @@ Partial Public Class AuxClassificationForm
                     intRet = m_clsSeibiBnr.GetSeibiBnr(dsList, "", PO_ErrMsg)
                 Case enmTaisyo.Haitatu
                     ' Only delivery kinds are read here, selected by the Haitatu flag.
-                    intRet = _deliveryLogic.GetHaihen(FieldDefinitions.genmHaihenFl.Haitatu, dsList, "", PO_ErrMsg)
+                    intRet = _deliveryLogic.GetHaihen(FKDef.genmHaihenFl.Haitatu, dsList, "", PO_ErrMsg)
                 Case enmTaisyo.Remark
                     intRet = _remarkService.GetTekiyou(dsList, "", PO_ErrMsg)
                 Case enmTaisyo.Tani
@@ -85,7 +85,7 @@ Partial Public Class AuxClassificationForm
             Dim WS As ExcelWorksheet = pck.Workbook.Worksheets.Add("Sheet1")
 
             ROW = 1
-            '出力するフィールドは[List(Of MasterDefinitions.gtypMstListKoumoku)]にまとめられているのでそれを参照する
+            '出力するフィールドは[List(Of MstDef.gtypMstListKoumoku)]にまとめられているのでそれを参照する
 
             'タイトル行出力
             For i As Integer = 0 To PI_OutList.Count - 1
@@ -95,7 +95,7 @@ Partial Public Class AuxClassificationForm
 
                 ' Columns with a format string are numeric. Every other column is set to "@"
                 ' (text) so that codes keep their exact characters when edited in Excel.
-                If PI_OutList(i).XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral AndAlso PI_OutList(i).FormatStr <> "" Then
+                If PI_OutList(i).XlsDataType = MstDef.defMstListExcelFormat.xlGeneral AndAlso PI_OutList(i).FormatStr <> "" Then
                     WS.Column(i + 1).Style.Numberformat.Format = PI_OutList(i).FormatStr
                 Else
                     WS.Column(i + 1).Style.Numberformat.Format = "@"
@@ -114,7 +114,7 @@ Partial Public Class AuxClassificationForm
                     ' This test must match the one used for the column format. Numeric columns get
                     ' Decimal values and write 0 for null. All other columns get text and write ""
                     ' for null.
-                    If PI_OutList(j).XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral And PI_OutList(j).FormatStr <> "" Then
+                    If PI_OutList(j).XlsDataType = MstDef.defMstListExcelFormat.xlGeneral And PI_OutList(j).FormatStr <> "" Then
                         '数値の場合
                         If Not drData.IsNull(strSqlNm) Then
                             WS.Cells(ROW, j + 1).Value = CDec(drData(strSqlNm))
@@ -173,7 +173,7 @@ Partial Public Class AuxClassificationForm
     ''' <param name="PI_FileNm">出力するファイル名</param>
     ''' <param name="PO_ErrMsg">エラーメッセージ（out）</param>
     ''' <returns>0：成功、-255:エラー</returns>
-    Private Function MakeExcel_Direct_HinBnr(ByRef PI_OutList As List(Of MasterDefinitions.gtypMstListKoumoku), ByRef PI_FileNm As String, ByRef PO_ErrMsg As String) As Integer
+    Private Function MakeExcel_Direct_HinBnr(ByRef PI_OutList As List(Of MstDef.gtypMstListKoumoku), ByRef PI_FileNm As String, ByRef PO_ErrMsg As String) As Integer
 
         Dim dsList As DataSet = Nothing
         Dim intRet As Integer
@@ -213,7 +213,7 @@ Partial Public Class AuxClassificationForm
             Dim WS As ExcelWorksheet = pck.Workbook.Worksheets.Add("Sheet1")
 
             ROW = 1
-            '出力するフィールドは[List(Of MasterDefinitions.gtypMstListKoumoku)]にまとめられているのでそれを参照する
+            '出力するフィールドは[List(Of MstDef.gtypMstListKoumoku)]にまとめられているのでそれを参照する
 
             'タイトル行出力
             For i As Integer = 0 To PI_OutList.Count - 1
@@ -221,7 +221,7 @@ Partial Public Class AuxClassificationForm
 
                 WS.Column(i + 1).Style.Font.Name = "Meiryo UI"
 
-                If PI_OutList(i).XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral AndAlso PI_OutList(i).FormatStr <> "" Then
+                If PI_OutList(i).XlsDataType = MstDef.defMstListExcelFormat.xlGeneral AndAlso PI_OutList(i).FormatStr <> "" Then
                     WS.Column(i + 1).Style.Numberformat.Format = PI_OutList(i).FormatStr
                 Else
                     WS.Column(i + 1).Style.Numberformat.Format = "@"
@@ -240,7 +240,7 @@ Partial Public Class AuxClassificationForm
                     Dim strSqlNm As String = PI_OutList(j).SqlColNm
                     Dim strJpnNm As String = PI_OutList(j).JpnColNm
 
-                    If PI_OutList(j).XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral And PI_OutList(j).FormatStr <> "" Then
+                    If PI_OutList(j).XlsDataType = MstDef.defMstListExcelFormat.xlGeneral And PI_OutList(j).FormatStr <> "" Then
                         '数値の場合
                         If Not drData.IsNull(strSqlNm) Then
                             WS.Cells(ROW, j + 1).Value = CDec(drData(strSqlNm))
@@ -271,11 +271,11 @@ Partial Public Class AuxClassificationForm
                         ' strings must match the JpnColNm built for the column list exactly. The
                         ' parent code comes from HIN_BNR_CD1 and the row's own code from
                         ' HIN_BNR_CD.
-                        If strJpnNm = "商品分類１(" & SharedUtilities.gstrHIN_BNR1 & ")コード" Then
+                        If strJpnNm = "商品分類１(" & FK01.gstrHIN_BNR1 & ")コード" Then
                             WS.Cells(ROW, j + 1).Value = CStr(drwBnr2(drw2)("HIN_BNR_CD1"))
-                        ElseIf strJpnNm = "商品分類２(" & SharedUtilities.gstrHIN_BNR2 & ")コード" Then
+                        ElseIf strJpnNm = "商品分類２(" & FK01.gstrHIN_BNR2 & ")コード" Then
                             WS.Cells(ROW, j + 1).Value = CStr(drwBnr2(drw2)("HIN_BNR_CD"))
-                        ElseIf PI_OutList(j).XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral And PI_OutList(j).FormatStr <> "" Then
+                        ElseIf PI_OutList(j).XlsDataType = MstDef.defMstListExcelFormat.xlGeneral And PI_OutList(j).FormatStr <> "" Then
                             '数値の場合
                             If Not drwBnr2(drw2).IsNull(strSqlNm) Then
                                 WS.Cells(ROW, j + 1).Value = CDec(drwBnr2(drw2)(strSqlNm))
@@ -301,13 +301,13 @@ Partial Public Class AuxClassificationForm
                             Dim strSqlNm As String = PI_OutList(j).SqlColNm
                             Dim strJpnNm As String = PI_OutList(j).JpnColNm
 
-                            If strJpnNm = "商品分類１(" & SharedUtilities.gstrHIN_BNR1 & ")コード" Then
+                            If strJpnNm = "商品分類１(" & FK01.gstrHIN_BNR1 & ")コード" Then
                                 WS.Cells(ROW, j + 1).Value = CStr(drwBnr3(drw3)("HIN_BNR_CD1"))
-                            ElseIf strJpnNm = "商品分類２(" & SharedUtilities.gstrHIN_BNR2 & ")コード" Then
+                            ElseIf strJpnNm = "商品分類２(" & FK01.gstrHIN_BNR2 & ")コード" Then
                                 WS.Cells(ROW, j + 1).Value = CStr(drwBnr3(drw3)("HIN_BNR_CD2"))
-                            ElseIf strJpnNm = "商品分類３(" & SharedUtilities.gstrHIN_BNR3 & ")コード" Then
+                            ElseIf strJpnNm = "商品分類３(" & FK01.gstrHIN_BNR3 & ")コード" Then
                                 WS.Cells(ROW, j + 1).Value = CStr(drwBnr3(drw3)("HIN_BNR_CD"))
-                            ElseIf PI_OutList(j).XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral And PI_OutList(j).FormatStr <> "" Then
+                            ElseIf PI_OutList(j).XlsDataType = MstDef.defMstListExcelFormat.xlGeneral And PI_OutList(j).FormatStr <> "" Then
                                 '数値の場合
                                 If Not drwBnr3(drw3).IsNull(strSqlNm) Then
                                     WS.Cells(ROW, j + 1).Value = CDec(drwBnr3(drw3)(strSqlNm))

@@ -218,11 +218,11 @@ Partial Public Class AuxClassificationForm
 
 #Region "ラジオボタンイベント"
     Private Sub radTaisyo1_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) _
-        Handles radSeibiBnr.CheckedChanged, radSkBnr.CheckedChanged, radTkBnr.CheckedChanged, _
+        Handles radSeibiBnr.CheckedChanged, SupplierClassRadio.CheckedChanged, CustomerClassRadio.CheckedChanged, _
                 radTani.CheckedChanged, radKeisyo.CheckedChanged, _
-                radHnBnr1.CheckedChanged, radHnBnr2.CheckedChanged, radHnBnr3.CheckedChanged, _
-                radHaitatu.CheckedChanged, radHenkyaku.CheckedChanged, _
-                radTekiyou.CheckedChanged, radMitTekiyo.CheckedChanged, radSeiqMeiBnr.CheckedChanged, radGotantou.CheckedChanged
+                ProductClass1Radio.CheckedChanged, ProductClass2Radio.CheckedChanged, ProductClass3Radio.CheckedChanged, _
+                radHaitatu.CheckedChanged, ReturnClassRadio.CheckedChanged, _
+                ApplicableRadio.CheckedChanged, NotApplicableRadio.CheckedChanged, BillingNameBannerRadio.CheckedChanged, radGotantou.CheckedChanged
         Const THIS_METHOD_NAME As String = "radTaisyo1_CheckedChanged"
 
         Dim strMsg As String = ""
@@ -234,7 +234,7 @@ Partial Public Class AuxClassificationForm
             ' the newly checked one is handled.
             If CType(sender, RadioButton).Checked = False Then Exit Sub
 
-            HideEditor(blnIdou:=True)
+            HideEditor(True)
 
             Dim clkRad As RadioButton = CType(sender, RadioButton)
 

@@ -619,7 +619,7 @@ AddRow:
                 ' 内容変更チェック
                 Dim intRow As Integer
                 intRow = _sheet.ActiveRowIndex
-                _sheet.RowHeader.Rows(intRow).BackColor = SharedUtilities.gcolorChangeRow
+                _sheet.RowHeader.Rows(intRow).BackColor = FK01.gcolorChangeRow
                 _sheet.Cells(m_curRow, Me.m_chgCol).Value = "1"
             End If
         End If

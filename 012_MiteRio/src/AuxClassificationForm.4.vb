@@ -56,7 +56,7 @@ Partial Public Class AuxClassificationForm
             If wkChgFlg = True Then
                 ' Flag "1" marks the row as changed, and the row header is tinted to match.
                 _sheet.Cells(m_curRow, m_chgCol).Value = "1"    '変更フラグ
-                _sheet.RowHeader.Rows(m_curRow).BackColor = SharedUtilities.gcolorChangeRow
+                _sheet.RowHeader.Rows(m_curRow).BackColor = FK01.gcolorChangeRow
                 If m_curTaisyo <> enmTaisyo.BillingDetailBanner Then
                     ' Editing the last row appends a blank row, so there is always an empty row at
                     ' the bottom for new input. The billing detail target never gains rows here.
@@ -100,7 +100,7 @@ Partial Public Class AuxClassificationForm
                 'セル模様替えのため入力不可のみtrue
                 SpdComm.SetCellState(_sheet, wkCurRow, m_delCol + 1, wkCurRow, _sheet.ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
                 _sheet.Cells(wkCurRow, m_delCol + 1, wkCurRow, _sheet.ColumnCount - 1).BackColor = SpdComm.spdDeathRowBackColor
-                _sheet.RowHeader.Rows(m_curRow).BackColor = SharedUtilities.gcolorChangeRow
+                _sheet.RowHeader.Rows(m_curRow).BackColor = FK01.gcolorChangeRow
             ElseIf _sheet.Cells(wkCurRow, m_trkCol).Text = "" Then
                 SpdComm.SetCellState(_sheet, wkCurRow, m_delCol + 1, wkCurRow, _sheet.ColumnCount - 1, SpdComm.genmCellState.Editable_NoSkip)
                 SpdComm.SetCellState(_sheet, wkCurRow, m_trkCol, wkCurRow, 7, SpdComm.genmCellState.UnEditable_Skip)
@@ -143,7 +143,7 @@ Partial Public Class AuxClassificationForm
                 'セル模様替えのため入力不可のみtrue
                 SpdComm.SetCellState(_sheet, wkCurRow, m_delCol + 1, wkCurRow, _sheet.ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
                 _sheet.Cells(wkCurRow, m_delCol + 1, wkCurRow, _sheet.ColumnCount - 1).BackColor = SpdComm.spdDeathRowBackColor
-                _sheet.RowHeader.Rows(m_curRow).BackColor = SharedUtilities.gcolorChangeRow
+                _sheet.RowHeader.Rows(m_curRow).BackColor = FK01.gcolorChangeRow
             ElseIf _sheet.Cells(wkCurRow, m_trkCol).Text = "" Then
                 SpdComm.SetCellState(_sheet, wkCurRow, m_delCol + 1, wkCurRow, _sheet.ColumnCount - 1, SpdComm.genmCellState.Editable_NoSkip)
                 SpdComm.SetCellState(_sheet, wkCurRow, 3, SpdComm.genmCellState.UnEditable_Skip)
@@ -309,8 +309,8 @@ Partial Public Class AuxClassificationForm
     ''' line.
     ''' </summary>
     Private Sub btnF5_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnF5.Enter, btnF6.Enter, btnF7.Enter, btnF8.Enter, btnF9.Enter, btnF10.Enter, btnF11.Enter, btnF12.Enter _
-                                                , SupplierClassRadio.Enter, CustomerClassRadio.Enter, ProductClass1Radio.Enter, ProductClass2Radio.Enter, ProductClass3Radio.Enter, NotApplicableRadio.Enter, radSeibiBnr.Enter, BillingNameBannerRadio.Enter, radTani.Enter, radKeisyo.Enter, radTekiyou.Enter _
-                                                , radHenkyaku.Enter, radHaitatu.Enter
+                                                , SupplierClassRadio.Enter, CustomerClassRadio.Enter, ProductClass1Radio.Enter, ProductClass2Radio.Enter, ProductClass3Radio.Enter, NotApplicableRadio.Enter, radSeibiBnr.Enter, BillingNameBannerRadio.Enter, radTani.Enter, radKeisyo.Enter, ApplicableRadio.Enter _
+                                                , ReturnClassRadio.Enter, radHaitatu.Enter
         Dim objRdoTmp As RadioButton
         Dim wkCtlName As String = CType(sender, Control).Name
         Select Case wkCtlName
@@ -330,8 +330,8 @@ Partial Public Class AuxClassificationForm
                 lblSetumei.Text = ""
             Case "btnF12"
                 lblSetumei.Text = "【終了】入力/変更内容を破棄してこの画面を終了します"
-            Case "radTkBnr", "radSkBnr", "radHnBnr1", "radHnBnr2", "radHnBnr3", "radSeibiBnr", "radSoBnr" _
-                        , "radTani", "radKeisyo", "radMitTekiyo", "radSeiqMeiBnr", "radGotantou"
+            Case "CustomerClassRadio", "SupplierClassRadio", "ProductClass1Radio", "ProductClass2Radio", "ProductClass3Radio", "radSeibiBnr", "radSoBnr" _
+                        , "radTani", "radKeisyo", "NotApplicableRadio", "BillingNameBannerRadio", "radGotantou"
                 objRdoTmp = CType(sender, RadioButton)
                 lblSetumei.Text = "【" & objRdoTmp.Text & "】" & objRdoTmp.Text & "を編集します"
             Case Else
@@ -366,7 +366,7 @@ Partial Public Class AuxClassificationForm
         Dim wkErMsg As String = ""
         Try
             ' While a drop-down list is open, keys belong to the list and never move the cell.
-            If ControlDefs.GetCustomControlIsDroppedDown(sender) = True Then
+            If CtlDef.GetCustomControlIsDroppedDown(sender) = True Then
                 Exit Try
             End If
             'キータイプミスを防止するためアクセラレータｷｰは以下に寄せない

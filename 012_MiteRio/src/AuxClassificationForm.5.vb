@@ -257,10 +257,10 @@ Partial Public Class AuxClassificationForm
 
 
             '帳票レイアウトファイルがあるかを確認する
-            If Com05.Com05_CheckFileExist(SharedUtilities.gstrXlsDirNm & C_LST_FMT_FILENM, False) <> 0 Then
+            If Com05.Com05_CheckFileExist(FK01.gstrXlsDirNm & C_LST_FMT_FILENM, False) <> 0 Then
 
                 wkMsg = "テンプレートファイルがありません" & vbCrLf _
-                         & "(" & SharedUtilities.gstrXlsDirNm & "\FkHb_ListFmtMst.xlsm" & ")"
+                         & "(" & FK01.gstrXlsDirNm & "\FkHb_ListFmtMst.xlsm" & ")"
 
                 ' Exit Try goes straight to Finally, which shows wkMsg.
                 Exit Try
@@ -315,13 +315,13 @@ Partial Public Class AuxClassificationForm
             ' The last saved file name is kept under XlsPath in the user ini. If it is missing,
             ' empty or cannot be split into path and drive, the temporary directory is offered
             ' instead.
-            If Com05.Com05_IniGet(SharedUtilities.gstrMyPgIniFullPath, Me.Name, "XlsPath", xlsPath) = 0 And xlsPath <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "XlsPath", xlsPath) = 0 And xlsPath <> "" Then
                 'エクセルパスフルパスをパスとドライブに分ける （戻り値0=正常終了/-1=異常終了）
                 If Com05.Com05_PathSeparate(xlsPath, outPath, outDrv) < 0 Then
-                    outPath = SharedUtilities.gstrMyTmpDirNm
+                    outPath = FK01.gstrMyTmpDirNm
                 End If
             Else
-                outPath = SharedUtilities.gstrMyTmpDirNm
+                outPath = FK01.gstrMyTmpDirNm
             End If
 
             dlgFileW.InitialDirectory = outPath
@@ -336,7 +336,7 @@ Partial Public Class AuxClassificationForm
             End If
 
             'ユーザIniファイルに書き込む
-            Com05.Com05_IniSet(SharedUtilities.gstrMyPgIniFullPath, Me.Name, "XlsPath", dlgFileW.FileName)
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "XlsPath", dlgFileW.FileName)
 
             'ユーザーが選択した名前を含むファイルがディレクトリに存在する場合（上書き）
             Try
@@ -394,7 +394,7 @@ Partial Public Class AuxClassificationForm
         Dim intErRow As Integer = -1         'エラーが発生した場所（行）
         Dim intErCol As Integer = -1         'エラーが発生した場所（列）
 
-        Dim typTksk As New MasterDefinitions.ClassificationRecord
+        Dim typTksk As New MstDef.gtypBnr
         Dim blnCheck As Boolean
         Dim blnUpdate As Boolean
 
@@ -533,7 +533,7 @@ Partial Public Class AuxClassificationForm
         Dim intErRow As Integer = -1         'エラーが発生した場所（行）
         Dim intErCol As Integer = -1         'エラーが発生した場所（列）
 
-        Dim typSksk As New MasterDefinitions.ClassificationRecord
+        Dim typSksk As New MstDef.gtypBnr
         Dim blnCheck As Boolean
         Dim blnUpdate As Boolean
 
@@ -653,7 +653,7 @@ Partial Public Class AuxClassificationForm
         Dim intErRow As Integer = -1         'エラーが発生した場所（行）
         Dim intErCol As Integer = -1         'エラーが発生した場所（列）
 
-        Dim typHinBnr As New MasterDefinitions.ClassificationRecord
+        Dim typHinBnr As New MstDef.gtypBnr
         Dim blnCheck As Boolean
         Dim blnUpdate As Boolean
 
@@ -666,11 +666,11 @@ Partial Public Class AuxClassificationForm
             ' wkNm only feeds the messages. It follows m_curTaisyo, and any value other than
             ' ItemBanner1 or ItemBanner2 gets the third label.
             If m_curTaisyo = enmTaisyo.ItemBanner1 Then
-                wkNm = SharedUtilities.gstrHIN_BNR1
+                wkNm = FK01.gstrHIN_BNR1
             ElseIf m_curTaisyo = enmTaisyo.ItemBanner2 Then
-                wkNm = SharedUtilities.gstrHIN_BNR2
+                wkNm = FK01.gstrHIN_BNR2
             Else
-                wkNm = SharedUtilities.gstrHIN_BNR3
+                wkNm = FK01.gstrHIN_BNR3
             End If
 
             For intRow = 0 To _sheet.RowCount - 2

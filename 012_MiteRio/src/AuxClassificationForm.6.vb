@@ -26,7 +26,7 @@ Partial Public Class AuxClassificationForm
 
         ' This receives the stored row when the lookup finds the code. The check itself only uses
         ' the return value.
-        Dim typSeibiBnrRow As New MasterDefinitions.ClassificationRecord
+        Dim typSeibiBnrRow As New MstDef.gtypBnr
         Dim blnAdd As Boolean
         Dim blnUpd As Boolean
 
@@ -191,7 +191,7 @@ Partial Public Class AuxClassificationForm
         Dim curRow As Integer = -1
         Dim curCol As Integer = -1
 
-        Dim typHaihenRow As New MasterDefinitions.ClassificationRecord
+        Dim typHaihenRow As New MstDef.gtypBnr
         Dim blnAdd As Boolean
         Dim blnUpd As Boolean
 
@@ -231,7 +231,7 @@ Partial Public Class AuxClassificationForm
                     Else
                         '   配達返却区分ｺｰﾄﾞが存在するかチェック
                         iRet = _deliveryLogic.GetOneHaihen(_sheet.Cells(i, m_cdCol).Text,
-                                                        CType(If(m_curTaisyo = enmTaisyo.Haitatu, 0, 1), FieldDefinitions.genmHaihenFl), typHaihenRow, strMsg)
+                                                        CType(If(m_curTaisyo = enmTaisyo.Haitatu, 0, 1), FKDef.genmHaihenFl), typHaihenRow, strMsg)
                         ' The existence test passes a kind flag: 0 when m_curTaisyo is Haitatu, 1
                         ' for any other target. The same code can therefore be judged free or
                         ' taken depending on which target is open.
@@ -329,7 +329,7 @@ Partial Public Class AuxClassificationForm
         Dim curRow As Integer = -1
         Dim curCol As Integer = -1
 
-        Dim typMitTekiRow As New MasterDefinitions.ClassificationRecord
+        Dim typMitTekiRow As New MstDef.gtypBnr
         Dim blnAdd As Boolean
         Dim blnUpd As Boolean
 
@@ -524,7 +524,7 @@ Partial Public Class AuxClassificationForm
         Dim curRow As Integer = -1
         Dim curCol As Integer = -1
 
-        Dim typTekiyou As New MasterDefinitions.ClassificationRecord
+        Dim typTekiyou As New MstDef.gtypBnr
         Dim blnAdd As Boolean
         Dim blnUpd As Boolean
 
@@ -660,7 +660,7 @@ Partial Public Class AuxClassificationForm
         Dim curRow As Integer = -1
         Dim curCol As Integer = -1
 
-        Dim typTaniRow As New MasterDefinitions.ClassificationRecord
+        Dim typTaniRow As New MstDef.gtypBnr
         Dim blnAdd As Boolean
         Dim blnUpd As Boolean
 
@@ -793,7 +793,7 @@ Partial Public Class AuxClassificationForm
         Dim curRow As Integer = -1
         Dim curCol As Integer = -1
 
-        Dim typKeisyo As New MasterDefinitions.ClassificationRecord
+        Dim typKeisyo As New MstDef.gtypBnr
         Dim blnAdd As Boolean
         Dim blnUpd As Boolean
 

@@ -54,7 +54,7 @@ Partial Public Class AuxClassificationForm
                         ' already registered and is reported as an error. A negative result ends
                         ' the check with -255 and no message from this method. Any other value
                         ' lets the row go on to the duplicate check.
-                        intSts = ContactSearch.FK02_Search_Gotantou(strTokCd, strGotanCd, False, ContactSearch.UsageFilter.SiyoAll)
+                        intSts = FK02_Search_Gotantou(strTokCd, strGotanCd, False, FK02.FK02Siyokbn.SiyoAll)
                         If intSts < 0 Then
                             Exit Try
                         End If
@@ -130,8 +130,8 @@ Partial Public Class AuxClassificationForm
     Private Function KousinTokskBnr() As Integer
         Dim strErrMsg As String = ""
         Dim i As Integer
-        Dim lstBnr As New List(Of MasterDefinitions.ClassificationRecord)
-        Dim typBnr As MasterDefinitions.ClassificationRecord = Nothing
+        Dim lstBnr As New List(Of MstDef.gtypBnr)
+        Dim typBnr As MstDef.gtypBnr = Nothing
         Dim intRet As Integer = -255
 
         Try
@@ -146,21 +146,21 @@ Partial Public Class AuxClassificationForm
                 ' The delete flag wins over the change flag.
                 If _sheet.Cells(i, m_trkCol).Text = "" Then
                     If Not CBool(_sheet.Cells(i, m_delCol).Value) Then
-                        typBnr.KousinSiji = MasterDefinitions.defKousin.Add
+                        typBnr.KousinSiji = MstDef.defKousin.Add
                     End If
                 ElseIf CBool(_sheet.Cells(i, m_delCol).Value) Then
-                    typBnr.KousinSiji = MasterDefinitions.defKousin.Del
+                    typBnr.KousinSiji = MstDef.defKousin.Del
                 ElseIf CInt(_sheet.Cells(i, m_chgCol).Value) = 1 Then
-                    typBnr.KousinSiji = MasterDefinitions.defKousin.Upd
+                    typBnr.KousinSiji = MstDef.defKousin.Upd
                 End If
                 If typBnr.KousinSiji <> 0 Then
                     typBnr.CD = _sheet.Cells(i, 2).Text
                     ' A delete carries only the code. Name, input user and CNTER are filled for
                     ' add and update only.
-                    If typBnr.KousinSiji = MasterDefinitions.defKousin.Add Or typBnr.KousinSiji = MasterDefinitions.defKousin.Upd Then
+                    If typBnr.KousinSiji = MstDef.defKousin.Add Or typBnr.KousinSiji = MstDef.defKousin.Upd Then
                         typBnr.NM = _sheet.Cells(i, 3).Text
                         typBnr.MNT_YMD = ""
-                        typBnr.INPMAN = SharedUtilities.gstrInpMan
+                        typBnr.INPMAN = FK01.gstrInpMan
                         typBnr.CNTER = CInt(_sheet.Cells(i, 7).Value)
                     End If
                     lstBnr.Add(typBnr)
@@ -194,10 +194,10 @@ Partial Public Class AuxClassificationForm
     ''' Writes all records in one transaction on the customer classification connection. Returns 0
     ''' on success or empty input, -255 otherwise with the reason in PO_ErrMsg.
     ''' </summary>
-    Private Function WriteList_TokskBnr(ByRef PI_WriteData As List(Of MasterDefinitions.ClassificationRecord), ByRef PO_ErrMsg As String) As Integer
+    Private Function WriteList_TokskBnr(ByRef PI_WriteData As List(Of MstDef.gtypBnr), ByRef PO_ErrMsg As String) As Integer
         Dim blnTrans As Boolean = False
         Dim i, intSts As Integer
-        Dim typBnr As MasterDefinitions.ClassificationRecord
+        Dim typBnr As MstDef.gtypBnr
         Dim intRet As Integer = -255
 
         Try
@@ -225,22 +225,22 @@ Partial Public Class AuxClassificationForm
             For i = 0 To PI_WriteData.Count - 1
                 typBnr = PI_WriteData(i)
                 Select Case typBnr.KousinSiji
-                    Case MasterDefinitions.defKousin.Del
+                    Case MstDef.defKousin.Del
                         ' Each log line is written before its delete, insert or update call, so an
                         ' entry is written even for the row whose write then fails.
-                        SharedUtilities.FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & typBnr.CD)
+                        FK01.FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & typBnr.CD)
                         intSts = _customerCategoryService.FncDelete(typBnr.CD, False, PO_ErrMsg)
                         If intSts <> 0 Then
                             Exit Try
                         End If
-                    Case MasterDefinitions.defKousin.Add
-                        SharedUtilities.FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & typBnr.CD)
+                    Case MstDef.defKousin.Add
+                        FK01.FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & typBnr.CD)
                         intSts = _customerCategoryService.FncInsert(typBnr, False, PO_ErrMsg)
                         If intSts <> 0 Then
                             Exit Try
                         End If
-                    Case MasterDefinitions.defKousin.Upd
-                        SharedUtilities.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & typBnr.CD)
+                    Case MstDef.defKousin.Upd
+                        FK01.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & typBnr.CD)
                         intSts = _customerCategoryService.FncUpdate(typBnr, False, PO_ErrMsg)
                         If intSts <> 0 Then
                             Exit Try
@@ -277,8 +277,8 @@ Partial Public Class AuxClassificationForm
     Private Function KousinSirskBnr() As Integer
         Dim strErrMsg As String = ""
         Dim i As Integer
-        Dim lstBnr As New List(Of MasterDefinitions.ClassificationRecord)
-        Dim typBnr As MasterDefinitions.ClassificationRecord = Nothing
+        Dim lstBnr As New List(Of MstDef.gtypBnr)
+        Dim typBnr As MstDef.gtypBnr = Nothing
         Dim intRet As Integer = -255
 
         Try
@@ -286,19 +286,19 @@ Partial Public Class AuxClassificationForm
                 typBnr.Initialize()
                 If _sheet.Cells(i, m_trkCol).Text = "" Then
                     If Not CBool(_sheet.Cells(i, m_delCol).Value) Then
-                        typBnr.KousinSiji = MasterDefinitions.defKousin.Add
+                        typBnr.KousinSiji = MstDef.defKousin.Add
                     End If
                 ElseIf CBool(_sheet.Cells(i, m_delCol).Value) Then
-                    typBnr.KousinSiji = MasterDefinitions.defKousin.Del
+                    typBnr.KousinSiji = MstDef.defKousin.Del
                 ElseIf CInt(_sheet.Cells(i, m_chgCol).Value) = 1 Then
-                    typBnr.KousinSiji = MasterDefinitions.defKousin.Upd
+                    typBnr.KousinSiji = MstDef.defKousin.Upd
                 End If
                 If typBnr.KousinSiji <> 0 Then
                     typBnr.CD = _sheet.Cells(i, 2).Text
-                    If typBnr.KousinSiji = MasterDefinitions.defKousin.Add Or typBnr.KousinSiji = MasterDefinitions.defKousin.Upd Then
+                    If typBnr.KousinSiji = MstDef.defKousin.Add Or typBnr.KousinSiji = MstDef.defKousin.Upd Then
                         typBnr.NM = _sheet.Cells(i, 3).Text
                         typBnr.MNT_YMD = ""
-                        typBnr.INPMAN = SharedUtilities.gstrInpMan
+                        typBnr.INPMAN = FK01.gstrInpMan
                         typBnr.CNTER = CInt(_sheet.Cells(i, 7).Value)
                     End If
                     lstBnr.Add(typBnr)
@@ -329,10 +329,10 @@ Partial Public Class AuxClassificationForm
     ''' Writes all records in one transaction on the contact classification connection. Returns 0 on
     ''' success or empty input, -255 otherwise with the reason in PO_ErrMsg.
     ''' </summary>
-    Private Function WriteList_SirskBnr(ByRef PI_WriteData As List(Of MasterDefinitions.ClassificationRecord), ByRef PO_ErrMsg As String) As Integer
+    Private Function WriteList_SirskBnr(ByRef PI_WriteData As List(Of MstDef.gtypBnr), ByRef PO_ErrMsg As String) As Integer
         Dim blnTrans As Boolean = False
         Dim i, intSts As Integer
-        Dim typBnr As MasterDefinitions.ClassificationRecord
+        Dim typBnr As MstDef.gtypBnr
         Dim intRet As Integer = -255
 
         Try
@@ -355,20 +355,20 @@ Partial Public Class AuxClassificationForm
             For i = 0 To PI_WriteData.Count - 1
                 typBnr = PI_WriteData(i)
                 Select Case typBnr.KousinSiji
-                    Case MasterDefinitions.defKousin.Del
-                        SharedUtilities.FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & typBnr.CD)
+                    Case MstDef.defKousin.Del
+                        FK01.FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & typBnr.CD)
                         intSts = _contactClassDataAccess.FncDelete(typBnr.CD, False, PO_ErrMsg)
                         If intSts <> 0 Then
                             Exit Try
                         End If
-                    Case MasterDefinitions.defKousin.Add
-                        SharedUtilities.FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & typBnr.CD)
+                    Case MstDef.defKousin.Add
+                        FK01.FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & typBnr.CD)
                         intSts = _contactClassDataAccess.FncInsert(typBnr, False, PO_ErrMsg)
                         If intSts <> 0 Then
                             Exit Try
                         End If
-                    Case MasterDefinitions.defKousin.Upd
-                        SharedUtilities.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & typBnr.CD)
+                    Case MstDef.defKousin.Upd
+                        FK01.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & typBnr.CD)
                         intSts = _contactClassDataAccess.FncUpdate(typBnr, False, PO_ErrMsg)
                         If intSts <> 0 Then
                             Exit Try
@@ -403,8 +403,8 @@ Partial Public Class AuxClassificationForm
     Private Function KousinHinBnr(ByVal PI_Kbn As String) As Integer
         Dim strErrMsg As String = ""
         Dim i As Integer
-        Dim lstBnr As New List(Of MasterDefinitions.ClassificationRecord)
-        Dim typBnr As MasterDefinitions.ClassificationRecord = Nothing
+        Dim lstBnr As New List(Of MstDef.gtypBnr)
+        Dim typBnr As MstDef.gtypBnr = Nothing
         Dim intRet As Integer = -255
 
         Try
@@ -412,21 +412,21 @@ Partial Public Class AuxClassificationForm
                 typBnr.Initialize()
                 If _sheet.Cells(i, m_trkCol).Text = "" Then
                     If Not CBool(_sheet.Cells(i, m_delCol).Value) Then
-                        typBnr.KousinSiji = MasterDefinitions.defKousin.Add
+                        typBnr.KousinSiji = MstDef.defKousin.Add
                     End If
                 ElseIf CBool(_sheet.Cells(i, m_delCol).Value) Then
-                    typBnr.KousinSiji = MasterDefinitions.defKousin.Del
+                    typBnr.KousinSiji = MstDef.defKousin.Del
                 ElseIf CInt(_sheet.Cells(i, m_chgCol).Value) = 1 Then
-                    typBnr.KousinSiji = MasterDefinitions.defKousin.Upd
+                    typBnr.KousinSiji = MstDef.defKousin.Upd
                 End If
                 If typBnr.KousinSiji <> 0 Then
                     ' KBN is set for every action, deletes included.
                     typBnr.KBN = PI_Kbn
                     typBnr.CD = _sheet.Cells(i, 2).Text
-                    If typBnr.KousinSiji = MasterDefinitions.defKousin.Add Or typBnr.KousinSiji = MasterDefinitions.defKousin.Upd Then
+                    If typBnr.KousinSiji = MstDef.defKousin.Add Or typBnr.KousinSiji = MstDef.defKousin.Upd Then
                         typBnr.NM = _sheet.Cells(i, 3).Text
                         typBnr.MNT_YMD = ""
-                        typBnr.INPMAN = SharedUtilities.gstrInpMan
+                        typBnr.INPMAN = FK01.gstrInpMan
                         typBnr.CNTER = CInt(_sheet.Cells(i, 7).Value)
                     End If
                     lstBnr.Add(typBnr)
@@ -457,10 +457,10 @@ Partial Public Class AuxClassificationForm
     ''' Writes all records in one transaction on the item classification connection, keyed also by
     ''' PI_Kbn and the two text box codes. Returns 0 or -255.
     ''' </summary>
-    Private Function WriteList_HinBnr(ByVal PI_Kbn As String, ByRef PI_WriteData As List(Of MasterDefinitions.ClassificationRecord), ByRef PO_ErrMsg As String) As Integer
+    Private Function WriteList_HinBnr(ByVal PI_Kbn As String, ByRef PI_WriteData As List(Of MstDef.gtypBnr), ByRef PO_ErrMsg As String) As Integer
         Dim blnTrans As Boolean = False
         Dim i, intSts As Integer
-        Dim typBnr As MasterDefinitions.ClassificationRecord
+        Dim typBnr As MstDef.gtypBnr
         Dim intRet As Integer = -255
 
         Try
@@ -483,8 +483,8 @@ Partial Public Class AuxClassificationForm
             For i = 0 To PI_WriteData.Count - 1
                 typBnr = PI_WriteData(i)
                 Select Case typBnr.KousinSiji
-                    Case MasterDefinitions.defKousin.Del
-                        SharedUtilities.FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & typBnr.CD & ", 品分類１コード：" & Trim(txtHinBnrCd1.Text) & ", 品分類２コード：" & Trim(txtHinBnrCd2.Text))
+                    Case MstDef.defKousin.Del
+                        FK01.FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & typBnr.CD & ", 品分類１コード：" & Trim(txtHinBnrCd1.Text) & ", 品分類２コード：" & Trim(txtHinBnrCd2.Text))
                         ' The two classification codes are read from the text boxes at save time
                         ' and passed on every delete, insert and update, so they must still hold
                         ' the codes the grid rows belong to when saving.
@@ -492,14 +492,14 @@ Partial Public Class AuxClassificationForm
                         If intSts <> 0 Then
                             Exit Try
                         End If
-                    Case MasterDefinitions.defKousin.Add
-                        SharedUtilities.FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & typBnr.CD & ", 品分類１コード：" & Trim(txtHinBnrCd1.Text) & ", 品分類２コード：" & Trim(txtHinBnrCd2.Text))
+                    Case MstDef.defKousin.Add
+                        FK01.FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & typBnr.CD & ", 品分類１コード：" & Trim(txtHinBnrCd1.Text) & ", 品分類２コード：" & Trim(txtHinBnrCd2.Text))
                         intSts = _itemBannerLogic.FncInsert(typBnr, Trim(txtHinBnrCd1.Text), Trim(txtHinBnrCd2.Text), False, PO_ErrMsg)
                         If intSts <> 0 Then
                             Exit Try
                         End If
-                    Case MasterDefinitions.defKousin.Upd
-                        SharedUtilities.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & typBnr.CD & ", 品分類１コード：" & Trim(txtHinBnrCd1.Text) & ", 品分類２コード：" & Trim(txtHinBnrCd2.Text))
+                    Case MstDef.defKousin.Upd
+                        FK01.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & typBnr.CD & ", 品分類１コード：" & Trim(txtHinBnrCd1.Text) & ", 品分類２コード：" & Trim(txtHinBnrCd2.Text))
                         intSts = _itemBannerLogic.FncUpdate(typBnr, Trim(txtHinBnrCd1.Text), Trim(txtHinBnrCd2.Text), False, PO_ErrMsg)
                         If intSts <> 0 Then
                             Exit Try
@@ -534,8 +534,8 @@ Partial Public Class AuxClassificationForm
     Private Function KousinSeibiBnr() As Integer
         Dim strErrMsg As String = ""
         Dim i As Integer
-        Dim lstBnr As New List(Of MasterDefinitions.ClassificationRecord)
-        Dim typBnr As MasterDefinitions.ClassificationRecord = Nothing
+        Dim lstBnr As New List(Of MstDef.gtypBnr)
+        Dim typBnr As MstDef.gtypBnr = Nothing
         Dim intRet As Integer = -255
 
         Try
@@ -543,19 +543,19 @@ Partial Public Class AuxClassificationForm
                 typBnr.Initialize()
                 If _sheet.Cells(i, m_trkCol).Text = "" Then
                     If Not CBool(_sheet.Cells(i, m_delCol).Value) Then
-                        typBnr.KousinSiji = MasterDefinitions.defKousin.Add
+                        typBnr.KousinSiji = MstDef.defKousin.Add
                     End If
                 ElseIf CBool(_sheet.Cells(i, m_delCol).Value) Then
-                    typBnr.KousinSiji = MasterDefinitions.defKousin.Del
+                    typBnr.KousinSiji = MstDef.defKousin.Del
                 ElseIf CInt(_sheet.Cells(i, m_chgCol).Value) = 1 Then
-                    typBnr.KousinSiji = MasterDefinitions.defKousin.Upd
+                    typBnr.KousinSiji = MstDef.defKousin.Upd
                 End If
                 If typBnr.KousinSiji <> 0 Then
                     typBnr.CD = _sheet.Cells(i, 2).Text
-                    If typBnr.KousinSiji = MasterDefinitions.defKousin.Add Or typBnr.KousinSiji = MasterDefinitions.defKousin.Upd Then
+                    If typBnr.KousinSiji = MstDef.defKousin.Add Or typBnr.KousinSiji = MstDef.defKousin.Upd Then
                         typBnr.NM = _sheet.Cells(i, 3).Text
                         typBnr.MNT_YMD = ""
-                        typBnr.INPMAN = SharedUtilities.gstrInpMan
+                        typBnr.INPMAN = FK01.gstrInpMan
                         typBnr.CNTER = CInt(_sheet.Cells(i, 7).Value)
                     End If
                     lstBnr.Add(typBnr)
@@ -586,10 +586,10 @@ Partial Public Class AuxClassificationForm
     ''' Writes all records in one transaction on the process classification connection. Returns 0 on
     ''' success or empty input, -255 otherwise with the reason in PO_ErrMsg.
     ''' </summary>
-    Private Function WriteList_SeibiBnr(ByRef PI_WriteData As List(Of MasterDefinitions.ClassificationRecord), ByRef PO_ErrMsg As String) As Integer
+    Private Function WriteList_SeibiBnr(ByRef PI_WriteData As List(Of MstDef.gtypBnr), ByRef PO_ErrMsg As String) As Integer
         Dim blnTrans As Boolean = False
         Dim i, intSts As Integer
-        Dim typBnr As MasterDefinitions.ClassificationRecord
+        Dim typBnr As MstDef.gtypBnr
         Dim intRet As Integer = -255
 
         Try
@@ -612,20 +612,20 @@ Partial Public Class AuxClassificationForm
             For i = 0 To PI_WriteData.Count - 1
                 typBnr = PI_WriteData(i)
                 Select Case typBnr.KousinSiji
-                    Case MasterDefinitions.defKousin.Del
-                        SharedUtilities.FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & typBnr.CD)
+                    Case MstDef.defKousin.Del
+                        FK01.FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & typBnr.CD)
                         intSts = m_clsSeibiBnr.FncDelete(typBnr.CD, False, PO_ErrMsg)
                         If intSts <> 0 Then
                             Exit Try
                         End If
-                    Case MasterDefinitions.defKousin.Add
-                        SharedUtilities.FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & typBnr.CD)
+                    Case MstDef.defKousin.Add
+                        FK01.FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & typBnr.CD)
                         intSts = m_clsSeibiBnr.FncInsert(typBnr, False, PO_ErrMsg)
                         If intSts <> 0 Then
                             Exit Try
                         End If
-                    Case MasterDefinitions.defKousin.Upd
-                        SharedUtilities.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & typBnr.CD)
+                    Case MstDef.defKousin.Upd
+                        FK01.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & typBnr.CD)
                         intSts = m_clsSeibiBnr.FncUpdate(typBnr, False, PO_ErrMsg)
                         If intSts <> 0 Then
                             Exit Try

@@ -24,19 +24,19 @@ Partial Public Class AuxClassificationForm
         ' failure; the error text is shown to the user here, not passed back.
         Dim aIntRow As Integer                              'ループカウンタ
         Dim strErrMsg As String = ""                        'エラーメッセージ
-        Dim udtWriteData As MasterDefinitions.ClassificationRecord                  '書き込みデータ
-        Dim ColWriteData As New List(Of MasterDefinitions.ClassificationRecord)     '書き込みデータ
+        Dim udtWriteData As MstDef.gtypBnr                  '書き込みデータ
+        Dim ColWriteData As New List(Of MstDef.gtypBnr)     '書き込みデータ
         Dim intRtn As Integer                               '関数戻り地
         '   変数初期化
         KousinHaihenKbn = -255
         ' One record instance is reused for every row and reset with Initialize before each one.
-        udtWriteData = New MasterDefinitions.ClassificationRecord()
+        udtWriteData = New MstDef.gtypBnr()
 
         Try
             ' Reads every row of _sheet, the last one included; the MitTekiyo, Tekiyou and Tani
             ' versions stop one row earlier.
             For aIntRow = 0 To _sheet.RowCount - 1
-                ' A row whose KousinSiji is still None after the checks below is not written.
+                ' A row whose KousinSiji is still Skip after the checks below is not written.
                 udtWriteData.Initialize()
                 '   ---更新指示の判断---
                 If _sheet.Cells(aIntRow, m_trkCol).Text = "" Then
@@ -46,43 +46,43 @@ Partial Public Class AuxClassificationForm
                         ' delete; such a new, ticked row is dropped, since the master has nothing
                         ' to remove. CBool turns an empty delete cell into False, so an unticked
                         ' or blank box counts as not deleted.
-                        udtWriteData.KousinSiji = MasterDefinitions.defKousin.Add
+                        udtWriteData.KousinSiji = MstDef.defKousin.Add
                     End If
                 Else
                     '   マスタに登録済
                     If CBool(_sheet.Cells(aIntRow, m_delCol).Value) = True Then
                         ' Delete wins over change: a registered row that was both edited and
                         ' ticked is deleted, not updated.
-                        udtWriteData.KousinSiji = MasterDefinitions.defKousin.Del
+                        udtWriteData.KousinSiji = MstDef.defKousin.Del
                     Else
                         ' Any change value other than 1 leaves a registered row untouched,
                         ' including an empty cell, which CInt turns into 0.
                         If CInt(_sheet.Cells(aIntRow, m_chgCol).Value) = 1 Then
-                            udtWriteData.KousinSiji = MasterDefinitions.defKousin.Upd
+                            udtWriteData.KousinSiji = MstDef.defKousin.Upd
                         End If
                     End If
                 End If
 
                 '   ---更新指示の値代入---
-                If udtWriteData.KousinSiji <> MasterDefinitions.defKousin.None Then
+                If udtWriteData.KousinSiji <> MstDef.defKousin.Skip Then
                     ' Column 2 holds the code that identifies the row for every action.
                     udtWriteData.CD = _sheet.Cells(aIntRow, 2).Text
 
                     ' Name, flag, user and counter are filled only for Add and Upd; a Del record
                     ' gets nothing from the grid beyond the code.
-                    If udtWriteData.KousinSiji = MasterDefinitions.defKousin.Add Or udtWriteData.KousinSiji = MasterDefinitions.defKousin.Upd Then
+                    If udtWriteData.KousinSiji = MstDef.defKousin.Add Or udtWriteData.KousinSiji = MstDef.defKousin.Upd Then
                         udtWriteData.NM = _sheet.Cells(aIntRow, 3).Text
 
                         ' Only Haitatu and ReturnType set HAIHEN_FL; for any other m_curTaisyo it
                         ' keeps the value Initialize left.
                         Select Case m_curTaisyo
                             Case enmTaisyo.Haitatu
-                                udtWriteData.HAIHEN_FL = FieldDefinitions.genmHaihenFl.UriHaitatu
+                                udtWriteData.HAIHEN_FL = FKDef.genmHaihenFl.UriHaitatu
                             Case enmTaisyo.ReturnType
-                                udtWriteData.HAIHEN_FL = FieldDefinitions.genmHaihenFl.UriHenkyaku
+                                udtWriteData.HAIHEN_FL = FKDef.genmHaihenFl.UriHenkyaku
                         End Select
                         udtWriteData.MNT_YMD = ""
-                        udtWriteData.INPMAN = SharedUtilities.gstrInpMan
+                        udtWriteData.INPMAN = FK01.gstrInpMan
                         ' CInt turns an empty cell into 0 and throws on non-numeric text; that
                         ' throw lands in the Catch below before the write step is reached, so
                         ' nothing from the grid is written.
@@ -130,7 +130,7 @@ Partial Public Class AuxClassificationForm
     ''' </returns>
     ''' <remarks></remarks>
     Private Function WriteList_HaihenKbn( _
-                                    ByRef PI_WriteData As List(Of MasterDefinitions.ClassificationRecord), _
+                                    ByRef PI_WriteData As List(Of MstDef.gtypBnr), _
                                     ByRef PO_ErrMsg As String _
                                     ) As Integer
         ' True only between a successful BeginTrans and Commit; Finally rolls back only while it
@@ -138,7 +138,7 @@ Partial Public Class AuxClassificationForm
         Dim blnDBBegin As Boolean                           'トランザクション区分
         Dim aIntRow As Integer                              '処理対象行
         Dim intRtn As Integer                               '関数戻り値
-        Dim aUDTWriteData As MasterDefinitions.ClassificationRecord                 '書き込みデータ
+        Dim aUDTWriteData As MstDef.gtypBnr                 '書き込みデータ
         '   -----------------------------------------
         '   初期処理
         '   -----------------------------------------
@@ -173,24 +173,24 @@ Partial Public Class AuxClassificationForm
             For aIntRow = 0 To PI_WriteData.Count - 1
                 aUDTWriteData = PI_WriteData.Item(aIntRow)
                 Select Case aUDTWriteData.KousinSiji
-                    Case MasterDefinitions.defKousin.Del
+                    Case MstDef.defKousin.Del
                         ' The operation log line is written before the delete is tried, so it is
                         ' written whether or not the call then succeeds.
-                        SharedUtilities.FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & aUDTWriteData.CD)
+                        FK01.FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & aUDTWriteData.CD)
                         ' A nonzero result leaves the return value at -255, and Finally then rolls
                         ' back every record already written in this batch, not just this one.
                         intRtn = _deliveryLogic.FncDelete(aUDTWriteData.CD, aUDTWriteData.HAIHEN_FL, False, PO_ErrMsg)
                         If intRtn <> 0 Then
                             Exit Function
                         End If
-                    Case MasterDefinitions.defKousin.Add
-                        SharedUtilities.FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & aUDTWriteData.CD)
+                    Case MstDef.defKousin.Add
+                        FK01.FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & aUDTWriteData.CD)
                         intRtn = _deliveryLogic.FncInsert(aUDTWriteData, False, PO_ErrMsg)
                         If intRtn <> 0 Then
                             Exit Function
                         End If
-                    Case MasterDefinitions.defKousin.Upd
-                        SharedUtilities.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & aUDTWriteData.CD)
+                    Case MstDef.defKousin.Upd
+                        FK01.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & aUDTWriteData.CD)
                         intRtn = _deliveryLogic.FncUpdate(aUDTWriteData, False, PO_ErrMsg)
                         If intRtn <> 0 Then
                             Exit Function
@@ -235,12 +235,12 @@ Partial Public Class AuxClassificationForm
         ' sheet of spdMaster, never sets HAIHEN_FL and skips the last row.
         Dim aIntRow As Integer                              'ループカウンタ
         Dim strErrMsg As String = ""                        'エラーメッセージ
-        Dim udtWriteData As MasterDefinitions.ClassificationRecord                  '書き込みデータ
-        Dim ColWriteData As New List(Of MasterDefinitions.ClassificationRecord)     '書き込みデータ
+        Dim udtWriteData As MstDef.gtypBnr                  '書き込みデータ
+        Dim ColWriteData As New List(Of MstDef.gtypBnr)     '書き込みデータ
         Dim intRtn As Integer                               '関数戻り地
         '   変数初期化
         KousinMitTekiyo = -255
-        udtWriteData = New MasterDefinitions.ClassificationRecord()
+        udtWriteData = New MstDef.gtypBnr()
 
         Try
             With spdMaster.ActiveSheet
@@ -253,27 +253,27 @@ Partial Public Class AuxClassificationForm
                     If .Cells(aIntRow, m_trkCol).Text = "" Then
                         '   マスタに未登録
                         If CBool(.Cells(aIntRow, m_delCol).Value) = False Then
-                            udtWriteData.KousinSiji = MasterDefinitions.defKousin.Add
+                            udtWriteData.KousinSiji = MstDef.defKousin.Add
                         End If
                     Else
                         '   マスタに登録済
                         If CBool(.Cells(aIntRow, m_delCol).Value) = True Then
-                            udtWriteData.KousinSiji = MasterDefinitions.defKousin.Del
+                            udtWriteData.KousinSiji = MstDef.defKousin.Del
                         Else
                             If CInt(.Cells(aIntRow, m_chgCol).Value) = 1 Then
-                                udtWriteData.KousinSiji = MasterDefinitions.defKousin.Upd
+                                udtWriteData.KousinSiji = MstDef.defKousin.Upd
                             End If
                         End If
                     End If
 
                     '   ---更新指示の値代入---
-                    If udtWriteData.KousinSiji <> MasterDefinitions.defKousin.None Then
+                    If udtWriteData.KousinSiji <> MstDef.defKousin.Skip Then
                         udtWriteData.CD = .Cells(aIntRow, 2).Text
 
-                        If udtWriteData.KousinSiji = MasterDefinitions.defKousin.Add Or udtWriteData.KousinSiji = MasterDefinitions.defKousin.Upd Then
+                        If udtWriteData.KousinSiji = MstDef.defKousin.Add Or udtWriteData.KousinSiji = MstDef.defKousin.Upd Then
                             udtWriteData.NM = .Cells(aIntRow, 3).Text
                             udtWriteData.MNT_YMD = ""
-                            udtWriteData.INPMAN = SharedUtilities.gstrInpMan
+                            udtWriteData.INPMAN = FK01.gstrInpMan
                             ' Same counter rule as column 7 elsewhere: empty gives 0, non-numeric
                             ' text throws before anything is written.
                             udtWriteData.CNTER = CInt(.Cells(aIntRow, 7).Value)
@@ -311,7 +311,7 @@ Partial Public Class AuxClassificationForm
     ''' </returns>
     ''' <remarks></remarks>
     Private Function MitTekiyoWriteList(
-                                    ByRef PI_WriteData As List(Of MasterDefinitions.ClassificationRecord), _
+                                    ByRef PI_WriteData As List(Of MstDef.gtypBnr), _
                                     ByRef PO_ErrMsg As String _
                                     ) As Integer
         ' Same transaction rules as WriteList_HaihenKbn, through m_clsMiTeki; a delete is by code
@@ -319,7 +319,7 @@ Partial Public Class AuxClassificationForm
         Dim blnDBBegin As Boolean                           'トランザクション区分
         Dim aIntRow As Integer                              '処理対象行
         Dim intRtn As Integer                               '関数戻り値
-        Dim aUDTWriteData As MasterDefinitions.ClassificationRecord                 '書き込みデータ
+        Dim aUDTWriteData As MstDef.gtypBnr                 '書き込みデータ
 
         '   -----------------------------------------
         '   初期処理
@@ -350,21 +350,21 @@ Partial Public Class AuxClassificationForm
             For aIntRow = 0 To PI_WriteData.Count - 1
                 aUDTWriteData = PI_WriteData.Item(aIntRow)
                 Select Case aUDTWriteData.KousinSiji
-                    Case MasterDefinitions.defKousin.Del
-                        SharedUtilities.FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & aUDTWriteData.CD)
+                    Case MstDef.defKousin.Del
+                        FK01.FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & aUDTWriteData.CD)
                         ' A nonzero result leaves -255, and Finally rolls back the whole batch.
                         intRtn = m_clsMiTeki.FncDelete(aUDTWriteData.CD, False, PO_ErrMsg)
                         If intRtn <> 0 Then
                             Exit Function
                         End If
-                    Case MasterDefinitions.defKousin.Add
-                        SharedUtilities.FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & aUDTWriteData.CD)
+                    Case MstDef.defKousin.Add
+                        FK01.FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & aUDTWriteData.CD)
                         intRtn = m_clsMiTeki.FncInsert(aUDTWriteData, False, PO_ErrMsg)
                         If intRtn <> 0 Then
                             Exit Function
                         End If
-                    Case MasterDefinitions.defKousin.Upd
-                        SharedUtilities.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & aUDTWriteData.CD)
+                    Case MstDef.defKousin.Upd
+                        FK01.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & aUDTWriteData.CD)
                         intRtn = m_clsMiTeki.FncUpdate(aUDTWriteData, False, PO_ErrMsg)
                         If intRtn <> 0 Then
                             Exit Function
@@ -417,11 +417,11 @@ Partial Public Class AuxClassificationForm
                     udtWriteData.Initialize()
                     '   ---更新指示の判断---
                     If CInt(.Cells(aIntRow, m_chgCol).Value) = 1 Then
-                        udtWriteData.KousinSiji = MasterDefinitions.defKousin.Upd
+                        udtWriteData.KousinSiji = MstDef.defKousin.Upd
                     End If
 
                     '   ---更新指示の値代入---
-                    If udtWriteData.KousinSiji <> MasterDefinitions.defKousin.None Then
+                    If udtWriteData.KousinSiji <> MstDef.defKousin.Skip Then
                         ' CInt on the cell text throws on an empty or non-numeric number and
                         ' aborts the save before anything is written.
                         udtWriteData.CategoryNo = CInt(.Cells(aIntRow, 2).Text)
@@ -434,7 +434,7 @@ Partial Public Class AuxClassificationForm
                             udtWriteData.RENT_SYUKEI_FL = 0
                         End If
                         udtWriteData.UpdatedDate = ""
-                        udtWriteData.INPMAN = SharedUtilities.gstrInpMan
+                        udtWriteData.INPMAN = FK01.gstrInpMan
                         ' The counter comes from column 8 on this sheet, not column 7 as in the
                         ' other masters.
                         udtWriteData.CNTER = CInt(.Cells(aIntRow, 8).Value)
@@ -511,9 +511,9 @@ Partial Public Class AuxClassificationForm
             For aIntRow = 0 To PI_WriteData.Count - 1
                 aUDTWriteData = PI_WriteData.Item(aIntRow)
                 Select Case aUDTWriteData.KousinSiji
-                    Case MasterDefinitions.defKousin.Upd
+                    Case MstDef.defKousin.Upd
                         ' The log uses CategoryNo as the code.
-                        SharedUtilities.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & aUDTWriteData.CategoryNo)
+                        FK01.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & aUDTWriteData.CategoryNo)
                         intRtn = _billingDetailLogic.FncUpdate(aUDTWriteData, False, PO_ErrMsg)
                         If intRtn <> 0 Then
                             Exit Function
@@ -551,12 +551,12 @@ Partial Public Class AuxClassificationForm
         ' Same flow as KousinMitTekiyo, for the remark master through _remarkService.
         Dim aIntRow As Integer                              'ループカウンタ
         Dim strErrMsg As String = ""                        'エラーメッセージ
-        Dim udtWriteData As MasterDefinitions.ClassificationRecord                  '書き込みデータ
-        Dim ColWriteData As New List(Of MasterDefinitions.ClassificationRecord)     '書き込みデータ
+        Dim udtWriteData As MstDef.gtypBnr                  '書き込みデータ
+        Dim ColWriteData As New List(Of MstDef.gtypBnr)     '書き込みデータ
         Dim intRtn As Integer                               '関数戻り地
         '   変数初期化
         KousinTekiyou = -255
-        udtWriteData = New MasterDefinitions.ClassificationRecord()
+        udtWriteData = New MstDef.gtypBnr()
 
         Try
             With spdMaster.ActiveSheet
@@ -567,27 +567,27 @@ Partial Public Class AuxClassificationForm
                     If .Cells(aIntRow, m_trkCol).Text = "" Then
                         '   マスタに未登録
                         If CBool(.Cells(aIntRow, m_delCol).Value) = False Then
-                            udtWriteData.KousinSiji = MasterDefinitions.defKousin.Add
+                            udtWriteData.KousinSiji = MstDef.defKousin.Add
                         End If
                     Else
                         '   マスタに登録済
                         If CBool(.Cells(aIntRow, m_delCol).Value) = True Then
-                            udtWriteData.KousinSiji = MasterDefinitions.defKousin.Del
+                            udtWriteData.KousinSiji = MstDef.defKousin.Del
                         Else
                             If CInt(.Cells(aIntRow, m_chgCol).Value) = 1 Then
-                                udtWriteData.KousinSiji = MasterDefinitions.defKousin.Upd
+                                udtWriteData.KousinSiji = MstDef.defKousin.Upd
                             End If
                         End If
                     End If
 
                     '   ---更新指示の値代入---
-                    If udtWriteData.KousinSiji <> MasterDefinitions.defKousin.None Then
+                    If udtWriteData.KousinSiji <> MstDef.defKousin.Skip Then
                         udtWriteData.CD = .Cells(aIntRow, 2).Text
 
-                        If udtWriteData.KousinSiji = MasterDefinitions.defKousin.Add Or udtWriteData.KousinSiji = MasterDefinitions.defKousin.Upd Then
+                        If udtWriteData.KousinSiji = MstDef.defKousin.Add Or udtWriteData.KousinSiji = MstDef.defKousin.Upd Then
                             udtWriteData.NM = .Cells(aIntRow, 3).Text
                             udtWriteData.MNT_YMD = ""
-                            udtWriteData.INPMAN = SharedUtilities.gstrInpMan
+                            udtWriteData.INPMAN = FK01.gstrInpMan
                             udtWriteData.CNTER = CInt(.Cells(aIntRow, 7).Value)
                         End If
                         ColWriteData.Add(udtWriteData)
@@ -623,7 +623,7 @@ Partial Public Class AuxClassificationForm
     ''' </returns>
     ''' <remarks></remarks>
     Private Function TekiyouWriteList(
-                                    ByRef PI_WriteData As List(Of MasterDefinitions.ClassificationRecord), _
+                                    ByRef PI_WriteData As List(Of MstDef.gtypBnr), _
                                     ByRef PO_ErrMsg As String _
                                     ) As Integer
         ' Same transaction rules as WriteList_HaihenKbn, through _remarkService; a delete is by
@@ -631,7 +631,7 @@ Partial Public Class AuxClassificationForm
         Dim blnDBBegin As Boolean                           'トランザクション区分
         Dim aIntRow As Integer                              '処理対象行
         Dim intRtn As Integer                               '関数戻り値
-        Dim aUDTWriteData As MasterDefinitions.ClassificationRecord                 '書き込みデータ
+        Dim aUDTWriteData As MstDef.gtypBnr                 '書き込みデータ
 
         '   -----------------------------------------
         '   初期処理
@@ -662,20 +662,20 @@ Partial Public Class AuxClassificationForm
             For aIntRow = 0 To PI_WriteData.Count - 1
                 aUDTWriteData = PI_WriteData.Item(aIntRow)
                 Select Case aUDTWriteData.KousinSiji
-                    Case MasterDefinitions.defKousin.Del
-                        SharedUtilities.FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & aUDTWriteData.CD)
+                    Case MstDef.defKousin.Del
+                        FK01.FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & aUDTWriteData.CD)
                         intRtn = _remarkService.FncDelete(aUDTWriteData.CD, False, PO_ErrMsg)
                         If intRtn <> 0 Then
                             Exit Function
                         End If
-                    Case MasterDefinitions.defKousin.Add
-                        SharedUtilities.FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & aUDTWriteData.CD)
+                    Case MstDef.defKousin.Add
+                        FK01.FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & aUDTWriteData.CD)
                         intRtn = _remarkService.FncInsert(aUDTWriteData, False, PO_ErrMsg)
                         If intRtn <> 0 Then
                             Exit Function
                         End If
-                    Case MasterDefinitions.defKousin.Upd
-                        SharedUtilities.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & aUDTWriteData.CD)
+                    Case MstDef.defKousin.Upd
+                        FK01.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & aUDTWriteData.CD)
                         intRtn = _remarkService.FncUpdate(aUDTWriteData, False, PO_ErrMsg)
                         If intRtn <> 0 Then
                             Exit Function
@@ -714,12 +714,12 @@ Partial Public Class AuxClassificationForm
         ' earlier and never sets HAIHEN_FL.
         Dim aIntRow As Integer                              'ループカウンタ
         Dim strErrMsg As String = ""                        'エラーメッセージ
-        Dim udtWriteData As MasterDefinitions.ClassificationRecord                  '書き込みデータ
-        Dim ColWriteData As New List(Of MasterDefinitions.ClassificationRecord)     '書き込みデータ
+        Dim udtWriteData As MstDef.gtypBnr                  '書き込みデータ
+        Dim ColWriteData As New List(Of MstDef.gtypBnr)     '書き込みデータ
         Dim intRtn As Integer                               '関数戻り地
         '   変数初期化
         KousinTani = -255
-        udtWriteData = New MasterDefinitions.ClassificationRecord()
+        udtWriteData = New MstDef.gtypBnr()
 
         Try
             ' With RowCount 5 only rows 0 to 3 are read; the last row is never saved.
@@ -729,27 +729,27 @@ Partial Public Class AuxClassificationForm
                 If _sheet.Cells(aIntRow, m_trkCol).Text = "" Then
                     '   マスタに未登録
                     If CBool(_sheet.Cells(aIntRow, m_delCol).Value) = False Then
-                        udtWriteData.KousinSiji = MasterDefinitions.defKousin.Add
+                        udtWriteData.KousinSiji = MstDef.defKousin.Add
                     End If
                 Else
                     '   マスタに登録済
                     If CBool(_sheet.Cells(aIntRow, m_delCol).Value) = True Then
-                        udtWriteData.KousinSiji = MasterDefinitions.defKousin.Del
+                        udtWriteData.KousinSiji = MstDef.defKousin.Del
                     Else
                         If CInt(_sheet.Cells(aIntRow, m_chgCol).Value) = 1 Then
-                            udtWriteData.KousinSiji = MasterDefinitions.defKousin.Upd
+                            udtWriteData.KousinSiji = MstDef.defKousin.Upd
                         End If
                     End If
                 End If
 
                 '   ---更新指示の値代入---
-                If udtWriteData.KousinSiji <> MasterDefinitions.defKousin.None Then
+                If udtWriteData.KousinSiji <> MstDef.defKousin.Skip Then
                     udtWriteData.CD = _sheet.Cells(aIntRow, 2).Text
 
-                    If udtWriteData.KousinSiji = MasterDefinitions.defKousin.Add Or udtWriteData.KousinSiji = MasterDefinitions.defKousin.Upd Then
+                    If udtWriteData.KousinSiji = MstDef.defKousin.Add Or udtWriteData.KousinSiji = MstDef.defKousin.Upd Then
                         udtWriteData.NM = _sheet.Cells(aIntRow, 3).Text
                         udtWriteData.MNT_YMD = ""
-                        udtWriteData.INPMAN = SharedUtilities.gstrInpMan
+                        udtWriteData.INPMAN = FK01.gstrInpMan
                         udtWriteData.CNTER = CInt(_sheet.Cells(aIntRow, 7).Value)
                     End If
                     ColWriteData.Add(udtWriteData)
@@ -785,7 +785,7 @@ Partial Public Class AuxClassificationForm
     ''' </returns>
     ''' <remarks></remarks>
     Private Function WriteList_Tani( _
-                                    ByRef PI_WriteData As List(Of MasterDefinitions.ClassificationRecord), _
+                                    ByRef PI_WriteData As List(Of MstDef.gtypBnr), _
                                     ByRef PO_ErrMsg As String _
                                     ) As Integer
         ' Same transaction rules as WriteList_HaihenKbn, through m_clsTani; a delete is by code
@@ -793,7 +793,7 @@ Partial Public Class AuxClassificationForm
         Dim blnDBBegin As Boolean                           'トランザクション区分
         Dim aIntRow As Integer                              '処理対象行
         Dim intRtn As Integer                               '関数戻り値
-        Dim aUDTWriteData As MasterDefinitions.ClassificationRecord                 '書き込みデータ
+        Dim aUDTWriteData As MstDef.gtypBnr                 '書き込みデータ
         '   -----------------------------------------
         '   初期処理
         '   -----------------------------------------
@@ -823,20 +823,20 @@ Partial Public Class AuxClassificationForm
             For aIntRow = 0 To PI_WriteData.Count - 1
                 aUDTWriteData = PI_WriteData.Item(aIntRow)
                 Select Case aUDTWriteData.KousinSiji
-                    Case MasterDefinitions.defKousin.Del
-                        SharedUtilities.FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & aUDTWriteData.CD)
+                    Case MstDef.defKousin.Del
+                        FK01.FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & aUDTWriteData.CD)
                         intRtn = m_clsTani.FncDelete(aUDTWriteData.CD, False, PO_ErrMsg)
                         If intRtn <> 0 Then
                             Exit Function
                         End If
-                    Case MasterDefinitions.defKousin.Add
-                        SharedUtilities.FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & aUDTWriteData.CD)
+                    Case MstDef.defKousin.Add
+                        FK01.FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & aUDTWriteData.CD)
                         intRtn = m_clsTani.FncInsert(aUDTWriteData, False, PO_ErrMsg)
                         If intRtn <> 0 Then
                             Exit Function
                         End If
-                    Case MasterDefinitions.defKousin.Upd
-                        SharedUtilities.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & aUDTWriteData.CD)
+                    Case MstDef.defKousin.Upd
+                        FK01.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & aUDTWriteData.CD)
                         intRtn = m_clsTani.FncUpdate(aUDTWriteData, False, PO_ErrMsg)
                         If intRtn <> 0 Then
                             Exit Function

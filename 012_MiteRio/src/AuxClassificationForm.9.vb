@@ -29,8 +29,8 @@ Partial Public Class AuxClassificationForm
         Dim strErrMsg As String = ""
         Dim Ans As DialogResult
         Dim r As Integer
-        Dim ListWork As New List(Of MasterDefinitions.ClassificationRecord)
-        Dim RecData As MasterDefinitions.ClassificationRecord = Nothing
+        Dim ListWork As New List(Of MstDef.gtypBnr)
+        Dim RecData As MstDef.gtypBnr = Nothing
 
         Try
 
@@ -54,7 +54,7 @@ Partial Public Class AuxClassificationForm
                 If _sheet.Cells(r, m_trkCol).Text = "" Then
                     '追加対象の場合
                     If CType(_sheet.Cells(r, m_delCol).Value, Boolean) = False Then
-                        RecData.KousinSiji = MasterDefinitions.defKousin.Add
+                        RecData.KousinSiji = MstDef.defKousin.Add
                     End If
                 Else
                     '更新の場合
@@ -62,9 +62,9 @@ Partial Public Class AuxClassificationForm
                         ' CType of an empty (Nothing) cell gives False for the delete box and 0
                         ' for the change flag, so untouched cells count as not deleted and
                         ' unchanged.
-                        RecData.KousinSiji = MasterDefinitions.defKousin.Del
+                        RecData.KousinSiji = MstDef.defKousin.Del
                     ElseIf CType(_sheet.Cells(r, m_chgCol).Value, Integer) = 1 Then
-                        RecData.KousinSiji = MasterDefinitions.defKousin.Upd
+                        RecData.KousinSiji = MstDef.defKousin.Upd
                     End If
                 End If
 
@@ -73,8 +73,8 @@ Partial Public Class AuxClassificationForm
                     ' only for add and update.
                     RecData.CD = _sheet.Cells(r, 2).Text
 
-                    If RecData.KousinSiji = MasterDefinitions.defKousin.Add Or _
-                       RecData.KousinSiji = MasterDefinitions.defKousin.Upd Then
+                    If RecData.KousinSiji = MstDef.defKousin.Add Or _
+                       RecData.KousinSiji = MstDef.defKousin.Upd Then
                         ' The fixed column numbers 2, 3 and 7 must match the layout of the Keisyo
                         ' sheet.
                         RecData.NM = _sheet.Cells(r, 3).Text
@@ -122,12 +122,12 @@ Partial Public Class AuxClassificationForm
 
     '----------------------------------------------------------
     '　機能：補助分類テーブル登録
-    '　引数：List(Of MasterDefinitions.ClassificationRecord) PI_WriteData -  （I/-）登録データ
+    '　引数：List(Of MstDef.gtypBnr) PI_WriteData -  （I/-）登録データ
     '       String PO_ErrMsg     -  （-/O）エラーメッセージ
     '　戻値：成功=0、失敗=-1
     '　備考：トランザクション制御は行うが、メッセージボックス表示は行わない
     '----------------------------------------------------------
-    Private Function WriteList_Keisyo(ByRef PI_WriteData As List(Of MasterDefinitions.ClassificationRecord), _
+    Private Function WriteList_Keisyo(ByRef PI_WriteData As List(Of MstDef.gtypBnr), _
                          ByRef PO_ErrMsg As String) As Integer
 
         ' Every failure path leaves -255, and KousinKeisyo only tests for a negative result.
@@ -136,7 +136,7 @@ Partial Public Class AuxClassificationForm
         Dim IsTrans As Boolean
         Dim r As Integer
         Dim i As Integer
-        Dim ListRec As MasterDefinitions.ClassificationRecord
+        Dim ListRec As MstDef.gtypBnr
 
         Try
 
@@ -169,11 +169,11 @@ Partial Public Class AuxClassificationForm
 
                 Select Case ListRec.KousinSiji
 
-                    Case MasterDefinitions.defKousin.Del
+                    Case MstDef.defKousin.Del
 
                         ' The operation log line is written before the database call for each
                         ' record.
-                        SharedUtilities.FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & ListRec.CD)
+                        FK01.FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & ListRec.CD)
 
                         ' The first nonzero result stops the loop. Finally then rolls back every
                         ' record already applied, so the whole list is saved or none of it.
@@ -182,18 +182,18 @@ Partial Public Class AuxClassificationForm
                             Exit Try
                         End If
 
-                    Case MasterDefinitions.defKousin.Add
+                    Case MstDef.defKousin.Add
 
-                        SharedUtilities.FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & ListRec.CD)
+                        FK01.FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & ListRec.CD)
 
                         r = m_clsKeisyo.FncInsert(ListRec, False, PO_ErrMsg)
                         If r <> 0 Then
                             Exit Try
                         End If
 
-                    Case MasterDefinitions.defKousin.Upd
+                    Case MstDef.defKousin.Upd
 
-                        SharedUtilities.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & ListRec.CD)
+                        FK01.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & ListRec.CD)
 
                         r = m_clsKeisyo.FncUpdate(ListRec, False, PO_ErrMsg)
                         If r <> 0 Then
@@ -244,8 +244,8 @@ Partial Public Class AuxClassificationForm
         Dim strErrMsg As String = ""
         Dim Ans As DialogResult
         Dim r As Integer
-        Dim ListWork As New List(Of ContactSearch.gtypGotantou_Rec)
-        Dim RecData As ContactSearch.gtypGotantou_Rec = Nothing
+        Dim ListWork As New List(Of CLS_M81_Gotantou.gtypGotantou_Rec)
+        Dim RecData As CLS_M81_Gotantou.gtypGotantou_Rec = Nothing
 
         Try
 
@@ -326,12 +326,12 @@ Partial Public Class AuxClassificationForm
 
     '----------------------------------------------------------
     '　機能：補助分類テーブル登録
-    '　引数：List(Of ContactSearch.gtypGotantou_Rec) PI_WriteData -  （I/-）登録データ
+    '　引数：List(Of CLS_M81_Gotantou.gtypGotantou_Rec) PI_WriteData -  （I/-）登録データ
     '       String PO_ErrMsg     -  （-/O）エラーメッセージ
     '　戻値：成功=0、失敗=-1
     '　備考：トランザクション制御は行うが、メッセージボックス表示は行わない
     '----------------------------------------------------------
-    Private Function WriteList_Gotantou(ByRef PI_WriteData As List(Of ContactSearch.gtypGotantou_Rec), _
+    Private Function WriteList_Gotantou(ByRef PI_WriteData As List(Of CLS_M81_Gotantou.gtypGotantou_Rec), _
                          ByRef PO_ErrMsg As String) As Integer
 
         WriteList_Gotantou = -255
@@ -339,7 +339,7 @@ Partial Public Class AuxClassificationForm
         Dim IsTrans As Boolean
         Dim r As Integer
         Dim i As Integer
-        Dim ListRec As ContactSearch.gtypGotantou_Rec
+        Dim ListRec As CLS_M81_Gotantou.gtypGotantou_Rec
 
         Try
 
@@ -371,7 +371,7 @@ Partial Public Class AuxClassificationForm
 
                     Case -1
 
-                        SharedUtilities.FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & ReturnTaisyoName() & ", 得意先コード：" & ListRec.TOKSK_CD & ", 先方担当者コード：" & ListRec.GOTANTOU_CD)
+                        FK01.FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & ReturnTaisyoName() & ", 得意先コード：" & ListRec.TOKSK_CD & ", 先方担当者コード：" & ListRec.GOTANTOU_CD)
 
                         ' Deletion is by the pair of codes, not by contact code alone.
                         r = m_clsGotantou.FncDelete(ListRec.TOKSK_CD, ListRec.GOTANTOU_CD, False, PO_ErrMsg)
@@ -381,7 +381,7 @@ Partial Public Class AuxClassificationForm
 
                     Case 1
 
-                        SharedUtilities.FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & ReturnTaisyoName() & ", 得意先コード：" & ListRec.TOKSK_CD & ", 先方担当者コード：" & ListRec.GOTANTOU_CD)
+                        FK01.FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & ReturnTaisyoName() & ", 得意先コード：" & ListRec.TOKSK_CD & ", 先方担当者コード：" & ListRec.GOTANTOU_CD)
 
                         r = m_clsGotantou.FncInsert(ListRec, False, PO_ErrMsg)
                         If r <> 0 Then
@@ -390,7 +390,7 @@ Partial Public Class AuxClassificationForm
 
                     Case 2
 
-                        SharedUtilities.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & ReturnTaisyoName() & ", 得意先コード：" & ListRec.TOKSK_CD & ", 先方担当者コード：" & ListRec.GOTANTOU_CD)
+                        FK01.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & ReturnTaisyoName() & ", 得意先コード：" & ListRec.TOKSK_CD & ", 先方担当者コード：" & ListRec.GOTANTOU_CD)
 
                         r = m_clsGotantou.FncUpdate(ListRec, False, PO_ErrMsg)
                         If r <> 0 Then
@@ -588,7 +588,7 @@ Partial Public Class AuxClassificationForm
     '　戻値：
     '----------------------------------------------------------
     Private Sub btnHyoji_Click(sender As Object, e As EventArgs) _
-    Handles btnHyoji.Click
+    Handles DisplayButton.Click
 
         HideEditor(True)
 
@@ -627,7 +627,7 @@ Partial Public Class AuxClassificationForm
         End If
 
         ' Logged only after validation passes, so a refused display leaves no log entry.
-        SharedUtilities.FK01_WriteOpeLog("表示", "対象分類マスタ名: " & ReturnTaisyoName())
+        FK01.FK01_WriteOpeLog("表示", "対象分類マスタ名: " & ReturnTaisyoName())
 
         '一覧表示
         Call FncShowItiran(m_curTaisyo)
@@ -644,7 +644,7 @@ Partial Public Class AuxClassificationForm
 
         txtTokskCd.CdCheck()
 
-        SharedUtilities.FK01_WriteOpeLog("表示", "対象分類マスタ名: " & ReturnTaisyoName())
+        FK01.FK01_WriteOpeLog("表示", "対象分類マスタ名: " & ReturnTaisyoName())
 
         '一覧表示
         Call FncShowItiran(m_curTaisyo)
@@ -716,13 +716,13 @@ Partial Public Class AuxClassificationForm
     '　戻値：なし
     '----------------------------------------------------------
     Private Sub CreateKoumokuList(ByVal PI_Taisyo As enmTaisyo, _
-                                 ByRef PO_KoumokuList As List(Of MasterDefinitions.gtypMstListKoumoku))
+                                 ByRef PO_KoumokuList As List(Of MstDef.gtypMstListKoumoku))
 
-        Dim Rec As MasterDefinitions.gtypMstListKoumoku = Nothing
+        Dim Rec As MstDef.gtypMstListKoumoku = Nothing
 
         ' Rec is reused for every column. Initialize before each one keeps values from the
         ' previous column out of the next.
-        Rec = New MasterDefinitions.gtypMstListKoumoku
+        Rec = New MstDef.gtypMstListKoumoku
 
         ' The list is cleared first, so calling this again for another master replaces the columns
         ' instead of appending to them.
@@ -737,105 +737,105 @@ Partial Public Class AuxClassificationForm
 
                 Case enmTaisyo.CustomerCategory
                     Rec.Initialize()
-                    Rec.JpnColNm = "得意先分類コード" : Rec.SqlColNm = "TOKSK_BNR_CD" : Rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
+                    Rec.JpnColNm = "得意先分類コード" : Rec.SqlColNm = "TOKSK_BNR_CD" : Rec.XlsDataType = MstDef.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
                     Rec.Initialize()
-                    Rec.JpnColNm = "得意先分類名" : Rec.SqlColNm = "TOKSK_BNR_NM" : Rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
+                    Rec.JpnColNm = "得意先分類名" : Rec.SqlColNm = "TOKSK_BNR_NM" : Rec.XlsDataType = MstDef.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
 
                 Case enmTaisyo.ShiiresakiBanner
                     Rec.Initialize()
-                    Rec.JpnColNm = "仕入先分類コード" : Rec.SqlColNm = "SIRSK_BNR_CD" : Rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
+                    Rec.JpnColNm = "仕入先分類コード" : Rec.SqlColNm = "SIRSK_BNR_CD" : Rec.XlsDataType = MstDef.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
                     Rec.Initialize()
-                    Rec.JpnColNm = "仕入先分類名" : Rec.SqlColNm = "SIRSK_BNR_NM" : Rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
+                    Rec.JpnColNm = "仕入先分類名" : Rec.SqlColNm = "SIRSK_BNR_NM" : Rec.XlsDataType = MstDef.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
 
                 ' All three item levels export the same five columns. The labels from gstrHIN_BNR1
                 ' to gstrHIN_BNR3 are placed in the code headers.
                 Case enmTaisyo.ItemBanner1, enmTaisyo.ItemBanner2, enmTaisyo.ItemBanner3
                     Rec.Initialize()
-                    Rec.JpnColNm = "商品分類区分" : Rec.SqlColNm = "HIN_BNR_KBN" : Rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
+                    Rec.JpnColNm = "商品分類区分" : Rec.SqlColNm = "HIN_BNR_KBN" : Rec.XlsDataType = MstDef.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
                     Rec.Initialize()
-                    Rec.JpnColNm = "商品分類１(" & gstrHIN_BNR1 & ")コード" : Rec.SqlColNm = "HIN_BNR_CD" : Rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
+                    Rec.JpnColNm = "商品分類１(" & gstrHIN_BNR1 & ")コード" : Rec.SqlColNm = "HIN_BNR_CD" : Rec.XlsDataType = MstDef.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
                     Rec.Initialize()
-                    Rec.JpnColNm = "商品分類２(" & gstrHIN_BNR2 & ")コード" : Rec.SqlColNm = "HIN_BNR_CD1" : Rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
+                    Rec.JpnColNm = "商品分類２(" & gstrHIN_BNR2 & ")コード" : Rec.SqlColNm = "HIN_BNR_CD1" : Rec.XlsDataType = MstDef.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
                     Rec.Initialize()
-                    Rec.JpnColNm = "商品分類３(" & gstrHIN_BNR3 & ")コード" : Rec.SqlColNm = "HIN_BNR_CD2" : Rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
+                    Rec.JpnColNm = "商品分類３(" & gstrHIN_BNR3 & ")コード" : Rec.SqlColNm = "HIN_BNR_CD2" : Rec.XlsDataType = MstDef.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
                     Rec.Initialize()
-                    Rec.JpnColNm = "商品分類名" : Rec.SqlColNm = "HIN_BNR_NM" : Rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
+                    Rec.JpnColNm = "商品分類名" : Rec.SqlColNm = "HIN_BNR_NM" : Rec.XlsDataType = MstDef.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
 
                 Case enmTaisyo.SeibiBnr
                     Rec.Initialize()
-                    Rec.JpnColNm = "整備分類コード" : Rec.SqlColNm = "SEIBI_BNR_CD" : Rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
+                    Rec.JpnColNm = "整備分類コード" : Rec.SqlColNm = "SEIBI_BNR_CD" : Rec.XlsDataType = MstDef.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
                     Rec.Initialize()
-                    Rec.JpnColNm = "整備分類名" : Rec.SqlColNm = "SEIBI_BNR_NM" : Rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
+                    Rec.JpnColNm = "整備分類名" : Rec.SqlColNm = "SEIBI_BNR_NM" : Rec.XlsDataType = MstDef.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
 
                 Case enmTaisyo.Haitatu
                     Rec.Initialize()
-                    Rec.JpnColNm = "配達区分コード" : Rec.SqlColNm = "HAIHEN_CD" : Rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
+                    Rec.JpnColNm = "配達区分コード" : Rec.SqlColNm = "HAIHEN_CD" : Rec.XlsDataType = MstDef.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
                     Rec.Initialize()
-                    Rec.JpnColNm = "配達区分名" : Rec.SqlColNm = "HAIHEN_NM" : Rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
+                    Rec.JpnColNm = "配達区分名" : Rec.SqlColNm = "HAIHEN_NM" : Rec.XlsDataType = MstDef.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
 
                 Case enmTaisyo.Remark
                     Rec.Initialize()
-                    Rec.JpnColNm = "摘要コード" : Rec.SqlColNm = "TEKI_CD" : Rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
+                    Rec.JpnColNm = "摘要コード" : Rec.SqlColNm = "TEKI_CD" : Rec.XlsDataType = MstDef.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
                     Rec.Initialize()
-                    Rec.JpnColNm = "摘要名" : Rec.SqlColNm = "TEKI_NM" : Rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
+                    Rec.JpnColNm = "摘要名" : Rec.SqlColNm = "TEKI_NM" : Rec.XlsDataType = MstDef.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
 
                 Case enmTaisyo.Tani
                     Rec.Initialize()
-                    Rec.JpnColNm = "単位コード" : Rec.SqlColNm = "TANI_CD" : Rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
+                    Rec.JpnColNm = "単位コード" : Rec.SqlColNm = "TANI_CD" : Rec.XlsDataType = MstDef.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
                     Rec.Initialize()
-                    Rec.JpnColNm = "単位名" : Rec.SqlColNm = "TANI_NM" : Rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
+                    Rec.JpnColNm = "単位名" : Rec.SqlColNm = "TANI_NM" : Rec.XlsDataType = MstDef.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
 
                 Case enmTaisyo.Keisyo
                     Rec.Initialize()
-                    Rec.JpnColNm = "敬称コード" : Rec.SqlColNm = "KEISYO_CD" : Rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
+                    Rec.JpnColNm = "敬称コード" : Rec.SqlColNm = "KEISYO_CD" : Rec.XlsDataType = MstDef.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
                     Rec.Initialize()
-                    Rec.JpnColNm = "敬称名" : Rec.SqlColNm = "KEISYO_NM" : Rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
+                    Rec.JpnColNm = "敬称名" : Rec.SqlColNm = "KEISYO_NM" : Rec.XlsDataType = MstDef.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
 
                 Case enmTaisyo.EstimateRemark
                     Rec.Initialize()
-                    Rec.JpnColNm = "見積摘要コード" : Rec.SqlColNm = "MITTEKI_CD" : Rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
+                    Rec.JpnColNm = "見積摘要コード" : Rec.SqlColNm = "MITTEKI_CD" : Rec.XlsDataType = MstDef.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
                     Rec.Initialize()
-                    Rec.JpnColNm = "見積摘要名" : Rec.SqlColNm = "MITTEKI_NM" : Rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
+                    Rec.JpnColNm = "見積摘要名" : Rec.SqlColNm = "MITTEKI_NM" : Rec.XlsDataType = MstDef.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
 
                 Case enmTaisyo.BillingDetailBanner
                     Rec.Initialize()
-                    Rec.JpnColNm = "請求明細分類No" : Rec.SqlColNm = "SEIQ_MEI_BNR_NO" : Rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
+                    Rec.JpnColNm = "請求明細分類No" : Rec.SqlColNm = "SEIQ_MEI_BNR_NO" : Rec.XlsDataType = MstDef.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
                     Rec.Initialize()
-                    Rec.JpnColNm = "請求明細分類名" : Rec.SqlColNm = "SEIQ_MEI_BNR_NM" : Rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
+                    Rec.JpnColNm = "請求明細分類名" : Rec.SqlColNm = "SEIQ_MEI_BNR_NM" : Rec.XlsDataType = MstDef.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
                     Rec.Initialize()
-                    Rec.JpnColNm = "商品別繰越数集計フラグ" : Rec.SqlColNm = "RENT_SYUKEI_FL" : Rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
+                    Rec.JpnColNm = "商品別繰越数集計フラグ" : Rec.SqlColNm = "RENT_SYUKEI_FL" : Rec.XlsDataType = MstDef.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
 
                 ' Gotantou has seven columns of its own, so with the common five its list has 12.
                 ' Two-column masters such as Keisyo end with 7, and the item banners with 10.
                 Case enmTaisyo.Gotantou
                     Rec.Initialize()
-                    Rec.JpnColNm = "得意先コード" : Rec.SqlColNm = "TOKSK_CD" : Rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
+                    Rec.JpnColNm = "得意先コード" : Rec.SqlColNm = "TOKSK_CD" : Rec.XlsDataType = MstDef.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
                     Rec.Initialize()
-                    Rec.JpnColNm = "得意先名" : Rec.SqlColNm = "TOKSK_NM1" : Rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
+                    Rec.JpnColNm = "得意先名" : Rec.SqlColNm = "TOKSK_NM1" : Rec.XlsDataType = MstDef.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
                     Rec.Initialize()
-                    Rec.JpnColNm = "先方担当者コード" : Rec.SqlColNm = "GOTANTOU_CD" : Rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
+                    Rec.JpnColNm = "先方担当者コード" : Rec.SqlColNm = "GOTANTOU_CD" : Rec.XlsDataType = MstDef.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
                     Rec.Initialize()
-                    Rec.JpnColNm = "先方担当者名" : Rec.SqlColNm = "GOTANTOU_NM" : Rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
+                    Rec.JpnColNm = "先方担当者名" : Rec.SqlColNm = "GOTANTOU_NM" : Rec.XlsDataType = MstDef.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
                     Rec.Initialize()
-                    Rec.JpnColNm = "先方担当者カナ" : Rec.SqlColNm = "GOTANTOU_KM" : Rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
+                    Rec.JpnColNm = "先方担当者カナ" : Rec.SqlColNm = "GOTANTOU_KM" : Rec.XlsDataType = MstDef.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
                     Rec.Initialize()
-                    Rec.JpnColNm = "連絡先" : Rec.SqlColNm = "TEL" : Rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
+                    Rec.JpnColNm = "連絡先" : Rec.SqlColNm = "TEL" : Rec.XlsDataType = MstDef.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
                     Rec.Initialize()
-                    Rec.JpnColNm = "メール" : Rec.SqlColNm = "MAIL" : Rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
+                    Rec.JpnColNm = "メール" : Rec.SqlColNm = "MAIL" : Rec.XlsDataType = MstDef.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
 
             End Select
 
             ' These five columns are appended for every master, after its own columns.
             Rec.Initialize()
-            Rec.JpnColNm = "登録日時" : Rec.SqlColNm = "TRK_YMD" : Rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral : Rec.checked = False : .Add(Rec)
+            Rec.JpnColNm = "登録日時" : Rec.SqlColNm = "TRK_YMD" : Rec.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral : Rec.checked = False : .Add(Rec)
             Rec.Initialize()
-            Rec.JpnColNm = "更新日時" : Rec.SqlColNm = "MNT_YMD" : Rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral : Rec.checked = False : .Add(Rec)
+            Rec.JpnColNm = "更新日時" : Rec.SqlColNm = "MNT_YMD" : Rec.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral : Rec.checked = False : .Add(Rec)
             Rec.Initialize()
-            Rec.JpnColNm = "入力担当者コード" : Rec.SqlColNm = "INPMAN" : Rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
+            Rec.JpnColNm = "入力担当者コード" : Rec.SqlColNm = "INPMAN" : Rec.XlsDataType = MstDef.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
             Rec.Initialize()
-            Rec.JpnColNm = "入力担当者略名" : Rec.SqlColNm = "INPMAN_RM" : Rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral : Rec.checked = False : .Add(Rec)
+            Rec.JpnColNm = "入力担当者略名" : Rec.SqlColNm = "INPMAN_RM" : Rec.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral : Rec.checked = False : .Add(Rec)
             Rec.Initialize()
-            Rec.JpnColNm = "更新回数" : Rec.SqlColNm = "CNTER" : Rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral : Rec.checked = False : .Add(Rec)
+            Rec.JpnColNm = "更新回数" : Rec.SqlColNm = "CNTER" : Rec.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral : Rec.checked = False : .Add(Rec)
 
         End With
 

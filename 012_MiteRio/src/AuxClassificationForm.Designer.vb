@@ -1095,11 +1095,11 @@ Partial Public Class AuxClassificationForm
         Me.txtHinBnrCd2.orgLabelRm = Me.lblHinBnrNm2
         Me.txtHinBnrCd2.orgNeedHinSyokeihiFl = -1
         Me.txtHinBnrCd2.orgNeedKeyDownSansyo = True
-        Me.txtHinBnrCd2.orgNeedTanpinFl = FieldDefinitions.genmFindTapinFl.All
+        Me.txtHinBnrCd2.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
         Me.txtHinBnrCd2.orgNeedValidCheck = True
         Me.txtHinBnrCd2.orgNeedZaikoYou = False
         Me.txtHinBnrCd2.orgNotNeedZaikoYou = False
-        Me.txtHinBnrCd2.orgSiyoFlg = ContactSearch.UsageFilter.SiyoOn
+        Me.txtHinBnrCd2.orgSiyoFlg = FK02.FK02Siyokbn.SiyoOn
         Me.txtHinBnrCd2.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr2
         Me.txtHinBnrCd2.orgTokskCdText = Nothing
         Me.txtHinBnrCd2.Size = New System.Drawing.Size(C_WIDTH_NM_TANI, 19)
@@ -1131,11 +1131,11 @@ Partial Public Class AuxClassificationForm
         Me.txtHinBnrCd1.orgLabelRm = Me.lblHinBnrNm1
         Me.txtHinBnrCd1.orgNeedHinSyokeihiFl = -1
         Me.txtHinBnrCd1.orgNeedKeyDownSansyo = True
-        Me.txtHinBnrCd1.orgNeedTanpinFl = FieldDefinitions.genmFindTapinFl.All
+        Me.txtHinBnrCd1.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
         Me.txtHinBnrCd1.orgNeedValidCheck = True
         Me.txtHinBnrCd1.orgNeedZaikoYou = False
         Me.txtHinBnrCd1.orgNotNeedZaikoYou = False
-        Me.txtHinBnrCd1.orgSiyoFlg = ContactSearch.UsageFilter.SiyoOn
+        Me.txtHinBnrCd1.orgSiyoFlg = FK02.FK02Siyokbn.SiyoOn
         Me.txtHinBnrCd1.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr1
         Me.txtHinBnrCd1.orgTokskCdText = Nothing
         Me.txtHinBnrCd1.Size = New System.Drawing.Size(C_WIDTH_NM_TANI, 19)
@@ -1260,11 +1260,11 @@ Partial Public Class AuxClassificationForm
         Me.txtItiranTanCd.orgLabelRm = Nothing
         Me.txtItiranTanCd.orgNeedHinSyokeihiFl = -1
         Me.txtItiranTanCd.orgNeedKeyDownSansyo = True
-        Me.txtItiranTanCd.orgNeedTanpinFl = FieldDefinitions.genmFindTapinFl.All
+        Me.txtItiranTanCd.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
         Me.txtItiranTanCd.orgNeedValidCheck = True
         Me.txtItiranTanCd.orgNeedZaikoYou = False
         Me.txtItiranTanCd.orgNotNeedZaikoYou = False
-        Me.txtItiranTanCd.orgSiyoFlg = ContactSearch.UsageFilter.SiyoAll
+        Me.txtItiranTanCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtItiranTanCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Tanto
         Me.txtItiranTanCd.orgTokskCdText = Nothing
         Me.GcShortcut1.SetShortcuts(Me.txtItiranTanCd, New GrapeCity.Win.Editors.ShortcutCollection(New System.Windows.Forms.Keys() {System.Windows.Forms.Keys.F2}, New Object() {Me.txtItiranTanCd}, New String() {"ShortcutClear"}))
@@ -1344,11 +1344,11 @@ Partial Public Class AuxClassificationForm
         Me.txtTokskCd.orgLabelRm = Me.lblTokskRm
         Me.txtTokskCd.orgNeedHinSyokeihiFl = -1
         Me.txtTokskCd.orgNeedKeyDownSansyo = True
-        Me.txtTokskCd.orgNeedTanpinFl = FieldDefinitions.genmFindTapinFl.All
+        Me.txtTokskCd.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
         Me.txtTokskCd.orgNeedValidCheck = True
         Me.txtTokskCd.orgNeedZaikoYou = False
         Me.txtTokskCd.orgNotNeedZaikoYou = False
-        Me.txtTokskCd.orgSiyoFlg = ContactSearch.UsageFilter.SiyoAll
+        Me.txtTokskCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTokskCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Toksk
         Me.txtTokskCd.orgTokskCdText = Nothing
         Me.txtTokskCd.Size = New System.Drawing.Size(128, 19)

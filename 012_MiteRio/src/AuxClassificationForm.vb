@@ -35,19 +35,19 @@ Partial Public Class AuxClassificationForm
     Private Const C_LST_EXP_MACRO_NM As String = "gSubMst_MakeExoprt"
 
     ''' <summary>登録区分データ</summary>
-    Private m_bnrData As List(Of MasterDefinitions.ClassificationRecord)
+    Private m_bnrData As List(Of MstDef.gtypBnr)
 
     ''' <summary>請求名一括登録データ</summary>
     Private m_Data_SeiqMeiBnrData As List(Of BillingDetailCategoryStore.BillingDetailCategoryRecord)
     ''' <summary>補助分類照会用後単統データ</summary>
-    Private m_gotantouData As List(Of ContactSearch.gtypGotantou_Rec)
+    Private m_gotantouData As List(Of CLS_M81_Gotantou.gtypGotantou_Rec)
 
     ''' <summary>得意先区分クラス</summary>
     Private _customerCategoryService As CLS_M31_TokskBnr
     ''' <summary>仕入先区分クラス</summary>
     Private _contactClassDataAccess As CLS_M41_SirskBnr
     ''' <summary>品区分クラス</summary>
-    Private _itemBannerLogic As ProductCategory
+    Private _itemBannerLogic As CLS_M51_HinBnr
     Private m_clsSeibiBnr As CLS_M72_SeibiBnr
     Private _deliveryLogic As CLS_M37_Haihen
     ''' <summary>見積摘要クラス</summary>
@@ -99,7 +99,7 @@ Partial Public Class AuxClassificationForm
 
     Private _sheet As FarPoint.Win.Spread.SheetView
 
-    Private m_List As List(Of MasterDefinitions.gtypMstListKoumoku) = New List(Of MasterDefinitions.gtypMstListKoumoku)
+    Private m_List As List(Of MstDef.gtypMstListKoumoku) = New List(Of MstDef.gtypMstListKoumoku)
 
     Private components As System.ComponentModel.IContainer
 
@@ -124,12 +124,12 @@ Partial Public Class AuxClassificationForm
             pnl1.Visible = False
 
             '//権限取得
-            m_kengenHyj = SharedUtilities.FK01_Kengen_CanSyokai(-1)
+            m_kengenHyj = FK01.FK01_Kengen_CanSyokai(-1)
             ' All four rights are read once at construction and are not refreshed while the form
             ' is open.
-            m_kengenAdd = SharedUtilities.FK01_Kengen_CanAdd(-1)
-            m_kengenEdt = SharedUtilities.FK01_Kengen_CanEdit(-1)
-            m_kengenDel = SharedUtilities.FK01_Kengen_CanDelete(-1)
+            m_kengenAdd = FK01.FK01_Kengen_CanAdd(-1)
+            m_kengenEdt = FK01.FK01_Kengen_CanEdit(-1)
+            m_kengenDel = FK01.FK01_Kengen_CanDelete(-1)
 
             ' spdMaster fills the space its docked siblings leave. Windows Forms lays out docked
             ' controls from the back of the z-order, so these panels are placed before the grid
@@ -139,14 +139,14 @@ Partial Public Class AuxClassificationForm
             pnlFoot.SendToBack()
             pnlTitle.SendToBack()
 
-            ProductClass1Radio.Text = SharedUtilities.gstrHIN_BNR1
-            ProductClass2Radio.Text = SharedUtilities.gstrHIN_BNR2
-            ProductClass3Radio.Text = SharedUtilities.gstrHIN_BNR3
+            ProductClass1Radio.Text = FK01.gstrHIN_BNR1
+            ProductClass2Radio.Text = FK01.gstrHIN_BNR2
+            ProductClass3Radio.Text = FK01.gstrHIN_BNR3
 
-            lblHinBnr1Title.Text = SharedUtilities.gstrHIN_BNR1
+            lblHinBnr1Title.Text = FK01.gstrHIN_BNR1
             txtHinBnrCd1.Text = ""
             lblHinBnrNm1.Text = ""
-            lblHinBnr2Title.Text = SharedUtilities.gstrHIN_BNR2
+            lblHinBnr2Title.Text = FK01.gstrHIN_BNR2
             txtHinBnrCd2.Text = ""
             lblHinBnrNm2.Text = ""
             txtHinBnrCd1.ReadOnly = False
@@ -164,21 +164,21 @@ Partial Public Class AuxClassificationForm
                 Exit Sub
             End If
 
-            _customerCategoryService = New CLS_M31_TokskBnr(SharedUtilities.gcnnMain)
-            _contactClassDataAccess = New CLS_M41_SirskBnr(SharedUtilities.gcnnMain)
-            _itemBannerLogic = New ProductCategory(SharedUtilities.gcnnMain)
-            m_clsSeibiBnr = New CLS_M72_SeibiBnr(SharedUtilities.gcnnMain)
-            _deliveryLogic = New CLS_M37_Haihen(SharedUtilities.gcnnMain)
-            m_clsMiTeki = New EstimateSummaryStore(SharedUtilities.gcnnMain)
-            _billingDetailLogic = New BillingDetailCategoryStore(SharedUtilities.gcnnMain)
-            _remarkService = New SummaryStore(SharedUtilities.gcnnMain)
-            m_clsTani = New CLS_M21_Tani(SharedUtilities.gcnnMain)
-            m_clsKeisyo = New CLS_M22_Keisyo(SharedUtilities.gcnnMain)
-            m_clsGotantou = New CLS_M81_Gotantou(SharedUtilities.gcnnMain)
+            _customerCategoryService = New CLS_M31_TokskBnr(FK01.gcnnMain)
+            _contactClassDataAccess = New CLS_M41_SirskBnr(FK01.gcnnMain)
+            _itemBannerLogic = New CLS_M51_HinBnr(FK01.gcnnMain)
+            m_clsSeibiBnr = New CLS_M72_SeibiBnr(FK01.gcnnMain)
+            _deliveryLogic = New CLS_M37_Haihen(FK01.gcnnMain)
+            m_clsMiTeki = New EstimateSummaryStore(FK01.gcnnMain)
+            _billingDetailLogic = New BillingDetailCategoryStore(FK01.gcnnMain)
+            _remarkService = New SummaryStore(FK01.gcnnMain)
+            m_clsTani = New CLS_M21_Tani(FK01.gcnnMain)
+            m_clsKeisyo = New CLS_M22_Keisyo(FK01.gcnnMain)
+            m_clsGotantou = New CLS_M81_Gotantou(FK01.gcnnMain)
 
-            m_bnrData = New List(Of MasterDefinitions.ClassificationRecord)
+            m_bnrData = New List(Of MstDef.gtypBnr)
             m_Data_SeiqMeiBnrData = New List(Of BillingDetailCategoryStore.BillingDetailCategoryRecord)
-            m_gotantouData = New List(Of ContactSearch.gtypGotantou_Rec)
+            m_gotantouData = New List(Of CLS_M81_Gotantou.gtypGotantou_Rec)
 
             ' The array index is the position used to look up each category radio button.
             ' Inserting a button means shifting every later index and enlarging the array above
@@ -219,16 +219,16 @@ Partial Public Class AuxClassificationForm
         Try
             ' A negative result aborts the load. Any message filled in by the call is shown in
             ' Finally.
-            If SharedUtilities.FK01_UpdateActivePG(SharedUtilities.gstrPgID, Me.Handle, strMsg) < 0 Then
+            If FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, strMsg) < 0 Then
                 Exit Sub
             End If
 
             'ショートカット設定
-            ControlDefs.SetShortcuts(Me, GcShortcut1, New String() {"txtItiranCd", "txtItiranTanCd", "txtItiranNm", "txtItiranKm", "txtHinBnrCd1", "txtHinBnrCd2"}, True)
+            CtlDef.SetShortcuts(Me, GcShortcut1, New String() {"txtItiranCd", "txtItiranTanCd", "txtItiranNm", "txtItiranKm", "txtHinBnrCd1", "txtHinBnrCd2"}, True)
 
             'Mod開始 20141205
             'ウインドウサイズ取得
-            If Com05.Com05_IniGet(SharedUtilities.gstrMyPgIniFullPath, Me.Name, "WindowState", strValue) = 0 And strValue <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strValue) = 0 And strValue <> "" Then
                 ' A non-numeric stored value makes CInt throw, and the exception is reported as a
                 ' load error. A stored Minimized state is skipped, so the form opens at its
                 ' designer size instead of minimized.
@@ -236,10 +236,10 @@ Partial Public Class AuxClassificationForm
                     Me.WindowState = FormWindowState.Maximized
                 ElseIf strValue <> CStr(FormWindowState.Minimized) Then
                     '画面幅、高さ取得
-                    If Com05.Com05_IniGet(SharedUtilities.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strValue) = 0 And strValue <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strValue) = 0 And strValue <> "" Then
                         Me.Width = CInt(strValue)
                     End If
-                    If Com05.Com05_IniGet(SharedUtilities.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strValue) = 0 And strValue <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strValue) = 0 And strValue <> "" Then
                         Me.Height = CInt(strValue)
                     End If
 
@@ -281,13 +281,13 @@ Partial Public Class AuxClassificationForm
             End If
         End If
 
-        SharedUtilities.FK01_WriteOpeLog("終了", "")
+        FK01.FK01_WriteOpeLog("終了", "")
 
         'Mod開始 20141205
         'ウィンドウ状態とサイズを記録
-        Com05.Com05_IniSet(SharedUtilities.gstrMyPgIniFullPath, Me.Name, "WindowState", CInt(Me.WindowState))
-        Com05.Com05_IniSet(SharedUtilities.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
-        Com05.Com05_IniSet(SharedUtilities.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CInt(Me.WindowState))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
         'Mod開始 20141205
 
     End Sub

@@ -7,18 +7,18 @@ Public Class BillingDetailCategoryStore
 #Region "変数定義"
 
 	Private Const C_CLASS_NAME As String = "CLS_M38_SeiqMeiBnr"
-	Public Database As DbAccess
+	Public Database As Com01
 
 #End Region
 
 	''' <summary>
 	''' クラスのコンストラクタ
 	''' </summary>
-	Public Sub New(ByRef PI_Com01 As DbAccess)
+	Public Sub New(ByRef PI_Com01 As Com01)
 
 		' Com01がNothingだった場合エラーを発生
 		If PI_Com01 Is Nothing Then
-			' The class cannot work without a DbAccess, so construction fails at once.
+			' The class cannot work without a Com01, so construction fails at once.
 			Throw New Exception("CLS_M38_SeiqMeiBnr初期化エラー  PI_Com01がNothingです")
 		End If
 
@@ -63,7 +63,7 @@ Public Class BillingDetailCategoryStore
 					Exit Function
 				' Inv means zero rows; the list was already cleared above, so it is returned empty
 				' with 15.
-				Case DbDefinitions.Com01Err.Inv ' データが無い
+				Case Com01Def.Com01Err.Inv ' データが無い
 					GetSeiqMeiBnr = 15 ' 該当データ無し
 					rtnDs.Dispose()
 					rtnDs = Nothing
@@ -166,7 +166,7 @@ Public Class BillingDetailCategoryStore
 				Case Is < 0		' エラー発生
 					PO_ErrMsg = "請求明細分類マスタの読み込みに失敗しました。"
 					Exit Function
-				Case DbDefinitions.Com01Err.Inv ' データが無い
+				Case Com01Def.Com01Err.Inv ' データが無い
 					GetSeiqMeiBnr = 15 ' 該当データ無し
 					Exit Function
 			End Select
@@ -217,7 +217,7 @@ Public Class BillingDetailCategoryStore
 		strSQL &= " TNT.TAN_CD = M38.INPMAN AND "
 		' The staff join is also limited to the logged-in company, so staff codes of other
 		' companies cannot add extra rows.
-		strSQL &= " TNT.KAISYA_CD  = '" & Replace(AppContext.gstrKaiCd, "'", "''") & "' "
+		strSQL &= " TNT.KAISYA_CD  = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 		strSQL &= "WHERE "
 		' Nothing for an Integer is 0, so 0 reads every record of the company and any other value
 		' reads just that number.
@@ -225,7 +225,7 @@ Public Class BillingDetailCategoryStore
 			strSQL &= " M38.SEIQ_MEI_BNR_NO = '" & PI_SeqMeiBnrNo & "' AND "
 		End If
 
-		strSQL &= " M38.KAISYA_CD = '" & Replace(AppContext.gstrKaiCd, "'", "''") & "' "
+		strSQL &= " M38.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
 		strSQL &= "ORDER BY M38.SEIQ_MEI_BNR_NO ASC "
 
@@ -273,7 +273,7 @@ Public Class BillingDetailCategoryStore
 				Case Is < 0		'エラー発生
 					PO_ErrMsg = "請求明細分類マスタの読み込みに失敗しました。"
 					Exit Function
-				Case DbDefinitions.Com01Err.Inv	'該当レコードなし
+				Case Com01Def.Com01Err.Inv	'該当レコードなし
 					GetOneSeiqMeiBnr = 15
 					RS.Dispose()
 					RS = Nothing
@@ -374,7 +374,7 @@ Public Class BillingDetailCategoryStore
 				strSQL &= " MNT_YMD = '" & Replace(PI_Struct.UpdatedDate, "'", "''") & "', "
 			Else
 				' An empty UpdatedDate falls back to the server's time.
-				strSQL &= " MNT_YMD = '" & AppContext.gcnnMain.GetSvrTime(False) & "',"
+				strSQL &= " MNT_YMD = '" & FK01.gcnnMain.GetSvrTime(False) & "',"
 			End If
 
 			strSQL &= " INPMAN = '" & Replace(PI_Struct.INPMAN, "'", "''") & "', "
@@ -387,11 +387,11 @@ Public Class BillingDetailCategoryStore
 
 			strSQL &= " SEIQ_MEI_BNR_NO = '" & PI_Struct.CategoryNo & "' AND "
 
-			strSQL &= " KAISYA_CD = '" & Replace(AppContext.gstrKaiCd, "'", "''") & "' "
+			strSQL &= " KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
 			'更新
 			Select Case Database.RunSql(strSQL, lngCnt)
-				Case DbDefinitions.Com01Err.LockErr
+				Case Com01Def.Com01Err.LockErr
 					PO_ErrMsg = "他の端末で処理中のため、更新処理ができませんでした。"
 					PO_ErrMsg &= "(請求明細分類マスタ　請求明細分類NO[" & PI_Struct.CategoryNo & "])"
 					FncUpdate = -115
@@ -474,16 +474,16 @@ Public Class BillingDetailCategoryStore
 
 			strSQL &= " SEIQ_MEI_BNR_NO = " & PI_SeiqMeiBnrNo & " AND "
 
-			strSQL &= " KAISYA_CD = '" & Replace(AppContext.gstrKaiCd, "'", "''") & "' "
+			strSQL &= " KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
 			' コンポーネントの取得
 			RS = New DataSet
 			Select Case Database.ExecuteAdapter(strSQL, RS, "")
-				Case DbDefinitions.Com01Err.LockErr
+				Case Com01Def.Com01Err.LockErr
 					PO_ErrMsg = "他の端末で処理中のため更新できません。"
 					PO_ErrMsg &= "(請求明細分類マスタ　請求明細分類NO[" & PI_SeiqMeiBnrNo & "])"
 					Exit Function
-				Case DbDefinitions.Com01Err.Ok
+				Case Com01Def.Com01Err.Ok
 					'排他チェック(もう一度読込んで作成者が別端末で挿入済みの場合)
 					If PI_OldCnter <> -1 AndAlso CInt(RS.Tables(0).Rows(0).Item("CNTER")) <> PI_OldCnter Then
 						'余所で更新済みエラー
@@ -495,7 +495,7 @@ Public Class BillingDetailCategoryStore
 						'正常
 					End If
 				' Inv means no row matched, so the record was deleted after it was read.
-				Case DbDefinitions.Com01Err.Inv
+				Case Com01Def.Com01Err.Inv
 					'レコードなしエラー（更新の場合、おかしい）
 					PO_ErrMsg = "他の端末により削除されています。"
 					PO_ErrMsg &= "(請求明細分類マスタ　請求明細分類NO[" & PI_SeiqMeiBnrNo & "])"
@@ -539,7 +539,7 @@ Public Class BillingDetailCategoryStore
 		Dim INPMAN As String
 		Dim CNTER As Integer
 		Dim INPMAN_RM As String
-		Dim KousinSiji As MasterDefinitions.defKousin
+		Dim KousinSiji As MstDef.defKousin
 		''' <summary>構造体の初期化(STRUCTUREのNewは未サポートの為)</summary>
 		Public Sub Initialize()
 			Me.CategoryNo = Nothing
@@ -553,7 +553,7 @@ Public Class BillingDetailCategoryStore
 			Me.CNTER = -1
 			Me.INPMAN_RM = ""
 			' Skip is the default update instruction of a freshly initialized record.
-			Me.KousinSiji = MasterDefinitions.defKousin.Skip
+			Me.KousinSiji = MstDef.defKousin.Skip
 		End Sub
 	End Structure
 

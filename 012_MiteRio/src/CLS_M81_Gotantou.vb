@@ -9,14 +9,26 @@ Public Class CLS_M81_Gotantou
     Private Const C_CLASS_NAME As String = "CLS_M81_Gotantou"
 
 #Region "プロパティ・フィールド"
-    Public Database As DbAccess
+    Public Database As Com01
+
+    ''' <summary>先方担当者マスタの1件</summary>
+    Public Structure gtypGotantou_Rec
+        Dim TOKSK_CD, TOKSK_NM1, GOTANTOU_CD, GOTANTOU_NM, GOTANTOU_KM, TEL, MAIL, TRK_YMD, MNT_YMD, INPMAN, INPMAN_RM As String
+        Dim SIYO_KBN As genmSiyoKbn
+        Dim CNTER As Integer
+        Dim KousinSiji As Integer
+        Public Sub Initialize()
+            TOKSK_CD = "" : TOKSK_NM1 = "" : GOTANTOU_CD = "" : GOTANTOU_NM = "" : GOTANTOU_KM = "" : TEL = "" : MAIL = "" : TRK_YMD = "" : MNT_YMD = "" : INPMAN = "" : INPMAN_RM = ""
+            SIYO_KBN = genmSiyoKbn.SiyoOn : CNTER = -1 : KousinSiji = 0
+        End Sub
+    End Structure
 
 #End Region
 
     ''' <summary>
-    ''' A Nothing DbAccess throws here, so Database is set whenever construction succeeds.
+    ''' A Nothing Com01 throws here, so Database is set whenever construction succeeds.
     ''' </summary>
-    Public Sub New(ByRef PI_Com01 As DbAccess)
+    Public Sub New(ByRef PI_Com01 As Com01)
 
         If PI_Com01 Is Nothing Then
             Throw New Exception("CLS_M81_Gotantou初期化エラー  PI_Com01がNothingです")
@@ -36,7 +48,7 @@ Public Class CLS_M81_Gotantou
     ''' <returns>0:正常
     '''          15:該当データなし  -255:プログラム例外</returns>
     Public Function GetGotantou(ByVal PI_TokskCd As String _
-                                , ByRef PO_DataList As List(Of ContactSearch.gtypGotantou_Rec) _
+                                , ByRef PO_DataList As List(Of CLS_M81_Gotantou.gtypGotantou_Rec) _
                                 , ByRef PO_ErrMsg As String) As Integer
 
         Dim Sql As String = ""
@@ -64,13 +76,13 @@ Public Class CLS_M81_Gotantou
             Sql = FncMakeSqlRead(PI_TokskCd, "")
 
             Ds = New DataSet
-            Dim Com01Erc As DbDefinitions.Com01Err
+            Dim Com01Erc As Com01Def.Com01Err
 
             Com01Erc = Me.Database.ExecuteAdapter(Sql, Ds, "")
             If Com01Erc < 0 Then
                 PO_ErrMsg = "先方担当者マスタの読み込みに失敗しました。"
                 Exit Try
-            ElseIf Com01Erc = DbDefinitions.Com01Err.Inv Then
+            ElseIf Com01Erc = Com01Def.Com01Err.Inv Then
                 ' No matching rows gives 15, with the list left empty.
                 rtn = 15
                 Ds.Dispose() : Ds = Nothing
@@ -80,7 +92,7 @@ Public Class CLS_M81_Gotantou
                 ' added and the call returns -255.
                 For cnt = 0 To Ds.Tables(0).Rows.Count - 1
 
-                    Dim DataStruct As ContactSearch.gtypGotantou_Rec
+                    Dim DataStruct As CLS_M81_Gotantou.gtypGotantou_Rec
                     Me.SetToStruct(Ds.Tables(0).Rows(cnt), DataStruct)
                     PO_DataList.Add(DataStruct)
 
@@ -118,7 +130,7 @@ Public Class CLS_M81_Gotantou
     End Function
 
     Private Sub SetToStruct(ByRef PI_DataRow As DataRow _
-                            , ByRef PO_Struct As ContactSearch.gtypGotantou_Rec)
+                            , ByRef PO_Struct As CLS_M81_Gotantou.gtypGotantou_Rec)
 
         PO_Struct.Initialize()
 
@@ -132,7 +144,7 @@ Public Class CLS_M81_Gotantou
             PO_Struct.GOTANTOU_KM = CType(.Item("GOTANTOU_KM"), String).Trim
             PO_Struct.TEL = CType(.Item("TEL"), String).Trim
             PO_Struct.MAIL = CType(.Item("MAIL"), String).Trim
-            PO_Struct.SIYO_KBN = CType(CType(.Item("SIYO_KBN"), Integer), FieldDefinitions.genmSiyoKbn)
+            PO_Struct.SIYO_KBN = CType(CType(.Item("SIYO_KBN"), Integer), FKDef.genmSiyoKbn)
             ' Invariant format keeps "/" and ":" as separators whatever the machine culture is.
             ' FncInsert and FncUpdate put these strings back into SQL as literals.
             PO_Struct.TRK_YMD = CType(.Item("TRK_YMD"), Date).ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo)
@@ -176,11 +188,11 @@ Public Class CLS_M81_Gotantou
 
             ' This overload does not clear PO_Ds; rows are read into it under the table name
             ' PI_TableNm.
-            Dim Com01Erc As DbDefinitions.Com01Err = Me.Database.ExecuteAdapter(Sql, PO_Ds, PI_TableNm)
+            Dim Com01Erc As Com01Def.Com01Err = Me.Database.ExecuteAdapter(Sql, PO_Ds, PI_TableNm)
             If Com01Erc < 0 Then
                 PO_ErrMsg = "先方担当者マスタの読み込みに失敗しました。"
                 Exit Try
-            ElseIf Com01Erc = DbDefinitions.Com01Err.Inv Then
+            ElseIf Com01Erc = Com01Def.Com01Err.Inv Then
                 rtn = 15
                 Exit Try
             End If
@@ -278,12 +290,12 @@ Public Class CLS_M81_Gotantou
     '''         -100:主キー重複
     '''         -115:ロックエラー 
     '''         -255:プログラム例外</returns>
-    Public Function FncInsert(ByRef PI_AddStruct As ContactSearch.gtypGotantou_Rec _
+    Public Function FncInsert(ByRef PI_AddStruct As CLS_M81_Gotantou.gtypGotantou_Rec _
                                  , ByRef PI_CanCommit As Boolean _
                                  , ByRef PO_ErrMsg As String) As Integer
 
 
-        Dim Com01Erc As DbDefinitions.Com01Err
+        Dim Com01Erc As Com01Def.Com01Err
         Dim MyTrans As Boolean = False
         Dim Sql As New StringBuilder
         Dim RtnCode As Integer = -255
@@ -297,7 +309,7 @@ Public Class CLS_M81_Gotantou
                 ' PI_CanCommit True means this method begins, commits and rolls back on its own.
                 ' False means it runs inside the caller's transaction and never commits.
                 Com01Erc = Me.Database.BeginTrans
-                If Com01Erc <> DbDefinitions.Com01Err.Ok Then
+                If Com01Erc <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
@@ -362,20 +374,20 @@ Public Class CLS_M81_Gotantou
             Select Case Com01Erc
                 ' The customer and contact code pair already exists for this company, and -100 is
                 ' returned. No lock is taken before an insert, so a clash shows up only here.
-                Case DbDefinitions.Com01Err.PrKeyErr
+                Case Com01Def.Com01Err.PrKeyErr
 
                     PO_ErrMsg = "他の端末または他の処理で同じ主キーをもつデータが登録されたため登録できませんでした。"
                     PO_ErrMsg = PO_ErrMsg & "(先方担当者マスタ　得意先コード[" & PI_AddStruct.TOKSK_CD & "]、先方担当者コード[" & PI_AddStruct.GOTANTOU_CD & "])"
                     RtnCode = -100
                     Exit Try
 
-                Case DbDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
 
                     PO_ErrMsg = "他の端末または他の処理で処理中のため、追加処理ができませんでした。"
                     PO_ErrMsg = PO_ErrMsg & "(先方担当者マスタ　得意先コード[" & PI_AddStruct.TOKSK_CD & "]、先方担当者コード[" & PI_AddStruct.GOTANTOU_CD & "])"
                     RtnCode = -115
                     Exit Try
-                Case DbDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     '正常終了
                 Case Else
                     PO_ErrMsg = "先方担当者マスタの追加に失敗しました。"
@@ -429,11 +441,11 @@ Public Class CLS_M81_Gotantou
     ''' <returns> 0:正常
     '''         -115:ロックエラー
     '''         -255:プログラム例外</returns>
-    Public Function FncUpdate(ByRef PI_UpdStruct As ContactSearch.gtypGotantou_Rec _
+    Public Function FncUpdate(ByRef PI_UpdStruct As CLS_M81_Gotantou.gtypGotantou_Rec _
                                 , ByRef PI_CanCommit As Boolean _
                                 , ByRef PO_ErrMsg As String) As Integer
 
-        Dim Com01Erc As DbDefinitions.Com01Err
+        Dim Com01Erc As Com01Def.Com01Err
         Dim MyTrans As Boolean = False
         Dim Sql As New StringBuilder
         Dim RowCount As Integer
@@ -447,7 +459,7 @@ Public Class CLS_M81_Gotantou
             'トランザクション開始
             If PI_CanCommit = True Then
                 Com01Erc = Me.Database.BeginTrans
-                If Com01Erc <> DbDefinitions.Com01Err.Ok Then
+                If Com01Erc <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
@@ -501,12 +513,12 @@ Public Class CLS_M81_Gotantou
 
             ' A lock error from the statement itself is reported as -115, the same code
             ' FncLockMyRec uses.
-            If Com01Erc = DbDefinitions.Com01Err.LockErr Then
+            If Com01Erc = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他の端末または他の処理で処理中のため、更新処理ができませんでした。"
                 PO_ErrMsg = PO_ErrMsg & "(先方担当者マスタ　得意先コード[" & PI_UpdStruct.TOKSK_CD & "]、先方担当者コード[" & PI_UpdStruct.GOTANTOU_CD & "])"
                 RtnCode = -115
                 Exit Try
-            ElseIf Com01Erc <> DbDefinitions.Com01Err.Ok Then
+            ElseIf Com01Erc <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "先方担当者マスタの更新に失敗しました。"
                 PO_ErrMsg = PO_ErrMsg & "(先方担当者マスタ　得意先コード[" & PI_UpdStruct.TOKSK_CD & "]、先方担当者コード[" & PI_UpdStruct.GOTANTOU_CD & "])"
                 Exit Try
@@ -567,7 +579,7 @@ Public Class CLS_M81_Gotantou
                                  , ByRef PI_CanCommit As Boolean _
                                  , ByRef PO_ErrMsg As String) As Integer
 
-        Dim Com01Erc As DbDefinitions.Com01Err
+        Dim Com01Erc As Com01Def.Com01Err
         Dim MyTrans As Boolean = False
         Dim Sql As New StringBuilder
         Dim RowCount As Integer
@@ -591,7 +603,7 @@ Public Class CLS_M81_Gotantou
             'トランザクション開始
             If PI_CanCommit = True Then
                 Com01Erc = Me.Database.BeginTrans
-                If Com01Erc <> DbDefinitions.Com01Err.Ok Then
+                If Com01Erc <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
@@ -618,12 +630,12 @@ Public Class CLS_M81_Gotantou
             'レコードの更新
             Com01Erc = Me.Database.RunSql(Sql.ToString, 0)
 
-            If Com01Erc = DbDefinitions.Com01Err.LockErr Then
+            If Com01Erc = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他の端末または他の処理で処理中のため、更新処理ができませんでした。"
                 PO_ErrMsg = PO_ErrMsg & "(先方担当者マスタ　得意先コード[" & PI_TokskCd & "]、先方担当者コード[" & PI_GotantouCd & "])"
                 RtnCode = -115
                 Exit Try
-            ElseIf Com01Erc <> DbDefinitions.Com01Err.Ok Then
+            ElseIf Com01Erc <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "先方担当者マスタの更新に失敗しました。"
                 PO_ErrMsg = PO_ErrMsg & "(先方担当者マスタ　得意先コード[" & PI_TokskCd & "]、先方担当者コード[" & PI_GotantouCd & "])"
                 Exit Try
@@ -677,7 +689,7 @@ Public Class CLS_M81_Gotantou
                                  , Optional ByVal PI_OldCnter As Integer = -1) As Integer
 
         Dim Sql As New System.Text.StringBuilder
-        Dim Com01Erc As DbDefinitions.Com01Err '//DbAccess関数戻り値
+        Dim Com01Erc As Com01Def.Com01Err '//Com01関数戻り値
         Dim RtnCode As Integer = -255 '//当関数戻り値
         Dim Ds As DataSet = Nothing
 
@@ -701,19 +713,19 @@ Public Class CLS_M81_Gotantou
 
             Select Case Com01Erc
 
-                Case DbDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他の端末または他の処理で処理中のため更新できません。"
                     PO_ErrMsg = PO_ErrMsg & "(先方担当者マスタ　得意先コード[" & PI_TokskCd & "]、先方担当者コード[" & PI_GotantouCd & "])"
                     RtnCode = -115
                     Exit Try
 
-                Case DbDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     PO_ErrMsg = "他の端末または他の処理により削除されています。"
                     PO_ErrMsg = PO_ErrMsg & "(先方担当者マスタ　得意先コード[" & PI_TokskCd & "]、先方担当者コード[" & PI_GotantouCd & "])"
                     RtnCode = -150
                     Exit Try
 
-                Case DbDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     ' A counter of -1 (the default) skips the change check. FncDelete relies on
                     ' this, so a delete goes ahead even if the row changed after the caller read
                     ' it.
@@ -780,7 +792,7 @@ Public Class CLS_M81_Gotantou
         Dim strTable As String
         Dim strTableNm As String
         Dim Ds As DataSet = Nothing
-        Dim Com01Erc As DbDefinitions.Com01Err
+        Dim Com01Erc As Com01Def.Com01Err
         Dim RtnCode As Integer = -255
 
         Try
@@ -804,12 +816,12 @@ Public Class CLS_M81_Gotantou
             ' Ok from the read means at least one sales order header uses this contact, so
             ' deletion is refused. Only Inv (no rows) lets the delete proceed; any other code
             ' returns -255.
-            If Com01Erc = DbDefinitions.Com01Err.Ok Then
+            If Com01Erc = Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "この先方担当者は" & strTableNm & "で使用されているため削除できません"
                 PO_ErrMsg = PO_ErrMsg & "(得意先コード[" & PI_TokskCd & "]、先方担当者コード[" & PI_GotantouCd & "])"
                 RtnCode = 15
                 Exit Try
-            ElseIf Com01Erc <> DbDefinitions.Com01Err.Inv Then
+            ElseIf Com01Erc <> Com01Def.Com01Err.Inv Then
                 PO_ErrMsg = strTableNm & "での使用チェックに失敗しました"
                 PO_ErrMsg = PO_ErrMsg & "(得意先コード[" & PI_TokskCd & "]、先方担当者コード[" & PI_GotantouCd & "])"
                 Exit Try

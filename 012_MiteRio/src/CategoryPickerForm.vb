@@ -11,9 +11,9 @@ Public Class CategoryPickerForm
 
         ' The designer captions of the three product class buttons are replaced by names from the
         ' shared settings, so the labels follow configuration.
-        radHnBnr1.Text = SharedUtilities.gstrHIN_BNR1
-        radHnBnr2.Text = SharedUtilities.gstrHIN_BNR2
-        radHnBnr3.Text = SharedUtilities.gstrHIN_BNR3
+        radHnBnr1.Text = FK01.gstrHIN_BNR1
+        radHnBnr2.Text = FK01.gstrHIN_BNR2
+        radHnBnr3.Text = FK01.gstrHIN_BNR3
 
 
         ' CustomerCategory and any value not listed fall through to the customer class button,

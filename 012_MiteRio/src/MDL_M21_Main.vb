@@ -8,7 +8,7 @@ Module MDL_M21_Main
     '------------------------------------------------------------------------------
     Public Const C_MSGBOX_TITLE As String = "補助分類登録"
     ''' <summary>
-    ''' Assigned to SharedUtilities.gstrPgID before FK01_Initialize runs.
+    ''' Assigned to FK01.gstrPgID before FK01_Initialize runs.
     ''' </summary>
     Public Const C_PG_ID As String = "M21"
 
@@ -50,15 +50,15 @@ Module MDL_M21_Main
             Application.SetCompatibleTextRenderingDefault(False)
 
             'FKメインの初期処理
-            SharedUtilities.gstrPgID = C_PG_ID
+            FK01.gstrPgID = C_PG_ID
             ' A nonzero result ends startup. Finally still shows strFk01_now_error if it is not
             ' empty.
-            If SharedUtilities.FK01_Initialize(True, strFk01_now_error) <> 0 Then
+            If FK01.FK01_Initialize(True, strFk01_now_error) <> 0 Then
                 Exit Sub
             End If
 
             '起動のログを残す
-            SharedUtilities.FK01_WriteOpeLog("起動", "")
+            FK01.FK01_WriteOpeLog("起動", "")
 
             Dim Frm As New AuxClassificationForm
             ' Only the constructor can have set Abort here, which means the form cannot be used,
@@ -71,7 +71,7 @@ Module MDL_M21_Main
             End If
 
             'FKグローバル変数のクリア
-            SharedUtilities.FK01_Finalize()
+            FK01.FK01_Finalize()
 
         Catch ex As Exception
 

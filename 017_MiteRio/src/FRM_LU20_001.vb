@@ -58,19 +58,11 @@ Public Class FRM_LU20_001
     End Sub
 
     Protected Overrides Sub SubF10Syori()
-        If PrintData() <> 0 Then Exit Sub
-        Using frm As New FRM_COM01_Preview(C_XLS_SHEET_NM, gstrMyTmpDirNm & "\" & C_XLS_SHEET_NM, "", True)
-            frm.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM))
-            If chkPreview.Checked Then frm.ShowDialog(Me) Else frm.PrintDirect()
-        End Using
+        If PrintData() = 0 Then FRM_COM01_Report.Output(Me, XlsxReport1, C_XLS_SHEET_NM, False, chkPreview.Checked)
     End Sub
 
     Protected Overrides Sub SubF11Syori()
-        If PrintData() <> 0 Then Exit Sub
-        Using frm As New FRM_COM01_Preview(C_XLS_SHEET_NM, gstrMyTmpDirNm & "\" & C_XLS_SHEET_NM & ".xlsx", "", True)
-            frm.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM))
-            frm.ExcelOutDirect()
-        End Using
+        If PrintData() = 0 Then FRM_COM01_Report.Output(Me, XlsxReport1, C_XLS_SHEET_NM, True, False)
     End Sub
 
     ''' <summary>一覧の行をテンプレートの明細行(**列名)に1行ずつ書く</summary>

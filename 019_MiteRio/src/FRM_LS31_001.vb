@@ -1,34 +1,14 @@
 Public Class FRM_LS31_001
+    Inherits FRM_COM01_Kikan
+
     Public Sub New()
-        InitializeComponent()
-        Me.Text = lblFrmTitle.Text
+        MyBase.New(C_MSGBOX_TITLE)
         m_Joken.Initialize()
     End Sub
 
-    Private Sub btnSearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSearch.Click
-        Dim strMsg As String = ""
-        Dim ds As New DataSet
-        If txtKikanFr.Text.Trim = "" OrElse txtKikanTo.Text.Trim = "" Then
-            Me.ActiveControl = txtKikanFr
-            MessageBox.Show("期間を入力してください", C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-            Exit Sub
-        End If
-        m_Joken.KikanFr = txtKikanFr.Text.Trim
-        m_Joken.KikanTo = txtKikanTo.Text.Trim
-        spdMain_Sheet1.RowCount = 0
-        If GetData_T(ds, strMsg) <> 0 Then
-            MessageBox.Show(strMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-            Exit Sub
-        End If
-        Dim dt As DataTable = ds.Tables(0)
-        spdMain_Sheet1.ColumnCount = dt.Columns.Count
-        spdMain_Sheet1.RowCount = dt.Rows.Count
-        For c As Integer = 0 To dt.Columns.Count - 1
-            spdMain_Sheet1.ColumnHeader.Cells(0, c).Text = dt.Columns(c).ColumnName
-            For i As Integer = 0 To dt.Rows.Count - 1
-                spdMain_Sheet1.Cells(i, c).Value = dt.Rows(i)(c)
-            Next
-        Next
-        If dt.Rows.Count = 0 Then MessageBox.Show("該当データがありません", C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Information)
-    End Sub
+    Protected Overrides Function Syukei(ByVal kikanFr As String, ByVal kikanTo As String, ByRef ds As DataSet, ByRef strMsg As String) As Integer
+        m_Joken.KikanFr = kikanFr
+        m_Joken.KikanTo = kikanTo
+        Return GetData_T(ds, strMsg)
+    End Function
 End Class

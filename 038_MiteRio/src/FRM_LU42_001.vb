@@ -127,19 +127,11 @@ Public Class FRM_LU42_001
     End Sub
 
     Protected Overrides Sub SubF10Syori()
-        If PrintData() <> 0 Then Exit Sub
-        Using frm As New FRM_COM01_Preview(C_MSGBOX_TITLE, gstrMyTmpDirNm & "\" & C_MSGBOX_TITLE, "", True)
-            frm.SetDocument(XlsxReport1.GetDocument(C_MSGBOX_TITLE))
-            If chkPreview.Checked Then frm.ShowDialog(Me) Else frm.PrintDirect()
-        End Using
+        If PrintData() = 0 Then FRM_COM01_Report.Output(Me, XlsxReport1, C_MSGBOX_TITLE, False, chkPreview.Checked)
     End Sub
 
     Protected Overrides Sub SubF11Syori()
-        If PrintData() <> 0 Then Exit Sub
-        Using frm As New FRM_COM01_Preview(C_MSGBOX_TITLE, gstrMyTmpDirNm & "\" & C_MSGBOX_TITLE & ".xlsx", "", True)
-            frm.SetDocument(XlsxReport1.GetDocument(C_MSGBOX_TITLE))
-            frm.ExcelOutDirect()
-        End Using
+        If PrintData() = 0 Then FRM_COM01_Report.Output(Me, XlsxReport1, C_MSGBOX_TITLE, True, False)
     End Sub
 
     ''' <summary>表題と期間、3行目に見出し、4行目から行を書く</summary>

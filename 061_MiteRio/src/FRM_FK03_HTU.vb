@@ -1,7 +1,8 @@
 ''' <summary>発注 検索・選択 (FK03Htu.ShowSansyo)</summary>
 Public Class FRM_FK03_HTU
+    Inherits FRM_FK03_Sansyo
     Public Sub New(ByVal PI_Cond As FK03Htu.gtypFK03HtuInitialCond)
-        InitializeComponent()
+        MyBase.New("発注検索")
         dgv1.MultiSelect = PI_Cond.CanMultiSelect
         Dim sql As String = "", msg As String = "", ds As New DataSet
         FK03Htu.m_JokenFk03Htu.Initialize()

@@ -1,7 +1,8 @@
 ''' <summary>仕入 検索・選択 (FK03Sir.ShowSansyo)</summary>
 Public Class FRM_FK03_SIR
+    Inherits FRM_FK03_Sansyo
     Public Sub New(ByVal PI_Cond As FK03Sir.gtypFK03SirInitialCond)
-        InitializeComponent()
+        MyBase.New("仕入検索")
         dgv1.MultiSelect = PI_Cond.CanMultiSelect
         Dim sql As String = "", msg As String = "", ds As New DataSet
         FK03Sir.m_JokenFk03Sir.Initialize()

@@ -1,7 +1,8 @@
 ''' <summary>売上 検索・選択 (FK03Uri.ShowSansyo)</summary>
 Public Class FRM_FK03_URI
+    Inherits FRM_FK03_Sansyo
     Public Sub New(ByVal PI_Cond As FK03Uri.gtypFK03UriInitialCond)
-        InitializeComponent()
+        MyBase.New("売上検索")
         dgv1.MultiSelect = PI_Cond.CanMultiSelect
         Dim sql As String = "", msg As String = "", ds As New DataSet
         FK03Uri.m_JokenFk03Uri.Initialize()

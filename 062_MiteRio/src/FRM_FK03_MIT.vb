@@ -1,7 +1,8 @@
 ''' <summary>見積 検索・選択 (FK03Mit.ShowSansyo)</summary>
 Public Class FRM_FK03_MIT
+    Inherits FRM_FK03_Sansyo
     Public Sub New(ByVal PI_Cond As FK03Mit.gtypFK03MitInitialCond)
-        InitializeComponent()
+        MyBase.New("見積検索")
         dgv1.MultiSelect = PI_Cond.CanMultiSelect
         Dim sql As String = "", msg As String = "", ds As New DataSet
         FK03Mit.m_JokenFK03Mit.Initialize()

@@ -11,8 +11,10 @@ Public Class CLS_D13_Henk
     End Structure
 
     Public Structure gtypHenkyak
-        Public JDATA_NO, JMEI_SEQ As Integer
+        Public JDATA_NO, JMEI_SEQ, SYUKKA_DATA_NO, UniqueKey, KENSYU_MEI_SEQ As Integer
         Public HENK_SUR As Decimal
+        Public JYU_NO, END_YMD, HENK_YMD, SOUKO_CD, D54_BIKOU As String
+        Public D08_Syukka As CLS_D08_Syukka.gtypSyukka
     End Structure
 
     Public Sub New(ByVal PI_Com01 As Com01)

@@ -1,38 +1,10 @@
-''' <summary>Customer contact (M81_GOTANTOU) search and the slip's e-document (WebReport ledger) calls of order entry.</summary>
+''' <summary>The slip's e-document (WebReport ledger) calls of order entry.</summary>
 Module MDL_D06_Sub
-    Public Structure gtypGotantou_Rec
-        Dim GOTANTOU_CD, GOTANTOU_NM, TEL As String
-    End Structure
-    Public gusrFK02_Gotantou As gtypGotantou_Rec
 
     Public Structure gtypWRAzureInfo
         Dim ST_USER As String
     End Structure
     Public m_WRAzureInfo As gtypWRAzureInfo
-
-    ''' <summary>The customer's contact PI_Cd into gusrFK02_Gotantou, picked from a list when PI_ShowDisp. 0: found, 15: none, 100: cancelled, -255: error.</summary>
-    Public Function FK02_Search_Gotantou(ByVal PI_TokskCd As String, ByVal PI_Cd As String, ByVal PI_ShowDisp As Boolean, ByVal PI_SiyoKbnCond As FK02.FK02Siyokbn) As Integer
-        Dim ds As New DataSet
-        gusrFK02_Gotantou = New gtypGotantou_Rec With {.GOTANTOU_CD = "", .GOTANTOU_NM = "", .TEL = ""}
-        If gcnnMain.ExecuteAdapterPrm("SELECT GOTANTOU_CD, GOTANTOU_NM, TEL FROM M81_GOTANTOU WHERE KAISYA_CD = @K AND TOKSK_CD = @T AND (@S = 0 OR (@S = 1 AND SIYO_KBN = 1) OR (@S = 2 AND SIYO_KBN = 0))" &
-                If(PI_ShowDisp, "", " AND GOTANTOU_CD = @C") & " ORDER BY GOTANTOU_CD", ds, "@K", gstrKaiCd, "@T", PI_TokskCd.Trim, "@S", CInt(PI_SiyoKbnCond), "@C", PI_Cd.Trim) <> Com01Err.Ok Then Return -255
-        Dim t As DataTable = ds.Tables(0), i As Integer = 0
-        If t.Rows.Count = 0 Then Return 15
-        If PI_ShowDisp Then
-            Dim lst As New ListBox With {.Dock = DockStyle.Fill}
-            For Each r As DataRow In t.Rows
-                lst.Items.Add(r("GOTANTOU_CD").ToString.Trim & "  " & r("GOTANTOU_NM").ToString.Trim)
-            Next
-            Using frm As New Form With {.Text = "御担当者参照", .StartPosition = FormStartPosition.CenterParent}
-                frm.Controls.AddRange({lst, New Button With {.Text = "選択", .Dock = DockStyle.Bottom, .DialogResult = DialogResult.OK}})
-                AddHandler lst.DoubleClick, Sub() frm.DialogResult = DialogResult.OK
-                If frm.ShowDialog() <> DialogResult.OK OrElse lst.SelectedIndex < 0 Then Return 100
-            End Using
-            i = lst.SelectedIndex
-        End If
-        gusrFK02_Gotantou = New gtypGotantou_Rec With {.GOTANTOU_CD = t.Rows(i)("GOTANTOU_CD").ToString.Trim, .GOTANTOU_NM = t.Rows(i)("GOTANTOU_NM").ToString.Trim, .TEL = t.Rows(i)("TEL").ToString.Trim}
-        Return 0
-    End Function
 
     ''' <summary>The ledger rows of the slip (CHOBO_ID, UP_FILE_NM, DW_FILE_NM, FILE_PATH) into PO_Ds. 0: normal, -1: error.</summary>
     Public Function GetWRChoboInfo(ByVal PI_TKbn As String, ByVal PI_UserNm As String, ByVal PI_PgId As String, ByVal PI_DataNo As Integer, ByVal PI_PgNm As String, ByRef PO_Ds As DataSet, ByRef PO_ErrMsg As String,

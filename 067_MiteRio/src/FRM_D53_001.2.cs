@@ -1,10 +1,8 @@
 using System;
 using System.Collections.Generic;
 using System.Diagnostics;
-using LornefenCommon;
 using Microsoft.VisualBasic;
 using Microsoft.VisualBasic.CompilerServices;
-using SpdComm2.EXTENSION;
 using VB = Microsoft.VisualBasic;
 
 namespace MiteRio

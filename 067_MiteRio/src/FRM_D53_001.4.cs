@@ -102,7 +102,7 @@ namespace MiteRio
                 PO_UriBd.HENK_YMD = PI_HenkData.HENK_YMD;
                 PO_UriBd.KENSYU_MEI_SEQ = PI_HenkData.KENSYU_MEI_SEQ;
                 PO_UriBd.KEIZOKU_FL = PI_UriHd.KEIZOKU_FL;
-                PO_UriBd.SEIBI_FL = FKDef.genmSeibiFl.Normal;
+                PO_UriBd.SEIBI_FL = (int)FKDef.genmSeibiFl.Normal;
                 PO_UriBd.SOUKO_CD = PI_HenkData.SOUKO_CD;
                 PO_UriBd.HIN_CD = PI_HenkData.D08_Syukka.HIN_CD;
                 PO_UriBd.HIN_NM1 = PI_HenkData.D08_Syukka.HIN_NM1;
@@ -177,7 +177,7 @@ namespace MiteRio
 
                     // nobeNisu is the calendar day count of the period before idle days are taken
                     // off. It later becomes the line's operating-day count.
-                    Com06.Com06_CalcNobeNissu(PO_UriBd.KIKAN_FROM, PO_UriBd.KIKAN_TO, ref nobeNisu, 0, 0);
+                    Com06.Com06_CalcNobeNissu(PO_UriBd.KIKAN_FROM, PO_UriBd.KIKAN_TO, ref nobeNisu);
 
 
                     // With no idle periods for the site, idle counts keep the zero set by
@@ -330,7 +330,7 @@ namespace MiteRio
                                 // Syu and Nyu are two guarantee billing modes. Any other flag
                                 // value leaves kikanNissu and hosyoTekiyouNissu at zero, so the
                                 // line bills nothing.
-                                switch (MDL_Main.g_Toksk.HOSYO_SEIQ_FL)
+                                switch ((FKDef.genmHosyoSeqFl)MDL_Main.g_Toksk.HOSYO_SEIQ_FL)
                                 {
                                     case FKDef.genmHosyoSeqFl.Syu:
 
@@ -371,7 +371,7 @@ namespace MiteRio
                                                 // For the one-month guarantee, the days billed on a
                                                 // continued line are counted from the day after the
                                                 // guaranteed month.
-                                                Com06.Com06_CalcNobeNissu(Microsoft.VisualBasic.Strings.Format(dtFromPlusOneMonth, "yyyyMMdd"), PO_UriBd.KIKAN_TO, ref kikanNissu, 0, 0);
+                                                Com06.Com06_CalcNobeNissu(Microsoft.VisualBasic.Strings.Format(dtFromPlusOneMonth, "yyyyMMdd"), PO_UriBd.KIKAN_TO, ref kikanNissu);
                                                 hosyoTekiyouNissu = ZengetuHosyoNissu;
                                             }
                                             else
@@ -409,7 +409,7 @@ namespace MiteRio
                                 // shifted to the day after the guarantee for continued lines.
                                 if (kikanNissu > 0)
                                 {
-                                    switch (MDL_Main.g_Toksk.HOSYO_SEIQ_FL)
+                                    switch ((FKDef.genmHosyoSeqFl)MDL_Main.g_Toksk.HOSYO_SEIQ_FL)
                                     {
 
                                         case FKDef.genmHosyoSeqFl.Syu:

@@ -53,8 +53,8 @@ namespace MiteRio
                 PO_UriHd.Initialize();
 
                 // 得意先レコード
-                PO_UriHd.M32_KNG_HSU_FL = MDL_Main.g_Toksk.KNG_HSU_FL;
-                PO_UriHd.M32_TAX_HSU_FL = MDL_Main.g_Toksk.TAX_HSU_FL;
+                PO_UriHd.M32_KNG_HSU_FL = (FKDef.genmKngHsuFl)MDL_Main.g_Toksk.KNG_HSU_FL;
+                PO_UriHd.M32_TAX_HSU_FL = (FKDef.genmTaxHsuFl)MDL_Main.g_Toksk.TAX_HSU_FL;
                 PO_UriHd.M32_KAISYU_CD_TUDO = MDL_Main.g_Toksk.KAISYU_CD_TUDO;
 
                 PO_UriHd.KAISYA_CD = m_KensyuNew.KAISYA_CD;
@@ -111,7 +111,7 @@ namespace MiteRio
                     if (sHinsyuKbn == FKDef.genmHinSyuBnr.Rent_TukigimeOnly)
                     {
                         // 月極締日 かつ 終了日が締日 かつ ７日前から終了日間
-                        if (PI_HenkData.D08_Syukka.JyuHd.SIME_YMD_FL == FKDef.genmSimeYmdFl.Sitei & Operators.CompareString(PI_HenkData.D08_Syukka.JyuHd.SIME_YMD_FIRST, Com06.Com06_DDto99(sKikanFrom), false) >= 0)
+                        if ((FKDef.genmSimeYmdFl)PI_HenkData.D08_Syukka.JyuHd.SIME_YMD_FL == FKDef.genmSimeYmdFl.Sitei & Operators.CompareString(PI_HenkData.D08_Syukka.JyuHd.SIME_YMD_FIRST, Com06.Com06_DDto99(sKikanFrom), false) >= 0)
                         {
                             PO_UriHd.KEIZOKU_FL = 0;//継続終了データとする
 
@@ -130,7 +130,7 @@ namespace MiteRio
                     }
                     else
                     {
-                        if (PI_HenkData.D08_Syukka.JyuHd.SIME_YMD_FL == FKDef.genmSimeYmdFl.Sitei & Operators.CompareString(PI_HenkData.D08_Syukka.JyuHd.SIME_YMD_FIRST, Com06.Com06_DDto99(sKikanFrom), false) >= 0)
+                        if ((FKDef.genmSimeYmdFl)PI_HenkData.D08_Syukka.JyuHd.SIME_YMD_FL == FKDef.genmSimeYmdFl.Sitei & Operators.CompareString(PI_HenkData.D08_Syukka.JyuHd.SIME_YMD_FIRST, Com06.Com06_DDto99(sKikanFrom), false) >= 0)
                         {
                             PO_UriHd.KEIZOKU_FL = 0;   //継続終了データとする
 
@@ -155,7 +155,7 @@ namespace MiteRio
                     PO_UriHd.SIME_YMD = Com06.Com06_DDto99(sKikanFrom);
                 }
                 else if (PO_UriHd.KEIZOKU_FL == 0
-                          & PI_HenkData.D08_Syukka.JyuHd.SIME_YMD_FL == FKDef.genmSimeYmdFl.Sitei)
+                          & (FKDef.genmSimeYmdFl)PI_HenkData.D08_Syukka.JyuHd.SIME_YMD_FL == FKDef.genmSimeYmdFl.Sitei)
                 {
                     PO_UriHd.SIME_YMD = PI_HenkData.D08_Syukka.JyuHd.SIME_YMD_FIRST;
                 }
@@ -205,7 +205,7 @@ namespace MiteRio
                     }
                 }
 
-                PO_UriHd.TENSO_FL = FKDef.genmTensoFl.Mi;
+                PO_UriHd.TENSO_FL = (int)FKDef.genmTensoFl.Mi;
                 PO_UriHd.INPMAN = FK01.gstrInpMan;
 
                 // 以下は、数字項目（ストラクチャの都合上、文字で設定）
@@ -216,8 +216,8 @@ namespace MiteRio
                 // メンテ業務での登録とする
                 PO_UriHd.M32_CNTER = -1;
                 PO_UriHd.M32_TAN_CD = MDL_Main.g_Toksk.EIG_TNT_CD;
-                PO_UriHd.M32_KNG_HSU_FL = MDL_Main.g_Toksk.KNG_HSU_FL;
-                PO_UriHd.M32_TAX_HSU_FL = MDL_Main.g_Toksk.TAX_HSU_FL;
+                PO_UriHd.M32_KNG_HSU_FL = (FKDef.genmKngHsuFl)MDL_Main.g_Toksk.KNG_HSU_FL;
+                PO_UriHd.M32_TAX_HSU_FL = (FKDef.genmTaxHsuFl)MDL_Main.g_Toksk.TAX_HSU_FL;
 
                 // 制御情報
                 if (PO_UriHd.SIME_TYPE == FKDef.genmSimeType.Tudo)
@@ -282,8 +282,8 @@ namespace MiteRio
                 PO_UriHd.Initialize();
 
                 // 得意先レコード
-                PO_UriHd.M32_KNG_HSU_FL = MDL_Main.g_Toksk.KNG_HSU_FL;
-                PO_UriHd.M32_TAX_HSU_FL = MDL_Main.g_Toksk.TAX_HSU_FL;
+                PO_UriHd.M32_KNG_HSU_FL = (FKDef.genmKngHsuFl)MDL_Main.g_Toksk.KNG_HSU_FL;
+                PO_UriHd.M32_TAX_HSU_FL = (FKDef.genmTaxHsuFl)MDL_Main.g_Toksk.TAX_HSU_FL;
                 PO_UriHd.M32_KAISYU_CD_TUDO = MDL_Main.g_Toksk.KAISYU_CD_TUDO;
 
                 PO_UriHd.KAISYA_CD = m_KensyuNew.KAISYA_CD;
@@ -326,7 +326,7 @@ namespace MiteRio
                 PO_UriHd.TOKSK_TNO = PI_HenkData.D08_Syukka.JyuHd.TOKSK_TNO;
 
                 // 締日判定
-                if (PI_HenkData.D08_Syukka.JyuHd.SIME_YMD_FL == FKDef.genmSimeYmdFl.Sitei & Operators.CompareString(PI_HenkData.D08_Syukka.JyuHd.SIME_YMD_FIRST, Com06.Com06_DDto99(sKikanFrom), false) >= 0)
+                if ((FKDef.genmSimeYmdFl)PI_HenkData.D08_Syukka.JyuHd.SIME_YMD_FL == FKDef.genmSimeYmdFl.Sitei & Operators.CompareString(PI_HenkData.D08_Syukka.JyuHd.SIME_YMD_FIRST, Com06.Com06_DDto99(sKikanFrom), false) >= 0)
                 {
                     PO_UriHd.KEIZOKU_FL = 0;   //継続終了データとする
                 }
@@ -363,7 +363,7 @@ namespace MiteRio
                         }
                     }
                 }
-                PO_UriHd.TENSO_FL = FKDef.genmTensoFl.Mi;
+                PO_UriHd.TENSO_FL = (int)FKDef.genmTensoFl.Mi;
                 PO_UriHd.INPMAN = FK01.gstrInpMan;
 
                 // 以下は、数字項目（ストラクチャの都合上、文字で設定）
@@ -374,8 +374,8 @@ namespace MiteRio
                 // メンテ業務での登録とする
                 PO_UriHd.M32_CNTER = -1;
                 PO_UriHd.M32_TAN_CD = MDL_Main.g_Toksk.EIG_TNT_CD;
-                PO_UriHd.M32_KNG_HSU_FL = MDL_Main.g_Toksk.KNG_HSU_FL;
-                PO_UriHd.M32_TAX_HSU_FL = MDL_Main.g_Toksk.TAX_HSU_FL;
+                PO_UriHd.M32_KNG_HSU_FL = (FKDef.genmKngHsuFl)MDL_Main.g_Toksk.KNG_HSU_FL;
+                PO_UriHd.M32_TAX_HSU_FL = (FKDef.genmTaxHsuFl)MDL_Main.g_Toksk.TAX_HSU_FL;
 
                 // 制御情報
                 PO_UriHd.KousinSiji = CLS_D11_Uri.enmKouSiji.Add;
@@ -401,8 +401,8 @@ namespace MiteRio
                 PO_UriHd.Initialize();
 
                 // 得意先レコード
-                PO_UriHd.M32_KNG_HSU_FL = MDL_Main.g_Toksk.KNG_HSU_FL;
-                PO_UriHd.M32_TAX_HSU_FL = MDL_Main.g_Toksk.TAX_HSU_FL;
+                PO_UriHd.M32_KNG_HSU_FL = (FKDef.genmKngHsuFl)MDL_Main.g_Toksk.KNG_HSU_FL;
+                PO_UriHd.M32_TAX_HSU_FL = (FKDef.genmTaxHsuFl)MDL_Main.g_Toksk.TAX_HSU_FL;
                 PO_UriHd.M32_KAISYU_CD_TUDO = MDL_Main.g_Toksk.KAISYU_CD_TUDO;
 
                 PO_UriHd.KAISYA_CD = PI_KensyuData.KAISYA_CD;
@@ -434,9 +434,9 @@ namespace MiteRio
                     PO_UriHd.GOTANTOU = MDL_Main.g_Toksk.GOTANTOU;
                 }
                 PO_UriHd.SIME_TYPE = (FKDef.genmSimeType)Conversions.ToInteger(cboSimeType.SelectedItem.Tag);
-                if (MDL_Main.g_Toksk.TAX_PROC_FL == FKDef.genmTaxProcFl.Nasi)
+                if ((FKDef.genmTaxProcFl)MDL_Main.g_Toksk.TAX_PROC_FL == FKDef.genmTaxProcFl.Nasi)
                 {
-                    PO_UriHd.TAX_PROC_FL = MDL_Main.g_Toksk.TAX_PROC_FL;
+                    PO_UriHd.TAX_PROC_FL = (FKDef.genmTaxProcFl)MDL_Main.g_Toksk.TAX_PROC_FL;
                 }
                 else if (PO_UriHd.SIME_TYPE == FKDef.genmSimeType.Tudo)// 取引先情報：税計算区分=外税の場合、締め処理区分で、内税にするか外税にするかを判断する
                 {
@@ -446,7 +446,7 @@ namespace MiteRio
                 {
                     PO_UriHd.TAX_PROC_FL = FKDef.genmTaxProcFl.SeiqSoto;
                 }
-                PO_UriHd.GENKAKE_FL = MDL_Main.g_Toksk.GENKAKE_FL;
+                PO_UriHd.GENKAKE_FL = (FKDef.genmGenKakeFl)MDL_Main.g_Toksk.GENKAKE_FL;
                 PO_UriHd.JDATA_NO = 0;
                 PO_UriHd.JYU_NO = "";
                 PO_UriHd.KENSYU_DATA_NO = 0;
@@ -517,7 +517,7 @@ namespace MiteRio
                 PO_UriHd.CHECK_FL = 0;
                 PO_UriHd.DEN_FL = 0;
 
-                PO_UriHd.TENSO_FL = FKDef.genmTensoFl.Mi;
+                PO_UriHd.TENSO_FL = (int)FKDef.genmTensoFl.Mi;
                 PO_UriHd.INPMAN = FK01.gstrInpMan;
 
                 // 以下は、数字項目（ストラクチャの都合上、文字で設定）
@@ -527,8 +527,8 @@ namespace MiteRio
                 // メンテ業務での登録とする
                 PO_UriHd.M32_CNTER = -1;
                 PO_UriHd.M32_TAN_CD = MDL_Main.g_Toksk.EIG_TNT_CD;
-                PO_UriHd.M32_KNG_HSU_FL = MDL_Main.g_Toksk.KNG_HSU_FL;
-                PO_UriHd.M32_TAX_HSU_FL = MDL_Main.g_Toksk.TAX_HSU_FL;
+                PO_UriHd.M32_KNG_HSU_FL = (FKDef.genmKngHsuFl)MDL_Main.g_Toksk.KNG_HSU_FL;
+                PO_UriHd.M32_TAX_HSU_FL = (FKDef.genmTaxHsuFl)MDL_Main.g_Toksk.TAX_HSU_FL;
 
                 // 制御情報
                 if (PO_UriHd.SIME_TYPE == FKDef.genmSimeType.Tudo)

@@ -23,9 +23,11 @@ namespace MiteRio
 
         public struct gtypSeibiUriHd
         {
-            public int SEIBIURI_DATA_NO, SEIBIURI_NO, KENSYU_DATA_NO, D53_KENSYU_NO, CNTER;
-            public string URI_YMD, TAN_CD, MEMO, D53_TOKSK_CD, D53_TOKSK_NM1, D53_TOKSK_NM2, D53_GENBA_CD, M33_GENBA_NM1, M33_GENBA_NM2;
+            public int SEIBIURI_DATA_NO, SEIBIURI_NO, KENSYU_DATA_NO, D53_KENSYU_NO, CNTER, D53_CNTER, M32_CNTER;
+            public string URI_YMD, TAN_CD, MEMO, D53_TOKSK_CD, D53_TOKSK_NM1, D53_TOKSK_NM2, D53_GENBA_CD, M33_GENBA_NM1, M33_GENBA_NM2, KAISYA_CD, BUKA_CD, JIGYOU_CD, INPMAN, M32_TAN_CD, TOKSK_RM, TAN_RM, JIGYOU_RM;
+            public enmKouSiji KousinSiji;
             public List<gtypSeibiUriBd> Bd;
+            public void Initialize() { this = Map<gtypSeibiUriHd>(null); Bd = new List<gtypSeibiUriBd>(); }
         }
 
         public struct gtypKensyuHd

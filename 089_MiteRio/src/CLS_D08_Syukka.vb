@@ -12,6 +12,9 @@ Public Class CLS_D08_Syukka
         Public SIME_TYPE As genmSimeType
         Public IDLE_VALID_FL As genmIdleValidKbn
         Public M62_HIN_SYU_BNR As genmHinSyuBnr
+        Public M62_HIN_SYU_RM As String
+        Public JyuHd As CLS_D06_Jyu.gtypJyuHd
+        Public JyuBd As CLS_D06_Jyu.gtypJyuBd
         Public Sub Initialize()
             KAISYA_CD = "" : JYU_NO = "" : START_YMD = "" : HAIT_YMD = "" : TOKSK_CD = "" : GENBA_CD = "" : DENKU_CD = "" : SOUKO_CD = "" : HIN_CD = "" : HIN_NM1 = "" : KIKAKU = ""
             HIN_SYU_CD = "" : SIRSK_CD = "" : HAIT_KBN = "" : HENK_KBN = "" : SYUKKA_DATA_NO = 0 : JDATA_NO = 0 : JMEI_SEQ = 0 : HOSYO_NISSU = 0

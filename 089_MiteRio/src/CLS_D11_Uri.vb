@@ -230,8 +230,8 @@ Public Class CLS_D11_Uri
             If .GenkakeFl <> genmGenKakeFl.None Then w.Append(" AND D11.GENKAKE_FL = @GENKAKE_FL") : prm.AddRange({"@GENKAKE_FL", CInt(.GenkakeFl)})
             If Trim(.DenYmd_Fr) <> "" Then w.Append(" AND D11.DEN_YMD >= @DEN_YMD_FR") : prm.AddRange({"@DEN_YMD_FR", Ymd(.DenYmd_Fr)})
             If Trim(.DenYmd_To) <> "" Then w.Append(" AND D11.DEN_YMD <= @DEN_YMD_TO") : prm.AddRange({"@DEN_YMD_TO", Ymd(.DenYmd_To)})
-            If Trim(.SimeYmdInit_Fr) <> "" Then w.Append(" AND D11.SIME_YMD_INIT >= @SIME_INIT_FR") : prm.AddRange({"@SIME_INIT_FR", .SimeYmdInit_Fr})
-            If Trim(.SimeYmdInit_To) <> "" Then w.Append(" AND D11.SIME_YMD_INIT <= @SIME_INIT_TO") : prm.AddRange({"@SIME_INIT_TO", .SimeYmdInit_To})
+            If Trim(.SimeYmdInit_Fr) <> "" Then w.Append(" AND D11.SIME_YMD_INIT >= @SIME_INIT_FR") : prm.AddRange({"@SIME_INIT_FR", Com06_DDto99(Ymd(.SimeYmdInit_Fr))})
+            If Trim(.SimeYmdInit_To) <> "" Then w.Append(" AND D11.SIME_YMD_INIT <= @SIME_INIT_TO") : prm.AddRange({"@SIME_INIT_TO", Com06_DDto99(Ymd(.SimeYmdInit_To))})
             If Trim(.SeqskCd) <> "" Then
                 '複数は 'A','B' の形で渡される
                 Dim cds() As String = .SeqskCd.Split(","c)

@@ -15,7 +15,7 @@ Public Class CLS_M41_SirskBnr
 
     ''' <summary>全件をコード順に読む。0:正常、15:データ無し、-255:異常</summary>
     Public Function GetSirskBnr(ByRef PO_DataList As List(Of MstDef.gtypBnr), ByRef PO_ErrMsg As String) As Integer
-        Return MstRead(m_Com01, C_SQL & " ORDER BY SIRSK_BNR_CD", C_MAP, PO_DataList, PO_ErrMsg, "仕入先分類マスタ")
+        Return MstRead(m_Com01, "SELECT B.*, ISNULL(TNT.TAN_RM, '') AS INPMAN_RM FROM M41_SIRSK_BNR AS B LEFT JOIN M29_TANTO AS TNT ON TNT.KAISYA_CD = B.KAISYA_CD AND TNT.TAN_CD = B.INPMAN WHERE B.KAISYA_CD = @KAISYA_CD ORDER BY B.SIRSK_BNR_CD", C_MAP & ",TRK_YMD,MNT_YMD,INPMAN,INPMAN_RM,CNTER", PO_DataList, PO_ErrMsg, "仕入先分類マスタ")
     End Function
 
     ''' <summary>全件(入力者略名付き)をコード順にPO_Dsに読む。0:正常、15:データ無し、-255:異常</summary>

@@ -4873,4 +4873,35 @@ Public Module FK02
 
 #End Region
 
+    Public Structure gtypGotantou_Rec
+        Dim GOTANTOU_CD, GOTANTOU_NM, TEL As String
+    End Structure
+    Public gusrFK02_Gotantou As gtypGotantou_Rec
+
+    ''' <summary>The customer's contact PI_Cd into gusrFK02_Gotantou, picked from a list when PI_ShowDisp. 0: found, 15: none, 100: cancelled, -255: error.</summary>
+    Public Function FK02_Search_Gotantou(ByVal PI_TokskCd As String, ByVal PI_Cd As String, ByVal PI_ShowDisp As Boolean, ByVal PI_SiyoKbnCond As FK02.FK02Siyokbn) As Integer
+        Dim ds As New DataSet
+        gusrFK02_Gotantou = New gtypGotantou_Rec With {.GOTANTOU_CD = "", .GOTANTOU_NM = "", .TEL = ""}
+        Select Case gcnnMain.ExecuteAdapterPrm("SELECT GOTANTOU_CD, GOTANTOU_NM, TEL FROM M81_GOTANTOU WHERE KAISYA_CD = @K AND TOKSK_CD = @T AND (@S = 0 OR (@S = 1 AND SIYO_KBN = 1) OR (@S = 2 AND SIYO_KBN = 0))" &
+                If(PI_ShowDisp, "", " AND GOTANTOU_CD = @C") & " ORDER BY GOTANTOU_CD", ds, "@K", gstrKaiCd, "@T", PI_TokskCd.Trim, "@S", CInt(PI_SiyoKbnCond), "@C", PI_Cd.Trim)
+            Case Com01Err.Inv : Return 15
+            Case Is <> Com01Err.Ok : Return -255
+        End Select
+        Dim t As DataTable = ds.Tables(0), i As Integer = 0
+        If PI_ShowDisp Then
+            Dim lst As New ListBox With {.Dock = DockStyle.Fill}
+            For Each r As DataRow In t.Rows
+                lst.Items.Add(r("GOTANTOU_CD").ToString.Trim & "  " & r("GOTANTOU_NM").ToString.Trim)
+            Next
+            Using frm As New Form With {.Text = "御担当者参照", .StartPosition = FormStartPosition.CenterParent}
+                frm.Controls.AddRange({lst, New Button With {.Text = "選択", .Dock = DockStyle.Bottom, .DialogResult = DialogResult.OK}})
+                AddHandler lst.DoubleClick, Sub() frm.DialogResult = DialogResult.OK
+                If frm.ShowDialog() <> DialogResult.OK OrElse lst.SelectedIndex < 0 Then Return 100
+            End Using
+            i = lst.SelectedIndex
+        End If
+        gusrFK02_Gotantou = New gtypGotantou_Rec With {.GOTANTOU_CD = t.Rows(i)("GOTANTOU_CD").ToString.Trim, .GOTANTOU_NM = t.Rows(i)("GOTANTOU_NM").ToString.Trim, .TEL = t.Rows(i)("TEL").ToString.Trim}
+        Return 0
+    End Function
+
 End Module

@@ -75,18 +75,18 @@ Public MustInherit Class FRM_COM01_Report
     End Sub
 
     Protected Overrides Sub SubF10Syori()
-        If PrintData() <> 0 Then Exit Sub
-        Using frm As New FRM_COM01_Preview(m_Title, gstrMyTmpDirNm & "\" & m_Title, "", True)
-            frm.SetDocument(XlsxReport1.GetDocument(m_Title))
-            If chkPreview.Checked Then frm.ShowDialog(Me) Else frm.PrintDirect()
-        End Using
+        If PrintData() = 0 Then Output(Me, XlsxReport1, m_Title, False, chkPreview.Checked)
     End Sub
 
     Protected Overrides Sub SubF11Syori()
-        If PrintData() <> 0 Then Exit Sub
-        Using frm As New FRM_COM01_Preview(m_Title, gstrMyTmpDirNm & "\" & m_Title & ".xlsx", "", True)
-            frm.SetDocument(XlsxReport1.GetDocument(m_Title))
-            frm.ExcelOutDirect()
+        If PrintData() = 0 Then Output(Me, XlsxReport1, m_Title, True, False)
+    End Sub
+
+    ''' <summary>作った帳票を、F10は印刷(プレビュー指定時は画面表示)、F11はExcelに出力する</summary>
+    Public Shared Sub Output(ByVal owner As Form, ByVal rpt As AdvanceSoftware.VBReport7.Xlsx.XlsxReport, ByVal title As String, ByVal excel As Boolean, ByVal preview As Boolean)
+        Using frm As New FRM_COM01_Preview(title, gstrMyTmpDirNm & "\" & title & If(excel, ".xlsx", ""), "", True)
+            frm.SetDocument(rpt.GetDocument(title))
+            If excel Then frm.ExcelOutDirect() Else If preview Then frm.ShowDialog(owner) Else frm.PrintDirect()
         End Using
     End Sub
 

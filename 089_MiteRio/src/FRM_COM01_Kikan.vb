@@ -1,6 +1,39 @@
-<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class FRM_LS30_001
-    Inherits MiteRio.FRM_COM01_001
+''' <summary>期間を入れて集計し、結果の列をそのまま一覧に出す画面の共通部分(仕入先元帳・買掛残高一覧表)</summary>
+Public MustInherit Class FRM_COM01_Kikan
+    Inherits FRM_COM01_001
+
+    Protected MustOverride Function Syukei(ByVal kikanFr As String, ByVal kikanTo As String, ByRef ds As DataSet, ByRef strMsg As String) As Integer
+
+    Protected Sub New(ByVal title As String)
+        InitializeComponent()
+        lblFrmTitle.Text = title
+        Me.Text = title
+    End Sub
+
+    Private Sub btnSearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSearch.Click
+        Dim strMsg As String = ""
+        Dim ds As New DataSet
+        If txtKikanFr.Text.Trim = "" OrElse txtKikanTo.Text.Trim = "" Then
+            Me.ActiveControl = txtKikanFr
+            MessageBox.Show("期間を入力してください", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Exit Sub
+        End If
+        spdMain_Sheet1.RowCount = 0
+        If Syukei(txtKikanFr.Text.Trim, txtKikanTo.Text.Trim, ds, strMsg) <> 0 Then
+            MessageBox.Show(strMsg, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Exit Sub
+        End If
+        Dim dt As DataTable = ds.Tables(0)
+        spdMain_Sheet1.ColumnCount = dt.Columns.Count
+        spdMain_Sheet1.RowCount = dt.Rows.Count
+        For c As Integer = 0 To dt.Columns.Count - 1
+            spdMain_Sheet1.ColumnHeader.Cells(0, c).Text = dt.Columns(c).ColumnName
+            For i As Integer = 0 To dt.Rows.Count - 1
+                spdMain_Sheet1.Cells(i, c).Value = dt.Rows(i)(c)
+            Next
+        Next
+        If dt.Rows.Count = 0 Then MessageBox.Show("該当データがありません", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
+    End Sub
 
     Private components As System.ComponentModel.IContainer
 
@@ -16,7 +49,6 @@ Partial Class FRM_LS30_001
         Me.spdMain_Sheet1 = New FarPoint.Win.Spread.SheetView()
         Me.pnl1.SuspendLayout()
         Me.SuspendLayout()
-        Me.lblFrmTitle.Text = "買掛残高一覧表"
         Me.pnl1.Controls.Add(Me.spdMain)
         Me.pnl1.Controls.Add(Me.pnlJoken)
         Me.pnlJoken.Controls.AddRange(New System.Windows.Forms.Control() {Me.lblKikan, Me.txtKikanFr, Me.txtKikanTo, Me.btnSearch})
@@ -41,7 +73,7 @@ Partial Class FRM_LS30_001
         Me.spdMain_Sheet1.SheetName = "Sheet1"
         Me.spdMain_Sheet1.RowCount = 0
         Me.ClientSize = New System.Drawing.Size(792, 492)
-        Me.Name = "FRM_LS30_001"
+        Me.Name = Me.GetType.Name
         Me.pnl1.ResumeLayout(False)
         Me.ResumeLayout(False)
     End Sub
