@@ -2,54 +2,22 @@
 ''' 敬称マスタ(M22_KEISYO)のクラス
 ''' </summary>
 Public Class CLS_M22_Keisyo
-
-    Public m_Com01 As Com01
-
-    Private Const C_MAP As String = "CD=KEISYO_CD,NM=KEISYO_NM"
-    Private Const C_SQL As String = "SELECT B.*, ISNULL(TNT.TAN_RM, '') AS INPMAN_RM FROM M22_KEISYO AS B LEFT JOIN M29_TANTO AS TNT ON TNT.KAISYA_CD = B.KAISYA_CD AND TNT.TAN_CD = B.INPMAN WHERE B.KAISYA_CD = @KAISYA_CD"
+    Inherits CLS_MstBnr
 
     Public Sub New(ByRef PI_Com01 As Com01)
-        If PI_Com01 Is Nothing Then Throw New Exception("CLS_M22_Keisyo初期化エラー  PI_Com01がNothingです")
-        m_Com01 = PI_Com01
+        MyBase.New(PI_Com01, "M22_KEISYO", "KEISYO_CD", "KEISYO_NM", "敬称マスタ")
     End Sub
 
-    ''' <summary>全件(入力者略名付き)をコード順に読む。0:正常、15:データ無し、-255:異常</summary>
     Public Function GetKeisyo(ByRef PO_DataList As List(Of MstDef.gtypBnr), ByRef PO_ErrMsg As String) As Integer
-        Return MstRead(m_Com01, C_SQL & " ORDER BY B.KEISYO_CD", C_MAP & ",TRK_YMD,MNT_YMD,INPMAN,INPMAN_RM,CNTER", PO_DataList, PO_ErrMsg, "敬称マスタ")
+        Return GetAll(PO_DataList, PO_ErrMsg)
     End Function
 
-    ''' <summary>全件(入力者略名付き)をコード順にPO_Dsに読む。0:正常、15:データ無し、-255:異常</summary>
     Public Function GetKeisyo(ByRef PO_Ds As DataSet, ByVal PI_TableNm As String, ByRef PO_ErrMsg As String) As Integer
-        PO_ErrMsg = ""
-        Select Case m_Com01.ExecuteAdapterPrm(C_SQL & " ORDER BY B.KEISYO_CD", PO_Ds, "@KAISYA_CD", FK01.gstrKaiCd)
-            Case Is < Com01Def.Com01Err.Ok
-                PO_ErrMsg = "敬称マスタの読み込みに失敗しました。"
-                Return -255
-            Case Com01Def.Com01Err.Inv
-                Return 15
-        End Select
-        Return 0
+        Return GetAll(PO_Ds, PO_ErrMsg)
     End Function
 
-    ''' <summary>1件を読む。0:正常、15:データ無し、-255:異常</summary>
     Public Function GetOneKeisyo(ByVal PI_Cd As String, ByRef PO_Data As MstDef.gtypBnr, ByRef PO_ErrMsg As String) As Integer
-        Dim lst As New List(Of MstDef.gtypBnr)
-        PO_Data.Initialize()
-        Dim rtn As Integer = MstRead(m_Com01, C_SQL & " AND B.KEISYO_CD = @CD", C_MAP, lst, PO_ErrMsg, "敬称マスタ", "@CD", PI_Cd)
-        If rtn = 0 Then PO_Data = lst(0)
-        Return rtn
-    End Function
-
-    Public Function FncInsert(ByRef PI_Struct As MstDef.gtypBnr, ByRef PI_CanCommit As Boolean, ByRef PO_ErrMsg As String) As Integer
-        Return MstWrite(m_Com01, "M22_KEISYO", C_MAP, 1, PI_Struct, True, PI_CanCommit, PO_ErrMsg, "敬称マスタ")
-    End Function
-
-    Public Function FncUpdate(ByRef PI_Struct As MstDef.gtypBnr, ByRef PI_CanCommit As Boolean, ByRef PO_ErrMsg As String) As Integer
-        Return MstWrite(m_Com01, "M22_KEISYO", C_MAP, 1, PI_Struct, False, PI_CanCommit, PO_ErrMsg, "敬称マスタ")
-    End Function
-
-    Public Function FncDelete(ByVal PI_Cd As String, ByRef PI_CanCommit As Boolean, ByRef PO_ErrMsg As String) As Integer
-        Return MstDelete(m_Com01, "M22_KEISYO", PI_CanCommit, PO_ErrMsg, "敬称マスタ", "KEISYO_CD", PI_Cd)
+        Return GetOne(PI_Cd, PO_Data, PO_ErrMsg)
     End Function
 
 End Class

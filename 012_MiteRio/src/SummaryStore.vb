@@ -2,54 +2,22 @@
 ''' 摘要マスタ(M08_TEKIYOU)のクラス
 ''' </summary>
 Public Class SummaryStore
-
-    Public m_Com01 As Com01
-
-    Private Const C_MAP As String = "CD=TEKI_CD,NM=TEKI_NM"
-    Private Const C_SQL As String = "SELECT B.*, ISNULL(TNT.TAN_RM, '') AS INPMAN_RM FROM M08_TEKIYOU AS B LEFT JOIN M29_TANTO AS TNT ON TNT.KAISYA_CD = B.KAISYA_CD AND TNT.TAN_CD = B.INPMAN WHERE B.KAISYA_CD = @KAISYA_CD"
+    Inherits CLS_MstBnr
 
     Public Sub New(ByRef PI_Com01 As Com01)
-        If PI_Com01 Is Nothing Then Throw New Exception("SummaryStore初期化エラー  PI_Com01がNothingです")
-        m_Com01 = PI_Com01
+        MyBase.New(PI_Com01, "M08_TEKIYOU", "TEKI_CD", "TEKI_NM", "摘要マスタ")
     End Sub
 
-    ''' <summary>全件(入力者略名付き)をコード順に読む。0:正常、15:データ無し、-255:異常</summary>
     Public Function GetTekiyou(ByRef PO_DataList As List(Of MstDef.gtypBnr), ByRef PO_ErrMsg As String) As Integer
-        Return MstRead(m_Com01, C_SQL & " ORDER BY B.TEKI_CD", C_MAP & ",TRK_YMD,MNT_YMD,INPMAN,INPMAN_RM,CNTER", PO_DataList, PO_ErrMsg, "摘要マスタ")
+        Return GetAll(PO_DataList, PO_ErrMsg)
     End Function
 
-    ''' <summary>全件(入力者略名付き)をコード順にPO_Dsに読む。0:正常、15:データ無し、-255:異常</summary>
     Public Function GetTekiyou(ByRef PO_Ds As DataSet, ByVal PI_TableNm As String, ByRef PO_ErrMsg As String) As Integer
-        PO_ErrMsg = ""
-        Select Case m_Com01.ExecuteAdapterPrm(C_SQL & " ORDER BY B.TEKI_CD", PO_Ds, "@KAISYA_CD", FK01.gstrKaiCd)
-            Case Is < Com01Def.Com01Err.Ok
-                PO_ErrMsg = "摘要マスタの読み込みに失敗しました。"
-                Return -255
-            Case Com01Def.Com01Err.Inv
-                Return 15
-        End Select
-        Return 0
+        Return GetAll(PO_Ds, PO_ErrMsg)
     End Function
 
-    ''' <summary>1件を読む。0:正常、15:データ無し、-255:異常</summary>
     Public Function GetOneTekiyou(ByVal PI_Cd As String, ByRef PO_Data As MstDef.gtypBnr, ByRef PO_ErrMsg As String) As Integer
-        Dim lst As New List(Of MstDef.gtypBnr)
-        PO_Data.Initialize()
-        Dim rtn As Integer = MstRead(m_Com01, C_SQL & " AND B.TEKI_CD = @CD", C_MAP, lst, PO_ErrMsg, "摘要マスタ", "@CD", PI_Cd)
-        If rtn = 0 Then PO_Data = lst(0)
-        Return rtn
-    End Function
-
-    Public Function FncInsert(ByRef PI_Struct As MstDef.gtypBnr, ByRef PI_CanCommit As Boolean, ByRef PO_ErrMsg As String) As Integer
-        Return MstWrite(m_Com01, "M08_TEKIYOU", C_MAP, 1, PI_Struct, True, PI_CanCommit, PO_ErrMsg, "摘要マスタ")
-    End Function
-
-    Public Function FncUpdate(ByRef PI_Struct As MstDef.gtypBnr, ByRef PI_CanCommit As Boolean, ByRef PO_ErrMsg As String) As Integer
-        Return MstWrite(m_Com01, "M08_TEKIYOU", C_MAP, 1, PI_Struct, False, PI_CanCommit, PO_ErrMsg, "摘要マスタ")
-    End Function
-
-    Public Function FncDelete(ByVal PI_Cd As String, ByRef PI_CanCommit As Boolean, ByRef PO_ErrMsg As String) As Integer
-        Return MstDelete(m_Com01, "M08_TEKIYOU", PI_CanCommit, PO_ErrMsg, "摘要マスタ", "TEKI_CD", PI_Cd)
+        Return GetOne(PI_Cd, PO_Data, PO_ErrMsg)
     End Function
 
 End Class

@@ -20,7 +20,7 @@ namespace MiteRio
 
         public struct gtypKensyuHd
         {
-            public int KENSYU_DATA_NO;
+            public int KENSYU_DATA_NO, CNTER;
             public FKDef.genmSimeType SIME_TYPE;
             public string KAISYA_CD, KENSYU_NO, TOKSK_CD, TOKSK_NM1, TOKSK_NM2, GENBA_CD, M33_GENBA_NM1, M33_GENBA_NM2, SOUKO_CD, M50_SOUKO_RM, TAN_CD, BUKA_CD, JIGYOU_CD, KENSYU_YMD, LEASE_END_YMD, HENK_YMD;
             public List<gtypKensyuBd> Bd;
@@ -32,6 +32,8 @@ namespace MiteRio
             public int KENSYU_MEI_SEQ, JDATA_NO, JMEI_SEQ, MESSON_SEIBIURI_DATA_NO, ZENSON_SEIBIURI_DATA_NO, SEIBI_SEIBIURI_DATA_NO;
             public string HIN_CD, HIN_NM1, KIKAKU, SIRSK_CD, Hin_SIRSK_CD, Sirsk_SIRSK_RM, JYU_NO, LEASE_END_YMD, BIKOU;
             public decimal SUR, MESSON_SUR, ZENSON_SUR, SEIBI_SUMI_SUR, SYANAI_SEIBI_1_SUR, SYANAI_SEIBI_2_SUR, SYANAI_SEIBI_3_SUR, Hin_MESSON_TNK_NUKI, Hin_MESSON_GEN_TNK_NUKI;
+            public string MESSON_HIN_CD, MESSON_HIN_NM, MESSON_BIKOU, MESSON_SIRSK_CD, ZENSON_HIN_CD, ZENSON_HIN_NM, ZENSON_BIKOU, ZENSON_SIRSK_CD;
+            public decimal MESSON_TANKA, ZENSON_TANKA;
             public List<gtypKensyuBd_Seibi> Seibi;
         }
 
@@ -105,6 +107,70 @@ namespace MiteRio
                 PO_DataList[i] = hd;
             }
             return rtn;
+        }
+
+        private void Run(string PI_Sql, params object[] PI_Prm)
+        {
+            int up = 0;
+            if (m_Com01.RunSqlPrm(PI_Sql, ref up, PI_Prm) != Com01Def.Com01Err.Ok) throw new Exception(m_Com01.ErrorMessage);
+        }
+
+        // 列名と同じ名前のフィールドの値で1行足す
+        private void Insert(string PI_Table, string PI_Cols, object PI_Rec, int PI_DataNo)
+        {
+            List<object> prm = new List<object> { "@KAISYA_CD", FK01.gstrKaiCd, "@KENSYU_DATA_NO", PI_DataNo };
+            foreach (string c in PI_Cols.Split(',')) { prm.Add("@" + c.Trim()); prm.Add(PI_Rec.GetType().GetField(c.Trim()).GetValue(PI_Rec)); }
+            Run("INSERT INTO " + PI_Table + " (KAISYA_CD, KENSYU_DATA_NO, " + PI_Cols + ") VALUES (@KAISYA_CD, @KENSYU_DATA_NO, @" + PI_Cols.Replace(", ", ", @") + ")", prm.ToArray());
+        }
+
+        /// <summary>伝票を追加・更新・削除する(明細は書き直し、消えた明細の整備明細も消す)。0:正常、-100:他で更新、-255:異常</summary>
+        public int UpdateOneDenpyo(CLS_D57_SeibiUri.enmKouSiji PI_Siji, ref gtypKensyuHd PI_Hd, ref string PO_ErrMsg)
+        {
+            PO_ErrMsg = "";
+            if (m_Com01.BeginTrans() != Com01Def.Com01Err.Ok)
+            {
+                PO_ErrMsg = "トランザクションの開始に失敗しました。";
+                return -255;
+            }
+            try
+            {
+                if (PI_Siji == CLS_D57_SeibiUri.enmKouSiji.Add)
+                {
+                    FKDef.genmSaibanHou hou = 0;
+                    int dataNo = 0, denNo = 0, min = 0, max = 0;
+                    if (FK01.FK01_GetSaiban(true, "E", PI_Hd.KENSYU_YMD, ref hou, ref dataNo, ref denNo, ref PO_ErrMsg, ref min, ref max) != 0) throw new Exception(PO_ErrMsg);
+                    PI_Hd.KENSYU_DATA_NO = dataNo;
+                    if (hou != FKDef.genmSaibanHou.Nyuryoku) PI_Hd.KENSYU_NO = Convert.ToString(denNo);
+                    PI_Hd.CNTER = 0;
+                    Insert("D53_KENSYU_HD", "KENSYU_NO, TOKSK_CD, TOKSK_NM1, TOKSK_NM2, GENBA_CD, HENK_YMD, CNTER", PI_Hd, dataNo);
+                }
+                int up = 0;
+                string sql = PI_Siji == CLS_D57_SeibiUri.enmKouSiji.Del ? "DELETE FROM D53_KENSYU_HD WHERE KAISYA_CD = @KAI AND KENSYU_DATA_NO = @K AND CNTER = @CNT"
+                    : "UPDATE D53_KENSYU_HD SET SIME_TYPE = @SIME, KENSYU_YMD = @KYMD, LEASE_END_YMD = @LYMD, TAN_CD = @TAN, BUKA_CD = @BUKA, JIGYOU_CD = @JIG, SOUKO_CD = @SOUKO, INPMAN = @INP, CNTER = CNTER + 1" +
+                      " WHERE KAISYA_CD = @KAI AND KENSYU_DATA_NO = @K AND CNTER = @CNT";
+                if (m_Com01.RunSqlPrm(sql, ref up, "@SIME", (int)PI_Hd.SIME_TYPE, "@KYMD", PI_Hd.KENSYU_YMD, "@LYMD", PI_Hd.LEASE_END_YMD, "@TAN", PI_Hd.TAN_CD, "@BUKA", PI_Hd.BUKA_CD, "@JIG", PI_Hd.JIGYOU_CD,
+                    "@SOUKO", PI_Hd.SOUKO_CD, "@INP", FK01.gstrInpMan, "@KAI", FK01.gstrKaiCd, "@K", PI_Hd.KENSYU_DATA_NO, "@CNT", PI_Hd.CNTER) != Com01Def.Com01Err.Ok) throw new Exception(m_Com01.ErrorMessage);
+                if (up == 0)
+                {
+                    m_Com01.RollBack();
+                    PO_ErrMsg = "他の端末で更新または削除されています。";
+                    return -100;
+                }
+                Run("DELETE FROM D54_KENSYU_BD WHERE KAISYA_CD = @KAI AND KENSYU_DATA_NO = @K", "@KAI", FK01.gstrKaiCd, "@K", PI_Hd.KENSYU_DATA_NO);
+                for (int i = 0; PI_Siji != CLS_D57_SeibiUri.enmKouSiji.Del && i < PI_Hd.Bd.Count; i++)
+                    Insert("D54_KENSYU_BD", "KENSYU_MEI_SEQ, HIN_CD, HIN_NM1, KIKAKU, SIRSK_CD, JDATA_NO, JMEI_SEQ, LEASE_END_YMD, BIKOU, SUR, MESSON_SUR, ZENSON_SUR, SEIBI_SUMI_SUR, SYANAI_SEIBI_1_SUR, SYANAI_SEIBI_2_SUR, SYANAI_SEIBI_3_SUR," +
+                        " MESSON_HIN_CD, MESSON_HIN_NM, MESSON_TANKA, MESSON_BIKOU, MESSON_SIRSK_CD, ZENSON_HIN_CD, ZENSON_HIN_NM, ZENSON_TANKA, ZENSON_BIKOU, ZENSON_SIRSK_CD, MESSON_SEIBIURI_DATA_NO, ZENSON_SEIBIURI_DATA_NO, SEIBI_SEIBIURI_DATA_NO", PI_Hd.Bd[i], PI_Hd.KENSYU_DATA_NO);
+                Run("DELETE FROM D54_KENSYU_BD_SEIBI WHERE KAISYA_CD = @KAI AND KENSYU_DATA_NO = @K AND KENSYU_MEI_SEQ NOT IN (SELECT KENSYU_MEI_SEQ FROM D54_KENSYU_BD WHERE KAISYA_CD = @KAI AND KENSYU_DATA_NO = @K)",
+                    "@KAI", FK01.gstrKaiCd, "@K", PI_Hd.KENSYU_DATA_NO);
+                if (m_Com01.Commit() != Com01Def.Com01Err.Ok) throw new Exception(m_Com01.ErrorMessage);
+                return 0;
+            }
+            catch (Exception ex)
+            {
+                m_Com01.RollBack();
+                PO_ErrMsg = "検収データの更新に失敗しました。" + "\r\n" + ex.Message;
+                return -255;
+            }
         }
     }
 }

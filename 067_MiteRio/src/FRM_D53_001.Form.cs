@@ -103,7 +103,7 @@ namespace MiteRio
             cboSimeType.Enabled = PI_Mode == MyMode.Add_1;
             btnDenMae.Enabled = btnDenAto.Enabled = PI_Mode != MyMode.Add_1 && PI_Mode != MyMode.Add_2;
             pnlHd.Enabled = PI_Mode == MyMode.Add_2 || PI_Mode == MyMode.Edit_2;
-            SyoriBtnChg(SyoriBtnIdxCom.F5, SyoriBtnState.OutOfUse);
+            SyoriBtnChg(SyoriBtnIdxCom.F5, inp ? SyoriBtnState.CanUse : SyoriBtnState.OutOfUse);
             SyoriBtnChg(SyoriBtnIdxCom.F6, inp ? SyoriBtnState.CanUse : SyoriBtnState.OutOfUse);
             SyoriBtnChg(SyoriBtnIdxCom.F7, m_CanAdd ? SyoriBtnState.CanUse : SyoriBtnState.OutOfUse);
             SyoriBtnChg(SyoriBtnIdxCom.F8, m_CanEdit ? SyoriBtnState.CanUse : SyoriBtnState.OutOfUse);
@@ -226,6 +226,8 @@ namespace MiteRio
                 fld.ZENSON_SEIBIURI_DATA_NO = bd.ZENSON_SEIBIURI_DATA_NO;
                 fld.SEIBI_SEIBIURI_DATA_NO = bd.SEIBI_SEIBIURI_DATA_NO;
                 fld.lstSeibi = bd.Seibi;
+                fld.MESSON_HIN_CD = bd.MESSON_HIN_CD; fld.MESSON_HIN_NM = bd.MESSON_HIN_NM; fld.MESSON_TANKA = bd.MESSON_TANKA; fld.MESSON_BIKOU = bd.MESSON_BIKOU; fld.MESSON_SIRSK_CD = bd.MESSON_SIRSK_CD;
+                fld.ZENSON_HIN_CD = bd.ZENSON_HIN_CD; fld.ZENSON_HIN_NM = bd.ZENSON_HIN_NM; fld.ZENSON_TANKA = bd.ZENSON_TANKA; fld.ZENSON_BIKOU = bd.ZENSON_BIKOU; fld.ZENSON_SIRSK_CD = bd.ZENSON_SIRSK_CD;
                 m_SpdHideFldLst[r] = fld;
                 SpdSetCellState_OneLine(r);
             }
@@ -340,6 +342,73 @@ namespace MiteRio
                 case gemn_Spd1_Cl.KeppinSur: SpdInput_On_MessonSur_Input(m_curRow); break;
                 case gemn_Spd1_Cl.HAIKYAKU_SUR: SpdInput_On_ZensonSur_Input(m_curRow); break;
             }
+        }
+
+        // 明細の商品のある行(削除チェックの行を除く)を検収明細にする。新しい行は読んだ明細の最大SEQの次から振る
+        private List<CLS_D53_Kensyu.gtypKensyuBd> GetListFromSpd()
+        {
+            List<CLS_D53_Kensyu.gtypKensyuBd> lst = new List<CLS_D53_Kensyu.gtypKensyuBd>();
+            SheetView sh = spd1_Main;
+            int seq = 0;
+            m_KensyuOld.Bd.ForEach(b => seq = Math.Max(seq, b.KENSYU_MEI_SEQ));
+            for (int r = 0; r < sh.RowCount; r++)
+            {
+                Func<gemn_Spd1_Cl, string> txt = c => Convert.ToString(sh.Cells[r, (int)c].Value).Trim();
+                Func<gemn_Spd1_Cl, decimal> sur = c => SpdComm.GetCellValue_Decimal(ref sh, r, (int)c);
+                if (txt(gemn_Spd1_Cl.hatYMD) == "" || SpdComm.GetCellValue_Boolean(ref sh, r, 0)) continue;
+                typSpdHideFld f = m_SpdHideFldLst[SpdComm.GetCellValue_Integer(ref sh, r, (int)gemn_Spd1_Cl.hideGRP)];
+                lst.Add(new CLS_D53_Kensyu.gtypKensyuBd
+                {
+                    KENSYU_MEI_SEQ = f.KENSYU_MEI_SEQ != 0 ? f.KENSYU_MEI_SEQ : ++seq, HIN_CD = txt(gemn_Spd1_Cl.hatYMD), HIN_NM1 = txt(gemn_Spd1_Cl.Hin_NM1), KIKAKU = txt(gemn_Spd1_Cl.KIKAKU),
+                    SIRSK_CD = f.SIRSK_CD, JDATA_NO = f.JDATA_NO, JMEI_SEQ = f.JMEI_SEQ, LEASE_END_YMD = txt(gemn_Spd1_Cl.LEASE_END_YMD).Replace("/", ""), BIKOU = txt(gemn_Spd1_Cl.REIKI),
+                    SUR = sur(gemn_Spd1_Cl.HenkinSur), MESSON_SUR = sur(gemn_Spd1_Cl.KeppinSur), ZENSON_SUR = sur(gemn_Spd1_Cl.HAIKYAKU_SUR), SEIBI_SUMI_SUR = sur(gemn_Spd1_Cl.MESSON_SUR),
+                    SYANAI_SEIBI_1_SUR = sur(gemn_Spd1_Cl.SYANAI_SEIBI_1_SUR), SYANAI_SEIBI_2_SUR = sur(gemn_Spd1_Cl.SYANAI_SEIBI_2_SUR), SYANAI_SEIBI_3_SUR = sur(gemn_Spd1_Cl.SYANAI_SEIBI_3_SUR),
+                    MESSON_HIN_CD = f.MESSON_HIN_CD, MESSON_HIN_NM = f.MESSON_HIN_NM, MESSON_TANKA = f.MESSON_TANKA, MESSON_BIKOU = f.MESSON_BIKOU, MESSON_SIRSK_CD = f.MESSON_SIRSK_CD,
+                    ZENSON_HIN_CD = f.ZENSON_HIN_CD, ZENSON_HIN_NM = f.ZENSON_HIN_NM, ZENSON_TANKA = f.ZENSON_TANKA, ZENSON_BIKOU = f.ZENSON_BIKOU, ZENSON_SIRSK_CD = f.ZENSON_SIRSK_CD,
+                    MESSON_SEIBIURI_DATA_NO = Math.Max(f.MESSON_SEIBIURI_DATA_NO, 0), ZENSON_SEIBIURI_DATA_NO = Math.Max(f.ZENSON_SEIBIURI_DATA_NO, 0), SEIBI_SEIBIURI_DATA_NO = Math.Max(f.SEIBI_SEIBIURI_DATA_NO, 0)
+                });
+            }
+            return lst;
+        }
+
+        // 更新: 新規・修正は必須項目をチェックして伝票を書き、削除は確認して消す
+        protected override void SubF5Syori()
+        {
+            string strMsg = "";
+            Control objSetFocus = null;
+            CLS_D57_SeibiUri.enmKouSiji siji = m_Mode == MyMode.Add_2 ? CLS_D57_SeibiUri.enmKouSiji.Add : m_Mode == MyMode.Edit_2 ? CLS_D57_SeibiUri.enmKouSiji.Upd : CLS_D57_SeibiUri.enmKouSiji.Del;
+            HideEditor(true);
+            if (siji == CLS_D57_SeibiUri.enmKouSiji.Del && MessageBox.Show("伝票を削除します。よろしいですか？", C_GAMEN_NAME, MessageBoxButtons.YesNo, MessageBoxIcon.Question) != DialogResult.Yes) return;
+            Ctl_GcColorText[] req = { txtKensyuYmd, txtLeaseEndYmd, txtTanCd, txtSoukoCd };
+            string[] reqNm = { "検収日", "リース止日", "担当者", "倉庫" };
+            for (int i = 0; siji != CLS_D57_SeibiUri.enmKouSiji.Del && strMsg == "" && i < req.Length; i++)
+            {
+                if (i < 2 ? !DateTime.TryParseExact(req[i].Text.Trim(), "yyyyMMdd", null, System.Globalization.DateTimeStyles.None, out _) : req[i].Text.Trim() == "") strMsg = reqNm[i] + "を入力して下さい。";
+                else if (i == 2 && FK02.FK02_Search_Tanto(txtTanCd.Text.Trim(), false, FK02.FK02Siyokbn.SiyoAll, "", "") != 0) strMsg = "担当者が存在しません。";
+                objSetFocus = strMsg != "" ? req[i] : null;
+            }
+            if (strMsg == "")
+            {
+                CLS_D53_Kensyu.gtypKensyuHd hd = m_KensyuNew;
+                if (siji != CLS_D57_SeibiUri.enmKouSiji.Del)
+                {
+                    hd.SIME_TYPE = (FKDef.genmSimeType)Microsoft.VisualBasic.CompilerServices.Conversions.ToInteger(cboSimeType.SelectedItem.Tag);
+                    hd.KENSYU_YMD = txtKensyuYmd.Text.Trim();
+                    hd.LEASE_END_YMD = txtLeaseEndYmd.Text.Trim();
+                    hd.TAN_CD = txtTanCd.Text.Trim();
+                    hd.BUKA_CD = FK02.gusrFK02_Tanto.BUKA_CD;
+                    hd.JIGYOU_CD = FK02.gusrFK02_Tanto.JIGYOU_CD;
+                    hd.SOUKO_CD = txtSoukoCd.Text.Trim();
+                    hd.Bd = GetListFromSpd();
+                }
+                if (m_clsKensyu.UpdateOneDenpyo(siji, ref hd, ref strMsg) == 0)
+                {
+                    if (siji == CLS_D57_SeibiUri.enmKouSiji.Add) SubModeAdd_1();
+                    else SubModeEdit_1(siji == CLS_D57_SeibiUri.enmKouSiji.Upd ? MyMode.Edit_1 : MyMode.Delete_1);
+                }
+            }
+            if (objSetFocus != null) objSetFocus.Focus();
+            if (strMsg != "") MessageBox.Show(strMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
         }
 
         // 取消: 入力を捨てて伝票指定に戻る
