@@ -1,21 +1,16 @@
 ''' <summary>伝票設定: g_Settei の表示・機能の項目を切り替え、表示設定を運用情報に保存する</summary>
 Public Class FRM_D11_005
+    Inherits FRM_COM01_DenSettei
+
     Public Sub New()
-        InitializeComponent()
-        With g_Settei
-            For i As Integer = 0 To .Hyoji_ItemName.Count - 1 : clbHyoji.Items.Add(.Hyoji_ItemName(i), .Hyoji_ItemValue(i)) : Next
-            For i As Integer = 0 To .Kinou_ItemName.Count - 1 : clbKinou.Items.Add(.Kinou_ItemName(i), .Kinou_ItemValue(i)) : Next
-        End With
+        MyBase.New(C_MSGBOX_TITLE, g_Settei.Hyoji_ItemName, g_Settei.Hyoji_ItemValue, g_Settei.Kinou_ItemName, g_Settei.Kinou_ItemValue)
     End Sub
 
-    Private Sub btnOk_Click(sender As Object, e As EventArgs) Handles btnOk.Click
+    Protected Overrides Sub Saved()
         With g_Settei
             For i As Integer = 0 To .Hyoji_ItemName.Count - 1
-                .Hyoji_ItemValue(i) = clbHyoji.GetItemChecked(i)
                 FK01_WriteUnyoInfo(C_PG_ID, If(gunyHYOJI_SETTEI_TANTO = genmKyokaKbn.Ari, gstrInpMan, "9999"), .Hyoji_ItemName(i), If(.Hyoji_ItemValue(i), "1", "0"))
             Next
-            For i As Integer = 0 To .Kinou_ItemName.Count - 1 : .Kinou_ItemValue(i) = clbKinou.GetItemChecked(i) : Next
         End With
-        Me.DialogResult = DialogResult.OK
     End Sub
 End Class

@@ -1,5 +1,4 @@
 Imports System.Reflection
-<Assembly: Runtime.CompilerServices.InternalsVisibleTo("FkHb_M21")>
 
 ''' <summary>Parameterised reads and writes of master rows for the master classes. A map lists "FIELD=COLUMN" (or "FIELD" when both are named alike), keys first.</summary>
 Friend Module MDL_MstTbl
