@@ -98,51 +98,51 @@ Module NyukinGroupModule
                 ' This uses the same source or non-source split as the outer WHERE, so each pass
                 ' only aggregates the customers it returns.
                 If ii = 0 Then
-                    strSQL.AppendLine(" SEQSK_CD = '" & CommonUtil.Com06_ForSql(MDL_D72_Main.m_Joken.SeqskCd_Moto, False) & "' AND ")
+                    strSQL.AppendLine(" SEQSK_CD = '" & Com06.Com06_ForSql(MDL_D72_Main.m_Joken.SeqskCd_Moto, False) & "' AND ")
                 Else
-                    strSQL.AppendLine(" SEQSK_CD <> '" & CommonUtil.Com06_ForSql(MDL_D72_Main.m_Joken.SeqskCd_Moto, False) & "' AND ")
+                    strSQL.AppendLine(" SEQSK_CD <> '" & Com06.Com06_ForSql(MDL_D72_Main.m_Joken.SeqskCd_Moto, False) & "' AND ")
                 End If
-                strSQL.AppendLine(" KAISYA_CD = '" & BillingCore.gstrKaiCd & "' ")
+                strSQL.AppendLine(" KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
                 strSQL.AppendLine(" GROUP BY SEQSK_CD ")
                 strSQL.AppendLine(" /* 請求先残高ファイルを請求先コードで集計　========ここまで　*/")
                 strSQL.AppendLine(") AS M63 ON ")
                 strSQL.AppendLine(" M63.SEQSK_CD = M32.SEQSK_CD ")
                 strSQL.AppendLine("WHERE ")
                 If ii = 0 Then
-                    strSQL.AppendLine(" M32.SEQSK_CD = '" & CommonUtil.Com06_ForSql(MDL_D72_Main.m_Joken.SeqskCd_Moto, False) & "' AND ")
+                    strSQL.AppendLine(" M32.SEQSK_CD = '" & Com06.Com06_ForSql(MDL_D72_Main.m_Joken.SeqskCd_Moto, False) & "' AND ")
                 Else
-                    strSQL.AppendLine(" M32.SEQSK_CD <> '" & CommonUtil.Com06_ForSql(MDL_D72_Main.m_Joken.SeqskCd_Moto, False) & "' AND ")
+                    strSQL.AppendLine(" M32.SEQSK_CD <> '" & Com06.Com06_ForSql(MDL_D72_Main.m_Joken.SeqskCd_Moto, False) & "' AND ")
                 End If
                 strSQL.AppendLine(" M32.OYA_FL = " & 1 & " AND ")
-                strSQL.AppendLine(" M32.NYUKIN_GRP_KBN = '" & CommonUtil.Com06_ForSql(MDL_D72_Main.m_Joken.NyukinGrpKbn, False) & "' AND ")
+                strSQL.AppendLine(" M32.NYUKIN_GRP_KBN = '" & Com06.Com06_ForSql(MDL_D72_Main.m_Joken.NyukinGrpKbn, False) & "' AND ")
                 strSQL.AppendLine(" (M32.SIYO_KBN = " & 1 & " OR M32.SIYO_KBN = " & 2 & ") AND ")
-                strSQL.AppendLine(" M32.KAISYA_CD = '" & BillingCore.gstrKaiCd & "' ")
+                strSQL.AppendLine(" M32.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
                 strSQL.AppendLine("/* 請求先コードで集約　=*=*=*=*=*=*=*=*=*=*=*=*=*=*=*=*=*=*=ここまで */")
                 strSQL.AppendLine(" ) AS A ")
                 strSQL.AppendLine("LEFT JOIN M23_KAISYU AS M23 ON ")
                 strSQL.AppendLine(" M23.KAISYU_CD = A.KAISYU_CD1 AND ")
                 strSQL.AppendLine(" M23.LINE_NO = 1 AND ")
-                strSQL.AppendLine(" M23.KAISYA_CD = '" & BillingCore.gstrKaiCd & "' ")
+                strSQL.AppendLine(" M23.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
                 strSQL.AppendLine("LEFT JOIN M29_TANTO AS M29 ON ")
                 strSQL.AppendLine(" M29.TAN_CD = A.EIG_TNT_CD AND ")
-                strSQL.AppendLine(" M29.KAISYA_CD = '" & BillingCore.gstrKaiCd & "' ")
+                strSQL.AppendLine(" M29.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
                 strSQL.AppendLine("LEFT JOIN M28_BUKA AS M28 ON ")
                 strSQL.AppendLine(" M28.BUKA_CD = M29.BUKA_CD AND ")
-                strSQL.AppendLine(" M28.KAISYA_CD = '" & BillingCore.gstrKaiCd & "' ")
+                strSQL.AppendLine(" M28.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
                 strSQL.AppendLine("LEFT JOIN M20_JIGYOUSYO AS M20 ON ")
                 strSQL.AppendLine(" M20.JIGYOU_CD = M28.JIGYOU_CD AND ")
-                strSQL.AppendLine(" M20.KAISYA_CD = '" & BillingCore.gstrKaiCd & "' ")
+                strSQL.AppendLine(" M20.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
                 strSQL.AppendLine(" LEFT JOIN C06_DENKU AS C06 ON ")
                 strSQL.AppendLine(" C06.DENKU_CD = '660' AND ") '修正位置
-                strSQL.AppendLine(" C06.KAISYA_CD = '" & BillingCore.gstrKaiCd & "' ")
+                strSQL.AppendLine(" C06.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
                 strSQL.AppendLine("LEFT JOIN D71_NYUKN_HD AS D71 ON ")
                 ' Matches only payment records whose FURI_OYA_DATA_NO is the source payment's
                 ' DATA_NO. Otherwise KO_DATA_NO stays 0.
                 strSQL.AppendLine(" D71.FURI_OYA_DATA_NO = " & MDL_D72_Main.m_NykMoto.DATA_NO & " AND ")
                 strSQL.AppendLine(" D71.SEQSK_CD = A.SEQSK_CD AND ")
-                strSQL.AppendLine(" D71.KAISYA_CD = '" & BillingCore.gstrKaiCd & "' ")
+                strSQL.AppendLine(" D71.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
                 strSQL.AppendLine("ORDER BY A.SEQSK_CD ")
-                If BillingCore.gcnnMain.ExecuteAdapter(strSQL.ToString, ds, "seqsk") <> 0 Then
+                If FK01.gcnnMain.ExecuteAdapter(strSQL.ToString, ds, "seqsk") <> 0 Then
                     PO_ErrMsg = "同じ入金グループの請求先データ取得に失敗しました"
                     Exit Function
                 End If
@@ -166,9 +166,9 @@ Module NyukinGroupModule
                 strSimeYmdKaikaku(1) = SeqskData.Item("HONKET_MD")
 
                 Dim strSimeYmdNew As String = "" 'xxxxx  請求予定月、請求予定日 xxxxx
-                BillingCore.FK01_CalcSimeYmd(MDL_D72_Main.m_Joken.DenYmd_Moto, CType(SeqskData.Item("SIME_TYPE"), BillingDefs.genmSimeType), strSimeYmdTo, strSimeYmdKaikaku, strSimeYmdNew)
+                FK01.FK01_CalcSimeYmd(MDL_D72_Main.m_Joken.DenYmd_Moto, CType(SeqskData.Item("SIME_TYPE"), FKDef.genmSimeType), strSimeYmdTo, strSimeYmdKaikaku, strSimeYmdNew)
 
-                SeqskTable.Rows(ii).Item("SIME_YMD_NEW") = CommonUtil.Com06_DDto99(strSimeYmdNew)
+                SeqskTable.Rows(ii).Item("SIME_YMD_NEW") = Com06.Com06_DDto99(strSimeYmdNew)
 
             Next
 
@@ -213,13 +213,13 @@ Module NyukinGroupModule
                 strSQL.AppendLine("FROM ")
                 strSQL.AppendLine("R12_SEIQ AS RUI ")
                 strSQL.AppendLine(" LEFT JOIN C06_DENKU AS DN ON ")
-                strSQL.AppendLine("  (DN.DENKU_CD = RUI.DENKU_CD AND DN.KAISYA_CD = '" & BillingCore.gstrKaiCd & "') ")
+                strSQL.AppendLine("  (DN.DENKU_CD = RUI.DENKU_CD AND DN.KAISYA_CD = '" & FK01.gstrKaiCd & "') ")
                 strSQL.AppendLine("WHERE ")
-                strSQL.AppendLine(" RUI.SEQSK_CD = '" & CommonUtil.Com06_ForSql(CStr(SeqskData.Item("SEQSK_CD")).Trim, False) & "' AND ")
+                strSQL.AppendLine(" RUI.SEQSK_CD = '" & Com06.Com06_ForSql(CStr(SeqskData.Item("SEQSK_CD")).Trim, False) & "' AND ")
                 ' The window excludes the last balance date and includes PI_SimeYmd. An empty
                 ' ST_SEZN_YMD therefore takes every row up to PI_SimeYmd.
-                strSQL.AppendLine(" RUI.SEIQ_YMD > '" & CommonUtil.Com06_ForSql(CommonUtil.Com06_DDto99(CStr(SeqskData.Item("ST_SEZN_YMD")).Trim), False) & "' AND ")
-                strSQL.AppendLine(" RUI.SEIQ_YMD <= '" & CommonUtil.Com06_ForSql(CommonUtil.Com06_DDto99(PI_SimeYmd), False) & "' AND ")
+                strSQL.AppendLine(" RUI.SEIQ_YMD > '" & Com06.Com06_ForSql(Com06.Com06_DDto99(CStr(SeqskData.Item("ST_SEZN_YMD")).Trim), False) & "' AND ")
+                strSQL.AppendLine(" RUI.SEIQ_YMD <= '" & Com06.Com06_ForSql(Com06.Com06_DDto99(PI_SimeYmd), False) & "' AND ")
                 strSQL.AppendLine(" (RUI.DEN_BNR_CD = '6' OR ")
                 strSQL.AppendLine("  RUI.DEN_BNR_CD = '5' OR ")
                 strSQL.AppendLine("  RUI.DENKU_CD = '961' OR ")
@@ -229,11 +229,11 @@ Module NyukinGroupModule
                 ' Because this condition is in WHERE, R12 rows with no matching C06 entry are
                 ' excluded just as if the join were inner.
                 strSQL.AppendLine(" DN.GENKAKE_FL = " & 1 & " AND ") '修正位置 
-                strSQL.AppendLine(" RUI.KAISYA_CD = '" & BillingCore.gstrKaiCd & "' ")
+                strSQL.AppendLine(" RUI.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
                 strSQL.AppendLine("GROUP BY RUI.SEQSK_CD ")
 
                 ds = New DataSet
-                If BillingCore.gcnnMain.ExecuteAdapter(strSQL.ToString, ds, "") < 0 Then
+                If FK01.gcnnMain.ExecuteAdapter(strSQL.ToString, ds, "") < 0 Then
                     PO_ErrMsg = "請求額の取得に失敗しました（請求先コード[" & CStr(SeqskData.Item("SEQSK_CD")).Trim & "])"
                     Exit Function
                 End If

@@ -5,9 +5,9 @@ Public Module FK11
     End Structure
 
     Public Structure gtypFK11RuikeiSum
-        Public SUR As Decimal
+        Public SUR, MI_SEIBI_SUR As Decimal
         Public Sub Initialize()
-            SUR = 0
+            SUR = 0 : MI_SEIBI_SUR = 0
         End Sub
     End Structure
 
@@ -26,13 +26,14 @@ Public Module FK11
         Return 0
     End Function
 
-    ''' <summary>基準日までの倉庫・商品の累計在庫数。PI_DenBnrCd/PI_DataNo の伝票の分は除く。0:正常 -255:エラー</summary>
+    ''' <summary>基準日までの倉庫・商品の累計在庫数と未整備数。PI_DenBnrCd/PI_DataNo の伝票の分は除く。0:正常 -255:エラー</summary>
     Public Function GetRuikeiSum(ByVal PI_SoukoCd As String, ByVal PI_HinCd As String, ByVal PI_Kikaku As String, ByVal PI_KjnYmd As String, ByRef PO_Sum As gtypFK11RuikeiSum,
                                  ByRef PO_ErrMsg As String, ByVal PI_DenBnrCd As String, ByVal PI_DataNo As Integer, ByVal PI_Dummy1 As Boolean, ByVal PI_Dummy2 As Boolean) As Integer
         PO_Sum.Initialize()
         Dim v As Object = Sum("SUM(SUR)", "", PI_SoukoCd, PI_HinCd, PI_KjnYmd, PI_DenBnrCd, PI_DataNo, PO_ErrMsg)
-        If v Is Nothing Then Return -255
-        PO_Sum.SUR = CDec(v)
+        Dim m As Object = Sum("SUM(MI_SEIBI_SUR)", "", PI_SoukoCd, PI_HinCd, PI_KjnYmd, PI_DenBnrCd, PI_DataNo, PO_ErrMsg)
+        If v Is Nothing OrElse m Is Nothing Then Return -255
+        PO_Sum.SUR = CDec(v) : PO_Sum.MI_SEIBI_SUR = CDec(m)
         Return 0
     End Function
 
