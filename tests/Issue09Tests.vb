@@ -81,7 +81,7 @@ Public Class Issue09Tests
     End Sub
 
     ''' <summary>Opens D17 in the mode of the key (F7 add, F8 edit, F9 delete) and presses Enter on the slip number.</summary>
-    Private Shared Function D17(ByVal key As String, Optional ByVal dataNo As String = "") As CarRentalEntryForm
+    Friend Shared Function D17(ByVal key As String, Optional ByVal dataNo As String = "") As CarRentalEntryForm
         TestServer.Login("D17")
         Dim frm As New CarRentalEntryForm
         frm.Show()
