@@ -21,11 +21,11 @@ Public Class FRM_LS31_001
         For i As Integer = 0 To 4
             txtSirskKbn(i) = Box(pnl, "区分" & (i + 1), 62, "txtSirskKbn" & (i + 1), i)
         Next
-        chkShaMi = Check(pnl, "未消込", 430)
-        chkShaItibu = Check(pnl, "一部消込", 510)
-        chkShaAll = Check(pnl, "消込済", 600)
-        chkGyoTekiyo = Check(pnl, "行摘要", 680)
-        cboJisya = New ComboBox With {.Name = "cboJisya", .DropDownStyle = ComboBoxStyle.DropDownList, .Location = New Point(430, 6), .Width = 150}
+        chkShaMi = Check(pnl, "未消込", 460)
+        chkShaItibu = Check(pnl, "一部消込", 540)
+        chkShaAll = Check(pnl, "消込済", 630)
+        chkGyoTekiyo = Check(pnl, "行摘要", 710)
+        cboJisya = New ComboBox With {.Name = "cboJisya", .DropDownStyle = ComboBoxStyle.DropDownList, .Location = New Point(300, 34), .Width = 140}
         '自社出力区分（Ari・Nasi・Nomi の順）
         cboJisya.Items.AddRange({"自社を含める", "自社を除く", "自社のみ"})
         cboJisya.SelectedIndex = m_Joken.Jisya
