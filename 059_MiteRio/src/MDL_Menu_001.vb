@@ -34,4 +34,42 @@ Module MDL_Menu_001
         Catch ex As Exception
         End Try
     End Sub
+
+    ''' <summary>The tables that hold KAISYA_CD, read from the database's own catalogue.</summary>
+    Public Function GetKaisyaTables(ByRef PO_Tables As List(Of String), ByRef PO_ErrMsg As String) As Integer
+        Dim ds As New DataSet
+        PO_ErrMsg = ""
+        PO_Tables = New List(Of String)
+        If gcnnMain.ExecuteAdapter("SELECT t.name AS table_name FROM sys.tables AS t INNER JOIN sys.columns AS c ON c.object_id = t.object_id " &
+                                   "WHERE c.name = 'KAISYA_CD' ORDER BY t.name", ds) <> Com01Def.Com01Err.Ok Then
+            PO_ErrMsg = "テーブル一覧の取得に失敗しました。" & vbCrLf & gcnnMain.ErrorMessage
+            Return -255
+        End If
+        For Each dr As DataRow In ds.Tables(0).Rows
+            PO_Tables.Add(CStr(dr("table_name")))
+        Next
+        Return 0
+    End Function
+
+    ''' <summary>Deletes the company's rows from each of the tables in one transaction.</summary>
+    Public Function DeleteKaisyaRows(ByVal PI_KaisyaCd As String, ByVal PI_Tables As List(Of String), ByRef PO_ErrMsg As String) As Integer
+        PO_ErrMsg = ""
+        If gcnnMain.BeginTrans() <> Com01Def.Com01Err.Ok Then
+            PO_ErrMsg = "トランザクションの開始に失敗しました。" & vbCrLf & gcnnMain.ErrorMessage
+            Return -255
+        End If
+        For Each strTable As String In PI_Tables
+            If gcnnMain.RunSqlPrm("DELETE FROM " & strTable & " WHERE KAISYA_CD = @KAISYA_CD", 0, "@KAISYA_CD", PI_KaisyaCd) <> Com01Def.Com01Err.Ok Then
+                PO_ErrMsg = strTable & "の削除に失敗しました。" & vbCrLf & gcnnMain.ErrorMessage
+                gcnnMain.RollBack()
+                Return -255
+            End If
+        Next
+        If gcnnMain.Commit() <> Com01Def.Com01Err.Ok Then
+            PO_ErrMsg = "データの削除に失敗しました。" & vbCrLf & gcnnMain.ErrorMessage
+            gcnnMain.RollBack()
+            Return -255
+        End If
+        Return 0
+    End Function
 End Module

@@ -1,51 +1,23 @@
-''' <summary>The plain dialogs that the menu opens with ShowDialog: a caption and a close button.</summary>
+''' <summary>The plain frame of the dialogs that the menu opens with ShowDialog: a caption and a close button at the bottom right.</summary>
 Public Class frmMenuDlg
     Inherits System.Windows.Forms.Form
 
-    Public Sub New(ByVal PI_Text As String)
-        Dim btnEnd As New Button
+    Protected WithEvents btnEnd As New Button
+
+    Public Sub New(ByVal PI_Text As String, Optional ByVal PI_Width As Integer = 300, Optional ByVal PI_Height As Integer = 160)
         Me.SuspendLayout()
+        btnEnd.Name = "btnEnd"
         btnEnd.Text = "閉じる"
         btnEnd.DialogResult = DialogResult.Cancel
-        btnEnd.Bounds = New Rectangle(200, 120, 90, 28)
+        btnEnd.Bounds = New Rectangle(PI_Width - 100, PI_Height - 40, 90, 28)
         Me.Controls.Add(btnEnd)
         Me.CancelButton = btnEnd
-        Me.ClientSize = New Size(300, 160)
+        Me.ClientSize = New Size(PI_Width, PI_Height)
         Me.FormBorderStyle = FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
         Me.MinimizeBox = False
-        Me.StartPosition = FormStartPosition.CenterParent
+        Me.StartPosition = FormStartPosition.CenterScreen
         Me.Text = PI_Text
         Me.ResumeLayout(False)
-    End Sub
-End Class
-
-Public Class frmKaisyaSet : Inherits frmMenuDlg
-    Public Sub New()
-        MyBase.New("処理会社の切替")
-    End Sub
-End Class
-
-Public Class frmTanmatuState : Inherits frmMenuDlg
-    Public Sub New()
-        MyBase.New("端末稼働状況表示")
-    End Sub
-End Class
-
-Public Class frmAutoUpdate : Inherits frmMenuDlg
-    Public Sub New()
-        MyBase.New("自動更新設定")
-    End Sub
-End Class
-
-Public Class frmDelKaisyaData : Inherits frmMenuDlg
-    Public Sub New()
-        MyBase.New("会社データ削除")
-    End Sub
-End Class
-
-Public Class frmDelDenData : Inherits frmMenuDlg
-    Public Sub New()
-        MyBase.New("テストデータ削除")
     End Sub
 End Class
