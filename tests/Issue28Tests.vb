@@ -55,16 +55,12 @@ Public Class Issue28Tests
         lst.SelectedIndex = lst.Items.Cast(Of Object).ToList.FindIndex(Function(i) i.ToString.StartsWith(kaisyaCd))
     End Sub
 
-    Private Shared Function Buttons(ByVal frm As Control) As List(Of Control)
-        Dim all As New List(Of Control)
-        Dim walk As Action(Of Control) = Sub(p)
-                                             For Each c As Control In p.Controls
-                                                 If TypeOf c Is ButtonBase Then all.Add(c)
-                                                 walk(c)
-                                             Next
-                                         End Sub
-        walk(frm)
-        Return all
+    Private Shared Function Launcher(ByVal parent As Control, ByVal pgId As String) As Control
+        For Each c As Control In parent.Controls
+            If TypeOf c Is ButtonBase AndAlso CStr(c.Tag) = pgId Then Return c
+            If Launcher(c, pgId) IsNot Nothing Then Return Launcher(c, pgId)
+        Next
+        Return Nothing
     End Function
 
     <Test>
@@ -80,9 +76,8 @@ Public Class Issue28Tests
                                                              End Sub)
             Assert.That(gstrKaiCd, [Is].EqualTo("0005"))
             Assert.That(frm.Text, Does.EndWith("第二会社　第二担当"))
-            Dim btns As List(Of Control) = Buttons(frm)
-            Assert.That(btns.First(Function(c) CStr(c.Tag) = "D11").Visible, [Is].False, "0005 has no D11 in its program master")
-            Ui.Click(btns.First(Function(c) CStr(c.Tag) = "LU43"))
+            Assert.That(Launcher(frm, "D11").Visible, [Is].False, "0005 has no D11 in its program master")
+            Ui.Click(Launcher(frm, "LU43"))
             Dim limit As Date = Now.AddSeconds(60)
             Do
                 Application.DoEvents()

@@ -2,9 +2,8 @@
 Public Class frmMenuDlg
     Inherits System.Windows.Forms.Form
 
-    Protected WithEvents btnEnd As New Button
-
     Public Sub New(ByVal PI_Text As String, Optional ByVal PI_Width As Integer = 300, Optional ByVal PI_Height As Integer = 160)
+        Dim btnEnd As New Button
         Me.SuspendLayout()
         btnEnd.Name = "btnEnd"
         btnEnd.Text = "閉じる"
