@@ -96,6 +96,7 @@ Public Class Issue28Tests
     <Test>
     Public Sub KaisyaSet_RefusesACompanyWithoutTheLoginUser()
         MakeCompany(False)
+        gcnnMain.RunSql("DELETE FROM C14_ACTIVE_PG") ' programs other tests left registered
         Using ui As New Ui, frm As New frmSysMenu
             frm.Show()
             Application.DoEvents()
