@@ -663,7 +663,7 @@ Public Class FRM_MR32_001
     End Sub
 
 
-    Private Sub txtCd_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub txtCd_KeyDown(sender As Object, e As KeyEventArgs) Handles txtCd.KeyDown
         If e.KeyCode = Keys.Enter Then
             ' Marking the key handled stops Enter from being processed further. An empty code does
             ' nothing.
@@ -674,7 +674,7 @@ Public Class FRM_MR32_001
         End If
     End Sub
 
-    Private Sub txtCd_SansyoSelected(ByRef sender As System.Object, ByVal Cd As String)
+    Private Sub txtCd_SansyoSelected(ByRef sender As System.Object, ByVal Cd As String) Handles txtCd.SansyoSelected
         If txtCd.Text <> "" Then
             ShowData()
         End If

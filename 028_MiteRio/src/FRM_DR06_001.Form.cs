@@ -190,7 +190,7 @@ namespace MiteRio
             FK01.FK01_WriteOpeLog("表示", "受注No: " + txtKnskJyuNo.Text);
             HensuuClear_On_DataInput();
             var rc = FK01.gcnnMain.ExecuteAdapterPrm("SELECT JDATA_NO FROM D06_JYU_HD WHERE KAISYA_CD = @KAI AND JYU_NO = @NO UNION SELECT JDATA_NO FROM DR06_JYU_HD_LOG WHERE KAISYA_CD = @KAI AND JYU_NO = @NO ORDER BY JDATA_NO DESC",
-                ref ds, "@KAI", FK01.gstrKaiCd, "@NO", txtKnskJyuNo.Text.Trim());
+                ref ds, "@KAI", FK01.gstrKaiCd, "@NO", txtKnskJyuNo.Text.Trim().PadLeft(9));
             if (rc < 0) msg = FK01.gcnnMain.ErrorMessage;
             else
             {

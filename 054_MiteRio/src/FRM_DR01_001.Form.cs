@@ -151,7 +151,7 @@ namespace MiteRio
             m_Rireki.Clear();
             FK01.FK01_WriteOpeLog("表示", "見積No: " + txtKnskMitNo.Text);
             var rc = FK01.gcnnMain.ExecuteAdapterPrm("SELECT MDATA_NO FROM D01_MIT_HD WHERE KAISYA_CD = @KAI AND MIT_NO = @NO UNION SELECT MDATA_NO FROM DR01_MIT_HD_LOG WHERE KAISYA_CD = @KAI AND MIT_NO = @NO ORDER BY MDATA_NO DESC",
-                ref ds, "@KAI", FK01.gstrKaiCd, "@NO", txtKnskMitNo.Text.Trim());
+                ref ds, "@KAI", FK01.gstrKaiCd, "@NO", txtKnskMitNo.Text.Trim().PadLeft(9));
             m_nDataNo = rc == Com01Def.Com01Err.Ok ? Convert.ToInt32(ds.Tables[0].Rows[0][0]) : 0;
             if (rc < 0) msg = FK01.gcnnMain.ErrorMessage;
             else if (txtKnskMitNo.Text.Trim() == "") msg = "見積Noを入力して下さい。";
