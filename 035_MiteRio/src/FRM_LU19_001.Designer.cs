@@ -20,8 +20,9 @@ namespace MiteRio
                 new System.Windows.Forms.Label { Text = "事業所", Location = new System.Drawing.Point(10, 43), AutoSize = true },
                 new System.Windows.Forms.Label { Text = "担当者", Location = new System.Drawing.Point(10, 73), AutoSize = true },
                 txtYoteiTuki, txtJigyouCd, txtTanCd, radYotei, radJisseki, spdList });
-            lblFrmTitle.Text = MDL_LU19_Main.C_MSGBOX_TITLE;
+            lblFrmTitle.Text = Text = MDL_LU19_Main.C_MSGBOX_TITLE;
             btnF5.Text = "集計"; btnF9.Text = "印刷"; btnF10.Text = "Excel"; btnF12.Text = "終了";
+            foreach (var c in new System.Windows.Forms.Control[] { btnF6, btnF7, btnF8, btnF11, lblF6, lblF7, lblF8, lblF11 }) { c.Text = ""; c.Visible = false; }
         }
     }
 }

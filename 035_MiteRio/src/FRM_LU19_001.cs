@@ -18,7 +18,9 @@ namespace MiteRio
 
         private string Title => radJisseki.Checked ? MDL_LU19_Main.C_MSGBOX_TITLEJI : MDL_LU19_Main.C_MSGBOX_TITLE;
 
-        // 条件を m_Joken に移して帳票の行を読む
+        // 条件を m_Joken に移し、帳票の行を得意先ごとに組み立てる
+        // 予定表：予定のある得意先（SubMakeSqlJ0）に前月までの残（ZENJI）、入金（NYU）、サイト跨ぎと種別ごとの予定額（JI）
+        // 実績表：得意先（JI）に予定額（JI）、種別ごとの入金と実績（NYU）、残
         private bool Syukei()
         {
             string msg = "";
@@ -29,19 +31,37 @@ namespace MiteRio
                 return false;
             }
             MDL_LU19_Main.m_Joken.YoteiTuki = txtYoteiTuki.Text;
+            MDL_LU19_Main.m_Joken.ZenYoteiMatu = DateTime.ParseExact(txtYoteiTuki.Text + "01", "yyyyMMdd", null).AddMonths(-1).ToString("yyyyMM") + "99";
             MDL_LU19_Main.m_Joken.JigyouCd = txtJigyouCd.Text.Trim();
             MDL_LU19_Main.m_Joken.TanCd = txtTanCd.Text.Trim();
-            MDL_LU19_Main.m_Joken.Tyohyo = radJisseki.Checked ? ReceivableReportQueries.ReportKind.Jisseki : ReceivableReportQueries.ReportKind.Yotei;
+            // JI と ZENJI は実績の形（得意先ごとの GROUP BY）で読む
+            MDL_LU19_Main.m_Joken.Tyohyo = ReceivableReportQueries.ReportKind.Jisseki;
             var j = MDL_LU19_Main.m_Joken;
             DataSet ds = new DataSet();
-            if ((radJisseki.Checked ? FK01.gcnnMain.ExecuteAdapter(ReceivableReportQueries.SubMakeSqlJI(ref msg), ref ds, "")
-                : FK01.gcnnMain.ExecuteAdapterPrm(ReceivableReportQueries.SubMakeSqlJ0(ref msg), ref ds, "@YM", j.YoteiTuki, "@JIG", j.JigyouCd, "@BUKA", j.BukaCd,
-                    "@TAN", j.TanCd, "@GRP", j.NyukinGrpKbn, "@FR", j.SeqskCdFr, "@TO", j.SeqskCdTo)) < 0)
+            DataTable ji = Read(ReceivableReportQueries.SubMakeSqlJI(ref msg)), nyu = Read(ReceivableReportQueries.SubMakeSqlNYU(ref msg)),
+                zen = radJisseki.Checked ? null : Read(ReceivableReportQueries.SubMakeSql_ZENJI(ref msg));
+            if (ji == null || nyu == null || !radJisseki.Checked && (zen == null || FK01.gcnnMain.ExecuteAdapterPrm(ReceivableReportQueries.SubMakeSqlJ0(ref msg), ref ds, "@YM", j.YoteiTuki,
+                "@JIG", j.JigyouCd, "@BUKA", j.BukaCd, "@TAN", j.TanCd, "@GRP", j.NyukinGrpKbn, "@FR", j.SeqskCdFr, "@TO", j.SeqskCdTo) < 0))
             {
                 MessageBox.Show(FK01.gcnnMain.ErrorMessage, Title, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
                 return false;
             }
-            m_dt = ds.Tables[0];
+            if (radJisseki.Checked)
+            {
+                m_dt = new DataView(ji).ToTable(true, "JIGYOU_CD", "JIGYOU_RM", "BUKA_CD", "BUKA_RM", "GRP_CD", "GRP_RM", "SEQSK_CD", "SEQSK_RM");
+                Kingaku(ji, "SEIQ_ZAN", "YOT");
+                foreach (string c in new[] { "GENKIN", "KOGITTE", "FURI", "TEGATA", "SONOTA" }) Kingaku(nyu, c, c);
+                Kingaku(nyu, "KIN", "JISSEKI");
+                m_dt.Columns.Add("ZAN", typeof(decimal), "YOT - JISSEKI");
+            }
+            else
+            {
+                m_dt = ds.Tables[0];
+                Kingaku(zen, "SEIQ_ZAN", "ZEN");
+                Kingaku(nyu, "KIN", "NYU");
+                Kingaku(ji, "KAISYU_GAI", "GAI", false);
+                foreach (string c in new[] { "FURIKOMI", "GENKIN", "TEGATA", "SONOTA" }) Kingaku(ji, c, c);
+            }
             if (m_dt.Rows.Count == 0)
             {
                 MessageBox.Show("該当データがありません。", Title, MessageBoxButtons.OK, MessageBoxIcon.Information);
@@ -54,6 +74,30 @@ namespace MiteRio
             for (int r = 0; r < m_dt.Rows.Count; r++)
                 for (int c = 0; c < m_dt.Columns.Count; c++) sh.Cells[r, c].Value = m_dt.Rows[r][c];
             return true;
+        }
+
+        private DataTable Read(string sql)
+        {
+            DataSet ds = new DataSet();
+            return FK01.gcnnMain.ExecuteAdapter(sql, ref ds, "") < 0 ? null : ds.Tables[0];
+        }
+
+        // 得意先（SEQSK_CD）ごとに src の col を合計し（sum が false なら得意先の最初の値）、m_dt の列 nm に書く
+        private void Kingaku(DataTable src, string col, string nm, bool sum = true)
+        {
+            var kin = new System.Collections.Generic.Dictionary<string, decimal>();
+            foreach (DataRow r in src.Rows)
+            {
+                string cd = Convert.ToString(r["SEQSK_CD"]).Trim();
+                decimal v = Convert.ToDecimal(r[col]);
+                kin[cd] = kin.ContainsKey(cd) ? (sum ? kin[cd] + v : kin[cd]) : v;
+            }
+            m_dt.Columns.Add(nm, typeof(decimal));
+            foreach (DataRow r in m_dt.Rows)
+            {
+                decimal v;
+                r[nm] = kin.TryGetValue(Convert.ToString(r["SEQSK_CD"]).Trim(), out v) ? v : 0;
+            }
         }
 
         // 集計した行をテンプレートに書き、プレビュー画面で印刷または Excel 保存する

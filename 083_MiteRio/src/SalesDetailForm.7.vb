@@ -108,6 +108,9 @@ Partial Public Class SalesDetailForm
                                 Else
                                     'KIN型、TNK型、SUR型
                                     '非数なら何もなし
+                                    If IsNumeric(PI_row(cell.fieldNm)) Then
+                                        .Cell("**項目", X_Hensyu, Y).Value = CDec(PI_row(cell.fieldNm))
+                                    End If
                                 End If
                         End Select
                     End If

@@ -334,6 +334,46 @@ Public Class SalesBreakdownForm
         End Select
     End Sub
 
+    '---------------------------------------------------------------------------------------
+    '   機能      : 明細行ダブルクリック処理
+    '   返り      : なし
+    '   機能説明  : 行の得意先で得意先元帳（LU31）を起動する
+    '   備考      : 権限がない時、得意先コードのない合計行では何もしない
+    '---------------------------------------------------------------------------------------
+    Private Sub spdMain_CellDoubleClick(ByVal sender As Object, ByVal e As CellClickEventArgs) Handles spdMain.CellDoubleClick
+        Dim strErrInfo As String = ""
+        Dim handle_Uridai As IntPtr
+        Try
+            Dim strTokskCd As String = spdMain.ActiveSheet.Cells(e.Row, enmCol.TokskCd).Text.Trim
+            If Not FK01_Kengen_CanUse(m_nKyokaKbn_Uridai) OrElse strTokskCd = "" Then Exit Sub
+
+            Select Case FK01_FncCheckHyojiPG(C_URIDAI_PGID, handle_Uridai, strErrInfo)
+                Case Is < 0
+                    Exit Sub
+                Case 15
+                    strErrInfo = "得意先元帳は表示中です。先に閉じてください"
+                    Exit Sub
+            End Select
+
+            '// 引数：会社 担当者 端末 端末名 0 得意先 期間From 期間To 対象 事業所 消費税算出 集計方法(売上) 集計方法(入金)
+            '// 売上内訳表は請求締日で集計するので、元帳も締日の期間（集計方法 0）で開く
+            Dim strPrm As String = gstrKaiCd & " " & gstrInpMan & " " & gstrTanmatu & " " & gstrTanmatuName & " 0 " & strTokskCd & " " &
+                m_Joken.KikanYm & "01 " & m_Joken.KikanYm & "99 0 " & If(m_Joken.TokJigyouCd = "", "Blank", m_Joken.TokJigyouCd) & " 0 0 0"
+            If Process.Start(m_exePath_Uridai, strPrm) Is Nothing Then
+                strErrInfo = "プログラムの起動に失敗しました。"
+            End If
+
+        Catch ex As Exception
+            Dim objStackFrame As StackFrame = New StackTrace().GetFrame(0)
+            strErrInfo = ex.Message & vbCrLf & vbCrLf & objStackFrame.GetMethod().ReflectedType.ToString() & vbCrLf & objStackFrame.GetMethod().Name
+
+        Finally
+            If strErrInfo <> "" Then
+                MessageBox.Show(strErrInfo, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            End If
+        End Try
+    End Sub
+
 #End Region
 
 #Region "スプレッド関連"

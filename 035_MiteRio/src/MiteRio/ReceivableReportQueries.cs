@@ -261,8 +261,7 @@ namespace MiteRio
 			strSQL.AppendLine(" AND KAISYA_CD = '" + SqlText(CompanyContext.gstrKaiCd) + "' ");
 			strSQL.AppendLine(" GROUP BY SEQSK_CD) AS GAI ON GAI.SEQSK_CD = YOT.SEQSK_CD");
 			strSQL.AppendLine("WHERE ");
-			// The SIME_YMD limit built inside is never added to m_JokenSqlJI, so the closing-date
-			// limit does not reach this query.
+			// Plans closed by the end of the month before YoteiTuki (ZenYoteiMatu).
 			SubMakeJokenSql_ZENJI(ref PO_ErrMsg);
 			strSQL.Append(m_JokenSqlJI);
 			strSQL.AppendLine(" YOT.KAISYA_CD = '" + SqlText(CompanyContext.gstrKaiCd) + "' ");
@@ -326,8 +325,6 @@ namespace MiteRio
 				var withBlock4 = MDL_LU19_Main.m_Joken;
 				if (Operators.CompareString(withBlock4.YoteiTuki, "", false) != 0)
 				{
-					// Goes into a local builder that is dropped on return, so ZenYoteiMatu never
-					// limits the query.
 					strDetail_Joken.AppendLine(" YOT.SIME_YMD <= '" + SqlText(MDL_LU19_Main.m_Joken.ZenYoteiMatu) + "' AND");
 				}
 
@@ -358,6 +355,7 @@ namespace MiteRio
 					m_JokenSqlJI.Append(" YOT.SEQSK_CD <= '" + SqlText(withBlock4.SeqskCdTo) + "' AND");
 				}
 			}
+			m_JokenSqlJI.Append(strDetail_Joken);
 
 			rtn = 0;
 
