@@ -101,7 +101,7 @@ Public Class Issue11Tests
             Using pkg As New OfficeOpenXml.ExcelPackage(New IO.FileInfo(path))
                 Dim ws As OfficeOpenXml.ExcelWorksheet = pkg.Workbook.Worksheets(1)
                 Assert.That(ws.Cells(3, 1).Text, [Is].EqualTo("T11"))
-                Assert.That(ws.Cells.Where(Function(c) c.Text = "FURIKOMI").Select(Function(c) ws.Cells(3, c.Start.Column).Text).First(), [Is].EqualTo("5000"))
+                Assert.That(ws.Cells.Where(Function(c) c.Text = "YOT").Select(Function(c) ws.Cells(3, c.Start.Column).Text).First(), [Is].EqualTo("5000"))
             End Using
         End Using
     End Sub

@@ -48,7 +48,7 @@ namespace MiteRio
             }
             if (radJisseki.Checked)
             {
-                m_dt = new DataView(ji).ToTable(true, "JIGYOU_CD", "JIGYOU_RM", "BUKA_CD", "BUKA_RM", "GRP_CD", "GRP_RM", "SEQSK_CD", "SEQSK_RM");
+                m_dt = new DataView(ji).ToTable(true, "GRP_CD", "GRP_RM", "BUKA_CD", "BUKA_RM", "JIGYOU_CD", "JIGYOU_RM", "SEQSK_CD", "SEQSK_RM");
                 Kingaku(ji, "SEIQ_ZAN", "YOT");
                 foreach (string c in new[] { "GENKIN", "KOGITTE", "FURI", "TEGATA", "SONOTA" }) Kingaku(nyu, c, c);
                 Kingaku(nyu, "KIN", "JISSEKI");
