@@ -110,7 +110,7 @@ Public Class Issue30Tests
         Process.Start("chmod", "+x " & exe).WaitForExit()
         IO.File.Delete(args)
         TestServer.Login("LU53")
-        ' A ledger form shown by another fixture of the run leaves its window registered as shown.
+        ' A ledger started by another fixture of the run and stopped there stays registered as shown.
         Sql("DELETE FROM C14_ACTIVE_PG WHERE PG_ID = 'LU31'")
         gstrExeDirNm = dir
         Using ui As New Ui, frm As New SalesBreakdownForm
