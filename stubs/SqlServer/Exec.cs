@@ -7,6 +7,7 @@ using SQLitePCL;
 partial class Session
 {
     enum K { Int, Big, Dec, Flt, Dt, Bit, Str, Max, Bin }
+    HashSet<string> dates;
 
     // Runs each statement of a batch; returns false after the first error, which ends the batch.
     bool Exec(string text, Dictionary<string, object> prms, W w, bool rpc)
@@ -53,7 +54,7 @@ partial class Session
             case "DELETE": t = TSql.DeleteFrom(t); break;
         }
         bool dml = first is "INSERT" or "UPDATE" or "DELETE";
-        string sql = TSql.Expressions(t);
+        string sql = TSql.Expressions(t, Dates());
         var db = cn.Handle;
         if (raw.sqlite3_prepare_v2(db, sql, out sqlite3_stmt st) != raw.SQLITE_OK) throw Fail(sql);
         using (st)
@@ -128,6 +129,18 @@ partial class Session
             }
             Done(w, tok, more | 0x10, 0xC1, rows.Count);
         }
+    }
+
+    // The DATETIME columns: each name that every table holding it declares as a date.
+    HashSet<string> Dates()
+    {
+        if (dates != null) return dates;
+        using var cmd = cn.CreateCommand();
+        cmd.CommandText = "SELECT p.name FROM sqlite_master m, pragma_table_info(m.name) p WHERE m.type = 'table' GROUP BY p.name HAVING MIN(p.type LIKE '%DATE%' OR p.type LIKE '%TIME%') = 1";
+        using var r = cmd.ExecuteReader();
+        dates = new(StringComparer.OrdinalIgnoreCase);
+        while (r.Read()) dates.Add(r.GetString(0));
+        return dates;
     }
 
     // SQLite's names and declared types of the columns of a SELECT written in T-SQL; null when SQLite cannot prepare it.

@@ -84,12 +84,21 @@ static class TSql
     static bool Compound(string t) => Is(t, "UNION") || Is(t, "ALL") || Is(t, "EXCEPT") || Is(t, "INTERSECT");
     static bool Call(List<string> t, int i) => i + 1 < t.Count && t[i + 1] == "(" && IsWord(t[i]) && !Kw.Contains(t[i]);
 
-    // Expression-level rewrites: names, hints, functions, TOP and string '+'.
-    public static string Expressions(List<string> t)
+    // Expression-level rewrites: names, hints, functions, TOP and string '+'; dates names the DATETIME columns.
+    public static string Expressions(List<string> t, ISet<string> dates = null)
     {
         t = new List<string>(t);
         for (int i = 0; i + 2 < t.Count; i++)
             if (t[i + 1] == "." && (Is(t[i], "dbo") || Is(t[i], "sys"))) { t[i + 2] = Is(t[i], "sys") ? "sys_" + t[i + 2] : t[i + 2]; t.RemoveRange(i, 2); }
+        // A DATETIME column compared with a string literal: SQL Server converts the literal, so both sides compare as dates.
+        int w = Is(t[0], "UPDATE") ? Find(t, 0, t.Count, x => Is(x, "WHERE")) : 1;
+        for (int i = Math.Max(w, 1); dates != null && w > 0 && i + 1 < t.Count; i++)
+            if (t[i] is "=" or "<>" or "!=" or "<" or ">" or "<=" or ">=" && t[i + 1][0] == '\'' && IsWord(t[i - 1]) && dates.Contains(t[i - 1].Trim('"')))
+            {
+                t.Insert(i + 2, ")"); t.InsertRange(i + 1, ["T_CONVERT", "(", "'DATETIME'", ","]);
+                t.Insert(i, ")"); t.InsertRange(i > 2 && t[i - 2] == "." ? i - 3 : i - 1, ["T_CONVERT", "(", "'DATETIME'", ","]);
+                i += 10;
+            }
         for (int i = 0; i + 1 < t.Count; i++)
             if (Is(t[i], "COLLATE")) t[i + 1] = t[i + 1].Contains("_CI", StringComparison.OrdinalIgnoreCase) ? "NOCASE" : "BINARY";
             else if (t[i] == "(" && Hints.Contains(t[i + 1])) { int e = Close(t, i); if (i > 0 && Is(t[i - 1], "WITH")) i--; t.RemoveRange(i, e - i + 1); i--; }
