@@ -97,12 +97,13 @@ namespace AdvanceSoftware.VBReport7.Xlsx
             for (int r = r1; r <= r2; r++) sheet.Row(r + off).Height = design.Row(r).Height;
         }
 
-        // Marker cells the code left unwritten are emptied when their page is done.
+        // Marker cells the code left unwritten, and their copies made by ColumnPaste, are emptied when their page is done.
         internal void FinishPage(bool close = true)
         {
             if (sheet == null) return;
-            foreach (var m in marks)
-                if (sheet.Cells[m.Value.Row + off, m.Value.Column].Value as string == m.Key) sheet.Cells[m.Value.Row + off, m.Value.Column].Value = null;
+            if (sheet.Dimension != null)
+                foreach (var c in sheet.Cells[off == 0 ? 1 : r1 + off, 1, off == 0 ? sheet.Dimension.End.Row : r2 + off, sheet.Dimension.End.Column])
+                    if (c.Value is string s && marks.ContainsKey(s)) c.Value = null;
             if (close) sheet = null;
         }
 
