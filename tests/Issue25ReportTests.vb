@@ -12,6 +12,14 @@ Public Class Issue25ReportTests
             "INSERT INTO DR56_SEIBI_BD_LOG (KAISYA_CD, SEIBI_DATA_NO, SEIBI_MEI_SEQ, HIN_CD, HIN_NM1, SUR, MNT_YMD) VALUES ('0001', 2501, 1, 'H25', N'二五足場', 4, '2026-12-01 09:00:00')",
             "INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, SEQSK_CD, TOKSK_NM1, TOKSK_RM, NHN_PRN_FL) VALUES ('0001', 'T25', 'T25', N'二五商事', N'二五', 1)",
             "UPDATE M32_TOKSK SET NHNSEQ_PRN_FL = 1, KENSYU_PRN_FL = 1, HIKITORI_PRN_FL = 1 WHERE TOKSK_CD = 'T25'",
+            "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, KIZAI_FL) VALUES ('0001', 'C25', N'二五号車', N'二五号車', 1)",
+            "INSERT INTO M57_TANPIN (KAISYA_CD, HIN_CD, SYUTOKU_YMD, JOKYAKU_YMD, SYOZOKU_JIGYOU_CD, CAR_SYU_FL, CAR_KEI_FL) VALUES ('0001', 'C25', '20260401', '', '', 1, 1)",
+            "INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, SEQSK_CD, TOKSK_NM1, TOKSK_RM, TOKSK_KM, JIGYOU_CD, GENKAKE_FL, SIME_YMD1, SEK_PRN_FL, SIYO_KBN, SEIQ_SIM_YMD, SIME_TIME) VALUES ('0001', 'T25S', 'T25S', N'二五建設', N'二五建', 'ﾆｺﾞ', '" & gstrInpJigyou & "', 1, 99, 1, 1, '20261299', '2026-12-31 10:00:00')",
+            "INSERT INTO LU10_SEIQ (KAISYA_CD, SEQSK_CD) VALUES ('0001', 'T25S')",
+            "INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, DEN_BNR_CD, GENKAKE_FL) VALUES ('0001', 'Z25', N'売上', '5', 1)",
+            "INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, SIME_YMD, TOKSK_CD, SEQSK_CD, KEIJO_FL) VALUES ('0001', 2506, 2506, '20261210', '20261299', 'T25S', 'T25S', 1)",
+            "INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1, SUR, TANKA, KIN, ZEIOFF, IKKATUZEI, ZEIRIT) VALUES ('0001', 2506, 1, 1, 'Z25', 'H25', N'二五足場', 4, 1750, 7000, 7000, 700, 10)",
+            "INSERT INTO R12_SEIQ (KAISYA_CD, DATA_NO, DENKU_CD, DEN_BNR_CD, SEIQ_YMD, SEQSK_CD, TOKSK_CD, KEIJO_FL, ZEIOFF, IKKATUZEI) VALUES ('0001', 2506, 'Z25', '5', '20261299', 'T25S', 'T25S', 1, 7000, 700)",
             "INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_NM1, SIRSK_RM) VALUES ('0001', 'K25', N'二五工業', N'二五')",
             "INSERT INTO D06_JYU_HD (KAISYA_CD, JDATA_NO, JYU_NO, TOKSK_CD, TOKSK_NM1, GENBA_NM1, JIGYOU_CD, DENHA_FL) VALUES ('0001', 2502, '     2502', 'T25', N'二五商事', N'二五現場', '" & gstrInpJigyou & "', 0)",
             "INSERT INTO D07_JYU_BD (KAISYA_CD, JDATA_NO, JMEI_SEQ, LINE_NO, GYO_SYU_FL, HIN_CD, HIN_NM1, SUR, TANKA) VALUES ('0001', 2502, 1, 1, 0, 'H25', N'二五足場', 6, 100)",
@@ -164,6 +172,25 @@ Public Class Issue25ReportTests
             For Each preview As Boolean In {False, True}
                 Ui.Click(frm, "btnAllChoose")
                 Assert.That(Printed(ui, frm, preview), Does.Contain("二五足場").And.Contains("2,700"))
+            Next
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub DL18_F10PrintsTheInvoiceDirectAndWithPreview()
+        Using ui As New Ui, frm As InvoicePrintForm = Opened(Of InvoicePrintForm)("DL18", {"txtSimeDate", "20261231", "txtSeqskCdFr", "T25S"}, "btnSearch")
+            For Each preview As Boolean In {False, True}
+                Ui.Click(frm, "btnAllChoose")
+                Assert.That(Printed(ui, frm, preview), Does.Contain("請求書.xlsx").And.Contains("二五建設").And.Contains("7,700"))
+            Next
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub LG06_F10PrintsBothReportsDirectAndWithPreview()
+        Using ui As New Ui, frm As FRM_LG06_001 = Opened(Of FRM_LG06_001)("LG06", {"txtNendo", "2026"})
+            For Each preview As Boolean In {False, True}
+                Assert.That(Printed(ui, frm, preview), Does.Contain("事務所別車種別配置車両一覧表.xlsx").And.Contains("令和9年03月31日|1|1|"))
             Next
         End Using
     End Sub
