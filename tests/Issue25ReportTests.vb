@@ -11,7 +11,7 @@ Public Class Issue25ReportTests
             "INSERT INTO DR55_SEIBI_HD_LOG (KAISYA_CD, SEIBI_DATA_NO, SEIBI_NO, SEIBI_YMD, LOG_FL, MNT_YMD) VALUES ('0001', 2501, '2501', '20261201', 1, '2026-12-01 09:00:00')",
             "INSERT INTO DR56_SEIBI_BD_LOG (KAISYA_CD, SEIBI_DATA_NO, SEIBI_MEI_SEQ, HIN_CD, HIN_NM1, SUR, MNT_YMD) VALUES ('0001', 2501, 1, 'H25', N'二五足場', 4, '2026-12-01 09:00:00')",
             "INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, SEQSK_CD, TOKSK_NM1, TOKSK_RM, NHN_PRN_FL) VALUES ('0001', 'T25', 'T25', N'二五商事', N'二五', 1)",
-            "UPDATE M32_TOKSK SET NHNSEQ_PRN_FL = 1, KENSYU_PRN_FL = 1, HIKITORI_PRN_FL = 1 WHERE TOKSK_CD = 'T25'",
+            "UPDATE M32_TOKSK SET NHNSEQ_PRN_FL = 1, KENSYU_PRN_FL = 1, HIKITORI_PRN_FL = 1, WR_USER_NAME = 'wr25' WHERE TOKSK_CD = 'T25'",
             "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, KIZAI_FL) VALUES ('0001', 'C25', N'二五号車', N'二五号車', 1)",
             "INSERT INTO M57_TANPIN (KAISYA_CD, HIN_CD, SYUTOKU_YMD, JOKYAKU_YMD, SYOZOKU_JIGYOU_CD, CAR_SYU_FL, CAR_KEI_FL) VALUES ('0001', 'C25', '20260401', '', '', 1, 1)",
             "INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, SEQSK_CD, TOKSK_NM1, TOKSK_RM, TOKSK_KM, JIGYOU_CD, GENKAKE_FL, SIME_YMD1, SEK_PRN_FL, SIYO_KBN, SEIQ_SIM_YMD, SIME_TIME) VALUES ('0001', 'T25S', 'T25S', N'二五建設', N'二五建', 'ﾆｺﾞ', '" & gstrInpJigyou & "', 1, 99, 1, 1, '20261299', '2026-12-31 10:00:00')",
@@ -193,5 +193,21 @@ Public Class Issue25ReportTests
                 Assert.That(Printed(ui, frm, preview), Does.Contain("事務所別車種別配置車両一覧表.xlsx").And.Contains("令和9年03月31日|1|1|"))
             Next
         End Using
+    End Sub
+
+    ''' <summary>F7 with WebReport on: the inspection report goes into the ledger of the WebReport database (a site with a contract, a storage and the customer's user).</summary>
+    <Test>
+    Public Sub DL15_F7UploadsTheReportToWebReport()
+        Sql("UPDATE C15_UNYO SET UNYO_VAL = '1' WHERE UNYO_KEY = 'WEB_REPORT_OPTION'",
+            "INSERT INTO WR_KEIYAKU (WR_KEIYAKU_ID) VALUES ('K25')", "INSERT INTO WR_STORAGE (WR_KEIYAKU_ID) VALUES ('K25')", "INSERT INTO WR_USER (USER_NAME) VALUES ('wr25')")
+        Try
+            Using ui As New Ui, frm As FRM_DL15_001 = Opened(Of FRM_DL15_001)("DL15", {"txtTokskCd", "T25"}, "rdoHakkoAll", "btnSearch", "btnAllChoose")
+                Ui.Press(frm, "btnF7")
+                Ui.Wait(frm)
+                Assert.That(Val("SELECT TORIHIKISK_CD + '|' + USER_NAME + '|' + DEN_NO + '|' + PG_NM FROM WRTRN2 WHERE PG_ID = 'DL15' AND DATA_NO = '2504'"), [Is].EqualTo("T25|wr25|2504|検収報告書"), String.Join(" / ", ui.Messages))
+            End Using
+        Finally
+            Sql("UPDATE C15_UNYO SET UNYO_VAL = '0' WHERE UNYO_KEY = 'WEB_REPORT_OPTION'", "DELETE FROM WR_KEIYAKU", "DELETE FROM WR_STORAGE", "DELETE FROM WR_USER")
+        End Try
     End Sub
 End Class

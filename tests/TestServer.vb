@@ -5,7 +5,7 @@ Imports NUnit.Framework
 
 ''' <summary>
 ''' Starts the SQL Server stand-in on a free loopback port with a fresh database for the whole run,
-''' points the run's FkHanbai.udl at it and logs FK01 in as the company and user of db/init.sql.
+''' points the run's FkHanbai.udl and WebReport.udl at it and logs FK01 in as the company and user of db/init.sql.
 ''' </summary>
 <SetUpFixture>
 Public Class TestServer
@@ -23,8 +23,9 @@ Public Class TestServer
         m_proc = Process.Start(psi)
         Dim line As String = m_proc.StandardOutput.ReadLine()
         Assert.That(line, Does.StartWith("listening"), "SQL Server stand-in did not start")
-        Dim udl As String = Path.Combine(bin, "FkHanbai.udl")
-        File.WriteAllText(udl, Text.RegularExpressions.Regex.Replace(File.ReadAllText(udl), "127\.0\.0\.1,\d+", "127.0.0.1," & Port))
+        For Each udl As String In {Path.Combine(bin, "FkHanbai.udl"), Path.Combine(bin, "WebReport.udl")}
+            File.WriteAllText(udl, Text.RegularExpressions.Regex.Replace(File.ReadAllText(udl), "127\.0\.0\.1,\d+", "127.0.0.1," & Port))
+        Next
         Login()
     End Sub
 

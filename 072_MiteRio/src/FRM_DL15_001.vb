@@ -857,9 +857,9 @@ EXIT_TRY:
                                        ", " & "指定伝票件数: " & CStr(MDL_DL15_001.m_dtPrintOn.Rows.Count))
 
             ' Only the original form is set as the target, so the copy form is never uploaded.
-            m_nowDocNm = nowDoc(0)  '対象帳票を先頭に設定する
+            MDL_DL15_001.m_nowDocNm = nowDoc(0)  '対象帳票を先頭に設定する
 
-            If Upload_WR_Denpyo(sOutDir, uploadCnt, strErrMsg) <> 0 Then Exit Try
+            If MDL_DL15_001.Upload_WR_Denpyo(sOutDir, uploadCnt, strErrMsg) <> 0 Then Exit Try
 
             ' The confirmation appears only when exactly one upload was counted.
             If uploadCnt = 1 Then
