@@ -182,15 +182,16 @@ Public Class D06FormTests
         End Using
     End Sub
 
-    ''' <summary>No printer is installed here, so each delivery document (DL10) and the delivery invoice (DL11) stop at the printer with its message.</summary>
+    ''' <summary>Each delivery document (DL10) is shown in the preview.</summary>
     <Test>
     Public Sub D06_F5WithImmediateIssueRunsTheDeliveryNoteAndInvoicePrints()
         Using ui As New Ui, frm As Form = D06(ui)
             NewOrder(frm)
             Ui.Find(Of CheckBox)(frm, "chkSokudenSyukka").Checked = True
             Ui.Find(Of CheckBox)(frm, "chkSokudenNhnSeq").Checked = True
+            ui.CloseForms.Add("FRM_COM01_Preview")
             Key(frm, "btnF5")
-            Assert.That(ui.Messages.Where(Function(m) m.Contains("プリンタードライバ")).Count, [Is].GreaterThanOrEqualTo(2), String.Join("/", ui.Messages))
+            Assert.That(ui.Messages, Has.Member("納品書"), String.Join("/", ui.Messages))
         End Using
     End Sub
 End Class

@@ -103,12 +103,13 @@ Public Class DL18Tests
     End Sub
 
     <Test>
-    Public Sub DL18_IssueWithoutAPrinterGetsTheMessage()
+    Public Sub DL18_IssueOnThePrinterGetsNoMessage()
         Using ui As New Ui, frm As InvoicePrintForm = Searched("T18")
             Ui.Find(Of CheckBox)(frm, "chkPreview").Checked = False
             Ui.Click(frm, "btnF10")
-            Assert.That(ui.Messages, Has.Some.StartsWith("使えるプリンタがありませんでした。"))
+            Assert.That(ui.Messages, [Is].Empty)
         End Using
+        Sql("UPDATE M32_TOKSK SET SEIQ_FL = 0 WHERE TOKSK_CD = 'T18'")
     End Sub
 
     <Test>
@@ -123,11 +124,11 @@ Public Class DL18Tests
     End Sub
 
     <Test>
-    Public Sub DL18_UploadWithoutWebReportGetsTheCodesMessage()
+    Public Sub DL18_UploadWithoutAWebReportContractGetsTheCodesMessage()
         Using ui As New Ui, frm As InvoicePrintForm = Searched("T18")
             Assert.That(Ui.Find(Of Control)(frm, "btnF7").Enabled, [Is].False)
             Ui.Click(frm, "btnF7")
-            Assert.That(ui.Messages, Has.Some.StartsWith("WebReportデータベースに接続できません。"))
+            Assert.That(ui.Messages, Has.Some.StartsWith("WebReport契約者情報を取得できません。"))
         End Using
     End Sub
 

@@ -61,13 +61,15 @@ Public Class Issue08Tests
     End Sub
 
     <Test>
-    Public Sub DL01_F10WithoutAPrinterGivesTheCodesMessageAndLeavesTheQuoteUnissued()
+    Public Sub DL01_F10PrintsAndMarksTheQuoteIssued()
         Using ui As New Ui, frm As FRM_DL01_001 = DL01("80801")
             Ui.Sheet(frm, "spdBody").AddSelection(0, 0, 1, 1)
+            Ui.Find(Of CheckBox)(frm, "chkPreview").Checked = False
             Ui.Click(frm, "btnF10")
-            Assert.That(ui.Messages, Has.Some.Contains("プリンタードライバがインストールされていません"))
-            Assert.That(Value("SELECT DENHA_FL FROM D01_MIT_HD WHERE MDATA_NO = 80801"), [Is].EqualTo(0))
+            Assert.That(ui.Messages, [Is].Empty)
+            Assert.That(Value("SELECT DENHA_FL FROM D01_MIT_HD WHERE MDATA_NO = 80801"), [Is].EqualTo(1))
         End Using
+        Sql("UPDATE D01_MIT_HD SET DENHA_FL = 0 WHERE MDATA_NO = 80801")
     End Sub
 
     <Test>

@@ -49,11 +49,11 @@ Public Class Issue09Tests
     End Sub
 
     <Test>
-    Public Sub DL11_IssueWithoutAPrinterGetsTheMessage()
+    Public Sub DL11_IssueOnThePrinterGetsNoMessage()
         Using ui As New Ui, frm As FRM_DL11_001 = Searched("T09A")
             Ui.Find(Of CheckBox)(frm, "chkPreview").Checked = False
             Ui.Click(frm, "btnF10")
-            Assert.That(ui.Messages, Has.Some.StartsWith("使えるプリンタがありませんでした。"))
+            Assert.That(ui.Messages, [Is].Empty)
         End Using
     End Sub
 
