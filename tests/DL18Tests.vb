@@ -33,7 +33,7 @@ Public Class DL18Tests
         Return frm
     End Function
 
-    ''' <summary>Opens the settings dialog, lets the test set it and presses OK (a printer entry to pick, as none is installed).</summary>
+    ''' <summary>Opens the settings dialog, lets the test set it and presses OK (with a printer entry of its own to pick).</summary>
     Private Shared Sub Settings(ByVal setUp As Action(Of Form))
         Using dlg As New InvoiceDetailSettingsForm
             dlg.Show()

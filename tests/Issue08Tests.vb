@@ -10,7 +10,7 @@ Public Class Issue08Tests
         Return ds.Tables(0).Rows(0)(0)
     End Function
 
-    ''' <summary>With no printer installed the code skips each copy at F10, so the print module's own PrintData renders the listed rows; returns the document's cells.</summary>
+    ''' <summary>Renders the listed rows through the print module's own PrintData; returns the document's cells.</summary>
     Private Shared Function Rendered(ByVal frm As Form, ByVal modName As String, ByVal doc As String, ByVal template As String, ParamArray ByVal reads() As String) As String
         Dim t As Type = If(frm.GetType.Assembly.GetType("MiteRio." & modName), GetType(FK01).Assembly.GetType("MiteRio." & modName))
         Dim f = Function(n As String) t.GetField(n, Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public)

@@ -46,7 +46,7 @@ Public Class Issue10Tests
             ui.CloseForms.Add("FRM_COM01_Preview")
             Ui.Click(frm, "btnAllChoose")
             Ui.Click(frm, "btnF10")
-            ' No printer here, so PrintJikko_DL15 prints no copy: the slips it read are printed through its own PrintData.
+            ' The slips F10 read are printed again through the module's own PrintData.
             Dim m As Type = Mdl()
             m.GetField("m_frmSyori").SetValue(Nothing, New FRM_COM09_001(frm, False, {"出力中"}))
             m.GetField("m_nowDocNm").SetValue(Nothing, "検収報告書（正）")

@@ -40,7 +40,7 @@ namespace AdvanceSoftware.VBReport7
         }
     }
 
-    // No screen preview or printer here: printing and saving both write the document's workbook.
+    // No renderer here for the screen or the printer: printing, preview and saving write the document's workbook.
     public class ViewerControl : Control
     {
         public Document Document { get; set; }
