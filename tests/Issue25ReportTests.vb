@@ -10,8 +10,7 @@ Public Class Issue25ReportTests
         Sql("INSERT INTO D55_SEIBI_HD (KAISYA_CD, SEIBI_DATA_NO, SEIBI_NO, SEIBI_YMD, MNT_YMD) VALUES ('0001', 2501, '2501', '20261205', '2026-12-05 09:00:00')",
             "INSERT INTO DR55_SEIBI_HD_LOG (KAISYA_CD, SEIBI_DATA_NO, SEIBI_NO, SEIBI_YMD, LOG_FL, MNT_YMD) VALUES ('0001', 2501, '2501', '20261201', 1, '2026-12-01 09:00:00')",
             "INSERT INTO DR56_SEIBI_BD_LOG (KAISYA_CD, SEIBI_DATA_NO, SEIBI_MEI_SEQ, HIN_CD, HIN_NM1, SUR, MNT_YMD) VALUES ('0001', 2501, 1, 'H25', N'二五足場', 4, '2026-12-01 09:00:00')",
-            "INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, SEQSK_CD, TOKSK_NM1, TOKSK_RM, NHN_PRN_FL) VALUES ('0001', 'T25', 'T25', N'二五商事', N'二五', 1)",
-            "UPDATE M32_TOKSK SET NHNSEQ_PRN_FL = 1, KENSYU_PRN_FL = 1, HIKITORI_PRN_FL = 1, WR_USER_NAME = 'wr25' WHERE TOKSK_CD = 'T25'",
+            "INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, SEQSK_CD, TOKSK_NM1, TOKSK_RM, NHN_PRN_FL, NHNSEQ_PRN_FL, KENSYU_PRN_FL, HIKITORI_PRN_FL, WR_USER_NAME) VALUES ('0001', 'T25', 'T25', N'二五商事', N'二五', 1, 1, 1, 1, 'wr25')",
             "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, KIZAI_FL) VALUES ('0001', 'C25', N'二五号車', N'二五号車', 1)",
             "INSERT INTO M57_TANPIN (KAISYA_CD, HIN_CD, SYUTOKU_YMD, JOKYAKU_YMD, SYOZOKU_JIGYOU_CD, CAR_SYU_FL, CAR_KEI_FL) VALUES ('0001', 'C25', '20260401', '', '', 1, 1)",
             "INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, SEQSK_CD, TOKSK_NM1, TOKSK_RM, TOKSK_KM, JIGYOU_CD, GENKAKE_FL, SIME_YMD1, SEK_PRN_FL, SIYO_KBN, SEIQ_SIM_YMD, SIME_TIME) VALUES ('0001', 'T25S', 'T25S', N'二五建設', N'二五建', 'ﾆｺﾞ', '" & gstrInpJigyou & "', 1, 99, 1, 1, '20261299', '2026-12-31 10:00:00')",
@@ -42,7 +41,7 @@ Public Class Issue25ReportTests
     ''' <summary>Ends as the programs' FK01_Finalize does and logs back in as the run's default.</summary>
     <OneTimeTearDown>
     Public Sub Finish()
-        For Each pg As String In {"DL01", "DL10", "DL11", "DL13", "DL15", "DL18", "DL21", "LG06"}
+        For Each pg As String In {"DR55", "LG01", "DL01", "DL10", "DL11", "DL13", "DL15", "DL18", "DL21", "LG06"}
             FK01_FncClear_PGID(pg, "")
         Next
         TestServer.Login()
