@@ -10,7 +10,7 @@ Public Class Issue08Tests
         Return ds.Tables(0).Rows(0)(0)
     End Function
 
-    ''' <summary>With no printer installed the code skips each copy at F10, so the print module's own PrintData renders the listed rows; returns the document's cells.</summary>
+    ''' <summary>Renders the listed rows through the print module's own PrintData; returns the document's cells.</summary>
     Private Shared Function Rendered(ByVal frm As Form, ByVal modName As String, ByVal doc As String, ByVal template As String, ParamArray ByVal reads() As String) As String
         Dim t As Type = If(frm.GetType.Assembly.GetType("MiteRio." & modName), GetType(FK01).Assembly.GetType("MiteRio." & modName))
         Dim f = Function(n As String) t.GetField(n, Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public)
@@ -61,13 +61,15 @@ Public Class Issue08Tests
     End Sub
 
     <Test>
-    Public Sub DL01_F10WithoutAPrinterGivesTheCodesMessageAndLeavesTheQuoteUnissued()
+    Public Sub DL01_F10PrintsAndMarksTheQuoteIssued()
         Using ui As New Ui, frm As FRM_DL01_001 = DL01("80801")
             Ui.Sheet(frm, "spdBody").AddSelection(0, 0, 1, 1)
+            Ui.Find(Of CheckBox)(frm, "chkPreview").Checked = False
             Ui.Click(frm, "btnF10")
-            Assert.That(ui.Messages, Has.Some.Contains("プリンタードライバがインストールされていません"))
-            Assert.That(Value("SELECT DENHA_FL FROM D01_MIT_HD WHERE MDATA_NO = 80801"), [Is].EqualTo(0))
+            Assert.That(ui.Messages, [Is].Empty)
+            Assert.That(Value("SELECT DENHA_FL FROM D01_MIT_HD WHERE MDATA_NO = 80801"), [Is].EqualTo(1))
         End Using
+        Sql("UPDATE D01_MIT_HD SET DENHA_FL = 0 WHERE MDATA_NO = 80801")
     End Sub
 
     <Test>
