@@ -20,7 +20,7 @@ Public Class Issue07Tests
             t.Start()
             frm.Show()
             Application.DoEvents()
-            Assert.That(Ui.Find(Of Control)(frm, "cboDelNend").Text, [Is].EqualTo("2022/12/31"))
+            Assert.That(Ui.Find(Of Control)(frm, "cboDelNend").Text, [Is].EqualTo("2021/03/31"))
             Ui.Click(frm, "btnF5")
             Return ui.Messages
         End Using
@@ -28,11 +28,10 @@ Public Class Issue07Tests
 
     <OneTimeSetUp>
     Public Sub Data()
-        Sql("INSERT INTO C02_HANB_NDO (KAISYA_CD, SETL_YMD, FROM_YMD, TO_YMD) VALUES ('0001', '20221231', '20220101', '20221231')",
-            "INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, DEN_BNR_CD, URIK_FUGO, GENKAKE_FL) VALUES ('0001', 'C51', N'売上', '5', 1, 1)",
-            "INSERT INTO M63_SEQSK_ZAN (KAISYA_CD, SEQSK_CD, ST_URZN_YMD, ST_URZN_KIN) VALUES ('0001', 'C30', '20211231', 1000)",
-            "INSERT INTO R11_URINYUKN (KAISYA_CD, DATA_NO, DENKU_CD, DEN_BNR_CD, DEN_YMD, SEQSK_CD, TOKSK_CD, KEIJO_FL, ZEIOFF, ZEI) VALUES ('0001', 3001, 'C51', '5', '20220610', 'C30', 'C30', 1, 500, 50)",
-            "INSERT INTO D41_NYUSYU_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, DENKU_CD) VALUES ('0001', 3001, 3001, '20220301', '712')")
+        Sql("INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, DEN_BNR_CD, URIK_FUGO, GENKAKE_FL) VALUES ('0001', 'C51', N'売上', '5', 1, 1)",
+            "INSERT INTO M63_SEQSK_ZAN (KAISYA_CD, SEQSK_CD, ST_URZN_YMD, ST_URZN_KIN) VALUES ('0001', 'C30', '20200331', 1000)",
+            "INSERT INTO R11_URINYUKN (KAISYA_CD, DATA_NO, DENKU_CD, DEN_BNR_CD, DEN_YMD, SEQSK_CD, TOKSK_CD, KEIJO_FL, ZEIOFF, ZEI) VALUES ('0001', 3001, 'C51', '5', '20200610', 'C30', 'C30', 1, 500, 50)",
+            "INSERT INTO D41_NYUSYU_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, DENKU_CD) VALUES ('0001', 3001, 3001, '20210301', '712')")
     End Sub
 
     <Test>
@@ -47,7 +46,7 @@ Public Class Issue07Tests
         Assert.That(msgs, Has.Some.Contains("データを削除しました。"), String.Join(";", msgs) & gcnnMain.ErrorMessage)
         Assert.That(Scalar("SELECT COUNT(*) FROM D41_NYUSYU_HD WHERE DATA_NO = 3001"), [Is].EqualTo(0))
         Assert.That(CDec(Scalar("SELECT ST_URZN_KIN FROM M63_SEQSK_ZAN WHERE SEQSK_CD = 'C30'")), [Is].EqualTo(1550D))
-        Assert.That(Scalar("SELECT ST_URZN_YMD FROM M63_SEQSK_ZAN WHERE SEQSK_CD = 'C30'"), [Is].EqualTo("20221231"))
+        Assert.That(Scalar("SELECT ST_URZN_YMD FROM M63_SEQSK_ZAN WHERE SEQSK_CD = 'C30'"), [Is].EqualTo("20210331"))
     End Sub
 
     <Test>

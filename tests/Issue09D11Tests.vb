@@ -9,7 +9,7 @@ Public Class Issue09D11Tests
     Public Sub Data()
         TestServer.Login("D11")
         Sql("DELETE FROM C03_SAIBANOYA WHERE KAISYA_CD = '0001' AND DEN_BNR_CD = '5'",
-            "INSERT INTO C03_SAIBANOYA (KAISYA_CD, DEN_BNR_CD, SAIBANHOU, DATA_NO, DEN_NO, MIN_NO, MAX_NO) VALUES ('0001', '5', 0, 9000, 9000, 1, 999999)")
+            "INSERT INTO C03_SAIBANOYA (KAISYA_CD, DEN_BNR_CD, SAIBANHOU, DATA_NO, DEN_NO, MIN_NO, MAX_NO) VALUES ('0001', '5', 0, 9000, 9000, 0, 999999)")
         m_Uri = New CLS_D11_Uri(gcnnMain)
     End Sub
 
