@@ -56,8 +56,7 @@ Public Class Issue18Tests
     <Test>
     Public Sub C01_CreatesCompanyCopyingTemplateMasters()
         TestServer.Login("C01")
-        Sql("INSERT INTO M50_SOUKO (KAISYA_CD, SOUKO_CD, SOUKO_NM, SOUKO_RM) VALUES ('9999', '01', N'本社倉庫', N'本社')",
-            "INSERT INTO C15_UNYO (KAISYA_CD, PG_ID, TAN_CD, UNYO_KEY, UNYO_VAL) VALUES ('9999', '', '', 'KESSAN_MD', '1231')")
+        Sql("INSERT INTO M50_SOUKO (KAISYA_CD, SOUKO_CD, SOUKO_NM, SOUKO_RM) VALUES ('9999', '01', N'本社倉庫', N'本社')")
         Using ui As New Ui, frm As New FRM_C01_001
             frm.Show()
             Ui.Find(Of TextBox)(frm, "txtKaisyaCd").Text = "T18C"

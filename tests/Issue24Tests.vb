@@ -9,9 +9,10 @@ Public Class Issue24Tests
     <OneTimeSetUp>
     Public Sub Data()
         TestServer.Login()
-        Sql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, SEQSK_CD, SIYO_KBN) VALUES ('0001', 'T24', N'二四商事', N'二四', 'T24', 1)",
+        Sql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, SEQSK_CD, SIYO_KBN, GENKAKE_FL) VALUES ('0001', 'T24', N'二四商事', N'二四', 'T24', 1, 1)",
             "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_SYU_CD, KAZEI_URICD, URI_TNK1_NUKI, SIYO_KBN) VALUES ('0001', 'H24', N'単管', '001', 'A2', 500, 1), ('0001', 'H24B', N'クランプ', '001', 'A2', 120, 1)",
             "INSERT INTO M50_SOUKO (KAISYA_CD, SOUKO_CD, SOUKO_NM, SOUKO_RM) VALUES ('0001', 'S24', N'二四倉庫', N'二四')",
+            "INSERT INTO M37_HAIHEN (KAISYA_CD, HAIHEN_FL, HAIHEN_CD, HAIHEN_NM, SIYO_KBN) SELECT '0001', 0, '2400', N'配送', 1 WHERE NOT EXISTS (SELECT 1 FROM M37_HAIHEN WHERE KAISYA_CD = '0001' AND HAIHEN_FL = 0)",
             "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, ZAIKO_YOUHI, TANPIN_FL, SIYO_KBN) VALUES ('0001', 'Z24', N'二四資材', N'二四', 1, 0, 1)")
     End Sub
 
@@ -104,6 +105,7 @@ Public Class Issue24Tests
         Next
         gstrPgID = "D11"
         Assert.That(FK01.FK01_Initialize(False, msg, {"test", "0002", "0001"}), [Is].EqualTo(0), msg)
+        TestServer.Login()
     End Sub
 
     <Test>
@@ -158,7 +160,9 @@ Public Class Issue24Tests
             Ui.Click(frm, "btnF10")
             Assert.That(ui.Messages, [Is].Empty)
         End Using
-        Assert.That(Val("SELECT DEN_YMD || '|' || INOUT_YMD FROM R31_SOUKO_HIN WHERE SOUKO_CD = 'S24' AND HIN_CD = 'Z24'"), [Is].EqualTo("20200401|20200401"))
+        Dim kaisi As String = Val("SELECT UNYO_VAL FROM C15_UNYO WHERE KAISYA_CD = '0001' AND UNYO_KEY = 'ZAIKO_KAISI_YMD'")
+        Assert.That(kaisi, [Is].Not.Empty)
+        Assert.That(Val("SELECT DEN_YMD || '|' || INOUT_YMD FROM R31_SOUKO_HIN WHERE SOUKO_CD = 'S24' AND HIN_CD = 'Z24'"), [Is].EqualTo(kaisi & "|" & kaisi))
     End Sub
 
     <Test>
