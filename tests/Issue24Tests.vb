@@ -37,6 +37,7 @@ Public Class Issue24Tests
     Private Shared Sub D11Cell(ByVal frm As FRM_D11_001, ByVal r As Integer, ByVal id As Integer, ByVal v As Object)
         Dim fi As SpdComm2.gtypSpdFldInfo = CType(GetType(FRM_D11_001).GetField("m_SpdInfo", F).GetValue(frm), SpdComm2.gtypSpdInfo).Fld(id)
         Ui.Invoke(frm, "ShowEditor", r + fi.Dan, fi.Retu, True, False)
+        Application.DoEvents()
         Dim ed As Object = GetType(FRM_D11_001).GetField("m_curEditor", F).GetValue(frm)
         If TypeOf ed Is Ctl_GcColorCombo Then
             Dim c As Ctl_GcColorCombo = CType(ed, Ctl_GcColorCombo)
@@ -73,8 +74,9 @@ Public Class Issue24Tests
             frm.Show() : Application.DoEvents()
             Ui.Click(frm, "btnF7")
             D11Enter(frm, "txtTokskCd", "T24")
+            Assert.That(ui.Messages, [Is].Empty)
             D11Cell(frm, 0, 1, "510") : D11Cell(frm, 0, 3, "H24") : D11Cell(frm, 0, 7, 3) : D11Cell(frm, 0, 18, 500)
-            D11Cell(frm, 3, 1, "510") : D11Cell(frm, 3, 3, "H24B") : D11Cell(frm, 3, 7, 2) : D11Cell(frm, 3, 18, 120)
+            D11Cell(frm, 2, 1, "510") : D11Cell(frm, 2, 3, "H24B") : D11Cell(frm, 2, 7, 2) : D11Cell(frm, 2, 18, 120)
             D11F5(ui, frm)
             Dim no As String = Val("SELECT MAX(DATA_NO) FROM D11_URI_HD WHERE TOKSK_CD = 'T24'")
             Assert.That(Val("SELECT COUNT(*) FROM D12_URI_BD WHERE HIN_CD IN ('H24', 'H24B') AND DATA_NO = " & no), [Is].EqualTo("2"), String.Join("|", ui.Messages))
