@@ -11,6 +11,8 @@ Public Class Issue24Tests
         TestServer.Login()
         Sql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, SEQSK_CD, SIYO_KBN, GENKAKE_FL) VALUES ('0001', 'T24', N'二四商事', N'二四', 'T24', 1, 1)",
             "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_SYU_CD, KAZEI_URICD, URI_TNK1_NUKI, SIYO_KBN) VALUES ('0001', 'H24', N'単管', '001', 'A2', 500, 1), ('0001', 'H24B', N'クランプ', '001', 'A2', 120, 1)",
+            "INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_NM1, SIRSK_RM, SIHSK_CD, EIG_TNT_CD, SIME_YMD1, SIYO_KBN) VALUES ('0001', 'S24P', N'二四資材', N'二四', 'S24P', '0001', 99, 1)",
+            "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, TANI_NM, HSIR_TNK_NUKI, SIYO_KBN) VALUES ('0001', 'H24P', N'品一', N'本', 300, 1), ('0001', 'H24Q', N'品二', N'本', 40, 1)",
             "INSERT INTO M50_SOUKO (KAISYA_CD, SOUKO_CD, SOUKO_NM, SOUKO_RM) VALUES ('0001', 'S24', N'二四倉庫', N'二四')",
             "INSERT INTO M37_HAIHEN (KAISYA_CD, HAIHEN_FL, HAIHEN_CD, HAIHEN_NM, SIYO_KBN) SELECT '0001', 0, '2400', N'配送', 1 WHERE NOT EXISTS (SELECT 1 FROM M37_HAIHEN WHERE KAISYA_CD = '0001' AND HAIHEN_FL = 0)",
             "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, ZAIKO_YOUHI, TANPIN_FL, SIYO_KBN) VALUES ('0001', 'Z24', N'二四資材', N'二四', 1, 0, 1)")
@@ -31,6 +33,100 @@ Public Class Issue24Tests
                 Assert.That(ui.Messages, [Is].Empty, t.Name)
             End Using
         Next
+    End Sub
+
+    ''' <summary>Types a value into D01's grid cell of field fld on line row as the cell editor would.</summary>
+    Private Shared Sub D01Cell(ByVal frm As Form, ByVal row As Integer, ByVal fld As Integer, ByVal editor As String, ByVal value As Object)
+        Dim ed As Control = Ui.Find(Of Control)(frm, editor)
+        If TypeOf value Is Decimal Then
+            ed.GetType.GetProperty("Value").SetValue(ed, CType(value, Decimal?))
+        ElseIf TypeOf value Is Integer Then
+            ed.GetType.GetProperty("SelectedIndex").SetValue(ed, value)
+        Else
+            ed.Text = CStr(value)
+        End If
+        CType(ed, GrapeCity.Win.Editors.EditBase).Modified = True
+        ed.Tag = fld
+        frm.GetType.GetField("m_curRow", F).SetValue(frm, row * 2)
+        frm.GetType.GetField("m_curEditor", F).SetValue(frm, ed)
+        Ui.Invoke(frm, "HideEditor", False)
+        CType(ed, GrapeCity.Win.Editors.EditBase).Modified = False
+    End Sub
+
+    <Test>
+    Public Sub D01_SavesAnEstimateOfTwoLines()
+        TestServer.Login("D01")
+        Using ui As New Ui, frm As New FRM_D01_001
+            frm.Show() : Application.DoEvents()
+            Ui.Click(frm, "btnF7")
+            Dim cd As Control = Ui.Find(Of Control)(frm, "txtTokskCd")
+            cd.Text = "T24" : CType(cd, GrapeCity.Win.Editors.EditBase).Modified = True
+            Ui.Invoke(frm, "txtTokskCd_KeyDown", cd, New KeyEventArgs(Keys.Enter))
+            For Each ln As Object() In {New Object() {0, "H24", 3D, 200D}, New Object() {1, "H24B", 2D, 50D}}
+                D01Cell(frm, CInt(ln(0)), 2, "cboEditor_Denku", 0)
+                D01Cell(frm, CInt(ln(0)), 4, "txtEditorStr_Cd", ln(1))
+                D01Cell(frm, CInt(ln(0)), 8, "txtEditorNum", ln(2))
+                D01Cell(frm, CInt(ln(0)), 18, "txtEditorNum", ln(3))
+            Next
+            ui.Answer = DialogResult.Yes
+            Ui.Click(frm, "btnF5")
+            Ui.Wait(frm)
+            Dim no As String = Val("SELECT MAX(MIT_NO) FROM D01_MIT_HD WHERE TOKSK_CD = 'T24'")
+            Assert.That(Val("SELECT GROUP_CONCAT(DENKU_CD || ':' || HIN_CD || ':' || KIN, ' ') FROM D02_MIT_BD WHERE MIT_NO = '" & no & "'"), [Is].EqualTo("C10:H24:600 C10:H24B:100"), String.Join("|", ui.Messages))
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub D06_SavesAnOrderOfTwoLines()
+        TestServer.Login("D06")
+        Dim asm As Reflection.Assembly = Reflection.Assembly.LoadFrom(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "FkHb_D06.exe"))
+        Using ui As New Ui With {.Answer = DialogResult.Yes}, frm As Form = CType(Activator.CreateInstance(asm.GetType("MiteRio.FRM_D06_001")), Form)
+            frm.Show() : Application.DoEvents()
+            Ui.Click(frm, "btnF7")
+            Dim cd As Control = Ui.Find(Of Control)(frm, "txtTokskCd")
+            cd.Text = "T24" : CallByName(cd, "Modified", CallType.Let, True)
+            Ui.Invoke(frm, "txtTokskCd_KeyDown", cd, New KeyEventArgs(Keys.Enter))
+            For Each ln As Object() In {New Object() {0, "H24", 3D, 100D}, New Object() {2, "H24B", 2D, 50D}}
+                For Each c As Object() In {New Object() {CInt(ln(0)), 2, "txtEditorStr_Cd", ln(1)}, New Object() {CInt(ln(0)) + 1, 4, "txtEditorNum", ln(2)}, New Object() {CInt(ln(0)) + 1, 10, "txtEditorNum", ln(3)}}
+                    Ui.Invoke(frm, "ShowEditor", c(0), c(1), False, False) : Application.DoEvents()
+                    Dim ed As Control = Ui.Find(Of Control)(frm, CStr(c(2)))
+                    CallByName(ed, If(TypeOf c(3) Is String, "Text", "Value"), CallType.Let, c(3))
+                    CallByName(ed, "Modified", CallType.Let, True)
+                    Ui.Invoke(frm, "CellUpdateFromEditor", New Object() {Nothing}) : Application.DoEvents()
+                Next
+            Next
+            Ui.Click(frm, "btnF5")
+            Dim bgw = CType(frm.GetType.GetField("_bgwKousin", F Or BindingFlags.Public).GetValue(frm), ComponentModel.BackgroundWorker), t As Date = Now
+            Do While bgw.IsBusy AndAlso Now < t.AddSeconds(30)
+                Threading.Thread.Sleep(20) : Application.DoEvents()
+            Loop
+            Dim no As String = Val("SELECT MAX(JDATA_NO) FROM D06_JYU_HD WHERE TOKSK_CD = 'T24'")
+            Assert.That(Val("SELECT GROUP_CONCAT(DENKU_CD || ':' || HIN_CD || ':' || SUR, ' ') FROM D07_JYU_BD WHERE HIN_CD <> '' AND JDATA_NO = " & If(no = "", "0", no)), [Is].EqualTo("410:H24:3 410:H24B:2"), String.Join("|", ui.Messages))
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub D31_SavesAPurchaseOfTwoLines()
+        TestServer.Login("D31")
+        Using ui As New Ui, frm As New FRM_D31_001
+            frm.Show() : Application.DoEvents()
+            Dim c As Control = Ui.Find(Of Control)(frm, "txtSirskCd")
+            c.Text = "S24P"
+            GetType(Control).GetMethod("OnKeyDown", F).Invoke(c, {New KeyEventArgs(Keys.Enter)})
+            Application.DoEvents()
+            Dim sh As FarPoint.Win.Spread.SheetView = Ui.Find(Of FarPoint.Win.Spread.FpSpread)(frm, "spd1").ActiveSheet
+            For Each ln As Object() In {New Object() {0, "H24P", 1D, 300D, 300D}, New Object() {2, "H24Q", 2D, 40D, 80D}}
+                Dim r As Integer = CInt(ln(0))
+                Ui.Invoke(frm, "ShowEditor", r, 3, False, False)
+                Dim ed As Control = CType(frm.GetType.GetField("m_curEditor", F).GetValue(frm), Control)
+                ed.Text = CStr(ln(1))
+                Ui.Invoke(frm, "CellUpdateFromEditor", New Object() {Nothing})
+                sh.Cells(r + 1, 5).Value = ln(2) : sh.Cells(r + 1, 11).Value = ln(3) : sh.Cells(r + 1, 12).Value = ln(4)
+            Next
+            Ui.Click(frm, "btnF5")
+        End Using
+        Assert.That(Val("SELECT GROUP_CONCAT(B.DENKU_CD || ':' || B.HIN_CD || ':' || CAST(B.KIN AS INT), ' ') FROM D31_SIR_HD AS H INNER JOIN D32_SIR_BD AS B ON B.KAISYA_CD = H.KAISYA_CD AND B.DATA_NO = H.DATA_NO WHERE H.SIRSK_CD = 'S24P'"),
+                    [Is].EqualTo("110:H24P:300 110:H24Q:80"))
     End Sub
 
     ''' <summary>Types a value into field id of D11's record at row r through the field's editor, as the grid does.</summary>
@@ -184,11 +280,28 @@ Public Class Issue24Tests
     End Sub
 
     <Test>
-    Public Sub DL18_InvoiceAmountsAreWholeYen()
-        Sql("INSERT INTO R12_SEIQ (KAISYA_CD, DATA_NO, DENKU_CD, DEN_BNR_CD, SEIQ_YMD, SEQSK_CD, TOKSK_CD, KEIJO_FL, ZEIOFF, IKKATUZEI) VALUES ('0001', 2424, '510', '5', '20261299', 'T24', 'T24', 1, 2000, 200)")
-        Dim ds As New DataSet
-        gcnnMain.ExecuteAdapter("SELECT ZEIOFF + IKKATUZEI AS URI_KIN FROM R12_SEIQ WHERE DATA_NO = 2424 AND SEQSK_CD = 'T24'", ds)
-        Assert.That(Com06.ToCurrency(ds.Tables(0).Rows(0)("URI_KIN")), [Is].EqualTo("2,200"))
+    Public Sub DL18_BillingDetailShowsWholeYenAmounts()
+        Sql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, SEQSK_CD, TOKSK_NM1, TOKSK_RM, TOKSK_KM, JIGYOU_CD, GENKAKE_FL, SIME_YMD1, SEK_PRN_FL, SIYO_KBN, SEIQ_SIM_YMD, SIME_TIME) VALUES " &
+                "('0001', 'T24D', 'T24D', N'二四建設', N'二四建', 'ﾆｼ', '" & gstrInpJigyou & "', 1, 99, 1, 1, '20261299', '2026-12-31 10:00:00')",
+            "INSERT INTO LU10_SEIQ (KAISYA_CD, SEQSK_CD) VALUES ('0001', 'T24D')",
+            "INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, SIME_YMD, TOKSK_CD, SEQSK_CD, KEIJO_FL) VALUES ('0001', 2424, 2424, '20261210', '20261299', 'T24D', 'T24D', 1)",
+            "INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1, SUR, TANKA, KIN, ZEIOFF, IKKATUZEI, ZEIRIT) VALUES ('0001', 2424, 1, 1, '510', 'H24', N'単管', 4, 500, 2000, 2000, 200, 10)",
+            "INSERT INTO R12_SEIQ (KAISYA_CD, DATA_NO, DENKU_CD, DEN_BNR_CD, SEIQ_YMD, SEQSK_CD, TOKSK_CD, KEIJO_FL, ZEIOFF, IKKATUZEI) VALUES ('0001', 2424, '510', '5', '20261299', 'T24D', 'T24D', 1, 2000, 200)")
+        Try
+            Using ui As New Ui, frm As InvoicePrintForm = Ui.Shown(Of InvoicePrintForm)("DL18")
+                Ui.Find(Of Control)(frm, "txtSimeDate").Text = "20261231"
+                Ui.Find(Of Control)(frm, "txtSeqskCdFr").Text = "T24D"
+                Ui.Find(Of Control)(frm, "txtSeqskCdTo").Text = "T24D"
+                Ui.Click(frm, "btnSearch")
+                Ui.Click(frm, "btnF6")
+                Assert.That(ui.Messages, [Is].Empty)
+                Dim dlg As Form = Application.OpenForms.Cast(Of Form).First(Function(f) TypeOf f Is FRM_FK26_SEIQ)
+                Assert.That(Ui.Find(Of Control)(dlg, "lblKonkaiUri_Komi").Text & "|" & Ui.Find(Of Control)(dlg, "lblKonkaiZei").Text, [Is].EqualTo("2,200|200"))
+                dlg.Close()
+            End Using
+        Finally
+            FK01_FncClear_PGID("DL18", "")
+        End Try
     End Sub
 
     ''' <summary>Imports the tab file (a header line first) as F01's master number taisyo with the listed items checked; the messages shown.</summary>
