@@ -21,6 +21,9 @@ Public Class Issue24Tests
     <OneTimeTearDown>
     Public Sub LogBackIn()
         TestServer.Login()
+        For Each pg As String In {"D01", "D06", "D11", "D31", "DR57", "F01", "F02", "F71", "C30", "M42"}
+            FK01_FncClear_PGID(pg, "")
+        Next
     End Sub
 
     <Test>
@@ -226,7 +229,10 @@ Public Class Issue24Tests
 
     <Test>
     Public Sub F71_ListRunsOnTheDefaultMonth()
-        TestServer.Login("F71")
+        ' The template company 9999 holds the shipped settings and no slips of other tests.
+        Dim msg As String = "", wrn As String = ""
+        gstrPgID = "F71"
+        Assert.That(FK01.FK01_Initialize(False, msg, {"test", "9999", "0001"}), [Is].EqualTo(0), msg)
         Dim ymd As String
         Using ui As New Ui, frm As New FRM_F71_001
             frm.Show() : Application.DoEvents()
@@ -235,7 +241,6 @@ Public Class Issue24Tests
         Assert.That(ymd, [Is].EqualTo(New Date(Now.Year, Now.Month, 1).AddDays(-1).ToString("yyyyMMdd")))
         MDL_F71_001.m_ListPath = IO.Path.GetTempFileName()
         MDL_F71_001.m_ListOnly = True
-        Dim msg As String = "", wrn As String = ""
         Assert.That(MDL_F71_001.KessanList_Make(msg), [Is].EqualTo(0), msg)
         Dim main As FieldInfo = GetType(FRM_F71_001).Assembly.GetType("MiteRio.MDL_Main").GetField("m_frmSyori")
         Using frm As New Form
@@ -243,6 +248,7 @@ Public Class Issue24Tests
             Assert.That(MDL_F71_001.FncKessanSyori(ymd, msg, wrn), [Is].EqualTo(0), msg)
         End Using
         Assert.That(IO.File.ReadAllLines(MDL_F71_001.m_ListPath)(1), Does.StartWith("受注No" & vbTab))
+        TestServer.Login()
     End Sub
 
     <Test>

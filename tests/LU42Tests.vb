@@ -54,9 +54,9 @@ Public Class LU42Tests
         Using ui As New Ui, frm As FRM_LU42_001 = Searched(False)
             Assert.That(ui.Messages, [Is].Empty)
             Dim s As String = Cells(frm)
-            Assert.That(s, Does.Contain("T421|四二商事|3.0000|4000.0000|40.0|"))
-            Assert.That(s, Does.Contain("T422|四二建設|5.0000|5000.0000|20.0|"))
-            Assert.That(s, Does.Contain("|総合計|8.0000|9000.0000|28.9|"))
+            Assert.That(s, Does.Contain("T421|四二商事|3.0000|4000|40.0|"))
+            Assert.That(s, Does.Contain("T422|四二建設|5.0000|5000|20.0|"))
+            Assert.That(s, Does.Contain("|総合計|8.0000|9000|28.9|"))
         End Using
     End Sub
 
@@ -66,8 +66,8 @@ Public Class LU42Tests
             Assert.That(ui.Messages, [Is].Empty)
             Dim s As String = Cells(frm)
             Assert.That(s, Does.Contain("2031/03 金額").And.Contains("2031/04 金額").And.Contains("合計 金額"))
-            Assert.That(s, Does.Contain("T421|四二商事|2.0000|3000.0000|33.3|1.0000|1000.0000|60.0|3.0000|4000.0000|40.0|"))
-            Assert.That(s, Does.Contain("|合計|7.0000|8000.0000|25.0|1.0000|1000.0000|60.0|8.0000|9000.0000|28.9|"))
+            Assert.That(s, Does.Contain("T421|四二商事|2.0000|3000|33.3|1.0000|1000|60.0|3.0000|4000|40.0|"))
+            Assert.That(s, Does.Contain("|合計|7.0000|8000|25.0|1.0000|1000|60.0|8.0000|9000|28.9|"))
         End Using
     End Sub
 
