@@ -142,7 +142,7 @@ Public Class Issue07Tests
         Assert.That(sheet.Cells(2, 0).Value, [Is].EqualTo("A"))
         Dim fld, rec, r, c As Integer
         SpdComm2.GetSpdFldIdx(info, 3, 1, fld, rec)
-        Assert.That({fld, rec}, [Is].EqualTo({1, 1}))
+        Assert.That({fld, rec}, [Is].EqualTo({1, 2}))
         SpdComm2.SearchNextCell(info, sheet, 1, 1, SpdComm2.SearchDirection.NextEditableNoSkip, r, c)
         Assert.That({r, c}, [Is].EqualTo({2, 0}))
         SpdComm2.SearchNextCell(info, sheet, 1, 1, SpdComm2.SearchDirection.Left, r, c)

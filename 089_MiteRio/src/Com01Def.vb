@@ -20,7 +20,7 @@ Public Class Com01Def
     End Class
 
     Public Enum ExitCode
-        Abort = 1
+        Abort = 15
     End Enum
 
     ''' <summary>Return codes of Com01: Ok = 0, Inv = no rows (not an error), errors are negative.</summary>

@@ -352,6 +352,7 @@ Public Module FK01
         If FK01_GetUnyoInfo("", "", "", lst, PO_ErrMsg) < 0 Then Return FUNCTION_ERROR
         Dim t As Type = GetType(FK01)
         For Each u As gtypUnyoInfo In lst
+            If u.UNYO_KEY = "WR_OPTION" Then u.UNYO_KEY = "WEB_REPORT_OPTION" ' C15 saves the WebReport option as WR_OPTION
             Dim f As Reflection.FieldInfo = If(t.GetField("guny" & u.UNYO_KEY), If(t.GetField("gKeta" & u.UNYO_KEY), t.GetField("gstr" & u.UNYO_KEY)))
             If f Is Nothing OrElse f.IsLiteral Then Continue For
             Dim v As String = If(u.UNYO_VAL, "").Trim

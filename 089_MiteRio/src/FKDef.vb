@@ -173,8 +173,8 @@ Public Class FKDef
     End Enum
 
     Public Enum genmGM_In_Out_Flg
-        Kihon = 0
-        Man = 1
+        Kihon = 1
+        Man = 0
     End Enum
 
     Public Enum genmGyoSyuFl
@@ -192,8 +192,8 @@ Public Class FKDef
     End Enum
 
     Public Enum genmGyousyuType
-        kihon = 0
-        normal = 1
+        kihon = 1
+        normal = 0
     End Enum
 
     Public Enum genmHaibunHouFl
@@ -490,8 +490,8 @@ Public Class FKDef
 
     Public Enum genmMitLossFl
         Taisyogai = 0
-        NotSittyu = 1
-        Sittyu = 2
+        NotSittyu = 0
+        Sittyu = 1
     End Enum
 
     Public Enum genmMitState
@@ -657,7 +657,7 @@ Public Class FKDef
     End Enum
 
     Public Enum genmSY_Sumi_Flg
-        Syuryo = 0
+        Syuryo = 1
     End Enum
 
     Public Enum genmSyukeiHou

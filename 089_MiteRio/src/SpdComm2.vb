@@ -68,10 +68,10 @@ Public Module SpdComm2
         End With
     End Sub
 
-    ''' <summary>Field at a sheet cell (covering spans): PO_FldIdx gets its index in Fld (-1 when none), PO_RecIdx the record the row belongs to.</summary>
-    Public Sub GetSpdFldIdx(ByRef PI_Info As gtypSpdInfo, ByVal PI_Row As Integer, ByVal PI_Col As Integer, ByRef PO_FldIdx As Integer, ByRef PO_RecIdx As Integer)
+    ''' <summary>Field at a sheet cell (covering spans): PO_FldIdx gets its index in Fld (-1 when none), PO_RecRow the first sheet row of the record the row belongs to.</summary>
+    Public Sub GetSpdFldIdx(ByRef PI_Info As gtypSpdInfo, ByVal PI_Row As Integer, ByVal PI_Col As Integer, ByRef PO_FldIdx As Integer, ByRef PO_RecRow As Integer)
         PO_FldIdx = -1
-        PO_RecIdx = PI_Row \ Math.Max(PI_Info.DanSuu, 1)
+        PO_RecRow = PI_Row - PI_Row Mod Math.Max(PI_Info.DanSuu, 1)
         Dim dan As Integer = PI_Row Mod Math.Max(PI_Info.DanSuu, 1)
         For i As Integer = 0 To PI_Info.Fld.Length - 1
             With PI_Info.Fld(i)
@@ -95,6 +95,7 @@ Public Module SpdComm2
         PO_NextRow = PI_Row : PO_NextCol = PI_Col
         GetSpdFldIdx(PI_Info, PI_Row, PI_Col, cur, rec)
         If cur < 0 Then Exit Sub
+        rec \= dsu
         Dim f As gtypSpdFldInfo = PI_Info.Fld(cur)
         Dim best As Integer = -1, bestRow As Integer = 0, bestKey As Integer = Integer.MaxValue
         Dim recCnt As Integer = PI_Sheet.RowCount \ dsu
