@@ -128,7 +128,7 @@ Public Class D31Tests
                 Ui.Click(frm, "btnF5")
             End Using
             Assert.That(Val("SELECT B.HDATA_NO || '/' || B.HMEI_SEQ || '/' || CAST(B.KIN AS INT) FROM D32_SIR_BD AS B WHERE B.HIN_CD = 'H31P'"), [Is].EqualTo("3101/1/500"), String.Join("|", ui.Messages))
-            Assert.That(Val("SELECT NYUUKA_FL FROM D22_HTU_BD WHERE HDATA_NO = 3101"), [Is].EqualTo("2"))
+            Assert.That(Val("SELECT NYUUKA_FL FROM D22_HTU_BD WHERE HDATA_NO = 3101"), [Is].EqualTo("1"))
         End Using
     End Sub
 End Class

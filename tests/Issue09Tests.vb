@@ -8,7 +8,7 @@ Public Class Issue09Tests
         TestServer.Login("DL11")
         Dim chg As String = Now.ToString("yyyy/MM/dd HH:mm:ss")
         Sql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, SEQSK_CD, TOKSK_NM1, TOKSK_RM, NHNSEQ_PRN_FL) VALUES ('0001', 'T09A', 'T09A', N'〇九商事', N'〇九', 1), ('0001', 'T09B', 'T09B', N'〇九建設', N'〇九建', 1)",
-            "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, NOUHIN_PRIN_FL) VALUES ('0001', 'T09H', N'〇九足場', 0)",
+            "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, NOUHIN_PRIN_FL) VALUES ('0001', 'T09H', N'〇九足場', 1)",
             "INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, JDATA_NO, DEN_NO, DEN_YMD, HAIT_YMD, TOKSK_CD, TOKSK_NM1, GENBA_NM1, SIME_TYPE, KEIZOKU_FL, CHG_YMD) VALUES ('0001', 901, 901, 901, '20261201', '20261201', 'T09A', N'〇九商事', N'〇九現場', 2, 0, '" & chg & "'), ('0001', 902, 902, 902, '20261202', '20261202', 'T09B', N'〇九建設', N'〇九二現場', 2, 0, '" & chg & "')",
             "INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, HIN_CD, HIN_NM1, SUR, TANKA, KIN, ZEIOFF) VALUES ('0001', 901, 1, 1, 'T09H', N'〇九足場', 3, 1000, 3000, 3000), ('0001', 902, 1, 1, 'T09H', N'〇九足場', 2, 500, 1000, 1000)")
     End Sub

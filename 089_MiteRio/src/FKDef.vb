@@ -51,22 +51,22 @@ Public Class FKDef
         Null = 0
         Normal = 1
         Kei = 2
-        Local = 3
+        Local = 1
     End Enum
 
     Public Enum genmCarSyuFl
         None = 0
         Null = 0
         Normal = 1
-        Truck = 2
-        Bus = 3
-        Jyojyo = 4
-        Maikuro = 5
-        Micro = 5
-        Bike = 6
-        Motersai = 6
-        Special = 7
-        SpecialCar = 7
+        Truck = 3
+        Bus = 2
+        Jyojyo = 1
+        Maikuro = 2
+        Micro = 2
+        Bike = 5
+        Motersai = 5
+        Special = 4
+        SpecialCar = 4
     End Enum
 
     Public Enum genmCheck3Type
@@ -306,12 +306,12 @@ Public Class FKDef
     End Enum
 
     Public Enum genmHosyoSeqFl
-        inValid = 0
-        Mukou = 0
+        inValid = 2
+        Mukou = 2
         Nyu = 1
-        Syu = 2
-        Nyusyu = 3
-        Situgen = 4
+        Syu = 0
+        Nyusyu = 1
+        Situgen = 0
     End Enum
 
     Public Enum genmHoSyoTouroku
@@ -328,8 +328,8 @@ Public Class FKDef
     End Enum
 
     Public Enum genmHtuState
-        Mitumori = 0
-        SiharaiMisyori = 0
+        Mitumori = 1
+        SiharaiMisyori = 2
     End Enum
 
     Public Enum genmIdleValidFl
@@ -342,7 +342,7 @@ Public Class FKDef
     End Enum
 
     Public Enum genmInpTanKbn
-        Login = 0
+        Login = 1
     End Enum
 
     Public Enum genmJisyaTasyaFl
@@ -446,8 +446,8 @@ Public Class FKDef
     End Enum
 
     Public Enum genmKnskInitUriHin
-        TanJigyou = 0
-        Toksk = 1
+        TanJigyou = 1
+        Toksk = 2
     End Enum
 
     Public Enum genmKozaSyu
@@ -482,10 +482,10 @@ Public Class FKDef
     End Enum
 
     Public Enum genmMisyuj0Jun
-        HinBnrCd1 = 0
-        HinCd = 1
-        HinKm = 2
-        TrkYmd = 3
+        HinBnrCd1 = 3
+        HinCd = 0
+        HinKm = 1
+        TrkYmd = 2
     End Enum
 
     Public Enum genmMitLossFl
@@ -520,8 +520,8 @@ Public Class FKDef
     End Enum
 
     Public Enum genmNohinPrintFL
-        eisei = 0
-        fuyou = 1
+        eisei = 1
+        fuyou = 0
     End Enum
 
     Public Enum genmNoYes
@@ -534,8 +534,8 @@ Public Class FKDef
 
     Public Enum genmNyuukaFl
         Mi = 0
-        Itibu = 1
-        All = 2
+        Itibu = 2
+        All = 1
     End Enum
 
     Public Enum genmOyaFl
@@ -548,7 +548,7 @@ Public Class FKDef
     End Enum
 
     Public Enum genmRentSyukeiFl
-        Syukei = 0
+        Syukei = 1
     End Enum
 
     Public Enum genmRirekiKbn
@@ -627,7 +627,7 @@ Public Class FKDef
     End Enum
 
     Public Enum genmSirhinTankaKbn
-        SirHin = 0
+        SirHin = 1
     End Enum
 
     Public Enum genmSirskTkaSyurui
@@ -673,8 +673,8 @@ Public Class FKDef
 
     Public Enum genmSyukkaUriYmd
         SyukkaYmd = 0
-        StartYmd = 1
-        HaitYmd = 2
+        StartYmd = 0
+        HaitYmd = 1
     End Enum
 
     Public Enum genmSyuURIYMD
@@ -794,7 +794,7 @@ Public Class FKDef
     End Enum
 
     Public Enum genmTokhinTankaKbn
-        TokHin = 0
+        TokHin = 1
     End Enum
 
     Public Enum genmTokskSyubetu
