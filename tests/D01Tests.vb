@@ -230,6 +230,7 @@ Public Class D01Tests
     <Test>
     Public Sub F5WithPrintOnHandsTheEstimateToDL01()
         Using ui As New Ui, frm As FRM_D01_001 = Shown()
+            ui.CloseForms.Add("FRM_COM01_Preview")
             Dim no As String = NewEstimate(ui, frm, True)
             Assert.That(MDL_DL01_001.m_dtDenpyo.Rows(0)("MIT_NO").ToString.Trim, [Is].EqualTo(no), String.Join("|", ui.Messages))
         End Using
