@@ -12,11 +12,11 @@ Public Class Issue15Tests
             "INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_YMD, SIME_YMD, TOKSK_CD, SEQSK_CD, KEIJO_FL) VALUES ('0001', 5301, '20261205', '20261231', 'T53', 'T53', 1)",
             "INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, DEN_BNR_CD, GENKAKE_FL) VALUES ('0001', 'Z53', N'売上', '5', 1)",
             "INSERT INTO R12_SEIQ (KAISYA_CD, DATA_NO, DENKU_CD, DEN_BNR_CD, SEIQ_YMD, SEQSK_CD, TOKSK_CD, KEIJO_FL, ZEIOFF, IKKATUZEI) VALUES ('0001', 5301, 'Z53', '5', '20261299', 'T53', 'T53', 1, 3040, 304)",
-            "INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, HIN_CD, HIN_NM1, HIN_SYU_CD, SUR, TANKA, KIN, ZEIOFF, GYO_SYU_FL) VALUES ('0001', 5301, 9, 'HW', N'他社足場', 'S0', 1, 20, 20, 20, 1)"}
+            "INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, HIN_CD, HIN_NM1, HIN_SYU_CD, SUR, TANKA, KIN, ZEIOFF, GYO_SYU_FL) VALUES ('0001', 5301, 9, 'HW', N'他社足場', 'S0', 1, 20, 20, 20, 0)"}
         ' One line for each breakdown item (utiwake 0-5 and another), so each item's query has a row.
         For i As Integer = 0 To 6
             q.Add(String.Format("INSERT INTO M62_HIN_SYU (KAISYA_CD, HIN_SYU_CD, HIN_SYU_NM, HIN_SYU_UTIWAKE_FL) VALUES ('0001', 'S{0}', N'種{0}', {0})", i))
-            q.Add(String.Format("INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, HIN_CD, HIN_NM1, HIN_SYU_CD, SUR, TANKA, KIN, ZEIOFF, GYO_SYU_FL) VALUES ('0001', 5301, {0}, 'H53', N'五三足場', 'S{0}', 1, {1}, {1}, {1}, 1)", i, If(i = 0, 3000, 10)))
+            q.Add(String.Format("INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, HIN_CD, HIN_NM1, HIN_SYU_CD, SUR, TANKA, KIN, ZEIOFF, GYO_SYU_FL) VALUES ('0001', 5301, {0}, 'H53', N'五三足場', 'S{0}', 1, {1}, {1}, {1}, 0)", i, If(i = 0, 3000, 10)))
         Next
         Sql(q.ToArray)
     End Sub

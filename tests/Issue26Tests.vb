@@ -113,7 +113,7 @@ Public Class Issue26Tests
             Cell(frm, 1, 10, 100D)
             Ui.Click(frm, "btnF5")
             Ui.Wait(frm)
-            Dim no As String = Val("SELECT MAX(JDATA_NO) FROM D06_JYU_HD WHERE TOKSK_CD = 'T26' AND JDATA_NO > " & last)
+            Dim no As String = Val("SELECT IFNULL(MAX(JDATA_NO), 0) FROM D06_JYU_HD WHERE TOKSK_CD = 'T26' AND JDATA_NO > " & last)
             Assert.That(Val("SELECT COUNT(*) FROM D08_SYUKKA WHERE JDATA_NO = " & no), [Is].EqualTo("1"), String.Join("/", ui.Messages))
             Ui.Click(frm, "btnF8")
             Dim jyuNo As Control = Ui.Find(Of Control)(frm, "txtJyuNo")
@@ -124,6 +124,7 @@ Public Class Issue26Tests
             Assert.That(Val("SELECT COUNT(*) FROM D08_SYUKKA WHERE JDATA_NO = " & no), [Is].EqualTo("0"), String.Join("/", ui.Messages))
             Assert.That(Val("SELECT GROUP_CONCAT(SYUKKA_FL) FROM D07_JYU_BD WHERE HIN_CD = 'H26A' AND JDATA_NO = " & no), [Is].EqualTo("0"))
         End Using
+        gcnnMain.RunSql("DELETE FROM C14_ACTIVE_PG WHERE PG_ID = 'D06'")
     End Sub
 
     ''' <summary>
