@@ -451,8 +451,8 @@ Public Class FKDef
     End Enum
 
     Public Enum genmKozaSyu
-        Futu = 0
-        Toza = 1
+        Futu = 1
+        Toza = 2
     End Enum
 
     Public Enum genmKyokaKbn
@@ -617,9 +617,9 @@ Public Class FKDef
     End Enum
 
     Public Enum genmSimeYmdFl
-        Sitei = 0
-        Uri = 1
-        UriKijun = 1
+        Sitei = 1
+        Uri = 0
+        UriKijun = 0
     End Enum
 
     Public Enum genmSimeYmdOnFl
@@ -639,7 +639,7 @@ Public Class FKDef
     Public Enum genmSiyoKbn
         SiyoOff = 0
         Siyou_Siyousi = 0
-        Siyousi = 0
+        Siyousi = 2
         SiyoOn = 1
         Siyou_SiyouSaki = 1
     End Enum
@@ -785,8 +785,8 @@ Public Class FKDef
     End Enum
 
     Public Enum genmTesuuryoFl
-        Sakihou = 0
-        Touhou = 1
+        Sakihou = 1
+        Touhou = 0
     End Enum
 
     Public Enum genmTHhinSyuBnr
