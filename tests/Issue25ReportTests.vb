@@ -197,7 +197,7 @@ Public Class Issue25ReportTests
     ''' <summary>F7 with WebReport on: the inspection report goes into the ledger of the WebReport database (a site with a contract, a storage and the customer's user).</summary>
     <Test>
     Public Sub DL15_F7UploadsTheReportToWebReport()
-        Sql("UPDATE C15_UNYO SET UNYO_VAL = '1' WHERE UNYO_KEY = 'WEB_REPORT_OPTION'",
+        Sql("UPDATE C15_UNYO SET UNYO_VAL = '1' WHERE UNYO_KEY = 'WR_OPTION'",
             "INSERT INTO WR_KEIYAKU (WR_KEIYAKU_ID) VALUES ('K25')", "INSERT INTO WR_STORAGE (WR_KEIYAKU_ID) VALUES ('K25')", "INSERT INTO WR_USER (USER_NAME) VALUES ('wr25')")
         Try
             Using ui As New Ui, frm As FRM_DL15_001 = Opened(Of FRM_DL15_001)("DL15", {"txtTokskCd", "T25"}, "rdoHakkoAll", "btnSearch", "btnAllChoose")
@@ -206,7 +206,7 @@ Public Class Issue25ReportTests
                 Assert.That(Val("SELECT TORIHIKISK_CD + '|' + USER_NAME + '|' + DEN_NO + '|' + PG_NM FROM WRTRN2 WHERE PG_ID = 'DL15' AND DATA_NO = '2504'"), [Is].EqualTo("T25|wr25|2504|検収報告書"), String.Join(" / ", ui.Messages))
             End Using
         Finally
-            Sql("UPDATE C15_UNYO SET UNYO_VAL = '0' WHERE UNYO_KEY = 'WEB_REPORT_OPTION'", "DELETE FROM WR_KEIYAKU", "DELETE FROM WR_STORAGE", "DELETE FROM WR_USER")
+            Sql("UPDATE C15_UNYO SET UNYO_VAL = '0' WHERE UNYO_KEY = 'WR_OPTION'", "DELETE FROM WR_KEIYAKU", "DELETE FROM WR_STORAGE", "DELETE FROM WR_USER")
         End Try
     End Sub
 End Class
