@@ -17,6 +17,11 @@ Public Class FRM_M71_001
 
     Private Sub FRM_M71_001_Load(sender As Object, e As EventArgs) Handles Me.Load
         Dim lst As New List(Of MstDef.gtypBnr), strMsg As String = ""
+        'アクティブPG更新
+        If FK01_UpdateActivePG(gstrPgID, Me.Handle, strMsg) < 0 Then
+            MessageBox.Show(strMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Exit Sub
+        End If
         If New CLS_M72_SeibiBnr(gcnnMain).GetSeibiBnr(lst, strMsg) < 0 Then
             MessageBox.Show(strMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End If

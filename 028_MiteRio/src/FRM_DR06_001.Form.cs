@@ -71,6 +71,12 @@ namespace MiteRio
             txtKnskJyuNo.KeyDown += txtKnskJyuNo_KeyDown;
             btnMoveFirst.Click += btnMove_Click; btnMovePrevious.Click += btnMove_Click; btnMoveNext.Click += btnMove_Click; btnMoveLast.Click += btnMove_Click;
             SubChangeMode(MyMode.KeyInp);
+            Load += (s, e) =>
+            {
+                string pgMsg = "";
+                // アクティブPG更新
+                if (FK01.FK01_UpdateActivePG(FK01.gstrPgID, Handle, ref pgMsg) < 0) MessageBox.Show(pgMsg, MDL_Main.C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+            };
         }
 
         private static string S(DataRow r, string c) => Convert.ToString(r[c]).Trim();

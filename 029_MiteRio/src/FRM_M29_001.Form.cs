@@ -45,6 +45,9 @@ namespace MiteRio
             foreach (RadioButton rad in new[] { radTaisyo1, radTaisyo2, radTaisyo3 }) rad.CheckedChanged += radTaisyo_CheckedChanged;
             Load += (s, e) =>
             {
+                string pgMsg = "";
+                // アクティブPG更新
+                if (FK01.FK01_UpdateActivePG(FK01.gstrPgID, Handle, ref pgMsg) < 0) { MessageBox.Show(pgMsg, MDL_M29_Main.C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation); return; }
                 SyoriBtnChg(SyoriBtnIdxCom.F7, SyoriBtnState.OutOfUse);
                 SyoriBtnChg(SyoriBtnIdxCom.F9, SyoriBtnState.OutOfUse);
                 SyoriBtnChg(SyoriBtnIdxCom.F11, SyoriBtnState.OutOfUse);

@@ -122,6 +122,9 @@ namespace MiteRio
 
         private void FRM_DR01_001_Load(object sender, EventArgs e)
         {
+            string pgMsg = "";
+            // アクティブPG更新
+            if (FK01.FK01_UpdateActivePG(FK01.gstrPgID, Handle, ref pgMsg) < 0) { MessageBox.Show(pgMsg, MDL_DR01_Main.C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation); return; }
             m_fntBold = new Font(btnMoveFirst.Font, btnMoveFirst.Font.Style | FontStyle.Bold);
             m_fntUnBold = new Font(btnMoveFirst.Font, btnMoveFirst.Font.Style & ~FontStyle.Bold);
             pnlHd.Visible = pnlRireki.Visible = false;

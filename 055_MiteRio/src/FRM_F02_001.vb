@@ -1,5 +1,11 @@
 Public Class FRM_F02_001
 
+    Private Sub FRM_F02_001_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        Dim strMsg As String = ""
+        'アクティブPG更新
+        If FK01_UpdateActivePG(gstrPgID, Me.Handle, strMsg) < 0 Then MessageBox.Show(strMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+    End Sub
+
     Protected Overrides Sub SubF5Syori()
         Dim ds As New DataSet, msg As String = ""
         m_Joken.Initialize()

@@ -2,6 +2,11 @@ Public Class FRM_C22_001
 
     Private Sub FRM_C22_001_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim msg As String = ""
+        'アクティブPG更新
+        If FK01_UpdateActivePG(gstrPgID, Me.Handle, msg) < 0 Then
+            MessageBox.Show(msg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Exit Sub
+        End If
         Me.lblFrmTitle.Text = C_MSGBOX_TITLE
         cboTaisyo.SelectedIndex = 1 : cboCharCode.SelectedIndex = 0 : cboSeparator.SelectedIndex = 0 : cboErrType.SelectedIndex = 0
         g_clsToksk = New CLS_M32_Toksk(gcnnMain) : g_clsSirsk = New CLS_M42_Sirsk(gcnnMain) : g_clsHin = New CLS_M52_Hin(gcnnMain)

@@ -48,6 +48,9 @@ namespace MiteRio
             InitializeComponent();
             Load += (s, e) =>
             {
+                string pgMsg = "";
+                // アクティブPG更新
+                if (FK01.FK01_UpdateActivePG(FK01.gstrPgID, Handle, ref pgMsg) < 0) { MessageBox.Show(pgMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation); return; }
                 m_clsKensyu = new CLS_D53_Kensyu(ref FK01.gcnnMain);
                 m_clsUri = new CLS_D11_Uri(ref FK01.gcnnMain);
                 m_CanAdd = FK01.FK01_Kengen_CanAdd(-1);

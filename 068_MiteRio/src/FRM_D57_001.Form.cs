@@ -41,6 +41,9 @@ namespace MiteRio
             InitializeComponent();
             Load += (s, e) =>
             {
+                string pgMsg = "";
+                // アクティブPG更新
+                if (FK01.FK01_UpdateActivePG(FK01.gstrPgID, Handle, ref pgMsg) < 0) { MessageBox.Show(pgMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation); return; }
                 m_clsSeibiUri = new CLS_D57_SeibiUri(ref FK01.gcnnMain);
                 m_Kengen.Add = FK01.FK01_Kengen_CanAdd(-1);
                 m_Kengen.Edit = FK01.FK01_Kengen_CanEdit(-1);

@@ -9,6 +9,12 @@ Public Class FRM_DL01_001
         ReadIni_DL01()
     End Sub
 
+    Private Sub FRM_DL01_001_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        Dim strMsg As String = ""
+        'アクティブPG更新
+        If FK01_UpdateActivePG(gstrPgID, Me.Handle, strMsg) < 0 Then MessageBox.Show(strMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+    End Sub
+
     Private Sub btnSearch_Click(sender As Object, e As EventArgs) Handles btnSearch.Click
         Dim strMsg As String = ""
         MDL_DL01_001.m_Joken.MitNoFr = txtMitNoFr.Text.Trim

@@ -17,6 +17,12 @@ Public Class FRM_F01_001
         cboTaisyo.SelectedIndex = 0
     End Sub
 
+    Private Sub FRM_F01_001_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        Dim strMsg As String = ""
+        'アクティブPG更新
+        If FK01_UpdateActivePG(gstrPgID, Me.Handle, strMsg) < 0 Then MessageBox.Show(strMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+    End Sub
+
     Private Sub cboTaisyo_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboTaisyo.SelectedIndexChanged
         Dim msg As String = "", rtn As Integer
         m_taisyoM = CType(cboTaisyo.SelectedIndex, enmTaisyo)

@@ -23,6 +23,12 @@ Public MustInherit Class FRM_COM01_Report
         cboJoken.SelectedIndex = 0
     End Sub
 
+    Private Sub FRM_COM01_Report_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Dim strMsg As String = ""
+        'アクティブPG更新
+        If FK01_UpdateActivePG(gstrPgID, Me.Handle, strMsg) < 0 Then MessageBox.Show(strMsg, m_Title, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+    End Sub
+
     Private Sub cboJoken_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboJoken.SelectedIndexChanged
         Dim strMsg As String = ""
         If SetJoken(cboJoken.Text, strMsg) <> 0 Then MessageBox.Show(strMsg, m_Title, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)

@@ -18,6 +18,9 @@ namespace MiteRio
             InitializeComponent();
             Load += (s, e) =>
             {
+                string pgMsg = "";
+                // アクティブPG更新
+                if (FK01.FK01_UpdateActivePG(FK01.gstrPgID, Handle, ref pgMsg) < 0) { MessageBox.Show(pgMsg, MDL_M50_Main.C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation); return; }
                 MDL_M50_Main.m_clsSouko = new CLS_M50_Souko(ref FK01.gcnnMain);
                 MDL_M50_Main.m_kengenHyj = FK01.FK01_Kengen_CanSyokai(-1);
                 MDL_M50_Main.m_kengenAdd = FK01.FK01_Kengen_CanAdd(-1);
