@@ -33,7 +33,7 @@ Public Class CLS_M33_Genba
             TOKSK_CD = "" : TOKSK_RM = "" : CD = "" : NM1 = "" : NM2 = "" : RM = "" : KM = "" : POST_NO = "" : ADR1 = ""
             ADR2 = "" : TEL1 = "" : TEL2 = "" : TEL3 = "" : MAIL1 = "" : MAIL2 = "" : MAIL3 = "" : GOTANTOU = ""
             BIKOU = "" : TRK_YMD = "" : MNT_YMD = "" : INPMAN = ""
-            CNTER = 0 : SIYO_KBN = 0
+            CNTER = 0 : SIYO_KBN = FKDef.genmSiyoKbn.SiyoOn
             KousinSiji = MstDef.defKousin.Skip
         End Sub
     End Structure
@@ -87,14 +87,14 @@ Public Class CLS_M33_Genba
         Return rtn
     End Function
 
-    ''' <summary>得意先の数字の現場コードの最大+1を返す(読めなければ"")</summary>
+    ''' <summary>得意先の数字の現場コードの最大+1を6桁で返す(読めなければ"")</summary>
     Public Function GetNewGenbaNo(ByVal PI_TokskCd As String) As String
         Dim lst As New List(Of gtypGenba), msg As String = "", no As Long = 0
         If MstRead(m_Com01, C_SQL, "CD=GENBA_CD", lst, msg, C_TBL_NM, "@TOKSK", PI_TokskCd) < 0 Then Return ""
         For Each g As gtypGenba In lst
             If g.CD.Trim <> "" AndAlso g.CD.Trim.All(AddressOf Char.IsDigit) Then no = Math.Max(no, CLng(g.CD))
         Next
-        Return CStr(no + 1)
+        Return CStr(no + 1).PadLeft(6, "0"c)
     End Function
 
     ''' <summary>現場をロックし、PI_OldCnterが-1以外なら更新カウンタを比べる。0:正常、-100:他で更新、-150:削除済、-255:異常</summary>
