@@ -634,6 +634,9 @@ Public Class CLS_D11_Uri
                 If n < 0 Then Return -255
                 If n = 0 Then PO_ErrMsg = "売上伝票No[" & PI_Hd.DEN_NO & "]は他の端末で更新または削除されています。" : Return -150
                 If gunyRIREKI_KBN = genmRirekiKbn.Yes AndAlso WriteLog(PI_Hd.DATA_NO, If(PI_Syori = enmKouSiji.Del, genmLogKbn.Delete, genmLogKbn.Update), PO_ErrMsg) < 0 Then Return -255
+                '得意先請求累計の削除（この伝票の明細の伝区の分）
+                If Run("DELETE FROM R12_SEIQ WHERE KAISYA_CD = @KAISYA_CD AND DATA_NO = @DATA_NO AND DENKU_CD IN (SELECT DENKU_CD FROM D12_URI_BD WHERE KAISYA_CD = @KAISYA_CD AND DATA_NO = @DATA_NO)", PO_ErrMsg,
+                       "@KAISYA_CD", gstrKaiCd, "@DATA_NO", PI_Hd.DATA_NO) < 0 Then Return -255
                 For Each t As String In {"D12_URI_BD", "D11_URI_HD"}
                     If Run("DELETE FROM " & t & " WHERE KAISYA_CD = @KAISYA_CD AND DATA_NO = @DATA_NO", PO_ErrMsg, "@KAISYA_CD", gstrKaiCd, "@DATA_NO", PI_Hd.DATA_NO) < 0 Then Return -255
                 Next
@@ -653,6 +656,13 @@ Public Class CLS_D11_Uri
                         If InsertBd(PI_Hd.DATA_NO, k, genmGyoSyuFl.KihonLine, PI_MntYmd, PO_ErrMsg) < 0 Then Return -255
                     End If
                 Next
+                '得意先請求累計の追加（月締の伝票）: 伝区毎に売掛符号を掛けて集計する
+                If PI_Hd.SIME_TYPE = genmSimeType.Tuki AndAlso Run("INSERT INTO R12_SEIQ (KAISYA_CD, SEQSK_CD, TOKSK_CD, GENBA_CD, SEIQ_YMD, JIGYOU_CD, DEN_BNR_CD, DATA_NO, DENKU_CD, ZEIOFF, ZEI, IKKATUZEI, KEIJO_FL, MNT_PG_ID, MNT_PC_NM, TRK_YMD, MNT_YMD, INPMAN)" &
+                        " SELECT H.KAISYA_CD, H.SEQSK_CD, H.TOKSK_CD, H.GENBA_CD, H.SIME_YMD, H.JIGYOU_CD, LEFT(B.DENKU_CD, 1), H.DATA_NO, B.DENKU_CD, SUM(B.ZEIOFF) * DK.URIK_FUGO, SUM(B.ZEI) * DK.URIK_FUGO, SUM(B.IKKATUZEI) * DK.URIK_FUGO, H.KEIJO_FL, @PG_ID, @PC_NM, @MNT_YMD, @MNT_YMD, @INPMAN" &
+                        " FROM D11_URI_HD AS H INNER JOIN D12_URI_BD AS B ON B.KAISYA_CD = H.KAISYA_CD AND B.DATA_NO = H.DATA_NO INNER JOIN C06_DENKU AS DK ON DK.KAISYA_CD = B.KAISYA_CD AND DK.DENKU_CD = B.DENKU_CD" &
+                        " WHERE DK.URIK_FUGO <> 0 AND H.KAISYA_CD = @KAISYA_CD AND H.DATA_NO = @DATA_NO" &
+                        " GROUP BY H.KAISYA_CD, H.SEQSK_CD, H.TOKSK_CD, H.GENBA_CD, H.SIME_YMD, H.JIGYOU_CD, H.KEIJO_FL, H.DATA_NO, B.DENKU_CD, DK.URIK_FUGO", PO_ErrMsg,
+                        "@PG_ID", gstrPgID, "@PC_NM", gstrTanmatuName, "@MNT_YMD", PI_MntYmd, "@INPMAN", gstrInpMan, "@KAISYA_CD", gstrKaiCd, "@DATA_NO", PI_Hd.DATA_NO) < 0 Then Return -255
                 If PI_Hd.AutoMake_KaisyuYoteiData = enmAutoMakeKaisyuYotei.ReMake AndAlso
                    InsertKaisyuYoteiDataToDB(gstrKaiCd, PI_Hd.SEQSK_CD, PI_Hd.SIME_YMD, PI_Hd.GokeiKin_for_KaisyuYoteiData, PI_Hd.KaisyuMstRec, PI_MntYmd, False, PO_ErrMsg, PI_Hd.DATA_NO) <> 0 Then Return -255
                 If gunyRIREKI_KBN = genmRirekiKbn.Yes AndAlso WriteLog(PI_Hd.DATA_NO, If(PI_Syori = enmKouSiji.Add, genmLogKbn.Insert, genmLogKbn.CurRec), PO_ErrMsg) < 0 Then Return -255
