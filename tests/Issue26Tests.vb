@@ -15,7 +15,7 @@ Public Class Issue26Tests
             "INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, DEN_BNR_CD, SIYO_KBN, KNG_FUGO, SUR_FUGO, TANKA_FUGO) SELECT '0001', '510', N'売上', '5', 1, 1, 1, 1 WHERE NOT EXISTS (SELECT 1 FROM C06_DENKU WHERE DENKU_CD = '510')",
             "INSERT INTO M62_HIN_SYU (KAISYA_CD, HIN_SYU_CD, HIN_SYU_RM, HIN_SYU_BNR, SIYO_KBN) VALUES ('0001', 'S26', N'販売', 0, 1), ('0001', 'R26', N'レンタル', 101, 1)",
             "INSERT INTO M37_HAIHEN (KAISYA_CD, HAIHEN_CD, HAIHEN_NM, HAIHEN_FL, SIYO_KBN) SELECT '0001', '2000', N'配達', 0, 1 WHERE NOT EXISTS (SELECT 1 FROM M37_HAIHEN WHERE HAIHEN_CD = '2000' AND HAIHEN_FL = 0)",
-            "INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, SEQSK_CD, SIYO_KBN, TAX_PROC_FL, NHN_PRN_FL, NHNSEQ_PRN_FL, EIG_TNT_CD) VALUES ('0001', 'T26', N'二六商事', N'二六', 'T26', 1, 21, 1, 1, '0001')",
+            "INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, SEQSK_CD, SIYO_KBN, TAX_PROC_FL, NHN_PRN_FL, NHNSEQ_PRN_FL, EIG_TNT_CD, GENKAKE_FL) VALUES ('0001', 'T26', N'二六商事', N'二六', 'T26', 1, 21, 1, 1, '0001', 1)",
             "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_SYU_CD, KAZEI_URICD, NOUHIN_PRIN_FL, SIYO_KBN) VALUES ('0001', 'H26A', N'単管', 'S26', 'D1', 1, 1), ('0001', 'H26B', N'クランプ', 'S26', 'D1', 1, 1), ('0001', 'H26R', N'足場板', 'R26', 'D1', 1, 1)")
     End Sub
 
@@ -104,7 +104,6 @@ Public Class Issue26Tests
             Using ui As New Ui With {.Answer = DialogResult.Yes}, frm As Form = CType(Activator.CreateInstance(asm.GetType("MiteRio.FRM_D06_001")), Form)
                 frm.Show()
                 Application.DoEvents()
-                Dim last As String = Val("SELECT IFNULL(MAX(JDATA_NO), 0) FROM D06_JYU_HD")
                 Ui.Click(frm, "btnF7")
                 Dim cd As Control = Ui.Find(Of Control)(frm, "txtTokskCd")
                 cd.Text = "T26" : CallByName(cd, "Modified", CallType.Let, True)
@@ -114,7 +113,7 @@ Public Class Issue26Tests
                 Cell(frm, 1, 10, 100D)
                 Ui.Click(frm, "btnF5")
                 Ui.Wait(frm)
-                Dim no As String = Val("SELECT IFNULL(MAX(JDATA_NO), 0) FROM D06_JYU_HD WHERE TOKSK_CD = 'T26' AND JDATA_NO > " & last)
+                Dim no As String = Val("SELECT IFNULL(MAX(JDATA_NO), 0) FROM D07_JYU_BD WHERE HIN_CD = 'H26A'")
                 Assert.That(Val("SELECT COUNT(*) FROM D08_SYUKKA WHERE HIN_CD = 'H26A' AND JDATA_NO = " & no), [Is].EqualTo("1"), String.Join("/", ui.Messages))
                 Ui.Click(frm, "btnF8")
                 Dim jyuNo As Control = Ui.Find(Of Control)(frm, "txtJyuNo")
