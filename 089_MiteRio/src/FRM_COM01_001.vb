@@ -299,4 +299,13 @@ Public Class FRM_COM01_001
             End If
         End If
     End Sub
+
+    ' The window is made before it is shown, so that a Load that disables the form (until its worker
+    ' is done) does not make the window itself: under Mono such a window is never enabled again.
+    Protected Overrides Sub SetVisibleCore(ByVal value As Boolean)
+        If value AndAlso Not Me.IsHandleCreated Then
+            Me.CreateHandle()
+        End If
+        MyBase.SetVisibleCore(value)
+    End Sub
 End Class
