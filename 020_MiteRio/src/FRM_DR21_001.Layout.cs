@@ -39,6 +39,10 @@ namespace MiteRio
                 spdBody });
             lblFrmTitle.Text = MDL_DR21_Main.C_MSGBOX_TITLE;
             btnF12.Text = "終了";
+            btnF5.Text = btnF6.Text = btnF7.Text = btnF8.Text = btnF9.Text = btnF10.Text = btnF11.Text = "";
+            Text = MDL_DR21_Main.C_MSGBOX_TITLE;
+            string[] hd = { "行", "商品コード", "商品名", "規格", "倉庫", "数量", "単位", "単価", "金額", "入荷区分", "備考" };
+            for (int i = 0; i < hd.Length; i++) spdBody.ActiveSheet.Columns[i].Label = hd[i];
             txtDenNo.KeyDown += txtDenNo_KeyDown;
             btnMoveFirst.Click += btnMove_Click; btnMovePrevious.Click += btnMove_Click; btnMoveNext.Click += btnMove_Click; btnMoveLast.Click += btnMove_Click;
         }

@@ -34,4 +34,10 @@ Public Class FRM_C22_001
         MessageBox.Show(String.Join(vbCrLf, lst), C_MSGBOX_TITLE, MessageBoxButtons.OK, If(rtn = 0, MessageBoxIcon.Information, MessageBoxIcon.Exclamation))
     End Sub
 
+    Protected Overrides Sub SubF10Syori()
+        Using dlg As New OpenFileDialog With {.Title = "取込ファイルを指定してください"}
+            If dlg.ShowDialog(Me) = DialogResult.OK Then txtFileNm.Text = dlg.FileName
+        End Using
+    End Sub
+
 End Class

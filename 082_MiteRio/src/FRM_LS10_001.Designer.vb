@@ -17,6 +17,7 @@ Partial Class FRM_LS10_001
         Me.btnF5.Text = "実行"
         Me.pnl1.Controls.Add(Me.lvwSihsk)
         Me.pnl1.Controls.Add(Me.pnlJoken)
+        Me.pnl1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.pnlJoken.Controls.AddRange(New System.Windows.Forms.Control() {Me.lblSimeYmd, Me.txtSimeYmd})
         Me.pnlJoken.Dock = System.Windows.Forms.DockStyle.Top
         Me.pnlJoken.Size = New System.Drawing.Size(792, 40)
