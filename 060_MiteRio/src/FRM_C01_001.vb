@@ -10,7 +10,8 @@ Public Class FRM_C01_001
         End If
         m_NewKaisyaCd = txtKaisyaCd.Text.Trim
         m_NewKessanMd99 = CInt(txtKessanMd.Text).ToString("00") & "99"
-        m_TankaSyosuDisp = CStr(numTanka.Value) : m_SurSyosuDisp = CStr(numSur.Value) : m_JurSyosuDisp = CStr(numJur.Value)
+        ' The digits are read from the text shown: under Mono a number typed in the box does not reach Value.
+        m_TankaSyosuDisp = CStr(CInt(Val(numTanka.Text))) : m_SurSyosuDisp = CStr(CInt(Val(numSur.Text))) : m_JurSyosuDisp = CStr(CInt(Val(numJur.Text)))
         m_frmSyori = New FRM_COM09_001(Me, True, {"マスタ複写中"})
         Try
             If gcnnMain.RunSqlPrm("INSERT INTO M02_KAISYA (KAISYA_CD, KAISYA_NM, KAISYA_RM) VALUES (@CD, @NM, @NM)", 0, "@CD", m_NewKaisyaCd, "@NM", txtKaisyaNm.Text.Trim) <> Com01Err.Ok Then
