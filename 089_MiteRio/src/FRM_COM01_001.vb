@@ -300,8 +300,9 @@ Public Class FRM_COM01_001
         End If
     End Sub
 
-    ' The window is made before it is shown, so that a Load that disables the form (until its worker
-    ' is done) does not make the window itself: under Mono such a window is never enabled again.
+    ' The window is made before the form is shown. Made during Show, it would take the state its Load
+    ' leaves (disabled until the worker is done), and under Mono a window made disabled stays so when
+    ' the form is enabled again.
     Protected Overrides Sub SetVisibleCore(ByVal value As Boolean)
         If value AndAlso Not Me.IsHandleCreated Then
             Me.CreateHandle()
