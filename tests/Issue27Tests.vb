@@ -24,23 +24,23 @@ Public Class Issue27Tests
     End Sub
 
     ''' <summary>
-    ''' Runs the form as its program does and, once the form has enabled itself again, tells whether
-    ''' its window takes input (the window system's own enabled state).
+    ''' Runs the form as its program does and tells whether, within 20 seconds, the form has enabled
+    ''' itself again and its window takes input (the window system's own enabled state).
     ''' </summary>
-    Private Shared Function TakesInput(ByVal frm As Form) As Boolean
+    Private Shared Function TakesInput(ByVal frm As Form) As String
         Dim isEnabled As MethodInfo = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUI").GetMethod("IsEnabled", BindingFlags.Static Or BindingFlags.NonPublic Or BindingFlags.Public)
         Dim ok As Boolean, until As Date = Now.AddSeconds(20)
         Using ui As New Ui, t As New Timer With {.Interval = 100}
             AddHandler t.Tick, Sub()
-                                   If Not frm.Enabled AndAlso Now < until Then Return
+                                   ok = frm.Enabled AndAlso CBool(isEnabled.Invoke(Nothing, {frm.Handle}))
+                                   If Not ok AndAlso Now < until Then Return
                                    t.Stop()
-                                   ok = CBool(isEnabled.Invoke(Nothing, {frm.Handle}))
                                    frm.Close()
                                End Sub
             t.Start()
             Application.Run(frm)
+            Return If(ok, "", "no input " & String.Join("|", ui.Messages))
         End Using
-        Return ok
     End Function
 
     ''' <summary>Whether the control is the one a click at its middle reaches, not hidden behind another.</summary>
@@ -84,11 +84,11 @@ Public Class Issue27Tests
     <Test>
     Public Sub C15_M21_M62_TakeInputOnceTheirListIsLoaded()
         TestServer.Login("C15")
-        Assert.That(TakesInput(New FRM_C15_001), "C15")
+        Assert.That(TakesInput(New FRM_C15_001), [Is].Empty, "C15")
         TestServer.Login("M21")
-        Assert.That(TakesInput(New AuxClassificationForm), "M21")
+        Assert.That(TakesInput(New AuxClassificationForm), [Is].Empty, "M21")
         TestServer.Login("M62")
-        Assert.That(TakesInput(New FRM_M62_001), "M62")
+        Assert.That(TakesInput(New FRM_M62_001), [Is].Empty, "M62")
     End Sub
 
     <Test>
