@@ -299,4 +299,14 @@ Public Class FRM_COM01_001
             End If
         End If
     End Sub
+
+    ' The window is made before the form is shown. Made during Show, it would take the state its Load
+    ' leaves (disabled until the worker is done), and under Mono a window made disabled stays so when
+    ' the form is enabled again.
+    Protected Overrides Sub SetVisibleCore(ByVal value As Boolean)
+        If value AndAlso Not Me.IsHandleCreated Then
+            Me.CreateHandle()
+        End If
+        MyBase.SetVisibleCore(value)
+    End Sub
 End Class
