@@ -11,12 +11,7 @@ Public Class Issue27Tests
     <OneTimeSetUp>
     Public Sub Data()
         TestServer.Login("C15")
-        ' The four additional deposit slip types that C15's その他 page shows and updates, and a log
-        ' retention C15 accepts (1 to 12 months).
-        Sql("DELETE FROM C06_DENKU WHERE KAISYA_CD = '0001' AND DENKU_CD IN ('61W', '61X', '61Y', '61Z')",
-            "INSERT INTO C06_DENKU (KAISYA_CD, DEN_BNR_CD, DENKU_CD, DENKU_RM, SIYO_KBN) VALUES ('0001', '6', '61W', N'振込追加1', 0), ('0001', '6', '61X', N'振込追加2', 0), ('0001', '6', '61Y', N'値引追加1', 0), ('0001', '6', '61Z', N'値引追加2', 0)",
-            "UPDATE C15_UNYO SET UNYO_VAL = '3' WHERE KAISYA_CD = '0001' AND UNYO_KEY = 'LOGSAVE_MONTH'",
-            "DELETE FROM C15_UNYO WHERE KAISYA_CD = '9999' AND UNYO_KEY = 'KESSAN_MD'",
+        Sql("DELETE FROM C15_UNYO WHERE KAISYA_CD = '9999' AND UNYO_KEY = 'KESSAN_MD'",
             "INSERT INTO C15_UNYO (KAISYA_CD, PG_ID, TAN_CD, UNYO_KEY, KEY_NM, CAPTION, UNYO_VAL, HENKO_OK, HYOJI_OK) VALUES ('9999', '', '', 'KESSAN_MD', 'KESSAN_MD', 'KESSAN_MD', '0399', '1', '1')",
             "INSERT INTO M50_SOUKO (KAISYA_CD, SOUKO_CD, SOUKO_NM) VALUES ('0001', 'F27', N'二七倉庫')",
             "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, ZAIKO_YOUHI, TANPIN_FL, SIYO_KBN) VALUES ('0001', 'F27H', N'二七足場', 1, 0, 1)",
