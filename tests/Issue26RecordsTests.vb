@@ -153,7 +153,9 @@ Public Class Issue26RecordsTests
         Dim forms As New Dictionary(Of String, Type) From {
             {"DL01", GetType(FRM_DL01_001)}, {"F02", GetType(FRM_F02_001)}, {"M71", GetType(FRM_M71_001)}, {"C22", GetType(FRM_C22_001)}, {"F01", GetType(FRM_F01_001)},
             {"LU03", GetType(FRM_LU03_001)}, {"D53", GetType(FRM_D53_001)}, {"D57", GetType(FRM_D57_001)}, {"M29", GetType(FRM_M29_001)}, {"M50", GetType(FRM_M50_001)},
-            {"DR01", GetType(FRM_DR01_001)}, {"DR06", GetType(FRM_DR06_001)}, {"DR41", GetType(FRM_DR41_001)}}
+            {"DR01", GetType(FRM_DR01_001)}, {"DR06", GetType(FRM_DR06_001)}, {"DR41", GetType(FRM_DR41_001)}, {"DR21", GetType(FRM_DR21_001)}, {"DR31", GetType(FRM_DR31_001)},
+            {"LS10", GetType(FRM_LS10_001)}, {"LS31", GetType(FRM_LS31_001)}, {"LU19", GetType(FRM_LU19_001)}, {"LU20", GetType(FRM_LU20_001)}, {"LU22", GetType(FRM_LU22_001)},
+            {"LU42", GetType(FRM_LU42_001)}, {"C01", GetType(FRM_C01_001)}}
         Dim missing As New List(Of String)
         Try
             For Each p As KeyValuePair(Of String, Type) In forms

@@ -3,6 +3,12 @@ Public Class FRM_LU22_001
     Private ReadOnly m_Cols() As String = {"TOKSK_CD", "TOKSK_NM1", "TOKSK_NM2", "KEISYO_NM", "POST_NO", "ADR1", "ADR2", "JIGYOU_NM", "END_ZAN"}
     Public m_ExcelTemplateNm As String
 
+    Private Sub FRM_LU22_001_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        Dim strMsg As String = ""
+        'アクティブPG更新
+        If FK01_UpdateActivePG(gstrPgID, Me.Handle, strMsg) < 0 Then MessageBox.Show(strMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+    End Sub
+
     Public Sub New()
         InitializeComponent()
         Me.Text = lblFrmTitle.Text

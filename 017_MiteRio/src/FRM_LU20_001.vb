@@ -4,6 +4,12 @@ Public Class FRM_LU20_001
     Public m_ExcelTemplateNm As String
     Private m_ds As DataSet
 
+    Private Sub FRM_LU20_001_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        Dim strMsg As String = ""
+        'アクティブPG更新
+        If FK01_UpdateActivePG(gstrPgID, Me.Handle, strMsg) < 0 Then MessageBox.Show(strMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+    End Sub
+
     Public Sub New()
         InitializeComponent()
         Me.Text = lblFrmTitle.Text

@@ -81,6 +81,12 @@ namespace MiteRio
         public FRM_DR31_001()
         {
             InitializeComponent();
+            Load += (s, e) =>
+            {
+                string pgMsg = "";
+                // アクティブPG更新
+                if (FK01.FK01_UpdateActivePG(FK01.gstrPgID, Handle, ref pgMsg) < 0) MessageBox.Show(pgMsg, MDL_DR31_Main.C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+            };
         }
 
         // 伝票Noの履歴を読み、最新の履歴を表示する

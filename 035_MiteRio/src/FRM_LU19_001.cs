@@ -14,6 +14,12 @@ namespace MiteRio
             InitializeComponent();
             MDL_LU19_Main.m_Joken.Initialize();
             txtJigyouCd.Text = MDL_LU19_Main.m_Joken.JigyouCd;
+            Load += (s, e) =>
+            {
+                string pgMsg = "";
+                // アクティブPG更新
+                if (FK01.FK01_UpdateActivePG(FK01.gstrPgID, Handle, ref pgMsg) < 0) MessageBox.Show(pgMsg, MDL_LU19_Main.C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
+            };
         }
 
         private string Title => radJisseki.Checked ? MDL_LU19_Main.C_MSGBOX_TITLEJI : MDL_LU19_Main.C_MSGBOX_TITLE;

@@ -2,6 +2,12 @@ Public Class FRM_LU42_001
     Private m_Head As New List(Of String)
     Private m_Rows As New List(Of Object())
 
+    Private Sub FRM_LU42_001_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        Dim strMsg As String = ""
+        'アクティブPG更新
+        If FK01_UpdateActivePG(gstrPgID, Me.Handle, strMsg) < 0 Then MessageBox.Show(strMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+    End Sub
+
     Public Sub New()
         InitializeComponent()
         Me.Text = lblFrmTitle.Text

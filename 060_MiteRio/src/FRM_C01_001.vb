@@ -1,5 +1,11 @@
 Public Class FRM_C01_001
 
+    Private Sub FRM_C01_001_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        Dim strMsg As String = ""
+        'アクティブPG更新
+        If FK01_UpdateActivePG(gstrPgID, Me.Handle, strMsg) < 0 Then MessageBox.Show(strMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+    End Sub
+
     Protected Overrides Sub SubF10Syori()
         Dim msg As String = ""
         If txtKaisyaCd.Text.Trim = "" OrElse txtKaisyaNm.Text.Trim = "" Then

@@ -1,4 +1,10 @@
 Public Class FRM_LS10_001
+    Private Sub FRM_LS10_001_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        Dim strMsg As String = ""
+        'アクティブPG更新
+        If FK01_UpdateActivePG(gstrPgID, Me.Handle, strMsg) < 0 Then MessageBox.Show(strMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+    End Sub
+
     Public Sub New()
         InitializeComponent()
         Me.Text = lblFrmTitle.Text

@@ -4,6 +4,12 @@ Public MustInherit Class FRM_COM01_Kikan
 
     Protected MustOverride Function Syukei(ByVal kikanFr As String, ByVal kikanTo As String, ByRef ds As DataSet, ByRef strMsg As String) As Integer
 
+    Private Sub FRM_COM01_Kikan_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        Dim strMsg As String = ""
+        'アクティブPG更新
+        If FK01_UpdateActivePG(gstrPgID, Me.Handle, strMsg) < 0 Then MessageBox.Show(strMsg, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+    End Sub
+
     Protected Sub New(ByVal title As String)
         InitializeComponent()
         lblFrmTitle.Text = title
