@@ -40,7 +40,7 @@ namespace GrapeCity.Win.Editors
         }
         FlatStyleEx flat;
         public EllipsisMode Ellipsis { get; set; }
-        public AllowSpace AllowSpace { get; set; }
+        public AllowSpace AllowSpace { get; set; } = AllowSpace.Both;
         public LengthUnit MaxLengthUnit { get; set; }
         public Color DisabledBackColor { get; set; }
         public Color DisabledForeColor { get; set; }
@@ -56,7 +56,7 @@ namespace GrapeCity.Win.Editors
         public bool DroppedDown
         {
             get => popup != null && popup.Visible;
-            set { if (value && !DroppedDown) OpenDropDown(); else if (!value && popup != null) popup.Close(); }
+            set { if (value && !DroppedDown) OpenDropDown(); else if (!value) CloseDropDown(); }
         }
         public void SwitchDropDown() => DroppedDown = !DroppedDown;
         public virtual void ShortcutClear() { if (!ReadOnly) Text = ""; }
@@ -73,13 +73,20 @@ namespace GrapeCity.Win.Editors
             popup.Show(this, new Point(0, Height));
         }
         internal virtual Control CreateDropDownContent() => null;
-        internal void CloseDropDown() => popup?.Close();
+        // Mono leaves the keyboard with a drop-down shut by Close(), so F-keys no longer reach the form;
+        // its own dismissal (as on a click outside) hands the keyboard back.
+        internal void CloseDropDown()
+        {
+            if (popup == null || !popup.Visible) return;
+            var dismiss = popup.GetType().GetMethod("Dismiss", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance, null, new[] { typeof(ToolStripDropDownCloseReason) }, null);
+            if (dismiss != null) dismiss.Invoke(popup, new object[] { ToolStripDropDownCloseReason.CloseCalled }); else popup.Close();
+        }
 
         protected override void OnKeyDown(KeyEventArgs e)
         {
             if (!e.Handled && (e.KeyCode == Keys.F4 || e.Alt && e.KeyCode == Keys.Down)) { SwitchDropDown(); e.Handled = true; }
             else if (!e.Handled && Spin.SpinOnKeys && Spin.AllowSpin && !ReadOnly && (e.KeyCode == Keys.Up || e.KeyCode == Keys.Down)) { DoSpin(e.KeyCode == Keys.Up ? 1 : -1); e.Handled = true; }
-            else if (!e.Handled && e.KeyCode == Keys.Delete && !ReadOnly && !RaiseTextChanging(SelectionLength > 0 ? Text.Remove(SelectionStart, SelectionLength) : SelectionStart < TextLength ? Text.Remove(SelectionStart, 1) : Text)) e.Handled = e.SuppressKeyPress = true;
+            else if (!e.Handled && e.KeyCode == Keys.Delete && !ReadOnly && !RaiseTextChanging(SelectionLength > 0 ? base.Text.Remove(SelectionStart, SelectionLength) : SelectionStart < TextLength ? base.Text.Remove(SelectionStart, 1) : base.Text)) e.Handled = e.SuppressKeyPress = true;
             base.OnKeyDown(e);
         }
         protected override void OnMouseWheel(MouseEventArgs e)
@@ -96,7 +103,7 @@ namespace GrapeCity.Win.Editors
                 char c = e.KeyChar;
                 if (c == '\r' || c == '\n') { if (!Multiline || AcceptsCrLf != CrLfMode.NoControl) e.Handled = true; }
                 else if (c == '\t') e.Handled = AcceptsTabChar != TabCharMode.NoControl || !Multiline;
-                else if (c == '\b') e.Handled = !RaiseTextChanging(SelectionLength > 0 ? Text.Remove(SelectionStart, SelectionLength) : SelectionStart > 0 ? Text.Remove(SelectionStart - 1, 1) : Text);
+                else if (c == '\b') e.Handled = !RaiseTextChanging(SelectionLength > 0 ? base.Text.Remove(SelectionStart, SelectionLength) : SelectionStart > 0 ? base.Text.Remove(SelectionStart - 1, 1) : base.Text);
                 else if (!char.IsControl(c))
                 {
                     var m = FilterChar(c);
@@ -104,7 +111,7 @@ namespace GrapeCity.Win.Editors
                     else
                     {
                         e.KeyChar = m;
-                        var result = Text.Remove(SelectionStart, SelectionLength).Insert(SelectionStart, m.ToString());
+                        var result = base.Text.Remove(SelectionStart, SelectionLength).Insert(SelectionStart, m.ToString());
                         e.Handled = !RaiseTextChanging(result) || MaxLength > 0 && MaxLength < 32767 && TextLengthOf(result) > MaxLength;
                     }
                 }
@@ -159,7 +166,7 @@ namespace GrapeCity.Win.Editors
             {
                 var clip = Clipboard.GetText();
                 if (AcceptsCrLf != CrLfMode.NoControl || !Multiline) clip = clip.Replace("\r", "").Replace("\n", "");
-                var result = Text.Remove(SelectionStart, SelectionLength).Insert(SelectionStart, clip);
+                var result = base.Text.Remove(SelectionStart, SelectionLength).Insert(SelectionStart, clip);
                 if (clip.Any(ch => FilterChar(ch) == '\0') || !RaiseTextChanging(result)) return;
             }
             base.WndProc(ref m);

@@ -1,0 +1,117 @@
+Imports System.Reflection
+Imports NUnit.Framework
+
+''' <summary>Typing, clicking and F-keys in the edit controls and grids, sent as the window messages Windows sends.</summary>
+<TestFixture>
+Public Class Issue25InputTests
+    Private Const WM_KEYDOWN As Integer = &H100, WM_CHAR As Integer = &H102, WM_LBUTTONDOWN As Integer = &H201, WM_LBUTTONUP As Integer = &H202
+
+    ''' <summary>One message through the message loop: the pre-processing first, then the window procedure.</summary>
+    Private Shared Sub Send(ByVal ctl As Control, ByVal msg As Integer, ByVal w As Integer, Optional ByVal pt As Point = Nothing)
+        Dim m As Message = Message.Create(ctl.Handle, msg, New IntPtr(w), New IntPtr(pt.Y << 16 Or pt.X))
+        If Not ctl.PreProcessMessage(m) Then
+            Dim args() As Object = {m}
+            GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, args)
+        End If
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>A key pressed in the focused control.</summary>
+    Private Shared Sub Key(ByVal ctl As Control, ByVal k As Keys)
+        Send(ctl, WM_KEYDOWN, k)
+    End Sub
+
+    ''' <summary>Characters typed into the focused control.</summary>
+    Private Shared Sub Type(ByVal ctl As Control, ByVal text As String)
+        For Each c As Char In text
+            Send(ctl, WM_CHAR, AscW(c))
+        Next
+    End Sub
+
+    ''' <summary>A left click at a point of the control.</summary>
+    Private Shared Sub Click(ByVal ctl As Control, ByVal pt As Point)
+        Send(ctl, WM_LBUTTONDOWN, 1, pt)
+        Send(ctl, WM_LBUTTONUP, 0, pt)
+    End Sub
+
+    Private Shared Function Focused(Of T As Control)(ByVal frm As Form, ByVal name As String) As T
+        Dim ctl As T = Ui.Find(Of T)(frm, name)
+        ctl.Focus()
+        Application.DoEvents()
+        Return ctl
+    End Function
+
+    ''' <summary>The control that an InputMan box shows in its open drop-down.</summary>
+    Private Shared Function DropDownContent(ByVal box As GrapeCity.Win.Editors.EditBase) As Control
+        Dim popup = CType(GetType(GrapeCity.Win.Editors.EditBase).GetField("popup", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box), ToolStripDropDown)
+        Return CType(popup.Items(0), ToolStripControlHost).Control
+    End Function
+
+    <OneTimeSetUp>
+    Public Sub Data()
+        TestServer.Login("LU10")
+        Sql("INSERT INTO M23_KAISYU (KAISYA_CD, KAISYU_CD, KAISYU_NM, LINE_NO, KAISYU_SYU_FL, KAISYU_MON, KAISYU_DAY) VALUES ('0001', 'K25', N'現金', 1, 1, 1, 10)",
+            "INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, SEQSK_CD, TOKSK_NM1, TOKSK_RM, EIG_TNT_CD, JIGYOU_CD, SIYO_KBN, GENKAKE_FL, SIME_YMD1, KAISYU_CD1, SIME_TIME) VALUES ('0001', 'L25T', 'L25T', N'二五商事', N'二五', '0001', '01', 1, 1, 99, 'K25', '2025/12/31 00:00:00')",
+            "INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, TOKSK_CD, SEQSK_CD, SIME_YMD, GENKAKE_FL, KEIJO_FL, SIME_TYPE) VALUES ('0001', 92510, 92510, '20260115', 'L25T', 'L25T', '20260199', 1, 1, 0)",
+            "INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, LINE_NO, DENKU_CD, KIN, ZEIOFF, ZEI) VALUES ('0001', 92510, 1, '510', 5000, 5000, 500)",
+            "INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, DEN_BNR_CD, SIYO_KBN, KNG_FUGO, SUR_FUGO, TANKA_FUGO) SELECT '0001', '510', N'売上', '5', 1, 1, 1, 1 WHERE NOT EXISTS (SELECT 1 FROM C06_DENKU WHERE KAISYA_CD = '0001' AND DENKU_CD = '510')")
+    End Sub
+
+    <Test>
+    Public Sub LU10_TypedClosingDateIsTakenAndF5FromAComboRunsTheClosing()
+        TestServer.Login("LU10")
+        Using ui As New Ui, frm As New FRM_LU10_001
+            frm.Show()
+            Application.DoEvents()
+            Dim ymd = Focused(Of GrapeCity.Win.Editors.GcDateTime)(frm, "txtSimeYmd")
+            ymd.SelectAll()
+            Type(ymd, "20260131")
+            Type(Focused(Of Control)(frm, "txtSeqskCd_Fr"), "L25T")
+            Type(Focused(Of Control)(frm, "txtSeqskCd_To"), "L25T")
+            Assert.That(ymd.Value, [Is].EqualTo(#1/31/2026#))
+            Ui.Click(frm, "btnSearch")
+            Assert.That(Ui.Sheet(frm, "spd1").RowCount, [Is].EqualTo(1), String.Join("/", ui.Messages))
+            Dim cbo = Focused(Of GrapeCity.Win.Editors.GcComboBox)(frm, "cboJigyou")
+            cbo.DroppedDown = True
+            Dim list = CType(DropDownContent(cbo), ListBox)
+            Click(list, list.GetItemRectangle(0).Location + New Size(2, 2))
+            Assert.That(cbo.DroppedDown, [Is].False)
+            Assert.That(GetType(Application).GetField("keyboard_capture", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing), [Is].Null, "Mono's message loop hands the keys to the closed list")
+            ui.Answer = DialogResult.Yes
+            Key(cbo, Keys.F5)
+            Assert.That(Val("SELECT SEIQ_SIM_YMD FROM M32_TOKSK WHERE TOKSK_CD = 'L25T'"), [Is].EqualTo("20260199"), String.Join("/", ui.Messages))
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub DL15_ADayClickedInTheCalendarIsTheDate()
+        Using ui As New Ui, frm As FRM_DL15_001 = Ui.Shown(Of FRM_DL15_001)("DL15")
+            Dim ymd = Focused(Of GrapeCity.Win.Editors.GcDateTime)(frm, "txtDenYmdFr")
+            ymd.DroppedDown = True
+            Dim cal = CType(DropDownContent(ymd), MonthCalendar)
+            Dim day As Date = cal.SelectionStart.AddDays(1)
+            Dim pt = (From x In Enumerable.Range(0, cal.Width) From y In Enumerable.Range(0, cal.Height)
+                      Let h = cal.HitTest(x, y) Where h.HitArea = MonthCalendar.HitArea.Date AndAlso h.Time = day Select New Point(x, y)).First
+            Click(cal, pt)
+            Assert.That(ymd.Value, [Is].EqualTo(day))
+            Assert.That(ymd.DroppedDown, [Is].False)
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub M32_ASpaceTypedInTheNameIsSaved()
+        TestServer.Login("M32")
+        Using ui As New Ui, frm As New FRM_M32_001
+            frm.Show()
+            Ui.Wait(frm)
+            Ui.Find(Of Control)(frm, "txtCd").Text = "S25"
+            Type(Focused(Of Control)(frm, "txtNm1"), "Customer One")
+            Ui.Find(Of Control)(frm, "txtRm").Text = "S25"
+            Ui.Find(Of Control)(frm, "txtEigTntCd").Text = "0001"
+            ui.Answer = DialogResult.Yes
+            Ui.Click(frm, "btnF5")
+            Ui.Wait(frm)
+            Assert.That(Val("SELECT TOKSK_NM1 FROM M32_TOKSK WHERE TOKSK_CD = 'S25'"), [Is].EqualTo("Customer One"), String.Join("|", ui.Messages))
+        End Using
+    End Sub
+End Class
