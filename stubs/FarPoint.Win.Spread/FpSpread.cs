@@ -313,16 +313,22 @@ namespace FarPoint.Win.Spread
             if (rowHeader) col = 0;
             return (row >= 0 || colHeader) && (col >= 0 || rowHeader);
         }
-        bool MoveTo(int r, int c)
+        // Moves the active cell; in the row modes the row is selected, and a click in MultiSelect (or with Ctrl in
+        // ExtendedSelect) adds the row to the selected ones or takes it out again.
+        bool MoveTo(int r, int c, bool click = false)
         {
             var s = S; if (s == null || r < 0 || c < 0 || r >= s.RowCount || c >= s.ColumnCount) return false;
-            if (r == s.ar && c == s.ac) return true;
-            LeaveCell?.Invoke(this, new LeaveCellEventArgs());
-            s.SetActiveCell(r, c);
-            if (s.OperationMode == OperationMode.RowMode || s.OperationMode == OperationMode.SingleSelect || s.SelectionUnit == Model.SelectionUnit.Row) s.AddSelection(r, -1, 1, -1);
+            var om = s.OperationMode; bool moved = r != s.ar || c != s.ac;
+            bool rows = om == OperationMode.RowMode || om == OperationMode.SingleSelect || om == OperationMode.MultiSelect || om == OperationMode.ExtendedSelect || s.SelectionUnit == Model.SelectionUnit.Row;
+            if (!moved && !(rows && click)) return true;
+            bool keep = click && (om == OperationMode.MultiSelect || om == OperationMode.ExtendedSelect && (ModifierKeys & Keys.Control) != 0);
+            if (moved) LeaveCell?.Invoke(this, new LeaveCellEventArgs());
+            if (keep) { s.ar = r; s.ac = c; } else s.SetActiveCell(r, c);
+            if (rows && !(keep && s.Models.Selection.Unselect(r))) s.Models.Selection.Ranges.Add(new Model.CellRange(r, -1, 1, -1));
             ShowActiveCell(VerticalPosition.Nearest, HorizontalPosition.Nearest);
-            EnterCell?.Invoke(this, new EnterCellEventArgs(r, c));
+            if (moved) EnterCell?.Invoke(this, new EnterCellEventArgs(r, c));
             SelectionChanged?.Invoke(this, new SelectionChangedEventArgs());
+            Invalidate();
             return true;
         }
         bool Editable(SheetView s, int r, int c) { return s.OperationMode == OperationMode.Normal && !(s.Protect && s.Cells.Get(r, c).Locked); }
@@ -344,7 +350,7 @@ namespace FarPoint.Win.Spread
                 if (ch && !rh && c >= 0 && s.Columns.Get(c).AllowAutoSort) { sortAsc = !sortAsc; s.SortRows(c, sortAsc); AutoSortedColumn?.Invoke(this, new AutoSortedColumnEventArgs()); }
                 else if (rh && !ch && MoveTo(r, s.ac) && (SelectionBlockOptions & SelectionBlockOptions.Rows) != 0) s.AddSelection(r, -1, 1, -1);
                 else if (ch && !rh && c >= 0 && (SelectionBlockOptions & SelectionBlockOptions.Columns) != 0) s.AddSelection(-1, c, -1, 1);
-                else if (!ch && !rh && MoveTo(r, c) && e.Button == MouseButtons.Left && e.Clicks == 1)
+                else if (!ch && !rh && MoveTo(r, c, true) && e.Button == MouseButtons.Left && e.Clicks == 1)
                 {
                     var ct = s.Cells.Get(r, c).CellType;
                     if ((ct is ButtonCellType || ct is CheckBoxCellType) && Editable(s, r, c))

@@ -120,7 +120,13 @@ namespace FarPoint.Win.Spread
         internal override void S(string n, object v) { if (to == null) p[n] = v; else for (int k = i; k <= to.i; k++) (row ? (Line)a.Rows.Get(k) : a.Columns.Get(k)).p[n] = v; a.Changed(); }
         public bool Visible { get => G("Visible", true); set => S("Visible", value); }
         public bool Resizable { get => G("Resizable", true); set => S("Resizable", value); }
-        public string Label { get => G<string>("Label"); set => S("Label", value); }
+        // A sheet's column label is the text of its last column header row, a row label that of its last row header column.
+        public string Label
+        {
+            get => a is SheetView sv && i >= 0 ? Convert.ToString(Header(sv).Value) is var t && t != "" ? t : null : G<string>("Label");
+            set { if (a is SheetView sv && i >= 0) Header(sv).Value = value; else S("Label", value); }
+        }
+        Cell Header(SheetView sv) => row ? sv.RowHeader.Cells.Get(i, sv.RowHeader.ColumnCount - 1) : sv.ColumnHeader.Cells.Get(sv.ColumnHeader.RowCount - 1, i);
         public string DataField { get => G<string>("DataField"); set => S("DataField", value); }
         public bool AllowAutoSort { get => G<bool>("AllowAutoSort"); set => S("AllowAutoSort", value); }
         internal float Size => G<float>(row ? "Height" : "Width", row ? 20f : 60f);
@@ -202,7 +208,7 @@ namespace FarPoint.Win.Spread
         public GridLine HorizontalGridLine { get; set; }
         public GridLine VerticalGridLine { get; set; }
         internal Area(SheetView s) { sheet = s ?? (SheetView)this; Rows = new Rows(this); Columns = new Columns(this); Cells = new Cells(this); }
-        public virtual int RowCount { get => rc; set { rc = Math.Max(0, value); Rows.Fit(rc); Drop(); } }
+        public virtual int RowCount { get => rc; set { rc = Math.Max(0, value); Rows.Fit(rc); Drop(); (this as SheetView)?.Models?.Selection.Clip(rc); } }
         public virtual int ColumnCount { get => cc; set { cc = Math.Max(0, value); Columns.Fit(cc); Drop(); } }
         // Cells beyond the row and column counts are dropped.
         void Drop()
@@ -219,11 +225,12 @@ namespace FarPoint.Win.Spread
         {
             if (data.TryGetValue(K(r, c), out var d) && d.p.TryGetValue(n, out var v)) return v;
             if (n == "Value" || n == "Tag" || n == "Note" || n == "RowSpan" || n == "ColumnSpan" || n == "Border" || n == "NoteStyle") return null;
-            var x = (r >= 0 && r < Rows.l.Count ? Rows.l[r].Raw(n) : null) ?? (c >= 0 && c < Columns.l.Count ? Columns.l[c].Raw(n) : null);
-            if (x != null) return x;
+            // The cell's own named style comes before its row's and column's settings.
             var sn = d != null && d.p.TryGetValue("StyleName", out var s) ? s as string : null;
-            var ns = sn == null ? null : sheet.Owner?.NamedStyles.Find(sn);
-            return ns?.Raw(n) ?? DefaultStyle.Raw(n);
+            var x = (sn == null ? null : sheet.Owner?.NamedStyles.Find(sn))?.Raw(n);
+            if (x != null) return x;
+            x = (r >= 0 && r < Rows.l.Count ? Rows.l[r].Raw(n) : null) ?? (c >= 0 && c < Columns.l.Count ? Columns.l[c].Raw(n) : null);
+            return x ?? DefaultStyle.Raw(n);
         }
         internal object Value(int r, int c) { return Eff(r, c, "Value"); }
         internal string Text(int r, int c)
@@ -248,6 +255,16 @@ namespace FarPoint.Win.Spread
         // Inserts (n > 0) or removes (n < 0) rows or columns at i, moving the cells after them.
         internal void Insert(bool row, int i, int n)
         {
+            data = Moved(data, row, i, n);
+            // The header cells (and so the labels) of the rows or columns move with them.
+            if (this is SheetView sv) { var h = row ? (Area)sv.RowHeader : sv.ColumnHeader; h.data = Moved(h.data, row, i, n); }
+            if (row) { Rows.Fit(rc); if (n > 0) Rows.l.InsertRange(Math.Min(i, Rows.l.Count), MakeN(Rows, n)); else Rows.l.RemoveRange(i, Math.Min(-n, Rows.l.Count - i)); Rows.Renum(); rc = Math.Max(0, rc + n); Rows.Fit(rc); }
+            else { Columns.Fit(cc); if (n > 0) Columns.l.InsertRange(Math.Min(i, Columns.l.Count), MakeN(Columns, n)); else Columns.l.RemoveRange(i, Math.Min(-n, Columns.l.Count - i)); Columns.Renum(); cc = Math.Max(0, cc + n); Columns.Fit(cc); }
+            if (row) (this as SheetView)?.Models.Selection.Clip(rc);
+            Changed();
+        }
+        static Dictionary<long, CellData> Moved(Dictionary<long, CellData> data, bool row, int i, int n)
+        {
             var nd = new Dictionary<long, CellData>();
             foreach (var kv in data)
             {
@@ -256,10 +273,7 @@ namespace FarPoint.Win.Spread
                 if (x >= i) x += n;
                 nd[row ? K(x, c) : K(r, x)] = kv.Value;
             }
-            data = nd;
-            if (row) { Rows.Fit(rc); if (n > 0) Rows.l.InsertRange(Math.Min(i, Rows.l.Count), MakeN(Rows, n)); else Rows.l.RemoveRange(i, Math.Min(-n, Rows.l.Count - i)); Rows.Renum(); rc = Math.Max(0, rc + n); Rows.Fit(rc); }
-            else { Columns.Fit(cc); if (n > 0) Columns.l.InsertRange(Math.Min(i, Columns.l.Count), MakeN(Columns, n)); else Columns.l.RemoveRange(i, Math.Min(-n, Columns.l.Count - i)); Columns.Renum(); cc = Math.Max(0, cc + n); Columns.Fit(cc); }
-            Changed();
+            return nd;
         }
         // Reorders the rows by the values in column c.
         internal void SortRows(int c, bool asc)
@@ -474,5 +488,29 @@ namespace FarPoint.Win.Spread.Model
         public SelectionPolicy SelectionPolicy { get; set; }
         public void ClearSelection() { Ranges.Clear(); s?.Changed(); }
         public void AddSelection(int r, int c, int rn, int cn) { if (SelectionPolicy == SelectionPolicy.Single) Ranges.Clear(); Ranges.Add(new CellRange(r, c, rn, cn)); s?.Changed(); }
+        // Selections end at the last row.
+        internal void Clip(int rows)
+        {
+            for (int k = Ranges.Count - 1; k >= 0; k--)
+            {
+                var x = Ranges[k];
+                if (x.Row >= rows) Ranges.RemoveAt(k);
+                else if (x.Row >= 0 && x.Row + x.RowCount > rows) Ranges[k] = new CellRange(x.Row, x.Column, rows - x.Row, x.ColumnCount);
+            }
+        }
+        // Takes one row out of the selections (a second click in MultiSelect).
+        internal bool Unselect(int r)
+        {
+            bool hit = false;
+            foreach (var x in Ranges.ToArray())
+                if (x.Row >= 0 && r >= x.Row && r < x.Row + x.RowCount)
+                {
+                    hit = true; Ranges.Remove(x);
+                    if (r > x.Row) Ranges.Add(new CellRange(x.Row, x.Column, r - x.Row, x.ColumnCount));
+                    if (r + 1 < x.Row + x.RowCount) Ranges.Add(new CellRange(r + 1, x.Column, x.Row + x.RowCount - r - 1, x.ColumnCount));
+                }
+            if (hit) s?.Changed();
+            return hit;
+        }
     }
 }
