@@ -54,7 +54,10 @@ Public Class Issue25InputTests
             "INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, SEQSK_CD, TOKSK_NM1, TOKSK_RM, EIG_TNT_CD, JIGYOU_CD, SIYO_KBN, GENKAKE_FL, SIME_YMD1, KAISYU_CD1, SIME_TIME) VALUES ('0001', 'L25T', 'L25T', N'二五商事', N'二五', '0001', '01', 1, 1, 99, 'K25', '2025/12/31 00:00:00')",
             "INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, TOKSK_CD, SEQSK_CD, SIME_YMD, GENKAKE_FL, KEIJO_FL, SIME_TYPE) VALUES ('0001', 92510, 92510, '20260115', 'L25T', 'L25T', '20260199', 1, 1, 0)",
             "INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, LINE_NO, DENKU_CD, KIN, ZEIOFF, ZEI) VALUES ('0001', 92510, 1, '510', 5000, 5000, 500)",
-            "INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, DEN_BNR_CD, SIYO_KBN, KNG_FUGO, SUR_FUGO, TANKA_FUGO) SELECT '0001', '510', N'売上', '5', 1, 1, 1, 1 WHERE NOT EXISTS (SELECT 1 FROM C06_DENKU WHERE KAISYA_CD = '0001' AND DENKU_CD = '510')")
+            "INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, DEN_BNR_CD, SIYO_KBN, KNG_FUGO, SUR_FUGO, TANKA_FUGO) SELECT '0001', '510', N'売上', '5', 1, 1, 1, 1 WHERE NOT EXISTS (SELECT 1 FROM C06_DENKU WHERE KAISYA_CD = '0001' AND DENKU_CD = '510')",
+            "INSERT INTO D01_MIT_HD (KAISYA_CD, MDATA_NO, MIT_NO, DEN_YMD, TOKSK_CD, TOKSK_NM1, JIGYOU_CD, DENHA_FL, MIT_STATE) VALUES ('0001', 82501, '    82501', '20261201', 'L25T', N'二五商事', '" & gstrInpJigyou & "', 0, 1)",
+            "INSERT INTO MR32_TOKSK_LOG (KAISYA_CD, TOKSK_CD, TOKSK_NM1, LOG_FL, CNTER, NEW_CNTER, INPMAN, MNT_YMD) VALUES ('0001', 'T25', N'二五', 0, 0, 0, '0001', '2026-12-01 09:00:00')",
+            "INSERT INTO MR32_TOKSK_LOG (KAISYA_CD, TOKSK_CD, TOKSK_NM1, LOG_FL, CNTER, NEW_CNTER, INPMAN, MNT_YMD) VALUES ('0001', 'T25', N'二五', 3, 0, 0, '0001', '2026-12-02 09:00:00')")
     End Sub
 
     <Test>
@@ -112,6 +115,53 @@ Public Class Issue25InputTests
             Ui.Click(frm, "btnF5")
             Ui.Wait(frm)
             Assert.That(Val("SELECT TOKSK_NM1 FROM M32_TOKSK WHERE TOKSK_CD = 'S25'"), [Is].EqualTo("Customer One"), String.Join("|", ui.Messages))
+        End Using
+    End Sub
+    <Test>
+    Public Sub LU10_ReferenceOpensForAClickedRow()
+        TestServer.Login("LU10")
+        Using ui As New Ui, frm As New FRM_LU10_001
+            frm.Show()
+            Application.DoEvents()
+            Ui.Find(Of Control)(frm, "txtSimeYmd").Text = "20260131"
+            Ui.Find(Of Control)(frm, "txtSeqskCd_Fr").Text = "L25T"
+            Ui.Find(Of Control)(frm, "txtSeqskCd_To").Text = "L25T"
+            Ui.Click(frm, "btnSearch")
+            Ui.Click(frm, "btnNone")
+            Dim spd = Ui.Find(Of FarPoint.Win.Spread.FpSpread)(frm, "spd1")
+            Click(spd, spd.GetCellRectangle(0, 0, 0, 1).Location + New Size(3, 3))
+            Assert.That(Ui.Find(Of Button)(frm, "btnSankou").Enabled, [Is].True)
+            ui.CloseForms.Add("FRM_LU10_002")
+            Ui.Click(frm, "btnSankou")
+            Assert.That(ui.Messages, Has.Some.EqualTo("請求締切処理　参照"))
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub MR32_HeaderNamesTheNewAndTheDeletedEntry()
+        Using ui As New Ui, frm As FRM_MR32_001 = Ui.Shown(Of FRM_MR32_001)("MR32")
+            Ui.Find(Of Ctl_GcCdBox)(frm, "txtCd").Text = "T25"
+            Ui.Click(frm, "btnHyoji")
+            Dim sh = Ui.Sheet(frm, "spd1")
+            Assert.That(sh.ColumnHeader.Cells(sh.ColumnHeader.RowCount - 1, 2).Text, [Is].EqualTo("削除内容"))
+            Ui.Click(frm, "btnPrev")
+            Assert.That(sh.ColumnHeader.Cells(sh.ColumnHeader.RowCount - 1, 2).Text, [Is].EqualTo("新規登録"))
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub DL01_F10AfterASearchWithoutHitsGivesTheCodesMessage()
+        Using ui As New Ui, frm As FRM_DL01_001 = Ui.Shown(Of FRM_DL01_001)("DL01")
+            For Each no As String In {"82501", "82599"}
+                Ui.Find(Of Control)(frm, "txtMitNoFr").Text = no
+                Ui.Find(Of Control)(frm, "txtMitNoTo").Text = no
+                Ui.Click(frm, "btnSearch")
+                Dim spd = Ui.Find(Of FarPoint.Win.Spread.FpSpread)(frm, "spdBody")
+                If spd.ActiveSheet.RowCount > 0 Then Click(spd, spd.GetCellRectangle(0, 0, 0, 1).Location + New Size(3, 3))
+            Next
+            Ui.Click(frm, "btnF10")
+            Assert.That(ui.Messages, Has.Some.Contains("出力対象データが選択されていません"))
+            Assert.That(frm.Visible, [Is].True)
         End Using
     End Sub
 End Class
