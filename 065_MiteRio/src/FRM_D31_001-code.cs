@@ -712,6 +712,8 @@ namespace MiteRio
             FarPoint.Win.Spread.FpSpread argspd = spd1;
             FarPoint.Win.Spread.SheetView argsheet = spd1_Main;
             Rectangle rec = SpdComm.GetCellRectangle(ref argspd, ref argsheet, m_curRow, m_curCol);
+            // The editors sit inside the grid, so the rectangle goes back from the grid's container into the grid.
+            rec.Offset(-spd1.Left, -spd1.Top);
             spd1_Main = argsheet;
             spd1 = argspd;
             RecTarget = rec;
