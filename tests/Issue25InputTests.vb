@@ -57,7 +57,10 @@ Public Class Issue25InputTests
             "INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, DEN_BNR_CD, SIYO_KBN, KNG_FUGO, SUR_FUGO, TANKA_FUGO) SELECT '0001', '510', N'売上', '5', 1, 1, 1, 1 WHERE NOT EXISTS (SELECT 1 FROM C06_DENKU WHERE KAISYA_CD = '0001' AND DENKU_CD = '510')",
             "INSERT INTO D01_MIT_HD (KAISYA_CD, MDATA_NO, MIT_NO, DEN_YMD, TOKSK_CD, TOKSK_NM1, JIGYOU_CD, DENHA_FL, MIT_STATE) VALUES ('0001', 82501, '    82501', '20261201', 'L25T', N'二五商事', '" & gstrInpJigyou & "', 0, 1)",
             "INSERT INTO MR32_TOKSK_LOG (KAISYA_CD, TOKSK_CD, TOKSK_NM1, LOG_FL, CNTER, NEW_CNTER, INPMAN, MNT_YMD) VALUES ('0001', 'T25', N'二五', 0, 0, 0, '0001', '2026-12-01 09:00:00')",
-            "INSERT INTO MR32_TOKSK_LOG (KAISYA_CD, TOKSK_CD, TOKSK_NM1, LOG_FL, CNTER, NEW_CNTER, INPMAN, MNT_YMD) VALUES ('0001', 'T25', N'二五', 3, 0, 0, '0001', '2026-12-02 09:00:00')")
+            "INSERT INTO MR32_TOKSK_LOG (KAISYA_CD, TOKSK_CD, TOKSK_NM1, LOG_FL, CNTER, NEW_CNTER, INPMAN, MNT_YMD) VALUES ('0001', 'T25', N'二五', 3, 0, 0, '0001', '2026-12-02 09:00:00')",
+            "INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, DEN_BNR_CD, SIYO_KBN, KAIK_FUGO, KNG_FUGO, SUR_FUGO, TANKA_FUGO) SELECT '0001', '110', N'仕入', '1', 1, 1, 1, 1, 1 WHERE NOT EXISTS (SELECT 1 FROM C06_DENKU WHERE DENKU_CD = '110')",
+            "INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_NM1, SIRSK_RM, SIHSK_CD, EIG_TNT_CD, SIME_YMD1, SIYO_KBN) VALUES ('0001', 'S25', N'二五資材', N'二五', 'S25', '0001', 99, 1)",
+            "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, TANI_NM, HSIR_TNK_NUKI, SIYO_KBN) VALUES ('0001', 'H25M', N'二五部材', N'本', 250, 1)")
     End Sub
 
     <Test>
@@ -162,6 +165,35 @@ Public Class Issue25InputTests
             Ui.Click(frm, "btnF10")
             Assert.That(ui.Messages, Has.Some.Contains("出力対象データが選択されていません"))
             Assert.That(frm.Visible, [Is].True)
+        End Using
+    End Sub
+    ''' <summary>Clicks the grid's cell and types into the editor that opens over it, ending with Enter.</summary>
+    Private Shared Sub TypeInCell(ByVal frm As Form, ByVal spd As FarPoint.Win.Spread.FpSpread, ByVal row As Integer, ByVal col As Integer, ByVal text As String)
+        Dim cell As Rectangle = spd.GetCellRectangle(0, 0, row, col)
+        Click(spd, cell.Location + New Size(3, 3))
+        Dim editor As Control = frm.ActiveControl
+        While TypeOf editor Is ContainerControl
+            editor = CType(editor, ContainerControl).ActiveControl
+        End While
+        Assert.That(editor.Visible AndAlso cell.Contains(spd.PointToClient(editor.PointToScreen(Point.Empty))), [Is].True, "the editor opens over the cell")
+        Type(editor, text)
+        Key(editor, Keys.Enter)
+    End Sub
+
+    <Test>
+    Public Sub D31_ALineTypedIntoTheGridIsSaved()
+        TestServer.Login("D31")
+        Using ui As New Ui, frm As New FRM_D31_001
+            frm.Show()
+            Application.DoEvents()
+            Dim sir = Focused(Of Control)(frm, "txtSirskCd")
+            Type(sir, "S25")
+            Key(sir, Keys.Enter)
+            Dim spd = Ui.Find(Of FarPoint.Win.Spread.FpSpread)(frm, "spd1")
+            TypeInCell(frm, spd, 0, 3, "H25M")
+            TypeInCell(frm, spd, 1, 5, "4")
+            Ui.Click(frm, "btnF5")
+            Assert.That(Val("SELECT B.SUR || '/' || B.KIN FROM D31_SIR_HD AS H INNER JOIN D32_SIR_BD AS B ON B.DATA_NO = H.DATA_NO WHERE H.SIRSK_CD = 'S25' AND B.HIN_CD = 'H25M'"), [Is].EqualTo("4/1000"), String.Join("|", ui.Messages))
         End Using
     End Sub
 End Class

@@ -292,6 +292,7 @@ namespace MiteRio
             int rec = RecCnt;
             SpdComm2.AddNewRow(ref m_SpdInfo, ref sh, spd1_Main.RowCount, SpdComm2.cellBorderType.Meisai_Top);
             if (m_nInitDenkuIdx >= 0) { Cel(rec, 35).Value = m_DenkuSir[m_nInitDenkuIdx].DENKU_CD; Cel(rec, 3).Value = m_DenkuSir[m_nInitDenkuIdx].DENKU_RM; }
+            SpdSetCellState_OneLine(rec * m_SpdInfo.DanSuu);
             return rec;
         }
 
