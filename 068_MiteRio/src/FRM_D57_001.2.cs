@@ -46,11 +46,10 @@ namespace MiteRio
 
 
                     // iSeq is the block index within the grid. Each loss or repair block already
-                    // incremented it, so it is stepped once more here for the next record's
-                    // inspected block. It is left at zero only for the very first block. Example:
-                    // record 0 with one loss row uses blocks 0 and 1, so record 1 starts at block
-                    // 2.
-                    if (iSeq != 0) iSeq = iSeq + 1;
+                    // incremented it, so it is stepped once more here for every record's
+                    // inspected block but the first. Example: record 0 with one loss row uses
+                    // blocks 0 and 1, so record 1 starts at block 2; without one, at block 1.
+                    if (i != 0) iSeq = iSeq + 1;
 
                     // Converts the block index to a sheet row, because each logical line spans
                     // DanSuu physical rows. Example: with DanSuu 2, block 3 starts at row 6.
