@@ -55,7 +55,9 @@ Public Class Issue25InputTests
             "INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, TOKSK_CD, SEQSK_CD, SIME_YMD, GENKAKE_FL, KEIJO_FL, SIME_TYPE) VALUES ('0001', 92510, 92510, '20260115', 'L25T', 'L25T', '20260199', 1, 1, 0)",
             "INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, LINE_NO, DENKU_CD, KIN, ZEIOFF, ZEI) VALUES ('0001', 92510, 1, '510', 5000, 5000, 500)",
             "INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, DEN_BNR_CD, SIYO_KBN, KNG_FUGO, SUR_FUGO, TANKA_FUGO) SELECT '0001', '510', N'売上', '5', 1, 1, 1, 1 WHERE NOT EXISTS (SELECT 1 FROM C06_DENKU WHERE KAISYA_CD = '0001' AND DENKU_CD = '510')",
-            "INSERT INTO D01_MIT_HD (KAISYA_CD, MDATA_NO, MIT_NO, DEN_YMD, TOKSK_CD, TOKSK_NM1, JIGYOU_CD, DENHA_FL, MIT_STATE) VALUES ('0001', 82501, '    82501', '20261201', 'L25T', N'二五商事', '" & gstrInpJigyou & "', 0, 1)",
+            "INSERT INTO D01_MIT_HD (KAISYA_CD, MDATA_NO, MIT_NO, DEN_YMD, TOKSK_CD, TOKSK_NM1, GENBA_NM1, JIGYOU_CD, DENHA_FL, MIT_STATE) VALUES ('0001', 82501, '    82501', '20261201', 'L25T', N'二五商事', N'二五現場', '" & gstrInpJigyou & "', 0, 1)",
+            "INSERT INTO D02_MIT_BD (KAISYA_CD, MDATA_NO, MIT_NO, LINE_NO, HIN_CD, HIN_NM1, SUR, TANKA, KIN, LOSS_FL) VALUES ('0001', 82501, '    82501', 1, 'H25P', N'支柱', 2, 150, 300, 0)",
+            "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, NOUHIN_PRIN_FL) VALUES ('0001', 'H25P', N'支柱', 1)",
             "INSERT INTO MR32_TOKSK_LOG (KAISYA_CD, TOKSK_CD, TOKSK_NM1, LOG_FL, CNTER, NEW_CNTER, INPMAN, MNT_YMD) VALUES ('0001', 'T25', N'二五', 0, 0, 0, '0001', '2026-12-01 09:00:00')",
             "INSERT INTO MR32_TOKSK_LOG (KAISYA_CD, TOKSK_CD, TOKSK_NM1, LOG_FL, CNTER, NEW_CNTER, INPMAN, MNT_YMD) VALUES ('0001', 'T25', N'二五', 3, 0, 0, '0001', '2026-12-02 09:00:00')",
             "INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, DEN_BNR_CD, SIYO_KBN, KAIK_FUGO, KNG_FUGO, SUR_FUGO, TANKA_FUGO) SELECT '0001', '110', N'仕入', '1', 1, 1, 1, 1, 1 WHERE NOT EXISTS (SELECT 1 FROM C06_DENKU WHERE DENKU_CD = '110')",
@@ -163,7 +165,11 @@ Public Class Issue25InputTests
                 Ui.Find(Of Control)(frm, "txtMitNoTo").Text = no
                 Ui.Click(frm, "btnSearch")
                 Dim spd = Ui.Find(Of FarPoint.Win.Spread.FpSpread)(frm, "spdBody")
-                If spd.ActiveSheet.RowCount > 0 Then Click(spd, spd.GetCellRectangle(0, 0, 0, 1).Location + New Size(3, 3))
+                If no = "82501" Then
+                    Assert.That(spd.ActiveSheet.RowCount, [Is].EqualTo(1), "rows")
+                    Ui.Click(frm, "btnAllChoose")
+                    Assert.That(spd.ActiveSheet.SelectionCount, [Is].EqualTo(1), "selected")
+                End If
             Next
             Ui.Click(frm, "btnF10")
             Assert.That(ui.Messages, Has.Some.Contains("出力対象データが選択されていません"))
