@@ -408,8 +408,6 @@ namespace MiteRio
 					SpdComm.SetCellState_Editable(ref spd, PI_FirstRow + m_SpdInfo.Fld[iCnt].Dan, m_SpdInfo.Fld[iCnt].Retu, false);
 				}
 
-				// 品番の制御
-				SpdComm.SetCellState_Editable(ref spd, PI_FirstRow + m_SpdInfo.Fld[CLS_D31_Sir.SPDFLD_HIN_CD1].Dan, m_SpdInfo.Fld[CLS_D31_Sir.SPDFLD_HIN_CD1].Retu, true);
 				// 品名の制御
 				SpdComm.SetCellState_Editable(ref spd, PI_FirstRow + m_SpdInfo.Fld[CLS_D31_Sir.SPDFLD_NAME].Dan, m_SpdInfo.Fld[CLS_D31_Sir.SPDFLD_NAME].Retu, true);
 				// Field 18 is the cell set from the amount calculation, so on a tax line the
