@@ -123,7 +123,7 @@ namespace FarPoint.Win.Spread
         // A sheet's column label is the text of its last column header row, a row label that of its last row header column.
         public string Label
         {
-            get => a is SheetView sv && i >= 0 ? Convert.ToString(Header(sv).Value) is var t && t != "" ? t : null : G<string>("Label");
+            get => a is SheetView sv && i >= 0 ? Header(sv).Value is object v ? Convert.ToString(v) : null : G<string>("Label");
             set { if (a is SheetView sv && i >= 0) Header(sv).Value = value; else S("Label", value); }
         }
         Cell Header(SheetView sv) => row ? sv.RowHeader.Cells.Get(i, sv.RowHeader.ColumnCount - 1) : sv.ColumnHeader.Cells.Get(sv.ColumnHeader.RowCount - 1, i);
