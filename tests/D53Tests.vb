@@ -123,7 +123,9 @@ Public Class D53Tests
             Enter(frm, "txtKensyuNo", "5303")
             Ui.Find(Of Control)(frm, "txtKensyuYmd").Text = "20251215"
             Sheet(frm).Cells(0, 10).Value = 8D
-            Sheet(frm).Cells(1, 0).Value = True
+            Dim spd = Ui.Find(Of FarPoint.Win.Spread.FpSpread)(frm, "spd1")
+            Issue25InputTests.Click(spd, spd.GetCellRectangle(0, 0, 1, 0).Location + New Size(3, 3))
+            Assert.That(Sheet(frm).Cells(1, 0).Value, [Is].True, "a click ticks the line's 削除")
             Ui.Click(frm, "btnF5")
             Assert.That(ui.Messages, [Is].Empty)
             Assert.That(Val("SELECT KENSYU_YMD FROM D53_KENSYU_HD WHERE KENSYU_DATA_NO = 5303"), [Is].EqualTo("20251215"))

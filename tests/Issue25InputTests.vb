@@ -29,7 +29,7 @@ Public Class Issue25InputTests
     End Sub
 
     ''' <summary>A left click at a point of the control.</summary>
-    Private Shared Sub Click(ByVal ctl As Control, ByVal pt As Point)
+    Friend Shared Sub Click(ByVal ctl As Control, ByVal pt As Point)
         Send(ctl, WM_LBUTTONDOWN, 1, pt)
         Send(ctl, WM_LBUTTONUP, 0, pt)
     End Sub

@@ -233,6 +233,10 @@ namespace MiteRio
                 fld.ZENSON_HIN_CD = bd.ZENSON_HIN_CD; fld.ZENSON_HIN_NM = bd.ZENSON_HIN_NM; fld.ZENSON_TANKA = bd.ZENSON_TANKA; fld.ZENSON_BIKOU = bd.ZENSON_BIKOU; fld.ZENSON_SIRSK_CD = bd.ZENSON_SIRSK_CD;
                 m_SpdHideFldLst[r] = fld;
                 SpdSetCellState_OneLine(r);
+                // 読んだ明細は削除チェックを付けられる（SpdAddNewRow がロックする最終の入力行は除く）
+                SheetView wkSpd = spd1_Main;
+                wkSpd.Cells[r + m_SpdInfo.Fld[0].Dan, m_SpdInfo.Fld[0].Retu].Locked = !m_GamenKyoka.HenkEdit;
+                SpdComm.SetCellState_Editable(ref wkSpd, r + m_SpdInfo.Fld[0].Dan, m_SpdInfo.Fld[0].Retu, m_GamenKyoka.HenkEdit);
             }
             if (m_GamenKyoka.HenkEdit) SpdAddNewRow(spd1_Main.RowCount);
             SpdReNumber();
