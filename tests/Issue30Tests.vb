@@ -48,9 +48,9 @@ Public Class Issue30Tests
                 AddHandler t.Tick, Sub()
                                        Dim dlg As Form = Application.OpenForms.OfType(Of FRM_FK02_001).FirstOrDefault(Function(f) f.Visible AndAlso f.Enabled)
                                        If dlg Is Nothing Then Exit Sub
-                                       ' The row is found through the list the dialog reads its choice from.
-                                       Dim ds As DataSet = CType(dlg.GetType.GetField("m_ds", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dlg), DataSet)
-                                       Dim r As Integer = If(ds Is Nothing OrElse ds.Tables.Count = 0, -1, ds.Tables(0).Rows.IndexOf(ds.Tables(0).Select("TOKSK_CD = 'T30'").FirstOrDefault))
+                                       ' The row is found by the code and name the list shows.
+                                       Dim r As Integer = Ui.RowOf(Ui.Sheet(dlg), 0, "T30")
+                                       If r >= 0 Then Assert.That(Ui.Sheet(dlg).Cells(r, 1).Text, [Is].Not.Empty)
                                        If r < 0 AndAlso Not searched Then searched = True : Ui.Click(dlg, "btnSearchF4")
                                        If r < 0 Then Exit Sub
                                        t.Stop()

@@ -396,19 +396,20 @@ namespace FarPoint.Win.Spread
                 }
             Changed();
         }
-        // Data binding copies the table's rows into the sheet: bound columns by DataField, or all when AutoGenerateColumns.
+        // Data binding copies the table's rows into the sheet: bound columns by DataField, or all when AutoGenerateColumns
+        // (columns are generated when the source is set; BindDataColumn then binds one column to another field).
         [NonSerialized] object ds;
         public object DataSource { get => ds; set { ds = value; Bind(); } }
         public bool AutoGenerateColumns { get; set; } = true;
         public bool DataAutoCellTypes { get; set; } = true;
         public bool DataAutoSizeColumns { get; set; } = true;
-        public void BindDataColumn(int c, string field) { Columns.Get(c).DataField = field; Bind(); }
-        void Bind()
+        public void BindDataColumn(int c, string field) { Columns.Get(c).DataField = field; Bind(false); }
+        void Bind(bool generate = true)
         {
             var set = ds as System.Data.DataSet;
             var dt = ds as System.Data.DataTable ?? (ds as System.Data.DataView)?.Table ?? (set != null && set.Tables.Count > 0 ? set.Tables[0] : null);
             if (dt == null) return;
-            Bind(dt, dt.Rows.Count);
+            Bind(dt, dt.Rows.Count, generate);
             children.Clear();
             foreach (System.Data.DataRelation rel in dt.ChildRelations)
                 for (int i = 0; i < dt.Rows.Count; i++)
@@ -426,9 +427,9 @@ namespace FarPoint.Win.Spread
         public SheetView[] GetChildSheets() { return children.ToArray(); }
         public void ExpandRow(int r, bool expand) { for (int i = r < 0 ? 0 : r; i <= (r < 0 ? RowCount - 1 : r); i++) if (expand) expanded.Add(i); else expanded.Remove(i); }
         public bool IsRowExpanded(int r) { return expanded.Contains(r); }
-        void Bind(System.Data.DataTable dt, int n)
+        void Bind(System.Data.DataTable dt, int n, bool generate = true)
         {
-            if (AutoGenerateColumns)
+            if (AutoGenerateColumns && generate)
             {
                 ColumnCount = dt.Columns.Count;
                 for (int j = 0; j < dt.Columns.Count; j++) { Columns.Get(j).DataField = dt.Columns[j].ColumnName; if (Columns.Get(j).Label == null) Columns.Get(j).Label = dt.Columns[j].ColumnName; }
