@@ -95,6 +95,16 @@ Public Class Issue25InputTests
     End Sub
 
     <Test>
+    Public Sub LU53_ATypedMonthIsTheMonthSearched()
+        Using frm As SalesBreakdownForm = Ui.Shown(Of SalesBreakdownForm)("LU53")
+            Dim ym = Focused(Of GrapeCity.Win.Editors.GcDateTime)(frm, "txtYm")
+            ym.SelectAll()
+            Type(ym, "202503")
+            Assert.That(ym.Text, [Is].EqualTo("2025年03月"))
+        End Using
+    End Sub
+
+    <Test>
     Public Sub DL15_ADayClickedInTheCalendarIsTheDate()
         Using ui As New Ui, frm As FRM_DL15_001 = Ui.Shown(Of FRM_DL15_001)("DL15")
             Dim ymd = Focused(Of GrapeCity.Win.Editors.GcDateTime)(frm, "txtDenYmdFr")

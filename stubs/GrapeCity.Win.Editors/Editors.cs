@@ -296,6 +296,8 @@ namespace GrapeCity.Win.Editors
             if (DateTime.TryParse(text, CultureInfo.CurrentCulture, DateTimeStyles.AllowWhiteSpaces, out d)) return d;
             var digits = new string(text.Where(char.IsDigit).ToArray());
             if (digits.Length == 8 && DateTime.TryParseExact(digits, "yyyyMMdd", CultureInfo.InvariantCulture, DateTimeStyles.None, out d)) return d;
+            // A year-and-month box (no day field) takes its six digits.
+            if (digits.Length == 6 && p != null && !p.Contains("d") && DateTime.TryParseExact(digits, "yyyyMM", CultureInfo.InvariantCulture, DateTimeStyles.None, out d)) return d;
             return null;
         }
         internal override void SetParsed(object v) { if (v != null || string.IsNullOrWhiteSpace(base.Text)) SetValue((DateTime?)v); }
