@@ -52,7 +52,7 @@ Public Class D01Tests
     End Sub
 
     ''' <summary>Types a value into the grid cell of field fld on line row as the cell editor would.</summary>
-    Private Shared Sub Cell(ByVal frm As Form, ByVal row As Integer, ByVal fld As Integer, ByVal editor As String, ByVal value As Object)
+    Friend Shared Sub Cell(ByVal frm As Form, ByVal row As Integer, ByVal fld As Integer, ByVal editor As String, ByVal value As Object)
         Dim ed As Control = Ui.Find(Of Control)(frm, editor)
         If TypeOf value Is Decimal Then
             ed.GetType.GetProperty("Value").SetValue(ed, CType(value, Decimal?))

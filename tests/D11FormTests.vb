@@ -39,7 +39,7 @@ Public Class D11FormTests
     End Sub
 
     ''' <summary>Types a value into field id of the record at row r through the field's editor, as the grid does.</summary>
-    Private Shared Sub Cell(ByVal frm As FRM_D11_001, ByVal r As Integer, ByVal id As Integer, ByVal v As Object)
+    Friend Shared Sub Cell(ByVal frm As FRM_D11_001, ByVal r As Integer, ByVal id As Integer, ByVal v As Object)
         Dim f As SpdComm2.gtypSpdFldInfo = CType(Fld(frm, "m_SpdInfo"), SpdComm2.gtypSpdInfo).Fld(id)
         Run(frm, "ShowEditor", r + f.Dan, f.Retu, True, False)
         Dim ed As Object = Fld(frm, "m_curEditor")

@@ -4,7 +4,7 @@ Imports NUnit.Framework
 <TestFixture>
 Public Class Issue06Tests
     ''' <summary>Writes the lines (a header line first) as a Shift_JIS tab file, imports them as master number taisyo with the listed items checked, and returns the messages shown.</summary>
-    Private Shared Function Import(ByVal taisyo As Integer, ByVal lines() As String, ParamArray ByVal items() As String) As List(Of String)
+    Friend Shared Function Import(ByVal taisyo As Integer, ByVal lines() As String, ParamArray ByVal items() As String) As List(Of String)
         Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "F01_" & taisyo & ".txt")
         IO.File.WriteAllLines(path, lines, Text.Encoding.GetEncoding(932))
         TestServer.Login("F01")

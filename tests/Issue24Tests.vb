@@ -38,24 +38,6 @@ Public Class Issue24Tests
         Next
     End Sub
 
-    ''' <summary>Types a value into D01's grid cell of field fld on line row as the cell editor would.</summary>
-    Private Shared Sub D01Cell(ByVal frm As Form, ByVal row As Integer, ByVal fld As Integer, ByVal editor As String, ByVal value As Object)
-        Dim ed As Control = Ui.Find(Of Control)(frm, editor)
-        If TypeOf value Is Decimal Then
-            ed.GetType.GetProperty("Value").SetValue(ed, CType(value, Decimal?))
-        ElseIf TypeOf value Is Integer Then
-            ed.GetType.GetProperty("SelectedIndex").SetValue(ed, value)
-        Else
-            ed.Text = CStr(value)
-        End If
-        CType(ed, GrapeCity.Win.Editors.EditBase).Modified = True
-        ed.Tag = fld
-        frm.GetType.GetField("m_curRow", F).SetValue(frm, row * 2)
-        frm.GetType.GetField("m_curEditor", F).SetValue(frm, ed)
-        Ui.Invoke(frm, "HideEditor", False)
-        CType(ed, GrapeCity.Win.Editors.EditBase).Modified = False
-    End Sub
-
     <Test>
     Public Sub D01_SavesAnEstimateOfTwoLines()
         TestServer.Login("D01")
@@ -66,10 +48,10 @@ Public Class Issue24Tests
             cd.Text = "T24" : CType(cd, GrapeCity.Win.Editors.EditBase).Modified = True
             Ui.Invoke(frm, "txtTokskCd_KeyDown", cd, New KeyEventArgs(Keys.Enter))
             For Each ln As Object() In {New Object() {0, "H24", 3D, 200D}, New Object() {1, "H24B", 2D, 50D}}
-                D01Cell(frm, CInt(ln(0)), 2, "cboEditor_Denku", 0)
-                D01Cell(frm, CInt(ln(0)), 4, "txtEditorStr_Cd", ln(1))
-                D01Cell(frm, CInt(ln(0)), 8, "txtEditorNum", ln(2))
-                D01Cell(frm, CInt(ln(0)), 18, "txtEditorNum", ln(3))
+                D01Tests.Cell(frm, CInt(ln(0)), 2, "cboEditor_Denku", 0)
+                D01Tests.Cell(frm, CInt(ln(0)), 4, "txtEditorStr_Cd", ln(1))
+                D01Tests.Cell(frm, CInt(ln(0)), 8, "txtEditorNum", ln(2))
+                D01Tests.Cell(frm, CInt(ln(0)), 18, "txtEditorNum", ln(3))
             Next
             ui.Answer = DialogResult.Yes
             Ui.Click(frm, "btnF5")
@@ -132,25 +114,6 @@ Public Class Issue24Tests
                     [Is].EqualTo("110:H24P:300 110:H24Q:80"))
     End Sub
 
-    ''' <summary>Types a value into field id of D11's record at row r through the field's editor, as the grid does.</summary>
-    Private Shared Sub D11Cell(ByVal frm As FRM_D11_001, ByVal r As Integer, ByVal id As Integer, ByVal v As Object)
-        Dim fi As SpdComm2.gtypSpdFldInfo = CType(GetType(FRM_D11_001).GetField("m_SpdInfo", F).GetValue(frm), SpdComm2.gtypSpdInfo).Fld(id)
-        Ui.Invoke(frm, "ShowEditor", r + fi.Dan, fi.Retu, True, False)
-        Application.DoEvents()
-        Dim ed As Object = GetType(FRM_D11_001).GetField("m_curEditor", F).GetValue(frm)
-        If TypeOf ed Is Ctl_GcColorCombo Then
-            Dim c As Ctl_GcColorCombo = CType(ed, Ctl_GcColorCombo)
-            c.SelectedIndex = c.Items.Cast(Of GrapeCity.Win.Editors.ListItem).ToList.FindIndex(Function(it) CStr(it.Tag) = CStr(v))
-        ElseIf TypeOf ed Is Ctl_GcColorNum Then
-            CType(ed, Ctl_GcColorNum).Value = CDec(v)
-        Else
-            CType(ed, Control).Text = CStr(v)
-        End If
-        ed.Modified = True
-        Ui.Invoke(frm, "CellUpdateFromEditor", New Object() {Nothing})
-        Application.DoEvents()
-    End Sub
-
     Private Shared Sub D11F5(ByVal ui As Ui, ByVal frm As FRM_D11_001)
         ui.Answer = DialogResult.Yes
         Ui.Click(frm, "btnF5")
@@ -174,8 +137,8 @@ Public Class Issue24Tests
             Ui.Click(frm, "btnF7")
             D11Enter(frm, "txtTokskCd", "T24")
             Assert.That(ui.Messages, [Is].Empty)
-            D11Cell(frm, 0, 1, "510") : D11Cell(frm, 0, 3, "H24") : D11Cell(frm, 0, 7, 3) : D11Cell(frm, 0, 18, 500)
-            D11Cell(frm, 2, 1, "510") : D11Cell(frm, 2, 3, "H24B") : D11Cell(frm, 2, 7, 2) : D11Cell(frm, 2, 18, 120)
+            D11FormTests.Cell(frm, 0, 1, "510") : D11FormTests.Cell(frm, 0, 3, "H24") : D11FormTests.Cell(frm, 0, 7, 3) : D11FormTests.Cell(frm, 0, 18, 500)
+            D11FormTests.Cell(frm, 2, 1, "510") : D11FormTests.Cell(frm, 2, 3, "H24B") : D11FormTests.Cell(frm, 2, 7, 2) : D11FormTests.Cell(frm, 2, 18, 120)
             D11F5(ui, frm)
             Dim no As String = Val("SELECT MAX(DATA_NO) FROM D11_URI_HD WHERE TOKSK_CD = 'T24'")
             Assert.That(Val("SELECT COUNT(*) FROM D12_URI_BD WHERE HIN_CD IN ('H24', 'H24B') AND DATA_NO = " & no), [Is].EqualTo("2"), String.Join("|", ui.Messages))
@@ -310,32 +273,15 @@ Public Class Issue24Tests
         End Try
     End Sub
 
-    ''' <summary>Imports the tab file (a header line first) as F01's master number taisyo with the listed items checked; the messages shown.</summary>
-    Private Shared Function Import(ByVal taisyo As Integer, ByVal line As String, ParamArray ByVal items() As String) As List(Of String)
-        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "F01_24_" & taisyo & ".txt")
-        IO.File.WriteAllLines(path, {"code", line}, Text.Encoding.GetEncoding(932))
-        TestServer.Login("F01")
-        Using ui As New Ui, frm As New FRM_F01_001
-            frm.Show()
-            Ui.Find(Of ComboBox)(frm, "cboTaisyo").SelectedIndex = taisyo
-            Ui.Find(Of TextBox)(frm, "txtFilePath").Text = path
-            For Each itm As ListViewItem In Ui.Find(Of ListView)(frm, "lvwItem").Items
-                itm.Checked = items.Contains(itm.Text)
-            Next
-            Ui.Click(frm, "btnF5")
-            Return ui.Messages
-        End Using
-    End Function
-
     <Test>
     Public Sub F01_ImportsProductsAndCustomersOnTheShippedMasters()
         ' Product and customer classes are the user's own, registered with M21.
         Sql("INSERT INTO M51_HIN_BNR (KAISYA_CD, HIN_BNR_KBN, HIN_BNR_CD, HIN_BNR_NM) SELECT '0001', '1', 'B24', N'二四分類' WHERE NOT EXISTS (SELECT 1 FROM M51_HIN_BNR WHERE KAISYA_CD = '0001' AND HIN_BNR_KBN = '1')",
             "INSERT INTO M31_TOKSK_BNR (KAISYA_CD, TOKSK_BNR_CD, TOKSK_BNR_NM) SELECT '0001', 'B24', N'二四' WHERE NOT EXISTS (SELECT 1 FROM M31_TOKSK_BNR WHERE KAISYA_CD = '0001')")
-        Dim msgs As List(Of String) = Import(3, "H24I" & vbTab & "二四号機" & vbTab & "二四号", "品名", "商品略名")
+        Dim msgs As List(Of String) = Issue06Tests.Import(3, {"code", "H24I" & vbTab & "二四号機" & vbTab & "二四号"}, "品名", "商品略名")
         Assert.That(msgs, Has.Some.Contains("追加 1 件"), String.Join("|", msgs))
         Assert.That(Val("SELECT KAZEI_URICD || '|' || KAZEI_SIRCD FROM M52_HIN WHERE HIN_CD = 'H24I'"), [Is].EqualTo("A2|Q2"))
-        msgs = Import(0, "T24I" & vbTab & "二四商会" & vbTab & "二四会", "名称１", "略名")
+        msgs = Issue06Tests.Import(0, {"code", "T24I" & vbTab & "二四商会" & vbTab & "二四会"}, "名称１", "略名")
         Assert.That(msgs, Has.Some.Contains("追加 1 件"), String.Join("|", msgs))
         Assert.That(Val("SELECT KAISYU_CD1 FROM M32_TOKSK WHERE TOKSK_CD = 'T24I'"), [Is].EqualTo("01"))
     End Sub
