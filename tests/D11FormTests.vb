@@ -56,7 +56,7 @@ Public Class D11FormTests
     End Sub
 
     ''' <summary>F5 answered Yes, waiting for the background update to end.</summary>
-    Private Shared Sub F5(ByVal ui As Ui, ByVal frm As FRM_D11_001)
+    Friend Shared Sub F5(ByVal ui As Ui, ByVal frm As FRM_D11_001)
         ui.Answer = DialogResult.Yes
         Ui.Click(frm, "btnF5")
         Dim bgw As ComponentModel.BackgroundWorker = CType(GetType(FRM_D11_001).GetProperty("bgwKousin", F).GetValue(frm), ComponentModel.BackgroundWorker)

@@ -114,14 +114,6 @@ Public Class Issue24Tests
                     [Is].EqualTo("110:H24P:300 110:H24Q:80"))
     End Sub
 
-    Private Shared Sub D11F5(ByVal ui As Ui, ByVal frm As FRM_D11_001)
-        ui.Answer = DialogResult.Yes
-        Ui.Click(frm, "btnF5")
-        Dim bgw As ComponentModel.BackgroundWorker = CType(GetType(FRM_D11_001).GetProperty("bgwKousin", F).GetValue(frm), ComponentModel.BackgroundWorker)
-        Do While bgw.IsBusy : Application.DoEvents() : Threading.Thread.Sleep(20) : Loop
-        Application.DoEvents()
-    End Sub
-
     Private Shared Sub D11Enter(ByVal frm As FRM_D11_001, ByVal box As String, ByVal text As String)
         Dim t As TextBoxBase = Ui.Find(Of TextBoxBase)(frm, box)
         t.Text = text : t.Modified = True
@@ -139,13 +131,13 @@ Public Class Issue24Tests
             Assert.That(ui.Messages, [Is].Empty)
             D11FormTests.Cell(frm, 0, 1, "510") : D11FormTests.Cell(frm, 0, 3, "H24") : D11FormTests.Cell(frm, 0, 7, 3) : D11FormTests.Cell(frm, 0, 18, 500)
             D11FormTests.Cell(frm, 2, 1, "510") : D11FormTests.Cell(frm, 2, 3, "H24B") : D11FormTests.Cell(frm, 2, 7, 2) : D11FormTests.Cell(frm, 2, 18, 120)
-            D11F5(ui, frm)
+            D11FormTests.F5(ui, frm)
             Dim no As String = Val("SELECT MAX(DATA_NO) FROM D11_URI_HD WHERE TOKSK_CD = 'T24'")
             Assert.That(Val("SELECT COUNT(*) FROM D12_URI_BD WHERE HIN_CD IN ('H24', 'H24B') AND DATA_NO = " & no), [Is].EqualTo("2"), String.Join("|", ui.Messages))
             Assert.That(Val("SELECT JDATA_NO FROM D11_URI_HD WHERE DATA_NO = " & no), [Is].EqualTo("0"))
             Ui.Click(frm, "btnF9")
             D11Enter(frm, "txtDenNo", Val("SELECT DEN_NO FROM D11_URI_HD WHERE DATA_NO = " & no))
-            D11F5(ui, frm)
+            D11FormTests.F5(ui, frm)
             Assert.That(Val("SELECT COUNT(*) FROM D11_URI_HD WHERE DATA_NO = " & no), [Is].EqualTo("0"), String.Join("|", ui.Messages))
         End Using
     End Sub
