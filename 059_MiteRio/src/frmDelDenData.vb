@@ -19,22 +19,8 @@ Public Class frmDelDenData : Inherits frmMenuDlg
     End Sub
 
     Private Sub btnDel_Click(sender As Object, e As EventArgs) Handles btnDel.Click
-        Dim strMsg As String = ""
-        Dim lstTables As List(Of String) = Nothing
-        If MessageBox.Show("処理会社「" & gstrKaiCd & "　" & gstrKaiMei & "」の伝票データを全て削除します。" & vbCrLf & "よろしいですか？",
-                           C_MSGBOX_TITLE, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) <> DialogResult.Yes Then
-            Exit Sub
-        End If
-        Me.Cursor = Cursors.WaitCursor
-        If GetKaisyaTables(lstTables, strMsg) = 0 Then
-            lstTables = lstTables.FindAll(Function(t) t.StartsWith("D") OrElse t.StartsWith("R"))
-            DeleteKaisyaRows(gstrKaiCd, lstTables, strMsg)
-        End If
-        Me.Cursor = Cursors.Default
-        If strMsg <> "" Then
-            MessageBox.Show(strMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Warning)
-        Else
-            MessageBox.Show("削除しました。", C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Information)
+        If DeleteKaisyaData(C_MSGBOX_TITLE, "処理会社「" & gstrKaiCd & "　" & gstrKaiMei & "」の伝票データを全て削除します。", gstrKaiCd,
+                            Function(t) t.StartsWith("D") OrElse t.StartsWith("R")) Then
             Me.Close()
         End If
     End Sub

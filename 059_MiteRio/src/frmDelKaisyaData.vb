@@ -11,14 +11,7 @@ Public Class frmDelKaisyaData : Inherits frmMenuDlg
 
     Public Sub New()
         MyBase.New("会社データ削除", 360, 300)
-        Dim lblKaisya As New Label With {.Text = "削除する会社", .Bounds = New Rectangle(10, 10, 200, 20)}
-        lstKaisya.Name = "lstKaisya"
-        lstKaisya.Bounds = New Rectangle(10, 32, 340, 216)
-        btnDel.Name = "btnDel"
-        btnDel.Text = "削除"
-        btnDel.Bounds = New Rectangle(160, 260, 90, 28)
-        Me.Controls.AddRange(New Control() {lblKaisya, lstKaisya, btnDel})
-        Me.ActiveControl = lstKaisya
+        LayOutKaisyaList("削除する会社", lstKaisya, btnDel, "btnDel", "削除")
     End Sub
 
     Private Sub frmDelKaisyaData_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -34,24 +27,11 @@ Public Class frmDelKaisyaData : Inherits frmMenuDlg
     End Sub
 
     Private Sub btnDel_Click(sender As Object, e As EventArgs) Handles btnDel.Click
-        Dim strMsg As String = ""
-        Dim lstTables As List(Of String) = Nothing
         Dim intIdx As Integer = lstKaisya.SelectedIndex
         If intIdx < 0 Then Exit Sub
-        If MessageBox.Show("会社「" & lstKaisya.Items(intIdx).ToString & "」のデータを全て削除します。" & vbCrLf & "よろしいですか？",
-                           C_MSGBOX_TITLE, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) <> DialogResult.Yes Then
-            Exit Sub
-        End If
-        Me.Cursor = Cursors.WaitCursor
-        If GetKaisyaTables(lstTables, strMsg) = 0 AndAlso DeleteKaisyaRows(m_lstKaisyaCd(intIdx), lstTables, strMsg) = 0 Then
+        If DeleteKaisyaData(C_MSGBOX_TITLE, "会社「" & lstKaisya.Items(intIdx).ToString & "」のデータを全て削除します。", m_lstKaisyaCd(intIdx), Function(t) True) Then
             m_lstKaisyaCd.RemoveAt(intIdx)
             lstKaisya.Items.RemoveAt(intIdx)
-        End If
-        Me.Cursor = Cursors.Default
-        If strMsg <> "" Then
-            MessageBox.Show(strMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Warning)
-        Else
-            MessageBox.Show("削除しました。", C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If
     End Sub
 End Class

@@ -13,14 +13,7 @@ Public Class frmKaisyaSet : Inherits frmMenuDlg
 
     Public Sub New()
         MyBase.New("処理会社の切替", 360, 300)
-        Dim lblKaisya As New Label With {.Text = "処理会社", .Bounds = New Rectangle(10, 10, 200, 20)}
-        lstKaisya.Name = "lstKaisya"
-        lstKaisya.Bounds = New Rectangle(10, 32, 340, 216)
-        btnOk.Name = "btnOk"
-        btnOk.Text = "切替"
-        btnOk.Bounds = New Rectangle(160, 260, 90, 28)
-        Me.Controls.AddRange(New Control() {lblKaisya, lstKaisya, btnOk})
-        Me.ActiveControl = lstKaisya
+        LayOutKaisyaList("処理会社", lstKaisya, btnOk, "btnOk", "切替")
         Me.AcceptButton = btnOk
     End Sub
 
