@@ -140,7 +140,7 @@ namespace MiteRio
             lblGenbaNm1.Text = Txt(h.GENBA_NM1);
             lblTekiNm.Text = Txt(h.TEKI_NM);
             lblGokeikin.Text = Txt(h.GokeiKin);
-            lblLogFl.Text = h.LOG_FL == FKDef.genmLogKbn.Insert ? "新規" : h.LOG_FL == FKDef.genmLogKbn.Update ? "修正後" : h.LOG_FL == FKDef.genmLogKbn.Delete ? "削除前" : h.LOG_FL == FKDef.genmLogKbn.CURRENT ? "現在" : "(不明)";
+            lblLogFl.Text = FKDef.LogKbnNm(h.LOG_FL);
             lblMntYmd.Text = Txt(h.MNT_YMD);
             lblInpmanRm.Text = Txt(h.INPMAN_RM);
             var sh = spdBody.ActiveSheet;

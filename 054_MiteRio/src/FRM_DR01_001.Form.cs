@@ -192,7 +192,7 @@ namespace MiteRio
             lblTaxProcFl.Text = h.TAX_PROC_FL == FKDef.genmTaxProcFl.SeiqSoto ? "請求時外税" : h.TAX_PROC_FL == FKDef.genmTaxProcFl.DenSoto ? "伝票毎外税" : h.TAX_PROC_FL == FKDef.genmTaxProcFl.DenUti ? "伝票毎内税" : "不課税";
             lblRentalSum.Text = h.Rental_Sum.ToString("#,##0"); lblGokeiKin.Text = h.GokeiKin.ToString("#,##0");
             lblRirekiPos.Text = (m_nRirekiPos + 1).ToString(); lblRirekiCnt.Text = m_Rireki.Count.ToString();
-            lblLogFl.Text = h.LOG_FL == FKDef.genmLogKbn.Insert ? "新規" : h.LOG_FL == FKDef.genmLogKbn.Update ? "修正後" : h.LOG_FL == FKDef.genmLogKbn.Delete ? "削除前" : h.LOG_FL == FKDef.genmLogKbn.CURRENT ? "現在" : "(不明)";
+            lblLogFl.Text = FKDef.LogKbnNm(h.LOG_FL);
             lblMntYmd.Text = h.MNT_YMD; lblInpManRm.Text = h.INPMAN_RM; lblMntPgId.Text = h.MNT_PG_ID; lblMntPcNm.Text = h.MNT_PC_NM;
             btnMoveFirst.Font = btnMovePrevious.Font = m_nRirekiPos > 0 ? m_fntBold : m_fntUnBold;
             btnMoveNext.Font = btnMoveLast.Font = m_nRirekiPos < m_Rireki.Count - 1 ? m_fntBold : m_fntUnBold;

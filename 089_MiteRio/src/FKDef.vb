@@ -469,6 +469,17 @@ Public Class FKDef
         Sakujyo = 4
     End Enum
 
+    ''' <summary>更新区分の表示名（履歴照会の画面）</summary>
+    Public Shared Function LogKbnNm(ByVal PI_LogFl As genmLogKbn) As String
+        Select Case PI_LogFl
+            Case genmLogKbn.Insert : Return "新規"
+            Case genmLogKbn.Update : Return "修正後"
+            Case genmLogKbn.Delete : Return "削除前"
+            Case genmLogKbn.CURRENT : Return "現在"
+            Case Else : Return "(不明)"
+        End Select
+    End Function
+
     Public Enum genmLossFl
         Normal = 0
     End Enum
