@@ -5,20 +5,25 @@ Imports NUnit.Framework
 Public Class Issue06Tests
     ''' <summary>Writes the lines (a header line first) as a Shift_JIS tab file, imports them as master number taisyo with the listed items checked, and returns the messages shown.</summary>
     Friend Shared Function Import(ByVal taisyo As Integer, ByVal lines() As String, ParamArray ByVal items() As String) As List(Of String)
-        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "F01_" & taisyo & ".txt")
-        IO.File.WriteAllLines(path, lines, Text.Encoding.GetEncoding(932))
         TestServer.Login("F01")
         Using ui As New Ui, frm As New FRM_F01_001
             frm.Show()
-            Ui.Find(Of ComboBox)(frm, "cboTaisyo").SelectedIndex = taisyo
-            Ui.Find(Of TextBox)(frm, "txtFilePath").Text = path
-            For Each itm As ListViewItem In Ui.Find(Of ListView)(frm, "lvwItem").Items
-                itm.Checked = items.Contains(itm.Text)
-            Next
-            Ui.Click(frm, "btnF5")
+            Import(frm, taisyo, lines, items)
             Return ui.Messages
         End Using
     End Function
+
+    ''' <summary>The same import on a form already shown.</summary>
+    Friend Shared Sub Import(ByVal frm As FRM_F01_001, ByVal taisyo As Integer, ByVal lines() As String, ParamArray ByVal items() As String)
+        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "F01_" & taisyo & ".txt")
+        IO.File.WriteAllLines(path, lines, Text.Encoding.GetEncoding(932))
+        Ui.Find(Of ComboBox)(frm, "cboTaisyo").SelectedIndex = taisyo
+        Ui.Find(Of TextBox)(frm, "txtFilePath").Text = path
+        For Each itm As ListViewItem In Ui.Find(Of ListView)(frm, "lvwItem").Items
+            itm.Checked = items.Contains(itm.Text)
+        Next
+        Ui.Click(frm, "btnF5")
+    End Sub
 
     <OneTimeSetUp>
     Public Sub Data()

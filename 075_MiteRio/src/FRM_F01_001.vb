@@ -51,7 +51,8 @@ Public Class FRM_F01_001
             m_arrID.Add(i)
             m_arrNm.Add(m_keyNm(m_taisyoM)(i))
         Next
-        For Each itm As ListViewItem In lvwItem.CheckedItems
+        For Each itm As ListViewItem In lvwItem.Items
+            If Not itm.Checked Then Continue For
             m_arrID.Add(CInt(itm.Tag))
             m_arrNm.Add(itm.Text)
         Next
