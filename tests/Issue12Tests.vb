@@ -3,11 +3,6 @@ Imports NUnit.Framework
 ''' <summary>The change-history inquiries MR32, MR42, MR52 and DR55 through their own forms.</summary>
 <TestFixture>
 Public Class Issue12Tests
-    ''' <summary>The program's own MDL_Main.g_sMemo (each history program has its MDL_Main).</summary>
-    Private Shared Function Memo(ByVal frm As Form) As String
-        Return CStr(frm.GetType.Assembly.GetType("MiteRio.MDL_Main").GetField("g_sMemo").GetValue(Nothing))
-    End Function
-
     Private Shared Function Lbl(ByVal frm As Form, ByVal name As String) As String
         Return frm.Controls.Find(name, True)(0).Text
     End Function
@@ -122,10 +117,10 @@ Public Class Issue12Tests
             Assert.That(ui.Messages, [Is].Empty)
             Assert.That(Lbl(frm, "lblTokskNm1"), [Is].EqualTo("一二建設"))
             Assert.That(Lbl(frm, "lblRirekiCnt"), [Is].EqualTo("2"))
-            Assert.That(Memo(frm), [Is].EqualTo("今のメモ"))
+            Assert.That(MDL_Memo.g_sMemo, [Is].EqualTo("今のメモ"))
             Ui.Click(frm, "btnMoveFirst")
             Assert.That(Lbl(frm, "lblRirekiPos"), [Is].EqualTo("1"))
-            Assert.That(Memo(frm), [Is].EqualTo("最初のメモ"))
+            Assert.That(MDL_Memo.g_sMemo, [Is].EqualTo("最初のメモ"))
             ui.CloseForms.Add("MemoForm")
             Ui.Click(frm, "btnMemo")
             Assert.That(ui.Messages.Count, [Is].EqualTo(1))

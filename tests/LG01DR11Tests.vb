@@ -93,7 +93,7 @@ Public Class LG01DR11Tests
             Assert.That(sh.Cells(0, 1).Text, [Is].EqualTo("H79"))
             For Each b In {"btnMoveFirst:1:最初のメモ", "btnMoveNext:2:今のメモ", "btnMovePrevious:1:最初のメモ", "btnMoveLast:2:今のメモ"}
                 Ui.Click(frm, b.Split(":"c)(0))
-                Assert.That(Lbl(frm, "lblRirekiPos") & ":" & CStr(frm.GetType.Assembly.GetType("MiteRio.MDL_Main").GetField("g_sMemo").GetValue(Nothing)), [Is].EqualTo(b.Substring(b.IndexOf(":"c) + 1)))
+                Assert.That(Lbl(frm, "lblRirekiPos") & ":" & MDL_Memo.g_sMemo, [Is].EqualTo(b.Substring(b.IndexOf(":"c) + 1)))
             Next
             ui.CloseForms.Add("MemoForm")
             Ui.Click(frm, "btnMemo")

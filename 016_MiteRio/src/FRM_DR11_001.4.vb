@@ -728,9 +728,9 @@ Partial Public Class FRM_DR11_001
                 lblTekiCd.Text = .TEKI_CD
                 lblTekiNm.Text = .TEKI_NM
 
-                ' The memo is kept in the shared MDL_Main.g_sMemo as well as in the label. The
+                ' The memo is kept in the shared g_sMemo as well as in the label. The
                 ' button caption only shows whether the memo is blank after Trim.
-                MDL_Main.g_sMemo = .MEMO
+                g_sMemo = .MEMO
                 If .MEMO.Trim = "" Then
                     btnMemo.Text = "メモ 無"
                 Else

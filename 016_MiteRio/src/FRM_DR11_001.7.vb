@@ -426,9 +426,9 @@ Partial Public Class FRM_DR11_001
                 lblTekiCd.Text = .TEKI_CD
                 lblTekiNm.Text = .TEKI_NM
 
-                ' MDL_Main.g_sMemo is replaced on every refresh with the memo of the version being
+                ' g_sMemo is replaced on every refresh with the memo of the version being
                 ' shown.
-                MDL_Main.g_sMemo = .MEMO
+                g_sMemo = .MEMO
                 If .MEMO.Trim = "" Then
                     btnMemo.Text = "メモ 無"
                 Else

@@ -3,7 +3,6 @@ Module MDL_Main
     Public Const C_PG_ID As String = "DR11"
 
     Public Const NO_ERROR As Integer = 0
-    Public g_sMemo As String = ""
 
     Sub Main()
         Dim strMsg As String = ""

@@ -22,8 +22,6 @@ Module MDL_Main
 
     Private m_mutex As System.Threading.Mutex
 
-    Public g_sMemo As String = ""
-
     Public g_SeibiHin As FK02.gtypHin_Rec = Nothing
 
 #End Region
