@@ -23,7 +23,7 @@ Public Class Issue30Tests
     End Sub
 
     ''' <summary>Raises a protected Control event method (OnKeyDown, OnMouseDoubleClick) as the key or mouse does.</summary>
-    Private Shared Sub Raise(ByVal ctl As Control, ByVal name As String, ByVal e As EventArgs)
+    Friend Shared Sub Raise(ByVal ctl As Control, ByVal name As String, ByVal e As EventArgs)
         GetType(Control).GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, {e})
         Application.DoEvents()
     End Sub

@@ -202,12 +202,20 @@ namespace FarPoint.Win.Spread
         internal SpreadView activeView;
         public SpreadView GetRootWorkbook() { return view; }
 
-        // Layout: header sizes and the rectangle of a data cell in the current viewport.
+        // Layout: header sizes and the rectangle of a data cell in the current viewport. The frozen columns (rows) stay at the
+        // left (top); the rest scroll, from the viewport's left column (top row), which is never a frozen one.
         SheetView S => activeView?.sheet ?? ActiveSheet;
+        int FC => Math.Min(S.FrozenColumnCount, S.ColumnCount);
+        int FR => Math.Min(S.FrozenRowCount, S.RowCount);
+        int L => Math.Max(left, FC);
+        int T => Math.Max(top, FR);
+        int NextC(int c) => c + 1 < FC ? c + 1 : Math.Max(c + 1, L);
+        int NextR(int r) => r + 1 < FR ? r + 1 : Math.Max(r + 1, T);
+        static int Sum<X>(Lines<X> l, int a, int b) where X : Line { int n = 0; for (int i = Math.Min(a, b); i < Math.Max(a, b); i++) if (l.Get(i).Visible) n += (int)l.Get(i).Size; return b < a ? -n : n; }
         int HeaderH { get { var s = S; int h = 0; for (int i = 0; i < s.ColumnHeader.RowCount; i++) h += (int)s.ColumnHeader.Rows.Get(i).Height; return h; } }
         int HeaderW { get { var s = S; int w = 0; if (s.RowHeader.Visible) for (int i = 0; i < s.RowHeader.ColumnCount; i++) w += (int)s.RowHeader.Columns.Get(i).Width; return w; } }
-        int ColX(int c) { var s = S; int x = HeaderW; if (c >= left) { for (int j = left; j < c; j++) if (s.Columns.Get(j).Visible) x += (int)s.Columns.Get(j).Width; } else for (int j = c; j < left; j++) if (s.Columns.Get(j).Visible) x -= (int)s.Columns.Get(j).Width; return x; }
-        int RowY(int r) { var s = S; int y = HeaderH; if (r >= top) { for (int i = top; i < r; i++) if (s.Rows.Get(i).Visible) y += (int)s.Rows.Get(i).Height; } else for (int i = r; i < top; i++) if (s.Rows.Get(i).Visible) y -= (int)s.Rows.Get(i).Height; return y; }
+        int ColX(int c) { var s = S; return HeaderW + (c < FC ? Sum(s.Columns, 0, c) : Sum(s.Columns, 0, FC) + Sum(s.Columns, L, c)); }
+        int RowY(int r) { var s = S; return HeaderH + (r < FR ? Sum(s.Rows, 0, r) : Sum(s.Rows, 0, FR) + Sum(s.Rows, T, r)); }
         Rectangle CellRect(int r, int c)
         {
             var s = S; var cell = s.Cells.Get(r, c);
@@ -221,16 +229,16 @@ namespace FarPoint.Win.Spread
         public void SetViewportTopRow(int rowViewport, int columnViewport, int row) { SetTop(row); }
         public void SetViewportLeftColumn(int rowViewport, int columnViewport, int column) { SetLeft(column); }
         public void SetActiveViewport(int sheet, int rowViewport, int columnViewport) { }
-        void SetTop(int r) { r = Math.Max(0, Math.Min(r, Math.Max(0, S.RowCount - 1))); if (r == top) return; top = r; Invalidate(); TopChange?.Invoke(this, new TopChangeEventArgs()); }
-        void SetLeft(int c) { c = Math.Max(0, Math.Min(c, Math.Max(0, S.ColumnCount - 1))); if (c == left) return; left = c; Invalidate(); LeftChange?.Invoke(this, new LeftChangeEventArgs()); }
+        void SetTop(int r) { r = Math.Max(FR, Math.Min(r, S.RowCount - 1)); if (r == T) return; top = r; Invalidate(); TopChange?.Invoke(this, new TopChangeEventArgs()); }
+        void SetLeft(int c) { c = Math.Max(FC, Math.Min(c, S.ColumnCount - 1)); if (c == L) return; left = c; Invalidate(); LeftChange?.Invoke(this, new LeftChangeEventArgs()); }
         public void ShowActiveCell(VerticalPosition v, HorizontalPosition h)
         {
             var s = S; if (s == null) return;
             int r = s.ActiveRowIndex, c = s.ActiveColumnIndex;
-            if (v == VerticalPosition.Top || r < top) SetTop(r);
-            else while (top < r && RowY(r + 1) > ClientSize.Height) SetTop(top + 1);
-            if (h == HorizontalPosition.Left || c < left) SetLeft(c);
-            else while (left < c && ColX(c + 1) > ClientSize.Width) SetLeft(left + 1);
+            if (r >= FR && (v == VerticalPosition.Top || r < T)) SetTop(r);
+            else while (T < r && RowY(r + 1) > ClientSize.Height) SetTop(T + 1);
+            if (c >= FC && (h == HorizontalPosition.Left || c < L)) SetLeft(c);
+            else while (L < c && ColX(c + 1) > ClientSize.Width) SetLeft(L + 1);
         }
 
         protected override void OnPaint(PaintEventArgs e)
@@ -241,16 +249,16 @@ namespace FarPoint.Win.Spread
             using (var pen = new Pen(grid))
             {
                 int hh = HeaderH, hw = HeaderW;
-                for (int r = top; r < s.RowCount && RowY(r) < ClientSize.Height; r++)
+                for (int r = NextR(-1); r < s.RowCount && RowY(r) < ClientSize.Height; r = NextR(r))
                 {
                     if (!s.Rows.Get(r).Visible) continue;
-                    for (int c = left; c < s.ColumnCount && ColX(c) < ClientSize.Width; c++)
+                    for (int c = NextC(-1); c < s.ColumnCount && ColX(c) < ClientSize.Width; c = NextC(c))
                         if (s.Columns.Get(c).Visible && !Covered(s, r, c)) DrawCell(g, pen, s, r, c, CellRect(r, c), s.ar == r && s.ac == c, Selected(s, r, c));
                     if (hw > 0) DrawText(g, pen, s.RowHeader.Cells.Get(r, 0).Text is var t && t != "" ? t : s.Rows.Get(r).Label ?? (r + 1).ToString(), new Rectangle(0, RowY(r), hw, (int)s.Rows.Get(r).Height), SystemColors.Control, Color.Black, null, CellHorizontalAlignment.Center);
                 }
                 var ch = s.ColumnHeader; int y = 0;
                 for (int hr = 0; hh > 0 && hr < ch.RowCount; y += (int)ch.Rows.Get(hr).Height, hr++)
-                    for (int c = left; c < s.ColumnCount && ColX(c) < ClientSize.Width; c++)
+                    for (int c = NextC(-1); c < s.ColumnCount && ColX(c) < ClientSize.Width; c = NextC(c))
                     {
                         if (!s.Columns.Get(c).Visible || Covered(ch, hr, c)) continue;
                         var cell = ch.Cells.Get(hr, c); var t = cell.Text;
@@ -307,8 +315,8 @@ namespace FarPoint.Win.Spread
         {
             var s = S; row = col = -1; colHeader = pt.Y < HeaderH; rowHeader = pt.X < HeaderW;
             if (s == null) return false;
-            for (int r = colHeader ? 0 : top; r < s.RowCount; r++) if (s.Rows.Get(r).Visible && pt.Y >= RowY(r) && pt.Y < RowY(r) + s.Rows.Get(r).Height) { row = r; break; }
-            for (int c = rowHeader ? 0 : left; c < s.ColumnCount; c++) if (s.Columns.Get(c).Visible && pt.X >= ColX(c) && pt.X < ColX(c) + s.Columns.Get(c).Width) { col = c; break; }
+            for (int r = NextR(-1); r < s.RowCount; r = NextR(r)) if (s.Rows.Get(r).Visible && pt.Y >= RowY(r) && pt.Y < RowY(r) + s.Rows.Get(r).Height) { row = r; break; }
+            for (int c = NextC(-1); c < s.ColumnCount; c = NextC(c)) if (s.Columns.Get(c).Visible && pt.X >= ColX(c) && pt.X < ColX(c) + s.Columns.Get(c).Width) { col = c; break; }
             if (colHeader) { int y = 0; for (int i = 0; i < s.ColumnHeader.RowCount; i++) { if (pt.Y < y + s.ColumnHeader.Rows.Get(i).Height) { row = i; break; } y += (int)s.ColumnHeader.Rows.Get(i).Height; } }
             if (rowHeader) col = 0;
             return (row >= 0 || colHeader) && (col >= 0 || rowHeader);
@@ -342,8 +350,8 @@ namespace FarPoint.Win.Spread
             if (HitTest(e.Location, out int r, out int c, out bool ch, out bool rh))
             {
                 var s = S;
-                for (int k = c; ch && k >= Math.Max(0, c - 1); k--) if (Math.Abs(e.X - ColX(k) - s.Columns.Get(k).Width) <= 3 && s.Columns.Get(k).Resizable) { dragCol = k; return; }
-                for (int k = r; rh && !ch && k >= Math.Max(0, r - 1); k--) if (Math.Abs(e.Y - RowY(k) - s.Rows.Get(k).Height) <= 3 && s.Rows.Get(k).Resizable) { dragRow = k; return; }
+                for (int k = c; ch && k >= Math.Max(0, c - 1); k--) if ((k < FC || k >= L) && Math.Abs(e.X - ColX(k) - s.Columns.Get(k).Width) <= 3 && s.Columns.Get(k).Resizable) { dragCol = k; return; }
+                for (int k = r; rh && !ch && k >= Math.Max(0, r - 1); k--) if ((k < FR || k >= T) && Math.Abs(e.Y - RowY(k) - s.Rows.Get(k).Height) <= 3 && s.Rows.Get(k).Resizable) { dragRow = k; return; }
                 var a = new CellClickEventArgs(r, c, e.X, e.Y, e.Button, rh);
                 CellClick?.Invoke(this, a);
                 if (a.Cancel) { base.OnMouseDown(e); return; }
@@ -408,7 +416,7 @@ namespace FarPoint.Win.Spread
             foreach (var ch in t) { if (TextRenderer.MeasureText(line + ch, Font).Width > w) { yield return line; line = ""; } line += ch; }
             yield return line;
         }
-        protected override void OnMouseWheel(MouseEventArgs e) { if (S != null) SetTop(top - Math.Sign(e.Delta) * 3); base.OnMouseWheel(e); }
+        protected override void OnMouseWheel(MouseEventArgs e) { if (S != null) SetTop(T - Math.Sign(e.Delta) * 3); base.OnMouseWheel(e); }
         protected override bool IsInputKey(Keys k) { return (k & Keys.KeyCode) is Keys.Up or Keys.Down or Keys.Left or Keys.Right or Keys.Tab or Keys.Enter || base.IsInputKey(k); }
         protected override void OnKeyDown(KeyEventArgs e)
         {

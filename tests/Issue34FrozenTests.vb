@@ -1,0 +1,32 @@
+Imports FarPoint.Win.Spread
+Imports NUnit.Framework
+
+''' <summary>Frozen grid columns stay at the left while the rest scroll: DR55's product code and name.</summary>
+<TestFixture>
+Public Class Issue34FrozenTests
+    ''' <summary>Clicks the grid at the point and returns the column and text of the cell it made active.</summary>
+    Private Shared Function ClickAt(ByVal spd As FpSpread, ByVal x As Integer, ByVal y As Integer) As String
+        Issue30Tests.Raise(spd, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, x, y, 0))
+        Return spd.ActiveSheet.ActiveColumnIndex & ":" & spd.ActiveSheet.ActiveCell.Text
+    End Function
+
+    <Test>
+    Public Sub DR55_ProductColumnsStayInViewWhenTheGridScrolls()
+        Sql("INSERT INTO D55_SEIBI_HD (KAISYA_CD, SEIBI_DATA_NO, SEIBI_NO, SEIBI_YMD, MNT_YMD) VALUES ('0001', 3401, '3401', '20261205', '2026-12-05 09:00:00')",
+            "INSERT INTO D56_SEIBI_BD (KAISYA_CD, SEIBI_DATA_NO, SEIBI_MEI_SEQ, HIN_CD, HIN_NM1, SUR) VALUES ('0001', 3401, 1, 'H34', N'三四足場', 2)")
+        Using ui As New Ui, frm As MaintenanceHistoryForm = Ui.Shown(Of MaintenanceHistoryForm)("DR55")
+            Dim txt As Ctl_GcColorText = Ui.Find(Of Ctl_GcColorText)(frm, "txtDenNo")
+            txt.Text = "3401" : txt.Modified = True
+            Ui.Invoke(frm, "txtDenNo_KeyDown", txt, New KeyEventArgs(Keys.Enter))
+            Assert.That(ui.Messages, [Is].Empty)
+            Dim spd As FpSpread = Ui.Find(Of FpSpread)(frm, "spd1")
+            ' The line's second row, just right of the 36-wide row header and of the two frozen columns (128 and 153 wide).
+            Dim y As Integer = spd.GetCellRectangle(0, 0, 1, 0).Y + 2, last As Integer = Enumerable.Range(0, spd.ActiveSheet.ColumnCount).Last(Function(c) spd.ActiveSheet.Columns(c).Visible)
+            Assert.That(ClickAt(spd, 38, y), [Is].EqualTo("0:三四足場"))
+            Assert.That(ClickAt(spd, 319, y), [Is].EqualTo("2:2"))
+            spd.SetViewportLeftColumn(0, 0, last)
+            Assert.That(ClickAt(spd, 38, y), [Is].EqualTo("0:三四足場"))
+            Assert.That(ClickAt(spd, 319, y), Does.StartWith(last & ":"))
+        End Using
+    End Sub
+End Class
