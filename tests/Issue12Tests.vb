@@ -28,7 +28,7 @@ Public Class Issue12Tests
     End Function
 
     ''' <summary>Types the slip no into txtDenNo as the user changed it and runs the box's handler.</summary>
-    Private Shared Function DenNo(ByVal frm As Form, ByVal no As String, ByVal handler As String, ByVal e As EventArgs) As Ctl_GcColorText
+    Friend Shared Function DenNo(ByVal frm As Form, ByVal no As String, ByVal handler As String, ByVal e As EventArgs) As Ctl_GcColorText
         Dim txt As Ctl_GcColorText = Ui.Find(Of Ctl_GcColorText)(frm, "txtDenNo")
         txt.Text = no
         txt.Modified = True

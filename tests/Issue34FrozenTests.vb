@@ -15,9 +15,7 @@ Public Class Issue34FrozenTests
         Sql("INSERT INTO D55_SEIBI_HD (KAISYA_CD, SEIBI_DATA_NO, SEIBI_NO, SEIBI_YMD, MNT_YMD) VALUES ('0001', 3401, '3401', '20261205', '2026-12-05 09:00:00')",
             "INSERT INTO D56_SEIBI_BD (KAISYA_CD, SEIBI_DATA_NO, SEIBI_MEI_SEQ, HIN_CD, HIN_NM1, SUR) VALUES ('0001', 3401, 1, 'H34', N'三四足場', 2)")
         Using ui As New Ui, frm As MaintenanceHistoryForm = Ui.Shown(Of MaintenanceHistoryForm)("DR55")
-            Dim txt As Ctl_GcColorText = Ui.Find(Of Ctl_GcColorText)(frm, "txtDenNo")
-            txt.Text = "3401" : txt.Modified = True
-            Ui.Invoke(frm, "txtDenNo_KeyDown", txt, New KeyEventArgs(Keys.Enter))
+            Issue12Tests.DenNo(frm, "3401", "KeyDown", New KeyEventArgs(Keys.Enter))
             Assert.That(ui.Messages, [Is].Empty)
             Dim spd As FpSpread = Ui.Find(Of FpSpread)(frm, "spd1")
             ' The line's second row, just right of the 36-wide row header and of the two frozen columns (128 and 153 wide).
