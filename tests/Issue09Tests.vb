@@ -92,7 +92,7 @@ Public Class Issue09Tests
         Return frm
     End Function
 
-    Private Shared Sub Update(ByVal frm As Form)
+    Friend Shared Sub Update(ByVal frm As Form)
         Ui.Click(frm, "btnF5")
         Dim bgw = CType(frm.GetType.GetProperty("bgwKousin", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(frm), System.ComponentModel.BackgroundWorker)
         While bgw.IsBusy

@@ -50,20 +50,24 @@ Public Class Issue30ListTests
     Public Sub D17_PreviewFillsTheRentalCertificate()
         Sql("INSERT INTO D17_CAR_RENT (KAISYA_CD, DATA_NO, KARI_NAME, UNTE_NAME, KASI_KIKAN_FROM_YMD) VALUES ('0001', 93001, N'三〇借受', N'三〇運転', '20261201')")
         Using ui As New Ui, frm As CarRentalEntryForm = Issue09Tests.D17("btnF8", "93001")
-            ui.CloseForms.Add("FRM_COM01_Preview")
-            Ui.Find(Of CheckBox)(frm, "chkKasiwatasisyou").Checked = True
-            Ui.Find(Of CheckBox)(frm, "chkRyosyu").Checked = False
-            Ui.Find(Of CheckBox)(frm, "chkKasiwatasibo").Checked = False
-            Ui.Press(frm, "btnF10")
-            Dim rep = CType(frm.GetType.GetProperty("XlsxReport1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(frm), AdvanceSoftware.VBReport7.Xlsx.XlsxReport)
-            Dim doc = rep.GetDocument("貸渡証")
-            Assert.That(doc, [Is].Not.Null, String.Join(" / ", ui.Messages))
-            Dim path As String = IO.Path.Combine(gstrMyTmpDirNm, "d17.xlsx")
-            Call New AdvanceSoftware.VBReport7.ViewerControl With {.Document = doc}.SaveAs(path, AdvanceSoftware.VBReport7.xlsVersion.V2003)
-            Using pkg As New OfficeOpenXml.ExcelPackage(New IO.FileInfo(path))
-                Dim cells = pkg.Workbook.Worksheets.SelectMany(Function(w) w.Cells(w.Dimension.Address)).Select(Function(c) c.Text).ToList
-                Assert.That(cells, Has.Member("三〇借受").And.Member("三〇運転").And.No.Member("**借受人_氏名"))
-            End Using
+            Assert.That(Certificate(ui, frm), Has.Member("三〇借受").And.Member("三〇運転").And.No.Member("**借受人_氏名"))
         End Using
     End Sub
+
+    ''' <summary>F10 with only 貸渡証 ticked: the cells of the previewed 貸渡証.</summary>
+    Friend Shared Function Certificate(ByVal ui As Ui, ByVal frm As CarRentalEntryForm) As List(Of String)
+        ui.CloseForms.Add("FRM_COM01_Preview")
+        Ui.Find(Of CheckBox)(frm, "chkKasiwatasisyou").Checked = True
+        Ui.Find(Of CheckBox)(frm, "chkRyosyu").Checked = False
+        Ui.Find(Of CheckBox)(frm, "chkKasiwatasibo").Checked = False
+        Ui.Press(frm, "btnF10")
+        Dim rep = CType(frm.GetType.GetProperty("XlsxReport1", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(frm), AdvanceSoftware.VBReport7.Xlsx.XlsxReport)
+        Dim doc = rep.GetDocument("貸渡証")
+        Assert.That(doc, [Is].Not.Null, String.Join(" / ", ui.Messages))
+        Dim path As String = IO.Path.Combine(gstrMyTmpDirNm, "d17.xlsx")
+        Call New AdvanceSoftware.VBReport7.ViewerControl With {.Document = doc}.SaveAs(path, AdvanceSoftware.VBReport7.xlsVersion.V2003)
+        Using pkg As New OfficeOpenXml.ExcelPackage(New IO.FileInfo(path))
+            Return pkg.Workbook.Worksheets.SelectMany(Function(w) w.Cells(w.Dimension.Address)).Select(Function(c) c.Text).ToList
+        End Using
+    End Function
 End Class

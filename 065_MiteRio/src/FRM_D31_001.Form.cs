@@ -527,9 +527,9 @@ namespace MiteRio
         private void CellUpdateFromEditor(object sender)
         {
             if (m_curEditor == null || m_curRow < 0) return;
-            int fld = 0, rec = 0;
-            SpdComm2.GetSpdFldIdx(ref m_SpdInfo, m_curRow, m_curCol, ref fld, ref rec);
-            int first = rec * m_SpdInfo.DanSuu, idx = (m_curEditor as Ctl_GcColorCombo)?.SelectedIndex ?? -1;
+            int fld = 0, first = 0;
+            SpdComm2.GetSpdFldIdx(ref m_SpdInfo, m_curRow, m_curCol, ref fld, ref first);
+            int rec = first / m_SpdInfo.DanSuu, idx = (m_curEditor as Ctl_GcColorCombo)?.SelectedIndex ?? -1;
             var cel = spd1_Main.Cells[m_curRow, m_curCol];
             if (m_curEditor is Ctl_GcColorNum num) cel.Value = num.Value ?? 0m;
             else if (m_curEditor is Ctl_GcColorDate dt) cel.Value = Ymd(dt);

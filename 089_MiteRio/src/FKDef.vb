@@ -589,8 +589,8 @@ Public Class FKDef
     End Enum
 
     Public Enum genmSex
-        Man = 1
-        Woman = 2
+        Man = 0
+        Woman = 1
     End Enum
 
     Public Enum genmSHADEN_SYU_FL

@@ -1,0 +1,44 @@
+Imports NUnit.Framework
+
+''' <summary>Slip amounts, totals and printed fields of D01, D06, D31 and D17 on the shipped data.</summary>
+<TestFixture>
+Public Class Issue33SlipTests
+    <Test>
+    Public Sub D31_TwoTypedLinesAreSavedWithTheirAmounts()
+        TestServer.Login("D31")
+        Sql("INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_NM1, SIRSK_RM, SIHSK_CD, EIG_TNT_CD, SIME_YMD1, SIYO_KBN) VALUES ('0001', 'S33', N'三三資材', N'三三', 'S33', '0001', 99, 1)",
+            "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, TANI_NM, HSIR_TNK_NUKI, SIYO_KBN) VALUES ('0001', 'H33A', N'三三支柱', N'本', 250, 1), ('0001', 'H33B', N'三三床板', N'枚', 120, 1)")
+        Using ui As New Ui, frm As New FRM_D31_001
+            frm.Show()
+            Application.DoEvents()
+            Dim sir = Issue25InputTests.Focused(Of Control)(frm, "txtSirskCd")
+            Issue25InputTests.Type(sir, "S33")
+            Issue25InputTests.Key(sir, Keys.Enter)
+            Dim spd = Ui.Find(Of FarPoint.Win.Spread.FpSpread)(frm, "spd1")
+            Issue25InputTests.TypeInCell(frm, spd, 0, 3, "H33A")
+            Issue25InputTests.TypeInCell(frm, spd, 1, 5, "4")
+            Issue25InputTests.TypeInCell(frm, spd, 2, 3, "H33B")
+            Issue25InputTests.TypeInCell(frm, spd, 3, 5, "3")
+            Ui.Click(frm, "btnF5")
+            Assert.That(Val("SELECT GROUP_CONCAT(B.HIN_CD || ':' || B.SUR || '/' || B.KIN, ' ') FROM D31_SIR_HD AS H INNER JOIN D32_SIR_BD AS B ON B.DATA_NO = H.DATA_NO WHERE H.SIRSK_CD = 'S33'"),
+                        [Is].EqualTo("H33A:4/1000 H33B:3/360"), String.Join("|", ui.Messages))
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub D17_CertificateShowsMaleForAMaleDriver()
+        Using ui As New Ui
+            Using frm As CarRentalEntryForm = Issue09Tests.D17("btnF7")
+                Ui.Find(Of Control)(frm, "txtKariNm").Text = "三三借受"
+                Ui.Find(Of Control)(frm, "txtUntenNm").Text = "三三運転"
+                Ui.Find(Of Ctl_GcColorDate_NoFormat)(frm, "txtKasiKikanFrYmd").Value = #12/1/2026#
+                Ui.Find(Of RadioButton)(frm, "radSex_Man").Checked = True
+                Issue09Tests.Update(frm)
+            End Using
+            Using frm As CarRentalEntryForm = Issue09Tests.D17("btnF8", Val("SELECT DATA_NO FROM D17_CAR_RENT WHERE KARI_NAME = '三三借受'"))
+                Assert.That(Ui.Find(Of RadioButton)(frm, "radSex_Man").Checked, [Is].True, String.Join("|", ui.Messages))
+                Assert.That(Issue30ListTests.Certificate(ui, frm), Has.Member("男").And.No.Member("女"))
+            End Using
+        End Using
+    End Sub
+End Class
