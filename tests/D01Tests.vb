@@ -24,7 +24,7 @@ Public Class D01Tests
             "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_SYU_CD, KAZEI_URICD, SIYO_KBN) VALUES ('0001', 'H1D', N'単管', 'D1', 'D1', 1)")
     End Sub
 
-    Private Shared Function Shown() As FRM_D01_001
+    Friend Shared Function Shown() As FRM_D01_001
         TestServer.Login("D01")
         Dim frm As New FRM_D01_001
         frm.Show()
@@ -42,7 +42,7 @@ Public Class D01Tests
     End Function
 
     ''' <summary>Pumps messages until the update worker is done.</summary>
-    Private Shared Sub Wait(ByVal frm As Form)
+    Friend Shared Sub Wait(ByVal frm As Form)
         Dim bgw = CType(frm.GetType.GetProperty("bgwKousin", NP).GetValue(frm), ComponentModel.BackgroundWorker)
         Dim t As Date = Now.AddSeconds(20)
         Do
@@ -69,10 +69,10 @@ Public Class D01Tests
         CType(ed, GrapeCity.Win.Editors.EditBase).Modified = False
     End Sub
 
-    ''' <summary>F7 and the customer T1D: the new estimate's lines open (Add_2).</summary>
-    Private Shared Sub Customer(ByVal frm As Form)
+    ''' <summary>F7 and the customer (T1D): the new estimate's lines open (Add_2).</summary>
+    Friend Shared Sub Customer(ByVal frm As Form, Optional ByVal toksk As String = "T1D")
         Ui.Click(frm, "btnF7")
-        Ui.Find(Of Control)(frm, "txtTokskCd").Text = "T1D"
+        Ui.Find(Of Control)(frm, "txtTokskCd").Text = toksk
         Ui.Find(Of GrapeCity.Win.Editors.EditBase)(frm, "txtTokskCd").Modified = True
         Key(frm, "txtTokskCd", Keys.Enter)
     End Sub
@@ -102,7 +102,7 @@ Public Class D01Tests
     End Sub
 
     ''' <summary>F8 (or F9) and the estimate number: the estimate opened for edit (or delete).</summary>
-    Private Shared Sub Open(ByVal frm As Form, ByVal fkey As String, ByVal no As String)
+    Friend Shared Sub Open(ByVal frm As Form, ByVal fkey As String, ByVal no As String)
         Ui.Click(frm, fkey)
         Ui.Find(Of Control)(frm, "txtMitNo").Text = no
         Ui.Find(Of GrapeCity.Win.Editors.EditBase)(frm, "txtMitNo").Modified = True

@@ -30,7 +30,7 @@ Public Class D06FormTests
         Next
     End Sub
 
-    Private Shared Function D06(ByVal ui As Ui) As Form
+    Friend Shared Function D06(ByVal ui As Ui) As Form
         TestServer.Login("D06")
         ui.Answer = DialogResult.Yes
         Dim frm As Form = CType(Activator.CreateInstance(m_Asm.GetType("MiteRio.FRM_D06_001")), Form)
@@ -52,7 +52,7 @@ Public Class D06FormTests
     End Function
 
     ''' <summary>Presses the key and waits for the background update it starts (bgwKousin).</summary>
-    Private Shared Sub Key(ByVal frm As Form, ByVal btn As String)
+    Friend Shared Sub Key(ByVal frm As Form, ByVal btn As String)
         Ui.Click(frm, btn)
         Dim bgw = CType(frm.GetType.GetField("_bgwKousin", C_ANY).GetValue(frm), ComponentModel.BackgroundWorker), t As Date = Now
         Do While bgw.IsBusy AndAlso Now < t.AddSeconds(30)
@@ -70,15 +70,15 @@ Public Class D06FormTests
         [Call](frm, "CellUpdateFromEditor", New Object() {Nothing})
     End Sub
 
-    ''' <summary>F7, customer T6F and one line of 3 x H6F at 100, as the user enters a new order.</summary>
-    Private Shared Sub NewOrder(ByVal frm As Form)
+    ''' <summary>F7, the customer and one line of sur x hin at tanka (3 x H6F at 100 for T6F), as the user enters a new order.</summary>
+    Friend Shared Sub NewOrder(ByVal frm As Form, Optional ByVal toksk As String = "T6F", Optional ByVal hin As String = "H6F", Optional ByVal sur As Decimal = 3D, Optional ByVal tanka As Decimal = 100D)
         Ui.Click(frm, "btnF7")
         Dim cd As Control = Ui.Find(Of Control)(frm, "txtTokskCd")
-        cd.Text = "T6F" : CallByName(cd, "Modified", CallType.Let, True)
+        cd.Text = toksk : CallByName(cd, "Modified", CallType.Let, True)
         [Call](frm, "txtTokskCd_KeyDown", cd, New KeyEventArgs(Keys.Enter))
-        Cell(frm, 0, 2, "txtEditorStr_Cd", "H6F")
-        Cell(frm, 1, 4, "txtEditorNum", 3D)
-        Cell(frm, 1, 10, "txtEditorNum", 100D)
+        Cell(frm, 0, 2, "txtEditorStr_Cd", hin)
+        Cell(frm, 1, 4, "txtEditorNum", sur)
+        Cell(frm, 1, 10, "txtEditorNum", tanka)
     End Sub
 
     ''' <summary>Once the dialog formName shows, does what the user does in it and presses its OK.</summary>

@@ -4,6 +4,45 @@ Imports NUnit.Framework
 <TestFixture>
 Public Class Issue33SlipTests
     <Test>
+    Public Sub D01_SavedTotalIsTheTotalShown()
+        TestServer.Login("D01")
+        Sql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, SEQSK_CD, SIYO_KBN, TAX_PROC_FL) VALUES ('0001', 'T33E', N'三三見積', N'三三', 'T33E', 1, " & CInt(FKDef.genmTaxProcFl.DenSoto) & ")",
+            "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_SYU_CD, KAZEI_URICD, SIYO_KBN) VALUES ('0001', 'H33E', N'三三単管', '001', 'A2', 1)")
+        Using ui As New Ui, frm As FRM_D01_001 = D01Tests.Shown()
+            D01Tests.Customer(frm, "T33E")
+            For Each l In {({0D, 10D, 500D}), ({1D, 20D, 120D})}
+                D01Tests.Cell(frm, CInt(l(0)), 2, "cboEditor_Denku", 0)
+                D01Tests.Cell(frm, CInt(l(0)), 4, "txtEditorStr_Cd", "H33E")
+                D01Tests.Cell(frm, CInt(l(0)), 8, "txtEditorNum", l(1))
+                D01Tests.Cell(frm, CInt(l(0)), 18, "txtEditorNum", l(2))
+            Next
+            ui.Answer = DialogResult.Yes
+            Ui.Click(frm, "btnF5")
+            D01Tests.Wait(frm)
+            Dim no As String = Val("SELECT MIT_NO FROM D01_MIT_HD WHERE TOKSK_CD = 'T33E'")
+            Assert.That(Val("SELECT CAST(TOTAL_KIN AS INT) FROM D01_MIT_HD WHERE TOKSK_CD = 'T33E'"), [Is].EqualTo("8140"), String.Join("|", ui.Messages))
+            D01Tests.Open(frm, "btnF8", no)
+            Assert.That(Ui.Find(Of Label)(frm, "lblGokeiKin").Text, [Is].EqualTo("8,140"), String.Join("|", ui.Messages))
+            D01Tests.Cell(frm, 1, 8, "txtEditorNum", 20D)
+            Ui.Click(frm, "btnF5")
+            D01Tests.Wait(frm)
+            Assert.That(Val("SELECT CAST(TOTAL_KIN AS INT) FROM D01_MIT_HD WHERE TOKSK_CD = 'T33E'"), [Is].EqualTo("8140"), String.Join("|", ui.Messages))
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub D06_TypedLineSavesItsAmountAndShowsTheTotal()
+        Sql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, SEQSK_CD, TAX_PROC_FL, SIYO_KBN, GENKAKE_FL) VALUES ('0001', 'T33J', N'三三受注', N'三三', 'T33J', 21, 1, 1)",
+            "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_SYU_CD, KAZEI_URICD, SIYO_KBN) VALUES ('0001', 'H33J', N'三三足場', '001', 'A2', 1)")
+        Using ui As New Ui, frm As Form = D06FormTests.D06(ui)
+            D06FormTests.NewOrder(frm, "T33J", "H33J", 15D, 500D)
+            Assert.That(Ui.Sheet(frm, "spd1").Cells(1, 11).Text & "|" & Ui.Find(Of Label)(frm, "lblGokeiKin").Text, [Is].EqualTo("7,500|7,500"), String.Join("|", ui.Messages))
+            D06FormTests.Key(frm, "btnF5")
+            Assert.That(Val("SELECT CAST(B.KIN AS INT) FROM D06_JYU_HD AS H INNER JOIN D07_JYU_BD AS B ON B.JDATA_NO = H.JDATA_NO WHERE H.TOKSK_CD = 'T33J'"), [Is].EqualTo("7500"), String.Join("|", ui.Messages))
+        End Using
+    End Sub
+
+    <Test>
     Public Sub D31_TwoTypedLinesAreSavedWithTheirAmounts()
         TestServer.Login("D31")
         Sql("INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_NM1, SIRSK_RM, SIHSK_CD, EIG_TNT_CD, SIME_YMD1, SIYO_KBN) VALUES ('0001', 'S33', N'三三資材', N'三三', 'S33', '0001', 99, 1)",

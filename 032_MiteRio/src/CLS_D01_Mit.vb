@@ -1797,7 +1797,7 @@ Public Class CLS_D01_Mit
                         '消費税計算用グリッドからの削除チェックがはずれているか
                         'AND ロスフラグが非対象か
                         If .DelChk = False _
-                                AndAlso .LOSS_FL = genmMitLossFl.Taisyogai Then
+                                AndAlso .LOSS_FL = genmMitLossFl.Taisyogai AndAlso .LINE_NO < gunyTAX_LAST_LINE_NO Then
 
                             wTOTAL_KIN += .ZEIOFF + .IKKATUZEI + .KihonLine.ZEIOFF + .KihonLine.IKKATUZEI
 
@@ -1932,7 +1932,7 @@ Public Class CLS_D01_Mit
                         '消費税計算用グリッドからの削除チェックがはずれているか
                         'AND ロスフラグが非対象か
                         If .DelChk = False _
-                                AndAlso .LOSS_FL = genmMitLossFl.Taisyogai Then
+                                AndAlso .LOSS_FL = genmMitLossFl.Taisyogai AndAlso .LINE_NO < gunyTAX_LAST_LINE_NO Then
 
                             wTOTAL_KIN += .ZEIOFF + .IKKATUZEI + .KihonLine.ZEIOFF + .KihonLine.IKKATUZEI
 

@@ -190,7 +190,7 @@ Partial Public Class FRM_D06_001
                 Com06.Com06_CalcNobeNissu(txtStartYmd.Text, DENP_YMD, WKTOUKISU)
 
                 '賃貸原価の計算
-                Call FK22.FK22_AutoCalc_Genka(ZAIKO_FL, HINSYU_BNR, SURYO, GENKA_TANKA, WKKIKAN_NISSU, WKKISYU_DAI, WKTOUKISU, GENKA_KIKAN_MIN, GENKA_KINGAKU, "エラー表示する")
+                Call FK22.FK22_AutoCalc_Genka(SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu), HINSYU_BNR, SURYO, GENKA_TANKA, WKKIKAN_NISSU, WKKISYU_DAI, WKTOUKISU, GENKA_KIKAN_MIN, GENKA_KINGAKU, "エラー表示する")
 
                 'セルに結果をセット
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, GENKA_KINGAKU, bln_ChgKin)
@@ -204,7 +204,7 @@ Partial Public Class FRM_D06_001
                 End If
 
                 '売上金額の計算
-                Call FK22.FK22_AutoCalc_Kin_Jyu(ZAIKO_FL,
+                Call FK22.FK22_AutoCalc_Kin_Jyu(SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu),
                                                    HINSYU_BNR,
                                                    SURYO,
                                                    WKTANKA,
@@ -320,7 +320,7 @@ Partial Public Class FRM_D06_001
                 Call Com06.Com06_CalcNobeNissu(txtStartYmd.Text, DENP_YMD, WKTOUKISU)
 
                 '賃貸原価の計算
-                Call FK22.FK22_AutoCalc_Genka(ZAIKO_FL, HINSYU_BNR, SURYO, GENKA_TANKA, WKKIKAN_NISSU, WKKISYU_DAI, WKTOUKISU, GENKA_KIKAN_MIN, WKKINGAKU, "エラー表示する")
+                Call FK22.FK22_AutoCalc_Genka(SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu), HINSYU_BNR, SURYO, GENKA_TANKA, WKKIKAN_NISSU, WKKISYU_DAI, WKTOUKISU, GENKA_KIKAN_MIN, WKKINGAKU, "エラー表示する")
 
                 'セルに結果をセット
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, WKKINGAKU, bln_ChgKin)
@@ -413,7 +413,7 @@ Partial Public Class FRM_D06_001
                 Call Com06.Com06_CalcNobeNissu(txtStartYmd.Text, DENP_YMD, WKTOUKISU)
 
                 '売上金額の計算
-                Call FK22.FK22_AutoCalc_Kin_Jyu(ZAIKO_FL, HINSYU_BNR, SURYO,
+                Call FK22.FK22_AutoCalc_Kin_Jyu(SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu), HINSYU_BNR, SURYO,
                                            TANKA, WKKIKAN_NISSU, WKKISYU_DAI, WKTOUKISU, GENKA_KIKAN_MIN, g_Toksk.KNG_HSU_FL, WKKINGAKU, "エラー表示する")
 
                 'セルに結果をセット
@@ -600,7 +600,7 @@ Partial Public Class FRM_D06_001
                 ' This passes genmKngHsuFl.KngHsuFlNoFl, whereas SpdInput_On_KihonTanka passes
                 ' g_Toksk.KNG_HSU_FL for the basic sales amount. A change to one does not carry
                 ' over to the other.
-                Call FK22.FK22_AutoCalc_KihonKin(ZAIKO_FL, HINSYU_BNR,
+                Call FK22.FK22_AutoCalc_KihonKin(SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu), HINSYU_BNR,
                                          SURYO, KIH_GENKA_TANKA, genmKngHsuFl.KngHsuFlNoFl, KIHON_GENKA_KIN, "エラー表示する")
 
                 'セルに結果をセット
@@ -668,7 +668,7 @@ Partial Public Class FRM_D06_001
                 KIH_TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_TANKA).Dan, .Fld(fldId.KIHON_TANKA).Retu)
 
                 '基本売上金額の計算
-                Call FK22.FK22_AutoCalc_KihonKin(ZAIKO_FL, HINSYU_BNR,
+                Call FK22.FK22_AutoCalc_KihonKin(SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu), HINSYU_BNR,
                                          SURYO, KIH_TANKA, g_Toksk.KNG_HSU_FL, KIHON_KIN, "エラー表示する")
 
 
