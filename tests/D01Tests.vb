@@ -69,6 +69,16 @@ Public Class D01Tests
         CType(ed, GrapeCity.Win.Editors.EditBase).Modified = False
     End Sub
 
+    ''' <summary>Types each line (record, product code, quantity, unit price) into the grid under the first slip category.</summary>
+    Friend Shared Sub Lines(ByVal frm As Form, ParamArray ByVal lns As Object()())
+        For Each ln As Object() In lns
+            Cell(frm, CInt(ln(0)), 2, "cboEditor_Denku", 0)
+            Cell(frm, CInt(ln(0)), 4, "txtEditorStr_Cd", ln(1))
+            Cell(frm, CInt(ln(0)), 8, "txtEditorNum", ln(2))
+            Cell(frm, CInt(ln(0)), 18, "txtEditorNum", ln(3))
+        Next
+    End Sub
+
     ''' <summary>F7 and the customer (T1D): the new estimate's lines open (Add_2).</summary>
     Friend Shared Sub Customer(ByVal frm As Form, Optional ByVal toksk As String = "T1D")
         Ui.Click(frm, "btnF7")

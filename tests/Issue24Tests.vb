@@ -47,12 +47,7 @@ Public Class Issue24Tests
             Dim cd As Control = Ui.Find(Of Control)(frm, "txtTokskCd")
             cd.Text = "T24" : CType(cd, GrapeCity.Win.Editors.EditBase).Modified = True
             Ui.Invoke(frm, "txtTokskCd_KeyDown", cd, New KeyEventArgs(Keys.Enter))
-            For Each ln As Object() In {New Object() {0, "H24", 3D, 200D}, New Object() {1, "H24B", 2D, 50D}}
-                D01Tests.Cell(frm, CInt(ln(0)), 2, "cboEditor_Denku", 0)
-                D01Tests.Cell(frm, CInt(ln(0)), 4, "txtEditorStr_Cd", ln(1))
-                D01Tests.Cell(frm, CInt(ln(0)), 8, "txtEditorNum", ln(2))
-                D01Tests.Cell(frm, CInt(ln(0)), 18, "txtEditorNum", ln(3))
-            Next
+            D01Tests.Lines(frm, New Object() {0, "H24", 3D, 200D}, New Object() {1, "H24B", 2D, 50D})
             ui.Answer = DialogResult.Yes
             Ui.Click(frm, "btnF5")
             Ui.Wait(frm)

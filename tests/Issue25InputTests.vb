@@ -17,12 +17,12 @@ Public Class Issue25InputTests
     End Sub
 
     ''' <summary>A key pressed in the focused control.</summary>
-    Friend Shared Sub Key(ByVal ctl As Control, ByVal k As Keys)
+    Private Shared Sub Key(ByVal ctl As Control, ByVal k As Keys)
         Send(ctl, WM_KEYDOWN, k)
     End Sub
 
     ''' <summary>Characters typed into the focused control.</summary>
-    Friend Shared Sub Type(ByVal ctl As Control, ByVal text As String)
+    Private Shared Sub Type(ByVal ctl As Control, ByVal text As String)
         For Each c As Char In text
             Send(ctl, WM_CHAR, AscW(c))
         Next
@@ -34,7 +34,7 @@ Public Class Issue25InputTests
         Send(ctl, WM_LBUTTONUP, 0, pt)
     End Sub
 
-    Friend Shared Function Focused(Of T As Control)(ByVal frm As Form, ByVal name As String) As T
+    Private Shared Function Focused(Of T As Control)(ByVal frm As Form, ByVal name As String) As T
         Dim ctl As T = Ui.Find(Of T)(frm, name)
         ctl.Focus()
         Application.DoEvents()
@@ -199,15 +199,21 @@ Public Class Issue25InputTests
         Key(editor, Keys.Enter)
     End Sub
 
+    ''' <summary>D31 shown, with the supplier typed and Enter pressed.</summary>
+    Friend Shared Function D31(ByVal sirsk As String) As FRM_D31_001
+        TestServer.Login("D31")
+        Dim frm As New FRM_D31_001
+        frm.Show()
+        Application.DoEvents()
+        Dim sir = Focused(Of Control)(frm, "txtSirskCd")
+        Type(sir, sirsk)
+        Key(sir, Keys.Enter)
+        Return frm
+    End Function
+
     <Test>
     Public Sub D31_ALineTypedIntoTheGridIsSaved()
-        TestServer.Login("D31")
-        Using ui As New Ui, frm As New FRM_D31_001
-            frm.Show()
-            Application.DoEvents()
-            Dim sir = Focused(Of Control)(frm, "txtSirskCd")
-            Type(sir, "S25")
-            Key(sir, Keys.Enter)
+        Using ui As New Ui, frm As FRM_D31_001 = D31("S25")
             Dim spd = Ui.Find(Of FarPoint.Win.Spread.FpSpread)(frm, "spd1")
             TypeInCell(frm, spd, 0, 3, "H25M")
             TypeInCell(frm, spd, 1, 5, "4")

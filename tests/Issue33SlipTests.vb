@@ -10,12 +10,7 @@ Public Class Issue33SlipTests
             "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_SYU_CD, KAZEI_URICD, SIYO_KBN) VALUES ('0001', 'H33E', N'三三単管', '001', 'A2', 1)")
         Using ui As New Ui, frm As FRM_D01_001 = D01Tests.Shown()
             D01Tests.Customer(frm, "T33E")
-            For Each l In {({0D, 10D, 500D}), ({1D, 20D, 120D})}
-                D01Tests.Cell(frm, CInt(l(0)), 2, "cboEditor_Denku", 0)
-                D01Tests.Cell(frm, CInt(l(0)), 4, "txtEditorStr_Cd", "H33E")
-                D01Tests.Cell(frm, CInt(l(0)), 8, "txtEditorNum", l(1))
-                D01Tests.Cell(frm, CInt(l(0)), 18, "txtEditorNum", l(2))
-            Next
+            D01Tests.Lines(frm, New Object() {0, "H33E", 10D, 500D}, New Object() {1, "H33E", 20D, 120D})
             ui.Answer = DialogResult.Yes
             Ui.Click(frm, "btnF5")
             D01Tests.Wait(frm)
@@ -44,15 +39,9 @@ Public Class Issue33SlipTests
 
     <Test>
     Public Sub D31_TwoTypedLinesAreSavedWithTheirAmounts()
-        TestServer.Login("D31")
         Sql("INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_NM1, SIRSK_RM, SIHSK_CD, EIG_TNT_CD, SIME_YMD1, SIYO_KBN) VALUES ('0001', 'S33', N'三三資材', N'三三', 'S33', '0001', 99, 1)",
             "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, TANI_NM, HSIR_TNK_NUKI, SIYO_KBN) VALUES ('0001', 'H33A', N'三三支柱', N'本', 250, 1), ('0001', 'H33B', N'三三床板', N'枚', 120, 1)")
-        Using ui As New Ui, frm As New FRM_D31_001
-            frm.Show()
-            Application.DoEvents()
-            Dim sir = Issue25InputTests.Focused(Of Control)(frm, "txtSirskCd")
-            Issue25InputTests.Type(sir, "S33")
-            Issue25InputTests.Key(sir, Keys.Enter)
+        Using ui As New Ui, frm As FRM_D31_001 = Issue25InputTests.D31("S33")
             Dim spd = Ui.Find(Of FarPoint.Win.Spread.FpSpread)(frm, "spd1")
             Issue25InputTests.TypeInCell(frm, spd, 0, 3, "H33A")
             Issue25InputTests.TypeInCell(frm, spd, 1, 5, "4")
