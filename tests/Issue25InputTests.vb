@@ -187,7 +187,7 @@ Public Class Issue25InputTests
         End Using
     End Sub
     ''' <summary>Clicks the grid's cell and types into the editor that opens over it, ending with Enter.</summary>
-    Private Shared Sub TypeInCell(ByVal frm As Form, ByVal spd As FarPoint.Win.Spread.FpSpread, ByVal row As Integer, ByVal col As Integer, ByVal text As String)
+    Friend Shared Sub TypeInCell(ByVal frm As Form, ByVal spd As FarPoint.Win.Spread.FpSpread, ByVal row As Integer, ByVal col As Integer, ByVal text As String)
         Dim cell As Rectangle = spd.GetCellRectangle(0, 0, row, col)
         Click(spd, cell.Location + New Size(3, 3))
         Dim editor As Control = frm.ActiveControl
@@ -199,15 +199,21 @@ Public Class Issue25InputTests
         Key(editor, Keys.Enter)
     End Sub
 
+    ''' <summary>D31 shown, with the supplier typed and Enter pressed.</summary>
+    Friend Shared Function D31(ByVal sirsk As String) As FRM_D31_001
+        TestServer.Login("D31")
+        Dim frm As New FRM_D31_001
+        frm.Show()
+        Application.DoEvents()
+        Dim sir = Focused(Of Control)(frm, "txtSirskCd")
+        Type(sir, sirsk)
+        Key(sir, Keys.Enter)
+        Return frm
+    End Function
+
     <Test>
     Public Sub D31_ALineTypedIntoTheGridIsSaved()
-        TestServer.Login("D31")
-        Using ui As New Ui, frm As New FRM_D31_001
-            frm.Show()
-            Application.DoEvents()
-            Dim sir = Focused(Of Control)(frm, "txtSirskCd")
-            Type(sir, "S25")
-            Key(sir, Keys.Enter)
+        Using ui As New Ui, frm As FRM_D31_001 = D31("S25")
             Dim spd = Ui.Find(Of FarPoint.Win.Spread.FpSpread)(frm, "spd1")
             TypeInCell(frm, spd, 0, 3, "H25M")
             TypeInCell(frm, spd, 1, 5, "4")
