@@ -9,7 +9,7 @@ Public Class D11FormTests
         Return GetType(FRM_D11_001).GetField("m_Mode", F).GetValue(frm).ToString
     End Function
 
-    Private Shared Sub Key(ByVal ctl As Control, ByVal k As Keys)
+    Friend Shared Sub Key(ByVal ctl As Control, ByVal k As Keys)
         GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, {New KeyEventArgs(k)})
         Application.DoEvents()
     End Sub
@@ -21,7 +21,6 @@ Public Class D11FormTests
             "INSERT INTO M01_KAZEI_BD (KAZEI, SEKOU_YMD, ZEIRIT) SELECT 'D6', '20000101', 10 WHERE NOT EXISTS (SELECT 1 FROM M01_KAZEI_BD WHERE KAZEI = 'D6')",
             "INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, DEN_BNR_CD, SIYO_KBN, KNG_FUGO, SUR_FUGO, TANKA_FUGO) SELECT '0001', '510', N'売上', '5', 1, 1, 1, 1 WHERE NOT EXISTS (SELECT 1 FROM C06_DENKU WHERE DENKU_CD = '510')",
             "INSERT INTO M62_HIN_SYU (KAISYA_CD, HIN_SYU_CD, HIN_SYU_RM, HIN_SYU_BNR, SIYO_KBN) SELECT '0001', 'D6', N'販売', 0, 1 WHERE NOT EXISTS (SELECT 1 FROM M62_HIN_SYU WHERE HIN_SYU_CD = 'D6')",
-            "INSERT INTO M37_HAIHEN (KAISYA_CD, HAIHEN_FL, HAIHEN_CD, HAIHEN_NM, SIYO_KBN) SELECT '0001', 0, '1000', N'配送', 1 WHERE NOT EXISTS (SELECT 1 FROM M37_HAIHEN WHERE HAIHEN_FL = 0 AND HAIHEN_CD = '1000')",
             "INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, SEQSK_CD, SIME_TYPE, TAX_PROC_FL, KAISYU_CD_TUDO, SIYO_KBN, GENKAKE_FL) VALUES ('0001', 'T64', N'十一商事', N'十一', 'T64', 0, 0, '', 1, 1), ('0001', 'T64B', N'十一建設', N'十一B', 'T64B', 0, 0, '', 1, 1), ('0001', 'T64C', N'十一工務店', N'十一C', 'T64C', 2, 1, 'K64', 1, 1)",
             "INSERT INTO M23_KAISYU (KAISYA_CD, KAISYU_CD, KAISYU_NM, LINE_NO, KAISYU_SYU_FL, KAISYU_MON, KAISYU_DAY) VALUES ('0001', 'K64', N'現金', 1, 1, 0, 0)",
             "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_SYU_CD, KAZEI_URICD, URI_TNK1_NUKI, HGEN_TNK_NUKI, SIYO_KBN) VALUES ('0001', 'H64', N'単管', 'D6', 'D6', 500, 300, 1)")
