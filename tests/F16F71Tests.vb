@@ -31,7 +31,7 @@ Public Class F16F71Tests
     End Sub
 
     ''' <summary>Opens F16 on the slip type, searches the given slip dates and returns the form with the grid shown.</summary>
-    Private Shared Function Search(ByVal rad As String, ByVal fr As String, ByVal [to] As String) As BatchDeleteForm
+    Friend Shared Function Search(ByVal rad As String, ByVal fr As String, ByVal [to] As String) As BatchDeleteForm
         Dim frm As New BatchDeleteForm
         frm.Show()
         Application.DoEvents()
@@ -46,7 +46,7 @@ Public Class F16F71Tests
         Return frm
     End Function
 
-    Private Shared Function Rows(ByVal frm As BatchDeleteForm) As List(Of String)
+    Friend Shared Function Rows(ByVal frm As BatchDeleteForm) As List(Of String)
         Dim sh As FarPoint.Win.Spread.SheetView = Ui.Find(Of FarPoint.Win.Spread.FpSpread)(frm, "spd1").ActiveSheet
         Return Enumerable.Range(0, sh.RowCount).Select(Function(r) String.Join("|", Enumerable.Range(1, sh.ColumnCount - 1).Select(Function(c) sh.Cells(r, c).Text))).ToList
     End Function
