@@ -56,7 +56,7 @@ Public Class Issue24Tests
             Ui.Click(frm, "btnF5")
             Ui.Wait(frm)
             Dim no As String = Val("SELECT MAX(MIT_NO) FROM D01_MIT_HD WHERE TOKSK_CD = 'T24'")
-            Assert.That(Val("SELECT GROUP_CONCAT(DENKU_CD || ':' || HIN_CD || ':' || KIN, ' ') FROM D02_MIT_BD WHERE MIT_NO = '" & no & "'"), [Is].EqualTo("C10:H24:600 C10:H24B:100"), String.Join("|", ui.Messages))
+            Assert.That(Val("SELECT GROUP_CONCAT(DENKU_CD || ':' || HIN_CD || ':' || KIN || ':' || HAIT_KBN, ' ') FROM D02_MIT_BD WHERE MIT_NO = '" & no & "'"), [Is].EqualTo("C10:H24:600:2000 C10:H24B:100:2000"), String.Join("|", ui.Messages))
         End Using
     End Sub
 

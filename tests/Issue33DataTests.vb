@@ -39,38 +39,12 @@ Public Class Issue33DataTests
     End Function
 
     <Test>
-    Public Sub D01_TwoTypedLinesTakeTheShippedDeliveryClass()
-        TestServer.Login("D01")
-        Using ui As New Ui, frm As New FRM_D01_001
-            frm.Show() : Application.DoEvents()
-            Ui.Click(frm, "btnF7")
-            Dim cd As Control = Ui.Find(Of Control)(frm, "txtTokskCd")
-            cd.Text = "T33" : CType(cd, GrapeCity.Win.Editors.EditBase).Modified = True
-            Ui.Invoke(frm, "txtTokskCd_KeyDown", cd, New KeyEventArgs(Keys.Enter))
-            D01Tests.Cell(frm, 0, 4, "txtEditorStr_Cd", "H33A") : D01Tests.Cell(frm, 0, 8, "txtEditorNum", 2D) : D01Tests.Cell(frm, 0, 18, "txtEditorNum", 500D)
-            D01Tests.Cell(frm, 1, 4, "txtEditorStr_Cd", "H33B") : D01Tests.Cell(frm, 1, 8, "txtEditorNum", 3D) : D01Tests.Cell(frm, 1, 18, "txtEditorNum", 200D)
-            ui.Answer = DialogResult.Yes
-            Ui.Click(frm, "btnF5")
-            Ui.Wait(frm)
-            Assert.That(Val("SELECT GROUP_CONCAT(B.HIN_CD || ':' || B.HAIT_KBN, ' ') FROM D02_MIT_BD AS B INNER JOIN D01_MIT_HD AS H ON H.KAISYA_CD = B.KAISYA_CD AND H.MDATA_NO = B.MDATA_NO WHERE H.TOKSK_CD = 'T33' AND B.HIN_CD LIKE 'H33%'"),
-                        [Is].EqualTo("H33A:2000 H33B:2000"), String.Join("|", ui.Messages))
-        End Using
-    End Sub
-
-    <Test>
-    Public Sub D11_TwoTypedLinesSaveTheSlipTotalAndLineCountInTheHeader()
+    Public Sub D11_TypedLinesSaveTheSlipTotalAndLineCountInTheHeader()
         Using ui As New Ui
-            Dim no As String = D11Slip(ui, False)
+            Dim no As String = D11Slip(ui, False), struck As String = D11Slip(ui, True)
+            Dim totals As Func(Of String, String) = Function(n) Val("SELECT CAST(TOTAL_KIN AS INT) || ':' || LINE_CNT FROM D11_URI_HD WHERE DATA_NO = " & n)
             Assert.That(Val("SELECT GROUP_CONCAT(HIN_CD || ':' || HAIT_KBN, ' ') FROM D12_URI_BD WHERE HIN_CD LIKE 'H33%' AND DATA_NO = " & no), [Is].EqualTo("H33A:1000 H33B:1000"), String.Join("|", ui.Messages))
-            Assert.That(Val("SELECT CAST(TOTAL_KIN AS INT) || ':' || LINE_CNT FROM D11_URI_HD WHERE DATA_NO = " & no), [Is].EqualTo("1760:2"))
-        End Using
-    End Sub
-
-    <Test>
-    Public Sub D11_AStruckOutLineIsLeftOutOfTheHeaderTotals()
-        Using ui As New Ui
-            Dim no As String = D11Slip(ui, True)
-            Assert.That(Val("SELECT CAST(TOTAL_KIN AS INT) || ':' || LINE_CNT FROM D11_URI_HD WHERE DATA_NO = " & no), [Is].EqualTo("1100:1"), String.Join("|", ui.Messages))
+            Assert.That(totals(no) & " " & totals(struck), [Is].EqualTo("1760:2 1100:1"))
         End Using
     End Sub
 
