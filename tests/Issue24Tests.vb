@@ -14,7 +14,6 @@ Public Class Issue24Tests
             "INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_NM1, SIRSK_RM, SIHSK_CD, EIG_TNT_CD, SIME_YMD1, SIYO_KBN) VALUES ('0001', 'S24P', N'二四資材', N'二四', 'S24P', '0001', 99, 1)",
             "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, TANI_NM, HSIR_TNK_NUKI, SIYO_KBN) VALUES ('0001', 'H24P', N'品一', N'本', 300, 1), ('0001', 'H24Q', N'品二', N'本', 40, 1)",
             "INSERT INTO M50_SOUKO (KAISYA_CD, SOUKO_CD, SOUKO_NM, SOUKO_RM) VALUES ('0001', 'S24', N'二四倉庫', N'二四')",
-            "INSERT INTO M37_HAIHEN (KAISYA_CD, HAIHEN_FL, HAIHEN_CD, HAIHEN_NM, SIYO_KBN) SELECT '0001', 0, '2400', N'配送', 1 WHERE NOT EXISTS (SELECT 1 FROM M37_HAIHEN WHERE KAISYA_CD = '0001' AND HAIHEN_FL = 0)",
             "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, ZAIKO_YOUHI, TANPIN_FL, SIYO_KBN) VALUES ('0001', 'Z24', N'二四資材', N'二四', 1, 0, 1)")
     End Sub
 
@@ -52,7 +51,7 @@ Public Class Issue24Tests
             Ui.Click(frm, "btnF5")
             Ui.Wait(frm)
             Dim no As String = Val("SELECT MAX(MIT_NO) FROM D01_MIT_HD WHERE TOKSK_CD = 'T24'")
-            Assert.That(Val("SELECT GROUP_CONCAT(DENKU_CD || ':' || HIN_CD || ':' || KIN, ' ') FROM D02_MIT_BD WHERE MIT_NO = '" & no & "'"), [Is].EqualTo("C10:H24:600 C10:H24B:100"), String.Join("|", ui.Messages))
+            Assert.That(Val("SELECT GROUP_CONCAT(DENKU_CD || ':' || HIN_CD || ':' || KIN || ':' || HAIT_KBN, ' ') FROM D02_MIT_BD WHERE MIT_NO = '" & no & "'"), [Is].EqualTo("C10:H24:600:2000 C10:H24B:100:2000"), String.Join("|", ui.Messages))
         End Using
     End Sub
 
