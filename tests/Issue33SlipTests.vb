@@ -40,16 +40,16 @@ Public Class Issue33SlipTests
     <Test>
     Public Sub D31_TwoTypedLinesAreSavedWithTheirAmounts()
         Sql("INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_NM1, SIRSK_RM, SIHSK_CD, EIG_TNT_CD, SIME_YMD1, SIYO_KBN) VALUES ('0001', 'S33', N'三三資材', N'三三', 'S33', '0001', 99, 1)",
-            "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, TANI_NM, HSIR_TNK_NUKI, SIYO_KBN) VALUES ('0001', 'H33A', N'三三支柱', N'本', 250, 1), ('0001', 'H33B', N'三三床板', N'枚', 120, 1)")
+            "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, TANI_NM, HSIR_TNK_NUKI, SIYO_KBN) VALUES ('0001', 'H33C', N'三三支柱', N'本', 250, 1), ('0001', 'H33D', N'三三床板', N'枚', 120, 1)")
         Using ui As New Ui, frm As FRM_D31_001 = Issue25InputTests.D31("S33")
             Dim spd = Ui.Find(Of FarPoint.Win.Spread.FpSpread)(frm, "spd1")
-            Issue25InputTests.TypeInCell(frm, spd, 0, 3, "H33A")
+            Issue25InputTests.TypeInCell(frm, spd, 0, 3, "H33C")
             Issue25InputTests.TypeInCell(frm, spd, 1, 5, "4")
-            Issue25InputTests.TypeInCell(frm, spd, 2, 3, "H33B")
+            Issue25InputTests.TypeInCell(frm, spd, 2, 3, "H33D")
             Issue25InputTests.TypeInCell(frm, spd, 3, 5, "3")
             Ui.Click(frm, "btnF5")
             Assert.That(Val("SELECT GROUP_CONCAT(B.HIN_CD || ':' || B.SUR || '/' || B.KIN, ' ') FROM D31_SIR_HD AS H INNER JOIN D32_SIR_BD AS B ON B.DATA_NO = H.DATA_NO WHERE H.SIRSK_CD = 'S33'"),
-                        [Is].EqualTo("H33A:4/1000 H33B:3/360"), String.Join("|", ui.Messages))
+                        [Is].EqualTo("H33C:4/1000 H33D:3/360"), String.Join("|", ui.Messages))
         End Using
     End Sub
 

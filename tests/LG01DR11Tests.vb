@@ -74,6 +74,7 @@ Public Class LG01DR11Tests
     Public Sub LG01_DoubleClickOnAnOrderStartsOrderEntry()
         Using ui As New Ui, frm As ProductSchedule = Ui.Shown(Of ProductSchedule)("LG01")
             Searched(frm)
+            gcnnMain.RunSql("DELETE FROM C14_ACTIVE_PG WHERE PG_ID = 'D06'") ' order entry windows other tests left registered
             frm.GetType.GetMethod("spdMain_CellDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm,
                 {Ui.Find(Of FarPoint.Win.Spread.FpSpread)(frm, "spdMain"), New FarPoint.Win.Spread.CellClickEventArgs(1, 1, 0, 0, MouseButtons.Left, False)})
             Assert.That(String.Join(";", ui.Messages), Does.Contain("Cannot find the specified file"))
