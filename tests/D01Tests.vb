@@ -24,7 +24,7 @@ Public Class D01Tests
             "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_SYU_CD, KAZEI_URICD, SIYO_KBN) VALUES ('0001', 'H1D', N'単管', 'D1', 'D1', 1)")
     End Sub
 
-    Private Shared Function Shown() As FRM_D01_001
+    Friend Shared Function Shown() As FRM_D01_001
         TestServer.Login("D01")
         Dim frm As New FRM_D01_001
         frm.Show()
@@ -32,7 +32,7 @@ Public Class D01Tests
         Return frm
     End Function
 
-    Private Shared Sub Key(ByVal frm As Form, ByVal box As String, ByVal k As Keys)
+    Friend Shared Sub Key(ByVal frm As Form, ByVal box As String, ByVal k As Keys)
         frm.GetType.GetMethod(box & "_KeyDown", NP).Invoke(frm, {Ui.Find(Of Control)(frm, box), New KeyEventArgs(k)})
         Application.DoEvents()
     End Sub

@@ -4,7 +4,7 @@ Imports NUnit.Framework
 <TestFixture>
 Public Class M32Tests
     ''' <summary>The form opened on one customer (or empty for a new one).</summary>
-    Private Shared Function Shown(ByVal cd As String) As FRM_M32_001
+    Friend Shared Function Shown(ByVal cd As String) As FRM_M32_001
         TestServer.Login("M32")
         Dim frm As New FRM_M32_001
         frm.Show()

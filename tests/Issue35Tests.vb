@@ -1,0 +1,52 @@
+Imports NUnit.Framework
+
+''' <summary>The Windows API calls that the programs declare, through the native stand-ins in stubs/WinApi.</summary>
+<TestFixture>
+Public Class Issue35Tests
+    ''' <summary>Pumps messages until the form is enabled again or a minute has passed (a program's exe starts slowly).</summary>
+    Private Shared Sub WaitEnabled(ByVal frm As Form)
+        Dim limit As Date = Now.AddSeconds(60)
+        Do
+            Application.DoEvents()
+            Threading.Thread.Sleep(100)
+        Loop Until frm.Enabled OrElse Now > limit
+    End Sub
+
+    Private Shared Sub Kill(ByVal pgId As String)
+        For Each p As Process In Process.GetProcessesByName("FkHb_" & pgId)
+            p.Kill()
+        Next
+        gcnnMain.RunSql("DELETE FROM C14_ACTIVE_PG WHERE PG_ID = '" & pgId & "'")
+    End Sub
+
+    <Test>
+    Public Sub D01_F3OnANewCustomerStartsM32AndTakesTheCustomerBackOnceItIsRegistered()
+        Try
+            Using ui As New Ui, frm As FRM_D01_001 = D01Tests.Shown()
+                Ui.Click(frm, "btnF7")
+                Ui.Find(Of Control)(frm, "txtTokskCd").Text = "N35"
+                D01Tests.Key(frm, "txtTokskCd", Keys.F3)
+                WaitEnabled(frm) ' its worker waits (Sleep) until FkHb_M32.exe has shown its window
+                Assert.That(Val("SELECT COUNT(*) FROM C14_ACTIVE_PG WHERE PG_ID = 'M32' AND HWND <> 0"), [Is].EqualTo("1"), String.Join("|", ui.Messages))
+                Using m32 As FRM_M32_001 = M32Tests.Shown("")
+                    Ui.Find(Of Control)(m32, "txtCd").Text = "N35"
+                    Ui.Find(Of Control)(m32, "txtNm1").Text = "三五商事"
+                    Ui.Find(Of Control)(m32, "txtRm").Text = "三五"
+                    Ui.Find(Of Control)(m32, "txtEigTntCd").Text = "0001"
+                    ui.Answer = DialogResult.Yes
+                    Ui.Click(m32, "btnF5")
+                    Ui.Wait(m32)
+                End Using
+                Kill("M32")
+                TestServer.Login("D01")
+                CType(Ui.Find(Of Control)(frm, "txtTokskCd"), GrapeCity.Win.Editors.EditBase).Modified = True ' after M32 is closed, Enter on the code
+                D01Tests.Key(frm, "txtTokskCd", Keys.Enter)
+                Assert.That(Ui.Find(Of Control)(frm, "txtTokskNm1").Text, [Is].EqualTo("三五商事"))
+                Assert.That(ui.Messages, [Is].Empty)
+            End Using
+        Finally
+            Kill("M32")
+            TestServer.Login()
+        End Try
+    End Sub
+End Class
