@@ -57,7 +57,7 @@ Public Class Issue27Tests
     End Sub
 
     ''' <summary>Clicks 詳細設定; once the settings dialog shows, lets change alter it and presses OK.</summary>
-    Private Shared Sub Settings(ByVal frm As Form, ByVal dialog As String, ByVal change As Action(Of Form))
+    Friend Shared Sub Settings(ByVal frm As Form, ByVal dialog As String, ByVal change As Action(Of Form))
         Using t As New Timer With {.Interval = 100, .Enabled = True}
             AddHandler t.Tick, Sub()
                                    For Each d As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Name = dialog AndAlso f.Visible).ToList()
@@ -71,7 +71,7 @@ Public Class Issue27Tests
     End Sub
 
     ''' <summary>A field of the conditions m_Joken in the program's main module.</summary>
-    Private Shared Function Joken(ByVal frm As Form, ByVal mdl As String, ByVal field As String) As Object
+    Friend Shared Function Joken(ByVal frm As Form, ByVal mdl As String, ByVal field As String) As Object
         Dim j As Object = frm.GetType.Assembly.GetType("MiteRio." & mdl).GetField("m_Joken").GetValue(Nothing)
         Return j.GetType.GetField(field).GetValue(j)
     End Function

@@ -49,4 +49,33 @@ Public Class Issue35Tests
             TestServer.Login()
         End Try
     End Sub
+
+    <Test>
+    Public Sub LZ11_KeepsItsWindowSizeAndDetailSettingsAcrossARestart()
+        Dim ini As String = IO.Path.Combine(gstrExeDirNm, "FkHb_LZ11.ini")
+        Try
+            TestServer.Login("LZ11")
+            Using ui As New Ui, frm As New FRM_LZ11_001
+                frm.Show()
+                Application.DoEvents()
+                frm.Size = New Size(1000, 700)
+                Issue27Tests.Settings(frm, "FRM_LZ11_002", Sub(d)
+                                                               Ui.Find(Of CheckBox)(d, "chkJogai_Hassei0").Checked = True
+                                                               Ui.Find(Of CheckBox)(d, "chkSoukoKbn_Azukari").Checked = False
+                                                           End Sub)
+                frm.Close()
+            End Using
+            Using ui As New Ui, frm As New FRM_LZ11_001
+                frm.Show()
+                Application.DoEvents()
+                Assert.That(frm.Size, [Is].EqualTo(New Size(1000, 700)))
+                Assert.That(Issue27Tests.Joken(frm, "MDL_LZ11_Main", "Jogai_Hassei0"), [Is].True)
+                Assert.That(Issue27Tests.Joken(frm, "MDL_LZ11_Main", "SoukoKbn_Azukari"), [Is].False)
+            End Using
+            Assert.That(IO.File.ReadAllText(ini), Does.Contain("Jogai_Hassei0=1").And.Contains("GamenWidth=1000"))
+        Finally
+            IO.File.Delete(ini)
+            TestServer.Login()
+        End Try
+    End Sub
 End Class

@@ -24,14 +24,16 @@ Public Module Com05
 #Region "windowファイル"
 
     'ini読み込み
+    ' Strings the API only reads go as plain LPStr: under Mono a ByVal String of a Declare is copied back after the
+    ' call, and that copy fails on multibyte text (the default "??不明??").
     Declare Function GetPrivateProfileString Lib "KERNEL32.DLL" _
                                               Alias "GetPrivateProfileStringA" _
-                                            (ByVal lpAppName As String, _
-                                             ByVal lpKeyName As String, _
-                                             ByVal lpDefault As String, _
+                                            (<Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpAppName As String, _
+                                             <Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpKeyName As String, _
+                                             <Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpDefault As String, _
                                              ByVal lpReturnedString As String, _
                                              ByVal nSize As Integer, _
-                                             ByVal lpFileName As String) As Integer
+                                             <Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpFileName As String) As Integer
 
     ''' <summary>
     ''' Returns 0 with PO_Value set, 15 when the API returns no characters, -50 when the default
@@ -101,10 +103,10 @@ Public Module Com05
     Public Declare Function WritePrivateProfileString _
             Lib "KERNEL32.DLL" _
             Alias "WritePrivateProfileStringA" _
-    (ByVal lpAppName As String, _
-     ByVal lpKeyName As String, _
-     ByVal lpString As String, _
-     ByVal lpFileName As String) As Integer
+    (<Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpAppName As String, _
+     <Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpKeyName As String, _
+     <Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpString As String, _
+     <Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpFileName As String) As Integer
 
     '**********************************************************************************
     '   プロシージャ名  ：Com05_IniSet
