@@ -2,7 +2,7 @@ Imports NUnit.Framework
 
 <TestFixture>
 Public Class Issue04Tests
-    Private Shared Function Launcher(ByVal frm As Control, ByVal pgId As String) As Control
+    Friend Shared Function Launcher(ByVal frm As Control, ByVal pgId As String) As Control
         Return AllControls(frm).First(Function(c) TypeOf c Is ButtonBase AndAlso CStr(c.Tag) = pgId)
     End Function
 

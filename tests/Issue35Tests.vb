@@ -3,6 +3,26 @@ Imports NUnit.Framework
 ''' <summary>The Windows API calls that the programs declare, through the native stand-ins in stubs/WinApi.</summary>
 <TestFixture>
 Public Class Issue35Tests
+    Private Declare Function XOpenDisplay Lib "libX11" (ByVal name As IntPtr) As IntPtr
+    Private Declare Function XDefaultRootWindow Lib "libX11" (ByVal d As IntPtr) As IntPtr
+    Private Declare Function XQueryTree Lib "libX11" (ByVal d As IntPtr, ByVal w As IntPtr, ByRef root As IntPtr, ByRef parent As IntPtr, ByRef kids As IntPtr, ByRef n As Integer) As Integer
+    Private Declare Function XGetInputFocus Lib "libX11" (ByVal d As IntPtr, ByRef w As IntPtr, ByRef revert As Integer) As Integer
+    Private Declare Function XFree Lib "libX11" (ByVal p As IntPtr) As Integer
+    Private Declare Function XCloseDisplay Lib "libX11" (ByVal d As IntPtr) As Integer
+
+    ''' <summary>The X window that holds the window w, the top one of the root's windows, and the one with the input focus.</summary>
+    Private Shared Function Windows(ByVal w As IntPtr) As IntPtr()
+        Dim d As IntPtr = XOpenDisplay(IntPtr.Zero), root, parent, kids, focus As IntPtr, n, revert As Integer
+        XQueryTree(d, w, root, parent, kids, n)
+        XFree(kids)
+        XQueryTree(d, XDefaultRootWindow(d), root, IntPtr.Zero, kids, n)
+        Dim front As IntPtr = Runtime.InteropServices.Marshal.ReadIntPtr(kids, (n - 1) * IntPtr.Size)
+        XFree(kids)
+        XGetInputFocus(d, focus, revert)
+        XCloseDisplay(d)
+        Return {parent, front, focus}
+    End Function
+
     ''' <summary>Pumps messages until the form is enabled again or a minute has passed (a program's exe starts slowly).</summary>
     Private Shared Sub WaitEnabled(ByVal frm As Form)
         Dim limit As Date = Now.AddSeconds(60)
@@ -16,7 +36,7 @@ Public Class Issue35Tests
         For Each p As Process In Process.GetProcessesByName("FkHb_" & pgId)
             p.Kill()
         Next
-        gcnnMain.RunSql("DELETE FROM C14_ACTIVE_PG WHERE PG_ID = '" & pgId & "'")
+        gcnnMain.RunSqlPrm("DELETE FROM C14_ACTIVE_PG WHERE PG_ID = @PG_ID", 0, "@PG_ID", pgId)
     End Sub
 
     <Test>
@@ -76,6 +96,30 @@ Public Class Issue35Tests
         Finally
             IO.File.Delete(ini)
             TestServer.Login()
+        End Try
+    End Sub
+
+    <Test>
+    Public Sub Menu_ButtonOfAProgramAlreadyShownBringsItsWindowToTheFront()
+        Try
+            Using ui As New Ui, frm As New frmSysMenu
+                frm.Show()
+                Application.DoEvents()
+                Ui.Click(Issue04Tests.Launcher(frm, "LU43"))
+                WaitEnabled(frm) ' the menu's worker waits until FkHb_LU43.exe has shown its window
+                Dim hwnd As New IntPtr(CLng(Val("SELECT HWND FROM C14_ACTIVE_PG WHERE PG_ID = 'LU43' AND HWND <> 0")))
+                frm.BringToFront()
+                Application.DoEvents()
+                Dim w As IntPtr() = Windows(hwnd)
+                Assert.That(w(1), [Is].Not.EqualTo(w(0)), "the menu is in front")
+                Ui.Click(Issue04Tests.Launcher(frm, "LU43"))
+                WaitEnabled(frm)
+                w = Windows(hwnd)
+                Assert.That({w(1), w(2)}, [Is].EqualTo({w(0), w(0)}), String.Join("|", ui.Messages))
+                Assert.That(ui.Messages, [Is].Empty)
+            End Using
+        Finally
+            Kill("LU43")
         End Try
     End Sub
 End Class
