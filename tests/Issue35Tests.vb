@@ -23,15 +23,6 @@ Public Class Issue35Tests
         Return {parent, front, focus}
     End Function
 
-    ''' <summary>Pumps messages until the form is enabled again or a minute has passed (a program's exe starts slowly).</summary>
-    Private Shared Sub WaitEnabled(ByVal frm As Form)
-        Dim limit As Date = Now.AddSeconds(60)
-        Do
-            Application.DoEvents()
-            Threading.Thread.Sleep(100)
-        Loop Until frm.Enabled OrElse Now > limit
-    End Sub
-
     Private Shared Sub Kill(ByVal pgId As String)
         For Each p As Process In Process.GetProcessesByName("FkHb_" & pgId)
             p.Kill()
@@ -46,17 +37,9 @@ Public Class Issue35Tests
                 Ui.Click(frm, "btnF7")
                 Ui.Find(Of Control)(frm, "txtTokskCd").Text = "N35"
                 D01Tests.Key(frm, "txtTokskCd", Keys.F3)
-                WaitEnabled(frm) ' its worker waits (Sleep) until FkHb_M32.exe has shown its window
+                Ui.Wait(frm, 60) ' its worker waits (Sleep) until FkHb_M32.exe has shown its window
                 Assert.That(Val("SELECT COUNT(*) FROM C14_ACTIVE_PG WHERE PG_ID = 'M32' AND HWND <> 0"), [Is].EqualTo("1"), String.Join("|", ui.Messages))
-                Using m32 As FRM_M32_001 = M32Tests.Shown("")
-                    Ui.Find(Of Control)(m32, "txtCd").Text = "N35"
-                    Ui.Find(Of Control)(m32, "txtNm1").Text = "三五商事"
-                    Ui.Find(Of Control)(m32, "txtRm").Text = "三五"
-                    Ui.Find(Of Control)(m32, "txtEigTntCd").Text = "0001"
-                    ui.Answer = DialogResult.Yes
-                    Ui.Click(m32, "btnF5")
-                    Ui.Wait(m32)
-                End Using
+                M32Tests.Register(ui, "N35", "三五商事", "三五")
                 Kill("M32")
                 TestServer.Login("D01")
                 CType(Ui.Find(Of Control)(frm, "txtTokskCd"), GrapeCity.Win.Editors.EditBase).Modified = True ' after M32 is closed, Enter on the code
@@ -106,14 +89,14 @@ Public Class Issue35Tests
                 frm.Show()
                 Application.DoEvents()
                 Ui.Click(Issue04Tests.Launcher(frm, "LU43"))
-                WaitEnabled(frm) ' the menu's worker waits until FkHb_LU43.exe has shown its window
+                Ui.Wait(frm, 60) ' the menu's worker waits until FkHb_LU43.exe has shown its window
                 Dim hwnd As New IntPtr(CLng(Val("SELECT HWND FROM C14_ACTIVE_PG WHERE PG_ID = 'LU43' AND HWND <> 0")))
                 frm.BringToFront()
                 Application.DoEvents()
                 Dim w As IntPtr() = Windows(hwnd)
                 Assert.That(w(1), [Is].Not.EqualTo(w(0)), "the menu is in front")
                 Ui.Click(Issue04Tests.Launcher(frm, "LU43"))
-                WaitEnabled(frm)
+                Ui.Wait(frm, 60)
                 w = Windows(hwnd)
                 Assert.That({w(1), w(2)}, [Is].EqualTo({w(0), w(0)}), String.Join("|", ui.Messages))
                 Assert.That(ui.Messages, [Is].Empty)

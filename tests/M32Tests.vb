@@ -4,7 +4,7 @@ Imports NUnit.Framework
 <TestFixture>
 Public Class M32Tests
     ''' <summary>The form opened on one customer (or empty for a new one).</summary>
-    Friend Shared Function Shown(ByVal cd As String) As FRM_M32_001
+    Private Shared Function Shown(ByVal cd As String) As FRM_M32_001
         TestServer.Login("M32")
         Dim frm As New FRM_M32_001
         frm.Show()
@@ -34,16 +34,23 @@ Public Class M32Tests
         End Using
     End Sub
 
-    <Test>
-    Public Sub F5RegistersANewCustomer()
-        Using ui As New Ui, frm As FRM_M32_001 = Shown("")
-            Ui.Find(Of Control)(frm, "txtCd").Text = "N32"
-            Ui.Find(Of Control)(frm, "txtNm1").Text = "新規商事"
-            Ui.Find(Of Control)(frm, "txtRm").Text = "新規"
+    ''' <summary>Registers a new customer with F5, as a user does on the empty form.</summary>
+    Friend Shared Sub Register(ByVal ui As Ui, ByVal cd As String, ByVal nm As String, ByVal rm As String)
+        Using frm As FRM_M32_001 = Shown("")
+            Ui.Find(Of Control)(frm, "txtCd").Text = cd
+            Ui.Find(Of Control)(frm, "txtNm1").Text = nm
+            Ui.Find(Of Control)(frm, "txtRm").Text = rm
             Ui.Find(Of Control)(frm, "txtEigTntCd").Text = "0001"
             ui.Answer = DialogResult.Yes
             Ui.Click(frm, "btnF5")
             Ui.Wait(frm)
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub F5RegistersANewCustomer()
+        Using ui As New Ui
+            Register(ui, "N32", "新規商事", "新規")
             Assert.That(Val("SELECT TOKSK_NM1 FROM M32_TOKSK WHERE TOKSK_CD = 'N32'"), [Is].EqualTo("新規商事"), String.Join("|", ui.Messages))
         End Using
     End Sub

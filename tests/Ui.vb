@@ -54,8 +54,8 @@ Public Class Ui
     End Function
 
     ''' <summary>Pumps messages until the form is enabled again (its worker is done).</summary>
-    Public Shared Sub Wait(ByVal frm As Form)
-        Dim t As Date = Now.AddSeconds(20)
+    Public Shared Sub Wait(ByVal frm As Form, Optional ByVal seconds As Integer = 20)
+        Dim t As Date = Now.AddSeconds(seconds)
         Do
             Application.DoEvents()
             Threading.Thread.Sleep(20)
