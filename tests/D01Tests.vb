@@ -31,7 +31,7 @@ Public Class D01Tests
         Return frm
     End Function
 
-    Private Shared Sub Key(ByVal frm As Form, ByVal box As String, ByVal k As Keys)
+    Friend Shared Sub Key(ByVal frm As Form, ByVal box As String, ByVal k As Keys)
         frm.GetType.GetMethod(box & "_KeyDown", NP).Invoke(frm, {Ui.Find(Of Control)(frm, box), New KeyEventArgs(k)})
         Application.DoEvents()
     End Sub
