@@ -118,7 +118,7 @@ Partial Public Class FRM_D06_001
         Dim bln_ChgKin As Boolean = False
 
 
-        Dim ZAIKO_FL As String
+        Dim DENKU_CD As String
         Dim HINSYU_BNR As genmHinSyuBnr
 
         Dim SURYO As Decimal
@@ -139,7 +139,7 @@ Partial Public Class FRM_D06_001
             With m_SpdInfo
 
                 '相手先コード
-                ZAIKO_FL = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_ZAIKO_YOUHI).Dan, .Fld(fldId.Hin_ZAIKO_YOUHI).Retu)
+                DENKU_CD = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
 
                 '品種区分
                 HINSYU_BNR = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu)
@@ -190,7 +190,7 @@ Partial Public Class FRM_D06_001
                 Com06.Com06_CalcNobeNissu(txtStartYmd.Text, DENP_YMD, WKTOUKISU)
 
                 '賃貸原価の計算
-                Call FK22.FK22_AutoCalc_Genka(SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu), HINSYU_BNR, SURYO, GENKA_TANKA, WKKIKAN_NISSU, WKKISYU_DAI, WKTOUKISU, GENKA_KIKAN_MIN, GENKA_KINGAKU, "エラー表示する")
+                Call FK22.FK22_AutoCalc_Genka(DENKU_CD, HINSYU_BNR, SURYO, GENKA_TANKA, WKKIKAN_NISSU, WKKISYU_DAI, WKTOUKISU, GENKA_KIKAN_MIN, GENKA_KINGAKU, "エラー表示する")
 
                 'セルに結果をセット
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, GENKA_KINGAKU, bln_ChgKin)
@@ -204,7 +204,7 @@ Partial Public Class FRM_D06_001
                 End If
 
                 '売上金額の計算
-                Call FK22.FK22_AutoCalc_Kin_Jyu(SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu),
+                Call FK22.FK22_AutoCalc_Kin_Jyu(DENKU_CD,
                                                    HINSYU_BNR,
                                                    SURYO,
                                                    WKTANKA,
@@ -272,7 +272,7 @@ Partial Public Class FRM_D06_001
         Dim WK_Emsg As String = ""
         Dim bln_ChgKin As Boolean = False
 
-        Dim ZAIKO_FL As String
+        Dim DENKU_CD As String
         Dim HINSYU_BNR As genmHinSyuBnr
         Dim SURYO As Decimal
         Dim DENP_YMD As String
@@ -291,7 +291,7 @@ Partial Public Class FRM_D06_001
             With m_SpdInfo
 
                 '相手先コード
-                ZAIKO_FL = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_ZAIKO_YOUHI).Dan, .Fld(fldId.Hin_ZAIKO_YOUHI).Retu)
+                DENKU_CD = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
 
                 '品種区分
                 HINSYU_BNR = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu)
@@ -320,7 +320,7 @@ Partial Public Class FRM_D06_001
                 Call Com06.Com06_CalcNobeNissu(txtStartYmd.Text, DENP_YMD, WKTOUKISU)
 
                 '賃貸原価の計算
-                Call FK22.FK22_AutoCalc_Genka(SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu), HINSYU_BNR, SURYO, GENKA_TANKA, WKKIKAN_NISSU, WKKISYU_DAI, WKTOUKISU, GENKA_KIKAN_MIN, WKKINGAKU, "エラー表示する")
+                Call FK22.FK22_AutoCalc_Genka(DENKU_CD, HINSYU_BNR, SURYO, GENKA_TANKA, WKKIKAN_NISSU, WKKISYU_DAI, WKTOUKISU, GENKA_KIKAN_MIN, WKKINGAKU, "エラー表示する")
 
                 'セルに結果をセット
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, WKKINGAKU, bln_ChgKin)
@@ -365,7 +365,7 @@ Partial Public Class FRM_D06_001
         Dim WK_Emsg As String = ""
         Dim bln_ChgKin As Boolean = False
 
-        Dim ZAIKO_FL As String
+        Dim DENKU_CD As String
         Dim HINSYU_BNR As genmHinSyuBnr
         Dim SURYO As Decimal
         Dim DENP_YMD As String
@@ -384,7 +384,7 @@ Partial Public Class FRM_D06_001
             With m_SpdInfo
 
                 '相手先コード
-                ZAIKO_FL = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_ZAIKO_YOUHI).Dan, .Fld(fldId.Hin_ZAIKO_YOUHI).Retu)
+                DENKU_CD = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
 
                 '品種区分
                 HINSYU_BNR = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu)
@@ -413,7 +413,7 @@ Partial Public Class FRM_D06_001
                 Call Com06.Com06_CalcNobeNissu(txtStartYmd.Text, DENP_YMD, WKTOUKISU)
 
                 '売上金額の計算
-                Call FK22.FK22_AutoCalc_Kin_Jyu(SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu), HINSYU_BNR, SURYO,
+                Call FK22.FK22_AutoCalc_Kin_Jyu(DENKU_CD, HINSYU_BNR, SURYO,
                                            TANKA, WKKIKAN_NISSU, WKKISYU_DAI, WKTOUKISU, GENKA_KIKAN_MIN, g_Toksk.KNG_HSU_FL, WKKINGAKU, "エラー表示する")
 
                 'セルに結果をセット
@@ -583,7 +583,7 @@ Partial Public Class FRM_D06_001
             With m_SpdInfo
 
                 '賃料_相手先コード
-                Dim ZAIKO_FL As String = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_ZAIKO_YOUHI).Dan, .Fld(fldId.Hin_ZAIKO_YOUHI).Retu)
+                Dim DENKU_CD As String = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
 
 
                 '賃料_品種区分
@@ -600,7 +600,7 @@ Partial Public Class FRM_D06_001
                 ' This passes genmKngHsuFl.KngHsuFlNoFl, whereas SpdInput_On_KihonTanka passes
                 ' g_Toksk.KNG_HSU_FL for the basic sales amount. A change to one does not carry
                 ' over to the other.
-                Call FK22.FK22_AutoCalc_KihonKin(SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu), HINSYU_BNR,
+                Call FK22.FK22_AutoCalc_KihonKin(DENKU_CD, HINSYU_BNR,
                                          SURYO, KIH_GENKA_TANKA, genmKngHsuFl.KngHsuFlNoFl, KIHON_GENKA_KIN, "エラー表示する")
 
                 'セルに結果をセット
@@ -645,7 +645,7 @@ Partial Public Class FRM_D06_001
         Dim WK_Emsg As String = ""
         Dim bln_ChgKin As Boolean = False
 
-        Dim ZAIKO_FL As String
+        Dim DENKU_CD As String
         Dim HINSYU_BNR As genmHinSyuBnr
         Dim SURYO As Decimal
         Dim KIH_TANKA As Decimal
@@ -656,7 +656,7 @@ Partial Public Class FRM_D06_001
             With m_SpdInfo
 
                 '相手先コード
-                ZAIKO_FL = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_ZAIKO_YOUHI).Dan, .Fld(fldId.Hin_ZAIKO_YOUHI).Retu)
+                DENKU_CD = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
 
                 '品種区分
                 HINSYU_BNR = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu)
@@ -668,7 +668,7 @@ Partial Public Class FRM_D06_001
                 KIH_TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_TANKA).Dan, .Fld(fldId.KIHON_TANKA).Retu)
 
                 '基本売上金額の計算
-                Call FK22.FK22_AutoCalc_KihonKin(SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu), HINSYU_BNR,
+                Call FK22.FK22_AutoCalc_KihonKin(DENKU_CD, HINSYU_BNR,
                                          SURYO, KIH_TANKA, g_Toksk.KNG_HSU_FL, KIHON_KIN, "エラー表示する")
 
 
