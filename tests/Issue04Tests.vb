@@ -64,15 +64,9 @@ Public Class Issue04Tests
             Application.DoEvents()
             Ui.Click(Launcher(frm, "LU43"))
             Dim ds As New DataSet
-            Dim limit As Date = Now.AddSeconds(60)
-            Do ' the menu's own worker uses the connection until the program has shown its window
-                Application.DoEvents()
-                Threading.Thread.Sleep(100)
-            Loop Until Now > limit OrElse frm.Enabled
+            Ui.Wait(frm, 60) ' the menu's own worker uses the connection until the program has shown its window
             gcnnMain.ExecuteAdapter("SELECT HWND FROM C14_ACTIVE_PG WHERE KAISYA_CD = '0001' AND PG_ID = 'LU43' AND HWND <> 0", ds)
-            For Each p As Process In Process.GetProcessesByName("FkHb_LU43")
-                p.Kill()
-            Next
+            Issue35Tests.Kill("LU43")
             Assert.That(ds.Tables(0).Rows.Count, [Is].EqualTo(1), "FkHb_LU43.exe did not show its window")
             Assert.That(ui.Messages, [Is].Empty)
         End Using

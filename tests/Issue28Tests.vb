@@ -78,15 +78,9 @@ Public Class Issue28Tests
             Assert.That(frm.Text, Does.EndWith("第二会社　第二担当"))
             Assert.That(Launcher(frm, "D11").Visible, [Is].False, "0005 has no D11 in its program master")
             Ui.Click(Launcher(frm, "LU43"))
-            Dim limit As Date = Now.AddSeconds(60)
-            Do
-                Application.DoEvents()
-                Threading.Thread.Sleep(100)
-            Loop Until Now > limit OrElse frm.Enabled
+            Ui.Wait(frm, 60)
             Dim hwnd As String = Val("SELECT HWND FROM C14_ACTIVE_PG WHERE KAISYA_CD = '0005' AND PG_ID = 'LU43' AND HWND <> 0")
-            For Each p As Process In Process.GetProcessesByName("FkHb_LU43")
-                p.Kill()
-            Next
+            Issue35Tests.Kill("LU43")
             Assert.That(hwnd, [Is].Not.Empty, "FkHb_LU43.exe did not show its window as company 0005")
             Assert.That(ui.Messages, [Is].Empty)
             gcnnMain.RunSql("DELETE FROM C14_ACTIVE_PG")

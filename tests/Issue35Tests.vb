@@ -23,7 +23,8 @@ Public Class Issue35Tests
         Return {parent, front, focus}
     End Function
 
-    Private Shared Sub Kill(ByVal pgId As String)
+    ''' <summary>Ends the program's processes and takes its window out of C14_ACTIVE_PG.</summary>
+    Friend Shared Sub Kill(ByVal pgId As String)
         For Each p As Process In Process.GetProcessesByName("FkHb_" & pgId)
             p.Kill()
         Next
