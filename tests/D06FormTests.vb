@@ -61,7 +61,7 @@ Public Class D06FormTests
     End Sub
 
     ''' <summary>Types a value into the grid cell's editor as the user does, then leaves the cell.</summary>
-    Private Shared Sub Cell(ByVal frm As Form, ByVal row As Integer, ByVal col As Integer, ByVal editor As String, ByVal value As Object)
+    Friend Shared Sub Cell(ByVal frm As Form, ByVal row As Integer, ByVal col As Integer, ByVal editor As String, ByVal value As Object)
         [Call](frm, "ShowEditor", row, col, False, False)
         Dim ed As Object = Ui.Find(Of Control)(frm, editor)
         CallByName(ed, If(TypeOf value Is String, "Text", "Value"), CallType.Let, value)
@@ -81,7 +81,7 @@ Public Class D06FormTests
     End Sub
 
     ''' <summary>Once the dialog formName shows, does what the user does in it and presses its OK.</summary>
-    Private Shared Sub OnDialog(ByVal formName As String, ByVal act As Action(Of Form))
+    Friend Shared Sub OnDialog(ByVal formName As String, ByVal act As Action(Of Form))
         Dim tm As New Timer With {.Interval = 50}
         AddHandler tm.Tick, Sub()
                                 Dim f As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Name = formName AndAlso x.Visible)
@@ -94,7 +94,7 @@ Public Class D06FormTests
     End Sub
 
     ''' <summary>F8 (or F9) and the order's number, as the user opens an order.</summary>
-    Private Shared Sub Open(ByVal frm As Form, ByVal fkey As String, ByVal jdataNo As String)
+    Friend Shared Sub Open(ByVal frm As Form, ByVal fkey As String, ByVal jdataNo As String)
         Ui.Click(frm, fkey)
         Dim no As Control = Ui.Find(Of Control)(frm, "txtJyuNo")
         no.Text = Val("SELECT '[' || JYU_NO || ']' FROM D06_JYU_HD WHERE JDATA_NO = " & jdataNo).Trim("["c, "]"c) : CallByName(no, "Modified", CallType.Let, True)

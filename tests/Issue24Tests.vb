@@ -57,28 +57,12 @@ Public Class Issue24Tests
 
     <Test>
     Public Sub D06_SavesAnOrderOfTwoLines()
-        TestServer.Login("D06")
-        Dim asm As Reflection.Assembly = Reflection.Assembly.LoadFrom(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "FkHb_D06.exe"))
-        Using ui As New Ui With {.Answer = DialogResult.Yes}, frm As Form = CType(Activator.CreateInstance(asm.GetType("MiteRio.FRM_D06_001")), Form)
-            frm.Show() : Application.DoEvents()
-            Ui.Click(frm, "btnF7")
-            Dim cd As Control = Ui.Find(Of Control)(frm, "txtTokskCd")
-            cd.Text = "T24" : CallByName(cd, "Modified", CallType.Let, True)
-            Ui.Invoke(frm, "txtTokskCd_KeyDown", cd, New KeyEventArgs(Keys.Enter))
-            For Each ln As Object() In {New Object() {0, "H24", 3D, 100D}, New Object() {2, "H24B", 2D, 50D}}
-                For Each c As Object() In {New Object() {CInt(ln(0)), 2, "txtEditorStr_Cd", ln(1)}, New Object() {CInt(ln(0)) + 1, 4, "txtEditorNum", ln(2)}, New Object() {CInt(ln(0)) + 1, 10, "txtEditorNum", ln(3)}}
-                    Ui.Invoke(frm, "ShowEditor", c(0), c(1), False, False) : Application.DoEvents()
-                    Dim ed As Control = Ui.Find(Of Control)(frm, CStr(c(2)))
-                    CallByName(ed, If(TypeOf c(3) Is String, "Text", "Value"), CallType.Let, c(3))
-                    CallByName(ed, "Modified", CallType.Let, True)
-                    Ui.Invoke(frm, "CellUpdateFromEditor", New Object() {Nothing}) : Application.DoEvents()
-                Next
-            Next
-            Ui.Click(frm, "btnF5")
-            Dim bgw = CType(frm.GetType.GetField("_bgwKousin", F Or BindingFlags.Public).GetValue(frm), ComponentModel.BackgroundWorker), t As Date = Now
-            Do While bgw.IsBusy AndAlso Now < t.AddSeconds(30)
-                Threading.Thread.Sleep(20) : Application.DoEvents()
-            Loop
+        Using ui As New Ui, frm As Form = D06FormTests.D06(ui)
+            D06FormTests.NewOrder(frm, "T24", "H24", 3D, 100D)
+            D06FormTests.Cell(frm, 2, 2, "txtEditorStr_Cd", "H24B")
+            D06FormTests.Cell(frm, 3, 4, "txtEditorNum", 2D)
+            D06FormTests.Cell(frm, 3, 10, "txtEditorNum", 50D)
+            D06FormTests.Key(frm, "btnF5")
             Dim no As String = Val("SELECT MAX(JDATA_NO) FROM D06_JYU_HD WHERE TOKSK_CD = 'T24'")
             Assert.That(Val("SELECT GROUP_CONCAT(DENKU_CD || ':' || HIN_CD || ':' || SUR, ' ') FROM D07_JYU_BD WHERE HIN_CD <> '' AND JDATA_NO = " & If(no = "", "0", no)), [Is].EqualTo("410:H24:3 410:H24B:2"), String.Join("|", ui.Messages))
         End Using

@@ -3,8 +3,6 @@ Imports NUnit.Framework
 ''' <summary>Billing records of sales (LU10 → LU11/DL18), sites registered from D06's slip, and the window each program stores for the menu.</summary>
 <TestFixture>
 Public Class Issue26RecordsTests
-    Private Shared ReadOnly m_D06 As Reflection.Assembly = Reflection.Assembly.LoadFrom(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "FkHb_D06.exe"))
-    Private Const C_ANY As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance
 
     <OneTimeSetUp>
     Public Sub Data()
@@ -77,37 +75,6 @@ Public Class Issue26RecordsTests
         End Try
     End Sub
 
-    ''' <summary>Presses the key and waits for the background update it starts (bgwKousin).</summary>
-    Private Shared Sub Key(ByVal frm As Form, ByVal btn As String)
-        Ui.Click(frm, btn)
-        Dim bgw = CType(frm.GetType.GetField("_bgwKousin", C_ANY).GetValue(frm), ComponentModel.BackgroundWorker), t As Date = Now
-        Do While bgw.IsBusy AndAlso Now < t.AddSeconds(30)
-            Threading.Thread.Sleep(20) : Application.DoEvents()
-        Loop
-        Application.DoEvents()
-    End Sub
-
-    Private Shared Sub [Call](ByVal frm As Form, ByVal name As String, ParamArray ByVal args() As Object)
-        frm.GetType.GetMethod(name, C_ANY).Invoke(frm, args)
-        Application.DoEvents()
-    End Sub
-
-    ''' <summary>Types the code into the box and presses Enter, as the user does.</summary>
-    Private Shared Sub Enter(ByVal frm As Form, ByVal box As String, ByVal text As String)
-        Dim c As Control = Ui.Find(Of Control)(frm, box)
-        c.Text = text : CallByName(c, "Modified", CallType.Let, True)
-        [Call](frm, box & "_KeyDown", c, New KeyEventArgs(Keys.Enter))
-    End Sub
-
-    ''' <summary>Types a value into the grid cell's editor, then leaves the cell.</summary>
-    Private Shared Sub Cell(ByVal frm As Form, ByVal row As Integer, ByVal col As Integer, ByVal editor As String, ByVal value As Object)
-        [Call](frm, "ShowEditor", row, col, False, False)
-        Dim ed As Object = Ui.Find(Of Control)(frm, editor)
-        CallByName(ed, If(TypeOf value Is String, "Text", "Value"), CallType.Let, value)
-        CallByName(ed, "Modified", CallType.Let, True)
-        [Call](frm, "CellUpdateFromEditor", New Object() {Nothing})
-    End Sub
-
     ''' <summary>The site registered for the customer and the shipments of its latest order, as "GENBA_CD|SIYO_KBN|shipments".</summary>
     Private Shared Function Shipped(ByVal tokskCd As String) As String
         Return Val("SELECT G.GENBA_CD || '|' || G.SIYO_KBN || '|' || (SELECT COUNT(*) FROM D08_SYUKKA AS S WHERE S.JDATA_NO = H.JDATA_NO) FROM D06_JYU_HD AS H INNER JOIN M33_GENBA AS G ON G.TOKSK_CD = H.TOKSK_CD AND G.GENBA_CD = H.GENBA_CD" &
@@ -116,32 +83,17 @@ Public Class Issue26RecordsTests
 
     <Test>
     Public Sub D06_ShipsToASiteRegisteredFromItsSlip_AlsoOnACopyForAnotherCustomer()
-        TestServer.Login("D06")
-        Using ui As New Ui With {.Answer = DialogResult.Yes}, frm As Form = CType(Activator.CreateInstance(m_D06.GetType("MiteRio.FRM_D06_001")), Form)
-            frm.Show()
-            Application.DoEvents()
-            ' F7, customer T26A, a site named but not coded, one line of 3 x H26 at 100, and F5 (registering the site: Yes)
-            Ui.Click(frm, "btnF7")
-            Enter(frm, "txtTokskCd", "T26A")
+        Using ui As New Ui, frm As Form = D06FormTests.D06(ui)
+            ' F7, customer T26A, one line of 3 x H26 at 100, a site named but not coded, and F5 (registering the site: Yes)
+            D06FormTests.NewOrder(frm, "T26A", "H26", 3D, 100D)
             Ui.Find(Of Control)(frm, "txtGenbaNm1").Text = "二六現場"
-            Cell(frm, 0, 2, "txtEditorStr_Cd", "H26")
-            Cell(frm, 1, 4, "txtEditorNum", 3D)
-            Cell(frm, 1, 10, "txtEditorNum", 100D)
-            Key(frm, "btnF5")
+            D06FormTests.Key(frm, "btnF5")
             Assert.That(Shipped("T26A"), [Is].EqualTo("000001|1|1"), String.Join("/", ui.Messages))
             ' 伝票複写 (F8 the order, F10 to T26B): the site's name goes with the copy and is registered for T26B on F5.
-            Ui.Click(frm, "btnF8")
-            Enter(frm, "txtJyuNo", Val("SELECT JYU_NO FROM D06_JYU_HD WHERE JDATA_NO = (SELECT MAX(JDATA_NO) FROM D06_JYU_HD WHERE TOKSK_CD = 'T26A')"))
-            Dim tm As New Timer With {.Interval = 50, .Enabled = True}
-            AddHandler tm.Tick, Sub()
-                                    Dim f As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Name = "FRM_D06_004" AndAlso x.Visible)
-                                    If f Is Nothing Then Return
-                                    tm.Dispose()
-                                    Ui.Find(Of Control)(f, "txtTokskCd_New").Text = "T26B"
-                                    Ui.Click(f, "btnOk")
-                                End Sub
-            Key(frm, "btnF10")
-            Key(frm, "btnF5")
+            D06FormTests.Open(frm, "btnF8", Val("SELECT MAX(JDATA_NO) FROM D06_JYU_HD WHERE TOKSK_CD = 'T26A'"))
+            D06FormTests.OnDialog("FRM_D06_004", Sub(f) Ui.Find(Of Control)(f, "txtTokskCd_New").Text = "T26B")
+            D06FormTests.Key(frm, "btnF10")
+            D06FormTests.Key(frm, "btnF5")
             Assert.That(Shipped("T26B"), [Is].EqualTo("000001|1|1"), String.Join("/", ui.Messages))
         End Using
     End Sub
