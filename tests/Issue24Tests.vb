@@ -11,8 +11,6 @@ Public Class Issue24Tests
         TestServer.Login()
         Sql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, SEQSK_CD, SIYO_KBN, GENKAKE_FL) VALUES ('0001', 'T24', N'二四商事', N'二四', 'T24', 1, 1)",
             "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_SYU_CD, KAZEI_URICD, URI_TNK1_NUKI, SIYO_KBN) VALUES ('0001', 'H24', N'単管', '001', 'A2', 500, 1), ('0001', 'H24B', N'クランプ', '001', 'A2', 120, 1)",
-            "INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_NM1, SIRSK_RM, SIHSK_CD, EIG_TNT_CD, SIME_YMD1, SIYO_KBN) VALUES ('0001', 'S24P', N'二四資材', N'二四', 'S24P', '0001', 99, 1)",
-            "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, TANI_NM, HSIR_TNK_NUKI, SIYO_KBN) VALUES ('0001', 'H24P', N'品一', N'本', 300, 1), ('0001', 'H24Q', N'品二', N'本', 40, 1)",
             "INSERT INTO M50_SOUKO (KAISYA_CD, SOUKO_CD, SOUKO_NM, SOUKO_RM) VALUES ('0001', 'S24', N'二四倉庫', N'二四')",
             "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, ZAIKO_YOUHI, TANPIN_FL, SIYO_KBN) VALUES ('0001', 'Z24', N'二四資材', N'二四', 1, 0, 1)")
     End Sub
@@ -66,30 +64,6 @@ Public Class Issue24Tests
             Dim no As String = Val("SELECT MAX(JDATA_NO) FROM D06_JYU_HD WHERE TOKSK_CD = 'T24'")
             Assert.That(Val("SELECT GROUP_CONCAT(DENKU_CD || ':' || HIN_CD || ':' || SUR, ' ') FROM D07_JYU_BD WHERE HIN_CD <> '' AND JDATA_NO = " & If(no = "", "0", no)), [Is].EqualTo("410:H24:3 410:H24B:2"), String.Join("|", ui.Messages))
         End Using
-    End Sub
-
-    <Test>
-    Public Sub D31_SavesAPurchaseOfTwoLines()
-        TestServer.Login("D31")
-        Using ui As New Ui, frm As New FRM_D31_001
-            frm.Show() : Application.DoEvents()
-            Dim c As Control = Ui.Find(Of Control)(frm, "txtSirskCd")
-            c.Text = "S24P"
-            GetType(Control).GetMethod("OnKeyDown", F).Invoke(c, {New KeyEventArgs(Keys.Enter)})
-            Application.DoEvents()
-            Dim sh As FarPoint.Win.Spread.SheetView = Ui.Find(Of FarPoint.Win.Spread.FpSpread)(frm, "spd1").ActiveSheet
-            For Each ln As Object() In {New Object() {0, "H24P", 1D, 300D, 300D}, New Object() {2, "H24Q", 2D, 40D, 80D}}
-                Dim r As Integer = CInt(ln(0))
-                Ui.Invoke(frm, "ShowEditor", r, 3, False, False)
-                Dim ed As Control = CType(frm.GetType.GetField("m_curEditor", F).GetValue(frm), Control)
-                ed.Text = CStr(ln(1))
-                Ui.Invoke(frm, "CellUpdateFromEditor", New Object() {Nothing})
-                sh.Cells(r + 1, 5).Value = ln(2) : sh.Cells(r + 1, 11).Value = ln(3) : sh.Cells(r + 1, 12).Value = ln(4)
-            Next
-            Ui.Click(frm, "btnF5")
-        End Using
-        Assert.That(Val("SELECT GROUP_CONCAT(B.DENKU_CD || ':' || B.HIN_CD || ':' || CAST(B.KIN AS INT), ' ') FROM D31_SIR_HD AS H INNER JOIN D32_SIR_BD AS B ON B.KAISYA_CD = H.KAISYA_CD AND B.DATA_NO = H.DATA_NO WHERE H.SIRSK_CD = 'S24P'"),
-                    [Is].EqualTo("110:H24P:300 110:H24Q:80"))
     End Sub
 
     Private Shared Sub D11Enter(ByVal frm As FRM_D11_001, ByVal box As String, ByVal text As String)

@@ -60,9 +60,6 @@ Public Class Issue25InputTests
             "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, NOUHIN_PRIN_FL) VALUES ('0001', 'H25P', N'支柱', 1)",
             "INSERT INTO MR32_TOKSK_LOG (KAISYA_CD, TOKSK_CD, TOKSK_NM1, LOG_FL, CNTER, NEW_CNTER, INPMAN, MNT_YMD) VALUES ('0001', 'T25', N'二五', 0, 0, 0, '0001', '2026-12-01 09:00:00')",
             "INSERT INTO MR32_TOKSK_LOG (KAISYA_CD, TOKSK_CD, TOKSK_NM1, LOG_FL, CNTER, NEW_CNTER, INPMAN, MNT_YMD) VALUES ('0001', 'T25', N'二五', 3, 0, 0, '0001', '2026-12-02 09:00:00')",
-            "INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, DEN_BNR_CD, SIYO_KBN, KAIK_FUGO, KNG_FUGO, SUR_FUGO, TANKA_FUGO) SELECT '0001', '110', N'仕入', '1', 1, 1, 1, 1, 1 WHERE NOT EXISTS (SELECT 1 FROM C06_DENKU WHERE DENKU_CD = '110')",
-            "INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_NM1, SIRSK_RM, SIHSK_CD, EIG_TNT_CD, SIME_YMD1, SIYO_KBN) VALUES ('0001', 'S25', N'二五資材', N'二五', 'S25', '0001', 99, 1)",
-            "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, TANI_NM, HSIR_TNK_NUKI, SIYO_KBN) VALUES ('0001', 'H25M', N'二五部材', N'本', 250, 1)",
             "INSERT INTO D53_KENSYU_HD (KAISYA_CD, KENSYU_DATA_NO, KENSYU_NO, TOKSK_CD, TOKSK_NM1, GENBA_CD, KENSYU_YMD, LEASE_END_YMD, HENK_YMD) VALUES ('0001', 2557, 2557, 'T57', N'二五建設', 'G57', '20261201', '20261130', '20261201')",
             "INSERT INTO D54_KENSYU_BD (KAISYA_CD, KENSYU_DATA_NO, KENSYU_MEI_SEQ, HIN_CD, HIN_NM1, SUR) VALUES ('0001', 2557, 1, 'H25A', N'支柱', 4)",
             "INSERT INTO D54_KENSYU_BD (KAISYA_CD, KENSYU_DATA_NO, KENSYU_MEI_SEQ, HIN_CD, HIN_NM1, SUR, MESSON_HIN_CD, MESSON_HIN_NM, MESSON_SUR, MESSON_TANKA) VALUES ('0001', 2557, 2, 'H25B', N'足場', 10, 'H25L', N'足場滅失', 2, 500)")
@@ -211,16 +208,6 @@ Public Class Issue25InputTests
         Return frm
     End Function
 
-    <Test>
-    Public Sub D31_ALineTypedIntoTheGridIsSaved()
-        Using ui As New Ui, frm As FRM_D31_001 = D31("S25")
-            Dim spd = Ui.Find(Of FarPoint.Win.Spread.FpSpread)(frm, "spd1")
-            TypeInCell(frm, spd, 0, 3, "H25M")
-            TypeInCell(frm, spd, 1, 5, "4")
-            Ui.Click(frm, "btnF5")
-            Assert.That(Val("SELECT B.SUR || '/' || B.KIN FROM D31_SIR_HD AS H INNER JOIN D32_SIR_BD AS B ON B.DATA_NO = H.DATA_NO WHERE H.SIRSK_CD = 'S25' AND B.HIN_CD = 'H25M'"), [Is].EqualTo("4/1000"), String.Join("|", ui.Messages))
-        End Using
-    End Sub
     <Test>
     Public Sub D57_BothInspectionLinesComeIntoTheirColumns()
         TestServer.Login("D57")

@@ -48,8 +48,8 @@ Public Class Issue33SlipTests
             Issue25InputTests.TypeInCell(frm, spd, 2, 3, "H33D")
             Issue25InputTests.TypeInCell(frm, spd, 3, 5, "3")
             Ui.Click(frm, "btnF5")
-            Assert.That(Val("SELECT GROUP_CONCAT(B.HIN_CD || ':' || B.SUR || '/' || B.KIN, ' ') FROM D31_SIR_HD AS H INNER JOIN D32_SIR_BD AS B ON B.DATA_NO = H.DATA_NO WHERE H.SIRSK_CD = 'S33'"),
-                        [Is].EqualTo("H33C:4/1000 H33D:3/360"), String.Join("|", ui.Messages))
+            Assert.That(Val("SELECT GROUP_CONCAT(B.DENKU_CD || ':' || B.HIN_CD || ':' || B.SUR || '/' || B.KIN, ' ') FROM D31_SIR_HD AS H INNER JOIN D32_SIR_BD AS B ON B.DATA_NO = H.DATA_NO WHERE H.SIRSK_CD = 'S33'"),
+                        [Is].EqualTo("110:H33C:4/1000 110:H33D:3/360"), String.Join("|", ui.Messages))
         End Using
     End Sub
 
