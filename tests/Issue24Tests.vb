@@ -36,24 +36,6 @@ Public Class Issue24Tests
     End Sub
 
     <Test>
-    Public Sub D01_SavesAnEstimateOfTwoLines()
-        TestServer.Login("D01")
-        Using ui As New Ui, frm As New FRM_D01_001
-            frm.Show() : Application.DoEvents()
-            Ui.Click(frm, "btnF7")
-            Dim cd As Control = Ui.Find(Of Control)(frm, "txtTokskCd")
-            cd.Text = "T24" : CType(cd, GrapeCity.Win.Editors.EditBase).Modified = True
-            Ui.Invoke(frm, "txtTokskCd_KeyDown", cd, New KeyEventArgs(Keys.Enter))
-            D01Tests.Lines(frm, New Object() {0, "H24", 3D, 200D}, New Object() {1, "H24B", 2D, 50D})
-            ui.Answer = DialogResult.Yes
-            Ui.Click(frm, "btnF5")
-            Ui.Wait(frm)
-            Dim no As String = Val("SELECT MAX(MIT_NO) FROM D01_MIT_HD WHERE TOKSK_CD = 'T24'")
-            Assert.That(Val("SELECT GROUP_CONCAT(DENKU_CD || ':' || HIN_CD || ':' || KIN || ':' || HAIT_KBN, ' ') FROM D02_MIT_BD WHERE MIT_NO = '" & no & "'"), [Is].EqualTo("C10:H24:600:2000 C10:H24B:100:2000"), String.Join("|", ui.Messages))
-        End Using
-    End Sub
-
-    <Test>
     Public Sub D06_SavesAnOrderOfTwoLines()
         Using ui As New Ui, frm As Form = D06FormTests.D06(ui)
             D06FormTests.NewOrder(frm, "T24", "H24", 3D, 100D)

@@ -15,6 +15,7 @@ Public Class Issue33SlipTests
             Ui.Click(frm, "btnF5")
             D01Tests.Wait(frm)
             Dim no As String = Val("SELECT MIT_NO FROM D01_MIT_HD WHERE TOKSK_CD = 'T33E'")
+            Assert.That(Val("SELECT GROUP_CONCAT(DENKU_CD || ':' || HIN_CD || ':' || KIN || ':' || HAIT_KBN, ' ') FROM D02_MIT_BD WHERE HIN_CD <> '' AND MIT_NO = '" & no & "'"), [Is].EqualTo("C10:H33E:5000:2000 C10:H33E:2400:2000"), String.Join("|", ui.Messages))
             Assert.That(Val("SELECT CAST(TOTAL_KIN AS INT) FROM D01_MIT_HD WHERE TOKSK_CD = 'T33E'"), [Is].EqualTo("8140"), String.Join("|", ui.Messages))
             D01Tests.Open(frm, "btnF8", no)
             Assert.That(Ui.Find(Of Label)(frm, "lblGokeiKin").Text, [Is].EqualTo("8,140"), String.Join("|", ui.Messages))
