@@ -15,7 +15,7 @@ Public Class Issue14Tests
         Return frm
     End Function
 
-    Private Shared Sub Dates(ByVal frm As Form, ByVal fr As String, ByVal too As String, ByVal frDate As Date, ByVal toDate As Date)
+    Friend Shared Sub Dates(ByVal frm As Form, ByVal fr As String, ByVal too As String, ByVal frDate As Date, ByVal toDate As Date)
         Ui.Find(Of Ctl_GcColorDate)(frm, fr).Value = frDate
         Ui.Find(Of Ctl_GcColorDate)(frm, too).Value = toDate
     End Sub

@@ -1,7 +1,7 @@
 Imports FarPoint.Win.Spread
 Imports NUnit.Framework
 
-''' <summary>Frozen grid columns stay at the left while the rest scroll: DR55's product code and name.</summary>
+''' <summary>Frozen grid columns stay at the left while the rest scroll: DR55's product code and name, LU04's slip and customer.</summary>
 <TestFixture>
 Public Class Issue34FrozenTests
     ''' <summary>Clicks the grid at the point and returns the column and text of the cell it made active.</summary>
@@ -25,6 +25,21 @@ Public Class Issue34FrozenTests
             spd.SetViewportLeftColumn(0, 0, last)
             Assert.That(ClickAt(spd, 38, y), [Is].EqualTo("0:三四足場"))
             Assert.That(ClickAt(spd, 319, y), Does.StartWith(last & ":"))
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub LU04_ASearchScrollsTheGridBackToItsFirstColumns()
+        Sql("INSERT INTO D53_KENSYU_HD (KAISYA_CD, KENSYU_DATA_NO, KENSYU_NO, TOKSK_CD, GENBA_CD, HENK_YMD, KENSYU_YMD) VALUES ('0001', 3402, 3402, 'U34', 'G34', '20261110', '20261110')",
+            "INSERT INTO D54_KENSYU_BD (KAISYA_CD, KENSYU_DATA_NO, KENSYU_MEI_SEQ, HIN_CD, HIN_NM1, SUR) VALUES ('0001', 3402, 1, 'H34', N'三四足場', 5)")
+        Using ui As New Ui, frm As FRM_LU04_001 = Ui.Shown(Of FRM_LU04_001)("LU04")
+            Issue14Tests.Dates(frm, "txtHenkYmdFr", "txtHenkYmdTo", #11/1/2026#, #11/30/2026#)
+            Ui.Press(frm, "btnSearch")
+            Dim spd As FpSpread = Ui.Find(Of FpSpread)(frm, "spdMain"), fc As Integer = spd.ActiveSheet.FrozenColumnCount
+            spd.SetViewportLeftColumn(0, 0, spd.ActiveSheet.ColumnCount - 1)
+            Ui.Press(frm, "btnSearch")
+            Assert.That(ui.Messages, [Is].Empty)
+            Assert.That(spd.GetCellRectangle(0, 0, 1, fc).X, [Is].EqualTo(spd.GetCellRectangle(0, 0, 1, fc - 1).Right))
         End Using
     End Sub
 End Class

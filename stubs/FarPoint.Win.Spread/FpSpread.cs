@@ -237,7 +237,7 @@ namespace FarPoint.Win.Spread
             int r = s.ActiveRowIndex, c = s.ActiveColumnIndex;
             if (r >= FR && (v == VerticalPosition.Top || r < T)) SetTop(r);
             else while (T < r && RowY(r + 1) > ClientSize.Height) SetTop(T + 1);
-            if (c >= FC && (h == HorizontalPosition.Left || c < L)) SetLeft(c);
+            if (h == HorizontalPosition.Left || c >= FC && c < L) SetLeft(c);
             else while (L < c && ColX(c + 1) > ClientSize.Width) SetLeft(L + 1);
         }
 
