@@ -235,7 +235,7 @@ namespace FarPoint.Win.Spread
         {
             var s = S; if (s == null) return;
             int r = s.ActiveRowIndex, c = s.ActiveColumnIndex;
-            if (r >= FR && (v == VerticalPosition.Top || r < T)) SetTop(r);
+            if (v == VerticalPosition.Top || r >= FR && r < T) SetTop(r);
             else while (T < r && RowY(r + 1) > ClientSize.Height) SetTop(T + 1);
             if (h == HorizontalPosition.Left || c >= FC && c < L) SetLeft(c);
             else while (L < c && ColX(c + 1) > ClientSize.Width) SetLeft(L + 1);
