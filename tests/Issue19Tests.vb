@@ -3,14 +3,14 @@ Imports NUnit.Framework
 ''' <summary>Code change F70 and payment closing LS10 through their own forms.</summary>
 <TestFixture>
 Public Class Issue19Tests
-    ''' <summary>Types the old and new customer code on F70 and presses F5, answering yes.</summary>
-    Private Shared Function ChangeToksk(ByVal oldCd As String, ByVal newCd As String) As List(Of String)
+    ''' <summary>Types the old and new code of the target (the customer by default) on F70 and presses F5, answering yes.</summary>
+    Friend Shared Function ChangeCode(ByVal oldCd As String, ByVal newCd As String, Optional ByVal taisyo As Integer = 0) As List(Of String)
         TestServer.Login("F70")
         Using ui As New Ui, frm As New FRM_F70_001
             ui.Answer = DialogResult.Yes
             frm.Show()
             Application.DoEvents()
-            Ui.Find(Of GrapeCity.Win.Editors.GcComboBox)(frm, "cboTaisyo").SelectedIndex = 0
+            Ui.Find(Of GrapeCity.Win.Editors.GcComboBox)(frm, "cboTaisyo").SelectedIndex = taisyo
             Ui.Find(Of RadioButton)(frm, "radConvHandInput").Checked = True
             Ui.Find(Of Control)(frm, "txtOldCd").Text = oldCd
             Ui.Find(Of Control)(frm, "txtNewCd").Text = newCd
@@ -23,7 +23,7 @@ Public Class Issue19Tests
     Public Sub F70_ChangesACustomerCodeAndKeepsItsHistory()
         TestServer.Login("F70")
         Sql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, SEQSK_CD, TOKSK_NM1, TOKSK_RM) VALUES ('0001', 'T19A', 'T19A', N'十九商事', N'十九')")
-        Assert.That(ChangeToksk("T19A", "T19B"), Has.Some.Contains("変更しました"))
+        Assert.That(ChangeCode("T19A", "T19B"), Has.Some.Contains("変更しました"))
         Assert.That(Val("SELECT TOKSK_NM1 FROM M32_TOKSK WHERE TOKSK_CD = 'T19B'"), [Is].EqualTo("十九商事"))
         Assert.That(Val("SELECT COUNT(*) FROM M32_TOKSK WHERE TOKSK_CD = 'T19A'"), [Is].EqualTo("0"))
         Using frm As New FRM_F70_002
@@ -36,8 +36,8 @@ Public Class Issue19Tests
 
     <Test>
     Public Sub F70_RefusesAMissingOrSameCode()
-        Assert.That(ChangeToksk("", "T19C"), Has.Some.EqualTo("旧コードを入力してください"))
-        Assert.That(ChangeToksk("T19C", "T19C"), Has.Some.EqualTo("旧コードと新コードが同じです"))
+        Assert.That(ChangeCode("", "T19C"), Has.Some.EqualTo("旧コードを入力してください"))
+        Assert.That(ChangeCode("T19C", "T19C"), Has.Some.EqualTo("旧コードと新コードが同じです"))
     End Sub
 
     <Test>

@@ -129,8 +129,7 @@ Public Class Issue26Tests
     End Sub
 
     ''' <summary>
-    ''' C15 saves the switch through its KousinUnyoDB (FkHb_C15.exe) as F5 does; its F5 itself can't be driven here, because turning
-    ''' WebReport on first checks the contract on the outside WebReport database. The menu then shows オプション(O).
+    ''' C15 saves the switch through its KousinUnyoDB (FkHb_C15.exe) as F5 does. The menu then shows オプション(O).
     ''' </summary>
     <Test>
     Public Sub C15_WebReportOnShowsTheMenusOption()
