@@ -55,8 +55,8 @@ Partial Public Class FRM_D06_001
                         ' the change, not the newly entered one.
                         Com06.Com06_CalcYoteiNissu(HINSYU_BNR, txtStartYmd.Text, DENP_YMD_OLD, WKKIKAN_NISSU, WKKISYU_DAI, 0, MDL_Main.g_Toksk.SIME_YMD1)
 
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, WKKIKAN_NISSU, bln_ChgNissu)
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu, WKKISYU_DAI, bln_ChgGetuDai)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu, WKKIKAN_NISSU, bln_ChgNissu)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, WKKISYU_DAI, bln_ChgGetuDai)
 
                         '日数・月数があれば、日数月数連動計算処理へ（計算しない場合もある）
                         If bln_ChgNissu Or bln_ChgGetuDai Then
@@ -150,14 +150,14 @@ Partial Public Class FRM_D06_001
                 '伝票日付
                 DENP_YMD = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu)
 
-                '賃料_期間_日数
-                WKKIKAN_NISSU = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu)
+                '賃料_月数
+                WKKIKAN_NISSU = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu)
 
-                '賃料_起算_月数
-                WKKISYU_DAI = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu)
+                '賃料_日数
+                WKKISYU_DAI = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu)
 
-                '賃貸原価_期間_至
-                GENKA_KIKAN_MIN = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HOSYO_NISSU).Dan, .Fld(fldId.Hin_HOSYO_NISSU).Retu)
+                '保証日数
+                GENKA_KIKAN_MIN = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_NISSU).Dan, .Fld(fldId.HOSYO_NISSU).Retu)
 
                 '賃貸原価_単価
                 GENKA_TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu)
@@ -302,14 +302,14 @@ Partial Public Class FRM_D06_001
                 '伝票日付
                 DENP_YMD = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu)
 
-                '賃料_期間_日数
-                WKKIKAN_NISSU = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu)
+                '賃料_月数
+                WKKIKAN_NISSU = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu)
 
-                '賃料_起算_月数
-                WKKISYU_DAI = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu)
+                '賃料_日数
+                WKKISYU_DAI = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu)
 
-                '賃貸原価_期間_至
-                GENKA_KIKAN_MIN = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HOSYO_NISSU).Dan, .Fld(fldId.Hin_HOSYO_NISSU).Retu)
+                '保証日数
+                GENKA_KIKAN_MIN = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_NISSU).Dan, .Fld(fldId.HOSYO_NISSU).Retu)
 
                 '賃貸原価_単価
                 GENKA_TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu)
@@ -395,14 +395,14 @@ Partial Public Class FRM_D06_001
                 '伝票日付
                 DENP_YMD = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu)
 
-                '賃料_期間_日数
-                WKKIKAN_NISSU = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu)
+                '賃料_月数
+                WKKIKAN_NISSU = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu)
 
-                '賃料_起算_月数
-                WKKISYU_DAI = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu)
+                '賃料_日数
+                WKKISYU_DAI = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu)
 
-                '賃貸原価_期間_至
-                GENKA_KIKAN_MIN = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HOSYO_NISSU).Dan, .Fld(fldId.Hin_HOSYO_NISSU).Retu)
+                '保証日数
+                GENKA_KIKAN_MIN = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_NISSU).Dan, .Fld(fldId.HOSYO_NISSU).Retu)
 
                 '売上単価
                 TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu)
@@ -516,12 +516,12 @@ Partial Public Class FRM_D06_001
                 '金額
                 KINGAKU = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu)
 
-                '明細課税区分
-                ZEI_KBN = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.KAZEI_CD).Dan, .Fld(fldId.KAZEI_CD).Retu)
+                '消費税率
+                ZEI_KBN = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.ZEIRIT).Dan, .Fld(fldId.ZEIRIT).Retu)
 
                 ' The line tax uses the KINGAKU just read from the grid, m_Target.TAX_PROC_FL,
-                ' g_Toksk.TAX_HSU_FL and the line's MEISAI_KAZEI_KBN. SYA_ZEI and HIKAZEI_KIN are
-                ' written from its results.
+                ' g_Toksk.TAX_HSU_FL and the line's tax rate. SYA_ZEI (taxable amount) and
+                ' HIKAZEI_KIN (tax) are written from its results.
                 Call FK22.FK22_AutoCalc_LineZei(KINGAKU,
                                                     m_Target.TAX_PROC_FL,
                                                     g_Toksk.TAX_HSU_FL,
@@ -529,12 +529,12 @@ Partial Public Class FRM_D06_001
                                                     SYA_ZEI,
                                                     HIKAZEI_KIN, "エラー表示する")
 
+                '消費税対象額
+
+                Call SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.ZEIOFF).Dan, .Fld(fldId.ZEIOFF).Retu, SYA_ZEI, False)
+
                 '消費税
-
-                Call SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.ZEI).Dan, .Fld(fldId.ZEI).Retu, SYA_ZEI, False)
-
-                'セルに結果をセット
-                Call SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.ZEIOFF).Dan, .Fld(fldId.ZEIOFF).Retu, HIKAZEI_KIN, False)
+                Call SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.ZEI).Dan, .Fld(fldId.ZEI).Retu, HIKAZEI_KIN, False)
 
                 '合計値を再表示する（自動計算がある場合）
                 If PI_RefreshTotal Then

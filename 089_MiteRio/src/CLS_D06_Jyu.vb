@@ -3,7 +3,7 @@ Public Class CLS_D06_Jyu
     Private Const C_DEN_BNR_CD As String = "4"
     Private Const C_HD_COLS As String = "KAISYA_CD, JDATA_NO, JYU_NO, DEN_YMD, SETL_YMD, MDATA_NO, MIT_NO, START_YMD, HAIT_YMD, HAIT_TIME, TOKSK_CD, TOKSK_NM1, TOKSK_NM2, " &
         "GENBA_CD, GENBA_NM1, GENBA_NM2, POST_NO, ADR1, ADR2, TELNO, GOTANTOU, GOTANTOU_CD, TOKSK_TNO, GENKAKE_FL, TAX_PROC_FL, SIME_TYPE, SIME_YMD_FL, SIME_YMD_FIRST, " &
-        "TAN_CD, UNSO_TAN_CD, BUKA_CD, JIGYOU_CD, KENMEI, TEKI_CD, TEKI_NM, MEMO, FILE_PATH, CHECK_FL, DENHA_FL, IMPORT_FL, INPMAN"
+        "TAN_CD, UNSO_TAN_CD, BUKA_CD, JIGYOU_CD, KENMEI, TEKI_CD, TEKI_NM, MEMO, FILE_PATH, CHECK_FL, DENHA_FL, IMPORT_FL, TOTAL_KIN, LINE_CNT, INPMAN"
     Private Const C_BD_COLS As String = "KAISYA_CD, JDATA_NO, JMEI_SEQ, GYO_SYU_FL, JYU_NO, LINE_NO, DENKU_CD, SOUKO_CD, HIN_CD, HIN_NM1, KIKAKU, HIN_SYU_CD, KAZEI_CD, ZEIRIT, " &
         "SUR, TANI_NM, TANKA, KIN, ZEIOFF, ZEI, IKKATUZEI, GENTANKA, GENKA, HAIT_KBN, HENK_YMD, TUKISU, NISSU, HOSYO_NISSU, IDLE_VALID_FL, SYUKKA_FL, BIKOU, " &
         "SIRSK_CD, CHECK_MK, MDATA_NO, MIT_NO, SET_OYAKO_FL, INPMAN"
@@ -528,13 +528,16 @@ Public Class CLS_D06_Jyu
     End Function
 
     Private Function HdPrm(ByRef h As gtypJyuHd, ByVal PI_MntYmd As String) As Object()
+        '伝票金額（税込）と明細行数（消費税行を除く）は明細から数える
+        Dim bd As List(Of gtypJyuBd) = h.Bd.FindAll(Function(b) Not b.DelChk AndAlso b.KousinSiji <> enmKouSiji.Del)
         Return {"@KAISYA_CD", h.KAISYA_CD, "@JDATA_NO", h.JDATA_NO, "@JYU_NO", h.JYU_NO.Trim.PadLeft(9), "@DEN_YMD", h.DEN_YMD, "@SETL_YMD", h.SETL_YMD, "@MDATA_NO", h.MDATA_NO, "@MIT_NO", h.MIT_NO.Trim.PadLeft(9),
                 "@START_YMD", h.START_YMD, "@HAIT_YMD", h.HAIT_YMD, "@HAIT_TIME", h.HAIT_TIME, "@TOKSK_CD", h.TOKSK_CD, "@TOKSK_NM1", h.TOKSK_NM1, "@TOKSK_NM2", h.TOKSK_NM2,
                 "@GENBA_CD", h.GENBA_CD, "@GENBA_NM1", h.GENBA_NM1, "@GENBA_NM2", h.GENBA_NM2, "@POST_NO", h.POST_NO, "@ADR1", h.ADR1, "@ADR2", h.ADR2, "@TELNO", h.TELNO,
                 "@GOTANTOU", h.GOTANTOU, "@GOTANTOU_CD", h.GOTANTOU_CD, "@TOKSK_TNO", h.TOKSK_TNO, "@GENKAKE_FL", CInt(h.GENKAKE_FL), "@TAX_PROC_FL", CInt(h.TAX_PROC_FL), "@SIME_TYPE", CInt(h.SIME_TYPE),
                 "@SIME_YMD_FL", h.SIME_YMD_FL, "@SIME_YMD_FIRST", h.SIME_YMD_FIRST, "@TAN_CD", h.TAN_CD, "@UNSO_TAN_CD", h.UNSO_TAN_CD, "@BUKA_CD", h.BUKA_CD, "@JIGYOU_CD", h.JIGYOU_CD,
                 "@KENMEI", h.KENMEI, "@TEKI_CD", h.TEKI_CD, "@TEKI_NM", h.TEKI_NM, "@MEMO", h.MEMO, "@FILE_PATH", h.FILE_PATH, "@CHECK_FL", h.CHECK_FL, "@DENHA_FL", h.DENHA_FL,
-                "@IMPORT_FL", h.IMPORT_FL, "@INPMAN", h.INPMAN, "@MNT_YMD", PI_MntYmd}
+                "@IMPORT_FL", h.IMPORT_FL, "@TOTAL_KIN", bd.Sum(Function(b) b.ZEIOFF + b.IKKATUZEI + b.KihonLine.ZEIOFF + b.KihonLine.IKKATUZEI),
+                "@LINE_CNT", bd.FindAll(Function(b) b.LINE_NO < gunyTAX_LAST_LINE_NO).Count, "@INPMAN", h.INPMAN, "@MNT_YMD", PI_MntYmd}
     End Function
 
     Private Function BdPrm(ByRef h As gtypJyuHd, ByRef b As gtypJyuBd, ByVal PI_GyoSyuFl As Integer, ByVal PI_MntYmd As String) As Object()
