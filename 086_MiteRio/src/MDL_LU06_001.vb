@@ -1474,12 +1474,13 @@ Module MDL_LU06_001
 
         '受注残とそれ以外で処理が異なる
         If m_Joken.NouhinState = enmJokenNouhin.Zan Then
-            sb.AppendLine(" (B.SUR - ISNULL(SYUKKA.URI_SUR, 0)) AS SUR, ")
+            sb.AppendLine(" (B.SUR - ISNULL(SYUKKA.SYUKKA_SUR, 0)) AS SUR, ")
             If m_Joken.ZeiKomi = True Then
                 sb.AppendLine("CASE H.TAX_PROC_FL WHEN " & enmTaxTori.Hasuu & " THEN (B.KIN - ISNULL(SYUKKA.URI_KIN, 0)) ELSE ((B.ZEIOFF + B.IKKATUZEI) - ISNULL((SYUKKA.URI_ZEIOFF + SYUKKA.URI_IKKATUZEI), 0)) END AS NORMAL_KIN, ")
             Else
                 sb.AppendLine(" (B.ZEIOFF - ISNULL(SYUKKA.URI_ZEIOFF, 0)) AS NORMAL_KIN, ")
             End If
+            sb.AppendLine(" 0 AS KIHON_KIN, ")
             sb.AppendLine(" (B.ZEIOFF - ISNULL(SYUKKA.URI_ZEIOFF, 0)) AS ZEIOFF, ")
             sb.AppendLine(" (B.GENKA - ISNULL(SYUKKA.URI_GENKA, 0)) AS GENKA ")
         Else

@@ -22,7 +22,7 @@ Public Module FK11
         If ds.Tables(0).Rows.Count = 0 Then Return 15
         Dim r As DataRow = ds.Tables(0).Rows(0)
         PO_ZaikoYouhi = CType(CInt(r("ZAIKO_YOUHI")), genmZaikoYouhi)
-        If r.Table.Columns.Contains("SAITEI_ZAI") Then PO_ZaikoM.SAITEI_ZAI = CDec(r("SAITEI_ZAI")) : PO_ZaikoM.SAIDAI_ZAI = CDec(r("SAIDAI_ZAI"))
+        PO_ZaikoM.SAITEI_ZAI = CDec(r("SAITEI_ZAI")) : PO_ZaikoM.SAIDAI_ZAI = CDec(r("SAIDAI_ZAI"))
         Return 0
     End Function
 
