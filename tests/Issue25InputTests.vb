@@ -17,12 +17,12 @@ Public Class Issue25InputTests
     End Sub
 
     ''' <summary>A key pressed in the focused control.</summary>
-    Private Shared Sub Key(ByVal ctl As Control, ByVal k As Keys)
+    Friend Shared Sub Key(ByVal ctl As Control, ByVal k As Keys)
         Send(ctl, WM_KEYDOWN, k)
     End Sub
 
     ''' <summary>Characters typed into the focused control.</summary>
-    Private Shared Sub Type(ByVal ctl As Control, ByVal text As String)
+    Friend Shared Sub Type(ByVal ctl As Control, ByVal text As String)
         For Each c As Char In text
             Send(ctl, WM_CHAR, AscW(c))
         Next
@@ -34,7 +34,7 @@ Public Class Issue25InputTests
         Send(ctl, WM_LBUTTONUP, 0, pt)
     End Sub
 
-    Private Shared Function Focused(Of T As Control)(ByVal frm As Form, ByVal name As String) As T
+    Friend Shared Function Focused(Of T As Control)(ByVal frm As Form, ByVal name As String) As T
         Dim ctl As T = Ui.Find(Of T)(frm, name)
         ctl.Focus()
         Application.DoEvents()

@@ -40,7 +40,7 @@ Public Module SpdComm2
         Public BlankCellValue As Object
     End Structure
 
-    ''' <summary>Inserts one record (DanSuu rows) at PI_Row: blank cells first, then each field's style, spans, lock and new-row value.</summary>
+    ''' <summary>Inserts one record (DanSuu rows) at PI_Row: blank cells first, then each field's style, spans, lock, editable state (SpdComm.GetCellState_Editable) and new-row value.</summary>
     Public Sub AddNewRow(ByRef PI_Info As gtypSpdInfo, ByRef PI_Sheet As SheetView, ByVal PI_Row As Integer, ByVal PI_Border As cellBorderType,
                          Optional ByVal PI_RowHeader As String = Nothing)
         With PI_Sheet
@@ -61,6 +61,7 @@ Public Module SpdComm2
                     .RowSpan = Math.Max(f.RowSpan, 1)
                     .ColumnSpan = Math.Max(f.ColSpan, 1)
                     .Locked = Not f.CanEditAsNewRow
+                    .Tag = If(f.CanEditAsNewRow, CInt(SpdComm.enmCellStateBit.Editable), 0)
                     .Value = f.ValueAsNewRow
                 End With
             Next
@@ -85,7 +86,8 @@ Public Module SpdComm2
 
     ''' <summary>
     ''' The cell to move to from (PI_Row, PI_Col): Up/Down/Left/Right go to the nearest shown field that way;
-    ''' NextEditableNoSkip goes forward (field by field, then record by record) to the next shown, unlocked field that is not IsSkip.
+    ''' NextEditableNoSkip goes forward (field by field, then record by record) to the next shown field marked editable
+    ''' (SpdComm.GetCellState_Editable) that is not IsSkip.
     ''' Where there is none the outputs stay at the current cell.
     ''' </summary>
     Public Sub SearchNextCell(ByRef PI_Info As gtypSpdInfo, ByRef PI_Sheet As SheetView, ByVal PI_Row As Integer, ByVal PI_Col As Integer,
@@ -99,7 +101,7 @@ Public Module SpdComm2
         Dim f As gtypSpdFldInfo = PI_Info.Fld(cur)
         Dim best As Integer = -1, bestRow As Integer = 0, bestKey As Integer = Integer.MaxValue
         Dim recCnt As Integer = PI_Sheet.RowCount \ dsu
-        For r As Integer = Math.Max(rec - 1, 0) To Math.Min(rec + 1, recCnt - 1)
+        For r As Integer = Math.Max(rec - 1, 0) To If(PI_Direction = SearchDirection.NextEditableNoSkip, recCnt - 1, Math.Min(rec + 1, recCnt - 1))
             For i As Integer = 0 To PI_Info.Fld.Length - 1
                 Dim g As gtypSpdFldInfo = PI_Info.Fld(i)
                 If Not g.IsDisp OrElse (r = rec AndAlso i = cur) Then Continue For
@@ -111,8 +113,8 @@ Public Module SpdComm2
                     Case SearchDirection.Up : If row < PI_Row AndAlso overlap Then key = PI_Row - row
                     Case SearchDirection.Down : If row > PI_Row AndAlso overlap Then key = row - PI_Row
                     Case SearchDirection.NextEditableNoSkip
-                        Dim pos As Integer = (row * PI_Sheet.ColumnCount + g.Retu) - (PI_Row * PI_Sheet.ColumnCount + f.Retu)
-                        If pos > 0 AndAlso Not g.IsSkip AndAlso Not PI_Sheet.Cells(row, g.Retu).Locked Then key = pos
+                        Dim pos As Integer = (r - rec) * PI_Info.Fld.Length + i - cur
+                        If pos > 0 AndAlso Not g.IsSkip AndAlso SpdComm.GetCellState_Editable(PI_Sheet, row, g.Retu) Then key = pos
                 End Select
                 If key >= 0 AndAlso key < bestKey Then best = i : bestRow = row : bestKey = key
             Next
