@@ -7,7 +7,7 @@ Public Class Issue38GridTests
     <OneTimeSetUp>
     Public Sub Data()
         TestServer.Login("D11")
-        Sql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, SEQSK_CD, SIME_TYPE, TAX_PROC_FL, KAISYU_CD_TUDO, SIYO_KBN, GENKAKE_FL) VALUES ('0001', 'T38', N'三八商事', N'三八', 'T38', 0, 0, '', 1, 1)")
+        Sql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, SEQSK_CD, SIME_TYPE, TAX_PROC_FL, KAISYU_CD_TUDO, SIYO_KBN, GENKAKE_FL) VALUES ('0001', 'T38G', N'三八商事', N'三八', 'T38G', 0, 0, '', 1, 1)")
         For Each pg As String In {"D11", "D06", "D01"}
             Sql("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_SYU_CD, KAZEI_URICD, SIYO_KBN) VALUES ('0001', 'Q" & pg & "A', N'三八単管', '001', 'A2', 1), ('0001', 'Q" & pg & "B', N'三八支柱', '001', 'A2', 1)")
         Next
@@ -38,7 +38,7 @@ Public Class Issue38GridTests
             Using ui As New Ui, frm As Form = Opened(pg, ui)
                 Ui.Click(frm, "btnF7")
                 Dim toksk As Control = Issue25InputTests.Focused(Of Control)(frm, "txtTokskCd")
-                Issue25InputTests.Type(toksk, "T38")
+                Issue25InputTests.Type(toksk, "T38G")
                 Issue25InputTests.Key(toksk, Keys.Enter)
                 Dim spd As FpSpread = Ui.Find(Of FpSpread)(frm, "spd1")
                 Dim info As SpdComm2.gtypSpdInfo = CType(frm.GetType.GetField("m_SpdInfo", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(frm), SpdComm2.gtypSpdInfo)
