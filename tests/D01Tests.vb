@@ -40,9 +40,9 @@ Public Class D01Tests
         Return frm.GetType.GetField("m_Mode", NP).GetValue(frm).ToString
     End Function
 
-    ''' <summary>Pumps messages until the update worker is done.</summary>
-    Friend Shared Sub Wait(ByVal frm As Form)
-        Dim bgw = CType(frm.GetType.GetProperty("bgwKousin", NP).GetValue(frm), ComponentModel.BackgroundWorker)
+    ''' <summary>Pumps messages until the form's worker (the update worker unless named) is done and the form is enabled.</summary>
+    Friend Shared Sub Wait(ByVal frm As Form, Optional ByVal worker As String = "bgwKousin")
+        Dim bgw = CType(frm.GetType.GetProperty(worker, NP).GetValue(frm), ComponentModel.BackgroundWorker)
         Dim t As Date = Now.AddSeconds(20)
         Do
             Application.DoEvents() : Threading.Thread.Sleep(20)

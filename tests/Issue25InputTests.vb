@@ -183,14 +183,20 @@ Public Class Issue25InputTests
             Assert.That(frm.Visible, [Is].True)
         End Using
     End Sub
+    ''' <summary>The control that has the focus, inside the form's containers: a grid's open cell editor.</summary>
+    Friend Shared Function Focused(ByVal frm As Form) As Control
+        Dim c As Control = frm.ActiveControl
+        While TypeOf c Is ContainerControl
+            c = CType(c, ContainerControl).ActiveControl
+        End While
+        Return c
+    End Function
+
     ''' <summary>Clicks the grid's cell and types into the editor that opens over it, ending with Enter.</summary>
     Friend Shared Sub TypeInCell(ByVal frm As Form, ByVal spd As FarPoint.Win.Spread.FpSpread, ByVal row As Integer, ByVal col As Integer, ByVal text As String)
         Dim cell As Rectangle = spd.GetCellRectangle(0, 0, row, col)
         Click(spd, cell.Location + New Size(3, 3))
-        Dim editor As Control = frm.ActiveControl
-        While TypeOf editor Is ContainerControl
-            editor = CType(editor, ContainerControl).ActiveControl
-        End While
+        Dim editor As Control = Focused(frm)
         Assert.That(editor.Visible AndAlso cell.Contains(spd.PointToClient(editor.PointToScreen(Point.Empty))), [Is].True, "the editor opens over the cell")
         Type(editor, text)
         Key(editor, Keys.Enter)

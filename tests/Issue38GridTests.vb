@@ -13,23 +13,10 @@ Public Class Issue38GridTests
         Next
     End Sub
 
-    ''' <summary>The control that has the focus: the grid's cell editor.</summary>
-    Private Shared Function Editor(ByVal frm As Form) As Control
-        Dim c As Control = frm.ActiveControl
-        While TypeOf c Is ContainerControl
-            c = CType(c, ContainerControl).ActiveControl
-        End While
-        Return c
-    End Function
-
     Private Shared Function Opened(ByVal pg As String, ByVal ui As Ui) As Form
         If pg = "D06" Then Return D06FormTests.D06(ui)
         If pg = "D01" Then Return D01Tests.Shown()
-        TestServer.Login(pg)
-        Dim frm As New FRM_D11_001
-        frm.Show()
-        Application.DoEvents()
-        Return frm
+        Return Ui.Shown(Of FRM_D11_001)(pg)
     End Function
 
     <TestCase("D11", "D12_URI_BD"), TestCase("D06", "D07_JYU_BD"), TestCase("D01", "D02_MIT_BD")>
@@ -48,12 +35,12 @@ Public Class Issue38GridTests
                     Dim ln() As String = lines(line), code() As Integer = at(line, "HIN_CD"), sur() As Integer = at(line, "SUR"), tanka() As Integer = at(line, "TANKA")
                     Issue25InputTests.TypeInCell(frm, spd, code(0), code(1), "Q" & pg & ln(0))
                     Assert.That({spd.ActiveSheet.ActiveRowIndex, spd.ActiveSheet.ActiveColumnIndex}, [Is].EqualTo(at(line, "HIN_NM1")), "品名 " & String.Join("|", ui.Messages))
-                    Issue25InputTests.Key(Editor(frm), Keys.Enter)
+                    Issue25InputTests.Key(Issue25InputTests.Focused(frm), Keys.Enter)
                     Assert.That({spd.ActiveSheet.ActiveRowIndex, spd.ActiveSheet.ActiveColumnIndex}, [Is].EqualTo(sur), "数量")
                     Dim cell As Rectangle = spd.GetCellRectangle(0, 0, sur(0), sur(1))
                     Assert.That(cell.X >= spd.GetCellRectangle(0, 0, sur(0), sur(1) - 1).Right AndAlso cell.Right <= spd.ClientSize.Width, [Is].True, "数量 in view")
-                    Issue25InputTests.Type(Editor(frm), ln(1))
-                    Issue25InputTests.Key(Editor(frm), Keys.Enter)
+                    Issue25InputTests.Type(Issue25InputTests.Focused(frm), ln(1))
+                    Issue25InputTests.Key(Issue25InputTests.Focused(frm), Keys.Enter)
                     Issue25InputTests.TypeInCell(frm, spd, tanka(0), tanka(1), ln(2))
                 Next
                 ui.Answer = DialogResult.Yes

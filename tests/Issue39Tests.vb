@@ -18,11 +18,7 @@ Public Class Issue39Tests
     ''' <summary>Presses F5 on C15 and waits until it has saved and shown the settings again.</summary>
     Private Shared Sub F5(ByVal frm As Form)
         Ui.Press(frm, "btnF5")
-        Ui.Wait(frm)
-        Dim hyoji = CType(frm.GetType.GetProperty("bgWorkerHyoji", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(frm), ComponentModel.BackgroundWorker)
-        Do While hyoji.IsBusy
-            Application.DoEvents()
-        Loop
+        D01Tests.Wait(frm, "bgWorkerHyoji")
     End Sub
 
     <Test>
