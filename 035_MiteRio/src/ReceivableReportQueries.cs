@@ -46,13 +46,12 @@ static partial class ReceivableReportQueries
 
 
         // NYH.SIME_TYPE is compared in WHERE even though NYH is left-joined. A customer with no
-        // header row has NULL there, the comparison is not true, and that customer is dropped. In
-        // effect only customers with at least one payment header in some month are listed.
+        // header row has NULL there, and that NULL is accepted explicitly so the customer is kept.
         strSQLBldr.AppendLine("WHERE ");
         // 会社
         strSQLBldr.AppendLine(" TK.KAISYA_CD = '" + CompanyContext.gstrKaiCd + "' AND ");
         // 入金締タイプ
-        strSQLBldr.AppendLine(" NYH.SIME_TYPE <> '2' AND");
+        strSQLBldr.AppendLine(" (NYH.SIME_TYPE IS NULL OR NYH.SIME_TYPE <> '2') AND");
         // 事業所コード
         if (Operators.CompareString(MDL_LU19_Main.m_Joken.JigyouCd, "", false) != 0)
         {
@@ -78,7 +77,7 @@ static partial class ReceivableReportQueries
         // 取引先FROM
         if (Operators.CompareString(MDL_LU19_Main.m_Joken.SeqskCdFr, "", false) != 0)
         {
-            // The range runs on TK.SEQSK_CD here, but the subquery below ranges on NYH.SEQSK_CD.
+            // The range runs on TK.SEQSK_CD here, and the subquery below ranges on TK.SEQSK_CD too.
             // Both are string comparisons, so the order is that of the codes' characters.
             strSQLBldr.AppendLine(" TK.SEQSK_CD >= '" + EscapeSqlLiteral(MDL_LU19_Main.m_Joken.SeqskCdFr) + "' AND");
         }
@@ -136,12 +135,12 @@ static partial class ReceivableReportQueries
         // 取引先FROM
         if (Operators.CompareString(MDL_LU19_Main.m_Joken.SeqskCdFr, "", false) != 0)
         {
-            strSQLBldr.AppendLine(" NYH.SEQSK_CD >= '" + EscapeSqlLiteral(MDL_LU19_Main.m_Joken.SeqskCdFr) + "' AND");
+            strSQLBldr.AppendLine(" TK.SEQSK_CD >= '" + EscapeSqlLiteral(MDL_LU19_Main.m_Joken.SeqskCdFr) + "' AND");
         }
         // 取引先TO
         if (Operators.CompareString(MDL_LU19_Main.m_Joken.SeqskCdTo, "", false) != 0)
         {
-            strSQLBldr.AppendLine(" NYH.SEQSK_CD <= '" + EscapeSqlLiteral(MDL_LU19_Main.m_Joken.SeqskCdTo) + "' AND");
+            strSQLBldr.AppendLine(" TK.SEQSK_CD <= '" + EscapeSqlLiteral(MDL_LU19_Main.m_Joken.SeqskCdTo) + "' AND");
         }
         // ﾏｽﾀ締ﾀｲﾌﾟ
         strSQLBldr.AppendLine(" TK.SIME_TYPE <> '2' AND");
