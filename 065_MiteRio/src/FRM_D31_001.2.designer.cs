@@ -243,7 +243,7 @@ namespace MiteRio
             try
             {
                 FarPoint.Win.Spread.SheetView spd = spd1_Main;
-                int J_End = checked(spd1_Main.RowCount - 1 - m_SpdInfo.DanSuu + 1);
+                int J_End = checked(spd1_Main.RowCount - 1 - (m_GamenKyoka.RowAdd ? m_SpdInfo.DanSuu : 0) - m_SpdInfo.DanSuu + 1);
                 for (int I = 0; I <= J_End; I = checked(I + m_SpdInfo.DanSuu))
                 {
                     string sDenku = SpdComm.GetCellValue_String(ref spd, checked(I + m_SpdInfo.Fld[35].Dan), m_SpdInfo.Fld[35].Retu);
