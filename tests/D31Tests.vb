@@ -120,6 +120,19 @@ Public Class D31Tests
     End Sub
 
     <Test>
+    Public Sub HtuLookupKeepsToTheTypedCustomer()
+        Using ui As New Ui, frm As New FRM_FK03_HTU_MEI
+            frm.Show()
+            Ui.Find(Of Control)(frm, "txtHtuNo_Fr").Text = "3101"
+            Ui.Find(Of Control)(frm, "txtHtuNo_To").Text = "3101"
+            Ui.Find(Of Control)(frm, "txtTokskCd").Text = "T31"
+            Ui.Click(frm, "btnKensaku")
+            Ui.Wait(frm)
+            Assert.That(ui.Messages, [Is].EqualTo({"該当するデータがありません。"}))
+        End Using
+    End Sub
+
+    <Test>
     Public Sub HtuNoFillsTheLinesAndF5ReceivesThem()
         Using ui As New Ui
             Using frm = Shown()

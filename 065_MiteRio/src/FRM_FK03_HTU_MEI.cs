@@ -174,11 +174,11 @@ namespace MiteRio
                     sBld.AppendLine(" D22.NOUKI_YMD <= '" + txtNoukiYmd_To.Text.Replace("'", "''") + "' AND ");
                 }
 
-                if( Strings.Trim(FK03Sir.m_JokenFk03Sir.TOKSK_CD) != "" )
+                if( Strings.Trim(txtTokskCd.Text) != "" )
                 {
                     sBld.AppendLine(" D21.TOKSK_CD = '" + Strings.Trim(txtTokskCd.Text).Replace("'", "''") + "' AND ");
                 }
-                if( Strings.Trim(FK03Sir.m_JokenFk03Sir.GENBA_CD) != "" )
+                if( Strings.Trim(txtGenbaCd.Text) != "" )
                 {
                     sBld.AppendLine(" D21.GENBA_CD = '" + Strings.Trim(txtGenbaCd.Text).Replace("'", "''") + "' AND ");
                 }
