@@ -296,9 +296,13 @@ namespace MiteRio
                 // 今回締め入力チェック
                 if (string.Compare(strLeaseEndYmd, Com06.Com06_99toDD(MDL_Main.g_Toksk.SEIQ_KAKUTEI_YMD)) <= 0)
                 {
-                    // This branch only ever sets the flag to true. Moving the date past the close
-                    // date does not clear a flag that is already set.
+                    // A date on or before the close date sets the flag. Moving the date past the
+                    // close date clears it.
                     SpdComm.SetCellValue_Boolean(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)gemn_Spd1_Cl.LEASE_END_AKA_FL].Dan, m_SpdInfo.Fld[(int)gemn_Spd1_Cl.LEASE_END_AKA_FL].Retu, true, ref L_blnFlg);
+                }
+                else
+                {
+                    SpdComm.SetCellValue_Boolean(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)gemn_Spd1_Cl.LEASE_END_AKA_FL].Dan, m_SpdInfo.Fld[(int)gemn_Spd1_Cl.LEASE_END_AKA_FL].Retu, false, ref L_blnFlg);
                 }
 
                 return;
