@@ -26,6 +26,8 @@ Public Class Issue11Tests
             "INSERT INTO DR22_HTU_BD_LOG (KAISYA_CD, HDATA_NO, LINE_NO, HIN_CD, SUR, KIN, MNT_YMD) VALUES ('0001', 1101, 1, 'T11B', 4, 400, '2026/12/02 09:00:00')",
             "INSERT INTO DR31_SIR_HD_LOG (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, SIRSK_NM1, LOG_FL, MNT_YMD) VALUES ('0001', 1101, 1101, '20261201', N'旧仕入先', 1, '2026/12/01 09:00:00'), ('0001', 1101, 1101, '20261202', N'新仕入先', 2, '2026/12/02 09:00:00')",
             "INSERT INTO DR32_SIR_BD_LOG (KAISYA_CD, DATA_NO, LINE_NO, MEI_SEQ, GYO_SYU_FL, HIN_CD, KIN, MNT_YMD) VALUES ('0001', 1101, 1, 1, 0, 'T11A', 300, '2026/12/02 09:00:00'), ('0001', 1101, 1, 1, 1, '', 30, '2026/12/02 09:00:00')",
+            "INSERT INTO D31_SIR_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, SIRSK_NM1, TAX_PROC_FL) VALUES ('0001', 1102, 1102, '20261203', N'外税仕入先', 1)",
+            "INSERT INTO D32_SIR_BD (KAISYA_CD, DATA_NO, LINE_NO, MEI_SEQ, GYO_SYU_FL, HIN_CD, KIN, ZEI) VALUES ('0001', 1102, 1, 1, 0, 'T11A', 1000, 100)",
             "INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_RM, EIG_TNT_CD) VALUES ('0001', 'T11', N'一一建設', 'T11')",
             "INSERT INTO R13_KAISYU_YOTEI (KAISYA_CD, SEQSK_CD, DATA_NO, SIME_YMD, KAISYU_YMD, KAISYU_SYU_FL, SEIQ_ZAN, KAISYU_KIN) VALUES ('0001', 'T11', 1101, '20261130', '20261210', 1, 5000, 5000)")
     End Sub
@@ -83,6 +85,14 @@ Public Class Issue11Tests
             Ui.Click(frm, "btnMovePrevious")
             Assert.That(Lbl(frm, "lblSirskNm1"), [Is].EqualTo("旧仕入先"))
             Assert.That(Lbl(frm, "lblGokeikin"), [Is].EqualTo("0"))
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub DR31_SlipTaxedOutsidePerSlipHasItsTaxInTheTotal()
+        Using ui As New Ui, frm As FRM_DR31_001 = Ui.Shown(Of FRM_DR31_001)("DR31")
+            Enter(frm, "1102")
+            Assert.That(Lbl(frm, "lblGokeikin"), [Is].EqualTo("1,100"), String.Join("|", ui.Messages))
         End Using
     End Sub
 

@@ -188,8 +188,9 @@ namespace MiteRio
                     // 伝票毎消費税額を編集
                     switch (P_OneHd.TAX_PROC_FL)
                     {
-                        // Only DenShiire and DenUri carry the summed tax as the slip tax. Every
-                        // other rule leaves ZEI_Denpyo at 0.
+                        // DenSoto, DenShiire and DenUri carry the summed tax as the slip tax.
+                        // Every other rule leaves ZEI_Denpyo at 0.
+                        case FKDef.genmTaxProcFl.DenSoto:
                         case FKDef.genmTaxProcFl.DenShiire:
                         case FKDef.genmTaxProcFl.DenUri:
                             {
@@ -207,8 +208,8 @@ namespace MiteRio
                     // 伝票毎合計金額を編集
                     switch (P_OneHd.TAX_PROC_FL)
                     {
-                        // DenSoto adds ZEI_Denpyo to the amount. Under this method's first switch
-                        // that value is 0 for DenSoto, so with KIN_Sum 1700 GokeiKin becomes 1700.
+                        // DenSoto adds ZEI_Denpyo to the amount, so with KIN_Sum 1700 and ZEI_Sum
+                        // 170 GokeiKin becomes 1870.
                         case FKDef.genmTaxProcFl.DenSoto:
                             {
                                 P_OneHd.GokeiKin = P_OneHd.KIN_Sum + P_OneHd.ZEI_Denpyo;
@@ -500,8 +501,9 @@ namespace MiteRio
                     // 伝票毎消費税額を編集
                     switch (P_OneHd.TAX_PROC_FL)
                     {
-                        // The summed tax becomes the slip tax only under DenShiire and DenUri.
-                        // Other rules get 0.
+                        // The summed tax becomes the slip tax only under DenSoto, DenShiire and
+                        // DenUri. Other rules get 0.
+                        case FKDef.genmTaxProcFl.DenSoto:
                         case FKDef.genmTaxProcFl.DenShiire:
                         case FKDef.genmTaxProcFl.DenUri:
                             {
@@ -519,8 +521,7 @@ namespace MiteRio
                     // 伝票毎合計金額を編集
                     switch (P_OneHd.TAX_PROC_FL)
                     {
-                        // Under DenSoto, GokeiKin is KIN_Sum plus ZEI_Denpyo, which the switch
-                        // above leaves at 0 for DenSoto.
+                        // Under DenSoto, GokeiKin is KIN_Sum plus ZEI_Denpyo.
                         case FKDef.genmTaxProcFl.DenSoto:
                             {
                                 P_OneHd.GokeiKin = P_OneHd.KIN_Sum + P_OneHd.ZEI_Denpyo;
