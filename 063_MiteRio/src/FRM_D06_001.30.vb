@@ -87,12 +87,15 @@ Partial Public Class FRM_D06_001
 
         Try
             Dim intRowCount As Integer = spd1_Main.RowCount - 1
+            If m_GamenKyoka.RowAdd Then
+                intRowCount = intRowCount - m_SpdInfo.DanSuu
+            End If
 
             Dim introw As Integer, strTmp As String, intIdx As Integer
 
             With m_SpdInfo
-                ' This loop visits every record in the sheet, flagged or not, and does not leave
-                ' out trailing add rows. Each must carry one of the codes below or the call fails.
+                ' This loop visits every record in the sheet, flagged or not, but not the
+                ' trailing add row. Each must carry one of the codes below or the call fails.
                 For introw = 0 To intRowCount - .DanSuu + 1 Step .DanSuu
 
                     strTmp = SpdComm.GetCellValue_String(spd1_Main, introw + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)

@@ -87,8 +87,9 @@ Partial Public Class FRM_D11_001
 
             'ｽﾌﾟﾚｯﾄﾞをﾙｰﾌﾟ
             iLastRow = Me.spd1_Main.RowCount - 1
-            ' Unlike SpdReNumber and RefreshTotal, this loop does not drop the trailing entry
-            ' record, so that record's hidden-field index and code go through the same switch.
+            If m_GamenKyoka.RowAdd = True Then
+                iLastRow = iLastRow - m_SpdInfo.DanSuu '行追加中の入力行は処理外
+            End If
             For i = 0 To iLastRow - m_SpdInfo.DanSuu + 1 Step m_SpdInfo.DanSuu
 
                 ' Fld(31) holds an index into m_SpdHideFldLst, not a row number. The hidden fields
