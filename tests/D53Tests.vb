@@ -124,7 +124,7 @@ Public Class D53Tests
             Ui.Find(Of Control)(frm, "txtKensyuYmd").Text = "20251215"
             Sheet(frm).Cells(0, 10).Value = 8D
             Dim spd = Ui.Find(Of FarPoint.Win.Spread.FpSpread)(frm, "spd1")
-            Issue25InputTests.Click(spd, spd.GetCellRectangle(0, 0, 1, 0).Location + New Size(3, 3))
+            InputTests.Click(spd, spd.GetCellRectangle(0, 0, 1, 0).Location + New Size(3, 3))
             Assert.That(Sheet(frm).Cells(1, 0).Value, [Is].True, "a click ticks the line's 削除")
             Ui.Click(frm, "btnF5")
             Assert.That(ui.Messages, [Is].Empty)
