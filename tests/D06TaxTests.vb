@@ -1,6 +1,6 @@
 Imports NUnit.Framework
 
-''' <summary>Issue 38: the tax figures of an order's typed lines in D06, and its header's total and line count that F16 lists.</summary>
+''' <summary>The tax figures of an order's typed lines in D06, and its header's total and line count that F16 lists.</summary>
 <TestFixture>
 Public Class D06TaxTests
     ''' <summary>A customer billed per slip and taxed per slip, a product at 10% and one rented by the day.</summary>

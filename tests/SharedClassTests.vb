@@ -1,6 +1,6 @@
 Imports NUnit.Framework
 
-''' <summary>Shared classes as their first-commit callers use them: grid record rows (D01), enum values (D01, LG04), "no row" codes (DR11, D06) and the WebReport option (C15, menu).</summary>
+''' <summary>Shared classes as the programs that call them use them: grid record rows (D01), enum values (D01, LG04), "no row" codes (DR11, D06) and the WebReport option (C15, menu).</summary>
 <TestFixture>
 Public Class SharedClassTests
     Private Const C_ANY As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance
