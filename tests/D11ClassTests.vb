@@ -9,8 +9,15 @@ Public Class D11ClassTests
     Public Sub Data()
         TestServer.Login("D11")
         Sql("DELETE FROM C03_SAIBANOYA WHERE KAISYA_CD = '0001' AND DEN_BNR_CD = '5'",
-            "INSERT INTO C03_SAIBANOYA (KAISYA_CD, DEN_BNR_CD, SAIBANHOU, DATA_NO, DEN_NO, MIN_NO, MAX_NO) VALUES ('0001', '5', 0, 9000, 9000, 0, 999999)")
+            "INSERT INTO C03_SAIBANOYA (KAISYA_CD, DEN_BNR_CD, SAIBANHOU, DATA_NO, DEN_NO, MIN_NO, MAX_NO) VALUES ('0001', '5', 0, 9000, 9000, 0, 999999999)")
         m_Uri = New CLS_D11_Uri(gcnnMain)
+    End Sub
+
+    ''' <summary>These slips have no line 1, which F16's list needs, and would be the first sales slips that D11's F8 shows; later fixtures of the run list and open the company's sales slips.</summary>
+    <OneTimeTearDown>
+    Public Sub RemoveSlips()
+        Sql("DELETE FROM D12_URI_BD WHERE DATA_NO IN (SELECT DATA_NO FROM D11_URI_HD WHERE TOKSK_CD = 'T09D')",
+            "DELETE FROM D11_URI_HD WHERE TOKSK_CD = 'T09D'")
     End Sub
 
     Private Shared Function Val(ByVal sql As String) As String

@@ -18,6 +18,13 @@ Public Class D11F16Tests
         TestServer.Login()
     End Sub
 
+    ''' <summary>D11's F8 and cost-only button start on the company's first sales slip, which D11FormTests expects to be its own.</summary>
+    <OneTimeTearDown>
+    Public Sub RemoveSlips()
+        Sql("DELETE FROM D12_URI_BD WHERE DATA_NO IN (SELECT DATA_NO FROM D11_URI_HD WHERE TOKSK_CD = 'T33')",
+            "DELETE FROM D11_URI_HD WHERE TOKSK_CD = 'T33'")
+    End Sub
+
     ''' <summary>D11, F7 and T33, lines 2 x H33A at 500 and 3 x H33B at 200 typed (the second struck out when asked), F5: the new slip's DATA_NO.</summary>
     Private Shared Function D11Slip(ByVal ui As Ui, ByVal strikeSecond As Boolean) As String
         TestServer.Login("D11")

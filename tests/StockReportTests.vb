@@ -189,6 +189,7 @@ Public Class StockReportTests
             Assert.That(Saved(frm, "btnF10", "貸出機材確認表.xlsx"), Does.Contain("K1901"))
             frm.GetType.GetMethod("ShowDenpyoData", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {0, 0, 0})
             Assert.That(Cells(Ui.Sheet(frm, "spdDenpyo")), Does.Contain("1790"))
+            gcnnMain.RunSql("DELETE FROM C14_ACTIVE_PG WHERE PG_ID = 'D06'") ' order entry windows other tests left registered
             frm.GetType.GetMethod("spdDenpyo_CellDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm,
                 {Ui.Find(Of FarPoint.Win.Spread.FpSpread)(frm, "spdDenpyo"), New FarPoint.Win.Spread.CellClickEventArgs(0, 0, 0, 0, MouseButtons.Left, False)})
             Application.DoEvents()
