@@ -150,17 +150,17 @@ namespace MiteRio {
 						typHd lastHd;
 						var prevHd = default(typHd);
 
-						ref var withBlock = ref m_Rireki;
-						int lastIndex = withBlock.Count - 1;
-						int prevIndex = withBlock.Count - 2;
-						lastHd = withBlock[lastIndex];
-						prevHd = withBlock[prevIndex];
+						ref var rireki = ref m_Rireki;
+						int lastIndex = rireki.Count - 1;
+						int prevIndex = rireki.Count - 2;
+						lastHd = rireki[lastIndex];
+						prevHd = rireki[prevIndex];
 						// CompareDataList takes its arguments by ref, and a list element cannot be
 						// passed by ref, so both headers are copied out and written back
 						// afterwards in case the call changed them.
 						nResult = CompareDataList(ref lastHd, ref prevHd, ref PO_ErrMsg);
-						withBlock[prevIndex] = prevHd;
-						withBlock[lastIndex] = lastHd;
+						rireki[prevIndex] = prevHd;
+						rireki[lastIndex] = lastHd;
 						// A result of 0 drops the live version from the list, so the newest log
 						// entry is what gets shown. 50 keeps both. Any other value is an error,
 						// and PO_ErrMsg is expected to be set by CompareDataList.
@@ -182,8 +182,7 @@ namespace MiteRio {
 				m_nRirekiPos = m_Rireki.Count - 1;
 
 				// 取引先情報を取得
-				ref var withBlock1 = ref m_Toksk;
-				withBlock1.Initialize(false);
+				m_Toksk.Initialize(false);
 				string arg = m_Rireki[m_nRirekiPos].TOKSK_CD;
 				MstDef.defFindSiyoKbn findKbn = MstDef.defFindSiyoKbn.All;
 				var switchExpr1 = m_clsToksk.GetOneToksk(arg, ref PO_ErrMsg, findKbn);
@@ -269,8 +268,7 @@ namespace MiteRio {
 				m_nRirekiPos = 0;
 
 				// 取引先情報を取得
-				ref var withBlock = ref m_Toksk;
-				withBlock.Initialize(false);
+				m_Toksk.Initialize(false);
 				string arg = m_Rireki[m_nRirekiPos].TOKSK_CD;
 				MstDef.defFindSiyoKbn findKbn = MstDef.defFindSiyoKbn.All;
 				var switchExpr1 = m_clsToksk.GetOneToksk(arg, ref PO_ErrMsg, findKbn);
