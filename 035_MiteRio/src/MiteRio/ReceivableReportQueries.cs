@@ -147,26 +147,26 @@ namespace MiteRio
 			// any subset of filters yields valid SQL.
 			strSQL.AppendLine("WHERE ");
 			{
-				var withBlock = MDL_LU19_Main.m_Joken;
-				if (Operators.CompareString(withBlock.JigyouCd, "", false) != 0)
+				var joken = MDL_LU19_Main.m_Joken;
+				if (Operators.CompareString(joken.JigyouCd, "", false) != 0)
 				{
-					strSQL.Append(" TK.JIGYOU_CD = '" + SqlText(withBlock.JigyouCd) + "' AND");
+					strSQL.Append(" TK.JIGYOU_CD = '" + SqlText(joken.JigyouCd) + "' AND");
 				}
-				if (Operators.CompareString(withBlock.TanCd, "", false) != 0)
+				if (Operators.CompareString(joken.TanCd, "", false) != 0)
 				{
-					strSQL.Append(" TK.EIG_TNT_CD = '" + SqlText(withBlock.TanCd) + "' AND");
+					strSQL.Append(" TK.EIG_TNT_CD = '" + SqlText(joken.TanCd) + "' AND");
 				}
-				if (Operators.CompareString(withBlock.NyukinGrpKbn, "", false) != 0)
+				if (Operators.CompareString(joken.NyukinGrpKbn, "", false) != 0)
 				{
-					strSQL.Append(" TK.NYUKIN_GRP_KBN = '" + SqlText(withBlock.NyukinGrpKbn) + "' AND");
+					strSQL.Append(" TK.NYUKIN_GRP_KBN = '" + SqlText(joken.NyukinGrpKbn) + "' AND");
 				}
-				if (Operators.CompareString(withBlock.SeqskCdFr, "", false) != 0)
+				if (Operators.CompareString(joken.SeqskCdFr, "", false) != 0)
 				{
-					strSQL.Append(" TK.TOKSK_CD >= '" + SqlText(withBlock.SeqskCdFr) + "' AND");
+					strSQL.Append(" TK.TOKSK_CD >= '" + SqlText(joken.SeqskCdFr) + "' AND");
 				}
-				if (Operators.CompareString(withBlock.SeqskCdTo, "", false) != 0)
+				if (Operators.CompareString(joken.SeqskCdTo, "", false) != 0)
 				{
-					strSQL.Append(" TK.TOKSK_CD <= '" + SqlText(withBlock.SeqskCdTo) + "' AND");
+					strSQL.Append(" TK.TOKSK_CD <= '" + SqlText(joken.SeqskCdTo) + "' AND");
 				}
 			}
 			strSQL.AppendLine(" TK.KAISYA_CD = '" + SqlText(CompanyContext.gstrKaiCd) + "' ");
@@ -322,37 +322,37 @@ namespace MiteRio
 
 			// 年月
 			{
-				var withBlock4 = MDL_LU19_Main.m_Joken;
-				if (Operators.CompareString(withBlock4.YoteiTuki, "", false) != 0)
+				var joken = MDL_LU19_Main.m_Joken;
+				if (Operators.CompareString(joken.YoteiTuki, "", false) != 0)
 				{
 					strDetail_Joken.AppendLine(" YOT.SIME_YMD <= '" + SqlText(MDL_LU19_Main.m_Joken.ZenYoteiMatu) + "' AND");
 				}
 
-				if (Operators.CompareString(withBlock4.JigyouCd, "", false) != 0)
+				if (Operators.CompareString(joken.JigyouCd, "", false) != 0)
 				{
-					m_JokenSqlJI.AppendLine(" JIG.JIGYOU_CD = '" + SqlText(withBlock4.JigyouCd) + "' AND");
+					m_JokenSqlJI.AppendLine(" JIG.JIGYOU_CD = '" + SqlText(joken.JigyouCd) + "' AND");
 				}
 				// This department filter has no counterpart in SubMakeSqlJI, so department applies
 				// to the carried-over and payment queries only.
-				if (Operators.CompareString(withBlock4.BukaCd, "", false) != 0)
+				if (Operators.CompareString(joken.BukaCd, "", false) != 0)
 				{
-					m_JokenSqlJI.AppendLine(" BK.BUKA_CD = '" + SqlText(withBlock4.BukaCd) + "' AND");
+					m_JokenSqlJI.AppendLine(" BK.BUKA_CD = '" + SqlText(joken.BukaCd) + "' AND");
 				}
-				if (Operators.CompareString(withBlock4.TanCd, "", false) != 0)
+				if (Operators.CompareString(joken.TanCd, "", false) != 0)
 				{
-					m_JokenSqlJI.AppendLine(" TK.EIG_TNT_CD = '" + SqlText(withBlock4.TanCd) + "' AND");
+					m_JokenSqlJI.AppendLine(" TK.EIG_TNT_CD = '" + SqlText(joken.TanCd) + "' AND");
 				}
-				if (Operators.CompareString(withBlock4.NyukinGrpKbn, "", false) != 0)
+				if (Operators.CompareString(joken.NyukinGrpKbn, "", false) != 0)
 				{
-					m_JokenSqlJI.AppendLine(" TK.NYUKIN_GRP_KBN = '" + SqlText(withBlock4.NyukinGrpKbn) + "' AND");
+					m_JokenSqlJI.AppendLine(" TK.NYUKIN_GRP_KBN = '" + SqlText(joken.NyukinGrpKbn) + "' AND");
 				}
-				if (Operators.CompareString(withBlock4.SeqskCdFr, "", false) != 0)
+				if (Operators.CompareString(joken.SeqskCdFr, "", false) != 0)
 				{
-					m_JokenSqlJI.Append(" YOT.SEQSK_CD >= '" + SqlText(withBlock4.SeqskCdFr) + "' AND");
+					m_JokenSqlJI.Append(" YOT.SEQSK_CD >= '" + SqlText(joken.SeqskCdFr) + "' AND");
 				}
-				if (Operators.CompareString(withBlock4.SeqskCdTo, "", false) != 0)
+				if (Operators.CompareString(joken.SeqskCdTo, "", false) != 0)
 				{
-					m_JokenSqlJI.Append(" YOT.SEQSK_CD <= '" + SqlText(withBlock4.SeqskCdTo) + "' AND");
+					m_JokenSqlJI.Append(" YOT.SEQSK_CD <= '" + SqlText(joken.SeqskCdTo) + "' AND");
 				}
 			}
 			m_JokenSqlJI.Append(strDetail_Joken);
@@ -402,30 +402,30 @@ namespace MiteRio
 			strSQL.AppendLine("JIG.JIGYOU_CD = TK.JIGYOU_CD AND JIG.KAISYA_CD = '" + SqlText(CompanyContext.gstrKaiCd) + "' ");
 			strSQL.AppendLine("WHERE ");
 			{
-				var withBlock = MDL_LU19_Main.m_Joken;
-				if (Operators.CompareString(withBlock.JigyouCd, "", false) != 0)
+				var joken = MDL_LU19_Main.m_Joken;
+				if (Operators.CompareString(joken.JigyouCd, "", false) != 0)
 				{
-					strSQL.AppendLine("  JIG.JIGYOU_CD = '" + SqlText(withBlock.JigyouCd) + "' AND ");
+					strSQL.AppendLine("  JIG.JIGYOU_CD = '" + SqlText(joken.JigyouCd) + "' AND ");
 				}
-				if (Operators.CompareString(withBlock.BukaCd, "", false) != 0)
+				if (Operators.CompareString(joken.BukaCd, "", false) != 0)
 				{
-					strSQL.AppendLine("  TN.BUKA_CD = '" + SqlText(withBlock.BukaCd) + "' AND ");
+					strSQL.AppendLine("  TN.BUKA_CD = '" + SqlText(joken.BukaCd) + "' AND ");
 				}
-				if (Operators.CompareString(withBlock.TanCd, "", false) != 0)
+				if (Operators.CompareString(joken.TanCd, "", false) != 0)
 				{
-					strSQL.AppendLine(" TK.EIG_TNT_CD = '" + SqlText(withBlock.TanCd) + "' AND");
+					strSQL.AppendLine(" TK.EIG_TNT_CD = '" + SqlText(joken.TanCd) + "' AND");
 				}
-				if (Operators.CompareString(withBlock.NyukinGrpKbn, "", false) != 0)
+				if (Operators.CompareString(joken.NyukinGrpKbn, "", false) != 0)
 				{
-					strSQL.AppendLine(" TK.NYUKIN_GRP_KBN = '" + SqlText(withBlock.NyukinGrpKbn) + "' AND");
+					strSQL.AppendLine(" TK.NYUKIN_GRP_KBN = '" + SqlText(joken.NyukinGrpKbn) + "' AND");
 				}
-				if (Operators.CompareString(withBlock.SeqskCdFr, "", false) != 0)
+				if (Operators.CompareString(joken.SeqskCdFr, "", false) != 0)
 				{
-					strSQL.AppendLine(" NYH.SEQSK_CD >= '" + SqlText(withBlock.SeqskCdFr) + "' AND");
+					strSQL.AppendLine(" NYH.SEQSK_CD >= '" + SqlText(joken.SeqskCdFr) + "' AND");
 				}
-				if (Operators.CompareString(withBlock.SeqskCdTo, "", false) != 0)
+				if (Operators.CompareString(joken.SeqskCdTo, "", false) != 0)
 				{
-					strSQL.AppendLine(" NYH.SEQSK_CD <= '" + SqlText(withBlock.SeqskCdTo) + "' AND");
+					strSQL.AppendLine(" NYH.SEQSK_CD <= '" + SqlText(joken.SeqskCdTo) + "' AND");
 				}
 			}
 			// Payments are left out when either the customer master or the payment header has
