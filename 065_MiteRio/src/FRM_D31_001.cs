@@ -746,21 +746,18 @@ namespace MiteRio
                 // 画面クリア
                 m_Target.Initialize();
                 {
-                    var withBlock2 = txtDenNo;
-                    withBlock2.Text = strSaiban;
+                    txtDenNo.Text = strSaiban;
                     // Modified is reset after setting Text, so filling in the number does not
                     // count as a user edit.
-                    withBlock2.Modified = false;
+                    txtDenNo.Modified = false;
                 }
                 {
-                    var withBlock3 = txtHtuNo;
-                    withBlock3.Text = "";
-                    withBlock3.Modified = false;
+                    txtHtuNo.Text = "";
+                    txtHtuNo.Modified = false;
                 }
                 {
-                    var withBlock4 = txtSirskCd;
-                    withBlock4.Text = "";
-                    withBlock4.Modified = false;
+                    txtSirskCd.Text = "";
+                    txtSirskCd.Modified = false;
                 }
 
                 // 仕入先、単価は未取得
@@ -829,19 +826,16 @@ namespace MiteRio
                     // 残っている変更は破棄
                     m_Target.Initialize();
                     {
-                        var withBlock1 = txtDenNo;
-                        withBlock1.Text = "";
-                        withBlock1.Modified = false;
+                        txtDenNo.Text = "";
+                        txtDenNo.Modified = false;
                     }
                     {
-                        var withBlock2 = txtHtuNo;
-                        withBlock2.Text = "";
-                        withBlock2.Modified = false;
+                        txtHtuNo.Text = "";
+                        txtHtuNo.Modified = false;
                     }
                     {
-                        var withBlock3 = txtSirskCd;
-                        withBlock3.Text = "";
-                        withBlock3.Modified = false;
+                        txtSirskCd.Text = "";
+                        txtSirskCd.Modified = false;
                     }
 
                     // 仕入先、単価は未取得
@@ -907,10 +901,9 @@ namespace MiteRio
             try
             {
                 {
-                    var withBlock = this;
                     // The form is disabled to block input during setup. The finally block enables
                     // it again on every path, including early returns and exceptions.
-                    withBlock.Enabled = false;
+                    Enabled = false;
                 }
 
                 // 新規初期セット
@@ -922,15 +915,15 @@ namespace MiteRio
                     return;
                 // m_SirNew is taken by ref, so the defaults below are written into the field
                 // itself, not into a copy.
-                ref var withBlock1 = ref m_SirNew;
-                withBlock1.KEIJO_FL = FKDef.genmKeijoFl.Sumi;
-                withBlock1.DEN_YMD = m_KjnDate.DefaultDenYmd;
+                ref var sirNew = ref m_SirNew;
+                sirNew.KEIJO_FL = FKDef.genmKeijoFl.Sumi;
+                sirNew.DEN_YMD = m_KjnDate.DefaultDenYmd;
                 // The receiving date starts equal to the purchase date.
-                withBlock1.HAIT_YMD = withBlock1.DEN_YMD;
+                sirNew.HAIT_YMD = sirNew.DEN_YMD;
                 // The payment closing date is worked out from the default purchase date and the
                 // supplier's closing type.
-                FK01.FK01_CalcSimeYmd(withBlock1.DEN_YMD, ref m_Sirsk.SIME_TYPE, ref m_SimeYmdChkArgs.SIME_YMD, ref m_SimeYmdChkArgs.KET_MD, ref sSimeYmd);
-                withBlock1.SIME_YMD = sSimeYmd;                // 支払締日
+                FK01.FK01_CalcSimeYmd(sirNew.DEN_YMD, ref m_Sirsk.SIME_TYPE, ref m_SimeYmdChkArgs.SIME_YMD, ref m_SimeYmdChkArgs.KET_MD, ref sSimeYmd);
+                sirNew.SIME_YMD = sSimeYmd;                // 支払締日
                 // Staff defaults are filled only when HDATA_NO is 0. Which staff member is used
                 // depends on the operating setting: the logged-on user, or the supplier's staff
                 // code.
@@ -939,15 +932,15 @@ namespace MiteRio
                     // 担当者
                     if (FK01.gunyINP_TAN_KBN == FKDef.genmInpTanKbn.Login)
                     {
-                        withBlock1.TAN_CD = FK01.gstrInpMan;
+                        sirNew.TAN_CD = FK01.gstrInpMan;
                     }
                     else
                     {
-                        withBlock1.TAN_CD = Strings.Trim(m_Sirsk.EIG_TNT_CD);
+                        sirNew.TAN_CD = Strings.Trim(m_Sirsk.EIG_TNT_CD);
                     }
 
                     // 先方担当者
-                    withBlock1.GOTANTOU = m_Sirsk.GOTANTOU.Trim();
+                    sirNew.GOTANTOU = m_Sirsk.GOTANTOU.Trim();
                 }
 
                 // 取得データセット
@@ -992,8 +985,7 @@ namespace MiteRio
             finally
             {
                 {
-                    var withBlock3 = this;
-                    withBlock3.Enabled = true;
+                    Enabled = true;
                     try
                     {
                         // Without an error field, focus goes to the next control in pnlHd instead
