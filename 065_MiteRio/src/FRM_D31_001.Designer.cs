@@ -34,219 +34,219 @@ namespace MiteRio
 				//************************************
 				for (int i = 0; i <= 27; i++)
 				{
-					ref var withBlock = ref m_SpdInfo.Fld[i];
-					withBlock.Initialize();
-					withBlock.Nm = ((fldId)i).ToString();
-					withBlock.IsDisp = true;
-					withBlock.IsSkip = false;        //TAB遷移：該当、
-					withBlock.CanEditAsNewRow = false;
+					ref var fld = ref m_SpdInfo.Fld[i];
+					fld.Initialize();
+					fld.Nm = ((fldId)i).ToString();
+					fld.IsDisp = true;
+					fld.IsSkip = false;        //TAB遷移：該当、
+					fld.CanEditAsNewRow = false;
 					switch (i)
 					{
 						case 0:
-							withBlock.Retu = 0;
-							withBlock.Dan = 0;
-							withBlock.RowSpan = 2;
-							withBlock.IsSkip = true;    //TAB遷移：選択
-							withBlock.CellStyleNm = C_STYLENAME_CHK;
-							withBlock.ValueAsNewRow = false;
+							fld.Retu = 0;
+							fld.Dan = 0;
+							fld.RowSpan = 2;
+							fld.IsSkip = true;    //TAB遷移：選択
+							fld.CellStyleNm = C_STYLENAME_CHK;
+							fld.ValueAsNewRow = false;
 							break;
 
 						case 1:
-							withBlock.Retu = 1;
-							withBlock.Dan = 0;
-							withBlock.CellStyleNm = C_STYLENAME_TEXT_RIGHT;
-							withBlock.ValueAsNewRow = "";
-							withBlock.CanEditAsNewRow = true;
+							fld.Retu = 1;
+							fld.Dan = 0;
+							fld.CellStyleNm = C_STYLENAME_TEXT_RIGHT;
+							fld.ValueAsNewRow = "";
+							fld.CanEditAsNewRow = true;
 							break;
 
 						case 2:
-							withBlock.Retu = 1;
-							withBlock.Dan = 1;
-							withBlock.CellStyleNm = C_STYLENAME_INTEGER_HIDE_ZERO;
-							withBlock.ValueAsNewRow = 0;
+							fld.Retu = 1;
+							fld.Dan = 1;
+							fld.CellStyleNm = C_STYLENAME_INTEGER_HIDE_ZERO;
+							fld.ValueAsNewRow = 0;
 							break;
 
 						case 3:
-							withBlock.Retu = 2;
-							withBlock.Dan = 0;
-							withBlock.CellStyleNm = C_STYLENAME_TEXT;
-							withBlock.ValueAsNewRow = "";
-							withBlock.CanEditAsNewRow = true;
+							fld.Retu = 2;
+							fld.Dan = 0;
+							fld.CellStyleNm = C_STYLENAME_TEXT;
+							fld.ValueAsNewRow = "";
+							fld.CanEditAsNewRow = true;
 							break;
 
 						case 4:
-							withBlock.Retu = 2;
-							withBlock.Dan = 1;
-							withBlock.CellStyleNm = C_STYLENAME_TEXT;
-							withBlock.ValueAsNewRow = "";
+							fld.Retu = 2;
+							fld.Dan = 1;
+							fld.CellStyleNm = C_STYLENAME_TEXT;
+							fld.ValueAsNewRow = "";
 							break;
 
 						case 5:
-							withBlock.Retu = 3;
-							withBlock.Dan = 0;
-							withBlock.CellStyleNm = C_STYLENAME_TEXT;
-							withBlock.ValueAsNewRow = "";
-							withBlock.CanEditAsNewRow = true;
+							fld.Retu = 3;
+							fld.Dan = 0;
+							fld.CellStyleNm = C_STYLENAME_TEXT;
+							fld.ValueAsNewRow = "";
+							fld.CanEditAsNewRow = true;
 							break;
 
 						case 6:
-							withBlock.Retu = 3;
-							withBlock.Dan = 1;
-							withBlock.ColSpan = 2;
-							withBlock.CellStyleNm = C_STYLENAME_TEXT;
-							withBlock.ValueAsNewRow = "";
+							fld.Retu = 3;
+							fld.Dan = 1;
+							fld.ColSpan = 2;
+							fld.CellStyleNm = C_STYLENAME_TEXT;
+							fld.ValueAsNewRow = "";
 							break;
 
 						case 7:
-							withBlock.Retu = 4;
-							withBlock.Dan = 0;
-							withBlock.CellStyleNm = C_STYLENAME_TEXT;
-							withBlock.ValueAsNewRow = "";
+							fld.Retu = 4;
+							fld.Dan = 0;
+							fld.CellStyleNm = C_STYLENAME_TEXT;
+							fld.ValueAsNewRow = "";
 							break;
 
 						case 8:
-							withBlock.Retu = 5;
-							withBlock.Dan = 0;
-							withBlock.CellStyleNm = C_STYLENAME_TEXT;
-							withBlock.ValueAsNewRow = "";
+							fld.Retu = 5;
+							fld.Dan = 0;
+							fld.CellStyleNm = C_STYLENAME_TEXT;
+							fld.ValueAsNewRow = "";
 							break;
 
 						case 9:
-							withBlock.Retu = 5;
-							withBlock.Dan = 1;
-							withBlock.CellStyleNm = C_STYLENAME_SUR;
-							withBlock.ValueAsNewRow = decimal.Zero;
+							fld.Retu = 5;
+							fld.Dan = 1;
+							fld.CellStyleNm = C_STYLENAME_SUR;
+							fld.ValueAsNewRow = decimal.Zero;
 							break;
 
 						case 10:
-							withBlock.Retu = 6;
-							withBlock.Dan = 0;
-							withBlock.CellStyleNm = C_STYLENAME_TEXT;
-							withBlock.ValueAsNewRow = "";
+							fld.Retu = 6;
+							fld.Dan = 0;
+							fld.CellStyleNm = C_STYLENAME_TEXT;
+							fld.ValueAsNewRow = "";
 							break;
 
 						case 11:
-							withBlock.Retu = 6;
-							withBlock.Dan = 1;
-							withBlock.CellStyleNm = C_STYLENAME_TEXT;
-							withBlock.ValueAsNewRow = "";
+							fld.Retu = 6;
+							fld.Dan = 1;
+							fld.CellStyleNm = C_STYLENAME_TEXT;
+							fld.ValueAsNewRow = "";
 							break;
 
 						case 12:
-							withBlock.Retu = 7;
-							withBlock.Dan = 0;
-							withBlock.ColSpan = 2;
-							withBlock.CellStyleNm = C_STYLENAME_YMD;
-							withBlock.ValueAsNewRow = "";
+							fld.Retu = 7;
+							fld.Dan = 0;
+							fld.ColSpan = 2;
+							fld.CellStyleNm = C_STYLENAME_YMD;
+							fld.ValueAsNewRow = "";
 							break;
 
 						case 13:
-							withBlock.Retu = 9;
-							withBlock.Dan = 0;
-							withBlock.IsSkip = true;    //TAB遷移：該当、
-							withBlock.CellStyleNm = C_STYLENAME_TEXT_MID;
-							withBlock.ValueAsNewRow = "～";
+							fld.Retu = 9;
+							fld.Dan = 0;
+							fld.IsSkip = true;    //TAB遷移：該当、
+							fld.CellStyleNm = C_STYLENAME_TEXT_MID;
+							fld.ValueAsNewRow = "～";
 							break;
 
 						case 14:
-							withBlock.Retu = 8;
-							withBlock.Dan = 1;
-							withBlock.ColSpan = 2;
-							withBlock.CellStyleNm = C_STYLENAME_YMD;
-							withBlock.ValueAsNewRow = "";
+							fld.Retu = 8;
+							fld.Dan = 1;
+							fld.ColSpan = 2;
+							fld.CellStyleNm = C_STYLENAME_YMD;
+							fld.ValueAsNewRow = "";
 							break;
 
 						case 15:
-							withBlock.Retu = 10;
-							withBlock.Dan = 0;
-							withBlock.CellStyleNm = C_STYLENAME_INTEGER;
-							withBlock.ValueAsNewRow = decimal.Zero;
+							fld.Retu = 10;
+							fld.Dan = 0;
+							fld.CellStyleNm = C_STYLENAME_INTEGER;
+							fld.ValueAsNewRow = decimal.Zero;
 							break;
 
 						case 16:
-							withBlock.Retu = 10;
-							withBlock.Dan = 1;
-							withBlock.CellStyleNm = C_STYLENAME_INTEGER;
-							withBlock.ValueAsNewRow = decimal.Zero;
+							fld.Retu = 10;
+							fld.Dan = 1;
+							fld.CellStyleNm = C_STYLENAME_INTEGER;
+							fld.ValueAsNewRow = decimal.Zero;
 							break;
 
 						case 17:
-							withBlock.Retu = 11;
-							withBlock.Dan = 1;
-							withBlock.CellStyleNm = C_STYLENAME_TANKA;
-							withBlock.ValueAsNewRow = decimal.Zero;
+							fld.Retu = 11;
+							fld.Dan = 1;
+							fld.CellStyleNm = C_STYLENAME_TANKA;
+							fld.ValueAsNewRow = decimal.Zero;
 							break;
 
 						case 18:
-							withBlock.Retu = 12;
-							withBlock.Dan = 1;
-							withBlock.CellStyleNm = C_STYLENAME_KIN;
-							withBlock.ValueAsNewRow = decimal.Zero;
+							fld.Retu = 12;
+							fld.Dan = 1;
+							fld.CellStyleNm = C_STYLENAME_KIN;
+							fld.ValueAsNewRow = decimal.Zero;
 							break;
 
 						case 19:
-							withBlock.Retu = 13;
-							withBlock.Dan = 1;
-							withBlock.CellStyleNm = C_STYLENAME_TANKA;
-							withBlock.ValueAsNewRow = decimal.Zero;
+							fld.Retu = 13;
+							fld.Dan = 1;
+							fld.CellStyleNm = C_STYLENAME_TANKA;
+							fld.ValueAsNewRow = decimal.Zero;
 							break;
 
 						case 20:
-							withBlock.Retu = 14;
-							withBlock.Dan = 1;
-							withBlock.CellStyleNm = C_STYLENAME_KIN;
-							withBlock.ValueAsNewRow = decimal.Zero;
+							fld.Retu = 14;
+							fld.Dan = 1;
+							fld.CellStyleNm = C_STYLENAME_KIN;
+							fld.ValueAsNewRow = decimal.Zero;
 							break;
 
 						case 21:
-							withBlock.Retu = 15;
-							withBlock.Dan = 0;
-							withBlock.CellStyleNm = C_STYLENAME_TEXT;
-							withBlock.ValueAsNewRow = "";
-							withBlock.CanEditAsNewRow = true;
+							fld.Retu = 15;
+							fld.Dan = 0;
+							fld.CellStyleNm = C_STYLENAME_TEXT;
+							fld.ValueAsNewRow = "";
+							fld.CanEditAsNewRow = true;
 							break;
 
 						case 22:
-							withBlock.Retu = 16;
-							withBlock.Dan = 0;
-							withBlock.CellStyleNm = C_STYLENAME_CHK;
-							withBlock.ValueAsNewRow = false;
-							withBlock.CanEditAsNewRow = true;
+							fld.Retu = 16;
+							fld.Dan = 0;
+							fld.CellStyleNm = C_STYLENAME_CHK;
+							fld.ValueAsNewRow = false;
+							fld.CanEditAsNewRow = true;
 							break;
 
 						case 23:
-							withBlock.Retu = 16;
-							withBlock.Dan = 1;
-							withBlock.CellStyleNm = C_STYLENAME_TEXT;
-							withBlock.ValueAsNewRow = "";
+							fld.Retu = 16;
+							fld.Dan = 1;
+							fld.CellStyleNm = C_STYLENAME_TEXT;
+							fld.ValueAsNewRow = "";
 							break;
 
 						case 24:
-							withBlock.Retu = 17;
-							withBlock.Dan = 0;
-							withBlock.CellStyleNm = C_STYLENAME_TEXT_RIGHT;
-							withBlock.ValueAsNewRow = "";
+							fld.Retu = 17;
+							fld.Dan = 0;
+							fld.CellStyleNm = C_STYLENAME_TEXT_RIGHT;
+							fld.ValueAsNewRow = "";
 							break;
 
 						case 25:
-							withBlock.Retu = 17;
-							withBlock.Dan = 1;
-							withBlock.CellStyleNm = C_STYLENAME_TEXT_RIGHT;
-							withBlock.ValueAsNewRow = "";
+							fld.Retu = 17;
+							fld.Dan = 1;
+							fld.CellStyleNm = C_STYLENAME_TEXT_RIGHT;
+							fld.ValueAsNewRow = "";
 							break;
 
 						case 26:
-							withBlock.Retu = 18;
-							withBlock.Dan = 0;
-							withBlock.CellStyleNm = C_STYLENAME_TEXT;
-							withBlock.ValueAsNewRow = "";
+							fld.Retu = 18;
+							fld.Dan = 0;
+							fld.CellStyleNm = C_STYLENAME_TEXT;
+							fld.ValueAsNewRow = "";
 							break;
 
 						case 27:
-							withBlock.Retu = 18;
-							withBlock.Dan = 1;
-							withBlock.CellStyleNm = C_STYLENAME_TEXT;
-							withBlock.ValueAsNewRow = "";
+							fld.Retu = 18;
+							fld.Dan = 1;
+							fld.CellStyleNm = C_STYLENAME_TEXT;
+							fld.ValueAsNewRow = "";
 							break;
 
 						default:
@@ -256,10 +256,10 @@ namespace MiteRio
 							return functionReturnValue;
 					}
 
-					if (withBlock.Retu + withBlock.ColSpan > m_SpdInfo.ColCnt_Dsp)
+					if (fld.Retu + fld.ColSpan > m_SpdInfo.ColCnt_Dsp)
 					{
-						m_SpdInfo.ColCnt_Dsp = withBlock.Retu + withBlock.ColSpan;
-						m_SpdInfo.ColCnt_All = withBlock.Retu + withBlock.ColSpan;
+						m_SpdInfo.ColCnt_Dsp = fld.Retu + fld.ColSpan;
+						m_SpdInfo.ColCnt_All = fld.Retu + fld.ColSpan;
 					}
 				}
 
@@ -278,189 +278,189 @@ namespace MiteRio
 						retu_P2++;
 					}
 
-					ref var withBlock1 = ref m_SpdInfo.Fld[i];
-					withBlock1.Initialize();
-					withBlock1.Nm = ((fldId)i).ToString();
-					withBlock1.Retu = retu_P2;
-					withBlock1.Dan = dan;
-					withBlock1.IsDisp = false;        //画面には表示しない
-					withBlock1.IsSkip = true;        //TAB遷移：該当、
-					withBlock1.CanEditAsNewRow = false;
+					ref var fld = ref m_SpdInfo.Fld[i];
+					fld.Initialize();
+					fld.Nm = ((fldId)i).ToString();
+					fld.Retu = retu_P2;
+					fld.Dan = dan;
+					fld.IsDisp = false;        //画面には表示しない
+					fld.IsSkip = true;        //TAB遷移：該当、
+					fld.CanEditAsNewRow = false;
 					switch (i)
 					{
 						case 28:
-							withBlock1.CellStyleNm = C_STYLENAME_INTEGER;
-							withBlock1.ValueAsNewRow = 0;
+							fld.CellStyleNm = C_STYLENAME_INTEGER;
+							fld.ValueAsNewRow = 0;
 							break;
 
 						case 29:
-							withBlock1.CellStyleNm = C_STYLENAME_INTEGER;
-							withBlock1.ValueAsNewRow = 0;
+							fld.CellStyleNm = C_STYLENAME_INTEGER;
+							fld.ValueAsNewRow = 0;
 							break;
 
 						case 30:
-							withBlock1.CellStyleNm = C_STYLENAME_TEXT_RIGHT;
-							withBlock1.ValueAsNewRow = "";
+							fld.CellStyleNm = C_STYLENAME_TEXT_RIGHT;
+							fld.ValueAsNewRow = "";
 							break;
 
 						case 31:
-							withBlock1.CellStyleNm = C_STYLENAME_INTEGER;
-							withBlock1.ValueAsNewRow = -1;
+							fld.CellStyleNm = C_STYLENAME_INTEGER;
+							fld.ValueAsNewRow = -1;
 							break;
 
 						case 32:
-							withBlock1.CellStyleNm = C_STYLENAME_INTEGER;
-							withBlock1.ValueAsNewRow = 0;
+							fld.CellStyleNm = C_STYLENAME_INTEGER;
+							fld.ValueAsNewRow = 0;
 							break;
 
 						case 33:
-							withBlock1.CellStyleNm = C_STYLENAME_INTEGER;
-							withBlock1.ValueAsNewRow = 0;
+							fld.CellStyleNm = C_STYLENAME_INTEGER;
+							fld.ValueAsNewRow = 0;
 							break;
 
 						case 34:
-							withBlock1.CellStyleNm = C_STYLENAME_INTEGER;
-							withBlock1.ValueAsNewRow = 0;
+							fld.CellStyleNm = C_STYLENAME_INTEGER;
+							fld.ValueAsNewRow = 0;
 							break;
 
 						case 35:
-							withBlock1.CellStyleNm = C_STYLENAME_TEXT;
-							withBlock1.ValueAsNewRow = "";
+							fld.CellStyleNm = C_STYLENAME_TEXT;
+							fld.ValueAsNewRow = "";
 							break;
 
 						case 36:
-							withBlock1.CellStyleNm = C_STYLENAME_TEXT;
-							withBlock1.ValueAsNewRow = "";
+							fld.CellStyleNm = C_STYLENAME_TEXT;
+							fld.ValueAsNewRow = "";
 							break;
 
 						case 37:
-							withBlock1.CellStyleNm = C_STYLENAME_TEXT;
-							withBlock1.ValueAsNewRow = "";
+							fld.CellStyleNm = C_STYLENAME_TEXT;
+							fld.ValueAsNewRow = "";
 							break;
 
 						case 38:
-							withBlock1.CellStyleNm = C_STYLENAME_INTEGER;
-							withBlock1.ValueAsNewRow = 0;
+							fld.CellStyleNm = C_STYLENAME_INTEGER;
+							fld.ValueAsNewRow = 0;
 							break;
 
 						case 39:
-							withBlock1.CellStyleNm = C_STYLENAME_KIN;
-							withBlock1.ValueAsNewRow = decimal.Zero;
+							fld.CellStyleNm = C_STYLENAME_KIN;
+							fld.ValueAsNewRow = decimal.Zero;
 							break;
 
 						case 40:
-							withBlock1.CellStyleNm = C_STYLENAME_KIN;
-							withBlock1.ValueAsNewRow = decimal.Zero;
+							fld.CellStyleNm = C_STYLENAME_KIN;
+							fld.ValueAsNewRow = decimal.Zero;
 							break;
 
 						case 41:
-							withBlock1.CellStyleNm = C_STYLENAME_TEXT;
-							withBlock1.ValueAsNewRow = "";
+							fld.CellStyleNm = C_STYLENAME_TEXT;
+							fld.ValueAsNewRow = "";
 							break;
 
 						case 42:
-							withBlock1.CellStyleNm = C_STYLENAME_TEXT;
-							withBlock1.ValueAsNewRow = "";
+							fld.CellStyleNm = C_STYLENAME_TEXT;
+							fld.ValueAsNewRow = "";
 							break;
 
 						case 43:
-							withBlock1.CellStyleNm = C_STYLENAME_KIN;
-							withBlock1.ValueAsNewRow = decimal.Zero;
+							fld.CellStyleNm = C_STYLENAME_KIN;
+							fld.ValueAsNewRow = decimal.Zero;
 							break;
 
 						case 44:
-							withBlock1.CellStyleNm = C_STYLENAME_KIN;
-							withBlock1.ValueAsNewRow = decimal.Zero;
+							fld.CellStyleNm = C_STYLENAME_KIN;
+							fld.ValueAsNewRow = decimal.Zero;
 							break;
 
 						case 45:
-							withBlock1.CellStyleNm = C_STYLENAME_INTEGER;
-							withBlock1.ValueAsNewRow = 0;
+							fld.CellStyleNm = C_STYLENAME_INTEGER;
+							fld.ValueAsNewRow = 0;
 							break;
 
 						case 46:
-							withBlock1.CellStyleNm = C_STYLENAME_INTEGER;
-							withBlock1.ValueAsNewRow = 0;
+							fld.CellStyleNm = C_STYLENAME_INTEGER;
+							fld.ValueAsNewRow = 0;
 							break;
 
 						case 47:
-							withBlock1.CellStyleNm = C_STYLENAME_INTEGER;
-							withBlock1.ValueAsNewRow = 0;
+							fld.CellStyleNm = C_STYLENAME_INTEGER;
+							fld.ValueAsNewRow = 0;
 							break;
 
 						case 48:
-							withBlock1.CellStyleNm = C_STYLENAME_INTEGER;
-							withBlock1.ValueAsNewRow = 0;
+							fld.CellStyleNm = C_STYLENAME_INTEGER;
+							fld.ValueAsNewRow = 0;
 							break;
 
 						case 49:
-							withBlock1.CellStyleNm = C_STYLENAME_INTEGER;
-							withBlock1.ValueAsNewRow = 0;
+							fld.CellStyleNm = C_STYLENAME_INTEGER;
+							fld.ValueAsNewRow = 0;
 							break;
 
 						case 50:
-							withBlock1.CellStyleNm = C_STYLENAME_TEXT;
-							withBlock1.ValueAsNewRow = "";
+							fld.CellStyleNm = C_STYLENAME_TEXT;
+							fld.ValueAsNewRow = "";
 							break;
 
 						case 51:
-							withBlock1.CellStyleNm = C_STYLENAME_INTEGER;
-							withBlock1.ValueAsNewRow = FKDef.genmNyuukaFl.Mi;
+							fld.CellStyleNm = C_STYLENAME_INTEGER;
+							fld.ValueAsNewRow = FKDef.genmNyuukaFl.Mi;
 							break;
 
 						case 52:
-							withBlock1.CellStyleNm = C_STYLENAME_INTEGER;
-							withBlock1.ValueAsNewRow = 0;
+							fld.CellStyleNm = C_STYLENAME_INTEGER;
+							fld.ValueAsNewRow = 0;
 							break;
 
 						case 53:
-							withBlock1.CellStyleNm = C_STYLENAME_SUR;
-							withBlock1.ValueAsNewRow = decimal.Zero;
+							fld.CellStyleNm = C_STYLENAME_SUR;
+							fld.ValueAsNewRow = decimal.Zero;
 							break;
 
 						case 54:
-							withBlock1.CellStyleNm = C_STYLENAME_KIN;
-							withBlock1.ValueAsNewRow = decimal.Zero;
+							fld.CellStyleNm = C_STYLENAME_KIN;
+							fld.ValueAsNewRow = decimal.Zero;
 							break;
 
 						case 55:
-							withBlock1.CellStyleNm = C_STYLENAME_YMD;
-							withBlock1.ValueAsNewRow = "";
+							fld.CellStyleNm = C_STYLENAME_YMD;
+							fld.ValueAsNewRow = "";
 							break;
 
 						case 56:
-							withBlock1.CellStyleNm = C_STYLENAME_SUR;
-							withBlock1.ValueAsNewRow = decimal.Zero;
+							fld.CellStyleNm = C_STYLENAME_SUR;
+							fld.ValueAsNewRow = decimal.Zero;
 							break;
 
 						case 57:
-							withBlock1.CellStyleNm = C_STYLENAME_KIN;
-							withBlock1.ValueAsNewRow = decimal.Zero;
+							fld.CellStyleNm = C_STYLENAME_KIN;
+							fld.ValueAsNewRow = decimal.Zero;
 							break;
 
 						case 58:
-							withBlock1.CellStyleNm = C_STYLENAME_TEXT;
-							withBlock1.ValueAsNewRow = "";
+							fld.CellStyleNm = C_STYLENAME_TEXT;
+							fld.ValueAsNewRow = "";
 							break;
 
 						case 59:
-							withBlock1.CellStyleNm = C_STYLENAME_INTEGER;
-							withBlock1.ValueAsNewRow = 0;
+							fld.CellStyleNm = C_STYLENAME_INTEGER;
+							fld.ValueAsNewRow = 0;
 							break;
 
 						case 60:
-							withBlock1.CellStyleNm = C_STYLENAME_INTEGER;
-							withBlock1.ValueAsNewRow = FKDef.genmZaikoYouhi.NotNeed;
+							fld.CellStyleNm = C_STYLENAME_INTEGER;
+							fld.ValueAsNewRow = FKDef.genmZaikoYouhi.NotNeed;
 							break;
 
 						case 61:
-							withBlock1.CellStyleNm = C_STYLENAME_INTEGER;
-							withBlock1.ValueAsNewRow = 0;
+							fld.CellStyleNm = C_STYLENAME_INTEGER;
+							fld.ValueAsNewRow = 0;
 							break;
 
 						case 62:
-							withBlock1.CellStyleNm = C_STYLENAME_INTEGER;
-							withBlock1.ValueAsNewRow = FKDef.genmJisyaTasyaFl.Jisya;
+							fld.CellStyleNm = C_STYLENAME_INTEGER;
+							fld.ValueAsNewRow = FKDef.genmJisyaTasyaFl.Jisya;
 							break;
 
 						default:
@@ -470,9 +470,9 @@ namespace MiteRio
 							return functionReturnValue;
 					}
 
-					if (withBlock1.Retu + 1 > m_SpdInfo.ColCnt_All)
+					if (fld.Retu + 1 > m_SpdInfo.ColCnt_All)
 					{
-						m_SpdInfo.ColCnt_All = withBlock1.Retu + 1;
+						m_SpdInfo.ColCnt_All = fld.Retu + 1;
 					}
 				}
 
@@ -536,18 +536,18 @@ namespace MiteRio
 			{
 				PO_ErrMsg = "";
 
-				ref var withBlock = ref m_SpdInfo.Fld[7];
-				spd1_Main.ColumnHeader.Cells[withBlock.Dan, withBlock.Retu].Value = "";
+				ref var kikakuFld = ref m_SpdInfo.Fld[7];
+				spd1_Main.ColumnHeader.Cells[kikakuFld.Dan, kikakuFld.Retu].Value = "";
 
 				// 倉庫機能を使用しない場合
 				if (FK01.gunyUSE_SOUKO != FKDef.genmKyokaKbn.Ari)
 				{
 					// 入力・表示しない
-					ref var withBlock1 = ref m_SpdInfo.Fld[8];
-					withBlock1.IsYuko = false;
-					withBlock1.IsDisp = false;
-					withBlock1.IsSkip = true;
-					spd1_Main.ColumnHeader.Cells[withBlock1.Dan, withBlock1.Retu].Value = "";
+					ref var soukoFld = ref m_SpdInfo.Fld[8];
+					soukoFld.IsYuko = false;
+					soukoFld.IsDisp = false;
+					soukoFld.IsSkip = true;
+					spd1_Main.ColumnHeader.Cells[soukoFld.Dan, soukoFld.Retu].Value = "";
 					// 入力不可にする
 					m_SpdInfo.Fld[36].IsYuko = false;
 				}
