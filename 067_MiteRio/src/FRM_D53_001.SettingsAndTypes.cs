@@ -664,10 +664,10 @@ namespace MiteRio
 					this.txtTokskNm2.Text = KensyuHd.TOKSK_NM2;
 					this.txtTokskNm2.Modified = false;
 					{
-						object withBlock = cboSimeType;
+						object simeTypeCombo = cboSimeType;
 						// The closing type is picked in the combo by its numeric enum value
 						// written as a string.
-						FK04.FK04_GetComboSelectIndex(ref withBlock, System.Convert.ToString((int)KensyuHd.SIME_TYPE), true, 0, 0);
+						FK04.FK04_GetComboSelectIndex(ref simeTypeCombo, System.Convert.ToString((int)KensyuHd.SIME_TYPE), true, 0, 0);
 					}
 					this.txtGenbaCd.Text = KensyuHd.GENBA_CD;
 					this.txtGenbaCd.Modified = false;
@@ -676,88 +676,75 @@ namespace MiteRio
 					this.txtGenbaNm2.Text = KensyuHd.M33_GENBA_NM2;
 					this.txtGenbaNm2.Modified = false;
 					{
-						ref FRM_D53_001.typTarget withBlock1 = ref m_Target;
-						withBlock1.KENSYU_DATA_NO = lstKensyu[SelIdx].KENSYU_DATA_NO;
-						withBlock1.TOKSK_CD = lstKensyu[SelIdx].TOKSK_CD;
-						withBlock1.GENBA_CD = lstKensyu[SelIdx].GENBA_CD;
-						withBlock1.HENK_YMD = lstKensyu[SelIdx].HENK_YMD;
+						ref FRM_D53_001.typTarget target = ref m_Target;
+						target.KENSYU_DATA_NO = lstKensyu[SelIdx].KENSYU_DATA_NO;
+						target.TOKSK_CD = lstKensyu[SelIdx].TOKSK_CD;
+						target.GENBA_CD = lstKensyu[SelIdx].GENBA_CD;
+						target.HENK_YMD = lstKensyu[SelIdx].HENK_YMD;
 					}
 					// In Delete_1 the change date and customer names keep their current enabled
 					// state. They are only opened for editing in the other modes.
 					if (m_Mode != FRM_D53_001.MyMode.Delete_1)
 					{
 						{
-							var withBlock2 = this.txtHenkYmd;
-							withBlock2.Enabled = true;
-							withBlock2.ReadOnly = false;
+							this.txtHenkYmd.Enabled = true;
+							this.txtHenkYmd.ReadOnly = false;
 						}
 						{
-							var withBlock3 = this.txtTokskNm1;
-							withBlock3.Enabled = true;
-							withBlock3.ReadOnly = false;
+							this.txtTokskNm1.Enabled = true;
+							this.txtTokskNm1.ReadOnly = false;
 						}
 						{
-							var withBlock4 = this.txtTokskNm2;
-							withBlock4.Enabled = true;
-							withBlock4.ReadOnly = false;
+							this.txtTokskNm2.Enabled = true;
+							this.txtTokskNm2.ReadOnly = false;
 						}
 					}
 				}
 				else
 				{
 					{
-						var withBlock5 = this.txtKensyuNo;
-						withBlock5.Text = "";
-						withBlock5.Modified = false;
+						this.txtKensyuNo.Text = "";
+						this.txtKensyuNo.Modified = false;
 					}
 					{
-						var withBlock6 = this.txtTokskCd;
-						withBlock6.Text = "";
-						withBlock6.Modified = false;
+						this.txtTokskCd.Text = "";
+						this.txtTokskCd.Modified = false;
 					}
 					{
-						var withBlock7 = this.txtTokskNm1;
-						withBlock7.Text = "";
-						withBlock7.Modified = false;
+						this.txtTokskNm1.Text = "";
+						this.txtTokskNm1.Modified = false;
 					}
 					{
-						var withBlock8 = this.txtTokskNm2;
-						withBlock8.Text = "";
-						withBlock8.Modified = false;
+						this.txtTokskNm2.Text = "";
+						this.txtTokskNm2.Modified = false;
 					}
 					{
-						object withBlock9 = cboSimeType;
-						FK04.FK04_GetComboSelectIndex(ref withBlock9, System.Convert.ToString(0), true, 0, 0);
+						object simeTypeCombo = cboSimeType;
+						FK04.FK04_GetComboSelectIndex(ref simeTypeCombo, System.Convert.ToString(0), true, 0, 0);
 					}
 					{
-						var withBlock10 = this.txtGenbaCd;
-						withBlock10.Text = "";
-						withBlock10.Modified = false;
+						this.txtGenbaCd.Text = "";
+						this.txtGenbaCd.Modified = false;
 					}
 					{
-						var withBlock11 = this.txtGenbaNm1;
-						withBlock11.Text = "";
-						withBlock11.Modified = false;
+						this.txtGenbaNm1.Text = "";
+						this.txtGenbaNm1.Modified = false;
 					}
 					{
-						var withBlock12 = this.txtGenbaNm2;
-						withBlock12.Text = "";
-						withBlock12.Modified = false;
+						this.txtGenbaNm2.Text = "";
+						this.txtGenbaNm2.Modified = false;
 					}
 					{
-						var withBlock13 = this.txtHenkYmd;
-						withBlock13.Enabled = false;
-						withBlock13.ReadOnly = true;
+						this.txtHenkYmd.Enabled = false;
+						this.txtHenkYmd.ReadOnly = true;
 					}
 					{
-						var withBlock14 = this.txtTokskNm1;
-						withBlock14.Enabled = false;
-						withBlock14.ReadOnly = true;
+						this.txtTokskNm1.Enabled = false;
+						this.txtTokskNm1.ReadOnly = true;
 					}
 					{
-						var withBlock15 = this.txtTokskNm2;
-						withBlock15.Enabled = false;
-						withBlock15.ReadOnly = true;
+						this.txtTokskNm2.Enabled = false;
+						this.txtTokskNm2.ReadOnly = true;
 					}
 					m_Target.Initialize();
 					if (RetCd != 15)
