@@ -368,185 +368,185 @@ namespace MiteRio
             switch (PI_CtrlName ?? "")
             {
                 //========================================ヘッダ部＆フッタ部============================================
-                case var @case when @case == txtDenNo.Name:
+                case var ctrlName when ctrlName == txtDenNo.Name:
                     {
                         lblSetumei.Text = "【伝票No】新規時は自動採番されます。修正・削除時は対象の伝票Noを入力します";
                         return;
                     }
 
-                case var case1 when case1 == txtHtuNo.Name:
+                case var ctrlName when ctrlName == txtHtuNo.Name:
                     {
                         lblSetumei.Text = "【発注No】新規時のみ入力可能です。発注伝票からのリレー入力の場合に入力します。伝票登録後の変更はできません";
                         return;
                     }
 
-                case var case2 when case2 == txtSirskCd.Name:
+                case var ctrlName when ctrlName == txtSirskCd.Name:
                     {
                         lblSetumei.Text = "【仕入先コード】新規時のみ必須項目です。伝票登録後の変更はできません";
                         return;
                     }
 
-                case var case3 when case3 == txtSirskNm1.Name:
-                case var case4 when case4 == txtSirskNm2.Name:
+                case var sirskNm1Name when sirskNm1Name == txtSirskNm1.Name:
+                case var sirskNm2Name when sirskNm2Name == txtSirskNm2.Name:
                     {
                         lblSetumei.Text = "【仕入先名１～２】仕入先コード入力時にマスタの内容で自動設定されます。伝票削除時以外は訂正入力も可能です";
                         return;
                     }
 
-                case var case5 when case5 == cboTaxProcFl.Name:
+                case var ctrlName when ctrlName == cboTaxProcFl.Name:
                     {
                         lblSetumei.Text = "【税処理区分】新規時のみ選択可能です";
                         return;
                     }
 
-                case var case6 when case6 == chkKeijoFl.Name:
+                case var ctrlName when ctrlName == chkKeijoFl.Name:
                     {
                         lblSetumei.Text = "【仕入計上】チェックONで仕入として計上されます";
                         return;
                     }
 
-                case var case7 when case7 == txtDenYmd.Name:
+                case var ctrlName when ctrlName == txtDenYmd.Name:
                     {
                         lblSetumei.Text = "【仕入日】必須項目です";
                         return;
                     }
 
-                case var case8 when case8 == txtHaitYmd.Name:
+                case var ctrlName when ctrlName == txtHaitYmd.Name:
                     {
                         lblSetumei.Text = "【入庫日】必須項目です";
                         return;
                     }
 
-                case var case9 when case9 == txtSimeYmd.Name:
+                case var ctrlName when ctrlName == txtSimeYmd.Name:
                     {
                         lblSetumei.Text = "【支払締日】仕入日に応じて自動設定されます。必須項目です";
                         return;
                     }
 
-                case var case10 when case10 == txtTanCd.Name:
+                case var ctrlName when ctrlName == txtTanCd.Name:
                     {
                         lblSetumei.Text = "【担当者】新規時は運用設定により仕入先の担当者か、ログオン担当者の何れかが初期設定されます。必須項目です";
                         return;
                     }
 
-                case var case11 when case11 == txtGotantou.Name:
+                case var ctrlName when ctrlName == txtGotantou.Name:
                     {
                         lblSetumei.Text = "【先方担当者】先方(仕入先)の担当者の名前を入力します";
                         return;
                     }
 
-                case var case12 when case12 == txtTokskCd.Name:
+                case var ctrlName when ctrlName == txtTokskCd.Name:
                     {
                         lblSetumei.Text = "【得意先コード】この仕入伝票と得意先を紐づける場合は指定してください";
                         return;
                     }
 
-                case var case13 when case13 == txtGenbaCd.Name:
+                case var ctrlName when ctrlName == txtGenbaCd.Name:
                     {
                         lblSetumei.Text = "【現場コード】この仕入伝票と現場を紐づける場合は指定してください";
                         return;
                     }
 
-                case var case14 when case14 == txtPostNo.Name:
-                case var case15 when case15 == txtAdr1.Name:
-                case var case16 when case16 == txtAdr2.Name:
-                case var case17 when case17 == txtTelNo.Name:
+                case var postNoName when postNoName == txtPostNo.Name:
+                case var adr1Name when adr1Name == txtAdr1.Name:
+                case var adr2Name when adr2Name == txtAdr2.Name:
+                case var telNoName when telNoName == txtTelNo.Name:
                     {
                         lblSetumei.Text = "【納入場所情報】納入場所の〒、住所、電話番号を入力できます";
                         return;
                     }
 
-                case var case18 when case18 == txtTekiCd.Name:
+                case var ctrlName when ctrlName == txtTekiCd.Name:
                     {
                         lblSetumei.Text = "【摘要コード】事前に摘要マスタで登録しておいたコードを入力することで摘要文の入力の手間を省きます";
                         return;
                     }
 
-                case var case19 when case19 == txtTekiNm.Name:
+                case var ctrlName when ctrlName == txtTekiNm.Name:
                     {
                         lblSetumei.Text = "【摘要名】摘要コード入力時にマスタの内容で自動設定されます";
                         return;
                     }
 
-                case var case20 when case20 == btnMemo.Name:
+                case var ctrlName when ctrlName == btnMemo.Name:
                     {
                         lblSetumei.Text = "【メモ】メモ入力用の小画面が表示されます";
                         return;
                     }
 
-                case var case21 when case21 == lblFilePath.Name:
+                case var ctrlName when ctrlName == lblFilePath.Name:
                     {
                         lblSetumei.Text = "【ファイルパス】この伝票と関連するファイル（仕入先からの納品書など）のパスです。参照ボタンから指定できます";
                         return;
                     }
 
-                case var case22 when case22 == btnFileSansyo.Name:
+                case var ctrlName when ctrlName == btnFileSansyo.Name:
                     {
                         lblSetumei.Text = "【ファイル　参照】ファイル選択画面を表示します";
                         return;
                     }
 
-                case var case23 when case23 == btnFileClear.Name:
+                case var ctrlName when ctrlName == btnFileClear.Name:
                     {
                         lblSetumei.Text = "【ファイル　クリア】指定されているファイルパスを指定無しにします";
                         return;
                     }
 
-                case var case24 when case24 == chkDenchoUpload.Name:
+                case var ctrlName when ctrlName == chkDenchoUpload.Name:
                     {
                         lblSetumei.Text = "【電帳(pdf/png/bmp/jpg/jpeg/csv/txt)アップロード】チェックONで更新すると指定されているファイルをAzureストレージにアップロードします";
                         return;
                     }
 
-                case var case25 when case25 == txtZeiSum.Name:
+                case var ctrlName when ctrlName == txtZeiSum.Name:
                     {
                         lblSetumei.Text = "【内/外税計】伝票毎消費税額が自動計算されます。伝票外税の場合のみ訂正入力可能です";
                         return;
                     }
                 //========================================ファンクションボタン============================================
-                case var case26 when case26 == btnF5.Name:
+                case var ctrlName when ctrlName == btnF5.Name:
                     {
                         lblSetumei.Text = "【更新】伝票の新規登録 / 伝票の修正更新 / 伝票の削除 を行います。最終的にこのボタンを押さない限り、システムには反映されません";
                         return;
                     }
 
-                case var case27 when case27 == btnF6.Name:
+                case var ctrlName when ctrlName == btnF6.Name:
                     {
                         lblSetumei.Text = "【取消】入力/変更内容を破棄して伝票指定に戻ります";
                         return;
                     }
 
-                case var case28 when case28 == btnF7.Name:
+                case var ctrlName when ctrlName == btnF7.Name:
                     {
                         lblSetumei.Text = "【新規】新たな伝票を入力するためのモードに移行します";
                         return;
                     }
 
-                case var case29 when case29 == btnF8.Name:
+                case var ctrlName when ctrlName == btnF8.Name:
                     {
                         lblSetumei.Text = "【修正】既存の伝票を修正するためのモードに移行します";
                         return;
                     }
 
-                case var case30 when case30 == btnF9.Name:
+                case var ctrlName when ctrlName == btnF9.Name:
                     {
                         lblSetumei.Text = "【削除】既存の伝票を削除するためのモードに移行します";
                         return;
                     }
 
-                case var case31 when case31 == btnF10.Name:
+                case var ctrlName when ctrlName == btnF10.Name:
                     {
                         lblSetumei.Text = "【複写】この伝票をコピーして新規伝票の入力作業を行います";
                         return;
                     }
 
-                case var case32 when case32 == btnF11.Name:
+                case var ctrlName when ctrlName == btnF11.Name:
                     {
                         lblSetumei.Text = "【明細拡大】基本情報を小さくして明細情報を広げます";
                         return;
                     }
 
-                case var case33 when case33 == btnF12.Name:
+                case var ctrlName when ctrlName == btnF12.Name:
                     {
                         lblSetumei.Text = "【終了】入力/変更内容を破棄してこの画面を終了します";
                         return;
