@@ -114,7 +114,7 @@ namespace MiteRio
                     return functionReturnValue;
                 }
 
-                for (int I = 0, loopTo = ds.Tables[0].Rows.Count - 1; I <= loopTo; I++)
+                for (int I = 0, lastRow = ds.Tables[0].Rows.Count - 1; I <= lastRow; I++)
                 {
                     var R = ds.Tables[0].Rows[I];
                     // When DEN_NO is 999999999, every row becomes its own line with no MEI_SEQ
@@ -175,7 +175,7 @@ namespace MiteRio
                 if (P_OneHd.DEN_NO != 999999999)
                 {
                     // 数量、金額、税額の合計を編集
-                    for (int ii = 0, loopTo1 = P_OneHd.Bd.Count - 1; ii <= loopTo1; ii++)
+                    for (int ii = 0, lastLine = P_OneHd.Bd.Count - 1; ii <= lastLine; ii++)
                     {
                         // Each line counts twice: its own amount and its KihonLine amount. For
                         // example, line KIN 1000 with KihonLine KIN 200, plus a second line with
@@ -435,7 +435,7 @@ namespace MiteRio
                     return functionReturnValue;
                 }
 
-                for (int I = 0, loopTo = ds.Tables[0].Rows.Count - 1; I <= loopTo; I++)
+                for (int I = 0, lastRow = ds.Tables[0].Rows.Count - 1; I <= lastRow; I++)
                 {
                     var R = ds.Tables[0].Rows[I];
                     // When DEN_NO is 999999999, each row is its own line and only IKKATUZEI adds
@@ -489,7 +489,7 @@ namespace MiteRio
                 if (P_OneHd.DEN_NO != 999999999)
                 {
                     // 数量、金額、税額の合計を編集
-                    for (int ii = 0, loopTo1 = P_OneHd.Bd.Count - 1; ii <= loopTo1; ii++)
+                    for (int ii = 0, lastLine = P_OneHd.Bd.Count - 1; ii <= lastLine; ii++)
                     {
                         // Adds each line's own and KihonLine amounts onto the values already in
                         // the header. Lines with KIN 300 and KihonLine KIN 100 give KIN_Sum 400.

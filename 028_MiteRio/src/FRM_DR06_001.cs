@@ -374,8 +374,8 @@ namespace MiteRio {
 					}
 				}
 
-				int i, loopTo = ds.Tables[0].Rows.Count - 1;
-				for (i = 0; i <= loopTo; i++)
+				int i, lastRow = ds.Tables[0].Rows.Count - 1;
+				for (i = 0; i <= lastRow; i++)
 				{
 					var dr = ds.Tables[0].Rows[i];
 					SetToStructHd(ref dr, ref oneHd);
@@ -500,8 +500,8 @@ namespace MiteRio {
 				}
 
 				DataTable dt = ds.Tables[0];
-				int i, loopTo = dt.Rows.Count - 1;
-				for (i = 0; i <= loopTo; i++)
+				int i, lastRow = dt.Rows.Count - 1;
+				for (i = 0; i <= lastRow; i++)
 				{
 					var dr = dt.Rows[i];
 

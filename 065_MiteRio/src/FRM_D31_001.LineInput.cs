@@ -453,7 +453,7 @@ namespace MiteRio
 
 				// 全部、入力不可能状態
 				int iDspCnt = (int)m_SpdInfo.FldCnt_Dsp - 1;
-				for (int iCnt = 1, loopTo = iDspCnt; iCnt <= loopTo; iCnt++)
+				for (int iCnt = 1; iCnt <= iDspCnt; iCnt++)
 				{
 					SpdComm.SetCellState_Editable(ref spd, PI_FirstRow + m_SpdInfo.Fld[iCnt].Dan, m_SpdInfo.Fld[iCnt].Retu, false);
 				}
