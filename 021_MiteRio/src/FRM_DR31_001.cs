@@ -234,8 +234,8 @@ namespace MiteRio
             {
                 // Frame 0 is this method, so the message names this class and method, not the
                 // point inside it that threw.
-                var stf = new System.Diagnostics.StackTrace().GetFrame(0);
-                PO_ErrMsg = ex.Message + "\r\n" + "\r\n" + stf.GetMethod().ReflectedType.ToString() + "\r\n" + stf.GetMethod().Name;
+                var stackFrame = new System.Diagnostics.StackTrace().GetFrame(0);
+                PO_ErrMsg = ex.Message + "\r\n" + "\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
             }
             finally
             {
@@ -336,8 +336,8 @@ namespace MiteRio
             }
             catch (Exception ex)
             {
-                var stf = new System.Diagnostics.StackTrace().GetFrame(0);
-                PO_ErrMsg = ex.Message + "\r\n" + "\r\n" + stf.GetMethod().ReflectedType.ToString() + "\r\n" + stf.GetMethod().Name;
+                var stackFrame = new System.Diagnostics.StackTrace().GetFrame(0);
+                PO_ErrMsg = ex.Message + "\r\n" + "\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
             }
             finally
             {
@@ -541,8 +541,8 @@ namespace MiteRio
             }
             catch (Exception ex)
             {
-                var stf = new System.Diagnostics.StackTrace().GetFrame(0);
-                PO_ErrMsg = ex.Message + "\r\n" + "\r\n" + stf.GetMethod().ReflectedType.ToString() + "\r\n" + stf.GetMethod().Name;
+                var stackFrame = new System.Diagnostics.StackTrace().GetFrame(0);
+                PO_ErrMsg = ex.Message + "\r\n" + "\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
             }
             finally
             {
