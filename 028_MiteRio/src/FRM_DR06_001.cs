@@ -183,10 +183,7 @@ namespace MiteRio {
 
 				// 取引先情報を取得
 				m_Toksk.Initialize(false);
-				string arg = m_Rireki[m_nRirekiPos].TOKSK_CD;
-				MstDef.defFindSiyoKbn findKbn = MstDef.defFindSiyoKbn.All;
-				var switchExpr1 = m_clsToksk.GetOneToksk(arg, ref PO_ErrMsg, findKbn);
-				switch (switchExpr1)
+				switch (m_clsToksk.GetOneToksk(m_Rireki[m_nRirekiPos].TOKSK_CD, ref PO_ErrMsg, MstDef.defFindSiyoKbn.All))
 				{
 					case 0:
 						{
@@ -269,10 +266,7 @@ namespace MiteRio {
 
 				// 取引先情報を取得
 				m_Toksk.Initialize(false);
-				string arg = m_Rireki[m_nRirekiPos].TOKSK_CD;
-				MstDef.defFindSiyoKbn findKbn = MstDef.defFindSiyoKbn.All;
-				var switchExpr1 = m_clsToksk.GetOneToksk(arg, ref PO_ErrMsg, findKbn);
-				switch (switchExpr1)
+				switch (m_clsToksk.GetOneToksk(m_Rireki[m_nRirekiPos].TOKSK_CD, ref PO_ErrMsg, MstDef.defFindSiyoKbn.All))
 				{
 					case 0:
 						{
@@ -566,8 +560,8 @@ namespace MiteRio {
 				dt = null;
 
 				// 改めて集計する
-				int tmpTo;
-				for (i = 0, tmpTo = P_OneHd.Bd.Count - 1; i <= tmpTo; i++)
+				int lastLine;
+				for (i = 0, lastLine = P_OneHd.Bd.Count - 1; i <= lastLine; i++)
 				{
 					// Each total adds both the normal line and its basic line. The rental and
 					// other totals use only the normal line's amount, and Kihon_Sum takes the
