@@ -39,9 +39,9 @@ namespace MiteRio
             // GetCellState_Editable takes the sheet by ref, so the local copy is written back
             // afterwards. The same copy-in, copy-out pattern is used for every SpdComm call in
             // this file.
-            FarPoint.Win.Spread.SheetView argsheet = spd1_Main;
-            bool EditableFl = SpdComm.GetCellState_Editable(ref argsheet, m_curRow, m_curCol);
-            spd1_Main = argsheet;
+            FarPoint.Win.Spread.SheetView sheet = spd1_Main;
+            bool EditableFl = SpdComm.GetCellState_Editable(ref sheet, m_curRow, m_curCol);
+            spd1_Main = sheet;
 
             // A record spans m_SpdInfo.DanSuu grid rows, so this rounds down to the record's first
             // row. For example, with DanSuu 3 and m_curRow 7, RowNo is 7 - 1 = 6. Each field's Dan
@@ -51,18 +51,18 @@ namespace MiteRio
             int DenkuCd = 0;
             string SiireMae_Cd = "";
             string HinsyuCd = "";
-            argsheet = spd1_Main;
-            DenkuKbn = SpdComm.GetCellValue_String(ref argsheet, RowNo + m_SpdInfo.Fld[(int)FldId.spd_Denku_P].Dan, m_SpdInfo.Fld[(int)FldId.spd_Denku_P].Retu);
-            spd1_Main = argsheet;
-            argsheet = spd1_Main;
-            DenkuCd = SpdComm.GetCellValue_Integer(ref argsheet, RowNo + m_SpdInfo.Fld[(int)FldId.spd_DenkuCd].Dan, m_SpdInfo.Fld[(int)FldId.spd_DenkuCd].Retu);
-            spd1_Main = argsheet;
-            argsheet = spd1_Main;
-            SiireMae_Cd = SpdComm.GetCellValue_String(ref argsheet, RowNo + m_SpdInfo.Fld[(int)FldId.spd_Tek_Cd].Dan, m_SpdInfo.Fld[(int)FldId.spd_Tek_Cd].Retu);
-            spd1_Main = argsheet;
-            argsheet = spd1_Main;
-            HinsyuCd = SpdComm.GetCellValue_String(ref argsheet, RowNo + m_SpdInfo.Fld[(int)FldId.spd_Hinsyu_P].Dan, m_SpdInfo.Fld[(int)FldId.spd_Hinsyu_P].Retu);
-            spd1_Main = argsheet;
+            sheet = spd1_Main;
+            DenkuKbn = SpdComm.GetCellValue_String(ref sheet, RowNo + m_SpdInfo.Fld[(int)FldId.spd_Denku_P].Dan, m_SpdInfo.Fld[(int)FldId.spd_Denku_P].Retu);
+            spd1_Main = sheet;
+            sheet = spd1_Main;
+            DenkuCd = SpdComm.GetCellValue_Integer(ref sheet, RowNo + m_SpdInfo.Fld[(int)FldId.spd_DenkuCd].Dan, m_SpdInfo.Fld[(int)FldId.spd_DenkuCd].Retu);
+            spd1_Main = sheet;
+            sheet = spd1_Main;
+            SiireMae_Cd = SpdComm.GetCellValue_String(ref sheet, RowNo + m_SpdInfo.Fld[(int)FldId.spd_Tek_Cd].Dan, m_SpdInfo.Fld[(int)FldId.spd_Tek_Cd].Retu);
+            spd1_Main = sheet;
+            sheet = spd1_Main;
+            HinsyuCd = SpdComm.GetCellValue_String(ref sheet, RowNo + m_SpdInfo.Fld[(int)FldId.spd_Hinsyu_P].Dan, m_SpdInfo.Fld[(int)FldId.spd_Hinsyu_P].Retu);
+            spd1_Main = sheet;
 
             switch (FldIdx)
             {
@@ -244,9 +244,9 @@ namespace MiteRio
                         // pass below.
                         FKDef.genmJisyaTasyaFl genmJisyaTasyaFl = default;
                         {
-                            argsheet = spd1_Main;
-                            genmJisyaTasyaFl = (FKDef.genmJisyaTasyaFl)SpdComm.GetCellValue_Integer(ref argsheet, RowNo + m_SpdInfo.Fld[(int)FldId.spd_JiyaTasyaFl].Dan, m_SpdInfo.Fld[(int)FldId.spd_JiyaTasyaFl].Retu);
-                            spd1_Main = argsheet;
+                            sheet = spd1_Main;
+                            genmJisyaTasyaFl = (FKDef.genmJisyaTasyaFl)SpdComm.GetCellValue_Integer(ref sheet, RowNo + m_SpdInfo.Fld[(int)FldId.spd_JiyaTasyaFl].Dan, m_SpdInfo.Fld[(int)FldId.spd_JiyaTasyaFl].Retu);
+                            spd1_Main = sheet;
                         }
 
                         // An item stays visible if its type has SIYO_KBN set to SiyoOn, or if it
@@ -465,12 +465,12 @@ namespace MiteRio
             }
 
             SpdComm2.GetSpdFldIdx(ref m_SpdInfo, m_curRow, m_curCol, ref FldIdx, ref FldCol);
-                FarPoint.Win.Spread.SheetView argsheet = spd1_Main;
+                FarPoint.Win.Spread.SheetView sheet = spd1_Main;
                 // The row here is FldCol plus the field's Dan, where SetEditor uses RowNo plus
                 // Dan. The resulting DenkuIdx indexes m_DenkuSir, which holds the sign rules used
                 // below.
-                string DenkuCd = SpdComm.GetCellValue_String(ref argsheet, FldCol + m_SpdInfo.Fld[(int)FldId.spd_Denku_P].Dan, m_SpdInfo.Fld[(int)FldId.spd_Denku_P].Retu);
-                spd1_Main = argsheet;
+                string DenkuCd = SpdComm.GetCellValue_String(ref sheet, FldCol + m_SpdInfo.Fld[(int)FldId.spd_Denku_P].Dan, m_SpdInfo.Fld[(int)FldId.spd_Denku_P].Retu);
+                spd1_Main = sheet;
                 var DenkuIdx = FK07.FK07_GetDenkuIdx(ref m_DenkuSir, DenkuCd);
 
                 if (m_curEditor is Ctl_GcColorText)
@@ -478,9 +478,9 @@ namespace MiteRio
                     {
                         // cell -> editor
                         Ctl_GcColorText InsText = (Ctl_GcColorText)m_curEditor;
-                        argsheet = spd1_Main;
-                        InsText.Text = SpdComm.GetCellValue_String(ref argsheet, m_curRow, m_curCol);
-                        spd1_Main = argsheet;
+                        sheet = spd1_Main;
+                        InsText.Text = SpdComm.GetCellValue_String(ref sheet, m_curRow, m_curCol);
+                        spd1_Main = sheet;
 
                         // Is M odified Rreset
                         InsText.Modified = false;
@@ -489,9 +489,9 @@ namespace MiteRio
                 else if (m_curEditor is Ctl_GcColorNum)
                 {
                     {
-                        argsheet = spd1_Main;
-                        decimal Num = SpdComm.GetCellValue_Decimal(ref argsheet, m_curRow, m_curCol);
-                        spd1_Main = argsheet;
+                        sheet = spd1_Main;
+                        decimal Num = SpdComm.GetCellValue_Decimal(ref sheet, m_curRow, m_curCol);
+                        spd1_Main = sheet;
 
                         GrapeCity.Win.Editors.ValueSignControl ValueSign = GrapeCity.Win.Editors.ValueSignControl.NoControl;
                         // Sign control applies only when m_SirNew.DEN_NO is not 999999999.
@@ -569,9 +569,9 @@ namespace MiteRio
                 else if (m_curEditor is Ctl_GcColorDate)
                 {
                     Ctl_GcColorDate InsDate = (Ctl_GcColorDate)m_curEditor;
-                    argsheet = spd1_Main;
-                    InsDate.Text = SpdComm.GetCellValue_Date(ref argsheet, m_curRow, m_curCol);
-                    spd1_Main = argsheet;
+                    sheet = spd1_Main;
+                    InsDate.Text = SpdComm.GetCellValue_Date(ref sheet, m_curRow, m_curCol);
+                    spd1_Main = sheet;
                     // Is M odified Rreset
                     InsDate.Modified = false;
                 }
@@ -602,9 +602,9 @@ namespace MiteRio
                         case (int)FldId.spd_SyouhinNm:
                             {
                                 Ctl_GcColorCombo InsCbo = (Ctl_GcColorCombo)m_curEditor;
-                                argsheet = spd1_Main;
-                                InsCbo.Text = SpdComm.GetCellValue_String(ref argsheet, m_curRow, m_curCol);
-                                spd1_Main = argsheet;
+                                sheet = spd1_Main;
+                                InsCbo.Text = SpdComm.GetCellValue_String(ref sheet, m_curRow, m_curCol);
+                                spd1_Main = sheet;
 
                                 // Is M odified Rreset
                                 InsCbo.Modified = false;
@@ -613,9 +613,9 @@ namespace MiteRio
                         // Cell -> cmb
                         case (int)FldId.spd_Nyuuka:
                             {
-                                argsheet = spd1_Main;
-                                KumiSet = SpdComm.GetCellValue_Integer(ref argsheet, FldCol + m_SpdInfo.Fld[(int)FldId.spd_Shoyou_Cnt_P].Dan, m_SpdInfo.Fld[(int)FldId.spd_Shoyou_Cnt_P].Retu);
-                                spd1_Main = argsheet;
+                                sheet = spd1_Main;
+                                KumiSet = SpdComm.GetCellValue_Integer(ref sheet, FldCol + m_SpdInfo.Fld[(int)FldId.spd_Shoyou_Cnt_P].Dan, m_SpdInfo.Fld[(int)FldId.spd_Shoyou_Cnt_P].Retu);
+                                spd1_Main = sheet;
                                 // The stored count is 1-based and the combo index is 0-based. For
                                 // example, a stored 1 selects index 0.
                                 KumiSet = checked(KumiSet - 1);   // 0-1     1-0
@@ -633,9 +633,9 @@ namespace MiteRio
                         case (int)FldId.spd_Tanni:
                             {
                                 Ctl_GcColorCombo InsCbo = (Ctl_GcColorCombo)m_curEditor;
-                                argsheet = spd1_Main;
-                                InsCbo.Text = SpdComm.GetCellValue_String(ref argsheet, m_curRow, m_curCol);
-                                spd1_Main = argsheet;
+                                sheet = spd1_Main;
+                                InsCbo.Text = SpdComm.GetCellValue_String(ref sheet, m_curRow, m_curCol);
+                                spd1_Main = sheet;
 
                                 // Is M odified Rreset
                                 InsCbo.Modified = false;
@@ -644,9 +644,9 @@ namespace MiteRio
                         // cell -> cmb
                         case (int)FldId.spd_Hinsyu:
                             {
-                                argsheet = spd1_Main;
-                                string Hinsyu = SpdComm.GetCellValue_String(ref argsheet, FldCol + m_SpdInfo.Fld[(int)FldId.spd_Hinsyu_P].Dan, m_SpdInfo.Fld[(int)FldId.spd_Hinsyu_P].Retu);
-                                spd1_Main = argsheet;
+                                sheet = spd1_Main;
+                                string Hinsyu = SpdComm.GetCellValue_String(ref sheet, FldCol + m_SpdInfo.Fld[(int)FldId.spd_Hinsyu_P].Dan, m_SpdInfo.Fld[(int)FldId.spd_Hinsyu_P].Retu);
+                                spd1_Main = sheet;
                                 // The combo index is the position in m_Hinsyu. This relies on the
                                 // combo items matching m_Hinsyu's order, hidden items included.
                                 KumiSet = FK07.FK07_GetHinsyuIdx(ref m_Hinsyu, Hinsyu, 0);
@@ -659,9 +659,9 @@ namespace MiteRio
                             }
                         case (int)FldId.spd_Kazei:
                             {
-                                argsheet = spd1_Main;
-                                string Val = SpdComm.GetCellValue_String(ref argsheet, FldCol + m_SpdInfo.Fld[(int)FldId.spd_ZeiKbn].Dan, m_SpdInfo.Fld[(int)FldId.spd_ZeiKbn].Retu);
-                                spd1_Main = argsheet;
+                                sheet = spd1_Main;
+                                string Val = SpdComm.GetCellValue_String(ref sheet, FldCol + m_SpdInfo.Fld[(int)FldId.spd_ZeiKbn].Dan, m_SpdInfo.Fld[(int)FldId.spd_ZeiKbn].Retu);
+                                spd1_Main = sheet;
                                 KumiSet = FK07.FK07_GetKazeiIdx(ref m_KazeiSir, Val);
                                 Ctl_GcColorCombo RefCbo = (Ctl_GcColorCombo)m_curEditor;
                                 RefCbo.SelectedIndex = KumiSet;
@@ -709,13 +709,13 @@ namespace MiteRio
 
         if (m_curEditor != null)
         {
-            FarPoint.Win.Spread.FpSpread argspd = spd1;
-            FarPoint.Win.Spread.SheetView argsheet = spd1_Main;
-            Rectangle rec = SpdComm.GetCellRectangle(ref argspd, ref argsheet, m_curRow, m_curCol);
+            FarPoint.Win.Spread.FpSpread spread = spd1;
+            FarPoint.Win.Spread.SheetView sheet = spd1_Main;
+            Rectangle rec = SpdComm.GetCellRectangle(ref spread, ref sheet, m_curRow, m_curCol);
             // The editors sit inside the grid, so the rectangle goes back from the grid's container into the grid.
             rec.Offset(-spd1.Left, -spd1.Top);
-            spd1_Main = argsheet;
-            spd1 = argspd;
+            spd1_Main = sheet;
+            spd1 = spread;
             RecTarget = rec;
             System.Windows.Forms.Control editor = m_curEditor;
             editor.Width = checked(RecTarget.Width - 4);
