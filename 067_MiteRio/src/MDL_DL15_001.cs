@@ -447,13 +447,12 @@ namespace MiteRio
 			catch (Exception ex)
 			{
 				ProjectData.SetProjectError(ex);
-				Exception e = ex;
 				
 				
 				// The error text names this method as the place of failure, not the frame that
 				// threw.
 				System.Diagnostics.StackFrame StackCls = new System.Diagnostics.StackTrace().GetFrame(0);
-				PO_ErrMsg = e.Message + "\r\n" + "\r\n" + StackCls.GetMethod().ReflectedType.ToString() + "\r\n" + StackCls.GetMethod().Name;
+				PO_ErrMsg = ex.Message + "\r\n" + "\r\n" + StackCls.GetMethod().ReflectedType.ToString() + "\r\n" + StackCls.GetMethod().Name;
 				
 				ProjectData.ClearProjectError();
 				goto ErrorEnd;				
@@ -658,11 +657,10 @@ namespace MiteRio
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception e = ex;
 
 
                 System.Diagnostics.StackFrame StackCls = new System.Diagnostics.StackTrace().GetFrame(0);
-                PO_ErrMsg = e.Message + "\r\n" + "\r\n" + StackCls.GetMethod().ReflectedType.ToString() + "\r\n" + StackCls.GetMethod().Name;
+                PO_ErrMsg = ex.Message + "\r\n" + "\r\n" + StackCls.GetMethod().ReflectedType.ToString() + "\r\n" + StackCls.GetMethod().Name;
                 ProjectData.ClearProjectError();
                 goto ErrorEnd;
             }
@@ -761,11 +759,10 @@ namespace MiteRio
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception e = ex;
 
 
                 System.Diagnostics.StackFrame StackCls = new System.Diagnostics.StackTrace().GetFrame(0);
-                PO_ErrMsg = e.Message + "\r\n" + "\r\n" + StackCls.GetMethod().ReflectedType.ToString() + "\r\n" + StackCls.GetMethod().Name;
+                PO_ErrMsg = ex.Message + "\r\n" + "\r\n" + StackCls.GetMethod().ReflectedType.ToString() + "\r\n" + StackCls.GetMethod().Name;
 
                 ProjectData.ClearProjectError();
                 goto ErrorEnd;
@@ -1096,7 +1093,6 @@ namespace MiteRio
                 catch (Exception ex)
                 {
                     ProjectData.SetProjectError(ex);
-                    Exception e = ex;
                     ProjectData.ClearProjectError();
                 }
 
@@ -1116,11 +1112,10 @@ namespace MiteRio
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception e = ex;
 
 
                 System.Diagnostics.StackFrame StackCls = new System.Diagnostics.StackTrace().GetFrame(0);
-                PO_ErrMsg = e.Message + "\r\n" + "\r\n" + StackCls.GetMethod().ReflectedType.ToString() + "\r\n" + StackCls.GetMethod().Name;
+                PO_ErrMsg = ex.Message + "\r\n" + "\r\n" + StackCls.GetMethod().ReflectedType.ToString() + "\r\n" + StackCls.GetMethod().Name;
 
                 ProjectData.ClearProjectError();
                 goto ErrorEnd;
@@ -1217,7 +1212,6 @@ namespace MiteRio
                 catch (Exception ex)
                 {
                     ProjectData.SetProjectError(ex);
-                    Exception e = ex;
                     ProjectData.ClearProjectError();
                 }
 
@@ -1237,11 +1231,10 @@ namespace MiteRio
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception e = ex;
 
 
                 System.Diagnostics.StackFrame StackCls = new System.Diagnostics.StackTrace().GetFrame(0);
-                PO_ErrMsg = e.Message + "\r\n" + "\r\n" + StackCls.GetMethod().ReflectedType.ToString() + "\r\n" + StackCls.GetMethod().Name;
+                PO_ErrMsg = ex.Message + "\r\n" + "\r\n" + StackCls.GetMethod().ReflectedType.ToString() + "\r\n" + StackCls.GetMethod().Name;
 
                 ProjectData.ClearProjectError();
                 goto ErrorEnd;
@@ -1428,7 +1421,6 @@ namespace MiteRio
                 catch (Exception ex)
                 {
                     ProjectData.SetProjectError(ex);
-                    Exception e = ex;
                     
                     ProjectData.ClearProjectError();
                 }
@@ -1448,11 +1440,10 @@ namespace MiteRio
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception e = ex;
 
 
                 System.Diagnostics.StackFrame StackCls = new System.Diagnostics.StackTrace().GetFrame(0);
-                PO_ErrMsg = e.Message + "\r\n" + "\r\n" + StackCls.GetMethod().ReflectedType.ToString() + "\r\n" + StackCls.GetMethod().Name;
+                PO_ErrMsg = ex.Message + "\r\n" + "\r\n" + StackCls.GetMethod().ReflectedType.ToString() + "\r\n" + StackCls.GetMethod().Name;
 
                 ProjectData.ClearProjectError();
                 goto ErrorEnd;
@@ -1570,11 +1561,10 @@ namespace MiteRio
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception e = ex;
 
 
                 System.Diagnostics.StackFrame StackCls = new System.Diagnostics.StackTrace().GetFrame(0);
-                PO_ErrMsg = e.Message + "\r\n" + "\r\n" + StackCls.GetMethod().ReflectedType.ToString() + "\r\n" + StackCls.GetMethod().Name;
+                PO_ErrMsg = ex.Message + "\r\n" + "\r\n" + StackCls.GetMethod().ReflectedType.ToString() + "\r\n" + StackCls.GetMethod().Name;
 
                 ProjectData.ClearProjectError();
 
@@ -1700,11 +1690,10 @@ namespace MiteRio
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception e = ex;
 
 
                 System.Diagnostics.StackFrame StackCls = new System.Diagnostics.StackTrace().GetFrame(0);
-                PO_ErrMsg = e.Message + "\r\n" + "\r\n" + StackCls.GetMethod().ReflectedType.ToString() + "\r\n" + StackCls.GetMethod().Name;
+                PO_ErrMsg = ex.Message + "\r\n" + "\r\n" + StackCls.GetMethod().ReflectedType.ToString() + "\r\n" + StackCls.GetMethod().Name;
 
                 ProjectData.ClearProjectError();
 
@@ -1784,7 +1773,6 @@ namespace MiteRio
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception e = ex;
                 
                 ProjectData.ClearProjectError();
             }
@@ -1829,7 +1817,6 @@ namespace MiteRio
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception e = ex;
                 ProjectData.ClearProjectError();
             }
         }
@@ -1919,10 +1906,9 @@ namespace MiteRio
 			catch (Exception ex)
 			{
 				ProjectData.SetProjectError(ex);
-				Exception e = ex;
 				
 				System.Diagnostics.StackFrame StackCls = new System.Diagnostics.StackTrace().GetFrame(0);
-				PO_ErrMsg = e.Message + "\r\n" + "\r\n" + StackCls.GetMethod().ReflectedType.ToString() + "\r\n" + StackCls.GetMethod().Name;
+				PO_ErrMsg = ex.Message + "\r\n" + "\r\n" + StackCls.GetMethod().ReflectedType.ToString() + "\r\n" + StackCls.GetMethod().Name;
 				
 				ProjectData.ClearProjectError();
 				goto ErrorEnd;
@@ -1938,7 +1924,6 @@ namespace MiteRio
 				catch (Exception ex)
 				{
 					ProjectData.SetProjectError(ex);
-					Exception e = ex;
 					ProjectData.ClearProjectError();
 				}
 				
@@ -1949,7 +1934,6 @@ namespace MiteRio
 				catch (Exception ex)
 				{
 					ProjectData.SetProjectError(ex);
-					Exception e = ex;
 					ProjectData.ClearProjectError();
 				}
 			}
@@ -2178,10 +2162,9 @@ namespace MiteRio
 			catch (Exception ex)
 			{
 				ProjectData.SetProjectError(ex);
-				Exception e = ex;
 				
 				System.Diagnostics.StackFrame StackCls = new System.Diagnostics.StackTrace().GetFrame(0);
-				strErrMsg = e.Message + "\r\n" + "\r\n" + StackCls.GetMethod().ReflectedType.ToString() + "\r\n" + StackCls.GetMethod().Name;
+				strErrMsg = ex.Message + "\r\n" + "\r\n" + StackCls.GetMethod().ReflectedType.ToString() + "\r\n" + StackCls.GetMethod().Name;
 				
 				ProjectData.ClearProjectError();
 				goto ErrorEnd;
@@ -2267,11 +2250,10 @@ namespace MiteRio
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception e = ex;
 
 
                 System.Diagnostics.StackFrame StackCls = new System.Diagnostics.StackTrace().GetFrame(0);
-                strErrMsg = e.Message + "\r\n" + "\r\n" + StackCls.GetMethod().ReflectedType.ToString() + "\r\n" + StackCls.GetMethod().Name;
+                strErrMsg = ex.Message + "\r\n" + "\r\n" + StackCls.GetMethod().ReflectedType.ToString() + "\r\n" + StackCls.GetMethod().Name;
 
                 ProjectData.ClearProjectError();
                 goto ErrorEnd;
@@ -2361,11 +2343,10 @@ namespace MiteRio
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception e = ex;
 
 
                 System.Diagnostics.StackFrame StackCls = new System.Diagnostics.StackTrace().GetFrame(0);
-                strErrMsg = e.Message + "\r\n" + "\r\n" + StackCls.GetMethod().ReflectedType.ToString() + "\r\n" + StackCls.GetMethod().Name;
+                strErrMsg = ex.Message + "\r\n" + "\r\n" + StackCls.GetMethod().ReflectedType.ToString() + "\r\n" + StackCls.GetMethod().Name;
 
                 ProjectData.ClearProjectError();
                 goto ErrorEnd;
@@ -2437,11 +2418,10 @@ namespace MiteRio
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception e = ex;
 
 
                 System.Diagnostics.StackFrame StackCls = new System.Diagnostics.StackTrace().GetFrame(0);
-                strErrMsg = e.Message + "\r\n" + "\r\n" + StackCls.GetMethod().ReflectedType.ToString() + "\r\n" + StackCls.GetMethod().Name;
+                strErrMsg = ex.Message + "\r\n" + "\r\n" + StackCls.GetMethod().ReflectedType.ToString() + "\r\n" + StackCls.GetMethod().Name;
 
                 ProjectData.ClearProjectError();
                 goto ErrorEnd;
@@ -2511,11 +2491,10 @@ namespace MiteRio
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception e = ex;
 
 
                 System.Diagnostics.StackFrame StackCls = new System.Diagnostics.StackTrace().GetFrame(0);
-                strErrMsg = e.Message + "\r\n" + "\r\n" + StackCls.GetMethod().ReflectedType.ToString() + "\r\n" + StackCls.GetMethod().Name;
+                strErrMsg = ex.Message + "\r\n" + "\r\n" + StackCls.GetMethod().ReflectedType.ToString() + "\r\n" + StackCls.GetMethod().Name;
 
                 ProjectData.ClearProjectError();
                 goto ErrorEnd;
@@ -2596,11 +2575,10 @@ namespace MiteRio
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception e = ex;
 
 
                 System.Diagnostics.StackFrame StackCls = new System.Diagnostics.StackTrace().GetFrame(0);
-                strErrMsg = e.Message + "\r\n" + "\r\n" + StackCls.GetMethod().ReflectedType.ToString() + "\r\n" + StackCls.GetMethod().Name;
+                strErrMsg = ex.Message + "\r\n" + "\r\n" + StackCls.GetMethod().ReflectedType.ToString() + "\r\n" + StackCls.GetMethod().Name;
 
                 ProjectData.ClearProjectError();
                 goto ErrorEnd;
@@ -2783,10 +2761,9 @@ namespace MiteRio
             catch (Exception ex)
 			{
 				ProjectData.SetProjectError(ex);
-				Exception e = ex;
 				
 				System.Diagnostics.StackFrame StackCls = new System.Diagnostics.StackTrace().GetFrame(0);
-				strErrMsg = e.Message + "\r\n" + "\r\n" + StackCls.GetMethod().ReflectedType.ToString() + "\r\n" + StackCls.GetMethod().Name;
+				strErrMsg = ex.Message + "\r\n" + "\r\n" + StackCls.GetMethod().ReflectedType.ToString() + "\r\n" + StackCls.GetMethod().Name;
 				
 				ProjectData.ClearProjectError();
 				goto ErrorEnd;
@@ -2958,10 +2935,9 @@ namespace MiteRio
 			catch (Exception ex)
 			{
 				ProjectData.SetProjectError(ex);
-				Exception e = ex;
 				
 				System.Diagnostics.StackFrame StackCls = new System.Diagnostics.StackTrace().GetFrame(0);
-				PO_ErrMsg = e.Message + "\r\n" + "\r\n" + StackCls.GetMethod().ReflectedType.ToString() + "\r\n" + StackCls.GetMethod().Name;
+				PO_ErrMsg = ex.Message + "\r\n" + "\r\n" + StackCls.GetMethod().ReflectedType.ToString() + "\r\n" + StackCls.GetMethod().Name;
 				
 				ProjectData.ClearProjectError();
 				goto ErrorEnd;
@@ -3063,11 +3039,10 @@ namespace MiteRio
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception e = ex;
 
 
                 System.Diagnostics.StackFrame StackCls = new System.Diagnostics.StackTrace().GetFrame(0);
-                strErrMsg = e.Message + "\r\n" + "\r\n" + StackCls.GetMethod().ReflectedType.ToString() + "\r\n" + StackCls.GetMethod().Name;
+                strErrMsg = ex.Message + "\r\n" + "\r\n" + StackCls.GetMethod().ReflectedType.ToString() + "\r\n" + StackCls.GetMethod().Name;
 
                 ProjectData.ClearProjectError();
                 goto ErrorEnd;
@@ -3143,11 +3118,10 @@ namespace MiteRio
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception e = ex;
 
 
                 System.Diagnostics.StackFrame StackCls = new System.Diagnostics.StackTrace().GetFrame(0);
-                strErrMsg = e.Message + "\r\n" + "\r\n" + StackCls.GetMethod().ReflectedType.ToString() + "\r\n" + StackCls.GetMethod().Name;
+                strErrMsg = ex.Message + "\r\n" + "\r\n" + StackCls.GetMethod().ReflectedType.ToString() + "\r\n" + StackCls.GetMethod().Name;
 
                 ProjectData.ClearProjectError();
                 goto ErrorEnd;
@@ -3231,11 +3205,10 @@ namespace MiteRio
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception e = ex;
 
 
                 System.Diagnostics.StackFrame StackCls = new System.Diagnostics.StackTrace().GetFrame(0);
-                strErrMsg = e.Message + "\r\n" + "\r\n" + StackCls.GetMethod().ReflectedType.ToString() + "\r\n" + StackCls.GetMethod().Name;
+                strErrMsg = ex.Message + "\r\n" + "\r\n" + StackCls.GetMethod().ReflectedType.ToString() + "\r\n" + StackCls.GetMethod().Name;
 
                 ProjectData.ClearProjectError();
                 goto ErrorEnd;
@@ -3571,11 +3544,10 @@ namespace MiteRio
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception e = ex;
 
 
                 System.Diagnostics.StackFrame StackCls = new System.Diagnostics.StackTrace().GetFrame(0);
-                PO_ErrMsg = e.Message + "\r\n" + "\r\n" + StackCls.GetMethod().ReflectedType.ToString() + "\r\n" + StackCls.GetMethod().Name;
+                PO_ErrMsg = ex.Message + "\r\n" + "\r\n" + StackCls.GetMethod().ReflectedType.ToString() + "\r\n" + StackCls.GetMethod().Name;
 
                 ProjectData.ClearProjectError();
                 goto ErrorEnd;
@@ -3595,7 +3567,6 @@ namespace MiteRio
                     catch (Exception ex)
                     {
                         ProjectData.SetProjectError(ex);
-                        Exception e = ex;
                         ProjectData.ClearProjectError();
                     }
 
@@ -3606,7 +3577,6 @@ namespace MiteRio
                     catch (Exception ex)
                     {
                         ProjectData.SetProjectError(ex);
-                        Exception e = ex;
                         ProjectData.ClearProjectError();
                     }
                 }
@@ -3622,7 +3592,6 @@ namespace MiteRio
                 catch (Exception ex)
                 {
                     ProjectData.SetProjectError(ex);
-                    Exception e = ex;
                     ProjectData.ClearProjectError();
                 }
 
@@ -3633,7 +3602,6 @@ namespace MiteRio
                 catch (Exception ex)
                 {
                     ProjectData.SetProjectError(ex);
-                    Exception e = ex;
                     ProjectData.ClearProjectError();
                 }
 
