@@ -433,9 +433,8 @@ namespace MiteRio
             // Errors are not rethrown. The message, with the type and method name, is shown in the
             // finally block, and m_curEditor keeps whatever value it had when the error occurred.
             ProjectData.SetProjectError(ex);
-            Exception exc = ex;
             StackFrame st = new StackTrace().GetFrame(0);
-            ErrMsg = exc.Message + "\r\n\r\n" + st.GetMethod().ReflectedType.ToString() + "\r\n" + st.GetMethod().Name;
+            ErrMsg = ex.Message + "\r\n\r\n" + st.GetMethod().ReflectedType.ToString() + "\r\n" + st.GetMethod().Name;
             ProjectData.ClearProjectError();
         }
         finally
@@ -684,9 +683,8 @@ namespace MiteRio
         catch (Exception ex)
         {
             ProjectData.SetProjectError(ex);
-            Exception exc = ex;
             StackFrame st = new StackTrace().GetFrame(0);
-            ErrMsg = exc.Message + "\r\n\r\n" + st.GetMethod().ReflectedType.ToString() + "\r\n" + st.GetMethod().Name;
+            ErrMsg = ex.Message + "\r\n\r\n" + st.GetMethod().ReflectedType.ToString() + "\r\n" + st.GetMethod().Name;
             ProjectData.ClearProjectError();
         }
         finally
@@ -754,9 +752,8 @@ namespace MiteRio
         catch (Exception ex)
         {
             ProjectData.SetProjectError(ex);
-            Exception exc = ex;
             StackFrame st = new StackTrace().GetFrame(0);
-            ErrMsg = exc.Message + "\r\n\r\n" + st.GetMethod().ReflectedType.ToString() + "\r\n" + st.GetMethod().Name;
+            ErrMsg = ex.Message + "\r\n\r\n" + st.GetMethod().ReflectedType.ToString() + "\r\n" + st.GetMethod().Name;
             ProjectData.ClearProjectError();
         }
         finally

@@ -334,9 +334,8 @@ namespace MiteRio
                 // exception is not rethrown; it becomes a warning built from its message and this
                 // method's type and name.
                 Microsoft.VisualBasic.CompilerServices.ProjectData.SetProjectError(ex);
-                Exception exT = ex;
                 System.Diagnostics.StackFrame st = new System.Diagnostics.StackTrace().GetFrame(0);
-                strMsg = exT.Message + "\r\n\r\n" + st.GetMethod().ReflectedType.ToString() + "\r\n" + st.GetMethod().Name;
+                strMsg = ex.Message + "\r\n\r\n" + st.GetMethod().ReflectedType.ToString() + "\r\n" + st.GetMethod().Name;
                 Microsoft.VisualBasic.CompilerServices.ProjectData.ClearProjectError();
             }
             finally
@@ -777,9 +776,8 @@ namespace MiteRio
             catch (Exception ex)
             {
                 Microsoft.VisualBasic.CompilerServices.ProjectData.SetProjectError(ex);
-                Exception exT = ex;
                 System.Diagnostics.StackFrame st = new System.Diagnostics.StackTrace().GetFrame(0);
-                strMsg = exT.Message + "\r\n\r\n" + st.GetMethod().ReflectedType.ToString() + "\r\n" + st.GetMethod().Name;
+                strMsg = ex.Message + "\r\n\r\n" + st.GetMethod().ReflectedType.ToString() + "\r\n" + st.GetMethod().Name;
                 Microsoft.VisualBasic.CompilerServices.ProjectData.ClearProjectError();
             }
             finally
@@ -859,9 +857,8 @@ namespace MiteRio
             catch (Exception ex)
             {
                 Microsoft.VisualBasic.CompilerServices.ProjectData.SetProjectError(ex);
-                Exception exT = ex;
                 System.Diagnostics.StackFrame st = new System.Diagnostics.StackTrace().GetFrame(0);
-                strMsg = exT.Message + "\r\n\r\n" + st.GetMethod().ReflectedType.ToString() + "\r\n" + st.GetMethod().Name;
+                strMsg = ex.Message + "\r\n\r\n" + st.GetMethod().ReflectedType.ToString() + "\r\n" + st.GetMethod().Name;
                 Microsoft.VisualBasic.CompilerServices.ProjectData.ClearProjectError();
             }
             finally
@@ -977,9 +974,8 @@ namespace MiteRio
             catch (Exception ex)
             {
                 Microsoft.VisualBasic.CompilerServices.ProjectData.SetProjectError(ex);
-                Exception exT = ex;
                 System.Diagnostics.StackFrame st = new System.Diagnostics.StackTrace().GetFrame(0);
-                strMsg = exT.Message + "\r\n\r\n" + st.GetMethod().ReflectedType.ToString() + "\r\n" + st.GetMethod().Name;
+                strMsg = ex.Message + "\r\n\r\n" + st.GetMethod().ReflectedType.ToString() + "\r\n" + st.GetMethod().Name;
                 Microsoft.VisualBasic.CompilerServices.ProjectData.ClearProjectError();
             }
             finally

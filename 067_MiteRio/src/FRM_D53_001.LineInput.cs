@@ -139,11 +139,10 @@ namespace MiteRio
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception ex0 = ex;
                 StackFrame traceFrame = new StackTrace().GetFrame(0);
                 // GetFrame(0) is the current method, so the message names this handler. The
                 // exception is not rethrown, and the caller continues after the dialog.
-                L_strLastErrMsg = ex0.Message + "\r\n\r\n" + traceFrame.GetMethod().ReflectedType.ToString() + "\r\n" + traceFrame.GetMethod().Name;
+                L_strLastErrMsg = ex.Message + "\r\n\r\n" + traceFrame.GetMethod().ReflectedType.ToString() + "\r\n" + traceFrame.GetMethod().Name;
                 ProjectData.ClearProjectError();
             }
             finally
@@ -241,9 +240,8 @@ namespace MiteRio
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception ex0 = ex;
                 StackFrame traceFrame = new StackTrace().GetFrame(0);
-                L_strLastErrMsg = ex0.Message + "\r\n\r\n" + traceFrame.GetMethod().ReflectedType.ToString() + "\r\n" + traceFrame.GetMethod().Name;
+                L_strLastErrMsg = ex.Message + "\r\n\r\n" + traceFrame.GetMethod().ReflectedType.ToString() + "\r\n" + traceFrame.GetMethod().Name;
                 ProjectData.ClearProjectError();
             }
             finally
@@ -310,9 +308,8 @@ namespace MiteRio
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception ex0 = ex;
                 StackFrame traceFrame = new StackTrace().GetFrame(0);
-                L_strLastErrMsg = ex0.Message + "\r\n\r\n" + traceFrame.GetMethod().ReflectedType.ToString() + "\r\n" + traceFrame.GetMethod().Name;
+                L_strLastErrMsg = ex.Message + "\r\n\r\n" + traceFrame.GetMethod().ReflectedType.ToString() + "\r\n" + traceFrame.GetMethod().Name;
                 ProjectData.ClearProjectError();
             }
             finally
@@ -364,9 +361,8 @@ namespace MiteRio
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception ex0 = ex;
                 StackFrame traceFrame = new StackTrace().GetFrame(0);
-                L_strLastErrMsg = ex0.Message + "\r\n\r\n" + traceFrame.GetMethod().ReflectedType.ToString() + "\r\n" + traceFrame.GetMethod().Name;
+                L_strLastErrMsg = ex.Message + "\r\n\r\n" + traceFrame.GetMethod().ReflectedType.ToString() + "\r\n" + traceFrame.GetMethod().Name;
                 ProjectData.ClearProjectError();
             }
             finally
@@ -464,9 +460,8 @@ namespace MiteRio
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception ex0 = ex;
                 StackFrame traceFrame = new StackTrace().GetFrame(0);
-                L_strLastErrMsg = ex0.Message + "\r\n\r\n" + traceFrame.GetMethod().ReflectedType.ToString() + "\r\n" + traceFrame.GetMethod().Name;
+                L_strLastErrMsg = ex.Message + "\r\n\r\n" + traceFrame.GetMethod().ReflectedType.ToString() + "\r\n" + traceFrame.GetMethod().Name;
                 ProjectData.ClearProjectError();
             }
             finally

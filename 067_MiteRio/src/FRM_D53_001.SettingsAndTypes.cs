@@ -107,9 +107,8 @@ namespace MiteRio
 			catch (Exception ex)
 			{
 				ProjectData.SetProjectError(ex);
-				Exception er = ex;
 				StackFrame stackFrame = new StackTrace().GetFrame(0);
-				StrErrMsg = er.Message + "\r\n\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
+				StrErrMsg = ex.Message + "\r\n\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
 				ProjectData.ClearProjectError();
 			}
 			finally
@@ -774,9 +773,8 @@ namespace MiteRio
 			catch (Exception ex)
 			{
 				ProjectData.SetProjectError(ex);
-				Exception er = ex;
 				StackFrame stackFrame = new StackTrace().GetFrame(0);
-				StrErrMsg = er.Message + "\r\n\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
+				StrErrMsg = ex.Message + "\r\n\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
 				ProjectData.ClearProjectError();
 			}
 			finally
@@ -836,9 +834,8 @@ namespace MiteRio
 			catch (Exception ex)
 			{
 				ProjectData.SetProjectError(ex);
-				Exception er = ex;
 				StackFrame stackFrame = new StackTrace().GetFrame(0);
-				StrErrMsg = er.Message + "\r\n\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
+				StrErrMsg = ex.Message + "\r\n\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
 				ProjectData.ClearProjectError();
 			}
 			finally

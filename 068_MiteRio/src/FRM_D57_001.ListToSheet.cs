@@ -769,10 +769,9 @@ namespace MiteRio
                 // Sets and clears the VB error state around building the message, for runtime code
                 // that reads Err.
                 ProjectData.SetProjectError(ex);
-                Exception exc = ex;
                 // Frame 0 is this method, so the message names this form's type and method.
                 System.Diagnostics.StackFrame oSf = new System.Diagnostics.StackTrace().GetFrame(0);
-                PO_ErrMsg = exc.Message + "\r\n\r\n" + oSf.GetMethod().ReflectedType + "\r\n" + oSf.GetMethod().Name;
+                PO_ErrMsg = ex.Message + "\r\n\r\n" + oSf.GetMethod().ReflectedType + "\r\n" + oSf.GetMethod().Name;
                 ProjectData.ClearProjectError();
             }
 

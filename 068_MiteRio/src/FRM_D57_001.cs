@@ -300,11 +300,10 @@ namespace MiteRio
                 // Any error is turned into message text with the type and method name. The finally
                 // block shows it, and it is not rethrown, so the key is treated as not handled.
                 ProjectData.SetProjectError(ex);
-                Exception exThrown = ex;
                 var st = new StackTrace().GetFrame(0);
                 // The message carries the exception text followed by the declaring type and method
                 // name, separated by line breaks.
-                strRtn = exThrown.Message + "\r\n\r\n" + st.GetMethod().ReflectedType.ToString() + "\r\n" + st.GetMethod().Name;
+                strRtn = ex.Message + "\r\n\r\n" + st.GetMethod().ReflectedType.ToString() + "\r\n" + st.GetMethod().Name;
                 ProjectData.ClearProjectError();
             }
             finally
@@ -687,9 +686,8 @@ namespace MiteRio
             catch (Exception objErr)
             {
                 ProjectData.SetProjectError(objErr);
-                Exception exThrown = objErr;
                 var st = new StackTrace().GetFrame(0);
-                strMsg = exThrown.Message + "\r\n\r\n" + st.GetMethod().ReflectedType.ToString() + "\r\n" + st.GetMethod().Name;
+                strMsg = objErr.Message + "\r\n\r\n" + st.GetMethod().ReflectedType.ToString() + "\r\n" + st.GetMethod().Name;
                 ProjectData.ClearProjectError();
             }
 
@@ -719,7 +717,6 @@ namespace MiteRio
                     // Errors while redisplaying or focusing are swallowed so the earlier message
                     // can still be shown.
                     ProjectData.SetProjectError(objErr2);
-                    Exception exThrown2 = objErr2;
                     ProjectData.ClearProjectError();
                 }
 
@@ -767,9 +764,8 @@ namespace MiteRio
             catch (Exception objErr)
             {
                 ProjectData.SetProjectError(objErr);
-                Exception exThrown = objErr;
                 var st = new StackTrace().GetFrame(0);
-                strMsg = exThrown.Message + "\r\n\r\n" + st.GetMethod().ReflectedType.ToString() + "\r\n" + st.GetMethod().Name;
+                strMsg = objErr.Message + "\r\n\r\n" + st.GetMethod().ReflectedType.ToString() + "\r\n" + st.GetMethod().Name;
                 ProjectData.ClearProjectError();
             }
 
@@ -795,7 +791,6 @@ namespace MiteRio
                 catch (Exception objErr2)
                 {
                     ProjectData.SetProjectError(objErr2);
-                    Exception exThrown2 = objErr2;
                     ProjectData.ClearProjectError();
                 }
 
@@ -893,9 +888,8 @@ namespace MiteRio
             catch (Exception objErr)
             {
                 ProjectData.SetProjectError(objErr);
-                Exception exThrown = objErr;
                 var st = new StackTrace().GetFrame(0);
-                strMsg = exThrown.Message + "\r\n\r\n" + st.GetMethod().ReflectedType.ToString() + "\r\n" + st.GetMethod().Name;
+                strMsg = objErr.Message + "\r\n\r\n" + st.GetMethod().ReflectedType.ToString() + "\r\n" + st.GetMethod().Name;
                 ProjectData.ClearProjectError();
             }
 
@@ -923,7 +917,6 @@ namespace MiteRio
                 catch (Exception objErr2)
                 {
                     ProjectData.SetProjectError(objErr2);
-                    Exception exThrown2 = objErr2;
                     ProjectData.ClearProjectError();
                 }
 
