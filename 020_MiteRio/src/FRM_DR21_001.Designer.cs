@@ -132,7 +132,6 @@ namespace MiteRio
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception e = ex;
                 StackFrame sf = new StackTrace().GetFrame(0);
                 PO_ErrMsg = ex.Message + "\r\n\r\n" + sf.GetMethod().ReflectedType + "\r\n" + sf.GetMethod().Name.ToString();
                 ProjectData.ClearProjectError();
@@ -150,7 +149,6 @@ namespace MiteRio
                 catch (Exception ex)
                 {
                     ProjectData.SetProjectError(ex);
-                    Exception e = ex;
                     ProjectData.ClearProjectError();
                 }
             }
@@ -228,7 +226,6 @@ namespace MiteRio
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception e = ex;
                 StackFrame sf = new StackTrace().GetFrame(0);
                 PO_ErrMsg = ex.Message + "\r\n\r\n" + sf.GetMethod().ReflectedType + "\r\n" + sf.GetMethod().Name.ToString();
                 ProjectData.ClearProjectError();
@@ -246,7 +243,6 @@ namespace MiteRio
                 catch (Exception ex)
                 {
                     ProjectData.SetProjectError(ex);
-                    Exception e = ex;
                     ProjectData.ClearProjectError();
                 }
             }
@@ -368,7 +364,6 @@ namespace MiteRio
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception e = ex;
                 StackFrame sf = new StackTrace().GetFrame(0);
                 PO_ErrMsg = ex.Message + "\r\n\r\n" + sf.GetMethod().ReflectedType + "\r\n" + sf.GetMethod().Name.ToString();
                 ProjectData.ClearProjectError();
@@ -386,7 +381,6 @@ namespace MiteRio
                 catch (Exception ex)
                 {
                     ProjectData.SetProjectError(ex);
-                    Exception e = ex;
                     ProjectData.ClearProjectError();
                 }
             }

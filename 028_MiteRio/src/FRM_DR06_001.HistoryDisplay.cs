@@ -385,9 +385,8 @@ public partial class FRM_DR06_001 : FRM_COM01_001
         catch (Exception ex)
         {
             ProjectData.SetProjectError(ex);
-            Exception ex2 = ex;
             StackFrame frame = new StackTrace().GetFrame(0);
-            PO_ErrMsg = ex2.Message + "\r\n\r\n" + frame.GetMethod().ReflectedType + "\r\n" + frame.GetMethod().Name;
+            PO_ErrMsg = ex.Message + "\r\n\r\n" + frame.GetMethod().ReflectedType + "\r\n" + frame.GetMethod().Name;
             result = -255;
             ProjectData.ClearProjectError();
         }
@@ -554,9 +553,8 @@ public partial class FRM_DR06_001 : FRM_COM01_001
         catch (Exception ex)
         {
             ProjectData.SetProjectError(ex);
-            Exception ex2 = ex;
             StackFrame frame = new StackTrace().GetFrame(0);
-            text = ex2.Message + "\r\n\r\n" + frame.GetMethod().ReflectedType + "\r\n" + frame.GetMethod().Name;
+            text = ex.Message + "\r\n\r\n" + frame.GetMethod().ReflectedType + "\r\n" + frame.GetMethod().Name;
             ProjectData.ClearProjectError();
         }
         finally
@@ -759,9 +757,8 @@ public partial class FRM_DR06_001 : FRM_COM01_001
         catch (Exception ex)
         {
             ProjectData.SetProjectError(ex);
-            Exception ex2 = ex;
             StackFrame frame = new StackTrace().GetFrame(0);
-            PO_ErrMsg = ex2.Message + "\r\n\r\n" + frame.GetMethod().ReflectedType + "\r\n" + frame.GetMethod().Name;
+            PO_ErrMsg = ex.Message + "\r\n\r\n" + frame.GetMethod().ReflectedType + "\r\n" + frame.GetMethod().Name;
             ProjectData.ClearProjectError();
         }
 

@@ -39,12 +39,11 @@ namespace MiteRio {
 			catch (Exception ex)
 			{
 				ProjectData.SetProjectError(ex);
-				Exception exp = ex;
 				var stack = new StackTrace();
 				// FrameCount minus FrameCount is 0, so this is the frame of the current method,
 				// whose type and name are added to the message.
 				var stackFrame = stack.GetFrame(stack.FrameCount - stack.FrameCount);
-				strErrMsg = exp.Message + "\r\n\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
+				strErrMsg = ex.Message + "\r\n\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
 				ProjectData.ClearProjectError();
 			}
 			finally
@@ -78,10 +77,9 @@ namespace MiteRio {
 			catch (Exception ex)
 			{
 				ProjectData.SetProjectError(ex);
-				Exception exp = ex;
 				var stack = new StackTrace();
 				var stackFrame = stack.GetFrame(stack.FrameCount - stack.FrameCount);
-				strErrMsg = exp.Message + "\r\n\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
+				strErrMsg = ex.Message + "\r\n\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
 				ProjectData.ClearProjectError();
 			}
 			finally
@@ -211,10 +209,9 @@ namespace MiteRio {
 			catch (Exception ex)
 			{
 				ProjectData.SetProjectError(ex);
-				Exception exp = ex;
 				var stack = new StackTrace();
 				var stackFrame = stack.GetFrame(stack.FrameCount - stack.FrameCount);
-				PO_ErrMsg = exp.Message + "\r\n\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
+				PO_ErrMsg = ex.Message + "\r\n\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
 				ProjectData.ClearProjectError();
 			}
 		EndSub:;
@@ -291,10 +288,9 @@ namespace MiteRio {
 			catch (Exception ex)
 			{
 				ProjectData.SetProjectError(ex);
-				Exception exp = ex;
 				var stack = new StackTrace();
 				var stackFrame = stack.GetFrame(stack.FrameCount - stack.FrameCount);
-				PO_ErrMsg = exp.Message + "\r\n\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
+				PO_ErrMsg = ex.Message + "\r\n\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
 				ProjectData.ClearProjectError();
 			}
 		EndSub:;
@@ -386,10 +382,9 @@ namespace MiteRio {
 			catch (Exception ex)
 			{
 				ProjectData.SetProjectError(ex);
-				Exception exp = ex;
 				var stack = new StackTrace();
 				var stackFrame = stack.GetFrame(stack.FrameCount - stack.FrameCount);
-				PO_ErrMsg = exp.Message + "\r\n\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
+				PO_ErrMsg = ex.Message + "\r\n\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
 				ProjectData.ClearProjectError();
 			}
 			finally
@@ -405,7 +400,6 @@ namespace MiteRio {
 				catch (Exception ex)
 				{
 					ProjectData.SetProjectError(ex);
-					Exception exp = ex;
 					ProjectData.ClearProjectError();
 				}
 			}
@@ -648,10 +642,9 @@ namespace MiteRio {
 			catch (Exception ex)
 			{
 				ProjectData.SetProjectError(ex);
-				Exception exp = ex;
 				var stack = new StackTrace();
 				var stackFrame = stack.GetFrame(stack.FrameCount - stack.FrameCount);
-				PO_ErrMsg = exp.Message + "\r\n\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
+				PO_ErrMsg = ex.Message + "\r\n\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
 				ProjectData.ClearProjectError();
 			}
 			finally
@@ -667,7 +660,6 @@ namespace MiteRio {
 				catch (Exception ex)
 				{
 					ProjectData.SetProjectError(ex);
-					Exception exp = ex;
 					ProjectData.ClearProjectError();
 				}
 			}
@@ -748,10 +740,9 @@ namespace MiteRio {
 			catch (Exception ex)
 			{
 				ProjectData.SetProjectError(ex);
-				Exception exp = ex;
 				var stack = new StackTrace();
 				var stackFrame = stack.GetFrame(stack.FrameCount - stack.FrameCount);
-				PO_ErrMsg = exp.Message + "\r\n\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
+				PO_ErrMsg = ex.Message + "\r\n\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
 				ProjectData.ClearProjectError();
 			}
 			finally
@@ -767,7 +758,6 @@ namespace MiteRio {
 				catch (Exception ex)
 				{
 					ProjectData.SetProjectError(ex);
-					Exception exp = ex;
 					ProjectData.ClearProjectError();
 				}
 			}

@@ -265,12 +265,11 @@ namespace MiteRio
 					Insert_WF23_SIWAKE_URI_Kuro = 0;
 				}
 			}
-			catch (Exception exception3)
+			catch (Exception ex)
 			{
-				ProjectData.SetProjectError(exception3);
-				Exception exception1 = exception3;
+				ProjectData.SetProjectError(ex);
 				System.Diagnostics.StackFrame frame = new System.Diagnostics.StackTrace().GetFrame(0);
-				PO_ErrMsg = exception1.Message + "\r\n\r\n" + frame.GetMethod().ReflectedType.ToString() + "\r\n" + frame.GetMethod().Name;
+				PO_ErrMsg = ex.Message + "\r\n\r\n" + frame.GetMethod().ReflectedType.ToString() + "\r\n" + frame.GetMethod().Name;
 				ProjectData.ClearProjectError();
 			}
 			return Insert_WF23_SIWAKE_URI_Kuro;
@@ -462,12 +461,11 @@ namespace MiteRio
 					Insert_WF23_SIWAKE_URI_Aka = 0;
 				}
 			}
-			catch (Exception exception3)
+			catch (Exception ex)
 			{
-				ProjectData.SetProjectError(exception3);
-				Exception exception1 = exception3;
+				ProjectData.SetProjectError(ex);
 				System.Diagnostics.StackFrame frame = new System.Diagnostics.StackTrace().GetFrame(0);
-				PO_ErrMsg = exception1.Message + "\r\n\r\n" + frame.GetMethod().ReflectedType.ToString() + "\r\n" + frame.GetMethod().Name;
+				PO_ErrMsg = ex.Message + "\r\n\r\n" + frame.GetMethod().ReflectedType.ToString() + "\r\n" + frame.GetMethod().Name;
 				ProjectData.ClearProjectError();
 			}
 			return Insert_WF23_SIWAKE_URI_Aka;

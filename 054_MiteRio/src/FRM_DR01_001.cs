@@ -64,11 +64,10 @@ namespace MiteRio
                 // with the caught exception. The exception is not rethrown, so construction always
                 // completes and the caller sees the failure only through DialogResult.
                 ProjectData.SetProjectError(ex);
-                Exception exp = ex;
                 // Frame 0 is this constructor, so the message ends with this form's type name
                 // followed by ".ctor" instead of the place that threw.
                 StackFrame st = new StackTrace().GetFrame(0);
-                stMsg = exp.Message + "\r\n\r\n" + st.GetMethod().ReflectedType.ToString() + "\r\n" + st.GetMethod().Name;
+                stMsg = ex.Message + "\r\n\r\n" + st.GetMethod().ReflectedType.ToString() + "\r\n" + st.GetMethod().Name;
                 ProjectData.ClearProjectError();
             }
             finally

@@ -69,9 +69,8 @@ namespace MiteRio
 			catch (Exception ex)
 			{
 				ProjectData.SetProjectError(ex);
-				Exception ex2 = ex;
 				StackFrame frame = new StackTrace().GetFrame(0);
-				strMsg = ex2.Message + "\r\n\r\n" + frame.GetMethod().ReflectedType.ToString() + "\r\n" + frame.GetMethod().Name;
+				strMsg = ex.Message + "\r\n\r\n" + frame.GetMethod().ReflectedType.ToString() + "\r\n" + frame.GetMethod().Name;
 				ProjectData.ClearProjectError();
 			}
 			finally
@@ -252,9 +251,8 @@ namespace MiteRio
 			catch (Exception ex)
 			{
 				ProjectData.SetProjectError(ex);
-				Exception ex2 = ex;
 				StackFrame frame = new StackTrace().GetFrame(0);
-				strMsg = ex2.Message + "\r\n\r\n" + frame.GetMethod().ReflectedType.ToString() + "\r\n" + frame.GetMethod().Name;
+				strMsg = ex.Message + "\r\n\r\n" + frame.GetMethod().ReflectedType.ToString() + "\r\n" + frame.GetMethod().Name;
 				ProjectData.ClearProjectError();
 			}
 			finally
@@ -344,9 +342,8 @@ namespace MiteRio
 			catch (Exception ex)
 			{
 				ProjectData.SetProjectError(ex);
-				Exception ex2 = ex;
 				StackFrame frame = new StackTrace().GetFrame(0);
-				PO_ErrMsg = ex2.Message + "\r\n\r\n" + frame.GetMethod().ReflectedType.ToString() + "\r\n" + frame.GetMethod().Name;
+				PO_ErrMsg = ex.Message + "\r\n\r\n" + frame.GetMethod().ReflectedType.ToString() + "\r\n" + frame.GetMethod().Name;
 				ProjectData.ClearProjectError();
 			}
 			finally
@@ -523,9 +520,8 @@ namespace MiteRio
 			catch (Exception ex)
 			{
 				ProjectData.SetProjectError(ex);
-				Exception ex2 = ex;
 				StackFrame frame = new StackTrace().GetFrame(0);
-				strMsg = ex2.Message + "\r\n\r\n" + frame.GetMethod().ReflectedType.ToString() + "\r\n" + frame.GetMethod().Name;
+				strMsg = ex.Message + "\r\n\r\n" + frame.GetMethod().ReflectedType.ToString() + "\r\n" + frame.GetMethod().Name;
 				ProjectData.ClearProjectError();
 			}
 			finally
@@ -800,9 +796,8 @@ namespace MiteRio
 			catch (Exception ex)
 			{
 				ProjectData.SetProjectError(ex);
-				Exception ex2 = ex;
 				StackFrame frame = new StackTrace().GetFrame(0);
-				strMsg = ex2.Message + "\r\n\r\n" + frame.GetMethod().ReflectedType.ToString() + "\r\n" + frame.GetMethod().Name;
+				strMsg = ex.Message + "\r\n\r\n" + frame.GetMethod().ReflectedType.ToString() + "\r\n" + frame.GetMethod().Name;
 				ProjectData.ClearProjectError();
 			}
 			finally

@@ -90,10 +90,9 @@ namespace MiteRio
                     CompanyContext.FK01_Finalize();
                 }
             }
-            catch (Exception exc)
+            catch (Exception ex)
             {
-                ProjectData.SetProjectError(exc);
-                Exception ex = exc;
+                ProjectData.SetProjectError(ex);
                 // GetFrame(0) is the frame for Main itself, not the frame where the exception was
                 // thrown. The message therefore always names Main.
                 System.Diagnostics.StackFrame s = new System.Diagnostics.StackTrace().GetFrame(0);
