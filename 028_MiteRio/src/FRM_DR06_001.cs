@@ -338,7 +338,7 @@ namespace MiteRio {
 				// every logged version of the order is loaded.
 				if (PI_DelOnly)
 				{
-					sb.AppendLine(" JHL.LOG_FL = " + Conversions.ToString(4) + " AND ");
+					sb.AppendLine(" JHL.LOG_FL = 4 AND ");
 				}
 				sb.AppendLine(" JHL.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "' ");
 				// Oldest first. ErrCheck_1 relies on this order when it treats the last index as
@@ -429,7 +429,7 @@ namespace MiteRio {
 				sb.AppendLine(" ISNULL(DK.DENKU_RM, '') AS DENKU_RM, ");
 				sb.AppendLine(" ISNULL(SK.SOUKO_RM, '') AS SOUKO_RM, ");
 				sb.AppendLine(" ISNULL(HS.HIN_SYU_RM, '') AS HIN_SYU_RM, ");
-				sb.AppendLine(" ISNULL(HS.HIN_SYU_BNR, " + Conversions.ToString(0) + ") AS HIN_SYU_BNR, ");
+				sb.AppendLine(" ISNULL(HS.HIN_SYU_BNR, 0) AS HIN_SYU_BNR, ");
 				sb.AppendLine(" ISNULL(HAIHEN_1.HAIHEN_NM, '') AS HAIT_KBN_NM, ");
 				sb.AppendLine(" ISNULL(HAIHEN_2.HAIHEN_NM, '') AS HENK_KBN_NM, ");
 				sb.AppendLine(" ISNULL(KZ.KAZEI_RM, '') AS KAZEI_RM, ");
@@ -447,11 +447,11 @@ namespace MiteRio {
 				sb.AppendLine("   HS.HIN_SYU_CD = JBL.HIN_SYU_CD AND ");
 				sb.AppendLine("   HS.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "'");
 				sb.AppendLine(" LEFT JOIN M37_HAIHEN AS HAIHEN_1 ON ");
-				sb.AppendLine("   HAIHEN_1.HAIHEN_FL = " + Conversions.ToString(0) + " AND ");
+				sb.AppendLine("   HAIHEN_1.HAIHEN_FL = 0 AND ");
 				sb.AppendLine("   HAIHEN_1.HAIHEN_CD = JBL.HAIT_KBN AND ");
 				sb.AppendLine("   HAIHEN_1.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "'");
 				sb.AppendLine(" LEFT JOIN M37_HAIHEN AS HAIHEN_2 ON ");
-				sb.AppendLine("   HAIHEN_2.HAIHEN_FL = " + Conversions.ToString(1) + " AND ");
+				sb.AppendLine("   HAIHEN_2.HAIHEN_FL = 1 AND ");
 				sb.AppendLine("   HAIHEN_2.HAIHEN_CD = JBL.HENK_KBN AND ");
 				sb.AppendLine("   HAIHEN_2.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "'");
 				sb.AppendLine(" LEFT JOIN M01_KAZEI_HD AS KZ ON ");

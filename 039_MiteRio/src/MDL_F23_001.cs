@@ -65,7 +65,7 @@ namespace MiteRio
 				stringBuilder.AppendLine("SELECT ");
 				// Current slips are always written with DATA_KBN 0 and LOG_FL 0; the Aka variant
 				// sets its own values, so rows from both can share the work table.
-				stringBuilder.AppendLine(" " + Conversions.ToString(0) + " AS DATA_KBN, ");
+				stringBuilder.AppendLine(" 0 AS DATA_KBN, ");
 				stringBuilder.AppendLine(" UH.DATA_NO, ");
 				stringBuilder.AppendLine(" UB.MEI_SEQ, ");
 				stringBuilder.AppendLine(" UB.LINE_NO, ");
@@ -80,7 +80,7 @@ namespace MiteRio
 				stringBuilder.AppendLine(" UH.TEKI_NM, ");
 				stringBuilder.AppendLine(" UH.KEIJO_FL, ");
 				stringBuilder.AppendLine(" UH.TENSO_FL, ");
-				stringBuilder.AppendLine(" " + Conversions.ToString(0) + " AS LOG_FL, ");
+				stringBuilder.AppendLine(" 0 AS LOG_FL, ");
 				stringBuilder.AppendLine(" UH.MNT_YMD, ");
 				stringBuilder.AppendLine(" UB.DENKU_CD, ");
 				stringBuilder.AppendLine(" DK.DENKU_RM, ");
@@ -159,7 +159,7 @@ namespace MiteRio
 				stringBuilder.AppendLine(" LEFT JOIN D12_URI_BD AS UB_GyoSyu1 ON ");
 				stringBuilder.AppendLine("  (UB_GyoSyu1.DATA_NO = UB.DATA_NO AND ");
 				stringBuilder.AppendLine("   UB_GyoSyu1.MEI_SEQ = UB.MEI_SEQ AND ");
-				stringBuilder.AppendLine("   UB_GyoSyu1.GYO_SYU_FL = " + Conversions.ToString(0) + " AND ");
+				stringBuilder.AppendLine("   UB_GyoSyu1.GYO_SYU_FL = 0 AND ");
 				stringBuilder.AppendLine("   UB_GyoSyu1.KAISYA_CD = '" + EscapeSqlText(FK01.gstrKaiCd) + "') ");
 				stringBuilder.AppendLine(" LEFT JOIN M62_HIN_SYU AS HNS_GyoSyu1 ON ");
 				stringBuilder.AppendLine("  (HNS_GyoSyu1.HIN_SYU_CD = UB_GyoSyu1.HIN_SYU_CD AND ");
@@ -168,31 +168,31 @@ namespace MiteRio
 				// order; the company-code test is last because it is the only one without a
 				// trailing AND.
 				stringBuilder.AppendLine("WHERE ");
-				stringBuilder.AppendLine(" DK.SIWAKE_FL = " + Conversions.ToString(1) + " AND ");
+				stringBuilder.AppendLine(" DK.SIWAKE_FL = 1 AND ");
 				// Sumi selects slips with TENSO_FL 1 and KEIJO_FL 1. Otherwise, when the red/black
 				// transfer setting is Ari, slips with TENSO_FL 2 and KEIJO_FL 0 are taken as well
 				// as the usual TENSO_FL not 1 with KEIJO_FL 1 case.
 				if (MDL_F23_001.g_nOutKbn == MDL_F23_001.genmOutKbn.Sumi)
 				{
-					stringBuilder.AppendLine(" UH.TENSO_FL = " + Conversions.ToString(1) + " AND ");
-					stringBuilder.AppendLine(" UH.KEIJO_FL = " + Conversions.ToString(1) + " AND ");
+					stringBuilder.AppendLine(" UH.TENSO_FL = 1 AND ");
+					stringBuilder.AppendLine(" UH.KEIJO_FL = 1 AND ");
 				}
 				else if (FK01.gunyAKAKUROTENKI_KBN == FKDef.genmAkakuroTenkiKbn.Ari)
 				{
 					stringBuilder.AppendLine(" (");
 					stringBuilder.AppendLine(" (");
-					stringBuilder.AppendLine(" UH.TENSO_FL <> " + Conversions.ToString(1) + " AND ");
-					stringBuilder.AppendLine(" UH.KEIJO_FL = " + Conversions.ToString(1) + " ");
+					stringBuilder.AppendLine(" UH.TENSO_FL <> 1 AND ");
+					stringBuilder.AppendLine(" UH.KEIJO_FL = 1 ");
 					stringBuilder.AppendLine(" ) OR ( ");
-					stringBuilder.AppendLine(" UH.TENSO_FL = " + Conversions.ToString(2) + " AND ");
-					stringBuilder.AppendLine(" UH.KEIJO_FL = " + Conversions.ToString(0) + " ");
+					stringBuilder.AppendLine(" UH.TENSO_FL = 2 AND ");
+					stringBuilder.AppendLine(" UH.KEIJO_FL = 0 ");
 					stringBuilder.AppendLine(" )");
 					stringBuilder.AppendLine(" ) AND ");
 				}
 				else
 				{
-					stringBuilder.AppendLine(" UH.TENSO_FL <> " + Conversions.ToString(1) + " AND ");
-					stringBuilder.AppendLine(" UH.KEIJO_FL = " + Conversions.ToString(1) + " AND ");
+					stringBuilder.AppendLine(" UH.TENSO_FL <> 1 AND ");
+					stringBuilder.AppendLine(" UH.KEIJO_FL = 1 AND ");
 				}
 				// By slip date, each end of the range is applied only when it is non-blank, so an
 				// empty From or To leaves that side open.
@@ -351,8 +351,8 @@ namespace MiteRio
 				}
 				else
 				{
-					stringBuilder.AppendLine(" " + Conversions.ToString(2) + " AS TENSO_FL, ");
-					stringBuilder.AppendLine(" " + Conversions.ToString(4) + " AS LOG_FL, ");
+					stringBuilder.AppendLine(" 2 AS TENSO_FL, ");
+					stringBuilder.AppendLine(" 4 AS LOG_FL, ");
 					stringBuilder.AppendLine(" '" + EscapeSqlText(PI_MntYmd_Del) + "' AS MNT_YMD, ");
 				}
 				stringBuilder.AppendLine(" UBL.DENKU_CD, ");
@@ -428,13 +428,13 @@ namespace MiteRio
 				stringBuilder.AppendLine(" LEFT JOIN D12_URI_BD AS UBL_GyoSyu1 ON ");
 				stringBuilder.AppendLine("  (UBL_GyoSyu1.DATA_NO = UBL.DATA_NO AND ");
 				stringBuilder.AppendLine("   UBL_GyoSyu1.MEI_SEQ = UBL.MEI_SEQ AND ");
-				stringBuilder.AppendLine("   UBL_GyoSyu1.GYO_SYU_FL = " + Conversions.ToString(0) + " AND ");
+				stringBuilder.AppendLine("   UBL_GyoSyu1.GYO_SYU_FL = 0 AND ");
 				stringBuilder.AppendLine("   UBL_GyoSyu1.KAISYA_CD = '" + EscapeSqlText(FK01.gstrKaiCd) + "') ");
 				stringBuilder.AppendLine(" LEFT JOIN M62_HIN_SYU AS HNS_GyoSyu1 ON ");
 				stringBuilder.AppendLine("  (HNS_GyoSyu1.HIN_SYU_CD = UBL_GyoSyu1.HIN_SYU_CD AND ");
 				stringBuilder.AppendLine("   HNS_GyoSyu1.KAISYA_CD = '" + EscapeSqlText(FK01.gstrKaiCd) + "') ");
 				stringBuilder.AppendLine("WHERE ");
-				stringBuilder.AppendLine(" DK.SIWAKE_FL = " + Conversions.ToString(1) + " AND ");
+				stringBuilder.AppendLine(" DK.SIWAKE_FL = 1 AND ");
 				// The filters here select one exact version; no period or transfer-status filter
 				// is applied.
 				stringBuilder.AppendLine(" UHL.DATA_NO = " + Conversions.ToString(PI_DataNo) + " AND ");

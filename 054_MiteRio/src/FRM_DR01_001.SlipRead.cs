@@ -45,7 +45,7 @@ namespace MiteRio
             SB.AppendLine(" ISNULL(HS.HIN_SYU_RM, '') AS HIN_SYU_RM, ");
             // Unmatched product kinds get class 0, so the later switch sends them to the default
             // (other amount) branch.
-            SB.AppendLine(" ISNULL(HS.HIN_SYU_BNR, " + Conversions.ToString(0) + ") AS HIN_SYU_BNR, ");
+            SB.AppendLine(" ISNULL(HS.HIN_SYU_BNR, 0) AS HIN_SYU_BNR, ");
             SB.AppendLine(" ISNULL(HAIHEN_1.HAIHEN_NM, '') AS HAIT_KBN_NM, ");
             SB.AppendLine(" ISNULL(HAIHEN_2.HAIHEN_NM, '') AS HENK_KBN_NM, ");
             SB.AppendLine(" ISNULL(KZ.KAZEI_RM, '') AS KAZEI_RM, ");
@@ -65,11 +65,11 @@ namespace MiteRio
             SB.AppendLine(" LEFT JOIN M37_HAIHEN AS HAIHEN_1 ON ");
             // The same table is joined twice; flag 0 supplies the HAIT_KBN name and flag 1 the
             // HENK_KBN name.
-            SB.AppendLine("   HAIHEN_1.HAIHEN_FL = " + Conversions.ToString(0) + " AND ");
+            SB.AppendLine("   HAIHEN_1.HAIHEN_FL = 0 AND ");
             SB.AppendLine("   HAIHEN_1.HAIHEN_CD = MBL.HAIT_KBN AND ");
             SB.AppendLine("   HAIHEN_1.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "'");
             SB.AppendLine(" LEFT JOIN M37_HAIHEN AS HAIHEN_2 ON ");
-            SB.AppendLine("   HAIHEN_2.HAIHEN_FL = " + Conversions.ToString(1) + " AND ");
+            SB.AppendLine("   HAIHEN_2.HAIHEN_FL = 1 AND ");
             SB.AppendLine("   HAIHEN_2.HAIHEN_CD = MBL.HENK_KBN AND ");
             SB.AppendLine("   HAIHEN_2.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "'");
             SB.AppendLine(" LEFT JOIN M01_KAZEI_HD AS KZ ON ");
@@ -432,7 +432,7 @@ namespace MiteRio
             SB.AppendLine(" ISNULL(DK.DENKU_RM, '') AS DENKU_RM, ");
             SB.AppendLine(" ISNULL(SK.SOUKO_RM, '') AS SOUKO_RM, ");
             SB.AppendLine(" ISNULL(HS.HIN_SYU_RM, '') AS HIN_SYU_RM, ");
-            SB.AppendLine(" ISNULL(HS.HIN_SYU_BNR, " + Conversions.ToString(0) + ") AS HIN_SYU_BNR, ");
+            SB.AppendLine(" ISNULL(HS.HIN_SYU_BNR, 0) AS HIN_SYU_BNR, ");
             SB.AppendLine(" ISNULL(HAIHEN_1.HAIHEN_NM, '') AS HAIT_KBN_NM, ");
             SB.AppendLine(" ISNULL(HAIHEN_2.HAIHEN_NM, '') AS HENK_KBN_NM, ");
             SB.AppendLine(" ISNULL(KZ.KAZEI_RM, '') AS KAZEI_RM, ");
@@ -450,11 +450,11 @@ namespace MiteRio
             SB.AppendLine("   HS.HIN_SYU_CD = MB.HIN_SYU_CD AND ");
             SB.AppendLine("   HS.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "'");
             SB.AppendLine(" LEFT JOIN M37_HAIHEN AS HAIHEN_1 ON ");
-            SB.AppendLine("   HAIHEN_1.HAIHEN_FL = " + Conversions.ToString(0) + " AND ");
+            SB.AppendLine("   HAIHEN_1.HAIHEN_FL = 0 AND ");
             SB.AppendLine("   HAIHEN_1.HAIHEN_CD = MB.HAIT_KBN AND ");
             SB.AppendLine("   HAIHEN_1.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "'");
             SB.AppendLine(" LEFT JOIN M37_HAIHEN AS HAIHEN_2 ON ");
-            SB.AppendLine("   HAIHEN_2.HAIHEN_FL = " + Conversions.ToString(1) + " AND ");
+            SB.AppendLine("   HAIHEN_2.HAIHEN_FL = 1 AND ");
             SB.AppendLine("   HAIHEN_2.HAIHEN_CD = MB.HENK_KBN AND ");
             SB.AppendLine("   HAIHEN_2.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "'");
             SB.AppendLine(" LEFT JOIN M01_KAZEI_HD AS KZ ON ");

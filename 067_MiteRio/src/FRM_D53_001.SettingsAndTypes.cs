@@ -719,7 +719,7 @@ namespace MiteRio
 					}
 					{
 						object simeTypeCombo = cboSimeType;
-						FK04.FK04_GetComboSelectIndex(ref simeTypeCombo, System.Convert.ToString(0), true, 0, 0);
+						FK04.FK04_GetComboSelectIndex(ref simeTypeCombo, "0", true, 0, 0);
 					}
 					{
 						this.txtGenbaCd.Text = "";

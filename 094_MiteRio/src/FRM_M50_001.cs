@@ -375,7 +375,7 @@ namespace MiteRio
 			((Control)txtFaxno).Text = "";
 			// New records default to warehouse kind "1". That value must exist in m_listSoukoKbn,
 			// which MakeSentakuList fills.
-			cboSoukoKbn.SelectedIndex = MstDef.GetValListIdx(ref MDL_M50_Main.m_listSoukoKbn, Conversions.ToString(1));
+			cboSoukoKbn.SelectedIndex = MstDef.GetValListIdx(ref MDL_M50_Main.m_listSoukoKbn, "1");
 			((Control)lblSoukoColor).BackColor = Color.White;
 			((RadioButton)radSiyoOn).Checked = true;
 			((Control)(object)lblMntYmd).Text = "";
@@ -699,25 +699,25 @@ namespace MiteRio
 			listSoukoKbn.Clear();
 			MstDef.gtypValList item = new MstDef.gtypValList
 			{
-				value = Conversions.ToString(0),
+				value = "0",
 				nm = "直送等在庫管理不要"
 			};
 			listSoukoKbn.Add(item);
-			item.value = Conversions.ToString(1);
+			item.value = "1";
 			item.nm = "自社";
 			listSoukoKbn.Add(item);
-			item.value = Conversions.ToString(2);
+			item.value = "2";
 			item.nm = "預け";
 			listSoukoKbn.Add(item);
-			item.value = Conversions.ToString(3);
+			item.value = "3";
 			item.nm = "預り";
 			listSoukoKbn.Add(item);
 			List<MstDef.gtypValList> listSiyoKbn = MDL_M50_Main.m_listSiyoKbn;
 			listSiyoKbn.Clear();
-			item.value = Conversions.ToString(1);
+			item.value = "1";
 			item.nm = "使用する";
 			listSiyoKbn.Add(item);
-			item.value = Conversions.ToString(0);
+			item.value = "0";
 			item.nm = "使用しない";
 			listSiyoKbn.Add(item);
 		}

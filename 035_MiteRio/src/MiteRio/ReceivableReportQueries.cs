@@ -86,7 +86,7 @@ namespace MiteRio
 					strSQL.AppendLine(" ISNULL(JIG.JIGYOU_RM, '') AS JIGYOU_RM, ");
 					// Null kind and date become 0 and "" for customers with no plan row, so they
 					// still group and sort.
-					strSQL.AppendLine(" ISNULL(YOT.KAISYU_SYU_FL, " + Conversions.ToString(0) + ") AS KAISYU_SYU_FL, ");
+					strSQL.AppendLine(" ISNULL(YOT.KAISYU_SYU_FL, 0) AS KAISYU_SYU_FL, ");
 					strSQL.AppendLine(" ISNULL(YOT.KAISYU_YMD, '') AS KAISYU_YMD1, ");
 					strSQL.AppendLine(" TK.TOKSK_CD AS SEQSK_CD, ");
 					strSQL.AppendLine(" TK.TOKSK_RM AS SEQSK_RM, ");
@@ -101,13 +101,13 @@ namespace MiteRio
 			strSQL.AppendLine(" 0 AS KIN, ");
 			strSQL.AppendLine(" ISNULL(GAI.KAISYU_KIN,0) AS KAISYU_GAI,");
 			strSQL.AppendLine(" '' AS TOTALKIN, ");
-			strSQL.AppendLine(" ISNULL(SUM( CASE YOT.KAISYU_SYU_FL WHEN " + Conversions.ToString(1) + " THEN YOT.SEIQ_ZAN ELSE 0 END),0) AS FURIKOMI, ");
-			strSQL.AppendLine(" ISNULL(SUM( CASE YOT.KAISYU_SYU_FL WHEN " + Conversions.ToString(2) + " THEN YOT.SEIQ_ZAN ELSE 0 END),0) AS GENKIN, ");
-			strSQL.AppendLine(" ISNULL(SUM( CASE YOT.KAISYU_SYU_FL WHEN " + Conversions.ToString(3) + " THEN YOT.SEIQ_ZAN ELSE 0 END),0) AS TEGATA, ");
+			strSQL.AppendLine(" ISNULL(SUM( CASE YOT.KAISYU_SYU_FL WHEN 1 THEN YOT.SEIQ_ZAN ELSE 0 END),0) AS FURIKOMI, ");
+			strSQL.AppendLine(" ISNULL(SUM( CASE YOT.KAISYU_SYU_FL WHEN 2 THEN YOT.SEIQ_ZAN ELSE 0 END),0) AS GENKIN, ");
+			strSQL.AppendLine(" ISNULL(SUM( CASE YOT.KAISYU_SYU_FL WHEN 3 THEN YOT.SEIQ_ZAN ELSE 0 END),0) AS TEGATA, ");
 			// Payment kinds 1, 2 and 3 each get their own column; anything below 1 or above 3
 			// falls into SONOTA, so the four columns always add up to SEIQ_ZAN for the group. A
 			// fifth kind sorted out here needs this range narrowed too.
-			strSQL.AppendLine(" ISNULL(SUM( CASE  WHEN YOT.KAISYU_SYU_FL < " + Conversions.ToString(1) + " THEN YOT.SEIQ_ZAN WHEN YOT.KAISYU_SYU_FL > " + Conversions.ToString(3) + " THEN YOT.SEIQ_ZAN ELSE 0 END),0) AS SONOTA, ");
+			strSQL.AppendLine(" ISNULL(SUM( CASE  WHEN YOT.KAISYU_SYU_FL < 1 THEN YOT.SEIQ_ZAN WHEN YOT.KAISYU_SYU_FL > 3 THEN YOT.SEIQ_ZAN ELSE 0 END),0) AS SONOTA, ");
 			strSQL.AppendLine(" '' AS DEN_YMD, ");
 			strSQL.AppendLine(" '' AS SIME1, ");
 			strSQL.AppendLine(" YOT.SIME_YMD AS SIME_YMD, ");
@@ -233,10 +233,10 @@ namespace MiteRio
 			strSQL.AppendLine(" 0 AS KIN, ");
 			strSQL.AppendLine(" ISNULL(GAI.KAISYU_KIN,0) AS KAISYU_GAI,");
 			strSQL.AppendLine(" '' AS TOTALKIN, ");
-			strSQL.AppendLine(" ISNULL(SUM( CASE YOT.KAISYU_SYU_FL WHEN " + Conversions.ToString(1) + " THEN YOT.SEIQ_ZAN ELSE 0 END),0) AS FURIKOMI, ");
-			strSQL.AppendLine(" ISNULL(SUM( CASE YOT.KAISYU_SYU_FL WHEN " + Conversions.ToString(2) + " THEN YOT.SEIQ_ZAN ELSE 0 END),0) AS GENKIN, ");
-			strSQL.AppendLine(" ISNULL(SUM( CASE YOT.KAISYU_SYU_FL WHEN " + Conversions.ToString(3) + " THEN YOT.SEIQ_ZAN ELSE 0 END),0) AS TEGATA, ");
-			strSQL.AppendLine(" ISNULL(SUM( CASE  WHEN YOT.KAISYU_SYU_FL < " + Conversions.ToString(1) + " THEN YOT.SEIQ_ZAN WHEN YOT.KAISYU_SYU_FL > " + Conversions.ToString(3) + " THEN YOT.SEIQ_ZAN ELSE 0 END),0) AS SONOTA, ");
+			strSQL.AppendLine(" ISNULL(SUM( CASE YOT.KAISYU_SYU_FL WHEN 1 THEN YOT.SEIQ_ZAN ELSE 0 END),0) AS FURIKOMI, ");
+			strSQL.AppendLine(" ISNULL(SUM( CASE YOT.KAISYU_SYU_FL WHEN 2 THEN YOT.SEIQ_ZAN ELSE 0 END),0) AS GENKIN, ");
+			strSQL.AppendLine(" ISNULL(SUM( CASE YOT.KAISYU_SYU_FL WHEN 3 THEN YOT.SEIQ_ZAN ELSE 0 END),0) AS TEGATA, ");
+			strSQL.AppendLine(" ISNULL(SUM( CASE  WHEN YOT.KAISYU_SYU_FL < 1 THEN YOT.SEIQ_ZAN WHEN YOT.KAISYU_SYU_FL > 3 THEN YOT.SEIQ_ZAN ELSE 0 END),0) AS SONOTA, ");
 			strSQL.AppendLine(" '' AS DEN_YMD, ");
 			strSQL.AppendLine(" '' AS SIME1, ");
 			strSQL.AppendLine(" YOT.SIME_YMD AS SIME_YMD, ");
@@ -430,8 +430,8 @@ namespace MiteRio
 			}
 			// Payments are left out when either the customer master or the payment header has
 			// closing type 2.
-			strSQL.AppendLine(" TK.SIME_TYPE <> '" + Conversions.ToString(2) + "' AND");
-			strSQL.AppendLine(" NYH.SIME_TYPE <> '" + Conversions.ToString(2) + "' AND");
+			strSQL.AppendLine(" TK.SIME_TYPE <> '2' AND");
+			strSQL.AppendLine(" NYH.SIME_TYPE <> '2' AND");
 			strSQL.AppendLine(" NYH.KAISYA_CD = '" + SqlText(CompanyContext.gstrKaiCd) + "' AND");
 			// Uses the same month-prefix range as the plans, for example "20240401" to "20240499".
 			// This condition is always applied, so an empty month gives the range "01" to "99".
