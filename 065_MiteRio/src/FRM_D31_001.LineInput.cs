@@ -402,7 +402,7 @@ namespace MiteRio
 			{
 				SheetView spd = spd1_Main;
 				// 全部、入力不可能状態
-				int iDspCnt = (int)m_SpdInfo.FldCnt_Dsp - 1;
+				int iDspCnt = m_SpdInfo.FldCnt_Dsp - 1;
 				for (int iCnt = 1; iCnt <= iDspCnt; iCnt++)
 				{
 					SpdComm.SetCellState_Editable(ref spd, PI_FirstRow + m_SpdInfo.Fld[iCnt].Dan, m_SpdInfo.Fld[iCnt].Retu, false);
@@ -452,7 +452,7 @@ namespace MiteRio
 				string sSyurui = SpdComm.GetCellValue_String(ref spd, PI_FirstRow + m_SpdInfo.Fld[CLS_D31_Sir.SPDFLD_SYURUI].Dan, m_SpdInfo.Fld[CLS_D31_Sir.SPDFLD_SYURUI].Retu);
 
 				// 全部、入力不可能状態
-				int iDspCnt = (int)m_SpdInfo.FldCnt_Dsp - 1;
+				int iDspCnt = m_SpdInfo.FldCnt_Dsp - 1;
 				for (int iCnt = 1; iCnt <= iDspCnt; iCnt++)
 				{
 					SpdComm.SetCellState_Editable(ref spd, PI_FirstRow + m_SpdInfo.Fld[iCnt].Dan, m_SpdInfo.Fld[iCnt].Retu, false);

@@ -42,7 +42,7 @@ namespace MiteRio
 
                 for (i = 0; i <= PI_Bd.Count - 1; i++)
                 {
-                    SpdAddNewRow((int)spd1_Main.RowCount);
+                    SpdAddNewRow(spd1_Main.RowCount);
 
 
                     // iSeq is the block index within the grid. Each loss or repair block already
@@ -60,7 +60,7 @@ namespace MiteRio
                     // The hidden-number cell written by SpdAddNewRow is the key into
                     // m_SpdHideFldLst. The row must be added before this read, or the index would
                     // come from the wrong row.
-                    iRet = (int)SpdComm.GetCellValue_Integer(ref sheet, iDan + (int)m_SpdInfo.Fld[(int)enmColNo.col05_nHidBouNo].Dan, (int)m_SpdInfo.Fld[(int)enmColNo.col05_nHidBouNo].Retu);
+                    iRet = SpdComm.GetCellValue_Integer(ref sheet, iDan + m_SpdInfo.Fld[(int)enmColNo.col05_nHidBouNo].Dan, m_SpdInfo.Fld[(int)enmColNo.col05_nHidBouNo].Retu);
                     spd1_Main = sheet;
 
 
@@ -88,18 +88,18 @@ namespace MiteRio
                     //品目コード
                     sheet = spd1_Main;
                     bFlg = false;
-                    SpdComm.SetCellValue_String(ref sheet, iDan + (int)spdInfo.Fld[(int)enmColNo.col05_HIN_CD].Dan, (int)spdInfo.Fld[(int)enmColNo.col05_HIN_CD].Retu, PI_Bd[i].D54_HIN_CD, ref bFlg);
+                    SpdComm.SetCellValue_String(ref sheet, iDan + spdInfo.Fld[(int)enmColNo.col05_HIN_CD].Dan, spdInfo.Fld[(int)enmColNo.col05_HIN_CD].Retu, PI_Bd[i].D54_HIN_CD, ref bFlg);
                     spd1_Main = sheet;
                     //品目名称
                     sheet = spd1_Main;
                     bFlg = false;
-                    SpdComm.SetCellValue_String(ref sheet, iDan + (int)spdInfo.Fld[(int)enmColNo.col05_HIN_NM].Dan, (int)spdInfo.Fld[(int)enmColNo.col05_HIN_NM].Retu, PI_Bd[i].D54_HIN_NM1, ref bFlg);
+                    SpdComm.SetCellValue_String(ref sheet, iDan + spdInfo.Fld[(int)enmColNo.col05_HIN_NM].Dan, spdInfo.Fld[(int)enmColNo.col05_HIN_NM].Retu, PI_Bd[i].D54_HIN_NM1, ref bFlg);
                     spd1_Main = sheet;
 
                     //企画
                     sheet = spd1_Main;
                     bFlg = false;
-                    SpdComm.SetCellValue_String(ref sheet, iDan + (int)spdInfo.Fld[(int)enmColNo.col05_KIKAKU].Dan, (int)spdInfo.Fld[(int)enmColNo.col05_KIKAKU].Retu, PI_Bd[i].D54_KIKAKU, ref bFlg);
+                    SpdComm.SetCellValue_String(ref sheet, iDan + spdInfo.Fld[(int)enmColNo.col05_KIKAKU].Dan, spdInfo.Fld[(int)enmColNo.col05_KIKAKU].Retu, PI_Bd[i].D54_KIKAKU, ref bFlg);
                     spd1_Main = sheet;
 
                     //引渡日
@@ -107,25 +107,25 @@ namespace MiteRio
                     bFlg = false;
                     // The hand-over date comes from the lease-end box on the form, not from the
                     // record. Every inspected row therefore shows the same date.
-                    SpdComm.SetCellValue_Date(ref sheet, iDan + (int)spdInfo.Fld[(int)enmColNo.col05_HIKIWATASIBI].Dan, (int)spdInfo.Fld[(int)enmColNo.col05_HIKIWATASIBI].Retu, this.txtLeaseEndYmd.Text.Trim(), ref bFlg);
+                    SpdComm.SetCellValue_Date(ref sheet, iDan + spdInfo.Fld[(int)enmColNo.col05_HIKIWATASIBI].Dan, spdInfo.Fld[(int)enmColNo.col05_HIKIWATASIBI].Retu, this.txtLeaseEndYmd.Text.Trim(), ref bFlg);
                     spd1_Main = sheet;
 
                     //数量
                     sheet = spd1_Main;
                     bFlg = false;
-                    SpdComm.SetCellValue_Decimal(ref sheet, iDan + (int)spdInfo.Fld[(int)enmColNo.col05_SUR].Dan, (int)spdInfo.Fld[(int)enmColNo.col05_SUR].Retu, PI_Bd[i].D54_SUR, ref bFlg);
+                    SpdComm.SetCellValue_Decimal(ref sheet, iDan + spdInfo.Fld[(int)enmColNo.col05_SUR].Dan, spdInfo.Fld[(int)enmColNo.col05_SUR].Retu, PI_Bd[i].D54_SUR, ref bFlg);
                     spd1_Main = sheet;
 
                     //備考
                     sheet = spd1_Main;
                     bFlg = false;
-                    SpdComm.SetCellValue_String(ref sheet, iDan + (int)spdInfo.Fld[(int)enmColNo.col05_BIKOU].Dan, (int)spdInfo.Fld[(int)enmColNo.col05_BIKOU].Retu, PI_Bd[i].D54_BIKOU, ref bFlg);
+                    SpdComm.SetCellValue_String(ref sheet, iDan + spdInfo.Fld[(int)enmColNo.col05_BIKOU].Dan, spdInfo.Fld[(int)enmColNo.col05_BIKOU].Retu, PI_Bd[i].D54_BIKOU, ref bFlg);
                     spd1_Main = sheet;
 
                     //指定先名称
                     sheet = spd1_Main;
                     bFlg = false;
-                    SpdComm.SetCellValue_String(ref sheet, iDan + (int)spdInfo.Fld[(int)enmColNo.col05_SIRSK_NM].Dan, (int)spdInfo.Fld[(int)enmColNo.col05_SIRSK_NM].Retu, PI_Bd[i].Sirsk_SIRSK_RM, ref bFlg);
+                    SpdComm.SetCellValue_String(ref sheet, iDan + spdInfo.Fld[(int)enmColNo.col05_SIRSK_NM].Dan, spdInfo.Fld[(int)enmColNo.col05_SIRSK_NM].Retu, PI_Bd[i].Sirsk_SIRSK_RM, ref bFlg);
                     spd1_Main = sheet;
 
 
@@ -187,11 +187,11 @@ namespace MiteRio
                         // told apart only by the item-kind text and MEISAI_KBN.
                         iSeq = iSeq + 1;
 
-                        SpdAddNewRow((int)spd1_Main.RowCount);
+                        SpdAddNewRow(spd1_Main.RowCount);
                         iDan = iSeq * spdInfo.DanSuu;
 
                         sheet = spd1_Main;
-                        iRet = (int)SpdComm.GetCellValue_Integer(ref sheet, iDan + (int)m_SpdInfo.Fld[(int)enmColNo.col05_nHidBouNo].Dan, (int)m_SpdInfo.Fld[(int)enmColNo.col05_nHidBouNo].Retu);
+                        iRet = SpdComm.GetCellValue_Integer(ref sheet, iDan + m_SpdInfo.Fld[(int)enmColNo.col05_nHidBouNo].Dan, m_SpdInfo.Fld[(int)enmColNo.col05_nHidBouNo].Retu);
                         spd1_Main = sheet;
 
                         SpdHideFld = m_SpdHideFldLst[iRet];
@@ -212,14 +212,14 @@ namespace MiteRio
                             //明損がある場合は最初からTrue
                             sheet = spd1_Main;
                             bFlg = false;
-                            SpdComm.SetCellValue_String(ref sheet, iDan + (int)spdInfo.Fld[(int)enmColNo.col05_Messon_REFSELECT].Dan, (int)spdInfo.Fld[(int)enmColNo.col05_Messon_REFSELECT].Retu, "True", ref bFlg);
+                            SpdComm.SetCellValue_String(ref sheet, iDan + spdInfo.Fld[(int)enmColNo.col05_Messon_REFSELECT].Dan, spdInfo.Fld[(int)enmColNo.col05_Messon_REFSELECT].Retu, "True", ref bFlg);
                             spd1_Main = sheet;
                         }
                         else
                         {
                             sheet = spd1_Main;
                             bFlg = false;
-                            SpdComm.SetCellValue_String(ref sheet, iDan + (int)spdInfo.Fld[(int)enmColNo.col05_Messon_REFSELECT].Dan, (int)spdInfo.Fld[(int)enmColNo.col05_Messon_REFSELECT].Retu, "False", ref bFlg);
+                            SpdComm.SetCellValue_String(ref sheet, iDan + spdInfo.Fld[(int)enmColNo.col05_Messon_REFSELECT].Dan, spdInfo.Fld[(int)enmColNo.col05_Messon_REFSELECT].Retu, "False", ref bFlg);
                             spd1_Main = sheet;
                         }
                         //有効
@@ -227,39 +227,39 @@ namespace MiteRio
                         {
                             sheet = spd1_Main;
                             bFlg = false;
-                            SpdComm.SetCellValue_String(ref sheet, iDan + (int)spdInfo.Fld[(int)enmColNo.col05_Messon_VALIDFLG].Dan, (int)spdInfo.Fld[(int)enmColNo.col05_Messon_VALIDFLG].Retu, "True", ref bFlg);
+                            SpdComm.SetCellValue_String(ref sheet, iDan + spdInfo.Fld[(int)enmColNo.col05_Messon_VALIDFLG].Dan, spdInfo.Fld[(int)enmColNo.col05_Messon_VALIDFLG].Retu, "True", ref bFlg);
                             spd1_Main = sheet;
                         }
                         else
                         {
                             sheet = spd1_Main;
                             bFlg = false;
-                            SpdComm.SetCellValue_String(ref sheet, iDan + (int)spdInfo.Fld[(int)enmColNo.col05_Messon_VALIDFLG].Dan, (int)spdInfo.Fld[(int)enmColNo.col05_Messon_VALIDFLG].Retu, "False", ref bFlg);
+                            SpdComm.SetCellValue_String(ref sheet, iDan + spdInfo.Fld[(int)enmColNo.col05_Messon_VALIDFLG].Dan, spdInfo.Fld[(int)enmColNo.col05_Messon_VALIDFLG].Retu, "False", ref bFlg);
                             spd1_Main = sheet;
                         }
 
                         //品目区分
                         sheet = spd1_Main;
                         bFlg = false;
-                        SpdComm.SetCellValue_String(ref sheet, iDan + (int)spdInfo.Fld[(int)enmColNo.col05_Messon_HINSYU_KBN].Dan, (int)spdInfo.Fld[(int)enmColNo.col05_Messon_HINSYU_KBN].Retu, m_typHinsyu_Messon.RM, ref bFlg);
+                        SpdComm.SetCellValue_String(ref sheet, iDan + spdInfo.Fld[(int)enmColNo.col05_Messon_HINSYU_KBN].Dan, spdInfo.Fld[(int)enmColNo.col05_Messon_HINSYU_KBN].Retu, m_typHinsyu_Messon.RM, ref bFlg);
                         spd1_Main = sheet;
 
                         //品目コード
                         sheet = spd1_Main;
                         bFlg = false;
-                        SpdComm.SetCellValue_String(ref sheet, iDan + (int)spdInfo.Fld[(int)enmColNo.col05_Messon_HIN_CD].Dan, (int)spdInfo.Fld[(int)enmColNo.col05_Messon_HIN_CD].Retu, PI_Bd[i].MESSON_HIN_CD, ref bFlg);
+                        SpdComm.SetCellValue_String(ref sheet, iDan + spdInfo.Fld[(int)enmColNo.col05_Messon_HIN_CD].Dan, spdInfo.Fld[(int)enmColNo.col05_Messon_HIN_CD].Retu, PI_Bd[i].MESSON_HIN_CD, ref bFlg);
                         spd1_Main = sheet;
 
                         //品目名称
                         sheet = spd1_Main;
                         bFlg = false;
-                        SpdComm.SetCellValue_String(ref sheet, iDan + (int)spdInfo.Fld[(int)enmColNo.col05_Messon_HIN_NM].Dan, (int)spdInfo.Fld[(int)enmColNo.col05_Messon_HIN_NM].Retu, PI_Bd[i].MESSON_HIN_NM, ref bFlg);
+                        SpdComm.SetCellValue_String(ref sheet, iDan + spdInfo.Fld[(int)enmColNo.col05_Messon_HIN_NM].Dan, spdInfo.Fld[(int)enmColNo.col05_Messon_HIN_NM].Retu, PI_Bd[i].MESSON_HIN_NM, ref bFlg);
                         spd1_Main = sheet;
 
                         //数量
                         sheet = spd1_Main;
                         bFlg = false;
-                        SpdComm.SetCellValue_Decimal(ref sheet, iDan + (int)spdInfo.Fld[(int)enmColNo.col05_Messon_SUR].Dan, (int)spdInfo.Fld[(int)enmColNo.col05_Messon_SUR].Retu, PI_Bd[i].MESSON_SUR, ref bFlg);
+                        SpdComm.SetCellValue_Decimal(ref sheet, iDan + spdInfo.Fld[(int)enmColNo.col05_Messon_SUR].Dan, spdInfo.Fld[(int)enmColNo.col05_Messon_SUR].Retu, PI_Bd[i].MESSON_SUR, ref bFlg);
                         spd1_Main = sheet;
 
                         //単位
@@ -267,25 +267,25 @@ namespace MiteRio
                         bFlg = false;
                         // The unit shown is the inspected item's unit (Hin_TANI_NM), not a unit of
                         // the loss item. Repair rows use their own TANI_NM instead.
-                        SpdComm.SetCellValue_String(ref sheet, iDan + (int)spdInfo.Fld[(int)enmColNo.col05_Messon_TANI_RM].Dan, (int)spdInfo.Fld[(int)enmColNo.col05_Messon_TANI_RM].Retu, PI_Bd[i].Hin_TANI_NM, ref bFlg);
+                        SpdComm.SetCellValue_String(ref sheet, iDan + spdInfo.Fld[(int)enmColNo.col05_Messon_TANI_RM].Dan, spdInfo.Fld[(int)enmColNo.col05_Messon_TANI_RM].Retu, PI_Bd[i].Hin_TANI_NM, ref bFlg);
                         spd1_Main = sheet;
 
                         //単価
                         sheet = spd1_Main;
                         bFlg = false;
-                        SpdComm.SetCellValue_Decimal(ref sheet, iDan + (int)spdInfo.Fld[(int)enmColNo.col05_Messon_TANKA].Dan, (int)spdInfo.Fld[(int)enmColNo.col05_Messon_TANKA].Retu, PI_Bd[i].MESSON_TANKA, ref bFlg);
+                        SpdComm.SetCellValue_Decimal(ref sheet, iDan + spdInfo.Fld[(int)enmColNo.col05_Messon_TANKA].Dan, spdInfo.Fld[(int)enmColNo.col05_Messon_TANKA].Retu, PI_Bd[i].MESSON_TANKA, ref bFlg);
                         spd1_Main = sheet;
 
                         //原価
                         sheet = spd1_Main;
                         bFlg = false;
-                        SpdComm.SetCellValue_Decimal(ref sheet, iDan + (int)spdInfo.Fld[(int)enmColNo.col05_Messon_GENTANKA].Dan, (int)spdInfo.Fld[(int)enmColNo.col05_Messon_GENTANKA].Retu, PI_Bd[i].MESSON_GENTANKA, ref bFlg);
+                        SpdComm.SetCellValue_Decimal(ref sheet, iDan + spdInfo.Fld[(int)enmColNo.col05_Messon_GENTANKA].Dan, spdInfo.Fld[(int)enmColNo.col05_Messon_GENTANKA].Retu, PI_Bd[i].MESSON_GENTANKA, ref bFlg);
                         spd1_Main = sheet;
 
                         //備考
                         sheet = spd1_Main;
                         bFlg = false;
-                        SpdComm.SetCellValue_String(ref sheet, iDan + (int)spdInfo.Fld[(int)enmColNo.col05_Messon_BIKOU].Dan, (int)spdInfo.Fld[(int)enmColNo.col05_Messon_BIKOU].Retu, PI_Bd[i].MESSON_BIKOU, ref bFlg);
+                        SpdComm.SetCellValue_String(ref sheet, iDan + spdInfo.Fld[(int)enmColNo.col05_Messon_BIKOU].Dan, spdInfo.Fld[(int)enmColNo.col05_Messon_BIKOU].Retu, PI_Bd[i].MESSON_BIKOU, ref bFlg);
                         spd1_Main = sheet;
 
                         //指定先名称
@@ -293,7 +293,7 @@ namespace MiteRio
                         bFlg = false;
                         // The column is named SIRSK_CD but receives the short display name. The
                         // code itself is kept only in the hidden SIRSK_CD field.
-                        SpdComm.SetCellValue_String(ref sheet, iDan + (int)spdInfo.Fld[(int)enmColNo.col05_Messon_SIRSK_CD].Dan, (int)spdInfo.Fld[(int)enmColNo.col05_Messon_SIRSK_CD].Retu, PI_Bd[i].Sirsk_Messon_SIRSK_RM, ref bFlg);
+                        SpdComm.SetCellValue_String(ref sheet, iDan + spdInfo.Fld[(int)enmColNo.col05_Messon_SIRSK_CD].Dan, spdInfo.Fld[(int)enmColNo.col05_Messon_SIRSK_CD].Retu, PI_Bd[i].Sirsk_Messon_SIRSK_RM, ref bFlg);
                         spd1_Main = sheet;
 
 
@@ -356,11 +356,11 @@ namespace MiteRio
                         // text from m_typHinsyu_Zenson and MEISAI_KBN Zenson differ.
                         iSeq = iSeq + 1;
 
-                        SpdAddNewRow((int)spd1_Main.RowCount);
+                        SpdAddNewRow(spd1_Main.RowCount);
                         iDan = iSeq * spdInfo.DanSuu;
 
                         sheet = spd1_Main;
-                        iRet = (int)SpdComm.GetCellValue_Integer(ref sheet, iDan + (int)m_SpdInfo.Fld[(int)enmColNo.col05_nHidBouNo].Dan, (int)m_SpdInfo.Fld[(int)enmColNo.col05_nHidBouNo].Retu);
+                        iRet = SpdComm.GetCellValue_Integer(ref sheet, iDan + m_SpdInfo.Fld[(int)enmColNo.col05_nHidBouNo].Dan, m_SpdInfo.Fld[(int)enmColNo.col05_nHidBouNo].Retu);
                         spd1_Main = sheet;
 
                         SpdHideFld = m_SpdHideFldLst[iRet];
@@ -377,14 +377,14 @@ namespace MiteRio
                             //前損がある場合は最初からTrue
                             sheet = spd1_Main;
                             bFlg = false;
-                            SpdComm.SetCellValue_String(ref sheet, iDan + (int)spdInfo.Fld[(int)enmColNo.col05_Messon_REFSELECT].Dan, (int)spdInfo.Fld[(int)enmColNo.col05_Messon_REFSELECT].Retu, "True", ref bFlg);
+                            SpdComm.SetCellValue_String(ref sheet, iDan + spdInfo.Fld[(int)enmColNo.col05_Messon_REFSELECT].Dan, spdInfo.Fld[(int)enmColNo.col05_Messon_REFSELECT].Retu, "True", ref bFlg);
                             spd1_Main = sheet;
                         }
                         else
                         {
                             sheet = spd1_Main;
                             bFlg = false;
-                            SpdComm.SetCellValue_String(ref sheet, iDan + (int)spdInfo.Fld[(int)enmColNo.col05_Messon_REFSELECT].Dan, (int)spdInfo.Fld[(int)enmColNo.col05_Messon_REFSELECT].Retu, "False", ref bFlg);
+                            SpdComm.SetCellValue_String(ref sheet, iDan + spdInfo.Fld[(int)enmColNo.col05_Messon_REFSELECT].Dan, spdInfo.Fld[(int)enmColNo.col05_Messon_REFSELECT].Retu, "False", ref bFlg);
                             spd1_Main = sheet;
                         }
                         //有効
@@ -392,69 +392,69 @@ namespace MiteRio
                         {
                             sheet = spd1_Main;
                             bFlg = false;
-                            SpdComm.SetCellValue_String(ref sheet, iDan + (int)spdInfo.Fld[(int)enmColNo.col05_Messon_VALIDFLG].Dan, (int)spdInfo.Fld[(int)enmColNo.col05_Messon_VALIDFLG].Retu, "True", ref bFlg);
+                            SpdComm.SetCellValue_String(ref sheet, iDan + spdInfo.Fld[(int)enmColNo.col05_Messon_VALIDFLG].Dan, spdInfo.Fld[(int)enmColNo.col05_Messon_VALIDFLG].Retu, "True", ref bFlg);
                             spd1_Main = sheet;
                         }
                         else
                         {
                             sheet = spd1_Main;
                             bFlg = false;
-                            SpdComm.SetCellValue_String(ref sheet, iDan + (int)spdInfo.Fld[(int)enmColNo.col05_Messon_VALIDFLG].Dan, (int)spdInfo.Fld[(int)enmColNo.col05_Messon_VALIDFLG].Retu, "False", ref bFlg);
+                            SpdComm.SetCellValue_String(ref sheet, iDan + spdInfo.Fld[(int)enmColNo.col05_Messon_VALIDFLG].Dan, spdInfo.Fld[(int)enmColNo.col05_Messon_VALIDFLG].Retu, "False", ref bFlg);
                             spd1_Main = sheet;
                         }
 
                         //品目区分
                         sheet = spd1_Main;
                         bFlg = false;
-                        SpdComm.SetCellValue_String(ref sheet, iDan + (int)spdInfo.Fld[(int)enmColNo.col05_Messon_HINSYU_KBN].Dan, (int)spdInfo.Fld[(int)enmColNo.col05_Messon_HINSYU_KBN].Retu, m_typHinsyu_Zenson.RM, ref bFlg);
+                        SpdComm.SetCellValue_String(ref sheet, iDan + spdInfo.Fld[(int)enmColNo.col05_Messon_HINSYU_KBN].Dan, spdInfo.Fld[(int)enmColNo.col05_Messon_HINSYU_KBN].Retu, m_typHinsyu_Zenson.RM, ref bFlg);
                         spd1_Main = sheet;
 
                         //品目コード
                         sheet = spd1_Main;
                         bFlg = false;
-                        SpdComm.SetCellValue_String(ref sheet, iDan + (int)spdInfo.Fld[(int)enmColNo.col05_Messon_HIN_CD].Dan, (int)spdInfo.Fld[(int)enmColNo.col05_Messon_HIN_CD].Retu, PI_Bd[i].ZENSON_HIN_CD, ref bFlg);
+                        SpdComm.SetCellValue_String(ref sheet, iDan + spdInfo.Fld[(int)enmColNo.col05_Messon_HIN_CD].Dan, spdInfo.Fld[(int)enmColNo.col05_Messon_HIN_CD].Retu, PI_Bd[i].ZENSON_HIN_CD, ref bFlg);
                         spd1_Main = sheet;
 
                         //品目名称
                         sheet = spd1_Main;
                         bFlg = false;
-                        SpdComm.SetCellValue_String(ref sheet, iDan + (int)spdInfo.Fld[(int)enmColNo.col05_Messon_HIN_NM].Dan, (int)spdInfo.Fld[(int)enmColNo.col05_Messon_HIN_NM].Retu, PI_Bd[i].ZENSON_HIN_NM, ref bFlg);
+                        SpdComm.SetCellValue_String(ref sheet, iDan + spdInfo.Fld[(int)enmColNo.col05_Messon_HIN_NM].Dan, spdInfo.Fld[(int)enmColNo.col05_Messon_HIN_NM].Retu, PI_Bd[i].ZENSON_HIN_NM, ref bFlg);
                         spd1_Main = sheet;
 
                         //数量
                         sheet = spd1_Main;
                         bFlg = false;
-                        SpdComm.SetCellValue_Decimal(ref sheet, iDan + (int)spdInfo.Fld[(int)enmColNo.col05_Messon_SUR].Dan, (int)spdInfo.Fld[(int)enmColNo.col05_Messon_SUR].Retu, PI_Bd[i].ZENSON_SUR, ref bFlg);
+                        SpdComm.SetCellValue_Decimal(ref sheet, iDan + spdInfo.Fld[(int)enmColNo.col05_Messon_SUR].Dan, spdInfo.Fld[(int)enmColNo.col05_Messon_SUR].Retu, PI_Bd[i].ZENSON_SUR, ref bFlg);
                         spd1_Main = sheet;
 
                         //単位
                         sheet = spd1_Main;
                         bFlg = false;
-                        SpdComm.SetCellValue_String(ref sheet, iDan + (int)spdInfo.Fld[(int)enmColNo.col05_Messon_TANI_RM].Dan, (int)spdInfo.Fld[(int)enmColNo.col05_Messon_TANI_RM].Retu, PI_Bd[i].Hin_TANI_NM, ref bFlg);
+                        SpdComm.SetCellValue_String(ref sheet, iDan + spdInfo.Fld[(int)enmColNo.col05_Messon_TANI_RM].Dan, spdInfo.Fld[(int)enmColNo.col05_Messon_TANI_RM].Retu, PI_Bd[i].Hin_TANI_NM, ref bFlg);
                         spd1_Main = sheet;
 
                         //単価
                         sheet = spd1_Main;
                         bFlg = false;
-                        SpdComm.SetCellValue_Decimal(ref sheet, iDan + (int)spdInfo.Fld[(int)enmColNo.col05_Messon_TANKA].Dan, (int)spdInfo.Fld[(int)enmColNo.col05_Messon_TANKA].Retu, PI_Bd[i].ZENSON_TANKA, ref bFlg);
+                        SpdComm.SetCellValue_Decimal(ref sheet, iDan + spdInfo.Fld[(int)enmColNo.col05_Messon_TANKA].Dan, spdInfo.Fld[(int)enmColNo.col05_Messon_TANKA].Retu, PI_Bd[i].ZENSON_TANKA, ref bFlg);
                         spd1_Main = sheet;
 
                         //原価
                         sheet = spd1_Main;
                         bFlg = false;
-                        SpdComm.SetCellValue_Decimal(ref sheet, iDan + (int)spdInfo.Fld[(int)enmColNo.col05_Messon_GENTANKA].Dan, (int)spdInfo.Fld[(int)enmColNo.col05_Messon_GENTANKA].Retu, PI_Bd[i].ZENSON_GENTANKA, ref bFlg);
+                        SpdComm.SetCellValue_Decimal(ref sheet, iDan + spdInfo.Fld[(int)enmColNo.col05_Messon_GENTANKA].Dan, spdInfo.Fld[(int)enmColNo.col05_Messon_GENTANKA].Retu, PI_Bd[i].ZENSON_GENTANKA, ref bFlg);
                         spd1_Main = sheet;
 
                         //備考
                         sheet = spd1_Main;
                         bFlg = false;
-                        SpdComm.SetCellValue_String(ref sheet, iDan + (int)spdInfo.Fld[(int)enmColNo.col05_Messon_BIKOU].Dan, (int)spdInfo.Fld[(int)enmColNo.col05_Messon_BIKOU].Retu, PI_Bd[i].ZENSON_BIKOU, ref bFlg);
+                        SpdComm.SetCellValue_String(ref sheet, iDan + spdInfo.Fld[(int)enmColNo.col05_Messon_BIKOU].Dan, spdInfo.Fld[(int)enmColNo.col05_Messon_BIKOU].Retu, PI_Bd[i].ZENSON_BIKOU, ref bFlg);
                         spd1_Main = sheet;
 
                         //指定先名称
                         sheet = spd1_Main;
                         bFlg = false;
-                        SpdComm.SetCellValue_String(ref sheet, iDan + (int)spdInfo.Fld[(int)enmColNo.col05_Messon_SIRSK_CD].Dan, (int)spdInfo.Fld[(int)enmColNo.col05_Messon_SIRSK_CD].Retu, PI_Bd[i].Sirsk_Zenson_SIRSK_RM, ref bFlg);
+                        SpdComm.SetCellValue_String(ref sheet, iDan + spdInfo.Fld[(int)enmColNo.col05_Messon_SIRSK_CD].Dan, spdInfo.Fld[(int)enmColNo.col05_Messon_SIRSK_CD].Retu, PI_Bd[i].Sirsk_Zenson_SIRSK_RM, ref bFlg);
                         spd1_Main = sheet;
 
 
@@ -517,11 +517,11 @@ namespace MiteRio
                         {
                             iSeq = iSeq + 1;
 
-                            SpdAddNewRow((int)spd1_Main.RowCount);
+                            SpdAddNewRow(spd1_Main.RowCount);
                             iDan = iSeq * spdInfo.DanSuu;
 
                             sheet = spd1_Main;
-                            iRet = (int)SpdComm.GetCellValue_Integer(ref sheet, iDan + (int)m_SpdInfo.Fld[(int)enmColNo.col05_nHidBouNo].Dan, (int)m_SpdInfo.Fld[(int)enmColNo.col05_nHidBouNo].Retu);
+                            iRet = SpdComm.GetCellValue_Integer(ref sheet, iDan + m_SpdInfo.Fld[(int)enmColNo.col05_nHidBouNo].Dan, m_SpdInfo.Fld[(int)enmColNo.col05_nHidBouNo].Retu);
                             spd1_Main = sheet;
 
                             SpdHideFld = m_SpdHideFldLst[iRet];
@@ -549,14 +549,14 @@ namespace MiteRio
                                 //整備がある場合は最初からTrue
                                 sheet = spd1_Main;
                                 bFlg = false;
-                                SpdComm.SetCellValue_String(ref sheet, iDan + (int)spdInfo.Fld[(int)enmColNo.col05_Messon_REFSELECT].Dan, (int)spdInfo.Fld[(int)enmColNo.col05_Messon_REFSELECT].Retu, "True", ref bFlg);
+                                SpdComm.SetCellValue_String(ref sheet, iDan + spdInfo.Fld[(int)enmColNo.col05_Messon_REFSELECT].Dan, spdInfo.Fld[(int)enmColNo.col05_Messon_REFSELECT].Retu, "True", ref bFlg);
                                 spd1_Main = sheet;
                             }
                             else
                             {
                                 sheet = spd1_Main;
                                 bFlg = false;
-                                SpdComm.SetCellValue_String(ref sheet, iDan + (int)spdInfo.Fld[(int)enmColNo.col05_Messon_REFSELECT].Dan, (int)spdInfo.Fld[(int)enmColNo.col05_Messon_REFSELECT].Retu, "", ref bFlg);
+                                SpdComm.SetCellValue_String(ref sheet, iDan + spdInfo.Fld[(int)enmColNo.col05_Messon_REFSELECT].Dan, spdInfo.Fld[(int)enmColNo.col05_Messon_REFSELECT].Retu, "", ref bFlg);
                                 spd1_Main = sheet;
                             }
 
@@ -570,14 +570,14 @@ namespace MiteRio
                                 {
                                     sheet = spd1_Main;
                                     bFlg = false;
-                                    SpdComm.SetCellValue_String(ref sheet, iDan + (int)spdInfo.Fld[(int)enmColNo.col05_Messon_VALIDFLG].Dan, (int)spdInfo.Fld[(int)enmColNo.col05_Messon_VALIDFLG].Retu, "True", ref bFlg);
+                                    SpdComm.SetCellValue_String(ref sheet, iDan + spdInfo.Fld[(int)enmColNo.col05_Messon_VALIDFLG].Dan, spdInfo.Fld[(int)enmColNo.col05_Messon_VALIDFLG].Retu, "True", ref bFlg);
                                     spd1_Main = sheet;
                                 }
                                 else
                                 {
                                     sheet = spd1_Main;
                                     bFlg = false;
-                                    SpdComm.SetCellValue_String(ref sheet, iDan + (int)spdInfo.Fld[(int)enmColNo.col05_Messon_VALIDFLG].Dan, (int)spdInfo.Fld[(int)enmColNo.col05_Messon_VALIDFLG].Retu, "False", ref bFlg);
+                                    SpdComm.SetCellValue_String(ref sheet, iDan + spdInfo.Fld[(int)enmColNo.col05_Messon_VALIDFLG].Dan, spdInfo.Fld[(int)enmColNo.col05_Messon_VALIDFLG].Retu, "False", ref bFlg);
                                     spd1_Main = sheet;
                                 }
                             }
@@ -585,62 +585,62 @@ namespace MiteRio
                             {
                                 sheet = spd1_Main;
                                 bFlg = false;
-                                SpdComm.SetCellValue_String(ref sheet, iDan + (int)spdInfo.Fld[(int)enmColNo.col05_Messon_VALIDFLG].Dan, (int)spdInfo.Fld[(int)enmColNo.col05_Messon_VALIDFLG].Retu, "", ref bFlg);
+                                SpdComm.SetCellValue_String(ref sheet, iDan + spdInfo.Fld[(int)enmColNo.col05_Messon_VALIDFLG].Dan, spdInfo.Fld[(int)enmColNo.col05_Messon_VALIDFLG].Retu, "", ref bFlg);
                                 spd1_Main = sheet;
                             }
 
                             //品目区分
                             sheet = spd1_Main;
                             bFlg = false;
-                            SpdComm.SetCellValue_String(ref sheet, iDan + (int)spdInfo.Fld[(int)enmColNo.col05_Messon_HINSYU_KBN].Dan, (int)spdInfo.Fld[(int)enmColNo.col05_Messon_HINSYU_KBN].Retu, m_typHinsyu_Seibi.RM, ref bFlg);
+                            SpdComm.SetCellValue_String(ref sheet, iDan + spdInfo.Fld[(int)enmColNo.col05_Messon_HINSYU_KBN].Dan, spdInfo.Fld[(int)enmColNo.col05_Messon_HINSYU_KBN].Retu, m_typHinsyu_Seibi.RM, ref bFlg);
                             spd1_Main = sheet;
 
                             //品目コード
                             sheet = spd1_Main;
                             bFlg = false;
-                            SpdComm.SetCellValue_String(ref sheet, iDan + (int)spdInfo.Fld[(int)enmColNo.col05_Messon_HIN_CD].Dan, (int)spdInfo.Fld[(int)enmColNo.col05_Messon_HIN_CD].Retu, PI_Bd[i].Bd_Seibi[s].HIN_CD, ref bFlg);
+                            SpdComm.SetCellValue_String(ref sheet, iDan + spdInfo.Fld[(int)enmColNo.col05_Messon_HIN_CD].Dan, spdInfo.Fld[(int)enmColNo.col05_Messon_HIN_CD].Retu, PI_Bd[i].Bd_Seibi[s].HIN_CD, ref bFlg);
                             spd1_Main = sheet;
 
                             //品目名称
                             sheet = spd1_Main;
                             bFlg = false;
-                            SpdComm.SetCellValue_String(ref sheet, iDan + (int)spdInfo.Fld[(int)enmColNo.col05_Messon_HIN_NM].Dan, (int)spdInfo.Fld[(int)enmColNo.col05_Messon_HIN_NM].Retu, PI_Bd[i].Bd_Seibi[s].HIN_NM, ref bFlg);
+                            SpdComm.SetCellValue_String(ref sheet, iDan + spdInfo.Fld[(int)enmColNo.col05_Messon_HIN_NM].Dan, spdInfo.Fld[(int)enmColNo.col05_Messon_HIN_NM].Retu, PI_Bd[i].Bd_Seibi[s].HIN_NM, ref bFlg);
                             spd1_Main = sheet;
 
                             //数量
                             sheet = spd1_Main;
                             bFlg = false;
-                            SpdComm.SetCellValue_Decimal(ref sheet, iDan + (int)spdInfo.Fld[(int)enmColNo.col05_Messon_SUR].Dan, (int)spdInfo.Fld[(int)enmColNo.col05_Messon_SUR].Retu, PI_Bd[i].Bd_Seibi[s].SUR, ref bFlg);
+                            SpdComm.SetCellValue_Decimal(ref sheet, iDan + spdInfo.Fld[(int)enmColNo.col05_Messon_SUR].Dan, spdInfo.Fld[(int)enmColNo.col05_Messon_SUR].Retu, PI_Bd[i].Bd_Seibi[s].SUR, ref bFlg);
                             spd1_Main = sheet;
 
                             //単位
                             sheet = spd1_Main;
                             bFlg = false;
-                            SpdComm.SetCellValue_String(ref sheet, iDan + (int)spdInfo.Fld[(int)enmColNo.col05_Messon_TANI_RM].Dan, (int)spdInfo.Fld[(int)enmColNo.col05_Messon_TANI_RM].Retu, PI_Bd[i].Bd_Seibi[s].TANI_NM, ref bFlg);
+                            SpdComm.SetCellValue_String(ref sheet, iDan + spdInfo.Fld[(int)enmColNo.col05_Messon_TANI_RM].Dan, spdInfo.Fld[(int)enmColNo.col05_Messon_TANI_RM].Retu, PI_Bd[i].Bd_Seibi[s].TANI_NM, ref bFlg);
                             spd1_Main = sheet;
 
                             //単価
                             sheet = spd1_Main;
                             bFlg = false;
-                            SpdComm.SetCellValue_Decimal(ref sheet, iDan + (int)spdInfo.Fld[(int)enmColNo.col05_Messon_TANKA].Dan, (int)spdInfo.Fld[(int)enmColNo.col05_Messon_TANKA].Retu, PI_Bd[i].Bd_Seibi[s].TANKA, ref bFlg);
+                            SpdComm.SetCellValue_Decimal(ref sheet, iDan + spdInfo.Fld[(int)enmColNo.col05_Messon_TANKA].Dan, spdInfo.Fld[(int)enmColNo.col05_Messon_TANKA].Retu, PI_Bd[i].Bd_Seibi[s].TANKA, ref bFlg);
                             spd1_Main = sheet;
 
                             //原価
                             sheet = spd1_Main;
                             bFlg = false;
-                            SpdComm.SetCellValue_Decimal(ref sheet, iDan + (int)spdInfo.Fld[(int)enmColNo.col05_Messon_GENTANKA].Dan, (int)spdInfo.Fld[(int)enmColNo.col05_Messon_GENTANKA].Retu, PI_Bd[i].Bd_Seibi[s].GENTANKA, ref bFlg);
+                            SpdComm.SetCellValue_Decimal(ref sheet, iDan + spdInfo.Fld[(int)enmColNo.col05_Messon_GENTANKA].Dan, spdInfo.Fld[(int)enmColNo.col05_Messon_GENTANKA].Retu, PI_Bd[i].Bd_Seibi[s].GENTANKA, ref bFlg);
                             spd1_Main = sheet;
 
                             //備考
                             sheet = spd1_Main;
                             bFlg = false;
-                            SpdComm.SetCellValue_String(ref sheet, iDan + (int)spdInfo.Fld[(int)enmColNo.col05_Messon_BIKOU].Dan, (int)spdInfo.Fld[(int)enmColNo.col05_Messon_BIKOU].Retu, PI_Bd[i].Bd_Seibi[s].BIKOU, ref bFlg);
+                            SpdComm.SetCellValue_String(ref sheet, iDan + spdInfo.Fld[(int)enmColNo.col05_Messon_BIKOU].Dan, spdInfo.Fld[(int)enmColNo.col05_Messon_BIKOU].Retu, PI_Bd[i].Bd_Seibi[s].BIKOU, ref bFlg);
                             spd1_Main = sheet;
 
                             //指定先名称
                             sheet = spd1_Main;
                             bFlg = false;
-                            SpdComm.SetCellValue_String(ref sheet, iDan + (int)spdInfo.Fld[(int)enmColNo.col05_Messon_SIRSK_CD].Dan, (int)spdInfo.Fld[(int)enmColNo.col05_Messon_SIRSK_CD].Retu, PI_Bd[i].Bd_Seibi[s].Sirsk_SIRSK_RM, ref bFlg);
+                            SpdComm.SetCellValue_String(ref sheet, iDan + spdInfo.Fld[(int)enmColNo.col05_Messon_SIRSK_CD].Dan, spdInfo.Fld[(int)enmColNo.col05_Messon_SIRSK_CD].Retu, PI_Bd[i].Bd_Seibi[s].Sirsk_SIRSK_RM, ref bFlg);
                             spd1_Main = sheet;
 
 
