@@ -13,9 +13,9 @@ namespace MiteRio
             try
             {
                 FarPoint.Win.Spread.SheetView spd = spd1_Main;
-                string sDenku = SpdComm.GetCellValue_String(ref spd, checked(PI_FirstRow + m_SpdInfo.Fld[35].Dan), m_SpdInfo.Fld[35].Retu);
+                string sDenku = SpdComm.GetCellValue_String(ref spd, checked(PI_FirstRow + m_SpdInfo.Fld[(int)fldId.DENKU_CD].Dan), m_SpdInfo.Fld[(int)fldId.DENKU_CD].Retu);
                 string sCode = SpdComm.GetCellValue_String(ref spd, checked(PI_FirstRow + m_SpdInfo.Fld[5].Dan), m_SpdInfo.Fld[5].Retu);
-                int iHinSyu = SpdComm.GetCellValue_Integer(ref spd, checked(PI_FirstRow + m_SpdInfo.Fld[60].Dan), m_SpdInfo.Fld[60].Retu);
+                int iHinSyu = SpdComm.GetCellValue_Integer(ref spd, checked(PI_FirstRow + m_SpdInfo.Fld[(int)fldId.ZAIKO_YOUHI].Dan), m_SpdInfo.Fld[(int)fldId.ZAIKO_YOUHI].Retu);
                 FKDef.genmZaikoYouhi eEigyoZaiko = (FKDef.genmZaikoYouhi)iHinSyu;
                 bool bFlag = SpdComm.GetCellValue_Boolean(ref spd, checked(PI_FirstRow + m_SpdInfo.Fld[61].Dan), m_SpdInfo.Fld[61].Retu);
 
@@ -87,13 +87,13 @@ namespace MiteRio
             try
             {
                 FarPoint.Win.Spread.SheetView spd = spd1_Main;
-                string sDenku = SpdComm.GetCellValue_String(ref spd, checked(PI_FirstRow + m_SpdInfo.Fld[35].Dan), m_SpdInfo.Fld[35].Retu);
+                string sDenku = SpdComm.GetCellValue_String(ref spd, checked(PI_FirstRow + m_SpdInfo.Fld[(int)fldId.DENKU_CD].Dan), m_SpdInfo.Fld[(int)fldId.DENKU_CD].Retu);
                 string sCode = SpdComm.GetCellValue_String(ref spd, checked(PI_FirstRow + m_SpdInfo.Fld[5].Dan), m_SpdInfo.Fld[5].Retu);
-                int iHinSyu = SpdComm.GetCellValue_Integer(ref spd, checked(PI_FirstRow + m_SpdInfo.Fld[60].Dan), m_SpdInfo.Fld[60].Retu);
+                int iHinSyu = SpdComm.GetCellValue_Integer(ref spd, checked(PI_FirstRow + m_SpdInfo.Fld[(int)fldId.ZAIKO_YOUHI].Dan), m_SpdInfo.Fld[(int)fldId.ZAIKO_YOUHI].Retu);
                 FKDef.genmZaikoYouhi eEigyoZaiko = (FKDef.genmZaikoYouhi)iHinSyu;
-                int iHinSyuBnr = SpdComm.GetCellValue_Integer(ref spd, checked(PI_FirstRow + m_SpdInfo.Fld[42].Dan), m_SpdInfo.Fld[42].Retu);
+                int iHinSyuBnr = SpdComm.GetCellValue_Integer(ref spd, checked(PI_FirstRow + m_SpdInfo.Fld[(int)fldId.HIN_SYU_BNR].Dan), m_SpdInfo.Fld[(int)fldId.HIN_SYU_BNR].Retu);
                 FKDef.genmHinSyuBnr eHinSyuBnr = (FKDef.genmHinSyuBnr)iHinSyuBnr;
-                string sUriDenpyo = SpdComm.GetCellValue_String(ref spd, checked(PI_FirstRow + m_SpdInfo.Fld[50].Dan), m_SpdInfo.Fld[50].Retu);
+                string sUriDenpyo = SpdComm.GetCellValue_String(ref spd, checked(PI_FirstRow + m_SpdInfo.Fld[(int)fldId.URI_DEN].Dan), m_SpdInfo.Fld[(int)fldId.URI_DEN].Retu);
                 sUriDenpyo = sUriDenpyo.Trim();
 
                 // 明細
@@ -246,7 +246,7 @@ namespace MiteRio
                 int J_End = checked(spd1_Main.RowCount - 1 - (m_GamenKyoka.RowAdd ? m_SpdInfo.DanSuu : 0) - m_SpdInfo.DanSuu + 1);
                 for (int I = 0; I <= J_End; I = checked(I + m_SpdInfo.DanSuu))
                 {
-                    string sDenku = SpdComm.GetCellValue_String(ref spd, checked(I + m_SpdInfo.Fld[35].Dan), m_SpdInfo.Fld[35].Retu);
+                    string sDenku = SpdComm.GetCellValue_String(ref spd, checked(I + m_SpdInfo.Fld[(int)fldId.DENKU_CD].Dan), m_SpdInfo.Fld[(int)fldId.DENKU_CD].Retu);
 
                     switch (sDenku ?? "")
                     {
@@ -308,9 +308,9 @@ namespace MiteRio
                     }
 
                     bool bFlg = false;
-                    SpdComm.SetCellValue_String(ref spd, checked(I + m_SpdInfo.Fld[35].Dan), m_SpdInfo.Fld[35].Retu, sDenku, ref bFlg);
+                    SpdComm.SetCellValue_String(ref spd, checked(I + m_SpdInfo.Fld[(int)fldId.DENKU_CD].Dan), m_SpdInfo.Fld[(int)fldId.DENKU_CD].Retu, sDenku, ref bFlg);
                     bFlg = false;
-                    SpdComm.SetCellValue_String(ref spd, checked(I + m_SpdInfo.Fld[3].Dan), m_SpdInfo.Fld[3].Retu, m_DenkuSir[iDenkuIdx].DENKU_RM, ref bFlg);
+                    SpdComm.SetCellValue_String(ref spd, checked(I + m_SpdInfo.Fld[(int)fldId.DENKU_RM].Dan), m_SpdInfo.Fld[(int)fldId.DENKU_RM].Retu, m_DenkuSir[iDenkuIdx].DENKU_RM, ref bFlg);
                     spd1_Main = spd;
                 }
                 functionReturnValue = 0;
