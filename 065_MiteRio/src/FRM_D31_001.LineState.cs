@@ -15,8 +15,8 @@ namespace MiteRio
                 FarPoint.Win.Spread.SheetView spd = spd1_Main;
                 string sDenku = SpdComm.GetCellValue_String(ref spd, checked(PI_FirstRow + m_SpdInfo.Fld[(int)fldId.DENKU_CD].Dan), m_SpdInfo.Fld[(int)fldId.DENKU_CD].Retu);
                 string sCode = SpdComm.GetCellValue_String(ref spd, checked(PI_FirstRow + m_SpdInfo.Fld[5].Dan), m_SpdInfo.Fld[5].Retu);
-                int iHinSyu = SpdComm.GetCellValue_Integer(ref spd, checked(PI_FirstRow + m_SpdInfo.Fld[(int)fldId.ZAIKO_YOUHI].Dan), m_SpdInfo.Fld[(int)fldId.ZAIKO_YOUHI].Retu);
-                FKDef.genmZaikoYouhi eEigyoZaiko = (FKDef.genmZaikoYouhi)iHinSyu;
+                int iZaikoYouhi = SpdComm.GetCellValue_Integer(ref spd, checked(PI_FirstRow + m_SpdInfo.Fld[(int)fldId.ZAIKO_YOUHI].Dan), m_SpdInfo.Fld[(int)fldId.ZAIKO_YOUHI].Retu);
+                FKDef.genmZaikoYouhi eEigyoZaiko = (FKDef.genmZaikoYouhi)iZaikoYouhi;
                 bool bFlag = SpdComm.GetCellValue_Boolean(ref spd, checked(PI_FirstRow + m_SpdInfo.Fld[61].Dan), m_SpdInfo.Fld[61].Retu);
 
                 // 明細
@@ -89,8 +89,8 @@ namespace MiteRio
                 FarPoint.Win.Spread.SheetView spd = spd1_Main;
                 string sDenku = SpdComm.GetCellValue_String(ref spd, checked(PI_FirstRow + m_SpdInfo.Fld[(int)fldId.DENKU_CD].Dan), m_SpdInfo.Fld[(int)fldId.DENKU_CD].Retu);
                 string sCode = SpdComm.GetCellValue_String(ref spd, checked(PI_FirstRow + m_SpdInfo.Fld[5].Dan), m_SpdInfo.Fld[5].Retu);
-                int iHinSyu = SpdComm.GetCellValue_Integer(ref spd, checked(PI_FirstRow + m_SpdInfo.Fld[(int)fldId.ZAIKO_YOUHI].Dan), m_SpdInfo.Fld[(int)fldId.ZAIKO_YOUHI].Retu);
-                FKDef.genmZaikoYouhi eEigyoZaiko = (FKDef.genmZaikoYouhi)iHinSyu;
+                int iZaikoYouhi = SpdComm.GetCellValue_Integer(ref spd, checked(PI_FirstRow + m_SpdInfo.Fld[(int)fldId.ZAIKO_YOUHI].Dan), m_SpdInfo.Fld[(int)fldId.ZAIKO_YOUHI].Retu);
+                FKDef.genmZaikoYouhi eEigyoZaiko = (FKDef.genmZaikoYouhi)iZaikoYouhi;
                 int iHinSyuBnr = SpdComm.GetCellValue_Integer(ref spd, checked(PI_FirstRow + m_SpdInfo.Fld[(int)fldId.HIN_SYU_BNR].Dan), m_SpdInfo.Fld[(int)fldId.HIN_SYU_BNR].Retu);
                 FKDef.genmHinSyuBnr eHinSyuBnr = (FKDef.genmHinSyuBnr)iHinSyuBnr;
                 string sUriDenpyo = SpdComm.GetCellValue_String(ref spd, checked(PI_FirstRow + m_SpdInfo.Fld[(int)fldId.URI_DEN].Dan), m_SpdInfo.Fld[(int)fldId.URI_DEN].Retu);
