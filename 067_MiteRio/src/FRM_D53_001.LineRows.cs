@@ -44,9 +44,9 @@ namespace MiteRio
 				DbD_SeibiSumiSur = DbD_DelivSur - DbD_MesSonSur - DbD_ZenSonSur;
 
 				wkSpd = spd1_Main;
-				IiD_SpdHideFldLstPos = SpdComm.GetCellValue_Integer(ref wkSpd, PI_FirstRow + m_SpdInfo.Fld[25].Dan, m_SpdInfo.Fld[25].Retu);
+				IiD_SpdHideFldLstPos = SpdComm.GetCellValue_Integer(ref wkSpd, PI_FirstRow + m_SpdInfo.Fld[(int)gemn_Spd1_Cl.hideGRP].Dan, m_SpdInfo.Fld[(int)gemn_Spd1_Cl.hideGRP].Retu);
 				spd1_Main = wkSpd;
-				// Hidden field Fld[25] holds this row's index into m_SpdHideFldLst. A missing or
+				// Hidden field hideGRP holds this row's index into m_SpdHideFldLst. A missing or
 				// stale index throws here and ends up in the message box below.
 				typSpdHideFldWk = m_SpdHideFldLst[IiD_SpdHideFldLstPos];
 
@@ -192,8 +192,8 @@ namespace MiteRio
 				m_SpdHideFldLst.Add(typSpdHideFldWk);
 				wkSpd = spd1_Main;
 				// The list only grows, so after Add the new entry's index is Count - 1. That index
-				// is stored in Fld[25] so later handlers can find this row's hidden data.
-				SpdComm.SetCellValue_Integer(ref wkSpd, PI_RowPos + m_SpdInfo.Fld[25].Dan, m_SpdInfo.Fld[25].Retu, m_SpdHideFldLst.Count - 1, ref BlFlg);
+				// is stored in hideGRP so later handlers can find this row's hidden data.
+				SpdComm.SetCellValue_Integer(ref wkSpd, PI_RowPos + m_SpdInfo.Fld[(int)gemn_Spd1_Cl.hideGRP].Dan, m_SpdInfo.Fld[(int)gemn_Spd1_Cl.hideGRP].Retu, m_SpdHideFldLst.Count - 1, ref BlFlg);
 				spd1_Main = wkSpd;
 				//１列目チェック本体
 				spd1_Main.Cells[PI_RowPos + m_SpdInfo.Fld[0].Dan, m_SpdInfo.Fld[0].Retu].Locked = true;
@@ -282,7 +282,7 @@ namespace MiteRio
 				BlSirskEditable = SpdComm.GetCellState_Editable(ref wkSpd, PI_FirstRow + m_SpdInfo.Fld[9].Dan, m_SpdInfo.Fld[9].Retu);
 				spd1_Main = wkSpd;
 				wkSpd = spd1_Main;
-				IiD_SpdHideFldLstPos = SpdComm.GetCellValue_Integer(ref wkSpd, PI_FirstRow + m_SpdInfo.Fld[25].Dan, m_SpdInfo.Fld[25].Retu);
+				IiD_SpdHideFldLstPos = SpdComm.GetCellValue_Integer(ref wkSpd, PI_FirstRow + m_SpdInfo.Fld[(int)gemn_Spd1_Cl.hideGRP].Dan, m_SpdInfo.Fld[(int)gemn_Spd1_Cl.hideGRP].Retu);
 				spd1_Main = wkSpd;
 				typSpdHideFldWk = m_SpdHideFldLst[IiD_SpdHideFldLstPos];
 
