@@ -340,9 +340,9 @@ namespace MiteRio
             {
                 // 明細区分
                 objSheet = spd1_Main;
-                // The integer in field 11 (row offset Dan, column Retu) is used directly as an
+                // The integer in field col05_nHidBouNo (row offset Dan, column Retu) is used directly as an
                 // index into m_SpdHideFldLst. It must therefore be a valid index for every row.
-                iIdx = SpdComm.GetCellValue_Integer(ref objSheet, PI_Row + m_SpdInfo.Fld[11].Dan, m_SpdInfo.Fld[11].Retu);
+                iIdx = SpdComm.GetCellValue_Integer(ref objSheet, PI_Row + m_SpdInfo.Fld[(int)enmColNo.col05_nHidBouNo].Dan, m_SpdInfo.Fld[(int)enmColNo.col05_nHidBouNo].Retu);
                 spd1_Main = objSheet;
                 tHideFld = m_SpdHideFldLst[iIdx];
             }
