@@ -511,8 +511,7 @@ public partial class FRM_DR06_001 : FRM_COM01_001
             columnStyles.Col_7.HAlign = FarPoint.Win.Spread.CellHorizontalAlignment.Left;
             columnStyles.Col_7.Width = 80;
             columnStyles.Col_7.Visible = true;
-            List<FK05.gtypFK05Data> list3 = list;
-            list3.Clear();
+            list.Clear();
             int num = PI_DataLst.Count - 1;
             for (int i = 0; i <= num; i++)
             {
@@ -538,10 +537,9 @@ public partial class FRM_DR06_001 : FRM_COM01_001
                 sansyoData.Fld_5 = PI_DataLst[i].GENBA_NM1;
                 sansyoData.Fld_6 = PI_DataLst[i].KENMEI;
                 sansyoData.Fld_7 = PI_DataLst[i].TAN_RM;
-                list3.Add(sansyoData);
+                list.Add(sansyoData);
             }
 
-            list3 = null;
             Form form = this;
             if (FK05.ShowSansyo(ref form, "受注No", columnStyles, list, ref PO_SelIdx) != 0)
             {
@@ -672,25 +670,22 @@ public partial class FRM_DR06_001 : FRM_COM01_001
             {
                 case FKDef.genmTaxProcFl.DenSoto:
                 {
-                    Label label2 = lblZeiSum_Title;
-                    label2.Text = "外税計";
-                    label2.Visible = true;
+                    lblZeiSum_Title.Text = "外税計";
+                    lblZeiSum_Title.Visible = true;
                     lblZeiSum.Visible = true;
                     break;
                 }
                 case FKDef.genmTaxProcFl.DenUti:
                 {
-                    Label label = lblZeiSum_Title;
-                    label.Text = "内税計";
-                    label.Visible = true;
+                    lblZeiSum_Title.Text = "内税計";
+                    lblZeiSum_Title.Visible = true;
                     lblZeiSum.Visible = true;
                     break;
                 }
                 default:
                 {
-                    Label obj = lblZeiSum_Title;
-                    obj.Text = "";
-                    obj.Visible = false;
+                    lblZeiSum_Title.Text = "";
+                    lblZeiSum_Title.Visible = false;
                     lblZeiSum.Visible = false;
                     break;
                 }
@@ -702,32 +697,30 @@ public partial class FRM_DR06_001 : FRM_COM01_001
             lblRirekiPos.Text = Conversions.ToString(m_nRirekiPos + 1);
             lblInpManRm.Text = m_Rireki[m_nRirekiPos].INPMAN_RM;
             lblMntYmd.Text = m_Rireki[m_nRirekiPos].MNT_YMD;
-            Label label3 = lblLogFl;
             switch (m_Rireki[m_nRirekiPos].LOG_FL)
             {
                 case FKDef.genmLogKbn.Insert:
-                    label3.Text = "新規";
-                    label3.ForeColor = Color.Green;
+                    lblLogFl.Text = "新規";
+                    lblLogFl.ForeColor = Color.Green;
                     break;
                 case FKDef.genmLogKbn.Update:
-                    label3.Text = "修正後";
-                    label3.ForeColor = Color.Blue;
+                    lblLogFl.Text = "修正後";
+                    lblLogFl.ForeColor = Color.Blue;
                     break;
                 case FKDef.genmLogKbn.Delete:
-                    label3.Text = "削除前";
-                    label3.ForeColor = Color.Red;
+                    lblLogFl.Text = "削除前";
+                    lblLogFl.ForeColor = Color.Red;
                     break;
                 case FKDef.genmLogKbn.CURRENT:
-                    label3.Text = "現在";
-                    label3.ForeColor = Color.Black;
+                    lblLogFl.Text = "現在";
+                    lblLogFl.ForeColor = Color.Black;
                     break;
                 default:
-                    label3.Text = "(不明)";
-                    label3.ForeColor = Color.Black;
+                    lblLogFl.Text = "(不明)";
+                    lblLogFl.ForeColor = Color.Black;
                     break;
             }
 
-            label3 = null;
             if (m_nRirekiPos > 0)
             {
                 btnMoveFirst.Font = m_fntBold;
