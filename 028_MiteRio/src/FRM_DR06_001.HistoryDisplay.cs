@@ -211,11 +211,11 @@ public partial class FRM_DR06_001 : FRM_COM01_001
                 return 50;
             }
 
-            int num = PI_OneHd1.Bd.Count - 1;
+            int lastLine = PI_OneHd1.Bd.Count - 1;
             int i = 0;
             while (true)
             {
-                if (i <= num)
+                if (i <= lastLine)
                 {
                     if (PI_OneHd1.Bd[i].LINE_NO != PI_OneHd2.Bd[i].LINE_NO)
                     {
@@ -512,8 +512,8 @@ public partial class FRM_DR06_001 : FRM_COM01_001
             columnStyles.Col_7.Width = 80;
             columnStyles.Col_7.Visible = true;
             list.Clear();
-            int num = PI_DataLst.Count - 1;
-            for (int i = 0; i <= num; i++)
+            int lastIndex = PI_DataLst.Count - 1;
+            for (int i = 0; i <= lastIndex; i++)
             {
                 sansyoData.Initialize();
                 if (PI_DataLst[i].LOG_FL == FKDef.genmLogKbn.Delete)
@@ -572,43 +572,43 @@ public partial class FRM_DR06_001 : FRM_COM01_001
         try
         {
             PO_ErrMsg = "";
-            typHd typHd = m_Rireki[m_nRirekiPos];
-            lblImport.Visible = typHd.IMPORT_FL == 1;
-            SetZeiKbnText(typHd.GENKAKE_FL, typHd.SIME_TYPE, typHd.TAX_PROC_FL);
+            typHd hd = m_Rireki[m_nRirekiPos];
+            lblImport.Visible = hd.IMPORT_FL == 1;
+            SetZeiKbnText(hd.GENKAKE_FL, hd.SIME_TYPE, hd.TAX_PROC_FL);
             lblGenbaCd.Text = m_Rireki[m_nRirekiPos].GENBA_CD;
             lblGenbaNm1.Text = m_Rireki[m_nRirekiPos].GENBA_NM1;
             lblGenbaNm2.Text = m_Rireki[m_nRirekiPos].GENBA_NM2;
-            lblPostNo.Text = typHd.POST_NO;
-            lblAdr1.Text = typHd.ADR1;
-            lblAdr2.Text = typHd.ADR2;
-            lblTelNo.Text = typHd.TELNO;
-            lblGotantouCd.Text = typHd.GOTANTOU_CD;
-            lblGotantou.Text = typHd.GOTANTOU;
-            lblDenYmd.Text = Com06.ToYMDFormat(typHd.DEN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD);
-            if (Operators.CompareString(typHd.START_YMD.Trim(), "", TextCompare: false) != 0)
+            lblPostNo.Text = hd.POST_NO;
+            lblAdr1.Text = hd.ADR1;
+            lblAdr2.Text = hd.ADR2;
+            lblTelNo.Text = hd.TELNO;
+            lblGotantouCd.Text = hd.GOTANTOU_CD;
+            lblGotantou.Text = hd.GOTANTOU;
+            lblDenYmd.Text = Com06.ToYMDFormat(hd.DEN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD);
+            if (Operators.CompareString(hd.START_YMD.Trim(), "", TextCompare: false) != 0)
             {
-                DateTime dateTime = Com06.Com06_ToDate(typHd.START_YMD, Com06.DATESTR_TYPE.YMD);
-                lblStartYmd.Text = dateTime.ToString("yyyy/MM/dd", DateTimeFormatInfo.InvariantInfo) +
-                                   dateTime.ToString("(ddd)");
+                DateTime startDate = Com06.Com06_ToDate(hd.START_YMD, Com06.DATESTR_TYPE.YMD);
+                lblStartYmd.Text = startDate.ToString("yyyy/MM/dd", DateTimeFormatInfo.InvariantInfo) +
+                                   startDate.ToString("(ddd)");
             }
             else
             {
                 lblStartYmd.Text = "";
             }
 
-            if (Operators.CompareString(typHd.HAIT_YMD.Trim(), "", TextCompare: false) != 0)
+            if (Operators.CompareString(hd.HAIT_YMD.Trim(), "", TextCompare: false) != 0)
             {
-                DateTime dateTime2 = Com06.Com06_ToDate(typHd.HAIT_YMD, Com06.DATESTR_TYPE.YMD);
-                lblHaitYmd.Text = dateTime2.ToString("yyyy/MM/dd", DateTimeFormatInfo.InvariantInfo) +
-                                  dateTime2.ToString("(ddd)");
+                DateTime haitDate = Com06.Com06_ToDate(hd.HAIT_YMD, Com06.DATESTR_TYPE.YMD);
+                lblHaitYmd.Text = haitDate.ToString("yyyy/MM/dd", DateTimeFormatInfo.InvariantInfo) +
+                                  haitDate.ToString("(ddd)");
             }
             else
             {
                 lblHaitYmd.Text = "";
             }
 
-            lblHaitTime.Text = typHd.HAIT_TIME;
-            if (typHd.SIME_YMD_FL == FKDef.genmSimeYmdFl.UriKijun)
+            lblHaitTime.Text = hd.HAIT_TIME;
+            if (hd.SIME_YMD_FL == FKDef.genmSimeYmdFl.UriKijun)
             {
                 radSimeYmdFirst_UriKijun.Checked = true;
             }
@@ -617,18 +617,18 @@ public partial class FRM_DR06_001 : FRM_COM01_001
                 radSimeYmdFirst_SimeSitei.Checked = true;
             }
 
-            lblSimeYmd.Text = Com06.ToYMDFormat(Com06.Com06_99toDD(typHd.SIME_YMD_FIRST), Com06.FORMAT_DATE_TYPE.SLASH_YMD);
-            lblTanCd.Text = typHd.TAN_CD;
-            lblTanRm.Text = typHd.TAN_RM;
-            lblJigyouRm.Text = typHd.JIGYOU_RM;
-            lblUnsoTanCd.Text = typHd.UNSO_TAN_CD;
-            lblUnsoTanNm.Text = typHd.UNSO_TAN_RM;
-            lblTokskTno.Text = typHd.TOKSK_TNO;
-            lblKenmei.Text = typHd.KENMEI;
-            lblTekiCd.Text = typHd.TEKI_CD;
-            lblTekiNm.Text = typHd.TEKI_NM;
-            MDL_Main.g_sMemo = typHd.MEMO;
-            if (Operators.CompareString(typHd.MEMO.Trim(), "", TextCompare: false) == 0)
+            lblSimeYmd.Text = Com06.ToYMDFormat(Com06.Com06_99toDD(hd.SIME_YMD_FIRST), Com06.FORMAT_DATE_TYPE.SLASH_YMD);
+            lblTanCd.Text = hd.TAN_CD;
+            lblTanRm.Text = hd.TAN_RM;
+            lblJigyouRm.Text = hd.JIGYOU_RM;
+            lblUnsoTanCd.Text = hd.UNSO_TAN_CD;
+            lblUnsoTanNm.Text = hd.UNSO_TAN_RM;
+            lblTokskTno.Text = hd.TOKSK_TNO;
+            lblKenmei.Text = hd.KENMEI;
+            lblTekiCd.Text = hd.TEKI_CD;
+            lblTekiNm.Text = hd.TEKI_NM;
+            MDL_Main.g_sMemo = hd.MEMO;
+            if (Operators.CompareString(hd.MEMO.Trim(), "", TextCompare: false) == 0)
             {
                 btnMemo.Text = "メモ 無";
             }
@@ -638,10 +638,10 @@ public partial class FRM_DR06_001 : FRM_COM01_001
             }
 
             lblMemo.Text = MDL_Main.g_sMemo;
-            lblFilePath.Text = typHd.FILE_PATH;
-            if (typHd.FILE_PATH.Contains("\\"))
+            lblFilePath.Text = hd.FILE_PATH;
+            if (hd.FILE_PATH.Contains("\\"))
             {
-                lblFilePath.LinkArea = new LinkArea(0, typHd.FILE_PATH.Length);
+                lblFilePath.LinkArea = new LinkArea(0, hd.FILE_PATH.Length);
                 lblFilePath.ForeColor = Control.DefaultForeColor;
                 lblFilePath.LinkBehavior = LinkBehavior.HoverUnderline;
             }
@@ -652,21 +652,21 @@ public partial class FRM_DR06_001 : FRM_COM01_001
                 lblFilePath.LinkBehavior = LinkBehavior.NeverUnderline;
             }
 
-            typHd = default;
+            hd = default;
             if (SetSpdFromList(m_Rireki[m_nRirekiPos].Bd, ref PO_ErrMsg) != 0)
             {
                 return result;
             }
 
-            typHd typHd2 = m_Rireki[m_nRirekiPos];
-            SetNumericLabelText(lblArariGak, typHd2.ArariGak);
-            SetNumericLabelText(lblArariRitu, typHd2.ArariRit);
-            SetNumericLabelText(lblRentalSum, typHd2.Rental_Sum);
-            SetNumericLabelText(lblOtherSum, typHd2.Other_Sum);
-            SetNumericLabelText(lblKihonSum, typHd2.Kihon_Sum);
-            SetNumericLabelText(lblZeiOffSum, typHd2.ZEIOFF_Sum);
-            SetNumericLabelText(lblZeiSum, typHd2.ZEI_Denpyo);
-            switch (typHd2.TAX_PROC_FL)
+            typHd sumsHd = m_Rireki[m_nRirekiPos];
+            SetNumericLabelText(lblArariGak, sumsHd.ArariGak);
+            SetNumericLabelText(lblArariRitu, sumsHd.ArariRit);
+            SetNumericLabelText(lblRentalSum, sumsHd.Rental_Sum);
+            SetNumericLabelText(lblOtherSum, sumsHd.Other_Sum);
+            SetNumericLabelText(lblKihonSum, sumsHd.Kihon_Sum);
+            SetNumericLabelText(lblZeiOffSum, sumsHd.ZEIOFF_Sum);
+            SetNumericLabelText(lblZeiSum, sumsHd.ZEI_Denpyo);
+            switch (sumsHd.TAX_PROC_FL)
             {
                 case FKDef.genmTaxProcFl.DenSoto:
                 {
@@ -691,9 +691,9 @@ public partial class FRM_DR06_001 : FRM_COM01_001
                 }
             }
 
-            SetNumericLabelText(lblGokeiKin, typHd2.GokeiKin);
-            SetNumericLabelText(lblJurSum, typHd2.Jur_Sum);
-            typHd2 = default;
+            SetNumericLabelText(lblGokeiKin, sumsHd.GokeiKin);
+            SetNumericLabelText(lblJurSum, sumsHd.Jur_Sum);
+            sumsHd = default;
             lblRirekiPos.Text = Conversions.ToString(m_nRirekiPos + 1);
             lblInpManRm.Text = m_Rireki[m_nRirekiPos].INPMAN_RM;
             lblMntYmd.Text = m_Rireki[m_nRirekiPos].MNT_YMD;
