@@ -286,11 +286,10 @@ namespace MiteRio
             }
             catch (Exception ex)
             {
-                var ex1 = ex;
                 var frm = new StackTrace().GetFrame(0);
                 // Message names the type and method taken from the current stack frame, for the
                 // error display.
-                PO_ErrMsg = ex1.Message + "\r\n\r\n" + frm.GetMethod().ReflectedType.ToString() + "\r\n" + frm.GetMethod().Name;
+                PO_ErrMsg = ex.Message + "\r\n\r\n" + frm.GetMethod().ReflectedType.ToString() + "\r\n" + frm.GetMethod().Name;
             }
             finally
             {
@@ -306,7 +305,6 @@ namespace MiteRio
                 }
                 catch (Exception ex)
                 {
-                    var ex2 = ex;
                 }
             }
 
@@ -388,9 +386,8 @@ namespace MiteRio
             }
             catch (Exception ex)
             {
-                var ex1 = ex;
                 var frm = new StackTrace().GetFrame(0);
-                PO_ErrMsg = ex1.Message + "\r\n\r\n" + frm.GetMethod().ReflectedType.ToString() + "\r\n" + frm.GetMethod().Name;
+                PO_ErrMsg = ex.Message + "\r\n\r\n" + frm.GetMethod().ReflectedType.ToString() + "\r\n" + frm.GetMethod().Name;
             }
             finally
             {
@@ -404,7 +401,6 @@ namespace MiteRio
                 }
                 catch (Exception ex)
                 {
-                    var ex2 = ex;
                 }
             }
 
@@ -643,9 +639,8 @@ namespace MiteRio
             }
             catch (Exception ex)
             {
-                var ex1 = ex;
                 var frm = new StackTrace().GetFrame(0);
-                PO_ErrMsg = ex1.Message + "\r\n\r\n" + frm.GetMethod().ReflectedType.ToString() + "\r\n" + frm.GetMethod().Name;
+                PO_ErrMsg = ex.Message + "\r\n\r\n" + frm.GetMethod().ReflectedType.ToString() + "\r\n" + frm.GetMethod().Name;
             }
             finally
             {
@@ -659,7 +654,6 @@ namespace MiteRio
                 }
                 catch (Exception ex)
                 {
-                    var ex2 = ex;
                 }
             }
 
