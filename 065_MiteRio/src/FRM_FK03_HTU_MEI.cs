@@ -253,9 +253,8 @@ namespace MiteRio
             catch( Exception ex )
             {
                 ProjectData.SetProjectError(ex);
-                var exp = ex;
                 var exST = new StackTrace(0);
-                PO_ErrMsg = exp.Message + "\r\n" + "\r\n" + exST.GetFrame(0).GetMethod().ReflectedType.ToString() + "\r\n" + exST.GetFrame(0).GetMethod().Name;
+                PO_ErrMsg = ex.Message + "\r\n" + "\r\n" + exST.GetFrame(0).GetMethod().ReflectedType.ToString() + "\r\n" + exST.GetFrame(0).GetMethod().Name;
                 ProjectData.ClearProjectError();
             }
             return iRet;
@@ -332,9 +331,8 @@ namespace MiteRio
             catch( Exception ex )
             {
                 ProjectData.SetProjectError(ex);
-                var exp = ex;
                 var exST = new StackTrace(0);
-                PO_ErrMsg = exp.Message + "\r\n" + "\r\n" + exST.GetFrame(0).GetMethod().ReflectedType.ToString() + "\r\n" + exST.GetFrame(0).GetMethod().Name;
+                PO_ErrMsg = ex.Message + "\r\n" + "\r\n" + exST.GetFrame(0).GetMethod().ReflectedType.ToString() + "\r\n" + exST.GetFrame(0).GetMethod().Name;
                 ProjectData.ClearProjectError();
             }
             return iRet;
@@ -383,9 +381,8 @@ namespace MiteRio
             catch( Exception ex )
             {
                 ProjectData.SetProjectError(ex);
-                var exp = ex;
                 var exST = new StackTrace(0);
-                PO_ErrMsg = exp.Message + "\r\n" + "\r\n" + exST.GetFrame(0).GetMethod().ReflectedType.ToString() + "\r\n" + exST.GetFrame(0).GetMethod().Name;
+                PO_ErrMsg = ex.Message + "\r\n" + "\r\n" + exST.GetFrame(0).GetMethod().ReflectedType.ToString() + "\r\n" + exST.GetFrame(0).GetMethod().Name;
                 ProjectData.ClearProjectError();
             }
             return iRet;
@@ -469,9 +466,8 @@ namespace MiteRio
             catch( Exception ex )
             {
                 ProjectData.SetProjectError(ex);
-                var exp = ex;
                 var exST = new StackTrace(0);
-                strErrMsg = exp.Message + "\r\n" + "\r\n" + exST.GetFrame(0).GetMethod().ReflectedType.ToString() + "\r\n" + exST.GetFrame(0).GetMethod().Name;
+                strErrMsg = ex.Message + "\r\n" + "\r\n" + exST.GetFrame(0).GetMethod().ReflectedType.ToString() + "\r\n" + exST.GetFrame(0).GetMethod().Name;
                 ProjectData.ClearProjectError();
             }
             finally
@@ -567,9 +563,8 @@ namespace MiteRio
             catch( Exception ex )
             {
                 ProjectData.SetProjectError(ex);
-                var exp = ex;
                 var exST = new StackTrace(0);
-                strErrMsg = exp.Message + "\r\n" + "\r\n" + exST.GetFrame(0).GetMethod().ReflectedType.ToString() + "\r\n" + exST.GetFrame(0).GetMethod().Name;
+                strErrMsg = ex.Message + "\r\n" + "\r\n" + exST.GetFrame(0).GetMethod().ReflectedType.ToString() + "\r\n" + exST.GetFrame(0).GetMethod().Name;
                 ProjectData.ClearProjectError();
             }
             finally
@@ -654,9 +649,8 @@ namespace MiteRio
             catch( Exception ex )
             {
                 ProjectData.SetProjectError(ex);
-                var exp = ex;
                 var exST = new StackTrace(0);
-                m_sBgErrMsg = exp.Message + "\r\n" + "\r\n" + exST.GetFrame(0).GetMethod().ReflectedType.ToString() + "\r\n" + exST.GetFrame(0).GetMethod().Name;
+                m_sBgErrMsg = ex.Message + "\r\n" + "\r\n" + exST.GetFrame(0).GetMethod().ReflectedType.ToString() + "\r\n" + exST.GetFrame(0).GetMethod().Name;
                 ProjectData.ClearProjectError();
             }
         }
