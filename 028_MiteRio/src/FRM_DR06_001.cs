@@ -40,9 +40,9 @@ namespace MiteRio {
 			{
 				ProjectData.SetProjectError(ex);
 				var stack = new StackTrace();
-				// FrameCount minus FrameCount is 0, so this is the frame of the current method,
-				// whose type and name are added to the message.
-				var stackFrame = stack.GetFrame(stack.FrameCount - stack.FrameCount);
+				// Frame 0 is the frame of the current method, whose type and name are added to
+				// the message.
+				var stackFrame = stack.GetFrame(0);
 				strErrMsg = ex.Message + "\r\n\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
 				ProjectData.ClearProjectError();
 			}
@@ -78,7 +78,7 @@ namespace MiteRio {
 			{
 				ProjectData.SetProjectError(ex);
 				var stack = new StackTrace();
-				var stackFrame = stack.GetFrame(stack.FrameCount - stack.FrameCount);
+				var stackFrame = stack.GetFrame(0);
 				strErrMsg = ex.Message + "\r\n\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
 				ProjectData.ClearProjectError();
 			}
@@ -210,7 +210,7 @@ namespace MiteRio {
 			{
 				ProjectData.SetProjectError(ex);
 				var stack = new StackTrace();
-				var stackFrame = stack.GetFrame(stack.FrameCount - stack.FrameCount);
+				var stackFrame = stack.GetFrame(0);
 				PO_ErrMsg = ex.Message + "\r\n\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
 				ProjectData.ClearProjectError();
 			}
@@ -289,7 +289,7 @@ namespace MiteRio {
 			{
 				ProjectData.SetProjectError(ex);
 				var stack = new StackTrace();
-				var stackFrame = stack.GetFrame(stack.FrameCount - stack.FrameCount);
+				var stackFrame = stack.GetFrame(0);
 				PO_ErrMsg = ex.Message + "\r\n\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
 				ProjectData.ClearProjectError();
 			}
@@ -383,7 +383,7 @@ namespace MiteRio {
 			{
 				ProjectData.SetProjectError(ex);
 				var stack = new StackTrace();
-				var stackFrame = stack.GetFrame(stack.FrameCount - stack.FrameCount);
+				var stackFrame = stack.GetFrame(0);
 				PO_ErrMsg = ex.Message + "\r\n\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
 				ProjectData.ClearProjectError();
 			}
@@ -643,7 +643,7 @@ namespace MiteRio {
 			{
 				ProjectData.SetProjectError(ex);
 				var stack = new StackTrace();
-				var stackFrame = stack.GetFrame(stack.FrameCount - stack.FrameCount);
+				var stackFrame = stack.GetFrame(0);
 				PO_ErrMsg = ex.Message + "\r\n\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
 				ProjectData.ClearProjectError();
 			}
@@ -741,7 +741,7 @@ namespace MiteRio {
 			{
 				ProjectData.SetProjectError(ex);
 				var stack = new StackTrace();
-				var stackFrame = stack.GetFrame(stack.FrameCount - stack.FrameCount);
+				var stackFrame = stack.GetFrame(0);
 				PO_ErrMsg = ex.Message + "\r\n\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
 				ProjectData.ClearProjectError();
 			}
