@@ -842,15 +842,15 @@ namespace MiteRio
 			[MethodImpl(MethodImplOptions.Synchronized)]
 			set
 			{
-				EventHandler value2 = NrmCtl_GotFocus;
+				EventHandler gotFocusHandler = NrmCtl_GotFocus;
 				if(base.btnF9 !=null)
 				{
-					base.btnF9.GotFocus -= value2;
+					base.btnF9.GotFocus -= gotFocusHandler;
 				}
 				base.btnF9 = value;
 				if(base.btnF9 !=null)
 				{
-					base.btnF9.GotFocus += value2;
+					base.btnF9.GotFocus += gotFocusHandler;
 				}
 			}
 		}
@@ -864,15 +864,15 @@ namespace MiteRio
 			[MethodImpl(MethodImplOptions.Synchronized)]
 			set
 			{
-				EventHandler value2 = NrmCtl_GotFocus;
+				EventHandler gotFocusHandler = NrmCtl_GotFocus;
 				if(base.btnF8 !=null)
 				{
-					base.btnF8.GotFocus -= value2;
+					base.btnF8.GotFocus -= gotFocusHandler;
 				}
 				base.btnF8 = value;
 				if(base.btnF8 !=null)
 				{
-					base.btnF8.GotFocus += value2;
+					base.btnF8.GotFocus += gotFocusHandler;
 				}
 			}
 		}
@@ -886,15 +886,15 @@ namespace MiteRio
 			[MethodImpl(MethodImplOptions.Synchronized)]
 			set
 			{
-				EventHandler value2 = NrmCtl_GotFocus;
+				EventHandler gotFocusHandler = NrmCtl_GotFocus;
 				if(base.btnF7 !=null)
 				{
-					base.btnF7.GotFocus -= value2;
+					base.btnF7.GotFocus -= gotFocusHandler;
 				}
 				base.btnF7 = value;
 				if(base.btnF7 !=null)
 				{
-					base.btnF7.GotFocus += value2;
+					base.btnF7.GotFocus += gotFocusHandler;
 				}
 			}
 		}
@@ -908,15 +908,15 @@ namespace MiteRio
 			[MethodImpl(MethodImplOptions.Synchronized)]
 			set
 			{
-				EventHandler value2 = NrmCtl_GotFocus;
+				EventHandler gotFocusHandler = NrmCtl_GotFocus;
 				if(base.btnF6 !=null)
 				{
-					base.btnF6.GotFocus -= value2;
+					base.btnF6.GotFocus -= gotFocusHandler;
 				}
 				base.btnF6 = value;
 				if(base.btnF6 !=null)
 				{
-					base.btnF6.GotFocus += value2;
+					base.btnF6.GotFocus += gotFocusHandler;
 				}
 			}
 		}
@@ -931,15 +931,15 @@ namespace MiteRio
 			[MethodImpl(MethodImplOptions.Synchronized)]
 			set
 			{
-				EventHandler value2 = NrmCtl_GotFocus;
+				EventHandler gotFocusHandler = NrmCtl_GotFocus;
 				if(base.btnF5 !=null)
 				{
-					base.btnF5.GotFocus -= value2;
+					base.btnF5.GotFocus -= gotFocusHandler;
 				}
 				base.btnF5 = value;
 				if(base.btnF5 !=null)
 				{
-					base.btnF5.GotFocus += value2;
+					base.btnF5.GotFocus += gotFocusHandler;
 				}
 			}
 		}
@@ -954,15 +954,15 @@ namespace MiteRio
 			[MethodImpl(MethodImplOptions.Synchronized)]
 			set
 			{
-				EventHandler value2 = NrmCtl_GotFocus;
+				EventHandler gotFocusHandler = NrmCtl_GotFocus;
 				if(base.btnF12 !=null)
 				{
-					base.btnF12.GotFocus -= value2;
+					base.btnF12.GotFocus -= gotFocusHandler;
 				}
 				base.btnF12 = value;
 				if(base.btnF12 !=null)
 				{
-					base.btnF12.GotFocus += value2;
+					base.btnF12.GotFocus += gotFocusHandler;
 				}
 			}
 		}
@@ -977,15 +977,15 @@ namespace MiteRio
 			[MethodImpl(MethodImplOptions.Synchronized)]
 			set
 			{
-				EventHandler value2 = NrmCtl_GotFocus;
+				EventHandler gotFocusHandler = NrmCtl_GotFocus;
 				if(base.btnF11 !=null)
 				{
-					base.btnF11.GotFocus -= value2;
+					base.btnF11.GotFocus -= gotFocusHandler;
 				}
 				base.btnF11 = value;
 				if(base.btnF11 !=null)
 				{
-					base.btnF11.GotFocus += value2;
+					base.btnF11.GotFocus += gotFocusHandler;
 				}
 			}
 		}
@@ -1000,15 +1000,15 @@ namespace MiteRio
 			[MethodImpl(MethodImplOptions.Synchronized)]
 			set
 			{
-				EventHandler value2 = NrmCtl_GotFocus;
+				EventHandler gotFocusHandler = NrmCtl_GotFocus;
 				if(base.btnF10 !=null)
 				{
-					base.btnF10.GotFocus -= value2;
+					base.btnF10.GotFocus -= gotFocusHandler;
 				}
 				base.btnF10 = value;
 				if(base.btnF10 !=null)
 				{
-					base.btnF10.GotFocus += value2;
+					base.btnF10.GotFocus += gotFocusHandler;
 				}
 			}
 		}
