@@ -461,8 +461,8 @@ namespace MiteRio
                 /*
                  * 入出庫データヘッダ情報の格納
                  */
-                DataRow dr1 = ds.Tables[0].Rows[0];
-                SetToStructHd(ref dr1, ref OneHd);
+                DataRow dr = ds.Tables[0].Rows[0];
+                SetToStructHd(ref dr, ref OneHd);
 
                 /*
                  * 入出庫データボディ情報の格納
