@@ -243,9 +243,9 @@ namespace MiteRio
 				// categories with no row for that kind produce no lines.
 				stringBuilder.AppendLine(" BSM.TENKI_KBN = " + Conversions.ToString((int)MDL_F23_001.g_nUriTenkiKbn) + " AND ");
 				stringBuilder.AppendLine(" UH.KAISYA_CD = '" + EscapeSqlText(FK01.gstrKaiCd) + "' ");
-				string str2 = stringBuilder.ToString();
+				string sql = stringBuilder.ToString();
 				int lngRECORDS = 0;
-				com01Err = FK01.gcnnMain.RunSql(str2, ref lngRECORDS);
+				com01Err = FK01.gcnnMain.RunSql(sql, ref lngRECORDS);
 				// A primary-key clash and a lock conflict get their own messages; any other
 				// non-zero result gets a generic insert failure.
 				if (com01Err == Com01Def.Com01Err.PrKeyErr)
@@ -441,9 +441,9 @@ namespace MiteRio
 				stringBuilder.AppendLine(" UHL.MNT_YMD = '" + EscapeSqlText(PI_MntYmd) + "' AND ");
 				stringBuilder.AppendLine(" BSM.TENKI_KBN = " + Conversions.ToString((int)MDL_F23_001.g_nUriTenkiKbn) + " AND ");
 				stringBuilder.AppendLine(" UHL.KAISYA_CD = '" + EscapeSqlText(FK01.gstrKaiCd) + "' ");
-				string str2 = stringBuilder.ToString();
+				string sql = stringBuilder.ToString();
 				int lngRECORDS = 0;
-				com01Err = FK01.gcnnMain.RunSql(str2, ref lngRECORDS);
+				com01Err = FK01.gcnnMain.RunSql(sql, ref lngRECORDS);
 				if (com01Err == Com01Def.Com01Err.PrKeyErr)
 				{
 					PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。\r\n(奉行仕訳ワーク(売上))";
