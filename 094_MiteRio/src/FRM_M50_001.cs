@@ -32,17 +32,17 @@ namespace MiteRio
 					MDL_M50_Main.m_clsSouko.m_Joken.SiyoKbn = MstDef.defFindSiyoKbn.All;
 					MDL_M50_Main.m_clsSouko.m_Joken.Cd1 = txtCd.Text;
 					MDL_M50_Main.m_clsSouko.m_Joken.Cd2 = txtCd.Text;
-					int num = MDL_M50_Main.m_clsSouko.GetSouko(ref listSouko, ref strMsg);
+					int findRet = MDL_M50_Main.m_clsSouko.GetSouko(ref listSouko, ref strMsg);
 					// A negative result from GetSouko is a lookup failure; the message it put in
 					// strMsg is shown by the finally block.
-					if (num < 0)
+					if (findRet < 0)
 					{
 						return result;
 					}
 					// A result of 0 means a warehouse with this code already exists. This can
 					// happen when another terminal registered the same code after this screen
 					// loaded it.
-					if (num == 0)
+					if (findRet == 0)
 					{
 						strMsg = "指定されたｺｰﾄﾞは既に登録されています。\r\n同じｺｰﾄﾞで登録する事は出来ません。\r\n\r\n画面に同じｺｰﾄﾞの倉庫が表示されていない場合は他の端末で登録された可能性があります。\r\n一度、画面を閉じてから再度開いてください。";
 						ActiveControl = (Control)(object)txtCd;
@@ -106,13 +106,12 @@ namespace MiteRio
 					// With add permission the last sheet row is left out of the loop. For example,
 					// 5 rows gives i = 0..3. Without add permission, every row up to RowCount - 1
 					// is processed.
-					int num = checked(sheet.RowCount - 2);
+					int lastRow = checked(sheet.RowCount - 2);
 					if (!MDL_M50_Main.m_kengenAdd)
 					{
-						num = checked(sheet.RowCount - 1);
+						lastRow = checked(sheet.RowCount - 1);
 					}
-					int num2 = num;
-					for (int i = 0; i <= num2; i = checked(i + 1))
+					for (int i = 0; i <= lastRow; i = checked(i + 1))
 					{
 						item.Initialize();
 						// An empty m_trkCol cell marks a row not yet stored, so it becomes an Add.
@@ -151,17 +150,17 @@ namespace MiteRio
 								item.TELNO = sheet.Cells[i, 9].Text;
 								item.FAXNO = sheet.Cells[i, 10].Text;
 								item.SOUKO_KBN = (FKDef.genmSoukoKbn)Conversions.ToInteger(sheet.Cells[i, 11].Value);
-								string text = sheet.Cells[i, 13].Text.Trim();
-								if (Operators.CompareString(text, "", false) != 0)
+								string color = sheet.Cells[i, 13].Text.Trim();
+								if (Operators.CompareString(color, "", false) != 0)
 								{
 									// Only the first three comma-separated parts are kept, e.g.
 									// "10,20,30" stays "10,20,30". A value with fewer than three
 									// parts throws and ends up in the catch.
-									string[] array = text.Split(new char[1]
+									string[] rgb = color.Split(new char[1]
 									{
 										','
 									});
-									item.SOUKO_COLOR = array[0] + "," + array[1] + "," + array[2];
+									item.SOUKO_COLOR = rgb[0] + "," + rgb[1] + "," + rgb[2];
 								}
 								else
 								{
@@ -296,18 +295,18 @@ namespace MiteRio
 				// Trn records that a transaction is open, so the finally block knows whether a
 				// rollback is needed.
 				Trn = true;
-				int num = checked(PI_WriteData.Count - 1);
-				for (int i = 0; i <= num; i = checked(i + 1))
+				int lastIndex = checked(PI_WriteData.Count - 1);
+				for (int i = 0; i <= lastIndex; i = checked(i + 1))
 				{
 					CLS_M50_Souko.gtypSouko gtypSouko = PI_WriteData[i];
 					bool trnFlag;
-					int num2;
+					int ret;
 					switch (gtypSouko.KousinSiji)
 					{
 					case MstDef.defKousin.Upd:
 						trnFlag = false;
-						num2 = MDL_M50_Main.m_clsSouko.FncUpdate(ref gtypSouko, ref trnFlag, ref PO_ErrMsg);
-						if (num2 == 0)
+						ret = MDL_M50_Main.m_clsSouko.FncUpdate(ref gtypSouko, ref trnFlag, ref PO_ErrMsg);
+						if (ret == 0)
 						{
 							break;
 						}
@@ -316,16 +315,16 @@ namespace MiteRio
 						return result;
 					case MstDef.defKousin.Del:
 						trnFlag = false;
-						num2 = MDL_M50_Main.m_clsSouko.FncDelete(gtypSouko.CD, ref trnFlag, ref PO_ErrMsg);
-						if (num2 == 0)
+						ret = MDL_M50_Main.m_clsSouko.FncDelete(gtypSouko.CD, ref trnFlag, ref PO_ErrMsg);
+						if (ret == 0)
 						{
 							break;
 						}
 						return result;
 					case MstDef.defKousin.Add:
 						trnFlag = false;
-						num2 = MDL_M50_Main.m_clsSouko.FncInsert(ref gtypSouko, ref trnFlag, ref PO_ErrMsg);
-						if (num2 == 0)
+						ret = MDL_M50_Main.m_clsSouko.FncInsert(ref gtypSouko, ref trnFlag, ref PO_ErrMsg);
+						if (ret == 0)
 						{
 							break;
 						}
@@ -425,12 +424,12 @@ namespace MiteRio
 				MDL_M50_Main.m_clsSouko.m_Joken.Cd2 = txtCd.Text;
 				MDL_M50_Main.m_clsSouko.m_Joken.SiyoKbn = MstDef.defFindSiyoKbn.All;
 				List<CLS_M50_Souko.gtypSouko> listSouko = new List<CLS_M50_Souko.gtypSouko>();
-				int num = MDL_M50_Main.m_clsSouko.GetSouko(ref listSouko, ref strMsg);
-				if (num >= 0)
+				int findRet = MDL_M50_Main.m_clsSouko.GetSouko(ref listSouko, ref strMsg);
+				if (findRet >= 0)
 				{
 					// Inv is "no warehouse with this code". The form switches to add
 					// mode only if the user has add permission.
-					if (num == (int)Com01Def.Com01Err.Inv)
+					if (findRet == (int)Com01Def.Com01Err.Inv)
 					{
 						if (!MDL_M50_Main.m_kengenAdd)
 						{
@@ -484,11 +483,11 @@ namespace MiteRio
 							// The colour is stored as "R,G,B". An empty value falls back to white.
 							if (Operators.CompareString(listSouko[0].SOUKO_COLOR, "", false) != 0)
 							{
-								string[] array = listSouko[0].SOUKO_COLOR.Trim().Split(new char[1]
+								string[] rgb = listSouko[0].SOUKO_COLOR.Trim().Split(new char[1]
 								{
 									','
 								});
-								((Control)lblSoukoColor).BackColor = Color.FromArgb(Conversions.ToInteger(array[0]), Conversions.ToInteger(array[1]), Conversions.ToInteger(array[2]));
+								((Control)lblSoukoColor).BackColor = Color.FromArgb(Conversions.ToInteger(rgb[0]), Conversions.ToInteger(rgb[1]), Conversions.ToInteger(rgb[2]));
 							}
 							else
 							{
@@ -725,8 +724,8 @@ namespace MiteRio
 		private void SetComboItem(ref List<MstDef.gtypValList> PI_List, ref Ctl_GcColorCombo PO_Cbo)
 		{
 			PO_Cbo.Items.Clear();
-			int num = checked(PI_List.Count - 1);
-			for (int i = 0; i <= num; i = checked(i + 1))
+			int lastIndex = checked(PI_List.Count - 1);
+			for (int i = 0; i <= lastIndex; i = checked(i + 1))
 			{
 				PO_Cbo.AddList(PI_List[i].nm, PI_List[i].value);
 			}
