@@ -157,12 +157,12 @@ namespace MiteRio
                                     break;
                                 if (sender is GrapeCity.Win.Editors.GcTextBox)
                                 {
-                                    var obj = (GrapeCity.Win.Editors.GcTextBox)sender;
+                                    var txt = (GrapeCity.Win.Editors.GcTextBox)sender;
                                     // Left moves to another cell only when the text box is
                                     // read-only, or the caret sits at position 0 with no
                                     // selection. Otherwise the key stays in the box so the caret
                                     // can move inside the text.
-                                    if (obj.ReadOnly == true | (obj.SelectionStart == 0 & obj.SelectionLength == 0))
+                                    if (txt.ReadOnly == true | (txt.SelectionStart == 0 & txt.SelectionLength == 0))
                                     {
                                     }
                                     // キーイベントを無効にしない
@@ -173,11 +173,11 @@ namespace MiteRio
                                 }
                                 else if (sender is GrapeCity.Win.Editors.GcNumber)
                                 {
-                                    var obj = (GrapeCity.Win.Editors.GcNumber)sender;
+                                    var num = (GrapeCity.Win.Editors.GcNumber)sender;
                                     // This is the same rule as for GcTextBox, written the other
                                     // way round. An editable number box with the caret away from
                                     // the start keeps the key.
-                                    if (obj.ReadOnly == false && !(obj.SelectionStart == 0 & obj.SelectionLength == 0))
+                                    if (num.ReadOnly == false && !(num.SelectionStart == 0 & num.SelectionLength == 0))
                                     {
                                         // キーイベントを無効にしない
                                         break;
@@ -208,11 +208,11 @@ namespace MiteRio
                                     break;
                                 if (sender is GrapeCity.Win.Editors.GcTextBox)
                                 {
-                                    var obj = (GrapeCity.Win.Editors.GcTextBox)sender;
+                                    var txt = (GrapeCity.Win.Editors.GcTextBox)sender;
                                     // Right leaves the box only when it is read-only or the caret
                                     // is at the end of the text with nothing selected. For
                                     // example, with Text "123" the caret must be at position 3.
-                                    if (obj.ReadOnly == true | (obj.SelectionStart == obj.Text.Length & obj.SelectionLength == 0))
+                                    if (txt.ReadOnly == true | (txt.SelectionStart == txt.Text.Length & txt.SelectionLength == 0))
                                     {
                                     }
                                     // キーイベントを無効にしない
@@ -223,10 +223,10 @@ namespace MiteRio
                                 }
                                 else if (sender is GrapeCity.Win.Editors.GcNumber)
                                 {
-                                    var obj = (GrapeCity.Win.Editors.GcNumber)sender;
+                                    var num = (GrapeCity.Win.Editors.GcNumber)sender;
                                     // Same end-of-text rule as the text box. Mid-text, the key
                                     // stays with the number control.
-                                    if (obj.ReadOnly == false && !(obj.SelectionStart == obj.Text.Length & obj.SelectionLength == 0))
+                                    if (num.ReadOnly == false && !(num.SelectionStart == num.Text.Length & num.SelectionLength == 0))
                                     {
                                         // キーイベントを無効にしない
                                         break;
