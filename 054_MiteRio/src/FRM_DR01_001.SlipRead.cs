@@ -108,11 +108,11 @@ namespace MiteRio
 
                     // 見積データ明細情報セットループ
                     {
-                        var forEndVariable = DT.Rows.Count - 1;
+                        var lastRow = DT.Rows.Count - 1;
                         // Rows arrive ordered by LINE_NO, MMEI_SEQ, GYO_SYU_FL, so all rows of one
                         // MMEI_SEQ are adjacent and the normal line (flag NormalLine) must come
                         // first within its group; grouping depends on that order.
-                        for (int i = 0; i <= forEndVariable; i++)
+                        for (int i = 0; i <= lastRow; i++)
                         {
                             var Row = DT.Rows[i];
                             // 消費税行
@@ -185,10 +185,10 @@ namespace MiteRio
                     // 集計処理
                     // ★★★
                     {
-                        var forEndVariable1 = P_OneHd.Bd.Count - 1;
+                        var lastLine = P_OneHd.Bd.Count - 1;
                         // Sums are added onto the header's existing fields, so they start from
                         // whatever values P_OneHd already holds.
-                        for (int k = 0; k <= forEndVariable1; k++)
+                        for (int k = 0; k <= lastLine; k++)
                         {
                             string wDenkuCD = P_OneHd.Bd[k].DENKU_CD;
                             // Totals include only details whose DENKU_CD is not CA1 to CA4 and
@@ -486,8 +486,8 @@ namespace MiteRio
 
                     // 見積データ明細情報セットループ
                     {
-                        var forEndVariable = DT.Rows.Count - 1;
-                        for (int i = 0; i <= forEndVariable; i++)
+                        var lastRow = DT.Rows.Count - 1;
+                        for (int i = 0; i <= lastRow; i++)
                         {
                             var Row = DT.Rows[i];
                             // 消費税行
@@ -548,8 +548,8 @@ namespace MiteRio
                     // 集計処理
                     // ★★★
                     {
-                        var forEndVariable1 = P_OneHd.Bd.Count - 1;
-                        for (int k = 0; k <= forEndVariable1; k++)
+                        var lastLine = P_OneHd.Bd.Count - 1;
+                        for (int k = 0; k <= lastLine; k++)
                         {
                             string wDenkuCD = P_OneHd.Bd[k].DENKU_CD;
                             // Same exclusions as for the log: CA1 to CA4 details and non-normal
