@@ -1861,14 +1861,14 @@ namespace MiteRio
 
 
                 //Excel REPORT定義
-                CellReport _with3 = m_XlsxReport1;
+                CellReport xlsxReport = m_XlsxReport1;
 
-                _with3.FileName = FK01.gstrXlsDirNm + @"\" + m_ExcelTemplateNm;
+                xlsxReport.FileName = FK01.gstrXlsDirNm + @"\" + m_ExcelTemplateNm;
 
                 //プレビュー表示エラー対策
-                _with3.Report.Start(AdvanceSoftware.VBReport.ReportMode.Excel, m_nowDocNm);
+                xlsxReport.Report.Start(AdvanceSoftware.VBReport.ReportMode.Excel, m_nowDocNm);
 
-                _with3.Report.File();
+                xlsxReport.Report.File();
 
 				int cnt;
 				for (cnt = 0; cnt <= dr.Length - 1; cnt++)
@@ -1895,9 +1895,9 @@ namespace MiteRio
 					}
 				}
 
-                _with3.Report.End();
+                xlsxReport.Report.End();
 
-                _with3 = null;
+                xlsxReport = null;
 				
 				returnCode = 0;
 				goto FuncEnd;
