@@ -39,12 +39,11 @@ namespace MiteRio {
 			catch (Exception ex)
 			{
 				ProjectData.SetProjectError(ex);
-				Exception exp = ex;
 				var stack = new StackTrace();
-				// FrameCount minus FrameCount is 0, so this is the frame of the current method,
-				// whose type and name are added to the message.
-				var stackFrame = stack.GetFrame(stack.FrameCount - stack.FrameCount);
-				strErrMsg = exp.Message + "\r\n\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
+				// Frame 0 is the frame of the current method, whose type and name are added to
+				// the message.
+				var stackFrame = stack.GetFrame(0);
+				strErrMsg = ex.Message + "\r\n\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
 				ProjectData.ClearProjectError();
 			}
 			finally
@@ -78,10 +77,9 @@ namespace MiteRio {
 			catch (Exception ex)
 			{
 				ProjectData.SetProjectError(ex);
-				Exception exp = ex;
 				var stack = new StackTrace();
-				var stackFrame = stack.GetFrame(stack.FrameCount - stack.FrameCount);
-				strErrMsg = exp.Message + "\r\n\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
+				var stackFrame = stack.GetFrame(0);
+				strErrMsg = ex.Message + "\r\n\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
 				ProjectData.ClearProjectError();
 			}
 			finally
@@ -150,17 +148,17 @@ namespace MiteRio {
 						typHd lastHd;
 						var prevHd = default(typHd);
 
-						ref var withBlock = ref m_Rireki;
-						int lastIndex = withBlock.Count - 1;
-						int prevIndex = withBlock.Count - 2;
-						lastHd = withBlock[lastIndex];
-						prevHd = withBlock[prevIndex];
+						ref var rireki = ref m_Rireki;
+						int lastIndex = rireki.Count - 1;
+						int prevIndex = rireki.Count - 2;
+						lastHd = rireki[lastIndex];
+						prevHd = rireki[prevIndex];
 						// CompareDataList takes its arguments by ref, and a list element cannot be
 						// passed by ref, so both headers are copied out and written back
 						// afterwards in case the call changed them.
 						nResult = CompareDataList(ref lastHd, ref prevHd, ref PO_ErrMsg);
-						withBlock[prevIndex] = prevHd;
-						withBlock[lastIndex] = lastHd;
+						rireki[prevIndex] = prevHd;
+						rireki[lastIndex] = lastHd;
 						// A result of 0 drops the live version from the list, so the newest log
 						// entry is what gets shown. 50 keeps both. Any other value is an error,
 						// and PO_ErrMsg is expected to be set by CompareDataList.
@@ -182,12 +180,8 @@ namespace MiteRio {
 				m_nRirekiPos = m_Rireki.Count - 1;
 
 				// 取引先情報を取得
-				ref var withBlock1 = ref m_Toksk;
-				withBlock1.Initialize(false);
-				string arg = m_Rireki[m_nRirekiPos].TOKSK_CD;
-				MstDef.defFindSiyoKbn findKbn = MstDef.defFindSiyoKbn.All;
-				var switchExpr1 = m_clsToksk.GetOneToksk(arg, ref PO_ErrMsg, findKbn);
-				switch (switchExpr1)
+				m_Toksk.Initialize(false);
+				switch (m_clsToksk.GetOneToksk(m_Rireki[m_nRirekiPos].TOKSK_CD, ref PO_ErrMsg, MstDef.defFindSiyoKbn.All))
 				{
 					case 0:
 						{
@@ -215,10 +209,9 @@ namespace MiteRio {
 			catch (Exception ex)
 			{
 				ProjectData.SetProjectError(ex);
-				Exception exp = ex;
 				var stack = new StackTrace();
-				var stackFrame = stack.GetFrame(stack.FrameCount - stack.FrameCount);
-				PO_ErrMsg = exp.Message + "\r\n\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
+				var stackFrame = stack.GetFrame(0);
+				PO_ErrMsg = ex.Message + "\r\n\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
 				ProjectData.ClearProjectError();
 			}
 		EndSub:;
@@ -269,12 +262,8 @@ namespace MiteRio {
 				m_nRirekiPos = 0;
 
 				// 取引先情報を取得
-				ref var withBlock = ref m_Toksk;
-				withBlock.Initialize(false);
-				string arg = m_Rireki[m_nRirekiPos].TOKSK_CD;
-				MstDef.defFindSiyoKbn findKbn = MstDef.defFindSiyoKbn.All;
-				var switchExpr1 = m_clsToksk.GetOneToksk(arg, ref PO_ErrMsg, findKbn);
-				switch (switchExpr1)
+				m_Toksk.Initialize(false);
+				switch (m_clsToksk.GetOneToksk(m_Rireki[m_nRirekiPos].TOKSK_CD, ref PO_ErrMsg, MstDef.defFindSiyoKbn.All))
 				{
 					case 0:
 						{
@@ -299,10 +288,9 @@ namespace MiteRio {
 			catch (Exception ex)
 			{
 				ProjectData.SetProjectError(ex);
-				Exception exp = ex;
 				var stack = new StackTrace();
-				var stackFrame = stack.GetFrame(stack.FrameCount - stack.FrameCount);
-				PO_ErrMsg = exp.Message + "\r\n\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
+				var stackFrame = stack.GetFrame(0);
+				PO_ErrMsg = ex.Message + "\r\n\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
 				ProjectData.ClearProjectError();
 			}
 		EndSub:;
@@ -350,7 +338,7 @@ namespace MiteRio {
 				// every logged version of the order is loaded.
 				if (PI_DelOnly)
 				{
-					sb.AppendLine(" JHL.LOG_FL = " + Conversions.ToString(4) + " AND ");
+					sb.AppendLine(" JHL.LOG_FL = 4 AND ");
 				}
 				sb.AppendLine(" JHL.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "' ");
 				// Oldest first. ErrCheck_1 relies on this order when it treats the last index as
@@ -376,8 +364,8 @@ namespace MiteRio {
 					}
 				}
 
-				int i, loopTo = ds.Tables[0].Rows.Count - 1;
-				for (i = 0; i <= loopTo; i++)
+				int i, lastRow = ds.Tables[0].Rows.Count - 1;
+				for (i = 0; i <= lastRow; i++)
 				{
 					var dr = ds.Tables[0].Rows[i];
 					SetToStructHd(ref dr, ref oneHd);
@@ -394,10 +382,9 @@ namespace MiteRio {
 			catch (Exception ex)
 			{
 				ProjectData.SetProjectError(ex);
-				Exception exp = ex;
 				var stack = new StackTrace();
-				var stackFrame = stack.GetFrame(stack.FrameCount - stack.FrameCount);
-				PO_ErrMsg = exp.Message + "\r\n\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
+				var stackFrame = stack.GetFrame(0);
+				PO_ErrMsg = ex.Message + "\r\n\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
 				ProjectData.ClearProjectError();
 			}
 			finally
@@ -413,7 +400,6 @@ namespace MiteRio {
 				catch (Exception ex)
 				{
 					ProjectData.SetProjectError(ex);
-					Exception exp = ex;
 					ProjectData.ClearProjectError();
 				}
 			}
@@ -443,7 +429,7 @@ namespace MiteRio {
 				sb.AppendLine(" ISNULL(DK.DENKU_RM, '') AS DENKU_RM, ");
 				sb.AppendLine(" ISNULL(SK.SOUKO_RM, '') AS SOUKO_RM, ");
 				sb.AppendLine(" ISNULL(HS.HIN_SYU_RM, '') AS HIN_SYU_RM, ");
-				sb.AppendLine(" ISNULL(HS.HIN_SYU_BNR, " + Conversions.ToString(0) + ") AS HIN_SYU_BNR, ");
+				sb.AppendLine(" ISNULL(HS.HIN_SYU_BNR, 0) AS HIN_SYU_BNR, ");
 				sb.AppendLine(" ISNULL(HAIHEN_1.HAIHEN_NM, '') AS HAIT_KBN_NM, ");
 				sb.AppendLine(" ISNULL(HAIHEN_2.HAIHEN_NM, '') AS HENK_KBN_NM, ");
 				sb.AppendLine(" ISNULL(KZ.KAZEI_RM, '') AS KAZEI_RM, ");
@@ -461,11 +447,11 @@ namespace MiteRio {
 				sb.AppendLine("   HS.HIN_SYU_CD = JBL.HIN_SYU_CD AND ");
 				sb.AppendLine("   HS.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "'");
 				sb.AppendLine(" LEFT JOIN M37_HAIHEN AS HAIHEN_1 ON ");
-				sb.AppendLine("   HAIHEN_1.HAIHEN_FL = " + Conversions.ToString(0) + " AND ");
+				sb.AppendLine("   HAIHEN_1.HAIHEN_FL = 0 AND ");
 				sb.AppendLine("   HAIHEN_1.HAIHEN_CD = JBL.HAIT_KBN AND ");
 				sb.AppendLine("   HAIHEN_1.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "'");
 				sb.AppendLine(" LEFT JOIN M37_HAIHEN AS HAIHEN_2 ON ");
-				sb.AppendLine("   HAIHEN_2.HAIHEN_FL = " + Conversions.ToString(1) + " AND ");
+				sb.AppendLine("   HAIHEN_2.HAIHEN_FL = 1 AND ");
 				sb.AppendLine("   HAIHEN_2.HAIHEN_CD = JBL.HENK_KBN AND ");
 				sb.AppendLine("   HAIHEN_2.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "'");
 				sb.AppendLine(" LEFT JOIN M01_KAZEI_HD AS KZ ON ");
@@ -502,8 +488,8 @@ namespace MiteRio {
 				}
 
 				DataTable dt = ds.Tables[0];
-				int i, loopTo = dt.Rows.Count - 1;
-				for (i = 0; i <= loopTo; i++)
+				int i, lastRow = dt.Rows.Count - 1;
+				for (i = 0; i <= lastRow; i++)
 				{
 					var dr = dt.Rows[i];
 
@@ -568,8 +554,8 @@ namespace MiteRio {
 				dt = null;
 
 				// 改めて集計する
-				int tmpTo;
-				for (i = 0, tmpTo = P_OneHd.Bd.Count - 1; i <= tmpTo; i++)
+				int lastLine;
+				for (i = 0, lastLine = P_OneHd.Bd.Count - 1; i <= lastLine; i++)
 				{
 					// Each total adds both the normal line and its basic line. The rental and
 					// other totals use only the normal line's amount, and Kihon_Sum takes the
@@ -656,10 +642,9 @@ namespace MiteRio {
 			catch (Exception ex)
 			{
 				ProjectData.SetProjectError(ex);
-				Exception exp = ex;
 				var stack = new StackTrace();
-				var stackFrame = stack.GetFrame(stack.FrameCount - stack.FrameCount);
-				PO_ErrMsg = exp.Message + "\r\n\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
+				var stackFrame = stack.GetFrame(0);
+				PO_ErrMsg = ex.Message + "\r\n\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
 				ProjectData.ClearProjectError();
 			}
 			finally
@@ -675,7 +660,6 @@ namespace MiteRio {
 				catch (Exception ex)
 				{
 					ProjectData.SetProjectError(ex);
-					Exception exp = ex;
 					ProjectData.ClearProjectError();
 				}
 			}
@@ -756,10 +740,9 @@ namespace MiteRio {
 			catch (Exception ex)
 			{
 				ProjectData.SetProjectError(ex);
-				Exception exp = ex;
 				var stack = new StackTrace();
-				var stackFrame = stack.GetFrame(stack.FrameCount - stack.FrameCount);
-				PO_ErrMsg = exp.Message + "\r\n\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
+				var stackFrame = stack.GetFrame(0);
+				PO_ErrMsg = ex.Message + "\r\n\r\n" + stackFrame.GetMethod().ReflectedType.ToString() + "\r\n" + stackFrame.GetMethod().Name;
 				ProjectData.ClearProjectError();
 			}
 			finally
@@ -775,7 +758,6 @@ namespace MiteRio {
 				catch (Exception ex)
 				{
 					ProjectData.SetProjectError(ex);
-					Exception exp = ex;
 					ProjectData.ClearProjectError();
 				}
 			}

@@ -45,7 +45,7 @@ namespace MiteRio
             SB.AppendLine(" ISNULL(HS.HIN_SYU_RM, '') AS HIN_SYU_RM, ");
             // Unmatched product kinds get class 0, so the later switch sends them to the default
             // (other amount) branch.
-            SB.AppendLine(" ISNULL(HS.HIN_SYU_BNR, " + Conversions.ToString(0) + ") AS HIN_SYU_BNR, ");
+            SB.AppendLine(" ISNULL(HS.HIN_SYU_BNR, 0) AS HIN_SYU_BNR, ");
             SB.AppendLine(" ISNULL(HAIHEN_1.HAIHEN_NM, '') AS HAIT_KBN_NM, ");
             SB.AppendLine(" ISNULL(HAIHEN_2.HAIHEN_NM, '') AS HENK_KBN_NM, ");
             SB.AppendLine(" ISNULL(KZ.KAZEI_RM, '') AS KAZEI_RM, ");
@@ -65,11 +65,11 @@ namespace MiteRio
             SB.AppendLine(" LEFT JOIN M37_HAIHEN AS HAIHEN_1 ON ");
             // The same table is joined twice; flag 0 supplies the HAIT_KBN name and flag 1 the
             // HENK_KBN name.
-            SB.AppendLine("   HAIHEN_1.HAIHEN_FL = " + Conversions.ToString(0) + " AND ");
+            SB.AppendLine("   HAIHEN_1.HAIHEN_FL = 0 AND ");
             SB.AppendLine("   HAIHEN_1.HAIHEN_CD = MBL.HAIT_KBN AND ");
             SB.AppendLine("   HAIHEN_1.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "'");
             SB.AppendLine(" LEFT JOIN M37_HAIHEN AS HAIHEN_2 ON ");
-            SB.AppendLine("   HAIHEN_2.HAIHEN_FL = " + Conversions.ToString(1) + " AND ");
+            SB.AppendLine("   HAIHEN_2.HAIHEN_FL = 1 AND ");
             SB.AppendLine("   HAIHEN_2.HAIHEN_CD = MBL.HENK_KBN AND ");
             SB.AppendLine("   HAIHEN_2.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "'");
             SB.AppendLine(" LEFT JOIN M01_KAZEI_HD AS KZ ON ");
@@ -108,11 +108,11 @@ namespace MiteRio
 
                     // 見積データ明細情報セットループ
                     {
-                        var forEndVariable = DT.Rows.Count - 1;
+                        var lastRow = DT.Rows.Count - 1;
                         // Rows arrive ordered by LINE_NO, MMEI_SEQ, GYO_SYU_FL, so all rows of one
                         // MMEI_SEQ are adjacent and the normal line (flag NormalLine) must come
                         // first within its group; grouping depends on that order.
-                        for (int i = 0; i <= forEndVariable; i++)
+                        for (int i = 0; i <= lastRow; i++)
                         {
                             var Row = DT.Rows[i];
                             // 消費税行
@@ -185,10 +185,10 @@ namespace MiteRio
                     // 集計処理
                     // ★★★
                     {
-                        var forEndVariable1 = P_OneHd.Bd.Count - 1;
+                        var lastLine = P_OneHd.Bd.Count - 1;
                         // Sums are added onto the header's existing fields, so they start from
                         // whatever values P_OneHd already holds.
-                        for (int k = 0; k <= forEndVariable1; k++)
+                        for (int k = 0; k <= lastLine; k++)
                         {
                             string wDenkuCD = P_OneHd.Bd[k].DENKU_CD;
                             // Totals include only details whose DENKU_CD is not CA1 to CA4 and
@@ -286,11 +286,10 @@ namespace MiteRio
             }
             catch (Exception ex)
             {
-                var ex1 = ex;
                 var frm = new StackTrace().GetFrame(0);
                 // Message names the type and method taken from the current stack frame, for the
                 // error display.
-                PO_ErrMsg = ex1.Message + "\r\n\r\n" + frm.GetMethod().ReflectedType.ToString() + "\r\n" + frm.GetMethod().Name;
+                PO_ErrMsg = ex.Message + "\r\n\r\n" + frm.GetMethod().ReflectedType.ToString() + "\r\n" + frm.GetMethod().Name;
             }
             finally
             {
@@ -306,7 +305,6 @@ namespace MiteRio
                 }
                 catch (Exception ex)
                 {
-                    var ex2 = ex;
                 }
             }
 
@@ -388,9 +386,8 @@ namespace MiteRio
             }
             catch (Exception ex)
             {
-                var ex1 = ex;
                 var frm = new StackTrace().GetFrame(0);
-                PO_ErrMsg = ex1.Message + "\r\n\r\n" + frm.GetMethod().ReflectedType.ToString() + "\r\n" + frm.GetMethod().Name;
+                PO_ErrMsg = ex.Message + "\r\n\r\n" + frm.GetMethod().ReflectedType.ToString() + "\r\n" + frm.GetMethod().Name;
             }
             finally
             {
@@ -404,7 +401,6 @@ namespace MiteRio
                 }
                 catch (Exception ex)
                 {
-                    var ex2 = ex;
                 }
             }
 
@@ -432,7 +428,7 @@ namespace MiteRio
             SB.AppendLine(" ISNULL(DK.DENKU_RM, '') AS DENKU_RM, ");
             SB.AppendLine(" ISNULL(SK.SOUKO_RM, '') AS SOUKO_RM, ");
             SB.AppendLine(" ISNULL(HS.HIN_SYU_RM, '') AS HIN_SYU_RM, ");
-            SB.AppendLine(" ISNULL(HS.HIN_SYU_BNR, " + Conversions.ToString(0) + ") AS HIN_SYU_BNR, ");
+            SB.AppendLine(" ISNULL(HS.HIN_SYU_BNR, 0) AS HIN_SYU_BNR, ");
             SB.AppendLine(" ISNULL(HAIHEN_1.HAIHEN_NM, '') AS HAIT_KBN_NM, ");
             SB.AppendLine(" ISNULL(HAIHEN_2.HAIHEN_NM, '') AS HENK_KBN_NM, ");
             SB.AppendLine(" ISNULL(KZ.KAZEI_RM, '') AS KAZEI_RM, ");
@@ -450,11 +446,11 @@ namespace MiteRio
             SB.AppendLine("   HS.HIN_SYU_CD = MB.HIN_SYU_CD AND ");
             SB.AppendLine("   HS.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "'");
             SB.AppendLine(" LEFT JOIN M37_HAIHEN AS HAIHEN_1 ON ");
-            SB.AppendLine("   HAIHEN_1.HAIHEN_FL = " + Conversions.ToString(0) + " AND ");
+            SB.AppendLine("   HAIHEN_1.HAIHEN_FL = 0 AND ");
             SB.AppendLine("   HAIHEN_1.HAIHEN_CD = MB.HAIT_KBN AND ");
             SB.AppendLine("   HAIHEN_1.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "'");
             SB.AppendLine(" LEFT JOIN M37_HAIHEN AS HAIHEN_2 ON ");
-            SB.AppendLine("   HAIHEN_2.HAIHEN_FL = " + Conversions.ToString(1) + " AND ");
+            SB.AppendLine("   HAIHEN_2.HAIHEN_FL = 1 AND ");
             SB.AppendLine("   HAIHEN_2.HAIHEN_CD = MB.HENK_KBN AND ");
             SB.AppendLine("   HAIHEN_2.KAISYA_CD = '" + EscapeSqlLiteral(FK01.gstrKaiCd) + "'");
             SB.AppendLine(" LEFT JOIN M01_KAZEI_HD AS KZ ON ");
@@ -490,8 +486,8 @@ namespace MiteRio
 
                     // 見積データ明細情報セットループ
                     {
-                        var forEndVariable = DT.Rows.Count - 1;
-                        for (int i = 0; i <= forEndVariable; i++)
+                        var lastRow = DT.Rows.Count - 1;
+                        for (int i = 0; i <= lastRow; i++)
                         {
                             var Row = DT.Rows[i];
                             // 消費税行
@@ -552,8 +548,8 @@ namespace MiteRio
                     // 集計処理
                     // ★★★
                     {
-                        var forEndVariable1 = P_OneHd.Bd.Count - 1;
-                        for (int k = 0; k <= forEndVariable1; k++)
+                        var lastLine = P_OneHd.Bd.Count - 1;
+                        for (int k = 0; k <= lastLine; k++)
                         {
                             string wDenkuCD = P_OneHd.Bd[k].DENKU_CD;
                             // Same exclusions as for the log: CA1 to CA4 details and non-normal
@@ -643,9 +639,8 @@ namespace MiteRio
             }
             catch (Exception ex)
             {
-                var ex1 = ex;
                 var frm = new StackTrace().GetFrame(0);
-                PO_ErrMsg = ex1.Message + "\r\n\r\n" + frm.GetMethod().ReflectedType.ToString() + "\r\n" + frm.GetMethod().Name;
+                PO_ErrMsg = ex.Message + "\r\n\r\n" + frm.GetMethod().ReflectedType.ToString() + "\r\n" + frm.GetMethod().Name;
             }
             finally
             {
@@ -659,7 +654,6 @@ namespace MiteRio
                 }
                 catch (Exception ex)
                 {
-                    var ex2 = ex;
                 }
             }
 
