@@ -1,403 +1,449 @@
 ﻿using System;
+using System.Linq;
 using System.Text;
 using System.Windows.Forms;
-using System.Data.Common;
-using System.Data.SqlClient;
-using System.Runtime.CompilerServices;
+using Microsoft.VisualBasic;
 using Microsoft.VisualBasic.CompilerServices;
-using MiteRio;
-namespace MiteRio;
 
-static partial class ReceivableReportQueries
+namespace MiteRio
 {
-    /// <summary>
-    /// 入金のない取引先の抽出SQL作成
-    /// </summary>
-    public static string SubMakeSqlNYUNASHI(ref string PO_ErrMsg)
-    {
-        // Builds the customer list for the month in YoteiTuki that has no payment rows. Every
-        // optional filter appends a condition that ends in AND, so the fixed conditions that
-        // follow must stay last to keep the WHERE clause well formed. PO_ErrMsg is never written
-        // here.
-        StringBuilder strSQLBldr = new StringBuilder();
+	internal static partial class ReceivableReportQueries
+	{
 
-        strSQLBldr.Length = 0;
-        strSQLBldr.AppendLine("SELECT DISTINCT ");
-        strSQLBldr.AppendLine("JIG.JIGYOU_CD,JIG.JIGYOU_RM,BK.BUKA_CD,BK.BUKA_RM,TK.EIG_TNT_CD,TN.TAN_RM, ");
-        strSQLBldr.AppendLine("TK.TOKSK_CD,TK.TOKSK_RM ");
-        strSQLBldr.AppendLine("FROM M32_TOKSK AS TK ");
-        // 入金ヘッダ
-        strSQLBldr.AppendLine("LEFT JOIN D71_NYUKN_HD AS NYH ON ");
-        // The company filter sits in the ON clause. Rows from other companies therefore still join
-        // as NULL rather than being removed, and the WHERE clause below repeats the filter on TK.
-        strSQLBldr.AppendLine("TK.TOKSK_CD = NYH.SEQSK_CD AND TK.KAISYA_CD = '" + CompanyContext.gstrKaiCd + "' ");
-        // 入金明細
-        strSQLBldr.AppendLine("LEFT JOIN D72_NYUKN_BD AS NYB ON ");
-        strSQLBldr.AppendLine("NYB.DATA_NO = NYH.DATA_NO AND NYB.KAISYA_CD = '" + CompanyContext.gstrKaiCd + "' ");
-        // 担当者
-        strSQLBldr.AppendLine("LEFT JOIN M29_TANTO AS TN ON ");
-        strSQLBldr.AppendLine("TN.TAN_CD = TK.EIG_TNT_CD AND TN.KAISYA_CD = '" + CompanyContext.gstrKaiCd + "' ");
-        // 部課
-        strSQLBldr.AppendLine("LEFT JOIN M28_BUKA AS BK ON ");
-        strSQLBldr.AppendLine("BK.BUKA_CD = TN.BUKA_CD AND BK.KAISYA_CD = '" + CompanyContext.gstrKaiCd + "' ");
-        // 事業所
-        strSQLBldr.AppendLine("INNER JOIN M20_JIGYOUSYO AS JIG ON ");
-        strSQLBldr.AppendLine("JIG.JIGYOU_CD = TK.JIGYOU_CD AND JIG.KAISYA_CD = '" + CompanyContext.gstrKaiCd + "' ");
+		/// <summary>
+		/// Shared across callers and rebuilt on every call, so two builds must not overlap.
+		/// </summary>
+		public static System.Text.StringBuilder m_JokenSql = new System.Text.StringBuilder();
+		public static System.Text.StringBuilder m_JokenSqlJI = new System.Text.StringBuilder();
+
+		// SQL 文字列リテラル用に単一引用符を重ねる
+		private static string SqlText(string value)
+		{
+			return value == null ? null : value.Replace("'", "''");
+		}
+
+		//機　能： SQL文 条件生成メイン
+		//
+		//引　数： PO_ErrMsg  (OUT)エラー時のメッセージ格納用
+		//
+		//戻り値： SQL文  文字列
+		public static string SubMakeSqlJ0(ref string PO_ErrMsg)
+		{
+
+			var strSQL = new System.Text.StringBuilder() {
+				Length = 0
+			};
+			strSQL.AppendLine("SELECT DISTINCT");
+			strSQL.AppendLine(" IsNUll(JIG.JIGYOU_CD,'') AS JIGYOU_CD,IsNull(JIG.JIGYOU_RM,'') AS JIGYOU_RM,TK.SEQSK_CD,TK2.TOKSK_RM, ");
+			strSQL.AppendLine(" TK2.EIG_TNT_CD,TN.TAN_RM,TK2.SIME_YMD1,TK2.KAISYU_CD1,TK2.TEGATA_SITE ");
+			strSQL.AppendLine("FROM ");
+			strSQL.AppendLine(" R13_KAISYU_YOTEI AS TK");
+			// The company code sits in the join condition instead of WHERE so that a missing
+			// master row leaves nulls rather than dropping the plan row.
+			strSQL.AppendLine(" LEFT JOIN M32_TOKSK AS TK2 ON TK.SEQSK_CD = TK2.TOKSK_CD AND TK2.KAISYA_CD = '" + SqlText(CompanyContext.gstrKaiCd) + "'");
+			strSQL.AppendLine(" LEFT JOIN M29_TANTO AS TN ON ");
+			strSQL.AppendLine(" TN.TAN_CD = TK2.EIG_TNT_CD AND TN.KAISYA_CD = '" + SqlText(CompanyContext.gstrKaiCd) + "'");
+			strSQL.AppendLine(" LEFT JOIN M28_BUKA AS BK ON  ");
+			strSQL.AppendLine(" BK.BUKA_CD = TN.BUKA_CD AND BK.KAISYA_CD = '" + SqlText(CompanyContext.gstrKaiCd) + "'");
+			strSQL.AppendLine(" LEFT JOIN M20_JIGYOUSYO AS JIG ON ");
+			strSQL.AppendLine(" JIG.JIGYOU_CD = TK2.JIGYOU_CD AND JIG.KAISYA_CD = '" + SqlText(CompanyContext.gstrKaiCd) + "'");
+			strSQL.AppendLine("WHERE ");
+			// Fills the shared m_JokenSql, whose text must end in "AND" because the company
+			// condition is appended straight after it.
+			SubMakeJokenSql0(ref PO_ErrMsg);
+			strSQL.Append(m_JokenSql);
+			strSQL.AppendLine(" TK.KAISYA_CD = '" + SqlText(CompanyContext.gstrKaiCd) + "' ");
+			strSQL.AppendLine(" ORDER BY TK2.EIG_TNT_CD, JIGYOU_CD, TK.SEQSK_CD ");
+
+			return strSQL.ToString();
+
+		}
 
 
-        // NYH.SIME_TYPE is compared in WHERE even though NYH is left-joined. A customer with no
-        // header row has NULL there, and that NULL is accepted explicitly so the customer is kept.
-        strSQLBldr.AppendLine("WHERE ");
-        // 会社
-        strSQLBldr.AppendLine(" TK.KAISYA_CD = '" + CompanyContext.gstrKaiCd + "' AND ");
-        // 入金締タイプ
-        strSQLBldr.AppendLine(" (NYH.SIME_TYPE IS NULL OR NYH.SIME_TYPE <> '2') AND");
-        // 事業所コード
-        if (Operators.CompareString(MDL_LU19_Main.m_Joken.JigyouCd, "", false) != 0)
-        {
-            // User-entered codes go through EscapeSqlLiteral, which doubles single quotes.
-            // CompanyContext.gstrKaiCd is concatenated as it stands.
-            strSQLBldr.AppendLine("  JIG.JIGYOU_CD = '" + EscapeSqlLiteral(MDL_LU19_Main.m_Joken.JigyouCd) + "' AND ");
-        }
-        // 部課コード
-        if (Operators.CompareString(MDL_LU19_Main.m_Joken.BukaCd, "", false) != 0)
-        {
-            strSQLBldr.AppendLine("  TN.BUKA_CD = '" + EscapeSqlLiteral(MDL_LU19_Main.m_Joken.BukaCd) + "' AND ");
-        }
-        // 担当者コード
-        if (Operators.CompareString(MDL_LU19_Main.m_Joken.TanCd, "", false) != 0)
-        {
-            strSQLBldr.AppendLine(" TK.EIG_TNT_CD = '" + EscapeSqlLiteral(MDL_LU19_Main.m_Joken.TanCd) + "' AND");
-        }
-        // 入金先ｸﾞﾙｰﾌﾟ区分
-        if (Operators.CompareString(MDL_LU19_Main.m_Joken.NyukinGrpKbn, "", false) != 0)
-        {
-            strSQLBldr.AppendLine(" TK.NYUKIN_GRP_KBN = '" + EscapeSqlLiteral(MDL_LU19_Main.m_Joken.NyukinGrpKbn) + "' AND");
-        }
-        // 取引先FROM
-        if (Operators.CompareString(MDL_LU19_Main.m_Joken.SeqskCdFr, "", false) != 0)
-        {
-            // The range runs on TK.SEQSK_CD here, and the subquery below ranges on TK.SEQSK_CD too.
-            // Both are string comparisons, so the order is that of the codes' characters.
-            strSQLBldr.AppendLine(" TK.SEQSK_CD >= '" + EscapeSqlLiteral(MDL_LU19_Main.m_Joken.SeqskCdFr) + "' AND");
-        }
-        // 取引先TO
-        if (Operators.CompareString(MDL_LU19_Main.m_Joken.SeqskCdTo, "", false) != 0)
-        {
-            strSQLBldr.AppendLine(" TK.SEQSK_CD <= '" + EscapeSqlLiteral(MDL_LU19_Main.m_Joken.SeqskCdTo) + "' AND");
-        }
-        // ﾏｽﾀ締ﾀｲﾌﾟ
-        strSQLBldr.AppendLine(" TK.SIME_TYPE <> '2' AND");
+		/// <summary>
+		/// Builds planned collections and balances per customer. TK drives the query, so customers
+		/// with no plan in the month still appear with zero sums.
+		/// </summary>
+		public static string SubMakeSqlJI(ref string PO_ErrMsg)
+		{
+			var strSQL = new System.Text.StringBuilder();
+			strSQL.Length = 0;
+			strSQL.AppendLine("SELECT ");
 
-        // 入金が存在しない取引先
-        strSQLBldr.AppendLine("TK.TOKSK_CD NOT IN (SELECT  DISTINCT ");
-        strSQLBldr.AppendLine("NYH.SEQSK_CD ");
-        strSQLBldr.AppendLine("FROM D71_NYUKN_HD AS NYH  ");
-        // 入金明細
-        strSQLBldr.AppendLine("LEFT JOIN D72_NYUKN_BD AS NYB ON ");
-        strSQLBldr.AppendLine("NYB.DATA_NO = NYH.DATA_NO AND NYB.KAISYA_CD = '" + CompanyContext.gstrKaiCd + "' ");
-        // マスタ取引先
-        strSQLBldr.AppendLine("INNER JOIN M32_TOKSK AS TK ON  ");
-        strSQLBldr.AppendLine("TK.TOKSK_CD = NYH.SEQSK_CD AND TK.KAISYA_CD = '" + CompanyContext.gstrKaiCd + "' ");
-        // マスタ担当者
-        strSQLBldr.AppendLine("LEFT JOIN M29_TANTO AS TN ON ");
-        strSQLBldr.AppendLine("TN.TAN_CD = TK.EIG_TNT_CD AND TN.KAISYA_CD = '" + CompanyContext.gstrKaiCd + "' ");
-        // マスタ部課
-        strSQLBldr.AppendLine("LEFT JOIN M28_BUKA AS BK ON ");
-        strSQLBldr.AppendLine("BK.BUKA_CD = TN.BUKA_CD AND BK.KAISYA_CD = '" + CompanyContext.gstrKaiCd + "' ");
-        // マスタ事業所
-        strSQLBldr.AppendLine("INNER JOIN M20_JIGYOUSYO AS JIG ON ");
-        strSQLBldr.AppendLine("JIG.JIGYOU_CD = TK.JIGYOU_CD AND JIG.KAISYA_CD = '" + CompanyContext.gstrKaiCd + "' ");
-        // The filters below mirror the outer query, so both sides apply the same office,
-        // department, staff and group conditions.
-        strSQLBldr.AppendLine("WHERE ");
+			switch (MDL_LU19_Main.m_Joken.Tyohyo)
+			{
+				// For Zenkai no grouping columns or GROUP BY are added, so the query returns a
+				// single row of totals.
+				case ReportKind.Zenkai:
+					break;
 
-        // 事業所コード
-        if (Operators.CompareString(MDL_LU19_Main.m_Joken.JigyouCd, "", false) != 0)
-        {
-            strSQLBldr.AppendLine("  JIG.JIGYOU_CD = '" + EscapeSqlLiteral(MDL_LU19_Main.m_Joken.JigyouCd) + "' AND ");
-        }
-        // 部課コード
-        if (Operators.CompareString(MDL_LU19_Main.m_Joken.BukaCd, "", false) != 0)
-        {
-            strSQLBldr.AppendLine("  TN.BUKA_CD = '" + EscapeSqlLiteral(MDL_LU19_Main.m_Joken.BukaCd) + "' AND ");
-        }
-        // 担当者コード
-        if (Operators.CompareString(MDL_LU19_Main.m_Joken.TanCd, "", false) != 0)
-        {
-            strSQLBldr.AppendLine(" TK.EIG_TNT_CD = '" + EscapeSqlLiteral(MDL_LU19_Main.m_Joken.TanCd) + "' AND");
-        }
-        // 入金先ｸﾞﾙｰﾌﾟ区分
-        if (Operators.CompareString(MDL_LU19_Main.m_Joken.NyukinGrpKbn, "", false) != 0)
-        {
-            strSQLBldr.AppendLine(" TK.NYUKIN_GRP_KBN = '" + EscapeSqlLiteral(MDL_LU19_Main.m_Joken.NyukinGrpKbn) + "' AND");
-        }
-        // 取引先FROM
-        if (Operators.CompareString(MDL_LU19_Main.m_Joken.SeqskCdFr, "", false) != 0)
-        {
-            strSQLBldr.AppendLine(" TK.SEQSK_CD >= '" + EscapeSqlLiteral(MDL_LU19_Main.m_Joken.SeqskCdFr) + "' AND");
-        }
-        // 取引先TO
-        if (Operators.CompareString(MDL_LU19_Main.m_Joken.SeqskCdTo, "", false) != 0)
-        {
-            strSQLBldr.AppendLine(" TK.SEQSK_CD <= '" + EscapeSqlLiteral(MDL_LU19_Main.m_Joken.SeqskCdTo) + "' AND");
-        }
-        // ﾏｽﾀ締ﾀｲﾌﾟ
-        strSQLBldr.AppendLine(" TK.SIME_TYPE <> '2' AND");
-        // 取引締タイプ
-        strSQLBldr.AppendLine(" NYH.SIME_TYPE <> '2' AND");
-        // 会社
-        strSQLBldr.AppendLine(" NYH.KAISYA_CD ='" + CompanyContext.gstrKaiCd + "' AND");
-        // 伝票日付(予定月)
-        strSQLBldr.AppendLine(" DEN_YMD >= '" + EscapeSqlLiteral(MDL_LU19_Main.m_Joken.YoteiTuki) + "01' AND " + " DEN_YMD <= '" + EscapeSqlLiteral(MDL_LU19_Main.m_Joken.YoteiTuki) + "99' ");
-        // GROUP BY inside the NOT IN subquery only removes duplicates. The outer query reads only
-        // SEQSK_CD from it.
-        strSQLBldr.AppendLine("GROUP BY JIG.JIGYOU_CD,JIG.JIGYOU_RM,BK.BUKA_CD,BK.BUKA_RM,TK.EIG_TNT_CD,TN.TAN_RM,DEN_YMD,NYH.SEQSK_CD,TK.TOKSK_RM  ");
-        strSQLBldr.AppendLine(") ");
-        // order by
-        strSQLBldr.AppendLine("ORDER BY JIG.JIGYOU_CD,BK.BUKA_CD,TK.EIG_TNT_CD ");
-        return strSQLBldr.ToString();
+				case ReportKind.Jisseki:
+					strSQL.AppendLine(" TK.EIG_TNT_CD AS GRP_CD, ");
+					strSQL.AppendLine(" ISNULL(TN.TAN_RM, '') AS GRP_RM, ");
+					strSQL.AppendLine(" ISNULL(BK.BUKA_CD, '') AS BUKA_CD, ");
+					strSQL.AppendLine(" ISNULL(BK.BUKA_RM, '') AS BUKA_RM, ");
+					strSQL.AppendLine(" TK.JIGYOU_CD AS JIGYOU_CD, ");
+					strSQL.AppendLine(" ISNULL(JIG.JIGYOU_RM, '') AS JIGYOU_RM, ");
+					// Null kind and date become 0 and "" for customers with no plan row, so they
+					// still group and sort.
+					strSQL.AppendLine(" ISNULL(YOT.KAISYU_SYU_FL, 0) AS KAISYU_SYU_FL, ");
+					strSQL.AppendLine(" ISNULL(YOT.KAISYU_YMD, '') AS KAISYU_YMD1, ");
+					strSQL.AppendLine(" TK.TOKSK_CD AS SEQSK_CD, ");
+					strSQL.AppendLine(" TK.TOKSK_RM AS SEQSK_RM, ");
+					strSQL.AppendLine(" '' AS KAISYU_YMD2, ");
+					break;
 
-    }
+				default:
+					break;
+			}
 
-    /// <summary>
-    /// SQL文字列リテラル用のエスケープ
-    /// </summary>
-    private static string EscapeSqlLiteral(string value)
-    {
-        // Doubling single quotes keeps a value inside its '...' literal. A null value stays null,
-        // and concatenation then turns it into an empty string.
-        return value == null ? null : value.Replace("'", "''");
-    }
+			strSQL.AppendLine(" ISNULL(SUM(YOT.SEIQ_ZAN),0) AS SEIQ_ZAN, ");
+			strSQL.AppendLine(" 0 AS KIN, ");
+			strSQL.AppendLine(" ISNULL(GAI.KAISYU_KIN,0) AS KAISYU_GAI,");
+			strSQL.AppendLine(" '' AS TOTALKIN, ");
+			strSQL.AppendLine(" ISNULL(SUM( CASE YOT.KAISYU_SYU_FL WHEN 1 THEN YOT.SEIQ_ZAN ELSE 0 END),0) AS FURIKOMI, ");
+			strSQL.AppendLine(" ISNULL(SUM( CASE YOT.KAISYU_SYU_FL WHEN 2 THEN YOT.SEIQ_ZAN ELSE 0 END),0) AS GENKIN, ");
+			strSQL.AppendLine(" ISNULL(SUM( CASE YOT.KAISYU_SYU_FL WHEN 3 THEN YOT.SEIQ_ZAN ELSE 0 END),0) AS TEGATA, ");
+			// Payment kinds 1, 2 and 3 each get their own column; anything below 1 or above 3
+			// falls into SONOTA, so the four columns always add up to SEIQ_ZAN for the group. A
+			// fifth kind sorted out here needs this range narrowed too.
+			strSQL.AppendLine(" ISNULL(SUM( CASE  WHEN YOT.KAISYU_SYU_FL < 1 THEN YOT.SEIQ_ZAN WHEN YOT.KAISYU_SYU_FL > 3 THEN YOT.SEIQ_ZAN ELSE 0 END),0) AS SONOTA, ");
+			strSQL.AppendLine(" '' AS DEN_YMD, ");
+			strSQL.AppendLine(" '' AS SIME1, ");
+			strSQL.AppendLine(" YOT.SIME_YMD AS SIME_YMD, ");
+			strSQL.AppendLine("TK.TEGATA_SITE AS TEGATA_SITE ");
 
-    /// <summary>
-    /// The search conditions passed from the main form and read through MDL_LU19_Main.m_Joken. An
-    /// empty string in a string field means that filter is not applied.
-    /// </summary>
-    public struct Joken
-    {
-        /// <summary>
-        /// 予定表　年月
-        /// </summary>
-        public string YoteiYmd;
-        /// <summary>
-        /// 前予定月初
-        /// </summary>
-        public string ZenYoteiGessyo;
-        /// <summary>
-        /// 前予定月末
-        /// </summary>
-        public string ZenYoteiMatu;
-        /// <summary>
-        /// 帳票種類
-        /// </summary>
-        public ReportKind Tyohyo;
-        /// <summary>
-        /// 担当者コード
-        /// </summary>
-        public string TanCd;
-        /// <summary>
-        /// 事業所コード
-        /// </summary>
-        public string JigyouCd;
-        /// <summary>
-        /// 部課コード
-        /// </summary>
-        public string BukaCd;
-        /// <summary>
-        /// 入金先グループ区分
-        /// </summary>
-        public string NyukinGrpKbn;
-        /// <summary>
-        /// 入力月
-        /// </summary>
-        public string Nyu;
-        /// <summary>
-        /// 予定月
-        /// </summary>
-        public string YoteiTuki;
-        /// <summary>
-        /// 除外有0
-        /// </summary>
-        public bool Jogai_YouKaisyu0;
-        /// <summary>
-        /// 除外0
-        /// </summary>
-        public bool Jogai_Kaisyu0;
-        /// <summary>
-        /// 除外(全)
-        /// </summary>
-        public bool Jogai_All0;
-        /// <summary>
-        /// 取引先コードFROM
-        /// </summary>
-        public string SeqskCdFr;
-        /// <summary>
-        /// 取引先コードTo
-        /// </summary>
-        public string SeqskCdTo;
-        /// <summary>
-        /// 速報PreviewOn
-        /// </summary>
-        public bool SokudenPreviewOn;
-        /// <summary>
-        /// ﾊﾟﾗﾒｰﾀｰ初期化
-        /// </summary>
-        public void Initialize()
-        {
-            // YoteiTuki, ZenYoteiGessyo and ZenYoteiMatu are not reset here. Because Joken is a
-            // struct, they keep any earlier value, or null if none was ever set.
-            this.YoteiYmd = "";
-            this.Tyohyo = ReceivableReportQueries.ReportKind.Yotei;
-            this.TanCd = "";
-            // When the system setting says so, the office starts as the login office. Otherwise it
-            // starts empty, which means all offices.
-            if (CompanyContext.gunyKNSK_INIT_JIGYOU == FKDef.genmKnskInitJigyou.LoginJigyou)
-            {
-                this.JigyouCd = CompanyContext.gstrInpJigyou;
-            }
-            else
-            {
-                this.JigyouCd = "";
-            }
-            this.BukaCd = "";
-            this.NyukinGrpKbn = "";
-            this.Nyu = "";
+			strSQL.AppendLine("FROM ");
+			strSQL.AppendLine(" M32_TOKSK AS TK ");
+			strSQL.AppendLine(" LEFT JOIN R13_KAISYU_YOTEI AS YOT ON ");
+			// With no month chosen, only the customer and company conditions remain, so plans from
+			// every month are joined.
+			if (Operators.CompareString(MDL_LU19_Main.m_Joken.YoteiTuki, "", false) != 0)
+			{
+				// YoteiTuki is a year-month prefix compared as text against eight-digit dates: for
+				// "202404" the range is "20240401" to "20240499", which covers every day of that
+				// month without knowing how many days it has.
+				strSQL.AppendLine(" YOT.KAISYU_YMD >= '" + SqlText(MDL_LU19_Main.m_Joken.YoteiTuki) + "01' AND ");
+				strSQL.AppendLine(" YOT.KAISYU_YMD <= '" + SqlText(MDL_LU19_Main.m_Joken.YoteiTuki) + "99' AND");
+			}
+			strSQL.AppendLine(" YOT.SEQSK_CD = TK.TOKSK_CD AND YOT.KAISYA_CD = '" + SqlText(CompanyContext.gstrKaiCd) + "'");
+			strSQL.AppendLine(" LEFT JOIN M29_TANTO AS TN ON ");
+			strSQL.AppendLine(" TN.TAN_CD = TK.EIG_TNT_CD AND TN.KAISYA_CD = '" + SqlText(CompanyContext.gstrKaiCd) + "'");
+			strSQL.AppendLine(" LEFT JOIN M28_BUKA AS BK ON  ");
+			strSQL.AppendLine(" BK.BUKA_CD = TN.BUKA_CD AND BK.KAISYA_CD = '" + SqlText(CompanyContext.gstrKaiCd) + "'");
+			strSQL.AppendLine(" LEFT JOIN M20_JIGYOUSYO AS JIG ON ");
+			strSQL.AppendLine(" JIG.JIGYOU_CD = TK.JIGYOU_CD AND JIG.KAISYA_CD = '" + SqlText(CompanyContext.gstrKaiCd) + "'");
+			// GAI sums amounts collected after the chosen month on bills that closed before it
+			// began. The month is not optional here; an empty YoteiTuki gives the bounds "99" and
+			// "01".
+			strSQL.AppendLine(" LEFT JOIN (SELECT SEQSK_CD,SUM(KAISYU_KIN) AS KAISYU_KIN "); //サイト跨ぎ入金
+			strSQL.AppendLine(" FROM R13_KAISYU_YOTEI");
+			strSQL.AppendLine(" WHERE KAISYU_YMD > '" + SqlText(MDL_LU19_Main.m_Joken.YoteiTuki) + "99' AND ");
+			strSQL.AppendLine(" SIME_YMD < '" + SqlText(MDL_LU19_Main.m_Joken.YoteiTuki) + "01' AND ");
+			strSQL.AppendLine(" KAISYA_CD = '" + SqlText(CompanyContext.gstrKaiCd) + "'");
+			strSQL.AppendLine(" GROUP BY SEQSK_CD) AS GAI ON GAI.SEQSK_CD = TK.TOKSK_CD ");
 
-            this.Jogai_YouKaisyu0 = false;
-            this.Jogai_Kaisyu0 = false;
-            this.Jogai_All0 = false;
-            this.SeqskCdFr = "";
-            this.SeqskCdTo = "";
-            this.SokudenPreviewOn = true;
-        }
-    }
+			// Each optional filter ends in "AND" and the company condition closes the chain, so
+			// any subset of filters yields valid SQL.
+			strSQL.AppendLine("WHERE ");
+			{
+				var joken = MDL_LU19_Main.m_Joken;
+				if (Operators.CompareString(joken.JigyouCd, "", false) != 0)
+				{
+					strSQL.Append(" TK.JIGYOU_CD = '" + SqlText(joken.JigyouCd) + "' AND");
+				}
+				if (Operators.CompareString(joken.TanCd, "", false) != 0)
+				{
+					strSQL.Append(" TK.EIG_TNT_CD = '" + SqlText(joken.TanCd) + "' AND");
+				}
+				if (Operators.CompareString(joken.NyukinGrpKbn, "", false) != 0)
+				{
+					strSQL.Append(" TK.NYUKIN_GRP_KBN = '" + SqlText(joken.NyukinGrpKbn) + "' AND");
+				}
+				if (Operators.CompareString(joken.SeqskCdFr, "", false) != 0)
+				{
+					strSQL.Append(" TK.TOKSK_CD >= '" + SqlText(joken.SeqskCdFr) + "' AND");
+				}
+				if (Operators.CompareString(joken.SeqskCdTo, "", false) != 0)
+				{
+					strSQL.Append(" TK.TOKSK_CD <= '" + SqlText(joken.SeqskCdTo) + "' AND");
+				}
+			}
+			strSQL.AppendLine(" TK.KAISYA_CD = '" + SqlText(CompanyContext.gstrKaiCd) + "' ");
+			switch (MDL_LU19_Main.m_Joken.Tyohyo)
+			{
 
-    /// <summary>
-    /// 処理用構造体
-    /// </summary>
-    public struct typResult
-    {
-        /// <summary>
-        /// システム締日チェック引数
-        /// </summary>
-        public CompanyContext.gtypSimeYmdChkArgs SimeYmdChkArgs;
-        /// <summary>
-        /// 初期化
-        /// </summary>
-        public void Initialize()
-        {
-            // SimeYmdChkArgs is a struct field, so this Initialize call acts on the field in
-            // place.
-            this.SimeYmdChkArgs.Initialize();
-        }
-    }
+				case ReportKind.Zenkai:
+					break;
 
-    /// <summary>
-    /// 回収予定表テーブル用構造体
-    /// </summary>
-    private struct typKaisyuYotei
-    {
-        /// <summary>
-        /// 会社コード
-        /// </summary>
-        public string KAISYA_CD;
-        /// <summary>
-        /// 取引先コード
-        /// </summary>
-        public string SEQSK_CD;
-        /// <summary>
-        /// データ№
-        /// </summary>
-        public int DATA_NO;
-        /// <summary>
-        /// 締日
-        /// </summary>
-        public string SIME_YMD;
-        /// <summary>
-        /// 予定日
-        /// </summary>
-        public string KAISYU_YMD;
-        /// <summary>
-        /// 回収種別
-        /// </summary>
-        public FKDef.genmKaisyuSyuFl KAISYU_SYU_FL;
-        /// <summary>
-        /// 回収金額
-        /// </summary>
-        public decimal KAISYU_KIN;
-        /// <summary>
-        /// 初期化
-        /// </summary>
-        public void Initialize()
-        {
-            this.KAISYA_CD = "";
-            this.SEQSK_CD = "";
-            this.DATA_NO = 0;
-            this.SIME_YMD = "";
-            this.KAISYU_YMD = "";
-            this.KAISYU_SYU_FL = FKDef.genmKaisyuSyuFl.Nasi;
-            this.KAISYU_KIN = 0;
-        }
-    }
+				case ReportKind.Jisseki:
+					// Every non-aggregated column in the Jisseki select list must appear here.
+					// Adding a select column without adding it here makes the query fail.
+					strSQL.AppendLine("GROUP BY TK.EIG_TNT_CD, YOT.KAISYU_YMD, TK.TOKSK_CD, TK.TOKSK_RM, TN.TAN_RM, YOT.SIME_YMD, TK.TEGATA_SITE ,GAI.KAISYU_KIN,YOT.KAISYU_SYU_FL,");
+					strSQL.AppendLine(" BK.BUKA_CD,BK.BUKA_RM,TK.JIGYOU_CD,JIG.JIGYOU_RM");
+					strSQL.AppendLine("ORDER BY TK.JIGYOU_CD,BK.BUKA_CD,TK.EIG_TNT_CD,  TK.TOKSK_CD,YOT.KAISYU_YMD ");
+					break;
 
-    /// <summary>
-    /// 回収予定表　期間(指定月)
-    /// </summary>
-    public enum KikanTuki
-    {
-        mae2, mae1, tou, yoku
-    }
 
-    /// <summary>
-    /// 帳票種類
-    /// </summary>
-    public enum ReportKind
-    {
-        Yotei
-        , Jisseki
-        , Zenkai
+				default:
+					break;
+			}
 
-    }
+			return strSQL.ToString();
+		}
 
-    /// <summary>
-    /// 現金列：予定_1
-    /// </summary>
-    public enum genmKinCol
-    {
-        /// <summary>
-        /// ZEN starts at 1 and the following members count up from there. ListEnd follows Sonota,
-        /// so ListEnd equals 10 and can serve as the member count.
-        /// </summary>
-        All = 0,
-        ZEN = 1,
-        NYU,
-        GAI,
-        Furikomi,
-        Genkin,
-        Tegata,
-        Factoring,
-        Sousai,
-        Sonota,
-        ListEnd
-    }
-    /// <summary>
-    /// 現金列：実績_1
-    /// </summary>
-    public enum genmKinCol_JI
-    {
-        /// <summary>
-        /// YOT is 0, so ListEnd equals 8, the number of members before it.
-        /// </summary>
-        YOT,
-        Genkin,
-        Kogitte,
-        Furi,
-        Tegata,
-        Sonota,
-        Jisseki,
-        Zan,
-        ListEnd
 
-    }
+		/// <summary>
+		/// Carried-over balances. YOT drives the query with an inner join on the customer, so only
+		/// customers that have plan rows appear.
+		/// </summary>
+		public static string SubMakeSql_ZENJI(ref string PO_ErrMsg)
+		{
+
+			var strSQL = new System.Text.StringBuilder();
+			strSQL.Length = 0;
+			strSQL.AppendLine("SELECT ");
+
+			switch (MDL_LU19_Main.m_Joken.Tyohyo)
+			{
+				case ReportKind.Zenkai:
+					break;
+
+
+				case ReportKind.Jisseki:
+					strSQL.AppendLine(" TK.EIG_TNT_CD AS GRP_CD, ");
+					strSQL.AppendLine(" TN.TAN_RM AS GRP_RM, ");
+					strSQL.AppendLine(" BK.BUKA_CD AS BUKA_CD, ");
+					strSQL.AppendLine(" BK.BUKA_RM AS BUKA_RM, ");
+					strSQL.AppendLine(" JIG.JIGYOU_CD AS JIGYOU_CD, ");
+					strSQL.AppendLine(" JIG.JIGYOU_RM AS JIGYOU_RM, ");
+					strSQL.AppendLine(" YOT.KAISYU_SYU_FL AS KAISYU_SYU_FL, ");
+					strSQL.AppendLine(" YOT.KAISYU_YMD AS KAISYU_YMD1, ");
+					strSQL.AppendLine(" YOT.SEQSK_CD, ");
+					strSQL.AppendLine(" TK.TOKSK_RM AS SEQSK_RM, ");
+					strSQL.AppendLine(" '' AS KAISYU_YMD2, ");
+					break;
+
+				default:
+
+					break;
+			}
+
+			strSQL.AppendLine(" ISNULL(SUM(YOT.SEIQ_ZAN),0) AS SEIQ_ZAN, ");
+			strSQL.AppendLine(" 0 AS KIN, ");
+			strSQL.AppendLine(" ISNULL(GAI.KAISYU_KIN,0) AS KAISYU_GAI,");
+			strSQL.AppendLine(" '' AS TOTALKIN, ");
+			strSQL.AppendLine(" ISNULL(SUM( CASE YOT.KAISYU_SYU_FL WHEN 1 THEN YOT.SEIQ_ZAN ELSE 0 END),0) AS FURIKOMI, ");
+			strSQL.AppendLine(" ISNULL(SUM( CASE YOT.KAISYU_SYU_FL WHEN 2 THEN YOT.SEIQ_ZAN ELSE 0 END),0) AS GENKIN, ");
+			strSQL.AppendLine(" ISNULL(SUM( CASE YOT.KAISYU_SYU_FL WHEN 3 THEN YOT.SEIQ_ZAN ELSE 0 END),0) AS TEGATA, ");
+			strSQL.AppendLine(" ISNULL(SUM( CASE  WHEN YOT.KAISYU_SYU_FL < 1 THEN YOT.SEIQ_ZAN WHEN YOT.KAISYU_SYU_FL > 3 THEN YOT.SEIQ_ZAN ELSE 0 END),0) AS SONOTA, ");
+			strSQL.AppendLine(" '' AS DEN_YMD, ");
+			strSQL.AppendLine(" '' AS SIME1, ");
+			strSQL.AppendLine(" YOT.SIME_YMD AS SIME_YMD, ");
+			strSQL.AppendLine("TK.TEGATA_SITE AS TEGATA_SITE ");
+
+			strSQL.AppendLine("FROM ");
+			strSQL.AppendLine(" R13_KAISYU_YOTEI AS YOT ");
+			strSQL.AppendLine(" INNER JOIN M32_TOKSK AS TK ON ");
+			strSQL.AppendLine(" TK.TOKSK_CD = YOT.SEQSK_CD AND TK.KAISYA_CD = '" + SqlText(CompanyContext.gstrKaiCd) + "' ");
+			strSQL.AppendLine(" LEFT JOIN M29_TANTO AS TN ON ");
+			strSQL.AppendLine(" TN.TAN_CD = TK.EIG_TNT_CD AND TN.KAISYA_CD = '" + SqlText(CompanyContext.gstrKaiCd) + "' ");
+			strSQL.AppendLine(" LEFT JOIN M28_BUKA AS BK ON  ");
+			strSQL.AppendLine(" BK.BUKA_CD = TN.BUKA_CD AND BK.KAISYA_CD = '" + SqlText(CompanyContext.gstrKaiCd) + "' ");
+			strSQL.AppendLine(" LEFT JOIN M20_JIGYOUSYO AS JIG ON ");
+			strSQL.AppendLine(" JIG.JIGYOU_CD = TK.JIGYOU_CD AND JIG.KAISYA_CD = '" + SqlText(CompanyContext.gstrKaiCd) + "' ");
+
+
+			strSQL.AppendLine(" LEFT JOIN (SELECT SEQSK_CD,SUM(KAISYU_KIN) AS KAISYU_KIN");
+			strSQL.AppendLine(" FROM R13_KAISYU_YOTEI");
+			strSQL.AppendLine(" WHERE KAISYU_YMD > '" + SqlText(MDL_LU19_Main.m_Joken.YoteiTuki) + "99' AND ");
+			strSQL.AppendLine(" SIME_YMD < '" + SqlText(MDL_LU19_Main.m_Joken.YoteiTuki) + "01'  ");
+			strSQL.AppendLine(" AND KAISYA_CD = '" + SqlText(CompanyContext.gstrKaiCd) + "' ");
+			strSQL.AppendLine(" GROUP BY SEQSK_CD) AS GAI ON GAI.SEQSK_CD = YOT.SEQSK_CD");
+			strSQL.AppendLine("WHERE ");
+			// Plans closed by the end of the month before YoteiTuki (ZenYoteiMatu).
+			SubMakeJokenSql_ZENJI(ref PO_ErrMsg);
+			strSQL.Append(m_JokenSqlJI);
+			strSQL.AppendLine(" YOT.KAISYA_CD = '" + SqlText(CompanyContext.gstrKaiCd) + "' ");
+			switch (MDL_LU19_Main.m_Joken.Tyohyo)
+			{
+				case ReportKind.Zenkai:
+					break;
+
+				case ReportKind.Jisseki:
+					{
+						strSQL.AppendLine("GROUP BY TK.EIG_TNT_CD, YOT.KAISYU_YMD, YOT.SEQSK_CD, TK.TOKSK_RM, TN.TAN_RM, YOT.SIME_YMD, TK.TEGATA_SITE ,GAI.KAISYU_KIN,YOT.KAISYU_SYU_FL,");
+						strSQL.AppendLine(" BK.BUKA_CD,BK.BUKA_RM,JIG.JIGYOU_CD,JIG.JIGYOU_RM");
+						// Newest closing date first within each customer, unlike the date order
+						// used by the monthly query.
+						strSQL.AppendLine("ORDER BY JIG.JIGYOU_CD,BK.BUKA_CD,TK.EIG_TNT_CD,  YOT.SEQSK_CD ,YOT.SIME_YMD DESC ");
+
+						break;
+					}
+
+				default:
+
+					break;
+			}
+
+			return strSQL.ToString();
+
+		}
+
+
+		// 回収予定の抽出条件（末尾は AND、値は @YM @JIG @BUKA @TAN @GRP @FR @TO）を m_JokenSql に作る
+		public static int SubMakeJokenSql0(ref string PO_ErrMsg)
+		{
+			m_JokenSql.Length = 0;
+			var j = MDL_LU19_Main.m_Joken;
+			if (j.YoteiTuki != "") m_JokenSql.AppendLine(" TK.KAISYU_YMD >= @YM + '01' AND TK.KAISYU_YMD <= @YM + '99' AND");
+			if (j.JigyouCd != "") m_JokenSql.AppendLine(" TK2.JIGYOU_CD = @JIG AND");
+			if (j.BukaCd != "") m_JokenSql.AppendLine(" BK.BUKA_CD = @BUKA AND");
+			if (j.TanCd != "") m_JokenSql.AppendLine(" TK2.EIG_TNT_CD = @TAN AND");
+			if (j.NyukinGrpKbn != "") m_JokenSql.AppendLine(" TK2.NYUKIN_GRP_KBN = @GRP AND");
+			if (j.SeqskCdFr != "") m_JokenSql.AppendLine(" TK.SEQSK_CD >= @FR AND");
+			if (j.SeqskCdTo != "") m_JokenSql.AppendLine(" TK.SEQSK_CD <= @TO AND");
+			return 0;
+		}
+
+		//機　能： ＳＱＬ文　条件生成
+		//
+		//引　数： PO_ErrMsg  (OUT)エラー時のメッセージ格納用
+		//
+		//戻り値： 0=正常　-1=ｴﾗｰ
+
+		public static int SubMakeJokenSql_ZENJI(ref string PO_ErrMsg)
+		{
+			// Cleared first because the builder is static and would otherwise keep the filters
+			// from the previous call.
+			m_JokenSqlJI.Length = 0;
+			var strDetail_Joken = new StringBuilder();
+			short rtn = -255;
+
+			// 年月
+			{
+				var joken = MDL_LU19_Main.m_Joken;
+				if (Operators.CompareString(joken.YoteiTuki, "", false) != 0)
+				{
+					strDetail_Joken.AppendLine(" YOT.SIME_YMD <= '" + SqlText(MDL_LU19_Main.m_Joken.ZenYoteiMatu) + "' AND");
+				}
+
+				if (Operators.CompareString(joken.JigyouCd, "", false) != 0)
+				{
+					m_JokenSqlJI.AppendLine(" JIG.JIGYOU_CD = '" + SqlText(joken.JigyouCd) + "' AND");
+				}
+				// This department filter has no counterpart in SubMakeSqlJI, so department applies
+				// to the carried-over and payment queries only.
+				if (Operators.CompareString(joken.BukaCd, "", false) != 0)
+				{
+					m_JokenSqlJI.AppendLine(" BK.BUKA_CD = '" + SqlText(joken.BukaCd) + "' AND");
+				}
+				if (Operators.CompareString(joken.TanCd, "", false) != 0)
+				{
+					m_JokenSqlJI.AppendLine(" TK.EIG_TNT_CD = '" + SqlText(joken.TanCd) + "' AND");
+				}
+				if (Operators.CompareString(joken.NyukinGrpKbn, "", false) != 0)
+				{
+					m_JokenSqlJI.AppendLine(" TK.NYUKIN_GRP_KBN = '" + SqlText(joken.NyukinGrpKbn) + "' AND");
+				}
+				if (Operators.CompareString(joken.SeqskCdFr, "", false) != 0)
+				{
+					m_JokenSqlJI.Append(" YOT.SEQSK_CD >= '" + SqlText(joken.SeqskCdFr) + "' AND");
+				}
+				if (Operators.CompareString(joken.SeqskCdTo, "", false) != 0)
+				{
+					m_JokenSqlJI.Append(" YOT.SEQSK_CD <= '" + SqlText(joken.SeqskCdTo) + "' AND");
+				}
+			}
+			m_JokenSqlJI.Append(strDetail_Joken);
+
+			rtn = 0;
+
+			return rtn;
+
+		}
+
+		/// <summary>
+		/// Payments received in the month, summed by slip type. The inner joins to TK and JIG drop
+		/// payments whose customer or business office has no master row.
+		/// </summary>
+		public static string SubMakeSqlNYU(ref string PO_ErrMsg)
+		{
+
+			var strSQL = new System.Text.StringBuilder();
+			strSQL.Length = 0;
+			strSQL.AppendLine("SELECT  ");
+			strSQL.AppendLine("JIG.JIGYOU_CD,JIG.JIGYOU_RM,BK.BUKA_CD,BK.BUKA_RM,TK.EIG_TNT_CD,TN.TAN_RM, ");
+			strSQL.AppendLine("NYH.SEQSK_CD,TK.TOKSK_RM,DEN_YMD, ");
+			strSQL.AppendLine("ISNULL(SUM( CASE NYB.DENKU_CD WHEN '612' THEN NYB.KIN ELSE 0 END),0) AS GENKIN,  ");
+			strSQL.AppendLine("ISNULL(SUM( CASE NYB.DENKU_CD WHEN '613' THEN NYB.KIN ELSE 0 END),0) AS KOGITTE,  ");
+			strSQL.AppendLine("ISNULL(SUM( CASE NYB.DENKU_CD WHEN '610' THEN NYB.KIN ELSE 0 END),0) AS FURI,  ");
+			strSQL.AppendLine("ISNULL(SUM( CASE NYB.DENKU_CD WHEN '614' THEN NYB.KIN ELSE 0 END),0) AS TEGATA,  ");
+			// SONOTA is the total less the four known slip types, so any new slip type counts as
+			// other until it gets its own column.
+			strSQL.AppendLine("ISNULL(ISNULL(SUM( NYB.KIN),0) ");
+			strSQL.AppendLine("-ISNULL(SUM( CASE NYB.DENKU_CD WHEN '612' THEN NYB.KIN ELSE 0 END),0) ");
+			strSQL.AppendLine("-ISNULL(SUM( CASE NYB.DENKU_CD WHEN '613' THEN NYB.KIN ELSE 0 END),0) ");
+			strSQL.AppendLine("-ISNULL(SUM( CASE NYB.DENKU_CD WHEN '610' THEN NYB.KIN ELSE 0 END),0) ");
+			strSQL.AppendLine("-ISNULL(SUM( CASE NYB.DENKU_CD WHEN '614' THEN NYB.KIN ELSE 0 END),0),0) AS SONOTA, ");
+			strSQL.AppendLine("ISNULL(SUM(NYB.KIN),0) AS KIN ");
+			strSQL.AppendLine("FROM D71_NYUKN_HD AS NYH ");
+			// The left join keeps a header with no detail rows, and its amounts come out as 0
+			// through ISNULL.
+			strSQL.AppendLine("LEFT JOIN D72_NYUKN_BD AS NYB ON ");
+			strSQL.AppendLine("NYB.DATA_NO = NYH.DATA_NO AND NYB.KAISYA_CD = '" + SqlText(CompanyContext.gstrKaiCd) + "' ");
+			strSQL.AppendLine("INNER JOIN M32_TOKSK AS TK ON ");
+			strSQL.AppendLine("TK.TOKSK_CD = NYH.SEQSK_CD AND TK.KAISYA_CD = '" + SqlText(CompanyContext.gstrKaiCd) + "' ");
+			strSQL.AppendLine("LEFT JOIN M29_TANTO AS TN ON ");
+			strSQL.AppendLine("TN.TAN_CD = TK.EIG_TNT_CD AND TN.KAISYA_CD = '" + SqlText(CompanyContext.gstrKaiCd) + "' ");
+			strSQL.AppendLine("LEFT JOIN M28_BUKA AS BK ON ");
+			strSQL.AppendLine("BK.BUKA_CD = TN.BUKA_CD AND BK.KAISYA_CD = '" + SqlText(CompanyContext.gstrKaiCd) + "' ");
+			strSQL.AppendLine("INNER JOIN M20_JIGYOUSYO AS JIG ON ");
+			strSQL.AppendLine("JIG.JIGYOU_CD = TK.JIGYOU_CD AND JIG.KAISYA_CD = '" + SqlText(CompanyContext.gstrKaiCd) + "' ");
+			strSQL.AppendLine("WHERE ");
+			{
+				var joken = MDL_LU19_Main.m_Joken;
+				if (Operators.CompareString(joken.JigyouCd, "", false) != 0)
+				{
+					strSQL.AppendLine("  JIG.JIGYOU_CD = '" + SqlText(joken.JigyouCd) + "' AND ");
+				}
+				if (Operators.CompareString(joken.BukaCd, "", false) != 0)
+				{
+					strSQL.AppendLine("  TN.BUKA_CD = '" + SqlText(joken.BukaCd) + "' AND ");
+				}
+				if (Operators.CompareString(joken.TanCd, "", false) != 0)
+				{
+					strSQL.AppendLine(" TK.EIG_TNT_CD = '" + SqlText(joken.TanCd) + "' AND");
+				}
+				if (Operators.CompareString(joken.NyukinGrpKbn, "", false) != 0)
+				{
+					strSQL.AppendLine(" TK.NYUKIN_GRP_KBN = '" + SqlText(joken.NyukinGrpKbn) + "' AND");
+				}
+				if (Operators.CompareString(joken.SeqskCdFr, "", false) != 0)
+				{
+					strSQL.AppendLine(" NYH.SEQSK_CD >= '" + SqlText(joken.SeqskCdFr) + "' AND");
+				}
+				if (Operators.CompareString(joken.SeqskCdTo, "", false) != 0)
+				{
+					strSQL.AppendLine(" NYH.SEQSK_CD <= '" + SqlText(joken.SeqskCdTo) + "' AND");
+				}
+			}
+			// Payments are left out when either the customer master or the payment header has
+			// closing type 2.
+			strSQL.AppendLine(" TK.SIME_TYPE <> '2' AND");
+			strSQL.AppendLine(" NYH.SIME_TYPE <> '2' AND");
+			strSQL.AppendLine(" NYH.KAISYA_CD = '" + SqlText(CompanyContext.gstrKaiCd) + "' AND");
+			// Uses the same month-prefix range as the plans, for example "20240401" to "20240499".
+			// This condition is always applied, so an empty month gives the range "01" to "99".
+			strSQL.AppendLine(" DEN_YMD >= '" + SqlText(MDL_LU19_Main.m_Joken.YoteiTuki) + "01' AND  DEN_YMD <= '" + SqlText(MDL_LU19_Main.m_Joken.YoteiTuki) + "99' ");
+			// Grouped by date, so a customer gets one row per payment day rather than one per
+			// month.
+			strSQL.AppendLine("GROUP BY JIG.JIGYOU_CD,JIG.JIGYOU_RM,BK.BUKA_CD,BK.BUKA_RM,TK.EIG_TNT_CD,TN.TAN_RM,DEN_YMD,NYH.SEQSK_CD,TK.TOKSK_RM ");
+			strSQL.AppendLine("ORDER BY JIG.JIGYOU_CD,BK.BUKA_CD,TK.EIG_TNT_CD,NYH.SEQSK_CD,DEN_YMD ");
+
+			return strSQL.ToString();
+
+		}
+
+	}
 }
