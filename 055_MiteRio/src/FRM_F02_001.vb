@@ -14,7 +14,7 @@ Public Class FRM_F02_001
         m_Joken.Jogai_Zero = chkJogaiZero.Checked
         Select Case ReadZaikoData(ds, msg)
             Case 0 : dgvZaiko.DataSource = ds.Tables(ds.Tables.Count - 1)
-            Case 15 : dgvZaiko.DataSource = Nothing : MessageBox.Show("該当データがありません。", C_MSGBOX_TITLE)
+            Case Com01Def.Com01Err.Inv : dgvZaiko.DataSource = Nothing : MessageBox.Show("該当データがありません。", C_MSGBOX_TITLE)
             Case Else : MessageBox.Show(msg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Select
     End Sub

@@ -28,7 +28,7 @@ Public Class CLS_D13_Henk
         PO_Lst.Clear()
         Dim rc As Com01Err = m_Com01.ExecuteAdapterPrm("SELECT JDATA_NO, JMEI_SEQ, HENK_SUR FROM D13_HENKYAK WHERE KAISYA_CD = @K AND JDATA_NO BETWEEN @F AND @T ORDER BY JDATA_NO, JMEI_SEQ", ds,
                                      "@K", gstrKaiCd, "@F", m_Joken.JDataNo_Fr, "@T", m_Joken.JDataNo_To)
-        If rc = Com01Err.Inv Then Return 15
+        If rc = Com01Err.Inv Then Return Com01Err.Inv
         If rc <> Com01Err.Ok Then PO_ErrMsg = m_Com01.ErrorMessage : Return -255
         For Each r As DataRow In ds.Tables(0).Rows
             PO_Lst.Add(New gtypHenkyak With {.JDATA_NO = CInt(r("JDATA_NO")), .JMEI_SEQ = CInt(r("JMEI_SEQ")), .HENK_SUR = CDec(r("HENK_SUR"))})

@@ -130,10 +130,10 @@ Public Class CLS_D06_Jyu
             Dim prm As New List(Of Object)
             Select Case m_Com01.ExecuteAdapterPrm(MakeSqlRead(PI_GetHdOnly, prm), ds, prm.ToArray)
                 Case Com01Err.Ok
-                Case Com01Err.Inv : Return 15
+                Case Com01Err.Inv : Return Com01Err.Inv
                 Case Else : PO_ErrMsg = "受注データの読み込みに失敗しました。" & vbCrLf & m_Com01.ErrorMessage : Exit Function
             End Select
-            If ds.Tables(0).Rows.Count = 0 Then Return 15
+            If ds.Tables(0).Rows.Count = 0 Then Return Com01Err.Inv
             Dim hd As New gtypJyuHd, bd As New gtypJyuBd
             For Each dr As DataRow In ds.Tables(0).Rows
                 If PO_DataList.Count = 0 OrElse CInt(dr("JDATA_NO")) <> hd.JDATA_NO Then

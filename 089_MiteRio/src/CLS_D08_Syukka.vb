@@ -48,10 +48,10 @@ Public Class CLS_D08_Syukka
             If m_Joken.JDataNo_To <> 0 Then sql &= "AND S.JDATA_NO <= @TO "
             Select Case m_Com01.ExecuteAdapterPrm(sql & "ORDER BY S.JDATA_NO, S.JMEI_SEQ, S.SYUKKA_DATA_NO", ds, "@KAISYA_CD", gstrKaiCd, "@FR", m_Joken.JDataNo_Fr, "@TO", m_Joken.JDataNo_To)
                 Case Com01Err.Ok
-                Case Com01Err.Inv : Return 15
+                Case Com01Err.Inv : Return Com01Err.Inv
                 Case Else : PO_ErrMsg = "出荷データの読み込みに失敗しました。" & vbCrLf & m_Com01.ErrorMessage : Exit Function
             End Select
-            If ds.Tables(0).Rows.Count = 0 Then Return 15
+            If ds.Tables(0).Rows.Count = 0 Then Return Com01Err.Inv
             For Each dr As DataRow In ds.Tables(0).Rows
                 Dim s As New gtypSyukka
                 s.Initialize()

@@ -592,7 +592,7 @@ Public Class CLS_D11_Uri
         PO_ErrMsg = ""
         Dim hd As gtypUriHd = Nothing
         Dim r As Integer = GetOneDenpyo(PI_DataNo, hd, PO_ErrMsg, True)
-        If r <> 0 Then Return If(r = 15, 0, r)
+        If r <> 0 Then Return If(r = Com01Err.Inv, 0, r)
         Return Write(enmKouSiji.Del, hd, PI_MntYmd, False, PO_ErrMsg, "", False, False)
     End Function
 

@@ -36,7 +36,7 @@ Public Class CLS_M23_Kaisyu
     Public Function GetOneKaisyu(ByVal PI_Cd As String, ByVal PI_Kin As Decimal, ByRef PO_Rec As gtypKaisyu, ByRef PO_ErrMsg As String) As Integer
         Dim lst As New List(Of gtypKaisyu)
         Dim iRtn As Integer = GetKaisyu(lst, PO_ErrMsg, PI_Cd, PI_Kin)
-        If iRtn = 0 AndAlso lst.Count = 0 Then iRtn = 15
+        If iRtn = 0 AndAlso lst.Count = 0 Then iRtn = Com01Err.Inv
         If iRtn = 0 Then PO_Rec = lst(0)
         Return iRtn
     End Function

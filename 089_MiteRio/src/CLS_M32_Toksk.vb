@@ -103,7 +103,7 @@ Public Class CLS_M32_Toksk
         If myData.SEQSK_CD = myData.CD Then Return 0
         rtn = MstRead(m_Com01, C_SQL & " AND M32.TOKSK_CD = @CD", C_MAP_READ, lst, PO_ErrMsg, C_TBL_NM, "@CD", myData.SEQSK_CD)
         If rtn = 0 Then OyaData = lst(0)
-        Return If(rtn = 15, 0, rtn)
+        Return If(rtn = Com01Def.Com01Err.Inv, 0, rtn)
     End Function
 
     ''' <summary>得意先をロックし、PI_OldCnterが-1以外なら更新カウンタを比べる。0:正常、-100:他で更新、-150:削除済、-255:異常</summary>

@@ -57,7 +57,7 @@ Public Class CLS_M33_Genba
                 PO_ErrMsg = C_TBL_NM & "の読み込みに失敗しました。"
                 Return -255
             Case Com01Def.Com01Err.Inv
-                Return 15
+                Return Com01Def.Com01Err.Inv
         End Select
         Return 0
     End Function

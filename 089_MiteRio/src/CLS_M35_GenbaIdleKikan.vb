@@ -46,7 +46,7 @@ Public Class CLS_M35_GenbaIdleKikan
                 PO_ErrMsg = C_TBL_NM & "の読み込みに失敗しました。"
                 Return -255
             Case Com01Def.Com01Err.Inv
-                Return 15
+                Return Com01Def.Com01Err.Inv
         End Select
         Return 0
     End Function

@@ -26,7 +26,7 @@ Public Class CLS_M37_Haihen
                 PO_ErrMsg = "配達返却区分マスタの読み込みに失敗しました。"
                 Return -255
             Case Com01Def.Com01Err.Inv
-                Return 15
+                Return Com01Def.Com01Err.Inv
         End Select
         Return 0
     End Function

@@ -88,7 +88,7 @@ Public Class CLS_M42_Sirsk
         If myData.SIHSK_CD = myData.CD Then Return 0
         rtn = MstRead(m_Com01, C_SQL & " AND M42.SIRSK_CD = @CD", map, lst, PO_ErrMsg, C_TBL_NM, "@CD", myData.SIHSK_CD)
         If rtn = 0 Then OyaData = lst(0)
-        Return If(rtn = 15, 0, rtn)
+        Return If(rtn = Com01Def.Com01Err.Inv, 0, rtn)
     End Function
 
     ''' <summary>仕入先をロックし、PI_OldCnterが-1以外なら更新カウンタを比べる。0:正常、-100:他で更新、-150:削除済、-255:異常</summary>

@@ -4884,7 +4884,7 @@ Public Module FK02
         gusrFK02_Gotantou = New gtypGotantou_Rec With {.GOTANTOU_CD = "", .GOTANTOU_NM = "", .TEL = ""}
         Select Case gcnnMain.ExecuteAdapterPrm("SELECT GOTANTOU_CD, GOTANTOU_NM, TEL FROM M81_GOTANTOU WHERE KAISYA_CD = @K AND TOKSK_CD = @T AND (@S = 0 OR (@S = 1 AND SIYO_KBN = 1) OR (@S = 2 AND SIYO_KBN = 0))" &
                 If(PI_ShowDisp, "", " AND GOTANTOU_CD = @C") & " ORDER BY GOTANTOU_CD", ds, "@K", gstrKaiCd, "@T", PI_TokskCd.Trim, "@S", CInt(PI_SiyoKbnCond), "@C", PI_Cd.Trim)
-            Case Com01Err.Inv : Return 15
+            Case Com01Err.Inv : Return Com01Err.Inv
             Case Is <> Com01Err.Ok : Return -255
         End Select
         Dim t As DataTable = ds.Tables(0), i As Integer = 0

@@ -19,7 +19,7 @@ Public Module FK11
                                       "WHERE M53.KAISYA_CD = @KAI AND M53.SOUKO_CD = @SOUKO AND M53.HIN_CD = @HIN", ds, "@KAI", gstrKaiCd, "@SOUKO", PI_SoukoCd, "@HIN", PI_HinCd) < 0 Then
             PO_ErrMsg = gcnnMain.ErrorMessage : Return -255
         End If
-        If ds.Tables(0).Rows.Count = 0 Then Return 15
+        If ds.Tables(0).Rows.Count = 0 Then Return Com01Err.Inv
         Dim r As DataRow = ds.Tables(0).Rows(0)
         PO_ZaikoYouhi = CType(CInt(r("ZAIKO_YOUHI")), genmZaikoYouhi)
         PO_ZaikoM.SAITEI_ZAI = CDec(r("SAITEI_ZAI")) : PO_ZaikoM.SAIDAI_ZAI = CDec(r("SAIDAI_ZAI"))

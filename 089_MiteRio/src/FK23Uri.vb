@@ -78,7 +78,7 @@ Public Module FK23Uri
         Select Case gcnnMain.ExecuteAdapterPrm("SELECT DATA_NO FROM D11_URI_HD WHERE KAISYA_CD = @K AND SIME_YMD = @S AND TOKSK_KESSAN_FL = 1 AND DATA_NO IN (SELECT DATA_NO FROM D12_URI_BD WHERE KAISYA_CD = @K AND SYUKKA_DATA_NO = @N)", ds,
                                                "@K", gstrKaiCd, "@S", PI_SimeYmd, "@N", PI_SyukkaDataNo)
             Case Com01Def.Com01Err.Ok : Return 0
-            Case Com01Def.Com01Err.Inv : Return 15
+            Case Com01Def.Com01Err.Inv : Return Com01Def.Com01Err.Inv
         End Select
         PO_ErrMsg = "売上データの読み込みに失敗しました。" & vbCrLf & gcnnMain.ErrorMessage
         Return -255
@@ -120,7 +120,7 @@ Public Module FK23Uri
                 Dim lst As New List(Of CLS_D11_Uri.gtypUriHd)
                 cls.m_Joken.Initialize() : cls.m_Joken.SeqskCd = PI_Joken.SEQSK_CD_csv
                 r = cls.GetDenpyoLst(lst, PO_ErrMsg, True)
-                If r <> 0 AndAlso r <> 15 Then Return -255
+                If r <> 0 AndAlso r <> Com01Def.Com01Err.Inv Then Return -255
                 For Each h As CLS_D11_Uri.gtypUriHd In lst.Where(Function(x) x.KEIZOKU_FL = 1 AndAlso x.KEIZOKU_INIT_FL = 1 AndAlso x.SIME_YMD = sime)
                     r = cls.DeleteOneDenpyo(h, mnt, False, PO_ErrMsg, False, False)
                     If r <> 0 Then Return r

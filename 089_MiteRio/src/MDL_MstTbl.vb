@@ -25,7 +25,7 @@ Friend Module MDL_MstTbl
                 PO_ErrMsg = PI_TblNm & "の読み込みに失敗しました。"
                 Return -255
             Case Com01Def.Com01Err.Inv
-                Return 15
+                Return Com01Def.Com01Err.Inv
         End Select
         For Each row As DataRow In ds.Tables(0).Rows
             Dim o As ValueType = New T

@@ -350,7 +350,7 @@ Public Class SalesBreakdownForm
             Select Case FK01_FncCheckHyojiPG(C_URIDAI_PGID, handle_Uridai, strErrInfo)
                 Case Is < 0
                     Exit Sub
-                Case 15
+                Case FK01_Err.ERR_RECORDData
                     strErrInfo = "得意先元帳は表示中です。先に閉じてください"
                     Exit Sub
             End Select
