@@ -68,9 +68,9 @@ Partial Public Class InvoicePrintForm
     End Structure
     ''' <summary>列インデックス</summary>
     Private Enum enmCol 'チェッカー＞カラム情報
-        SequenceSkipCode
-        SequenceSkipAccount
-        SequenceSkipName
+        SeqskCd
+        SeqskKm
+        SeqskNm
         Zenkai
         KonkaiNyu
         Kurikosi
@@ -80,7 +80,7 @@ Partial Public Class InvoicePrintForm
         KonkaiZan
         LastSeqSimeYmd
         IssueTypeName
-        BusinessRemark
+        JigyouRm
         NyukinGrpKbn
         ''' <summary>
         ''' Keep this entry last: its value, 14, equals the number of columns above it.

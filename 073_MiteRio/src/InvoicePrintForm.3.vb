@@ -540,15 +540,15 @@ Partial Public Class InvoicePrintForm
 
                 ' The caller reaches this only with at least one row. With zero rows the range end
                 ' would be -1.
-                .Cells(0, 10, .RowCount - 1, 10).StyleName = C_STYLENAME_TEXT_CENTER      '   請求締日
+                .Cells(0, enmCol.LastSeqSimeYmd, .RowCount - 1, enmCol.LastSeqSimeYmd).StyleName = C_STYLENAME_TEXT_CENTER      '   請求締日
 
                 '順番表示
                 If m_Joken.Sort = enmFk26Sort.SeqskCd Then
-                    .Columns(1).Visible = False
-                    .Columns(0).Visible = True
+                    .Columns(enmCol.SeqskKm).Visible = False
+                    .Columns(enmCol.SeqskCd).Visible = True
                 Else
-                    .Columns(0).Visible = False
-                    .Columns(1).Visible = True
+                    .Columns(enmCol.SeqskCd).Visible = False
+                    .Columns(enmCol.SeqskKm).Visible = True
                 End If
 
 
@@ -557,38 +557,38 @@ Partial Public Class InvoicePrintForm
                     Dim row As DataRow = gdtFK26_Seqsk.Rows(i)
 
                     '   請求先コード
-                    .Cells(i, 0).Text = row("SEQSK_CD").ToString            '   請求先コード
+                    .Cells(i, enmCol.SeqskCd).Text = row("SEQSK_CD").ToString            '   請求先コード
 
                     '   請求先略称
-                    .Cells(i, 1).Text = row("SEQSK_KM").ToString
+                    .Cells(i, enmCol.SeqskKm).Text = row("SEQSK_KM").ToString
 
                     '   請求先名
                     'セル結合が出来ないため請求先名1と2を連続文字として設定。
-                    .Cells(i, 2).Text = row("SEQSK_NM1").ToString.Trim & " " & row("SEQSK_NM2").ToString.Trim
+                    .Cells(i, enmCol.SeqskNm).Text = row("SEQSK_NM1").ToString.Trim & " " & row("SEQSK_NM2").ToString.Trim
 
                     '   前 残
-                    .Cells(i, 3).Value = CDec(row("ZENZAN"))
+                    .Cells(i, enmCol.Zenkai).Value = CDec(row("ZENZAN"))
 
                     '   入 金
-                    .Cells(i, 4).Value = CDec(row("NYU_KIN"))
+                    .Cells(i, enmCol.KonkaiNyu).Value = CDec(row("NYU_KIN"))
 
                     '   繰 越
-                    .Cells(i, 5).Value = CDec(row("KURIKOSI"))
+                    .Cells(i, enmCol.Kurikosi).Value = CDec(row("KURIKOSI"))
 
                     '   売上             （売上合計-一括税）
-                    .Cells(i, 6).Value = CDec(row("URI_KIN")) - CDec(row("IKKATUZEI"))
+                    .Cells(i, enmCol.KonkaiUri_Nuki).Value = CDec(row("URI_KIN")) - CDec(row("IKKATUZEI"))
 
                     '   一括税
-                    .Cells(i, 7).Value = CDec(row("IKKATUZEI"))
+                    .Cells(i, enmCol.KonkaiZei).Value = CDec(row("IKKATUZEI"))
 
                     '   売上合計
-                    .Cells(i, 8).Value = CDec(row("URI_KIN"))
+                    .Cells(i, enmCol.KonkaiUri).Value = CDec(row("URI_KIN"))
 
                     '   今 残
-                    .Cells(i, 9).Value = CDec(row("KONZAN"))
+                    .Cells(i, enmCol.KonkaiZan).Value = CDec(row("KONZAN"))
 
                     '   請求締日
-                    .Cells(i, 10).Text = Com06.Com06_DayFmt(CStr(row("SEIQ_SIM_YMD")))
+                    .Cells(i, enmCol.LastSeqSimeYmd).Text = Com06.Com06_DayFmt(CStr(row("SEIQ_SIM_YMD")))
                     ' This is a text comparison, so both values must be digit strings of the same
                     ' width. Rows whose closing date sorts before the value derived from the
                     ' chosen closing date are shown in orange-red.
@@ -598,18 +598,16 @@ Partial Public Class InvoicePrintForm
 
                     '  発行区分
                     If CInt(row("SEIQ_FL")) = 1 Then
-                        ' The constant is 11, which is used here as the issue status column,
-                        ' between the closing date (10) and the office name (12).
-                        .Cells(i, C_DSN_START_ROW_UTI).Text = "発行済"    '   発行済み
+                        .Cells(i, enmCol.IssueTypeName).Text = "発行済"    '   発行済み
                     Else
-                        .Cells(i, C_DSN_START_ROW_UTI).Text = "未発行"        '   未発行
+                        .Cells(i, enmCol.IssueTypeName).Text = "未発行"        '   未発行
                     End If
 
                     '   事業所名
-                    .Cells(i, 12).Text = CStr(row("JIGYOU_RM"))
+                    .Cells(i, enmCol.JigyouRm).Text = CStr(row("JIGYOU_RM"))
 
                     '   入金グループ
-                    .Cells(i, 13).Text = CStr(row("NYUKIN_GRP_KBN"))
+                    .Cells(i, enmCol.NyukinGrpKbn).Text = CStr(row("NYUKIN_GRP_KBN"))
 
                     'プログレスバーの更新＆処理中止判定
                     If m_frmSyori IsNot Nothing Then
