@@ -38,7 +38,7 @@ Partial Public Class AuxClassificationForm
             Select Case m_curTaisyo
                 Case enmTaisyo.CustomerCategory
                     intRet = _customerCategoryService.GetTokskBnr(dsList, "", PO_ErrMsg)
-                Case enmTaisyo.ShiiresakiBanner
+                Case enmTaisyo.ShiiresakiCategory
                     intRet = _contactClassDataAccess.GetSirskBnr(dsList, "", PO_ErrMsg)
                 Case enmTaisyo.SeibiBnr
                     intRet = m_clsSeibiBnr.GetSeibiBnr(dsList, "", PO_ErrMsg)
@@ -53,7 +53,7 @@ Partial Public Class AuxClassificationForm
                     intRet = m_clsKeisyo.GetKeisyo(dsList, "", PO_ErrMsg)
                 Case enmTaisyo.EstimateRemark
                     intRet = m_clsMiTeki.GetMitTekiyo(dsList, "", PO_ErrMsg)
-                Case enmTaisyo.BillingDetailBanner
+                Case enmTaisyo.BillingDetailCategory
                     intRet = _billingDetailLogic.GetSeiqMeiBnr(dsList, "", PO_ErrMsg)
                 Case enmTaisyo.Gotantou
                     ' Contacts are read only for the customer code currently in txtTokskCd.
@@ -188,18 +188,18 @@ Partial Public Class AuxClassificationForm
             ' Only level 1 being empty stops the export. Empty level 2 or 3 tables just give
             ' parents with no child rows. All three levels go into the same DataSet under the
             ' table names Bnr1, Bnr2 and Bnr3.
-            intRet = _itemBannerLogic.GetHinBnr("1", dsList, "", "", "Bnr1", PO_ErrMsg)
+            intRet = _itemCategoryLogic.GetHinBnr("1", dsList, "", "", "Bnr1", PO_ErrMsg)
             If intRet < 0 Then Exit Try
             If intRet = 15 Then
                 PO_ErrMsg = "出力するデータがありません"
                 Exit Try
             End If
 
-            intRet = _itemBannerLogic.GetHinBnr("2", dsList, "", "", "Bnr2", PO_ErrMsg)
+            intRet = _itemCategoryLogic.GetHinBnr("2", dsList, "", "", "Bnr2", PO_ErrMsg)
             If intRet < 0 Then Exit Try
 
 
-            intRet = _itemBannerLogic.GetHinBnr("3", dsList, "", "", "Bnr3", PO_ErrMsg)
+            intRet = _itemCategoryLogic.GetHinBnr("3", dsList, "", "", "Bnr3", PO_ErrMsg)
             If intRet < 0 Then Exit Try
 
             'ワークシートオープン
@@ -364,13 +364,13 @@ Partial Public Class AuxClassificationForm
         Select Case m_curTaisyo
             Case enmTaisyo.CustomerCategory
                 ReturnTaisyoName = "得意先分類"
-            Case enmTaisyo.ShiiresakiBanner
+            Case enmTaisyo.ShiiresakiCategory
                 ReturnTaisyoName = "仕入先分類"
-            Case enmTaisyo.ItemBanner1
+            Case enmTaisyo.ItemCategory1
                 ReturnTaisyoName = "商品分類1"
-            Case enmTaisyo.ItemBanner2
+            Case enmTaisyo.ItemCategory2
                 ReturnTaisyoName = "商品分類2"
-            Case enmTaisyo.ItemBanner3
+            Case enmTaisyo.ItemCategory3
                 ReturnTaisyoName = "商品分類3"
             Case enmTaisyo.Haitatu
                 ReturnTaisyoName = "配達区分"
@@ -378,7 +378,7 @@ Partial Public Class AuxClassificationForm
                 ReturnTaisyoName = "返却区分"
             Case enmTaisyo.EstimateRemark
                 ReturnTaisyoName = "見積摘要"
-            Case enmTaisyo.BillingDetailBanner
+            Case enmTaisyo.BillingDetailCategory
                 ReturnTaisyoName = "請求明細分類"
             Case enmTaisyo.Gotantou
                 ReturnTaisyoName = "先方担当者"

@@ -56,7 +56,7 @@ Partial Public Class AuxClassificationForm
         Cnter
     End Enum
     Private Enum SheetKind As Integer
-        BannerSheet = 0
+        CategorySheet = 0
         BillingDetailSheet = 1
         Gotantou = 2
     End Enum
@@ -66,15 +66,15 @@ Partial Public Class AuxClassificationForm
     ''' </summary>
     Public Enum enmTaisyo As Integer
         CustomerCategory = 0
-        ShiiresakiBanner = 1
-        ItemBanner1 = 2
-        ItemBanner2 = 3
-        ItemBanner3 = 4
+        ShiiresakiCategory = 1
+        ItemCategory1 = 2
+        ItemCategory2 = 3
+        ItemCategory3 = 4
         SeibiBnr = 5
         Haitatu = 6
         ReturnType = 7
         EstimateRemark = 8
-        BillingDetailBanner = 9
+        BillingDetailCategory = 9
         Gotantou = 10
         Remark = 11
         Tani = 12

@@ -147,7 +147,7 @@ Partial Public Class AuxClassificationForm
 
                     ' The grid for item categories 2 and 3 stays hidden while parent code 1 is
                     ' blank.
-                    If m_curTaisyo = enmTaisyo.ItemBanner2 Or m_curTaisyo = enmTaisyo.ItemBanner3 Then
+                    If m_curTaisyo = enmTaisyo.ItemCategory2 Or m_curTaisyo = enmTaisyo.ItemCategory3 Then
 
                         If Trim(txtHinBnrCd1.Text) = "" Then
                             spdMaster.Visible = False
@@ -284,20 +284,20 @@ Partial Public Class AuxClassificationForm
                     FncShowItiran(enmTaisyo.CustomerCategory)
 
                 Case "仕入先分類"
-                    FncShowItiran_State(enmTaisyo.ShiiresakiBanner)
-                    FncShowItiran(enmTaisyo.ShiiresakiBanner)
+                    FncShowItiran_State(enmTaisyo.ShiiresakiCategory)
+                    FncShowItiran(enmTaisyo.ShiiresakiCategory)
 
                 Case gstrHIN_BNR1
-                    FncShowItiran_State(enmTaisyo.ItemBanner1)
-                    FncShowItiran(enmTaisyo.ItemBanner1)
+                    FncShowItiran_State(enmTaisyo.ItemCategory1)
+                    FncShowItiran(enmTaisyo.ItemCategory1)
 
                 Case gstrHIN_BNR2
                     ' Item categories 2 and 3 load no list here. The list waits until the parent
                     ' category code is entered.
-                    FncShowItiran_State(enmTaisyo.ItemBanner2)
+                    FncShowItiran_State(enmTaisyo.ItemCategory2)
 
                 Case gstrHIN_BNR3
-                    FncShowItiran_State(enmTaisyo.ItemBanner3)
+                    FncShowItiran_State(enmTaisyo.ItemCategory3)
 
                 Case "整備分類"
                     FncShowItiran_State(enmTaisyo.SeibiBnr)
@@ -316,8 +316,8 @@ Partial Public Class AuxClassificationForm
                     FncShowItiran(enmTaisyo.EstimateRemark)
 
                 Case "請求明細分類"
-                    FncShowItiran_State(enmTaisyo.BillingDetailBanner)
-                    FncShowItiran(enmTaisyo.BillingDetailBanner)
+                    FncShowItiran_State(enmTaisyo.BillingDetailCategory)
+                    FncShowItiran(enmTaisyo.BillingDetailCategory)
 
                 Case "先方担当者"
                     FncShowItiran_State(enmTaisyo.Gotantou)
@@ -378,7 +378,7 @@ Partial Public Class AuxClassificationForm
 
             Select Case PI_Taisyo
 
-                Case enmTaisyo.ItemBanner2 '品分類2
+                Case enmTaisyo.ItemCategory2 '品分類2
 
                     ' Item categories 2 and 3 start with an empty, hidden grid until a parent code
                     ' is given.
@@ -393,7 +393,7 @@ Partial Public Class AuxClassificationForm
                     lblHinBnrNm2.Visible = False
                     pnlGotantou.Visible = False
 
-                Case enmTaisyo.ItemBanner3 '品分類3
+                Case enmTaisyo.ItemCategory3 '品分類3
                     _sheet.RowCount = 0
                     spdMaster.Visible = False
 
@@ -418,13 +418,13 @@ Partial Public Class AuxClassificationForm
 
             ' FncShowItiran reads m_curTaisyo and m_curSht, so this method must run before it.
             m_curTaisyo = PI_Taisyo
-            If m_curTaisyo = enmTaisyo.BillingDetailBanner Then
+            If m_curTaisyo = enmTaisyo.BillingDetailCategory Then
                 m_curSht = SheetKind.BillingDetailSheet
             Else
                 If PI_Taisyo = enmTaisyo.Gotantou Then
                     m_curSht = SheetKind.Gotantou
                 Else
-                    m_curSht = SheetKind.BannerSheet
+                    m_curSht = SheetKind.CategorySheet
                 End If
             End If
 
@@ -540,27 +540,27 @@ Partial Public Class AuxClassificationForm
                         Exit Sub
                     End If
 
-                Case enmTaisyo.ShiiresakiBanner
+                Case enmTaisyo.ShiiresakiCategory
                     If _contactClassDataAccess.GetSirskBnr(m_bnrData, strMsg) < 0 Then
                         Exit Sub
                     End If
 
-                Case enmTaisyo.ItemBanner1
-                    If _itemBannerLogic.GetHinBnr("1", m_bnrData, "", "", strMsg) < 0 Then
+                Case enmTaisyo.ItemCategory1
+                    If _itemCategoryLogic.GetHinBnr("1", m_bnrData, "", "", strMsg) < 0 Then
                         Exit Sub
                     End If
 
                 ' Category 2 is filtered by parent code 1. Category 3 is filtered by codes 1 and
                 ' 2. Both codes are trimmed, and an empty code is passed as "".
-                Case enmTaisyo.ItemBanner2
-                    If _itemBannerLogic.GetHinBnr("2", m_bnrData, _
+                Case enmTaisyo.ItemCategory2
+                    If _itemCategoryLogic.GetHinBnr("2", m_bnrData, _
                                             Trim(txtHinBnrCd1.Text), _
                                             "", strMsg) < 0 Then
                         Exit Sub
                     End If
 
-                Case enmTaisyo.ItemBanner3
-                    If _itemBannerLogic.GetHinBnr("3", m_bnrData, _
+                Case enmTaisyo.ItemCategory3
+                    If _itemCategoryLogic.GetHinBnr("3", m_bnrData, _
                                             Trim(txtHinBnrCd1.Text), _
                                             Trim(txtHinBnrCd2.Text), strMsg) < 0 Then
                         Exit Sub
@@ -589,7 +589,7 @@ Partial Public Class AuxClassificationForm
                     End If
 
 
-                Case enmTaisyo.BillingDetailBanner
+                Case enmTaisyo.BillingDetailCategory
                     ' Billing detail categories fill their own list. Every other category shares
                     ' m_bnrData, so only the last loaded category is held there.
                     If _billingDetailLogic.GetSeiqMeiBnr(m_Data_SeiqMeiBnrData, strMsg) < 0 Then

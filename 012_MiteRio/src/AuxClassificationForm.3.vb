@@ -73,7 +73,7 @@ Partial Public Class AuxClassificationForm
             End If
 
             '請求名番帳以外の処理
-            If m_curTaisyo = enmTaisyo.BillingDetailBanner Then
+            If m_curTaisyo = enmTaisyo.BillingDetailCategory Then
                 ' Billing-detail categories use their own nine-column layout. On success this
                 ' jumps to Skip2, so that list never gets a blank entry row from SpdAddRow. On
                 ' failure it exits without switching to the initial mode.
@@ -99,7 +99,7 @@ Partial Public Class AuxClassificationForm
                     Me.m_trkCol = 4
                     Me.m_cntCol = 7
                     _sheet.ColumnCount = 8
-                Case enmTaisyo.ShiiresakiBanner
+                Case enmTaisyo.ShiiresakiCategory
                     txtItiranCd.MaxLength = 4
                     txtItiranNm.MaxLength = 10
                     Me.m_chgCol = 0
@@ -109,7 +109,7 @@ Partial Public Class AuxClassificationForm
                     Me.m_trkCol = 4
                     Me.m_cntCol = 7
                     _sheet.ColumnCount = 8
-                Case enmTaisyo.ItemBanner1, enmTaisyo.ItemBanner2, enmTaisyo.ItemBanner3
+                Case enmTaisyo.ItemCategory1, enmTaisyo.ItemCategory2, enmTaisyo.ItemCategory3
                     txtItiranCd.MaxLength = 4
                     txtItiranNm.MaxLength = 40
                     Me.m_chgCol = 0
@@ -191,7 +191,7 @@ Partial Public Class AuxClassificationForm
                     ' Name column widths follow the name length of each list. Targets not listed
                     ' get 95.
                     _sheet.Columns(m_nmCol).Width = 55
-                Case enmTaisyo.ItemBanner1, enmTaisyo.ItemBanner2, enmTaisyo.ItemBanner3
+                Case enmTaisyo.ItemCategory1, enmTaisyo.ItemCategory2, enmTaisyo.ItemCategory3
                     _sheet.Columns(m_nmCol).Width = 310
                 Case enmTaisyo.SeibiBnr
                     _sheet.Columns(m_nmCol).Width = 310

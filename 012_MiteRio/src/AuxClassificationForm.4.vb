@@ -57,7 +57,7 @@ Partial Public Class AuxClassificationForm
                 ' Flag "1" marks the row as changed, and the row header is tinted to match.
                 _sheet.Cells(m_curRow, m_chgCol).Value = "1"    '変更フラグ
                 _sheet.RowHeader.Rows(m_curRow).BackColor = FK01.gcolorChangeRow
-                If m_curTaisyo <> enmTaisyo.BillingDetailBanner Then
+                If m_curTaisyo <> enmTaisyo.BillingDetailCategory Then
                     ' Editing the last row appends a blank row, so there is always an empty row at
                     ' the bottom for new input. The billing detail target never gains rows here.
                     If m_curRow = _sheet.RowCount - 1 Then
@@ -241,7 +241,7 @@ Partial Public Class AuxClassificationForm
     Private Sub ShowSetumei(ByVal PI_Row As Integer, ByVal PI_Col As Integer)
         ' The billing detail target has an extra column 4, so every column after it is numbered
         ' one higher than for the other targets.
-        If m_curTaisyo = enmTaisyo.BillingDetailBanner Then
+        If m_curTaisyo = enmTaisyo.BillingDetailCategory Then
             Select Case PI_Col
                 Case 1       '削除
                     lblSetumei.Text = "【削除】削除はできません"

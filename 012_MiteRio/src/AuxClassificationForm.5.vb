@@ -41,13 +41,13 @@ Partial Public Class AuxClassificationForm
             Select Case m_curTaisyo
                 Case enmTaisyo.CustomerCategory
                     If FncErrCheckTokskBnr() < 0 Then Exit Sub
-                Case enmTaisyo.ShiiresakiBanner
+                Case enmTaisyo.ShiiresakiCategory
                     If FncErrCheckSirskBnr() < 0 Then Exit Sub
-                Case enmTaisyo.ItemBanner1
+                Case enmTaisyo.ItemCategory1
                     If FncErrCheckHinBnr("1") < 0 Then Exit Sub
-                Case enmTaisyo.ItemBanner2
+                Case enmTaisyo.ItemCategory2
                     If FncErrCheckHinBnr("2") < 0 Then Exit Sub
-                Case enmTaisyo.ItemBanner3
+                Case enmTaisyo.ItemCategory3
                     If FncErrCheckHinBnr("3") < 0 Then Exit Sub
                 Case enmTaisyo.SeibiBnr
                     If FncErrCheckSeibiBnr() < 0 Then Exit Sub
@@ -60,7 +60,7 @@ Partial Public Class AuxClassificationForm
                 Case enmTaisyo.EstimateRemark
                     If FncErrCheckMitTekiyo() < 0 Then Exit Sub
 
-                Case enmTaisyo.BillingDetailBanner
+                Case enmTaisyo.BillingDetailCategory
                     If FncErrCheckSeiqMeiBnr() < 0 Then Exit Sub
 
                 Case enmTaisyo.Gotantou
@@ -128,9 +128,9 @@ Partial Public Class AuxClassificationForm
                     Exit Sub
                 End If
             End If
-            ' ItemBanner2 and ItemBanner3 only refresh the state here. The other categories also
+            ' ItemCategory2 and ItemCategory3 only refresh the state here. The other categories also
             ' reload the list with FncShowItiran.
-            If m_curTaisyo = enmTaisyo.ItemBanner2 Or m_curTaisyo = enmTaisyo.ItemBanner3 Then
+            If m_curTaisyo = enmTaisyo.ItemCategory2 Or m_curTaisyo = enmTaisyo.ItemCategory3 Then
                 FncShowItiran_State(m_curTaisyo)
             Else
                 FncShowItiran_State(m_curTaisyo)
@@ -188,13 +188,13 @@ Partial Public Class AuxClassificationForm
                     Select Case frm.m_Taisyo
                         Case enmTaisyo.CustomerCategory
                             Me.CustomerClassRadio.Checked = True
-                        Case enmTaisyo.ShiiresakiBanner
+                        Case enmTaisyo.ShiiresakiCategory
                             Me.SupplierClassRadio.Checked = True
-                        Case enmTaisyo.ItemBanner1
+                        Case enmTaisyo.ItemCategory1
                             Me.ProductClass1Radio.Checked = True
-                        Case enmTaisyo.ItemBanner2
+                        Case enmTaisyo.ItemCategory2
                             Me.ProductClass2Radio.Checked = True
-                        Case enmTaisyo.ItemBanner3
+                        Case enmTaisyo.ItemCategory3
                             Me.ProductClass3Radio.Checked = True
                         Case enmTaisyo.SeibiBnr
                             Me.radSeibiBnr.Checked = True
@@ -204,7 +204,7 @@ Partial Public Class AuxClassificationForm
                             Me.ReturnClassRadio.Checked = True
                         Case enmTaisyo.EstimateRemark
                             Me.NotApplicableRadio.Checked = True
-                        Case enmTaisyo.BillingDetailBanner
+                        Case enmTaisyo.BillingDetailCategory
                             Me.BillingNameBannerRadio.Checked = True
                         Case enmTaisyo.Gotantou
                             Me.radGotantou.Checked = True
@@ -272,13 +272,13 @@ Partial Public Class AuxClassificationForm
                 Case enmTaisyo.CustomerCategory
                     dlgFileW.FileName = "得意先分類リスト"
                     CreateKoumokuList(enmTaisyo.CustomerCategory, m_List)
-                Case enmTaisyo.ShiiresakiBanner
+                Case enmTaisyo.ShiiresakiCategory
                     dlgFileW.FileName = "仕入先分類リスト"
-                    CreateKoumokuList(enmTaisyo.ShiiresakiBanner, m_List)
-                ' All three product levels export the same list, built as ItemBanner1.
-                Case enmTaisyo.ItemBanner1, enmTaisyo.ItemBanner2, enmTaisyo.ItemBanner3
+                    CreateKoumokuList(enmTaisyo.ShiiresakiCategory, m_List)
+                ' All three product levels export the same list, built as ItemCategory1.
+                Case enmTaisyo.ItemCategory1, enmTaisyo.ItemCategory2, enmTaisyo.ItemCategory3
                     dlgFileW.FileName = "商品分類リスト"
-                    CreateKoumokuList(enmTaisyo.ItemBanner1, m_List)
+                    CreateKoumokuList(enmTaisyo.ItemCategory1, m_List)
                 Case enmTaisyo.SeibiBnr
                     dlgFileW.FileName = "整備分類リスト"
                     CreateKoumokuList(enmTaisyo.SeibiBnr, m_List)
@@ -290,9 +290,9 @@ Partial Public Class AuxClassificationForm
                 Case enmTaisyo.EstimateRemark
                     dlgFileW.FileName = "見積摘要リスト"
                     CreateKoumokuList(enmTaisyo.EstimateRemark, m_List)
-                Case enmTaisyo.BillingDetailBanner
+                Case enmTaisyo.BillingDetailCategory
                     dlgFileW.FileName = "請求明細分類リスト"
-                    CreateKoumokuList(enmTaisyo.BillingDetailBanner, m_List)
+                    CreateKoumokuList(enmTaisyo.BillingDetailCategory, m_List)
                 Case enmTaisyo.Gotantou
                     dlgFileW.FileName = "先方担当者リスト"
                     CreateKoumokuList(enmTaisyo.Gotantou, m_List)
@@ -351,7 +351,7 @@ Partial Public Class AuxClassificationForm
             End Try
 
             Select Case m_curTaisyo
-                Case enmTaisyo.ItemBanner1, enmTaisyo.ItemBanner2, enmTaisyo.ItemBanner3
+                Case enmTaisyo.ItemCategory1, enmTaisyo.ItemCategory2, enmTaisyo.ItemCategory3
                     '商品分類リスト出力
                     If MakeExcel_Direct_HinBnr(m_List, dlgFileW.FileName, wkMsg) < 0 Then
                         Exit Try
@@ -664,10 +664,10 @@ Partial Public Class AuxClassificationForm
         Try
             Dim wkNm As String = ""
             ' wkNm only feeds the messages. It follows m_curTaisyo, and any value other than
-            ' ItemBanner1 or ItemBanner2 gets the third label.
-            If m_curTaisyo = enmTaisyo.ItemBanner1 Then
+            ' ItemCategory1 or ItemCategory2 gets the third label.
+            If m_curTaisyo = enmTaisyo.ItemCategory1 Then
                 wkNm = FK01.gstrHIN_BNR1
-            ElseIf m_curTaisyo = enmTaisyo.ItemBanner2 Then
+            ElseIf m_curTaisyo = enmTaisyo.ItemCategory2 Then
                 wkNm = FK01.gstrHIN_BNR2
             Else
                 wkNm = FK01.gstrHIN_BNR3
@@ -692,7 +692,7 @@ Partial Public Class AuxClassificationForm
                                 Exit Try
                             End If
 
-                            intRtn = _itemBannerLogic.GetOneHinBnr(PI_Kbn, _sheet.Cells(intRow, m_cdCol).Text, Trim(txtHinBnrCd1.Text), Trim(txtHinBnrCd2.Text), typHinBnr, strMSG)
+                            intRtn = _itemCategoryLogic.GetOneHinBnr(PI_Kbn, _sheet.Cells(intRow, m_cdCol).Text, Trim(txtHinBnrCd1.Text), Trim(txtHinBnrCd2.Text), typHinBnr, strMSG)
 
                             If intRtn < 0 Then
                                 '異常

@@ -474,7 +474,7 @@ Partial Public Class AuxClassificationForm
                 Exit Try
             End If
 
-            If _itemBannerLogic.m_Com01.BeginTrans() <> 0 Then
+            If _itemCategoryLogic.m_Com01.BeginTrans() <> 0 Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Try
             End If
@@ -488,26 +488,26 @@ Partial Public Class AuxClassificationForm
                         ' The two classification codes are read from the text boxes at save time
                         ' and passed on every delete, insert and update, so they must still hold
                         ' the codes the grid rows belong to when saving.
-                        intSts = _itemBannerLogic.FncDelete(PI_Kbn, typBnr.CD, Trim(txtHinBnrCd1.Text), Trim(txtHinBnrCd2.Text), False, PO_ErrMsg)
+                        intSts = _itemCategoryLogic.FncDelete(PI_Kbn, typBnr.CD, Trim(txtHinBnrCd1.Text), Trim(txtHinBnrCd2.Text), False, PO_ErrMsg)
                         If intSts <> 0 Then
                             Exit Try
                         End If
                     Case MstDef.defKousin.Add
                         FK01.FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & typBnr.CD & ", 品分類１コード：" & Trim(txtHinBnrCd1.Text) & ", 品分類２コード：" & Trim(txtHinBnrCd2.Text))
-                        intSts = _itemBannerLogic.FncInsert(typBnr, Trim(txtHinBnrCd1.Text), Trim(txtHinBnrCd2.Text), False, PO_ErrMsg)
+                        intSts = _itemCategoryLogic.FncInsert(typBnr, Trim(txtHinBnrCd1.Text), Trim(txtHinBnrCd2.Text), False, PO_ErrMsg)
                         If intSts <> 0 Then
                             Exit Try
                         End If
                     Case MstDef.defKousin.Upd
                         FK01.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & typBnr.CD & ", 品分類１コード：" & Trim(txtHinBnrCd1.Text) & ", 品分類２コード：" & Trim(txtHinBnrCd2.Text))
-                        intSts = _itemBannerLogic.FncUpdate(typBnr, Trim(txtHinBnrCd1.Text), Trim(txtHinBnrCd2.Text), False, PO_ErrMsg)
+                        intSts = _itemCategoryLogic.FncUpdate(typBnr, Trim(txtHinBnrCd1.Text), Trim(txtHinBnrCd2.Text), False, PO_ErrMsg)
                         If intSts <> 0 Then
                             Exit Try
                         End If
                 End Select
             Next
 
-            _itemBannerLogic.m_Com01.Commit()
+            _itemCategoryLogic.m_Com01.Commit()
             blnTrans = False
 
             intRet = 0
@@ -519,7 +519,7 @@ Partial Public Class AuxClassificationForm
             Exit Try
         Finally
             If intRet <> 0 And blnTrans Then
-                _itemBannerLogic.m_Com01.RollBack()
+                _itemCategoryLogic.m_Com01.RollBack()
                 blnTrans = False
             End If
         End Try

@@ -452,18 +452,18 @@ Partial Public Class AuxClassificationForm
                 Case enmTaisyo.CustomerCategory
                     r = KousinTokskBnr()
 
-                Case enmTaisyo.ShiiresakiBanner
+                Case enmTaisyo.ShiiresakiCategory
                     r = KousinSirskBnr()
 
-                Case enmTaisyo.ItemBanner1
+                Case enmTaisyo.ItemCategory1
                     ' The three item-banner levels share KousinHinBnr, told apart by the level
                     ' passed as a string.
                     r = KousinHinBnr("1")
 
-                Case enmTaisyo.ItemBanner2
+                Case enmTaisyo.ItemCategory2
                     r = KousinHinBnr("2")
 
-                Case enmTaisyo.ItemBanner3
+                Case enmTaisyo.ItemCategory3
                     r = KousinHinBnr("3")
 
                 Case enmTaisyo.SeibiBnr
@@ -476,7 +476,7 @@ Partial Public Class AuxClassificationForm
                 Case enmTaisyo.EstimateRemark
                     r = KousinMitTekiyo()
 
-                Case enmTaisyo.BillingDetailBanner
+                Case enmTaisyo.BillingDetailCategory
                     r = KousinSeiqMeiBnr()
 
                 Case enmTaisyo.Gotantou
@@ -592,9 +592,9 @@ Partial Public Class AuxClassificationForm
 
         HideEditor(True)
 
-        ' ItemBanner2 needs a level 1 code before the list is shown. The code box is made read
+        ' ItemCategory2 needs a level 1 code before the list is shown. The code box is made read
         ' only only after that check passes.
-        If m_curTaisyo = enmTaisyo.ItemBanner2 Then
+        If m_curTaisyo = enmTaisyo.ItemCategory2 Then
             '2017/6/9 No.171
             If Trim(txtHinBnrCd1.Text) = "" Then
                 MessageBox.Show(lblHinBnr1Title.Text & "を入力して下さい。", "補助分類登録", _
@@ -605,9 +605,9 @@ Partial Public Class AuxClassificationForm
             txtHinBnrCd1.ReadOnly = True
             '2017/6/9 No.171 END
         End If
-        ' ItemBanner3 needs both the level 1 and level 2 codes. Level 1 is checked first, so focus
+        ' ItemCategory3 needs both the level 1 and level 2 codes. Level 1 is checked first, so focus
         ' goes to the first empty one, and both boxes are locked only when both are filled.
-        If m_curTaisyo = enmTaisyo.ItemBanner3 Then
+        If m_curTaisyo = enmTaisyo.ItemCategory3 Then
             '2017/6/9 No.171 START
             If Trim(txtHinBnrCd1.Text) = "" Then
                 MessageBox.Show(lblHinBnr1Title.Text & "を入力して下さい。", "補助分類登録", _
@@ -741,7 +741,7 @@ Partial Public Class AuxClassificationForm
                     Rec.Initialize()
                     Rec.JpnColNm = "得意先分類名" : Rec.SqlColNm = "TOKSK_BNR_NM" : Rec.XlsDataType = MstDef.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
 
-                Case enmTaisyo.ShiiresakiBanner
+                Case enmTaisyo.ShiiresakiCategory
                     Rec.Initialize()
                     Rec.JpnColNm = "仕入先分類コード" : Rec.SqlColNm = "SIRSK_BNR_CD" : Rec.XlsDataType = MstDef.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
                     Rec.Initialize()
@@ -749,7 +749,7 @@ Partial Public Class AuxClassificationForm
 
                 ' All three item levels export the same five columns. The labels from gstrHIN_BNR1
                 ' to gstrHIN_BNR3 are placed in the code headers.
-                Case enmTaisyo.ItemBanner1, enmTaisyo.ItemBanner2, enmTaisyo.ItemBanner3
+                Case enmTaisyo.ItemCategory1, enmTaisyo.ItemCategory2, enmTaisyo.ItemCategory3
                     Rec.Initialize()
                     Rec.JpnColNm = "商品分類区分" : Rec.SqlColNm = "HIN_BNR_KBN" : Rec.XlsDataType = MstDef.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
                     Rec.Initialize()
@@ -797,7 +797,7 @@ Partial Public Class AuxClassificationForm
                     Rec.Initialize()
                     Rec.JpnColNm = "見積摘要名" : Rec.SqlColNm = "MITTEKI_NM" : Rec.XlsDataType = MstDef.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
 
-                Case enmTaisyo.BillingDetailBanner
+                Case enmTaisyo.BillingDetailCategory
                     Rec.Initialize()
                     Rec.JpnColNm = "請求明細分類No" : Rec.SqlColNm = "SEIQ_MEI_BNR_NO" : Rec.XlsDataType = MstDef.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
                     Rec.Initialize()

@@ -47,7 +47,7 @@ Partial Public Class AuxClassificationForm
     ''' <summary>仕入先区分クラス</summary>
     Private _contactClassDataAccess As CLS_M41_SirskBnr
     ''' <summary>品区分クラス</summary>
-    Private _itemBannerLogic As CLS_M51_HinBnr
+    Private _itemCategoryLogic As CLS_M51_HinBnr
     Private m_clsSeibiBnr As CLS_M72_SeibiBnr
     Private _deliveryLogic As CLS_M37_Haihen
     ''' <summary>見積摘要クラス</summary>
@@ -166,7 +166,7 @@ Partial Public Class AuxClassificationForm
 
             _customerCategoryService = New CLS_M31_TokskBnr(FK01.gcnnMain)
             _contactClassDataAccess = New CLS_M41_SirskBnr(FK01.gcnnMain)
-            _itemBannerLogic = New CLS_M51_HinBnr(FK01.gcnnMain)
+            _itemCategoryLogic = New CLS_M51_HinBnr(FK01.gcnnMain)
             m_clsSeibiBnr = New CLS_M72_SeibiBnr(FK01.gcnnMain)
             _deliveryLogic = New CLS_M37_Haihen(FK01.gcnnMain)
             m_clsMiTeki = New EstimateSummaryStore(FK01.gcnnMain)
@@ -394,7 +394,7 @@ Partial Public Class AuxClassificationForm
                 ' Handling, return and billing-detail rows can never be deleted, whatever the
                 ' user's delete right. The delete column is locked for the whole range.
                 _sheet.Cells(PI_FirstRow, m_delCol, PI_LastRow, m_delCol).Locked = True
-            ElseIf m_curTaisyo = enmTaisyo.BillingDetailBanner Then '//請求名一括の場合はどの行も削除不可
+            ElseIf m_curTaisyo = enmTaisyo.BillingDetailCategory Then '//請求名一括の場合はどの行も削除不可
                 SpdComm.SetCellState(_sheet, PI_FirstRow, m_delCol, PI_LastRow, m_delCol, SpdComm.genmCellState.UnEditable_Skip)
                 _sheet.Cells(PI_FirstRow, m_delCol, PI_LastRow, m_delCol).Locked = True
             Else

@@ -19,13 +19,13 @@ Public Class CategoryPickerForm
         ' CustomerCategory and any value not listed fall through to the customer class button,
         ' matching the Case Else in btnOK_Click.
         Select Case m_Taisyo
-            Case AuxClassificationForm.enmTaisyo.ShiiresakiBanner
+            Case AuxClassificationForm.enmTaisyo.ShiiresakiCategory
                 radSkBnr.Checked = True
-            Case AuxClassificationForm.enmTaisyo.ItemBanner1
+            Case AuxClassificationForm.enmTaisyo.ItemCategory1
                 radHnBnr1.Checked = True
-            Case AuxClassificationForm.enmTaisyo.ItemBanner2
+            Case AuxClassificationForm.enmTaisyo.ItemCategory2
                 radHnBnr2.Checked = True
-            Case AuxClassificationForm.enmTaisyo.ItemBanner3
+            Case AuxClassificationForm.enmTaisyo.ItemCategory3
                 radHnBnr3.Checked = True
             Case AuxClassificationForm.enmTaisyo.SeibiBnr
                 radSeibiBnr.Checked = True
@@ -37,7 +37,7 @@ Public Class CategoryPickerForm
                 radHenkyaku.Checked = True
             Case AuxClassificationForm.enmTaisyo.EstimateRemark
                 radMitTekiyo.Checked = True
-            Case AuxClassificationForm.enmTaisyo.BillingDetailBanner
+            Case AuxClassificationForm.enmTaisyo.BillingDetailCategory
                 radSeiqMeiBnr.Checked = True
             Case AuxClassificationForm.enmTaisyo.Gotantou
                 radGotantou.Checked = True
@@ -64,13 +64,13 @@ Public Class CategoryPickerForm
         ' first matching case wins, and none checked maps to CustomerCategory.
         Select Case True
             Case radSkBnr.Checked
-                m_Taisyo = AuxClassificationForm.enmTaisyo.ShiiresakiBanner
+                m_Taisyo = AuxClassificationForm.enmTaisyo.ShiiresakiCategory
             Case radHnBnr1.Checked
-                m_Taisyo = AuxClassificationForm.enmTaisyo.ItemBanner1
+                m_Taisyo = AuxClassificationForm.enmTaisyo.ItemCategory1
             Case radHnBnr2.Checked
-                m_Taisyo = AuxClassificationForm.enmTaisyo.ItemBanner2
+                m_Taisyo = AuxClassificationForm.enmTaisyo.ItemCategory2
             Case radHnBnr3.Checked
-                m_Taisyo = AuxClassificationForm.enmTaisyo.ItemBanner3
+                m_Taisyo = AuxClassificationForm.enmTaisyo.ItemCategory3
             Case radSeibiBnr.Checked
                 m_Taisyo = AuxClassificationForm.enmTaisyo.SeibiBnr
             Case radHaitatu.Checked
@@ -80,7 +80,7 @@ Public Class CategoryPickerForm
             Case radMitTekiyo.Checked
                 m_Taisyo = AuxClassificationForm.enmTaisyo.EstimateRemark
             Case radSeiqMeiBnr.Checked
-                m_Taisyo = AuxClassificationForm.enmTaisyo.BillingDetailBanner
+                m_Taisyo = AuxClassificationForm.enmTaisyo.BillingDetailCategory
             Case radGotantou.Checked
                 m_Taisyo = AuxClassificationForm.enmTaisyo.Gotantou
             Case radTekiyou.Checked

@@ -55,8 +55,8 @@ Module MaintenanceStockReport
         Dim KensyuNoTo As String            '検収No（至）
         Dim ItemCodeFrom As String          '品名コード（自）
         Dim ItemCodeTo As String            '品名コード（至）
-        Dim ItemBannerCode1 As String       '品区分コード１
-        Dim ItemBannerCode2 As String       '品区分コード２
+        Dim ItemCategoryCode1 As String       '品区分コード１
+        Dim ItemCategoryCode2 As String       '品区分コード２
         Dim hyojiSeibi As enmHyojiSeibi     '表示整備項目
         Dim ItemKind1 As String             '品区分１
         Dim ItemKind2 As String             '品区分２
@@ -88,8 +88,8 @@ Module MaintenanceStockReport
             KensyuNoTo = ""             '検収Noｔｏ
             ItemCodeFrom = ""           '品名コードＦＲ
             ItemCodeTo = ""             '品名コードＴＯ
-            ItemBannerCode1 = ""        '品区分コード１
-            ItemBannerCode2 = ""        '品区分コード２
+            ItemCategoryCode1 = ""        '品区分コード１
+            ItemCategoryCode2 = ""        '品区分コード２
             hyojiSeibi = enmHyojiSeibi.Unfinished        '表示整備項目
             ItemKind1 = ""              '品区分１
             ItemKind2 = ""              '品区分２
@@ -633,11 +633,11 @@ Module MaintenanceStockReport
         If m_Joken.ItemCodeTo <> "" Then    '品名コード（至）の指定がある場合
             sbSql.AppendLine(" M52.HIN_CD <= '" & EscapeSqlText(m_Joken.ItemCodeTo) & "' AND")
         End If
-        If m_Joken.ItemBannerCode1 <> "" Then    '品区分コード１の指定がある場合
-            sbSql.AppendLine(" M52.HIN_BNR_CD1 = '" & EscapeSqlText(m_Joken.ItemBannerCode1) & "' AND")
+        If m_Joken.ItemCategoryCode1 <> "" Then    '品区分コード１の指定がある場合
+            sbSql.AppendLine(" M52.HIN_BNR_CD1 = '" & EscapeSqlText(m_Joken.ItemCategoryCode1) & "' AND")
         End If
-        If m_Joken.ItemBannerCode2 <> "" Then    '品区分コード２の指定がある場合
-            sbSql.AppendLine(" M52.HIN_BNR_CD2 = '" & EscapeSqlText(m_Joken.ItemBannerCode2) & "' AND")
+        If m_Joken.ItemCategoryCode2 <> "" Then    '品区分コード２の指定がある場合
+            sbSql.AppendLine(" M52.HIN_BNR_CD2 = '" & EscapeSqlText(m_Joken.ItemCategoryCode2) & "' AND")
         End If
         If m_Joken.ItemKind1 <> "" Then    '品区分１の指定がある場合
             sbSql.AppendLine(" M52.HIN_KBN1 = '" & EscapeSqlText(m_Joken.ItemKind1) & "' AND")
@@ -889,11 +889,11 @@ Module MaintenanceStockReport
             sbSql.AppendLine(" KB.HIN_CD <= '" & EscapeSqlText(m_Joken.ItemCodeTo) & "' AND")
         End If
         '品の指定が存在する場合
-        If m_Joken.ItemBannerCode1 <> "" Then    '品名区分コード１記録がある場合
-            sbSql.AppendLine(" HN.HIN_BNR_CD1 = '" & EscapeSqlText(m_Joken.ItemBannerCode1) & "' AND")
+        If m_Joken.ItemCategoryCode1 <> "" Then    '品名区分コード１記録がある場合
+            sbSql.AppendLine(" HN.HIN_BNR_CD1 = '" & EscapeSqlText(m_Joken.ItemCategoryCode1) & "' AND")
         End If
-        If m_Joken.ItemBannerCode2 <> "" Then    '品名区分コード２記録がある場合
-            sbSql.AppendLine(" HN.HIN_BNR_CD2 = '" & EscapeSqlText(m_Joken.ItemBannerCode2) & "' AND")
+        If m_Joken.ItemCategoryCode2 <> "" Then    '品名区分コード２記録がある場合
+            sbSql.AppendLine(" HN.HIN_BNR_CD2 = '" & EscapeSqlText(m_Joken.ItemCategoryCode2) & "' AND")
         End If
         If m_Joken.ItemKind1 <> "" Then    '品名区分記録１がある場合
             sbSql.AppendLine(" HN.HIN_KBN1 = '" & EscapeSqlText(m_Joken.ItemKind1) & "' AND")

@@ -740,8 +740,8 @@ SecondIF:
             m_Joken.KensyuNoTo = Trim(Me.txtKensyuNo_To.Text)
             m_Joken.ItemCodeFrom = Trim(Me.txtHinCdFr.Text)
             m_Joken.ItemCodeTo = Trim(Me.txtHinCdTo.Text)
-            m_Joken.ItemBannerCode1 = Trim(Me.txtHinBnrCd1.Text)
-            m_Joken.ItemBannerCode2 = Trim(Me.txtHinBnrCd2.Text)
+            m_Joken.ItemCategoryCode1 = Trim(Me.txtHinBnrCd1.Text)
+            m_Joken.ItemCategoryCode2 = Trim(Me.txtHinBnrCd2.Text)
 
             ' Uses the Tag, not SelectedIndex, so skipped empty titles do not shift the item
             ' chosen.
