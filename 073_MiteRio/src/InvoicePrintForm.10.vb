@@ -48,7 +48,7 @@ Partial Public Class InvoicePrintForm
     Private Structure typTotalByZeirit
         Public ZEIRIT As Decimal
         Public TaxClassCode As String
-        Public TaxClassRemark As String
+        Public TaxClassShortName As String
         Public Amount As Decimal
         Public ZEIOFF As Decimal
         Public LumpSumTax As Decimal
@@ -60,7 +60,7 @@ Partial Public Class InvoicePrintForm
         Public Sub Initialize()
             Me.ZEIRIT = 0
             Me.TaxClassCode = ""
-            Me.TaxClassRemark = ""
+            Me.TaxClassShortName = ""
             Me.Amount = 0
             Me.ZEIOFF = 0
             Me.LumpSumTax = 0

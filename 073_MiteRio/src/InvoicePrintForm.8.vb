@@ -413,9 +413,9 @@ Partial Public Class InvoicePrintForm
                         Dim sZeiTxt As String
                         ' A zero rate shows only the tax class remark, with no percentage.
                         If resultArray(i).ZEIRIT = 0 Then
-                            sZeiTxt = resultArray(i).TaxClassRemark
+                            sZeiTxt = resultArray(i).TaxClassShortName
                         Else
-                            sZeiTxt = resultArray(i).TaxClassRemark & " " & resultArray(i).ZEIRIT & "%"
+                            sZeiTxt = resultArray(i).TaxClassShortName & " " & resultArray(i).ZEIRIT & "%"
                         End If
                         .Cell("**明細_合計", 0, m_SeiqNow.cy).Value = "【　現 場 計(" & sZeiTxt & ")  】"
                         .Cell("**明細_単価", 0, m_SeiqNow.cy).Value = "税抜金額"

@@ -184,7 +184,7 @@ Partial Public Class InvoicePrintForm
                 typKazei.Initialize()
                 typKazei.ZEIRIT = PI_Zeirit
                 typKazei.TaxClassCode = PI_KazeiUriCd
-                typKazei.TaxClassRemark = PI_KazeiUriRm
+                typKazei.TaxClassShortName = PI_KazeiUriRm
                 typKazei.Amount = PI_Kin
                 typKazei.ZEIOFF = PI_Zeioff
                 typKazei.LumpSumTax = PI_IkkatuZei
@@ -244,9 +244,9 @@ Partial Public Class InvoicePrintForm
                         ' A zero rate prints the remark alone. Otherwise remark "X" at rate 10
                         ' prints "X 10%".
                         If ary(i).ZEIRIT <> 0 Then
-                            wkZeirit = ary(i).TaxClassRemark & Space(1) & ary(i).ZEIRIT & "%"
+                            wkZeirit = ary(i).TaxClassShortName & Space(1) & ary(i).ZEIRIT & "%"
                         Else
-                            wkZeirit = ary(i).TaxClassRemark
+                            wkZeirit = ary(i).TaxClassShortName
                         End If
                         .Cell("**現場内訳", 0, m_SeiqNow.cy).Value = "【　売上金額 (" + wkZeirit + ")　】"
 
@@ -635,7 +635,7 @@ Partial Public Class InvoicePrintForm
                 typKazei.Initialize()
                 typKazei.ZEIRIT = PI_Zeirit
                 typKazei.TaxClassCode = PI_KazeiUriCd
-                typKazei.TaxClassRemark = PI_KazeiUriRm
+                typKazei.TaxClassShortName = PI_KazeiUriRm
                 typKazei.Amount = PI_Kin
                 typKazei.ZEIOFF = PI_Zeioff
                 typKazei.LumpSumTax = PI_IkkatuZei
