@@ -30,14 +30,14 @@ Partial Public Class FRM_M32_001
         Me.txtItiranStr.AllowSpace = GrapeCity.Win.Editors.AllowSpace.Narrow + GrapeCity.Win.Editors.AllowSpace.Wide
 
         Select Case m_curCol
-            Case 2
+            Case enmCol.Cd
                 ' The code column gets an editor only while column 107 of the row is empty.
                 If spdMaster.ActiveSheet.Cells(m_curRow, 107).Text = "" Then
                     m_curEditor = txtItiranCd
                 Else
                     m_curEditor = Nothing
                 End If
-            Case 3
+            Case enmCol.Nm1
                 With txtNm1
                     txtItiranStr.MaxLength = .MaxLength
                     txtItiranStr.ImeMode = .ImeMode
@@ -48,7 +48,7 @@ Partial Public Class FRM_M32_001
                 ' CellUpdateFromEditor appends it to column 14.
                 txtItiranKm.Text = ""
                 ImeComp.SetReadingStringOutput(txtItiranStr, New GrapeCity.Win.Editors.ReadingStringOutput(txtItiranKm))
-            Case 4
+            Case enmCol.Nm2
                 With txtNm2
                     txtItiranStr.MaxLength = .MaxLength
                     txtItiranStr.ImeMode = .ImeMode
@@ -57,86 +57,86 @@ Partial Public Class FRM_M32_001
                 m_curEditor = txtItiranStr
                 txtItiranKm.Text = ""
                 ImeComp.SetReadingStringOutput(txtItiranStr, New GrapeCity.Win.Editors.ReadingStringOutput(txtItiranKm))
-            Case 5
+            Case enmCol.KeisyoNm
                 m_curEditor = cboItiranKeisyoNm
-            Case 6
+            Case enmCol.Rm
                 With txtRm
                     txtItiranStr.MaxLength = .MaxLength
                     txtItiranStr.ImeMode = .ImeMode
                     txtItiranStr.Format = .Format
                 End With
                 m_curEditor = txtItiranStr
-            Case 7
+            Case enmCol.PostNo
                 With txtPostNo
                     txtItiranStr.MaxLength = .MaxLength
                     txtItiranStr.ImeMode = .ImeMode
                     txtItiranStr.Format = .Format
                 End With
                 m_curEditor = txtItiranStr
-            Case 8
+            Case enmCol.Adr1
                 With txtAdr1
                     txtItiranStr.MaxLength = .MaxLength
                     txtItiranStr.ImeMode = .ImeMode
                     txtItiranStr.Format = .Format
                 End With
                 m_curEditor = txtItiranStr
-            Case 9
+            Case enmCol.Adr2
                 With txtAdr2
                     txtItiranStr.MaxLength = .MaxLength
                     txtItiranStr.ImeMode = .ImeMode
                     txtItiranStr.Format = .Format
                 End With
                 m_curEditor = txtItiranStr
-            Case 10
+            Case enmCol.Telno
                 With txtTelno
                     txtItiranStr.MaxLength = .MaxLength
                     txtItiranStr.ImeMode = .ImeMode
                     txtItiranStr.Format = .Format
                 End With
                 m_curEditor = txtItiranStr
-            Case 11
+            Case enmCol.Faxno
                 With txtFaxno
                     txtItiranStr.MaxLength = .MaxLength
                     txtItiranStr.ImeMode = .ImeMode
                     txtItiranStr.Format = .Format
                 End With
                 m_curEditor = txtItiranStr
-            Case 12
+            Case enmCol.Mail
                 With txtMail
                     txtItiranStr.MaxLength = .MaxLength
                     txtItiranStr.ImeMode = .ImeMode
                     txtItiranStr.Format = .Format
                 End With
                 m_curEditor = txtItiranStr
-            Case 13
+            Case enmCol.Url
                 With txtUrl
                     txtItiranStr.MaxLength = .MaxLength
                     txtItiranStr.ImeMode = .ImeMode
                     txtItiranStr.Format = .Format
                 End With
                 m_curEditor = txtItiranStr
-            Case 14
+            Case enmCol.Km
                 With txtKm
                     txtItiranStr.MaxLength = .MaxLength
                     txtItiranStr.ImeMode = .ImeMode
                     txtItiranStr.Format = .Format
                 End With
                 m_curEditor = txtItiranStr
-            Case 15
+            Case enmCol.Bikou
                 With txtBikou
                     txtItiranStr.MaxLength = .MaxLength
                     txtItiranStr.ImeMode = .ImeMode
                     txtItiranStr.Format = .Format
                 End With
                 m_curEditor = txtItiranStr
-            Case 16
+            Case enmCol.Bikou2
                 With txtBikou2
                     txtItiranStr.MaxLength = .MaxLength
                     txtItiranStr.ImeMode = .ImeMode
                     txtItiranStr.Format = .Format
                 End With
                 m_curEditor = txtItiranStr
-            Case 17
+            Case enmCol.Bikou3
                 With txtBikou3
                     txtItiranStr.MaxLength = .MaxLength
                     txtItiranStr.ImeMode = .ImeMode
@@ -144,59 +144,59 @@ Partial Public Class FRM_M32_001
                 End With
                 m_curEditor = txtItiranStr
             ' Columns 100 to 104 all share the limits of txtTokskKbn1.
-            Case 100 To 104
+            Case enmCol.TokskKbn1 To enmCol.TokskKbn5
                 With txtTokskKbn1
                     txtItiranStr.MaxLength = .MaxLength
                     txtItiranStr.ImeMode = .ImeMode
                     txtItiranStr.Format = .Format
                 End With
                 m_curEditor = txtItiranStr
-            Case 24
+            Case enmCol.JigyouRm
                 ' Combo columns reload their list for this row and column before the shared combo
                 ' is used.
                 SetItiranCboList(m_curRow, m_curCol)
                 m_curEditor = cboItiranCombo
-            Case 98
+            Case enmCol.TokskBnrCd
                 With txtItiranMstCd
                     .orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.TokskBnr
                     .m_SeqSansyoGamen = False
                 End With
                 m_curEditor = txtItiranMstCd
-            Case 21
+            Case enmCol.EigTntCd
                 With txtItiranMstCd
                     .orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Tanto
                     .m_SeqSansyoGamen = False
                 End With
                 m_curEditor = txtItiranMstCd
-            Case 27
+            Case enmCol.SeqskCd
                 With txtItiranMstCd
                     .orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Seqsk
                     .m_SeqSansyoGamen = False
                 End With
                 m_curEditor = txtItiranMstCd
-            Case 33
+            Case enmCol.NyukinGrpKbn
                 cboItiranNyukinGrpKbn.ImeMode = cboNyukinGrpKbn.ImeMode
                 cboItiranNyukinGrpKbn.MaxLength = cboNyukinGrpKbn.MaxLength
                 m_curEditor = cboItiranNyukinGrpKbn
-            Case 29
+            Case enmCol.SimeTypeNm
                 SetItiranCboList(m_curRow, m_curCol)
                 m_curEditor = cboItiranCombo
-            Case 34,
-                35,
-                36,
-                37
+            Case enmCol.KaisyuCd1,
+                enmCol.KaisyuCdTudo,
+                enmCol.ChuketKaisyuCd,
+                enmCol.HonketKaisyuCd
 
                 With txtItiranMstCd
                     .orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Kaisyu
                     .m_SeqSansyoGamen = False
                 End With
                 m_curEditor = txtItiranMstCd
-            Case 74,
-                 76
+            Case enmCol.Ysn_t_day,
+                 enmCol.Ysn_r_day
 
                 m_curEditor = txtItiranDate
 
-            Case 75
+            Case enmCol.Ysn_t_gak
 
                 With txtYsn_t_gak
                     txtItiranNum.SetInputFields(.orgInputIntKeta, .orgInputDecKeta, "")
@@ -205,7 +205,7 @@ Partial Public Class FRM_M32_001
                 End With
                 m_curEditor = txtItiranNum
 
-            Case 77
+            Case enmCol.Ysn_r_gak
 
                 With txtYsn_r_gak
                     txtItiranNum.SetInputFields(.orgInputIntKeta, .orgInputDecKeta, "")
@@ -214,34 +214,34 @@ Partial Public Class FRM_M32_001
                 End With
                 m_curEditor = txtItiranNum
 
-            Case 39,
-                 41,
-                 43,
-                 45,
-                 47,
-                 49,
-                 51,
-                 53,
-                 79,
-                 82,
-                 85,
-                 88,
-                 91,
-                 93,
-                 95,
-                 97
+            Case enmCol.SekPrnFlNm,
+                 enmCol.KngHsuFlNm,
+                 enmCol.TaxProcFlNm,
+                 enmCol.TaxGenbaBetuNm,
+                 enmCol.TaxHsuFlNm,
+                 enmCol.GenkakeFlNm,
+                 enmCol.TokskSyubetuNm,
+                 enmCol.TesuuryoFlNm,
+                 enmCol.HosyoSeqKbnNm,
+                 enmCol.TkaSyuruiNm,
+                 enmCol.TkaSyuruiRentNm,
+                 enmCol.TkaSyuruiKihonNm,
+                 enmCol.NhnPrnFlNm,
+                 enmCol.NhnSeqPrnFlNm,
+                 enmCol.HikitoriPrnFlNm,
+                 enmCol.KensyuPrnFlNm
                 SetItiranCboList(m_curRow, m_curCol)
                 m_curEditor = cboItiranCombo
-            Case 83,
-                 86,
-                 89
+            Case enmCol.TkaKakeRate,
+                 enmCol.TkaKakeRateRent,
+                 enmCol.TkaKakeRateKihon
                 With txtTkaKakeRate
                     txtItiranNum.SetInputFields(.orgInputIntKeta, .orgInputDecKeta, "")
                     txtItiranNum.orgMaxValue = .orgMaxValue
                     txtItiranNum.orgMinValue = .orgMinValue
                 End With
                 m_curEditor = txtItiranNum
-            Case 18
+            Case enmCol.Gotantou
                 With txtGotantou
                     txtItiranStr.MaxLength = .MaxLength
                     txtItiranStr.ImeMode = .ImeMode
@@ -249,7 +249,7 @@ Partial Public Class FRM_M32_001
                 End With
                 m_curEditor = txtItiranStr
 
-            Case 54
+            Case enmCol.TegataSite
                 With txtTegataSite
                     txtItiranNum.SetInputFields(.orgInputIntKeta, .orgInputDecKeta, "")
                     txtItiranNum.orgMaxValue = .orgMaxValue
@@ -257,20 +257,20 @@ Partial Public Class FRM_M32_001
                 End With
                 m_curEditor = txtItiranNum
 
-            Case 55
+            Case enmCol.KozaCd
                 With txtItiranMstCd
                     .orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Koza
                     .m_SeqSansyoGamen = False
                 End With
                 m_curEditor = txtItiranMstCd
-            Case 57
+            Case enmCol.SousaiSirskCd
                 With txtItiranMstCd
                     .orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Sirsk
                     ' Column 57 is the only master code column with m_SeqSansyoGamen set to True.
                     .m_SeqSansyoGamen = True
                 End With
                 m_curEditor = txtItiranMstCd
-            Case 62
+            Case enmCol.IraininNm
                 With txtIraininNm
                     txtItiranStr.AllowSpace = .AllowSpace
                     txtItiranStr.MaxLength = .MaxLength
@@ -279,10 +279,10 @@ Partial Public Class FRM_M32_001
 
                 End With
                 m_curEditor = txtItiranStr
-            Case 65
+            Case enmCol.JidoHikiKozaFlNm
                 SetItiranCboList(m_curRow, m_curCol)
                 m_curEditor = cboItiranCombo
-            Case 66
+            Case enmCol.JidoBankCd
                 With txtJidoBankCd
                     txtItiranStr.AllowSpace = .AllowSpace
                     txtItiranStr.MaxLength = .MaxLength
@@ -290,7 +290,7 @@ Partial Public Class FRM_M32_001
                     txtItiranStr.Format = .Format
                 End With
                 m_curEditor = txtItiranStr
-            Case 67
+            Case enmCol.JidoBankNm
                 With txtJidoBankNm
                     txtItiranStr.AllowSpace = .AllowSpace
                     txtItiranStr.MaxLength = .MaxLength
@@ -299,7 +299,7 @@ Partial Public Class FRM_M32_001
                 End With
                 m_curEditor = txtItiranStr
 
-            Case 68
+            Case enmCol.JidoSitenCd
                 With txtJidoSitenCd
                     txtItiranStr.MaxLength = .MaxLength
                     txtItiranStr.ImeMode = .ImeMode
@@ -307,7 +307,7 @@ Partial Public Class FRM_M32_001
                 End With
                 m_curEditor = txtItiranStr
 
-            Case 69
+            Case enmCol.JidoSitenNm
                 With txtJidoSitenNm
                     txtItiranStr.AllowSpace = .AllowSpace
                     txtItiranStr.MaxLength = .MaxLength
@@ -316,11 +316,11 @@ Partial Public Class FRM_M32_001
                 End With
                 m_curEditor = txtItiranStr
 
-            Case 71
+            Case enmCol.JidoKozaSyuNm
                 SetItiranCboList(m_curRow, m_curCol)
                 m_curEditor = cboItiranCombo
 
-            Case 72
+            Case enmCol.JidoKozaNo
                 With txtJidoKozaNo
                     txtItiranStr.AllowSpace = .AllowSpace
                     txtItiranStr.MaxLength = .MaxLength
@@ -329,7 +329,7 @@ Partial Public Class FRM_M32_001
                 End With
                 m_curEditor = txtItiranStr
 
-            Case 73
+            Case enmCol.JidoMeigi
                 With txtJidoMeigi
                     txtItiranStr.AllowSpace = .AllowSpace
                     txtItiranStr.MaxLength = .MaxLength
@@ -337,27 +337,27 @@ Partial Public Class FRM_M32_001
                     txtItiranStr.Format = .Format
                 End With
                 m_curEditor = txtItiranStr
-            Case 59
+            Case enmCol.YayoiHjo
                 m_curEditor = txtItiranYayoiHjo
-            Case 60
+            Case enmCol.BugyoTorisk
                 m_curEditor = txtItiranBugyoTorisk
-            Case 61
+            Case enmCol.DaijinHjo
                 m_curEditor = txtItiranDaijinHjo
 
-            Case 20
+            Case enmCol.SiyoKbnNm
                 SetItiranCboList(m_curRow, m_curCol)
                 m_curEditor = cboItiranCombo
-            Case 26
+            Case enmCol.OyaFlNm
                 SetItiranCboList(m_curRow, m_curCol)
                 m_curEditor = cboItiranCombo
-            Case 80
+            Case enmCol.HosyoNissu
                 With txtHosyoNissu
                     txtItiranNum.SetInputFields(.orgInputIntKeta, .orgInputDecKeta, "")
                     txtItiranNum.orgMaxValue = .orgMaxValue
                     txtItiranNum.orgMinValue = .orgMinValue
                 End With
                 m_curEditor = txtItiranNum
-            Case 63
+            Case enmCol.JidoHikiYouhi
             Case Else
                 m_curEditor = Nothing
         End Select
@@ -434,9 +434,9 @@ Partial Public Class FRM_M32_001
                         Select Case m_curCol
                             ' Column 29 is never written from the combo. It is rebuilt by
                             ' CreateSimeTypeString after a column 27 change.
-                            Case 29
-                            Case 5,
-                                33
+                            Case enmCol.SimeTypeNm
+                            Case enmCol.KeisyoNm,
+                                enmCol.NyukinGrpKbn
                                 ' Columns 5 and 33 store only the entered text, so they are
                                 ' compared by text.
                                 If .Cells(m_curRow, m_curCol).Text <> Trim(cb.Text) Then
@@ -490,14 +490,14 @@ Partial Public Class FRM_M32_001
                                 ' column 55 and m_Rm for the rest. Columns 27 and 34 to 37 get no
                                 ' name.
                                 Select Case m_curCol
-                                    Case 27,
-                                     34,
-                                     35,
-                                     36,
-                                     37
+                                    Case enmCol.SeqskCd,
+                                     enmCol.KaisyuCd1,
+                                     enmCol.KaisyuCdTudo,
+                                     enmCol.ChuketKaisyuCd,
+                                     enmCol.HonketKaisyuCd
 
                                         '文字を表示しない
-                                    Case 55
+                                    Case enmCol.KozaCd
                                         .Cells(m_curRow, m_curCol + 1).Value = txtItiranMstCd.m_Nm1
                                     Case Else
                                         .Cells(m_curRow, m_curCol + 1).Value = txtItiranMstCd.m_Rm
@@ -525,13 +525,13 @@ Partial Public Class FRM_M32_001
                     .RowHeader.Rows(m_curRow).BackColor = gcolorChangeRow
 
                     Select Case m_curCol
-                        Case 2
+                        Case enmCol.Cd
                             ' While column 25 is 1, column 27 follows the code in column 2.
                             If CInt(.Cells(m_curRow, 25).Value) = 1 Then
                                 .Cells(m_curRow, 27).Text = m_curEditor.Text
                             End If
 
-                        Case 3
+                        Case enmCol.Nm1
                             ' The short name is filled from the name only when it is still empty,
                             ' so a short name already entered is kept.
                             If Trim(m_curEditor.Text) <> "" And
@@ -550,7 +550,7 @@ Partial Public Class FRM_M32_001
                                 txtYayoiHjo.Text = Trim(m_curEditor.Text)
                                 .Cells(m_curRow, 59).Text = txtYayoiHjo.Text
                             End If
-                        Case 26
+                        Case enmCol.OyaFlNm
                             ' Locks for the row are recomputed before dependent cells change. On
                             ' failure, msg holds the reason, which Finally shows, and the row add
                             ' and mode change below are skipped.
@@ -569,7 +569,7 @@ Partial Public Class FRM_M32_001
                             End If
 
 
-                        Case 27
+                        Case enmCol.SeqskCd
                             If .Cells(m_curRow, 27).Text <> "" Then
                                 ' Dependent fields are read for the column 27 code, then column 29
                                 ' is rebuilt from the row. A failure leaves column 29 as it was.
@@ -580,7 +580,7 @@ Partial Public Class FRM_M32_001
                                 End If
                             End If
 
-                        Case 65
+                        Case enmCol.JidoHikiKozaFlNm
                             If SetSpdCellLock_ByLine(m_curRow, m_curRow, msg) < 0 Then
                                 Exit Sub
                             Else
@@ -596,7 +596,7 @@ Partial Public Class FRM_M32_001
                                     spdMaster.ActiveSheet.Cells.Item(m_curRow, 73).Text = ""
                                 End If
                             End If
-                        Case 43
+                        Case enmCol.TaxProcFlNm
                             If SetSpdCellLock_ByLine(m_curRow, m_curRow, msg) < 0 Then
                                 Exit Sub
                             End If

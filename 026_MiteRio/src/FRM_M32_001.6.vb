@@ -244,163 +244,163 @@ Partial Public Class FRM_M32_001
         Select Case PI_Col
             ' Cases are keyed by the same column indexes SpdAddRow writes, so moving a column
             ' means updating both; no index appears in two cases, so case order does not matter.
-            Case 1 '削除
+            Case enmCol.DelBtn '削除
                 lblSetumei.Text = "【削除】この行を削除する場合はチェックをつけてください"
-            Case 2 'コード
+            Case enmCol.Cd 'コード
                 lblSetumei.Text = "【ｺｰﾄﾞ】新規登録時のみ半角英数字記号" & txtCd.MaxLength & "文字まで指定できます。登録後の変更はできません"
-            Case 3 '得意先名１
+            Case enmCol.Nm1 '得意先名１
                 ' The full-width limit shown is MaxLength / 2, e.g. MaxLength 40 gives 20
                 ' full-width and 40 half-width characters; the same rule repeats in the name,
                 ' address, kana and remark cases.
                 lblSetumei.Text = "【名称１】必須入力です。全角" & txtNm1.MaxLength / 2 & "文字、半角" & txtNm1.MaxLength & "文字まで指定できます"
-            Case 4 '得意先名２
+            Case enmCol.Nm2 '得意先名２
                 lblSetumei.Text = "【名称２】全角" & txtNm2.MaxLength / 2 & "文字、半角" & txtNm2.MaxLength & "文字まで指定できます"
-            Case 5 '敬称
+            Case enmCol.KeisyoNm '敬称
                 lblSetumei.Text = "【敬称】全角" & txtKeisyoNm.MaxLength / 2 & "文字、半角" & txtKeisyoNm.MaxLength & "文字まで指定できます"
-            Case 6 '略名
+            Case enmCol.Rm '略名
                 lblSetumei.Text = "【略名】必須入力です。全角" & txtRm.MaxLength / 2 & "文字、半角" & txtRm.MaxLength & "文字まで指定できます"
-            Case 8 '住所1  
+            Case enmCol.Adr1 '住所1  
                 lblSetumei.Text = "【住所１】全角" & txtAdr1.MaxLength / 2 & "文字、半角" & txtAdr1.MaxLength & "文字まで指定できます"
-            Case 9 '住所2
+            Case enmCol.Adr2 '住所2
                 lblSetumei.Text = "【住所２】全角" & txtAdr2.MaxLength / 2 & "文字、半角" & txtAdr2.MaxLength & "文字まで指定できます"
-            Case 7 '郵便番号  
+            Case enmCol.PostNo '郵便番号  
                 lblSetumei.Text = "【郵便番号】" & txtPostNo.MaxLength & "文字まで指定できます"
-            Case 10 '電話番号
+            Case enmCol.Telno '電話番号
                 lblSetumei.Text = "【電話番号】" & txtTelno.MaxLength & "文字まで指定できます"
-            Case 11 'ファックス
+            Case enmCol.Faxno 'ファックス
                 lblSetumei.Text = "【FAX】" & txtFaxno.MaxLength & "文字まで指定できます"
-            Case 12 'メール
+            Case enmCol.Mail 'メール
                 lblSetumei.Text = "【メール】" & txtMail.MaxLength & "文字まで指定できます"
-            Case 13 'URL
+            Case enmCol.Url 'URL
                 lblSetumei.Text = "【URL】" & txtUrl.MaxLength & "文字まで指定できます"
-            Case 14 'カナ
+            Case enmCol.Km 'カナ
                 lblSetumei.Text = "【カナ】全角" & txtKm.MaxLength / 2 & "文字、半角" & txtKm.MaxLength & "文字まで指定できます"
-            Case 15 '備考
+            Case enmCol.Bikou '備考
                 lblSetumei.Text = "【備考】全角" & txtBikou.MaxLength / 2 & "文字、半角" & txtBikou.MaxLength & "文字まで指定できます"
-            Case 16 '備考2
+            Case enmCol.Bikou2 '備考2
                 lblSetumei.Text = "【備考】全角" & txtBikou2.MaxLength / 2 & "文字、半角" & txtBikou2.MaxLength & "文字まで指定できます"
-            Case 17 '備考3
+            Case enmCol.Bikou3 '備考3
                 lblSetumei.Text = "【備考】全角" & txtBikou3.MaxLength / 2 & "文字、半角" & txtBikou3.MaxLength & "文字まで指定できます"
-            Case 18 '先方担当者
+            Case enmCol.Gotantou '先方担当者
                 lblSetumei.Text = "【先方担当者】全角" & txtGotantou.MaxLength / 2 & "文字、半角" & txtGotantou.MaxLength & "文字まで指定できます。受注・売上入力時、先方担当者に初期表示されます。現場を指定した場合は現場の先方担当者が優先されます"
 
-            Case 21, 22 '営業担当者ｺｰﾄﾞ
+            Case enmCol.EigTntCd, enmCol.EigTntRm '営業担当者ｺｰﾄﾞ
                 lblSetumei.Text = "【営業担当】必須入力です。得意先の主担当者です。帳票によってはこの担当者ごとに出力・集計されます"
-            Case 24 '事業所
+            Case enmCol.JigyouRm '事業所
                 lblSetumei.Text = "【事業所】事業所を指定すると検索の絞込みに利用できます。帳票によっては事業所ごとに出力・集計されます"
-            Case 26 '請求先として使用
+            Case enmCol.OyaFlNm '請求先として使用
                 lblSetumei.Text = "【請求先として使用】この得意先を請求先としても使用しない場合は、使用する請求先コードを右に指定して下さい"
-            Case 27 '請求先
+            Case enmCol.SeqskCd '請求先
                 lblSetumei.Text = "【請求先】必須入力です。請求書の宛先や残高（売掛/請求）の集計単位になります。別得意先を請求先にする場合は登録済みの得意先コードを指定してください。"
-            Case 33 '入金ｸﾞﾙｰﾌﾟ
+            Case enmCol.NyukinGrpKbn '入金ｸﾞﾙｰﾌﾟ
                 lblSetumei.Text = "【入金ｸﾞﾙｰﾌﾟ】本社がまとめて入金するなど、本社・支店に同じ値を設定してグループ化すると、合計請求書の発行や入金振替処理ができます。"
-            Case 29 '締切形式
+            Case enmCol.SimeTypeNm '締切形式
                 lblSetumei.Text = "【締切形式】締切形式を選択してください。変更、確認する場合はリストの「変更、確認」を選択してください。"
-            Case 30 '締日
+            Case enmCol.SimeYmd1 '締日
                 lblSetumei.Text = "【締日】リストから選択してください。末日は99です。締切形式が月締の場合、締日は必須入力です。"
-            Case 34 To 37 '各回収方法
+            Case enmCol.KaisyuCd1 To enmCol.HonketKaisyuCd '各回収方法
                 lblSetumei.Text = "【回収方法】各締め方法に対応する回収方法を選択してください。"
-            Case 39 '請求書種類
+            Case enmCol.SekPrnFlNm '請求書種類
                 lblSetumei.Text = "【請求書種類】リストから選択してください。"
-            Case 41 '金額端数区分
+            Case enmCol.KngHsuFlNm '金額端数区分
                 lblSetumei.Text = "【金額端数区分】金額の端数処理方法をリストから選択してください"
-            Case 43 '税処理区分
+            Case enmCol.TaxProcFlNm '税処理区分
                 lblSetumei.Text = "【税処理区分】リストから選択してください。請求時外税を選択した場合は現掛区分に現金は設定できません"
-            Case 44 '現場別請求時外税区分
+            Case enmCol.TaxGenbaBetu '現場別請求時外税区分
                 lblSetumei.Text = "【現場別請求時外税】現場ごとに請求時外税を算出する場合に設定してください（請求時外税の場合のみ有効）"
-            Case 47 '消費税端数区分
+            Case enmCol.TaxHsuFlNm '消費税端数区分
                 lblSetumei.Text = "【税端数区分】消費税の端数処理方法をリストから選択してください"
-            Case 49 '現掛区分
+            Case enmCol.GenkakeFlNm '現掛区分
                 lblSetumei.Text = "【現掛区分】リストから選択してください。税処理区分が請求時外税の場合は現金を登録できません"
-            Case 51 '得意先種別
+            Case enmCol.TokskSyubetuNm '得意先種別
                 lblSetumei.Text = "【得意先種別】リストから選択してください。"
-            Case 53 '手数料負担区分
+            Case enmCol.TesuuryoFlNm '手数料負担区分
                 lblSetumei.Text = "【手数料負担区分】リストから選択してください。"
-            Case 54 '手形ｻｲﾄ
+            Case enmCol.TegataSite '手形ｻｲﾄ
                 ' The range text is read from the editor's orgMinValue and orgMaxValue, so it
                 ' follows whatever limits that control holds.
                 lblSetumei.Text = "【手形ｻｲﾄ】" & txtTegataSite.orgMinValue & "日～" & txtTegataSite.orgMaxValue & "日が指定できます"
-            Case 55, 56 '取引口座
+            Case enmCol.KozaCd, enmCol.KozaNm '取引口座
                 lblSetumei.Text = "【取引口座】指定した口座が入金入力で初期表示されます"
-            Case 57, 58 '相殺仕入先
+            Case enmCol.SousaiSirskCd, enmCol.SousaiSirskRm '相殺仕入先
                 lblSetumei.Text = "【相殺仕入先】入金入力で相殺指定時に初期表示される仕入先です。"
-            Case 62 '振込依頼人名
+            Case enmCol.IraininNm '振込依頼人名
                 lblSetumei.Text = "【振込依頼人名】FB入金ｲﾝﾎﾟｰﾄで請求先引当に利用します。半角" & txtIraininNm.MaxLength & "文字まで指定できます"
-            Case 63 'FB振替依頼
+            Case enmCol.JidoHikiYouhi 'FB振替依頼
                 lblSetumei.Text = "【FB振替依頼】FB振替依頼作成を作成する得意先の場合はチェックをつけます"
-            Case 65, 64 '引落口座指定
+            Case enmCol.JidoHikiKozaFlNm, enmCol.JidoHikiKozaFl '引落口座指定
                 lblSetumei.Text = "【引落口座指定】振替依頼（引落）をする口座の指定方法を選択します"
-            Case 66 '引落銀行ｺｰﾄﾞ
+            Case enmCol.JidoBankCd '引落銀行ｺｰﾄﾞ
                 lblSetumei.Text = "【引落銀行ｺｰﾄﾞ】振替依頼（引落）をする口座の銀行ｺｰﾄﾞを指定します。半角数字 " & txtJidoBankCd.MaxLength & "文字を指定します"
-            Case 67 '引落銀行名
+            Case enmCol.JidoBankNm '引落銀行名
                 lblSetumei.Text = "【引落銀行名】振替依頼（引落）をする口座の銀行名を指定します。半角英数字ｶﾅ " & txtJidoBankNm.MaxLength & "文字まで指定できます"
-            Case 68 '引落支店ｺｰﾄﾞ
+            Case enmCol.JidoSitenCd '引落支店ｺｰﾄﾞ
                 lblSetumei.Text = "【引落支店ｺｰﾄﾞ】振替依頼（引落）をする口座の支店ｺｰﾄﾞを指定します。半角数字 " & txtJidoSitenCd.MaxLength & "文字を指定します"
-            Case 69 '引落支店名
+            Case enmCol.JidoSitenNm '引落支店名
                 lblSetumei.Text = "【引落支店名】振替依頼（引落）をする口座の支店名を指定します。半角英数字ｶﾅ " & txtJidoSitenNm.MaxLength & "文字まで指定できます"
-            Case 70, 71 '引落口座種別
+            Case enmCol.JidoKozaSyu, enmCol.JidoKozaSyuNm '引落口座種別
                 lblSetumei.Text = "【引落口座種別】振替依頼（引落）をする口座の種別を指定します"
-            Case 72 '引落口座番号
+            Case enmCol.JidoKozaNo '引落口座番号
                 lblSetumei.Text = "【引落口座番号】振替依頼（引落）をする口座の口座番号を指定します。半角数字 " & txtJidoKozaNo.MaxLength & "文字まで指定できます"
-            Case 73 '引落口座名義
+            Case enmCol.JidoMeigi '引落口座名義
                 lblSetumei.Text = "【引落口座名義】振替依頼（引落）をする口座の名義を指定します。半角英数字ｶﾅ " & txtJidoMeigi.MaxLength & "文字まで指定できます"
-            Case 59 '弥生補助
+            Case enmCol.YayoiHjo '弥生補助
                 lblSetumei.Text = "【弥生補助】弥生会計に転記する際の補助科目です。"
-            Case 60 '奉行取引先
+            Case enmCol.BugyoTorisk '奉行取引先
                 lblSetumei.Text = "【奉行取引先】勘定奉行に転記する際の取引先コードです。"
-            Case 61 '大蔵大臣補助
+            Case enmCol.DaijinHjo '大蔵大臣補助
                 lblSetumei.Text = "【大蔵大臣補助】大蔵大臣行に転記する際の補助科目です。"
-            Case 74 '与信常備終了日
+            Case enmCol.Ysn_t_day '与信常備終了日
                 lblSetumei.Text = "【与信常備終了日】通常の与信管理終了日を入力してください。終了日、限度額を登録している場合、与信管理表で売掛金の与信管理ができます"
-            Case 75 '与信常備限度額
+            Case enmCol.Ysn_t_gak '与信常備限度額
                 ' N0 formats with group separators and no decimals under the current culture, e.g.
                 ' 1000000 shows as 1,000,000.
                 lblSetumei.Text = "【与信常備限度額】入力画面に表示されます。" & String.Format("{0:N0}", txtYsn_t_gak.orgMinValue) & "～" & String.Format("{0:N0}", txtYsn_t_gak.orgMaxValue) & "が指定できます"
-            Case 76 '与信臨時終了日
+            Case enmCol.Ysn_r_day '与信臨時終了日
                 lblSetumei.Text = "【与信臨時終了日】臨時の与信管理終了日を入力してください"
-            Case 77 '与信臨時限度額
+            Case enmCol.Ysn_r_gak '与信臨時限度額
                 lblSetumei.Text = "【与信臨時限度額】入力画面に表示されます。" & String.Format("{0:N0}", txtYsn_r_gak.orgMinValue) & "～" & String.Format("{0:N0}", txtYsn_r_gak.orgMaxValue) & "が指定できます"
-            Case 79 '保証請求区分
+            Case enmCol.HosyoSeqKbnNm '保証請求区分
                 lblSetumei.Text = "【保証請求区分】保証料を請求するタイミングを、リストから選択してください。"
-            Case 80 '保証日数
+            Case enmCol.HosyoNissu '保証日数
                 lblSetumei.Text = "【保証日数】" & txtHosyoNissu.orgMinValue & "日～" & txtHosyoNissu.orgMaxValue & "日が指定できます"
-            Case 82 '販売単価種類
+            Case enmCol.TkaSyuruiNm '販売単価種類
                 lblSetumei.Text = "【販売単価種類】売上(種別=販売)時に商品に登録されているどの単価を採用するか、リストから選択してください"
-            Case 83 '販売単価掛率
+            Case enmCol.TkaKakeRate '販売単価掛率
                 lblSetumei.Text = "【販売単価掛率】採用単価への掛率を設定します。(種別=販売)" & txtTkaKakeRate.orgMinValue & "～" & txtTkaKakeRate.orgMaxValue & "が指定できます"
-            Case 85 'レンタル単価種類
+            Case enmCol.TkaSyuruiRentNm 'レンタル単価種類
                 lblSetumei.Text = "【ﾚﾝﾀﾙ単価種類】売上(種別=ﾚﾝﾀﾙ)時に商品に登録されているどの単価を採用するか、リストから選択してください"
-            Case 86 'レンタル単価掛率
+            Case enmCol.TkaKakeRateRent 'レンタル単価掛率
                 lblSetumei.Text = "【ﾚﾝﾀﾙ単価掛率】採用単価への掛率を設定します。(種別=ﾚﾝﾀﾙ)" & txtTkaKakeRateRent.orgMinValue & "～" & txtTkaKakeRateRent.orgMaxValue & "が指定できます"
-            Case 88 '基本料単価種類
+            Case enmCol.TkaSyuruiKihonNm '基本料単価種類
                 lblSetumei.Text = "【基本料単価種類】売上時に商品に登録されているどの単価を採用するか、リストから選択してください"
-            Case 89 '基本料単価掛率
+            Case enmCol.TkaKakeRateKihon '基本料単価掛率
                 lblSetumei.Text = "【基本料単価掛率】採用単価への掛率を設定します。" & txtTkaKakeRateKihon.orgMinValue & "～" & txtTkaKakeRateKihon.orgMaxValue & "が指定できます"
-            Case 91 '納品書種類
+            Case enmCol.NhnPrnFlNm '納品書種類
                 lblSetumei.Text = "【納品書種類】リストから選択してください。"
-            Case 93 '納品請求書種類
+            Case enmCol.NhnSeqPrnFlNm '納品請求書種類
                 lblSetumei.Text = "【納品請求書種類】リストから選択してください。"
-            Case 95 '引取書種類
+            Case enmCol.HikitoriPrnFlNm '引取書種類
                 lblSetumei.Text = "【引取書種類】リストから選択してください。"
-            Case 97 '検収報告書種類
+            Case enmCol.KensyuPrnFlNm '検収報告書種類
                 lblSetumei.Text = "【検収報告書種類】リストから選択してください。"
-            Case 98, 99 '得意先分類
+            Case enmCol.TokskBnrCd, enmCol.TokskBnrNm '得意先分類
                 lblSetumei.Text = "【得意先分類】帳票によっては得意先分類ごとに出力・集計されます"
-            Case 100 To 104 '得意先区分
+            Case enmCol.TokskKbn1 To enmCol.TokskKbn5 '得意先区分
                 lblSetumei.Text = "【得意先区分】半角1文字を指定できます。検索に利用します"
-            Case 19, 20 '使用区分
+            Case enmCol.SiyoKbn, enmCol.SiyoKbnNm '使用区分
                 lblSetumei.Text = "【使用区分】「売上停止」は受注・売上入力時に検索表示されません。「使用しない」にすると全ての伝票入力時や検索時に表示されません。"
-            Case 105 '最終請求締切日
+            Case enmCol.SeiqSimYmd '最終請求締切日
                 lblSetumei.Text = "【最終請求締切日】最終請求締切日と請求書発行状況です"
-            Case 106 '最終請求確定日
+            Case enmCol.SeiqKakuteiYmd '最終請求確定日
                 lblSetumei.Text = "【最終請求確定日】最終請求確定日です"
-            Case 107 '登録日時
+            Case enmCol.TrkYmd '登録日時
                 lblSetumei.Text = "【登録日時】登録日時です"
-            Case 108 '更新日時
+            Case enmCol.MntYmd '更新日時
                 lblSetumei.Text = "【更新日時】最終更新日時です"
-            Case 109 '入力担当者
+            Case enmCol.Inpman '入力担当者
                 lblSetumei.Text = "【入力担当者】このデータを登録した担当者のコードです"
-            Case 110 '更新回数
+            Case enmCol.Cnter '更新回数
                 lblSetumei.Text = "【更新回数】更新された回数です"
             ' Clears the label so help from a previously selected column does not remain for
             ' columns without a case.

@@ -230,56 +230,56 @@ Partial Public Class FRM_M32_001
 
             '事業所
             Select Case m_curCol
-                Case 24
+                Case enmCol.JigyouRm
                     ' The list is copied from the detail-form cboJigyou as it stands now, so both
                     ' show the same offices with the same tags.
                     For I = 0 To cboJigyou.Items.Count - 1
                         cboItiranCombo.AddList(cboJigyou.Items(I).Text, cboJigyou.Items(I).Tag)
                     Next
-                Case 26
+                Case enmCol.OyaFlNm
                     lValList = m_listSeqSiyoKbn
-                Case 29
+                Case enmCol.SimeTypeNm
                     ' The first choice, valued "0", is the cell's current text, so the user can
                     ' keep it. The second choice, valued "1", is the change-and-confirm action.
                     cboItiranCombo.AddList(Me.spdMaster.ActiveSheet.ActiveCell.Text, "0")
                     cboItiranCombo.AddList("変更、確認", "1")
-                Case 39
+                Case enmCol.SekPrnFlNm
                     lValList = m_listSekPrnFl
-                Case 41
+                Case enmCol.KngHsuFlNm
                     lValList = m_listKngHsuFl
-                Case 43
+                Case enmCol.TaxProcFlNm
                     lValList = m_listTaxProcFl
-                Case 45
+                Case enmCol.TaxGenbaBetuNm
                     lValList = m_listTaxGenbaBetu
-                Case 47
+                Case enmCol.TaxHsuFlNm
                     lValList = m_listTaxHsuFl
-                Case 49
+                Case enmCol.GenkakeFlNm
                     lValList = m_listGenkakeFl
-                Case 51
+                Case enmCol.TokskSyubetuNm
                     lValList = m_listTokskSyubetu
-                Case 82
+                Case enmCol.TkaSyuruiNm
                     lValList = m_listTkaSyurui
-                Case 85
+                Case enmCol.TkaSyuruiRentNm
                     lValList = m_listTkaSyuruiRent
-                Case 88
+                Case enmCol.TkaSyuruiKihonNm
                     lValList = m_listTkaSyuruiKihon
-                Case 53
+                Case enmCol.TesuuryoFlNm
                     lValList = m_listTesuuryoFl
-                Case 79
+                Case enmCol.HosyoSeqKbnNm
                     lValList = m_listHosyoSeqFl
-                Case 91
+                Case enmCol.NhnPrnFlNm
                     lValList = m_listNhnPrnFl
-                Case 93
+                Case enmCol.NhnSeqPrnFlNm
                     lValList = m_listNhnSeqPrnFl
-                Case 95
+                Case enmCol.HikitoriPrnFlNm
                     lValList = m_listHikitoriPrnFl
-                Case 97
+                Case enmCol.KensyuPrnFlNm
                     lValList = m_listKensyuPrnFl
-                Case 65
+                Case enmCol.JidoHikiKozaFlNm
                     lValList = m_listJidoHikiKozaFl
-                Case 71
+                Case enmCol.JidoKozaSyuNm
                     lValList = m_listJidoKozaSyu
-                Case 20
+                Case enmCol.SiyoKbnNm
                     lValList = m_listSiyoKbn
             End Select
 

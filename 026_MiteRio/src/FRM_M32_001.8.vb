@@ -224,13 +224,13 @@ Partial Public Class FRM_M32_001
     Private Sub txtItiranMstCd_SansyoSelected(ByRef sender As Object, Cd As String) Handles txtItiranMstCd.SansyoSelected
         With spdMaster.ActiveSheet
             Select Case m_curCol
-                Case 21
+                Case enmCol.EigTntCd
                     .Cells(m_curRow, 22).Text = txtItiranMstCd.m_Rm
-                Case 98
+                Case enmCol.TokskBnrCd
                     .Cells(m_curRow, 99).Text = txtItiranMstCd.m_Rm
-                Case 55
+                Case enmCol.KozaCd
                     .Cells(m_curRow, 56).Text = txtItiranMstCd.m_Nm1
-                Case 57
+                Case enmCol.SousaiSirskCd
                     .Cells(m_curRow, 58).Text = txtItiranMstCd.m_Rm
             End Select
         End With

@@ -33,7 +33,7 @@ Partial Public Class FRM_M42_001
         With spdMaster
             'コントロール選択セルへの割当（値およびフォントの種類）
             Select Case m_curCol
-                Case 2
+                Case enmCol.Cd
                     ' The code column gets an editor only while column 87 of the row is blank. Any
                     ' text there leaves the cell without an editor.
                     If spdMaster.ActiveSheet.Cells(m_curRow, 87).Text = "" Then
@@ -41,7 +41,7 @@ Partial Public Class FRM_M42_001
                     Else
                         m_curEditor = Nothing
                     End If
-                Case 3
+                Case enmCol.Nm1
                     ' One shared text editor serves many columns. It borrows MaxLength, ImeMode
                     ' and Format from the matching single-record control so that each column keeps
                     ' that control's limits.
@@ -56,7 +56,7 @@ Partial Public Class FRM_M42_001
                     ' txtItiranKm is cleared first so that only the reading typed in this edit is
                     ' collected. CellUpdateFromEditor prepends column 17 to it for column 3.
                     ImeComp.SetReadingStringOutput(txtItiranStr, New ReadingStringOutput(txtItiranKm, ReadingStringOutputMode.Append))
-                Case 4
+                Case enmCol.Nm2
                     With txtNm2
                         txtItiranStr.MaxLength = .MaxLength
                         txtItiranStr.ImeMode = .ImeMode
@@ -66,93 +66,93 @@ Partial Public Class FRM_M42_001
 
                     txtItiranKm.Text = ""
                     ImeComp.SetReadingStringOutput(txtItiranStr, New ReadingStringOutput(txtItiranKm, ReadingStringOutputMode.Append))
-                Case 5
+                Case enmCol.KeisyoNm
                     m_curEditor = cboItiranKeisyoNm
-                Case 6
+                Case enmCol.Rm
                     With txtRm
                         txtItiranStr.MaxLength = .MaxLength
                         txtItiranStr.ImeMode = .ImeMode
                         txtItiranStr.Format = .Format
                     End With
                     m_curEditor = txtItiranStr
-                Case 17
+                Case enmCol.Km
                     With txtKm
                         txtItiranStr.MaxLength = .MaxLength
                         txtItiranStr.ImeMode = .ImeMode
                         txtItiranStr.Format = .Format
                     End With
                     m_curEditor = txtItiranStr
-                Case 7
+                Case enmCol.PostNo
                     With txtPostNo
                         txtItiranStr.MaxLength = .MaxLength
                         txtItiranStr.ImeMode = .ImeMode
                         txtItiranStr.Format = .Format
                     End With
                     m_curEditor = txtItiranStr
-                Case 8
+                Case enmCol.Adr1
                     With txtAdr1
                         txtItiranStr.MaxLength = .MaxLength
                         txtItiranStr.ImeMode = .ImeMode
                         txtItiranStr.Format = .Format
                     End With
                     m_curEditor = txtItiranStr
-                Case 9
+                Case enmCol.Adr2
                     With txtAdr2
                         txtItiranStr.MaxLength = .MaxLength
                         txtItiranStr.ImeMode = .ImeMode
                         txtItiranStr.Format = .Format
                     End With
                     m_curEditor = txtItiranStr
-                Case 10
+                Case enmCol.Telno
                     With txtTelno
                         txtItiranStr.MaxLength = .MaxLength
                         txtItiranStr.ImeMode = .ImeMode
                         txtItiranStr.Format = .Format
                     End With
                     m_curEditor = txtItiranStr
-                Case 11
+                Case enmCol.Faxno
                     With txtFaxno
                         txtItiranStr.MaxLength = .MaxLength
                         txtItiranStr.ImeMode = .ImeMode
                         txtItiranStr.Format = .Format
                     End With
                     m_curEditor = txtItiranStr
-                Case 18
+                Case enmCol.Gotantou
                     With txtGotantou
                         txtItiranStr.MaxLength = .MaxLength
                         txtItiranStr.ImeMode = .ImeMode
                         txtItiranStr.Format = .Format
                     End With
                     m_curEditor = txtItiranStr
-                Case 12
+                Case enmCol.Mail
                     With txtMail
                         txtItiranStr.MaxLength = .MaxLength
                         txtItiranStr.ImeMode = .ImeMode
                         txtItiranStr.Format = .Format
                     End With
                     m_curEditor = txtItiranStr
-                Case 13
+                Case enmCol.Url
                     With txtUrl
                         txtItiranStr.MaxLength = .MaxLength
                         txtItiranStr.ImeMode = .ImeMode
                         txtItiranStr.Format = .Format
                     End With
                     m_curEditor = txtItiranStr
-                Case 14
+                Case enmCol.Bikou
                     With txtBikou                   '機能追加No.02のため追加
                         txtItiranStr.MaxLength = .MaxLength
                         txtItiranStr.ImeMode = .ImeMode
                         txtItiranStr.Format = .Format
                     End With
                     m_curEditor = txtItiranStr
-                Case 15
+                Case enmCol.Bikou2
                     With txtBikou2
                         txtItiranStr.MaxLength = .MaxLength
                         txtItiranStr.ImeMode = .ImeMode
                         txtItiranStr.Format = .Format
                     End With
                     m_curEditor = txtItiranStr
-                Case 16
+                Case enmCol.Bikou3
                     With txtBikou3
                         txtItiranStr.MaxLength = .MaxLength
                         txtItiranStr.ImeMode = .ImeMode
@@ -160,12 +160,12 @@ Partial Public Class FRM_M42_001
                     End With
                     m_curEditor = txtItiranStr
 
-                Case 22 '国外国内区分
+                Case enmCol.JigyouRm '国外国内区分
                     ' The list is rebuilt for this row and column before the shared combo is
                     ' shown, because the same combo serves every combo column.
                     SetItiranCboList(m_curRow, m_curCol)
                     m_curEditor = cboItiranCombo
-                Case 19 '消費税課税方法
+                Case enmCol.EigTntCd '消費税課税方法
                     With txtItiranMstCd
                         ' The shared code box is pointed at the master for this column before use.
                         ' CellUpdateFromEditor relies on it for CdCheck and for the name it writes
@@ -174,50 +174,50 @@ Partial Public Class FRM_M42_001
                         .m_SeqSansyoGamen = False    'SPREAD入力時コード選択で呼ばれる照会が一度きりか、そうでないか
                     End With
                     m_curEditor = txtItiranMstCd
-                Case 25 '所属仕入先コード
+                Case enmCol.SihskCd '所属仕入先コード
                     With txtItiranMstCd
                         .orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Sihsk
                         .m_SeqSansyoGamen = False    'SPREAD入力時コード選択で呼ばれる照会が一度きりか、そうでないか
                     End With
                     m_curEditor = txtItiranMstCd
-                Case 27 '締め方区分
+                Case enmCol.SimeTypeNm '締め方区分
                     SetItiranCboList(m_curRow, m_curCol)
                     m_curEditor = cboItiranCombo
-                Case 34 '手形区分
+                Case enmCol.GenkakeFlNm '手形区分
                     SetItiranCboList(m_curRow, m_curCol)
                     m_curEditor = cboItiranCombo
-                Case 36 '手数料区分
+                Case enmCol.TesuuryoFlNm '手数料区分
                     SetItiranCboList(m_curRow, m_curCol)
                     m_curEditor = cboItiranCombo
-                Case 39 '消費税計算区分
+                Case enmCol.SirskSyubetuNm '消費税計算区分
                     SetItiranCboList(m_curRow, m_curCol)
                     m_curEditor = cboItiranCombo
-                Case 41 '端数処理区分
+                Case enmCol.KngHsuFlNm '端数処理区分
                     SetItiranCboList(m_curRow, m_curCol)
                     m_curEditor = cboItiranCombo
-                Case 43 '仮払金区分
+                Case enmCol.TaxProcFlNm '仮払金区分
                     SetItiranCboList(m_curRow, m_curCol)
                     m_curEditor = cboItiranCombo
-                Case 45 '本勘区分
+                Case enmCol.TaxHsuFlNm '本勘区分
                     SetItiranCboList(m_curRow, m_curCol)
                     m_curEditor = cboItiranCombo
-                Case 54 '建値区分
+                Case enmCol.TkaSyuruiNm '建値区分
                     SetItiranCboList(m_curRow, m_curCol)
                     m_curEditor = cboItiranCombo
-                Case 57 '仕入区分１
+                Case enmCol.ChuPrnFlNm '仕入区分１
                     SetItiranCboList(m_curRow, m_curCol)
                     m_curEditor = cboItiranCombo
-                Case 77 '振込手数料負担
+                Case enmCol.FbKozaSyuNm '振込手数料負担
                     SetItiranCboList(m_curRow, m_curCol)
                     m_curEditor = cboItiranCombo
-                Case 82 '仕入区分2
+                Case enmCol.FbTesuryoFlNm '仕入区分2
                     SetItiranCboList(m_curRow, m_curCol)
                     m_curEditor = cboItiranCombo
-                Case 85 '税込区分
+                Case enmCol.FbFuriHouFlNm '税込区分
                     SetItiranCboList(m_curRow, m_curCol)
                     m_curEditor = cboItiranCombo
 
-                Case 55 '軽減税率
+                Case enmCol.TkaKakeRate '軽減税率
                     With txtTkaKakeRate
                         ' The shared numeric editor takes the integer and decimal digits and the
                         ' range from the matching control. This must be done before it is shown,
@@ -227,38 +227,38 @@ Partial Public Class FRM_M42_001
                         txtItiranNum.orgMinValue = .orgMinValue
                     End With
                     m_curEditor = txtItiranNum
-                Case 37 '手手形サイト
+                Case enmCol.TegataSite '手手形サイト
                     With txtTegataSite
                         txtItiranNum.SetInputFields(.orgInputIntKeta, .orgInputDecKeta)
                         txtItiranNum.orgMaxValue = .orgMaxValue
                         txtItiranNum.orgMinValue = .orgMinValue
                     End With
                     m_curEditor = txtItiranNum
-                Case 46  '既定口座
+                Case enmCol.KozaCd  '既定口座
                     With txtItiranMstCd
                         .orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Koza
                         .m_SeqSansyoGamen = False    'SPREAD入力時コード選択で呼ばれる照会が一度きりか、そうでないか
                     End With
                     m_curEditor = txtItiranMstCd
-                Case 51  '所属得意先
+                Case enmCol.SousaiTokskCd  '所属得意先
                     With txtItiranMstCd
                         .orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Toksk
                         .m_SeqSansyoGamen = True    'SPREAD入力時コード選択で呼ばれる照会が一度きりか、そうでないか　所属得意先のみTrue(繰り返し照会)
                     End With
                     m_curEditor = txtItiranMstCd
-                Case 48    '弥生補助(コード)
+                Case enmCol.YayoiHjo    '弥生補助(コード)
                     m_curEditor = txtItiranYayoiHjo
-                Case 49    '部課取先CD(登録番号)
+                Case enmCol.BugyoTorisk    '部課取先CD(登録番号)
                     m_curEditor = txtItiranBugyoTorisk
-                Case 50    '代位弁済補助(コード)
+                Case enmCol.DaijinHjo    '代位弁済補助(コード)
                     m_curEditor = txtItiranDaijinHjo
-                Case 58    '仕入先分類分類マスタコード
+                Case enmCol.SirskBnrCd    '仕入先分類分類マスタコード
                     With txtItiranMstCd
                         .orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.SirskBnr
                         .m_SeqSansyoGamen = False    'SPREAD入力時コード選択で呼ばれる照会が一度きりか、そうでないか
                     End With
                     m_curEditor = txtItiranMstCd
-                Case 60 To 64  '仕入先分類分類値コード / 仕入先分類分類値名称 / 仕入先分類分類値短縮名 / 仕入先分類分類値カナ / 仕入先分類分類値経理呼称
+                Case enmCol.SirskKbn1 To enmCol.SirskKbn5  '仕入先分類分類値コード / 仕入先分類分類値名称 / 仕入先分類分類値短縮名 / 仕入先分類分類値カナ / 仕入先分類分類値経理呼称
                     With txtSirskKbn1   '機能追加No.02のため追加
                         txtItiranStr.MaxLength = .MaxLength
                         txtItiranStr.ImeMode = .ImeMode
@@ -266,10 +266,10 @@ Partial Public Class FRM_M42_001
                     End With
                     m_curEditor = txtItiranStr
 
-                Case 24, 66, 68, 80 '締区分, 取引区分, 取引区分（手数料）, オンラインID有
+                Case enmCol.OyaFlNm, enmCol.SiyoKbnNm, enmCol.FbFlNm, enmCol.FbTakoFlNm '締区分, 取引区分, 取引区分（手数料）, オンラインID有
                     SetItiranCboList(m_curRow, m_curCol)
                     m_curEditor = cboItiranCombo
-                Case 69    '口座フリガナ文字
+                Case enmCol.FbBankCd    '口座フリガナ文字
                     With txtFbBankCd
                         txtItiranStr.MaxLength = .MaxLength
                         txtItiranStr.ImeMode = .ImeMode
@@ -277,7 +277,7 @@ Partial Public Class FRM_M42_001
                     End With
                     m_curEditor = txtItiranStr
 
-                Case 70    '仕入先FB振込銀行名
+                Case enmCol.FbBankNm    '仕入先FB振込銀行名
                     With txtFbBankNm
                         txtItiranStr.MaxLength = .MaxLength
                         txtItiranStr.ImeMode = .ImeMode
@@ -285,7 +285,7 @@ Partial Public Class FRM_M42_001
                     End With
                     m_curEditor = txtItiranStr
 
-                Case 71    '仕入先FB振込銀行名カナ
+                Case enmCol.FbBankKn    '仕入先FB振込銀行名カナ
                     With txtFbBankkn
                         txtItiranStr.MaxLength = .MaxLength
                         txtItiranStr.ImeMode = .ImeMode
@@ -293,7 +293,7 @@ Partial Public Class FRM_M42_001
                     End With
                     m_curEditor = txtItiranStr
 
-                Case 72    '仕入先FB支店コード
+                Case enmCol.FbSitenCd    '仕入先FB支店コード
                     With txtFbSitenCd
                         txtItiranStr.MaxLength = .MaxLength
                         txtItiranStr.ImeMode = .ImeMode
@@ -301,7 +301,7 @@ Partial Public Class FRM_M42_001
                     End With
                     m_curEditor = txtItiranStr
 
-                Case 73    '仕入先FB支店名
+                Case enmCol.FbSitenNm    '仕入先FB支店名
                     With txtFbSitenNm
                         txtItiranStr.MaxLength = .MaxLength
                         txtItiranStr.ImeMode = .ImeMode
@@ -309,7 +309,7 @@ Partial Public Class FRM_M42_001
                     End With
                     m_curEditor = txtItiranStr
 
-                Case 74    '仕入先FB支店名カナ
+                Case enmCol.FbSitenKn    '仕入先FB支店名カナ
                     With txtFbSitenKn
                         txtItiranStr.MaxLength = .MaxLength
                         txtItiranStr.ImeMode = .ImeMode
@@ -317,7 +317,7 @@ Partial Public Class FRM_M42_001
                     End With
                     m_curEditor = txtItiranStr
 
-                Case 75    '仕入先FB口座番号
+                Case enmCol.FbKozaNo    '仕入先FB口座番号
                     With txtFbKozaNo
                         txtItiranStr.MaxLength = .MaxLength
                         txtItiranStr.ImeMode = .ImeMode
@@ -325,7 +325,7 @@ Partial Public Class FRM_M42_001
                     End With
                     m_curEditor = txtItiranStr
 
-                Case 78    '口座フリガナ文字
+                Case enmCol.FbKozaKn    '口座フリガナ文字
                     With txtFbKozaKn
                         txtItiranStr.MaxLength = .MaxLength
                         txtItiranStr.ImeMode = .ImeMode
@@ -333,7 +333,7 @@ Partial Public Class FRM_M42_001
                     End With
                     m_curEditor = txtItiranStr
 
-                Case 83    '振込手数料（消費税込）
+                Case enmCol.FbTesuryo    '振込手数料（消費税込）
 
                     With txtFbTesuryo
                         txtItiranNum.SetInputFields(.orgInputIntKeta, .orgInputDecKeta)
@@ -494,13 +494,13 @@ Partial Public Class FRM_M42_001
 
                     '列毎の処理
                     Select Case m_curCol
-                        Case 2  'マスタと、一覧のコードが同じ場合,名称のみの設定が使われているマスタでは一覧も変更
+                        Case enmCol.Cd  'マスタと、一覧のコードが同じ場合,名称のみの設定が使われているマスタでは一覧も変更
                             ' When column 23 is 1, the parent supplier code in column 25 follows
                             ' every edit of the row's own code.
                             If CInt(.Cells(m_curRow, 23).Value) = 1 Then
                                 .Cells(m_curRow, 25).Text = m_curEditor.Text
                             End If
-                        Case 3  '仕入先名称１←入力があってかつ 仕入先名称２に入力がない場合,仕入先名称２にコピーする　&　略称に追加
+                        Case enmCol.Nm1  '仕入先名称１←入力があってかつ 仕入先名称２に入力がない場合,仕入先名称２にコピーする　&　略称に追加
                             ' The short name is filled only when the new name is non-blank and the
                             ' short name is still empty, so a short name typed earlier is never
                             ' overwritten.
@@ -519,7 +519,7 @@ Partial Public Class FRM_M42_001
                                 txtYayoiHjo.Text = Trim(m_curEditor.Text)
                                 .Cells(m_curRow, 48).Text = txtYayoiHjo.Text
                             End If
-                        Case 24  '締区分　更新区分="1"時、仕入区分 = 1（都度）部品振分金種 ’56
+                        Case enmCol.OyaFlNm  '締区分　更新区分="1"時、仕入区分 = 1（都度）部品振分金種 ’56
                             ' A negative result leaves the method here with wrkMsg set, and the
                             ' Finally shows it. The row is already flagged as changed, but the
                             ' new-row check, the current-name update and the mode change below are
@@ -548,7 +548,7 @@ Partial Public Class FRM_M42_001
                             Else
                                 spdMaster.ActiveSheet.Cells(m_curRow, 25).Text = spdMaster.ActiveSheet.Cells(m_curRow, 2).Text '所属仕入先コード
                             End If
-                        Case 25  '所属仕入先コード 更新区分("1")="1"時、締区分('54')='4'  締め方区分’55’
+                        Case enmCol.SihskCd  '所属仕入先コード 更新区分("1")="1"時、締区分('54')='4'  締め方区分’55’
                             ' An emptied parent code triggers no lookup, and column 27 keeps its
                             ' old text.
                             If .Cells(m_curRow, 25).Text <> "" Then
@@ -557,7 +557,7 @@ Partial Public Class FRM_M42_001
                                 End If
                                 .Cells(m_curRow, 27).Text = CreateSimeTypeString(m_curRow)
                             End If
-                        Case 36  '手数料区分
+                        Case enmCol.TesuuryoFlNm  '手数料区分
                             If (SetSpdCellLock_ByLine_Tesu(m_curRow, m_curRow, wrkMsg) < 0) Then
                                 Exit Sub
                             End If
@@ -574,7 +574,7 @@ Partial Public Class FRM_M42_001
                                 spdMaster.ActiveSheet.Cells(m_curRow, 78).Text = ""  'FB口座フリガナ文字（半角）
                                 spdMaster.ActiveSheet.Cells(m_curRow, 83).Value = 0  'FB手数料（消費税込）
                             End If
-                        Case 82
+                        Case enmCol.FbTesuryoFlNm
                             If (SetSpdCellLock_ByLine_FBTesu(m_curRow, m_curRow, wrkMsg) < 0) Then
                                 Exit Sub
                             End If

@@ -190,132 +190,132 @@ Partial Public Class FRM_M42_001
         ' form controls share one help text per field. Paired columns such as a code and its name
         ' map to the same text.
         Select Case PI_Col
-            Case 1  '削除
+            Case enmCol.DelBtn  '削除
                 lblSetumei.Text = "【削除】この行を削除する場合はチェックをつけてください"
-            Case 2   'コード
+            Case enmCol.Cd   'コード
                 lblSetumei.Text = "【ｺｰﾄﾞ】新規登録時のみ半角英数字記号" & txtCd.MaxLength & "文字まで指定できます。登録後の変更はできません"
-            Case 3  '名称1
+            Case enmCol.Nm1  '名称1
                 ' The full-width limit is half of MaxLength, for example MaxLength 40 shows 全角20
                 ' and 半角40.
                 lblSetumei.Text = "【名称１】必須入力です。全角" & txtNm1.MaxLength / 2 & "文字、半角" & txtNm1.MaxLength & "文字まで指定できます"
-            Case 4  '名称2
+            Case enmCol.Nm2  '名称2
                 lblSetumei.Text = "【名称２】全角" & txtNm2.MaxLength / 2 & "文字、半角" & txtNm2.MaxLength & "文字まで指定できます"
-            Case 5   '敬称
+            Case enmCol.KeisyoNm   '敬称
                 lblSetumei.Text = "【敬称】全角" & txtKeisyoNm.MaxLength / 2 & "文字、半角" & txtKeisyoNm.MaxLength & "文字まで指定できます"
-            Case 6       '略称
+            Case enmCol.Rm       '略称
                 lblSetumei.Text = "【略名】必須入力です。全角" & txtRm.MaxLength / 2 & "文字、半角" & txtRm.MaxLength & "文字まで指定できます"
-            Case 8     '住所1
+            Case enmCol.Adr1     '住所1
                 lblSetumei.Text = "【住所１】全角" & txtAdr1.MaxLength / 2 & "文字、半角" & txtAdr1.MaxLength & "文字まで指定できます"
-            Case 9     '住所2
+            Case enmCol.Adr2     '住所2
                 lblSetumei.Text = "【住所２】全角" & txtAdr2.MaxLength / 2 & "文字、半角" & txtAdr2.MaxLength & "文字まで指定できます"
-            Case 7   '郵便番号
+            Case enmCol.PostNo   '郵便番号
                 lblSetumei.Text = "【郵便番号】" & txtPostNo.MaxLength & "文字まで指定できます"
-            Case 10    'TEL
+            Case enmCol.Telno    'TEL
                 lblSetumei.Text = "【電話番号】" & txtTelno.MaxLength & "文字まで指定できます"
-            Case 11    'FAX
+            Case enmCol.Faxno    'FAX
                 lblSetumei.Text = "【FAX】" & txtFaxno.MaxLength & "文字まで指定できます"
-            Case 12     'メール
+            Case enmCol.Mail     'メール
                 lblSetumei.Text = "【メール】" & txtMail.MaxLength & "文字まで指定できます"
-            Case 13      'URL
+            Case enmCol.Url      'URL
                 lblSetumei.Text = "【URL】" & txtUrl.MaxLength & "文字まで指定できます"
-            Case 14    '備考
+            Case enmCol.Bikou    '備考
                 lblSetumei.Text = "【備考】全角" & txtBikou.MaxLength / 2 & "文字、半角" & txtBikou.MaxLength & "文字まで指定できます"
-            Case 15    '備考2
+            Case enmCol.Bikou2    '備考2
                 lblSetumei.Text = "【備考】全角" & txtBikou2.MaxLength / 2 & "文字、半角" & txtBikou2.MaxLength & "文字まで指定できます"
-            Case 16    '備考3
+            Case enmCol.Bikou3    '備考3
                 lblSetumei.Text = "【備考】全角" & txtBikou3.MaxLength / 2 & "文字、半角" & txtBikou3.MaxLength & "文字まで指定できます"
-            Case 18 '先方担当者
+            Case enmCol.Gotantou '先方担当者
                 lblSetumei.Text = "【先方担当者】" & txtGotantou.MaxLength & "文字まで指定できます"
-            Case 22   '事業所
+            Case enmCol.JigyouRm   '事業所
                 lblSetumei.Text = "【事業所】事業所を指定すると検索の絞込みに利用できます。帳票によっては事業所ごとに出力・集計されます"
-            Case 19, 20 '営業担当
+            Case enmCol.EigTntCd, enmCol.EigTntRm '営業担当
                 lblSetumei.Text = "【営業担当】必須入力です。仕入先の主担当者です。帳票によってはこの担当者ごとに出力・集計されます。必須項目です。"
-            Case 25 '支払先
+            Case enmCol.SihskCd '支払先
                 lblSetumei.Text = "【支払先】必須入力です。残高（買掛/前払/支払）の集計先になります。別仕入先を支払先にする場合は登録済みの仕入先コードを指定してください。"
-            Case 27    '締込形式
+            Case enmCol.SimeTypeNm    '締込形式
                 lblSetumei.Text = "【締切形式】締切形式を選択してください。変更、確認する場合はリストの「変更、確認」を選択してください。支払先依存の項目です。支払先として使用する仕入先のみ設定できます。"
-            Case 34    '現掛区分
+            Case enmCol.GenkakeFlNm    '現掛区分
                 lblSetumei.Text = "【現掛区分】リストから選択してください。税処理区分が支払時外税の場合は現金を登録できません"
-            Case 36    '支払手数料負担区分
+            Case enmCol.TesuuryoFlNm    '支払手数料負担区分
                 lblSetumei.Text = "【手数料負担区分】リストから選択してください。"
-            Case 37     '手形サイト
+            Case enmCol.TegataSite     '手形サイト
                 ' The day range comes from the control's orgMinValue and orgMaxValue, so the text
                 ' follows any change to those limits.
                 lblSetumei.Text = "【手形ｻｲﾄ】" & txtTegataSite.orgMinValue & "日～" & txtTegataSite.orgMaxValue & "日が指定できます"
-            Case 39 '仕入先種別
+            Case enmCol.SirskSyubetuNm '仕入先種別
                 lblSetumei.Text = "【仕入先種別】リストから選択してください。支払先依存の項目です。支払先として使用する仕入先のみ設定できます。"
-            Case 41    '金額端数区分
+            Case enmCol.KngHsuFlNm    '金額端数区分
                 lblSetumei.Text = "【金額端数区分】金額の端数処理方法をリストから選択してください"
-            Case 43    '税処理区分
+            Case enmCol.TaxProcFlNm    '税処理区分
                 lblSetumei.Text = "【税処理区分】リストから選択してください。支払時外税を選択した場合は現掛区分に現金は設定できません"
-            Case 45    '消費税端数区分
+            Case enmCol.TaxHsuFlNm    '消費税端数区分
                 lblSetumei.Text = "【税端数区分】消費税の端数処理方法をリストから選択してください"
-            Case 46, 47   'とりあつかい口座
+            Case enmCol.KozaCd, enmCol.KozaNm   'とりあつかい口座
                 lblSetumei.Text = "【取引口座】指定した口座が支払入力で初期表示されます"
-            Case 48    '弥生補助
+            Case enmCol.YayoiHjo    '弥生補助
                 lblSetumei.Text = "【弥生補助】弥生会計に転記する際の補助科目です。支払先依存の項目です。支払先として使用する仕入先のみ設定できます。"
-            Case 49   '奉行取引先
+            Case enmCol.BugyoTorisk   '奉行取引先
                 lblSetumei.Text = "【奉行取引先】勘定奉行に転記する際の取引先コードです。支払先依存の項目です。支払先として使用する仕入先のみ設定できます。"
-            Case 50 '大臣補助
+            Case enmCol.DaijinHjo '大臣補助
                 lblSetumei.Text = "【大臣補助】大蔵大臣に転記する際の補助科目です。支払先依存の項目です。支払先として使用する仕入先のみ設定できます。"
-            Case 51, 52 '相殺得意先
+            Case enmCol.SousaiTokskCd, enmCol.SousaiTokskRm '相殺得意先
                 lblSetumei.Text = "【相殺得意先】支払入力で相殺指定時に初期表示される得意先です。支払先として使用する仕入先のみ設定できます。"
-            Case 54   '単価種類
+            Case enmCol.TkaSyuruiNm   '単価種類
                 lblSetumei.Text = "【単価種類】仕入時に商品に登録されているどの単価を採用するか、リストから選択してください"
-            Case 55 '掛率
+            Case enmCol.TkaKakeRate '掛率
                 ' The range shown comes from txtTkaKakeRate's own limits, as with the bill term.
                 lblSetumei.Text = "【単価掛率】採用単価への掛率を設定します。" & txtTkaKakeRate.orgMinValue & "～" & txtTkaKakeRate.orgMaxValue & "が指定できます"
-            Case 57 '注文書種類
+            Case enmCol.ChuPrnFlNm '注文書種類
                 lblSetumei.Text = "【注文書種類】リストから選択してください。"
-            Case 58, 59     '仕入先分類
+            Case enmCol.SirskBnrCd, enmCol.SirskBnrNm     '仕入先分類
                 lblSetumei.Text = "【仕入先分類】帳票によっては仕入先分類ごとに出力・集計されます。"
-            Case 60, 61, 62, 63, 64  '仕入先区分
+            Case enmCol.SirskKbn1, enmCol.SirskKbn2, enmCol.SirskKbn3, enmCol.SirskKbn4, enmCol.SirskKbn5  '仕入先区分
                 lblSetumei.Text = "【仕入先区分】半角1文字を指定できます。検索に利用できます"
-            Case 65, 66  '使用区分
+            Case enmCol.SiyoKbn, enmCol.SiyoKbnNm  '使用区分
                 lblSetumei.Text = "【使用区分】「仕入停止」「使用しない」にすると伝票入力時や検索時に表示されません。"
-            Case 67, 68    'FB作成区分
+            Case enmCol.FbFl, enmCol.FbFlNm    'FB作成区分
                 lblSetumei.Text = "【FB作成区分】FB作成する場合はチェックをつけます。"
-            Case 69        'FB取引銀行コード
+            Case enmCol.FbBankCd        'FB取引銀行コード
                 lblSetumei.Text = "【FB取引銀行番号】FB取引銀行番号を入力します。数字" & txtFbBankCd.MaxLength & "桁を指定します。"
-            Case 70        'FB取引銀行名
+            Case enmCol.FbBankNm        'FB取引銀行名
                 lblSetumei.Text = "【FB取引銀行名】FB取引銀行名を入力します。全角" & txtFbBankNm.MaxLength / 2 & "文字、半角" & txtFbBankNm.MaxLength & "文字まで指定できます。"
-            Case 71        'FB取引銀行カナ
+            Case enmCol.FbBankKn        'FB取引銀行カナ
                 ' The kana fields round the half down, for example MaxLength 15 shows 全角7 and
                 ' 半角15.
                 lblSetumei.Text = "【FB取引銀行カナ】FB取引銀行カナ名を入力します。全角" & CDec(Com07.COM07_RoundDecimal(CDec(txtFbBankkn.MaxLength / 2), 0, Com07.Com07_RoundKbn.Down, False)) & "文字、半角" & txtFbBankkn.MaxLength & "文字まで指定できます。"
-            Case 72       'FB取引支店コード
+            Case enmCol.FbSitenCd       'FB取引支店コード
                 lblSetumei.Text = "【FB取引支店番号】FB取引支店番号を入力します。数字" & txtFbSitenCd.MaxLength & "桁を指定します。"
-            Case 73      'FB取引支店名
+            Case enmCol.FbSitenNm      'FB取引支店名
                 lblSetumei.Text = "【FB取引支店名】FB取引支店名を入力します。全角" & txtFbSitenNm.MaxLength / 2 & "文字、半角" & txtFbSitenNm.MaxLength & "文字まで指定できます。"
-            Case 74       'FB取引支店カナ
+            Case enmCol.FbSitenKn       'FB取引支店カナ
                 lblSetumei.Text = "【FB取引支店カナ】FB取引支店カナ名を入力します。全角" & CDec(Com07.COM07_RoundDecimal(CDec(txtFbSitenKn.MaxLength / 2), 0, Com07.Com07_RoundKbn.Down, False)) & "文字、半角" & txtFbSitenKn.MaxLength & "文字まで指定できます。"
-            Case 75        'FB取引口座番号
+            Case enmCol.FbKozaNo        'FB取引口座番号
                 lblSetumei.Text = "【FB取引口座番号】FB取引口座番号を入力します。数字" & txtFbKozaNo.MaxLength & "桁を指定します。"
-            Case 76, 77      'FB取引口座種別
+            Case enmCol.FbKozaSyu, enmCol.FbKozaSyuNm      'FB取引口座種別
                 lblSetumei.Text = "【FB取引口座種別】FB取引口座種別をリストから選択してください。"
-            Case 78       'FB口座名義カナ
+            Case enmCol.FbKozaKn       'FB口座名義カナ
                 lblSetumei.Text = "【FB口座名義カナ】FB口座名義カナ名を入力します。全角" & txtFbKozaKn.MaxLength / 2 & "文字、半角" & txtFbKozaKn.MaxLength & "文字まで指定できます。"
-            Case 79, 80      'FB他行区分
+            Case enmCol.FbTakoFl, enmCol.FbTakoFlNm      'FB他行区分
                 lblSetumei.Text = "【自社口座との関係】仕入先のFB口座と自社口座との関係をリストから選択してください。支払手数料の算出に利用されます。"
-            Case 81, 82     'FB手数料計算区分
+            Case enmCol.FbTesuryoFl, enmCol.FbTesuryoFlNm     'FB手数料計算区分
                 lblSetumei.Text = "【FB手数料計算区分】手数料負担が「先方」の場合のみ指定できます。リストから選択してください。"
-            Case 83       'FB手数料
+            Case enmCol.FbTesuryo       'FB手数料
                 lblSetumei.Text = "【FB手数料】FB手数料計算区分が「固定」の場合のみ指定できます。"
-            Case 84, 85      'FB振込方法
+            Case enmCol.FbFuriHouFl, enmCol.FbFuriHouFlNm      'FB振込方法
                 lblSetumei.Text = "【FB振込方法】FB振込方法ををリストから選択してください。"
-            Case 86    '最終支払締切日
+            Case enmCol.ShaSimYmd    '最終支払締切日
                 lblSetumei.Text = "【最終支払締切日】最終支払締切日です"
-            Case 87    '登録日時
+            Case enmCol.TrkYmd    '登録日時
                 lblSetumei.Text = "【登録日時】登録日時です"
-            Case 88    '更新日時
+            Case enmCol.MntYmd    '更新日時
                 lblSetumei.Text = "【更新日時】最終更新日時です"
-            Case 89    '入力担当者
+            Case enmCol.Inpman    '入力担当者
                 lblSetumei.Text = "【入力担当者】このデータを登録した担当者のコードです"
-            Case 90  '更新回数
+            Case enmCol.Cnter  '更新回数
                 lblSetumei.Text = "【更新回数】更新された回数です"
             ' An empty Case does not fall through in Visual Basic, so column 17 leaves lblSetumei
             ' showing whatever it showed before rather than clearing it.
-            Case 17  '正式名称
+            Case enmCol.Km  '正式名称
             Case Else
                 lblSetumei.Text = ""
         End Select

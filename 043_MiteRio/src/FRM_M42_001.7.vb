@@ -73,60 +73,60 @@ Partial Public Class FRM_M42_001
             ' not listed below leaves the combo empty.
             cboItiranCombo.Items.Clear()
             Select Case m_curCol
-                Case 22     '事業所
+                Case enmCol.JigyouRm     '事業所
                     For w_Ix As Integer = 0 To cboJigyou.Items.Count - 1
                         cboItiranCombo.AddList(cboJigyou.Items(w_Ix).Text, cboJigyou.Items(w_Ix).Tag)
                     Next
 
-                Case 34     '現価計上区分
+                Case enmCol.GenkakeFlNm     '現価計上区分
                     wk_data = MDL_M42_Main.m_listGenkakeFl
 
-                Case 36     '手数料計上区分
+                Case enmCol.TesuuryoFlNm     '手数料計上区分
                     wk_data = MDL_M42_Main.m_listTesuuryoFl
 
-                Case 57     '注文書への印刷区分
+                Case enmCol.ChuPrnFlNm     '注文書への印刷区分
                     wk_data = MDL_M42_Main.m_listChuPrnFl
 
-                Case 39     '仕入先種別
+                Case enmCol.SirskSyubetuNm     '仕入先種別
                     wk_data = MDL_M42_Main.m_listSirskSyubetu
 
-                Case 27     '顧客コード
+                Case enmCol.SimeTypeNm     '顧客コード
                     ' This column's list has two entries: the cell's current text with value "0",
                     ' and "変更、確認" with value "1".
                     cboItiranCombo.AddList(spdMaster.ActiveSheet.ActiveCell.Text, "0")
                     cboItiranCombo.AddList("変更、確認", "1")
 
-                Case 41     '金額端数処理区分
+                Case enmCol.KngHsuFlNm     '金額端数処理区分
                     wk_data = MDL_M42_Main.m_listKngHsuFL
 
-                Case 43     '仕入先計上区分
+                Case enmCol.TaxProcFlNm     '仕入先計上区分
                     wk_data = MDL_M42_Main.m_listTaxProcFl
 
-                Case 45     '消費税課税区分
+                Case enmCol.TaxHsuFlNm     '消費税課税区分
                     wk_data = MDL_M42_Main.m_listTaxHsuFl
 
-                Case 54     '手数料課税区分
+                Case enmCol.TkaSyuruiNm     '手数料課税区分
                     wk_data = MDL_M42_Main.m_listTkaSyurui
 
-                Case 66     '使用区分
+                Case enmCol.SiyoKbnNm     '使用区分
                     wk_data = MDL_M42_Main.m_listSiyoKbn
 
-                Case 24     '仕入先使用区分
+                Case enmCol.OyaFlNm     '仕入先使用区分
                     wk_data = MDL_M42_Main.m_listSihSiyoKbn
 
-                Case 68     'FB
+                Case enmCol.FbFlNm     'FB
                     wk_data = MDL_M42_Main.m_listFbFl
 
-                Case 77     '預金種類
+                Case enmCol.FbKozaSyuNm     '預金種類
                     wk_data = MDL_M42_Main.m_listFbKozaSyu
 
-                Case 80     '他振込区分
+                Case enmCol.FbTakoFlNm     '他振込区分
                     wk_data = MDL_M42_Main.m_listFbTakoFl
 
-                Case 82     '振込手数料負担区分
+                Case enmCol.FbTesuryoFlNm     '振込手数料負担区分
                     wk_data = MDL_M42_Main.m_listFbTesuryoFl
 
-                Case 85     '振込方法区分
+                Case enmCol.FbFuriHouFlNm     '振込方法区分
                     wk_data = MDL_M42_Main.m_listFbFuriHouFl
 
             End Select

@@ -316,13 +316,13 @@ Partial Public Class FRM_M52_001
 
         Select Case e.Column
 
-            Case 2
+            Case enmCol.DelBtn
                 '行色
                 Call SetLineBackColor(e.Row)
                 Call SubChangeMode(FRM_M52_001.MyMode.ItiranChanged)
             ' Column 61 is checked before 65 on purpose: turning 61 off also unchecks 65, so the
             ' second test then clears 66 to 68 too. Unchecking only 65 clears just 66 to 68.
-            Case 61, 65 'マージンチェック、軽減後計算元単価
+            Case enmCol.SyokeihiFl, enmCol.KariHjoFl 'マージンチェック、軽減後計算元単価
                 If CBool(spdMaster.ActiveSheet.Cells(e.Row, 61).Value) = False Then
                     spdMaster.ActiveSheet.Cells(e.Row, 62).Text = "" '軽減前販売価格
                     spdMaster.ActiveSheet.Cells(e.Row, 64).Text = ""

@@ -37,7 +37,7 @@ Partial Public Class FRM_M52_001
 
         Select Case m_curCol
             'コード
-            Case 3
+            Case enmCol.Cd
                 ' The code can be entered only while column 125 is blank, i.e. on rows with no
                 ' stored data.
                 If spdMaster.ActiveSheet.Cells(m_curRow, 125).Text = "" Then 'データなし
@@ -47,7 +47,7 @@ Partial Public Class FRM_M52_001
                     m_curEditor = Nothing
                 End If
             '名称１
-            Case 6
+            Case enmCol.Nm1
                 ' The shared text editor copies its length, IME and format limits from the
                 ' matching detail field every time, so settings from the previous column do not
                 ' carry over.
@@ -59,56 +59,56 @@ Partial Public Class FRM_M52_001
                 txtItiranKm.Text = ""
                 ImeComp.SetReadingStringOutput(txtItiranStr, New GrapeCity.Win.Editors.ReadingStringOutput(txtItiranKm, CType(0, GrapeCity.Win.Editors.ReadingStringOutputMode)))
             '名称２
-            Case 7
+            Case enmCol.Km
                 txtItiranStr.MaxLength = txtKm.MaxLength
                 txtItiranStr.ImeMode = txtKm.ImeMode
                 txtItiranStr.Format = txtKm.Format
                 m_curEditor = txtItiranStr
             '名称３
-            Case 8
+            Case enmCol.Rm
                 txtItiranStr.MaxLength = txtRm.MaxLength
                 txtItiranStr.ImeMode = txtRm.ImeMode
                 txtItiranStr.Format = txtRm.Format
                 m_curEditor = txtItiranStr
             '商品分類表示
-            Case 10
+            Case enmCol.HinSyuCdNm
                 SetComboItem(m_listHinSyu, cboItiranCombo)
                 SetItemHyoji_HinSyu(spdMaster.ActiveSheet.Cells(m_curRow, 9).Text, cboItiranCombo)
                 'セルの値から該当する項目を表示
                 FK04_GetComboSelectIndex(cboItiranCombo, spdMaster.ActiveSheet.Cells(m_curRow, 9).Text, True)
                 m_curEditor = cboItiranCombo
             'ひん区分名称
-            Case 4
+            Case enmCol.HinBnrCd1
                 ' The three category code boxes each get the row's other two codes from columns 4,
                 ' 18 and 20 before one of them becomes the editor.
                 txtItiranHinBnr2.Text = spdMaster.ActiveSheet.Cells(m_curRow, 18).Text
                 txtItiranHinBnr3.Text = spdMaster.ActiveSheet.Cells(m_curRow, 20).Text
                 m_curEditor = txtItiranHinBnr1
-            Case 18 'ひん区分名称
+            Case enmCol.HinBnrCd2 'ひん区分名称
                 txtItiranHinBnr1.Text = spdMaster.ActiveSheet.Cells(m_curRow, 4).Text
                 txtItiranHinBnr3.Text = spdMaster.ActiveSheet.Cells(m_curRow, 20).Text
                 m_curEditor = txtItiranHinBnr2
-            Case 20 'ひん区分名称
+            Case enmCol.HinBnrCd3 'ひん区分名称
                 txtItiranHinBnr1.Text = spdMaster.ActiveSheet.Cells(m_curRow, 4).Text
                 txtItiranHinBnr2.Text = spdMaster.ActiveSheet.Cells(m_curRow, 18).Text
                 m_curEditor = txtItiranHinBnr3
 
             '主整備分類
-            Case 22
+            Case enmCol.SeibiBnrCd
                 txtItiranMstCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.SeibiBnr
                 m_curEditor = txtItiranMstCd
 
-            Case 25 '画像パス
+            Case enmCol.GazoPath '画像パス
                 txtItiranStr.MaxLength = txtGazoPath.MaxLength
                 txtItiranStr.ImeMode = txtGazoPath.ImeMode
                 txtItiranStr.Format = txtGazoPath.Format
                 m_curEditor = txtItiranStr
-            Case 26 'コメント
+            Case enmCol.Comment 'コメント
                 txtItiranMultiLine.MaxLength = txtComment.MaxLength
                 txtItiranMultiLine.ImeMode = txtComment.ImeMode
                 m_curEditor = txtItiranMultiLine
             '通常計上区分
-            Case 17
+            Case enmCol.TanpinFlNm
                 SetItiranCboList(m_curRow, m_curCol)
                 m_curEditor = cboItiranCombo
                 ' When it is zero, items whose Tag is 1 are hidden. Otherwise all items are shown
@@ -127,28 +127,28 @@ Partial Public Class FRM_M52_001
                     Next
                 End If
             '単価区分
-            Case 13
+            Case enmCol.KizaiFlNm
                 SetItiranCboList(m_curRow, m_curCol)
                 m_curEditor = cboItiranCombo
             '固定単価、実質単価区分
-            Case 28
+            Case enmCol.NouhinPrinFlNm
                 SetItiranCboList(m_curRow, m_curCol)
                 m_curEditor = cboItiranCombo
-            Case 11 '単位
+            Case enmCol.TaniNm '単位
                 m_curEditor = cboItiranTaniNm
-            Case 24 '1単位入数
+            Case enmCol.TaniJur '1単位入数
                 ' The shared number editor takes its digit counts and range from the matching
                 ' detail field each time it is assigned.
                 txtItiranNum.SetInputFields(txtTaniJur.orgInputIntKeta, txtTaniJur.orgInputDecKeta)
                 txtItiranNum.orgMaxValue = txtTaniJur.orgMaxValue
                 txtItiranNum.orgMinValue = txtTaniJur.orgMinValue
                 m_curEditor = txtItiranNum
-            Case 31, 32, 33, 34, 35  '品区分名称
+            Case enmCol.HinKbn1, enmCol.HinKbn2, enmCol.HinKbn3, enmCol.HinKbn4, enmCol.HinKbn5  '品区分名称
                 txtItiranStr.MaxLength = txtHinKbn1.MaxLength
                 txtItiranStr.ImeMode = txtHinKbn1.ImeMode
                 txtItiranStr.Format = txtHinKbn1.Format
                 m_curEditor = txtItiranStr
-            Case 30  '現場指定区分
+            Case enmCol.JigyouRm  '現場指定区分
                 SetItiranCboList(m_curRow, m_curCol)
                 '処理場所・モードで変わる
                 '他事業モードで選択されていなく、IDが空ではない場合、かつIDが現ユーザーｘprjでない場合は変更不可
@@ -160,95 +160,95 @@ Partial Public Class FRM_M52_001
                 End If
 
                 m_curEditor = cboItiranCombo
-            Case 45, 47 'メッソーパー在庫区分,メッソーペー在庫区分
+            Case enmCol.KazeiUriRm, enmCol.KazeiSirRm 'メッソーパー在庫区分,メッソーペー在庫区分
                 SetItiranCboList(m_curRow, m_curCol)
                 m_curEditor = cboItiranCombo
-            Case 50  '保証日数
+            Case enmCol.HosyoNissu  '保証日数
                 txtItiranNum.SetInputFields(txtHosyoNissu.orgInputIntKeta, txtHosyoNissu.orgInputDecKeta)
                 txtItiranNum.orgMaxValue = txtHosyoNissu.orgMaxValue
                 txtItiranNum.orgMinValue = txtHosyoNissu.orgMinValue
                 m_curEditor = txtItiranNum
 
-            Case 53  '整備日数
+            Case enmCol.SeibiNissu  '整備日数
                 txtItiranNum.SetInputFields(txtSeibiNissu.orgInputIntKeta, txtSeibiNissu.orgInputDecKeta)
                 txtItiranNum.orgMaxValue = txtSeibiNissu.orgMaxValue
                 txtItiranNum.orgMinValue = txtSeibiNissu.orgMinValue
                 m_curEditor = txtItiranNum
-            Case 37, 39, 15, 41, 43, 49, 52  '経費区分,社内合併区分,自社在庫区分,他社在庫区分,社内在庫区分,計上区分,メッソー在庫区分,
+            Case enmCol.KngHsuFlNm, enmCol.KakerituYouhiNm, enmCol.ZaikoYouhiNm, enmCol.GenkaHouNm, enmCol.TanaHouNm, enmCol.JisyaTasyaFlNm, enmCol.IdleValidKbnNm  '経費区分,社内合併区分,自社在庫区分,他社在庫区分,社内在庫区分,計上区分,メッソー在庫区分,
                 SetItiranCboList(m_curRow, m_curCol)
                 m_curEditor = cboItiranCombo
-            Case 54  '相手先
+            Case enmCol.TokskCd  '相手先
                 txtItiranMstCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Toksk
                 m_curEditor = txtItiranMstCd
 
-            Case 56  '仕入先（自社在庫）
+            Case enmCol.SirskCd  '仕入先（自社在庫）
                 txtItiranMstCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Sirsk
                 m_curEditor = txtItiranMstCd
 
-            Case 58 '備考１
+            Case enmCol.Bikou '備考１
                 txtItiranStr.MaxLength = txtBikou.MaxLength
                 txtItiranStr.ImeMode = txtBikou.ImeMode
                 txtItiranStr.Format = txtBikou.Format
                 m_curEditor = txtItiranStr
 
-            Case 59 '備考2
+            Case enmCol.Bikou2 '備考2
                 txtItiranStr.MaxLength = txtBikou2.MaxLength
                 txtItiranStr.ImeMode = txtBikou2.ImeMode
                 txtItiranStr.Format = txtBikou2.Format
                 m_curEditor = txtItiranStr
 
-            Case 60 '備考3
+            Case enmCol.Bikou3 '備考3
                 txtItiranStr.MaxLength = txtBikou3.MaxLength
                 txtItiranStr.ImeMode = txtBikou3.ImeMode
                 txtItiranStr.Format = txtBikou3.Format
                 m_curEditor = txtItiranStr
 
-            Case 61
+            Case enmCol.SyokeihiFl
 
-            Case 62 '部署名称
+            Case enmCol.BugyoKariKmk '部署名称
                 txtItiranBugyoKmk.MaxLength = txtBugyoKariKmk.MaxLength
                 txtItiranBugyoKmk.ImeMode = txtBugyoKariKmk.ImeMode
                 txtItiranBugyoKmk.Format = txtBugyoKariKmk.Format
                 m_curEditor = txtItiranBugyoKmk
 
-            Case 63 '大陣名称
+            Case enmCol.DaijinKariKmk '大陣名称
                 txtItiranDaijinKmk.MaxLength = txtDaijinKariKmk.MaxLength
                 txtItiranDaijinKmk.ImeMode = txtDaijinKariKmk.ImeMode
                 txtItiranDaijinKmk.Format = txtDaijinKariKmk.Format
                 m_curEditor = txtItiranDaijinKmk
 
-            Case 64 '弥生名称
+            Case enmCol.YayoiKariKmk '弥生名称
                 txtItiranYayoiHjo.MaxLength = txtYayoiKariKmk.MaxLength
                 txtItiranYayoiHjo.ImeMode = txtYayoiKariKmk.ImeMode
                 txtItiranYayoiHjo.Format = txtYayoiKariKmk.Format
                 m_curEditor = txtItiranYayoiHjo
 
-            Case 65
+            Case enmCol.KariHjoFl
 
-            Case 66 '部署名称
+            Case enmCol.BugyoKariHjo '部署名称
                 txtItiranBugyoHjo.MaxLength = txtBugyoKariHjo.MaxLength
                 txtItiranBugyoHjo.ImeMode = txtBugyoKariHjo.ImeMode
                 txtItiranBugyoHjo.Format = txtBugyoKariHjo.Format
                 m_curEditor = txtItiranBugyoHjo
 
-            Case 67 '大陣名称
+            Case enmCol.DaijinKariHjo '大陣名称
                 txtItiranDaijinHjo.MaxLength = txtDaijinKariHjo.MaxLength
                 txtItiranDaijinHjo.ImeMode = txtDaijinKariHjo.ImeMode
                 txtItiranDaijinHjo.Format = txtDaijinKariHjo.Format
                 m_curEditor = txtItiranDaijinHjo
 
-            Case 68 '弥生名称
+            Case enmCol.YayoiKariHjo '弥生名称
                 txtItiranYayoiHjo.MaxLength = txtYayoiKariHjo.MaxLength
                 txtItiranYayoiHjo.ImeMode = txtYayoiKariHjo.ImeMode
                 txtItiranYayoiHjo.Format = txtYayoiKariHjo.Format
                 m_curEditor = txtItiranYayoiHjo
             ' Columns 69 through 99 all share the limits of txtHgenTnkNuki.
-            Case 69 To 99 '日単位
+            Case enmCol.HgenTnkNuki To enmCol.UriTnk4_NukiTuki '日単位
                 txtItiranNum.SetInputFields(txtHgenTnkNuki.orgInputIntKeta, txtHgenTnkNuki.orgInputDecKeta)
                 txtItiranNum.orgMaxValue = txtHgenTnkNuki.orgMaxValue
                 txtItiranNum.orgMinValue = txtHgenTnkNuki.orgMinValue
                 m_curEditor = txtItiranNum
-            Case 100 To 102 'メッソーペー単価,メッソーパー単価
+            Case enmCol.MessonTnkNuki To enmCol.ZaikoTnkNuki 'メッソーペー単価,メッソーパー単価
                 '単価の表示を変更
                 txtItiranNum.SetInputFields(txtMessonTnkNuki.orgInputIntKeta, txtMessonTnkNuki.orgInputDecKeta)
                 txtItiranNum.orgMaxValue = txtMessonTnkNuki.orgMaxValue
@@ -256,7 +256,7 @@ Partial Public Class FRM_M52_001
 
                 m_curEditor = txtItiranNum
 
-            Case 104 '商品端数計上区分
+            Case enmCol.SiyoKbnNm '商品端数計上区分
                 SetItiranCboList(m_curRow, m_curCol)
                 m_curEditor = cboItiranCombo
 
@@ -440,12 +440,12 @@ Partial Public Class FRM_M52_001
 
                 Select Case m_curCol
                     ' Changes to the code column and to name 1 both refresh the current name.
-                    Case 3
+                    Case enmCol.Cd
                         SetCurrentName(m_curRow)
 
-                    Case 6 '名称１の場合元マスターデータ更新
+                    Case enmCol.Nm1 '名称１の場合元マスターデータ更新
                         SetCurrentName(m_curRow)
-                    Case 15
+                    Case enmCol.ZaikoYouhiNm
                         ' preValue holds the selected Tag here. When column 15's code becomes 0,
                         ' columns 16 and 17 are reset to code "0" and its name.
                         If CType(preValue, Integer) = 0 Then

@@ -235,249 +235,249 @@ Partial Public Class FRM_M52_001
         ' matter because no two cases overlap, which is why 76 to 81 can follow 99.
         Select Case PI_Col
 
-            Case 2              '削除チェックボックス
+            Case enmCol.DelBtn              '削除チェックボックス
                 lblSetumei.Text = "【削除】この行を削除する場合はチェックをつけてください"
 
-            Case 3              '商品ｺｰﾄﾞ
+            Case enmCol.Cd              '商品ｺｰﾄﾞ
                 lblSetumei.Text = "【ｺｰﾄﾞ】新規登録時のみ半角英数字記号" & txtCd.MaxLength & "文字まで指定できます。登録後の変更はできません"
 
-            Case 6, 7, 8        '商品名、カナ、略名
+            Case enmCol.Nm1, enmCol.Km, enmCol.Rm        '商品名、カナ、略名
                 Select Case PI_Col
-                    Case 6
+                    Case enmCol.Nm1
                         ' MaxLength counts half-width characters, and a full-width character
                         ' counts as two. For example, MaxLength 40 is shown as full-width 20 and
                         ' half-width 40.
                         lblSetumei.Text = "【品名】必須入力です。全角" & txtNm1.MaxLength / 2 & "文字、半角" & txtNm1.MaxLength & "文字まで指定できます"
-                    Case 7
+                    Case enmCol.Km
                         lblSetumei.Text = "【カナ】全角" & txtKm.MaxLength / 2 & "文字、半角" & txtKm.MaxLength & "文字まで指定できます"
-                    Case 8
+                    Case enmCol.Rm
                         lblSetumei.Text = "【略名】全角" & txtRm.MaxLength / 2 & "文字、半角" & txtRm.MaxLength & "文字まで指定できます"
                 End Select
 
-            Case 10           '商品種別コード
+            Case enmCol.HinSyuCdNm           '商品種別コード
                 lblSetumei.Text = "【商品種別】伝票の入力時に初期設定される商品種別を設定します"
 
             ' The code column and the name column of each pair share one help text.
-            Case 103, 104       '使用区分、使用区分名
+            Case enmCol.SiyoKbn, enmCol.SiyoKbnNm       '使用区分、使用区分名
                 lblSetumei.Text = "【使用区分】「使用しない」にすると伝票入力時や検索時に表示されません"
 
-            Case 4, 5           '商品分類１コード、名
+            Case enmCol.HinBnrCd1, enmCol.HinBnrNm1           '商品分類１コード、名
                 lblSetumei.Text = "【" & FK01.gstrHIN_BNR1 & "】必須入力です。帳票によっては商品分類ごとに出力・集計できます"
 
-            Case 18, 19         '商品分類２コード、名
+            Case enmCol.HinBnrCd2, enmCol.HinBnrNm2         '商品分類２コード、名
                 lblSetumei.Text = "【" & FK01.gstrHIN_BNR2 & "】帳票によっては商品分類ごとに出力・集計できます"
 
-            Case 20, 21         '商品分類３コード、名
+            Case enmCol.HinBnrCd3, enmCol.HinBnrNm3         '商品分類３コード、名
                 lblSetumei.Text = "【" & FK01.gstrHIN_BNR3 & "】帳票によっては商品分類ごとに出力・集計できます"
 
-            Case 22, 23         '整備分類コード、名
+            Case enmCol.SeibiBnrCd, enmCol.SeibiBnrNm         '整備分類コード、名
                 lblSetumei.Text = "【整備分類】この商品の整備分類です。検収入力や整備売上入力で整備内容に整備単価登録されている内容が初期表示されます"
 
-            Case 25             '画像パス
+            Case enmCol.GazoPath             '画像パス
                 lblSetumei.Text = "【画像パス】この商品の画像ファイルのパスを指定してください"
 
-            Case 26             '商品説明(コメント)
+            Case enmCol.Comment             '商品説明(コメント)
                 lblSetumei.Text = "【コメント】この商品のメモを入力します"
 
-            Case 13             '機材タイプ
+            Case enmCol.KizaiFlNm             '機材タイプ
                 lblSetumei.Text = "【機材タイプ】リストから選択してください。「車両」商品は自動車貸渡入力で指定できます"
 
-            Case 15             '在庫要否
+            Case enmCol.ZaikoYouhiNm             '在庫要否
                 lblSetumei.Text = "【在庫管理要否】この商品を在庫管理する場合は「必要」を選択してください"
 
-            Case 16, 17         '単品管理フラグ
+            Case enmCol.TanpinFl, enmCol.TanpinFlNm         '単品管理フラグ
                 lblSetumei.Text = "【単品管理】この商品を単品管理するかどうかを指定してください。在庫管理が必要な商品のみ単品管理できます。伝票で使用済みまたは単品登録されている場合は変更できません"
 
-            Case 27, 28         '伝票印字
+            Case enmCol.NouhinPrinFl, enmCol.NouhinPrinFlNm         '伝票印字
                 lblSetumei.Text = "【伝票印刷】この商品を出荷案内書や納品書に印刷するかどうかを指定してください"
 
-            Case 11            '単位
+            Case enmCol.TaniNm            '単位
                 lblSetumei.Text = "【単位】全角" & txtTaniNm.MaxLength / 2 & "文字、半角" & txtTaniNm.MaxLength & "文字まで指定できます"
 
-            Case 24             '単位重量
+            Case enmCol.TaniJur             '単位重量
                 lblSetumei.Text = "【単位重量】商品１つあたりの重量です"
 
             ' Columns 31 to 35 are five single-character product class fields that share one text.
-            Case 31 To 35       '商品区分
+            Case enmCol.HinKbn1 To enmCol.HinKbn5       '商品区分
                 lblSetumei.Text = "【商品区分】半角1文字を指定できます。検索に利用できます"
 
-            Case 30             '事業所
+            Case enmCol.JigyouRm             '事業所
                 lblSetumei.Text = "【事業所】事業所を指定すると検索の絞込みに利用できます。帳票によっては事業所ごとに出力・集計されます"
 
-            Case 37             '金額内部区分
+            Case enmCol.KngHsuFlNm             '金額内部区分
                 lblSetumei.Text = "【金額端数区分】金額の端数処理方法をリストから選択してください"
 
-            Case 39             '掛率利用フラグ
+            Case enmCol.KakerituYouhiNm             '掛率利用フラグ
                 lblSetumei.Text = "【掛率使用要否】得意先マスタ、仕入先マスタの単価掛率を使用するかしないかを選択してください"
 
-            Case 41             '原価内部区分
+            Case enmCol.GenkaHouNm             '原価内部区分
                 lblSetumei.Text = "【販売原価計算法】売上原価の計算方法をリストから選択してください"
 
-            Case 43             '棚卸評価法
+            Case enmCol.TanaHouNm             '棚卸評価法
                 lblSetumei.Text = "【棚卸評価法】在庫金額の計算方法をリストから選択してください。単品管理する商品は「在庫単価」を選択してください。単品管理する商品は帳簿在庫一覧表では単品マスタの在庫金額が単価に採用されます"
 
-            Case 45             '課税区分売上
+            Case enmCol.KazeiUriRm             '課税区分売上
                 lblSetumei.Text = "【課税区分売上】商品の売上時の税率を設定している課税区分を設定します"
 
-            Case 47             '課税区分仕入
+            Case enmCol.KazeiSirRm             '課税区分仕入
                 lblSetumei.Text = "【課税区分仕入】商品の仕入時の税率を設定している課税区分を設定します"
 
-            Case 49       'Wレンタル品フラグ
+            Case enmCol.JisyaTasyaFlNm       'Wレンタル品フラグ
                 lblSetumei.Text = "【Ｗレンタル】商品をＷレンタル品として使用するかを設定して下さい。"
 
-            Case 50      '保証日数
+            Case enmCol.HosyoNissu      '保証日数
                 lblSetumei.Text = "【保証日数】保証日数を設定します。0～99で設定してください。（月極日割の場合は0～27または30が有効となります。）"
 
-            Case 52      '遊休有効区分
+            Case enmCol.IdleValidKbnNm      '遊休有効区分
                 lblSetumei.Text = "【遊休有効区分】商品別に現場マスタで設定している遊休期間を有効/無効に設定することができます。"
 
-            Case 53      '標準整備日数
+            Case enmCol.SeibiNissu      '標準整備日数
                 lblSetumei.Text = "【標準整備日数】返却後、整備にかかる日数を設定します。商品予定表で利用されます。0～99で設定してください。"
 
-            Case 54, 55           '得意先１コード、名
+            Case enmCol.TokskCd, enmCol.TokskRm           '得意先１コード、名
                 lblSetumei.Text = "【得意先】この商品の主得意先です。検索に利用できます"
 
-            Case 56, 57           '仕入先コード、名
+            Case enmCol.SirskCd, enmCol.SirskRm           '仕入先コード、名
                 lblSetumei.Text = "【仕入先】この商品の主仕入先です。検索に利用できます"
 
-            Case 58
+            Case enmCol.Bikou
                 lblSetumei.Text = "【備考】全角" & txtBikou.MaxLength / 2 & "文字、半角" & txtBikou.MaxLength & "文字まで指定できます"
 
-            Case 59
+            Case enmCol.Bikou2
                 lblSetumei.Text = "【備考】全角" & txtBikou2.MaxLength / 2 & "文字、半角" & txtBikou2.MaxLength & "文字まで指定できます"
 
-            Case 60
+            Case enmCol.Bikou3
                 lblSetumei.Text = "【備考】全角" & txtBikou3.MaxLength / 2 & "文字、半角" & txtBikou3.MaxLength & "文字まで指定できます"
 
-            Case 61             '諸経費区分
+            Case enmCol.SyokeihiFl             '諸経費区分
                 lblSetumei.Text = "【諸経費区分】未払金管理を行う場合に発注伝票、仕入伝票で伝区が「諸経費」の場合に使用できる商品を登録します。ONにすると借方科目を指定できます。伝票で使用された後は変更できません"
 
-            Case 62, 63, 64     '借方科目
+            Case enmCol.BugyoKariKmk, enmCol.DaijinKariKmk, enmCol.YayoiKariKmk     '借方科目
                 lblSetumei.Text = "【借方科目】諸経費区分がONの場合に会計ソフトの科目を指定します"
 
-            Case 65             '補助科目使用
+            Case enmCol.KariHjoFl             '補助科目使用
                 lblSetumei.Text = "【補助科目使用】諸経費区分がONの場合に使用できます。ONにすると借方科目の補助科目を指定できるようになります"
 
-            Case 66, 67, 68     '借方補助科目
+            Case enmCol.BugyoKariHjo, enmCol.DaijinKariHjo, enmCol.YayoiKariHjo     '借方補助科目
                 lblSetumei.Text = "【補助科目】補助科目「使用する」ONの場合に会計ソフトの補助科目を指定します"
 
-            Case 69
+            Case enmCol.HgenTnkNuki
                 lblSetumei.Text = "【[販売] 標準原価単価】受注伝票・売上伝票で種別=販売の場合、得意先で販売原価計算法に標準原価を選択していると原単価に初期設定されます。発注伝票・仕入伝票で種別=販売の場合、仕入で販売単価種類に標準原価を選択していると単価に初期設定されます"
 
-            Case 70
+            Case enmCol.HuriTnkNuki
                 lblSetumei.Text = "【[販売] 標準売上単価】受注伝票・売上伝票で種別=販売の場合、得意先や仕入先で販売単価種類に標準売上単価を指定しているとこの単価が初期設定されます"
 
-            Case 71
+            Case enmCol.UriTnk1_Nuki
                 lblSetumei.Text = "【[販売] 売上単価１】受注伝票・売上伝票で種別=販売の場合、得意先で販売単価種類に売上単価１を指定しているとこの単価が初期設定されます"
 
-            Case 72
+            Case enmCol.UriTnk2_Nuki
                 lblSetumei.Text = "【[販売] 売上単価２】受注伝票・売上伝票で種別=販売の場合、得意先で販売単価種類に売上単価２を指定しているとこの単価が初期設定されます"
 
-            Case 73
+            Case enmCol.UriTnk3_Nuki
                 lblSetumei.Text = "【[販売] 売上単価３】受注伝票・売上伝票で種別=販売の場合、得意先で販売単価種類に売上単価３を指定しているとこの単価が初期設定されます"
 
-            Case 74
+            Case enmCol.UriTnk4_Nuki
                 lblSetumei.Text = "【[販売] 売上単価４】受注伝票・売上伝票で種別=販売の場合、得意先で販売単価種類に売上単価４を指定しているとこの単価が初期設定されます"
 
-            Case 75
+            Case enmCol.HsirTnkNuki
                 lblSetumei.Text = "【[販売] 標準仕入単価】発注伝票・仕入伝票で種別=販売の場合、仕入先で販売単価種類に標準仕入単価を指定しているとこの単価が初期設定されます"
 
-            Case 82
+            Case enmCol.HgenTnkNukiRent
                 lblSetumei.Text = "【[ﾚﾝﾀﾙ_一括] 標準原価単価】種別=一括のとき、販売原価計算法で標準原価を選択していると原単価に初期設定されます。在庫一覧表などで棚卸評価法=標準原価の商品にこの単価が採用されます"
 
-            Case 83
+            Case enmCol.HuriTnkNukiRent
                 lblSetumei.Text = "【[ﾚﾝﾀﾙ_一括] 標準売上単価】種別=一括のとき、得意先マスタ、仕入先マスタで単価種類に標準売上単価を指定している場合この単価が初期設定されます"
 
-            Case 84
+            Case enmCol.UriTnk1_NukiRent
                 lblSetumei.Text = "【[ﾚﾝﾀﾙ_一括] 売上単価１】種別=一括のとき、得意先マスタで単価種類に売上単価１を指定している場合この単価が初期設定されます"
 
-            Case 85
+            Case enmCol.UriTnk2_NukiRent
                 lblSetumei.Text = "【[ﾚﾝﾀﾙ_一括] 売上単価２】種別=一括のとき、得意先マスタで単価種類に売上単価２を指定している場合この単価が初期設定されます"
 
-            Case 86
+            Case enmCol.UriTnk3_NukiRent
                 lblSetumei.Text = "【[ﾚﾝﾀﾙ_一括] 売上単価３】種別=一括のとき、得意先マスタで単価種類に売上単価３を指定している場合この単価が初期設定されます"
 
-            Case 87
+            Case enmCol.UriTnk4_NukiRent
                 lblSetumei.Text = "【[ﾚﾝﾀﾙ_一括] 売上単価４】種別=一括のとき、得意先マスタで単価種類に売上単価４を指定している場合この単価が初期設定されます"
 
-            Case 88
+            Case enmCol.HgenTnkNukiHi
                 lblSetumei.Text = "【[ﾚﾝﾀﾙ_日] 標準原価単価】日極の種別で、販売原価計算法で標準原価を選択していると原単価に初期設定されます。在庫一覧表などで棚卸評価法=標準原価の商品にこの単価が採用されます"
 
-            Case 89
+            Case enmCol.HuriTnkNukiHi
                 lblSetumei.Text = "【[ﾚﾝﾀﾙ_日] 標準売上単価】日極の種別で、得意先マスタ、仕入先マスタで単価種類に標準売上単価を指定している場合この単価が初期設定されます"
 
-            Case 90
+            Case enmCol.UriTnk1_NukiHi
                 lblSetumei.Text = "【[ﾚﾝﾀﾙ_日] 売上単価１】日極の種別で、得意先マスタで単価種類に売上単価１を指定している場合この単価が初期設定されます"
 
-            Case 91
+            Case enmCol.UriTnk2_NukiHi
                 lblSetumei.Text = "【[ﾚﾝﾀﾙ_日] 売上単価２】日極の種別で、得意先マスタで単価種類に売上単価２を指定している場合この単価が初期設定されます"
 
-            Case 92
+            Case enmCol.UriTnk3_NukiHi
                 lblSetumei.Text = "【[ﾚﾝﾀﾙ_日] 売上単価３】日極の種別で、得意先マスタで単価種類に売上単価３を指定している場合この単価が初期設定されます"
 
-            Case 93
+            Case enmCol.UriTnk4_NukiHi
                 lblSetumei.Text = "【[ﾚﾝﾀﾙ_日] 売上単価４】日極の種別で、得意先マスタで単価種類に売上単価４を指定している場合この単価が初期設定されます"
 
-            Case 94
+            Case enmCol.HgenTnkNukiTuki
                 lblSetumei.Text = "【[ﾚﾝﾀﾙ_月] 標準原価単価】月極の種別で、販売原価計算法で標準原価を選択していると原単価に初期設定されます。在庫一覧表などで棚卸評価法=標準原価の商品にこの単価が採用されます"
 
-            Case 95
+            Case enmCol.HuriTnkNukiTuki
                 lblSetumei.Text = "【[ﾚﾝﾀﾙ_月] 標準売上単価】月極の種別で、得意先マスタ、仕入先マスタで単価種類に標準売上単価を指定している場合この単価が初期設定されます"
 
-            Case 96
+            Case enmCol.UriTnk1_NukiTuki
                 lblSetumei.Text = "【[ﾚﾝﾀﾙ_月] 売上単価１】月極の種別で、得意先マスタで単価種類に売上単価１を指定している場合この単価が初期設定されます"
 
-            Case 97
+            Case enmCol.UriTnk2_NukiTuki
                 lblSetumei.Text = "【[ﾚﾝﾀﾙ_月] 売上単価２】月極の種別で、得意先マスタで単価種類に売上単価２を指定している場合この単価が初期設定されます"
 
-            Case 98
+            Case enmCol.UriTnk3_NukiTuki
                 lblSetumei.Text = "【[ﾚﾝﾀﾙ_月] 売上単価３】月極の種別で、得意先マスタで単価種類に売上単価３を指定している場合この単価が初期設定されます"
 
-            Case 99
+            Case enmCol.UriTnk4_NukiTuki
                 lblSetumei.Text = "【[ﾚﾝﾀﾙ_月] 売上単価４】月極の種別で、得意先マスタで単価種類に売上単価４を指定している場合この単価が初期設定されます"
 
-            Case 76
+            Case enmCol.HgenTnkNukiKihon
                 lblSetumei.Text = "【[基本] 標準原価単価】レンタル系の種別で、基本料の原単価に初期設定されます。"
 
-            Case 77
+            Case enmCol.HuriTnkNukiKihon
                 lblSetumei.Text = "【[基本] 標準売上単価】レンタル系の種別で、得意先マスタで単価種類に標準売上単価を指定している場合この単価が基本料単価に初期設定されます"
 
-            Case 78
+            Case enmCol.UriTnk1_NukiKihon
                 lblSetumei.Text = "【[基本] 売上単価１】レンタル系の種別で、得意先マスタで単価種類に売上単価１を指定している場合この単価が基本料単価に初期設定されます"
 
-            Case 79
+            Case enmCol.UriTnk2_NukiKihon
                 lblSetumei.Text = "【[基本] 売上単価２】レンタル系の種別で、得意先マスタで単価種類に売上単価２を指定している場合この単価が基本料単価に初期設定されます"
 
-            Case 80
+            Case enmCol.UriTnk3_NukiKihon
                 lblSetumei.Text = "【[基本] 売上単価３】レンタル系の種別で、得意先マスタで単価種類に売上単価３を指定している場合この単価が基本料単価に初期設定されます"
 
-            Case 81
+            Case enmCol.UriTnk4_NukiKihon
                 lblSetumei.Text = "【[基本] 売上単価４】レンタル系の種別で、得意先マスタで単価種類に売上単価４を指定している場合この単価が基本料単価に初期設定されます"
 
-            Case 100
+            Case enmCol.MessonTnkNuki
                 lblSetumei.Text = "【滅失・全損単価】受注入力または売上入力で種別=滅失・全損の場合にこの単価が初期設定されます"
 
-            Case 101
+            Case enmCol.MessonGenTnkNuki
                 lblSetumei.Text = "【滅失・全損原単価】受注入力、売上入力、検収入力で種別=滅失・全損の場合にこの原単価が初期設定されます"
 
-            Case 102
+            Case enmCol.ZaikoTnkNuki
                 lblSetumei.Text = "【在庫単価】在庫一覧表などで棚卸評価法＝在庫単価の商品に採用される単価です"
 
             ' Ten accessory code columns (105 to 114), paired with the ten quantity columns 115 to
             ' 124.
-            Case 105 To 114
+            Case enmCol.HinCd_Accessory_1 To enmCol.HinCd_Accessory_10
                 lblSetumei.Text = "【付属品　商品ｺｰﾄﾞ】この商品を指定した時に同時に表示されます。（見積入力、受注入力、売上入力）"
 
-            Case 115 To 124
+            Case enmCol.Sur_Accessory_1 To enmCol.Sur_Accessory_10
                 lblSetumei.Text = "【付属品　付属数ﾞ】この商品１つあたりの付属品数を指定します。付属品の数量として表示されます。（見積入力、受注入力、売上入力）"
 
-            Case 125
+            Case enmCol.TrkYmd
                 lblSetumei.Text = "【登録日時】登録日時です"
-            Case 126
+            Case enmCol.MntYmd
                 lblSetumei.Text = "【更新日時】最終更新日時です"
-            Case 127
+            Case enmCol.Inpman
                 lblSetumei.Text = "【登録担当者】このデータを登録した担当者のコードです"
-            Case 128
+            Case enmCol.Cnter
                 lblSetumei.Text = "【更新回数】更新された回数です"
 
             ' Clears the label so that text from a previously focused column does not stay

@@ -386,36 +386,36 @@ Partial Public Class FRM_M52_001
             Select Case m_curCol
                 ' Office entries are copied from the detail combo cboJigyou, using its Tag as the
                 ' value, so the grid list matches that combo's current items.
-                Case 30 '事業所
+                Case enmCol.JigyouRm '事業所
                     For I = 0 To cboJigyou.Items.Count - 1
                         cboItiranCombo.AddList(Me.cboJigyou.Items(I).Text, Me.cboJigyou.Items(I).Tag)
                     Next
-                Case 15 '在庫要否
+                Case enmCol.ZaikoYouhiNm '在庫要否
                     ' The other lists are shared from MDL_M52_Main and are only read here.
                     ListObj = MDL_M52_Main.m_listZaikoYouhi
-                Case 45 '外税売上
+                Case enmCol.KazeiUriRm '外税売上
                     ListObj = MDL_M52_Main.m_listKazeiUri
-                Case 47 '外税仕入
+                Case enmCol.KazeiSirRm '外税仕入
                     ListObj = MDL_M52_Main.m_listKazeiSir
-                Case 37 '金額端数区分
+                Case enmCol.KngHsuFlNm '金額端数区分
                     ListObj = MDL_M52_Main.m_listKngHsuFl
-                Case 39 '掛率
+                Case enmCol.KakerituYouhiNm '掛率
                     ListObj = MDL_M52_Main.m_listKakerituYouhi
-                Case 41 '原価方法
+                Case enmCol.GenkaHouNm '原価方法
                     ListObj = MDL_M52_Main.m_listGenkaHou
-                Case 43 '棚卸方法
+                Case enmCol.TanaHouNm '棚卸方法
                     ListObj = MDL_M52_Main.m_listTanaHou
-                Case 49 '自社他社区分
+                Case enmCol.JisyaTasyaFlNm '自社他社区分
                     ListObj = MDL_M52_Main.m_listJisyaTasyaFl
-                Case 52 'リース上段
+                Case enmCol.IdleValidKbnNm 'リース上段
                     ListObj = MDL_M52_Main.m_listIdleValidKbn
-                Case 17 '単品区分
+                Case enmCol.TanpinFlNm '単品区分
                     ListObj = MDL_M52_Main.m_listTanpinFl
-                Case 13 '在庫品区分
+                Case enmCol.KizaiFlNm '在庫品区分
                     ListObj = MDL_M52_Main.m_listKizaiFl
-                Case 28 '納品書印刷
+                Case enmCol.NouhinPrinFlNm '納品書印刷
                     ListObj = MDL_M52_Main.m_listNouhinPrinFl
-                Case 104 '使用区分
+                Case enmCol.SiyoKbnNm '使用区分
                     ListObj = MDL_M52_Main.m_listSiyoKbn
 
             End Select
@@ -777,17 +777,17 @@ Partial Public Class FRM_M52_001
         Dim obj As SheetView = Me.spdMaster.ActiveSheet
 
         Select Case m_curCol
-            Case 4
+            Case enmCol.HinBnrCd1
                 obj.Cells(m_curRow, 5).Text = Me.txtItiranMstCd.m_Rm   '自社商品分類
-            Case 18
+            Case enmCol.HinBnrCd2
                 obj.Cells(m_curRow, 19).Text = Me.txtItiranMstCd.m_Rm    '商品分類２
-            Case 20
+            Case enmCol.HinBnrCd3
                 obj.Cells(m_curRow, 21).Text = Me.txtItiranMstCd.m_Rm    '商品分類３
-            Case 22
+            Case enmCol.SeibiBnrCd
                 obj.Cells(m_curRow, 23).Text = Me.txtItiranMstCd.m_Rm    '製品分類
-            Case 54
+            Case enmCol.TokskCd
                 obj.Cells(m_curRow, 55).Text = Me.txtItiranMstCd.m_Rm    '得意先
-            Case 56
+            Case enmCol.SirskCd
                 obj.Cells(m_curRow, 57).Text = Me.txtItiranMstCd.m_Rm    '仕入先
         End Select
         ' Only the local reference is dropped; the sheet itself is unaffected.
