@@ -607,7 +607,7 @@ Partial Public Class FRM_D01_001
                 End With
 
                 With spd1
-                    With m_SpdInfo.Fld(2)
+                    With m_SpdInfo.Fld(fldId.DENKU_RM)
                         m_curRow = 0 + .Dan
                         m_curCol = .Retu
                     End With

@@ -26,7 +26,7 @@ Partial Public Class FRM_D01_001
 
             '初期値設定
             '伝区コード
-            With m_SpdInfo.Fld(29)
+            With m_SpdInfo.Fld(fldId.DENKU_CD)
                 ' A new line takes the slip type at m_nInitDenkuIdx. That index must lie within
                 ' m_DenkuMit, or the exception is shown as a message and the row is left half
                 ' initialised.
@@ -34,7 +34,7 @@ Partial Public Class FRM_D01_001
             End With
 
             ' 摘要名称
-            With m_SpdInfo.Fld(2)
+            With m_SpdInfo.Fld(fldId.DENKU_RM)
                 ' The description defaults to the same slip type entry as the code above, so the
                 ' two cells start out consistent.
                 SpdComm.SetCellValue_String(spd1_Main, PI_RowPos + .Dan, .Retu, m_DenkuMit(m_nInitDenkuIdx).DENKU_RM, False)
@@ -43,21 +43,21 @@ Partial Public Class FRM_D01_001
             '行削除を許可している場合のみ、削除チェックボックスをチェック可とする。
             '※行追加を許可していない場合でも入力途中の行の削除はできるようにする
             If (m_GamenKyoka.RowDel = True) AndAlso (PI_RowPos < spd1_Main.RowCount - m_SpdInfo.DanSuu) Then
-                With m_SpdInfo.Fld(0)
+                With m_SpdInfo.Fld(fldId.DelChk)
                     ' Locked and the editable state are set together in both branches. Changing
                     ' only one leaves the cell's lock and its editable state out of step.
                     spd1_Main.Cells(PI_RowPos + .Dan, .Retu).Locked = False
                     SpdComm.SetCellState_Editable(spd1_Main, PI_RowPos + .Dan, .Retu, True)
                 End With
             Else
-                With m_SpdInfo.Fld(0)
+                With m_SpdInfo.Fld(fldId.DelChk)
                     spd1_Main.Cells(PI_RowPos + .Dan, .Retu).Locked = True
                     SpdComm.SetCellState_Editable(spd1_Main, PI_RowPos + .Dan, .Retu, False)
                 End With
             End If
 
             ' チェック欄は編集可否に合わせてロックする
-            With m_SpdInfo.Fld(26)
+            With m_SpdInfo.Fld(fldId.CHECK_MK)
                 ' The Locked flag follows the editable state already stored on this cell, so that
                 ' state must be set before this point. Locked is never changed here without
                 ' reading it back.

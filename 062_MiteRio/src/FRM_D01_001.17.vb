@@ -364,7 +364,7 @@ Partial Public Class FRM_D01_001
                     ' Field 0 of this row is unlocked and made editable only when deleting rows is
                     ' allowed.
                     If m_GamenKyoka.RowDel = True Then
-                        With m_SpdInfo.Fld(0)
+                        With m_SpdInfo.Fld(fldId.DelChk)
                             spd1_Main.Cells(PI_FirstRow + .Dan, .Retu).Locked = False
                             SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, True)
                         End With

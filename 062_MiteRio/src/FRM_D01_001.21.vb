@@ -64,7 +64,7 @@ Partial Public Class FRM_D01_001
             Dim JYUTANKA_KIHON_ENDGEN As Decimal
 
             '----<DENKU_CD>-----------------------------------------------------------------
-            DENKU_CD = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(29).Dan, m_SpdInfo.Fld(29).Retu)
+            DENKU_CD = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.DENKU_CD).Dan, m_SpdInfo.Fld(fldId.DENKU_CD).Retu)
 
             ' The index is looked up before the code check. Any line whose DENKU_CD is not "C10"
             ' leaves with no cell, state or total touched.

@@ -39,36 +39,36 @@ Partial Public Class FRM_D01_001
 
         Try
             '現在の単価取得
-            With m_SpdInfo.Fld(29)
+            With m_SpdInfo.Fld(fldId.DENKU_CD)
                 strSpecKata = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
-            With m_SpdInfo.Fld(38)
+            With m_SpdInfo.Fld(fldId.HIN_SYU_BNR)
                 intHinSyuBnr = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
             '見積数量取得
-            With m_SpdInfo.Fld(8)
+            With m_SpdInfo.Fld(fldId.SUR)
                 decSuu = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
             'DateFr取得
-            With m_SpdInfo.Fld(11)
+            With m_SpdInfo.Fld(fldId.HENK_YMD)
                 strMinDate = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
-            With m_SpdInfo.Fld(13)
+            With m_SpdInfo.Fld(fldId.TUKISU)
                 decTukisu = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
-            With m_SpdInfo.Fld(14)
+            With m_SpdInfo.Fld(fldId.NISSU)
                 decNissu = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
             'スプレッド上に表示されている適用表建単価を取得→標準/特別区分。
-            With m_SpdInfo.Fld(15)
+            With m_SpdInfo.Fld(fldId.HOSYO_NISSU)
                 decHyoTuNgk = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
             '単位原価取得
-            With m_SpdInfo.Fld(16)
+            With m_SpdInfo.Fld(fldId.GENTANKA)
                 decGenTUnit = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
             '単価取得
-            With m_SpdInfo.Fld(18)
+            With m_SpdInfo.Fld(fldId.TANKA)
                 decTanka = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
             ' The elapsed-period amount is passed to Com06_CalcNobeNissu together with the months
@@ -80,7 +80,7 @@ Partial Public Class FRM_D01_001
             '原価金額の算出
             FK22.FK22_AutoCalc_Genka(strSpecKata, intHinSyuBnr, decSuu, decGenTUnit, decTukisu, decNissu, decFrNobeTuNgk, decHyoTuNgk, decFrGenKin, "エラー表示する")
             '再表示
-            With m_SpdInfo.Fld(17)
+            With m_SpdInfo.Fld(fldId.GENKA)
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, decFrGenKin, wChangeFl)
             End With
             ' The cascade runs only when the write reports a change. False is passed so the
@@ -96,7 +96,7 @@ Partial Public Class FRM_D01_001
                  strSpecKata, intHinSyuBnr _
                  , decSuu, decTanka, decTukisu, decNissu, decFrNobeTuNgk, decHyoTuNgk _
                  , m_Toksk.KNG_HSU_FL, decFrNobeTuNgk_Calc, "エラー表示する")
-            With m_SpdInfo.Fld(19)
+            With m_SpdInfo.Fld(fldId.KIN)
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, decFrNobeTuNgk_Calc, wChangeFl)
             End With
             ' False here for the same reason: a second total from the tax step would repeat the
@@ -158,32 +158,32 @@ Partial Public Class FRM_D01_001
 
         Try
             '現在の単価取得
-            With m_SpdInfo.Fld(29)
+            With m_SpdInfo.Fld(fldId.DENKU_CD)
                 strSpecKata = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
-            With m_SpdInfo.Fld(38)
+            With m_SpdInfo.Fld(fldId.HIN_SYU_BNR)
                 intHinSyuBnr = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
             '見積数量取得
-            With m_SpdInfo.Fld(8)
+            With m_SpdInfo.Fld(fldId.SUR)
                 decSuu = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
             'DateFr取得
-            With m_SpdInfo.Fld(11)
+            With m_SpdInfo.Fld(fldId.HENK_YMD)
                 strMinDate = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
-            With m_SpdInfo.Fld(13)
+            With m_SpdInfo.Fld(fldId.TUKISU)
                 decTukisu = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
-            With m_SpdInfo.Fld(14)
+            With m_SpdInfo.Fld(fldId.NISSU)
                 decNissu = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
             'スプレッド上に表示されている適用表建単価を取得→標準/特別区分。
-            With m_SpdInfo.Fld(15)
+            With m_SpdInfo.Fld(fldId.HOSYO_NISSU)
                 decHyoTuNgk = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
             '単位原価取得
-            With m_SpdInfo.Fld(16)
+            With m_SpdInfo.Fld(fldId.GENTANKA)
                 decGenTUnit = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
             ' The period amount must be set by Com06_CalcNobeNissu before the cost calculation
@@ -194,7 +194,7 @@ Partial Public Class FRM_D01_001
             '原価金額の算出
             FK22.FK22_AutoCalc_Genka(strSpecKata, intHinSyuBnr, decSuu, decGenTUnit, decTukisu, decNissu, decFrNobeTuNgk, decHyoTuNgk, decFrGenKin, "エラー表示する")
             '再表示
-            With m_SpdInfo.Fld(17)
+            With m_SpdInfo.Fld(fldId.GENKA)
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, decFrGenKin, wChangeFl)
             End With
             ' When the cost amount is unchanged, nothing further runs, including the total
@@ -242,32 +242,32 @@ Partial Public Class FRM_D01_001
 
         Try
             '現在の単価取得
-            With m_SpdInfo.Fld(29)
+            With m_SpdInfo.Fld(fldId.DENKU_CD)
                 strSpecKata = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
-            With m_SpdInfo.Fld(38)
+            With m_SpdInfo.Fld(fldId.HIN_SYU_BNR)
                 intHinSyuBnr = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
             '見積数量取得
-            With m_SpdInfo.Fld(8)
+            With m_SpdInfo.Fld(fldId.SUR)
                 decSuu = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
             'DateFr取得
-            With m_SpdInfo.Fld(11)
+            With m_SpdInfo.Fld(fldId.HENK_YMD)
                 strMinDate = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
-            With m_SpdInfo.Fld(13)
+            With m_SpdInfo.Fld(fldId.TUKISU)
                 decTukisu = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
-            With m_SpdInfo.Fld(14)
+            With m_SpdInfo.Fld(fldId.NISSU)
                 decNissu = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
             'スプレッド上に表示されている適用表建単価を取得→標準/特別区分。
-            With m_SpdInfo.Fld(15)
+            With m_SpdInfo.Fld(fldId.HOSYO_NISSU)
                 decHyoTuNgk = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
             '単価取得
-            With m_SpdInfo.Fld(18)
+            With m_SpdInfo.Fld(fldId.TANKA)
                 decTanka = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
             ' The period amount must come from Com06_CalcNobeNissu before FK22_AutoCalc_Kin_Jyu
@@ -280,7 +280,7 @@ Partial Public Class FRM_D01_001
                  strSpecKata, intHinSyuBnr _
                  , decSuu, decTanka, decTukisu, decNissu, decFrNobeTuNgk, decHyoTuNgk _
                  , m_Toksk.KNG_HSU_FL, decFrNobeTuNgk_Calc, "エラー表示する")
-            With m_SpdInfo.Fld(19)
+            With m_SpdInfo.Fld(fldId.KIN)
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, decFrNobeTuNgk_Calc, wChangeFl)
             End With
             ' PI_RefreshTotal passes through. When the amount is unchanged, tax, subtotal and
@@ -346,26 +346,26 @@ Partial Public Class FRM_D01_001
         Dim decSyoKei As Decimal
 
         Try
-            With m_SpdInfo.Fld(29)
+            With m_SpdInfo.Fld(fldId.DENKU_CD)
                 strSpecKata = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
-            With m_SpdInfo.Fld(38)
+            With m_SpdInfo.Fld(fldId.HIN_SYU_BNR)
                 intHinSyuBnr = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
-            With m_SpdInfo.Fld(19)
+            With m_SpdInfo.Fld(fldId.KIN)
                 decGenKin = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
             ' The tax rate cell is read as an Integer.
-            With m_SpdInfo.Fld(32)
+            With m_SpdInfo.Fld(fldId.ZEIRIT)
                 intZei_Rt = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
             '税金額・小計の算出
             Call FK22.FK22_AutoCalc_LineZei(decGenKin, m_Target.TAX_PROC_FL, m_Toksk.TAX_HSU_FL, intZei_Rt, decZeiKin, decSyoKei, "エラー表示する")
             '再表示
-            With m_SpdInfo.Fld(33)
+            With m_SpdInfo.Fld(fldId.ZEIOFF)
                 Call SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, decZeiKin)
             End With
-            With m_SpdInfo.Fld(34)
+            With m_SpdInfo.Fld(fldId.ZEI)
                 Call SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, decSyoKei)
             End With
 
@@ -405,16 +405,16 @@ Partial Public Class FRM_D01_001
 
         Try
             '現在の単価取得
-            With m_SpdInfo.Fld(29)     '「Spec,型式,仕様」取得
+            With m_SpdInfo.Fld(fldId.DENKU_CD)     '「Spec,型式,仕様」取得
                 strSpecKata = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
-            With m_SpdInfo.Fld(38)        '「品種分」取得
+            With m_SpdInfo.Fld(fldId.HIN_SYU_BNR)        '「品種分」取得
                 intHinSyuBnr = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
-            With m_SpdInfo.Fld(8)          '「見積数量」取得
+            With m_SpdInfo.Fld(fldId.SUR)          '「見積数量」取得
                 decSuu = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
-            With m_SpdInfo.Fld(20)    '「基本原単価」取得
+            With m_SpdInfo.Fld(fldId.KIHON_GENTANKA)    '「基本原単価」取得
                 decKihonGenTanka = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
 
@@ -422,7 +422,7 @@ Partial Public Class FRM_D01_001
             '原価金額の算出
             FK22.FK22_AutoCalc_KihonKin(strSpecKata, intHinSyuBnr, decSuu, decKihonGenTanka, 2, decKihonGenKin, "エラー表示する")
             '再表示
-            With m_SpdInfo.Fld(21)
+            With m_SpdInfo.Fld(fldId.KIHON_GENKA)
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, decKihonGenKin, wChangeFl)
             End With
             ' Only a changed base cost amount leads on to SpdInput_On_KihonGenka, which does no
@@ -462,22 +462,22 @@ Partial Public Class FRM_D01_001
 
         Try
             '現在の単価取得
-            With m_SpdInfo.Fld(29)     '「Spec,型式,仕様」取得
+            With m_SpdInfo.Fld(fldId.DENKU_CD)     '「Spec,型式,仕様」取得
                 strSpecKata = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
-            With m_SpdInfo.Fld(38)        '「品種分」取得
+            With m_SpdInfo.Fld(fldId.HIN_SYU_BNR)        '「品種分」取得
                 intHinSyuBnr = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
-            With m_SpdInfo.Fld(8)          '「見積数量」取得
+            With m_SpdInfo.Fld(fldId.SUR)          '「見積数量」取得
                 decSuu = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
-            With m_SpdInfo.Fld(22)    '「基本単価」取得
+            With m_SpdInfo.Fld(fldId.KIHON_TANKA)    '「基本単価」取得
                 decHyoTuNgk = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
 
             '基本金額(順)
             FK22.FK22_AutoCalc_KihonKin(strSpecKata, intHinSyuBnr, decSuu, decHyoTuNgk, m_Toksk.KNG_HSU_FL, decKihonGenKin, "エラー表示する")
-            With m_SpdInfo.Fld(23)
+            With m_SpdInfo.Fld(fldId.KIHON_KIN)
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, decKihonGenKin, wChangeFl)
             End With
             ' PI_RefreshTotal passes through. When the base amount is unchanged, base tax,
@@ -542,26 +542,26 @@ Partial Public Class FRM_D01_001
         Dim decSyoKei As Decimal
 
         Try
-            With m_SpdInfo.Fld(29)
+            With m_SpdInfo.Fld(fldId.DENKU_CD)
                 strSpecKata = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
-            With m_SpdInfo.Fld(38)        '【品種分】
+            With m_SpdInfo.Fld(fldId.HIN_SYU_BNR)        '【品種分】
                 intHinSyuBnr = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
-            With m_SpdInfo.Fld(23)      '【基本金額(順)】
+            With m_SpdInfo.Fld(fldId.KIHON_KIN)      '【基本金額(順)】
                 decGenKin = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
-            With m_SpdInfo.Fld(32)       '【税率】
+            With m_SpdInfo.Fld(fldId.ZEIRIT)       '【税率】
                 intZei_Rt = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
             '税金額・小計の算出
             Call FK22.FK22_AutoCalc_LineZei(decGenKin, m_Target.TAX_PROC_FL, m_Toksk.TAX_HSU_FL, intZei_Rt, decZeiKin, decSyoKei, "エラー表示する")
 
             '再表示
-            With m_SpdInfo.Fld(35)   '【基本スプレッド上表示】
+            With m_SpdInfo.Fld(fldId.KIHON_ZEIOFF)   '【基本スプレッド上表示】
                 Call SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, decZeiKin)
             End With
-            With m_SpdInfo.Fld(36)   '【基本スプレッド上表示】
+            With m_SpdInfo.Fld(fldId.KIHON_ZEI)   '【基本スプレッド上表示】
                 Call SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, decSyoKei)
             End With
 

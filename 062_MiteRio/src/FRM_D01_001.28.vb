@@ -234,17 +234,17 @@ Partial Public Class FRM_D01_001
                     Dim intCurDenkuIdx As Integer = FK07_GetDenkuIdx(m_DenkuMit, m_MitNew.Bd(i).DENKU_CD)
 
                     '-- 行単位のエラーチェックでスキップされる項目について編集可能状態かを判定する
-                    bolEditable数量 = GetCellState_Editable(spd1_Main, R1 + m_SpdInfo.Fld(8).Dan, m_SpdInfo.Fld(8).Retu) ' 数量の編集可状態を保持
-                    bolEditable原単価 = GetCellState_Editable(spd1_Main, R1 + m_SpdInfo.Fld(16).Dan, m_SpdInfo.Fld(16).Retu) ' 原単価の編集可状態を保持
-                    bolEditable原価 = GetCellState_Editable(spd1_Main, R1 + m_SpdInfo.Fld(17).Dan, m_SpdInfo.Fld(17).Retu) ' 原価の編集可状態を保持
-                    bolEditable単価 = GetCellState_Editable(spd1_Main, R1 + m_SpdInfo.Fld(18).Dan, m_SpdInfo.Fld(18).Retu) ' 単価の編集可状態を保持
-                    bolEditable金額 = GetCellState_Editable(spd1_Main, R1 + m_SpdInfo.Fld(19).Dan, m_SpdInfo.Fld(19).Retu) ' 金額の編集可状態を保持
+                    bolEditable数量 = GetCellState_Editable(spd1_Main, R1 + m_SpdInfo.Fld(fldId.SUR).Dan, m_SpdInfo.Fld(fldId.SUR).Retu) ' 数量の編集可状態を保持
+                    bolEditable原単価 = GetCellState_Editable(spd1_Main, R1 + m_SpdInfo.Fld(fldId.GENTANKA).Dan, m_SpdInfo.Fld(fldId.GENTANKA).Retu) ' 原単価の編集可状態を保持
+                    bolEditable原価 = GetCellState_Editable(spd1_Main, R1 + m_SpdInfo.Fld(fldId.GENKA).Dan, m_SpdInfo.Fld(fldId.GENKA).Retu) ' 原価の編集可状態を保持
+                    bolEditable単価 = GetCellState_Editable(spd1_Main, R1 + m_SpdInfo.Fld(fldId.TANKA).Dan, m_SpdInfo.Fld(fldId.TANKA).Retu) ' 単価の編集可状態を保持
+                    bolEditable金額 = GetCellState_Editable(spd1_Main, R1 + m_SpdInfo.Fld(fldId.KIN).Dan, m_SpdInfo.Fld(fldId.KIN).Retu) ' 金額の編集可状態を保持
 
                     '-- 商品コード
                     Select Case Trim(m_MitNew.Bd(i).DENKU_CD)
                         Case "C10", "C12", "C13"         ' 施工 工事 支給（工事）
                             If Trim(m_MitNew.Bd(i).HIN_CD) = "" Then
-                                PO_ErrRow = R1 + m_SpdInfo.Fld(4).Dan : PO_ErrCol = m_SpdInfo.Fld(4).Retu
+                                PO_ErrRow = R1 + m_SpdInfo.Fld(fldId.HIN_CD).Dan : PO_ErrCol = m_SpdInfo.Fld(fldId.HIN_CD).Retu
                                 PO_ErrMsg = "商品コードを入力して下さい。" : Exit Try
                             End If
                     End Select
@@ -256,7 +256,7 @@ Partial Public Class FRM_D01_001
                         ' result leaves with no message set here.
                         rtn = FK02_Search_Hin(m_MitNew.Bd(i).HIN_CD, False, Nothing, FK02Siyokbn.SiyoAll)
                         If rtn <> 0 Then
-                            PO_ErrRow = R1 + m_SpdInfo.Fld(4).Dan : PO_ErrCol = m_SpdInfo.Fld(4).Retu
+                            PO_ErrRow = R1 + m_SpdInfo.Fld(fldId.HIN_CD).Dan : PO_ErrCol = m_SpdInfo.Fld(fldId.HIN_CD).Retu
                             If rtn = 15 Then
                                 PO_ErrMsg = "この商品コードは他の端末により割り込み削除されました。"
                             End If
@@ -265,7 +265,7 @@ Partial Public Class FRM_D01_001
                             '-- この商品が「仕入経費用商品」の場合はエラー（発注・仕入伝票以外では指定できない）
                             If gusrFK02_Hin.SYOKEIHI_FL = 1 Then
                                 '-- 「仕入経費用商品」
-                                PO_ErrRow = R1 + m_SpdInfo.Fld(4).Dan : PO_ErrCol = m_SpdInfo.Fld(4).Retu
+                                PO_ErrRow = R1 + m_SpdInfo.Fld(fldId.HIN_CD).Dan : PO_ErrCol = m_SpdInfo.Fld(fldId.HIN_CD).Retu
                                 PO_ErrMsg = "この商品コードは仕入経費用商品のため、発注・仕入伝票以外では指定できません。" : Exit Try
                             End If
                         End If
@@ -284,7 +284,7 @@ Partial Public Class FRM_D01_001
                                     '-- 開始日が入力された場合
                                     If m_MitNew.Bd(i).HENK_YMD < txtStartYmd.Text Then
                                         '-- 返却予定日が開始日より前はNG
-                                        PO_ErrRow = R1 + m_SpdInfo.Fld(11).Dan : PO_ErrCol = m_SpdInfo.Fld(11).Retu
+                                        PO_ErrRow = R1 + m_SpdInfo.Fld(fldId.HENK_YMD).Dan : PO_ErrCol = m_SpdInfo.Fld(fldId.HENK_YMD).Retu
                                         PO_ErrMsg = "返却予定日には開始日以降の日付を入力して下さい。" : Exit Try
                                     End If
                                 End If
@@ -310,7 +310,7 @@ Partial Public Class FRM_D01_001
                         Next
                         If Not bolSiyoOk Then
                             '-- 非使用の課税区分が入力行あり
-                            PO_ErrRow = R1 + m_SpdInfo.Fld(4).Dan : PO_ErrCol = m_SpdInfo.Fld(4).Retu
+                            PO_ErrRow = R1 + m_SpdInfo.Fld(fldId.HIN_CD).Dan : PO_ErrCol = m_SpdInfo.Fld(fldId.HIN_CD).Retu
                             ' The form is re-enabled only so the cell and the dialog can be
                             ' shown, then disabled again, so this check expects to run with
                             ' the form disabled.
@@ -331,7 +331,7 @@ Partial Public Class FRM_D01_001
                         End If
                         ' -- 開始日が課税区分に登録されている施工日(箇所No.1)より古ければエラー
                         If txtStartYmd.Text < strZeirit Then
-                            PO_ErrRow = R1 + m_SpdInfo.Fld(27).Dan : PO_ErrCol = m_SpdInfo.Fld(27).Retu
+                            PO_ErrRow = R1 + m_SpdInfo.Fld(fldId.KAZEI_RM).Dan : PO_ErrCol = m_SpdInfo.Fld(fldId.KAZEI_RM).Retu
                             PO_ErrMsg = "指定した税区分の施工日(" & Com06.Com06_DayFmt(strZeirit) & ")より" & _
                                         "開始日が古い日付になっているため、登録できません。"
                             Exit Try
@@ -340,7 +340,7 @@ Partial Public Class FRM_D01_001
                         ' -- 課税区分が指定されている場合、"税計算なし"はエラー(A-52.0 20200818変更)
                         If m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.Nasi Then
                             If m_MitNew.Bd(i).ZEIRIT <> 0 Then
-                                PO_ErrRow = R1 + m_SpdInfo.Fld(27).Dan : PO_ErrCol = m_SpdInfo.Fld(27).Retu
+                                PO_ErrRow = R1 + m_SpdInfo.Fld(fldId.KAZEI_RM).Dan : PO_ErrCol = m_SpdInfo.Fld(fldId.KAZEI_RM).Retu
                                 PO_ErrMsg = "税処理区分が「税計算なし」の場合は課税対象の税区分を登録できません。"
                                 Exit Try
                             End If
@@ -427,7 +427,7 @@ Partial Public Class FRM_D01_001
                         ' shown once per line.
                         If blnWarning Then
                             '-- 警告対象の場合
-                            PO_ErrRow = R1 + m_SpdInfo.Fld(2).Dan : PO_ErrCol = m_SpdInfo.Fld(2).Retu
+                            PO_ErrRow = R1 + m_SpdInfo.Fld(fldId.DENKU_RM).Dan : PO_ErrCol = m_SpdInfo.Fld(fldId.DENKU_RM).Retu
                             Me.Enabled = True : HideEditor(False) : spd1.Focus()
                             ShowEditor(PO_ErrRow, PO_ErrCol, True, False)
                             rtn = MessageBox.Show("伝区が " & m_DenkuMit(intCurDenkuIdx).DENKU_RM & " の場合、" & _
@@ -456,7 +456,7 @@ Partial Public Class FRM_D01_001
                             If gunyCHECK_GENKAWARE <> 0 Then
                                 If m_MitNew.Bd(i).GENKA > m_MitNew.Bd(i).KIN Then
                                     If gunyCHECK_GENKAWARE = FKDef.genmCheck3Type.Warning Then
-                                        PO_ErrRow = R1 + m_SpdInfo.Fld(17).Dan : PO_ErrCol = m_SpdInfo.Fld(17).Retu
+                                        PO_ErrRow = R1 + m_SpdInfo.Fld(fldId.GENKA).Dan : PO_ErrCol = m_SpdInfo.Fld(fldId.GENKA).Retu
                                         Me.Enabled = True : HideEditor(False) : spd1.Focus()
                                         ShowEditor(PO_ErrRow, PO_ErrCol, True, False)
                                         rtn = MessageBox.Show("見積原価が見積金額を超えています。" & "（行No＝" & m_MitNew.Bd(i).LINE_NO & "）" & vbCrLf & _
@@ -474,7 +474,7 @@ Partial Public Class FRM_D01_001
                                             Exit Try
                                         End If
                                     Else
-                                        PO_ErrRow = R1 + m_SpdInfo.Fld(17).Dan : PO_ErrCol = m_SpdInfo.Fld(17).Retu
+                                        PO_ErrRow = R1 + m_SpdInfo.Fld(fldId.GENKA).Dan : PO_ErrCol = m_SpdInfo.Fld(fldId.GENKA).Retu
                                         PO_ErrMsg = "見積原価が見積金額を超えています。" & "（行No＝" & m_MitNew.Bd(i).LINE_NO & "）"
                                         Exit Try
                                     End If
@@ -486,7 +486,7 @@ Partial Public Class FRM_D01_001
 
             '-- 明細0行のエラーチェック
             If m_BdTotal.LineCnt = 0 Then
-                PO_ErrRow = 0 + m_SpdInfo.Fld(4).Dan : PO_ErrCol = m_SpdInfo.Fld(4).Retu
+                PO_ErrRow = 0 + m_SpdInfo.Fld(fldId.HIN_CD).Dan : PO_ErrCol = m_SpdInfo.Fld(fldId.HIN_CD).Retu
                 PO_ErrMsg = "明細を1行以上入力して下さい。"
                 If m_Mode <> MyMode.Add_2 Then  ' Mode.Add以外
                     PO_ErrMsg = PO_ErrMsg & vbCrLf & vbCrLf & "伝票を削除したい場合は「取消」ボタンクリック→「削除」ボタンクリックして削除モードで伝票を表示後、「更新」ボタンをクリックしてください"
@@ -498,7 +498,7 @@ Partial Public Class FRM_D01_001
             If m_BdTotal.LineCnt > 255 Then
                 ' The error cell is placed on the last detail block; with 256 lines and DanSuu
                 ' = 2 the row is 510 plus Fld(2).Dan.
-                PO_ErrRow = (m_MitNew.Bd.Count - 1) * m_SpdInfo.DanSuu + m_SpdInfo.Fld(2).Dan : PO_ErrCol = m_SpdInfo.Fld(2).Retu
+                PO_ErrRow = (m_MitNew.Bd.Count - 1) * m_SpdInfo.DanSuu + m_SpdInfo.Fld(fldId.DENKU_RM).Dan : PO_ErrCol = m_SpdInfo.Fld(fldId.DENKU_RM).Retu
                 PO_ErrMsg = "明細が" & 255 & "行を超えています。" : Exit Try
             End If
 

@@ -91,7 +91,7 @@ Partial Public Class FRM_D01_001
                                             ' An empty KANRI_NO leaves the existing Fld(6) cell
                                             ' value as it is.
                                             If m_MeisaiInput_Hin.KANRI_NO <> "" Then
-                                                With m_SpdInfo.Fld(6)
+                                                With m_SpdInfo.Fld(fldId.KIKAKU)
                                                     SetCellValue_String(spd1_Main, nCurRowTop + .Dan, .Retu, m_MeisaiInput_Hin.KANRI_NO, True)
                                                 End With
                                             End If
@@ -190,7 +190,7 @@ Partial Public Class FRM_D01_001
                                                 CellUpdateFromEditor(Nothing)
 
                                                 If m_MeisaiInput_Hin.KANRI_NO <> "" Then
-                                                    With m_SpdInfo.Fld(6)
+                                                    With m_SpdInfo.Fld(fldId.KIKAKU)
                                                         SetCellValue_String(spd1_Main, nCurRowTop + .Dan, .Retu, m_MeisaiInput_Hin.KANRI_NO, True)
                                                     End With
                                                 End If
@@ -223,8 +223,8 @@ Partial Public Class FRM_D01_001
 
                                 ' Code comes from Fld(40) and name from Fld(24) of the record
                                 ' above. Only the code is put into the editor.
-                                m_MeisaiInput_Sirsk.SIRSK_CD = GetCellValue_String(Me.spd1_Main, nCurRowTop - m_SpdInfo.DanSuu + m_SpdInfo.Fld(40).Dan, m_SpdInfo.Fld(40).Retu)
-                                m_MeisaiInput_Sirsk.SIRSK_RM = GetCellValue_String(Me.spd1_Main, nCurRowTop - m_SpdInfo.DanSuu + m_SpdInfo.Fld(24).Dan, m_SpdInfo.Fld(24).Retu)
+                                m_MeisaiInput_Sirsk.SIRSK_CD = GetCellValue_String(Me.spd1_Main, nCurRowTop - m_SpdInfo.DanSuu + m_SpdInfo.Fld(fldId.SIRSK_CD).Dan, m_SpdInfo.Fld(fldId.SIRSK_CD).Retu)
+                                m_MeisaiInput_Sirsk.SIRSK_RM = GetCellValue_String(Me.spd1_Main, nCurRowTop - m_SpdInfo.DanSuu + m_SpdInfo.Fld(fldId.SIRSK_RM).Dan, m_SpdInfo.Fld(fldId.SIRSK_RM).Retu)
                                 With txtEditorStr_Cd
                                     .Text = m_MeisaiInput_Sirsk.SIRSK_CD
                                     .Modified = True
@@ -307,16 +307,16 @@ Partial Public Class FRM_D01_001
                     Select Case CInt(txtEditorStr_Nm.Tag)
                         Case 7
                             e.Handled = True
-                            With m_SpdInfo.Fld(4)
+                            With m_SpdInfo.Fld(fldId.HIN_CD)
                                 sSouCd = GetCellValue_String(Me.spd1_Main, nCurRowTop + .Dan, .Retu)
                             End With
-                            With m_SpdInfo.Fld(30)
+                            With m_SpdInfo.Fld(fldId.SOUKO_CD)
                                 sSouRyak = GetCellValue_String(Me.spd1_Main, nCurRowTop + .Dan, .Retu)
                             End With
 
                             Dim iID As Integer
                             '-Mod
-                            With m_SpdInfo.Fld(54)
+                            With m_SpdInfo.Fld(fldId.Hin_ZAIKO_YOUHI)
                                 ' An ID of 0 in Fld(54) means no stock list is opened.
                                 iID = GetCellValue_Integer(Me.spd1_Main, nCurRowTop + .Dan, .Retu)
                             End With
@@ -328,7 +328,7 @@ Partial Public Class FRM_D01_001
                                 Exit Sub
                             Else
                                 Dim bFixFlag As Boolean = False
-                                With m_SpdInfo.Fld(55)
+                                With m_SpdInfo.Fld(fldId.Hin_TANPIN_FL)
                                     bFixFlag = GetCellValue_Boolean(spd1_Main, nCurRowTop + .Dan, .Retu)
                                 End With
                                 ' The flag in Fld(55) chooses the list. Both lists take the
@@ -347,7 +347,7 @@ Partial Public Class FRM_D01_001
                     Select Case CInt(txtEditorStr_Nm.Tag)
                         Case 5 '備考
                             Dim sKikakuId_Hi As String = ""
-                            With m_SpdInfo.Fld(29)
+                            With m_SpdInfo.Fld(fldId.DENKU_CD)
                                 sKikakuId_Hi = GetCellValue_String(Me.spd1_Main, nCurRowTop + .Dan, .Retu)
                             End With
                             ' The remark search opens only on F4, not Space, and only when Fld(29)
@@ -368,7 +368,7 @@ Partial Public Class FRM_D01_001
                         Case 7 '倉庫
                             If bEditable Then
                                 e.Handled = True
-                                With m_SpdInfo.Fld(30)
+                                With m_SpdInfo.Fld(fldId.SOUKO_CD)
                                     sSouRyak = GetCellValue_String(Me.spd1_Main, nCurRowTop + .Dan, .Retu)
                                 End With
                                 ' The search is seeded with the abbreviation stored in Fld(30),
@@ -409,7 +409,7 @@ Partial Public Class FRM_D01_001
                         Select Case CInt(txtEditorStr_Nm.Tag)
                             Case 5 '備考
                                 e.Handled = True
-                                With m_SpdInfo.Fld(5)
+                                With m_SpdInfo.Fld(fldId.HIN_NM1)
                                     ' The remark takes the value of Fld(5) from the record above.
                                     sHinCd = GetCellValue_String(Me.spd1_Main, nCurRowTop - m_SpdInfo.DanSuu + .Dan, .Retu)
                                 End With
@@ -421,7 +421,7 @@ Partial Public Class FRM_D01_001
                                 End With
                             Case 25 '商品摘要
                                 e.Handled = True
-                                With m_SpdInfo.Fld(25)
+                                With m_SpdInfo.Fld(fldId.BIKOU)
                                     ' The product remark takes Fld(25) from the record above.
                                     sHinRm = GetCellValue_String(Me.spd1_Main, nCurRowTop - m_SpdInfo.DanSuu + .Dan, .Retu)
                                 End With

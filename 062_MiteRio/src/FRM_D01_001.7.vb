@@ -121,12 +121,12 @@ Partial Public Class FRM_D01_001 : Inherits FRM_COM01_001
                                 e.Handled = True
 
                                 '伝区コードインデックス検索
-                                With m_SpdInfo.Fld(29)
+                                With m_SpdInfo.Fld(fldId.DENKU_CD)
                                     sDenku_No = GetCellValue_String(spd1_Main, iRow + .Dan, .Retu)
                                 End With
                                 iDenku_Idx = FK07_GetDenkuIdx(m_DenkuMit, sDenku_No)
 
-                                With m_SpdInfo.Fld(4)
+                                With m_SpdInfo.Fld(fldId.HIN_CD)
                                     sHIN_CD = GetCellValue_String(spd1_Main, iRow + .Dan, .Retu)
                                 End With
 
@@ -383,30 +383,30 @@ Partial Public Class FRM_D01_001 : Inherits FRM_COM01_001
     '-------------------------------------------------------------------
     Private Sub spd1_ButtonClicked(ByVal sender As Object, ByVal e As EditorNotifyEventArgs) Handles spd1.ButtonClicked
 
-        Dim cell_Row As Integer
-        Dim cell_Idx As Integer
+        Dim fldIdx As Integer
+        Dim recRow As Integer
 
-        ' The clicked cell is mapped to a field row and index within the record. Only field rows
-        ' 0, 1, 3 and 26 enable the update button, and row 2 does nothing.
-        GetSpdFldIdx(m_SpdInfo, e.Row, e.Column, cell_Row, cell_Idx)
+        ' The clicked cell is mapped to its field and the first row of its record. Only the delete
+        ' and loss checks, the order-done flag and the check mark enable the update button.
+        GetSpdFldIdx(m_SpdInfo, e.Row, e.Column, fldIdx, recRow)
 
-        Select Case cell_Row
+        Select Case fldIdx
 
-            Case 0
-                SpdInput_On_DelChk(cell_Idx)
+            Case fldId.DelChk
+                SpdInput_On_DelChk(recRow)
                 ChangeKosinBtnStateToCanUse()
 
-            Case 1
-                SpdInput_On_LossChk(cell_Idx)
+            Case fldId.LOSS_FL
+                SpdInput_On_LossChk(recRow)
                 ChangeKosinBtnStateToCanUse()
 
-            Case 3
+            Case fldId.JYU_SUMI_FL
                 ChangeKosinBtnStateToCanUse()
 
-            Case 26
+            Case fldId.CHECK_MK
                 ChangeKosinBtnStateToCanUse()
 
-            Case 2
+            Case fldId.DENKU_RM
 
             Case Else
 
@@ -449,7 +449,7 @@ Partial Public Class FRM_D01_001 : Inherits FRM_COM01_001
             SpdReNumber()
             HideEditor(True)
             ' After renumbering, the editor is reopened on field 4 of the inserted record.
-            ShowEditor(cell_top + m_SpdInfo.Fld(4).Dan, m_SpdInfo.Fld(4).Retu, True, False)
+            ShowEditor(cell_top + m_SpdInfo.Fld(fldId.HIN_CD).Dan, m_SpdInfo.Fld(fldId.HIN_CD).Retu, True, False)
 
             ' Totals are recomputed after each structural change to the rows.
             RefreshTotal(-1)

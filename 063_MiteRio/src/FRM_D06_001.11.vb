@@ -46,7 +46,7 @@ Partial Public Class FRM_D06_001
             Editerble = SpdComm.GetCellState_Editable(spd1_Main, m_curRow, m_curCol)
 
             Dim strDenkuKbn As String = ""
-            With m_SpdInfo.Fld(32)
+            With m_SpdInfo.Fld(fldId.DENKU_CD)
                 ' Each record spans DanSuu grid rows. Subtracting m_curRow Mod DanSuu gives the
                 ' record's first row, and .Dan picks the field's row inside it. With DanSuu 2,
                 ' m_curRow 5 and Dan 1: 5 - 1 + 1 = 5.
@@ -58,12 +58,12 @@ Partial Public Class FRM_D06_001
                 strHinCd = SpdComm.GetCellValue_String(spd1_Main, m_curRow + (0 - (m_curRow Mod m_SpdInfo.DanSuu)) + .Dan, .Retu)
             End With
 
-            With m_SpdInfo.Fld(41)
+            With m_SpdInfo.Fld(fldId.HIN_SYU_BNR)
                 HinSyuBnr = SpdComm.GetCellValue_Integer(spd1_Main, m_curRow + (0 - (m_curRow Mod m_SpdInfo.DanSuu)) + .Dan, .Retu)
             End With
             ' The row's current kind code keeps a kind that is not in use visible in the kind
             ' list.
-            With m_SpdInfo.Fld(40)
+            With m_SpdInfo.Fld(fldId.HIN_SYU_CD)
                 strHinSyuCd = SpdComm.GetCellValue_String(spd1_Main, m_curRow + (0 - (m_curRow Mod m_SpdInfo.DanSuu)) + .Dan, .Retu)
             End With
 
@@ -208,14 +208,14 @@ Partial Public Class FRM_D06_001
                             End If
                         Next
 
-                        With m_SpdInfo.Fld(32)
+                        With m_SpdInfo.Fld(fldId.DENKU_CD)
                             strDenkuKbn = SpdComm.GetCellValue_String(spd1_Main, m_curRow + (0 - (m_curRow Mod m_SpdInfo.DanSuu)) + .Dan, .Retu)
                         End With
                         Dim curTanka As Decimal
-                        With m_SpdInfo.Fld(47)
+                        With m_SpdInfo.Fld(fldId.SyukkaCnt)
                             curTanka = SpdComm.GetCellValue_Decimal(spd1_Main, m_curRow + (0 - (m_curRow Mod m_SpdInfo.DanSuu)) + .Dan, .Retu)
                         End With
-                        With m_SpdInfo.Fld(41)
+                        With m_SpdInfo.Fld(fldId.HIN_SYU_BNR)
                             HinSyuBnr = SpdComm.GetCellValue_Integer(spd1_Main, m_curRow + (0 - (m_curRow Mod m_SpdInfo.DanSuu)) + .Dan, .Retu)
                         End With
 
@@ -289,7 +289,7 @@ Partial Public Class FRM_D06_001
 
                 Case fldId.HOSYO_NISSU
                     If (Editerble = True) Then
-                        With m_SpdInfo.Fld(41)
+                        With m_SpdInfo.Fld(fldId.HIN_SYU_BNR)
                             HinSyuBnr = SpdComm.GetCellValue_Integer(spd1_Main, m_curRow + (0 - (m_curRow Mod m_SpdInfo.DanSuu)) + .Dan, .Retu)
                         End With
                         With txtEditorNum
@@ -494,7 +494,7 @@ Partial Public Class FRM_D06_001
             ' field cells are read at lngFld_Row + Dan.
             SpdComm2.GetSpdFldIdx(m_SpdInfo, m_curRow, m_curCol, lngFld_Index, lngFld_Row)
 
-            With m_SpdInfo.Fld(32)
+            With m_SpdInfo.Fld(fldId.DENKU_CD)
                 DenkuKbn = SpdComm.GetCellValue_String(spd1_Main, lngFld_Row + .Dan, .Retu)
             End With
             ' This index drives both the sign rules below and the slip-kind combo selection.
@@ -510,7 +510,7 @@ Partial Public Class FRM_D06_001
                     With DirectCast(m_curEditor, Ctl_GcColorText)
                         If lngFld_Index = fldId.SIRSK_RM Then
                             '得意先CDは必ず管理先を表示
-                            .Text = SpdComm.GetCellValue_String(spd1_Main, lngFld_Row + m_SpdInfo.Fld(44).Dan, m_SpdInfo.Fld(44).Retu)
+                            .Text = SpdComm.GetCellValue_String(spd1_Main, lngFld_Row + m_SpdInfo.Fld(fldId.SIRSK_CD).Dan, m_SpdInfo.Fld(fldId.SIRSK_CD).Retu)
                         Else
                             .Text = SpdComm.GetCellValue_String(spd1_Main, m_curRow, m_curCol)
                         End If
@@ -611,7 +611,7 @@ Partial Public Class FRM_D06_001
                             End With
 
                         Case fldId.HIN_SYU_RM  '品種
-                            With m_SpdInfo.Fld(40)
+                            With m_SpdInfo.Fld(fldId.HIN_SYU_CD)
                                 strHinSyuCd = SpdComm.GetCellValue_String(spd1_Main, lngFld_Row + .Dan, .Retu)
                             End With
                             ' The same rule applies here: the combo items must follow m_Hinsyu
@@ -624,7 +624,7 @@ Partial Public Class FRM_D06_001
 
                         Case fldId.HAIT_KBN_NM  '廃区分
                             Dim strHaiKbn As String = ""
-                            With m_SpdInfo.Fld(42)
+                            With m_SpdInfo.Fld(fldId.HAIT_KBN_CD)
                                 strHaiKbn = SpdComm.GetCellValue_String(spd1_Main, lngFld_Row + .Dan, .Retu)
                             End With
                             ' The index from m_HaitKbn is used as SelectedIndex, so the combo
@@ -636,7 +636,7 @@ Partial Public Class FRM_D06_001
                             End With
 
                         Case fldId.IDLE_VALID_FL_NM  'アイドル区分
-                            With m_SpdInfo.Fld(43)
+                            With m_SpdInfo.Fld(fldId.IDLE_VALID_FL)
                                 ' The stored value itself becomes SelectedIndex, so each item's
                                 ' position must equal the value it stands for.
                                 intTmp = SpdComm.GetCellValue_Integer(spd1_Main, lngFld_Row + .Dan, .Retu)
@@ -647,7 +647,7 @@ Partial Public Class FRM_D06_001
                             End With
 
                         Case fldId.KAZEI_RM    '課税区分
-                            With m_SpdInfo.Fld(34)
+                            With m_SpdInfo.Fld(fldId.KAZEI_CD)
                                 strKazeiKbn = SpdComm.GetCellValue_String(spd1_Main, lngFld_Row + .Dan, .Retu)
                             End With
                             ' The index from m_KazeiUri is used as SelectedIndex, so the combo

@@ -165,14 +165,14 @@ Partial Public Class FRM_D06_001
             '変更された項目により以降の処理を実施
             '----------------------------------------------------------
             '電空区分名マスタ一覧中のIdx取得
-            wDenkuGrpKey = SpdComm.GetCellValue_String(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(32).Dan, m_SpdInfo.Fld(32).Retu)
+            wDenkuGrpKey = SpdComm.GetCellValue_String(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(fldId.DENKU_CD).Dan, m_SpdInfo.Fld(fldId.DENKU_CD).Retu)
             FK07.FK07_GetDenkuIdx(m_DenkuJyuAll, wDenkuGrpKey)
 
             Select Case wItemIdx
                 Case fldId.DENKU_RM
-                    SpdComm.SetCellValue_String(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(32).Dan, m_SpdInfo.Fld(32).Retu, wStrData, wChangeFlg)
+                    SpdComm.SetCellValue_String(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(fldId.DENKU_CD).Dan, m_SpdInfo.Fld(fldId.DENKU_CD).Retu, wStrData, wChangeFlg)
                     If wChangeFlg = True Then
-                        SpdComm.SetCellValue_String(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(1).Dan, m_SpdInfo.Fld(1).Retu, wStrDisp, False)
+                        SpdComm.SetCellValue_String(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(fldId.DENKU_RM).Dan, m_SpdInfo.Fld(fldId.DENKU_RM).Retu, wStrDisp, False)
                         '画面に反映
                         SpdInput_On_Denku(wDanTopCtlRow, True, True)
                     End If
@@ -180,9 +180,9 @@ Partial Public Class FRM_D06_001
                 Case fldId.SOUKO_RM
                     ' The warehouse code comes from m_MeisaiInput_Souko, not from the editor
                     ' value.
-                    SpdComm.SetCellValue_String(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(33).Dan, m_SpdInfo.Fld(33).Retu, m_MeisaiInput_Souko.SOUKO_CD, wChangeFlg)
+                    SpdComm.SetCellValue_String(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(fldId.SOUKO_CD).Dan, m_SpdInfo.Fld(fldId.SOUKO_CD).Retu, m_MeisaiInput_Souko.SOUKO_CD, wChangeFlg)
                     If wChangeFlg = True Then
-                        SpdComm.SetCellValue_String(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(6).Dan, m_SpdInfo.Fld(6).Retu, m_MeisaiInput_Souko.SOUKO_RM, False)
+                        SpdComm.SetCellValue_String(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(fldId.SOUKO_RM).Dan, m_SpdInfo.Fld(fldId.SOUKO_RM).Retu, m_MeisaiInput_Souko.SOUKO_RM, False)
                         '画面に反映
                         SpdInput_On_Souko(wDanTopCtlRow, True, True)
                     End If
@@ -216,7 +216,7 @@ Partial Public Class FRM_D06_001
                         End If
                     End If
 
-                    SpdComm.SetCellValue_String(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(3).Dan, m_SpdInfo.Fld(3).Retu, wStr, wChangeFlg)
+                    SpdComm.SetCellValue_String(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(fldId.HIN_CD).Dan, m_SpdInfo.Fld(fldId.HIN_CD).Retu, wStr, wChangeFlg)
                     If wChangeFlg = True Then
                         If wStr = "" Then
                             SpdInput_On_HinCd_Clear(wDanTopCtlRow, True, True)
@@ -241,7 +241,7 @@ Partial Public Class FRM_D06_001
                                         SpdComm.SetCellValue_Decimal(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(fldId.SUR).Dan, m_SpdInfo.Fld(fldId.SUR).Retu, wTempSur, wChangeFlg)
                                         SpdInput_On_Sur(wDanTopCtlRow, True)
                                     End If
-                                    SpdComm.SetCellValue_Integer(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(45).Dan, m_SpdInfo.Fld(45).Retu, 2, wChangeFlg)
+                                    SpdComm.SetCellValue_Integer(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(fldId.SET_OYAKO_FL).Dan, m_SpdInfo.Fld(fldId.SET_OYAKO_FL).Retu, 2, wChangeFlg)
                                 End If
                             Next
 
@@ -275,12 +275,12 @@ Partial Public Class FRM_D06_001
                 Case fldId.HIN_SYU_RM
                     ' wCom_idx indexes m_Hinsyu directly, so the combo items must be in the same
                     ' order as that array.
-                    SpdComm.SetCellValue_String(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(40).Dan, m_SpdInfo.Fld(40).Retu, m_Hinsyu(wCom_idx).HIN_SYU_CD, wChangeFlg)
+                    SpdComm.SetCellValue_String(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(fldId.HIN_SYU_CD).Dan, m_SpdInfo.Fld(fldId.HIN_SYU_CD).Retu, m_Hinsyu(wCom_idx).HIN_SYU_CD, wChangeFlg)
                     If wChangeFlg = True Then
-                        SpdComm.SetCellValue_String(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(9).Dan, m_SpdInfo.Fld(9).Retu, m_Hinsyu(wCom_idx).HIN_SYU_RM, False)
+                        SpdComm.SetCellValue_String(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(fldId.HIN_SYU_RM).Dan, m_SpdInfo.Fld(fldId.HIN_SYU_RM).Retu, m_Hinsyu(wCom_idx).HIN_SYU_RM, False)
 
                         Dim wFlg As Boolean = False
-                        SpdComm.SetCellValue_Integer(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(41).Dan, m_SpdInfo.Fld(41).Retu, m_Hinsyu(wCom_idx).HIN_SYU_BNR, wFlg)
+                        SpdComm.SetCellValue_Integer(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(fldId.HIN_SYU_BNR).Dan, m_SpdInfo.Fld(fldId.HIN_SYU_BNR).Retu, m_Hinsyu(wCom_idx).HIN_SYU_BNR, wFlg)
                         If wFlg = True Then
                             ' The item-type refresh runs only when the field 41 value actually
                             ' changed, not on every name change.
@@ -289,7 +289,7 @@ Partial Public Class FRM_D06_001
                     End If
 
                 Case fldId.HENK_YMD
-                    SpdComm.SetCellValue_Date(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(10).Dan, m_SpdInfo.Fld(10).Retu, wStr, wChangeFlg)
+                    SpdComm.SetCellValue_Date(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(fldId.HENK_YMD).Dan, m_SpdInfo.Fld(fldId.HENK_YMD).Retu, wStr, wChangeFlg)
                     If wChangeFlg = True Then
                         SpdInput_On_HenkYmd(wDanTopCtlRow, True)
                         If MessageBox.Show("同じ日付をここより下の返却予定日に全て設定しますか？", C_GAMEN_NAME, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
@@ -297,8 +297,8 @@ Partial Public Class FRM_D06_001
                             ' and RowCount 10, starting from row 2, it visits rows 4, 6 and 8.
                             ' Rows whose date cell is not editable are skipped.
                             For i As Integer = wDanTopCtlRow + m_SpdInfo.DanSuu To spd1_Main.RowCount - m_SpdInfo.DanSuu Step m_SpdInfo.DanSuu
-                                If SpdComm.GetCellState_Editable(spd1_Main, i + m_SpdInfo.Fld(10).Dan, m_SpdInfo.Fld(10).Retu) = True Then
-                                    SpdComm.SetCellValue_Date(spd1_Main, i + m_SpdInfo.Fld(10).Dan, m_SpdInfo.Fld(10).Retu, wStr, True)
+                                If SpdComm.GetCellState_Editable(spd1_Main, i + m_SpdInfo.Fld(fldId.HENK_YMD).Dan, m_SpdInfo.Fld(fldId.HENK_YMD).Retu) = True Then
+                                    SpdComm.SetCellValue_Date(spd1_Main, i + m_SpdInfo.Fld(fldId.HENK_YMD).Dan, m_SpdInfo.Fld(fldId.HENK_YMD).Retu, wStr, True)
                                     SpdInput_On_HenkYmd(i, True)
                                 End If
                             Next i
@@ -308,45 +308,45 @@ Partial Public Class FRM_D06_001
                 Case fldId.HAIT_KBN_NM
                     ' wCom_idx indexes m_HaitKbn directly, so the combo items must be in the same
                     ' order as that array.
-                    SpdComm.SetCellValue_String(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(42).Dan, m_SpdInfo.Fld(42).Retu, m_HaitKbn(wCom_idx).HAIHEN_CD, wChangeFlg)
+                    SpdComm.SetCellValue_String(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(fldId.HAIT_KBN_CD).Dan, m_SpdInfo.Fld(fldId.HAIT_KBN_CD).Retu, m_HaitKbn(wCom_idx).HAIHEN_CD, wChangeFlg)
                     If wChangeFlg = True Then
-                        SpdComm.SetCellValue_String(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(11).Dan, m_SpdInfo.Fld(11).Retu, m_HaitKbn(wCom_idx).HAIHEN_NM, False)
+                        SpdComm.SetCellValue_String(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(fldId.HAIT_KBN_NM).Dan, m_SpdInfo.Fld(fldId.HAIT_KBN_NM).Retu, m_HaitKbn(wCom_idx).HAIHEN_NM, False)
                     End If
 
                 Case fldId.IDLE_VALID_FL_NM
                     ' The combo index itself is stored as the code. The name shown is read from
                     ' cboEditor_IdleKbn at that index, so the order of its items defines the
                     ' codes.
-                    SpdComm.SetCellValue_Integer(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(43).Dan, m_SpdInfo.Fld(43).Retu, wCom_idx, wChangeFlg)
+                    SpdComm.SetCellValue_Integer(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(fldId.IDLE_VALID_FL).Dan, m_SpdInfo.Fld(fldId.IDLE_VALID_FL).Retu, wCom_idx, wChangeFlg)
                     If wChangeFlg = True Then
-                        SpdComm.SetCellValue_String(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(14).Dan, m_SpdInfo.Fld(14).Retu, cboEditor_IdleKbn.Items.Item(wCom_idx).Text, False)
+                        SpdComm.SetCellValue_String(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(fldId.IDLE_VALID_FL_NM).Dan, m_SpdInfo.Fld(fldId.IDLE_VALID_FL_NM).Retu, cboEditor_IdleKbn.Items.Item(wCom_idx).Text, False)
                     End If
 
                 Case fldId.TUKISU
-                    SpdComm.SetCellValue_Decimal(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(12).Dan, m_SpdInfo.Fld(12).Retu, wNum, wChangeFlg)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(fldId.TUKISU).Dan, m_SpdInfo.Fld(fldId.TUKISU).Retu, wNum, wChangeFlg)
                     If wChangeFlg = True Then
                         SpdInput_On_Tukisu_Nissu(wDanTopCtlRow, True)
                     End If
 
                 Case fldId.NISSU
-                    SpdComm.SetCellValue_Decimal(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(13).Dan, m_SpdInfo.Fld(13).Retu, wNum, wChangeFlg)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(fldId.NISSU).Dan, m_SpdInfo.Fld(fldId.NISSU).Retu, wNum, wChangeFlg)
                     If wChangeFlg = True Then
                         SpdInput_On_Tukisu_Nissu(wDanTopCtlRow, True)
                     End If
 
                 Case fldId.HOSYO_NISSU
-                    Dim wVal As Integer = SpdComm.GetCellValue_Integer(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(41).Dan, m_SpdInfo.Fld(41).Retu)
+                    Dim wVal As Integer = SpdComm.GetCellValue_Integer(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(fldId.HIN_SYU_BNR).Dan, m_SpdInfo.Fld(fldId.HIN_SYU_BNR).Retu)
                     ' Field 41 holds HIN_SYU_BNR from the item-type master. When it is 111, up to
                     ' 99 days are accepted; otherwise only up to 27, or exactly 30. A value
                     ' outside the range is dropped: the cell keeps its old value and wChangeFlg
                     ' stays False.
                     If wVal = 111 Then
                         If wNum <= 99 Then
-                            SpdComm.SetCellValue_Decimal(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(15).Dan, m_SpdInfo.Fld(15).Retu, wNum, wChangeFlg)
+                            SpdComm.SetCellValue_Decimal(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(fldId.HOSYO_NISSU).Dan, m_SpdInfo.Fld(fldId.HOSYO_NISSU).Retu, wNum, wChangeFlg)
                         End If
                     Else
                         If wNum <= 27 OrElse wNum = 30 Then
-                            SpdComm.SetCellValue_Decimal(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(15).Dan, m_SpdInfo.Fld(15).Retu, wNum, wChangeFlg)
+                            SpdComm.SetCellValue_Decimal(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(fldId.HOSYO_NISSU).Dan, m_SpdInfo.Fld(fldId.HOSYO_NISSU).Retu, wNum, wChangeFlg)
                         End If
 
                     End If
@@ -359,16 +359,16 @@ Partial Public Class FRM_D06_001
                             If MessageBox.Show("同じ日数をここより下の保証日数に全て設定しますか？", C_GAMEN_NAME, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
                                 For i As Integer = wDanTopCtlRow + m_SpdInfo.DanSuu To spd1_Main.RowCount - m_SpdInfo.DanSuu Step m_SpdInfo.DanSuu
                                     If SpdComm.GetCellState_Editable(spd1_Main, i + m_SpdInfo.Fld(fldId.HOSYO_NISSU).Dan, m_SpdInfo.Fld(fldId.HOSYO_NISSU).Retu) = True Then
-                                        wVal = SpdComm.GetCellValue_Integer(spd1_Main, i + m_SpdInfo.Fld(41).Dan, m_SpdInfo.Fld(41).Retu)
+                                        wVal = SpdComm.GetCellValue_Integer(spd1_Main, i + m_SpdInfo.Fld(fldId.HIN_SYU_BNR).Dan, m_SpdInfo.Fld(fldId.HIN_SYU_BNR).Retu)
                                         If wVal = 111 Then
                                             ' Each lower row is checked against its own field 41
                                             ' value, not the one on the edited row.
                                             If wNum <= 99 Then
-                                                SpdComm.SetCellValue_Decimal(spd1_Main, i + m_SpdInfo.Fld(15).Dan, m_SpdInfo.Fld(15).Retu, wNum, wChangeFlg)
+                                                SpdComm.SetCellValue_Decimal(spd1_Main, i + m_SpdInfo.Fld(fldId.HOSYO_NISSU).Dan, m_SpdInfo.Fld(fldId.HOSYO_NISSU).Retu, wNum, wChangeFlg)
                                             End If
                                         Else
                                             If wNum <= 27 Then
-                                                SpdComm.SetCellValue_Decimal(spd1_Main, i + m_SpdInfo.Fld(15).Dan, m_SpdInfo.Fld(15).Retu, wNum, wChangeFlg)
+                                                SpdComm.SetCellValue_Decimal(spd1_Main, i + m_SpdInfo.Fld(fldId.HOSYO_NISSU).Dan, m_SpdInfo.Fld(fldId.HOSYO_NISSU).Retu, wNum, wChangeFlg)
                                             End If
 
                                         End If
@@ -383,50 +383,50 @@ Partial Public Class FRM_D06_001
                     End If
 
                 Case fldId.GENTANKA
-                    SpdComm.SetCellValue_Decimal(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(16).Dan, m_SpdInfo.Fld(16).Retu, wNum, wChangeFlg)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(fldId.GENTANKA).Dan, m_SpdInfo.Fld(fldId.GENTANKA).Retu, wNum, wChangeFlg)
                     If wChangeFlg = True Then
                         SpdInput_On_GenTanka(wDanTopCtlRow, True)
                     End If
 
 
                 Case fldId.GENKA
-                    SpdComm.SetCellValue_Decimal(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(17).Dan, m_SpdInfo.Fld(17).Retu, wNum, wChangeFlg)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(fldId.GENKA).Dan, m_SpdInfo.Fld(fldId.GENKA).Retu, wNum, wChangeFlg)
                     If wChangeFlg = True Then
                         SpdInput_On_Genka(wDanTopCtlRow, True)
                     End If
 
                 Case fldId.TANKA
-                    SpdComm.SetCellValue_Decimal(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(18).Dan, m_SpdInfo.Fld(18).Retu, wNum, wChangeFlg)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(fldId.TANKA).Dan, m_SpdInfo.Fld(fldId.TANKA).Retu, wNum, wChangeFlg)
                     If wChangeFlg = True Then
                         SpdInput_On_Tanka(wDanTopCtlRow, True)
                     End If
 
                 Case fldId.KIN
-                    SpdComm.SetCellValue_Decimal(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(19).Dan, m_SpdInfo.Fld(19).Retu, wNum, wChangeFlg)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(fldId.KIN).Dan, m_SpdInfo.Fld(fldId.KIN).Retu, wNum, wChangeFlg)
                     If wChangeFlg = True Then
                         SpdInput_On_Kin(wDanTopCtlRow, True)
                     End If
 
                 Case fldId.KIHON_GENTANKA
-                    SpdComm.SetCellValue_Decimal(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(20).Dan, m_SpdInfo.Fld(20).Retu, wNum, wChangeFlg)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(fldId.KIHON_GENTANKA).Dan, m_SpdInfo.Fld(fldId.KIHON_GENTANKA).Retu, wNum, wChangeFlg)
                     If wChangeFlg = True Then
                         SpdInput_On_KihonGenTanka(wDanTopCtlRow, True)
                     End If
 
                 Case fldId.KIHON_GENKA
-                    SpdComm.SetCellValue_Decimal(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(21).Dan, m_SpdInfo.Fld(21).Retu, wNum, wChangeFlg)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(fldId.KIHON_GENKA).Dan, m_SpdInfo.Fld(fldId.KIHON_GENKA).Retu, wNum, wChangeFlg)
                     If wChangeFlg = True Then
                         SpdInput_On_KihonGenka(wDanTopCtlRow, True)
                     End If
 
                 Case fldId.KIHON_TANKA
-                    SpdComm.SetCellValue_Decimal(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(22).Dan, m_SpdInfo.Fld(22).Retu, wNum, wChangeFlg)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(fldId.KIHON_TANKA).Dan, m_SpdInfo.Fld(fldId.KIHON_TANKA).Retu, wNum, wChangeFlg)
                     If wChangeFlg = True Then
                         SpdInput_On_KihonTanka(wDanTopCtlRow, True)
                     End If
 
                 Case fldId.KIHON_KIN
-                    SpdComm.SetCellValue_Decimal(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(23).Dan, m_SpdInfo.Fld(23).Retu, wNum, wChangeFlg)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(fldId.KIHON_KIN).Dan, m_SpdInfo.Fld(fldId.KIHON_KIN).Retu, wNum, wChangeFlg)
                     If wChangeFlg = True Then
                         SpdInput_On_KihonKin(wDanTopCtlRow, True)
                     End If
@@ -458,15 +458,15 @@ Partial Public Class FRM_D06_001
                     End If
                     ' The cell gets the cached record's code rather than wStr, so it always
                     ' matches the supplier name written below it.
-                    SpdComm.SetCellValue_String(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(44).Dan, m_SpdInfo.Fld(44).Retu, m_MeisaiInput_Sirsk.SIRSK_CD, wChangeFlg)
+                    SpdComm.SetCellValue_String(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(fldId.SIRSK_CD).Dan, m_SpdInfo.Fld(fldId.SIRSK_CD).Retu, m_MeisaiInput_Sirsk.SIRSK_CD, wChangeFlg)
                     If wChangeFlg = True Then
-                        SpdComm.SetCellValue_String(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(24).Dan, m_SpdInfo.Fld(24).Retu, m_MeisaiInput_Sirsk.SIRSK_RM, False)
+                        SpdComm.SetCellValue_String(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(fldId.SIRSK_RM).Dan, m_SpdInfo.Fld(fldId.SIRSK_RM).Retu, m_MeisaiInput_Sirsk.SIRSK_RM, False)
                     End If
 
                 Case fldId.KAZEI_RM
-                    SpdComm.SetCellValue_String(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(34).Dan, m_SpdInfo.Fld(34).Retu, wStrData, wChangeFlg)
+                    SpdComm.SetCellValue_String(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(fldId.KAZEI_CD).Dan, m_SpdInfo.Fld(fldId.KAZEI_CD).Retu, wStrData, wChangeFlg)
                     If wChangeFlg = True Then
-                        SpdComm.SetCellValue_String(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(27).Dan, m_SpdInfo.Fld(27).Retu, wStrDisp, False)
+                        SpdComm.SetCellValue_String(spd1_Main, wDanTopCtlRow + m_SpdInfo.Fld(fldId.KAZEI_RM).Dan, m_SpdInfo.Fld(fldId.KAZEI_RM).Retu, wStrDisp, False)
                         '画面に反映
                         SpdInput_On_Kazei(wDanTopCtlRow, True)
                     End If

@@ -536,39 +536,39 @@ Partial Public Class FRM_D06_001
 
                 Select Case intFldIdx
                     '行削除
-                    Case 0 : lblSetumei.Text = "【行削除】この行を削除する場合はチェックをつけて下さい"
+                    Case fldId.DelChk : lblSetumei.Text = "【行削除】この行を削除する場合はチェックをつけて下さい"
                     '"伝区"
-                    Case 1 : lblSetumei.Text = "【伝区】リストから選択して下さい"
+                    Case fldId.DENKU_RM : lblSetumei.Text = "【伝区】リストから選択して下さい"
                     '出荷区分
-                    Case 2 : lblSetumei.Text = "【出荷区分】受注数に対する売上数の割合を、未納/一部/完納 として表示されます"
+                    Case fldId.SYUKKA_RM : lblSetumei.Text = "【出荷区分】受注数に対する売上数の割合を、未納/一部/完納 として表示されます"
                     '商品コード
-                    Case 3 : lblSetumei.Text = "【商品コード】摘要以外の伝区で必須入力です。入力することで他の項目を入力できるようになります"
+                    Case fldId.HIN_CD : lblSetumei.Text = "【商品コード】摘要以外の伝区で必須入力です。入力することで他の項目を入力できるようになります"
                     '品名
-                    Case 4 : lblSetumei.Text = "【品名】商品コード入力時にマスタの品名が自動設定されます"
+                    Case fldId.HIN_NM1 : lblSetumei.Text = "【品名】商品コード入力時にマスタの品名が自動設定されます"
                     '規格
-                    Case 5 : lblSetumei.Text = "【" & FK01.gstrKIKAKU_TITLE & "】単品管理する商品のみ入力できます。単品管理する商品の場合、出荷時は指定必須です"
+                    Case fldId.KIKAKU : lblSetumei.Text = "【" & FK01.gstrKIKAKU_TITLE & "】単品管理する商品のみ入力できます。単品管理する商品の場合、出荷時は指定必須です"
 
                     '倉庫
-                    Case 6 : If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then lblSetumei.Text = "【倉庫】商品コード入力時に担当者の所属する事業所の倉庫が自動設定されます。F3=貸出機材確認表(単品管理する商品)/商品予定表(単品管理しない商品)、F4(space)=倉庫参照画面"
+                    Case fldId.SOUKO_RM : If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then lblSetumei.Text = "【倉庫】商品コード入力時に担当者の所属する事業所の倉庫が自動設定されます。F3=貸出機材確認表(単品管理する商品)/商品予定表(単品管理しない商品)、F4(space)=倉庫参照画面"
 
                     '受注数量
-                    Case 7 : lblSetumei.Text = "【受注数量】入力すると原価および金額が自動的に再計算されます"
+                    Case fldId.SUR : lblSetumei.Text = "【受注数量】入力すると原価および金額が自動的に再計算されます"
                     '単位
-                    Case 8 : lblSetumei.Text = "【単位】商品コード入力時にマスタの単位が自動設定されます"
+                    Case fldId.TANI_NM : lblSetumei.Text = "【単位】商品コード入力時にマスタの単位が自動設定されます"
                     '商品種別
-                    Case 9 : lblSetumei.Text = "【商品種別】商品コード入力時にマスタの商品種別が自動設定されます"
+                    Case fldId.HIN_SYU_RM : lblSetumei.Text = "【商品種別】商品コード入力時にマスタの商品種別が自動設定されます"
                     '返却予定日
-                    Case 10 : lblSetumei.Text = "【返却予定日】貸出期間の返却予定日です。変更すると、当該行以下の行の返却予定日も一括で変更することができます。"
+                    Case fldId.HENK_YMD : lblSetumei.Text = "【返却予定日】貸出期間の返却予定日です。変更すると、当該行以下の行の返却予定日も一括で変更することができます。"
                     '配達区分
-                    Case 11 : lblSetumei.Text = "【配達区分】リストから選択して下さい"
+                    Case fldId.HAIT_KBN_NM : lblSetumei.Text = "【配達区分】リストから選択して下さい"
                     '月数
-                    Case 12 : lblSetumei.Text = "【月数】貸出期間の月数が自動表示されます"
+                    Case fldId.TUKISU : lblSetumei.Text = "【月数】貸出期間の月数が自動表示されます"
                     '日数
-                    Case 13 : lblSetumei.Text = "【日数】貸出期間の日数が自動表示されます"
+                    Case fldId.NISSU : lblSetumei.Text = "【日数】貸出期間の日数が自動表示されます"
                     '遊休区分
-                    Case 14 : lblSetumei.Text = "【遊休区分】リストから有効/無効を選択して下さい"
+                    Case fldId.IDLE_VALID_FL_NM : lblSetumei.Text = "【遊休区分】リストから有効/無効を選択して下さい"
                     '保証日数
-                    Case 15
+                    Case fldId.HOSYO_NISSU
                         ' With gunyHOSYO_TOUROKUSAKI = 0 the default comes from the customer
                         ' master, and the text adds the bulk change of the rows below. Otherwise
                         ' the default comes from the product master.
@@ -582,32 +582,32 @@ Partial Public Class FRM_D06_001
                         "月分を請求。遊休は無効となります）、日極は0～99の範囲を指定できます。新規入力時の初期値は商品マスタの保証日数が表示されます。"
                         End If
                     '受注原単価
-                    Case 16 : lblSetumei.Text = "【受注原単価】商品コード入力時にマスタの原価計算法に応じて自動設定されます"
+                    Case fldId.GENTANKA : lblSetumei.Text = "【受注原単価】商品コード入力時にマスタの原価計算法に応じて自動設定されます"
                     '受注原価
-                    Case 17 : lblSetumei.Text = "【受注原価】自動的に計算されますので基本的には入力不要です"
+                    Case fldId.GENKA : lblSetumei.Text = "【受注原価】自動的に計算されますので基本的には入力不要です"
                     '受注単価
-                    Case 18 : lblSetumei.Text = "【受注単価】商品コード入力時に運用設定や得意先の単価種類などに応じて自動設定されます。F3=売上単価" & _
+                    Case fldId.TANKA : lblSetumei.Text = "【受注単価】商品コード入力時に運用設定や得意先の単価種類などに応じて自動設定されます。F3=売上単価" & _
                             "履歴画面、F4(space)=売上単価計算画面"
                     '受注金額
-                    Case 19 : lblSetumei.Text = "【受注金額】自動的に計算されますので基本的には入力不要です"
+                    Case fldId.KIN : lblSetumei.Text = "【受注金額】自動的に計算されますので基本的には入力不要です"
 
                     '基本料原単価～基本料金額
-                    Case 20, _
-                         21, _
-                         22, _
-                         23 : lblSetumei.Text = "【基本料原単価～基本料金額】基本料に関する各種金額を入力します"
+                    Case fldId.KIHON_GENTANKA, _
+                         fldId.KIHON_GENKA, _
+                         fldId.KIHON_TANKA, _
+                         fldId.KIHON_KIN : lblSetumei.Text = "【基本料原単価～基本料金額】基本料に関する各種金額を入力します"
 
                     '仕入先
-                    Case 24 : lblSetumei.Text = "【仕入先】この明細の商品の仕入先ｺｰﾄﾞを入力します（カーソルが離れると仕入先略名が表" & _
+                    Case fldId.SIRSK_RM : lblSetumei.Text = "【仕入先】この明細の商品の仕入先ｺｰﾄﾞを入力します（カーソルが離れると仕入先略名が表" & _
                             "示されます）。仕入先を入力することで明細表で仕入先別原価を集計できます。仕入機材確認表の出力対象になります"
 
                     '備考
-                    Case 25 : lblSetumei.Text = "【備考】この明細に関するコメント等を入力します"
+                    Case fldId.BIKOU : lblSetumei.Text = "【備考】この明細に関するコメント等を入力します"
 
                     'チェックマーク
-                    Case 26 : lblSetumei.Text = "【チェックマーク】付箋代わりとして利用します"
+                    Case fldId.CHECK_MK : lblSetumei.Text = "【チェックマーク】付箋代わりとして利用します"
                     '課税区分
-                    Case 27 : lblSetumei.Text = "【課税区分】商品コード入力時にマスタの売上用課税区分が自動設定されます"
+                    Case fldId.KAZEI_RM : lblSetumei.Text = "【課税区分】商品コード入力時にマスタの売上用課税区分が自動設定されます"
                 End Select
 
         End Select
@@ -619,13 +619,13 @@ Partial Public Class FRM_D06_001
             ' 23 keep their text whatever the settings say. The others are blanked when their
             ' display setting is off. The setting index is not the field index: field 24 reads
             ' setting 19, and fields 16, 17, 20 and 21 all share setting 15.
-            Case 11, 12, 13
-            Case 10 : lblSetumei.Text = If(Not g_Settei.Hyoji_ItemValue(10), "", lblSetumei.Text)
-            Case 14 : lblSetumei.Text = If(Not g_Settei.Hyoji_ItemValue(13), "", lblSetumei.Text)
-            Case 15 : lblSetumei.Text = If(Not g_Settei.Hyoji_ItemValue(14), "", lblSetumei.Text)
-            Case 16, 17, 20, 21 : lblSetumei.Text = If(Not g_Settei.Hyoji_ItemValue(15), "", lblSetumei.Text)
-            Case 18, 19, 22, 23
-            Case 24 : lblSetumei.Text = If(Not g_Settei.Hyoji_ItemValue(19), "", lblSetumei.Text)
+            Case fldId.HAIT_KBN_NM, fldId.TUKISU, fldId.NISSU
+            Case fldId.HENK_YMD : lblSetumei.Text = If(Not g_Settei.Hyoji_ItemValue(10), "", lblSetumei.Text)
+            Case fldId.IDLE_VALID_FL_NM : lblSetumei.Text = If(Not g_Settei.Hyoji_ItemValue(13), "", lblSetumei.Text)
+            Case fldId.HOSYO_NISSU : lblSetumei.Text = If(Not g_Settei.Hyoji_ItemValue(14), "", lblSetumei.Text)
+            Case fldId.GENTANKA, fldId.GENKA, fldId.KIHON_GENTANKA, fldId.KIHON_GENKA : lblSetumei.Text = If(Not g_Settei.Hyoji_ItemValue(15), "", lblSetumei.Text)
+            Case fldId.TANKA, fldId.KIN, fldId.KIHON_TANKA, fldId.KIHON_KIN
+            Case fldId.SIRSK_RM : lblSetumei.Text = If(Not g_Settei.Hyoji_ItemValue(19), "", lblSetumei.Text)
         End Select
 
     End Sub

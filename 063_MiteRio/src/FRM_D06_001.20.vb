@@ -176,12 +176,12 @@ Partial Public Class FRM_D06_001
                     ' marked for deletion here.
                     If PI_Bd(i).SyukkaCnt = 0 Then
                         ' Inside this With, .Dan and .Retu refer to Fld(0), not m_SpdInfo.
-                        With m_SpdInfo.Fld(0)
+                        With m_SpdInfo.Fld(fldId.DelChk)
                             spd1_Main.Cells(wDan + .Dan, .Retu).Locked = False
                             SpdComm.SetCellState_Editable(spd1_Main, wDan + .Dan, .Retu, True)
                         End With
                     Else
-                        With m_SpdInfo.Fld(0)
+                        With m_SpdInfo.Fld(fldId.DelChk)
                             spd1_Main.Cells(wDan + .Dan, .Retu).Locked = True
                             SpdComm.SetCellState_Editable(spd1_Main, wDan + .Dan, .Retu, False)
                         End With
@@ -193,18 +193,18 @@ Partial Public Class FRM_D06_001
                     If PI_Bd(i).DelChk = True Then
                         '削除の品目コードは参照出来ない
                         For ii = wDan To wDan + .DanSuu - 1
-                            For r = m_SpdInfo.Fld(0).Retu + 1 To m_SpdInfo.ColCnt_Dsp - 1
+                            For r = m_SpdInfo.Fld(fldId.DelChk).Retu + 1 To m_SpdInfo.ColCnt_Dsp - 1
                                 SpdComm.SetCellState_Editable(spd1_Main, ii, r, False)
                             Next r
                         Next ii
                         '備考の連番は変えない
-                        With m_SpdInfo.Fld(26)
+                        With m_SpdInfo.Fld(fldId.CHECK_MK)
                             ' The Fld(26) checkbox is also Locked, not only set uneditable.
                             spd1_Main.Cells(wDan + .Dan, .Retu).Locked = True
                         End With
 
                         '背景を変える
-                        spd1_Main.Cells(wDan, m_SpdInfo.Fld(0).Retu + 1, wDan + .DanSuu - 1, m_SpdInfo.ColCnt_Dsp - 1).BackColor = SpdComm.spdDeathRowBackColor
+                        spd1_Main.Cells(wDan, m_SpdInfo.Fld(fldId.DelChk).Retu + 1, wDan + .DanSuu - 1, m_SpdInfo.ColCnt_Dsp - 1).BackColor = SpdComm.spdDeathRowBackColor
 
                     Else
                         ' Lines that are not deleted get their normal per-line cell states
@@ -255,8 +255,8 @@ Partial Public Class FRM_D06_001
                         ' The final active cell is Fld(1) in the first line's block, replacing the
                         ' frozen-area position set above. m_curRow and m_curCol must match it,
                         ' because ShowEditor opens the editor at that cell.
-                        m_curRow = 0 + m_SpdInfo.Fld(1).Dan
-                        m_curCol = m_SpdInfo.Fld(1).Retu
+                        m_curRow = 0 + m_SpdInfo.Fld(fldId.DENKU_RM).Dan
+                        m_curCol = m_SpdInfo.Fld(fldId.DENKU_RM).Retu
                         .ActiveSheet.SetActiveCell(m_curRow, m_curCol)
                         'アクティブセルにフォーカスが来るようにする
                         .ShowActiveCell(FarPoint.Win.Spread.VerticalPosition.Top, FarPoint.Win.Spread.HorizontalPosition.Left)

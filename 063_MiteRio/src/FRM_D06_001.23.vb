@@ -564,7 +564,7 @@ Partial Public Class FRM_D06_001
                     PI_FirstRow = spd1_Main.RowCount - m_SpdInfo.DanSuu Then
                     If m_GamenKyoka.RowDel AndAlso WW_HOUJI_FL = 0 Then
                         '削除可能の時
-                        With m_SpdInfo.Fld(0)
+                        With m_SpdInfo.Fld(fldId.DelChk)
                             spd1_Main.Cells(PI_FirstRow + .Dan, .Retu).Locked = False    '※最終行は削除可に
                             SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, True)
 

@@ -178,7 +178,7 @@ Partial Public Class FRM_D06_001
             ' The rate depends on the tax base date as well as the category. It must be written to
             ' column 35 before SpdInput_On_KihonKin runs, because that method reads the rate back
             ' from this cell.
-            Call SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(35).Dan, m_SpdInfo.Fld(35).Retu, intZeiritsu, blnChange)
+            Call SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.ZEIRIT).Dan, m_SpdInfo.Fld(fldId.ZEIRIT).Retu, intZeiritsu, blnChange)
 
             ' The four recalculations run only when blnChange comes back True from the set call
             ' above. Each is passed False so that the totals are refreshed once, at the end, and

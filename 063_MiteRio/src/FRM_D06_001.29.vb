@@ -37,43 +37,43 @@ Partial Public Class FRM_D06_001
         Try
 
             '初期出荷数を取得
-            wFld = m_SpdInfo.Fld(47)
+            wFld = m_SpdInfo.Fld(fldId.SyukkaCnt)
             WW_SYUKKA_SU = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + wFld.Dan, wFld.Retu)
             '補修指示№を取得
-            wFld = m_SpdInfo.Fld(32)
+            wFld = m_SpdInfo.Fld(fldId.DENKU_CD)
             WwHOSYO_SEQNO = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + wFld.Dan, wFld.Retu)
 
-            wFld = m_SpdInfo.Fld(3)
+            wFld = m_SpdInfo.Fld(fldId.HIN_CD)
             WwHOSYO_SEQ_EDABAN = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + wFld.Dan, wFld.Retu)
 
-            wFld = m_SpdInfo.Fld(41)
+            wFld = m_SpdInfo.Fld(fldId.HIN_SYU_BNR)
             ' CType to an enum does not check the value, so an integer with no matching member
             ' passes through unchanged. The numeric tests against 61 and 101 still apply to it.
             WW_HINSYU_BNR = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + wFld.Dan, wFld.Retu), genmHinSyuBnr)
 
-            wFld = m_SpdInfo.Fld(7)
+            wFld = m_SpdInfo.Fld(fldId.SUR)
             WW_SURYO = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + wFld.Dan, wFld.Retu)
 
-            wFld = m_SpdInfo.Fld(15)
+            wFld = m_SpdInfo.Fld(fldId.HOSYO_NISSU)
             WW_RENT_KAISU = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + wFld.Dan, wFld.Retu)
 
             '在庫要否
-            wFld = m_SpdInfo.Fld(60)
+            wFld = m_SpdInfo.Fld(fldId.Hin_ZAIKO_YOUHI)
             WW_ZAIKO_KEIYU = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + wFld.Dan, wFld.Retu), FKDef.genmZaikoYouhi)
 
-            wFld = m_SpdInfo.Fld(61)
+            wFld = m_SpdInfo.Fld(fldId.Hin_TANPIN_FL)
             WW_SIZAI_FLAG = SpdComm.GetCellValue_Boolean(spd1_Main, PI_FirstRow + wFld.Dan, wFld.Retu)
 
-            wFld = m_SpdInfo.Fld(50)
+            wFld = m_SpdInfo.Fld(fldId.Hin_JISYA_TASYA_FL)
             WW_JISYA_TASYA_FL = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + wFld.Dan, wFld.Retu), FKDef.genmJisyaTasyaFl)
 
-            wFld = m_SpdInfo.Fld(66)
+            wFld = m_SpdInfo.Fld(fldId.RENT_ZUMI_KIKAN_FROM)
             WW_SYADOU_KEIYU = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + wFld.Dan, wFld.Retu)
 
-            wFld = m_SpdInfo.Fld(67)
+            wFld = m_SpdInfo.Fld(fldId.RENT_ZUMI_KIKAN_TO)
             WW_BIKOU = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + wFld.Dan, wFld.Retu)
 
-            wFld = m_SpdInfo.Fld(68)
+            wFld = m_SpdInfo.Fld(fldId.HenkSur)
             WW_NYUKO_SU = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + wFld.Dan, wFld.Retu)
 
             '項目で制御___________________________
@@ -110,29 +110,29 @@ Partial Public Class FRM_D06_001
                     ' The columns run from the one after Fld(0).Retu to ColCnt_Dsp - 1. If
                     ' Fld(0).Retu is 2 and ColCnt_Dsp is 30, columns 3 to 29 are locked. The
                     ' column of Fld(0) and any column to its left are left as they were.
-                    For j As Integer = m_SpdInfo.Fld(0).Retu + 1 To m_SpdInfo.ColCnt_Dsp - 1
+                    For j As Integer = m_SpdInfo.Fld(fldId.DelChk).Retu + 1 To m_SpdInfo.ColCnt_Dsp - 1
                         SpdComm.SetCellState_Editable(spd1_Main, i, j, False)
                     Next
                 Next
                 ' Fld(26) also has its Locked flag set directly. The else branch must clear that
                 ' flag again before making the cell editable.
-                With m_SpdInfo.Fld(26)
+                With m_SpdInfo.Fld(fldId.CHECK_MK)
                     spd1_Main.Cells(PI_FirstRow + .Dan, .Retu).Locked = True
                 End With
             Else
 
-                With m_SpdInfo.Fld(1)
+                With m_SpdInfo.Fld(fldId.DENKU_RM)
                     ' Field 1 can be edited only while nothing has shipped. That holds whatever
                     ' the branch number or code is.
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_SYUKKA_SU = 0)
                 End With
 
-                With m_SpdInfo.Fld(25)
+                With m_SpdInfo.Fld(fldId.BIKOU)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, True)
                 End With
 
                 '無償編集制御
-                With m_SpdInfo.Fld(26)
+                With m_SpdInfo.Fld(fldId.CHECK_MK)
                     ' Locked is cleared explicitly because the full-lock branch may have set it
                     ' for this row on an earlier call. Making the cell editable alone would leave
                     ' that flag in place.
@@ -141,13 +141,13 @@ Partial Public Class FRM_D06_001
                 End With
 
                 '製品
-                With m_SpdInfo.Fld(12)
+                With m_SpdInfo.Fld(fldId.TUKISU)
                     ' Fields 12 and 13 are always locked whenever the whole record is not locked.
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                 End With
 
                 '製品名
-                With m_SpdInfo.Fld(13)
+                With m_SpdInfo.Fld(fldId.NISSU)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                 End With
 
@@ -163,26 +163,26 @@ Partial Public Class FRM_D06_001
                        WwHOSYO_SEQNO = "413" OrElse
                        WwHOSYO_SEQNO = "423" Then
 
-                        With m_SpdInfo.Fld(3)
+                        With m_SpdInfo.Fld(fldId.HIN_CD)
                             SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, True)
                         End With
 
-                        With m_SpdInfo.Fld(4)
+                        With m_SpdInfo.Fld(fldId.HIN_NM1)
                             SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                         End With
                     Else
 
-                        With m_SpdInfo.Fld(3)
+                        With m_SpdInfo.Fld(fldId.HIN_CD)
                             SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                         End With
 
-                        With m_SpdInfo.Fld(4)
+                        With m_SpdInfo.Fld(fldId.HIN_NM1)
                             SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, True)
                         End With
                     End If
 
                     '場所 FROM
-                    With m_SpdInfo.Fld(5)
+                    With m_SpdInfo.Fld(fldId.KIKAKU)
                         SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                     End With
 
@@ -190,80 +190,80 @@ Partial Public Class FRM_D06_001
                     ' previous state.
                     If FK01.gunyUSE_SOUKO = genmKyokaKbn.Ari Then
                         '場所_TO
-                        With m_SpdInfo.Fld(6)
+                        With m_SpdInfo.Fld(fldId.SOUKO_RM)
                             SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                         End With
                     End If
 
-                    With m_SpdInfo.Fld(7)
+                    With m_SpdInfo.Fld(fldId.SUR)
                         SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                     End With
 
-                    With m_SpdInfo.Fld(8)
+                    With m_SpdInfo.Fld(fldId.TANI_NM)
                         SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                     End With
 
                     '備考　品質項目
-                    With m_SpdInfo.Fld(9)
+                    With m_SpdInfo.Fld(fldId.HIN_SYU_RM)
                         SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                     End With
 
-                    With m_SpdInfo.Fld(11)
+                    With m_SpdInfo.Fld(fldId.HAIT_KBN_NM)
                         SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                     End With
 
                     'レンタルＬＣ
-                    With m_SpdInfo.Fld(14)
+                    With m_SpdInfo.Fld(fldId.IDLE_VALID_FL_NM)
                         SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                     End With
 
                     '枚数
-                    With m_SpdInfo.Fld(10)
+                    With m_SpdInfo.Fld(fldId.HENK_YMD)
                         SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                     End With
 
                     'レンタル枚数変更
-                    With m_SpdInfo.Fld(15)
+                    With m_SpdInfo.Fld(fldId.HOSYO_NISSU)
                         SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                     End With
                     'レンタル日数
-                    With m_SpdInfo.Fld(16)
+                    With m_SpdInfo.Fld(fldId.GENTANKA)
                         SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                     End With
                     'レンタル日数変位
-                    With m_SpdInfo.Fld(17)
+                    With m_SpdInfo.Fld(fldId.GENKA)
                         SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                     End With
 
-                    With m_SpdInfo.Fld(18)
+                    With m_SpdInfo.Fld(fldId.TANKA)
                         SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                     End With
 
-                    With m_SpdInfo.Fld(19)
+                    With m_SpdInfo.Fld(fldId.KIN)
                         SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                     End With
                     'セット服数
-                    With m_SpdInfo.Fld(20)
+                    With m_SpdInfo.Fld(fldId.KIHON_GENTANKA)
                         SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                     End With
 
-                    With m_SpdInfo.Fld(21)
+                    With m_SpdInfo.Fld(fldId.KIHON_GENKA)
                         SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                     End With
                     'LAP
-                    With m_SpdInfo.Fld(22)
+                    With m_SpdInfo.Fld(fldId.KIHON_TANKA)
                         SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                     End With
 
-                    With m_SpdInfo.Fld(23)
+                    With m_SpdInfo.Fld(fldId.KIHON_KIN)
                         SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                     End With
 
-                    With m_SpdInfo.Fld(24)
+                    With m_SpdInfo.Fld(fldId.SIRSK_RM)
                         SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                     End With
 
-                    With m_SpdInfo.Fld(27)
+                    With m_SpdInfo.Fld(fldId.KAZEI_RM)
                         SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                     End With
 
@@ -271,32 +271,32 @@ Partial Public Class FRM_D06_001
 
                     ' With a branch number present, fields 3, 4, 7 and 8 can be edited only while
                     ' the shipped count is 0.
-                    With m_SpdInfo.Fld(3)
+                    With m_SpdInfo.Fld(fldId.HIN_CD)
                         SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_SYUKKA_SU = 0)
                     End With
 
-                    With m_SpdInfo.Fld(4)
+                    With m_SpdInfo.Fld(fldId.HIN_NM1)
                         SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_SYUKKA_SU = 0)
                     End With
 
-                    With m_SpdInfo.Fld(7)
+                    With m_SpdInfo.Fld(fldId.SUR)
                         SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_SYUKKA_SU = 0)
                     End With
 
-                    With m_SpdInfo.Fld(8)
+                    With m_SpdInfo.Fld(fldId.TANI_NM)
                         SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_SYUKKA_SU = 0)
                     End With
 
-                    With m_SpdInfo.Fld(18)
+                    With m_SpdInfo.Fld(fldId.TANKA)
                         SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, True)
                     End With
 
-                    With m_SpdInfo.Fld(19)
+                    With m_SpdInfo.Fld(fldId.KIN)
                         SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, True)
                     End With
 
                     '追加項目（無償品も入力許可）
-                    With m_SpdInfo.Fld(27)
+                    With m_SpdInfo.Fld(fldId.KAZEI_RM)
                         SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, True)
                     End With
 
@@ -305,7 +305,7 @@ Partial Public Class FRM_D06_001
                     If WwHOSYO_SEQNO = "410" OrElse
                        WwHOSYO_SEQNO = "420" Then
                         '場所 FROM
-                        With m_SpdInfo.Fld(5)
+                        With m_SpdInfo.Fld(fldId.KIKAKU)
                             SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_SIZAI_FLAG AndAlso
                                                           WW_SYUKKA_SU = 0)
                         End With
@@ -314,14 +314,14 @@ Partial Public Class FRM_D06_001
                         ' when USE_SOUKO is anything else.
                         If FK01.gunyUSE_SOUKO = genmKyokaKbn.Ari Then
                             '場所_TO
-                            With m_SpdInfo.Fld(6)
+                            With m_SpdInfo.Fld(fldId.SOUKO_RM)
                                 SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_ZAIKO_KEIYU = genmZaikoYouhi.Need AndAlso
                                                               WW_SYUKKA_SU = 0)
                             End With
                         End If
 
                         '備考　品質項目
-                        With m_SpdInfo.Fld(9)
+                        With m_SpdInfo.Fld(fldId.HIN_SYU_RM)
                             ' Once something has shipped, this cell is locked unless the category
                             ' is one of the three rental kinds listed. With a shipped count of
                             ' zero or less, it is always editable.
@@ -340,18 +340,18 @@ Partial Public Class FRM_D06_001
                         End With
 
                         '枚数
-                        With m_SpdInfo.Fld(10)
+                        With m_SpdInfo.Fld(fldId.HENK_YMD)
                             ' Setting 10 also controls the colour of this cell further down. Tying
                             ' editability to it stops a hidden cell from taking input.
                             SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_HINSYU_BNR >= 101 AndAlso
                                 WW_SYUKKA_SU = 0 AndAlso g_Settei.Hyoji_ItemValue(10) = True)
                         End With
 
-                        With m_SpdInfo.Fld(11)
+                        With m_SpdInfo.Fld(fldId.HAIT_KBN_NM)
                             SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_HINSYU_BNR <> genmHinSyuBnr.Messon)
                         End With
                         'レンタルＬＣ
-                        With m_SpdInfo.Fld(14)
+                        With m_SpdInfo.Fld(fldId.IDLE_VALID_FL_NM)
                             If WW_HINSYU_BNR = genmHinSyuBnr.Rent_TukigimeHiwariNew Then
                                 ' Not has lower precedence than =, so this is Not (WW_RENT_KAISU =
                                 ' 30). A count of exactly 30 locks the cell, and any other count
@@ -368,7 +368,7 @@ Partial Public Class FRM_D06_001
                         End With
 
                         'レンタル枚数変更
-                        With m_SpdInfo.Fld(15)
+                        With m_SpdInfo.Fld(fldId.HOSYO_NISSU)
                             ' The cell opens only when three things hold. The category must be
                             ' Rent_Higime or Rent_TukigimeHiwariNew. HOSYO_SEIQ_FL must not be
                             ' inValid. Both fields 66 and 67 must be empty.
@@ -393,37 +393,37 @@ Partial Public Class FRM_D06_001
                         End With
 
                         'レンタル日数
-                        With m_SpdInfo.Fld(16)
+                        With m_SpdInfo.Fld(fldId.GENTANKA)
                             SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, g_Settei.Hyoji_ItemValue(15) = True)
                         End With
 
                         'レンタル日数変位
-                        With m_SpdInfo.Fld(17)
+                        With m_SpdInfo.Fld(fldId.GENKA)
                             SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, g_Settei.Hyoji_ItemValue(15) = True)
                         End With
                         'セット服数
-                        With m_SpdInfo.Fld(20)
+                        With m_SpdInfo.Fld(fldId.KIHON_GENTANKA)
                             ' Fields 20 and 21 need a category of 101 or above and setting 15.
                             ' Setting 15 is the same one that hides their text below.
                             SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_HINSYU_BNR >= 101 AndAlso g_Settei.Hyoji_ItemValue(15) = True)
                         End With
 
-                        With m_SpdInfo.Fld(21)
+                        With m_SpdInfo.Fld(fldId.KIHON_GENKA)
                             SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_HINSYU_BNR >= 101 AndAlso g_Settei.Hyoji_ItemValue(15) = True)
                         End With
 
                         'LAP
-                        With m_SpdInfo.Fld(22)
+                        With m_SpdInfo.Fld(fldId.KIHON_TANKA)
                             ' Fields 22 and 23 depend only on the category being 101 or above. No
                             ' display setting gates them.
                             SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_HINSYU_BNR >= 101)
                         End With
 
-                        With m_SpdInfo.Fld(23)
+                        With m_SpdInfo.Fld(fldId.KIHON_KIN)
                             SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_HINSYU_BNR >= 101)
                         End With
 
-                        With m_SpdInfo.Fld(24)
+                        With m_SpdInfo.Fld(fldId.SIRSK_RM)
                             ' And binds tighter than Or here. The cell is editable when the
                             ' category is below 101, or when it is Tasya with m_KanrenExist.Henk
                             ' False. In both cases setting 19 must also be on.
@@ -434,128 +434,128 @@ Partial Public Class FRM_D06_001
 
                     ElseIf WwHOSYO_SEQNO = "412" OrElse WwHOSYO_SEQNO = "422" Then
                         '場所 FROM
-                        With m_SpdInfo.Fld(5)
+                        With m_SpdInfo.Fld(fldId.KIKAKU)
                             SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                         End With
                         If FK01.gunyUSE_SOUKO = genmKyokaKbn.Ari Then
                             '場所_TO
-                            With m_SpdInfo.Fld(6)
+                            With m_SpdInfo.Fld(fldId.SOUKO_RM)
                                 SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_ZAIKO_KEIYU = genmZaikoYouhi.Need AndAlso
                                                             WW_SYUKKA_SU = 0)
                             End With
                         End If
                         '備考　品質項目
-                        With m_SpdInfo.Fld(9)
+                        With m_SpdInfo.Fld(fldId.HIN_SYU_RM)
                             SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, True)
                         End With
                         '枚数
-                        With m_SpdInfo.Fld(10)
+                        With m_SpdInfo.Fld(fldId.HENK_YMD)
                             SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                         End With
 
-                        With m_SpdInfo.Fld(11)
+                        With m_SpdInfo.Fld(fldId.HAIT_KBN_NM)
                             SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                         End With
 
                         'レンタルＬＣ
-                        With m_SpdInfo.Fld(14)
+                        With m_SpdInfo.Fld(fldId.IDLE_VALID_FL_NM)
                             SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                         End With
 
                         'レンタル枚数変更
-                        With m_SpdInfo.Fld(15)
+                        With m_SpdInfo.Fld(fldId.HOSYO_NISSU)
                             SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                         End With
 
                         'レンタル日数
-                        With m_SpdInfo.Fld(16)
+                        With m_SpdInfo.Fld(fldId.GENTANKA)
                             SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                         End With
                         'レンタル日数変位
-                        With m_SpdInfo.Fld(17)
+                        With m_SpdInfo.Fld(fldId.GENKA)
                             SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                         End With
                         'セット服数
-                        With m_SpdInfo.Fld(20)
+                        With m_SpdInfo.Fld(fldId.KIHON_GENTANKA)
                             SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                         End With
 
-                        With m_SpdInfo.Fld(21)
+                        With m_SpdInfo.Fld(fldId.KIHON_GENKA)
                             SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                         End With
                         'LAP
-                        With m_SpdInfo.Fld(22)
+                        With m_SpdInfo.Fld(fldId.KIHON_TANKA)
                             SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                         End With
 
-                        With m_SpdInfo.Fld(23)
+                        With m_SpdInfo.Fld(fldId.KIHON_KIN)
                             SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                         End With
 
-                        With m_SpdInfo.Fld(24)
+                        With m_SpdInfo.Fld(fldId.SIRSK_RM)
                             SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                         End With
 
                     ElseIf WwHOSYO_SEQNO = "413" OrElse WwHOSYO_SEQNO = "423" Then
                         '場所 FROM
-                        With m_SpdInfo.Fld(5)
+                        With m_SpdInfo.Fld(fldId.KIKAKU)
                             SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                         End With
 
                         If FK01.gunyUSE_SOUKO = genmKyokaKbn.Ari Then
                             '場所_TO
-                            With m_SpdInfo.Fld(6)
+                            With m_SpdInfo.Fld(fldId.SOUKO_RM)
                                 SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                             End With
                         End If
                         '備考　品質項目
-                        With m_SpdInfo.Fld(9)
+                        With m_SpdInfo.Fld(fldId.HIN_SYU_RM)
                             SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, True)
                         End With
                         '枚数
-                        With m_SpdInfo.Fld(10)
+                        With m_SpdInfo.Fld(fldId.HENK_YMD)
                             SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                         End With
 
-                        With m_SpdInfo.Fld(11)
+                        With m_SpdInfo.Fld(fldId.HAIT_KBN_NM)
                             SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                         End With
 
                         'レンタルＬＣ
-                        With m_SpdInfo.Fld(14)
+                        With m_SpdInfo.Fld(fldId.IDLE_VALID_FL_NM)
                             SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                         End With
                         'レンタル枚数変更
-                        With m_SpdInfo.Fld(15)
+                        With m_SpdInfo.Fld(fldId.HOSYO_NISSU)
                             SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                         End With
                         'レンタル日数
-                        With m_SpdInfo.Fld(16)
+                        With m_SpdInfo.Fld(fldId.GENTANKA)
                             SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                         End With
                         'レンタル日数変位
-                        With m_SpdInfo.Fld(17)
+                        With m_SpdInfo.Fld(fldId.GENKA)
                             SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                         End With
                         'セット服数
-                        With m_SpdInfo.Fld(20)
+                        With m_SpdInfo.Fld(fldId.KIHON_GENTANKA)
                             SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                         End With
 
-                        With m_SpdInfo.Fld(21)
+                        With m_SpdInfo.Fld(fldId.KIHON_GENKA)
                             SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                         End With
 
                         'LAP
-                        With m_SpdInfo.Fld(22)
+                        With m_SpdInfo.Fld(fldId.KIHON_TANKA)
                             SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                         End With
 
-                        With m_SpdInfo.Fld(23)
+                        With m_SpdInfo.Fld(fldId.KIHON_KIN)
                             SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                         End With
 
-                        With m_SpdInfo.Fld(24)
+                        With m_SpdInfo.Fld(fldId.SIRSK_RM)
                             SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, g_Settei.Hyoji_ItemValue(19) = True)
                         End With
                     End If
@@ -563,7 +563,7 @@ Partial Public Class FRM_D06_001
             End If
 
             '枚数
-            With m_SpdInfo.Fld(10)
+            With m_SpdInfo.Fld(fldId.HENK_YMD)
                 ' The colour steps run after either branch, including the fully locked one. A
                 ' Transparent ForeColor hides the value while leaving the cell in place.
                 If g_Settei.Hyoji_ItemValue(10) = True Then
@@ -574,7 +574,7 @@ Partial Public Class FRM_D06_001
             End With
 
             'レンタルＬＣ
-            With m_SpdInfo.Fld(14)
+            With m_SpdInfo.Fld(fldId.IDLE_VALID_FL_NM)
                 If g_Settei.Hyoji_ItemValue(13) = True Then
                     spd1_Main.Cells(PI_FirstRow + .Dan, .Retu).ForeColor = System.Drawing.Color.Black
                 Else
@@ -582,7 +582,7 @@ Partial Public Class FRM_D06_001
                 End If
             End With
             'レンタル枚数変更
-            With m_SpdInfo.Fld(15)
+            With m_SpdInfo.Fld(fldId.HOSYO_NISSU)
                 If g_Settei.Hyoji_ItemValue(14) = True Then
                     spd1_Main.Cells(PI_FirstRow + .Dan, .Retu).ForeColor = System.Drawing.Color.Black
                 Else
@@ -590,7 +590,7 @@ Partial Public Class FRM_D06_001
                 End If
             End With
 
-            With m_SpdInfo.Fld(24)
+            With m_SpdInfo.Fld(fldId.SIRSK_RM)
                 If g_Settei.Hyoji_ItemValue(19) = True Then
                     spd1_Main.Cells(PI_FirstRow + .Dan, .Retu).ForeColor = System.Drawing.Color.Black
                 Else
@@ -604,7 +604,7 @@ Partial Public Class FRM_D06_001
             ' to be hidden.
             Dim wTorF As Boolean = g_Settei.Hyoji_ItemValue(15)
             'レンタル日数
-            With m_SpdInfo.Fld(16)
+            With m_SpdInfo.Fld(fldId.GENTANKA)
                 CType(spd1_Main.Cells(PI_FirstRow + .Dan, .Retu).CellType, CurrencyCellType).NegativeRed = wTorF
                 If wTorF = True Then
                     spd1_Main.Cells(PI_FirstRow + .Dan, .Retu).ForeColor = System.Drawing.Color.Black
@@ -613,7 +613,7 @@ Partial Public Class FRM_D06_001
                 End If
             End With
             'レンタル日数変位
-            With m_SpdInfo.Fld(17)
+            With m_SpdInfo.Fld(fldId.GENKA)
                 CType(spd1_Main.Cells(PI_FirstRow + .Dan, .Retu).CellType, CurrencyCellType).NegativeRed = wTorF
                 If wTorF = True Then
                     spd1_Main.Cells(PI_FirstRow + .Dan, .Retu).ForeColor = System.Drawing.Color.Black
@@ -622,7 +622,7 @@ Partial Public Class FRM_D06_001
                 End If
             End With
             'セット服数
-            With m_SpdInfo.Fld(20)
+            With m_SpdInfo.Fld(fldId.KIHON_GENTANKA)
                 If wTorF = True Then
                     spd1_Main.Cells(PI_FirstRow + .Dan, .Retu).ForeColor = System.Drawing.Color.Black
                 Else
@@ -630,7 +630,7 @@ Partial Public Class FRM_D06_001
                 End If
             End With
 
-            With m_SpdInfo.Fld(21)
+            With m_SpdInfo.Fld(fldId.KIHON_GENKA)
                 If wTorF = True Then
                     spd1_Main.Cells(PI_FirstRow + .Dan, .Retu).ForeColor = System.Drawing.Color.Black
                 Else

@@ -537,26 +537,26 @@ NewSaiban_YES:
                     ' so values in locked cells never raise the sign warning.
                     i = FK07.FK07_GetDenkuIdx(m_DenkuJyuAll, m_JyuNew.Bd(cntSpd).DENKU_CD)
                     '数量
-                    SurEdit = SpdComm.GetCellState_Editable(spd1_Main, ii + m_SpdInfo.Fld(7).Dan, m_SpdInfo.Fld(7).Retu)
+                    SurEdit = SpdComm.GetCellState_Editable(spd1_Main, ii + m_SpdInfo.Fld(fldId.SUR).Dan, m_SpdInfo.Fld(fldId.SUR).Retu)
 
                     '原単価
-                    GenTankaEdit = SpdComm.GetCellState_Editable(spd1_Main, ii + m_SpdInfo.Fld(16).Dan, m_SpdInfo.Fld(16).Retu)
+                    GenTankaEdit = SpdComm.GetCellState_Editable(spd1_Main, ii + m_SpdInfo.Fld(fldId.GENTANKA).Dan, m_SpdInfo.Fld(fldId.GENTANKA).Retu)
 
                     '原価
-                    GenkaEdit = SpdComm.GetCellState_Editable(spd1_Main, ii + m_SpdInfo.Fld(17).Dan, m_SpdInfo.Fld(17).Retu)
+                    GenkaEdit = SpdComm.GetCellState_Editable(spd1_Main, ii + m_SpdInfo.Fld(fldId.GENKA).Dan, m_SpdInfo.Fld(fldId.GENKA).Retu)
 
                     '単価
-                    TankaEdit = SpdComm.GetCellState_Editable(spd1_Main, ii + m_SpdInfo.Fld(18).Dan, m_SpdInfo.Fld(18).Retu)
+                    TankaEdit = SpdComm.GetCellState_Editable(spd1_Main, ii + m_SpdInfo.Fld(fldId.TANKA).Dan, m_SpdInfo.Fld(fldId.TANKA).Retu)
 
                     '金額
-                    KingakuEdit = SpdComm.GetCellState_Editable(spd1_Main, ii + m_SpdInfo.Fld(19).Dan, m_SpdInfo.Fld(19).Retu)
+                    KingakuEdit = SpdComm.GetCellState_Editable(spd1_Main, ii + m_SpdInfo.Fld(fldId.KIN).Dan, m_SpdInfo.Fld(fldId.KIN).Retu)
 
                     Select Case Trim(m_JyuNew.Bd(cntSpd).DENKU_CD)
                         ' These slip codes require a product code.
                         Case "410", "420", "412", "422", "413", "423"
                             If Trim(m_JyuNew.Bd(cntSpd).HIN_CD) = "" Then
-                                PO_ErrRow = ii + m_SpdInfo.Fld(3).Dan
-                                PO_ErrCol = m_SpdInfo.Fld(3).Retu
+                                PO_ErrRow = ii + m_SpdInfo.Fld(fldId.HIN_CD).Dan
+                                PO_ErrCol = m_SpdInfo.Fld(fldId.HIN_CD).Retu
                                 PO_ErrMsg = "商品コードを入力して下さい。"
                                 GoTo ErrCheck_2_END
                             End If
@@ -568,16 +568,16 @@ NewSaiban_YES:
                         Sts = FK02.FK02_Search_Hin(m_JyuNew.Bd(cntSpd).HIN_CD, False, condHin, FK02.FK02Siyokbn.SiyoAll)
                         ' For nonzero statuses other than 15, no message is set here.
                         If Sts <> 0 Then
-                            PO_ErrRow = ii + m_SpdInfo.Fld(3).Dan
-                            PO_ErrCol = m_SpdInfo.Fld(3).Retu
+                            PO_ErrRow = ii + m_SpdInfo.Fld(fldId.HIN_CD).Dan
+                            PO_ErrCol = m_SpdInfo.Fld(fldId.HIN_CD).Retu
                             If Sts = 15 Then
                                 PO_ErrMsg = "この商品コードは他の端末により割り込み削除されました。"
                             End If
                             GoTo ErrCheck_2_END
                         End If
                         If FK02.gusrFK02_Hin.SYOKEIHI_FL = 1 Then
-                            PO_ErrRow = ii + m_SpdInfo.Fld(3).Dan
-                            PO_ErrCol = m_SpdInfo.Fld(3).Retu
+                            PO_ErrRow = ii + m_SpdInfo.Fld(fldId.HIN_CD).Dan
+                            PO_ErrCol = m_SpdInfo.Fld(fldId.HIN_CD).Retu
                             PO_ErrMsg = "この商品コードは仕入経費用商品のため、発注・仕入伝票以外では指定できません。"
                             GoTo ErrCheck_2_END
                         End If
@@ -600,8 +600,8 @@ NewSaiban_YES:
                                m_JyuNew.Bd(cntSpd).HENK_YMD.Trim <> "" Then
                                 If Me.txtStartYmd.Value.HasValue AndAlso
                                     m_JyuNew.Bd(cntSpd).HENK_YMD < Me.txtStartYmd.Text Then
-                                    PO_ErrRow = ii + m_SpdInfo.Fld(10).Dan
-                                    PO_ErrCol = m_SpdInfo.Fld(10).Retu
+                                    PO_ErrRow = ii + m_SpdInfo.Fld(fldId.HENK_YMD).Dan
+                                    PO_ErrCol = m_SpdInfo.Fld(fldId.HENK_YMD).Retu
                                     PO_ErrMsg = "返却予定日には開始日以降の日付を入力して下さい。"
                                     GoTo ErrCheck_2_END
                                 End If
@@ -613,8 +613,8 @@ NewSaiban_YES:
                         Case "410", "420"
                             ' KIKAKU is not trimmed, so a value of only spaces passes.
                             If m_JyuNew.Bd(cntSpd).Hin_TANPIN_FL = True AndAlso m_JyuNew.Bd(cntSpd).KIKAKU = "" Then
-                                PO_ErrRow = ii + m_SpdInfo.Fld(5).Dan
-                                PO_ErrCol = m_SpdInfo.Fld(5).Retu
+                                PO_ErrRow = ii + m_SpdInfo.Fld(fldId.KIKAKU).Dan
+                                PO_ErrCol = m_SpdInfo.Fld(fldId.KIKAKU).Retu
                                 PO_ErrMsg = gstrKIKAKU_TITLE & "を指定してください"
                                 GoTo ErrCheck_2_END
                             End If
@@ -644,8 +644,8 @@ NewSaiban_YES:
                         Next
 
                         If Not existKazei Then
-                            PO_ErrRow = ii + m_SpdInfo.Fld(3).Dan
-                            PO_ErrCol = m_SpdInfo.Fld(3).Retu
+                            PO_ErrRow = ii + m_SpdInfo.Fld(fldId.HIN_CD).Dan
+                            PO_ErrCol = m_SpdInfo.Fld(fldId.HIN_CD).Retu
                             ' The form is enabled only while the cell is shown and the prompt is
                             ' up. It is disabled again afterwards, whatever the answer.
                             Me.Enabled = True
@@ -670,8 +670,8 @@ NewSaiban_YES:
 
                         '施工日のチェック
                         If Me.txtStartYmd.Text < kensyuYmd Then
-                            PO_ErrRow = ii + m_SpdInfo.Fld(27).Dan
-                            PO_ErrCol = m_SpdInfo.Fld(27).Retu
+                            PO_ErrRow = ii + m_SpdInfo.Fld(fldId.KAZEI_RM).Dan
+                            PO_ErrCol = m_SpdInfo.Fld(fldId.KAZEI_RM).Retu
                             PO_ErrMsg = "指定した税区分の施工日(" & Com06.Com06_DayFmt(kensyuYmd) & ")より開始日が古い日付になっているため、登録できません。"
                             GoTo ErrCheck_2_END
                         End If
@@ -679,8 +679,8 @@ NewSaiban_YES:
                         ' This is checked against the customer's tax handling in m_Target, not the
                         ' combo on screen.
                         If m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.Nasi AndAlso Not m_JyuNew.Bd(cntSpd).ZEIRIT = 0 Then
-                            PO_ErrRow = ii + m_SpdInfo.Fld(27).Dan
-                            PO_ErrCol = m_SpdInfo.Fld(27).Retu
+                            PO_ErrRow = ii + m_SpdInfo.Fld(fldId.KAZEI_RM).Dan
+                            PO_ErrCol = m_SpdInfo.Fld(fldId.KAZEI_RM).Retu
                             PO_ErrMsg = "税処理区分が「税計算なし」の場合は課税対象の税区分を登録できません。"
                             GoTo ErrCheck_2_END
                         End If
@@ -852,8 +852,8 @@ NewSaiban_YES:
                         ' A sign mismatch is only a warning. Yes clears the error position and the
                         ' loop goes on.
                         If MISTM_ERR_FL Then
-                            PO_ErrRow = ii + m_SpdInfo.Fld(1).Dan
-                            PO_ErrCol = m_SpdInfo.Fld(1).Retu
+                            PO_ErrRow = ii + m_SpdInfo.Fld(fldId.DENKU_RM).Dan
+                            PO_ErrCol = m_SpdInfo.Fld(fldId.DENKU_RM).Retu
                             Me.Enabled = True
                             HideEditor(False)
                             spd1.Focus()
@@ -883,8 +883,8 @@ NewSaiban_YES:
                             ' Warning asks the user, and any other setting is a hard error.
                             If FK01.gunyCHECK_GENKAWARE <> FKDef.genmCheck3Type.None AndAlso m_JyuNew.Bd(cntSpd).GENKA > m_JyuNew.Bd(cntSpd).KIN Then
                                 If FK01.gunyCHECK_GENKAWARE = FKDef.genmCheck3Type.Warning Then
-                                    PO_ErrRow = ii + m_SpdInfo.Fld(17).Dan
-                                    PO_ErrCol = m_SpdInfo.Fld(17).Retu
+                                    PO_ErrRow = ii + m_SpdInfo.Fld(fldId.GENKA).Dan
+                                    PO_ErrCol = m_SpdInfo.Fld(fldId.GENKA).Retu
                                     Me.Enabled = True
                                     HideEditor(False)
                                     spd1.Focus()
@@ -902,8 +902,8 @@ NewSaiban_YES:
                                         GoTo ErrCheck_2_END
                                     End If
                                 Else
-                                    PO_ErrRow = ii + m_SpdInfo.Fld(17).Dan
-                                    PO_ErrCol = m_SpdInfo.Fld(17).Retu
+                                    PO_ErrRow = ii + m_SpdInfo.Fld(fldId.GENKA).Dan
+                                    PO_ErrCol = m_SpdInfo.Fld(fldId.GENKA).Retu
                                     PO_ErrMsg = "受注原価が受注金額を超えています。（行No＝" & m_JyuNew.Bd(cntSpd).LINE_NO & "）"
                                     GoTo ErrCheck_2_END
                                 End If
@@ -917,8 +917,8 @@ NewSaiban_YES:
             ' 明細行数チェック
             '-----------------------------------------------------------
             If m_BdTotal.LineCnt = 0 Then
-                PO_ErrRow = 0 + m_SpdInfo.Fld(3).Dan
-                PO_ErrCol = m_SpdInfo.Fld(3).Retu
+                PO_ErrRow = 0 + m_SpdInfo.Fld(fldId.HIN_CD).Dan
+                PO_ErrCol = m_SpdInfo.Fld(fldId.HIN_CD).Retu
                 PO_ErrMsg = "明細を1行以上入力して下さい。"
                 If m_Mode <> MyMode.Add_2 Then
                     PO_ErrMsg = PO_ErrMsg & vbCrLf & vbCrLf & "伝票を削除したい場合は「取消」ボタンクリック→「削除」ボタンクリックして削除モードで伝票を表示後、「更新」ボタンをクリックしてください"
@@ -930,8 +930,8 @@ NewSaiban_YES:
             If m_BdTotal.LineCnt > CInt(255) Then
                 ' The error row points to the first field of the last line block. Example: 260
                 ' lines with DanSuu 2 give row 518 plus Fld(1).Dan.
-                PO_ErrRow = ((m_JyuNew.Bd.Count) - 1) * m_SpdInfo.DanSuu + m_SpdInfo.Fld(1).Dan
-                PO_ErrCol = m_SpdInfo.Fld(1).Retu
+                PO_ErrRow = ((m_JyuNew.Bd.Count) - 1) * m_SpdInfo.DanSuu + m_SpdInfo.Fld(fldId.DENKU_RM).Dan
+                PO_ErrCol = m_SpdInfo.Fld(fldId.DENKU_RM).Retu
                 PO_ErrMsg = "明細が" & CInt(255) & "行を超えています。"
                 GoTo ErrCheck_2_END
             End If

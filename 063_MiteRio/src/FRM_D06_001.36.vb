@@ -261,7 +261,7 @@ Partial Public Class FRM_D06_001
                         HideEditor(True)
                         ' Ending cell editing before moving the active cell keeps the value being
                         ' typed from being lost.
-                        spd1.ActiveSheet.SetActiveCell(m_curRow, m_SpdInfo.Fld(0).Retu)  'データを受け渡しているときにactiveCellをして伝票設定の正しい位置にスクロールさせる
+                        spd1.ActiveSheet.SetActiveCell(m_curRow, m_SpdInfo.Fld(fldId.DelChk).Retu)  'データを受け渡しているときにactiveCellをして伝票設定の正しい位置にスクロールさせる
 
                         Dim frm As New FRM_D06_005
                         '戻り値なき場合何もしない
@@ -391,48 +391,48 @@ Partial Public Class FRM_D06_001
                             csInfo = lblFilePath_Title
 
                         Case 10 '明細項目の表示項目(master_name)
-                            Dim fldInfo As SpdComm2.gtypSpdFldInfo = m_SpdInfo.Fld(10)
+                            Dim fldInfo As SpdComm2.gtypSpdFldInfo = m_SpdInfo.Fld(fldId.HENK_YMD)
                             ' Only the header caption is made transparent; the column itself stays
                             ' visible.
                             spd1_Main.ColumnHeader.Cells(fldInfo.Dan, fldInfo.Retu).ForeColor = If(value, Color.Black, Color.Transparent)
 
                         Case 11 '明細項目の表示項目(数量)
-                            spd1_Main.Columns(m_SpdInfo.Fld(11).Retu).Visible = value
+                            spd1_Main.Columns(m_SpdInfo.Fld(fldId.HAIT_KBN_NM).Retu).Visible = value
 
                         Case 12 '明細項目の表示項目(金額)
-                            spd1_Main.Columns(m_SpdInfo.Fld(12).Retu).Visible = value
+                            spd1_Main.Columns(m_SpdInfo.Fld(fldId.TUKISU).Retu).Visible = value
 
                         Case 13 '明細項目の表示項目(摘要と備考)
-                            Dim fldInfo As SpdComm2.gtypSpdFldInfo = m_SpdInfo.Fld(14)
+                            Dim fldInfo As SpdComm2.gtypSpdFldInfo = m_SpdInfo.Fld(fldId.IDLE_VALID_FL_NM)
                             spd1_Main.ColumnHeader.Cells(fldInfo.Dan, fldInfo.Retu).ForeColor = If(value, Color.Black, Color.Transparent)
                         Case 14 '明細項目の表示項目(0/F)
-                            Dim fldInfo As SpdComm2.gtypSpdFldInfo = m_SpdInfo.Fld(15)
+                            Dim fldInfo As SpdComm2.gtypSpdFldInfo = m_SpdInfo.Fld(fldId.HOSYO_NISSU)
                             spd1_Main.ColumnHeader.Cells(fldInfo.Dan, fldInfo.Retu).ForeColor = If(value, Color.Blue, Color.Transparent)
 
                         Case 15 '明細項目の表示項目(入数,ｹｰｽ)
                             Dim fldInfos As List(Of SpdComm2.gtypSpdFldInfo) = New List(Of SpdComm2.gtypSpdFldInfo)
-                            fldInfos.Add(m_SpdInfo.Fld(16)) '入数
-                            fldInfos.Add(m_SpdInfo.Fld(17)) '入数の単位
-                            fldInfos.Add(m_SpdInfo.Fld(20)) 'ｹｰｽ
-                            fldInfos.Add(m_SpdInfo.Fld(21)) 'ｹｰｽの単位
+                            fldInfos.Add(m_SpdInfo.Fld(fldId.GENTANKA)) '入数
+                            fldInfos.Add(m_SpdInfo.Fld(fldId.GENKA)) '入数の単位
+                            fldInfos.Add(m_SpdInfo.Fld(fldId.KIHON_GENTANKA)) 'ｹｰｽ
+                            fldInfos.Add(m_SpdInfo.Fld(fldId.KIHON_GENKA)) 'ｹｰｽの単位
                             For j As Integer = 0 To fldInfos.Count - 1 Step 1
                                 spd1_Main.ColumnHeader.Cells(fldInfos(j).Dan, fldInfos(j).Retu).ForeColor = If(value, Color.Black, Color.Transparent)
                             Next
                         Case 16 '明細項目の表示項目(原価)
-                            spd1_Main.Columns(m_SpdInfo.Fld(19).Retu).Visible = value
+                            spd1_Main.Columns(m_SpdInfo.Fld(fldId.KIN).Retu).Visible = value
 
                         Case 17 '明細項目の表示項目(原価粗利益)
-                            spd1_Main.Columns(m_SpdInfo.Fld(22).Retu).Visible = value
+                            spd1_Main.Columns(m_SpdInfo.Fld(fldId.KIHON_TANKA).Retu).Visible = value
 
                         Case 18 '明細項目の表示項目(粗利益率)
-                            spd1_Main.Columns(m_SpdInfo.Fld(23).Retu).Visible = value
+                            spd1_Main.Columns(m_SpdInfo.Fld(fldId.KIHON_KIN).Retu).Visible = value
 
                         Case 19 '明細項目の表示項目(消費税)
-                            Dim fldInfo As SpdComm2.gtypSpdFldInfo = m_SpdInfo.Fld(24)
+                            Dim fldInfo As SpdComm2.gtypSpdFldInfo = m_SpdInfo.Fld(fldId.SIRSK_RM)
                             spd1_Main.ColumnHeader.Cells(fldInfo.Dan, fldInfo.Retu).ForeColor = If(value, Color.Black, Color.Transparent)
 
                         Case 20 '明細項目の表示項目(商品毎税区分)
-                            spd1_Main.Columns(m_SpdInfo.Fld(26).Retu).Visible = value
+                            spd1_Main.Columns(m_SpdInfo.Fld(fldId.CHECK_MK).Retu).Visible = value
                     End Select
 
                     '先頭のTableLayoutPanel内での伝票レイアウト調整
@@ -459,9 +459,9 @@ Partial Public Class FRM_D06_001
             ' The Fld(15) column is shown when either item 13 or 14 is on, so it is set after the
             ' loop once both values are known.
             If MDL_Main.g_Settei.Hyoji_ItemValue(13) = True OrElse MDL_Main.g_Settei.Hyoji_ItemValue(14) = True Then
-                spd1_Main.Columns(m_SpdInfo.Fld(15).Retu).Visible = True
+                spd1_Main.Columns(m_SpdInfo.Fld(fldId.HOSYO_NISSU).Retu).Visible = True
             Else
-                spd1_Main.Columns(m_SpdInfo.Fld(15).Retu).Visible = False
+                spd1_Main.Columns(m_SpdInfo.Fld(fldId.HOSYO_NISSU).Retu).Visible = False
             End If
 
             'Upd 2020/03/31 若干の処理速度向上
@@ -509,7 +509,7 @@ Partial Public Class FRM_D06_001
 
         Try
             HideEditor(True)
-            spd1.ActiveSheet.SetActiveCell(m_curRow, m_SpdInfo.Fld(0).Retu)  'データを受け渡しているときにactiveCellをして伝票設定の正しい位置にスクロールさせる
+            spd1.ActiveSheet.SetActiveCell(m_curRow, m_SpdInfo.Fld(fldId.DelChk).Retu)  'データを受け渡しているときにactiveCellをして伝票設定の正しい位置にスクロールさせる
 
             Dim tempFont As Font = Me.Font
             ' Only the family name and size carry over, so any style of the old font is not kept.

@@ -470,7 +470,7 @@ Partial Public Class FRM_D06_001
                                         ' empty one leaves that cell as CellUpdateFromEditor left
                                         ' it.
                                         If m_MeisaiInput_Hin.KANRI_NO <> "" Then
-                                            With m_SpdInfo.Fld(5)
+                                            With m_SpdInfo.Fld(fldId.KIKAKU)
                                                 SpdComm.SetCellValue_String(spd1_Main, top_row + .Dan, .Retu, m_MeisaiInput_Hin.KANRI_NO, True)
                                             End With
                                         End If
@@ -575,7 +575,7 @@ Partial Public Class FRM_D06_001
                                             CellUpdateFromEditor(Nothing)
 
                                             If m_MeisaiInput_Hin.KANRI_NO <> "" Then
-                                                With m_SpdInfo.Fld(5)
+                                                With m_SpdInfo.Fld(fldId.KIKAKU)
                                                     SpdComm.SetCellValue_String(spd1_Main, top_row + .Dan, .Retu, m_MeisaiInput_Hin.KANRI_NO, True)
                                                 End With
                                             End If
@@ -611,13 +611,13 @@ Partial Public Class FRM_D06_001
                                     ' Only the code from field 44 and the value from field 24 are
                                     ' copied; every other member keeps its Initialize value.
                                     m_MeisaiInput_Sirsk.Initialize()
-                                    With m_SpdInfo.Fld(44)
+                                    With m_SpdInfo.Fld(fldId.SIRSK_CD)
                                         ' The source row is the same Dan of the record above. With
                                         ' DanSuu 2, top_row 4 and Dan 1 the value is read from
                                         ' sheet row 3.
                                         m_MeisaiInput_Sirsk.SIRSK_CD = SpdComm.GetCellValue_String(spd1_Main, top_row - m_SpdInfo.DanSuu + .Dan, .Retu)
                                     End With
-                                    With m_SpdInfo.Fld(24)
+                                    With m_SpdInfo.Fld(fldId.SIRSK_RM)
                                         m_MeisaiInput_Sirsk.SIRSK_RM = SpdComm.GetCellValue_String(spd1_Main, top_row - m_SpdInfo.DanSuu + .Dan, .Retu)
                                     End With
 

@@ -67,16 +67,16 @@ Partial Public Class FRM_D06_001
                             e.Handled = True
 
                             ' 得意先コード取得
-                            With m_SpdInfo.Fld(3)
+                            With m_SpdInfo.Fld(fldId.HIN_CD)
                                 TOKSK_CD = GetCellValue_String(spd1_Main, intCurRow + .Dan, .Retu)
                             End With
 
                             ' 倉庫コード取得
-                            With m_SpdInfo.Fld(33)
+                            With m_SpdInfo.Fld(fldId.SOUKO_CD)
                                 SOUKO_CD = GetCellValue_String(spd1_Main, intCurRow + .Dan, .Retu)
                             End With
 
-                            With m_SpdInfo.Fld(60)
+                            With m_SpdInfo.Fld(fldId.Hin_ZAIKO_YOUHI)
                                 ' When field 60 is 0, F3 does nothing at all. Because e.Handled is
                                 ' already True, the key also skips FncItiranKeyDown, and the
                                 ' Finally block still runs with an empty message.
@@ -84,7 +84,7 @@ Partial Public Class FRM_D06_001
                             End With
                             ' The flag in field 61 chooses which list opens. Only KickHinYoteiLst
                             ' receives the warehouse code.
-                            If GetCellValue_Boolean(spd1_Main, intCurRow + m_SpdInfo.Fld(61).Dan, m_SpdInfo.Fld(61).Retu) Then
+                            If GetCellValue_Boolean(spd1_Main, intCurRow + m_SpdInfo.Fld(fldId.Hin_TANPIN_FL).Dan, m_SpdInfo.Fld(fldId.Hin_TANPIN_FL).Retu) Then
                                 KickKizaiLst(TOKSK_CD, txtHaitYmd.Text)
                             Else
                                 KickHinYoteiLst(TOKSK_CD, SOUKO_CD, txtHaitYmd.Text)
@@ -95,7 +95,7 @@ Partial Public Class FRM_D06_001
                     Select Case CInt(txtEditorStr_Nm.Tag)
                         Case 4      ' 備考
                             Dim HIN_SYU_CD As String = ""
-                            With m_SpdInfo.Fld(32)
+                            With m_SpdInfo.Fld(fldId.DENKU_CD)
                                 HIN_SYU_CD = GetCellValue_String(spd1_Main, intCurRow + .Dan, .Retu)
                             End With
 
@@ -123,7 +123,7 @@ Partial Public Class FRM_D06_001
 
                                 '' 倉庫選択
                                 '' 倉庫:hidden(33)
-                                With m_SpdInfo.Fld(33)
+                                With m_SpdInfo.Fld(fldId.SOUKO_CD)
                                     SOUKO_CD = GetCellValue_String(spd1_Main, intCurRow + .Dan, .Retu)
                                 End With
 
@@ -179,7 +179,7 @@ Partial Public Class FRM_D06_001
                                 Case 4      ' 備考
 
                                     e.Handled = True
-                                    With m_SpdInfo.Fld(4)
+                                    With m_SpdInfo.Fld(fldId.HIN_NM1)
                                         dispHIN_CD = GetCellValue_String(spd1_Main, intCurRow - m_SpdInfo.DanSuu + .Dan, .Retu)
                                         txtEditorStr_Nm.Text = dispHIN_CD
                                         txtEditorStr_Nm.Modified = True
@@ -191,7 +191,7 @@ Partial Public Class FRM_D06_001
 
                                 Case 25
                                     e.Handled = True
-                                    With m_SpdInfo.Fld(25)
+                                    With m_SpdInfo.Fld(fldId.BIKOU)
                                         dispHIN_SYU_CD = GetCellValue_String(spd1_Main, intCurRow - m_SpdInfo.DanSuu + .Dan, .Retu)
                                         txtEditorStr_Nm.Text = dispHIN_SYU_CD
                                         txtEditorStr_Nm.Modified = True
@@ -343,7 +343,7 @@ Partial Public Class FRM_D06_001
                                 e.Handled = True
 
                                 ' 品名コード取得
-                                With m_SpdInfo.Fld(3)
+                                With m_SpdInfo.Fld(fldId.HIN_CD)
                                     tmpHIN_CD = GetCellValue_String(spd1_Main, intCurRow + .Dan, .Retu)
                                 End With
 
@@ -511,17 +511,17 @@ Partial Public Class FRM_D06_001
     Private Sub spd1_ButtonClicked(ByVal sender As System.Object, ByVal e As FarPoint.Win.Spread.EditorNotifyEventArgs) _
         Handles spd1.ButtonClicked
 
-        Dim retRow As Integer = 0
-        Dim retCol As Integer = 0
+        Dim fldIdx As Integer = 0
+        Dim recRow As Integer = 0
 
         ' GetSpdFldIdx maps the clicked sheet cell to a field index. Field 0 toggles the delete
         ' check, and field 26 only enables the update button.
-        GetSpdFldIdx(m_SpdInfo, e.Row, e.Column, retRow, retCol)
-        Select Case retRow
-            Case 0  '削除チェック
-                SpdInput_On_DelChk(retCol)
+        GetSpdFldIdx(m_SpdInfo, e.Row, e.Column, fldIdx, recRow)
+        Select Case fldIdx
+            Case fldId.DelChk  '削除チェック
+                SpdInput_On_DelChk(recRow)
                 ChangeKosinBtnStateToCanUse()
-            Case 26
+            Case fldId.CHECK_MK
 
                 ChangeKosinBtnStateToCanUse()
         End Select
@@ -676,7 +676,7 @@ Partial Public Class FRM_D06_001
             ' The inserted record takes the position intCurRow, so the editor is reopened on field
             ' 3 of that new, empty record.
             Call HideEditor(True)
-            With m_SpdInfo.Fld(3)
+            With m_SpdInfo.Fld(fldId.HIN_CD)
                 Call ShowEditor(intCurRow + .Dan, .Retu, True, False)
             End With
 

@@ -130,53 +130,53 @@ Partial Public Class FRM_D06_001
                         ' matching the 0 to 27 loop in SpdInitialize.
                         Case "DENKU_CD"                             'スプレッド.伝区
                             'スプレッド列項目の非表示ではなく、入力スキップを設定する
-                            m_SpdInfo.Fld(1).IsSkip = True
+                            m_SpdInfo.Fld(fldId.DENKU_RM).IsSkip = True
                         Case "HIN_NM1"                              'スプレッド.品名
-                            m_SpdInfo.Fld(4).IsSkip = True
+                            m_SpdInfo.Fld(fldId.HIN_NM1).IsSkip = True
                         Case "SOUKO_CD"                             'スプレッド.倉庫
-                            m_SpdInfo.Fld(6).IsSkip = True
+                            m_SpdInfo.Fld(fldId.SOUKO_RM).IsSkip = True
                         Case "SUR"                                  'スプレッド.数量
-                            m_SpdInfo.Fld(7).IsSkip = True
+                            m_SpdInfo.Fld(fldId.SUR).IsSkip = True
                         Case "TANI_NM"                              'スプレッド.単位
-                            m_SpdInfo.Fld(8).IsSkip = True
+                            m_SpdInfo.Fld(fldId.TANI_NM).IsSkip = True
                         Case "HIN_SYU_CD"                           'スプレッド.品種
-                            m_SpdInfo.Fld(9).IsSkip = True
+                            m_SpdInfo.Fld(fldId.HIN_SYU_RM).IsSkip = True
                         Case "HENK_YMD"
-                            m_SpdInfo.Fld(10).IsSkip = True
+                            m_SpdInfo.Fld(fldId.HENK_YMD).IsSkip = True
                         Case "HAIT_KBN"
-                            m_SpdInfo.Fld(11).IsSkip = True
+                            m_SpdInfo.Fld(fldId.HAIT_KBN_NM).IsSkip = True
                         Case "TUKISU"
-                            m_SpdInfo.Fld(12).IsSkip = True
+                            m_SpdInfo.Fld(fldId.TUKISU).IsSkip = True
                         Case "NISSU"
-                            m_SpdInfo.Fld(13).IsSkip = True
+                            m_SpdInfo.Fld(fldId.NISSU).IsSkip = True
                         Case "IDLE_VALID_FL"
-                            m_SpdInfo.Fld(14).IsSkip = True
+                            m_SpdInfo.Fld(fldId.IDLE_VALID_FL_NM).IsSkip = True
                         Case "HOSYO_NISSU"
-                            m_SpdInfo.Fld(15).IsSkip = True
+                            m_SpdInfo.Fld(fldId.HOSYO_NISSU).IsSkip = True
                         Case "GENTANKA"
-                            m_SpdInfo.Fld(16).IsSkip = True
+                            m_SpdInfo.Fld(fldId.GENTANKA).IsSkip = True
                         Case "GENKA"
-                            m_SpdInfo.Fld(17).IsSkip = True
+                            m_SpdInfo.Fld(fldId.GENKA).IsSkip = True
                         Case "TANKA"
-                            m_SpdInfo.Fld(18).IsSkip = True
+                            m_SpdInfo.Fld(fldId.TANKA).IsSkip = True
                         Case "KIN"
-                            m_SpdInfo.Fld(19).IsSkip = True
+                            m_SpdInfo.Fld(fldId.KIN).IsSkip = True
                         Case "KIHON_GENTANKA"
-                            m_SpdInfo.Fld(20).IsSkip = True
+                            m_SpdInfo.Fld(fldId.KIHON_GENTANKA).IsSkip = True
                         Case "KIHON_GENKA"
-                            m_SpdInfo.Fld(21).IsSkip = True
+                            m_SpdInfo.Fld(fldId.KIHON_GENKA).IsSkip = True
                         Case "KIHON_TANKA"
-                            m_SpdInfo.Fld(22).IsSkip = True
+                            m_SpdInfo.Fld(fldId.KIHON_TANKA).IsSkip = True
                         Case "KIHON_KIN"
-                            m_SpdInfo.Fld(23).IsSkip = True
+                            m_SpdInfo.Fld(fldId.KIHON_KIN).IsSkip = True
                         Case "SIRSK_CD"
-                            m_SpdInfo.Fld(24).IsSkip = True
+                            m_SpdInfo.Fld(fldId.SIRSK_RM).IsSkip = True
                         Case "BIKOU"
-                            m_SpdInfo.Fld(25).IsSkip = True
+                            m_SpdInfo.Fld(fldId.BIKOU).IsSkip = True
                         Case "CHECK_MK"
-                            m_SpdInfo.Fld(26).IsSkip = True
+                            m_SpdInfo.Fld(fldId.CHECK_MK).IsSkip = True
                         Case "KAZEI_CD"
-                            m_SpdInfo.Fld(27).IsSkip = True
+                            m_SpdInfo.Fld(fldId.KAZEI_RM).IsSkip = True
 
                         Case "IKKATUZEI"                            '画面.一括税
                             txtZeiSum.TabStop = False

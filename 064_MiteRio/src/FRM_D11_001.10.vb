@@ -94,7 +94,7 @@ Partial Public Class FRM_D11_001
             ' multiple of DanSuu. For example, with 2 rows per line, row 7 gives 6. The Fld(31)
             ' cell on that line holds the index into m_SpdHideFldLst, so the list is addressed by
             ' that stored value, not by line position.
-            WK_ColIdx = SpdComm.GetCellValue_Integer(spd1_Main, WK_Dan + m_SpdInfo.Fld(31).Dan, m_SpdInfo.Fld(31).Retu)
+            WK_ColIdx = SpdComm.GetCellValue_Integer(spd1_Main, WK_Dan + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
 
             W_typSpdHideFld = m_SpdHideFldLst(WK_ColIdx)
 
@@ -157,7 +157,7 @@ Partial Public Class FRM_D11_001
                             W_fgCellChange = True
 
                             W_typSpdHideFld.DENKU_CD = W_CmbBox_ItemTag
-                            SpdComm.SetCellValue_String(spd1_Main, WK_Dan + m_SpdInfo.Fld(1).Dan, m_SpdInfo.Fld(1).Retu, W_CmbBox_ItemText, False)
+                            SpdComm.SetCellValue_String(spd1_Main, WK_Dan + m_SpdInfo.Fld(fldId.DENKU_RM).Dan, m_SpdInfo.Fld(fldId.DENKU_RM).Retu, W_CmbBox_ItemText, False)
 
                             ' The hidden data is written back to the list before SpdInput_On_Denku
                             ' runs, because that routine derives its items from the hidden data.
@@ -175,7 +175,7 @@ Partial Public Class FRM_D11_001
                             W_fgCellChange = True
 
                             W_typSpdHideFld.SYUKKA_FL = W_CmbBox_ItemTag
-                            SpdComm.SetCellValue_String(spd1_Main, WK_Dan + m_SpdInfo.Fld(2).Dan, m_SpdInfo.Fld(2).Retu, W_CmbBox_ItemText, False)
+                            SpdComm.SetCellValue_String(spd1_Main, WK_Dan + m_SpdInfo.Fld(fldId.SYUKKA_RM).Dan, m_SpdInfo.Fld(fldId.SYUKKA_RM).Retu, W_CmbBox_ItemText, False)
 
                             m_SpdHideFldLst(WK_ColIdx) = W_typSpdHideFld
 
@@ -210,7 +210,7 @@ Partial Public Class FRM_D11_001
 
                         End If
                         '品名項目にテキスト内容を設定
-                        SpdComm.SetCellValue_String(spd1_Main, WK_Dan + m_SpdInfo.Fld(3).Dan, m_SpdInfo.Fld(3).Retu, W_TextStr, W_fgCellChange)
+                        SpdComm.SetCellValue_String(spd1_Main, WK_Dan + m_SpdInfo.Fld(fldId.HIN_CD).Dan, m_SpdInfo.Fld(fldId.HIN_CD).Retu, W_TextStr, W_fgCellChange)
 
                         If W_fgCellChange = True Then
                             '品名コードが見つかった場合（品名コード以外の項目をここでスプレッドに設定）
@@ -241,7 +241,7 @@ Partial Public Class FRM_D11_001
                                         WK_Dan += m_SpdInfo.DanSuu
 
                                         '品名セットコードフィールドに設定
-                                        SpdComm.SetCellValue_String(spd1_Main, WK_Dan + m_SpdInfo.Fld(3).Dan, m_SpdInfo.Fld(3).Retu, W_HinCd, W_fgCellChange)
+                                        SpdComm.SetCellValue_String(spd1_Main, WK_Dan + m_SpdInfo.Fld(fldId.HIN_CD).Dan, m_SpdInfo.Fld(fldId.HIN_CD).Retu, W_HinCd, W_fgCellChange)
                                         '品名コードから関連情報を設定
                                         SpdInput_On_HinCd_Input(WK_Dan, W_KeyMeisaiInput_Set_Hin, True, True)
 
@@ -249,13 +249,13 @@ Partial Public Class FRM_D11_001
                                         ' the product lookup set them.
                                         If W_Sur <> 0 Then
                                             '数量を設定
-                                            SpdComm.SetCellValue_Decimal(spd1_Main, WK_Dan + m_SpdInfo.Fld(7).Dan, m_SpdInfo.Fld(7).Retu, W_Sur, W_fgCellChange)
+                                            SpdComm.SetCellValue_Decimal(spd1_Main, WK_Dan + m_SpdInfo.Fld(fldId.SUR).Dan, m_SpdInfo.Fld(fldId.SUR).Retu, W_Sur, W_fgCellChange)
                                             '数量から自身連動とスプレッド更新
                                             SpdInput_On_Sur(WK_Dan, True)
                                         End If
 
                                         '親子フラグをセット
-                                        Dim dWK_ColIdx As Integer = SpdComm.GetCellValue_Integer(spd1_Main, WK_Dan + m_SpdInfo.Fld(31).Dan, m_SpdInfo.Fld(31).Retu)
+                                        Dim dWK_ColIdx As Integer = SpdComm.GetCellValue_Integer(spd1_Main, WK_Dan + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
                                         ' The child line's own hidden index is read from its
                                         ' Fld(31) cell and the line is marked as a set child.
                                         Dim dW_typSpdHideFld As typSpdHideFld = New typSpdHideFld
@@ -296,7 +296,7 @@ Partial Public Class FRM_D11_001
                             W_fgCellChange = True
 
                             W_typSpdHideFld.SOUKO_CD = m_MeisaiInput_Souko.SOUKO_CD
-                            SpdComm.SetCellValue_String(spd1_Main, WK_Dan + m_SpdInfo.Fld(6).Dan, m_SpdInfo.Fld(6).Retu, m_MeisaiInput_Souko.SOUKO_RM, False)
+                            SpdComm.SetCellValue_String(spd1_Main, WK_Dan + m_SpdInfo.Fld(fldId.SOUKO_RM).Dan, m_SpdInfo.Fld(fldId.SOUKO_RM).Retu, m_MeisaiInput_Souko.SOUKO_RM, False)
 
                             m_SpdHideFldLst(WK_ColIdx) = W_typSpdHideFld
 
@@ -305,7 +305,7 @@ Partial Public Class FRM_D11_001
                         End If
 
                     Case 7
-                        SpdComm.SetCellValue_Decimal(spd1_Main, WK_Dan + m_SpdInfo.Fld(7).Dan, m_SpdInfo.Fld(7).Retu, W_DecValue, W_fgCellChange)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, WK_Dan + m_SpdInfo.Fld(fldId.SUR).Dan, m_SpdInfo.Fld(fldId.SUR).Retu, W_DecValue, W_fgCellChange)
 
                         If W_fgCellChange = True Then
                             '数量から金額の再計算＆表示
@@ -314,7 +314,7 @@ Partial Public Class FRM_D11_001
                     Case 8
                         '文字数制限を先にかけないと入力された項目数によっては単位にスラッシュが残ってしまうため4バイト制限はチェック時ではなく入力時にかけております
                         W_TextStr = Com06.Com06_StrCut(W_TextStr, 4, "L", False).Trim()
-                        SpdComm.SetCellValue_String(spd1_Main, WK_Dan + m_SpdInfo.Fld(8).Dan, m_SpdInfo.Fld(8).Retu, W_TextStr, W_fgCellChange)
+                        SpdComm.SetCellValue_String(spd1_Main, WK_Dan + m_SpdInfo.Fld(fldId.TANI_NM).Dan, m_SpdInfo.Fld(fldId.TANI_NM).Retu, W_TextStr, W_fgCellChange)
                     Case 9
                         ' The combo's SelectedIndex indexes m_Hinsyu directly, so the combo items
                         ' must be in the same order as the array. An index of -1 or past the end
@@ -325,7 +325,7 @@ Partial Public Class FRM_D11_001
                             W_fgCellChange = True
 
                             W_typSpdHideFld.HIN_SYU_CD = m_Hinsyu(W_CmbBox_SelectedIndex).HIN_SYU_CD
-                            SpdComm.SetCellValue_String(spd1_Main, WK_Dan + m_SpdInfo.Fld(9).Dan, m_SpdInfo.Fld(9).Retu, m_Hinsyu(W_CmbBox_SelectedIndex).HIN_SYU_RM, False)
+                            SpdComm.SetCellValue_String(spd1_Main, WK_Dan + m_SpdInfo.Fld(fldId.HIN_SYU_RM).Dan, m_SpdInfo.Fld(fldId.HIN_SYU_RM).Retu, m_Hinsyu(W_CmbBox_SelectedIndex).HIN_SYU_RM, False)
 
                             ' Connected product name and display unit are reset only when the
                             ' classification changes, not on every kind change.
@@ -348,42 +348,42 @@ Partial Public Class FRM_D11_001
                             W_fgCellChange = True
 
                             W_typSpdHideFld.HAIT_KBN_CD = m_HaitKbn(W_CmbBox_SelectedIndex).HAIHEN_CD
-                            SpdComm.SetCellValue_String(spd1_Main, WK_Dan + m_SpdInfo.Fld(13).Dan, m_SpdInfo.Fld(13).Retu, m_HaitKbn(W_CmbBox_SelectedIndex).HAIHEN_NM, False)
+                            SpdComm.SetCellValue_String(spd1_Main, WK_Dan + m_SpdInfo.Fld(fldId.HAIT_KBN_NM).Dan, m_SpdInfo.Fld(fldId.HAIT_KBN_NM).Retu, m_HaitKbn(W_CmbBox_SelectedIndex).HAIHEN_NM, False)
 
                             m_SpdHideFldLst(WK_ColIdx) = W_typSpdHideFld
 
                             'HaitKbnCdの設定（現在HaitKbnCdに紐づくデータ連動項目が無い）
                         End If
                     Case 15
-                        SpdComm.SetCellValue_Decimal(spd1_Main, WK_Dan + m_SpdInfo.Fld(15).Dan, m_SpdInfo.Fld(15).Retu, W_DecValue, W_fgCellChange)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, WK_Dan + m_SpdInfo.Fld(fldId.NISSU).Dan, m_SpdInfo.Fld(fldId.NISSU).Retu, W_DecValue, W_fgCellChange)
 
                         If W_fgCellChange = True Then
                             '日数から金額の再計算＆表示
                             SpdInput_On_Nissu(WK_Dan, True)
                         End If
                     Case 16
-                        SpdComm.SetCellValue_Decimal(spd1_Main, WK_Dan + m_SpdInfo.Fld(16).Dan, m_SpdInfo.Fld(16).Retu, W_DecValue, W_fgCellChange)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, WK_Dan + m_SpdInfo.Fld(fldId.GENTANKA).Dan, m_SpdInfo.Fld(fldId.GENTANKA).Retu, W_DecValue, W_fgCellChange)
 
                         If W_fgCellChange = True Then
                             '単価から金額の再計算＆表示
                             SpdInput_On_GenTanka(WK_Dan, True)
                         End If
                     Case 17
-                        SpdComm.SetCellValue_Decimal(spd1_Main, WK_Dan + m_SpdInfo.Fld(17).Dan, m_SpdInfo.Fld(17).Retu, W_DecValue, W_fgCellChange)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, WK_Dan + m_SpdInfo.Fld(fldId.GENKA).Dan, m_SpdInfo.Fld(fldId.GENKA).Retu, W_DecValue, W_fgCellChange)
 
                         If W_fgCellChange = True Then
                             '原価単価から金額の再計算＆表示
                             SpdInput_On_Genka(WK_Dan, True)
                         End If
                     Case 18
-                        SpdComm.SetCellValue_Decimal(spd1_Main, WK_Dan + m_SpdInfo.Fld(18).Dan, m_SpdInfo.Fld(18).Retu, W_DecValue, W_fgCellChange)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, WK_Dan + m_SpdInfo.Fld(fldId.TANKA).Dan, m_SpdInfo.Fld(fldId.TANKA).Retu, W_DecValue, W_fgCellChange)
 
                         If W_fgCellChange = True Then
                             '単価から金額、消費税率、税込金額の再計算＆表示
                             SpdInput_On_Tanka(WK_Dan, True)
                         End If
                     Case 19
-                        SpdComm.SetCellValue_Decimal(spd1_Main, WK_Dan + m_SpdInfo.Fld(19).Dan, m_SpdInfo.Fld(19).Retu, W_DecValue, W_fgCellChange)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, WK_Dan + m_SpdInfo.Fld(fldId.KIN).Dan, m_SpdInfo.Fld(fldId.KIN).Retu, W_DecValue, W_fgCellChange)
 
                         If W_fgCellChange = True Then
                             '■売上で金額が0のレコードが減ったとき代理売上以外のデータと合わせて0データの行数が変わったか確認し、変わった場合は全体再表示
@@ -399,8 +399,8 @@ Partial Public Class FRM_D11_001
                                     dW_Kin = 0
                                     ' Only amount cells that are editable are added, so locked
                                     ' lines stay out of the total.
-                                    If SpdComm.GetCellState_Editable(spd1_Main, LmIdx + m_SpdInfo.Fld(19).Dan, m_SpdInfo.Fld(19).Retu) Then
-                                        dW_Kin = SpdComm.GetCellValue_Decimal(spd1_Main, LmIdx + m_SpdInfo.Fld(19).Dan, m_SpdInfo.Fld(19).Retu)
+                                    If SpdComm.GetCellState_Editable(spd1_Main, LmIdx + m_SpdInfo.Fld(fldId.KIN).Dan, m_SpdInfo.Fld(fldId.KIN).Retu) Then
+                                        dW_Kin = SpdComm.GetCellValue_Decimal(spd1_Main, LmIdx + m_SpdInfo.Fld(fldId.KIN).Dan, m_SpdInfo.Fld(fldId.KIN).Retu)
                                         dW_Gokeikin = dW_Gokeikin + dW_Kin
                                     End If
                                     LmIdx += m_SpdInfo.DanSuu
@@ -412,28 +412,28 @@ Partial Public Class FRM_D11_001
                             End If
                         End If
                     Case 20
-                        SpdComm.SetCellValue_Decimal(spd1_Main, WK_Dan + m_SpdInfo.Fld(20).Dan, m_SpdInfo.Fld(20).Retu, W_DecValue, W_fgCellChange)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, WK_Dan + m_SpdInfo.Fld(fldId.KIHON_GENTANKA).Dan, m_SpdInfo.Fld(fldId.KIHON_GENTANKA).Retu, W_DecValue, W_fgCellChange)
 
                         If W_fgCellChange = True Then
                             '基本単価から基本金額の再計算＆表示
                             SpdInput_On_KihonGenTanka(WK_Dan, True)
                         End If
                     Case 21
-                        SpdComm.SetCellValue_Decimal(spd1_Main, WK_Dan + m_SpdInfo.Fld(21).Dan, m_SpdInfo.Fld(21).Retu, W_DecValue, W_fgCellChange)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, WK_Dan + m_SpdInfo.Fld(fldId.KIHON_GENKA).Dan, m_SpdInfo.Fld(fldId.KIHON_GENKA).Retu, W_DecValue, W_fgCellChange)
 
                         If W_fgCellChange = True Then
                             '基本原価単価から基本原価金額の再計算＆表示
                             SpdInput_On_KihonGenka(WK_Dan, True)
                         End If
                     Case 22
-                        SpdComm.SetCellValue_Decimal(spd1_Main, WK_Dan + m_SpdInfo.Fld(22).Dan, m_SpdInfo.Fld(22).Retu, W_DecValue, W_fgCellChange)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, WK_Dan + m_SpdInfo.Fld(fldId.KIHON_TANKA).Dan, m_SpdInfo.Fld(fldId.KIHON_TANKA).Retu, W_DecValue, W_fgCellChange)
 
                         If W_fgCellChange = True Then
                             '基本単価から基本金額の再計算＆表示
                             SpdInput_On_KihonTanka(WK_Dan, True)
                         End If
                     Case 23
-                        SpdComm.SetCellValue_Decimal(spd1_Main, WK_Dan + m_SpdInfo.Fld(23).Dan, m_SpdInfo.Fld(23).Retu, W_DecValue, W_fgCellChange)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, WK_Dan + m_SpdInfo.Fld(fldId.KIHON_KIN).Dan, m_SpdInfo.Fld(fldId.KIHON_KIN).Retu, W_DecValue, W_fgCellChange)
 
                         If W_fgCellChange = True Then
                             '基本金額から基本消費税と税込基本金額の再計算＆表示
@@ -467,7 +467,7 @@ Partial Public Class FRM_D11_001
                         If m_MeisaiInput_Sirsk.SIRSK_CD <> W_typSpdHideFld.SIRSK_CD Then
                             W_fgCellChange = True
                             W_typSpdHideFld.SIRSK_CD = m_MeisaiInput_Sirsk.SIRSK_CD
-                            SpdComm.SetCellValue_String(spd1_Main, WK_Dan + m_SpdInfo.Fld(24).Dan, m_SpdInfo.Fld(24).Retu, m_MeisaiInput_Sirsk.SIRSK_RM, False)
+                            SpdComm.SetCellValue_String(spd1_Main, WK_Dan + m_SpdInfo.Fld(fldId.SIRSK_RM).Dan, m_SpdInfo.Fld(fldId.SIRSK_RM).Retu, m_MeisaiInput_Sirsk.SIRSK_RM, False)
                             m_SpdHideFldLst(WK_ColIdx) = W_typSpdHideFld
                         End If
                     Case 30
@@ -475,7 +475,7 @@ Partial Public Class FRM_D11_001
                             W_fgCellChange = True
 
                             W_typSpdHideFld.KAZEI_CD = W_CmbBox_ItemTag
-                            SpdComm.SetCellValue_String(spd1_Main, WK_Dan + m_SpdInfo.Fld(30).Dan, m_SpdInfo.Fld(30).Retu, W_CmbBox_ItemText, False)
+                            SpdComm.SetCellValue_String(spd1_Main, WK_Dan + m_SpdInfo.Fld(fldId.KAZEI_RM).Dan, m_SpdInfo.Fld(fldId.KAZEI_RM).Retu, W_CmbBox_ItemText, False)
 
                             m_SpdHideFldLst(WK_ColIdx) = W_typSpdHideFld
 

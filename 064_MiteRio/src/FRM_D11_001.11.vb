@@ -407,54 +407,54 @@ Partial Public Class FRM_D11_001
                 GetSpdFldIdx(m_SpdInfo, PI_Row, PI_Col, iCol, iFIdx)
                 Select Case iCol
 
-                    Case 0      '行削除
+                    Case fldId.DelChk      '行削除
                         lblSetumei.Text = "【行削除】この行を削除する場合はチェックをつけて下さい。出荷処理で作成された明細は行削除できません"
-                    Case 1      '伝区
+                    Case fldId.DENKU_RM      '伝区
                         lblSetumei.Text = "【伝区】リストから選択して下さい"
-                    Case 2      '出荷区分
+                    Case fldId.SYUKKA_RM      '出荷区分
                         lblSetumei.Text = "【出荷区分】受注明細に紐付く明細の場合は「全数」と表示されます。"
-                    Case 3      '商品コード
+                    Case fldId.HIN_CD      '商品コード
                         lblSetumei.Text = "【商品コード】摘要以外の伝区で必須入力です。入力することで他の項目を入力できるようになります。F3=商品登録"
-                    Case 4      '品名
+                    Case fldId.HIN_NM1      '品名
                         lblSetumei.Text = "【品名】商品コード入力時にマスタの品名が自動設定されます"
-                    Case 5      '規格(種別)
+                    Case fldId.KIKAKU      '規格(種別)
                         ' The title comes from gstrKIKAKU_TITLE, so the label follows the
                         ' configured name.
                         lblSetumei.Text = "【" & gstrKIKAKU_TITLE & "】単品管理する商品のみ入力できます。単品管理する商品の場合、指定必須です"
-                    Case 6      '倉庫
+                    Case fldId.SOUKO_RM      '倉庫
                         ' Without warehouse use the warehouse column gets no help text.
                         If gunyUSE_SOUKO = genmKyokaKbn.Ari Then
                             lblSetumei.Text = "【倉庫】商品コード入力時に担当者の所属する事業所の倉庫が自動設定されます。ただし、レンタルの返却明細は返却倉庫が設定されます。継続明細には倉庫は設定されません。F3=貸出機材確認表(単品管理する商品)/商品予定表(単品管理しない商品)、F4(space)=倉庫参照画面"
                         End If
-                    Case 7      '売上数量
+                    Case fldId.SUR      '売上数量
                         lblSetumei.Text = "【売上数量】入力すると原価および金額が自動的に再計算されます"
-                    Case 8      '単位
+                    Case fldId.TANI_NM      '単位
                         lblSetumei.Text = "【単位】商品コード入力時にマスタの単位が自動設定されます"
-                    Case 9      '商品種別
+                    Case fldId.HIN_SYU_RM      '商品種別
                         lblSetumei.Text = "【商品種別】商品コード入力時にマスタの商品種別が自動設定されます"
-                    Case 13     '配達区分
+                    Case fldId.HAIT_KBN_NM     '配達区分
                         lblSetumei.Text = "【配達区分】リストから選択して下さい"
-                    Case 14     '月数
+                    Case fldId.TUKISU     '月数
                         lblSetumei.Text = "【月数】請求期間の月数が自動表示されます"
-                    Case 15     '日数
+                    Case fldId.NISSU     '日数
                         lblSetumei.Text = "【日数】請求期間から休止日を引いた日数が自動表示されます"
-                    Case 16     '原単価
+                    Case fldId.GENTANKA     '原単価
                         lblSetumei.Text = "【売上原単価】商品コード入力時にマスタの原価計算法に応じて自動設定されます"
-                    Case 17     '原価
+                    Case fldId.GENKA     '原価
                         lblSetumei.Text = "【売上原価】自動的に計算されますので基本的には入力不要です"
-                    Case 18     '売上単価
+                    Case fldId.TANKA     '売上単価
                         lblSetumei.Text = "【売上単価】商品コード入力時に運用設定や得意先の単価種類などに応じて自動設定されます。F3=売上単価履歴画面、F4(space)=売上単価計算画面"
-                    Case 19     '売上
+                    Case fldId.KIN     '売上
                         lblSetumei.Text = "【売上金額】自動的に計算されますので基本的には入力不要です"
-                    Case 20 To 23   '基本料原単価～基本料金額
+                    Case fldId.KIHON_GENTANKA To fldId.KIHON_KIN   '基本料原単価～基本料金額
                         lblSetumei.Text = "【基本料原単価～基本料金額】基本料に関する各種金額を入力します"
-                    Case 24     '仕入先
+                    Case fldId.SIRSK_RM     '仕入先
                         lblSetumei.Text = "【仕入先】この明細の商品の仕入先ｺｰﾄﾞを入力します（カーソルが離れると仕入先略名が表示されます）。仕入先を入力することで明細表で仕入先別原価を集計できます。売上内訳表ではWﾚﾝﾀﾙ(ﾚﾝﾀﾙのみ)に集計されます"
-                    Case 25     '備考
+                    Case fldId.BIKOU     '備考
                         lblSetumei.Text = "【備考】この明細に関するコメント等を入力します"
-                    Case 29     'チェックマーク
+                    Case fldId.CHECK_MK     'チェックマーク
                         lblSetumei.Text = "【チェックマーク】付箋代わりとして利用します"
-                    Case 30     '課税区分
+                    Case fldId.KAZEI_RM     '課税区分
                         lblSetumei.Text = "【課税区分】商品コード入力時にマスタの売上用課税区分が自動設定されます"
 
                 End Select
@@ -465,12 +465,12 @@ Partial Public Class FRM_D11_001
                 ' set.
                 Select Case iCol
 
-                    Case 16, 17, 20, 21     '原単価、原価、料原単価、料金額
+                    Case fldId.GENTANKA, fldId.GENKA, fldId.KIHON_GENTANKA, fldId.KIHON_GENKA     '原単価、原価、料原単価、料金額
                         lblSetumei.Text = If(Not g_Settei.Hyoji_ItemValue(8), "", lblSetumei.Text)
 
-                    Case 18, 19, 22, 23     '売上単価、売上金額、料単価、料金額
+                    Case fldId.TANKA, fldId.KIN, fldId.KIHON_TANKA, fldId.KIHON_KIN     '売上単価、売上金額、料単価、料金額
 
-                    Case 24     '仕入先
+                    Case fldId.SIRSK_RM     '仕入先
                         lblSetumei.Text = If(Not g_Settei.Hyoji_ItemValue(11), "", lblSetumei.Text)
 
                 End Select

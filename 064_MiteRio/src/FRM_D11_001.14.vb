@@ -218,7 +218,7 @@ Partial Public Class FRM_D11_001
             With m_SpdInfo
                 For i = 0 To WW_MaxRow - .DanSuu + 1 Step .DanSuu
 
-                    WW_DataNo_i = GetCellValue_Integer(spd1_Main, i + m_SpdInfo.Fld(31).Dan, m_SpdInfo.Fld(31).Retu)
+                    WW_DataNo_i = GetCellValue_Integer(spd1_Main, i + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
                     R_HideFld = m_SpdHideFldLst(WW_DataNo_i)
 
                     WW_DeleteFlag = GetCellValue_Boolean(spd1_Main, i + .Fld(0).Dan, .Fld(0).Retu)
@@ -365,7 +365,7 @@ Partial Public Class FRM_D11_001
                     Dim WW_DeleteFlag As Boolean = GetCellValue_Boolean(spd1_Main, i + .Fld(0).Dan, .Fld(0).Retu)
                     WW_SiresakiCd = GetCellValue_String(spd1_Main, i + .Fld(3).Dan, .Fld(3).Retu)
 
-                    WW_DataNo_i = GetCellValue_Integer(spd1_Main, i + m_SpdInfo.Fld(31).Dan, m_SpdInfo.Fld(31).Retu)
+                    WW_DataNo_i = GetCellValue_Integer(spd1_Main, i + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
                     WW_Denku_cd = m_SpdHideFldLst(WW_DataNo_i).DENKU_CD
                     WW_DenkuIdx = FK07.FK07_GetDenkuIdx(m_Denku, WW_Denku_cd)
 

@@ -554,12 +554,12 @@ CalcGenZaiko_Exit:
                 '非表示項目リストのIndexを取得
                 E_Row = SpdComm.GetCellValue_Integer(
                             spd1_Main,
-                            L_Row + m_SpdInfo.Fld(31).Dan,
-                            m_SpdInfo.Fld(31).Retu)
+                            L_Row + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan,
+                            m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
                 I_DelFlg = SpdComm.GetCellValue_Boolean(
                         spd1_Main,
-                        L_Row + m_SpdInfo.Fld(0).Dan,
-                        m_SpdInfo.Fld(0).Retu)
+                        L_Row + m_SpdInfo.Fld(fldId.DelChk).Dan,
+                        m_SpdInfo.Fld(fldId.DelChk).Retu)
 
                 I_StrDenkuCd = m_SpdHideFldLst(E_Row).DENKU_CD
 
@@ -569,8 +569,8 @@ CalcGenZaiko_Exit:
                 '品名コードを取得
                 I_StrHinCd = SpdComm.GetCellValue_String(
                                 spd1_Main,
-                                L_Row + m_SpdInfo.Fld(3).Dan,
-                                m_SpdInfo.Fld(3).Retu)
+                                L_Row + m_SpdInfo.Fld(fldId.HIN_CD).Dan,
+                                m_SpdInfo.Fld(fldId.HIN_CD).Retu)
 
                 ' Rows flagged as deleted in Fld(0) contribute nothing.
                 If Not I_DelFlg Then
@@ -586,8 +586,8 @@ CalcGenZaiko_Exit:
                             ' Fld(7) supplies the quantity added for each matching record.
                             I_KeySur += SpdComm.GetCellValue_Decimal(
                                             spd1_Main,
-                                            L_Row + m_SpdInfo.Fld(7).Dan,
-                                            m_SpdInfo.Fld(7).Retu)
+                                            L_Row + m_SpdInfo.Fld(fldId.SUR).Dan,
+                                            m_SpdInfo.Fld(fldId.SUR).Retu)
 
                         End If
 

@@ -271,8 +271,8 @@ Partial Public Class FRM_D11_001
                     With spd1
                         ' Then the cursor goes to the Fld(1) cell of the first line, and
                         ' m_curRow/m_curCol follow it.
-                        m_curRow = 0 + m_SpdInfo.Fld(1).Dan
-                        m_curCol = m_SpdInfo.Fld(1).Retu
+                        m_curRow = 0 + m_SpdInfo.Fld(fldId.DENKU_RM).Dan
+                        m_curCol = m_SpdInfo.Fld(fldId.DENKU_RM).Retu
                         .ActiveSheet.SetActiveCell(m_curRow, m_curCol)
                         .ShowActiveCell(FarPoint.Win.Spread.VerticalPosition.Top, _
                             FarPoint.Win.Spread.HorizontalPosition.Left)

@@ -37,7 +37,7 @@ Partial Public Class FRM_D11_001
         udtSpdHide = New typSpdHideFld
         Try
             '行番号を取得する
-            intRow = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(31).Dan, m_SpdInfo.Fld(31).Retu)
+            intRow = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
             udtSpdHide = m_SpdHideFldLst(intRow)
 
             With m_SpdInfo
@@ -354,7 +354,7 @@ Partial Public Class FRM_D11_001
                     ' Field 0 of this row is unlocked only when row deletion is allowed, and this
                     ' happens before the new row is added.
                     If m_GamenKyoka.RowDel Then
-                        With m_SpdInfo.Fld(0)
+                        With m_SpdInfo.Fld(fldId.DelChk)
                             spd1_Main.Cells(PI_FirstRow + .Dan, .Retu).Locked = False
                             SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, True)
                         End With

@@ -26,46 +26,46 @@ Partial Public Class FRM_D11_001
 
         Try
             'スプレッド分類列位置
-            Dim WW_Bnr_Ret As Integer = SpdComm.GetCellValue_Integer(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(31).Dan, m_SpdInfo.Fld(31).Retu)
+            Dim WW_Bnr_Ret As Integer = SpdComm.GetCellValue_Integer(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
 
             ' The index is read from the grid cell, so a value outside the list range throws. The
             ' Catch turns that into a message and nothing on the line is cleared.
             WW_idx = WW_Bnr_Ret
             WW_typSpdHideFld = m_SpdHideFldLst(WW_idx)
 
-            SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(4).Dan, m_SpdInfo.Fld(4).Retu, "")                    '品コード
-            SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(5).Dan, m_SpdInfo.Fld(5).Retu, "")                    '品名
+            SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.HIN_NM1).Dan, m_SpdInfo.Fld(fldId.HIN_NM1).Retu, "")                    '品コード
+            SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.KIKAKU).Dan, m_SpdInfo.Fld(fldId.KIKAKU).Retu, "")                    '品名
 
             '倉庫コード使用
             If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                 WW_typSpdHideFld.SOUKO_CD = ""
-                SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(6).Dan, m_SpdInfo.Fld(6).Retu, "")         '倉庫コード
+                SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SOUKO_RM).Dan, m_SpdInfo.Fld(fldId.SOUKO_RM).Retu, "")         '倉庫コード
             End If
 
-            SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(7).Dan, m_SpdInfo.Fld(7).Retu, 0D)                    '数量
-            SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(8).Dan, m_SpdInfo.Fld(8).Retu, "")
+            SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SUR).Dan, m_SpdInfo.Fld(fldId.SUR).Retu, 0D)                    '数量
+            SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.TANI_NM).Dan, m_SpdInfo.Fld(fldId.TANI_NM).Retu, "")
             WW_typSpdHideFld.HIN_SYU_CD = ""
-            SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(9).Dan, m_SpdInfo.Fld(9).Retu, "")        '品種コード
+            SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.HIN_SYU_RM).Dan, m_SpdInfo.Fld(fldId.HIN_SYU_RM).Retu, "")        '品種コード
             ' After clearing, the line counts as a normal sales item (Hanbai) with standard-cost
             ' pricing, no set parent/child and no stock need, until a new product is loaded.
             WW_typSpdHideFld.HIN_SYU_BNR = FKDef.genmHinSyuBnr.Hanbai
             WW_typSpdHideFld.HAIT_KBN_CD = ""
-            SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(13).Dan, m_SpdInfo.Fld(13).Retu, "")    '配賦区分
-            SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(14).Dan, m_SpdInfo.Fld(14).Retu, 0D)
-            SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(15).Dan, m_SpdInfo.Fld(15).Retu, 0D)
-            SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(16).Dan, m_SpdInfo.Fld(16).Retu, 0D)              '原単価
-            SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(17).Dan, m_SpdInfo.Fld(17).Retu, 0D)              '原価金額
-            SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(18).Dan, m_SpdInfo.Fld(18).Retu, 0D)
-            SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(19).Dan, m_SpdInfo.Fld(19).Retu, 0D)
-            SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(20).Dan, m_SpdInfo.Fld(20).Retu, 0D)
-            SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(21).Dan, m_SpdInfo.Fld(21).Retu, 0D)
-            SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(22).Dan, m_SpdInfo.Fld(22).Retu, 0D)
-            SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(23).Dan, m_SpdInfo.Fld(23).Retu, 0D)
+            SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.HAIT_KBN_NM).Dan, m_SpdInfo.Fld(fldId.HAIT_KBN_NM).Retu, "")    '配賦区分
+            SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.TUKISU).Dan, m_SpdInfo.Fld(fldId.TUKISU).Retu, 0D)
+            SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.NISSU).Dan, m_SpdInfo.Fld(fldId.NISSU).Retu, 0D)
+            SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GENTANKA).Dan, m_SpdInfo.Fld(fldId.GENTANKA).Retu, 0D)              '原単価
+            SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GENKA).Dan, m_SpdInfo.Fld(fldId.GENKA).Retu, 0D)              '原価金額
+            SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.TANKA).Dan, m_SpdInfo.Fld(fldId.TANKA).Retu, 0D)
+            SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.KIN).Dan, m_SpdInfo.Fld(fldId.KIN).Retu, 0D)
+            SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.KIHON_GENTANKA).Dan, m_SpdInfo.Fld(fldId.KIHON_GENTANKA).Retu, 0D)
+            SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.KIHON_GENKA).Dan, m_SpdInfo.Fld(fldId.KIHON_GENKA).Retu, 0D)
+            SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.KIHON_TANKA).Dan, m_SpdInfo.Fld(fldId.KIHON_TANKA).Retu, 0D)
+            SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.KIHON_KIN).Dan, m_SpdInfo.Fld(fldId.KIHON_KIN).Retu, 0D)
             WW_typSpdHideFld.SIRSK_CD = ""
-            SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(24).Dan, m_SpdInfo.Fld(24).Retu, "")            '仕入先コード
+            SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SIRSK_RM).Dan, m_SpdInfo.Fld(fldId.SIRSK_RM).Retu, "")            '仕入先コード
             WW_typSpdHideFld.SET_OYAKO_FL = FKDef.genmSetOyakoFl.Nasi
             WW_typSpdHideFld.KAZEI_CD = ""
-            SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(30).Dan, m_SpdInfo.Fld(30).Retu, "")            '課税区分
+            SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.KAZEI_RM).Dan, m_SpdInfo.Fld(fldId.KAZEI_RM).Retu, "")            '課税区分
             WW_typSpdHideFld.ZEIRIT = 0
             WW_typSpdHideFld.ZEIOFF = 0D
             WW_typSpdHideFld.ZEI = 0D
@@ -137,7 +137,7 @@ Partial Public Class FRM_D11_001
             Dim WW_SetGenTnk As Decimal
 
             'スプレッド分類列位置
-            Dim WW_Bnr_Ret As Integer = SpdComm.GetCellValue_Integer(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(31).Dan, m_SpdInfo.Fld(31).Retu)
+            Dim WW_Bnr_Ret As Integer = SpdComm.GetCellValue_Integer(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
 
             WW_idx = WW_Bnr_Ret
             WW_typSpdHideFld = m_SpdHideFldLst(WW_idx)
@@ -151,7 +151,7 @@ Partial Public Class FRM_D11_001
             WW_SOUKO_CD = WW_typSpdHideFld.SOUKO_CD
 
             '倉庫名称取得
-            WW_SOUKO_NM = SpdComm.GetCellValue_String(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(3).Dan, m_SpdInfo.Fld(3).Retu)
+            WW_SOUKO_NM = SpdComm.GetCellValue_String(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.HIN_CD).Dan, m_SpdInfo.Fld(fldId.HIN_CD).Retu)
             WW_HIN_SYU_BNR = WW_typSpdHideFld.HIN_SYU_BNR
 
             ' Standard cost is kept as the fallback when the warehouse average is zero.
@@ -193,7 +193,7 @@ Partial Public Class FRM_D11_001
                                 ' the source value. For example, an average of -120 with
                                 ' TANKA_FUGO of -1 gives -120, and with TANKA_FUGO of 1 gives 120.
                                 WW_SetGenTnk = Math.Abs(WW_SetGenTnk) * m_Denku(WW_DenkuIdx).TANKA_FUGO
-                                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(16).Dan, m_SpdInfo.Fld(16).Retu, WW_SetGenTnk, WW_IsSetValue)
+                                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GENTANKA).Dan, m_SpdInfo.Fld(fldId.GENTANKA).Retu, WW_SetGenTnk, WW_IsSetValue)
                                 ' The cost-amount chain runs only when the set call reports a
                                 ' value was set. It gets PI_RefreshTotal, so it may also refresh
                                 ' totals.
@@ -252,7 +252,7 @@ Partial Public Class FRM_D11_001
         Try
 
             'スプレッド分類列位置
-            Dim WW_Bnr_Ret As Integer = SpdComm.GetCellValue_Integer(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(31).Dan, m_SpdInfo.Fld(31).Retu)
+            Dim WW_Bnr_Ret As Integer = SpdComm.GetCellValue_Integer(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
 
             WW_idx = WW_Bnr_Ret
             WW_typSpdHideFld = m_SpdHideFldLst(WW_idx)
@@ -262,21 +262,21 @@ Partial Public Class FRM_D11_001
 
             Call FK07.FK07_GetDenkuIdx(m_Denku, WW_DENKU_CD)
 
-            Call SpdComm.GetCellValue_String(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(3).Dan, m_SpdInfo.Fld(3).Retu)
-            WW_SU_RYO = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(7).Dan, m_SpdInfo.Fld(7).Retu)
+            Call SpdComm.GetCellValue_String(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.HIN_CD).Dan, m_SpdInfo.Fld(fldId.HIN_CD).Retu)
+            WW_SU_RYO = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SUR).Dan, m_SpdInfo.Fld(fldId.SUR).Retu)
             WW_HIN_SYU_BNR = WW_typSpdHideFld.HIN_SYU_BNR
-            Call SpdComm.GetCellValue_Date(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(10).Dan, m_SpdInfo.Fld(10).Retu)
-            Call SpdComm.GetCellValue_Date(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(12).Dan, m_SpdInfo.Fld(12).Retu)
+            Call SpdComm.GetCellValue_Date(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.KIKAN_FROM).Dan, m_SpdInfo.Fld(fldId.KIKAN_FROM).Retu)
+            Call SpdComm.GetCellValue_Date(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.KIKAN_TO).Dan, m_SpdInfo.Fld(fldId.KIKAN_TO).Retu)
 
             '売上通常
-            WW_BAI_TNK = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(14).Dan, m_SpdInfo.Fld(14).Retu)
-            WW_TEK_TNK = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(15).Dan, m_SpdInfo.Fld(15).Retu)
-            WW_GEN_TNK = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(16).Dan, m_SpdInfo.Fld(16).Retu)
-            WW_KIN_TNK = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(18).Dan, m_SpdInfo.Fld(18).Retu)
+            WW_BAI_TNK = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.TUKISU).Dan, m_SpdInfo.Fld(fldId.TUKISU).Retu)
+            WW_TEK_TNK = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.NISSU).Dan, m_SpdInfo.Fld(fldId.NISSU).Retu)
+            WW_GEN_TNK = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GENTANKA).Dan, m_SpdInfo.Fld(fldId.GENTANKA).Retu)
+            WW_KIN_TNK = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.TANKA).Dan, m_SpdInfo.Fld(fldId.TANKA).Retu)
 
             '基本
-            WW_KIHON_GEN_TNK = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(20).Dan, m_SpdInfo.Fld(20).Retu)
-            WW_KIHON_BAI_TNK = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(22).Dan, m_SpdInfo.Fld(22).Retu)
+            WW_KIHON_GEN_TNK = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.KIHON_GENTANKA).Dan, m_SpdInfo.Fld(fldId.KIHON_GENTANKA).Retu)
+            WW_KIHON_BAI_TNK = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.KIHON_TANKA).Dan, m_SpdInfo.Fld(fldId.KIHON_TANKA).Retu)
 
             m_SpdHideFldLst(WW_idx) = WW_typSpdHideFld
 
@@ -294,7 +294,7 @@ Partial Public Class FRM_D11_001
 
             ' The cost amount is computed first. Its follow-on handler runs before the sales
             ' amount is worked out, and both use the quantity and unit prices read above.
-            SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(17).Dan, m_SpdInfo.Fld(17).Retu, WW_GEN_KIN, WW_IsSetValue)
+            SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GENKA).Dan, m_SpdInfo.Fld(fldId.GENKA).Retu, WW_GEN_KIN, WW_IsSetValue)
 
             ' Follow-on handlers get False so totals are not refreshed once per changed cell. The
             ' single refresh happens at the end, if PI_RefreshTotal is set.
@@ -317,7 +317,7 @@ Partial Public Class FRM_D11_001
 
             ' The sales amount is rounded using the customer's KNG_HSU_FL, so the same quantity
             ' and price can give different amounts for different customers.
-            SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(19).Dan, m_SpdInfo.Fld(19).Retu, WW_TEK_KIN, WW_IsSetValue)
+            SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.KIN).Dan, m_SpdInfo.Fld(fldId.KIN).Retu, WW_TEK_KIN, WW_IsSetValue)
 
             If WW_IsSetValue Then
                 SpdInput_On_Kin(PI_FirstRow, False)
@@ -337,7 +337,7 @@ Partial Public Class FRM_D11_001
 
                 ' The basic cost amount always uses the fixed Nyuji rounding, while the basic
                 ' sales amount below uses the customer's rounding flag.
-                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(21).Dan, m_SpdInfo.Fld(21).Retu, WW_KIHON_GEN_KIN, WW_IsSetValue)
+                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.KIHON_GENKA).Dan, m_SpdInfo.Fld(fldId.KIHON_GENKA).Retu, WW_KIHON_GEN_KIN, WW_IsSetValue)
                 If WW_IsSetValue Then
                     SpdInput_On_KihonGenka(PI_FirstRow, False)
                 End If
@@ -351,7 +351,7 @@ Partial Public Class FRM_D11_001
                                                 , WW_KIHON_BAI_KIN _
                                                 , "エラー表示する")
 
-                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(23).Dan, m_SpdInfo.Fld(23).Retu, WW_KIHON_BAI_KIN, WW_IsSetValue)
+                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.KIHON_KIN).Dan, m_SpdInfo.Fld(fldId.KIHON_KIN).Retu, WW_KIHON_BAI_KIN, WW_IsSetValue)
                 If WW_IsSetValue Then
                     SpdInput_On_KihonKin(PI_FirstRow, False)
                 End If

@@ -74,12 +74,12 @@ Partial Public Class FRM_D11_001
             ' SpdInput_On_Nissu and SpdInput_On_Tanka pass columns 14 and 15 to AutoCalc_Kin as
             ' the day count and the cost amount. Clearing them here therefore changes those
             ' results.
-            WW_KIHON_GEN_TNK = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(14).Dan, Me.m_SpdInfo.Fld(14).Retu)
-            WW_KIHON_GENKA = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(15).Dan, Me.m_SpdInfo.Fld(15).Retu)
+            WW_KIHON_GEN_TNK = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(fldId.TUKISU).Dan, Me.m_SpdInfo.Fld(fldId.TUKISU).Retu)
+            WW_KIHON_GENKA = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(fldId.NISSU).Dan, Me.m_SpdInfo.Fld(fldId.NISSU).Retu)
             WW_GEN_TNK = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(C_TyFld.C_GenTnk).Dan, Me.m_SpdInfo.Fld(C_TyFld.C_GenTnk).Retu)
             WW_TANKA = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(C_TyFld.C_TanKa).Dan, Me.m_SpdInfo.Fld(C_TyFld.C_TanKa).Retu)
-            WW_KIHON_KIN = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(20).Dan, Me.m_SpdInfo.Fld(20).Retu)
-            WW_KIHON_GEN_KIN = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(22).Dan, Me.m_SpdInfo.Fld(22).Retu)
+            WW_KIHON_KIN = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(fldId.KIHON_GENTANKA).Dan, Me.m_SpdInfo.Fld(fldId.KIHON_GENTANKA).Retu)
+            WW_KIHON_GEN_KIN = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(fldId.KIHON_TANKA).Dan, Me.m_SpdInfo.Fld(fldId.KIHON_TANKA).Retu)
 
             Dim W_G_GenkaHou As FKDef.genmGenkaHou = rtypSpdHideFld.Hin_GENKA_HOU
             WW_Hin_MESSON_TNK_NUKI = rtypSpdHideFld.Hin_MESSON_TNK_NUKI
@@ -97,10 +97,10 @@ Partial Public Class FRM_D11_001
                     ' Assigning Nothing to a Decimal gives 0, so column 14 is given 0 rather than
                     ' being left alone.
                     WW_KIHON_GEN_TNK = Nothing
-                    SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(14).Dan, Me.m_SpdInfo.Fld(14).Retu, WW_KIHON_GEN_TNK, False)
+                    SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(fldId.TUKISU).Dan, Me.m_SpdInfo.Fld(fldId.TUKISU).Retu, WW_KIHON_GEN_TNK, False)
 
                     WW_KIHON_GENKA = Nothing
-                    SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(15).Dan, Me.m_SpdInfo.Fld(15).Retu, WW_KIHON_GENKA, False)
+                    SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(fldId.NISSU).Dan, Me.m_SpdInfo.Fld(fldId.NISSU).Retu, WW_KIHON_GENKA, False)
 
                     WW_GEN_TNK = WW_Hin_MESSON_GEN_TNK_NUKI
                     WW_TANKA = WW_Hin_MESSON_TNK_NUKI
@@ -130,10 +130,10 @@ Partial Public Class FRM_D11_001
                     End If
 
                     WW_KIHON_GEN_TNK = Nothing
-                    SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(14).Dan, Me.m_SpdInfo.Fld(14).Retu, WW_KIHON_GEN_TNK, False)
+                    SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(fldId.TUKISU).Dan, Me.m_SpdInfo.Fld(fldId.TUKISU).Retu, WW_KIHON_GEN_TNK, False)
 
                     WW_KIHON_GENKA = Nothing
-                    SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(15).Dan, Me.m_SpdInfo.Fld(15).Retu, WW_KIHON_GENKA, False)
+                    SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(fldId.NISSU).Dan, Me.m_SpdInfo.Fld(fldId.NISSU).Retu, WW_KIHON_GENKA, False)
 
                     Select Case W_G_GenkaHou
                         '個別仕入れのa)
@@ -192,12 +192,12 @@ Partial Public Class FRM_D11_001
                          , Me.m_SpdInfo.Fld(C_TyFld.C_TanKa).Retu, WW_TANKA, WW_NewSuuryou)
 
             WW_KIHON_KIN = Math.Abs(WW_KIHON_KIN) * m_Denku(WW_DENKU_IDX).TANKA_FUGO
-            SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(20).Dan _
-                         , Me.m_SpdInfo.Fld(20).Retu, WW_KIHON_KIN, False)
+            SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(fldId.KIHON_GENTANKA).Dan _
+                         , Me.m_SpdInfo.Fld(fldId.KIHON_GENTANKA).Retu, WW_KIHON_KIN, False)
 
             WW_KIHON_GEN_KIN = Math.Abs(WW_KIHON_GEN_KIN) * m_Denku(WW_DENKU_IDX).TANKA_FUGO
-            SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(22).Dan _
-                         , Me.m_SpdInfo.Fld(22).Retu, WW_KIHON_GEN_KIN, False)
+            SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(fldId.KIHON_TANKA).Dan _
+                         , Me.m_SpdInfo.Fld(fldId.KIHON_TANKA).Retu, WW_KIHON_GEN_KIN, False)
 
             ' The record is written back under the same index. Keep this after the distribution
             ' code changes and before the dependent recalculations, which read the list again.
@@ -270,8 +270,8 @@ Partial Public Class FRM_D11_001
 
 
             WW_SURYO = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(C_TyFld.C_Suryo).Dan, Me.m_SpdInfo.Fld(C_TyFld.C_Suryo).Retu)
-            WW_NJSSuu = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(14).Dan, Me.m_SpdInfo.Fld(14).Retu)
-            WW_GENKIN = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(15).Dan, Me.m_SpdInfo.Fld(15).Retu)
+            WW_NJSSuu = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(fldId.TUKISU).Dan, Me.m_SpdInfo.Fld(fldId.TUKISU).Retu)
+            WW_GENKIN = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(fldId.NISSU).Dan, Me.m_SpdInfo.Fld(fldId.NISSU).Retu)
             WW_TANKA = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(C_TyFld.C_TanKa).Dan, Me.m_SpdInfo.Fld(C_TyFld.C_TanKa).Retu)
 
             ' The customer's KNG_HSU_FL decides how the amount is rounded.
@@ -323,15 +323,15 @@ Partial Public Class FRM_D11_001
 
 
             WW_SURYO = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(C_TyFld.C_Suryo).Dan, Me.m_SpdInfo.Fld(C_TyFld.C_Suryo).Retu)
-            WW_NJSSuu = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(14).Dan, Me.m_SpdInfo.Fld(14).Retu)
-            WW_GENKIN = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(15).Dan, Me.m_SpdInfo.Fld(15).Retu)
+            WW_NJSSuu = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(fldId.TUKISU).Dan, Me.m_SpdInfo.Fld(fldId.TUKISU).Retu)
+            WW_GENKIN = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(fldId.NISSU).Dan, Me.m_SpdInfo.Fld(fldId.NISSU).Retu)
 
             WW_GENTANKA = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(C_TyFld.C_GenTnk).Dan, Me.m_SpdInfo.Fld(C_TyFld.C_GenTnk).Retu)
 
             Call FK23Uri.AutoCalc_Genka(rtypSpdHideFld.DENKU_CD, rtypSpdHideFld.HIN_SYU_BNR, WW_SURYO, WW_GENTANKA, WW_NJSSuu, WW_GENKIN, WW_CalcGENKIN, False, "エラー表示する")
             ' The cost amount goes to column 17. SpdInput_On_Genka then does nothing but refresh
             ' the totals.
-            SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(17).Dan, Me.m_SpdInfo.Fld(17).Retu, WW_CalcGENKIN, WW_NewKin)
+            SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(fldId.GENKA).Dan, Me.m_SpdInfo.Fld(fldId.GENKA).Retu, WW_CalcGENKIN, WW_NewKin)
 
             If WW_NewKin Then
                 SpdInput_On_Genka(PI_FirstRow, PI_RefreshTotal)
@@ -376,8 +376,8 @@ Partial Public Class FRM_D11_001
 
 
             WW_SURYO = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(C_TyFld.C_Suryo).Dan, Me.m_SpdInfo.Fld(C_TyFld.C_Suryo).Retu)
-            WW_NJSSuu = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(14).Dan, Me.m_SpdInfo.Fld(14).Retu)
-            WW_GENKIN = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(15).Dan, Me.m_SpdInfo.Fld(15).Retu)
+            WW_NJSSuu = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(fldId.TUKISU).Dan, Me.m_SpdInfo.Fld(fldId.TUKISU).Retu)
+            WW_GENKIN = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(fldId.NISSU).Dan, Me.m_SpdInfo.Fld(fldId.NISSU).Retu)
             WW_TANKA = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(C_TyFld.C_TanKa).Dan, Me.m_SpdInfo.Fld(C_TyFld.C_TanKa).Retu)
 
             Call FK23Uri.AutoCalc_Kin(rtypSpdHideFld.DENKU_CD, rtypSpdHideFld.HIN_SYU_BNR, WW_SURYO, WW_TANKA, WW_NJSSuu, WW_GENKIN, m_Toksk.KNG_HSU_FL, WW_CalcKIN, False, "エラー表示する")
@@ -498,7 +498,7 @@ Partial Public Class FRM_D11_001
             WW_SURYO = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(C_TyFld.C_Suryo).Dan, Me.m_SpdInfo.Fld(C_TyFld.C_Suryo).Retu)
             ' Column 20 is read as the unit price here. SpdInput_On_HinSyuBnr writes its basic
             ' amount into this same column.
-            WW_TANKA = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(20).Dan, Me.m_SpdInfo.Fld(20).Retu)
+            WW_TANKA = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(fldId.KIHON_GENTANKA).Dan, Me.m_SpdInfo.Fld(fldId.KIHON_GENTANKA).Retu)
 
             ' Rounding is fixed to Tikan here, unlike the sale amount, which uses the customer's
             ' KNG_HSU_FL.
@@ -506,7 +506,7 @@ Partial Public Class FRM_D11_001
 
             ' The result goes into column 21, and SpdInput_On_KihonGenka runs only when WW_NewKin
             ' is True afterwards.
-            SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(21).Dan, Me.m_SpdInfo.Fld(21).Retu, WW_KIHONGENKIN, WW_NewKin)
+            SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(fldId.KIHON_GENKA).Dan, Me.m_SpdInfo.Fld(fldId.KIHON_GENKA).Retu, WW_KIHONGENKIN, WW_NewKin)
 
             If WW_NewKin Then
                 SpdInput_On_KihonGenka(PI_FirstRow, PI_RefreshTotal)

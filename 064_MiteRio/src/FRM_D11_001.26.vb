@@ -94,7 +94,7 @@ Partial Public Class FRM_D11_001
 
                 ' Fld(31) holds an index into m_SpdHideFldLst, not a row number. The hidden fields
                 ' for a record are found only through this cell.
-                j = GetCellValue_Integer(Me.spd1_Main, i + m_SpdInfo.Fld(31).Dan, m_SpdInfo.Fld(31).Retu)
+                j = GetCellValue_Integer(Me.spd1_Main, i + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
                 typHideInfo = m_SpdHideFldLst.Item(j)
 
                 ' Each code is paired with its cash or credit counterpart (510/520, 511/521,

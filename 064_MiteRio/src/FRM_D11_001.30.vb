@@ -293,11 +293,11 @@ Partial Public Class FRM_D11_001
 
                         ' Editability decides which values the sign and zero checks apply to;
                         ' locked cells are left alone.
-                        HasSur = SpdComm.GetCellState_Editable(spd1_Main, row + m_SpdInfo.Fld(7).Dan, m_SpdInfo.Fld(7).Retu)         '数量
-                        HasGenTanka = SpdComm.GetCellState_Editable(spd1_Main, row + m_SpdInfo.Fld(16).Dan, m_SpdInfo.Fld(16).Retu)   '原単価
-                        HasTanka = SpdComm.GetCellState_Editable(spd1_Main, row + m_SpdInfo.Fld(18).Dan, m_SpdInfo.Fld(18).Retu)      '単価
-                        HasGenKin = SpdComm.GetCellState_Editable(spd1_Main, row + m_SpdInfo.Fld(17).Dan, m_SpdInfo.Fld(17).Retu)    '原価
-                        HasKin = SpdComm.GetCellState_Editable(spd1_Main, row + m_SpdInfo.Fld(19).Dan, m_SpdInfo.Fld(19).Retu)       '金額
+                        HasSur = SpdComm.GetCellState_Editable(spd1_Main, row + m_SpdInfo.Fld(fldId.SUR).Dan, m_SpdInfo.Fld(fldId.SUR).Retu)         '数量
+                        HasGenTanka = SpdComm.GetCellState_Editable(spd1_Main, row + m_SpdInfo.Fld(fldId.GENTANKA).Dan, m_SpdInfo.Fld(fldId.GENTANKA).Retu)   '原単価
+                        HasTanka = SpdComm.GetCellState_Editable(spd1_Main, row + m_SpdInfo.Fld(fldId.TANKA).Dan, m_SpdInfo.Fld(fldId.TANKA).Retu)      '単価
+                        HasGenKin = SpdComm.GetCellState_Editable(spd1_Main, row + m_SpdInfo.Fld(fldId.GENKA).Dan, m_SpdInfo.Fld(fldId.GENKA).Retu)    '原価
+                        HasKin = SpdComm.GetCellState_Editable(spd1_Main, row + m_SpdInfo.Fld(fldId.KIN).Dan, m_SpdInfo.Fld(fldId.KIN).Retu)       '金額
 
                         '商品コード
                         Select Case Trim(m_UriNew.Bd(index).DENKU_CD)
@@ -305,8 +305,8 @@ Partial Public Class FRM_D11_001
                                 '売上／返品
                                 If Trim(m_UriNew.Bd(index).HIN_CD) = "" Then
                                     'フォーカス業務コード
-                                    PO_ErrRow = row + m_SpdInfo.Fld(3).Dan
-                                    PO_ErrCol = m_SpdInfo.Fld(3).Retu
+                                    PO_ErrRow = row + m_SpdInfo.Fld(fldId.HIN_CD).Dan
+                                    PO_ErrCol = m_SpdInfo.Fld(fldId.HIN_CD).Retu
                                     PO_ErrMsg = "商品コードを入力して下さい。"
                                     GoTo ErrCheckEnd
                                 End If
@@ -326,8 +326,8 @@ Partial Public Class FRM_D11_001
                                 wSaveReturn = FK02.FK02_Search_Hin(TmpHinCd, TmpOptAria, TmpStr, FK02.FK02Siyokbn.SiyoAll)
                                 If wSaveReturn <> 0 Then
                                     'フォーカス業務コード行
-                                    PO_ErrRow = row + m_SpdInfo.Fld(3).Dan
-                                    PO_ErrCol = m_SpdInfo.Fld(3).Retu
+                                    PO_ErrRow = row + m_SpdInfo.Fld(fldId.HIN_CD).Dan
+                                    PO_ErrCol = m_SpdInfo.Fld(fldId.HIN_CD).Retu
                                     If wSaveReturn = 15 Then
                                         PO_ErrMsg = "この商品コードは他の端末により割り込み削除されました。"
                                     End If
@@ -335,8 +335,8 @@ Partial Public Class FRM_D11_001
                                 End If
                                 If FK02.gusrFK02_Hin.SYOKEIHI_FL = 1 Then
                                     'フォーカス業務コード行
-                                    PO_ErrRow = row + m_SpdInfo.Fld(3).Dan
-                                    PO_ErrCol = m_SpdInfo.Fld(3).Retu
+                                    PO_ErrRow = row + m_SpdInfo.Fld(fldId.HIN_CD).Dan
+                                    PO_ErrCol = m_SpdInfo.Fld(fldId.HIN_CD).Retu
                                     PO_ErrMsg = "この商品コードは仕入経費用商品のため、発注・仕入伝票以外では指定できません。"
                                     GoTo ErrCheckEnd
                                 End If
@@ -373,8 +373,8 @@ Partial Public Class FRM_D11_001
                                     Case "510", "520", "511", "521"
                                         '売上／返品
                                         'フォーカス業務規格行
-                                        PO_ErrRow = row + m_SpdInfo.Fld(5).Dan
-                                        PO_ErrCol = m_SpdInfo.Fld(5).Retu
+                                        PO_ErrRow = row + m_SpdInfo.Fld(fldId.KIKAKU).Dan
+                                        PO_ErrCol = m_SpdInfo.Fld(fldId.KIKAKU).Retu
                                         PO_ErrMsg = FK01.gstrKIKAKU_TITLE & "を指定してください"
                                         GoTo ErrCheckEnd
                                 End Select
@@ -396,8 +396,8 @@ Partial Public Class FRM_D11_001
                                         Select Case Trim(m_UriNew.Bd(index).DENKU_CD)
                                             Case "510", "520", "511", "521", "512", "522"
                                                 'フォーカス業務コード行
-                                                PO_ErrRow = row + m_SpdInfo.Fld(6).Dan
-                                                PO_ErrCol = m_SpdInfo.Fld(6).Retu
+                                                PO_ErrRow = row + m_SpdInfo.Fld(fldId.SOUKO_RM).Dan
+                                                PO_ErrCol = m_SpdInfo.Fld(fldId.SOUKO_RM).Retu
                                                 PO_ErrMsg = "この明細の商品は在庫管理要否＝要のため、倉庫を入力して下さい。"
                                                 GoTo ErrCheckEnd
                                             Case Else
@@ -428,8 +428,8 @@ Partial Public Class FRM_D11_001
                                         Case 100, 200, 300
                                             If FK01.gunyCHECK_ZAIKO = FKDef.genmCheck3Type.Warning Then    'OK
                                                 'フォーカス業務コード行
-                                                PO_ErrRow = row + m_SpdInfo.Fld(3).Dan
-                                                PO_ErrCol = m_SpdInfo.Fld(3).Retu
+                                                PO_ErrRow = row + m_SpdInfo.Fld(fldId.HIN_CD).Dan
+                                                PO_ErrCol = m_SpdInfo.Fld(fldId.HIN_CD).Retu
                                                 ' The form is re-enabled so the offending cell can
                                                 ' get focus and open in the editor while the
                                                 ' question is shown. It is then disabled again, the
@@ -457,15 +457,15 @@ Partial Public Class FRM_D11_001
                                                 End If
                                             Else
                                                 'フォーカス業務コード行
-                                                PO_ErrRow = row + m_SpdInfo.Fld(3).Dan
-                                                PO_ErrCol = m_SpdInfo.Fld(3).Retu
+                                                PO_ErrRow = row + m_SpdInfo.Fld(fldId.HIN_CD).Dan
+                                                PO_ErrCol = m_SpdInfo.Fld(fldId.HIN_CD).Retu
                                                 GoTo ErrCheckEnd
                                             End If
                                         Case Else
                                             'エラー
                                             'フォーカス業務コード行
-                                            PO_ErrRow = row + m_SpdInfo.Fld(3).Dan
-                                            PO_ErrCol = m_SpdInfo.Fld(3).Retu
+                                            PO_ErrRow = row + m_SpdInfo.Fld(fldId.HIN_CD).Dan
+                                            PO_ErrCol = m_SpdInfo.Fld(fldId.HIN_CD).Retu
                                             GoTo ErrCheckEnd
                                     End Select
                                 Case Else
@@ -493,8 +493,8 @@ Partial Public Class FRM_D11_001
                             Next
                             If Not IsUsable Then
                                 'フォーカス業務コード行
-                                PO_ErrRow = row + m_SpdInfo.Fld(3).Dan
-                                PO_ErrCol = m_SpdInfo.Fld(3).Retu
+                                PO_ErrRow = row + m_SpdInfo.Fld(fldId.HIN_CD).Dan
+                                PO_ErrCol = m_SpdInfo.Fld(fldId.HIN_CD).Retu
                                 Me.Enabled = True
                                 HideEditor(False)
                                 Me.spd1.Focus()
@@ -516,8 +516,8 @@ Partial Public Class FRM_D11_001
                             '2016/05/26 10％ 課税区分の適用開始日以降の売上日付であること---------------START
                             If txtDenYmd.Text < TmpSekouYmd Then
                                 'フォーカス課税区分行
-                                PO_ErrRow = row + m_SpdInfo.Fld(30).Dan
-                                PO_ErrCol = m_SpdInfo.Fld(30).Retu
+                                PO_ErrRow = row + m_SpdInfo.Fld(fldId.KAZEI_RM).Dan
+                                PO_ErrCol = m_SpdInfo.Fld(fldId.KAZEI_RM).Retu
                                 PO_ErrMsg = "指定した税区分の施工日(" & Com06.Com06_DayFmt(TmpSekouYmd) &
                                     ")より売上日が古い日付になっているため、登録できません。"
                                 GoTo ErrCheckEnd
@@ -528,8 +528,8 @@ Partial Public Class FRM_D11_001
                             If m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.Nasi AndAlso
                                 m_UriNew.Bd(index).ZEIRIT <> 0 Then
                                 '課税区分エラー
-                                PO_ErrRow = row + m_SpdInfo.Fld(30).Dan
-                                PO_ErrCol = m_SpdInfo.Fld(30).Retu
+                                PO_ErrRow = row + m_SpdInfo.Fld(fldId.KAZEI_RM).Dan
+                                PO_ErrCol = m_SpdInfo.Fld(fldId.KAZEI_RM).Retu
                                 PO_ErrMsg = "税処理区分が「税計算なし」の場合は課税対象の税区分を登録できません。"
                                 GoTo ErrCheckEnd
                             End If
@@ -682,8 +682,8 @@ Partial Public Class FRM_D11_001
 
                             If FugoChk Then
                                 'フォーカス数量行
-                                PO_ErrRow = row + m_SpdInfo.Fld(1).Dan
-                                PO_ErrCol = m_SpdInfo.Fld(1).Retu
+                                PO_ErrRow = row + m_SpdInfo.Fld(fldId.DENKU_RM).Dan
+                                PO_ErrCol = m_SpdInfo.Fld(fldId.DENKU_RM).Retu
                                 Me.Enabled = True
                                 HideEditor(False)
                                 Me.spd1.Focus()
@@ -717,11 +717,11 @@ Partial Public Class FRM_D11_001
                                    (HasKin AndAlso m_UriNew.Bd(index).KIN = 0) Then
                                     'フォーカス数量行
                                     If m_UriNew.Bd(index).SUR = 0 Then
-                                        PO_ErrRow = row + m_SpdInfo.Fld(7).Dan
-                                        PO_ErrCol = m_SpdInfo.Fld(7).Retu
+                                        PO_ErrRow = row + m_SpdInfo.Fld(fldId.SUR).Dan
+                                        PO_ErrCol = m_SpdInfo.Fld(fldId.SUR).Retu
                                     Else
-                                        PO_ErrRow = row + m_SpdInfo.Fld(19).Dan
-                                        PO_ErrCol = m_SpdInfo.Fld(19).Retu
+                                        PO_ErrRow = row + m_SpdInfo.Fld(fldId.KIN).Dan
+                                        PO_ErrCol = m_SpdInfo.Fld(fldId.KIN).Retu
                                     End If
                                     Me.Enabled = True
                                     HideEditor(False)
@@ -755,8 +755,8 @@ Partial Public Class FRM_D11_001
 
                                     If FK01.gunyCHECK_GENKAWARE = FKDef.genmCheck3Type.Warning Then
                                         'フォーカス原価行
-                                        PO_ErrRow = row + m_SpdInfo.Fld(17).Dan
-                                        PO_ErrCol = m_SpdInfo.Fld(17).Retu
+                                        PO_ErrRow = row + m_SpdInfo.Fld(fldId.GENKA).Dan
+                                        PO_ErrCol = m_SpdInfo.Fld(fldId.GENKA).Retu
                                         Me.Enabled = True
                                         HideEditor(False)
                                         Me.spd1.Focus()
@@ -775,8 +775,8 @@ Partial Public Class FRM_D11_001
                                         End If
                                     Else
                                         'フォーカス原価行
-                                        PO_ErrRow = row + m_SpdInfo.Fld(17).Dan
-                                        PO_ErrCol = m_SpdInfo.Fld(17).Retu
+                                        PO_ErrRow = row + m_SpdInfo.Fld(fldId.GENKA).Dan
+                                        PO_ErrCol = m_SpdInfo.Fld(fldId.GENKA).Retu
                                         PO_ErrMsg = "売上原価が売上金額を超えています。（行No＝" & m_UriNew.Bd(index).LINE_NO & "）"
                                         GoTo ErrCheckEnd
                                     End If
@@ -797,8 +797,8 @@ Partial Public Class FRM_D11_001
             '明細行
             If m_BdTotal.LineCnt = 0 Then
                 'フォーカス商品コード行
-                PO_ErrRow = 0 + m_SpdInfo.Fld(3).Dan
-                PO_ErrCol = m_SpdInfo.Fld(3).Retu
+                PO_ErrRow = 0 + m_SpdInfo.Fld(fldId.HIN_CD).Dan
+                PO_ErrCol = m_SpdInfo.Fld(fldId.HIN_CD).Retu
                 PO_ErrMsg = "明細を1行以上入力して下さい。"
 
                 ' In edit mode the message also tells the user to delete the slip through delete
@@ -812,8 +812,8 @@ Partial Public Class FRM_D11_001
                 GoTo ErrCheckEnd
             ElseIf m_BdTotal.LineCnt > 255 Then
                 'フォーカス数量行
-                PO_ErrRow = (m_UriNew.Bd.Count - 1) * m_SpdInfo.DanSuu + m_SpdInfo.Fld(1).Dan
-                PO_ErrCol = m_SpdInfo.Fld(1).Retu
+                PO_ErrRow = (m_UriNew.Bd.Count - 1) * m_SpdInfo.DanSuu + m_SpdInfo.Fld(fldId.DENKU_RM).Dan
+                PO_ErrCol = m_SpdInfo.Fld(fldId.DENKU_RM).Retu
                 PO_ErrMsg = "明細が" & 255 & "行を超えています。"
                 GoTo ErrCheckEnd
             Else

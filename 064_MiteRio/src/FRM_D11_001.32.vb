@@ -551,7 +551,7 @@ Partial Public Class FRM_D11_001
                     HideEditor(True)
 
                     'セル選択
-                    spd1.ActiveSheet.SetActiveCell(m_curRow, m_SpdInfo.Fld(0).Retu)
+                    spd1.ActiveSheet.SetActiveCell(m_curRow, m_SpdInfo.Fld(fldId.DelChk).Retu)
 
                     '伝票設定画面 呼び出し
                     Dim frm As New FRM_D11_005
@@ -822,10 +822,10 @@ Partial Public Class FRM_D11_001
                             '行備考
 
                             Dim ltFI As New List(Of SpdComm2.gtypSpdFldInfo)
-                            ltFI.Add(m_SpdInfo.Fld(16))
-                            ltFI.Add(m_SpdInfo.Fld(17))
-                            ltFI.Add(m_SpdInfo.Fld(20))
-                            ltFI.Add(m_SpdInfo.Fld(21))
+                            ltFI.Add(m_SpdInfo.Fld(fldId.GENTANKA))
+                            ltFI.Add(m_SpdInfo.Fld(fldId.GENKA))
+                            ltFI.Add(m_SpdInfo.Fld(fldId.KIHON_GENTANKA))
+                            ltFI.Add(m_SpdInfo.Fld(fldId.KIHON_GENKA))
                             For ci As Integer = 0 To ltFI.Count - 1
                                 ' Only the header text is made transparent, so these columns keep
                                 ' their width and cells.
@@ -835,34 +835,34 @@ Partial Public Class FRM_D11_001
                         Case 9
                             '数量
 
-                            spd1_Main.Columns(m_SpdInfo.Fld(22).Retu).Visible = blnValue
+                            spd1_Main.Columns(m_SpdInfo.Fld(fldId.KIHON_TANKA).Retu).Visible = blnValue
 
                         Case 10
                             '単位
 
-                            spd1_Main.Columns(m_SpdInfo.Fld(23).Retu).Visible = blnValue
+                            spd1_Main.Columns(m_SpdInfo.Fld(fldId.KIHON_KIN).Retu).Visible = blnValue
 
                         Case 11
                             '単価
 
-                            With m_SpdInfo.Fld(24)
+                            With m_SpdInfo.Fld(fldId.SIRSK_RM)
                                 spd1_Main.ColumnHeader.Cells(.Dan, .Retu).ForeColor = If(blnValue = True, Color.Black, Color.Transparent)
                             End With
 
                         Case 12
                             '内税表示
 
-                            spd1_Main.Columns(m_SpdInfo.Fld(26).Retu).Visible = blnValue
+                            spd1_Main.Columns(m_SpdInfo.Fld(fldId.IDLE_NISSU).Retu).Visible = blnValue
 
                         Case 13
                             '外税額表示
 
-                            spd1_Main.Columns(m_SpdInfo.Fld(27).Retu).Visible = blnValue
+                            spd1_Main.Columns(m_SpdInfo.Fld(fldId.KensyuHinCd).Retu).Visible = blnValue
 
                         Case 14
                             '課税区分
 
-                            spd1_Main.Columns(m_SpdInfo.Fld(29).Retu).Visible = blnValue
+                            spd1_Main.Columns(m_SpdInfo.Fld(fldId.CHECK_MK).Retu).Visible = blnValue
 
                     End Select
 

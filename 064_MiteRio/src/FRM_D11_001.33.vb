@@ -392,7 +392,7 @@ Partial Public Class FRM_D11_001
         Try
             ' 共通設定クラスの設定に従ってテキストサイズの変更を行う
             Call HideEditor(True)
-            spd1.ActiveSheet.SetActiveCell(m_curRow, m_SpdInfo.Fld(0).Retu)
+            spd1.ActiveSheet.SetActiveCell(m_curRow, m_SpdInfo.Fld(fldId.DelChk).Retu)
             ' Only the size changes; the font family stays the same.
             Me.Font = New Font(Me.Font.Name, PI_fontSize)
 

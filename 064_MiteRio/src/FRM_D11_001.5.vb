@@ -544,7 +544,7 @@ Partial Public Class FRM_D11_001
             iRow = m_curRow - (m_curRow Mod m_SpdInfo.DanSuu)
 
             '非表示フィールドから取出す
-            With m_SpdInfo.Fld(31)
+            With m_SpdInfo.Fld(fldId.SpdHideFldLstIdx)
                 INDEX_ = SpdComm.GetCellValue_Integer(spd1_Main, (iRow + .Dan), .Retu)
             End With
 
@@ -612,7 +612,7 @@ Partial Public Class FRM_D11_001
                                         If m_MeisaiInput_Hin.KANRI_NO <> "" Then
 
                                             '商品ロットのフィールド
-                                            With m_SpdInfo.Fld(5)
+                                            With m_SpdInfo.Fld(fldId.KIKAKU)
                                                 SpdComm.SetCellValue_String(spd1_Main, (iRow + .Dan), .Retu, m_MeisaiInput_Hin.KANRI_NO, True)
                                             End With
 
@@ -727,7 +727,7 @@ Partial Public Class FRM_D11_001
                                             If m_MeisaiInput_Hin.KANRI_NO <> "" Then
 
                                                 '商品ロットのフィールド
-                                                With m_SpdInfo.Fld(5)
+                                                With m_SpdInfo.Fld(fldId.KIKAKU)
                                                     SpdComm.SetCellValue_String(spd1_Main, (iRow + .Dan), .Retu, m_MeisaiInput_Hin.KANRI_NO, True)
                                                 End With
 
@@ -756,7 +756,7 @@ Partial Public Class FRM_D11_001
                                 e.Handled = True
                                 m_MeisaiInput_Sirsk.Initialize()
                                 m_MeisaiInput_Sirsk.SIRSK_CD = m_SpdHideFldLst(INDEX_).SIRSK_CD
-                                With m_SpdInfo.Fld(24)
+                                With m_SpdInfo.Fld(fldId.SIRSK_RM)
                                     ' The name comes from the record one DanSuu above, in field
                                     ' 24.
                                     m_MeisaiInput_Sirsk.SIRSK_RM = SpdComm.GetCellValue_String(spd1_Main, (iRow - m_SpdInfo.DanSuu + .Dan), .Retu)

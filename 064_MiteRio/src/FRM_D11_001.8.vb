@@ -87,45 +87,45 @@ Partial Public Class FRM_D11_001
                             Case "MEMO"
                                 btnMemo.TabStop = False
                             Case "DENKU_CD"
-                                m_SpdInfo.Fld(1).IsSkip = True
+                                m_SpdInfo.Fld(fldId.DENKU_RM).IsSkip = True
                             Case "SYUKKA_FL"
-                                m_SpdInfo.Fld(2).IsSkip = True
+                                m_SpdInfo.Fld(fldId.SYUKKA_RM).IsSkip = True
                             Case "HIN_NM1"
-                                m_SpdInfo.Fld(4).IsSkip = True
+                                m_SpdInfo.Fld(fldId.HIN_NM1).IsSkip = True
                             Case "SOUKO_CD"
-                                m_SpdInfo.Fld(6).IsSkip = True
+                                m_SpdInfo.Fld(fldId.SOUKO_RM).IsSkip = True
                             Case "SUR"
-                                m_SpdInfo.Fld(7).IsSkip = True
+                                m_SpdInfo.Fld(fldId.SUR).IsSkip = True
                             Case "TANI_NM"
-                                m_SpdInfo.Fld(8).IsSkip = True
+                                m_SpdInfo.Fld(fldId.TANI_NM).IsSkip = True
                             Case "HIN_SYU_CD"
-                                m_SpdInfo.Fld(9).IsSkip = True
+                                m_SpdInfo.Fld(fldId.HIN_SYU_RM).IsSkip = True
                             Case "HAIT_KBN"
-                                m_SpdInfo.Fld(13).IsSkip = True
+                                m_SpdInfo.Fld(fldId.HAIT_KBN_NM).IsSkip = True
                             Case "GENTANKA"
-                                m_SpdInfo.Fld(16).IsSkip = True
+                                m_SpdInfo.Fld(fldId.GENTANKA).IsSkip = True
                             Case "GENKA"
-                                m_SpdInfo.Fld(17).IsSkip = True
+                                m_SpdInfo.Fld(fldId.GENKA).IsSkip = True
                             Case "TANKA"
-                                m_SpdInfo.Fld(18).IsSkip = True
+                                m_SpdInfo.Fld(fldId.TANKA).IsSkip = True
                             Case "KIN"
-                                m_SpdInfo.Fld(19).IsSkip = True
+                                m_SpdInfo.Fld(fldId.KIN).IsSkip = True
                             Case "KIHON_GENTANKA"
-                                m_SpdInfo.Fld(20).IsSkip = True
+                                m_SpdInfo.Fld(fldId.KIHON_GENTANKA).IsSkip = True
                             Case "KIHON_GENKA"
-                                m_SpdInfo.Fld(21).IsSkip = True
+                                m_SpdInfo.Fld(fldId.KIHON_GENKA).IsSkip = True
                             Case "KIHON_TANKA"
-                                m_SpdInfo.Fld(22).IsSkip = True
+                                m_SpdInfo.Fld(fldId.KIHON_TANKA).IsSkip = True
                             Case "KIHON_KIN"
-                                m_SpdInfo.Fld(23).IsSkip = True
+                                m_SpdInfo.Fld(fldId.KIHON_KIN).IsSkip = True
                             Case "SIRSK_CD"
-                                m_SpdInfo.Fld(24).IsSkip = True
+                                m_SpdInfo.Fld(fldId.SIRSK_RM).IsSkip = True
                             Case "BIKOU"
-                                m_SpdInfo.Fld(25).IsSkip = True
+                                m_SpdInfo.Fld(fldId.BIKOU).IsSkip = True
                             Case "CHECK_MK"
-                                m_SpdInfo.Fld(29).IsSkip = True
+                                m_SpdInfo.Fld(fldId.CHECK_MK).IsSkip = True
                             Case "KAZEI_CD"
-                                m_SpdInfo.Fld(30).IsSkip = True
+                                m_SpdInfo.Fld(fldId.KAZEI_RM).IsSkip = True
                             Case "IKKATUZEI"
                                 txtZeiSum.TabStop = False
                         End Select

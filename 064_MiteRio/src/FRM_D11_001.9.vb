@@ -273,7 +273,7 @@ Partial Public Class FRM_D11_001
 
                     '未入力時は消費税額で表示
                     If Not (PI_Mode = MyMode.Add_2) And m_UriOld.DEN_NO = 999999999 Then
-                        With m_SpdInfo.Fld(19)
+                        With m_SpdInfo.Fld(fldId.KIN)
                             spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = "消費税額"
                         End With
                         lblArariGak_Title.Visible = False
@@ -296,7 +296,7 @@ Partial Public Class FRM_D11_001
                         lblJurSum_Kg.Visible = False
 
                     Else
-                        With m_SpdInfo.Fld(19)
+                        With m_SpdInfo.Fld(fldId.KIN)
                             spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = "売上金額"
                         End With
                         lblArariGak_Title.Visible = True

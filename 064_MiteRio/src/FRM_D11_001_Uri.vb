@@ -39,16 +39,16 @@ Partial Public Class FRM_D11_001
             ' Field 31 of the same record holds an index into m_SpdHideFldLst. The row is
             ' IntPos_Col plus the field's Dan offset, and the column is its Retu. Every per-row
             ' rule below reads from the entry it selects.
-            intHideFldNum = SpdComm.GetCellValue_Integer(spd1_Main, IntPos_Col + m_SpdInfo.Fld(31).Dan, m_SpdInfo.Fld(31).Retu)
+            intHideFldNum = SpdComm.GetCellValue_Integer(spd1_Main, IntPos_Col + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
 
             ' An index outside m_SpdHideFldLst throws here, before any editor is assigned. The
             ' catch block then shows the error and m_curEditor stays Nothing.
             typSpdHideFld = m_SpdHideFldLst(intHideFldNum)
             EditableFlg = SpdComm.GetCellState_Editable(spd1_Main, m_curRow, m_curCol)
-            strDensyuKbn = SpdComm.GetCellValue_String(spd1_Main, IntPos_Col + m_SpdInfo.Fld(3).Dan, m_SpdInfo.Fld(3).Retu)
+            strDensyuKbn = SpdComm.GetCellValue_String(spd1_Main, IntPos_Col + m_SpdInfo.Fld(fldId.HIN_CD).Dan, m_SpdInfo.Fld(fldId.HIN_CD).Retu)
             strDenku = typSpdHideFld.DENKU_CD
             Select Case IntPos_Fld
-                Case 1
+                Case fldId.DENKU_RM
                     If EditableFlg Then
                         'E : 実績単価変更処理機能追加 2018/10/29
                         'ADD START 2018/10/29
@@ -75,16 +75,16 @@ Partial Public Class FRM_D11_001
                         m_curEditor = cboEditor_Denku
                     End If
 
-                Case 2
+                Case fldId.SYUKKA_RM
                     If EditableFlg Then
                         'コンボ
                         m_curEditor = cboEditor_Syukka
                     End If
 
-                Case 3
+                Case fldId.HIN_CD
                     ' Fields 3 and 6 are gated on the field definition, not on EditableFlg. Their
                     ' editor is placed even over a read-only cell.
-                    If (m_SpdInfo.Fld(3).IsYuko = True AndAlso m_SpdInfo.Fld(3).IsDisp = True) Then
+                    If (m_SpdInfo.Fld(fldId.HIN_CD).IsYuko = True AndAlso m_SpdInfo.Fld(fldId.HIN_CD).IsDisp = True) Then
                         '文字列（コード）
                         With txtEditorStr_Cd
                             .MaxLength = 14
@@ -106,7 +106,7 @@ Partial Public Class FRM_D11_001
                         m_curEditor = txtEditorStr_Cd
                     End If
 
-                Case 4
+                Case fldId.HIN_NM1
                     If EditableFlg Then
                         '文字列（名称）
                         With txtEditorStr_Nm
@@ -130,7 +130,7 @@ Partial Public Class FRM_D11_001
                         m_curEditor = txtEditorStr_Nm
                     End If
 
-                Case 5
+                Case fldId.KIKAKU
                     If EditableFlg Then
                         '文字列（コンボボタン付き）
                         With cboEditor_KanriNo
@@ -149,8 +149,8 @@ Partial Public Class FRM_D11_001
                         m_curEditor = cboEditor_KanriNo
                     End If
 
-                Case 6
-                    If (m_SpdInfo.Fld(6).IsYuko = True AndAlso m_SpdInfo.Fld(6).IsDisp = True) Then
+                Case fldId.SOUKO_RM
+                    If (m_SpdInfo.Fld(fldId.SOUKO_RM).IsYuko = True AndAlso m_SpdInfo.Fld(fldId.SOUKO_RM).IsDisp = True) Then
                         '文字列（名称）
                         With txtEditorStr_Nm
                             .MaxLength = 10
@@ -167,7 +167,7 @@ Partial Public Class FRM_D11_001
                         m_curEditor = txtEditorStr_Nm
                     End If
 
-                Case 7
+                Case fldId.SUR
                     If EditableFlg Then
                         '数値
                         With txtEditorNum
@@ -185,12 +185,12 @@ Partial Public Class FRM_D11_001
                         m_curEditor = txtEditorNum
                     End If
 
-                Case 8
+                Case fldId.TANI_NM
                     If EditableFlg Then
                         'コンボ
                         m_curEditor = cboEditor_Tani
                     End If
-                Case 9
+                Case fldId.HIN_SYU_RM
                     If EditableFlg Then
                         'コンボ
                         '副単位売上：品種非表示
@@ -265,13 +265,13 @@ Partial Public Class FRM_D11_001
                         m_curEditor = cboEditor_Hinsyu
                     End If
 
-                Case 13
+                Case fldId.HAIT_KBN_NM
                     If EditableFlg Then
                         'コンボ
                         m_curEditor = cboEditor_HaitKbn
                     End If
 
-                Case 14
+                Case fldId.TUKISU
                     If EditableFlg Then
                         '数値
                         With txtEditorNum
@@ -289,7 +289,7 @@ Partial Public Class FRM_D11_001
                         m_curEditor = txtEditorNum
                     End If
 
-                Case 15
+                Case fldId.NISSU
                     If EditableFlg Then
                         '数値
                         With txtEditorNum
@@ -305,7 +305,7 @@ Partial Public Class FRM_D11_001
                         m_curEditor = txtEditorNum
                     End If
 
-                Case 16, 20
+                Case fldId.GENTANKA, fldId.KIHON_GENTANKA
                     If EditableFlg Then
                         '数値
                         With txtEditorNum
@@ -322,7 +322,7 @@ Partial Public Class FRM_D11_001
                         m_curEditor = txtEditorNum
                     End If
 
-                Case 17, 21
+                Case fldId.GENKA, fldId.KIHON_GENKA
                     If EditableFlg Then
                         '数値
                         With txtEditorNum
@@ -339,7 +339,7 @@ Partial Public Class FRM_D11_001
                         m_curEditor = txtEditorNum
                     End If
 
-                Case 18
+                Case fldId.TANKA
                     If EditableFlg Then
                         '数値
                         With txtEditorNum
@@ -355,7 +355,7 @@ Partial Public Class FRM_D11_001
                         End With
                         m_curEditor = txtEditorNum
                     End If
-                Case 22
+                Case fldId.KIHON_TANKA
                     If EditableFlg Then
                         '数値
                         With txtEditorNum
@@ -369,7 +369,7 @@ Partial Public Class FRM_D11_001
                         End With
                         m_curEditor = txtEditorNum
                     End If
-                Case 19, 23
+                Case fldId.KIN, fldId.KIHON_KIN
                     If EditableFlg Then
                         '数値
                         With txtEditorNum
@@ -383,7 +383,7 @@ Partial Public Class FRM_D11_001
                         End With
                         m_curEditor = txtEditorNum
                     End If
-                Case 24
+                Case fldId.SIRSK_RM
                     If EditableFlg Then
                         '文字列（コード）
                         With txtEditorStr_Cd
@@ -403,7 +403,7 @@ Partial Public Class FRM_D11_001
 
                         m_curEditor = txtEditorStr_Cd
                     End If
-                Case 25
+                Case fldId.BIKOU
                     If EditableFlg Then
                         '文字列（名称）
                         With txtEditorStr_Nm
@@ -417,7 +417,7 @@ Partial Public Class FRM_D11_001
                         End With
                         m_curEditor = txtEditorStr_Nm
                     End If
-                Case 30
+                Case fldId.KAZEI_RM
                     If EditableFlg Then
                         'コンボ
                         m_curEditor = cboEditor_Kazei
@@ -482,14 +482,14 @@ Partial Public Class FRM_D11_001
             SpdComm2.GetSpdFldIdx(m_SpdInfo, m_curRow, m_curCol, IntPos_Fld, IntPos_Col)
 
             '非表示フィールドのインデックス
-            IntHideFldNum = SpdComm.GetCellValue_Integer(spd1_Main, IntPos_Col + m_SpdInfo.Fld(31).Dan, m_SpdInfo.Fld(31).Retu)
+            IntHideFldNum = SpdComm.GetCellValue_Integer(spd1_Main, IntPos_Col + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
             strDenku = m_SpdHideFldLst(IntHideFldNum).DENKU_CD
             DenkuIdx = FK07.FK07_GetDenkuIdx(m_Denku, strDenku)
 
             Select Case True
                 Case TypeOf m_curEditor Is Ctl_GcColorText
                     With DirectCast(m_curEditor, Ctl_GcColorText)
-                        If IntPos_Fld = 24 Then
+                        If IntPos_Fld = fldId.SIRSK_RM Then
                             ' Field 24 loads SIRSK_CD from the hidden-field entry rather than the
                             ' cell's own text.
                             .Text = m_SpdHideFldLst(IntHideFldNum).SIRSK_CD
@@ -508,7 +508,7 @@ Partial Public Class FRM_D11_001
                     '計算項目で、符号によって背景色を変える
                     If m_UriNew.DEN_NO <> 999999999 Then
                         Select Case IntPos_Fld
-                            Case 7
+                            Case fldId.SUR
                                 ' Negative is chosen only when SUR_FUGO is -1 and the value is
                                 ' zero or below. A zero value therefore counts as the negative
                                 ' side.
@@ -517,15 +517,15 @@ Partial Public Class FRM_D11_001
                                 Else
                                     decEigySign = ValueSignControl.Both
                                 End If
-                            Case 14, 15
+                            Case fldId.TUKISU, fldId.NISSU
                                 decEigySign = ValueSignControl.Positive
-                            Case 16, 18, 20, 22
+                            Case fldId.GENTANKA, fldId.TANKA, fldId.KIHON_GENTANKA, fldId.KIHON_TANKA
                                 If m_Denku(DenkuIdx).TANKA_FUGO = -1 AndAlso decTanka <= 0 Then
                                     decEigySign = ValueSignControl.Negative
                                 Else
                                     decEigySign = ValueSignControl.Both
                                 End If
-                            Case 17, 19, 21, 23
+                            Case fldId.GENKA, fldId.KIN, fldId.KIHON_GENKA, fldId.KIHON_KIN
                                 ' The amount sign is the product of the quantity and price signs.
                                 ' For example, -1 × 1 = -1 and -1 × -1 = 1. If either sign is 0,
                                 ' the product is 0 and KNG_FUGO is used instead.
@@ -563,9 +563,9 @@ Partial Public Class FRM_D11_001
                 Case TypeOf m_curEditor Is Ctl_GcColorCombo
                     Select Case IntPos_Fld
                         ' These fields never use a combo editor, so nothing is loaded.
-                        Case 3, 4, 6, 7
+                        Case fldId.HIN_CD, fldId.HIN_NM1, fldId.SOUKO_RM, fldId.SUR
                             '処理なし
-                        Case 1
+                        Case fldId.DENKU_RM
                             ' SelectedIndex is taken straight from the position in m_Denku, so
                             ' cboEditor_Denku's items must be in the same order as m_Denku. A code
                             ' not found there yields whatever index FK07_GetDenkuIdx returns.
@@ -574,12 +574,12 @@ Partial Public Class FRM_D11_001
                                 .SelectedIndex = CboIndex
                                 .Modified = False
                             End With
-                        Case 5
+                        Case fldId.KIKAKU
                             With DirectCast(m_curEditor, Ctl_GcColorCombo)
                                 .Text = SpdComm.GetCellValue_String(spd1_Main, m_curRow, m_curCol)
                                 .Modified = False
                             End With
-                        Case 2
+                        Case fldId.SYUKKA_RM
                             ' SYUKKA_FL maps to a combo index by subtracting 1. A flag of 1 gives
                             ' index 0, and 0 gives -1.
                             CboIndex = m_SpdHideFldLst(IntHideFldNum).SYUKKA_FL                 '1:移動元　0:出荷先
@@ -588,12 +588,12 @@ Partial Public Class FRM_D11_001
                                 .SelectedIndex = CboIndex
                                 .Modified = False
                             End With
-                        Case 8
+                        Case fldId.TANI_NM
                             With DirectCast(m_curEditor, Ctl_GcColorCombo)
                                 .Text = SpdComm.GetCellValue_String(spd1_Main, m_curRow, m_curCol)
                                 .Modified = False
                             End With
-                        Case 9
+                        Case fldId.HIN_SYU_RM
                             ' The same ordering rule applies here. The combo items must follow
                             ' m_Hinsyu, and below that m_HaitKbn and m_KazeiUri, for the index to
                             ' select the right entry.
@@ -602,13 +602,13 @@ Partial Public Class FRM_D11_001
                                 .SelectedIndex = CboIndex
                                 .Modified = False
                             End With
-                        Case 13
+                        Case fldId.HAIT_KBN_NM
                             CboIndex = FK07.FK07_GetHaiHenIdx(m_HaitKbn, m_SpdHideFldLst(IntHideFldNum).HAIT_KBN_CD, 0)
                             With DirectCast(m_curEditor, Ctl_GcColorCombo)
                                 .SelectedIndex = CboIndex
                                 .Modified = False
                             End With
-                        Case 30
+                        Case fldId.KAZEI_RM
                             CboIndex = FK07.FK07_GetKazeiIdx(m_KazeiUri, m_SpdHideFldLst(IntHideFldNum).KAZEI_CD)
                             With DirectCast(m_curEditor, Ctl_GcColorCombo)
                                 .SelectedIndex = CboIndex
