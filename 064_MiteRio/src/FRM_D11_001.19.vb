@@ -128,7 +128,7 @@ Partial Public Class FRM_D11_001
         Dim WW_Denku As String
         Dim WW_DenkuIdx As Integer
         Dim WW_SOUKO_CD As String
-        Dim WW_SOUKO_NM As String
+        Dim WW_HIN_CD As String
         Dim WW_HIN_SYU_BNR As FKDef.genmHinSyuBnr
         Dim WW_GEN_TNK As Decimal
 
@@ -150,8 +150,8 @@ Partial Public Class FRM_D11_001
 
             WW_SOUKO_CD = WW_typSpdHideFld.SOUKO_CD
 
-            '倉庫名称取得
-            WW_SOUKO_NM = SpdComm.GetCellValue_String(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.HIN_CD).Dan, m_SpdInfo.Fld(fldId.HIN_CD).Retu)
+            '商品コード取得
+            WW_HIN_CD = SpdComm.GetCellValue_String(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.HIN_CD).Dan, m_SpdInfo.Fld(fldId.HIN_CD).Retu)
             WW_HIN_SYU_BNR = WW_typSpdHideFld.HIN_SYU_BNR
 
             ' Standard cost is kept as the fallback when the warehouse average is zero.
@@ -163,7 +163,7 @@ Partial Public Class FRM_D11_001
                 ' A new entry (Add_1/Add_2) passes data number 0, otherwise the stored data number
                 ' is passed. On -255 nothing is updated and Exit Sub still runs Finally, which
                 ' shows any message placed in WW_ERR_MSG.
-                If FK11.FK11_CalcSoukoAvgTnk(If(m_Mode = MyMode.Add_1 OrElse m_Mode = MyMode.Add_2, 0, m_UriOld.DATA_NO), WW_SOUKO_CD, WW_SOUKO_NM, m_KjnDate.GenkaKjnYmd, WW_TanVal, WW_ERR_MSG) = -255 Then
+                If FK11.FK11_CalcSoukoAvgTnk(If(m_Mode = MyMode.Add_1 OrElse m_Mode = MyMode.Add_2, 0, m_UriOld.DATA_NO), WW_SOUKO_CD, WW_HIN_CD, m_KjnDate.GenkaKjnYmd, WW_TanVal, WW_ERR_MSG) = -255 Then
                     Exit Sub
                 End If
 

@@ -33,7 +33,7 @@ Partial Public Class FRM_D11_001
             SpdComm2.GetSpdFldIdx(m_SpdInfo, m_curRow, m_curCol, IntPos_Fld, IntPos_Col)
 
             Dim intHideFldNum As Integer
-            Dim strDensyuKbn As String
+            Dim strHinCd As String
             Dim strDenku As String
 
             ' Field 31 of the same record holds an index into m_SpdHideFldLst. The row is
@@ -45,7 +45,7 @@ Partial Public Class FRM_D11_001
             ' catch block then shows the error and m_curEditor stays Nothing.
             typSpdHideFld = m_SpdHideFldLst(intHideFldNum)
             EditableFlg = SpdComm.GetCellState_Editable(spd1_Main, m_curRow, m_curCol)
-            strDensyuKbn = SpdComm.GetCellValue_String(spd1_Main, IntPos_Col + m_SpdInfo.Fld(fldId.HIN_CD).Dan, m_SpdInfo.Fld(fldId.HIN_CD).Retu)
+            strHinCd = SpdComm.GetCellValue_String(spd1_Main, IntPos_Col + m_SpdInfo.Fld(fldId.HIN_CD).Dan, m_SpdInfo.Fld(fldId.HIN_CD).Retu)
             strDenku = typSpdHideFld.DENKU_CD
             Select Case IntPos_Fld
                 Case fldId.DENKU_RM
@@ -144,7 +144,7 @@ Partial Public Class FRM_D11_001
                             ' The choices are reloaded on every entry from field 3 of this record
                             ' and the date in txtHaitYmd. A change to either shows up the next
                             ' time this cell is entered.
-                            FK04.FK04_SetCombo_KanriNo(strDensyuKbn, txtHaitYmd.Text, cboEditor_KanriNo, Nothing)
+                            FK04.FK04_SetCombo_KanriNo(strHinCd, txtHaitYmd.Text, cboEditor_KanriNo, Nothing)
                         End With
                         m_curEditor = cboEditor_KanriNo
                     End If
