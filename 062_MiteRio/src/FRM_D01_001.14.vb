@@ -41,19 +41,19 @@ Partial Public Class FRM_D01_001
                 ' and rows 0, 2 and 4 are visited. Rows 6-7 are the trailing blank entry line and
                 ' are skipped.
                 For intRow = 0 To intMaxRow - .DanSuu + 1 Step .DanSuu
-                    blnCheck = SpdComm.GetCellValue_Boolean(spd1_Main, intRow + .Fld(0).Dan, .Fld(0).Retu)
-                    strDenkuCd = SpdComm.GetCellValue_String(spd1_Main, intRow + .Fld(29).Dan, .Fld(29).Retu)
+                    blnCheck = SpdComm.GetCellValue_Boolean(spd1_Main, intRow + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu)
+                    strDenkuCd = SpdComm.GetCellValue_String(spd1_Main, intRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
                     intDenkuIdx = FK07.FK07_GetDenkuIdx(m_DenkuMit, strDenkuCd)
-                    strHinCd = SpdComm.GetCellValue_String(spd1_Main, intRow + .Fld(4).Dan, .Fld(4).Retu)
+                    strHinCd = SpdComm.GetCellValue_String(spd1_Main, intRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
                     If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
-                        strSoukoCd = SpdComm.GetCellValue_String(spd1_Main, intRow + .Fld(30).Dan, .Fld(30).Retu)
+                        strSoukoCd = SpdComm.GetCellValue_String(spd1_Main, intRow + .Fld(fldId.SOUKO_CD).Dan, .Fld(fldId.SOUKO_CD).Retu)
                     Else
                         strSoukoCd = ""
                     End If
-                    enmHinSyuBnr = CType(SpdComm.GetCellValue_Integer(spd1_Main, intRow + .Fld(38).Dan, .Fld(38).Retu), FKDef.genmHinSyuBnr)
-                    SpdComm.GetCellValue_Integer(spd1_Main, intRow + .Fld(32).Dan, .Fld(32).Retu)
-                    enmGenkaHou = CType(SpdComm.GetCellValue_Integer(spd1_Main, intRow + .Fld(56).Dan, .Fld(56).Retu), FKDef.genmGenkaHou)
-                    decHinGenTnk = SpdComm.GetCellValue_Decimal(spd1_Main, intRow + .Fld(57).Dan, .Fld(57).Retu)
+                    enmHinSyuBnr = CType(SpdComm.GetCellValue_Integer(spd1_Main, intRow + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu), FKDef.genmHinSyuBnr)
+                    SpdComm.GetCellValue_Integer(spd1_Main, intRow + .Fld(fldId.ZEIRIT).Dan, .Fld(fldId.ZEIRIT).Retu)
+                    enmGenkaHou = CType(SpdComm.GetCellValue_Integer(spd1_Main, intRow + .Fld(fldId.Hin_GENKA_HOU).Dan, .Fld(fldId.Hin_GENKA_HOU).Retu), FKDef.genmGenkaHou)
+                    decHinGenTnk = SpdComm.GetCellValue_Decimal(spd1_Main, intRow + .Fld(fldId.GenTnk_Standard).Dan, .Fld(fldId.GenTnk_Standard).Retu)
 
                     If strHinCd <> "" AndAlso enmGenkaHou <> 0 Then
                         Select Case enmGenkaHou
@@ -61,7 +61,7 @@ Partial Public Class FRM_D01_001
                                 If FK08.FK08_GetLastSirTnk(strHinCd, PI_GenkaKjnYmd, decLastSirTnk, strErrMsg) <> 0 Then
                                     Exit Try
                                 End If
-                                SpdComm.SetCellValue_Decimal(spd1_Main, intRow + .Fld(58).Dan, .Fld(58).Retu, decLastSirTnk, False)
+                                SpdComm.SetCellValue_Decimal(spd1_Main, intRow + .Fld(fldId.GenTnk_LastSir).Dan, .Fld(fldId.GenTnk_LastSir).Retu, decLastSirTnk, False)
                                 decGenTnk = decLastSirTnk
 
                             Case FKDef.genmGenkaHou.SoukoMovingAvg
@@ -71,7 +71,7 @@ Partial Public Class FRM_D01_001
                                     If FK11.FK11_CalcSoukoAvgTnk(0, strSoukoCd, strHinCd, PI_GenkaKjnYmd, decSoukoAvgTnk, strErrMsg) = -255 Then
                                         Exit Try
                                     End If
-                                    SpdComm.SetCellValue_Decimal(spd1_Main, intRow + .Fld(59).Dan, .Fld(59).Retu, decSoukoAvgTnk, False)
+                                    SpdComm.SetCellValue_Decimal(spd1_Main, intRow + .Fld(fldId.GenTnk_SoukoAvg).Dan, .Fld(fldId.GenTnk_SoukoAvg).Retu, decSoukoAvgTnk, False)
                                     decGenTnk = decSoukoAvgTnk
                                     ' A moving average of 0 falls back to the product cost price
                                     ' read from the line.
@@ -88,7 +88,7 @@ Partial Public Class FRM_D01_001
                             decGenTnk = Math.Abs(decGenTnk) * m_DenkuMit(intDenkuIdx).TANKA_FUGO
                             ' blnChanged is read after this call as whether the cell value
                             ' changed. Only then are the dependent cells recalculated.
-                            SpdComm.SetCellValue_Decimal(spd1_Main, intRow + .Fld(16).Dan, .Fld(16).Retu, decGenTnk, blnChanged)
+                            SpdComm.SetCellValue_Decimal(spd1_Main, intRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, decGenTnk, blnChanged)
                             If blnChanged Then
                                 SpdInput_On_GenTanka(intRow, False)
                                 If Not blnCheck Then

@@ -114,45 +114,45 @@ Partial Public Class FRM_D01_001
                 spd1_Main.RowHeader.Cells(PI_FirstRow, 0).Value = PI_OneBd.LINE_NO
 
                 '削除チェック
-                With .Fld(0)
+                With .Fld(fldId.DelChk)
                     SpdComm.SetCellValue_Boolean(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.DelChk, False)
                 End With
 
                 '失注
-                With .Fld(1)
+                With .Fld(fldId.LOSS_FL)
                     ' The lost-order box is checked only when LOSS_FL equals Sittyu. Any other
                     ' value shows unchecked.
                     SpdComm.SetCellValue_Boolean(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.LOSS_FL = FKDef.genmMitLossFl.Sittyu, False)
                 End With
 
                 ' 伝区
-                With .Fld(29)
+                With .Fld(fldId.DENKU_CD)
                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.DENKU_CD, False)
                 End With
 
                 ' 摘要名称
-                With .Fld(2)
+                With .Fld(fldId.DENKU_RM)
                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.DENKU_RM, False)
                 End With
 
                 ' 受注済
-                With .Fld(3)
+                With .Fld(fldId.JYU_SUMI_FL)
                     ' The ordered box is checked only when JYU_SUMI_FL equals JyutyuZumi.
                     SpdComm.SetCellValue_Boolean(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.JYU_SUMI_FL = FKDef.genmJyuSumiFl.JyutyuZumi, False)
                 End With
 
                 ' 品番
-                With .Fld(4)
+                With .Fld(fldId.HIN_CD)
                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.HIN_CD, False)
                 End With
 
                 ' 品名
-                With .Fld(5)
+                With .Fld(fldId.HIN_NM1)
                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.HIN_NM1, False)
                 End With
 
                 ' 規格
-                With .Fld(6)
+                With .Fld(fldId.KIKAKU)
                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.KIKAKU, False)
                 End With
 
@@ -163,66 +163,66 @@ Partial Public Class FRM_D01_001
                 If gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                     ' The warehouse code and name are written only when gunyUSE_SOUKO is Ari.
                     ' Otherwise these two cells keep whatever value the row already had.
-                    With .Fld(30)
+                    With .Fld(fldId.SOUKO_CD)
                         SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.SOUKO_CD, False)
                     End With
 
                     'Check 2014/5/8 倉庫名称に値をセットする
-                    With .Fld(7)
+                    With .Fld(fldId.SOUKO_RM)
                         SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.SOUKO_RM, False)
                     End With
                 End If
 
                 ' 数量
-                With .Fld(8)
+                With .Fld(fldId.SUR)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.SUR, False)
                 End With
 
                 ' 単位
-                With .Fld(9)
+                With .Fld(fldId.TANI_NM)
                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.TANI_NM, False)
                 End With
                 ' 品種コード（数値入力）
-                With .Fld(37)
+                With .Fld(fldId.HIN_SYU_CD)
                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.HIN_SYU_CD, False)
                 End With
 
                 ' 品種名称
-                With .Fld(10)
+                With .Fld(fldId.HIN_SYU_RM)
                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.HIN_SYU_RM, False)
                 End With
 
                 ' 品種区分
-                With .Fld(38)
+                With .Fld(fldId.HIN_SYU_BNR)
                     SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.HIN_SYU_BNR, False)
                 End With
 
                 ' 返却日
-                With .Fld(11)
+                With .Fld(fldId.HENK_YMD)
                     SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.HENK_YMD, False)
                 End With
                 ' 配分区分コード
-                With .Fld(39)
+                With .Fld(fldId.HAIT_KBN_CD)
                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.HAIT_KBN, False)
                 End With
                 ' 配分区分名称
-                With .Fld(12)
+                With .Fld(fldId.HAIT_KBN_NM)
                     ' The index from FK07_GetHaiHenIdx is used directly on m_HaitKbn. If it is
                     ' outside the array bounds, an exception is thrown and the function returns
                     ' -255 with the rest of the row left unwritten.
                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, m_HaitKbn(FK07.FK07_GetHaiHenIdx(m_HaitKbn, PI_OneBd.HAIT_KBN, 0)).HAIHEN_NM, False)
                 End With
                 ' 月数
-                With .Fld(13)
+                With .Fld(fldId.TUKISU)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.TUKISU, False)
                 End With
                 ' 日数
-                With .Fld(14)
+                With .Fld(fldId.NISSU)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.NISSU, False)
                 End With
 
                 ' #345 レンタルの時、保証日数取得　2018/10/11
-                With .Fld(15)
+                With .Fld(fldId.HOSYO_NISSU)
                     ' The guarantee days column shows the stored HOSYO_NISSU only for the two
                     ' rental kinds listed. Every other HIN_SYU_BNR shows 0, whatever the stored
                     ' line holds.
@@ -236,175 +236,175 @@ Partial Public Class FRM_D01_001
                 End With
 
                 ' 現単価
-                With .Fld(16)
+                With .Fld(fldId.GENTANKA)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.GENTANKA, False)
                 End With
 
                 ' 現原価
-                With .Fld(17)
+                With .Fld(fldId.GENKA)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.GENKA, False)
                 End With
                 ' 入力単価
-                With .Fld(18)
+                With .Fld(fldId.TANKA)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.TANKA, False)
                 End With
 
                 ' 入力金額
-                With .Fld(19)
+                With .Fld(fldId.KIN)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.KIN, False)
                 End With
 
                 ' #535 2021/9/8 税抜き単価など　追加
                 ' 現単価
-                With .Fld(20)
+                With .Fld(fldId.KIHON_GENTANKA)
                     ' Fields 20 to 23 come from KihonLine, while fields 16 to 19 come from the
                     ' line itself. Both sets are shown side by side.
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.KihonLine.GENTANKA, False)
                 End With
                 ' 現原価
-                With .Fld(21)
+                With .Fld(fldId.KIHON_GENKA)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.KihonLine.GENKA, False)
                 End With
                 ' 入力単価
-                With .Fld(22)
+                With .Fld(fldId.KIHON_TANKA)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.KihonLine.TANKA, False)
                 End With
                 ' 入力金額
-                With .Fld(23)
+                With .Fld(fldId.KIHON_KIN)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.KihonLine.KIN, False)
                 End With
 
                 ' 仕入先コード
-                With .Fld(40)
+                With .Fld(fldId.SIRSK_CD)
                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.SIRSK_CD, False)
                 End With
                 ' 仕入先名
-                With .Fld(24)
+                With .Fld(fldId.SIRSK_RM)
                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.SIRSK_RM, False)
                 End With
                 ' セット親子区分
-                With .Fld(41)
+                With .Fld(fldId.SET_OYAKO_FL)
                     ', ADD 2013/12/20
                     SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.SET_OYAKO_FL, False)
                     ', ADD END 2013/12/20
                 End With
 
                 ' 備考
-                With .Fld(25)
+                With .Fld(fldId.BIKOU)
                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.BIKOU, False)
                 End With
 
                 ' チェック
-                With .Fld(26)
+                With .Fld(fldId.CHECK_MK)
                     ' Any nonzero CHECK_MK shows as checked. Zero shows unchecked.
                     SpdComm.SetCellValue_Boolean(spd1_Main, PI_FirstRow + .Dan, .Retu, (PI_OneBd.CHECK_MK <> 0), False)
                 End With
 
                 ' 課税コード
-                With .Fld(31)
+                With .Fld(fldId.KAZEI_CD)
                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.KAZEI_CD, False)
                 End With
                 ' 課税名称
-                With .Fld(27)
+                With .Fld(fldId.KAZEI_RM)
                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.KAZEI_RM, False)
                 End With
                 ' 明細序列
-                With .Fld(28)
+                With .Fld(fldId.MMEI_SEQ)
                     SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.MMEI_SEQ, False)
                 End With
                 ' 税率
-                With .Fld(32)
+                With .Fld(fldId.ZEIRIT)
                     SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.ZEIRIT, False)
                 End With
                 ' 非課税額
-                With .Fld(33)
+                With .Fld(fldId.ZEIOFF)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.ZEIOFF, False)
                 End With
                 ' 消費税額
-                With .Fld(34)
+                With .Fld(fldId.ZEI)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.ZEI, False)
                 End With
                 ' #535 2021/9/8 非課税額　消費税額　追加
                 ' 非課税額
-                With .Fld(35)
+                With .Fld(fldId.KIHON_ZEIOFF)
                     ' Fields 35 and 36 are the KihonLine counterparts of the tax amounts in fields
                     ' 33 and 34.
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.KihonLine.ZEIOFF, False)
                 End With
                 ' 消費税額
-                With .Fld(36)
+                With .Fld(fldId.KIHON_ZEI)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.KihonLine.ZEI, False)
                 End With
 
                 'd)#359 2019/3/18
                 ' 販売先品番
-                With .Fld(42)
+                With .Fld(fldId.Hin_HIN_NM)
                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.Hin_HIN_NM, False)
                 End With
                 ' 自社事業部コード
-                With .Fld(43)
+                With .Fld(fldId.Hin_JIGYOU_CD)
                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.Hin_JIGYOU_CD, False)
                 End With
 
                 ' 単位重量
-                With .Fld(45)
+                With .Fld(fldId.Hin_TANI_JUR)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.Hin_TANI_JUR, False)
                 End With
                 ' レンタル償却額
-                With .Fld(46)
+                With .Fld(fldId.Hin_HGEN_TNK_NUKI_RENT)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.Hin_HGEN_TNK_NUKI_RENT, False)
                 End With
                 ' 日割額
-                With .Fld(47)
+                With .Fld(fldId.Hin_HGEN_TNK_NUKI_HI)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.Hin_HGEN_TNK_NUKI_HI, False)
                 End With
                 ' 月割額
-                With .Fld(48)
+                With .Fld(fldId.Hin_HGEN_TNK_NUKI_TUKI)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.Hin_HGEN_TNK_NUKI_TUKI, False)
                 End With
                 ' 行単価基本
-                With .Fld(49)
+                With .Fld(fldId.Hin_HURI_TNK_NUKI_KIHON)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.Hin_HURI_TNK_NUKI_KIHON, False)
                 End With
                 '  原価単価ベース
-                With .Fld(50)
+                With .Fld(fldId.Hin_HGEN_TNK_NUKI_KIHON)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.Hin_HGEN_TNK_NUKI_KIHON, False)
                 End With
                 ' 見積単価
-                With .Fld(51)
+                With .Fld(fldId.Hin_MESSON_TNK_NUKI)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.Hin_MESSON_TNK_NUKI, False)
                 End With
                 ' 見積原価単価
-                With .Fld(52)
+                With .Fld(fldId.Hin_MESSON_GEN_TNK_NUKI)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.Hin_MESSON_GEN_TNK_NUKI, False)
                 End With
                 ' 在庫要否
-                With .Fld(54)
+                With .Fld(fldId.Hin_ZAIKO_YOUHI)
                     SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.Hin_ZAIKO_YOUHI, False)
                 End With
                 ' 端品フラグ
-                With .Fld(55)
+                With .Fld(fldId.Hin_TANPIN_FL)
                     SpdComm.SetCellValue_Boolean(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.Hin_TANPIN_FL, False)
                 End With
                 ' 自社他社フラグ
-                With .Fld(44)
+                With .Fld(fldId.Hin_JISYA_TASYA_FL)
                     SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.Hin_JISYA_TASYA_FL, False)
                 End With
                 ' 原価方法
-                With .Fld(56)
+                With .Fld(fldId.Hin_GENKA_HOU)
                     SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.Hin_GENKA_HOU, False)
                 End With
 
                 'u)#359 Add 2019/4/5 見積在庫原価に仮設定
-                With .Fld(57)
+                With .Fld(fldId.GenTnk_Standard)
                     ' Fields 57 to 59 receive the standard, last purchase and warehouse average
                     ' cost bases in that order.
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.GenTnk_Standard, False)
                 End With
-                With .Fld(58)
+                With .Fld(fldId.GenTnk_LastSir)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.GenTnk_LastSir, False)
                 End With
-                With .Fld(59)
+                With .Fld(fldId.GenTnk_SoukoAvg)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.GenTnk_SoukoAvg, False)
                 End With
 
@@ -412,7 +412,7 @@ Partial Public Class FRM_D01_001
                 If (m_GamenKyoka.RowDel = True) Then
                     '削除を許可している場合のみ、削除チェックボックスをチェック可とする。
                     '※追加は許可していない場合でも入力途中の行の削除はできるようにする
-                    With .Fld(0)
+                    With .Fld(fldId.DelChk)
                         ' Unlike SpdAddNewRow, only RowDel decides here, so a loaded line's delete
                         ' box is unlocked even when it is the last record in the sheet.
                         spd1_Main.Cells(PI_FirstRow + .Dan, .Retu).Locked = False
@@ -420,7 +420,7 @@ Partial Public Class FRM_D01_001
                     End With
 
                 Else
-                    With .Fld(0)
+                    With .Fld(fldId.DelChk)
                         ' Without RowDel the delete box is both locked and marked not editable, so
                         ' a loaded line cannot be flagged for deletion.
                         spd1_Main.Cells(PI_FirstRow + .Dan, .Retu).Locked = True

@@ -33,36 +33,36 @@ Partial Public Class FRM_D01_001
             With m_SpdInfo
                 ' PI_FirstRow is the record's first sheet row, and Dan offsets it to the row of
                 ' the record that holds the delete box.
-                WW_Chk = SpdComm.GetCellValue_Boolean(spd1_Main, PI_FirstRow + .Fld(0).Dan, .Fld(0).Retu)
+                WW_Chk = SpdComm.GetCellValue_Boolean(spd1_Main, PI_FirstRow + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu)
 
                 If WW_Chk = True Then
                     '削チェックボックス以降の列を操作不可にする
                     For j As Integer = 0 To .DanSuu - 1
                         ' This covers every row of the record, and only columns right of the
                         ' delete box; with Retu 2 and ColCnt_Dsp 10, columns 3 to 9 are locked.
-                        For i = .Fld(0).Retu + 1 To .ColCnt_Dsp - 1
+                        For i = .Fld(fldId.DelChk).Retu + 1 To .ColCnt_Dsp - 1
                             SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + j, i, False)
                         Next
                     Next
                     '担当者、承認者を入力不可に
-                    With .Fld(1)
+                    With .Fld(fldId.LOSS_FL)
                         ' The loop above skips columns at or left of the delete box, so these
                         ' cells are locked one by one. Fld(1) is the loss box, so a deleted row
                         ' cannot be marked as a loss.
                         spd1_Main.Cells(PI_FirstRow + .Dan, .Retu).Locked = True
                     End With
-                    With .Fld(3)
+                    With .Fld(fldId.JYU_SUMI_FL)
                         spd1_Main.Cells(PI_FirstRow + .Dan, .Retu).Locked = True
                     End With
-                    With .Fld(26)
+                    With .Fld(fldId.CHECK_MK)
                         spd1_Main.Cells(PI_FirstRow + .Dan, .Retu).Locked = True
                     End With
 
                     '行網掛け設定
-                    spd1_Main.Cells(PI_FirstRow, .Fld(0).Retu + 1, PI_FirstRow + .DanSuu - 1, .ColCnt_Dsp - 1).BackColor = SpdComm.spdDeathRowBackColor
+                    spd1_Main.Cells(PI_FirstRow, .Fld(fldId.DelChk).Retu + 1, PI_FirstRow + .DanSuu - 1, .ColCnt_Dsp - 1).BackColor = SpdComm.spdDeathRowBackColor
                 Else
                     '行網掛け設定
-                    spd1_Main.Cells(PI_FirstRow, .Fld(0).Retu + 1, PI_FirstRow + .DanSuu - 1, .ColCnt_Dsp - 1).BackColor = CtlDef.lockedBackColor
+                    spd1_Main.Cells(PI_FirstRow, .Fld(fldId.DelChk).Retu + 1, PI_FirstRow + .DanSuu - 1, .ColCnt_Dsp - 1).BackColor = CtlDef.lockedBackColor
 
                     ' The colour is reset before this call, so anything the call sets on these
                     ' cells is not overwritten.
@@ -108,29 +108,29 @@ Partial Public Class FRM_D01_001
 
             'ロスチェックON
             With m_SpdInfo
-                WW_Chk = SpdComm.GetCellValue_Boolean(spd1_Main, PI_FirstRow + .Fld(1).Dan, .Fld(1).Retu)
+                WW_Chk = SpdComm.GetCellValue_Boolean(spd1_Main, PI_FirstRow + .Fld(fldId.LOSS_FL).Dan, .Fld(fldId.LOSS_FL).Retu)
 
                 ' Unlike the delete event, row numbers are not recounted here; only the totals row
                 ' is refreshed.
                 If WW_Chk = True Then
                     'ロスチェックボックス以降の列を操作不可にする
                     For j = 0 To .DanSuu - 1
-                        For i = .Fld(1).Retu + 1 To .ColCnt_Dsp - 1
+                        For i = .Fld(fldId.LOSS_FL).Retu + 1 To .ColCnt_Dsp - 1
                             SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + j, i, False)
                         Next
                     Next
                     '担当者、承認者を入力不可に
-                    With .Fld(3)
+                    With .Fld(fldId.JYU_SUMI_FL)
                         spd1_Main.Cells(PI_FirstRow + .Dan, .Retu).Locked = True
                     End With
-                    With .Fld(26)
+                    With .Fld(fldId.CHECK_MK)
                         spd1_Main.Cells(PI_FirstRow + .Dan, .Retu).Locked = True
                     End With
                     '行網掛け設定
-                    spd1_Main.Cells(PI_FirstRow, .Fld(1).Retu + 1, PI_FirstRow + .DanSuu - 1, .ColCnt_Dsp - 1).BackColor = SpdComm.spdLossRowBackColor
+                    spd1_Main.Cells(PI_FirstRow, .Fld(fldId.LOSS_FL).Retu + 1, PI_FirstRow + .DanSuu - 1, .ColCnt_Dsp - 1).BackColor = SpdComm.spdLossRowBackColor
                 Else
                     '行網掛け設定
-                    spd1_Main.Cells(PI_FirstRow, .Fld(1).Retu + 1, PI_FirstRow + .DanSuu - 1, .ColCnt_Dsp - 1).BackColor = CtlDef.lockedBackColor
+                    spd1_Main.Cells(PI_FirstRow, .Fld(fldId.LOSS_FL).Retu + 1, PI_FirstRow + .DanSuu - 1, .ColCnt_Dsp - 1).BackColor = CtlDef.lockedBackColor
                     SpdSetCellState_OneLine(PI_FirstRow)
 
                 End If

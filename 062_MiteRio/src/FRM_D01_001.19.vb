@@ -36,16 +36,16 @@ Partial Public Class FRM_D01_001
                 ' 商品名
                 SpdComm.SetCellValue_String(
                     spd1_Main,
-                    PI_FirstRow + .Fld(5).Dan,
-                    .Fld(5).Retu,
+                    PI_FirstRow + .Fld(fldId.HIN_NM1).Dan,
+                    .Fld(fldId.HIN_NM1).Retu,
                     ""
                 )
 
                 ' 品名設定区分
                 SpdComm.SetCellValue_String(
                     spd1_Main,
-                    PI_FirstRow + .Fld(6).Dan,
-                    .Fld(6).Retu,
+                    PI_FirstRow + .Fld(fldId.KIKAKU).Dan,
+                    .Fld(fldId.KIKAKU).Retu,
                     ""
                 )
 
@@ -55,16 +55,16 @@ Partial Public Class FRM_D01_001
                     ' otherwise those two cells keep whatever they held.
                     SpdComm.SetCellValue_String(
                         spd1_Main,
-                        PI_FirstRow + .Fld(30).Dan,
-                        .Fld(30).Retu,
+                        PI_FirstRow + .Fld(fldId.SOUKO_CD).Dan,
+                        .Fld(fldId.SOUKO_CD).Retu,
                         ""
                     )
 
                     ' 倉庫名
                     SpdComm.SetCellValue_String(
                         spd1_Main,
-                        PI_FirstRow + .Fld(7).Dan,
-                        .Fld(7).Retu,
+                        PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan,
+                        .Fld(fldId.SOUKO_RM).Retu,
                         ""
                     )
 
@@ -72,324 +72,324 @@ Partial Public Class FRM_D01_001
 
                 SpdComm.SetCellValue_Decimal(
                     spd1_Main,
-                    PI_FirstRow + .Fld(8).Dan,
-                    .Fld(8).Retu,
+                    PI_FirstRow + .Fld(fldId.SUR).Dan,
+                    .Fld(fldId.SUR).Retu,
                     0
                 )
 
                 SpdComm.SetCellValue_String(
                     spd1_Main,
-                    PI_FirstRow + .Fld(9).Dan,
-                    .Fld(9).Retu,
+                    PI_FirstRow + .Fld(fldId.TANI_NM).Dan,
+                    .Fld(fldId.TANI_NM).Retu,
                     ""
                 )
 
                 SpdComm.SetCellValue_String(
                     spd1_Main,
-                    PI_FirstRow + .Fld(37).Dan,
-                    .Fld(37).Retu,
+                    PI_FirstRow + .Fld(fldId.HIN_SYU_CD).Dan,
+                    .Fld(fldId.HIN_SYU_CD).Retu,
                     ""
                 )
 
                 SpdComm.SetCellValue_String(
                     spd1_Main,
-                    PI_FirstRow + .Fld(10).Dan,
-                    .Fld(10).Retu,
+                    PI_FirstRow + .Fld(fldId.HIN_SYU_RM).Dan,
+                    .Fld(fldId.HIN_SYU_RM).Retu,
                     ""
                 )
 
                 SpdComm.SetCellValue_Integer(
                     spd1_Main,
-                    PI_FirstRow + .Fld(38).Dan,
-                    .Fld(38).Retu,
+                    PI_FirstRow + .Fld(fldId.HIN_SYU_BNR).Dan,
+                    .Fld(fldId.HIN_SYU_BNR).Retu,
                     0
                 )
 
                 ' 納品日
                 SpdComm.SetCellValue_Date(
                     spd1_Main,
-                    PI_FirstRow + .Fld(11).Dan,
-                    .Fld(11).Retu,
+                    PI_FirstRow + .Fld(fldId.HENK_YMD).Dan,
+                    .Fld(fldId.HENK_YMD).Retu,
                     ""
                 )
 
                 SpdComm.SetCellValue_String(
                     spd1_Main,
-                    PI_FirstRow + .Fld(39).Dan,
-                    .Fld(39).Retu,
+                    PI_FirstRow + .Fld(fldId.HAIT_KBN_CD).Dan,
+                    .Fld(fldId.HAIT_KBN_CD).Retu,
                     ""
                 )
 
                 SpdComm.SetCellValue_String(
                     spd1_Main,
-                    PI_FirstRow + .Fld(12).Dan,
-                    .Fld(12).Retu,
+                    PI_FirstRow + .Fld(fldId.HAIT_KBN_NM).Dan,
+                    .Fld(fldId.HAIT_KBN_NM).Retu,
                     ""
                 )
 
                 SpdComm.SetCellValue_Decimal(
                     spd1_Main,
-                    PI_FirstRow + .Fld(13).Dan,
-                    .Fld(13).Retu,
+                    PI_FirstRow + .Fld(fldId.TUKISU).Dan,
+                    .Fld(fldId.TUKISU).Retu,
                     0
                 )
 
                 SpdComm.SetCellValue_Decimal(
                     spd1_Main,
-                    PI_FirstRow + .Fld(14).Dan,
-                    .Fld(14).Retu,
+                    PI_FirstRow + .Fld(fldId.NISSU).Dan,
+                    .Fld(fldId.NISSU).Retu,
                     0
                 )
 
                 SpdComm.SetCellValue_Decimal(
                     spd1_Main,
-                    PI_FirstRow + .Fld(15).Dan,
-                    .Fld(15).Retu,
+                    PI_FirstRow + .Fld(fldId.HOSYO_NISSU).Dan,
+                    .Fld(fldId.HOSYO_NISSU).Retu,
                     0
                 )
 
                 SpdComm.SetCellValue_Decimal(
                     spd1_Main,
-                    PI_FirstRow + .Fld(16).Dan,
-                    .Fld(16).Retu,
+                    PI_FirstRow + .Fld(fldId.GENTANKA).Dan,
+                    .Fld(fldId.GENTANKA).Retu,
                     0
                 )
 
                 SpdComm.SetCellValue_Decimal(
                     spd1_Main,
-                    PI_FirstRow + .Fld(17).Dan,
-                    .Fld(17).Retu,
+                    PI_FirstRow + .Fld(fldId.GENKA).Dan,
+                    .Fld(fldId.GENKA).Retu,
                     0
                 )
 
                 SpdComm.SetCellValue_Decimal(
                     spd1_Main,
-                    PI_FirstRow + .Fld(18).Dan,
-                    .Fld(18).Retu,
+                    PI_FirstRow + .Fld(fldId.TANKA).Dan,
+                    .Fld(fldId.TANKA).Retu,
                     0
                 )
 
                 SpdComm.SetCellValue_Decimal(
                     spd1_Main,
-                    PI_FirstRow + .Fld(19).Dan,
-                    .Fld(19).Retu,
+                    PI_FirstRow + .Fld(fldId.KIN).Dan,
+                    .Fld(fldId.KIN).Retu,
                     0
                 )
 
                 SpdComm.SetCellValue_Decimal(
                     spd1_Main,
-                    PI_FirstRow + .Fld(20).Dan,
-                    .Fld(20).Retu,
+                    PI_FirstRow + .Fld(fldId.KIHON_GENTANKA).Dan,
+                    .Fld(fldId.KIHON_GENTANKA).Retu,
                     0
                 )
 
                 SpdComm.SetCellValue_Decimal(
                     spd1_Main,
-                    PI_FirstRow + .Fld(21).Dan,
-                    .Fld(21).Retu,
+                    PI_FirstRow + .Fld(fldId.KIHON_GENKA).Dan,
+                    .Fld(fldId.KIHON_GENKA).Retu,
                     0
                 )
 
                 SpdComm.SetCellValue_Decimal(
                     spd1_Main,
-                    PI_FirstRow + .Fld(22).Dan,
-                    .Fld(22).Retu,
+                    PI_FirstRow + .Fld(fldId.KIHON_TANKA).Dan,
+                    .Fld(fldId.KIHON_TANKA).Retu,
                     0
                 )
 
                 SpdComm.SetCellValue_Decimal(
                     spd1_Main,
-                    PI_FirstRow + .Fld(23).Dan,
-                    .Fld(23).Retu,
+                    PI_FirstRow + .Fld(fldId.KIHON_KIN).Dan,
+                    .Fld(fldId.KIHON_KIN).Retu,
                     0
                 )
 
                 SpdComm.SetCellValue_String(
                     spd1_Main,
-                    PI_FirstRow + .Fld(40).Dan,
-                    .Fld(40).Retu,
+                    PI_FirstRow + .Fld(fldId.SIRSK_CD).Dan,
+                    .Fld(fldId.SIRSK_CD).Retu,
                     ""
                 )
 
                 SpdComm.SetCellValue_String(
                     spd1_Main,
-                    PI_FirstRow + .Fld(24).Dan,
-                    .Fld(24).Retu,
+                    PI_FirstRow + .Fld(fldId.SIRSK_RM).Dan,
+                    .Fld(fldId.SIRSK_RM).Retu,
                     ""
                 )
 
                 SpdComm.SetCellValue_String(
                     spd1_Main,
-                    PI_FirstRow + .Fld(31).Dan,
-                    .Fld(31).Retu,
+                    PI_FirstRow + .Fld(fldId.KAZEI_CD).Dan,
+                    .Fld(fldId.KAZEI_CD).Retu,
                     ""
                 )
 
                 SpdComm.SetCellValue_String(
                     spd1_Main,
-                    PI_FirstRow + .Fld(27).Dan,
-                    .Fld(27).Retu,
+                    PI_FirstRow + .Fld(fldId.KAZEI_RM).Dan,
+                    .Fld(fldId.KAZEI_RM).Retu,
                     ""
                 )
 
                 SpdComm.SetCellValue_Integer(
                     spd1_Main,
-                    PI_FirstRow + .Fld(32).Dan,
-                    .Fld(32).Retu,
+                    PI_FirstRow + .Fld(fldId.ZEIRIT).Dan,
+                    .Fld(fldId.ZEIRIT).Retu,
                     0
                 )
 
                 SpdComm.SetCellValue_Decimal(
                     spd1_Main,
-                    PI_FirstRow + .Fld(33).Dan,
-                    .Fld(33).Retu,
+                    PI_FirstRow + .Fld(fldId.ZEIOFF).Dan,
+                    .Fld(fldId.ZEIOFF).Retu,
                     0
                 )
 
                 SpdComm.SetCellValue_Decimal(
                     spd1_Main,
-                    PI_FirstRow + .Fld(34).Dan,
-                    .Fld(34).Retu,
+                    PI_FirstRow + .Fld(fldId.ZEI).Dan,
+                    .Fld(fldId.ZEI).Retu,
                     0
                 )
 
                 SpdComm.SetCellValue_Decimal(
                     spd1_Main,
-                    PI_FirstRow + .Fld(35).Dan,
-                    .Fld(35).Retu,
+                    PI_FirstRow + .Fld(fldId.KIHON_ZEIOFF).Dan,
+                    .Fld(fldId.KIHON_ZEIOFF).Retu,
                     0
                 )
 
                 SpdComm.SetCellValue_Decimal(
                     spd1_Main,
-                    PI_FirstRow + .Fld(36).Dan,
-                    .Fld(36).Retu,
+                    PI_FirstRow + .Fld(fldId.KIHON_ZEI).Dan,
+                    .Fld(fldId.KIHON_ZEI).Retu,
                     0
                 )
 
                 SpdComm.SetCellValue_Integer(
                     spd1_Main,
-                    PI_FirstRow + .Fld(41).Dan,
-                    .Fld(41).Retu,
+                    PI_FirstRow + .Fld(fldId.SET_OYAKO_FL).Dan,
+                    .Fld(fldId.SET_OYAKO_FL).Retu,
                     0
                 )
 
                 SpdComm.SetCellValue_String(
                     spd1_Main,
-                    PI_FirstRow + .Fld(42).Dan,
-                    .Fld(42).Retu,
+                    PI_FirstRow + .Fld(fldId.Hin_HIN_NM).Dan,
+                    .Fld(fldId.Hin_HIN_NM).Retu,
                     ""
                 )
 
                 SpdComm.SetCellValue_String(
                     spd1_Main,
-                    PI_FirstRow + .Fld(43).Dan,
-                    .Fld(43).Retu,
+                    PI_FirstRow + .Fld(fldId.Hin_JIGYOU_CD).Dan,
+                    .Fld(fldId.Hin_JIGYOU_CD).Retu,
                     ""
                 )
 
                 SpdComm.SetCellValue_Decimal(
                     spd1_Main,
-                    PI_FirstRow + .Fld(45).Dan,
-                    .Fld(45).Retu,
+                    PI_FirstRow + .Fld(fldId.Hin_TANI_JUR).Dan,
+                    .Fld(fldId.Hin_TANI_JUR).Retu,
                     0
                 )
 
                 SpdComm.SetCellValue_Decimal(
                     spd1_Main,
-                    PI_FirstRow + .Fld(46).Dan,
-                    .Fld(46).Retu,
+                    PI_FirstRow + .Fld(fldId.Hin_HGEN_TNK_NUKI_RENT).Dan,
+                    .Fld(fldId.Hin_HGEN_TNK_NUKI_RENT).Retu,
                     0
                 )
 
                 SpdComm.SetCellValue_Decimal(
                     spd1_Main,
-                    PI_FirstRow + .Fld(47).Dan,
-                    .Fld(47).Retu,
+                    PI_FirstRow + .Fld(fldId.Hin_HGEN_TNK_NUKI_HI).Dan,
+                    .Fld(fldId.Hin_HGEN_TNK_NUKI_HI).Retu,
                     0
                 )
 
                 SpdComm.SetCellValue_Decimal(
                     spd1_Main,
-                    PI_FirstRow + .Fld(48).Dan,
-                    .Fld(48).Retu,
+                    PI_FirstRow + .Fld(fldId.Hin_HGEN_TNK_NUKI_TUKI).Dan,
+                    .Fld(fldId.Hin_HGEN_TNK_NUKI_TUKI).Retu,
                     0
                 )
 
                 SpdComm.SetCellValue_Decimal(
                     spd1_Main,
-                    PI_FirstRow + .Fld(49).Dan,
-                    .Fld(49).Retu,
+                    PI_FirstRow + .Fld(fldId.Hin_HURI_TNK_NUKI_KIHON).Dan,
+                    .Fld(fldId.Hin_HURI_TNK_NUKI_KIHON).Retu,
                     0
                 )
 
                 SpdComm.SetCellValue_Decimal(
                     spd1_Main,
-                    PI_FirstRow + .Fld(50).Dan,
-                    .Fld(50).Retu,
+                    PI_FirstRow + .Fld(fldId.Hin_HGEN_TNK_NUKI_KIHON).Dan,
+                    .Fld(fldId.Hin_HGEN_TNK_NUKI_KIHON).Retu,
                     0
                 )
 
                 SpdComm.SetCellValue_Decimal(
                     spd1_Main,
-                    PI_FirstRow + .Fld(51).Dan,
-                    .Fld(51).Retu,
+                    PI_FirstRow + .Fld(fldId.Hin_MESSON_TNK_NUKI).Dan,
+                    .Fld(fldId.Hin_MESSON_TNK_NUKI).Retu,
                     0
                 )
 
                 SpdComm.SetCellValue_Decimal(
                     spd1_Main,
-                    PI_FirstRow + .Fld(52).Dan,
-                    .Fld(52).Retu,
+                    PI_FirstRow + .Fld(fldId.Hin_MESSON_GEN_TNK_NUKI).Dan,
+                    .Fld(fldId.Hin_MESSON_GEN_TNK_NUKI).Retu,
                     0
                 )
 
                 SpdComm.SetCellValue_Decimal(
                     spd1_Main,
-                    PI_FirstRow + .Fld(53).Dan,
-                    .Fld(53).Retu,
+                    PI_FirstRow + .Fld(fldId.Hin_HOSYO_NISSU).Dan,
+                    .Fld(fldId.Hin_HOSYO_NISSU).Retu,
                     0
                 )
 
                 SpdComm.SetCellValue_Integer(
                     spd1_Main,
-                    PI_FirstRow + .Fld(54).Dan,
-                    .Fld(54).Retu,
+                    PI_FirstRow + .Fld(fldId.Hin_ZAIKO_YOUHI).Dan,
+                    .Fld(fldId.Hin_ZAIKO_YOUHI).Retu,
                     0
                 )
 
                 SpdComm.SetCellValue_Boolean(
                     spd1_Main,
-                    PI_FirstRow + .Fld(55).Dan,
-                    .Fld(55).Retu,
+                    PI_FirstRow + .Fld(fldId.Hin_TANPIN_FL).Dan,
+                    .Fld(fldId.Hin_TANPIN_FL).Retu,
                     False
                 )
 
                 SpdComm.SetCellValue_Integer(
                     spd1_Main,
-                    PI_FirstRow + .Fld(56).Dan,
-                    .Fld(56).Retu,
+                    PI_FirstRow + .Fld(fldId.Hin_GENKA_HOU).Dan,
+                    .Fld(fldId.Hin_GENKA_HOU).Retu,
                     0
                 )
 
                 SpdComm.SetCellValue_Decimal(
                     spd1_Main,
-                    PI_FirstRow + .Fld(57).Dan,
-                    .Fld(57).Retu,
+                    PI_FirstRow + .Fld(fldId.GenTnk_Standard).Dan,
+                    .Fld(fldId.GenTnk_Standard).Retu,
                     0
                 )
 
                 SpdComm.SetCellValue_Decimal(
                     spd1_Main,
-                    PI_FirstRow + .Fld(58).Dan,
-                    .Fld(58).Retu,
+                    PI_FirstRow + .Fld(fldId.GenTnk_LastSir).Dan,
+                    .Fld(fldId.GenTnk_LastSir).Retu,
                     0
                 )
 
                 SpdComm.SetCellValue_Decimal(
                     spd1_Main,
-                    PI_FirstRow + .Fld(59).Dan,
-                    .Fld(59).Retu,
+                    PI_FirstRow + .Fld(fldId.GenTnk_SoukoAvg).Dan,
+                    .Fld(fldId.GenTnk_SoukoAvg).Retu,
                     0
                 )
 
@@ -452,18 +452,18 @@ Partial Public Class FRM_D01_001
 
         Try
             With m_SpdInfo
-                l_DenkuCd = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(29).Dan, .Fld(29).Retu)
+                l_DenkuCd = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
                 ' The index found here is used only when the slip type is "C10", to read
                 ' TANKA_FUGO.
                 l_DenkuIdx = FK07.FK07_GetDenkuIdx(m_DenkuMit, l_DenkuCd)
-                l_SoukoCD = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(30).Dan, .Fld(30).Retu)
-                l_HinCD = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(4).Dan, .Fld(4).Retu)
+                l_SoukoCD = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_CD).Dan, .Fld(fldId.SOUKO_CD).Retu)
+                l_HinCD = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
                 ' The integer cell value is cast straight to genmHinSyuBnr, so the checks below
                 ' compare the raw number.
-                l_HInSyubetu = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(38).Dan, .Fld(38).Retu), FKDef.genmHinSyuBnr)
-                l_TanniCD = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(32).Dan, .Fld(32).Retu)
-                l_GenkaProCD = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(56).Dan, .Fld(56).Retu)
-                l_Suryo = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(57).Dan, .Fld(57).Retu)
+                l_HInSyubetu = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu), FKDef.genmHinSyuBnr)
+                l_TanniCD = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.ZEIRIT).Dan, .Fld(fldId.ZEIRIT).Retu)
+                l_GenkaProCD = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_GENKA_HOU).Dan, .Fld(fldId.Hin_GENKA_HOU).Retu)
+                l_Suryo = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GenTnk_Standard).Dan, .Fld(fldId.GenTnk_Standard).Retu)
 
                 ' Only lines whose Fld(56) value is 12 fetch a warehouse average cost. For any
                 ' other value the method changes nothing.
@@ -479,8 +479,8 @@ Partial Public Class FRM_D01_001
                     ' only when it is True.
                     SpdComm.SetCellValue_Decimal(
                         spd1_Main,
-                        PI_FirstRow + .Fld(59).Dan,
-                        .Fld(59).Retu,
+                        PI_FirstRow + .Fld(fldId.GenTnk_SoukoAvg).Dan,
+                        .Fld(fldId.GenTnk_SoukoAvg).Retu,
                         l_GenkaTanka,
                         w_flg
                     )
@@ -511,8 +511,8 @@ Partial Public Class FRM_D01_001
                             ' not the earlier one.
                             SpdComm.SetCellValue_Decimal(
                                spd1_Main,
-                               PI_FirstRow + .Fld(16).Dan,
-                               .Fld(16).Retu,
+                               PI_FirstRow + .Fld(fldId.GENTANKA).Dan,
+                               .Fld(fldId.GENTANKA).Retu,
                                l_KingaKu,
                                w_flg
                            )

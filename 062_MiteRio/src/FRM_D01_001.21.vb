@@ -79,53 +79,53 @@ Partial Public Class FRM_D01_001
                 ' the first line SIR_DATE stays "".
                 If PI_FirstRow > 0 Then
                     Dim wkPrevRow As Integer = PI_FirstRow - .DanSuu
-                    SIR_DATE = SpdComm.GetCellValue_Date(spd1_Main, wkPrevRow + .Fld(11).Dan, .Fld(11).Retu)
+                    SIR_DATE = SpdComm.GetCellValue_Date(spd1_Main, wkPrevRow + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu)
                 End If
                 '<---<HIN_CD>------------------------------------------------------------
-                HIN_CD = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(4).Dan, .Fld(4).Retu)
+                HIN_CD = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
 
 
                 '<---<HINSYU_KBN_BUNRUI>------------------------------------------------------------
-                HINSYU_KBN_BUNRUI = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(38).Dan, .Fld(38).Retu)
+                HINSYU_KBN_BUNRUI = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu)
 
                 '<---<HON_TESURYO_RITU>------------------------------------------------------------
-                HON_TESURYO_RITU = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(8).Dan, .Fld(8).Retu)
+                HON_TESURYO_RITU = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)
 
                 '<---<KEN_DATE>------------------------------------------------------------
-                KEN_DATE = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(11).Dan, .Fld(11).Retu)
+                KEN_DATE = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu)
 
-                HAI_KBN = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(39).Dan, .Fld(39).Retu)
+                HAI_KBN = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_CD).Dan, .Fld(fldId.HAIT_KBN_CD).Retu)
 
                 '<---<RIY_YOTEI_NISU>------------------------------------------------------------
-                RIY_YOTEI_NISU = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(13).Dan, .Fld(13).Retu)
+                RIY_YOTEI_NISU = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu)
 
                 '<---<KEN_RIY_NISU>------------------------------------------------------------
-                KEN_RIY_NISU = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(14).Dan, .Fld(14).Retu)
+                KEN_RIY_NISU = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu)
 
                 '<---<元単価>------------------------------------------------------------
-                GENKA_TANKA_KYK = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu)
+                GENKA_TANKA_KYK = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu)
                 '<---<仕入単価>------------------------------------------------------------
-                SIR_TANKA_KYK = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(18).Dan, .Fld(18).Retu)
+                SIR_TANKA_KYK = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu)
                 '<---<再レン仕入単価>------------------------------------------------------------
-                IOE_TANKA_KYK = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(20).Dan, .Fld(20).Retu)
+                IOE_TANKA_KYK = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENTANKA).Dan, .Fld(fldId.KIHON_GENTANKA).Retu)
 
-                JYUTANKA_KIHON_ENDGEN = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(22).Dan, .Fld(22).Retu)
+                JYUTANKA_KIHON_ENDGEN = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_TANKA).Dan, .Fld(fldId.KIHON_TANKA).Retu)
 
-                HensyuYMD2 = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(42).Dan, .Fld(42).Retu)
+                HensyuYMD2 = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HIN_NM).Dan, .Fld(fldId.Hin_HIN_NM).Retu)
                 '<--単価-->
 
-                GENKA_TANKA_HEN = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(46).Dan, .Fld(46).Retu)
+                GENKA_TANKA_HEN = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HGEN_TNK_NUKI_RENT).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI_RENT).Retu)
 
-                SIR_TANKA_HEN = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(47).Dan, .Fld(47).Retu)
+                SIR_TANKA_HEN = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HGEN_TNK_NUKI_HI).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI_HI).Retu)
 
-                IOE_TANKA_HEN = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(48).Dan, .Fld(48).Retu)
+                IOE_TANKA_HEN = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HGEN_TNK_NUKI_TUKI).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI_TUKI).Retu)
 
-                IOE_TANKA_MENTAI = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(49).Dan, .Fld(49).Retu)
+                IOE_TANKA_MENTAI = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HURI_TNK_NUKI_KIHON).Dan, .Fld(fldId.Hin_HURI_TNK_NUKI_KIHON).Retu)
                 '--<仕入>
-                DENSIRKIN_KIHON_ZENGETU = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(50).Dan, .Fld(50).Retu)
+                DENSIRKIN_KIHON_ZENGETU = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HGEN_TNK_NUKI_KIHON).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI_KIHON).Retu)
 
-                OUT_TANKA_KIHON_ENDKURA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(51).Dan, .Fld(51).Retu)
-                OUT_TANKA_KIHON_ENDGEN = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(52).Dan, .Fld(52).Retu)
+                OUT_TANKA_KIHON_ENDKURA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_MESSON_TNK_NUKI).Dan, .Fld(fldId.Hin_MESSON_TNK_NUKI).Retu)
+                OUT_TANKA_KIHON_ENDGEN = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_MESSON_GEN_TNK_NUKI).Dan, .Fld(fldId.Hin_MESSON_GEN_TNK_NUKI).Retu)
 
                 ' The source of guarantee days depends on a global setting: either the customer
                 ' master or the line's own Fld(53).
@@ -134,14 +134,14 @@ Partial Public Class FRM_D01_001
                     HOSYO_NISSU = m_Toksk.HOSYO_NISSU
                 Else
                     '依頼書を参照する場合
-                    HOSYO_NISSU = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(53).Dan, .Fld(53).Retu)
+                    HOSYO_NISSU = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HOSYO_NISSU).Dan, .Fld(fldId.Hin_HOSYO_NISSU).Retu)
                 End If
                 '--<元>
-                FLG_JISYATASYA = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(44).Dan, .Fld(44).Retu)
-                GENKA_SYUHOU = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(56).Dan, .Fld(56).Retu)
-                NONSIR_GENKA_KIHON_ZENGETU = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(57).Dan, .Fld(57).Retu)
-                DENGENKA_KIHON_ZENGETU = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(58).Dan, .Fld(58).Retu)
-                NONSIR_GENKA_KIHON_ZENKURA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(59).Dan, .Fld(59).Retu)
+                FLG_JISYATASYA = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_JISYA_TASYA_FL).Dan, .Fld(fldId.Hin_JISYA_TASYA_FL).Retu)
+                GENKA_SYUHOU = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_GENKA_HOU).Dan, .Fld(fldId.Hin_GENKA_HOU).Retu)
+                NONSIR_GENKA_KIHON_ZENGETU = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GenTnk_Standard).Dan, .Fld(fldId.GenTnk_Standard).Retu)
+                DENGENKA_KIHON_ZENGETU = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GenTnk_LastSir).Dan, .Fld(fldId.GenTnk_LastSir).Retu)
+                NONSIR_GENKA_KIHON_ZENKURA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GenTnk_SoukoAvg).Dan, .Fld(fldId.GenTnk_SoukoAvg).Retu)
 
 
                 ' Cases are tested in order. Every value of 101 or more takes the rental branch
@@ -153,25 +153,25 @@ Partial Public Class FRM_D01_001
                         ' that is "", so it stays empty.
                         If KEN_DATE.Trim = "" Then
                             KEN_DATE = SIR_DATE
-                            SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(11).Dan, .Fld(11).Retu, KEN_DATE, False)
+                            SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu, KEN_DATE, False)
                         End If
 
                         ' When the distribution code is filled in with "2000", the name cell
                         ' Fld(12) is written in the same step so code and name match.
                         If HAI_KBN.Trim = "" Then
                             HAI_KBN = "2000"
-                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(39).Dan, .Fld(39).Retu, HAI_KBN, False)
-                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(12).Dan, .Fld(12).Retu, m_HaitKbn(FK07.FK07_GetHaiHenIdx(m_HaitKbn, HAI_KBN, 0)).HAIHEN_NM, False)
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_CD).Dan, .Fld(fldId.HAIT_KBN_CD).Retu, HAI_KBN, False)
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_NM).Dan, .Fld(fldId.HAIT_KBN_NM).Retu, m_HaitKbn(FK07.FK07_GetHaiHenIdx(m_HaitKbn, HAI_KBN, 0)).HAIHEN_NM, False)
                         End If
 
                         '日数計算
                         Com06.Com06_CalcYoteiNissu(HINSYU_KBN_BUNRUI, txtStartYmd.Text, KEN_DATE, RIY_YOTEI_NISU, KEN_RIY_NISU, SIR_NISU, m_Toksk.SIME_YMD1)
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(13).Dan, .Fld(13).Retu, RIY_YOTEI_NISU, False)
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(14).Dan, .Fld(14).Retu, KEN_RIY_NISU, False)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu, RIY_YOTEI_NISU, False)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, KEN_RIY_NISU, False)
 
                         ' Fld(15) holds guarantee days. Rental kinds other than the two listed
                         ' always get 0.
-                        With .Fld(15)
+                        With .Fld(fldId.HOSYO_NISSU)
                             Select Case HINSYU_KBN_BUNRUI
                                 Case FKDef.genmHinSyuBnr.Rent_Higime
                                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, HOSYO_NISSU, False)
@@ -234,8 +234,8 @@ Partial Public Class FRM_D01_001
                         ' For own-company lines the dates in Fld(40) and Fld(24) are cleared.
                         If FLG_JISYATASYA = FKDef.genmJisyaTasyaFl.Jisya Then
                             '自社の時
-                            SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(40).Dan, .Fld(40).Retu, "", False)
-                            SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(24).Dan, .Fld(24).Retu, "", False)
+                            SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(fldId.SIRSK_CD).Dan, .Fld(fldId.SIRSK_CD).Retu, "", False)
+                            SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(fldId.SIRSK_RM).Dan, .Fld(fldId.SIRSK_RM).Retu, "", False)
                         End If
 
 
@@ -244,20 +244,20 @@ Partial Public Class FRM_D01_001
                     ' are zero.
                     Case FKDef.genmHinSyuBnr.Messon
                         KEN_DATE = ""
-                        SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(11).Dan, .Fld(11).Retu, KEN_DATE, False)
+                        SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu, KEN_DATE, False)
                         HAI_KBN = ""
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(39).Dan, .Fld(39).Retu, HAI_KBN, False)
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(12).Dan, .Fld(12).Retu, "", False)
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_CD).Dan, .Fld(fldId.HAIT_KBN_CD).Retu, HAI_KBN, False)
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_NM).Dan, .Fld(fldId.HAIT_KBN_NM).Retu, "", False)
 
                         RIY_YOTEI_NISU = 0
 
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(13).Dan, .Fld(13).Retu, RIY_YOTEI_NISU, False)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu, RIY_YOTEI_NISU, False)
 
                         KEN_RIY_NISU = 0
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(14).Dan, .Fld(14).Retu, KEN_RIY_NISU, False)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, KEN_RIY_NISU, False)
 
                         HOSYO_NISSU = 0
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, HOSYO_NISSU, False)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_NISSU).Dan, .Fld(fldId.HOSYO_NISSU).Retu, HOSYO_NISSU, False)
 
                         '日極め・日々貸し・月極め一括
 
@@ -272,19 +272,19 @@ Partial Public Class FRM_D01_001
                         '=================================================================================================
 
                         KEN_DATE = ""
-                        SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(11).Dan, .Fld(11).Retu, KEN_DATE, False)
+                        SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu, KEN_DATE, False)
                         If HAI_KBN.Trim = "" Then  '転送時必ずあり得る
                             HAI_KBN = "2000"
-                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(39).Dan, .Fld(39).Retu, HAI_KBN, False)
-                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(12).Dan, .Fld(12).Retu, m_HaitKbn(FK07.FK07_GetHaiHenIdx(m_HaitKbn, HAI_KBN, 0)).HAIHEN_NM, False)
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_CD).Dan, .Fld(fldId.HAIT_KBN_CD).Retu, HAI_KBN, False)
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_NM).Dan, .Fld(fldId.HAIT_KBN_NM).Retu, m_HaitKbn(FK07.FK07_GetHaiHenIdx(m_HaitKbn, HAI_KBN, 0)).HAIHEN_NM, False)
                         End If
                         RIY_YOTEI_NISU = 0
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(13).Dan, .Fld(13).Retu, RIY_YOTEI_NISU, False)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu, RIY_YOTEI_NISU, False)
                         KEN_RIY_NISU = 0
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(14).Dan, .Fld(14).Retu, KEN_RIY_NISU, False)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, KEN_RIY_NISU, False)
 
                         HOSYO_NISSU = 0
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, HOSYO_NISSU, False)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_NISSU).Dan, .Fld(fldId.HOSYO_NISSU).Retu, HOSYO_NISSU, False)
 
                         Select Case GENKA_SYUHOU
 
@@ -324,14 +324,14 @@ Partial Public Class FRM_D01_001
                 '<---単価フラグに合わせた、フラグ保持---------------------------------------------------
                 '--<単価（まず共通フラグにする）>
                 GENKA_TANKA_KYK = Math.Abs(GENKA_TANKA_KYK) * m_DenkuMit(idx_denku).TANKA_FUGO
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu, GENKA_TANKA_KYK, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, GENKA_TANKA_KYK, False)
                 SIR_TANKA_KYK = Math.Abs(SIR_TANKA_KYK) * m_DenkuMit(idx_denku).TANKA_FUGO
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(18).Dan, .Fld(18).Retu, SIR_TANKA_KYK, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu, SIR_TANKA_KYK, False)
                 IOE_TANKA_KYK = Math.Abs(IOE_TANKA_KYK) * m_DenkuMit(idx_denku).TANKA_FUGO
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(20).Dan, .Fld(20).Retu, IOE_TANKA_KYK, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENTANKA).Dan, .Fld(fldId.KIHON_GENTANKA).Retu, IOE_TANKA_KYK, False)
 
                 JYUTANKA_KIHON_ENDGEN = Math.Abs(JYUTANKA_KIHON_ENDGEN) * m_DenkuMit(idx_denku).TANKA_FUGO
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(22).Dan, .Fld(22).Retu, JYUTANKA_KIHON_ENDGEN, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_TANKA).Dan, .Fld(fldId.KIHON_TANKA).Retu, JYUTANKA_KIHON_ENDGEN, False)
             End With
 
             ' Dependent prices are recalculated with False so totals are not refreshed per call.
@@ -389,9 +389,9 @@ Partial Public Class FRM_D01_001
             Dim HINSYU_KBN_BUNRUI As FKDef.genmHinSyuBnr
             Dim HEN_YMD As String
             With m_SpdInfo
-                HINSYU_KBN_BUNRUI = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(38).Dan, .Fld(38).Retu)
+                HINSYU_KBN_BUNRUI = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu)
 
-                HEN_YMD = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(11).Dan, .Fld(11).Retu)
+                HEN_YMD = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu)
 
                 Dim wkRiyNissu As Decimal = 0
                 Dim wkKenRiyNissu As Decimal = 0
@@ -402,8 +402,8 @@ Partial Public Class FRM_D01_001
                 If txtStartYmd.Text.Trim <> "" And HEN_YMD.Trim <> "" Then
                     '貸出日数セットする
                     Com06.Com06_CalcYoteiNissu(HINSYU_KBN_BUNRUI, txtStartYmd.Text, HEN_YMD, wkRiyNissu, wkKenRiyNissu, wkSirNissu, m_Toksk.SIME_YMD1)
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(13).Dan, .Fld(13).Retu, wkRiyNissu, blnNissu)
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(14).Dan, .Fld(14).Retu, wkKenRiyNissu, blnChg_TukiSu)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu, wkRiyNissu, blnNissu)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, wkKenRiyNissu, blnChg_TukiSu)
                     ' The flags start False and are passed to the two set calls. The month/day
                     ' recalculation runs only if either flag is True afterwards.
                     If blnNissu Or blnChg_TukiSu Then

@@ -31,7 +31,7 @@ Partial Public Class FRM_D01_001
             With Me.m_SpdInfo
 
                 Dim wKazeiKbn As String
-                wKazeiKbn = SpdComm.GetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(31).Dan, .Fld(31).Retu)
+                wKazeiKbn = SpdComm.GetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(fldId.KAZEI_CD).Dan, .Fld(fldId.KAZEI_CD).Retu)
                 wKazeiKbn = Trim(wKazeiKbn)
 
                 '課税区分表のあるメソッド：FK14_GetZeiritで、消費税率を直接取得できる
@@ -40,7 +40,7 @@ Partial Public Class FRM_D01_001
                 wZeiritu = MDL_FK14.FK14_GetZeirit(Me.m_KazeiAll, wKazeiKbn, Me.m_KjnDate.TaxKjnYmd)
 
                 Dim wChanged As Boolean = False
-                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(32).Dan, .Fld(32).Retu, wZeiritu, wChanged)
+                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.ZEIRIT).Dan, .Fld(fldId.ZEIRIT).Retu, wZeiritu, wChanged)
 
 
                 ' Recalculation runs only when wChanged comes back True. Each step passes False,

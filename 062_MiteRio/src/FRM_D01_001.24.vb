@@ -36,29 +36,29 @@ Partial Public Class FRM_D01_001
 
 				' Read before field 1 is locked or unlocked below. Its value decides the loss
 				' check at the end.
-				blnAzukariLose = SpdComm.GetCellValue_Boolean(spd1_Main, PI_FirstRow + .Fld(1).Dan, .Fld(1).Retu)  '預かり品数量ﾛｽ 
-                strHincd = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(29).Dan, .Fld(29).Retu)
+				blnAzukariLose = SpdComm.GetCellValue_Boolean(spd1_Main, PI_FirstRow + .Fld(fldId.LOSS_FL).Dan, .Fld(fldId.LOSS_FL).Retu)  '預かり品数量ﾛｽ 
+                strHincd = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
 
-                Dim strHinsyuBnr As String = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(4).Dan, .Fld(4).Retu)
+                Dim strHinsyuBnr As String = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
 
                 ' Option Strict Off lets the integer convert to the enum implicitly. The
                 ' comparisons with 101 below are numeric.
-                udtHBnrKB = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(38).Dan, .Fld(38).Retu)
-                udtYouhi = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(54).Dan, .Fld(54).Retu)
-                udtHosyo = SpdComm.GetCellValue_Boolean(spd1_Main, PI_FirstRow + .Fld(55).Dan, .Fld(55).Retu)
-                udtTasyaFL = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(44).Dan, .Fld(44).Retu)
-                ufldType = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(11).Dan, .Fld(11).Retu)
+                udtHBnrKB = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu)
+                udtYouhi = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_ZAIKO_YOUHI).Dan, .Fld(fldId.Hin_ZAIKO_YOUHI).Retu)
+                udtHosyo = SpdComm.GetCellValue_Boolean(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_TANPIN_FL).Dan, .Fld(fldId.Hin_TANPIN_FL).Retu)
+                udtTasyaFL = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_JISYA_TASYA_FL).Dan, .Fld(fldId.Hin_JISYA_TASYA_FL).Retu)
+                ufldType = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu)
 
                 ' Fields 2 and 25 are made editable for every line, before any branch on category
                 ' or item code.
-                Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(2).Dan, .Fld(2).Retu, True)
-                Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(25).Dan, .Fld(25).Retu, True)
+                Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_RM).Dan, .Fld(fldId.DENKU_RM).Retu, True)
+                Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.BIKOU).Dan, .Fld(fldId.BIKOU).Retu, True)
 
                 ' 2016/02/05 ③売上不具合対応:STR
-                spd1_Main.Cells(PI_FirstRow + .Fld(26).Dan, .Fld(26).Retu).Locked = False
+                spd1_Main.Cells(PI_FirstRow + .Fld(fldId.CHECK_MK).Dan, .Fld(fldId.CHECK_MK).Retu).Locked = False
                 ' The Locked flag is cleared directly as well as through the helper. The same
                 ' pairing is used for fields 1 and 3, while other fields rely on the helper alone.
-                Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(26).Dan, .Fld(26).Retu, True)
+                Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.CHECK_MK).Dan, .Fld(fldId.CHECK_MK).Retu, True)
                 ' 2016/02/05 ③売上不具合対応:END
 
 
@@ -67,79 +67,79 @@ Partial Public Class FRM_D01_001
                     If strHincd = "C10" OrElse strHincd = "C12" OrElse strHincd = "C13" Then
                         ' With no item category, codes C10, C12 and C13 open fields 1, 3 and 4 and
                         ' lock 5. Every other code gets the reverse.
-                        spd1_Main.Cells(PI_FirstRow + .Fld(1).Dan, .Fld(1).Retu).Locked = False
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(1).Dan, .Fld(1).Retu, True)
-                        spd1_Main.Cells(PI_FirstRow + .Fld(3).Dan, .Fld(3).Retu).Locked = False
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(3).Dan, .Fld(3).Retu, True)
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(4).Dan, .Fld(4).Retu, True)
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(5).Dan, .Fld(5).Retu, False)
+                        spd1_Main.Cells(PI_FirstRow + .Fld(fldId.LOSS_FL).Dan, .Fld(fldId.LOSS_FL).Retu).Locked = False
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.LOSS_FL).Dan, .Fld(fldId.LOSS_FL).Retu, True)
+                        spd1_Main.Cells(PI_FirstRow + .Fld(fldId.JYU_SUMI_FL).Dan, .Fld(fldId.JYU_SUMI_FL).Retu).Locked = False
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.JYU_SUMI_FL).Dan, .Fld(fldId.JYU_SUMI_FL).Retu, True)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu, True)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu, False)
                     Else
                         'その他の場合
-                        spd1_Main.Cells(PI_FirstRow + .Fld(1).Dan, .Fld(1).Retu).Locked = True
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(1).Dan, .Fld(1).Retu, False)
-                        spd1_Main.Cells(PI_FirstRow + .Fld(3).Dan, .Fld(3).Retu).Locked = True
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(3).Dan, .Fld(3).Retu, False)
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(4).Dan, .Fld(4).Retu, False)
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(5).Dan, .Fld(5).Retu, True)
+                        spd1_Main.Cells(PI_FirstRow + .Fld(fldId.LOSS_FL).Dan, .Fld(fldId.LOSS_FL).Retu).Locked = True
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.LOSS_FL).Dan, .Fld(fldId.LOSS_FL).Retu, False)
+                        spd1_Main.Cells(PI_FirstRow + .Fld(fldId.JYU_SUMI_FL).Dan, .Fld(fldId.JYU_SUMI_FL).Retu).Locked = True
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.JYU_SUMI_FL).Dan, .Fld(fldId.JYU_SUMI_FL).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu, True)
                     End If
 
                     ' In the no-category branch, fields 6 and 8 to 24 and 27 are always locked,
                     ' whatever the item code.
-                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(6).Dan, .Fld(6).Retu, False)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.KIKAKU).Dan, .Fld(fldId.KIKAKU).Retu, False)
 
                     ' When USE_SOUKO is not Ari, field 7 is not touched here and keeps its
                     ' previous state.
-                    If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(7).Dan, .Fld(7).Retu, False)
-                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(8).Dan, .Fld(8).Retu, False)
-                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(9).Dan, .Fld(9).Retu, False)
-                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(10).Dan, .Fld(10).Retu, False)
-                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(11).Dan, .Fld(11).Retu, False)
-                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(12).Dan, .Fld(12).Retu, False)
-                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(13).Dan, .Fld(13).Retu, False)
-                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(14).Dan, .Fld(14).Retu, False)
-                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, False)
-                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu, False)
-                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu, False)
-                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(18).Dan, .Fld(18).Retu, False)
-                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(19).Dan, .Fld(19).Retu, False)
-                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(20).Dan, .Fld(20).Retu, False)
-                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(21).Dan, .Fld(21).Retu, False)
-                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(22).Dan, .Fld(22).Retu, False)
-                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(23).Dan, .Fld(23).Retu, False)
-                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(24).Dan, .Fld(24).Retu, False)
+                    If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, False)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu, False)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.TANI_NM).Dan, .Fld(fldId.TANI_NM).Retu, False)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_RM).Dan, .Fld(fldId.HIN_SYU_RM).Retu, False)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu, False)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_NM).Dan, .Fld(fldId.HAIT_KBN_NM).Retu, False)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu, False)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, False)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_NISSU).Dan, .Fld(fldId.HOSYO_NISSU).Retu, False)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, False)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, False)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu, False)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, False)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENTANKA).Dan, .Fld(fldId.KIHON_GENTANKA).Retu, False)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu, False)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_TANKA).Dan, .Fld(fldId.KIHON_TANKA).Retu, False)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_KIN).Dan, .Fld(fldId.KIHON_KIN).Retu, False)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.SIRSK_RM).Dan, .Fld(fldId.SIRSK_RM).Retu, False)
 
-                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(27).Dan, .Fld(27).Retu, False)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.KAZEI_RM).Dan, .Fld(fldId.KAZEI_RM).Retu, False)
 
                 Else
                     ' With a category, these fields are opened for every item code, including
                     ' codes that match none of the branches below.
-                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(4).Dan, .Fld(4).Retu, True)
-                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(5).Dan, .Fld(5).Retu, True)
-                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(8).Dan, .Fld(8).Retu, True)
-                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(9).Dan, .Fld(9).Retu, True)
-                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(18).Dan, .Fld(18).Retu, True)
-                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(19).Dan, .Fld(19).Retu, True)
-                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(27).Dan, .Fld(27).Retu, True)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu, True)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu, True)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu, True)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.TANI_NM).Dan, .Fld(fldId.TANI_NM).Retu, True)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu, True)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, True)
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.KAZEI_RM).Dan, .Fld(fldId.KAZEI_RM).Retu, True)
 
 
                     ' Item codes other than C10, C12 and C13 get no branch here, so fields 1, 3,
                     ' 6, 7, 10 to 17 and 20 to 24 keep whatever state they already had for this
                     ' line.
                     If strHincd = "C10" Then
-                        spd1_Main.Cells(PI_FirstRow + .Fld(1).Dan, .Fld(1).Retu).Locked = False
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(1).Dan, .Fld(1).Retu, True)
-                        spd1_Main.Cells(PI_FirstRow + .Fld(3).Dan, .Fld(3).Retu).Locked = False
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(3).Dan, .Fld(3).Retu, True)
+                        spd1_Main.Cells(PI_FirstRow + .Fld(fldId.LOSS_FL).Dan, .Fld(fldId.LOSS_FL).Retu).Locked = False
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.LOSS_FL).Dan, .Fld(fldId.LOSS_FL).Retu, True)
+                        spd1_Main.Cells(PI_FirstRow + .Fld(fldId.JYU_SUMI_FL).Dan, .Fld(fldId.JYU_SUMI_FL).Retu).Locked = False
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.JYU_SUMI_FL).Dan, .Fld(fldId.JYU_SUMI_FL).Retu, True)
                         ' Follows the guarantee flag read from field 55.
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(6).Dan, .Fld(6).Retu, udtHosyo)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.KIKAKU).Dan, .Fld(fldId.KIKAKU).Retu, udtHosyo)
                         ' Editable only when the stock requirement read from field 54 is Need.
-                        If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(7).Dan, .Fld(7).Retu, udtYouhi = FKDef.genmZaikoYouhi.Need)
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(10).Dan, .Fld(10).Retu, True)
+                        If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, udtYouhi = FKDef.genmZaikoYouhi.Need)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_RM).Dan, .Fld(fldId.HIN_SYU_RM).Retu, True)
                         ' Both a category of 101 or more and display setting 9 are needed. Setting
                         ' 9 also drives the text colour of this field further down.
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(11).Dan, .Fld(11).Retu, (udtHBnrKB >= 101 AndAlso g_Settei.Hyoji_ItemValue(9)))
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu, (udtHBnrKB >= 101 AndAlso g_Settei.Hyoji_ItemValue(9)))
                         ' Locked only for the Messon category.
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(12).Dan, .Fld(12).Retu, udtHBnrKB <> FKDef.genmHinSyuBnr.Messon)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_NM).Dan, .Fld(fldId.HAIT_KBN_NM).Retu, udtHBnrKB <> FKDef.genmHinSyuBnr.Messon)
 
                         Dim bHostTanka As Boolean = False
                         ' Rent_TukigimeHiwariNew is listed here and in the Select below. With
@@ -155,7 +155,7 @@ Partial Public Class FRM_D01_001
                                 bHostTanka = True
                             End If
                         End If
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(13).Dan, .Fld(13).Retu, bHostTanka)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu, bHostTanka)
 
                         Dim bHostOrderTanka As Boolean = False
                         Select Case udtHBnrKB
@@ -168,7 +168,7 @@ Partial Public Class FRM_D01_001
                                     bHostOrderTanka = True
                                 End If
                         End Select
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(14).Dan, .Fld(14).Retu, bHostOrderTanka)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, bHostOrderTanka)
 
                         Dim bTehai As Boolean = False
                         ' Both a matching category and a customer HOSYO_SEIQ_FL other than inValid
@@ -178,65 +178,65 @@ Partial Public Class FRM_D01_001
                                 bTehai = True
                             End If
                         End If
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, bTehai)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_NISSU).Dan, .Fld(fldId.HOSYO_NISSU).Retu, bTehai)
 
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu, g_Settei.Hyoji_ItemValue(13))
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu, g_Settei.Hyoji_ItemValue(13))
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(20).Dan, .Fld(20).Retu, (udtHBnrKB >= 101 AndAlso g_Settei.Hyoji_ItemValue(13)))
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(21).Dan, .Fld(21).Retu, (udtHBnrKB >= 101 AndAlso g_Settei.Hyoji_ItemValue(13)))
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, g_Settei.Hyoji_ItemValue(13))
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, g_Settei.Hyoji_ItemValue(13))
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENTANKA).Dan, .Fld(fldId.KIHON_GENTANKA).Retu, (udtHBnrKB >= 101 AndAlso g_Settei.Hyoji_ItemValue(13)))
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu, (udtHBnrKB >= 101 AndAlso g_Settei.Hyoji_ItemValue(13)))
                         ' Fields 22 and 23 depend only on the category, not on any display
                         ' setting.
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(22).Dan, .Fld(22).Retu, (udtHBnrKB >= 101))
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(23).Dan, .Fld(23).Retu, (udtHBnrKB >= 101))
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_TANKA).Dan, .Fld(fldId.KIHON_TANKA).Retu, (udtHBnrKB >= 101))
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_KIN).Dan, .Fld(fldId.KIHON_KIN).Retu, (udtHBnrKB >= 101))
 
                         ' Or binds before AndAlso, so this reads (category below 101 or Tasya) and
                         ' setting 16. For example, a category of 101 that is not Tasya stays
                         ' locked even with setting 16 on.
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(24).Dan, .Fld(24).Retu, (udtHBnrKB < 101 Or udtTasyaFL = FKDef.genmJisyaTasyaFl.Tasya) AndAlso g_Settei.Hyoji_ItemValue(16))
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.SIRSK_RM).Dan, .Fld(fldId.SIRSK_RM).Retu, (udtHBnrKB < 101 Or udtTasyaFL = FKDef.genmJisyaTasyaFl.Tasya) AndAlso g_Settei.Hyoji_ItemValue(16))
                     ElseIf strHincd = "C12" Then
-                        spd1_Main.Cells(PI_FirstRow + .Fld(1).Dan, .Fld(1).Retu).Locked = False
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(1).Dan, .Fld(1).Retu, True)
-                        spd1_Main.Cells(PI_FirstRow + .Fld(3).Dan, .Fld(3).Retu).Locked = False
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(3).Dan, .Fld(3).Retu, True)
+                        spd1_Main.Cells(PI_FirstRow + .Fld(fldId.LOSS_FL).Dan, .Fld(fldId.LOSS_FL).Retu).Locked = False
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.LOSS_FL).Dan, .Fld(fldId.LOSS_FL).Retu, True)
+                        spd1_Main.Cells(PI_FirstRow + .Fld(fldId.JYU_SUMI_FL).Dan, .Fld(fldId.JYU_SUMI_FL).Retu).Locked = False
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.JYU_SUMI_FL).Dan, .Fld(fldId.JYU_SUMI_FL).Retu, True)
                         ' C12 opens fields 1, 3 and 10. Field 7 follows the stock requirement, and
                         ' every other field here is locked.
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(6).Dan, .Fld(6).Retu, False)
-                        If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(7).Dan, .Fld(7).Retu, udtYouhi = FKDef.genmZaikoYouhi.Need)
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(10).Dan, .Fld(10).Retu, True)
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(11).Dan, .Fld(11).Retu, False)
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(12).Dan, .Fld(12).Retu, False)
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(13).Dan, .Fld(13).Retu, False)
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(14).Dan, .Fld(14).Retu, False)
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, False)
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu, False)
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu, False)
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(20).Dan, .Fld(20).Retu, False)
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(21).Dan, .Fld(21).Retu, False)
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(22).Dan, .Fld(22).Retu, False)
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(23).Dan, .Fld(23).Retu, False)
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(24).Dan, .Fld(24).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.KIKAKU).Dan, .Fld(fldId.KIKAKU).Retu, False)
+                        If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, udtYouhi = FKDef.genmZaikoYouhi.Need)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_RM).Dan, .Fld(fldId.HIN_SYU_RM).Retu, True)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_NM).Dan, .Fld(fldId.HAIT_KBN_NM).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_NISSU).Dan, .Fld(fldId.HOSYO_NISSU).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENTANKA).Dan, .Fld(fldId.KIHON_GENTANKA).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_TANKA).Dan, .Fld(fldId.KIHON_TANKA).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_KIN).Dan, .Fld(fldId.KIHON_KIN).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.SIRSK_RM).Dan, .Fld(fldId.SIRSK_RM).Retu, False)
                     ElseIf strHincd = "C13" Then
-                        spd1_Main.Cells(PI_FirstRow + .Fld(1).Dan, .Fld(1).Retu).Locked = False
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(1).Dan, .Fld(1).Retu, True)
-                        spd1_Main.Cells(PI_FirstRow + .Fld(3).Dan, .Fld(3).Retu).Locked = False
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(3).Dan, .Fld(3).Retu, True)
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(6).Dan, .Fld(6).Retu, False)
+                        spd1_Main.Cells(PI_FirstRow + .Fld(fldId.LOSS_FL).Dan, .Fld(fldId.LOSS_FL).Retu).Locked = False
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.LOSS_FL).Dan, .Fld(fldId.LOSS_FL).Retu, True)
+                        spd1_Main.Cells(PI_FirstRow + .Fld(fldId.JYU_SUMI_FL).Dan, .Fld(fldId.JYU_SUMI_FL).Retu).Locked = False
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.JYU_SUMI_FL).Dan, .Fld(fldId.JYU_SUMI_FL).Retu, True)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.KIKAKU).Dan, .Fld(fldId.KIKAKU).Retu, False)
                         ' C13 differs from C12 in two ways: field 7 is always locked, and field 24
                         ' follows display setting 16.
-                        If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(7).Dan, .Fld(7).Retu, False)
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(10).Dan, .Fld(10).Retu, True)
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(11).Dan, .Fld(11).Retu, False)
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(12).Dan, .Fld(12).Retu, False)
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(13).Dan, .Fld(13).Retu, False)
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(14).Dan, .Fld(14).Retu, False)
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, False)
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu, False)
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu, False)
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(20).Dan, .Fld(20).Retu, False)
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(21).Dan, .Fld(21).Retu, False)
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(22).Dan, .Fld(22).Retu, False)
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(23).Dan, .Fld(23).Retu, False)
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(24).Dan, .Fld(24).Retu, g_Settei.Hyoji_ItemValue(16))
+                        If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_RM).Dan, .Fld(fldId.HIN_SYU_RM).Retu, True)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_NM).Dan, .Fld(fldId.HAIT_KBN_NM).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_NISSU).Dan, .Fld(fldId.HOSYO_NISSU).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENTANKA).Dan, .Fld(fldId.KIHON_GENTANKA).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_TANKA).Dan, .Fld(fldId.KIHON_TANKA).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_KIN).Dan, .Fld(fldId.KIHON_KIN).Retu, False)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.SIRSK_RM).Dan, .Fld(fldId.SIRSK_RM).Retu, g_Settei.Hyoji_ItemValue(16))
                     End If
                 End If
 
@@ -244,15 +244,15 @@ Partial Public Class FRM_D01_001
                 ' A transparent fore colour hides the value without clearing it. The cell keeps
                 ' its data whether or not it is editable.
                 If g_Settei.Hyoji_ItemValue(9) Then
-                    spd1_Main.Cells(PI_FirstRow + .Fld(11).Dan, .Fld(11).Retu).ForeColor = Color.Black
+                    spd1_Main.Cells(PI_FirstRow + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu).ForeColor = Color.Black
                 Else
-                    spd1_Main.Cells(PI_FirstRow + .Fld(11).Dan, .Fld(11).Retu).ForeColor = Color.Transparent
+                    spd1_Main.Cells(PI_FirstRow + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu).ForeColor = Color.Transparent
                 End If
 
                 If g_Settei.Hyoji_ItemValue(16) Then
-                    spd1_Main.Cells(PI_FirstRow + .Fld(24).Dan, .Fld(24).Retu).ForeColor = Color.Black
+                    spd1_Main.Cells(PI_FirstRow + .Fld(fldId.SIRSK_RM).Dan, .Fld(fldId.SIRSK_RM).Retu).ForeColor = Color.Black
                 Else
-                    spd1_Main.Cells(PI_FirstRow + .Fld(24).Dan, .Fld(24).Retu).ForeColor = Color.Transparent
+                    spd1_Main.Cells(PI_FirstRow + .Fld(fldId.SIRSK_RM).Dan, .Fld(fldId.SIRSK_RM).Retu).ForeColor = Color.Transparent
                 End If
 
                 ' The CType calls below throw InvalidCastException if field 16 or 17 is not a
@@ -261,16 +261,16 @@ Partial Public Class FRM_D01_001
                 Dim bHinritu As Boolean = g_Settei.Hyoji_ItemValue(13)
 
                 '歩留前工程ロス金額設定
-                CType(spd1_Main.Cells(PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu).CellType, CurrencyCellType).NegativeRed = bHinritu
+                CType(spd1_Main.Cells(PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu).CellType, CurrencyCellType).NegativeRed = bHinritu
                 ' NegativeRed follows the same setting as the text colour, so both change together
                 ' when setting 13 changes.
-                spd1_Main.Cells(PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu).ForeColor = (If(bHinritu, Color.Black, Color.Transparent))
-                CType(spd1_Main.Cells(PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu).CellType, CurrencyCellType).NegativeRed = bHinritu
-                spd1_Main.Cells(PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu).ForeColor = (If(bHinritu, Color.Black, Color.Transparent))
+                spd1_Main.Cells(PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu).ForeColor = (If(bHinritu, Color.Black, Color.Transparent))
+                CType(spd1_Main.Cells(PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu).CellType, CurrencyCellType).NegativeRed = bHinritu
+                spd1_Main.Cells(PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu).ForeColor = (If(bHinritu, Color.Black, Color.Transparent))
 
                 '歩りロス金額設定
-                spd1_Main.Cells(PI_FirstRow + .Fld(20).Dan, .Fld(20).Retu).ForeColor = (If(bHinritu, Color.Black, Color.Transparent))
-                spd1_Main.Cells(PI_FirstRow + .Fld(21).Dan, .Fld(21).Retu).ForeColor = (If(bHinritu, Color.Black, Color.Transparent))
+                spd1_Main.Cells(PI_FirstRow + .Fld(fldId.KIHON_GENTANKA).Dan, .Fld(fldId.KIHON_GENTANKA).Retu).ForeColor = (If(bHinritu, Color.Black, Color.Transparent))
+                spd1_Main.Cells(PI_FirstRow + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu).ForeColor = (If(bHinritu, Color.Black, Color.Transparent))
 
                 ' Called last, so anything it changes on this line is not overwritten by the steps
                 ' above.

@@ -48,7 +48,7 @@ Partial Public Class FRM_D01_001
                 ' Only the first row of each record gets a number. A deleted record gets a blank
                 ' header and does not use up a number, so live, deleted, live shows 1, blank, 2.
                 For i = 0 To lngMaxRow - .DanSuu + 1 Step .DanSuu
-                    If GetCellValue_Boolean(spd1_Main, i + .Fld(0).Dan, .Fld(0).Retu) = True Then
+                    If GetCellValue_Boolean(spd1_Main, i + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu) = True Then
                         spd1_Main.RowHeader.Cells(i, 0).Value = "" '削除の行はクリア
                     Else
                         lngLineNo += 1
@@ -130,9 +130,9 @@ Partial Public Class FRM_D01_001
             With m_SpdInfo
                 '******** フッダー計算
                 For i = 0 To LastRow - .DanSuu + 1 Step .DanSuu
-                    blnKeshi = GetCellValue_Boolean(spd1_Main, i + .Fld(0).Dan, .Fld(0).Retu)
-                    blnMeisai = GetCellValue_Boolean(spd1_Main, i + .Fld(1).Dan, .Fld(1).Retu)
-                    strZeiKbn = GetCellValue_String(spd1_Main, i + .Fld(29).Dan, .Fld(29).Retu)
+                    blnKeshi = GetCellValue_Boolean(spd1_Main, i + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu)
+                    blnMeisai = GetCellValue_Boolean(spd1_Main, i + .Fld(fldId.LOSS_FL).Dan, .Fld(fldId.LOSS_FL).Retu)
+                    strZeiKbn = GetCellValue_String(spd1_Main, i + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
                     Select Case strZeiKbn
                         Case "CA1", "CA2"
                             ' LineCnt counts every live record, subtotal rows and rows with the
@@ -144,10 +144,10 @@ Partial Public Class FRM_D01_001
                                 ' The four running sums hold columns 17, 19, 21 and 23 of the
                                 ' detail rows since the last reset. They are written back into the
                                 ' same columns of this subtotal row.
-                                Call SetCellValue_Decimal(spd1_Main, i + .Fld(17).Dan, .Fld(17).Retu, curSUBTOTAL_GENKA_KIHON, False)
-                                Call SetCellValue_Decimal(spd1_Main, i + .Fld(19).Dan, .Fld(19).Retu, curSUBTOTAL_KINGAKU_KIHON, False)
-                                Call SetCellValue_Decimal(spd1_Main, i + .Fld(21).Dan, .Fld(21).Retu, curSUBTOTAL_ZEIOFF_KIHON, False)
-                                Call SetCellValue_Decimal(spd1_Main, i + .Fld(23).Dan, .Fld(23).Retu, curSUBTOTAL_ZEI_KIHON, False)
+                                Call SetCellValue_Decimal(spd1_Main, i + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, curSUBTOTAL_GENKA_KIHON, False)
+                                Call SetCellValue_Decimal(spd1_Main, i + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, curSUBTOTAL_KINGAKU_KIHON, False)
+                                Call SetCellValue_Decimal(spd1_Main, i + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu, curSUBTOTAL_ZEIOFF_KIHON, False)
+                                Call SetCellValue_Decimal(spd1_Main, i + .Fld(fldId.KIHON_KIN).Dan, .Fld(fldId.KIHON_KIN).Retu, curSUBTOTAL_ZEI_KIHON, False)
 
                                 curSUBTOTAL_GENKA_KIHON = 0
                                 curSUBTOTAL_KINGAKU_KIHON = 0
@@ -156,10 +156,10 @@ Partial Public Class FRM_D01_001
                             Else
                                 ' A deleted subtotal row shows zeros and leaves the running sums
                                 ' untouched, so its amounts roll into the next live subtotal row.
-                                Call SetCellValue_Decimal(spd1_Main, i + .Fld(17).Dan, .Fld(17).Retu, 0D, False)
-                                Call SetCellValue_Decimal(spd1_Main, i + .Fld(19).Dan, .Fld(19).Retu, 0D, False)
-                                Call SetCellValue_Decimal(spd1_Main, i + .Fld(21).Dan, .Fld(21).Retu, 0D, False)
-                                Call SetCellValue_Decimal(spd1_Main, i + .Fld(23).Dan, .Fld(23).Retu, 0D, False)
+                                Call SetCellValue_Decimal(spd1_Main, i + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, 0D, False)
+                                Call SetCellValue_Decimal(spd1_Main, i + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, 0D, False)
+                                Call SetCellValue_Decimal(spd1_Main, i + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu, 0D, False)
+                                Call SetCellValue_Decimal(spd1_Main, i + .Fld(fldId.KIHON_KIN).Dan, .Fld(fldId.KIHON_KIN).Retu, 0D, False)
                             End If
 
                         Case "CA3", "CA4"
@@ -167,10 +167,10 @@ Partial Public Class FRM_D01_001
                                 '件数加算
                                 m_BdTotal.LineCnt += 1
 
-                                Call SetCellValue_Decimal(spd1_Main, i + .Fld(17).Dan, .Fld(17).Retu, curSUBTOTAL_GENKA_OTHER, False)
-                                Call SetCellValue_Decimal(spd1_Main, i + .Fld(19).Dan, .Fld(19).Retu, curSUBTOTAL_KINGAKU_OTHER, False)
-                                Call SetCellValue_Decimal(spd1_Main, i + .Fld(21).Dan, .Fld(21).Retu, curSUBTOTAL_ZEIOFF_OTHER, False)
-                                Call SetCellValue_Decimal(spd1_Main, i + .Fld(23).Dan, .Fld(23).Retu, curSUBTOTAL_ZEI_OTHER, False)
+                                Call SetCellValue_Decimal(spd1_Main, i + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, curSUBTOTAL_GENKA_OTHER, False)
+                                Call SetCellValue_Decimal(spd1_Main, i + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, curSUBTOTAL_KINGAKU_OTHER, False)
+                                Call SetCellValue_Decimal(spd1_Main, i + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu, curSUBTOTAL_ZEIOFF_OTHER, False)
+                                Call SetCellValue_Decimal(spd1_Main, i + .Fld(fldId.KIHON_KIN).Dan, .Fld(fldId.KIHON_KIN).Retu, curSUBTOTAL_ZEI_OTHER, False)
 
                                 ' A CA3 or CA4 row closes both groups, so the base sums restart as
                                 ' well. The other sums keep running across CA1 and CA2 rows until
@@ -187,10 +187,10 @@ Partial Public Class FRM_D01_001
                                 curSUBTOTAL_ZEIOFF_OTHER = 0
                                 curSUBTOTAL_ZEI_OTHER = 0
                             Else
-                                Call SetCellValue_Decimal(spd1_Main, i + .Fld(17).Dan, .Fld(17).Retu, 0D, False)
-                                Call SetCellValue_Decimal(spd1_Main, i + .Fld(19).Dan, .Fld(19).Retu, 0D, False)
-                                Call SetCellValue_Decimal(spd1_Main, i + .Fld(21).Dan, .Fld(21).Retu, 0D, False)
-                                Call SetCellValue_Decimal(spd1_Main, i + .Fld(23).Dan, .Fld(23).Retu, 0D, False)
+                                Call SetCellValue_Decimal(spd1_Main, i + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, 0D, False)
+                                Call SetCellValue_Decimal(spd1_Main, i + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, 0D, False)
+                                Call SetCellValue_Decimal(spd1_Main, i + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu, 0D, False)
+                                Call SetCellValue_Decimal(spd1_Main, i + .Fld(fldId.KIHON_KIN).Dan, .Fld(fldId.KIHON_KIN).Retu, 0D, False)
                             End If
 
                         Case Else
@@ -201,20 +201,20 @@ Partial Public Class FRM_D01_001
                                 ' Rows with this flag set are counted but add nothing to any total
                                 ' or subtotal.
                                 If blnMeisai = False Then
-                                    intRentalDays = GetCellValue_Integer(spd1_Main, i + .Fld(38).Dan, .Fld(38).Retu)
-                                    curGENKA = GetCellValue_Decimal(spd1_Main, i + .Fld(17).Dan, .Fld(17).Retu)
-                                    curKINGAKU = GetCellValue_Decimal(spd1_Main, i + .Fld(19).Dan, .Fld(19).Retu)
-                                    strSesakiCd = GetCellValue_String(spd1_Main, i + .Fld(31).Dan, .Fld(31).Retu)
-                                    strSesakiNounyuCd = GetCellValue_String(spd1_Main, i + .Fld(27).Dan, .Fld(27).Retu)
-                                    intSAGYOU_TANKA = GetCellValue_Integer(spd1_Main, i + .Fld(32).Dan, .Fld(32).Retu)
-                                    curARARI = GetCellValue_Decimal(spd1_Main, i + .Fld(33).Dan, .Fld(33).Retu)
-                                    curZEI = GetCellValue_Decimal(spd1_Main, i + .Fld(34).Dan, .Fld(34).Retu)
-                                    curGENKA_KIHON = GetCellValue_Decimal(spd1_Main, i + .Fld(21).Dan, .Fld(21).Retu)
-                                    curKINGAKU_KIHON = GetCellValue_Decimal(spd1_Main, i + .Fld(23).Dan, .Fld(23).Retu)
-                                    curARARI_KIHON = GetCellValue_Decimal(spd1_Main, i + .Fld(35).Dan, .Fld(35).Retu)
-                                    curZEI_KIHON = GetCellValue_Decimal(spd1_Main, i + .Fld(36).Dan, .Fld(36).Retu)
-                                    curJYURYO = GetCellValue_Decimal(spd1_Main, i + .Fld(45).Dan, .Fld(45).Retu)
-                                    curRYOUKIN = GetCellValue_Decimal(spd1_Main, i + .Fld(8).Dan, .Fld(8).Retu)
+                                    intRentalDays = GetCellValue_Integer(spd1_Main, i + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu)
+                                    curGENKA = GetCellValue_Decimal(spd1_Main, i + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu)
+                                    curKINGAKU = GetCellValue_Decimal(spd1_Main, i + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu)
+                                    strSesakiCd = GetCellValue_String(spd1_Main, i + .Fld(fldId.KAZEI_CD).Dan, .Fld(fldId.KAZEI_CD).Retu)
+                                    strSesakiNounyuCd = GetCellValue_String(spd1_Main, i + .Fld(fldId.KAZEI_RM).Dan, .Fld(fldId.KAZEI_RM).Retu)
+                                    intSAGYOU_TANKA = GetCellValue_Integer(spd1_Main, i + .Fld(fldId.ZEIRIT).Dan, .Fld(fldId.ZEIRIT).Retu)
+                                    curARARI = GetCellValue_Decimal(spd1_Main, i + .Fld(fldId.ZEIOFF).Dan, .Fld(fldId.ZEIOFF).Retu)
+                                    curZEI = GetCellValue_Decimal(spd1_Main, i + .Fld(fldId.ZEI).Dan, .Fld(fldId.ZEI).Retu)
+                                    curGENKA_KIHON = GetCellValue_Decimal(spd1_Main, i + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu)
+                                    curKINGAKU_KIHON = GetCellValue_Decimal(spd1_Main, i + .Fld(fldId.KIHON_KIN).Dan, .Fld(fldId.KIHON_KIN).Retu)
+                                    curARARI_KIHON = GetCellValue_Decimal(spd1_Main, i + .Fld(fldId.KIHON_ZEIOFF).Dan, .Fld(fldId.KIHON_ZEIOFF).Retu)
+                                    curZEI_KIHON = GetCellValue_Decimal(spd1_Main, i + .Fld(fldId.KIHON_ZEI).Dan, .Fld(fldId.KIHON_ZEI).Retu)
+                                    curJYURYO = GetCellValue_Decimal(spd1_Main, i + .Fld(fldId.Hin_TANI_JUR).Dan, .Fld(fldId.Hin_TANI_JUR).Retu)
+                                    curRYOUKIN = GetCellValue_Decimal(spd1_Main, i + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)
 
                                     '------------
                                     '各種合計
@@ -389,18 +389,18 @@ Partial Public Class FRM_D01_001
         With m_SpdInfo
             ' PI_FirstRow must be the first row of the record, because each field adds its own row
             ' offset. Columns 8 and 13 to 23 are cleared.
-            Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(13).Dan, .Fld(13).Retu, 0D, False)
-            Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(14).Dan, .Fld(14).Retu, 0D, False)
-            Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, 0D, False)
-            Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(8).Dan, .Fld(8).Retu, 0D, False)
-            Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu, 0D, False)
-            Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu, 0D, False)
-            Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(18).Dan, .Fld(18).Retu, 0D, False)
-            Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(19).Dan, .Fld(19).Retu, 0D, False)
-            Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(20).Dan, .Fld(20).Retu, 0D, False)
-            Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(21).Dan, .Fld(21).Retu, 0D, False)
-            Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(22).Dan, .Fld(22).Retu, 0D, False)
-            Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(23).Dan, .Fld(23).Retu, 0D, False)
+            Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu, 0D, False)
+            Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, 0D, False)
+            Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_NISSU).Dan, .Fld(fldId.HOSYO_NISSU).Retu, 0D, False)
+            Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu, 0D, False)
+            Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, 0D, False)
+            Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, 0D, False)
+            Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu, 0D, False)
+            Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, 0D, False)
+            Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENTANKA).Dan, .Fld(fldId.KIHON_GENTANKA).Retu, 0D, False)
+            Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu, 0D, False)
+            Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_TANKA).Dan, .Fld(fldId.KIHON_TANKA).Retu, 0D, False)
+            Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_KIN).Dan, .Fld(fldId.KIHON_KIN).Retu, 0D, False)
         End With
     End Sub
 

@@ -54,7 +54,7 @@ Partial Public Class FRM_D01_001
                     ' 旧の明細内容を取得
                     '------------------------------------------------------------------
                     '見積SEQをキー項目にインデックスを取得
-                    With .Fld(28)
+                    With .Fld(fldId.MMEI_SEQ)
                         ' A SEQ of 0 marks a line entered on this screen. Any other value must
                         ' match a loaded line.
                         intMitSEQ = GetCellValue_Integer(spd1_Main, j + .Dan, .Retu)
@@ -94,7 +94,7 @@ Partial Public Class FRM_D01_001
                     ' グリッド上の現在の内容を取得
                     '------------------------------------------------------------------
                     '[削除CHK]欄
-                    With .Fld(0)
+                    With .Fld(fldId.DelChk)
                         tMitBd.DelChk = GetCellValue_Boolean(spd1_Main, j + .Dan, .Retu)
                     End With
 
@@ -110,19 +110,19 @@ Partial Public Class FRM_D01_001
                     End With
 
                     '[伝区CD]欄
-                    With .Fld(29)
+                    With .Fld(fldId.DENKU_CD)
                         tMitBd.DENKU_CD = GetCellValue_String(spd1_Main, j + .Dan, .Retu)
                     End With
 
                     '[摘要欄]欄
-                    With .Fld(2)
+                    With .Fld(fldId.DENKU_RM)
                         tMitBd.DENKU_RM = GetCellValue_String(spd1_Main, j + .Dan, .Retu)
                     End With
 
                     '[失注]欄
                     Select Case tMitBd.DENKU_CD
                         Case "C10", "C12", "C13"
-                            With .Fld(1)
+                            With .Fld(fldId.LOSS_FL)
                                 If GetCellValue_Boolean(spd1_Main, j + .Dan, .Retu) = True Then
                                     tMitBd.LOSS_FL = genmMitLossFl.Sittyu
                                 Else
@@ -136,7 +136,7 @@ Partial Public Class FRM_D01_001
                     '[受済]欄
                     Select Case tMitBd.DENKU_CD
                         Case "C10", "C12", "C13"
-                            With .Fld(3)
+                            With .Fld(fldId.JYU_SUMI_FL)
                                 If GetCellValue_Boolean(spd1_Main, j + .Dan, .Retu) = True Then
                                     tMitBd.JYU_SUMI_FL = genmJyuSumiFl.JyutyuZumi
                                 Else
@@ -148,117 +148,117 @@ Partial Public Class FRM_D01_001
                     End Select
 
                     '[品CD]欄
-                    With .Fld(4)
+                    With .Fld(fldId.HIN_CD)
                         tMitBd.HIN_CD = GetCellValue_String(spd1_Main, j + .Dan, .Retu)
                     End With
 
                     '[品名1]欄
-                    With .Fld(5)
+                    With .Fld(fldId.HIN_NM1)
                         tMitBd.HIN_NM1 = GetCellValue_String(spd1_Main, j + .Dan, .Retu)
                     End With
 
                     '[規格]欄
-                    With .Fld(6)
+                    With .Fld(fldId.KIKAKU)
                         tMitBd.KIKAKU = GetCellValue_String(spd1_Main, j + .Dan, .Retu)
                     End With
 
                     '[倉庫]欄
                     If gunyUSE_SOUKO = genmKyokaKbn.Ari Then
-                        With .Fld(30)
+                        With .Fld(fldId.SOUKO_CD)
                             tMitBd.SOUKO_CD = GetCellValue_String(spd1_Main, j + .Dan, .Retu)
                         End With
-                        With .Fld(7)
+                        With .Fld(fldId.SOUKO_RM)
                             tMitBd.SOUKO_RM = GetCellValue_String(spd1_Main, j + .Dan, .Retu)
                         End With
                     End If
 
                     '[数量]欄
-                    With .Fld(8)
+                    With .Fld(fldId.SUR)
                         tMitBd.SUR = GetCellValue_Decimal(spd1_Main, j + .Dan, .Retu)
                     End With
 
                     '[単位]欄
-                    With .Fld(9)
+                    With .Fld(fldId.TANI_NM)
                         tMitBd.TANI_NM = GetCellValue_String(spd1_Main, j + .Dan, .Retu)
                     End With
 
                     '[品種CD]欄
-                    With .Fld(37)
+                    With .Fld(fldId.HIN_SYU_CD)
                         tMitBd.HIN_SYU_CD = GetCellValue_String(spd1_Main, j + .Dan, .Retu)
                     End With
 
                     '[品種]欄
-                    With .Fld(10)
+                    With .Fld(fldId.HIN_SYU_RM)
                         tMitBd.HIN_SYU_RM = GetCellValue_String(spd1_Main, j + .Dan, .Retu)
                     End With
 
                     '[品種分類]欄
-                    With .Fld(38)
+                    With .Fld(fldId.HIN_SYU_BNR)
                         tMitBd.HIN_SYU_BNR = GetCellValue_Integer(spd1_Main, j + .Dan, .Retu)
                     End With
 
                     '[変更日付]欄
-                    With .Fld(11)
+                    With .Fld(fldId.HENK_YMD)
                         tMitBd.HENK_YMD = GetCellValue_Date(spd1_Main, j + .Dan, .Retu)
                     End With
 
                     ' 廃止区分
-                    With .Fld(39)
+                    With .Fld(fldId.HAIT_KBN_CD)
                         tMitBd.HAIT_KBN = GetCellValue_String(spd1_Main, j + .Dan, .Retu)
                     End With
 
                     '[月数]欄
-                    With .Fld(13)
+                    With .Fld(fldId.TUKISU)
                         tMitBd.TUKISU = GetCellValue_Decimal(spd1_Main, j + .Dan, .Retu)
                     End With
 
                     '[日数]欄
-                    With .Fld(14)
+                    With .Fld(fldId.NISSU)
                         tMitBd.NISSU = GetCellValue_Decimal(spd1_Main, j + .Dan, .Retu)
                     End With
 
                     '[保証日数]欄
-                    With .Fld(15)
+                    With .Fld(fldId.HOSYO_NISSU)
                         tMitBd.HOSYO_NISSU = GetCellValue_Integer(spd1_Main, j + .Dan, .Retu)
                     End With
 
                     '[原単価]欄
-                    With .Fld(16)
+                    With .Fld(fldId.GENTANKA)
                         tMitBd.GENTANKA = GetCellValue_Decimal(spd1_Main, j + .Dan, .Retu)
                     End With
 
                     '[原価]欄
-                    With .Fld(17)
+                    With .Fld(fldId.GENKA)
                         tMitBd.GENKA = GetCellValue_Decimal(spd1_Main, j + .Dan, .Retu)
                     End With
 
                     '[単価]欄
-                    With .Fld(18)
+                    With .Fld(fldId.TANKA)
                         tMitBd.TANKA = GetCellValue_Decimal(spd1_Main, j + .Dan, .Retu)
                     End With
 
                     '[金額]欄
-                    With .Fld(19)
+                    With .Fld(fldId.KIN)
                         tMitBd.KIN = GetCellValue_Decimal(spd1_Main, j + .Dan, .Retu)
                     End With
 
                     '[仕入先CD]欄
-                    With .Fld(40)
+                    With .Fld(fldId.SIRSK_CD)
                         tMitBd.SIRSK_CD = GetCellValue_String(spd1_Main, j + .Dan, .Retu)
                     End With
 
                     '[仕入先]欄
-                    With .Fld(24)
+                    With .Fld(fldId.SIRSK_RM)
                         tMitBd.SIRSK_RM = GetCellValue_String(spd1_Main, j + .Dan, .Retu)
                     End With
 
                     '[備考１]欄
-                    With .Fld(25)
+                    With .Fld(fldId.BIKOU)
                         tMitBd.BIKOU = GetCellValue_String(spd1_Main, j + .Dan, .Retu)
                     End With
 
                     '[チェック]欄
-                    With .Fld(26)
+                    With .Fld(fldId.CHECK_MK)
                         ' The checkbox is stored as 1 or 0, not as a Boolean.
                         If GetCellValue_Boolean(spd1_Main, j + .Dan, .Retu) = True Then
                             tMitBd.CHECK_MK = 1                 'チェックあり
@@ -268,27 +268,27 @@ Partial Public Class FRM_D01_001
                     End With
 
                     '[課税CD]欄
-                    With .Fld(31)
+                    With .Fld(fldId.KAZEI_CD)
                         tMitBd.KAZEI_CD = GetCellValue_String(spd1_Main, j + .Dan, .Retu)
                     End With
 
                     '[課税]欄
-                    With .Fld(27)
+                    With .Fld(fldId.KAZEI_RM)
                         tMitBd.KAZEI_RM = GetCellValue_String(spd1_Main, j + .Dan, .Retu)
                     End With
 
                     '[税率]欄
-                    With .Fld(32)
+                    With .Fld(fldId.ZEIRIT)
                         tMitBd.ZEIRIT = GetCellValue_Integer(spd1_Main, j + .Dan, .Retu)
                     End With
 
                     '[税OFF]欄
-                    With .Fld(33)
+                    With .Fld(fldId.ZEIOFF)
                         tMitBd.ZEIOFF = GetCellValue_Decimal(spd1_Main, j + .Dan, .Retu)
                     End With
 
                     '[消費税額]欄
-                    With .Fld(34)
+                    With .Fld(fldId.ZEI)
                         tMitBd.ZEI = GetCellValue_Decimal(spd1_Main, j + .Dan, .Retu)
                     End With
 
@@ -296,77 +296,77 @@ Partial Public Class FRM_D01_001
                     tMitBd.IKKATUZEI = 0
 
                     '[セット親子]欄
-                    With .Fld(41)
+                    With .Fld(fldId.SET_OYAKO_FL)
                         tMitBd.SET_OYAKO_FL = GetCellValue_Integer(spd1_Main, j + .Dan, .Retu)
                     End With
 
                     '[品＿品名]欄
-                    With .Fld(42)
+                    With .Fld(fldId.Hin_HIN_NM)
                         tMitBd.Hin_HIN_NM = GetCellValue_String(spd1_Main, j + .Dan, .Retu)
                     End With
 
                     '[品＿事業CD]欄
-                    With .Fld(43)
+                    With .Fld(fldId.Hin_JIGYOU_CD)
                         tMitBd.Hin_JIGYOU_CD = GetCellValue_String(spd1_Main, j + .Dan, .Retu)
                     End With
 
                     '[品＿T/A]欄
-                    With .Fld(44)
+                    With .Fld(fldId.Hin_JISYA_TASYA_FL)
                         tMitBd.Hin_JISYA_TASYA_FL = GetCellValue_Integer(spd1_Main, j + .Dan, .Retu)
                     End With
 
                     '[品＿単位重量]欄
-                    With .Fld(45)
+                    With .Fld(fldId.Hin_TANI_JUR)
                         tMitBd.Hin_TANI_JUR = GetCellValue_Decimal(spd1_Main, j + .Dan, .Retu)
                     End With
 
                     '[品＿原単価抜賃借]欄
-                    With .Fld(46)
+                    With .Fld(fldId.Hin_HGEN_TNK_NUKI_RENT)
                         tMitBd.Hin_HGEN_TNK_NUKI_RENT = GetCellValue_Decimal(spd1_Main, j + .Dan, .Retu)
                     End With
 
                     '[品＿原単価抜費]欄
-                    With .Fld(47)
+                    With .Fld(fldId.Hin_HGEN_TNK_NUKI_HI)
                         tMitBd.Hin_HGEN_TNK_NUKI_HI = GetCellValue_Decimal(spd1_Main, j + .Dan, .Retu)
                     End With
 
                     '[品＿原単価抜月]欄
-                    With .Fld(48)
+                    With .Fld(fldId.Hin_HGEN_TNK_NUKI_TUKI)
                         tMitBd.Hin_HGEN_TNK_NUKI_TUKI = GetCellValue_Decimal(spd1_Main, j + .Dan, .Retu)
                     End With
 
                     '[品＿売単価抜基本]欄
-                    With .Fld(49)
+                    With .Fld(fldId.Hin_HURI_TNK_NUKI_KIHON)
                         tMitBd.Hin_HURI_TNK_NUKI_KIHON = GetCellValue_Decimal(spd1_Main, j + .Dan, .Retu)
                     End With
 
                     '[品＿原単価抜基本]欄
-                    With .Fld(50)
+                    With .Fld(fldId.Hin_HGEN_TNK_NUKI_KIHON)
                         tMitBd.Hin_HGEN_TNK_NUKI_KIHON = GetCellValue_Decimal(spd1_Main, j + .Dan, .Retu)
                     End With
 
                     '[品＿メッソン単抜]欄
-                    With .Fld(51)
+                    With .Fld(fldId.Hin_MESSON_TNK_NUKI)
                         tMitBd.Hin_MESSON_TNK_NUKI = GetCellValue_Decimal(spd1_Main, j + .Dan, .Retu)
                     End With
 
                     '[品＿メソッ原単抜]欄
-                    With .Fld(52)
+                    With .Fld(fldId.Hin_MESSON_GEN_TNK_NUKI)
                         tMitBd.Hin_MESSON_GEN_TNK_NUKI = GetCellValue_Decimal(spd1_Main, j + .Dan, .Retu)
                     End With
 
                     '[品＿在庫要否]欄
-                    With .Fld(54)
+                    With .Fld(fldId.Hin_ZAIKO_YOUHI)
                         tMitBd.Hin_ZAIKO_YOUHI = GetCellValue_Integer(spd1_Main, j + .Dan, .Retu)
                     End With
 
                     ' [品＿単品品]欄
-                    With .Fld(55)
+                    With .Fld(fldId.Hin_TANPIN_FL)
                         tMitBd.Hin_TANPIN_FL = GetCellValue_Boolean(spd1_Main, j + .Dan, .Retu)
                     End With
 
                     ' [品＿原価方]欄
-                    With .Fld(56)
+                    With .Fld(fldId.Hin_GENKA_HOU)
                         tMitBd.Hin_GENKA_HOU = GetCellValue_Integer(spd1_Main, j + .Dan, .Retu)
                     End With
 
@@ -438,22 +438,22 @@ Partial Public Class FRM_D01_001
                                 tMitBd.KihonLine.ZEIRIT = tMitBd.ZEIRIT
 
                                 '[単価]欄
-                                With .Fld(22)
+                                With .Fld(fldId.KIHON_TANKA)
                                     tMitBd.KihonLine.TANKA = GetCellValue_Decimal(spd1_Main, j + .Dan, .Retu)
                                 End With
 
                                 '[金額]欄
-                                With .Fld(23)
+                                With .Fld(fldId.KIHON_KIN)
                                     tMitBd.KihonLine.KIN = GetCellValue_Decimal(spd1_Main, j + .Dan, .Retu)
                                 End With
 
                                 '[税抜]欄
-                                With .Fld(35)
+                                With .Fld(fldId.KIHON_ZEIOFF)
                                     tMitBd.KihonLine.ZEIOFF = GetCellValue_Decimal(spd1_Main, j + .Dan, .Retu)
                                 End With
 
                                 '[税額]欄
-                                With .Fld(36)
+                                With .Fld(fldId.KIHON_ZEI)
                                     tMitBd.KihonLine.ZEI = GetCellValue_Decimal(spd1_Main, j + .Dan, .Retu)
                                 End With
 
@@ -461,12 +461,12 @@ Partial Public Class FRM_D01_001
                                 tMitBd.KihonLine.IKKATUZEI = 0
 
                                 '[原単価]欄
-                                With .Fld(20)
+                                With .Fld(fldId.KIHON_GENTANKA)
                                     tMitBd.KihonLine.GENTANKA = GetCellValue_Decimal(spd1_Main, j + .Dan, .Retu)
                                 End With
 
                                 '[原価]欄
-                                With .Fld(21)
+                                With .Fld(fldId.KIHON_GENKA)
                                     tMitBd.KihonLine.GENKA = GetCellValue_Decimal(spd1_Main, j + .Dan, .Retu)
                                 End With
 

@@ -289,8 +289,8 @@ Partial Public Class FRM_D01_001
         Dim sTMsg As String = ""
         Dim nCurRowTop As Integer
         Dim bEditable As Boolean = False
+        Dim sCurHinCd As String = ""
         Dim sSouCd As String = ""
-        Dim sSouRyak As String = ""
         Dim sHinCd As String = ""
         Dim sHinRm As String = ""
         '20120531
@@ -308,10 +308,10 @@ Partial Public Class FRM_D01_001
                         Case 7
                             e.Handled = True
                             With m_SpdInfo.Fld(fldId.HIN_CD)
-                                sSouCd = GetCellValue_String(Me.spd1_Main, nCurRowTop + .Dan, .Retu)
+                                sCurHinCd = GetCellValue_String(Me.spd1_Main, nCurRowTop + .Dan, .Retu)
                             End With
                             With m_SpdInfo.Fld(fldId.SOUKO_CD)
-                                sSouRyak = GetCellValue_String(Me.spd1_Main, nCurRowTop + .Dan, .Retu)
+                                sSouCd = GetCellValue_String(Me.spd1_Main, nCurRowTop + .Dan, .Retu)
                             End With
 
                             Dim iID As Integer
@@ -332,13 +332,13 @@ Partial Public Class FRM_D01_001
                                     bFixFlag = GetCellValue_Boolean(spd1_Main, nCurRowTop + .Dan, .Retu)
                                 End With
                                 ' The flag in Fld(55) chooses the list. Both lists take the
-                                ' warehouse code from Fld(4) and the date from txtHaitYmd.
+                                ' product code from Fld(4) and the date from txtHaitYmd.
                                 If bFixFlag = True Then
                                     '貸出在庫一覧
-                                    Call KickKizaiLst(sSouCd, txtHaitYmd.Text)
+                                    Call KickKizaiLst(sCurHinCd, txtHaitYmd.Text)
                                 Else
                                     '商品予定一覧：希望納品日付をセット
-                                    Call KickHinYoteiLst(sSouCd, sSouRyak, txtHaitYmd.Text)
+                                    Call KickHinYoteiLst(sCurHinCd, sSouCd, txtHaitYmd.Text)
                                 End If
                             End If
                     End Select
@@ -369,11 +369,11 @@ Partial Public Class FRM_D01_001
                             If bEditable Then
                                 e.Handled = True
                                 With m_SpdInfo.Fld(fldId.SOUKO_CD)
-                                    sSouRyak = GetCellValue_String(Me.spd1_Main, nCurRowTop + .Dan, .Retu)
+                                    sSouCd = GetCellValue_String(Me.spd1_Main, nCurRowTop + .Dan, .Retu)
                                 End With
                                 ' The search is seeded with the abbreviation stored in Fld(30),
                                 ' not with the editor text.
-                                If FK02.FK02_Search_Souko(sSouRyak, True, FK02.FK02Siyokbn.SiyoOn, True) = 0 Then
+                                If FK02.FK02_Search_Souko(sSouCd, True, FK02.FK02Siyokbn.SiyoOn, True) = 0 Then
                                     Me.m_MeisaiInput_Souko = FK02.gusrFK02_Souko
                                     With txtEditorStr_Nm
                                         .Text = m_MeisaiInput_Souko.SOUKO_RM

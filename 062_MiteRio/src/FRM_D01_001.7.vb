@@ -76,10 +76,10 @@ Partial Public Class FRM_D01_001 : Inherits FRM_COM01_001
 
                                 '伝区コードインデックス検索
                                 With m_SpdInfo
-                                    sDenku_No = GetCellValue_String(spd1_Main, iRow + .Fld(29).Dan, .Fld(29).Retu)
+                                    sDenku_No = GetCellValue_String(spd1_Main, iRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
                                     iDenku_Idx = FK07_GetDenkuIdx(m_DenkuMit, sDenku_No)
-                                    sHIN_CD = GetCellValue_String(spd1_Main, iRow + .Fld(4).Dan, .Fld(4).Retu)
-                                    typHinSyu = CType(GetCellValue_Integer(spd1_Main, iRow + .Fld(38).Dan, .Fld(38).Retu), FKDef.genmHinSyuBnr)
+                                    sHIN_CD = GetCellValue_String(spd1_Main, iRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
+                                    typHinSyu = CType(GetCellValue_Integer(spd1_Main, iRow + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu), FKDef.genmHinSyuBnr)
                                 End With
 
                                 'デフォルトアーギュメント
@@ -160,13 +160,13 @@ Partial Public Class FRM_D01_001 : Inherits FRM_COM01_001
 
                             '伝区コードインデックス検索
                             With m_SpdInfo
-                                sDenku_No = GetCellValue_String(spd1_Main, iRow + .Fld(29).Dan, .Fld(29).Retu)
+                                sDenku_No = GetCellValue_String(spd1_Main, iRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
                                 iDenku_Idx = FK07_GetDenkuIdx(m_DenkuMit, sDenku_No)
-                                sHIN_CD = GetCellValue_String(spd1_Main, iRow + .Fld(4).Dan, .Fld(4).Retu)
+                                sHIN_CD = GetCellValue_String(spd1_Main, iRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
                                 ' F3 also passes the product kind code from field 37, which the
                                 ' Space/F4 path does not read.
-                                sHIN_SYU_CD = GetCellValue_String(spd1_Main, iRow + .Fld(37).Dan, .Fld(37).Retu)
-                                typHinSyu = CType(GetCellValue_Integer(spd1_Main, iRow + .Fld(38).Dan, .Fld(38).Retu), FKDef.genmHinSyuBnr)
+                                sHIN_SYU_CD = GetCellValue_String(spd1_Main, iRow + .Fld(fldId.HIN_SYU_CD).Dan, .Fld(fldId.HIN_SYU_CD).Retu)
+                                typHinSyu = CType(GetCellValue_Integer(spd1_Main, iRow + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu), FKDef.genmHinSyuBnr)
                             End With
 
                             Dim arg As New FK18Uri.gtypFK18UriInfo
@@ -194,9 +194,9 @@ Partial Public Class FRM_D01_001 : Inherits FRM_COM01_001
                             e.Handled = True
 
                             With m_SpdInfo
-                                sDenku_No = GetCellValue_String(spd1_Main, iRow + .Fld(29).Dan, .Fld(29).Retu)
+                                sDenku_No = GetCellValue_String(spd1_Main, iRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
                                 iDenku_Idx = FK07_GetDenkuIdx(m_DenkuMit, sDenku_No)
-                                sHIN_CD = GetCellValue_String(spd1_Main, iRow + .Fld(4).Dan, .Fld(4).Retu)
+                                sHIN_CD = GetCellValue_String(spd1_Main, iRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
                             End With
 
                             ' Tag 22 sends a fixed kind code instead of reading field 37, and it

@@ -604,29 +604,29 @@ Partial Public Class FRM_D01_001
                     Dim strBIKO1 As String
                     Dim nZEIRIT As Integer
 
-                    With .Fld(0)
+                    With .Fld(fldId.DelChk)
                         bSagyoChanged = GetCellValue_Boolean(spd1_Main, row + .Dan, .Retu)
                     End With
-                    With .Fld(29)
+                    With .Fld(fldId.DENKU_CD)
                         DEN_KBN_CD = GetCellValue_String(spd1_Main, row + .Dan, .Retu)
                         FK07.FK07_GetDenkuIdx(m_DenkuMit, DEN_KBN_CD)
                     End With
-                    With .Fld(4)
+                    With .Fld(fldId.HIN_CD)
                         GetCellValue_String(spd1_Main, row + .Dan, .Retu)
                     End With
-                    With .Fld(38)
+                    With .Fld(fldId.HIN_SYU_BNR)
                         nHinsyuBunrui = GetCellValue_Integer(spd1_Main, row + .Dan, .Retu)
                     End With
-                    With .Fld(11)
+                    With .Fld(fldId.HENK_YMD)
                         strSagyoKijyunYmd = GetCellValue_Date(spd1_Main, row + .Dan, .Retu)
                     End With
-                    With .Fld(13)    '1行あたりの単価
+                    With .Fld(fldId.TUKISU)    '1行あたりの単価
                         dKIHON_TNK = CType(GetCellValue_Decimal(spd1_Main, row + .Dan, .Retu), Decimal)
                     End With
-                    With .Fld(14)
+                    With .Fld(fldId.NISSU)
                         dYOTEI_NISSU = CType(GetCellValue_Decimal(spd1_Main, row + .Dan, .Retu), Decimal)
                     End With
-                    With .Fld(31)
+                    With .Fld(fldId.KAZEI_CD)
                         strBIKO1 = GetCellValue_String(spd1_Main, row + .Dan, .Retu)
                     End With
 
@@ -638,15 +638,15 @@ Partial Public Class FRM_D01_001
 
                         Select Case DEN_KBN_CD
                             Case "C10"
-                                With .Fld(13)    '1行あたりの単価
+                                With .Fld(fldId.TUKISU)    '1行あたりの単価
                                     SetCellValue_Decimal(spd1_Main, row + .Dan, .Retu, dKIHON_TNK, bYoteiNissuChanged2)
                                 End With
-                                With .Fld(14)
+                                With .Fld(fldId.NISSU)
                                     SetCellValue_Decimal(spd1_Main, row + .Dan, .Retu, dYOTEI_NISSU, bYoteiNissuChanged)
                                 End With
                             Case "C12"
                                 '見合いの単価を算出すべし
-                                With .Fld(14)
+                                With .Fld(fldId.NISSU)
                                     SetCellValue_Decimal(spd1_Main, row + .Dan, .Retu, dKIHON_GENKA_TNK, bYoteiNissuChanged)
                                 End With
                         End Select
@@ -668,7 +668,7 @@ Partial Public Class FRM_D01_001
 
                     '消費税率の見直し
                     nZEIRIT = FK14_GetZeirit(m_KazeiAll, strBIKO1, PI_TaxKjnYmd)
-                    With .Fld(32)    '消費税率
+                    With .Fld(fldId.ZEIRIT)    '消費税率
                         SetCellValue_Integer(spd1_Main, row + .Dan, .Retu, nZEIRIT, bZeiritChanged)
                     End With
                     If bZeiritChanged Then

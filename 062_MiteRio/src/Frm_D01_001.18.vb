@@ -46,16 +46,16 @@ Partial Public Class FRM_D01_001
                     lngRow = PI_FirstRow - .DanSuu
 
                     '2021/11/09 - 2021090801 検収売上日設定 - START
-                    strKensyu = SpdComm.GetCellValue_Date(spd1_Main, lngRow + .Fld(11).Dan, .Fld(11).Retu)
+                    strKensyu = SpdComm.GetCellValue_Date(spd1_Main, lngRow + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu)
                     '2021/11/09 - 2021090801 検収売上日設定 - E N D
                 End If
 
                 ' The slip type is read from this line's own cell, and its index into m_DenkuMit
                 ' supplies the quantity and price signs used below.
-                Dim strDenku As String = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(29).Dan, .Fld(29).Retu)
+                Dim strDenku As String = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
                 Dim intDenkuIdx As Integer = FK07.FK07_GetDenkuIdx(m_DenkuMit, strDenku)
 
-                Dim decSurRyou_New As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(8).Dan, .Fld(8).Retu)
+                Dim decSurRyou_New As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)
 
                 '/* 20181018 税率10%対応 */
                 Dim strKazeiKbn As String = PI_HinStruct.KAZEI_URICD.Trim
@@ -63,16 +63,16 @@ Partial Public Class FRM_D01_001
                 ' the same product can get a different rate under a different base date.
                 Dim intZeiritu As Integer = MDL_FK14.FK14_GetZeirit(m_KazeiAll, strKazeiKbn, m_KjnDate.TaxKjnYmd)
 
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(5).Dan, .Fld(5).Retu, Trim(PI_HinStruct.HIN_NM), False)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu, Trim(PI_HinStruct.HIN_NM), False)
                 '20220421 start
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(6).Dan, .Fld(6).Retu, "", False) '空白
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.KIKAKU).Dan, .Fld(fldId.KIKAKU).Retu, "", False) '空白
                 '20220421 end
                 '発注数は倍率考慮
                 If gunyUSE_SOUKO = genmKyokaKbn.Ari Then
                     ' The warehouse cells are cleared here and filled again only for C10 and C12
                     ' when the product has ZAIKO_YOUHI = 1.
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(30).Dan, .Fld(30).Retu, "", False)
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(7).Dan, .Fld(7).Retu, "", False)
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_CD).Dan, .Fld(fldId.SOUKO_CD).Retu, "", False)
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, "", False)
                 End If
                 ' A zero quantity is replaced before the sign is applied, so an empty quantity
                 ' ends as SUR_FUGO itself.
@@ -80,9 +80,9 @@ Partial Public Class FRM_D01_001
                 ' The sign always comes from the slip type, never from what was typed. With
                 ' SUR_FUGO = -1, both 3 and -3 become -3.
                 decSurRyou_New = Math.Abs(decSurRyou_New) * m_DenkuMit(intDenkuIdx).SUR_FUGO
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(8).Dan, .Fld(8).Retu, decSurRyou_New, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu, decSurRyou_New, False)
 
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(9).Dan, .Fld(9).Retu, Trim(PI_HinStruct.TANI_NM), False)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.TANI_NM).Dan, .Fld(fldId.TANI_NM).Retu, Trim(PI_HinStruct.TANI_NM), False)
 
                 '************************************
                 '* 品種を設定
@@ -91,77 +91,77 @@ Partial Public Class FRM_D01_001
                 Dim intHinsyuIdx As Integer = FK07.FK07_GetHinsyuIdx(m_Hinsyu, strHinsyuCd, 0)
                 Dim intHinsyuBnr As genmHinSyuBnr = m_Hinsyu(intHinsyuIdx).HIN_SYU_BNR
 
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(37).Dan, .Fld(37).Retu, strHinsyuCd, False)
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(10).Dan, .Fld(10).Retu, m_Hinsyu(intHinsyuIdx).HIN_SYU_RM, False)
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(38).Dan, .Fld(38).Retu, intHinsyuBnr, False)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_CD).Dan, .Fld(fldId.HIN_SYU_CD).Retu, strHinsyuCd, False)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_RM).Dan, .Fld(fldId.HIN_SYU_RM).Retu, m_Hinsyu(intHinsyuIdx).HIN_SYU_RM, False)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu, intHinsyuBnr, False)
 
                 ' All dates, periods and prices are reset to blank or zero here. A slip type or
                 ' product type that sets nothing below leaves them that way, and the local
                 ' variables also start at 0 for the same reason.
                 Dim strKensyuYmd As String = ""
-                SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(11).Dan, .Fld(11).Retu, strKensyuYmd, False)
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(39).Dan, .Fld(39).Retu, "", False)
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(12).Dan, .Fld(12).Retu, "", False)
+                SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu, strKensyuYmd, False)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_CD).Dan, .Fld(fldId.HAIT_KBN_CD).Retu, "", False)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_NM).Dan, .Fld(fldId.HAIT_KBN_NM).Retu, "", False)
 
                 Dim decTuki As Decimal = 0
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(13).Dan, .Fld(13).Retu, decTuki, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu, decTuki, False)
                 Dim decNissu As Decimal = 0
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(14).Dan, .Fld(14).Retu, decNissu, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, decNissu, False)
                 Dim decHosyoNissu As Decimal = 0
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, decHosyoNissu, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_NISSU).Dan, .Fld(fldId.HOSYO_NISSU).Retu, decHosyoNissu, False)
                 Dim decGenTanka As Decimal = 0
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu, decGenTanka, False)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu, 0, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, decGenTanka, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, 0, False)
                 Dim decTanka_Rental As Decimal = 0
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(18).Dan, .Fld(18).Retu, decTanka_Rental, False)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(19).Dan, .Fld(19).Retu, 0, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu, decTanka_Rental, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, 0, False)
                 Dim decGenTanka_Kihon As Decimal = 0
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(20).Dan, .Fld(20).Retu, decGenTanka_Kihon, False)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(21).Dan, .Fld(21).Retu, 0, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENTANKA).Dan, .Fld(fldId.KIHON_GENTANKA).Retu, decGenTanka_Kihon, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu, 0, False)
                 Dim decTanka_Rental_Kihon As Decimal = 0
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(22).Dan, .Fld(22).Retu, decTanka_Rental_Kihon, False)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(23).Dan, .Fld(23).Retu, 0, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_TANKA).Dan, .Fld(fldId.KIHON_TANKA).Retu, decTanka_Rental_Kihon, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_KIN).Dan, .Fld(fldId.KIHON_KIN).Retu, 0, False)
 
                 Dim decNumDay As Decimal
 
                 'スプレッド.サプライヤー 	スプレッド.讓渡人 	
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(40).Dan, .Fld(40).Retu, Trim(PI_HinStruct.SIRSK_CD), False)
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(24).Dan, .Fld(24).Retu, Trim(PI_HinStruct.SIRSK_RM), False)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SIRSK_CD).Dan, .Fld(fldId.SIRSK_CD).Retu, Trim(PI_HinStruct.SIRSK_CD), False)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SIRSK_RM).Dan, .Fld(fldId.SIRSK_RM).Retu, Trim(PI_HinStruct.SIRSK_RM), False)
 
                 '(DB)商品マスタ.課税売上
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(31).Dan, .Fld(31).Retu, strKazeiKbn, False)
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(27).Dan, .Fld(27).Retu, m_KazeiUri(FK07.FK07_GetKazeiIdx(m_KazeiUri, strKazeiKbn)).KAZEI_RM, False)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.KAZEI_CD).Dan, .Fld(fldId.KAZEI_CD).Retu, strKazeiKbn, False)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.KAZEI_RM).Dan, .Fld(fldId.KAZEI_RM).Retu, m_KazeiUri(FK07.FK07_GetKazeiIdx(m_KazeiUri, strKazeiKbn)).KAZEI_RM, False)
 
                 '(DB)消費税率履歴.税率
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(32).Dan, .Fld(32).Retu, intZeiritu, False)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.ZEIRIT).Dan, .Fld(fldId.ZEIRIT).Retu, intZeiritu, False)
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(33).Dan, .Fld(33).Retu, 0, False)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(34).Dan, .Fld(34).Retu, 0, False)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(35).Dan, .Fld(35).Retu, 0, False)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(36).Dan, .Fld(36).Retu, 0, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.ZEIOFF).Dan, .Fld(fldId.ZEIOFF).Retu, 0, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.ZEI).Dan, .Fld(fldId.ZEI).Retu, 0, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_ZEIOFF).Dan, .Fld(fldId.KIHON_ZEIOFF).Retu, 0, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_ZEI).Dan, .Fld(fldId.KIHON_ZEI).Retu, 0, False)
 
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(41).Dan, .Fld(41).Retu, 0, False)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.SET_OYAKO_FL).Dan, .Fld(fldId.SET_OYAKO_FL).Retu, 0, False)
                 '492 case8916
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(42).Dan, .Fld(42).Retu, Trim(PI_HinStruct.HIN_NM), False)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HIN_NM).Dan, .Fld(fldId.Hin_HIN_NM).Retu, Trim(PI_HinStruct.HIN_NM), False)
                 '(DB)商品マスタ.事業コード
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(43).Dan, .Fld(43).Retu, Trim(PI_HinStruct.JIGYOU_CD), False)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_JIGYOU_CD).Dan, .Fld(fldId.Hin_JIGYOU_CD).Retu, Trim(PI_HinStruct.JIGYOU_CD), False)
                 'ＨＧ自他社フラグ 20181012
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(44).Dan, .Fld(44).Retu, PI_HinStruct.JISYA_TASYA_FL, False)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(45).Dan, .Fld(45).Retu, PI_HinStruct.TANI_JUR, False)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_JISYA_TASYA_FL).Dan, .Fld(fldId.Hin_JISYA_TASYA_FL).Retu, PI_HinStruct.JISYA_TASYA_FL, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_TANI_JUR).Dan, .Fld(fldId.Hin_TANI_JUR).Retu, PI_HinStruct.TANI_JUR, False)
                 ''4.1.3.	スプレッドＨＧ現全仕切ひきもとへ商品マスタ.ＨＧ現全仕切単価数量を設定します。 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(46).Dan, .Fld(46).Retu, PI_HinStruct.HGEN_TNK_NUKI_RENT, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HGEN_TNK_NUKI_RENT).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI_RENT).Retu, PI_HinStruct.HGEN_TNK_NUKI_RENT, False)
                 'スプレッドＨＧ現全仕切＿日へ商品マスタ.ＨＧ現全仕切単価（日）を設定します。 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(47).Dan, .Fld(47).Retu, PI_HinStruct.HGEN_TNK_NUKI_HI, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HGEN_TNK_NUKI_HI).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI_HI).Retu, PI_HinStruct.HGEN_TNK_NUKI_HI, False)
                 '''4.1.3.	スプレッドＨＧ現全仕切＿月へ商品マスタ.ＨＧ現全仕切単価（月）を設定します。 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(48).Dan, .Fld(48).Retu, PI_HinStruct.HGEN_TNK_NUKI_TUKI, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HGEN_TNK_NUKI_TUKI).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI_TUKI).Retu, PI_HinStruct.HGEN_TNK_NUKI_TUKI, False)
                 'スプレッドＨＧ現全仕切＿基本へ商品マスタ.ＨＧ現全仕切単価（基本）を設定します。 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(50).Dan, .Fld(50).Retu, PI_HinStruct.HGEN_TNK_NUKI_KIHON, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HGEN_TNK_NUKI_KIHON).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI_KIHON).Retu, PI_HinStruct.HGEN_TNK_NUKI_KIHON, False)
                 ''4.1.3.	スプレッドＭＧ現単仕切単価へ商品マスタ.MG現単仕切単価(meson_tnk_nuki)を設定します。
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(51).Dan, .Fld(51).Retu, PI_HinStruct.MESSON_TNK_NUKI, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_MESSON_TNK_NUKI).Dan, .Fld(fldId.Hin_MESSON_TNK_NUKI).Retu, PI_HinStruct.MESSON_TNK_NUKI, False)
                 'スプレッドＭＧ現全仕切単価へ商品マスタ.MG現全仕切単価(meson_gen_tnk_nuki)を設定します。 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(52).Dan, .Fld(52).Retu, PI_HinStruct.MESSON_GEN_TNK_NUKI, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_MESSON_GEN_TNK_NUKI).Dan, .Fld(fldId.Hin_MESSON_GEN_TNK_NUKI).Retu, PI_HinStruct.MESSON_GEN_TNK_NUKI, False)
                 '保証日数（商品マスタ）に設定する。
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(53).Dan, .Fld(53).Retu, PI_HinStruct.HOSYO_NISSU, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HOSYO_NISSU).Dan, .Fld(fldId.Hin_HOSYO_NISSU).Retu, PI_HinStruct.HOSYO_NISSU, False)
                 ' Guarantee days come from the customer or from the product, depending on the
                 ' setting. This value reaches the grid only in the C10 rental branch. Field 53
                 ' always gets the product's value.
@@ -171,13 +171,13 @@ Partial Public Class FRM_D01_001
                     decHosyoNissu = PI_HinStruct.HOSYO_NISSU
                 End If
                 ''4.1.3	スプレッド在庫要否へ商品マスタ.在庫管理要否(zaiko_youhi)を設定します。
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(54).Dan, .Fld(54).Retu, PI_HinStruct.ZAIKO_YOUHI, False)
-                SpdComm.SetCellValue_Boolean(spd1_Main, PI_FirstRow + .Fld(55).Dan, .Fld(55).Retu, PI_HinStruct.TANPIN_FL, False)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_ZAIKO_YOUHI).Dan, .Fld(fldId.Hin_ZAIKO_YOUHI).Retu, PI_HinStruct.ZAIKO_YOUHI, False)
+                SpdComm.SetCellValue_Boolean(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_TANPIN_FL).Dan, .Fld(fldId.Hin_TANPIN_FL).Retu, PI_HinStruct.TANPIN_FL, False)
                 'スプレッド原価方法（数値）へ商品マスタ.原価方法(genka_hou)を設定します。
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(56).Dan, .Fld(56).Retu, PI_HinStruct.GENKA_HOU, False)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_GENKA_HOU).Dan, .Fld(fldId.Hin_GENKA_HOU).Retu, PI_HinStruct.GENKA_HOU, False)
                 'スプレッド原単価（解除含む）へ商品マスタ.現原単価（解除含む）
                 Dim decTemp As Decimal = PI_HinStruct.HGEN_TNK_NUKI
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(57).Dan, .Fld(57).Retu, decTemp, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GenTnk_Standard).Dan, .Fld(fldId.GenTnk_Standard).Retu, decTemp, False)
 
                 '仕入先別最終仕入単価(原価方法が最終仕入の場合)
                 Dim decLastSirTnk As Decimal
@@ -190,7 +190,7 @@ Partial Public Class FRM_D01_001
                 Else
                     decLastSirTnk = 0
                 End If
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(58).Dan, .Fld(58).Retu, decLastSirTnk, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GenTnk_LastSir).Dan, .Fld(fldId.GenTnk_LastSir).Retu, decLastSirTnk, False)
 
                 '倉庫別移動平均単価(原価方法が倉庫別移動平均の場合)
                 Dim decAvgSirTnk As Decimal
@@ -202,15 +202,15 @@ Partial Public Class FRM_D01_001
                 Else
                     decAvgSirTnk = 0
                 End If
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(59).Dan, .Fld(59).Retu, decAvgSirTnk, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GenTnk_SoukoAvg).Dan, .Fld(fldId.GenTnk_SoukoAvg).Retu, decAvgSirTnk, False)
 
 
                 Select Case strDenku
                     Case "C10"
 
                         If gunyUSE_SOUKO = genmKyokaKbn.Ari AndAlso PI_HinStruct.ZAIKO_YOUHI = 1 Then
-                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(30).Dan, .Fld(30).Retu, Trim(m_Tanto.SOUKO_CD), False)
-                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(7).Dan, .Fld(7).Retu, Trim(m_Tanto.SOUKO_RM), False)
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_CD).Dan, .Fld(fldId.SOUKO_CD).Retu, Trim(m_Tanto.SOUKO_CD), False)
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, Trim(m_Tanto.SOUKO_RM), False)
                         End If
 
                         '267 from mitsu to defaultだったがレンタル商品・定額商品も考慮して下記に追加
@@ -222,37 +222,37 @@ Partial Public Class FRM_D01_001
                                 ' then recalculated from txtStartYmd and that date.
                                 strKensyuYmd = strKensyu
 
-                                SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(11).Dan, .Fld(11).Retu, strKensyuYmd, False)
+                                SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu, strKensyuYmd, False)
                                 ' Rental and sales lines both get code "2000" and the name found
                                 ' for it in m_HaitKbn. The Messon path sets neither.
-                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(39).Dan, .Fld(39).Retu, "2000", False)
-                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(12).Dan, .Fld(12).Retu, m_HaitKbn(FK07.FK07_GetHaiHenIdx(m_HaitKbn, "2000", 0)).HAIHEN_NM, False)
+                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_CD).Dan, .Fld(fldId.HAIT_KBN_CD).Retu, "2000", False)
+                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_NM).Dan, .Fld(fldId.HAIT_KBN_NM).Retu, m_HaitKbn(FK07.FK07_GetHaiHenIdx(m_HaitKbn, "2000", 0)).HAIHEN_NM, False)
 
                                 ' The months and days written next are the ones left in decTuki
                                 ' and decNissu after this call. decNumDay is not used further
                                 ' here.
                                 Call Com06.Com06_CalcYoteiNissu(intHinsyuBnr, txtStartYmd.Text, strKensyuYmd, decTuki, decNissu, decNumDay, m_Toksk.SIME_YMD1)
 
-                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(13).Dan, .Fld(13).Retu, decTuki, False)
-                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(14).Dan, .Fld(14).Retu, decNissu, False)
+                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu, decTuki, False)
+                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, decNissu, False)
 
                                 Select Case intHinsyuBnr
                                     Case genmHinSyuBnr.Rent_Higime
-                                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, decHosyoNissu, False)
+                                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_NISSU).Dan, .Fld(fldId.HOSYO_NISSU).Retu, decHosyoNissu, False)
                                     Case genmHinSyuBnr.Rent_TukigimeHiwariNew
                                         '521-72 実数と被っていたので通常の仕様に戻す
                                         If 30 < decHosyoNissu OrElse decHosyoNissu = 28 OrElse decHosyoNissu = 29 Then
                                             decHosyoNissu = 0
                                             '' 置き換え処理
-                                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, decHosyoNissu, False)
+                                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_NISSU).Dan, .Fld(fldId.HOSYO_NISSU).Retu, decHosyoNissu, False)
                                         ElseIf decHosyoNissu = 30 Then
-                                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, 30, False)
+                                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_NISSU).Dan, .Fld(fldId.HOSYO_NISSU).Retu, 30, False)
                                             SpdInput_On_Tukisu_Nissu(PI_FirstRow, True)
                                         Else
-                                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, decHosyoNissu, False)
+                                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_NISSU).Dan, .Fld(fldId.HOSYO_NISSU).Retu, decHosyoNissu, False)
                                         End If
                                     Case Else
-                                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, 0, False)
+                                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_NISSU).Dan, .Fld(fldId.HOSYO_NISSU).Retu, 0, False)
                                 End Select
 
                                 Select Case intHinsyuBnr
@@ -282,8 +282,8 @@ Partial Public Class FRM_D01_001
 
                                 ' Supplier cells are kept only when the product is flagged Tasya.
                                 If Not PI_HinStruct.JISYA_TASYA_FL = genmJisyaTasyaFl.Tasya Then '自社の場合クリア
-                                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(40).Dan, .Fld(40).Retu, "", False)
-                                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(24).Dan, .Fld(24).Retu, "", False)
+                                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SIRSK_CD).Dan, .Fld(fldId.SIRSK_CD).Retu, "", False)
+                                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SIRSK_RM).Dan, .Fld(fldId.SIRSK_RM).Retu, "", False)
                                 End If
                                 '---------------------------------------------
                                 '外注品
@@ -291,8 +291,8 @@ Partial Public Class FRM_D01_001
                                 decGenTanka = PI_HinStruct.MESSON_GEN_TNK_NUKI
                                 decTanka_Rental = PI_HinStruct.MESSON_TNK_NUKI
                             Case Else
-                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(39).Dan, .Fld(39).Retu, "2000", False)
-                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(12).Dan, .Fld(12).Retu, m_HaitKbn(FK07.FK07_GetHaiHenIdx(m_HaitKbn, "2000", 0)).HAIHEN_NM, False)
+                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_CD).Dan, .Fld(fldId.HAIT_KBN_CD).Retu, "2000", False)
+                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_NM).Dan, .Fld(fldId.HAIT_KBN_NM).Retu, m_HaitKbn(FK07.FK07_GetHaiHenIdx(m_HaitKbn, "2000", 0)).HAIHEN_NM, False)
 
                                 Select Case PI_HinStruct.GENKA_HOU
                                     Case genmGenkaHou.LastSir
@@ -323,22 +323,22 @@ Partial Public Class FRM_D01_001
                         ' value had. For example, 1200 with TANKA_FUGO = -1 becomes -1200. The
                         ' basic prices are set only on the rental path and stay 0 otherwise.
                         decGenTanka = Math.Abs(decGenTanka) * m_DenkuMit(intDenkuIdx).TANKA_FUGO
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu, decGenTanka, False)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, decGenTanka, False)
 
                         decTanka_Rental = Math.Abs(decTanka_Rental) * m_DenkuMit(intDenkuIdx).TANKA_FUGO
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(18).Dan, .Fld(18).Retu, decTanka_Rental, False)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu, decTanka_Rental, False)
 
                         decGenTanka_Kihon = Math.Abs(decGenTanka_Kihon) * m_DenkuMit(intDenkuIdx).TANKA_FUGO
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(20).Dan, .Fld(20).Retu, decGenTanka_Kihon, False)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENTANKA).Dan, .Fld(fldId.KIHON_GENTANKA).Retu, decGenTanka_Kihon, False)
 
                         decTanka_Rental_Kihon = Math.Abs(decTanka_Rental_Kihon) * m_DenkuMit(intDenkuIdx).TANKA_FUGO
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(22).Dan, .Fld(22).Retu, decTanka_Rental_Kihon, False)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_TANKA).Dan, .Fld(fldId.KIHON_TANKA).Retu, decTanka_Rental_Kihon, False)
 
                     Case "C12"
 
                         If gunyUSE_SOUKO = genmKyokaKbn.Ari AndAlso PI_HinStruct.ZAIKO_YOUHI = 1 Then
-                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(30).Dan, .Fld(30).Retu, Trim(m_Tanto.SOUKO_CD), False)
-                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(7).Dan, .Fld(7).Retu, Trim(m_Tanto.SOUKO_RM), False)
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_CD).Dan, .Fld(fldId.SOUKO_CD).Retu, Trim(m_Tanto.SOUKO_CD), False)
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, Trim(m_Tanto.SOUKO_RM), False)
                         End If
 
                         Select Case intHinsyuBnr
@@ -351,14 +351,14 @@ Partial Public Class FRM_D01_001
                                 intHinsyuIdx = FK07.FK07_GetHinsyuIdx(m_Hinsyu, strHinsyuCd, 0)
                                 intHinsyuBnr = m_Hinsyu(intHinsyuIdx).HIN_SYU_BNR
 
-                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(37).Dan, .Fld(37).Retu, strHinsyuCd, False)
-                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(10).Dan, .Fld(10).Retu, m_Hinsyu(intHinsyuIdx).HIN_SYU_RM, False)
-                                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(38).Dan, .Fld(38).Retu, intHinsyuBnr, False)
+                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_CD).Dan, .Fld(fldId.HIN_SYU_CD).Retu, strHinsyuCd, False)
+                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_RM).Dan, .Fld(fldId.HIN_SYU_RM).Retu, m_Hinsyu(intHinsyuIdx).HIN_SYU_RM, False)
+                                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu, intHinsyuBnr, False)
                         End Select
 
                         ' C12 always clears the supplier cells. C13 keeps them.
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(40).Dan, .Fld(40).Retu, "", False)
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(24).Dan, .Fld(24).Retu, "", False)
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SIRSK_CD).Dan, .Fld(fldId.SIRSK_CD).Retu, "", False)
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SIRSK_RM).Dan, .Fld(fldId.SIRSK_RM).Retu, "", False)
 
                     Case "C13"
 
@@ -371,9 +371,9 @@ Partial Public Class FRM_D01_001
                                 intHinsyuIdx = FK07.FK07_GetHinsyuIdx(m_Hinsyu, strHinsyuCd, 0)
                                 intHinsyuBnr = m_Hinsyu(intHinsyuIdx).HIN_SYU_BNR
 
-                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(37).Dan, .Fld(37).Retu, strHinsyuCd, False)
-                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(10).Dan, .Fld(10).Retu, m_Hinsyu(intHinsyuIdx).HIN_SYU_RM, False)
-                                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(38).Dan, .Fld(38).Retu, intHinsyuBnr, False)
+                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_CD).Dan, .Fld(fldId.HIN_SYU_CD).Retu, strHinsyuCd, False)
+                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_RM).Dan, .Fld(fldId.HIN_SYU_RM).Retu, m_Hinsyu(intHinsyuIdx).HIN_SYU_RM, False)
+                                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu, intHinsyuBnr, False)
                         End Select
 
                 End Select
@@ -395,8 +395,8 @@ Partial Public Class FRM_D01_001
                     ' it can be deleted, if deletion is allowed.
                     If PI_FirstRow = spd1_Main.RowCount - m_SpdInfo.DanSuu Then
                         If m_GamenKyoka.RowDel Then
-                            spd1_Main.Cells(PI_FirstRow + .Fld(0).Dan, .Fld(0).Retu).Locked = False
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(0).Dan, .Fld(0).Retu, True)
+                            spd1_Main.Cells(PI_FirstRow + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu).Locked = False
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu, True)
                         End If
 
                         ' The new row is added at the current row count and all lines are

@@ -173,17 +173,17 @@ Partial Public Class FRM_D06_001
                     blnUpd_Nisu = False
                     blnUpd_Zeirit = False
 
-                    Dim blnCancelChk As Boolean = SpdComm.GetCellValue_Boolean(spd1_Main, I + .Fld(0).Dan, .Fld(0).Retu)
-                    Dim strHinsyu As String = SpdComm.GetCellValue_String(spd1_Main, I + .Fld(32).Dan, .Fld(32).Retu)
+                    Dim blnCancelChk As Boolean = SpdComm.GetCellValue_Boolean(spd1_Main, I + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu)
+                    Dim strHinsyu As String = SpdComm.GetCellValue_String(spd1_Main, I + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
                     FK07.FK07_GetDenkuIdx(m_DenkuJyuAll, strHinsyu)
 
-                    Dim strTKUBUN As String = SpdComm.GetCellValue_String(spd1_Main, I + .Fld(3).Dan, .Fld(3).Retu)
-                    Dim intHinSyuBnr As Integer = SpdComm.GetCellValue_Integer(spd1_Main, I + .Fld(41).Dan, .Fld(41).Retu)
+                    Dim strTKUBUN As String = SpdComm.GetCellValue_String(spd1_Main, I + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
+                    Dim intHinSyuBnr As Integer = SpdComm.GetCellValue_Integer(spd1_Main, I + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu)
 
-                    Dim strTblDateYmd As String = SpdComm.GetCellValue_Date(spd1_Main, I + .Fld(10).Dan, .Fld(10).Retu)
-                    Dim decNisu As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, I + .Fld(12).Dan, .Fld(12).Retu)
-                    Dim decNisuTemp As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, I + .Fld(13).Dan, .Fld(13).Retu)
-                    Dim strZeiKbn As String = SpdComm.GetCellValue_String(spd1_Main, I + .Fld(34).Dan, .Fld(34).Retu)
+                    Dim strTblDateYmd As String = SpdComm.GetCellValue_Date(spd1_Main, I + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu)
+                    Dim decNisu As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, I + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu)
+                    Dim decNisuTemp As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, I + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu)
+                    Dim strZeiKbn As String = SpdComm.GetCellValue_String(spd1_Main, I + .Fld(fldId.KAZEI_CD).Dan, .Fld(fldId.KAZEI_CD).Retu)
 
                     '日数計算処理
                     Com06.Com06_CalcYoteiNissu(intHinSyuBnr, PI_StartYmd, strTblDateYmd, decNisu, decNisuTemp, decKihonTanka, MDL_Main.g_Toksk.SIME_YMD1)
@@ -196,11 +196,11 @@ Partial Public Class FRM_D06_001
                         Select Case strHinsyu
                             Case "410", "420"
                                 '月数・日数を更新
-                                SpdComm.SetCellValue_Decimal(spd1_Main, I + .Fld(12).Dan, .Fld(12).Retu, decNisu, blnChg_Mon)
-                                SpdComm.SetCellValue_Decimal(spd1_Main, I + .Fld(13).Dan, .Fld(13).Retu, decNisuTemp, blnChg_Nisu)
+                                SpdComm.SetCellValue_Decimal(spd1_Main, I + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu, decNisu, blnChg_Mon)
+                                SpdComm.SetCellValue_Decimal(spd1_Main, I + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, decNisuTemp, blnChg_Nisu)
                             Case "412", "422"
                                 '基本品も日数を更新
-                                SpdComm.SetCellValue_Decimal(spd1_Main, I + .Fld(13).Dan, .Fld(13).Retu, decKihonTanka, blnChg_Nisu)
+                                SpdComm.SetCellValue_Decimal(spd1_Main, I + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, decKihonTanka, blnChg_Nisu)
                         End Select
 
                         ' Cancelled lines still get the new months and days and the lock handling.
@@ -220,7 +220,7 @@ Partial Public Class FRM_D06_001
                     '指定日付での税率区分名称から消費税率を取得
                     Dim intZeirit As Integer = MDL_FK14.FK14_GetZeirit(MDL_Main.g_Kazei, strZeiKbn, PI_TaxKjnYmd)
                     'セルへの設定
-                    SpdComm.SetCellValue_Integer(spd1_Main, I + .Fld(35).Dan, .Fld(35).Retu, intZeirit, blnChg_Zeirit)
+                    SpdComm.SetCellValue_Integer(spd1_Main, I + .Fld(fldId.ZEIRIT).Dan, .Fld(fldId.ZEIRIT).Retu, intZeirit, blnChg_Zeirit)
                     ' The rate is fetched and written for every line, whatever its item code or
                     ' cancel state. Cost amounts are recalculated before sales amounts, first for
                     ' the main item and then for the basic item.
@@ -291,25 +291,25 @@ Partial Public Class FRM_D06_001
                 End If
 
                 For I = 0 To intEndRow - m_SpdInfo.DanSuu + 1 Step .DanSuu
-                    Dim blnCancelChk As Boolean = SpdComm.GetCellValue_Boolean(spd1_Main, I + .Fld(0).Dan, .Fld(0).Retu)
+                    Dim blnCancelChk As Boolean = SpdComm.GetCellValue_Boolean(spd1_Main, I + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu)
 
-                    strHinsyu = SpdComm.GetCellValue_String(spd1_Main, I + .Fld(32).Dan, .Fld(32).Retu)
+                    strHinsyu = SpdComm.GetCellValue_String(spd1_Main, I + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
                     intHinsyuary = FK07.FK07_GetDenkuIdx(m_DenkuJyuAll, strHinsyu)
-                    strTKUBUN = SpdComm.GetCellValue_String(spd1_Main, I + .Fld(3).Dan, .Fld(3).Retu)
+                    strTKUBUN = SpdComm.GetCellValue_String(spd1_Main, I + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
 
                     ' Without warehouse use, the warehouse code is blank and the moving-average
                     ' method fetches nothing.
                     If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                         '倉庫利用有りの場合
-                        strSoukoCode = SpdComm.GetCellValue_String(spd1_Main, I + .Fld(33).Dan, .Fld(33).Retu)
+                        strSoukoCode = SpdComm.GetCellValue_String(spd1_Main, I + .Fld(fldId.SOUKO_CD).Dan, .Fld(fldId.SOUKO_CD).Retu)
                     Else
                         strSoukoCode = ""
                     End If
 
-                    intHinSyuBnr = SpdComm.GetCellValue_Integer(spd1_Main, I + .Fld(41).Dan, .Fld(41).Retu)
-                    Dim intZeirit As Integer = SpdComm.GetCellValue_Integer(spd1_Main, I + .Fld(35).Dan, .Fld(35).Retu)
-                    intGenkaHou = SpdComm.GetCellValue_Integer(spd1_Main, I + .Fld(62).Dan, .Fld(62).Retu)
-                    decGenka = SpdComm.GetCellValue_Decimal(spd1_Main, I + .Fld(63).Dan, .Fld(63).Retu)
+                    intHinSyuBnr = SpdComm.GetCellValue_Integer(spd1_Main, I + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu)
+                    Dim intZeirit As Integer = SpdComm.GetCellValue_Integer(spd1_Main, I + .Fld(fldId.ZEIRIT).Dan, .Fld(fldId.ZEIRIT).Retu)
+                    intGenkaHou = SpdComm.GetCellValue_Integer(spd1_Main, I + .Fld(fldId.Hin_GENKA_HOU).Dan, .Fld(fldId.Hin_GENKA_HOU).Retu)
+                    decGenka = SpdComm.GetCellValue_Decimal(spd1_Main, I + .Fld(fldId.GenTnk_Standard).Dan, .Fld(fldId.GenTnk_Standard).Retu)
 
                     ' Only lines with an item code and a nonzero costing method are recalculated.
                     If strTKUBUN <> "" AndAlso CInt(intGenkaHou) <> 0 Then
@@ -324,7 +324,7 @@ Partial Public Class FRM_D06_001
                                 '原価方法が最終仕入であれば
                                 If FK08.FK08_GetLastSirTnk(strTKUBUN, PI_GenkaKjnYmd, decLastSirTnk, strErr) = 0 Then
                                     'Get成功
-                                    SpdComm.SetCellValue_Decimal(spd1_Main, I + .Fld(64).Dan, .Fld(64).Retu, decLastSirTnk, False)
+                                    SpdComm.SetCellValue_Decimal(spd1_Main, I + .Fld(fldId.GenTnk_LastSir).Dan, .Fld(fldId.GenTnk_LastSir).Retu, decLastSirTnk, False)
                                     decLastGenkaTnk = decLastSirTnk
                                 Else
                                     'Get失敗
@@ -338,7 +338,7 @@ Partial Public Class FRM_D06_001
                                     '倉庫利用が有りの場合に、倉庫情報が取得できれば
                                     If FK11.FK11_CalcSoukoAvgTnk(0, strSoukoCode, strTKUBUN, PI_GenkaKjnYmd, decSoukoMovingAvg, strErr) <> -255 Then
                                         'Get成功
-                                        SpdComm.SetCellValue_Decimal(spd1_Main, I + .Fld(65).Dan, .Fld(65).Retu, decSoukoMovingAvg, False)
+                                        SpdComm.SetCellValue_Decimal(spd1_Main, I + .Fld(fldId.GenTnk_SoukoAvg).Dan, .Fld(fldId.GenTnk_SoukoAvg).Retu, decSoukoMovingAvg, False)
                                         decLastGenkaTnk = decSoukoMovingAvg
                                         If decLastGenkaTnk = 0 Then
                                             '平均が0の場合は現在の原価を使用
@@ -360,7 +360,7 @@ Partial Public Class FRM_D06_001
                                 ' TANKA_FUGO -1, both 1500 and -1500 become -1500; with 1, both
                                 ' become 1500.
                                 decLastGenkaTnk = Math.Abs(decLastGenkaTnk) * m_DenkuJyuAll(intHinsyuary).TANKA_FUGO
-                                SpdComm.SetCellValue_Decimal(spd1_Main, I + .Fld(16).Dan, .Fld(16).Retu, decLastGenkaTnk, blnChg_Genka)
+                                SpdComm.SetCellValue_Decimal(spd1_Main, I + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, decLastGenkaTnk, blnChg_Genka)
                                 ' The cost recalculation runs for cancelled lines too, but only
                                 ' uncancelled lines are counted.
                                 If blnChg_Genka Then
@@ -417,12 +417,12 @@ Partial Public Class FRM_D06_001
                 For I = 0 To intEndRow - m_SpdInfo.DanSuu + 1 Step .DanSuu
                     blnChg = False
 
-                    Dim blnCancelChk As Boolean = SpdComm.GetCellValue_Boolean(spd1_Main, I + .Fld(0).Dan, .Fld(0).Retu)
+                    Dim blnCancelChk As Boolean = SpdComm.GetCellValue_Boolean(spd1_Main, I + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu)
 
-                    strHinsyu = SpdComm.GetCellValue_String(spd1_Main, I + .Fld(32).Dan, .Fld(32).Retu)
+                    strHinsyu = SpdComm.GetCellValue_String(spd1_Main, I + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
                     lngHinsyuary = FK07.FK07_GetDenkuIdx(m_DenkuJyuAll, strHinsyu)
-                    strTKUBUN = SpdComm.GetCellValue_String(spd1_Main, I + .Fld(3).Dan, .Fld(3).Retu)
-                    intHinSyuBnr = SpdComm.GetCellValue_Integer(spd1_Main, I + .Fld(41).Dan, .Fld(41).Retu)
+                    strTKUBUN = SpdComm.GetCellValue_String(spd1_Main, I + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
+                    intHinSyuBnr = SpdComm.GetCellValue_Integer(spd1_Main, I + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu)
 
                     If strHinsyu = "410" OrElse strHinsyu = "420" Then
 
@@ -436,11 +436,11 @@ Partial Public Class FRM_D06_001
                                 SetFK08UriTnkArg(argGtypFK08UriTnkArg)
                                 Call FK08.GetUriTnk_Rental(argGtypFK08UriTnkArg, strTKUBUN, intHinSyuBnr, decNewTnk, FK08.FK08GetUriTnk_SorceTable.None, False)
                                 decNewTnk = Math.Abs(decNewTnk) * m_DenkuJyuAll(lngHinsyuary).TANKA_FUGO
-                                SpdComm.SetCellValue_Decimal(spd1_Main, I + .Fld(18).Dan, .Fld(18).Retu, decNewTnk, blnChg)
+                                SpdComm.SetCellValue_Decimal(spd1_Main, I + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu, decNewTnk, blnChg)
 
                                 Call FK08.GetUriTnk_Rental(argGtypFK08UriTnkArg, strTKUBUN, FKDef.genmHinSyuBnr.Rent_Messon_Tnkset, decNewTnk61, FK08.FK08GetUriTnk_SorceTable.None, True)
                                 decNewTnk61 = Math.Abs(decNewTnk61) * m_DenkuJyuAll(lngHinsyuary).TANKA_FUGO
-                                SpdComm.SetCellValue_Decimal(spd1_Main, I + .Fld(22).Dan, .Fld(22).Retu, decNewTnk61, blnChg)
+                                SpdComm.SetCellValue_Decimal(spd1_Main, I + .Fld(fldId.KIHON_TANKA).Dan, .Fld(fldId.KIHON_TANKA).Retu, decNewTnk61, blnChg)
 
                             Case FKDef.genmHinSyuBnr.Messon
                                 '見積商品は対象外
@@ -450,7 +450,7 @@ Partial Public Class FRM_D06_001
                                 'レンタル品以外
                                 Call FK08.GetUriTnk_Hanbai(argGtypFK08UriTnkArg, strTKUBUN, decNewTnk, FK08.FK08GetUriTnk_SorceTable.None)
                                 decNewTnk = Math.Abs(decNewTnk) * m_DenkuJyuAll(lngHinsyuary).TANKA_FUGO
-                                SpdComm.SetCellValue_Decimal(spd1_Main, I + .Fld(18).Dan, .Fld(18).Retu, decNewTnk, blnChg)
+                                SpdComm.SetCellValue_Decimal(spd1_Main, I + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu, decNewTnk, blnChg)
                         End Select
 
                         If blnChg Then
@@ -506,14 +506,14 @@ Partial Public Class FRM_D06_001
                 End If
 
                 For I = 0 To intEndRow - m_SpdInfo.DanSuu + 1 Step .DanSuu
-                    Dim blnCancelChk As Boolean = SpdComm.GetCellValue_Boolean(spd1_Main, I + .Fld(0).Dan, .Fld(0).Retu)
+                    Dim blnCancelChk As Boolean = SpdComm.GetCellValue_Boolean(spd1_Main, I + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu)
 
-                    strHinsyu = SpdComm.GetCellValue_String(spd1_Main, I + .Fld(32).Dan, .Fld(32).Retu)
+                    strHinsyu = SpdComm.GetCellValue_String(spd1_Main, I + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
                     FK07.FK07_GetDenkuIdx(m_DenkuJyuAll, strHinsyu)
-                    Dim strTKUBUN As String = SpdComm.GetCellValue_String(spd1_Main, I + .Fld(3).Dan, .Fld(3).Retu)
-                    intHinSyuBnr = SpdComm.GetCellValue_Integer(spd1_Main, I + .Fld(41).Dan, .Fld(41).Retu)
+                    Dim strTKUBUN As String = SpdComm.GetCellValue_String(spd1_Main, I + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
+                    intHinSyuBnr = SpdComm.GetCellValue_Integer(spd1_Main, I + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu)
 
-                    intHosyo = SpdComm.GetCellValue_Integer(spd1_Main, I + .Fld(15).Dan, .Fld(15).Retu)
+                    intHosyo = SpdComm.GetCellValue_Integer(spd1_Main, I + .Fld(fldId.HOSYO_NISSU).Dan, .Fld(fldId.HOSYO_NISSU).Retu)
 
                     ' The maintenance period is cleared on item lines whether cancelled or not.
                     ' The month and day handling is then rerun without the extra flag.
@@ -521,7 +521,7 @@ Partial Public Class FRM_D06_001
                         '商品明細行であれば
                         If intHosyo <> 0 Then
                             '保守期間が設定されていれば初期化
-                            SpdComm.SetCellValue_Integer(spd1_Main, I + .Fld(15).Dan, .Fld(15).Retu, 0, blnChg)
+                            SpdComm.SetCellValue_Integer(spd1_Main, I + .Fld(fldId.HOSYO_NISSU).Dan, .Fld(fldId.HOSYO_NISSU).Retu, 0, blnChg)
                             If blnChg Then
                                 SpdInput_On_Tukisu_Nissu(I, False)
                             End If
@@ -569,8 +569,8 @@ Partial Public Class FRM_D06_001
                 End If
 
                 For I = 0 To intEndRow - m_SpdInfo.DanSuu + 1 Step .DanSuu
-                    blnCancelChk = SpdComm.GetCellValue_Boolean(spd1_Main, I + .Fld(0).Dan, .Fld(0).Retu)
-                    intHinSyuBnr = SpdComm.GetCellValue_Integer(spd1_Main, I + .Fld(41).Dan, .Fld(41).Retu)
+                    blnCancelChk = SpdComm.GetCellValue_Boolean(spd1_Main, I + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu)
+                    intHinSyuBnr = SpdComm.GetCellValue_Integer(spd1_Main, I + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu)
 
                     ' Unlike SpdResetHosyoNissu_AllLine, cancelled lines are skipped here.
                     If blnCancelChk = False Then

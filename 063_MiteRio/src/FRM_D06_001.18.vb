@@ -475,11 +475,11 @@ Partial Public Class FRM_D06_001
                 ' 0, 2, 4, 6, and rows 8 and 9 are skipped.
                 For jj = 0 To lastLno - .DanSuu + 1 Step .DanSuu
                     Dim LineDel As Boolean
-                    LineDel = SpdComm.GetCellValue_Boolean(spd1_Main, jj + .Fld(0).Dan, .Fld(0).Retu)
-                    wDenkuCd = SpdComm.GetCellValue_String(spd1_Main, jj + .Fld(32).Dan, .Fld(32).Retu)
-                    wSoukoCd = SpdComm.GetCellValue_String(spd1_Main, jj + .Fld(33).Dan, .Fld(33).Retu)
-                    wHinCd = SpdComm.GetCellValue_String(spd1_Main, jj + .Fld(3).Dan, .Fld(3).Retu)
-                    wSyukkaFl = SpdComm.GetCellValue_Integer(spd1_Main, jj + .Fld(46).Dan, .Fld(46).Retu)
+                    LineDel = SpdComm.GetCellValue_Boolean(spd1_Main, jj + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu)
+                    wDenkuCd = SpdComm.GetCellValue_String(spd1_Main, jj + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
+                    wSoukoCd = SpdComm.GetCellValue_String(spd1_Main, jj + .Fld(fldId.SOUKO_CD).Dan, .Fld(fldId.SOUKO_CD).Retu)
+                    wHinCd = SpdComm.GetCellValue_String(spd1_Main, jj + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
+                    wSyukkaFl = SpdComm.GetCellValue_Integer(spd1_Main, jj + .Fld(fldId.SYUKKA_FL).Dan, .Fld(fldId.SYUKKA_FL).Retu)
                     ' A line is counted only if it is not flagged deleted, matches the warehouse
                     ' and item, has a code other than 512, 522 or 590, and has a shipping flag of
                     ' 0. Only the arguments were trimmed; cell values are compared exactly as
@@ -491,7 +491,7 @@ Partial Public Class FRM_D06_001
                         AndAlso wSyukkaFl = 0 Then
                         ' Quantities come from the grid as it is currently edited, not from saved
                         ' data.
-                        wSuryoutb += SpdComm.GetCellValue_Decimal(spd1_Main, jj + .Fld(7).Dan, .Fld(7).Retu)
+                        wSuryoutb += SpdComm.GetCellValue_Decimal(spd1_Main, jj + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)
                     End If
                 Next
             End With

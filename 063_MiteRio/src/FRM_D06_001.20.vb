@@ -40,10 +40,10 @@ Partial Public Class FRM_D06_001
                     wDan = i * .DanSuu
                     spd1_Main.RowHeader.Cells(wDan, 0).Value = PI_Bd(i).LINE_NO
                     '
-                    SetCellValue_Boolean(spd1_Main, wDan + .Fld(0).Dan, .Fld(0).Retu, PI_Bd(i).DelChk)    'データ状態
-                    SetCellValue_String(spd1_Main, wDan + .Fld(32).Dan, .Fld(32).Retu, PI_Bd(i).DENKU_CD)     '伝区CD
-                    SetCellValue_String(spd1_Main, wDan + .Fld(1).Dan, .Fld(1).Retu, PI_Bd(i).DENKU_RM)     '伝区適要
-                    SetCellValue_Integer(spd1_Main, wDan + .Fld(46).Dan, .Fld(46).Retu, PI_Bd(i).SYUKKA_FL)    '受け入れFL()
+                    SetCellValue_Boolean(spd1_Main, wDan + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu, PI_Bd(i).DelChk)    'データ状態
+                    SetCellValue_String(spd1_Main, wDan + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu, PI_Bd(i).DENKU_CD)     '伝区CD
+                    SetCellValue_String(spd1_Main, wDan + .Fld(fldId.DENKU_RM).Dan, .Fld(fldId.DENKU_RM).Retu, PI_Bd(i).DENKU_RM)     '伝区適要
+                    SetCellValue_Integer(spd1_Main, wDan + .Fld(fldId.SYUKKA_FL).Dan, .Fld(fldId.SYUKKA_FL).Retu, PI_Bd(i).SYUKKA_FL)    '受け入れFL()
                     Dim wBuf As String = ""
                     ' Any SYUKKA_FL other than All or Itibu is shown as 未納. Fld(46) keeps the raw
                     ' flag and Fld(2) only the text.
@@ -55,44 +55,44 @@ Partial Public Class FRM_D06_001
                         Case Else
                             wBuf = "未納"
                     End Select
-                    SetCellValue_String(spd1_Main, wDan + .Fld(2).Dan, .Fld(2).Retu, wBuf)     '出荷(完納FL)
-                    SetCellValue_String(spd1_Main, wDan + .Fld(3).Dan, .Fld(3).Retu, PI_Bd(i).HIN_CD)     '品目CD
-                    SetCellValue_String(spd1_Main, wDan + .Fld(4).Dan, .Fld(4).Retu, PI_Bd(i).HIN_NM1)      '品目名(規格含む)
-                    SetCellValue_String(spd1_Main, wDan + .Fld(5).Dan, .Fld(5).Retu, PI_Bd(i).KIKAKU)     '規格
+                    SetCellValue_String(spd1_Main, wDan + .Fld(fldId.SYUKKA_RM).Dan, .Fld(fldId.SYUKKA_RM).Retu, wBuf)     '出荷(完納FL)
+                    SetCellValue_String(spd1_Main, wDan + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu, PI_Bd(i).HIN_CD)     '品目CD
+                    SetCellValue_String(spd1_Main, wDan + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu, PI_Bd(i).HIN_NM1)      '品目名(規格含む)
+                    SetCellValue_String(spd1_Main, wDan + .Fld(fldId.KIKAKU).Dan, .Fld(fldId.KIKAKU).Retu, PI_Bd(i).KIKAKU)     '規格
 
                     cboEditor_KanriNo.DataSource = Nothing '2009/09/27 追加
 
                     ' Warehouse columns are filled only when warehouse use is enabled. Otherwise
                     ' they keep whatever SpdAddNewRow put there.
                     If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
-                        SetCellValue_String(spd1_Main, wDan + .Fld(33).Dan, .Fld(33).Retu, PI_Bd(i).SOUKO_CD)      '倉庫CD
-                        SetCellValue_String(spd1_Main, wDan + .Fld(6).Dan, .Fld(6).Retu, PI_Bd(i).SOUKO_RM)        '倉庫略名
+                        SetCellValue_String(spd1_Main, wDan + .Fld(fldId.SOUKO_CD).Dan, .Fld(fldId.SOUKO_CD).Retu, PI_Bd(i).SOUKO_CD)      '倉庫CD
+                        SetCellValue_String(spd1_Main, wDan + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, PI_Bd(i).SOUKO_RM)        '倉庫略名
                     End If
 
-                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(7).Dan, .Fld(7).Retu, PI_Bd(i).SUR)        '数量
-                    SetCellValue_String(spd1_Main, wDan + .Fld(8).Dan, .Fld(8).Retu, PI_Bd(i).TANI_NM)        '数量単位
+                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu, PI_Bd(i).SUR)        '数量
+                    SetCellValue_String(spd1_Main, wDan + .Fld(fldId.TANI_NM).Dan, .Fld(fldId.TANI_NM).Retu, PI_Bd(i).TANI_NM)        '数量単位
 
-                    SetCellValue_String(spd1_Main, wDan + .Fld(40).Dan, .Fld(40).Retu, PI_Bd(i).HIN_SYU_CD)        '品名コード
-                    SetCellValue_String(spd1_Main, wDan + .Fld(9).Dan, .Fld(9).Retu, PI_Bd(i).HIN_SYU_RM)      '個体名
-                    SetCellValue_Integer(spd1_Main, wDan + .Fld(41).Dan, .Fld(41).Retu, PI_Bd(i).HIN_SYU_BNR)       '形態区分
+                    SetCellValue_String(spd1_Main, wDan + .Fld(fldId.HIN_SYU_CD).Dan, .Fld(fldId.HIN_SYU_CD).Retu, PI_Bd(i).HIN_SYU_CD)        '品名コード
+                    SetCellValue_String(spd1_Main, wDan + .Fld(fldId.HIN_SYU_RM).Dan, .Fld(fldId.HIN_SYU_RM).Retu, PI_Bd(i).HIN_SYU_RM)      '個体名
+                    SetCellValue_Integer(spd1_Main, wDan + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu, PI_Bd(i).HIN_SYU_BNR)       '形態区分
 
-                    SetCellValue_Date(spd1_Main, wDan + .Fld(10).Dan, .Fld(10).Retu, PI_Bd(i).HENK_YMD) '返却日付
-                    SetCellValue_String(spd1_Main, wDan + .Fld(42).Dan, .Fld(42).Retu, PI_Bd(i).HAIT_KBN)     '配賦区分
+                    SetCellValue_Date(spd1_Main, wDan + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu, PI_Bd(i).HENK_YMD) '返却日付
+                    SetCellValue_String(spd1_Main, wDan + .Fld(fldId.HAIT_KBN_CD).Dan, .Fld(fldId.HAIT_KBN_CD).Retu, PI_Bd(i).HAIT_KBN)     '配賦区分
                     ' The display name comes from m_HaitKbn through FK07_GetHaiHenIdx, not from
                     ' the record, so it depends on m_HaitKbn being loaded before this call.
-                    SetCellValue_String(spd1_Main, wDan + .Fld(11).Dan, .Fld(11).Retu, m_HaitKbn(FK07.FK07_GetHaiHenIdx(m_HaitKbn, PI_Bd(i).HAIT_KBN, 0)).HAIHEN_NM)     '配賦区分
-                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(12).Dan, .Fld(12).Retu, PI_Bd(i).TUKISU)       '月数
-                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(13).Dan, .Fld(13).Retu, PI_Bd(i).NISSU)       '日数
-                    SetCellValue_Integer(spd1_Main, wDan + .Fld(43).Dan, .Fld(43).Retu, PI_Bd(i).IDLE_VALID_FL)       '遊休有効区分
+                    SetCellValue_String(spd1_Main, wDan + .Fld(fldId.HAIT_KBN_NM).Dan, .Fld(fldId.HAIT_KBN_NM).Retu, m_HaitKbn(FK07.FK07_GetHaiHenIdx(m_HaitKbn, PI_Bd(i).HAIT_KBN, 0)).HAIHEN_NM)     '配賦区分
+                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu, PI_Bd(i).TUKISU)       '月数
+                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, PI_Bd(i).NISSU)       '日数
+                    SetCellValue_Integer(spd1_Main, wDan + .Fld(fldId.IDLE_VALID_FL).Dan, .Fld(fldId.IDLE_VALID_FL).Retu, PI_Bd(i).IDLE_VALID_FL)       '遊休有効区分
                     '20120125 修正開始
                     Select Case PI_Bd(i).HIN_SYU_BNR
                         Case FKDef.genmHinSyuBnr.Rent_Higime, FKDef.genmHinSyuBnr.Rent_TukigimeOnly, FKDef.genmHinSyuBnr.Rent_TukigimeHiwariNew
                             ' IDLE_VALID_FL is used directly as an index into the idle combo's
                             ' items. Only the three rental types get text; every other type shows
                             ' blank.
-                            SetCellValue_String(spd1_Main, wDan + .Fld(14).Dan, .Fld(14).Retu, cboEditor_IdleKbn.Items(PI_Bd(i).IDLE_VALID_FL).Text)       '遊休区分T()
+                            SetCellValue_String(spd1_Main, wDan + .Fld(fldId.IDLE_VALID_FL_NM).Dan, .Fld(fldId.IDLE_VALID_FL_NM).Retu, cboEditor_IdleKbn.Items(PI_Bd(i).IDLE_VALID_FL).Text)       '遊休区分T()
                         Case Else
-                            SetCellValue_String(spd1_Main, wDan + .Fld(14).Dan, .Fld(14).Retu, "")       '遊休区分(チェックボックスなし)
+                            SetCellValue_String(spd1_Main, wDan + .Fld(fldId.IDLE_VALID_FL_NM).Dan, .Fld(fldId.IDLE_VALID_FL_NM).Retu, "")       '遊休区分(チェックボックスなし)
                     End Select
 
                     '20120125 修正終了
@@ -100,76 +100,76 @@ Partial Public Class FRM_D06_001
                         ' Only Rent_Higime and Rent_TukigimeHiwariNew show HOSYO_NISSU.
                         ' Rent_TukigimeOnly gets idle text above but a quantity of 0 here.
                         Case FKDef.genmHinSyuBnr.Rent_Higime, FKDef.genmHinSyuBnr.Rent_TukigimeHiwariNew
-                            SetCellValue_Decimal(spd1_Main, wDan + .Fld(15).Dan, .Fld(15).Retu, PI_Bd(i).HOSYO_NISSU)       '遊休数量T()
+                            SetCellValue_Decimal(spd1_Main, wDan + .Fld(fldId.HOSYO_NISSU).Dan, .Fld(fldId.HOSYO_NISSU).Retu, PI_Bd(i).HOSYO_NISSU)       '遊休数量T()
                         Case Else
-                            SetCellValue_Decimal(spd1_Main, wDan + .Fld(15).Dan, .Fld(15).Retu, 0)       '遊休数量T()
+                            SetCellValue_Decimal(spd1_Main, wDan + .Fld(fldId.HOSYO_NISSU).Dan, .Fld(fldId.HOSYO_NISSU).Retu, 0)       '遊休数量T()
                     End Select
-                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(16).Dan, .Fld(16).Retu, PI_Bd(i).GENTANKA)
-                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(17).Dan, .Fld(17).Retu, PI_Bd(i).GENKA)
-                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(18).Dan, .Fld(18).Retu, PI_Bd(i).TANKA)
-                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(19).Dan, .Fld(19).Retu, PI_Bd(i).KIN)        '金額
+                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, PI_Bd(i).GENTANKA)
+                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, PI_Bd(i).GENKA)
+                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu, PI_Bd(i).TANKA)
+                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, PI_Bd(i).KIN)        '金額
 
                     '基本ライン情報
-                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(20).Dan, .Fld(20).Retu, PI_Bd(i).KihonLine.GENTANKA)
-                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(21).Dan, .Fld(21).Retu, PI_Bd(i).KihonLine.GENKA)
-                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(22).Dan, .Fld(22).Retu, PI_Bd(i).KihonLine.TANKA)
-                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(23).Dan, .Fld(23).Retu, PI_Bd(i).KihonLine.KIN)
+                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(fldId.KIHON_GENTANKA).Dan, .Fld(fldId.KIHON_GENTANKA).Retu, PI_Bd(i).KihonLine.GENTANKA)
+                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu, PI_Bd(i).KihonLine.GENKA)
+                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(fldId.KIHON_TANKA).Dan, .Fld(fldId.KIHON_TANKA).Retu, PI_Bd(i).KihonLine.TANKA)
+                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(fldId.KIHON_KIN).Dan, .Fld(fldId.KIHON_KIN).Retu, PI_Bd(i).KihonLine.KIN)
 
-                    SetCellValue_String(spd1_Main, wDan + .Fld(44).Dan, .Fld(44).Retu, PI_Bd(i).SIRSK_CD)
-                    SetCellValue_String(spd1_Main, wDan + .Fld(24).Dan, .Fld(24).Retu, PI_Bd(i).SIRSK_RM)
+                    SetCellValue_String(spd1_Main, wDan + .Fld(fldId.SIRSK_CD).Dan, .Fld(fldId.SIRSK_CD).Retu, PI_Bd(i).SIRSK_CD)
+                    SetCellValue_String(spd1_Main, wDan + .Fld(fldId.SIRSK_RM).Dan, .Fld(fldId.SIRSK_RM).Retu, PI_Bd(i).SIRSK_RM)
                     '10/02/13 追加開始***************************************
-                    SetCellValue_Integer(spd1_Main, wDan + .Fld(45).Dan, .Fld(45).Retu, PI_Bd(i).SET_OYAKO_FL) 'セット親子
+                    SetCellValue_Integer(spd1_Main, wDan + .Fld(fldId.SET_OYAKO_FL).Dan, .Fld(fldId.SET_OYAKO_FL).Retu, PI_Bd(i).SET_OYAKO_FL) 'セット親子
                     '10/02/13 追加終了***************************************
-                    SetCellValue_String(spd1_Main, wDan + .Fld(25).Dan, .Fld(25).Retu, PI_Bd(i).BIKOU)        '備考
+                    SetCellValue_String(spd1_Main, wDan + .Fld(fldId.BIKOU).Dan, .Fld(fldId.BIKOU).Retu, PI_Bd(i).BIKOU)        '備考
                     ' Any nonzero CHECK_MK shows as checked.
-                    SetCellValue_Boolean(spd1_Main, wDan + .Fld(26).Dan, .Fld(26).Retu, PI_Bd(i).CHECK_MK <> 0)
+                    SetCellValue_Boolean(spd1_Main, wDan + .Fld(fldId.CHECK_MK).Dan, .Fld(fldId.CHECK_MK).Retu, PI_Bd(i).CHECK_MK <> 0)
                     '
-                    SetCellValue_String(spd1_Main, wDan + .Fld(34).Dan, .Fld(34).Retu, PI_Bd(i).KAZEI_CD)      '税区分
-                    SetCellValue_String(spd1_Main, wDan + .Fld(27).Dan, .Fld(27).Retu, PI_Bd(i).KAZEI_RM)      '税略称
+                    SetCellValue_String(spd1_Main, wDan + .Fld(fldId.KAZEI_CD).Dan, .Fld(fldId.KAZEI_CD).Retu, PI_Bd(i).KAZEI_CD)      '税区分
+                    SetCellValue_String(spd1_Main, wDan + .Fld(fldId.KAZEI_RM).Dan, .Fld(fldId.KAZEI_RM).Retu, PI_Bd(i).KAZEI_RM)      '税略称
 
                     '予備
-                    SetCellValue_Integer(spd1_Main, wDan + .Fld(28).Dan, .Fld(28).Retu, PI_Bd(i).JMEI_SEQ)        '受入明細SEQ
-                    SetCellValue_Integer(spd1_Main, wDan + .Fld(29).Dan, .Fld(29).Retu, PI_Bd(i).MDATA_NO)        '戻し先移動データNO
-                    SetCellValue_String(spd1_Main, wDan + .Fld(30).Dan, .Fld(30).Retu, PI_Bd(i).MIT_NO)        '見積番号
-                    SetCellValue_Integer(spd1_Main, wDan + .Fld(31).Dan, .Fld(31).Retu, PI_Bd(i).MMEI_SEQ_for_JyuSumiFlUpd)        '見積明細SEQ
-                    SetCellValue_Integer(spd1_Main, wDan + .Fld(35).Dan, .Fld(35).Retu, PI_Bd(i).ZEIRIT)      '消費税率 20110111
-                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(36).Dan, .Fld(36).Retu, PI_Bd(i).ZEIOFF)        '正しい消費税オフセット額
-                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(37).Dan, .Fld(37).Retu, PI_Bd(i).ZEI)        'ユーザー入力された消費税額
-                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(38).Dan, .Fld(38).Retu, PI_Bd(i).KihonLine.ZEIOFF)
-                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(39).Dan, .Fld(39).Retu, PI_Bd(i).KihonLine.ZEI)
+                    SetCellValue_Integer(spd1_Main, wDan + .Fld(fldId.JMEI_SEQ).Dan, .Fld(fldId.JMEI_SEQ).Retu, PI_Bd(i).JMEI_SEQ)        '受入明細SEQ
+                    SetCellValue_Integer(spd1_Main, wDan + .Fld(fldId.MDATA_NO).Dan, .Fld(fldId.MDATA_NO).Retu, PI_Bd(i).MDATA_NO)        '戻し先移動データNO
+                    SetCellValue_String(spd1_Main, wDan + .Fld(fldId.MIT_NO).Dan, .Fld(fldId.MIT_NO).Retu, PI_Bd(i).MIT_NO)        '見積番号
+                    SetCellValue_Integer(spd1_Main, wDan + .Fld(fldId.MMEI_SEQ_for_JyuSumiFlUpd).Dan, .Fld(fldId.MMEI_SEQ_for_JyuSumiFlUpd).Retu, PI_Bd(i).MMEI_SEQ_for_JyuSumiFlUpd)        '見積明細SEQ
+                    SetCellValue_Integer(spd1_Main, wDan + .Fld(fldId.ZEIRIT).Dan, .Fld(fldId.ZEIRIT).Retu, PI_Bd(i).ZEIRIT)      '消費税率 20110111
+                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(fldId.ZEIOFF).Dan, .Fld(fldId.ZEIOFF).Retu, PI_Bd(i).ZEIOFF)        '正しい消費税オフセット額
+                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(fldId.ZEI).Dan, .Fld(fldId.ZEI).Retu, PI_Bd(i).ZEI)        'ユーザー入力された消費税額
+                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(fldId.KIHON_ZEIOFF).Dan, .Fld(fldId.KIHON_ZEIOFF).Retu, PI_Bd(i).KihonLine.ZEIOFF)
+                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(fldId.KIHON_ZEI).Dan, .Fld(fldId.KIHON_ZEI).Retu, PI_Bd(i).KihonLine.ZEI)
 
                     '2010/01/13 No85対応 出荷列に出荷件数をセット
-                    SetCellValue_Integer(spd1_Main, wDan + .Fld(47).Dan, .Fld(47).Retu, PI_Bd(i).SyukkaCnt)      '出荷件数
+                    SetCellValue_Integer(spd1_Main, wDan + .Fld(fldId.SyukkaCnt).Dan, .Fld(fldId.SyukkaCnt).Retu, PI_Bd(i).SyukkaCnt)      '出荷件数
                     '2014/05/26 品名変更対応
-                    SetCellValue_String(spd1_Main, wDan + .Fld(48).Dan, .Fld(48).Retu, PI_Bd(i).Hin_HIN_NM)      '品目名(規格含まず)
-                    SetCellValue_String(spd1_Main, wDan + .Fld(49).Dan, .Fld(49).Retu, PI_Bd(i).Hin_JIGYOU_CD)      '事業CD
-                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(51).Dan, .Fld(51).Retu, PI_Bd(i).Hin_TANI_JUR)   '単位重量
-                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(52).Dan, .Fld(52).Retu, PI_Bd(i).Hin_HGEN_TNK_NUKI_RENT)   '標準のレンタル時原価単価(発生時)抜き
-                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(53).Dan, .Fld(53).Retu, PI_Bd(i).Hin_HGEN_TNK_NUKI_HI)   '標準の日当時原価単価(発生時)抜き
-                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(54).Dan, .Fld(54).Retu, PI_Bd(i).Hin_HGEN_TNK_NUKI_TUKI)   '標準の月当時原価単価(発生時)抜き
-                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(55).Dan, .Fld(55).Retu, PI_Bd(i).Hin_HURI_TNK_NUKI_KIHON)    '標準の月割(契約時の基本)(払出時)抜き
-                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(56).Dan, .Fld(56).Retu, PI_Bd(i).Hin_HGEN_TNK_NUKI_KIHON)   '定価(発生時)抜き
-                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(57).Dan, .Fld(57).Retu, PI_Bd(i).Hin_MESSON_TNK_NUKI)   '定価改定時(附属)抜き
-                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(58).Dan, .Fld(58).Retu, PI_Bd(i).Hin_MESSON_GEN_TNK_NUKI)   '定価(加算用)抜き
+                    SetCellValue_String(spd1_Main, wDan + .Fld(fldId.Hin_HIN_NM).Dan, .Fld(fldId.Hin_HIN_NM).Retu, PI_Bd(i).Hin_HIN_NM)      '品目名(規格含まず)
+                    SetCellValue_String(spd1_Main, wDan + .Fld(fldId.Hin_JIGYOU_CD).Dan, .Fld(fldId.Hin_JIGYOU_CD).Retu, PI_Bd(i).Hin_JIGYOU_CD)      '事業CD
+                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(fldId.Hin_TANI_JUR).Dan, .Fld(fldId.Hin_TANI_JUR).Retu, PI_Bd(i).Hin_TANI_JUR)   '単位重量
+                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(fldId.Hin_HGEN_TNK_NUKI_RENT).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI_RENT).Retu, PI_Bd(i).Hin_HGEN_TNK_NUKI_RENT)   '標準のレンタル時原価単価(発生時)抜き
+                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(fldId.Hin_HGEN_TNK_NUKI_HI).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI_HI).Retu, PI_Bd(i).Hin_HGEN_TNK_NUKI_HI)   '標準の日当時原価単価(発生時)抜き
+                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(fldId.Hin_HGEN_TNK_NUKI_TUKI).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI_TUKI).Retu, PI_Bd(i).Hin_HGEN_TNK_NUKI_TUKI)   '標準の月当時原価単価(発生時)抜き
+                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(fldId.Hin_HURI_TNK_NUKI_KIHON).Dan, .Fld(fldId.Hin_HURI_TNK_NUKI_KIHON).Retu, PI_Bd(i).Hin_HURI_TNK_NUKI_KIHON)    '標準の月割(契約時の基本)(払出時)抜き
+                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(fldId.Hin_HGEN_TNK_NUKI_KIHON).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI_KIHON).Retu, PI_Bd(i).Hin_HGEN_TNK_NUKI_KIHON)   '定価(発生時)抜き
+                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(fldId.Hin_MESSON_TNK_NUKI).Dan, .Fld(fldId.Hin_MESSON_TNK_NUKI).Retu, PI_Bd(i).Hin_MESSON_TNK_NUKI)   '定価改定時(附属)抜き
+                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(fldId.Hin_MESSON_GEN_TNK_NUKI).Dan, .Fld(fldId.Hin_MESSON_GEN_TNK_NUKI).Retu, PI_Bd(i).Hin_MESSON_GEN_TNK_NUKI)   '定価(加算用)抜き
 
-                    SetCellValue_Integer(spd1_Main, wDan + .Fld(60).Dan, .Fld(60).Retu, PI_Bd(i).Hin_ZAIKO_YOUHI)
-                    SetCellValue_Boolean(spd1_Main, wDan + .Fld(61).Dan, .Fld(61).Retu, PI_Bd(i).Hin_TANPIN_FL)
+                    SetCellValue_Integer(spd1_Main, wDan + .Fld(fldId.Hin_ZAIKO_YOUHI).Dan, .Fld(fldId.Hin_ZAIKO_YOUHI).Retu, PI_Bd(i).Hin_ZAIKO_YOUHI)
+                    SetCellValue_Boolean(spd1_Main, wDan + .Fld(fldId.Hin_TANPIN_FL).Dan, .Fld(fldId.Hin_TANPIN_FL).Retu, PI_Bd(i).Hin_TANPIN_FL)
 
-                    SetCellValue_Integer(spd1_Main, wDan + .Fld(50).Dan, .Fld(50).Retu, PI_Bd(i).Hin_JISYA_TASYA_FL)
+                    SetCellValue_Integer(spd1_Main, wDan + .Fld(fldId.Hin_JISYA_TASYA_FL).Dan, .Fld(fldId.Hin_JISYA_TASYA_FL).Retu, PI_Bd(i).Hin_JISYA_TASYA_FL)
                     'TBC 追加 原価方法(取得)
-                    SetCellValue_Integer(spd1_Main, wDan + .Fld(62).Dan, .Fld(62).Retu, PI_Bd(i).Hin_GENKA_HOU)
+                    SetCellValue_Integer(spd1_Main, wDan + .Fld(fldId.Hin_GENKA_HOU).Dan, .Fld(fldId.Hin_GENKA_HOU).Retu, PI_Bd(i).Hin_GENKA_HOU)
 
                     '2014/01/31 追加
-                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(63).Dan, .Fld(63).Retu, PI_Bd(i).GenTnk_Standard)
-                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(64).Dan, .Fld(64).Retu, PI_Bd(i).GenTnk_LastSir)
-                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(65).Dan, .Fld(65).Retu, PI_Bd(i).GenTnk_SoukoAvg)
+                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(fldId.GenTnk_Standard).Dan, .Fld(fldId.GenTnk_Standard).Retu, PI_Bd(i).GenTnk_Standard)
+                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(fldId.GenTnk_LastSir).Dan, .Fld(fldId.GenTnk_LastSir).Retu, PI_Bd(i).GenTnk_LastSir)
+                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(fldId.GenTnk_SoukoAvg).Dan, .Fld(fldId.GenTnk_SoukoAvg).Retu, PI_Bd(i).GenTnk_SoukoAvg)
 
                     ' INSERT 2014/10/31 START
-                    SetCellValue_Date(spd1_Main, wDan + .Fld(66).Dan, .Fld(66).Retu, PI_Bd(i).RENT_ZUMI_KIKAN_FROM)
-                    SetCellValue_Date(spd1_Main, wDan + .Fld(67).Dan, .Fld(67).Retu, PI_Bd(i).RENT_ZUMI_KIKAN_TO)
+                    SetCellValue_Date(spd1_Main, wDan + .Fld(fldId.RENT_ZUMI_KIKAN_FROM).Dan, .Fld(fldId.RENT_ZUMI_KIKAN_FROM).Retu, PI_Bd(i).RENT_ZUMI_KIKAN_FROM)
+                    SetCellValue_Date(spd1_Main, wDan + .Fld(fldId.RENT_ZUMI_KIKAN_TO).Dan, .Fld(fldId.RENT_ZUMI_KIKAN_TO).Retu, PI_Bd(i).RENT_ZUMI_KIKAN_TO)
 
                     'INSERT 2014/11/11 START
-                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(68).Dan, .Fld(68).Retu, PI_Bd(i).HenkSur)
+                    SetCellValue_Decimal(spd1_Main, wDan + .Fld(fldId.HenkSur).Dan, .Fld(fldId.HenkSur).Retu, PI_Bd(i).HenkSur)
 
                     ' The delete checkbox in Fld(0) stays editable only while the line has no
                     ' shipments. Any nonzero SyukkaCnt locks it, so shipped lines can never be

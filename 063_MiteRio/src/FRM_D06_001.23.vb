@@ -54,23 +54,23 @@ Partial Public Class FRM_D06_001
                     Dim RowIdx As Integer = PI_FirstRow - .DanSuu
                     Dim wk_HinSyuCd As String =
                         SpdComm.GetCellValue_String(
-                        spd1_Main, RowIdx + .Fld(40).Dan, .Fld(40).Retu)
+                        spd1_Main, RowIdx + .Fld(fldId.HIN_SYU_CD).Dan, .Fld(fldId.HIN_SYU_CD).Retu)
                     Dim wk_KanriYmd As String =
                         SpdComm.GetCellValue_Date(
-                        spd1_Main, RowIdx + .Fld(10).Dan, .Fld(10).Retu)
+                        spd1_Main, RowIdx + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu)
 
                     WW_MaeKanriYmd = wk_KanriYmd
                 End If
 
                 WW_DenkuSys = SpdComm.GetCellValue_String(
-                        spd1_Main, PI_FirstRow + .Fld(32).Dan, .Fld(32).Retu)
+                        spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
                 WW_DenkuIdx = FK07.FK07_GetDenkuIdx(m_DenkuJyuAll, WW_DenkuSys)
 
                 WW_Suryo = SpdComm.GetCellValue_Decimal(
-                        spd1_Main, PI_FirstRow + .Fld(7).Dan, .Fld(7).Retu)
+                        spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)
 
                 WW_HOUJI_FL = SpdComm.GetCellValue_Integer(
-                        spd1_Main, PI_FirstRow + .Fld(47).Dan, .Fld(47).Retu)
+                        spd1_Main, PI_FirstRow + .Fld(fldId.SyukkaCnt).Dan, .Fld(fldId.SyukkaCnt).Retu)
 
                 W_KazeiUri = PI_HinStruct.KAZEI_URICD.Trim
                 ' The tax rate comes from the sales tax code on the tax base date and is stored in
@@ -78,21 +78,21 @@ Partial Public Class FRM_D06_001
                 WW_ZeiRitu = MDL_FK14.FK14_GetZeirit(MDL_Main.g_Kazei, W_KazeiUri, m_KjnDate.TaxKjnYmd)
 
                 SpdComm.SetCellValue_String(
-                    spd1_Main, PI_FirstRow + .Fld(4).Dan, .Fld(4).Retu,
+                    spd1_Main, PI_FirstRow + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu,
                     Trim(PI_HinStruct.HIN_NM))
 
                 '入力項目クリア
                 SpdComm.SetCellValue_String(
-                    spd1_Main, PI_FirstRow + .Fld(5).Dan, .Fld(5).Retu, "")
+                    spd1_Main, PI_FirstRow + .Fld(fldId.KIKAKU).Dan, .Fld(fldId.KIKAKU).Retu, "")
 
                 ' Warehouse cells are cleared only when warehouse use is on. Slip types 410, 420,
                 ' 412 and 422 refill them from the operator's warehouse when the item needs stock.
                 If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                     SpdComm.SetCellValue_String(
-                        spd1_Main, PI_FirstRow + .Fld(33).Dan, .Fld(33).Retu, "")
+                        spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_CD).Dan, .Fld(fldId.SOUKO_CD).Retu, "")
 
                     SpdComm.SetCellValue_String(
-                        spd1_Main, PI_FirstRow + .Fld(6).Dan, .Fld(6).Retu, "")
+                        spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, "")
 
                 End If
 
@@ -101,10 +101,10 @@ Partial Public Class FRM_D06_001
                 If WW_Suryo = 0 Then WW_Suryo = 1
                 WW_Suryo = Math.Abs(WW_Suryo) * m_DenkuJyuAll(WW_DenkuIdx).SUR_FUGO
                 SpdComm.SetCellValue_Decimal(
-                    spd1_Main, PI_FirstRow + .Fld(7).Dan, .Fld(7).Retu, WW_Suryo)
+                    spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu, WW_Suryo)
 
                 SpdComm.SetCellValue_String(
-                    spd1_Main, PI_FirstRow + .Fld(8).Dan, .Fld(8).Retu,
+                    spd1_Main, PI_FirstRow + .Fld(fldId.TANI_NM).Dan, .Fld(fldId.TANI_NM).Retu,
                     Trim(PI_HinStruct.TANI_NM))
 
                 WW_HIN_SYU_CD = PI_HinStruct.HIN_SYU_CD.Trim
@@ -114,14 +114,14 @@ Partial Public Class FRM_D06_001
                 WW_HIN_SYU_BNR = m_Hinsyu(WW_HinsyuIdx).HIN_SYU_BNR
 
                 SpdComm.SetCellValue_String(
-                    spd1_Main, PI_FirstRow + .Fld(40).Dan, .Fld(40).Retu, WW_HIN_SYU_CD)
+                    spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_CD).Dan, .Fld(fldId.HIN_SYU_CD).Retu, WW_HIN_SYU_CD)
 
                 SpdComm.SetCellValue_String(
-                    spd1_Main, PI_FirstRow + .Fld(9).Dan, .Fld(9).Retu,
+                    spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_RM).Dan, .Fld(fldId.HIN_SYU_RM).Retu,
                     m_Hinsyu(WW_HinsyuIdx).HIN_SYU_RM)
 
                 SpdComm.SetCellValue_Integer(
-                    spd1_Main, PI_FirstRow + .Fld(41).Dan, .Fld(41).Retu, WW_HIN_SYU_BNR)
+                    spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu, WW_HIN_SYU_BNR)
 
                 ' Every rental and price field is reset before the slip-type branch. Without this,
                 ' changing the product on a filled row would leave values from the previous
@@ -129,133 +129,133 @@ Partial Public Class FRM_D06_001
                 WW_DebutYmd = ""
 
                 SpdComm.SetCellValue_Date(
-                    spd1_Main, PI_FirstRow + .Fld(10).Dan, .Fld(10).Retu, WW_DebutYmd)
+                    spd1_Main, PI_FirstRow + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu, WW_DebutYmd)
 
                 SpdComm.SetCellValue_String(
-                    spd1_Main, PI_FirstRow + .Fld(42).Dan, .Fld(42).Retu, "")
+                    spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_CD).Dan, .Fld(fldId.HAIT_KBN_CD).Retu, "")
 
                 SpdComm.SetCellValue_String(
-                    spd1_Main, PI_FirstRow + .Fld(11).Dan, .Fld(11).Retu, "")
+                    spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_NM).Dan, .Fld(fldId.HAIT_KBN_NM).Retu, "")
 
                 SpdComm.SetCellValue_Integer(
-                    spd1_Main, PI_FirstRow + .Fld(43).Dan, .Fld(43).Retu, 1)
+                    spd1_Main, PI_FirstRow + .Fld(fldId.IDLE_VALID_FL).Dan, .Fld(fldId.IDLE_VALID_FL).Retu, 1)
 
                 SpdComm.SetCellValue_String(
-                    spd1_Main, PI_FirstRow + .Fld(14).Dan, .Fld(14).Retu, "")
+                    spd1_Main, PI_FirstRow + .Fld(fldId.IDLE_VALID_FL_NM).Dan, .Fld(fldId.IDLE_VALID_FL_NM).Retu, "")
 
                 WW_DebutnissuTo01 = 0
                 SpdComm.SetCellValue_Decimal(
-                    spd1_Main, PI_FirstRow + .Fld(12).Dan, .Fld(12).Retu, WW_DebutnissuTo01)
+                    spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu, WW_DebutnissuTo01)
 
                 WW_DebutnissuTo30 = 0
                 SpdComm.SetCellValue_Decimal(
-                    spd1_Main, PI_FirstRow + .Fld(13).Dan, .Fld(13).Retu, WW_DebutnissuTo30)
+                    spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, WW_DebutnissuTo30)
 
                 SpdComm.SetCellValue_Decimal(
-                    spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, 0)
+                    spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_NISSU).Dan, .Fld(fldId.HOSYO_NISSU).Retu, 0)
 
                 WW_MesonGtnk = 0
                 SpdComm.SetCellValue_Decimal(
-                    spd1_Main, PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu, WW_MesonGtnk)
+                    spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, WW_MesonGtnk)
 
                 SpdComm.SetCellValue_Decimal(
-                    spd1_Main, PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu, 0)
+                    spd1_Main, PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, 0)
 
                 WW_MesonUriTnk = 0
                 SpdComm.SetCellValue_Decimal(
-                    spd1_Main, PI_FirstRow + .Fld(18).Dan, .Fld(18).Retu, WW_MesonUriTnk)
+                    spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu, WW_MesonUriTnk)
 
                 SpdComm.SetCellValue_Decimal(
-                    spd1_Main, PI_FirstRow + .Fld(19).Dan, .Fld(19).Retu, 0)
+                    spd1_Main, PI_FirstRow + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, 0)
 
                 WW_KihonTanka = 0
                 SpdComm.SetCellValue_Decimal(
-                    spd1_Main, PI_FirstRow + .Fld(20).Dan, .Fld(20).Retu, WW_KihonTanka)
+                    spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENTANKA).Dan, .Fld(fldId.KIHON_GENTANKA).Retu, WW_KihonTanka)
 
                 SpdComm.SetCellValue_Decimal(
-                    spd1_Main, PI_FirstRow + .Fld(21).Dan, .Fld(21).Retu, 0)
+                    spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu, 0)
 
                 WW_KihonZeinukiHanbaiTnk = 0
                 SpdComm.SetCellValue_Decimal(
-                    spd1_Main, PI_FirstRow + .Fld(22).Dan, .Fld(22).Retu, WW_KihonZeinukiHanbaiTnk)
+                    spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_TANKA).Dan, .Fld(fldId.KIHON_TANKA).Retu, WW_KihonZeinukiHanbaiTnk)
 
                 SpdComm.SetCellValue_Decimal(
-                    spd1_Main, PI_FirstRow + .Fld(23).Dan, .Fld(23).Retu, 0)
+                    spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_KIN).Dan, .Fld(fldId.KIHON_KIN).Retu, 0)
 
                 '-----------------------------
                 '仕入先
                 '-----------------------------
                 SpdComm.SetCellValue_String(
-                    spd1_Main, PI_FirstRow + .Fld(44).Dan, .Fld(44).Retu, Trim(PI_HinStruct.SIRSK_CD))
+                    spd1_Main, PI_FirstRow + .Fld(fldId.SIRSK_CD).Dan, .Fld(fldId.SIRSK_CD).Retu, Trim(PI_HinStruct.SIRSK_CD))
 
                 SpdComm.SetCellValue_String(
-                    spd1_Main, PI_FirstRow + .Fld(24).Dan, .Fld(24).Retu, Trim(PI_HinStruct.SIRSK_RM))
+                    spd1_Main, PI_FirstRow + .Fld(fldId.SIRSK_RM).Dan, .Fld(fldId.SIRSK_RM).Retu, Trim(PI_HinStruct.SIRSK_RM))
 
                 SpdComm.SetCellValue_Integer(
-                    spd1_Main, PI_FirstRow + .Fld(45).Dan, .Fld(45).Retu, 0)
+                    spd1_Main, PI_FirstRow + .Fld(fldId.SET_OYAKO_FL).Dan, .Fld(fldId.SET_OYAKO_FL).Retu, 0)
 
                 '-----------------------------
                 '課税売上
                 '-----------------------------
                 SpdComm.SetCellValue_String(
-                    spd1_Main, PI_FirstRow + .Fld(34).Dan, .Fld(34).Retu, W_KazeiUri)
+                    spd1_Main, PI_FirstRow + .Fld(fldId.KAZEI_CD).Dan, .Fld(fldId.KAZEI_CD).Retu, W_KazeiUri)
 
                 SpdComm.SetCellValue_String(
-                    spd1_Main, PI_FirstRow + .Fld(27).Dan, .Fld(27).Retu,
+                    spd1_Main, PI_FirstRow + .Fld(fldId.KAZEI_RM).Dan, .Fld(fldId.KAZEI_RM).Retu,
                     m_KazeiUri(FK07.FK07_GetKazeiIdx(m_KazeiUri, W_KazeiUri)).KAZEI_RM)
 
                 SpdComm.SetCellValue_Integer(
-                    spd1_Main, PI_FirstRow + .Fld(35).Dan, .Fld(35).Retu, WW_ZeiRitu)
+                    spd1_Main, PI_FirstRow + .Fld(fldId.ZEIRIT).Dan, .Fld(fldId.ZEIRIT).Retu, WW_ZeiRitu)
 
                 SpdComm.SetCellValue_Decimal(
-                    spd1_Main, PI_FirstRow + .Fld(36).Dan, .Fld(36).Retu, 0)
+                    spd1_Main, PI_FirstRow + .Fld(fldId.ZEIOFF).Dan, .Fld(fldId.ZEIOFF).Retu, 0)
 
                 SpdComm.SetCellValue_Decimal(
-                    spd1_Main, PI_FirstRow + .Fld(37).Dan, .Fld(37).Retu, 0)
+                    spd1_Main, PI_FirstRow + .Fld(fldId.ZEI).Dan, .Fld(fldId.ZEI).Retu, 0)
 
                 SpdComm.SetCellValue_Decimal(
-                    spd1_Main, PI_FirstRow + .Fld(38).Dan, .Fld(38).Retu, 0)
+                    spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_ZEIOFF).Dan, .Fld(fldId.KIHON_ZEIOFF).Retu, 0)
 
                 SpdComm.SetCellValue_Decimal(
-                    spd1_Main, PI_FirstRow + .Fld(39).Dan, .Fld(39).Retu, 0)
+                    spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_ZEI).Dan, .Fld(fldId.KIHON_ZEI).Retu, 0)
 
                 '-----------------------------
                 '品名(検索用)
                 '-----------------------------
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(48).Dan, .Fld(48).Retu, Trim(PI_HinStruct.HIN_NM))
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HIN_NM).Dan, .Fld(fldId.Hin_HIN_NM).Retu, Trim(PI_HinStruct.HIN_NM))
 
                 '事業場
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(49).Dan, .Fld(49).Retu, Trim(PI_HinStruct.JIGYOU_CD))
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_JIGYOU_CD).Dan, .Fld(fldId.Hin_JIGYOU_CD).Retu, Trim(PI_HinStruct.JIGYOU_CD))
 
                 SpdComm.SetCellValue_Integer(
-                    spd1_Main, PI_FirstRow + .Fld(50).Dan, .Fld(50).Retu, PI_HinStruct.JISYA_TASYA_FL)
+                    spd1_Main, PI_FirstRow + .Fld(fldId.Hin_JISYA_TASYA_FL).Dan, .Fld(fldId.Hin_JISYA_TASYA_FL).Retu, PI_HinStruct.JISYA_TASYA_FL)
 
                 SpdComm.SetCellValue_Decimal(
-                    spd1_Main, PI_FirstRow + .Fld(51).Dan, .Fld(51).Retu, PI_HinStruct.TANI_JUR)
+                    spd1_Main, PI_FirstRow + .Fld(fldId.Hin_TANI_JUR).Dan, .Fld(fldId.Hin_TANI_JUR).Retu, PI_HinStruct.TANI_JUR)
 
                 SpdComm.SetCellValue_Decimal(
-                    spd1_Main, PI_FirstRow + .Fld(52).Dan, .Fld(52).Retu, PI_HinStruct.HGEN_TNK_NUKI_RENT)
+                    spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HGEN_TNK_NUKI_RENT).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI_RENT).Retu, PI_HinStruct.HGEN_TNK_NUKI_RENT)
 
                 SpdComm.SetCellValue_Decimal(
-                    spd1_Main, PI_FirstRow + .Fld(53).Dan, .Fld(53).Retu, PI_HinStruct.HGEN_TNK_NUKI_HI)
+                    spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HGEN_TNK_NUKI_HI).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI_HI).Retu, PI_HinStruct.HGEN_TNK_NUKI_HI)
 
                 SpdComm.SetCellValue_Decimal(
-                    spd1_Main, PI_FirstRow + .Fld(54).Dan, .Fld(54).Retu, PI_HinStruct.HGEN_TNK_NUKI_TUKI)
+                    spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HGEN_TNK_NUKI_TUKI).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI_TUKI).Retu, PI_HinStruct.HGEN_TNK_NUKI_TUKI)
 
                 SpdComm.SetCellValue_Decimal(
-                    spd1_Main, PI_FirstRow + .Fld(55).Dan, .Fld(55).Retu, PI_HinStruct.HURI_TNK_NUKI_KIHON)
+                    spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HURI_TNK_NUKI_KIHON).Dan, .Fld(fldId.Hin_HURI_TNK_NUKI_KIHON).Retu, PI_HinStruct.HURI_TNK_NUKI_KIHON)
 
                 SpdComm.SetCellValue_Decimal(
-                    spd1_Main, PI_FirstRow + .Fld(56).Dan, .Fld(56).Retu, PI_HinStruct.HGEN_TNK_NUKI_KIHON)
+                    spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HGEN_TNK_NUKI_KIHON).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI_KIHON).Retu, PI_HinStruct.HGEN_TNK_NUKI_KIHON)
 
                 SpdComm.SetCellValue_Decimal(
-                    spd1_Main, PI_FirstRow + .Fld(57).Dan, .Fld(57).Retu, PI_HinStruct.MESSON_TNK_NUKI)
+                    spd1_Main, PI_FirstRow + .Fld(fldId.Hin_MESSON_TNK_NUKI).Dan, .Fld(fldId.Hin_MESSON_TNK_NUKI).Retu, PI_HinStruct.MESSON_TNK_NUKI)
 
                 SpdComm.SetCellValue_Decimal(
-                    spd1_Main, PI_FirstRow + .Fld(58).Dan, .Fld(58).Retu, PI_HinStruct.MESSON_GEN_TNK_NUKI)
+                    spd1_Main, PI_FirstRow + .Fld(fldId.Hin_MESSON_GEN_TNK_NUKI).Dan, .Fld(fldId.Hin_MESSON_GEN_TNK_NUKI).Retu, PI_HinStruct.MESSON_GEN_TNK_NUKI)
 
                 SpdComm.SetCellValue_Decimal(
-                    spd1_Main, PI_FirstRow + .Fld(59).Dan, .Fld(59).Retu, PI_HinStruct.HOSYO_NISSU)
+                    spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HOSYO_NISSU).Dan, .Fld(fldId.Hin_HOSYO_NISSU).Retu, PI_HinStruct.HOSYO_NISSU)
 
                 ' The guarantee days come from the customer record or from the product, depending
                 ' on the system setting. Fld(59) still always receives the product's own value.
@@ -266,18 +266,18 @@ Partial Public Class FRM_D06_001
                 End If
 
                 SpdComm.SetCellValue_Integer(
-                    spd1_Main, PI_FirstRow + .Fld(60).Dan, .Fld(60).Retu, PI_HinStruct.ZAIKO_YOUHI)
+                    spd1_Main, PI_FirstRow + .Fld(fldId.Hin_ZAIKO_YOUHI).Dan, .Fld(fldId.Hin_ZAIKO_YOUHI).Retu, PI_HinStruct.ZAIKO_YOUHI)
 
                 SpdComm.SetCellValue_Boolean(
-                    spd1_Main, PI_FirstRow + .Fld(61).Dan, .Fld(61).Retu, PI_HinStruct.TANPIN_FL)
+                    spd1_Main, PI_FirstRow + .Fld(fldId.Hin_TANPIN_FL).Dan, .Fld(fldId.Hin_TANPIN_FL).Retu, PI_HinStruct.TANPIN_FL)
 
                 SpdComm.SetCellValue_Integer(
-                    spd1_Main, PI_FirstRow + .Fld(62).Dan, .Fld(62).Retu, PI_HinStruct.GENKA_HOU)
+                    spd1_Main, PI_FirstRow + .Fld(fldId.Hin_GENKA_HOU).Dan, .Fld(fldId.Hin_GENKA_HOU).Retu, PI_HinStruct.GENKA_HOU)
 
                 WW_HinGenTnk = PI_HinStruct.HGEN_TNK_NUKI
 
                 SpdComm.SetCellValue_Decimal(
-                    spd1_Main, PI_FirstRow + .Fld(63).Dan, .Fld(63).Retu, WW_HinGenTnk)
+                    spd1_Main, PI_FirstRow + .Fld(fldId.GenTnk_Standard).Dan, .Fld(fldId.GenTnk_Standard).Retu, WW_HinGenTnk)
 
                 ' A last purchase price is looked up only for the LastSir cost method, and a
                 ' moving average only for SoukoMovingAvg with warehouse use on. Otherwise both
@@ -288,7 +288,7 @@ Partial Public Class FRM_D06_001
                     WW_LastSirTnk = 0
                 End If
                 SpdComm.SetCellValue_Decimal(
-                    spd1_Main, PI_FirstRow + .Fld(64).Dan, .Fld(64).Retu, WW_LastSirTnk)
+                    spd1_Main, PI_FirstRow + .Fld(fldId.GenTnk_LastSir).Dan, .Fld(fldId.GenTnk_LastSir).Retu, WW_LastSirTnk)
 
                 If PI_HinStruct.GENKA_HOU = FKDef.genmGenkaHou.SoukoMovingAvg AndAlso
                     FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
@@ -297,35 +297,35 @@ Partial Public Class FRM_D06_001
                     WW_SoukoAvgTnk = 0
                 End If
                 SpdComm.SetCellValue_Decimal(
-                    spd1_Main, PI_FirstRow + .Fld(65).Dan, .Fld(65).Retu, WW_SoukoAvgTnk)
+                    spd1_Main, PI_FirstRow + .Fld(fldId.GenTnk_SoukoAvg).Dan, .Fld(fldId.GenTnk_SoukoAvg).Retu, WW_SoukoAvgTnk)
 
                 Select Case WW_DenkuSys
                     Case "410", "420"
 
                         If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                             If PI_HinStruct.ZAIKO_YOUHI = 1 Then     '在庫要否が要の時
-                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(33).Dan, .Fld(33).Retu, Trim(m_Tanto.SOUKO_CD))
-                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(6).Dan, .Fld(6).Retu, Trim(m_Tanto.SOUKO_RM))
+                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_CD).Dan, .Fld(fldId.SOUKO_CD).Retu, Trim(m_Tanto.SOUKO_CD))
+                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, Trim(m_Tanto.SOUKO_RM))
                             End If
                         End If
 
                         If WW_HIN_SYU_BNR >= 101 Then
                             WW_DebutYmd = WW_MaeKanriYmd
                             SpdComm.SetCellValue_Date(
-                                spd1_Main, PI_FirstRow + .Fld(10).Dan, .Fld(10).Retu, WW_DebutYmd)
+                                spd1_Main, PI_FirstRow + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu, WW_DebutYmd)
 
                             SpdComm.SetCellValue_String(
-                                spd1_Main, PI_FirstRow + .Fld(42).Dan, .Fld(42).Retu, "2000")
+                                spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_CD).Dan, .Fld(fldId.HAIT_KBN_CD).Retu, "2000")
 
                             SpdComm.SetCellValue_String(
-                                spd1_Main, PI_FirstRow + .Fld(11).Dan, .Fld(11).Retu,
+                                spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_NM).Dan, .Fld(fldId.HAIT_KBN_NM).Retu,
                                 m_HaitKbn(FK07.FK07_GetHaiHenIdx(m_HaitKbn, "2000", 0)).HAIHEN_NM)
 
                             ' The idle text is shown only for the three rental categories below.
                             ' Any other IDLE_VALID_FL value leaves it blank.
                             Dim wk_WAIT As String = ""
                             SpdComm.SetCellValue_Integer(
-                                spd1_Main, PI_FirstRow + .Fld(43).Dan, .Fld(43).Retu, PI_HinStruct.IDLE_VALID_FL)
+                                spd1_Main, PI_FirstRow + .Fld(fldId.IDLE_VALID_FL).Dan, .Fld(fldId.IDLE_VALID_FL).Retu, PI_HinStruct.IDLE_VALID_FL)
 
                             Select Case WW_HIN_SYU_BNR
 
@@ -343,7 +343,7 @@ Partial Public Class FRM_D06_001
 
                             End Select
                             SpdComm.SetCellValue_String(
-                                spd1_Main, PI_FirstRow + .Fld(14).Dan, .Fld(14).Retu, wk_WAIT)
+                                spd1_Main, PI_FirstRow + .Fld(fldId.IDLE_VALID_FL_NM).Dan, .Fld(fldId.IDLE_VALID_FL_NM).Retu, wk_WAIT)
 
                             ' Fld(12) and Fld(13) are written from the two day-count variables
                             ' passed here, so this call must come before those writes. It uses the
@@ -352,14 +352,14 @@ Partial Public Class FRM_D06_001
                                 WW_HIN_SYU_BNR, txtStartYmd.Text, WW_DebutYmd, WW_DebutnissuTo01, WW_DebutnissuTo30, WW_SyounoKisannissu, MDL_Main.g_Toksk.SIME_YMD1)
 
                             SpdComm.SetCellValue_Decimal(
-                                spd1_Main, PI_FirstRow + .Fld(12).Dan, .Fld(12).Retu, WW_DebutnissuTo01)
+                                spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu, WW_DebutnissuTo01)
 
                             SpdComm.SetCellValue_Decimal(
-                                spd1_Main, PI_FirstRow + .Fld(13).Dan, .Fld(13).Retu, WW_DebutnissuTo30)
+                                spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, WW_DebutnissuTo30)
 
                             ' Inside this With, .Dan and .Retu refer to Fld(15), not to m_SpdInfo,
                             ' so other fields cannot be addressed with .Fld here.
-                            With .Fld(15)
+                            With .Fld(fldId.HOSYO_NISSU)
                                 Select Case WW_HIN_SYU_BNR
 
                                     Case FKDef.genmHinSyuBnr.Rent_Higime
@@ -426,10 +426,10 @@ Partial Public Class FRM_D06_001
                             ' The supplier set earlier is kept only when JISYA_TASYA_FL is Tasya.
                             If PI_HinStruct.JISYA_TASYA_FL <> FKDef.genmJisyaTasyaFl.Tasya Then
                                 SpdComm.SetCellValue_String(
-                                    spd1_Main, PI_FirstRow + .Fld(44).Dan, .Fld(44).Retu, "")
+                                    spd1_Main, PI_FirstRow + .Fld(fldId.SIRSK_CD).Dan, .Fld(fldId.SIRSK_CD).Retu, "")
 
                                 SpdComm.SetCellValue_String(
-                                    spd1_Main, PI_FirstRow + .Fld(24).Dan, .Fld(24).Retu, "")
+                                    spd1_Main, PI_FirstRow + .Fld(fldId.SIRSK_RM).Dan, .Fld(fldId.SIRSK_RM).Retu, "")
                             End If
 
                         ElseIf WW_HIN_SYU_BNR = FKDef.genmHinSyuBnr.Messon Then
@@ -439,10 +439,10 @@ Partial Public Class FRM_D06_001
 
                         Else
                             SpdComm.SetCellValue_String(
-                                spd1_Main, PI_FirstRow + .Fld(42).Dan, .Fld(42).Retu, "2000")
+                                spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_CD).Dan, .Fld(fldId.HAIT_KBN_CD).Retu, "2000")
 
                             SpdComm.SetCellValue_String(
-                                spd1_Main, PI_FirstRow + .Fld(11).Dan, .Fld(11).Retu,
+                                spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_NM).Dan, .Fld(fldId.HAIT_KBN_NM).Retu,
                                 m_HaitKbn(FK07.FK07_GetHaiHenIdx(m_HaitKbn, "2000", 0)).HAIHEN_NM)
 
                             Select Case PI_HinStruct.GENKA_HOU
@@ -474,26 +474,26 @@ Partial Public Class FRM_D06_001
                         ' the other slip types keep the zeros written above.
                         WW_MesonGtnk = Math.Abs(WW_MesonGtnk) * m_DenkuJyuAll(WW_DenkuIdx).TANKA_FUGO
                         SpdComm.SetCellValue_Decimal(
-                            spd1_Main, PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu, WW_MesonGtnk)
+                            spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, WW_MesonGtnk)
 
                         WW_MesonUriTnk = Math.Abs(WW_MesonUriTnk) * m_DenkuJyuAll(WW_DenkuIdx).TANKA_FUGO
                         SpdComm.SetCellValue_Decimal(
-                            spd1_Main, PI_FirstRow + .Fld(18).Dan, .Fld(18).Retu, WW_MesonUriTnk)
+                            spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu, WW_MesonUriTnk)
 
                         WW_KihonTanka = Math.Abs(WW_KihonTanka) * m_DenkuJyuAll(WW_DenkuIdx).TANKA_FUGO
                         SpdComm.SetCellValue_Decimal(
-                            spd1_Main, PI_FirstRow + .Fld(20).Dan, .Fld(20).Retu, WW_KihonTanka)
+                            spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENTANKA).Dan, .Fld(fldId.KIHON_GENTANKA).Retu, WW_KihonTanka)
 
                         WW_KihonZeinukiHanbaiTnk = Math.Abs(WW_KihonZeinukiHanbaiTnk) * m_DenkuJyuAll(WW_DenkuIdx).TANKA_FUGO
                         SpdComm.SetCellValue_Decimal(
-                            spd1_Main, PI_FirstRow + .Fld(22).Dan, .Fld(22).Retu, WW_KihonZeinukiHanbaiTnk)
+                            spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_TANKA).Dan, .Fld(fldId.KIHON_TANKA).Retu, WW_KihonZeinukiHanbaiTnk)
 
                     Case "412", "422"
 
                         If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                             If PI_HinStruct.ZAIKO_YOUHI = 1 Then     '在庫要否が要の時
-                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(33).Dan, .Fld(33).Retu, Trim(m_Tanto.SOUKO_CD))
-                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(6).Dan, .Fld(6).Retu, Trim(m_Tanto.SOUKO_RM))
+                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_CD).Dan, .Fld(fldId.SOUKO_CD).Retu, Trim(m_Tanto.SOUKO_CD))
+                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, Trim(m_Tanto.SOUKO_RM))
                             End If
                         End If
 
@@ -506,24 +506,24 @@ Partial Public Class FRM_D06_001
                             WW_HIN_SYU_BNR = m_Hinsyu(WW_HinsyuIdx).HIN_SYU_BNR
 
                             SpdComm.SetCellValue_String(
-                                spd1_Main, PI_FirstRow + .Fld(40).Dan, .Fld(40).Retu, WW_HIN_SYU_CD)
+                                spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_CD).Dan, .Fld(fldId.HIN_SYU_CD).Retu, WW_HIN_SYU_CD)
 
                             SpdComm.SetCellValue_String(
-                                spd1_Main, PI_FirstRow + .Fld(9).Dan, .Fld(9).Retu,
+                                spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_RM).Dan, .Fld(fldId.HIN_SYU_RM).Retu,
                                 m_Hinsyu(WW_HinsyuIdx).HIN_SYU_RM)
 
                             SpdComm.SetCellValue_Integer(
-                                spd1_Main, PI_FirstRow + .Fld(41).Dan, .Fld(41).Retu, WW_HIN_SYU_BNR)
+                                spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu, WW_HIN_SYU_BNR)
 
                         End If
 
                         ' The supplier is always cleared for 412 and 422. For 413 and 423 it keeps
                         ' the master value written earlier.
                         SpdComm.SetCellValue_String(
-                            spd1_Main, PI_FirstRow + .Fld(44).Dan, .Fld(44).Retu, "")
+                            spd1_Main, PI_FirstRow + .Fld(fldId.SIRSK_CD).Dan, .Fld(fldId.SIRSK_CD).Retu, "")
 
                         SpdComm.SetCellValue_String(
-                            spd1_Main, PI_FirstRow + .Fld(24).Dan, .Fld(24).Retu, "")
+                            spd1_Main, PI_FirstRow + .Fld(fldId.SIRSK_RM).Dan, .Fld(fldId.SIRSK_RM).Retu, "")
 
                     Case "413", "423"
 
@@ -533,14 +533,14 @@ Partial Public Class FRM_D06_001
                             WW_HIN_SYU_BNR = m_Hinsyu(WW_HinsyuIdx).HIN_SYU_BNR
 
                             SpdComm.SetCellValue_String(
-                                spd1_Main, PI_FirstRow + .Fld(40).Dan, .Fld(40).Retu, WW_HIN_SYU_CD)
+                                spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_CD).Dan, .Fld(fldId.HIN_SYU_CD).Retu, WW_HIN_SYU_CD)
 
                             SpdComm.SetCellValue_String(
-                                spd1_Main, PI_FirstRow + .Fld(9).Dan, .Fld(9).Retu,
+                                spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_RM).Dan, .Fld(fldId.HIN_SYU_RM).Retu,
                                 m_Hinsyu(WW_HinsyuIdx).HIN_SYU_RM)
 
                             SpdComm.SetCellValue_Integer(
-                                spd1_Main, PI_FirstRow + .Fld(41).Dan, .Fld(41).Retu, WW_HIN_SYU_BNR)
+                                spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu, WW_HIN_SYU_BNR)
 
                         End If
 

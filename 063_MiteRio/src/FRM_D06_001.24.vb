@@ -16,68 +16,68 @@ Partial Public Class FRM_D06_001
         Try
 
             With Me.m_SpdInfo
-                SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(4).Dan, .Fld(4).Retu, "")
-                SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(5).Dan, .Fld(5).Retu, "")
+                SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu, "")
+                SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(fldId.KIKAKU).Dan, .Fld(fldId.KIKAKU).Retu, "")
                 ' Fld(33) and Fld(6) are cleared only when warehouse use is enabled. Otherwise
                 ' their contents are left untouched.
                 If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
-                    SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(33).Dan, .Fld(33).Retu, "")
-                    SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(6).Dan, .Fld(6).Retu, "")
+                    SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_CD).Dan, .Fld(fldId.SOUKO_CD).Retu, "")
+                    SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, "")
                 End If
 
 
-                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(7).Dan, .Fld(7).Retu, 0)
-                SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(8).Dan, .Fld(8).Retu, "")
-                SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(40).Dan, .Fld(40).Retu, "")
-                SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(9).Dan, .Fld(9).Retu, "")
-                SpdComm.SetCellValue_Integer(Me.spd1_Main, PI_FirstRow + .Fld(41).Dan, .Fld(41).Retu, 0)
-                SpdComm.SetCellValue_Date(Me.spd1_Main, PI_FirstRow + .Fld(10).Dan, .Fld(10).Retu, "")
-                SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(42).Dan, .Fld(42).Retu, "")
-                SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(11).Dan, .Fld(11).Retu, "")
+                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu, 0)
+                SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(fldId.TANI_NM).Dan, .Fld(fldId.TANI_NM).Retu, "")
+                SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_CD).Dan, .Fld(fldId.HIN_SYU_CD).Retu, "")
+                SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_RM).Dan, .Fld(fldId.HIN_SYU_RM).Retu, "")
+                SpdComm.SetCellValue_Integer(Me.spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu, 0)
+                SpdComm.SetCellValue_Date(Me.spd1_Main, PI_FirstRow + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu, "")
+                SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_CD).Dan, .Fld(fldId.HAIT_KBN_CD).Retu, "")
+                SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_NM).Dan, .Fld(fldId.HAIT_KBN_NM).Retu, "")
                 ' Fld(43) resets to 1, not 0, unlike the other numeric fields.
-                SpdComm.SetCellValue_Integer(Me.spd1_Main, PI_FirstRow + .Fld(43).Dan, .Fld(43).Retu, 1)
-                SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(14).Dan, .Fld(14).Retu, "")
-                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(12).Dan, .Fld(12).Retu, 0)
-                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(13).Dan, .Fld(13).Retu, 0)
-                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, 0)
-                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu, 0)
-                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu, 0)
-                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(18).Dan, .Fld(18).Retu, 0)
-                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(19).Dan, .Fld(19).Retu, 0)
-                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(20).Dan, .Fld(20).Retu, 0)
-                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(21).Dan, .Fld(21).Retu, 0)
-                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(22).Dan, .Fld(22).Retu, 0)
-                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(23).Dan, .Fld(23).Retu, 0)
-                SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(44).Dan, .Fld(44).Retu, "")
-                SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(24).Dan, .Fld(24).Retu, "")
-                SpdComm.SetCellValue_Integer(Me.spd1_Main, PI_FirstRow + .Fld(45).Dan, .Fld(45).Retu, 0)
-                SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(34).Dan, .Fld(34).Retu, "")
+                SpdComm.SetCellValue_Integer(Me.spd1_Main, PI_FirstRow + .Fld(fldId.IDLE_VALID_FL).Dan, .Fld(fldId.IDLE_VALID_FL).Retu, 1)
+                SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(fldId.IDLE_VALID_FL_NM).Dan, .Fld(fldId.IDLE_VALID_FL_NM).Retu, "")
+                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu, 0)
+                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, 0)
+                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_NISSU).Dan, .Fld(fldId.HOSYO_NISSU).Retu, 0)
+                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, 0)
+                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, 0)
+                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu, 0)
+                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, 0)
+                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENTANKA).Dan, .Fld(fldId.KIHON_GENTANKA).Retu, 0)
+                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu, 0)
+                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_TANKA).Dan, .Fld(fldId.KIHON_TANKA).Retu, 0)
+                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_KIN).Dan, .Fld(fldId.KIHON_KIN).Retu, 0)
+                SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(fldId.SIRSK_CD).Dan, .Fld(fldId.SIRSK_CD).Retu, "")
+                SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(fldId.SIRSK_RM).Dan, .Fld(fldId.SIRSK_RM).Retu, "")
+                SpdComm.SetCellValue_Integer(Me.spd1_Main, PI_FirstRow + .Fld(fldId.SET_OYAKO_FL).Dan, .Fld(fldId.SET_OYAKO_FL).Retu, 0)
+                SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(fldId.KAZEI_CD).Dan, .Fld(fldId.KAZEI_CD).Retu, "")
 
 
 
-                SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(27).Dan, .Fld(27).Retu, "")
-                SpdComm.SetCellValue_Integer(Me.spd1_Main, PI_FirstRow + .Fld(35).Dan, .Fld(35).Retu, 0)
-                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(36).Dan, .Fld(36).Retu, 0)
-                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(37).Dan, .Fld(37).Retu, 0)
-                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(38).Dan, .Fld(38).Retu, 0)
-                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(39).Dan, .Fld(39).Retu, 0)
-                SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(48).Dan, .Fld(48).Retu, "")
-                SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(49).Dan, .Fld(49).Retu, "")
-                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(51).Dan, .Fld(51).Retu, 0)
-                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(52).Dan, .Fld(52).Retu, 0)
-                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(53).Dan, .Fld(53).Retu, 0)
-                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(54).Dan, .Fld(54).Retu, 0)
-                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(55).Dan, .Fld(55).Retu, 0)
-                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(56).Dan, .Fld(56).Retu, 0)
-                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(57).Dan, .Fld(57).Retu, 0)
-                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(58).Dan, .Fld(58).Retu, 0)
-                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(59).Dan, .Fld(59).Retu, 0)
-                SpdComm.SetCellValue_Integer(Me.spd1_Main, PI_FirstRow + .Fld(60).Dan, .Fld(60).Retu, 0)
-                SpdComm.SetCellValue_Boolean(Me.spd1_Main, PI_FirstRow + .Fld(61).Dan, .Fld(61).Retu, False)
-                SpdComm.SetCellValue_Integer(Me.spd1_Main, PI_FirstRow + .Fld(62).Dan, .Fld(62).Retu, 0)
-                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(63).Dan, .Fld(63).Retu, 0)
-                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(64).Dan, .Fld(64).Retu, 0)
-                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(65).Dan, .Fld(65).Retu, 0)
+                SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(fldId.KAZEI_RM).Dan, .Fld(fldId.KAZEI_RM).Retu, "")
+                SpdComm.SetCellValue_Integer(Me.spd1_Main, PI_FirstRow + .Fld(fldId.ZEIRIT).Dan, .Fld(fldId.ZEIRIT).Retu, 0)
+                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.ZEIOFF).Dan, .Fld(fldId.ZEIOFF).Retu, 0)
+                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.ZEI).Dan, .Fld(fldId.ZEI).Retu, 0)
+                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_ZEIOFF).Dan, .Fld(fldId.KIHON_ZEIOFF).Retu, 0)
+                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_ZEI).Dan, .Fld(fldId.KIHON_ZEI).Retu, 0)
+                SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HIN_NM).Dan, .Fld(fldId.Hin_HIN_NM).Retu, "")
+                SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(fldId.Hin_JIGYOU_CD).Dan, .Fld(fldId.Hin_JIGYOU_CD).Retu, "")
+                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.Hin_TANI_JUR).Dan, .Fld(fldId.Hin_TANI_JUR).Retu, 0)
+                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HGEN_TNK_NUKI_RENT).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI_RENT).Retu, 0)
+                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HGEN_TNK_NUKI_HI).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI_HI).Retu, 0)
+                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HGEN_TNK_NUKI_TUKI).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI_TUKI).Retu, 0)
+                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HURI_TNK_NUKI_KIHON).Dan, .Fld(fldId.Hin_HURI_TNK_NUKI_KIHON).Retu, 0)
+                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HGEN_TNK_NUKI_KIHON).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI_KIHON).Retu, 0)
+                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.Hin_MESSON_TNK_NUKI).Dan, .Fld(fldId.Hin_MESSON_TNK_NUKI).Retu, 0)
+                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.Hin_MESSON_GEN_TNK_NUKI).Dan, .Fld(fldId.Hin_MESSON_GEN_TNK_NUKI).Retu, 0)
+                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HOSYO_NISSU).Dan, .Fld(fldId.Hin_HOSYO_NISSU).Retu, 0)
+                SpdComm.SetCellValue_Integer(Me.spd1_Main, PI_FirstRow + .Fld(fldId.Hin_ZAIKO_YOUHI).Dan, .Fld(fldId.Hin_ZAIKO_YOUHI).Retu, 0)
+                SpdComm.SetCellValue_Boolean(Me.spd1_Main, PI_FirstRow + .Fld(fldId.Hin_TANPIN_FL).Dan, .Fld(fldId.Hin_TANPIN_FL).Retu, False)
+                SpdComm.SetCellValue_Integer(Me.spd1_Main, PI_FirstRow + .Fld(fldId.Hin_GENKA_HOU).Dan, .Fld(fldId.Hin_GENKA_HOU).Retu, 0)
+                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.GenTnk_Standard).Dan, .Fld(fldId.GenTnk_Standard).Retu, 0)
+                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.GenTnk_LastSir).Dan, .Fld(fldId.GenTnk_LastSir).Retu, 0)
+                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.GenTnk_SoukoAvg).Dan, .Fld(fldId.GenTnk_SoukoAvg).Retu, 0)
                 ' Cell states are applied after every value is reset, so they reflect the cleared
                 ' line.
                 SpdSetCellState_OneLine(PI_FirstRow)
@@ -119,16 +119,16 @@ Partial Public Class FRM_D06_001
         Try
 
             With Me.m_SpdInfo
-                Dim D_PreK_Str As String = SpdComm.GetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(32).Dan, .Fld(32).Retu)        '電区ｺｰﾄﾞ
+                Dim D_PreK_Str As String = SpdComm.GetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)        '電区ｺｰﾄﾞ
                 Dim W_DenkuIdx As Integer = FK07.FK07_GetDenkuIdx(Me.m_DenkuJyuAll, D_PreK_Str)
 
-                Dim W_SIRE_CD As String = SpdComm.GetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(33).Dan, .Fld(33).Retu)
-                Dim W_SOUKO_CD As String = SpdComm.GetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(3).Dan, .Fld(3).Retu)
+                Dim W_SIRE_CD As String = SpdComm.GetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_CD).Dan, .Fld(fldId.SOUKO_CD).Retu)
+                Dim W_SOUKO_CD As String = SpdComm.GetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
 
-                Dim W_HIN_SYU_BNR As FKDef.genmHinSyuBnr = SpdComm.GetCellValue_Integer(Me.spd1_Main, PI_FirstRow + .Fld(41).Dan, .Fld(41).Retu)
-                Dim W_NOHIN_KJN_DT As Integer = SpdComm.GetCellValue_Integer(Me.spd1_Main, PI_FirstRow + .Fld(35).Dan, .Fld(35).Retu)
-                Dim W_KEYIN_KBN As Integer = SpdComm.GetCellValue_Integer(Me.spd1_Main, PI_FirstRow + .Fld(62).Dan, .Fld(62).Retu)
-                Dim W_SUURYO_GEN As Decimal = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(63).Dan, .Fld(63).Retu)
+                Dim W_HIN_SYU_BNR As FKDef.genmHinSyuBnr = SpdComm.GetCellValue_Integer(Me.spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu)
+                Dim W_NOHIN_KJN_DT As Integer = SpdComm.GetCellValue_Integer(Me.spd1_Main, PI_FirstRow + .Fld(fldId.ZEIRIT).Dan, .Fld(fldId.ZEIRIT).Retu)
+                Dim W_KEYIN_KBN As Integer = SpdComm.GetCellValue_Integer(Me.spd1_Main, PI_FirstRow + .Fld(fldId.Hin_GENKA_HOU).Dan, .Fld(fldId.Hin_GENKA_HOU).Retu)
+                Dim W_SUURYO_GEN As Decimal = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.GenTnk_Standard).Dan, .Fld(fldId.GenTnk_Standard).Retu)
 
                 If W_KEYIN_KBN = 12 Then
                     Dim W_Tnk As Decimal = 0
@@ -139,7 +139,7 @@ Partial Public Class FRM_D06_001
 
                     ' The average cost is stored in Fld(65) even when the denku or product group
                     ' later skips the cost update. W_Ret gates every following step.
-                    SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(65).Dan, .Fld(65).Retu, W_Tnk, W_Ret)
+                    SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.GenTnk_SoukoAvg).Dan, .Fld(fldId.GenTnk_SoukoAvg).Retu, W_Tnk, W_Ret)
                     If W_Ret Then
                         If D_PreK_Str = "410" OrElse D_PreK_Str = "420" Then
                             Select Case W_HIN_SYU_BNR
@@ -159,7 +159,7 @@ Partial Public Class FRM_D06_001
                                     ' only from TANKA_FUGO. For example, -1200 with TANKA_FUGO -1
                                     ' gives -1200, and 1200 with TANKA_FUGO 1 gives 1200.
                                     W_K001_V1010 = Math.Abs(W_K001_V1010) * Me.m_DenkuJyuAll(W_DenkuIdx).TANKA_FUGO
-                                    SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu, W_K001_V1010, W_Ret)
+                                    SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, W_K001_V1010, W_Ret)
                                     If W_Ret Then
                                         ' Cost-driven recalculation runs only after the new cost
                                         ' was written, and totals follow the caller's

@@ -51,25 +51,25 @@ Partial Public Class FRM_D06_001
 
                 ' Each field sits at PI_FirstRow plus its .Dan offset, in column .Retu, so one
                 ' record can span several sheet rows.
-                strDenku_Index = SpdComm.GetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(32).Dan, .Fld(32).Retu)
+                strDenku_Index = SpdComm.GetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
 
                 '■伝区のIndex取得
                 FK07.FK07_GetDenkuIdx(m_DenkuJyuAll, strDenku_Index)
 
-                Call SpdComm.GetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(3).Dan, .Fld(3).Retu)
+                Call SpdComm.GetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
 
-                decSuryo = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(7).Dan, .Fld(7).Retu)                 '数量
-                intHinSyuBnryo = SpdComm.GetCellValue_Integer(Me.spd1_Main, PI_FirstRow + .Fld(41).Dan, .Fld(41).Retu)         '品種分類
+                decSuryo = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)                 '数量
+                intHinSyuBnryo = SpdComm.GetCellValue_Integer(Me.spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu)         '品種分類
                 ' dteKyotuSet is declared String, so the date value is converted implicitly under
                 ' Option Strict Off.
-                dteKyotuSet = SpdComm.GetCellValue_Date(Me.spd1_Main, PI_FirstRow + .Fld(10).Dan, .Fld(10).Retu)               '共通設定（当日またはコピー元）
-                decGenkaTanka = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(12).Dan, .Fld(12).Retu)           '原価単価                          
-                decKihonGenTanka = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(13).Dan, .Fld(13).Retu)        '基本原単価
-                decBaika = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu)                '売価                          
-                decHatYasu_GnrRt = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu)        '発注単価/原単価率
-                decSejiGen_GnrRt = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(18).Dan, .Fld(18).Retu)        '製作原単価/原単価率
-                decKbnTaniSryo_HinSyu = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(20).Dan, .Fld(20).Retu)   '区分単位数量
-                decKihonTanka = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(22).Dan, .Fld(22).Retu)           '基本単価
+                dteKyotuSet = SpdComm.GetCellValue_Date(Me.spd1_Main, PI_FirstRow + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu)               '共通設定（当日またはコピー元）
+                decGenkaTanka = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu)           '原価単価                          
+                decKihonGenTanka = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu)        '基本原単価
+                decBaika = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_NISSU).Dan, .Fld(fldId.HOSYO_NISSU).Retu)                '売価                          
+                decHatYasu_GnrRt = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu)        '発注単価/原単価率
+                decSejiGen_GnrRt = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu)        '製作原単価/原単価率
+                decKbnTaniSryo_HinSyu = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENTANKA).Dan, .Fld(fldId.KIHON_GENTANKA).Retu)   '区分単位数量
+                decKihonTanka = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_TANKA).Dan, .Fld(fldId.KIHON_TANKA).Retu)           '基本単価
 
 
             End With
@@ -90,26 +90,26 @@ Partial Public Class FRM_D06_001
                 ' The flag is checked right after each write, and its follow-up handler runs only
                 ' when it is True. It is never reset to False here, so one True value also
                 ' triggers the later follow-up calls.
-                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu, decGenkaHakouTanka, bolSetChange_Grid2_IsTrue)
+                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, decGenkaHakouTanka, bolSetChange_Grid2_IsTrue)
                 If bolSetChange_Grid2_IsTrue = True Then Call SpdInput_On_Genka(PI_FirstRow, False)
 
                 '■原価金額計算
                 FK22.FK22_AutoCalc_Kin_Jyu(strDenku_Index, intHinSyuBnryo, decSuryo, decSejiGen_GnrRt, decGenkaTanka,
                                            decKihonGenTanka, decNobesyuSuryo, decBaika, MDL_Main.g_Toksk.KNG_HSU_FL, decGenkahakouGokeiKin, "エラー表示する")
 
-                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(19).Dan, .Fld(19).Retu, decGenkahakouGokeiKin, bolSetChange_Grid2_IsTrue)
+                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, decGenkahakouGokeiKin, bolSetChange_Grid2_IsTrue)
                 If bolSetChange_Grid2_IsTrue = True Then Call SpdInput_On_Kin(PI_FirstRow, False)
 
                 '■基本原単価計算
                 FK22.FK22_AutoCalc_KihonKin(strDenku_Index, intHinSyuBnryo, decSuryo, decKbnTaniSryo_HinSyu, FKDef.genmKngHsuFl.KNG_HSU_FL_Maru2, decJyutyuuTanka, "エラー表示する")
                 ' Unlike the basic amount below, the basic cost unit price always uses the fixed
                 ' Maru2 rounding setting, not the customer's KNG_HSU_FL.
-                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(21).Dan, .Fld(21).Retu, decJyutyuuTanka, bolSetChange_Grid2_IsTrue)
+                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu, decJyutyuuTanka, bolSetChange_Grid2_IsTrue)
                 If bolSetChange_Grid2_IsTrue = True Then Call SpdInput_On_KihonGenka(PI_FirstRow, False)
 
                 '■基本金額計算
                 FK22.FK22_AutoCalc_KihonKin(strDenku_Index, intHinSyuBnryo, decSuryo, decKihonTanka, MDL_Main.g_Toksk.KNG_HSU_FL, decKihonGokeiKin, "エラー表示する")
-                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(23).Dan, .Fld(23).Retu, decKihonGokeiKin, bolSetChange_Grid2_IsTrue)
+                SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_KIN).Dan, .Fld(fldId.KIHON_KIN).Retu, decKihonGokeiKin, bolSetChange_Grid2_IsTrue)
                 If bolSetChange_Grid2_IsTrue = True Then Call SpdInput_On_KihonKin(PI_FirstRow, False)
 
 

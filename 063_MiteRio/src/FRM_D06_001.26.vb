@@ -54,7 +54,7 @@ Partial Public Class FRM_D06_001
             With m_SpdInfo
 
                 '電区を取得
-                strHIN_CODE = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(32).Dan, .Fld(32).Retu)
+                strHIN_CODE = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
                 ' The index is looked up before the product-code check, but it is only used for
                 ' TANKA_FUGO when the four prices are written at the end.
                 intDenkuIdx = FK07.FK07_GetDenkuIdx(m_DenkuJyuAll, strHIN_CODE)
@@ -69,44 +69,44 @@ Partial Public Class FRM_D06_001
                 ' as the default. For example, with DanSuu 2, PI_FirstRow 4 and Fld(10).Dan 1, row
                 ' 3 is read. The first line has no predecessor, so the default stays empty.
                 If PI_FirstRow > 0 Then
-                    strSET_DEF_URI_YMD = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow - .DanSuu + .Fld(10).Dan, .Fld(10).Retu)
+                    strSET_DEF_URI_YMD = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow - .DanSuu + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu)
                 End If
 
-                strHIN_KBN = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(3).Dan, .Fld(3).Retu)
-                intHIN_SYU_KBN = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(41).Dan, .Fld(41).Retu)
-                decSURYO = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(7).Dan, .Fld(7).Retu)
-                strURI_YMD = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(10).Dan, .Fld(10).Retu)
-                strHAI_KBN = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(42).Dan, .Fld(42).Retu)
-                strGEN_CLSCD = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(14).Dan, .Fld(14).Retu)
+                strHIN_KBN = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
+                intHIN_SYU_KBN = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu)
+                decSURYO = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)
+                strURI_YMD = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu)
+                strHAI_KBN = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_CD).Dan, .Fld(fldId.HAIT_KBN_CD).Retu)
+                strGEN_CLSCD = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.IDLE_VALID_FL_NM).Dan, .Fld(fldId.IDLE_VALID_FL_NM).Retu)
 
-                decRNT_SYOKYA_KIN_NEW = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(12).Dan, .Fld(12).Retu)
-                decRNT_RSJ_KIN_NEW = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(13).Dan, .Fld(13).Retu)
-                decGEN_TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu)
-                decURI_TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(18).Dan, .Fld(18).Retu)
-                decKIHON_GEN_TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(20).Dan, .Fld(20).Retu)
-                decKIHON_URI_TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(22).Dan, .Fld(22).Retu)
-                strWork = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(48).Dan, .Fld(48).Retu)
+                decRNT_SYOKYA_KIN_NEW = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu)
+                decRNT_RSJ_KIN_NEW = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu)
+                decGEN_TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu)
+                decURI_TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu)
+                decKIHON_GEN_TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENTANKA).Dan, .Fld(fldId.KIHON_GENTANKA).Retu)
+                decKIHON_URI_TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_TANKA).Dan, .Fld(fldId.KIHON_TANKA).Retu)
+                strWork = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HIN_NM).Dan, .Fld(fldId.Hin_HIN_NM).Retu)
 
-                decRNT_RSJ_ZOG_USU_KIN_NEW = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(52).Dan, .Fld(52).Retu)
-                decRNT_SYOKYA_TOTAL_NEW = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(53).Dan, .Fld(53).Retu)
-                decRNT_GET_USU_KIN_NEW = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(54).Dan, .Fld(54).Retu)
-                decWork = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(55).Dan, .Fld(55).Retu)
-                decRNT_KIHON_GEN_TNK = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(56).Dan, .Fld(56).Retu)
-                decMESSON_URI_TNK = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(57).Dan, .Fld(57).Retu)
-                decMESSON_GEN_TNK = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(58).Dan, .Fld(58).Retu)
+                decRNT_RSJ_ZOG_USU_KIN_NEW = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HGEN_TNK_NUKI_RENT).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI_RENT).Retu)
+                decRNT_SYOKYA_TOTAL_NEW = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HGEN_TNK_NUKI_HI).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI_HI).Retu)
+                decRNT_GET_USU_KIN_NEW = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HGEN_TNK_NUKI_TUKI).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI_TUKI).Retu)
+                decWork = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HURI_TNK_NUKI_KIHON).Dan, .Fld(fldId.Hin_HURI_TNK_NUKI_KIHON).Retu)
+                decRNT_KIHON_GEN_TNK = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HGEN_TNK_NUKI_KIHON).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI_KIHON).Retu)
+                decMESSON_URI_TNK = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_MESSON_TNK_NUKI).Dan, .Fld(fldId.Hin_MESSON_TNK_NUKI).Retu)
+                decMESSON_GEN_TNK = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_MESSON_GEN_TNK_NUKI).Dan, .Fld(fldId.Hin_MESSON_GEN_TNK_NUKI).Retu)
 
                 '保証日数は登録先に従うか
                 If FK01.gunyHOSYO_TOUROKUSAKI = FKDef.genmHoSyoTouroku.FkHonsya Then
                     decRNT_MASTER_TEKIYO_SU = g_Toksk.HOSYO_NISSU
                 Else
-                    decRNT_MASTER_TEKIYO_SU = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(59).Dan, .Fld(59).Retu)
+                    decRNT_MASTER_TEKIYO_SU = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HOSYO_NISSU).Dan, .Fld(fldId.Hin_HOSYO_NISSU).Retu)
                 End If
 
-                intJisyaTasyaKbn = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(50).Dan, .Fld(50).Retu)
-                intGENKA_HOU = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(62).Dan, .Fld(62).Retu)
-                decGEN_TNK_DEF = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(63).Dan, .Fld(63).Retu)
-                decJIK_SIR_KIN = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(64).Dan, .Fld(64).Retu)
-                decSOK_MOVAVG_TNK = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(65).Dan, .Fld(65).Retu)
+                intJisyaTasyaKbn = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_JISYA_TASYA_FL).Dan, .Fld(fldId.Hin_JISYA_TASYA_FL).Retu)
+                intGENKA_HOU = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_GENKA_HOU).Dan, .Fld(fldId.Hin_GENKA_HOU).Retu)
+                decGEN_TNK_DEF = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GenTnk_Standard).Dan, .Fld(fldId.GenTnk_Standard).Retu)
+                decJIK_SIR_KIN = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GenTnk_LastSir).Dan, .Fld(fldId.GenTnk_LastSir).Retu)
+                decSOK_MOVAVG_TNK = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GenTnk_SoukoAvg).Dan, .Fld(fldId.GenTnk_SoukoAvg).Retu)
 
 
                 '商品種類区分をもとに各項目取得・セット
@@ -119,14 +119,14 @@ Partial Public Class FRM_D06_001
                         '売上日が空なら、元売上日をコピー
                         If strURI_YMD.Trim = "" Then
                             strURI_YMD = strSET_DEF_URI_YMD
-                            SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(10).Dan, .Fld(10).Retu, strURI_YMD)
+                            SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu, strURI_YMD)
                         End If
                         If strHAI_KBN.Trim = "" Then
                             strHAI_KBN = "2000"
-                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(42).Dan, .Fld(42).Retu, strHAI_KBN)
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_CD).Dan, .Fld(fldId.HAIT_KBN_CD).Retu, strHAI_KBN)
                             ' The delivery name in column 11 is looked up from m_HaitKbn, so it
                             ' stays paired with the code just written to column 42.
-                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(11).Dan, .Fld(11).Retu, m_HaitKbn(FK07.FK07_GetHaiHenIdx(m_HaitKbn, strHAI_KBN, 0)).HAIHEN_NM)
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_NM).Dan, .Fld(fldId.HAIT_KBN_NM).Retu, m_HaitKbn(FK07.FK07_GetHaiHenIdx(m_HaitKbn, strHAI_KBN, 0)).HAIHEN_NM)
                         End If
                         '代表行なら計上日数入力必須
                         '商品種類区分が規定値からの変更、且つ最初なら計上日数を１にセット
@@ -135,28 +135,28 @@ Partial Public Class FRM_D06_001
                                  genmHinSyuBnr.Rent_TukigimeOnly, genmHinSyuBnr.Rent_TukigimeHiwariNew
 
                                 If strGEN_CLSCD.Trim = "" Then
-                                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(43).Dan, .Fld(43).Retu, 0)
+                                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.IDLE_VALID_FL).Dan, .Fld(fldId.IDLE_VALID_FL).Retu, 0)
                                     Select Case intHIN_SYU_KBN
                                         Case genmHinSyuBnr.Rent_Higime, _
                                              genmHinSyuBnr.Rent_TukigimeOnly, genmHinSyuBnr.Rent_TukigimeHiwariNew
-                                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(14).Dan, .Fld(14).Retu, "有効")
+                                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.IDLE_VALID_FL_NM).Dan, .Fld(fldId.IDLE_VALID_FL_NM).Retu, "有効")
                                         Case Else
-                                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(14).Dan, .Fld(14).Retu, "")
+                                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.IDLE_VALID_FL_NM).Dan, .Fld(fldId.IDLE_VALID_FL_NM).Retu, "")
                                     End Select
                                 End If
                             Case Else
-                                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(43).Dan, .Fld(43).Retu, 1)
-                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(14).Dan, .Fld(14).Retu, "")
+                                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.IDLE_VALID_FL).Dan, .Fld(fldId.IDLE_VALID_FL).Retu, 1)
+                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.IDLE_VALID_FL_NM).Dan, .Fld(fldId.IDLE_VALID_FL_NM).Retu, "")
                         End Select
                         '予定日数計算
                         Com06.Com06_CalcYoteiNissu(intHIN_SYU_KBN, Me.txtStartYmd.Text, strURI_YMD, decRNT_SYOKYA_KIN_NEW, decRNT_RSJ_KIN_NEW, decGEN_TNK_CALC_SYOUSUU, g_Toksk.SIME_YMD1)
 
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(12).Dan, .Fld(12).Retu, decRNT_SYOKYA_KIN_NEW)
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(13).Dan, .Fld(13).Retu, decRNT_RSJ_KIN_NEW)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu, decRNT_SYOKYA_KIN_NEW)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, decRNT_RSJ_KIN_NEW)
 
                         Select Case intHIN_SYU_KBN
                             Case genmHinSyuBnr.Rent_Higime
-                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, decRNT_MASTER_TEKIYO_SU)
+                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_NISSU).Dan, .Fld(fldId.HOSYO_NISSU).Retu, decRNT_MASTER_TEKIYO_SU)
                             Case genmHinSyuBnr.Rent_TukigimeHiwariNew
                                 ' For this kind, a day count over 30, or exactly 28 or 29, is
                                 ' stored as 0. Exactly 30 is stored and also recalculates the
@@ -166,16 +166,16 @@ Partial Public Class FRM_D06_001
                                    decRNT_MASTER_TEKIYO_SU = 28 OrElse _
                                    decRNT_MASTER_TEKIYO_SU = 29 Then
                                     decRNT_MASTER_TEKIYO_SU = 0
-                                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, decRNT_MASTER_TEKIYO_SU)
+                                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_NISSU).Dan, .Fld(fldId.HOSYO_NISSU).Retu, decRNT_MASTER_TEKIYO_SU)
                                 ElseIf decRNT_MASTER_TEKIYO_SU = 30 Then
-                                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, 30)
+                                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_NISSU).Dan, .Fld(fldId.HOSYO_NISSU).Retu, 30)
                                     SpdInput_On_Tukisu_Nissu(PI_FirstRow, True)
                                 Else
-                                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, decRNT_MASTER_TEKIYO_SU)
+                                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_NISSU).Dan, .Fld(fldId.HOSYO_NISSU).Retu, decRNT_MASTER_TEKIYO_SU)
                                 End If
 
                             Case Else
-                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, 0)
+                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_NISSU).Dan, .Fld(fldId.HOSYO_NISSU).Retu, 0)
                         End Select
 
                         ' The cost price source depends on the rental kind. Any cost price read
@@ -207,8 +207,8 @@ Partial Public Class FRM_D06_001
                         ' Columns 44 and 24 are cleared only for Jisya lines. Other lines keep
                         ' their values.
                         If intJisyaTasyaKbn = genmJisyaTasyaFl.Jisya Then
-                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(44).Dan, .Fld(44).Retu, "")
-                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(24).Dan, .Fld(24).Retu, "")
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SIRSK_CD).Dan, .Fld(fldId.SIRSK_CD).Retu, "")
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SIRSK_RM).Dan, .Fld(fldId.SIRSK_RM).Retu, "")
                         End If
 
                     ' This kind clears the date and delivery category and zeroes the amounts and
@@ -218,20 +218,20 @@ Partial Public Class FRM_D06_001
 
                         '商品種類区分が規定値からの変更、且つ最初なら計上日数を１にセット
                         strURI_YMD = "" 'VB6に合わせる
-                        SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(10).Dan, .Fld(10).Retu, strURI_YMD)
+                        SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu, strURI_YMD)
 
                         strHAI_KBN = ""
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(42).Dan, .Fld(42).Retu, strHAI_KBN)
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(11).Dan, .Fld(11).Retu, "")
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_CD).Dan, .Fld(fldId.HAIT_KBN_CD).Retu, strHAI_KBN)
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_NM).Dan, .Fld(fldId.HAIT_KBN_NM).Retu, "")
 
-                        SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(43).Dan, .Fld(43).Retu, 1)
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(14).Dan, .Fld(14).Retu, "")
+                        SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.IDLE_VALID_FL).Dan, .Fld(fldId.IDLE_VALID_FL).Retu, 1)
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.IDLE_VALID_FL_NM).Dan, .Fld(fldId.IDLE_VALID_FL_NM).Retu, "")
 
                         decRNT_SYOKYA_KIN_NEW = 0
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(12).Dan, .Fld(12).Retu, decRNT_SYOKYA_KIN_NEW)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu, decRNT_SYOKYA_KIN_NEW)
                         decRNT_RSJ_KIN_NEW = 0
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(13).Dan, .Fld(13).Retu, decRNT_RSJ_KIN_NEW)
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, 0)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, decRNT_RSJ_KIN_NEW)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_NISSU).Dan, .Fld(fldId.HOSYO_NISSU).Retu, 0)
                         decGEN_TANKA = decMESSON_GEN_TNK
                         decURI_TANKA = decMESSON_URI_TNK
                         decKIHON_GEN_TANKA = 0
@@ -244,20 +244,20 @@ Partial Public Class FRM_D06_001
 
                         strURI_YMD = ""
                         '商品種類区分が規定値からの変更、且つ最初なら計上日数を１にセット
-                        SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(10).Dan, .Fld(10).Retu, strURI_YMD)
+                        SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu, strURI_YMD)
                         If strHAI_KBN.Trim = "" Then
                             strHAI_KBN = "2000"
-                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(42).Dan, .Fld(42).Retu, strHAI_KBN)
-                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(11).Dan, .Fld(11).Retu, m_HaitKbn(FK07.FK07_GetHaiHenIdx(m_HaitKbn, strHAI_KBN, 0)).HAIHEN_NM)
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_CD).Dan, .Fld(fldId.HAIT_KBN_CD).Retu, strHAI_KBN)
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_NM).Dan, .Fld(fldId.HAIT_KBN_NM).Retu, m_HaitKbn(FK07.FK07_GetHaiHenIdx(m_HaitKbn, strHAI_KBN, 0)).HAIHEN_NM)
                         End If
-                        SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(43).Dan, .Fld(43).Retu, 1)
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(14).Dan, .Fld(14).Retu, "")
+                        SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.IDLE_VALID_FL).Dan, .Fld(fldId.IDLE_VALID_FL).Retu, 1)
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.IDLE_VALID_FL_NM).Dan, .Fld(fldId.IDLE_VALID_FL_NM).Retu, "")
 
                         decRNT_SYOKYA_KIN_NEW = 0
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(12).Dan, .Fld(12).Retu, decRNT_SYOKYA_KIN_NEW)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu, decRNT_SYOKYA_KIN_NEW)
                         decRNT_RSJ_KIN_NEW = 0
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(13).Dan, .Fld(13).Retu, decRNT_RSJ_KIN_NEW)
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, 0)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, decRNT_RSJ_KIN_NEW)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_NISSU).Dan, .Fld(fldId.HOSYO_NISSU).Retu, 0)
 
                         ' With the warehouse moving average, a zero average falls back to the
                         ' default cost price. The last-purchase method has no such fallback and
@@ -289,16 +289,16 @@ Partial Public Class FRM_D06_001
                 ' TANKA_FUGO of the line's Denku entry. For example, 1200 or -1200 with TANKA_FUGO
                 ' -1 both give -1200. The same rule is applied to all four prices below.
                 decGEN_TANKA = Math.Abs(decGEN_TANKA) * m_DenkuJyuAll(intDenkuIdx).TANKA_FUGO
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu, decGEN_TANKA)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, decGEN_TANKA)
 
                 decURI_TANKA = Math.Abs(decURI_TANKA) * m_DenkuJyuAll(intDenkuIdx).TANKA_FUGO
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(18).Dan, .Fld(18).Retu, decURI_TANKA)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu, decURI_TANKA)
 
                 decKIHON_GEN_TANKA = Math.Abs(decKIHON_GEN_TANKA) * m_DenkuJyuAll(intDenkuIdx).TANKA_FUGO
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(20).Dan, .Fld(20).Retu, decKIHON_GEN_TANKA)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENTANKA).Dan, .Fld(fldId.KIHON_GENTANKA).Retu, decKIHON_GEN_TANKA)
 
                 decKIHON_URI_TANKA = Math.Abs(decKIHON_URI_TANKA) * m_DenkuJyuAll(intDenkuIdx).TANKA_FUGO
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(22).Dan, .Fld(22).Retu, decKIHON_URI_TANKA)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_TANKA).Dan, .Fld(fldId.KIHON_TANKA).Retu, decKIHON_URI_TANKA)
 
                 '粗利益/粗利率再計算
                 SpdInput_On_GenTanka(PI_FirstRow, False)

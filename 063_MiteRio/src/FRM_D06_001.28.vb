@@ -88,19 +88,19 @@ Partial Public Class FRM_D06_001
             ' first row 10 and Dan 1, the value is read from row 11.
             With m_SpdInfo
                 ' 売上先
-                Dim strUriageSakiCode As String = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(32).Dan, .Fld(32).Retu)
+                Dim strUriageSakiCode As String = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
 
                 ' 税制コード
                 '-----------------------------------------------------------------------------------------
-                Dim intZeiseiCode As Integer = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(41).Dan, .Fld(41).Retu)
+                Dim intZeiseiCode As Integer = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu)
 
                 ' 本体金額
                 '-----------------------------------------------------------------------------------------
-                Dim decHontaiKingaku As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(23).Dan, .Fld(23).Retu)
+                Dim decHontaiKingaku As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_KIN).Dan, .Fld(fldId.KIHON_KIN).Retu)
 
                 ' 消費税率
                 '-----------------------------------------------------------------------------------------
-                intTaxWari = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(35).Dan, .Fld(35).Retu)
+                intTaxWari = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.ZEIRIT).Dan, .Fld(fldId.ZEIRIT).Retu)
 
                 Dim decinp_Kin As Decimal = decHontaiKingaku
                 Dim intinp_TaxRitu As Integer = intTaxWari
@@ -116,10 +116,10 @@ Partial Public Class FRM_D06_001
                                                                                                 , "エラー表示する")
 
                 ' 社員価格
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(38).Dan, .Fld(38).Retu, decKeta_SyainSyu)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_ZEIOFF).Dan, .Fld(fldId.KIHON_ZEIOFF).Retu, decKeta_SyainSyu)
 
                 ' キャンセル計上額（請求前取消額）
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(39).Dan, .Fld(39).Retu, decKeta_Zei)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_ZEI).Dan, .Fld(fldId.KIHON_ZEI).Retu, decKeta_Zei)
 
 
             End With
@@ -165,7 +165,7 @@ Partial Public Class FRM_D06_001
                 ' 課税区分
                 '-----------------------------------------------------------------------------------------
                 strKazeiKbn = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + _
-                                                        .Fld(34).Dan, .Fld(34).Retu)
+                                                        .Fld(fldId.KAZEI_CD).Dan, .Fld(fldId.KAZEI_CD).Retu)
 
                 ' Trimmed so that padding in the cell is not part of the category passed to the
                 ' rate lookup.

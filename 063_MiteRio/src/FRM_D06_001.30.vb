@@ -45,7 +45,7 @@ Partial Public Class FRM_D06_001
                 ' 3 and RowAdd set, n = 8 - 3 = 5 and j takes 0 and 3, leaving rows 6 to 8 out.
                 ' With no rows the loop does not run.
                 For j As Integer = 0 To (n - .DanSuu + 1) Step .DanSuu
-                    bln = SpdComm.GetCellValue_Boolean(spd1_Main, j + .Fld(0).Dan, .Fld(0).Retu)
+                    bln = SpdComm.GetCellValue_Boolean(spd1_Main, j + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu)
 
                     ' Flagged rows get an empty header and do not advance the count, so flags off,
                     ' on, off give 1, blank, 2.
@@ -210,7 +210,7 @@ Partial Public Class FRM_D06_001
 
             With m_SpdInfo
                 For row = 0 To (n - .DanSuu + 1) Step .DanSuu
-                    generate_flg = SpdComm.GetCellValue_Boolean(spd1_Main, row + .Fld(0).Dan, .Fld(0).Retu)
+                    generate_flg = SpdComm.GetCellValue_Boolean(spd1_Main, row + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu)
 
                     ' Flagged records are skipped entirely and add nothing, not even to LineCnt.
                     If generate_flg Then

@@ -39,7 +39,7 @@ Partial Public Class FRM_D06_001
         Dim msg As String = ""
         Dim intCurRow As Integer
         Dim bolEditable As Boolean = False
-        Dim TOKSK_CD As String = ""
+        Dim HIN_CD As String = ""
         Dim SOUKO_CD As String = ""
         Dim dispHIN_CD As String = ""
         Dim dispHIN_SYU_CD As String = ""
@@ -68,7 +68,7 @@ Partial Public Class FRM_D06_001
 
                             ' 得意先コード取得
                             With m_SpdInfo.Fld(fldId.HIN_CD)
-                                TOKSK_CD = GetCellValue_String(spd1_Main, intCurRow + .Dan, .Retu)
+                                HIN_CD = GetCellValue_String(spd1_Main, intCurRow + .Dan, .Retu)
                             End With
 
                             ' 倉庫コード取得
@@ -85,9 +85,9 @@ Partial Public Class FRM_D06_001
                             ' The flag in field 61 chooses which list opens. Only KickHinYoteiLst
                             ' receives the warehouse code.
                             If GetCellValue_Boolean(spd1_Main, intCurRow + m_SpdInfo.Fld(fldId.Hin_TANPIN_FL).Dan, m_SpdInfo.Fld(fldId.Hin_TANPIN_FL).Retu) Then
-                                KickKizaiLst(TOKSK_CD, txtHaitYmd.Text)
+                                KickKizaiLst(HIN_CD, txtHaitYmd.Text)
                             Else
-                                KickHinYoteiLst(TOKSK_CD, SOUKO_CD, txtHaitYmd.Text)
+                                KickHinYoteiLst(HIN_CD, SOUKO_CD, txtHaitYmd.Text)
                             End If
                     End Select
 
@@ -287,18 +287,18 @@ Partial Public Class FRM_D06_001
 
                                 With m_SpdInfo
                                     ' 電区コード取得
-                                    With .Fld(32)
+                                    With .Fld(fldId.DENKU_CD)
                                         DENKU_CD = GetCellValue_String(spd1_Main, intCurRow + .Dan, .Retu)
                                         ' The slip type's index picks the TANKA_FUGO that signs
                                         ' the chosen price.
                                         intDENKU_Idx = FK07.FK07_GetDenkuIdx(m_DenkuJyuAll, DENKU_CD)
                                     End With
                                     ' 品名コード取得
-                                    With .Fld(3)
+                                    With .Fld(fldId.HIN_CD)
                                         tmpHIN_CD = GetCellValue_String(spd1_Main, intCurRow + .Dan, .Retu)
                                     End With
                                     ' 品種区分取得
-                                    With .Fld(41)
+                                    With .Fld(fldId.HIN_SYU_BNR)
                                         tmpHIN_SYU_KBN = GetCellValue_Integer(spd1_Main, intCurRow + .Dan, .Retu)
                                     End With
                                 End With
@@ -377,23 +377,23 @@ Partial Public Class FRM_D06_001
 
                             With m_SpdInfo
                                 ' 電区コード取得
-                                With .Fld(32)
+                                With .Fld(fldId.DENKU_CD)
                                     DENKU_CD = GetCellValue_String(spd1_Main, intCurRow + .Dan, .Retu)
                                     intDENKU_Idx = FK07.FK07_GetDenkuIdx(m_DenkuJyuAll, DENKU_CD)
                                 End With
 
                                 ' 品名コード取得
-                                With .Fld(3)
+                                With .Fld(fldId.HIN_CD)
                                     tmpHIN_CD = GetCellValue_String(spd1_Main, intCurRow + .Dan, .Retu)
                                 End With
 
                                 ' 品種取得
-                                With .Fld(40)
+                                With .Fld(fldId.HIN_SYU_CD)
                                     tmpHIN_SYU_CD = GetCellValue_String(spd1_Main, intCurRow + .Dan, .Retu)
                                 End With
 
                                 ' 品種区分取得
-                                With .Fld(41)
+                                With .Fld(fldId.HIN_SYU_BNR)
                                     tmpHIN_SYU_KBN = GetCellValue_Integer(spd1_Main, intCurRow + .Dan, .Retu)
                                 End With
                             End With
@@ -430,13 +430,13 @@ Partial Public Class FRM_D06_001
 
                             With m_SpdInfo
                                 '電区コード取得
-                                With .Fld(32)
+                                With .Fld(fldId.DENKU_CD)
                                     DENKU_CD = GetCellValue_String(spd1_Main, intCurRow + .Dan, .Retu)
                                     intDENKU_Idx = FK07.FK07_GetDenkuIdx(m_DenkuJyuAll, DENKU_CD)
                                 End With
 
                                 '品名コード取得
-                                With .Fld(3)
+                                With .Fld(fldId.HIN_CD)
                                     tmpHIN_CD = GetCellValue_String(spd1_Main, intCurRow + .Dan, .Retu)
                                 End With
                             End With

@@ -134,10 +134,10 @@ Partial Public Class FRM_D11_001
 
                     ' Field 31 holds the record's index into m_SpdHideFldLst, not a sheet row
                     ' number. The lookup fails if the cell holds an index outside the list.
-                    WW_DataNo_i = GetCellValue_Integer(spd1_Main, i + .Fld(31).Dan, .Fld(31).Retu)
+                    WW_DataNo_i = GetCellValue_Integer(spd1_Main, i + .Fld(fldId.SpdHideFldLstIdx).Dan, .Fld(fldId.SpdHideFldLstIdx).Retu)
                     R_HideFld = m_SpdHideFldLst(WW_DataNo_i)
 
-                    WW_DeleteFlag = GetCellValue_Boolean(spd1_Main, i + .Fld(0).Dan, .Fld(0).Retu)
+                    WW_DeleteFlag = GetCellValue_Boolean(spd1_Main, i + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu)
 
                     WW_KazeiCd = R_HideFld.KAZEI_CD
                     WW_ZeiRit = MDL_FK14.FK14_GetZeirit(m_KazeiAll, WW_KazeiCd, PI_TaxKjnYmd)
@@ -221,13 +221,13 @@ Partial Public Class FRM_D11_001
                     WW_DataNo_i = GetCellValue_Integer(spd1_Main, i + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
                     R_HideFld = m_SpdHideFldLst(WW_DataNo_i)
 
-                    WW_DeleteFlag = GetCellValue_Boolean(spd1_Main, i + .Fld(0).Dan, .Fld(0).Retu)
+                    WW_DeleteFlag = GetCellValue_Boolean(spd1_Main, i + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu)
 
                     WW_JDataNo = R_HideFld.JDATA_NO
                     WW_JMeiSeq = R_HideFld.JMEI_SEQ
                     WW_Denku = R_HideFld.DENKU_CD
                     WW_DenkuIdx = FK07.FK07_GetDenkuIdx(m_Denku, WW_Denku)
-                    WW_SiresakiCd = GetCellValue_String(spd1_Main, i + .Fld(3).Dan, .Fld(3).Retu)
+                    WW_SiresakiCd = GetCellValue_String(spd1_Main, i + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
 
                     If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                         WW_SoukoCd = R_HideFld.SOUKO_CD
@@ -294,7 +294,7 @@ Partial Public Class FRM_D11_001
                                             ' looked-up price. For example, a price of 120 or -120
                                             ' with TANKA_FUGO = -1 becomes -120.
                                             WW_Tnk = Math.Abs(WW_Tnk) * m_Denku(WW_DenkuIdx).TANKA_FUGO
-                                            Call SetCellValue_Decimal(spd1_Main, .Fld(16).Dan + i, .Fld(16).Retu, WW_Tnk, WW_Update)
+                                            Call SetCellValue_Decimal(spd1_Main, .Fld(fldId.GENTANKA).Dan + i, .Fld(fldId.GENTANKA).Retu, WW_Tnk, WW_Update)
                                             ' SpdInput_On_GenTanka runs only when
                                             ' SetCellValue_Decimal reports that the cell value
                                             ' changed.
@@ -362,8 +362,8 @@ Partial Public Class FRM_D11_001
 
                     WW_Update = False
 
-                    Dim WW_DeleteFlag As Boolean = GetCellValue_Boolean(spd1_Main, i + .Fld(0).Dan, .Fld(0).Retu)
-                    WW_SiresakiCd = GetCellValue_String(spd1_Main, i + .Fld(3).Dan, .Fld(3).Retu)
+                    Dim WW_DeleteFlag As Boolean = GetCellValue_Boolean(spd1_Main, i + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu)
+                    WW_SiresakiCd = GetCellValue_String(spd1_Main, i + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
 
                     WW_DataNo_i = GetCellValue_Integer(spd1_Main, i + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
                     WW_Denku_cd = m_SpdHideFldLst(WW_DataNo_i).DENKU_CD
@@ -389,7 +389,7 @@ Partial Public Class FRM_D11_001
                                     ' 表示数量も反転状態に合わせていることに注意
                                     WW_Tnk = Math.Abs(WW_Tnk) * m_Denku(WW_DenkuIdx).TANKA_FUGO
                                     '' スプレッドシート転記
-                                    Call SetCellValue_Decimal(spd1_Main, .Fld(18).Dan + i, .Fld(18).Retu, WW_Tnk, WW_Update)
+                                    Call SetCellValue_Decimal(spd1_Main, .Fld(fldId.TANKA).Dan + i, .Fld(fldId.TANKA).Retu, WW_Tnk, WW_Update)
 
                                     ' 入力情報取得(単価:基本)
                                     Call FK08.GetUriTnk_Rental(tanka_arg, WW_SiresakiCd, FKDef.genmHinSyuBnr.KihonKst, WW_TnkKh, FK08.FK08GetUriTnk_SorceTable.None, True)
@@ -397,7 +397,7 @@ Partial Public Class FRM_D11_001
                                     ' the base-unit price in field 22.
                                     WW_TnkKh = Math.Abs(WW_TnkKh) * m_Denku(WW_DenkuIdx).TANKA_FUGO
                                     '' スプレッドシート転記
-                                    Call SetCellValue_Decimal(spd1_Main, .Fld(22).Dan + i, .Fld(22).Retu, WW_TnkKh, WW_Update)
+                                    Call SetCellValue_Decimal(spd1_Main, .Fld(fldId.KIHON_TANKA).Dan + i, .Fld(fldId.KIHON_TANKA).Retu, WW_TnkKh, WW_Update)
 
                                 ' Messon lines are left as they are.
                                 Case FKDef.genmHinSyuBnr.Messon
@@ -410,7 +410,7 @@ Partial Public Class FRM_D11_001
                                     ' 表示数量も反転状態に合わせていることに注意
                                     WW_Tnk = Math.Abs(WW_Tnk) * m_Denku(WW_DenkuIdx).TANKA_FUGO
                                     '' スプレッドシート転記
-                                    Call SetCellValue_Decimal(spd1_Main, .Fld(18).Dan + i, .Fld(18).Retu, WW_Tnk, WW_Update)
+                                    Call SetCellValue_Decimal(spd1_Main, .Fld(fldId.TANKA).Dan + i, .Fld(fldId.TANKA).Retu, WW_Tnk, WW_Update)
                             End Select
 
                             If WW_Update = True Then

@@ -51,82 +51,82 @@ Partial Public Class FRM_D11_001
                     Idx2 = I_Idx * m_SpdInfo.DanSuu
 
                     ' Reads back the hidden-list index that SpdAddNewRow just wrote for this line.
-                    nBetuDenku = GetCellValue_Integer(spd1_Main, Idx2 + .Fld(31).Dan, .Fld(31).Retu)
+                    nBetuDenku = GetCellValue_Integer(spd1_Main, Idx2 + .Fld(fldId.SpdHideFldLstIdx).Dan, .Fld(fldId.SpdHideFldLstIdx).Retu)
                     WK_HideFld = m_SpdHideFldLst.Item(nBetuDenku)
 
                     spd1_Main.RowHeader.Cells(Idx2, 0).Value = PI_Bd(I_Idx).LINE_NO
 
                     ' Loaded lines always start with the delete box unchecked.
-                    SetCellValue_Boolean(spd1_Main, Idx2 + .Fld(0).Dan, .Fld(0).Retu, False, False)
-                    SetCellValue_String(spd1_Main, Idx2 + .Fld(1).Dan, .Fld(1).Retu, PI_Bd(I_Idx).DENKU_RM, False)
+                    SetCellValue_Boolean(spd1_Main, Idx2 + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu, False, False)
+                    SetCellValue_String(spd1_Main, Idx2 + .Fld(fldId.DENKU_RM).Dan, .Fld(fldId.DENKU_RM).Retu, PI_Bd(I_Idx).DENKU_RM, False)
 
                     Select Case PI_Bd(I_Idx).SYUKKA_FL
                         Case FKDef.genmSyukkaFl.All
 
-                            SetCellValue_String(spd1_Main, Idx2 + .Fld(2).Dan, .Fld(2).Retu, "全数", False)
+                            SetCellValue_String(spd1_Main, Idx2 + .Fld(fldId.SYUKKA_RM).Dan, .Fld(fldId.SYUKKA_RM).Retu, "全数", False)
 
                         Case FKDef.genmSyukkaFl.Itibu
 
-                            SetCellValue_String(spd1_Main, Idx2 + .Fld(2).Dan, .Fld(2).Retu, "一部", False)
+                            SetCellValue_String(spd1_Main, Idx2 + .Fld(fldId.SYUKKA_RM).Dan, .Fld(fldId.SYUKKA_RM).Retu, "一部", False)
 
                         Case Else
 
-                            SetCellValue_String(spd1_Main, Idx2 + .Fld(2).Dan, .Fld(2).Retu, "", False)
+                            SetCellValue_String(spd1_Main, Idx2 + .Fld(fldId.SYUKKA_RM).Dan, .Fld(fldId.SYUKKA_RM).Retu, "", False)
 
                     End Select
 
-                    SetCellValue_String(spd1_Main, Idx2 + .Fld(3).Dan, .Fld(3).Retu, PI_Bd(I_Idx).HIN_CD, False)
-                    SetCellValue_String(spd1_Main, Idx2 + .Fld(4).Dan, .Fld(4).Retu, PI_Bd(I_Idx).HIN_NM1, False)
-                    SetCellValue_String(spd1_Main, Idx2 + .Fld(5).Dan, .Fld(5).Retu, PI_Bd(I_Idx).KIKAKU, False)
+                    SetCellValue_String(spd1_Main, Idx2 + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu, PI_Bd(I_Idx).HIN_CD, False)
+                    SetCellValue_String(spd1_Main, Idx2 + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu, PI_Bd(I_Idx).HIN_NM1, False)
+                    SetCellValue_String(spd1_Main, Idx2 + .Fld(fldId.KIKAKU).Dan, .Fld(fldId.KIKAKU).Retu, PI_Bd(I_Idx).KIKAKU, False)
                     ' The warehouse is filled only when warehouse use is enabled. Otherwise the
                     ' cell and SOUKO_CD keep the new-row values.
                     If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
-                        SetCellValue_String(spd1_Main, Idx2 + .Fld(6).Dan, .Fld(6).Retu, PI_Bd(I_Idx).SOUKO_RM, False)
+                        SetCellValue_String(spd1_Main, Idx2 + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, PI_Bd(I_Idx).SOUKO_RM, False)
                     End If
-                    SetCellValue_Decimal(spd1_Main, Idx2 + .Fld(7).Dan, .Fld(7).Retu, PI_Bd(I_Idx).SUR, False)
-                    SetCellValue_String(spd1_Main, Idx2 + .Fld(8).Dan, .Fld(8).Retu, PI_Bd(I_Idx).TANI_NM, False)
+                    SetCellValue_Decimal(spd1_Main, Idx2 + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu, PI_Bd(I_Idx).SUR, False)
+                    SetCellValue_String(spd1_Main, Idx2 + .Fld(fldId.TANI_NM).Dan, .Fld(fldId.TANI_NM).Retu, PI_Bd(I_Idx).TANI_NM, False)
 
-                    SetCellValue_String(spd1_Main, Idx2 + .Fld(9).Dan, .Fld(9).Retu, PI_Bd(I_Idx).HIN_SYU_RM, False)
-                    SetCellValue_Date(spd1_Main, Idx2 + .Fld(10).Dan, .Fld(10).Retu, PI_Bd(I_Idx).KIKAN_FROM, False)
-                    SetCellValue_Date(spd1_Main, Idx2 + .Fld(12).Dan, .Fld(12).Retu, PI_Bd(I_Idx).KIKAN_TO, False)
+                    SetCellValue_String(spd1_Main, Idx2 + .Fld(fldId.HIN_SYU_RM).Dan, .Fld(fldId.HIN_SYU_RM).Retu, PI_Bd(I_Idx).HIN_SYU_RM, False)
+                    SetCellValue_Date(spd1_Main, Idx2 + .Fld(fldId.KIKAN_FROM).Dan, .Fld(fldId.KIKAN_FROM).Retu, PI_Bd(I_Idx).KIKAN_FROM, False)
+                    SetCellValue_Date(spd1_Main, Idx2 + .Fld(fldId.KIKAN_TO).Dan, .Fld(fldId.KIKAN_TO).Retu, PI_Bd(I_Idx).KIKAN_TO, False)
 
-                    SetCellValue_String(spd1_Main, Idx2 + .Fld(13).Dan, .Fld(13).Retu, _
+                    SetCellValue_String(spd1_Main, Idx2 + .Fld(fldId.HAIT_KBN_NM).Dan, .Fld(fldId.HAIT_KBN_NM).Retu, _
                                         m_HaitKbn(FK07.FK07_GetHaiHenIdx(m_HaitKbn, PI_Bd(I_Idx).HAIT_KBN, 0)).HAIHEN_NM, False)
-                    SetCellValue_Decimal(spd1_Main, Idx2 + .Fld(14).Dan, .Fld(14).Retu, PI_Bd(I_Idx).TUKISU, False)
-                    SetCellValue_Decimal(spd1_Main, Idx2 + .Fld(15).Dan, .Fld(15).Retu, PI_Bd(I_Idx).NISSU, False)
+                    SetCellValue_Decimal(spd1_Main, Idx2 + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu, PI_Bd(I_Idx).TUKISU, False)
+                    SetCellValue_Decimal(spd1_Main, Idx2 + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, PI_Bd(I_Idx).NISSU, False)
 
-                    SetCellValue_Decimal(spd1_Main, Idx2 + .Fld(16).Dan, .Fld(16).Retu, PI_Bd(I_Idx).GENTANKA, False)
-                    SetCellValue_Decimal(spd1_Main, Idx2 + .Fld(17).Dan, .Fld(17).Retu, PI_Bd(I_Idx).GENKA, False)
-                    SetCellValue_Decimal(spd1_Main, Idx2 + .Fld(18).Dan, .Fld(18).Retu, PI_Bd(I_Idx).TANKA, False)
+                    SetCellValue_Decimal(spd1_Main, Idx2 + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, PI_Bd(I_Idx).GENTANKA, False)
+                    SetCellValue_Decimal(spd1_Main, Idx2 + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, PI_Bd(I_Idx).GENKA, False)
+                    SetCellValue_Decimal(spd1_Main, Idx2 + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu, PI_Bd(I_Idx).TANKA, False)
                     ' For DEN_NO 999999999 the amount cell shows IKKATUZEI instead of KIN, and the
                     ' line tax is stored as 0 (see the ZEI step below).
                     If m_UriNew.DEN_NO = 999999999 Then
                         '売上分類単価(一括税抜)
-                        SetCellValue_Decimal(spd1_Main, Idx2 + .Fld(19).Dan, .Fld(19).Retu, PI_Bd(I_Idx).IKKATUZEI, False)
+                        SetCellValue_Decimal(spd1_Main, Idx2 + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, PI_Bd(I_Idx).IKKATUZEI, False)
                     Else
-                        SetCellValue_Decimal(spd1_Main, Idx2 + .Fld(19).Dan, .Fld(19).Retu, PI_Bd(I_Idx).KIN, False)
+                        SetCellValue_Decimal(spd1_Main, Idx2 + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, PI_Bd(I_Idx).KIN, False)
                     End If
 
-                    SetCellValue_Decimal(spd1_Main, Idx2 + .Fld(20).Dan, .Fld(20).Retu, PI_Bd(I_Idx).KihonLine.GENTANKA, False)
-                    SetCellValue_Decimal(spd1_Main, Idx2 + .Fld(21).Dan, .Fld(21).Retu, PI_Bd(I_Idx).KihonLine.GENKA, False)
-                    SetCellValue_Decimal(spd1_Main, Idx2 + .Fld(22).Dan, .Fld(22).Retu, PI_Bd(I_Idx).KihonLine.TANKA, False)
-                    SetCellValue_Decimal(spd1_Main, Idx2 + .Fld(23).Dan, .Fld(23).Retu, PI_Bd(I_Idx).KihonLine.KIN, False)
+                    SetCellValue_Decimal(spd1_Main, Idx2 + .Fld(fldId.KIHON_GENTANKA).Dan, .Fld(fldId.KIHON_GENTANKA).Retu, PI_Bd(I_Idx).KihonLine.GENTANKA, False)
+                    SetCellValue_Decimal(spd1_Main, Idx2 + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu, PI_Bd(I_Idx).KihonLine.GENKA, False)
+                    SetCellValue_Decimal(spd1_Main, Idx2 + .Fld(fldId.KIHON_TANKA).Dan, .Fld(fldId.KIHON_TANKA).Retu, PI_Bd(I_Idx).KihonLine.TANKA, False)
+                    SetCellValue_Decimal(spd1_Main, Idx2 + .Fld(fldId.KIHON_KIN).Dan, .Fld(fldId.KIHON_KIN).Retu, PI_Bd(I_Idx).KihonLine.KIN, False)
 
-                    SetCellValue_String(spd1_Main, Idx2 + .Fld(24).Dan, .Fld(24).Retu, PI_Bd(I_Idx).SIRSK_RM, False)
-                    SetCellValue_String(spd1_Main, Idx2 + .Fld(25).Dan, .Fld(25).Retu, PI_Bd(I_Idx).BIKOU, False)
+                    SetCellValue_String(spd1_Main, Idx2 + .Fld(fldId.SIRSK_RM).Dan, .Fld(fldId.SIRSK_RM).Retu, PI_Bd(I_Idx).SIRSK_RM, False)
+                    SetCellValue_String(spd1_Main, Idx2 + .Fld(fldId.BIKOU).Dan, .Fld(fldId.BIKOU).Retu, PI_Bd(I_Idx).BIKOU, False)
 
-                    SetCellValue_Decimal(spd1_Main, Idx2 + .Fld(26).Dan, .Fld(26).Retu, PI_Bd(I_Idx).IDLE_NISSU, False)
+                    SetCellValue_Decimal(spd1_Main, Idx2 + .Fld(fldId.IDLE_NISSU).Dan, .Fld(fldId.IDLE_NISSU).Retu, PI_Bd(I_Idx).IDLE_NISSU, False)
 
-                    SetCellValue_String(spd1_Main, Idx2 + .Fld(27).Dan, .Fld(27).Retu, PI_Bd(I_Idx).KensyuHinCd, False)
+                    SetCellValue_String(spd1_Main, Idx2 + .Fld(fldId.KensyuHinCd).Dan, .Fld(fldId.KensyuHinCd).Retu, PI_Bd(I_Idx).KensyuHinCd, False)
                     ' The name is shown only when the code is not blank, so a stale name never
                     ' appears without a code.
-                    SetCellValue_String(spd1_Main, Idx2 + .Fld(28).Dan, .Fld(28).Retu, _
+                    SetCellValue_String(spd1_Main, Idx2 + .Fld(fldId.KensyuHinNm).Dan, .Fld(fldId.KensyuHinNm).Retu, _
                                         If(PI_Bd(I_Idx).KensyuHinCd.Trim <> "", PI_Bd(I_Idx).KensyuHinNm, ""), False)
 
                     ' Any nonzero CHECK_MK shows as checked.
-                    SetCellValue_Boolean(spd1_Main, Idx2 + .Fld(29).Dan, .Fld(29).Retu, PI_Bd(I_Idx).CHECK_MK <> 0, False)
+                    SetCellValue_Boolean(spd1_Main, Idx2 + .Fld(fldId.CHECK_MK).Dan, .Fld(fldId.CHECK_MK).Retu, PI_Bd(I_Idx).CHECK_MK <> 0, False)
 
-                    SetCellValue_String(spd1_Main, Idx2 + .Fld(30).Dan, .Fld(30).Retu, PI_Bd(I_Idx).KAZEI_RM, False)
+                    SetCellValue_String(spd1_Main, Idx2 + .Fld(fldId.KAZEI_RM).Dan, .Fld(fldId.KAZEI_RM).Retu, PI_Bd(I_Idx).KAZEI_RM, False)
 
                     WK_HideFld.MEI_SEQ = PI_Bd(I_Idx).MEI_SEQ
                     WK_HideFld.JDATA_NO = PI_Bd(I_Idx).JDATA_NO
@@ -214,13 +214,13 @@ Partial Public Class FRM_D11_001
                             PI_Bd(I_Idx).JDATA_NO <> 0 OrElse _
                             PI_Bd(I_Idx).KENSYU_DATA_NO <> 0 Then
 
-                            spd1_Main.Cells(Idx2 + .Fld(0).Dan, .Fld(0).Retu).Locked = True
-                            SetCellState_Editable(spd1_Main, Idx2 + .Fld(0).Dan, .Fld(0).Retu, False)
+                            spd1_Main.Cells(Idx2 + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu).Locked = True
+                            SetCellState_Editable(spd1_Main, Idx2 + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu, False)
 
                         Else
 
-                            spd1_Main.Cells(Idx2 + .Fld(0).Dan, .Fld(0).Retu).Locked = False
-                            SetCellState_Editable(spd1_Main, Idx2 + .Fld(0).Dan, .Fld(0).Retu, True)
+                            spd1_Main.Cells(Idx2 + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu).Locked = False
+                            SetCellState_Editable(spd1_Main, Idx2 + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu, True)
 
                         End If
                     End With
@@ -317,25 +317,25 @@ Partial Public Class FRM_D11_001
             With m_SpdInfo
                 ' Count - 1 is the new entry's position in the list, wherever the row was inserted
                 ' in the grid. This cell is the only link between the row and its entry.
-                SetCellValue_Integer(spd1_Main, PI_RowPos + .Fld(31).Dan, .Fld(31).Retu, m_SpdHideFldLst.Count - 1, False)
+                SetCellValue_Integer(spd1_Main, PI_RowPos + .Fld(fldId.SpdHideFldLstIdx).Dan, .Fld(fldId.SpdHideFldLstIdx).Retu, m_SpdHideFldLst.Count - 1, False)
 
-                SetCellValue_String(spd1_Main, PI_RowPos + .Fld(1).Dan, .Fld(1).Retu, m_Denku(m_nInitDenkuIdx).DENKU_RM, False)
+                SetCellValue_String(spd1_Main, PI_RowPos + .Fld(fldId.DENKU_RM).Dan, .Fld(fldId.DENKU_RM).Retu, m_Denku(m_nInitDenkuIdx).DENKU_RM, False)
 
                 ' After appending at the end, PI_RowPos equals RowCount - DanSuu, so deletion is
                 ' unlocked only for rows inserted before the last line.
                 If m_GamenKyoka.RowDel = True AndAlso PI_RowPos < (spd1_Main.RowCount - .DanSuu) Then
-                    spd1_Main.Cells(PI_RowPos + .Fld(0).Dan, .Fld(0).Retu).Locked = False
-                    SetCellState_Editable(spd1_Main, PI_RowPos + .Fld(0).Dan, .Fld(0).Retu, True)
+                    spd1_Main.Cells(PI_RowPos + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu).Locked = False
+                    SetCellState_Editable(spd1_Main, PI_RowPos + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu, True)
                 Else
-                    spd1_Main.Cells(PI_RowPos + .Fld(0).Dan, .Fld(0).Retu).Locked = True
-                    SetCellState_Editable(spd1_Main, PI_RowPos + .Fld(0).Dan, .Fld(0).Retu, False)
+                    spd1_Main.Cells(PI_RowPos + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu).Locked = True
+                    SetCellState_Editable(spd1_Main, PI_RowPos + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu, False)
                 End If
 
                 ' The lock on Fld(29) follows that cell's current editable state.
-                If GetCellState_Editable(spd1_Main, PI_RowPos + .Fld(29).Dan, .Fld(29).Retu) Then
-                    spd1_Main.Cells(PI_RowPos + .Fld(29).Dan, .Fld(29).Retu).Locked = False
+                If GetCellState_Editable(spd1_Main, PI_RowPos + .Fld(fldId.CHECK_MK).Dan, .Fld(fldId.CHECK_MK).Retu) Then
+                    spd1_Main.Cells(PI_RowPos + .Fld(fldId.CHECK_MK).Dan, .Fld(fldId.CHECK_MK).Retu).Locked = False
                 Else
-                    spd1_Main.Cells(PI_RowPos + .Fld(29).Dan, .Fld(29).Retu).Locked = True
+                    spd1_Main.Cells(PI_RowPos + .Fld(fldId.CHECK_MK).Dan, .Fld(fldId.CHECK_MK).Retu).Locked = True
                 End If
             End With
             SpdSetCellState_OneLine(PI_RowPos)
@@ -365,19 +365,19 @@ Partial Public Class FRM_D11_001
             Dim r As Integer
             With m_SpdInfo
 
-                If GetCellValue_Boolean(spd1_Main, PI_FirstRow + .Fld(0).Dan, .Fld(0).Retu) = True Then
+                If GetCellValue_Boolean(spd1_Main, PI_FirstRow + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu) = True Then
                     For r = PI_FirstRow To PI_FirstRow + .DanSuu - 1
-                        For c As Integer = .Fld(0).Retu + 1 To .ColCnt_Dsp - 1
+                        For c As Integer = .Fld(fldId.DelChk).Retu + 1 To .ColCnt_Dsp - 1
                             SetCellState_Editable(spd1_Main, r, c, False)
                         Next
                     Next
 
                     ' Fld(29) is locked as well as made uneditable while the line is marked.
-                    spd1_Main.Cells(PI_FirstRow + .Fld(29).Dan, .Fld(29).Retu).Locked = True
-                    spd1_Main.Cells(PI_FirstRow, .Fld(0).Retu + 1, PI_FirstRow + .DanSuu - 1, .ColCnt_Dsp - 1).BackColor = spdDeathRowBackColor
+                    spd1_Main.Cells(PI_FirstRow + .Fld(fldId.CHECK_MK).Dan, .Fld(fldId.CHECK_MK).Retu).Locked = True
+                    spd1_Main.Cells(PI_FirstRow, .Fld(fldId.DelChk).Retu + 1, PI_FirstRow + .DanSuu - 1, .ColCnt_Dsp - 1).BackColor = spdDeathRowBackColor
                 Else
                     ' Unmarking resets the colour and then restores the line's normal cell states.
-                    spd1_Main.Cells(PI_FirstRow, .Fld(0).Retu + 1, PI_FirstRow + .DanSuu - 1, .ColCnt_Dsp - 1).BackColor = CtlDef.lockedBackColor
+                    spd1_Main.Cells(PI_FirstRow, .Fld(fldId.DelChk).Retu + 1, PI_FirstRow + .DanSuu - 1, .ColCnt_Dsp - 1).BackColor = CtlDef.lockedBackColor
                     SpdSetCellState_OneLine(PI_FirstRow)
                 End If
 

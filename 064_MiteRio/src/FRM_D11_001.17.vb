@@ -46,34 +46,34 @@ Partial Public Class FRM_D11_001
                 ' strDENKU_CD is expected to be found in m_Denku, because the index is used below
                 ' without a check.
                 intDenkuIdx = FK07_GetDenkuIdx(m_Denku, strDENKU_CD)
-                strBUMO_CD = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(3).Dan, .Fld(3).Retu)
-                curSURYO = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(7).Dan, .Fld(7).Retu)
+                strBUMO_CD = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
+                curSURYO = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)
                 strHIN_SYU_CD = udtSpdHide.HIN_SYU_CD
                 enmHIN_SYU_BNR = udtSpdHide.HIN_SYU_BNR
-                strDate1 = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(10).Dan, .Fld(10).Retu)
-                strDate2 = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(12).Dan, .Fld(12).Retu)
-                curSURYO_1 = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(14).Dan, .Fld(14).Retu)
-                curSURYO_2 = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu)
-                curGENKA_TNK = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu)
-                curURI_TNK = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(18).Dan, .Fld(18).Retu)
-                curKIHON_TNK_NUKI = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(20).Dan, .Fld(20).Retu)
-                curKIHON_TNK = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(22).Dan, .Fld(22).Retu)
+                strDate1 = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(fldId.KIKAN_FROM).Dan, .Fld(fldId.KIKAN_FROM).Retu)
+                strDate2 = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(fldId.KIKAN_TO).Dan, .Fld(fldId.KIKAN_TO).Retu)
+                curSURYO_1 = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu)
+                curSURYO_2 = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu)
+                curGENKA_TNK = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu)
+                curURI_TNK = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu)
+                curKIHON_TNK_NUKI = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENTANKA).Dan, .Fld(fldId.KIHON_GENTANKA).Retu)
+                curKIHON_TNK = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_TANKA).Dan, .Fld(fldId.KIHON_TANKA).Retu)
 
                 ' Abs runs first, then the type's factor, so the result has the type's sign
                 ' whatever sign was entered, and running this twice gives the same value. A factor
                 ' of -1 turns both 3 and -3 into -3; 0 stays 0.
                 curSURYO = Math.Abs(curSURYO) * m_Denku(intDenkuIdx).SUR_FUGO
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(7).Dan, .Fld(7).Retu, curSURYO, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu, curSURYO, False)
                 ' Unit prices take TANKA_FUGO, not SUR_FUGO, so price and quantity can end up with
                 ' different signs.
                 curGENKA_TNK = Math.Abs(curGENKA_TNK) * m_Denku(intDenkuIdx).TANKA_FUGO
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu, curGENKA_TNK, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, curGENKA_TNK, False)
                 curURI_TNK = Math.Abs(curURI_TNK) * m_Denku(intDenkuIdx).TANKA_FUGO
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(18).Dan, .Fld(18).Retu, curURI_TNK, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu, curURI_TNK, False)
                 curKIHON_TNK_NUKI = Math.Abs(curKIHON_TNK_NUKI) * m_Denku(intDenkuIdx).TANKA_FUGO
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(20).Dan, .Fld(20).Retu, curKIHON_TNK_NUKI, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENTANKA).Dan, .Fld(fldId.KIHON_GENTANKA).Retu, curKIHON_TNK_NUKI, False)
                 curKIHON_TNK = Math.Abs(curKIHON_TNK) * m_Denku(intDenkuIdx).TANKA_FUGO
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(22).Dan, .Fld(22).Retu, curKIHON_TNK, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_TANKA).Dan, .Fld(fldId.KIHON_TANKA).Retu, curKIHON_TNK, False)
 
                 ' Fields are cleared by slip type only when JMEI_SEQ is 0. For other rows only the
                 ' signs change and the amounts are recalculated.
@@ -88,8 +88,8 @@ Partial Public Class FRM_D11_001
                                 ' With no department only fields 4 and 5 are cleared. The product
                                 ' type and field rules in the Else part apply only when a
                                 ' department is set.
-                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(4).Dan, .Fld(4).Retu, "", False)
-                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(5).Dan, .Fld(5).Retu, "", False)
+                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu, "", False)
+                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.KIKAKU).Dan, .Fld(fldId.KIKAKU).Retu, "", False)
                             Else
                                 ' For these slip types a classification of 100 or more is not
                                 ' kept. The row switches to product type "001" and takes its name
@@ -98,7 +98,7 @@ Partial Public Class FRM_D11_001
                                     strHIN_SYU_CD = "001"
                                     udtSpdHide.HIN_SYU_CD = strHIN_SYU_CD
                                     intHinsyuIdx = FK07_GetHinsyuIdx(m_Hinsyu, strHIN_SYU_CD, 0)
-                                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(9).Dan, .Fld(9).Retu, m_Hinsyu(intHinsyuIdx).HIN_SYU_RM, False)
+                                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_RM).Dan, .Fld(fldId.HIN_SYU_RM).Retu, m_Hinsyu(intHinsyuIdx).HIN_SYU_RM, False)
                                     ' The local value is updated as well because the
                                     ' recalculations below take enmHIN_SYU_BNR, not the hidden
                                     ' field.
@@ -108,20 +108,20 @@ Partial Public Class FRM_D11_001
                                 ' Sales slips clear only quantity 2. Quantity 1, the delivery code
                                 ' and all prices stay.
                                 curSURYO_2 = 0
-                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, curSURYO_2, False)
+                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, curSURYO_2, False)
                             End If
                         Case "511", "521"
                             '売上訂正伝票の場合
 
                             If strBUMO_CD = "" Then
-                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(4).Dan, .Fld(4).Retu, "", False)
-                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(5).Dan, .Fld(5).Retu, "", False)
+                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu, "", False)
+                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.KIKAKU).Dan, .Fld(fldId.KIKAKU).Retu, "", False)
                             Else
                                 If enmHIN_SYU_BNR >= 100 Then
                                     strHIN_SYU_CD = "001"
                                     udtSpdHide.HIN_SYU_CD = strHIN_SYU_CD
                                     intHinsyuIdx = FK07_GetHinsyuIdx(m_Hinsyu, strHIN_SYU_CD, 0)
-                                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(9).Dan, .Fld(9).Retu, m_Hinsyu(intHinsyuIdx).HIN_SYU_RM, False)
+                                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_RM).Dan, .Fld(fldId.HIN_SYU_RM).Retu, m_Hinsyu(intHinsyuIdx).HIN_SYU_RM, False)
                                     enmHIN_SYU_BNR = m_Hinsyu(intHinsyuIdx).HIN_SYU_BNR
                                     udtSpdHide.HIN_SYU_BNR = enmHIN_SYU_BNR
                                 End If
@@ -129,17 +129,17 @@ Partial Public Class FRM_D11_001
                                 ' and the tax-included base price. The sale price and the
                                 ' tax-excluded base price are kept.
                                 udtSpdHide.HAIT_KBN_CD = "" '売上訂正伝票の場合配送区分コードは不要
-                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(13).Dan, .Fld(13).Retu, "", False)
+                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_NM).Dan, .Fld(fldId.HAIT_KBN_NM).Retu, "", False)
                                 curSURYO_1 = 0
-                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(14).Dan, .Fld(14).Retu, curSURYO_1, False)
+                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu, curSURYO_1, False)
                                 curSURYO_2 = 0
-                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, curSURYO_2, False)
-                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(20).Dan, .Fld(20).Retu, curKIHON_TNK_NUKI, False)
-                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(21).Dan, .Fld(21).Retu, 0, False)
+                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, curSURYO_2, False)
+                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENTANKA).Dan, .Fld(fldId.KIHON_GENTANKA).Retu, curKIHON_TNK_NUKI, False)
+                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu, 0, False)
 
                                 curKIHON_TNK = 0
-                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(22).Dan, .Fld(22).Retu, curKIHON_TNK, False)
-                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(23).Dan, .Fld(23).Retu, 0, False)
+                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_TANKA).Dan, .Fld(fldId.KIHON_TANKA).Retu, curKIHON_TNK, False)
+                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_KIN).Dan, .Fld(fldId.KIHON_KIN).Retu, 0, False)
 
                                 ' The hidden base tax values are zeroed together with the base
                                 ' price cells so they match the cleared cells.
@@ -150,34 +150,34 @@ Partial Public Class FRM_D11_001
                             '売上追加伝票の場合
 
                             If strBUMO_CD = "" Then
-                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(4).Dan, .Fld(4).Retu, "", False)
-                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(5).Dan, .Fld(5).Retu, "", False)
+                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu, "", False)
+                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.KIKAKU).Dan, .Fld(fldId.KIKAKU).Retu, "", False)
                             Else
                                 If enmHIN_SYU_BNR >= 100 Then
                                     strHIN_SYU_CD = "001"
                                     udtSpdHide.HIN_SYU_CD = strHIN_SYU_CD
                                     intHinsyuIdx = FK07_GetHinsyuIdx(m_Hinsyu, strHIN_SYU_CD, 0)
-                                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(9).Dan, .Fld(9).Retu, m_Hinsyu(intHinsyuIdx).HIN_SYU_RM, False)
+                                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_RM).Dan, .Fld(fldId.HIN_SYU_RM).Retu, m_Hinsyu(intHinsyuIdx).HIN_SYU_RM, False)
                                     enmHIN_SYU_BNR = m_Hinsyu(intHinsyuIdx).HIN_SYU_BNR
                                     udtSpdHide.HIN_SYU_BNR = enmHIN_SYU_BNR
                                 End If
                                 udtSpdHide.HAIT_KBN_CD = "" '売上追加伝票の場合配送区分コードは不要
-                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(13).Dan, .Fld(13).Retu, "", False)
+                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_NM).Dan, .Fld(fldId.HAIT_KBN_NM).Retu, "", False)
                                 curSURYO_1 = 0
-                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(14).Dan, .Fld(14).Retu, curSURYO_1, False)
+                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu, curSURYO_1, False)
                                 curSURYO_2 = 0
-                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, curSURYO_2, False)
+                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, curSURYO_2, False)
                                 ' Addition slips also clear cost price and cost, on top of what
                                 ' correction slips clear. The sale price is kept.
                                 curGENKA_TNK = 0
-                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu, curGENKA_TNK, False)
-                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu, 0, False)
-                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(20).Dan, .Fld(20).Retu, curKIHON_TNK_NUKI, False)
-                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(21).Dan, .Fld(21).Retu, 0, False)
+                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, curGENKA_TNK, False)
+                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, 0, False)
+                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENTANKA).Dan, .Fld(fldId.KIHON_GENTANKA).Retu, curKIHON_TNK_NUKI, False)
+                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu, 0, False)
 
                                 curKIHON_TNK = 0
-                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(22).Dan, .Fld(22).Retu, curKIHON_TNK, False)
-                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(23).Dan, .Fld(23).Retu, 0, False)
+                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_TANKA).Dan, .Fld(fldId.KIHON_TANKA).Retu, curKIHON_TNK, False)
+                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_KIN).Dan, .Fld(fldId.KIHON_KIN).Retu, 0, False)
 
                                 udtSpdHide.KIHON_ZEIOFF = 0
                                 udtSpdHide.KIHON_ZEI = 0
@@ -186,14 +186,14 @@ Partial Public Class FRM_D11_001
                             '返品伝票の場合
 
                             If strBUMO_CD = "" Then
-                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(4).Dan, .Fld(4).Retu, "", False)
-                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(5).Dan, .Fld(5).Retu, "", False)
+                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu, "", False)
+                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.KIKAKU).Dan, .Fld(fldId.KIKAKU).Retu, "", False)
                             Else
                                 If enmHIN_SYU_BNR >= 100 Then
                                     strHIN_SYU_CD = "001"
                                     udtSpdHide.HIN_SYU_CD = strHIN_SYU_CD
                                     intHinsyuIdx = FK07_GetHinsyuIdx(m_Hinsyu, strHIN_SYU_CD, 0)
-                                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(9).Dan, .Fld(9).Retu, m_Hinsyu(intHinsyuIdx).HIN_SYU_RM, False)
+                                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_RM).Dan, .Fld(fldId.HIN_SYU_RM).Retu, m_Hinsyu(intHinsyuIdx).HIN_SYU_RM, False)
                                     enmHIN_SYU_BNR = m_Hinsyu(intHinsyuIdx).HIN_SYU_BNR
                                     udtSpdHide.HIN_SYU_BNR = enmHIN_SYU_BNR
                                 End If
@@ -201,25 +201,25 @@ Partial Public Class FRM_D11_001
                                 ' Otherwise field 6 is left as entered.
                                 If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                                     udtSpdHide.SOUKO_CD = "" '返品伝票の場合倉庫コードは不要
-                                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(6).Dan, .Fld(6).Retu, "", False)
+                                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, "", False)
                                 End If
                                 udtSpdHide.HAIT_KBN_CD = "" '返品伝票の場合配送区分コードは不要
-                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(13).Dan, .Fld(13).Retu, "", False)
+                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_NM).Dan, .Fld(fldId.HAIT_KBN_NM).Retu, "", False)
                                 curSURYO_1 = 0
-                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(14).Dan, .Fld(14).Retu, curSURYO_1, False)
+                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu, curSURYO_1, False)
                                 curSURYO_2 = 0
-                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, curSURYO_2, False)
+                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, curSURYO_2, False)
                                 curGENKA_TNK = 0
-                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu, curGENKA_TNK, False)
-                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu, 0, False)
+                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, curGENKA_TNK, False)
+                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, 0, False)
                                 ' Return slips clear every price except the sale price in field
                                 ' 18.
                                 curKIHON_TNK_NUKI = 0
-                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(20).Dan, .Fld(20).Retu, curKIHON_TNK_NUKI, False)
-                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(21).Dan, .Fld(21).Retu, 0, False)
+                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENTANKA).Dan, .Fld(fldId.KIHON_GENTANKA).Retu, curKIHON_TNK_NUKI, False)
+                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu, 0, False)
                                 curKIHON_TNK = 0
-                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(22).Dan, .Fld(22).Retu, curKIHON_TNK, False)
-                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(23).Dan, .Fld(23).Retu, 0, False)
+                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_TANKA).Dan, .Fld(fldId.KIHON_TANKA).Retu, curKIHON_TNK, False)
+                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_KIN).Dan, .Fld(fldId.KIHON_KIN).Retu, 0, False)
                                 udtSpdHide.KIHON_ZEIOFF = 0
                                 udtSpdHide.KIHON_ZEI = 0
                             End If
@@ -229,49 +229,49 @@ Partial Public Class FRM_D11_001
                         Case Else
 
                             '売上伝票,訂正伝票,追加伝票,返品伝票以外の場合
-                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(3).Dan, .Fld(3).Retu, "", False)
-                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(4).Dan, .Fld(4).Retu, "", False)
-                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(5).Dan, .Fld(5).Retu, "", False)
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu, "", False)
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu, "", False)
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.KIKAKU).Dan, .Fld(fldId.KIKAKU).Retu, "", False)
                             If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                                 udtSpdHide.SOUKO_CD = ""
-                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(6).Dan, .Fld(6).Retu, "", False)
+                                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, "", False)
                             End If
                             curSURYO = 0
-                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(7).Dan, .Fld(7).Retu, curSURYO, False)
-                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(8).Dan, .Fld(8).Retu, "", False)
+                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu, curSURYO, False)
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.TANI_NM).Dan, .Fld(fldId.TANI_NM).Retu, "", False)
                             strHIN_SYU_CD = ""
                             udtSpdHide.HIN_SYU_CD = strHIN_SYU_CD
-                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(9).Dan, .Fld(9).Retu, "", False)
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_RM).Dan, .Fld(fldId.HIN_SYU_RM).Retu, "", False)
                             ' Classification is set to Hanbai rather than left empty because it is
                             ' still passed to every recalculation below.
                             enmHIN_SYU_BNR = FKDef.genmHinSyuBnr.Hanbai
                             udtSpdHide.HIN_SYU_BNR = enmHIN_SYU_BNR
                             udtSpdHide.HAIT_KBN_CD = ""
-                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(13).Dan, .Fld(13).Retu, "", False)
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_NM).Dan, .Fld(fldId.HAIT_KBN_NM).Retu, "", False)
                             curSURYO_1 = 0
-                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(14).Dan, .Fld(14).Retu, curSURYO_1, False)
+                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu, curSURYO_1, False)
                             curSURYO_2 = 0
-                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, curSURYO_2, False)
+                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, curSURYO_2, False)
                             curGENKA_TNK = 0
-                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu, curGENKA_TNK, False)
-                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu, 0, False)
+                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, curGENKA_TNK, False)
+                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, 0, False)
                             curURI_TNK = 0
-                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(18).Dan, .Fld(18).Retu, curURI_TNK, False)
-                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(19).Dan, .Fld(19).Retu, 0, False)
+                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu, curURI_TNK, False)
+                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, 0, False)
                             udtSpdHide.ZEIOFF = 0
                             udtSpdHide.ZEI = 0
                             curKIHON_TNK_NUKI = 0
-                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(20).Dan, .Fld(20).Retu, curKIHON_TNK_NUKI, False)
-                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(21).Dan, .Fld(21).Retu, 0, False)
+                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENTANKA).Dan, .Fld(fldId.KIHON_GENTANKA).Retu, curKIHON_TNK_NUKI, False)
+                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu, 0, False)
                             curKIHON_TNK = 0
-                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(22).Dan, .Fld(22).Retu, curKIHON_TNK, False)
-                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(23).Dan, .Fld(23).Retu, 0, False)
+                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_TANKA).Dan, .Fld(fldId.KIHON_TANKA).Retu, curKIHON_TNK, False)
+                            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_KIN).Dan, .Fld(fldId.KIHON_KIN).Retu, 0, False)
                             udtSpdHide.KIHON_ZEIOFF = 0
                             udtSpdHide.KIHON_ZEI = 0
                             udtSpdHide.SIRSK_CD = ""
-                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(24).Dan, .Fld(24).Retu, "", False)
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SIRSK_RM).Dan, .Fld(fldId.SIRSK_RM).Retu, "", False)
                             udtSpdHide.KAZEI_CD = ""
-                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(30).Dan, .Fld(30).Retu, "", False)
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.KAZEI_RM).Dan, .Fld(fldId.KAZEI_RM).Retu, "", False)
                             udtSpdHide.ZEIRIT = 0
                             udtSpdHide.Hin_JIGYOU_CD = ""
                             udtSpdHide.Hin_TANI_JUR = 0
@@ -301,7 +301,7 @@ Partial Public Class FRM_D11_001
                 '-----------------------------------------------------------------------------------------------
                 FK23Uri.AutoCalc_Genka(strDENKU_CD, enmHIN_SYU_BNR, curSURYO, curGENKA_TNK, curSURYO_1, curSURYO_2, _
                                        curGENKA, False, "エラー表示する")
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu, curGENKA, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, curGENKA, False)
                 SpdInput_On_Genka(PI_FirstRow, False)
 
                 '-----------------------------------------------------------------------------------------------
@@ -314,7 +314,7 @@ Partial Public Class FRM_D11_001
                                      curSURYO_1, _
                                      curSURYO_2, _
                                      m_Toksk.KNG_HSU_FL, curKIN, False, "エラー表示する")
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(19).Dan, .Fld(19).Retu, curKIN, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, curKIN, False)
                 SpdInput_On_Kin(PI_FirstRow, False)
 
                 ' Base amounts are recalculated only when KEIZOKU_FL is 0. Otherwise cells 21 and
@@ -326,7 +326,7 @@ Partial Public Class FRM_D11_001
                     '-----------------------------------------------------------------------------------------------
                     FK22_AutoCalc_KihonKin(strDENKU_CD, enmHIN_SYU_BNR, curSURYO, _
                                            curKIHON_TNK_NUKI, CType(2, FKDef.genmKngHsuFl), curKIHON_KIN_NUKI, "エラー表示する")
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(21).Dan, .Fld(21).Retu, curKIHON_KIN_NUKI, False)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu, curKIHON_KIN_NUKI, False)
                     SpdInput_On_KihonGenka(PI_FirstRow, False)
 
                     '-----------------------------------------------------------------------------------------------
@@ -334,7 +334,7 @@ Partial Public Class FRM_D11_001
                     '-----------------------------------------------------------------------------------------------
                     FK22_AutoCalc_KihonKin(strDENKU_CD, enmHIN_SYU_BNR, curSURYO, _
                                            curKIHON_TNK, m_Toksk.KNG_HSU_FL, curKIHON_KIN, "エラー表示する")
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(23).Dan, .Fld(23).Retu, curKIHON_KIN, False)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_KIN).Dan, .Fld(fldId.KIHON_KIN).Retu, curKIHON_KIN, False)
                     SpdInput_On_KihonKin(PI_FirstRow, False)
                 End If
 

@@ -123,20 +123,20 @@ Partial Public Class FRM_D11_001
                 ' Every price and day column is zeroed before the slip-type branches. Codes
                 ' 512/522, 513/523 and any other code set no prices, so they keep these zeros
                 ' instead of the previous product's values.
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(14).Dan, .Fld(14).Retu, L_ClearValue)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu, L_ClearValue)
                 L_NOBE_NISSU = 0
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FRM_D11_001.iCol_RENTAL_NISSUU).Dan, .Fld(FRM_D11_001.iCol_RENTAL_NISSUU).Retu, L_NOBE_NISSU)
                 L_TNK_GEN = 0
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FRM_D11_001.iCol_GENTANKA).Dan, .Fld(FRM_D11_001.iCol_GENTANKA).Retu, L_TNK_GEN)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, 0)
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FRM_D11_001.iCol_URITANKA).Dan, .Fld(FRM_D11_001.iCol_URITANKA).Retu, 0)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(19).Dan, .Fld(19).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, 0)
                 L_KIHON_TNK_GEN = 0
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FRM_D11_001.iCol_KIHON_GENTANKA).Dan, .Fld(FRM_D11_001.iCol_KIHON_GENTANKA).Retu, L_KIHON_TNK_GEN)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(21).Dan, .Fld(21).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu, 0)
                 L_KIHON_TNK = 0
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FRM_D11_001.iCol_KIHON_URITANKA).Dan, .Fld(FRM_D11_001.iCol_KIHON_URITANKA).Retu, L_KIHON_TNK)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(23).Dan, .Fld(23).Retu, 0)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_KIN).Dan, .Fld(fldId.KIHON_KIN).Retu, 0)
                 '-----------------------------
                 'k) 仕先CD  /  l) 仕先名
                 L_SPR1_RowData.SIRSK_CD = PI_HinStruct.SIRSK_CD.Trim

@@ -34,39 +34,39 @@ Partial Public Class FRM_D11_001
                 ' Each cell is addressed as PI_FirstRow plus the field's Dan offset, in column
                 ' Retu. This method sets the state of every field of the record starting at
                 ' PI_FirstRow.
-                sDenKbn = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(3).Dan, .Fld(3).Retu)
+                sDenKbn = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
 
-                lSuryo = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(7).Dan, .Fld(7).Retu)
+                lSuryo = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)
 
-                lInTankaKISETU = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(14).Dan, .Fld(14).Retu)
+                lInTankaKISETU = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu)
 
-                sGENDOMM = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(12).Dan, .Fld(12).Retu)
+                sGENDOMM = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.KIKAN_TO).Dan, .Fld(fldId.KIKAN_TO).Retu)
                 sGENDOMM.Replace("/", "")
 
                 ' Fields 2, 14 and 20 to 23 are closed in every case, whatever the slip type or
                 ' settlement state.
-                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(2).Dan, .Fld(2).Retu, False)
+                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.SYUKKA_RM).Dan, .Fld(fldId.SYUKKA_RM).Retu, False)
 
                 ' Fields 1, 25 and 29 are open only when the row is not restricted to cost
                 ' editing. Field 1 may be closed again below for settled slips.
-                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(1).Dan, .Fld(1).Retu, Not m_bGenkaOnlyEdit)
+                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_RM).Dan, .Fld(fldId.DENKU_RM).Retu, Not m_bGenkaOnlyEdit)
 
-                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(14).Dan, .Fld(14).Retu, False)
+                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu, False)
 
-                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(20).Dan, .Fld(20).Retu, False)
+                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENTANKA).Dan, .Fld(fldId.KIHON_GENTANKA).Retu, False)
 
-                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(21).Dan, .Fld(21).Retu, False)
+                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu, False)
 
-                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(22).Dan, .Fld(22).Retu, False)
+                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_TANKA).Dan, .Fld(fldId.KIHON_TANKA).Retu, False)
 
-                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(23).Dan, .Fld(23).Retu, False)
+                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_KIN).Dan, .Fld(fldId.KIHON_KIN).Retu, False)
 
-                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(25).Dan, .Fld(25).Retu, Not m_bGenkaOnlyEdit)
+                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.BIKOU).Dan, .Fld(fldId.BIKOU).Retu, Not m_bGenkaOnlyEdit)
 
                 ' Field 29 gets both its Locked flag and its editable state from m_bGenkaOnlyEdit,
                 ' so they are set together.
-                spd1_Main.Cells(PI_FirstRow + .Fld(29).Dan, .Fld(29).Retu).Locked = m_bGenkaOnlyEdit
-                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(29).Dan, .Fld(29).Retu, Not m_bGenkaOnlyEdit)
+                spd1_Main.Cells(PI_FirstRow + .Fld(fldId.CHECK_MK).Dan, .Fld(fldId.CHECK_MK).Retu).Locked = m_bGenkaOnlyEdit
+                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.CHECK_MK).Dan, .Fld(fldId.CHECK_MK).Retu, Not m_bGenkaOnlyEdit)
 
                 ' A blank or whitespace-only slip division counts as an empty row. Only field 3 or
                 ' field 4 is left open, and the other row fields are closed.
@@ -76,47 +76,47 @@ Partial Public Class FRM_D11_001
                     ' code field 4 is open instead and field 3 is closed.
                     Select Case PI_tSpdHideFld.DENKU_CD
                         Case "510", "520", "511", "521", "512", "522", "513", "523"
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(3).Dan, .Fld(3).Retu, Not m_bGenkaOnlyEdit)
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(4).Dan, .Fld(4).Retu, False)
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu, Not m_bGenkaOnlyEdit)
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu, False)
                         Case Else
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(3).Dan, .Fld(3).Retu, False)
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(4).Dan, .Fld(4).Retu, Not m_bGenkaOnlyEdit)
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu, False)
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu, Not m_bGenkaOnlyEdit)
                     End Select
 
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(5).Dan, .Fld(5).Retu, False)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.KIKAKU).Dan, .Fld(fldId.KIKAKU).Retu, False)
 
                     ' Field 6 is touched only when warehouse use is enabled. Otherwise its state
                     ' is left as it was.
                     If gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
-                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(6).Dan, .Fld(6).Retu, False)
+                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, False)
                     End If
 
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(7).Dan, .Fld(7).Retu, False)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(8).Dan, .Fld(8).Retu, False)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(9).Dan, .Fld(9).Retu, False)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(13).Dan, .Fld(13).Retu, False)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, False)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu, False)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu, False)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(18).Dan, .Fld(18).Retu, False)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(19).Dan, .Fld(19).Retu, False)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(24).Dan, .Fld(24).Retu, False)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(30).Dan, .Fld(30).Retu, False)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu, False)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.TANI_NM).Dan, .Fld(fldId.TANI_NM).Retu, False)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_RM).Dan, .Fld(fldId.HIN_SYU_RM).Retu, False)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_NM).Dan, .Fld(fldId.HAIT_KBN_NM).Retu, False)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, False)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, False)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, False)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu, False)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, False)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.SIRSK_RM).Dan, .Fld(fldId.SIRSK_RM).Retu, False)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.KAZEI_RM).Dan, .Fld(fldId.KAZEI_RM).Retu, False)
 
                 Else
 
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(3).Dan, .Fld(3).Retu, Not m_bGenkaOnlyEdit)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(4).Dan, .Fld(4).Retu, Not m_bGenkaOnlyEdit)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu, Not m_bGenkaOnlyEdit)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu, Not m_bGenkaOnlyEdit)
                     ' Field 5 opens only for items whose Hin_TANPIN_FL is set.
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(5).Dan, .Fld(5).Retu, PI_tSpdHideFld.Hin_TANPIN_FL AndAlso Not m_bGenkaOnlyEdit)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(7).Dan, .Fld(7).Retu, Not m_bGenkaOnlyEdit)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(8).Dan, .Fld(8).Retu, Not m_bGenkaOnlyEdit)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(18).Dan, .Fld(18).Retu, Not m_bGenkaOnlyEdit)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(19).Dan, .Fld(19).Retu, Not m_bGenkaOnlyEdit)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.KIKAKU).Dan, .Fld(fldId.KIKAKU).Retu, PI_tSpdHideFld.Hin_TANPIN_FL AndAlso Not m_bGenkaOnlyEdit)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu, Not m_bGenkaOnlyEdit)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.TANI_NM).Dan, .Fld(fldId.TANI_NM).Retu, Not m_bGenkaOnlyEdit)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu, Not m_bGenkaOnlyEdit)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, Not m_bGenkaOnlyEdit)
                     ' Field 24 also needs display setting 11. When that setting is off, the cell
                     ' is drawn transparent below, so a hidden value is never editable.
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(24).Dan, .Fld(24).Retu, Not m_bGenkaOnlyEdit AndAlso g_Settei.Hyoji_ItemValue(11))
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(30).Dan, .Fld(30).Retu, Not m_bGenkaOnlyEdit)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.SIRSK_RM).Dan, .Fld(fldId.SIRSK_RM).Retu, Not m_bGenkaOnlyEdit AndAlso g_Settei.Hyoji_ItemValue(11))
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.KAZEI_RM).Dan, .Fld(fldId.KAZEI_RM).Retu, Not m_bGenkaOnlyEdit)
 
                     Select Case PI_tSpdHideFld.DENKU_CD
 
@@ -124,70 +124,70 @@ Partial Public Class FRM_D11_001
 
                             If gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                                 ' The warehouse field opens only for items that need stock.
-                                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(6).Dan, .Fld(6).Retu, (PI_tSpdHideFld.Hin_ZAIKO_YOUHI = FKDef.genmZaikoYouhi.Need) AndAlso (Not m_bGenkaOnlyEdit))
+                                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, (PI_tSpdHideFld.Hin_ZAIKO_YOUHI = FKDef.genmZaikoYouhi.Need) AndAlso (Not m_bGenkaOnlyEdit))
                             End If
 
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(9).Dan, .Fld(9).Retu, Not m_bGenkaOnlyEdit)
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_RM).Dan, .Fld(fldId.HIN_SYU_RM).Retu, Not m_bGenkaOnlyEdit)
 
                             ' Field 13 is closed for Messon items.
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(13).Dan, .Fld(13).Retu, (PI_tSpdHideFld.HIN_SYU_BNR <> FKDef.genmHinSyuBnr.Messon) AndAlso (Not m_bGenkaOnlyEdit))
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_NM).Dan, .Fld(fldId.HAIT_KBN_NM).Retu, (PI_tSpdHideFld.HIN_SYU_BNR <> FKDef.genmHinSyuBnr.Messon) AndAlso (Not m_bGenkaOnlyEdit))
 
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, False)
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, False)
 
                             ' Fields 16 and 17 follow display setting 8 alone, even when only
                             ' costs may be edited.
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu, g_Settei.Hyoji_ItemValue(8))
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu, g_Settei.Hyoji_ItemValue(8))
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, g_Settei.Hyoji_ItemValue(8))
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, g_Settei.Hyoji_ItemValue(8))
 
                             ' A non-blank settlement date closes fields 1, 6, 9 and 13 for this
                             ' slip type. This must run after the settings above so that it
                             ' overrides them. Field 6 is closed here even when warehouse use is
                             ' off.
                             If m_UriNew.KESSAN_SETL_YMD.Trim <> "" Then
-                                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(1).Dan, .Fld(1).Retu, False)
-                                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(6).Dan, .Fld(6).Retu, False)
-                                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(9).Dan, .Fld(9).Retu, False)
-                                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(13).Dan, .Fld(13).Retu, False)
+                                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_RM).Dan, .Fld(fldId.DENKU_RM).Retu, False)
+                                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, False)
+                                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_RM).Dan, .Fld(fldId.HIN_SYU_RM).Retu, False)
+                                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_NM).Dan, .Fld(fldId.HAIT_KBN_NM).Retu, False)
                             End If
 
                         Case "511", "521"
 
                             If gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
-                                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(6).Dan, .Fld(6).Retu, (PI_tSpdHideFld.Hin_ZAIKO_YOUHI = FKDef.genmZaikoYouhi.Need) AndAlso (Not m_bGenkaOnlyEdit))
+                                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, (PI_tSpdHideFld.Hin_ZAIKO_YOUHI = FKDef.genmZaikoYouhi.Need) AndAlso (Not m_bGenkaOnlyEdit))
                             End If
 
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(9).Dan, .Fld(9).Retu, Not m_bGenkaOnlyEdit)
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(13).Dan, .Fld(13).Retu, False)
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, False)
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu, g_Settei.Hyoji_ItemValue(8))
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu, g_Settei.Hyoji_ItemValue(8))
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_RM).Dan, .Fld(fldId.HIN_SYU_RM).Retu, Not m_bGenkaOnlyEdit)
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_NM).Dan, .Fld(fldId.HAIT_KBN_NM).Retu, False)
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, False)
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, g_Settei.Hyoji_ItemValue(8))
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, g_Settei.Hyoji_ItemValue(8))
 
                         Case "512", "522"
 
                             If gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
-                                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(6).Dan, .Fld(6).Retu, (PI_tSpdHideFld.Hin_ZAIKO_YOUHI = FKDef.genmZaikoYouhi.Need) AndAlso (Not m_bGenkaOnlyEdit))
+                                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, (PI_tSpdHideFld.Hin_ZAIKO_YOUHI = FKDef.genmZaikoYouhi.Need) AndAlso (Not m_bGenkaOnlyEdit))
                             End If
 
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(9).Dan, .Fld(9).Retu, Not m_bGenkaOnlyEdit)
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(13).Dan, .Fld(13).Retu, False)
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_RM).Dan, .Fld(fldId.HIN_SYU_RM).Retu, Not m_bGenkaOnlyEdit)
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_NM).Dan, .Fld(fldId.HAIT_KBN_NM).Retu, False)
                             ' For 512 and 522, field 15 is the open amount, and fields 16 and 17
                             ' are closed.
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, Not m_bGenkaOnlyEdit)
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu, False)
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu, False)
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, Not m_bGenkaOnlyEdit)
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, False)
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, False)
 
                         Case "513", "523"
 
                             If gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                                 ' Types 513 and 523 never allow the warehouse field.
-                                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(6).Dan, .Fld(6).Retu, False)
+                                SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, False)
                             End If
 
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(9).Dan, .Fld(9).Retu, Not m_bGenkaOnlyEdit)
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(13).Dan, .Fld(13).Retu, False)
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, False)
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu, False)
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu, False)
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_RM).Dan, .Fld(fldId.HIN_SYU_RM).Retu, Not m_bGenkaOnlyEdit)
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_NM).Dan, .Fld(fldId.HAIT_KBN_NM).Retu, False)
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, False)
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, False)
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, False)
 
                     End Select
 
@@ -195,9 +195,9 @@ Partial Public Class FRM_D11_001
 
                 'フォントーカラー指定
                 If g_Settei.Hyoji_ItemValue(11) Then
-                    spd1_Main.Cells(PI_FirstRow + .Fld(24).Dan, .Fld(24).Retu).ForeColor = System.Drawing.Color.Black
+                    spd1_Main.Cells(PI_FirstRow + .Fld(fldId.SIRSK_RM).Dan, .Fld(fldId.SIRSK_RM).Retu).ForeColor = System.Drawing.Color.Black
                 Else
-                    spd1_Main.Cells(PI_FirstRow + .Fld(24).Dan, .Fld(24).Retu).ForeColor = System.Drawing.Color.Transparent
+                    spd1_Main.Cells(PI_FirstRow + .Fld(fldId.SIRSK_RM).Dan, .Fld(fldId.SIRSK_RM).Retu).ForeColor = System.Drawing.Color.Transparent
                 End If
 
                 ' Display setting 8 controls both negative-red formatting and visibility. When it
@@ -207,15 +207,15 @@ Partial Public Class FRM_D11_001
 
                 ' The cast assumes the cell type is CurrencyCellType. Any other cell type throws,
                 ' and the method returns -255.
-                CType(spd1_Main.Cells(PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu).CellType, CurrencyCellType).NegativeRed = bNegativeRed
-                spd1_Main.Cells(PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu).ForeColor = If(bNegativeRed, System.Drawing.Color.Black, System.Drawing.Color.Transparent)
+                CType(spd1_Main.Cells(PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu).CellType, CurrencyCellType).NegativeRed = bNegativeRed
+                spd1_Main.Cells(PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu).ForeColor = If(bNegativeRed, System.Drawing.Color.Black, System.Drawing.Color.Transparent)
 
-                CType(spd1_Main.Cells(PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu).CellType, CurrencyCellType).NegativeRed = bNegativeRed
-                spd1_Main.Cells(PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu).ForeColor = If(bNegativeRed, System.Drawing.Color.Black, System.Drawing.Color.Transparent)
+                CType(spd1_Main.Cells(PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu).CellType, CurrencyCellType).NegativeRed = bNegativeRed
+                spd1_Main.Cells(PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu).ForeColor = If(bNegativeRed, System.Drawing.Color.Black, System.Drawing.Color.Transparent)
 
-                spd1_Main.Cells(PI_FirstRow + .Fld(20).Dan, .Fld(20).Retu).ForeColor = If(bNegativeRed, System.Drawing.Color.Black, System.Drawing.Color.Transparent)
+                spd1_Main.Cells(PI_FirstRow + .Fld(fldId.KIHON_GENTANKA).Dan, .Fld(fldId.KIHON_GENTANKA).Retu).ForeColor = If(bNegativeRed, System.Drawing.Color.Black, System.Drawing.Color.Transparent)
 
-                spd1_Main.Cells(PI_FirstRow + .Fld(21).Dan, .Fld(21).Retu).ForeColor = If(bNegativeRed, System.Drawing.Color.Black, System.Drawing.Color.Transparent)
+                spd1_Main.Cells(PI_FirstRow + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu).ForeColor = If(bNegativeRed, System.Drawing.Color.Black, System.Drawing.Color.Transparent)
 
             End With
 

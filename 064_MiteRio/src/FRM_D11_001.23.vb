@@ -26,59 +26,59 @@ Partial Public Class FRM_D11_001
                 ' Each grid line spans several sheet rows. Dan is the row offset within the line
                 ' and Retu is the column, so with PI_FirstRow 10 and Dan 1 the cell is on sheet
                 ' row 11.
-                Dim sPrevWrkBmn As String = SpdComm.GetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(3).Dan, .Fld(3).Retu)
-                Dim decWrkSu As Decimal = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(7).Dan, .Fld(7).Retu)
-                Dim dwNISU As Integer = SpdComm.GetCellValue_Integer(Me.spd1_Main, PI_FirstRow + .Fld(14).Dan, .Fld(14).Retu)
-                Dim sKOMK_CD As String = SpdComm.GetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(12).Dan, .Fld(12).Retu)
+                Dim sPrevWrkBmn As String = SpdComm.GetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
+                Dim decWrkSu As Decimal = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)
+                Dim dwNISU As Integer = SpdComm.GetCellValue_Integer(Me.spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu)
+                Dim sKOMK_CD As String = SpdComm.GetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(fldId.KIKAN_TO).Dan, .Fld(fldId.KIKAN_TO).Retu)
 
                 sKOMK_CD.Replace("/", "")
 
                 '先頭行--------------------------------------------------
-                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(2).Dan, .Fld(2).Retu, False)
-                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(1).Dan, .Fld(1).Retu, False)
-                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(3).Dan, .Fld(3).Retu, False)
-                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(4).Dan, .Fld(4).Retu, True And (Not Me.m_bGenkaOnlyEdit))
-                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(5).Dan, .Fld(5).Retu, False)
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(fldId.SYUKKA_RM).Dan, .Fld(fldId.SYUKKA_RM).Retu, False)
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_RM).Dan, .Fld(fldId.DENKU_RM).Retu, False)
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu, False)
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu, True And (Not Me.m_bGenkaOnlyEdit))
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(fldId.KIKAKU).Dan, .Fld(fldId.KIKAKU).Retu, False)
                 '倉庫利用許可区分
                 If gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                     ' In the maintenance variant this cell is always locked when warehouse use is
                     ' allowed. When it is not allowed, the cell is not touched here and keeps
                     ' whatever state it already had.
-                    SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(6).Dan, .Fld(6).Retu, False)
+                    SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, False)
                 End If
                 ' A line whose DENKU_CD is "590" always keeps this cell locked, even when
                 ' cost-only editing is off.
-                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(8).Dan, .Fld(8).Retu, (PI_tSpdHideFld.DENKU_CD <> "590") AndAlso (Not Me.m_bGenkaOnlyEdit))
-                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(7).Dan, .Fld(7).Retu, False)
-                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(9).Dan, .Fld(9).Retu, False)
-                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(13).Dan, .Fld(13).Retu, False)
-                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, False)
-                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(14).Dan, .Fld(14).Retu, False)
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(fldId.TANI_NM).Dan, .Fld(fldId.TANI_NM).Retu, (PI_tSpdHideFld.DENKU_CD <> "590") AndAlso (Not Me.m_bGenkaOnlyEdit))
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu, False)
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_RM).Dan, .Fld(fldId.HIN_SYU_RM).Retu, False)
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_NM).Dan, .Fld(fldId.HAIT_KBN_NM).Retu, False)
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, False)
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu, False)
                 ' Amount cells can be edited only while amounts are shown. This does not depend on
                 ' the cost-only flag, so in cost-only mode these are the only cells this setup can
                 ' leave editable.
-                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu, g_Settei.Hyoji_ItemValue(8))
-                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu, g_Settei.Hyoji_ItemValue(8))
-                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(18).Dan, .Fld(18).Retu, (Not Me.m_bGenkaOnlyEdit))
-                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(19).Dan, .Fld(19).Retu, (Not Me.m_bGenkaOnlyEdit))
-                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(20).Dan, .Fld(20).Retu, False)
-                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(21).Dan, .Fld(21).Retu, False)
-                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(22).Dan, .Fld(22).Retu, False)
-                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(23).Dan, .Fld(23).Retu, False)
-                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(25).Dan, .Fld(25).Retu, (Not Me.m_bGenkaOnlyEdit))
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, g_Settei.Hyoji_ItemValue(8))
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, g_Settei.Hyoji_ItemValue(8))
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu, (Not Me.m_bGenkaOnlyEdit))
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, (Not Me.m_bGenkaOnlyEdit))
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENTANKA).Dan, .Fld(fldId.KIHON_GENTANKA).Retu, False)
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu, False)
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_TANKA).Dan, .Fld(fldId.KIHON_TANKA).Retu, False)
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_KIN).Dan, .Fld(fldId.KIHON_KIN).Retu, False)
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(fldId.BIKOU).Dan, .Fld(fldId.BIKOU).Retu, (Not Me.m_bGenkaOnlyEdit))
 
-                Me.spd1_Main.Cells(PI_FirstRow + .Fld(29).Dan, .Fld(29).Retu).Locked = Me.m_bGenkaOnlyEdit
-                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(29).Dan, .Fld(29).Retu, (Not Me.m_bGenkaOnlyEdit))
-                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(30).Dan, .Fld(30).Retu, (Not Me.m_bGenkaOnlyEdit))
+                Me.spd1_Main.Cells(PI_FirstRow + .Fld(fldId.CHECK_MK).Dan, .Fld(fldId.CHECK_MK).Retu).Locked = Me.m_bGenkaOnlyEdit
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(fldId.CHECK_MK).Dan, .Fld(fldId.CHECK_MK).Retu, (Not Me.m_bGenkaOnlyEdit))
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(fldId.KAZEI_RM).Dan, .Fld(fldId.KAZEI_RM).Retu, (Not Me.m_bGenkaOnlyEdit))
                 ' Editable only when display setting 11 shows the cell and cost-only editing is
                 ' off, so a hidden cell can never be edited.
-                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(24).Dan, .Fld(24).Retu, (Not Me.m_bGenkaOnlyEdit) AndAlso (g_Settei.Hyoji_ItemValue(11)))
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(fldId.SIRSK_RM).Dan, .Fld(fldId.SIRSK_RM).Retu, (Not Me.m_bGenkaOnlyEdit) AndAlso (g_Settei.Hyoji_ItemValue(11)))
                 If g_Settei.Hyoji_ItemValue(11) = True Then
-                    Me.spd1_Main.Cells(PI_FirstRow + .Fld(24).Dan, .Fld(24).Retu).ForeColor = Color.Black
+                    Me.spd1_Main.Cells(PI_FirstRow + .Fld(fldId.SIRSK_RM).Dan, .Fld(fldId.SIRSK_RM).Retu).ForeColor = Color.Black
                 Else
                     ' A transparent fore colour hides the value on screen but leaves it in the
                     ' cell, so it is still read and saved.
-                    Me.spd1_Main.Cells(PI_FirstRow + .Fld(24).Dan, .Fld(24).Retu).ForeColor = Color.Transparent
+                    Me.spd1_Main.Cells(PI_FirstRow + .Fld(fldId.SIRSK_RM).Dan, .Fld(fldId.SIRSK_RM).Retu).ForeColor = Color.Transparent
                 End If
 
                 Dim bDispKin As Boolean
@@ -86,14 +86,14 @@ Partial Public Class FRM_D11_001
                 ' The cell type must be CurrencyCellType, or the cast throws, the method returns
                 ' -255 and the lines below are skipped. Red negatives are turned off while amounts
                 ' are hidden, so a hidden negative amount does not show up in red.
-                CType(Me.spd1_Main.Cells(PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu).CellType, FarPoint.Win.Spread.CellType.CurrencyCellType).NegativeRed = bDispKin
-                Me.spd1_Main.Cells(PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu).ForeColor = If(bDispKin = True, Color.Black, Color.Transparent)
-                CType(Me.spd1_Main.Cells(PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu).CellType, FarPoint.Win.Spread.CellType.CurrencyCellType).NegativeRed = bDispKin
-                Me.spd1_Main.Cells(PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu).ForeColor = If(bDispKin = True, Color.Black, Color.Transparent)
+                CType(Me.spd1_Main.Cells(PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu).CellType, FarPoint.Win.Spread.CellType.CurrencyCellType).NegativeRed = bDispKin
+                Me.spd1_Main.Cells(PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu).ForeColor = If(bDispKin = True, Color.Black, Color.Transparent)
+                CType(Me.spd1_Main.Cells(PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu).CellType, FarPoint.Win.Spread.CellType.CurrencyCellType).NegativeRed = bDispKin
+                Me.spd1_Main.Cells(PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu).ForeColor = If(bDispKin = True, Color.Black, Color.Transparent)
                 ' These two amount cells are always locked, but they are still hidden or shown
                 ' together with the other amounts.
-                Me.spd1_Main.Cells(PI_FirstRow + .Fld(20).Dan, .Fld(20).Retu).ForeColor = If(bDispKin = True, Color.Black, Color.Transparent)
-                Me.spd1_Main.Cells(PI_FirstRow + .Fld(21).Dan, .Fld(21).Retu).ForeColor = If(bDispKin = True, Color.Black, Color.Transparent)
+                Me.spd1_Main.Cells(PI_FirstRow + .Fld(fldId.KIHON_GENTANKA).Dan, .Fld(fldId.KIHON_GENTANKA).Retu).ForeColor = If(bDispKin = True, Color.Black, Color.Transparent)
+                Me.spd1_Main.Cells(PI_FirstRow + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu).ForeColor = If(bDispKin = True, Color.Black, Color.Transparent)
 
             End With
 
@@ -127,64 +127,64 @@ Partial Public Class FRM_D11_001
 
             With Me.m_SpdInfo
 
-                Dim sPrevWrkBmn As String = SpdComm.GetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(3).Dan, .Fld(3).Retu)
-                Dim decWrkSu As Decimal = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(7).Dan, .Fld(7).Retu)
-                Dim dwNISU As Integer = SpdComm.GetCellValue_Integer(Me.spd1_Main, PI_FirstRow + .Fld(14).Dan, .Fld(14).Retu)
-                Dim sKOMK_CD As String = SpdComm.GetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(12).Dan, .Fld(12).Retu)
+                Dim sPrevWrkBmn As String = SpdComm.GetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
+                Dim decWrkSu As Decimal = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)
+                Dim dwNISU As Integer = SpdComm.GetCellValue_Integer(Me.spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu)
+                Dim sKOMK_CD As String = SpdComm.GetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(fldId.KIKAN_TO).Dan, .Fld(fldId.KIKAN_TO).Retu)
 
                 sKOMK_CD.Replace("/", "")
 
                 '先頭行--------------------------------------------------
-                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(2).Dan, .Fld(2).Retu, False)
-                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(1).Dan, .Fld(1).Retu, False)
-                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(3).Dan, .Fld(3).Retu, False)
-                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(4).Dan, .Fld(4).Retu, True And (Not Me.m_bGenkaOnlyEdit))
-                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(5).Dan, .Fld(5).Retu, False)
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(fldId.SYUKKA_RM).Dan, .Fld(fldId.SYUKKA_RM).Retu, False)
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_RM).Dan, .Fld(fldId.DENKU_RM).Retu, False)
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu, False)
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu, True And (Not Me.m_bGenkaOnlyEdit))
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(fldId.KIKAKU).Dan, .Fld(fldId.KIKAKU).Retu, False)
                 '倉庫利用許可区分
                 If gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                     ' In the sales variant this cell is editable only when the product needs
                     ' stock, cost-only editing is off and the product category is below 101. A
                     ' category of 101 or more always stays locked.
-                    SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(6).Dan, .Fld(6).Retu, (PI_tSpdHideFld.Hin_ZAIKO_YOUHI = FKDef.genmZaikoYouhi.Need) AndAlso (Not Me.m_bGenkaOnlyEdit) AndAlso (PI_tSpdHideFld.HIN_SYU_BNR < 101))
+                    SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, (PI_tSpdHideFld.Hin_ZAIKO_YOUHI = FKDef.genmZaikoYouhi.Need) AndAlso (Not Me.m_bGenkaOnlyEdit) AndAlso (PI_tSpdHideFld.HIN_SYU_BNR < 101))
                 End If
                 ' A line whose DENKU_CD is "590" always keeps this cell locked, even when
                 ' cost-only editing is off.
-                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(8).Dan, .Fld(8).Retu, (PI_tSpdHideFld.DENKU_CD <> "590") AndAlso (Not Me.m_bGenkaOnlyEdit))
-                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(7).Dan, .Fld(7).Retu, False)
-                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(9).Dan, .Fld(9).Retu, (Not Me.m_bGenkaOnlyEdit))
-                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(13).Dan, .Fld(13).Retu, False)
-                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, False)
-                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(14).Dan, .Fld(14).Retu, False)
-                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu, g_Settei.Hyoji_ItemValue(8))
-                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu, g_Settei.Hyoji_ItemValue(8))
-                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(18).Dan, .Fld(18).Retu, (Not Me.m_bGenkaOnlyEdit))
-                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(19).Dan, .Fld(19).Retu, (Not Me.m_bGenkaOnlyEdit))
-                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(20).Dan, .Fld(20).Retu, False)
-                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(21).Dan, .Fld(21).Retu, False)
-                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(22).Dan, .Fld(22).Retu, False)
-                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(23).Dan, .Fld(23).Retu, False)
-                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(25).Dan, .Fld(25).Retu, (Not Me.m_bGenkaOnlyEdit))
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(fldId.TANI_NM).Dan, .Fld(fldId.TANI_NM).Retu, (PI_tSpdHideFld.DENKU_CD <> "590") AndAlso (Not Me.m_bGenkaOnlyEdit))
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu, False)
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_RM).Dan, .Fld(fldId.HIN_SYU_RM).Retu, (Not Me.m_bGenkaOnlyEdit))
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_NM).Dan, .Fld(fldId.HAIT_KBN_NM).Retu, False)
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, False)
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu, False)
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, g_Settei.Hyoji_ItemValue(8))
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, g_Settei.Hyoji_ItemValue(8))
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu, (Not Me.m_bGenkaOnlyEdit))
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, (Not Me.m_bGenkaOnlyEdit))
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENTANKA).Dan, .Fld(fldId.KIHON_GENTANKA).Retu, False)
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu, False)
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_TANKA).Dan, .Fld(fldId.KIHON_TANKA).Retu, False)
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_KIN).Dan, .Fld(fldId.KIHON_KIN).Retu, False)
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(fldId.BIKOU).Dan, .Fld(fldId.BIKOU).Retu, (Not Me.m_bGenkaOnlyEdit))
 
-                Me.spd1_Main.Cells(PI_FirstRow + .Fld(29).Dan, .Fld(29).Retu).Locked = Me.m_bGenkaOnlyEdit
-                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(29).Dan, .Fld(29).Retu, (Not Me.m_bGenkaOnlyEdit))
-                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(30).Dan, .Fld(30).Retu, (Not Me.m_bGenkaOnlyEdit))
+                Me.spd1_Main.Cells(PI_FirstRow + .Fld(fldId.CHECK_MK).Dan, .Fld(fldId.CHECK_MK).Retu).Locked = Me.m_bGenkaOnlyEdit
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(fldId.CHECK_MK).Dan, .Fld(fldId.CHECK_MK).Retu, (Not Me.m_bGenkaOnlyEdit))
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(fldId.KAZEI_RM).Dan, .Fld(fldId.KAZEI_RM).Retu, (Not Me.m_bGenkaOnlyEdit))
                 ' In the sales variant this cell is never editable. Only its visibility follows
                 ' display setting 11, unlike the maintenance variant.
-                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(24).Dan, .Fld(24).Retu, False)
+                SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(fldId.SIRSK_RM).Dan, .Fld(fldId.SIRSK_RM).Retu, False)
                 If g_Settei.Hyoji_ItemValue(11) = True Then
-                    Me.spd1_Main.Cells(PI_FirstRow + .Fld(24).Dan, .Fld(24).Retu).ForeColor = Color.Black
+                    Me.spd1_Main.Cells(PI_FirstRow + .Fld(fldId.SIRSK_RM).Dan, .Fld(fldId.SIRSK_RM).Retu).ForeColor = Color.Black
                 Else
-                    Me.spd1_Main.Cells(PI_FirstRow + .Fld(24).Dan, .Fld(24).Retu).ForeColor = Color.Transparent
+                    Me.spd1_Main.Cells(PI_FirstRow + .Fld(fldId.SIRSK_RM).Dan, .Fld(fldId.SIRSK_RM).Retu).ForeColor = Color.Transparent
                 End If
 
                 Dim bDispKin As Boolean
                 bDispKin = g_Settei.Hyoji_ItemValue(8)
-                CType(Me.spd1_Main.Cells(PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu).CellType, FarPoint.Win.Spread.CellType.CurrencyCellType).NegativeRed = bDispKin
-                Me.spd1_Main.Cells(PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu).ForeColor = If(bDispKin = True, Color.Black, Color.Transparent)
-                CType(Me.spd1_Main.Cells(PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu).CellType, FarPoint.Win.Spread.CellType.CurrencyCellType).NegativeRed = bDispKin
-                Me.spd1_Main.Cells(PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu).ForeColor = If(bDispKin = True, Color.Black, Color.Transparent)
-                Me.spd1_Main.Cells(PI_FirstRow + .Fld(20).Dan, .Fld(20).Retu).ForeColor = If(bDispKin = True, Color.Black, Color.Transparent)
-                Me.spd1_Main.Cells(PI_FirstRow + .Fld(21).Dan, .Fld(21).Retu).ForeColor = If(bDispKin = True, Color.Black, Color.Transparent)
+                CType(Me.spd1_Main.Cells(PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu).CellType, FarPoint.Win.Spread.CellType.CurrencyCellType).NegativeRed = bDispKin
+                Me.spd1_Main.Cells(PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu).ForeColor = If(bDispKin = True, Color.Black, Color.Transparent)
+                CType(Me.spd1_Main.Cells(PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu).CellType, FarPoint.Win.Spread.CellType.CurrencyCellType).NegativeRed = bDispKin
+                Me.spd1_Main.Cells(PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu).ForeColor = If(bDispKin = True, Color.Black, Color.Transparent)
+                Me.spd1_Main.Cells(PI_FirstRow + .Fld(fldId.KIHON_GENTANKA).Dan, .Fld(fldId.KIHON_GENTANKA).Retu).ForeColor = If(bDispKin = True, Color.Black, Color.Transparent)
+                Me.spd1_Main.Cells(PI_FirstRow + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu).ForeColor = If(bDispKin = True, Color.Black, Color.Transparent)
 
             End With
 

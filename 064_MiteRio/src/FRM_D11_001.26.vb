@@ -43,7 +43,7 @@ Partial Public Class FRM_D11_001
                 For i = 0 To iLastRow - .DanSuu + 1 Step .DanSuu
                     ' Fld(0) is the deletion flag. Deleted records get a blank header and do not
                     ' use up a number, so the numbers shown stay consecutive.
-                    If GetCellValue_Boolean(Me.spd1_Main, i + .Fld(0).Dan, .Fld(0).Retu) = True Then
+                    If GetCellValue_Boolean(Me.spd1_Main, i + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu) = True Then
                         Me.spd1_Main.RowHeader.Cells(i, 0).Value = ""               '削除扱いの場合
                     Else
                         iGyoNo += 1
@@ -157,7 +157,7 @@ Partial Public Class FRM_D11_001
                 typHideInfo.DENKU_CD = strAutoDenkuCd
                 With m_SpdInfo
                     SetCellValue_String(Me.spd1_Main,
-                                        i + .Fld(1).Dan, .Fld(1).Retu, m_Denku(iDenkuIdx).DENKU_RM, False)
+                                        i + .Fld(fldId.DENKU_RM).Dan, .Fld(fldId.DENKU_RM).Retu, m_Denku(iDenkuIdx).DENKU_RM, False)
                 End With
 
                 ' Writes the changed record back at the same index so RefreshTotal and later steps
@@ -220,19 +220,19 @@ Partial Public Class FRM_D11_001
             With m_SpdInfo
                 For i = 0 To iLastRow - .DanSuu + 1 Step .DanSuu
 
-                    j = GetCellValue_Integer(Me.spd1_Main, i + .Fld(31).Dan, .Fld(31).Retu)
+                    j = GetCellValue_Integer(Me.spd1_Main, i + .Fld(fldId.SpdHideFldLstIdx).Dan, .Fld(fldId.SpdHideFldLstIdx).Retu)
                     typHideInfo = m_SpdHideFldLst.Item(j)
 
                     '削除行は除く
-                    If GetCellValue_Boolean(Me.spd1_Main, i + .Fld(0).Dan, .Fld(0).Retu) = False Then
+                    If GetCellValue_Boolean(Me.spd1_Main, i + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu) = False Then
 
-                        decGenka = GetCellValue_Decimal(Me.spd1_Main, i + .Fld(17).Dan, .Fld(17).Retu)
-                        decSeikyuKin = GetCellValue_Decimal(Me.spd1_Main, i + .Fld(19).Dan, .Fld(19).Retu)
-                        decSeikyuZeiOff = GetCellValue_Decimal(Me.spd1_Main, i + .Fld(21).Dan, .Fld(21).Retu)
-                        decSeikyuZei = GetCellValue_Decimal(Me.spd1_Main, i + .Fld(23).Dan, .Fld(23).Retu)
+                        decGenka = GetCellValue_Decimal(Me.spd1_Main, i + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu)
+                        decSeikyuKin = GetCellValue_Decimal(Me.spd1_Main, i + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu)
+                        decSeikyuZeiOff = GetCellValue_Decimal(Me.spd1_Main, i + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu)
+                        decSeikyuZei = GetCellValue_Decimal(Me.spd1_Main, i + .Fld(fldId.KIHON_KIN).Dan, .Fld(fldId.KIHON_KIN).Retu)
 
-                        decKin = GetCellValue_Decimal(Me.spd1_Main, i + .Fld(7).Dan, .Fld(7).Retu)
-                        strZeiRit = GetCellValue_String(Me.spd1_Main, i + .Fld(30).Dan, .Fld(30).Retu)
+                        decKin = GetCellValue_Decimal(Me.spd1_Main, i + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)
+                        strZeiRit = GetCellValue_String(Me.spd1_Main, i + .Fld(fldId.KAZEI_RM).Dan, .Fld(fldId.KAZEI_RM).Retu)
 
                         '必ず行わせる---ここより上で行単位の処理をする
                         With m_BdTotal
@@ -409,19 +409,19 @@ Partial Public Class FRM_D11_001
             If Not m_bGenkaOnlyEdit Then
                 ' PI_FirstRow must be the first row of a record, because each field is reached by
                 ' adding its Dan offset.
-                SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(14).Dan, .Fld(14).Retu, 0, False)
-                SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, 0, False)
-                SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(7).Dan, .Fld(7).Retu, 0, False)
-                SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(18).Dan, .Fld(18).Retu, 0, False)
-                SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(19).Dan, .Fld(19).Retu, 0, False)
-                SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(22).Dan, .Fld(22).Retu, 0, False)
-                SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(23).Dan, .Fld(23).Retu, 0, False)
+                SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu, 0, False)
+                SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, 0, False)
+                SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu, 0, False)
+                SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu, 0, False)
+                SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, 0, False)
+                SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_TANKA).Dan, .Fld(fldId.KIHON_TANKA).Retu, 0, False)
+                SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_KIN).Dan, .Fld(fldId.KIHON_KIN).Retu, 0, False)
             End If
 
-            SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu, 0, False)
-            SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu, 0, False)
-            SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(20).Dan, .Fld(20).Retu, 0, False)
-            SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(21).Dan, .Fld(21).Retu, 0, False)
+            SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, 0, False)
+            SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, 0, False)
+            SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENTANKA).Dan, .Fld(fldId.KIHON_GENTANKA).Retu, 0, False)
+            SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu, 0, False)
 
         End With
 

@@ -43,7 +43,7 @@ Partial Public Class FRM_D11_001
                     ' The cell under field 31 is used as an index into m_SpdHideFldLst, and the
                     ' sequence number is read from that entry; an index out of range throws and
                     ' ends in the Catch with -255.
-                    WV_MeiSeq = GetCellValue_Integer(spd1_Main, WV_RowCnt + .Fld(31).Dan, .Fld(31).Retu)
+                    WV_MeiSeq = GetCellValue_Integer(spd1_Main, WV_RowCnt + .Fld(fldId.SpdHideFldLstIdx).Dan, .Fld(fldId.SpdHideFldLstIdx).Retu)
                     WV_SpdHideFld = m_SpdHideFldLst(WV_MeiSeq)
 
                     WV_MeiSeq = WV_SpdHideFld.MEI_SEQ
@@ -72,15 +72,15 @@ Partial Public Class FRM_D11_001
                     'フィールド内容の取得 -----
                     WT_UriBd = m_UriOld.Bd(WV_FindIdx)
 
-                    WT_UriBd.HIN_NM1 = GetCellValue_String(spd1_Main, WV_RowCnt + .Fld(4).Dan, .Fld(4).Retu)
-                    WT_UriBd.KIKAKU = GetCellValue_String(spd1_Main, WV_RowCnt + .Fld(5).Dan, .Fld(5).Retu)
-                    WT_UriBd.IKKATUZEI = GetCellValue_Decimal(spd1_Main, WV_RowCnt + .Fld(19).Dan, .Fld(19).Retu)
+                    WT_UriBd.HIN_NM1 = GetCellValue_String(spd1_Main, WV_RowCnt + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu)
+                    WT_UriBd.KIKAKU = GetCellValue_String(spd1_Main, WV_RowCnt + .Fld(fldId.KIKAKU).Dan, .Fld(fldId.KIKAKU).Retu)
+                    WT_UriBd.IKKATUZEI = GetCellValue_Decimal(spd1_Main, WV_RowCnt + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu)
                     ' The tax rate and tax code come from the hidden field list, not from the
                     ' grid.
                     WT_UriBd.ZEIRIT = WV_SpdHideFld.ZEIRIT                                                                      '2025/05/21 ADD
                     WT_UriBd.KAZEI_CD = WV_SpdHideFld.KAZEI_CD                                                                  '2025/05/21 ADD
-                    WT_UriBd.BIKOU = GetCellValue_String(spd1_Main, WV_RowCnt + .Fld(25).Dan, .Fld(25).Retu)                   '2025/05/20 ADD
-                    If GetCellValue_Boolean(spd1_Main, WV_RowCnt + .Fld(29).Dan, .Fld(29).Retu) = True Then                    '2025/05/27 ADD
+                    WT_UriBd.BIKOU = GetCellValue_String(spd1_Main, WV_RowCnt + .Fld(fldId.BIKOU).Dan, .Fld(fldId.BIKOU).Retu)                   '2025/05/20 ADD
+                    If GetCellValue_Boolean(spd1_Main, WV_RowCnt + .Fld(fldId.CHECK_MK).Dan, .Fld(fldId.CHECK_MK).Retu) = True Then                    '2025/05/27 ADD
                         WT_UriBd.CHECK_MK = 1                                                                                   '2025/05/27 ADD
                     Else                                                                                                        '2025/05/27 ADD
                         WT_UriBd.CHECK_MK = 0                                                                                   '2025/05/27 ADD

@@ -975,7 +975,7 @@ Partial Public Class FRM_D11_001
 
             With Me.m_SpdInfo
                 '規格・入数 or 形態・重量・規格
-                With .Fld(5)
+                With .Fld(fldId.KIKAKU)
                     ' Header cells are addressed as (Dan, Retu), so this reads the row and column
                     ' set by SetSpdInfo, and that must run first.
                     Me.spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = gstrKIKAKU_TITLE
@@ -983,7 +983,7 @@ Partial Public Class FRM_D11_001
                 ' Unless gunyUSE_SOUKO is Ari, field 6 (Retu 4, two columns wide in the top row)
                 ' is switched off, hidden, skipped by Tab, and its header text cleared.
                 If gunyUSE_SOUKO <> FKDef.genmKyokaKbn.Ari Then
-                    With .Fld(6)
+                    With .Fld(fldId.SOUKO_RM)
                         .IsYuko = False
                         .IsDisp = False
                         .IsSkip = True
