@@ -241,12 +241,12 @@ Partial Public Class FRM_D01_001
                     '---- 工程数量
                     If b_Enabled Then
                         '110:仕事  111:社内移動
-                        Dim KotKin_Cd As Integer = SpdComm.GetCellValue_Integer(spd1_Main, i_Row + m_SpdInfo.Fld(fldId.HIN_SYU_BNR).Dan, m_SpdInfo.Fld(fldId.HIN_SYU_BNR).Retu)
+                        Dim HinSyuBnr As Integer = SpdComm.GetCellValue_Integer(spd1_Main, i_Row + m_SpdInfo.Fld(fldId.HIN_SYU_BNR).Dan, m_SpdInfo.Fld(fldId.HIN_SYU_BNR).Retu)
                         With Me.txtEditorNum
                             .MinValue = 0
                             ' Code 111 allows up to 99, and every other code, 110 included, up to
                             ' 30. Two input digits cover both limits.
-                            If KotKin_Cd = 111 Then
+                            If HinSyuBnr = 111 Then
                                 .MaxValue = CDec(99)
                             Else
                                 .MaxValue = CDec(30)

@@ -444,9 +444,9 @@ Partial Public Class FRM_D01_001
         Dim l_SoukoCD As String
         Dim l_HinCD As String
         Dim l_HInSyubetu As FKDef.genmHinSyuBnr
-        Dim l_TanniCD As Integer
-        Dim l_GenkaProCD As Integer
-        Dim l_Suryo As Decimal
+        Dim l_Zeirit As Integer
+        Dim l_HinGenkaHou As Integer
+        Dim l_GenTnkStandard As Decimal
         Dim l_KingaKu As Decimal
 
 
@@ -461,13 +461,13 @@ Partial Public Class FRM_D01_001
                 ' The integer cell value is cast straight to genmHinSyuBnr, so the checks below
                 ' compare the raw number.
                 l_HInSyubetu = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu), FKDef.genmHinSyuBnr)
-                l_TanniCD = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.ZEIRIT).Dan, .Fld(fldId.ZEIRIT).Retu)
-                l_GenkaProCD = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_GENKA_HOU).Dan, .Fld(fldId.Hin_GENKA_HOU).Retu)
-                l_Suryo = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GenTnk_Standard).Dan, .Fld(fldId.GenTnk_Standard).Retu)
+                l_Zeirit = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.ZEIRIT).Dan, .Fld(fldId.ZEIRIT).Retu)
+                l_HinGenkaHou = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_GENKA_HOU).Dan, .Fld(fldId.Hin_GENKA_HOU).Retu)
+                l_GenTnkStandard = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GenTnk_Standard).Dan, .Fld(fldId.GenTnk_Standard).Retu)
 
                 ' Only lines whose Fld(56) value is 12 fetch a warehouse average cost. For any
                 ' other value the method changes nothing.
-                If l_GenkaProCD = 12 Then
+                If l_HinGenkaHou = 12 Then
 
                     ' On -255 the method leaves before touching any cell. The Finally block still
                     ' runs, so an error text set by the call is shown.
@@ -498,7 +498,7 @@ Partial Public Class FRM_D01_001
                             If l_GenkaTanka <> 0 Then
                                 l_Suryousitei = l_GenkaTanka
                             Else
-                                l_Suryousitei = l_Suryo
+                                l_Suryousitei = l_GenTnkStandard
                             End If
 
                             ' Math.Abs removes any sign from the source value, so the result's

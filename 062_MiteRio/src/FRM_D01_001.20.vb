@@ -24,16 +24,16 @@ Partial Public Class FRM_D01_001
         Dim LW_Recalc As Boolean = False    '画面再描画要(True） 
         Dim LW_Row As Integer
 
-        Dim LW_HinmeiCD As String
-        Dim LW_SyoKigo As String
-        Dim LW_NjmYmd As String
+        Dim LW_DenkuCd As String
+        Dim LW_HinSyuCd As String
+        Dim LW_HenkYmd As String
         Dim LW_HinSyuBnr As FKDef.genmHinSyuBnr
-        Dim LW_Irisu As Decimal
+        Dim LW_Sur As Decimal
         Dim LW_GenkaTnk As Decimal
         Dim LW_JyuTnk As Decimal
-        Dim LW_NyknSu As Decimal                'Calc用
-        Dim LW_Suryou As Decimal
-        Dim LW_Keisu As Decimal
+        Dim LW_Tukisu As Decimal                'Calc用
+        Dim LW_Nissu As Decimal
+        Dim LW_HosyoNissu As Decimal
         Dim LW_KihonGenkaTnk As Decimal
         Dim LW_KihonTnk As Decimal
         Dim LW_NobeNissu As Decimal
@@ -50,22 +50,22 @@ Partial Public Class FRM_D01_001
                 '①スプレッド読込
                 LW_Row = PI_FirstRow
                 '品名CD
-                LW_HinmeiCD = SpdComm.GetCellValue_String(spd1_Main, LW_Row + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
-                Call FK07.FK07_GetDenkuIdx(m_DenkuMit, LW_HinmeiCD)
+                LW_DenkuCd = SpdComm.GetCellValue_String(spd1_Main, LW_Row + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
+                Call FK07.FK07_GetDenkuIdx(m_DenkuMit, LW_DenkuCd)
                 '符号
-                LW_SyoKigo = SpdComm.GetCellValue_String(spd1_Main, LW_Row + .Fld(fldId.HIN_SYU_CD).Dan, .Fld(fldId.HIN_SYU_CD).Retu)
+                LW_HinSyuCd = SpdComm.GetCellValue_String(spd1_Main, LW_Row + .Fld(fldId.HIN_SYU_CD).Dan, .Fld(fldId.HIN_SYU_CD).Retu)
                 '入数
-                LW_Irisu = SpdComm.GetCellValue_Decimal(spd1_Main, LW_Row + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)
+                LW_Sur = SpdComm.GetCellValue_Decimal(spd1_Main, LW_Row + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)
                 '品種分類
                 LW_HinSyuBnr = CType(SpdComm.GetCellValue_Integer(spd1_Main, LW_Row + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu), FKDef.genmHinSyuBnr)
                 '見積日
-                LW_NjmYmd = SpdComm.GetCellValue_Date(spd1_Main, LW_Row + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu)
+                LW_HenkYmd = SpdComm.GetCellValue_Date(spd1_Main, LW_Row + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu)
                 '日当り入数
-                LW_NyknSu = SpdComm.GetCellValue_Decimal(spd1_Main, LW_Row + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu)
+                LW_Tukisu = SpdComm.GetCellValue_Decimal(spd1_Main, LW_Row + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu)
                 '見積数量
-                LW_Suryou = SpdComm.GetCellValue_Decimal(spd1_Main, LW_Row + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu)
+                LW_Nissu = SpdComm.GetCellValue_Decimal(spd1_Main, LW_Row + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu)
                 '係数
-                LW_Keisu = SpdComm.GetCellValue_Decimal(spd1_Main, LW_Row + .Fld(fldId.HOSYO_NISSU).Dan, .Fld(fldId.HOSYO_NISSU).Retu)
+                LW_HosyoNissu = SpdComm.GetCellValue_Decimal(spd1_Main, LW_Row + .Fld(fldId.HOSYO_NISSU).Dan, .Fld(fldId.HOSYO_NISSU).Retu)
                 '原価単価
                 LW_GenkaTnk = SpdComm.GetCellValue_Decimal(spd1_Main, LW_Row + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu)
                 '見積単価
@@ -79,30 +79,30 @@ Partial Public Class FRM_D01_001
                 ' The day count is reset to 0 for every row and must be computed before the cost
                 ' and sales amount calls below, because both receive LW_NobeNissu. It is based on
                 ' the header start date and this row's date.
-                Call Com06.Com06_CalcNobeNissu(Me.txtStartYmd.Text, LW_NjmYmd, LW_NobeNissu, LW_NyknSu, LW_Suryou)
+                Call Com06.Com06_CalcNobeNissu(Me.txtStartYmd.Text, LW_HenkYmd, LW_NobeNissu, LW_Tukisu, LW_Nissu)
 
 
 
                 '②
                 '-------------------------------------------------------------
-                Call FK22.FK22_AutoCalc_Genka(LW_HinmeiCD, LW_HinSyuBnr, LW_Irisu, LW_GenkaTnk, LW_NyknSu, LW_Suryou, LW_NobeNissu, LW_Keisu, L_Genka)
+                Call FK22.FK22_AutoCalc_Genka(LW_DenkuCd, LW_HinSyuBnr, LW_Sur, LW_GenkaTnk, LW_Tukisu, LW_Nissu, LW_NobeNissu, LW_HosyoNissu, L_Genka)
                 ' LW_Recalc is not reset between writes. Each write receives it, and its value
                 ' after the write decides whether the dependent handler runs for this row.
                 SpdComm.SetCellValue_Decimal(spd1_Main, LW_Row + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, L_Genka, LW_Recalc)
                 If LW_Recalc Then Call SpdInput_On_Genka(LW_Row, False)
 
                 '-------------------------------------------------------------
-                Call FK22.FK22_AutoCalc_Kin_Jyu(LW_HinmeiCD, LW_HinSyuBnr, LW_Irisu, LW_JyuTnk, LW_NyknSu, LW_Suryou, LW_NobeNissu, LW_Keisu, CType(m_Toksk.KNG_HSU_FL, genmKngHsuFl), L_Kin)
+                Call FK22.FK22_AutoCalc_Kin_Jyu(LW_DenkuCd, LW_HinSyuBnr, LW_Sur, LW_JyuTnk, LW_Tukisu, LW_Nissu, LW_NobeNissu, LW_HosyoNissu, CType(m_Toksk.KNG_HSU_FL, genmKngHsuFl), L_Kin)
                 SpdComm.SetCellValue_Decimal(spd1_Main, LW_Row + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, L_Kin, LW_Recalc)
                 If LW_Recalc Then Call SpdInput_On_Kin(LW_Row, False)
 
                 '-------------------------------------------------------------
-                Call FK22.FK22_AutoCalc_KihonKin(LW_HinmeiCD, LW_HinSyuBnr, LW_Irisu, LW_KihonGenkaTnk, FKDef.genmKngHsuFl.iKKS, L_KihonGenka)
+                Call FK22.FK22_AutoCalc_KihonKin(LW_DenkuCd, LW_HinSyuBnr, LW_Sur, LW_KihonGenkaTnk, FKDef.genmKngHsuFl.iKKS, L_KihonGenka)
                 SpdComm.SetCellValue_Decimal(spd1_Main, LW_Row + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu, L_KihonGenka, LW_Recalc)
                 If LW_Recalc Then Call SpdInput_On_KihonGenka(LW_Row, False)
 
                 '-------------------------------------------------------------
-                Call FK22.FK22_AutoCalc_KihonKin(LW_HinmeiCD, LW_HinSyuBnr, LW_Irisu, LW_KihonTnk, CType(m_Toksk.KNG_HSU_FL, genmKngHsuFl), L_KihonKin)
+                Call FK22.FK22_AutoCalc_KihonKin(LW_DenkuCd, LW_HinSyuBnr, LW_Sur, LW_KihonTnk, CType(m_Toksk.KNG_HSU_FL, genmKngHsuFl), L_KihonKin)
                 SpdComm.SetCellValue_Decimal(spd1_Main, LW_Row + .Fld(fldId.KIHON_KIN).Dan, .Fld(fldId.KIHON_KIN).Retu, L_KihonKin, LW_Recalc)
                 If LW_Recalc Then Call SpdInput_On_KihonKin(LW_Row, False)
 

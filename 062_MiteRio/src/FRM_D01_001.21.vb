@@ -40,27 +40,27 @@ Partial Public Class FRM_D01_001
             Dim SIR_NISU As Decimal
             Dim HAI_KBN As String
             Dim FLG_JISYATASYA As FKDef.genmJisyaTasyaFl
-            Dim HensyuYMD2 As String
+            Dim HinHinNm As String
 
             Dim GENKA_TANKA_KYK As Decimal
-            Dim GENKA_TANKA_HEN As Decimal
+            Dim HinHgenTnkNukiRent As Decimal
             Dim SIR_TANKA_KYK As Decimal
-            Dim SIR_TANKA_HEN As Decimal
+            Dim HinHgenTnkNukiHi As Decimal
             Dim IOE_TANKA_KYK As Decimal
-            Dim IOE_TANKA_HEN As Decimal
+            Dim HinHgenTnkNukiTuki As Decimal
             Dim HOSYO_NISSU As Decimal
-            Dim DENGENKA_KIHON_ZENGETU As Decimal
-            Dim DENSIRKIN_KIHON_ZENGETU As Decimal
-            Dim IOE_TANKA_MENTAI As Decimal
+            Dim GenTnkLastSir As Decimal
+            Dim HinHgenTnkNukiKihon As Decimal
+            Dim HinHuriTnkNukiKihon As Decimal
 
-            Dim NONSIR_GENKA_KIHON_ZENGETU As Decimal
-            Dim NONSIR_GENKA_KIHON_ZENKURA As Decimal
+            Dim GenTnkStandard As Decimal
+            Dim GenTnkSoukoAvg As Decimal
             Dim GENKA_SYUHOU As FKDef.genmGenkaHou
 
 
             '貸出倉庫に在庫が有るか？までを含めた金額単価
-            Dim OUT_TANKA_KIHON_ENDGEN As Decimal
-            Dim OUT_TANKA_KIHON_ENDKURA As Decimal
+            Dim HinMessonGenTnkNuki As Decimal
+            Dim HinMessonTnkNuki As Decimal
             Dim JYUTANKA_KIHON_ENDGEN As Decimal
 
             '----<DENKU_CD>-----------------------------------------------------------------
@@ -111,21 +111,21 @@ Partial Public Class FRM_D01_001
 
                 JYUTANKA_KIHON_ENDGEN = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_TANKA).Dan, .Fld(fldId.KIHON_TANKA).Retu)
 
-                HensyuYMD2 = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HIN_NM).Dan, .Fld(fldId.Hin_HIN_NM).Retu)
+                HinHinNm = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HIN_NM).Dan, .Fld(fldId.Hin_HIN_NM).Retu)
                 '<--単価-->
 
-                GENKA_TANKA_HEN = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HGEN_TNK_NUKI_RENT).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI_RENT).Retu)
+                HinHgenTnkNukiRent = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HGEN_TNK_NUKI_RENT).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI_RENT).Retu)
 
-                SIR_TANKA_HEN = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HGEN_TNK_NUKI_HI).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI_HI).Retu)
+                HinHgenTnkNukiHi = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HGEN_TNK_NUKI_HI).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI_HI).Retu)
 
-                IOE_TANKA_HEN = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HGEN_TNK_NUKI_TUKI).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI_TUKI).Retu)
+                HinHgenTnkNukiTuki = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HGEN_TNK_NUKI_TUKI).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI_TUKI).Retu)
 
-                IOE_TANKA_MENTAI = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HURI_TNK_NUKI_KIHON).Dan, .Fld(fldId.Hin_HURI_TNK_NUKI_KIHON).Retu)
+                HinHuriTnkNukiKihon = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HURI_TNK_NUKI_KIHON).Dan, .Fld(fldId.Hin_HURI_TNK_NUKI_KIHON).Retu)
                 '--<仕入>
-                DENSIRKIN_KIHON_ZENGETU = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HGEN_TNK_NUKI_KIHON).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI_KIHON).Retu)
+                HinHgenTnkNukiKihon = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HGEN_TNK_NUKI_KIHON).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI_KIHON).Retu)
 
-                OUT_TANKA_KIHON_ENDKURA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_MESSON_TNK_NUKI).Dan, .Fld(fldId.Hin_MESSON_TNK_NUKI).Retu)
-                OUT_TANKA_KIHON_ENDGEN = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_MESSON_GEN_TNK_NUKI).Dan, .Fld(fldId.Hin_MESSON_GEN_TNK_NUKI).Retu)
+                HinMessonTnkNuki = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_MESSON_TNK_NUKI).Dan, .Fld(fldId.Hin_MESSON_TNK_NUKI).Retu)
+                HinMessonGenTnkNuki = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_MESSON_GEN_TNK_NUKI).Dan, .Fld(fldId.Hin_MESSON_GEN_TNK_NUKI).Retu)
 
                 ' The source of guarantee days depends on a global setting: either the customer
                 ' master or the line's own Fld(53).
@@ -139,9 +139,9 @@ Partial Public Class FRM_D01_001
                 '--<元>
                 FLG_JISYATASYA = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_JISYA_TASYA_FL).Dan, .Fld(fldId.Hin_JISYA_TASYA_FL).Retu)
                 GENKA_SYUHOU = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_GENKA_HOU).Dan, .Fld(fldId.Hin_GENKA_HOU).Retu)
-                NONSIR_GENKA_KIHON_ZENGETU = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GenTnk_Standard).Dan, .Fld(fldId.GenTnk_Standard).Retu)
-                DENGENKA_KIHON_ZENGETU = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GenTnk_LastSir).Dan, .Fld(fldId.GenTnk_LastSir).Retu)
-                NONSIR_GENKA_KIHON_ZENKURA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GenTnk_SoukoAvg).Dan, .Fld(fldId.GenTnk_SoukoAvg).Retu)
+                GenTnkStandard = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GenTnk_Standard).Dan, .Fld(fldId.GenTnk_Standard).Retu)
+                GenTnkLastSir = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GenTnk_LastSir).Dan, .Fld(fldId.GenTnk_LastSir).Retu)
+                GenTnkSoukoAvg = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GenTnk_SoukoAvg).Dan, .Fld(fldId.GenTnk_SoukoAvg).Retu)
 
 
                 ' Cases are tested in order. Every value of 101 or more takes the rental branch
@@ -202,15 +202,15 @@ Partial Public Class FRM_D01_001
                         '日極め・日々貸し・月極め一括
                         Dim FK08ArgWk As FK08.gtypFK08UriTnkArg
                         ' The base price for rentals is taken from the matching HEN field for the
-                        ' category. Lump-sum uses GENKA_TANKA_HEN, daily uses SIR_TANKA_HEN, and
-                        ' all other rental kinds use IOE_TANKA_HEN.
+                        ' category. Lump-sum uses HinHgenTnkNukiRent, daily uses HinHgenTnkNukiHi, and
+                        ' all other rental kinds use HinHgenTnkNukiTuki.
                         Select Case HINSYU_KBN_BUNRUI
                             Case FKDef.genmHinSyuBnr.Rent_Ikkatu
-                                GENKA_TANKA_KYK = GENKA_TANKA_HEN
+                                GENKA_TANKA_KYK = HinHgenTnkNukiRent
                             Case FKDef.genmHinSyuBnr.Rent_HigimeIkkatu, FKDef.genmHinSyuBnr.Rent_Higime
-                                GENKA_TANKA_KYK = SIR_TANKA_HEN
+                                GENKA_TANKA_KYK = HinHgenTnkNukiHi
                             Case Else
-                                GENKA_TANKA_KYK = IOE_TANKA_HEN
+                                GENKA_TANKA_KYK = HinHgenTnkNukiTuki
                         End Select
 
                         '--------------------------------------------------------
@@ -224,7 +224,7 @@ Partial Public Class FRM_D01_001
                         FK08.GetUriTnk_Rental(FK08ArgWk, HIN_CD, HINSYU_KBN_BUNRUI, SIR_TANKA_KYK, FK08.FK08GetUriTnk_SorceTable.None, False)
 
                         '貸倉庫・不可能すがた 期末全てＯＫ時
-                        If IOE_TANKA_KYK = 0 Then IOE_TANKA_KYK = DENSIRKIN_KIHON_ZENGETU
+                        If IOE_TANKA_KYK = 0 Then IOE_TANKA_KYK = HinHgenTnkNukiKihon
 
                         '貸倉庫・不可能すがた 期末一部出庫時
                         If JYUTANKA_KIHON_ENDGEN = 0 Then
@@ -261,8 +261,8 @@ Partial Public Class FRM_D01_001
 
                         '日極め・日々貸し・月極め一括
 
-                        GENKA_TANKA_KYK = OUT_TANKA_KIHON_ENDGEN
-                        SIR_TANKA_KYK = OUT_TANKA_KIHON_ENDKURA
+                        GENKA_TANKA_KYK = HinMessonGenTnkNuki
+                        SIR_TANKA_KYK = HinMessonTnkNuki
                         IOE_TANKA_KYK = 0
                         JYUTANKA_KIHON_ENDGEN = 0
 
@@ -290,18 +290,18 @@ Partial Public Class FRM_D01_001
 
 
                             Case FKDef.genmGenkaHou.LastSir    '登録仕入
-                                GENKA_TANKA_KYK = DENGENKA_KIHON_ZENGETU
+                                GENKA_TANKA_KYK = GenTnkLastSir
 
                             ' The moving average uses the warehouse figure first and falls back to
                             ' the month figure when that is 0.
                             Case FKDef.genmGenkaHou.SoukoMovingAvg    '移動平均
-                                GENKA_TANKA_KYK = NONSIR_GENKA_KIHON_ZENKURA
+                                GENKA_TANKA_KYK = GenTnkSoukoAvg
                                 If GENKA_TANKA_KYK = 0 Then
-                                    GENKA_TANKA_KYK = NONSIR_GENKA_KIHON_ZENGETU
+                                    GENKA_TANKA_KYK = GenTnkStandard
                                 End If
                             Case Else
 
-                                GENKA_TANKA_KYK = NONSIR_GENKA_KIHON_ZENGETU
+                                GENKA_TANKA_KYK = GenTnkStandard
                         End Select
 
                         '--------------------------------------------------------

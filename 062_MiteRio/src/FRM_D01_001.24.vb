@@ -22,7 +22,7 @@ Partial Public Class FRM_D01_001
         Dim strHincd As String
         Dim udtHBnrKB As FKDef.genmHinSyuBnr
         Dim udtYouhi As FKDef.genmZaikoYouhi
-        Dim udtHosyo As Boolean
+        Dim udtHinTanpinFl As Boolean
         Dim udtTasyaFL As FKDef.genmJisyaTasyaFl
         Dim blnAzukariLose As Boolean
         Dim ufldType As String = ""
@@ -45,7 +45,7 @@ Partial Public Class FRM_D01_001
                 ' comparisons with 101 below are numeric.
                 udtHBnrKB = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu)
                 udtYouhi = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_ZAIKO_YOUHI).Dan, .Fld(fldId.Hin_ZAIKO_YOUHI).Retu)
-                udtHosyo = SpdComm.GetCellValue_Boolean(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_TANPIN_FL).Dan, .Fld(fldId.Hin_TANPIN_FL).Retu)
+                udtHinTanpinFl = SpdComm.GetCellValue_Boolean(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_TANPIN_FL).Dan, .Fld(fldId.Hin_TANPIN_FL).Retu)
                 udtTasyaFL = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_JISYA_TASYA_FL).Dan, .Fld(fldId.Hin_JISYA_TASYA_FL).Retu)
                 ufldType = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu)
 
@@ -131,7 +131,7 @@ Partial Public Class FRM_D01_001
                         spd1_Main.Cells(PI_FirstRow + .Fld(fldId.JYU_SUMI_FL).Dan, .Fld(fldId.JYU_SUMI_FL).Retu).Locked = False
                         Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.JYU_SUMI_FL).Dan, .Fld(fldId.JYU_SUMI_FL).Retu, True)
                         ' Follows the guarantee flag read from field 55.
-                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.KIKAKU).Dan, .Fld(fldId.KIKAKU).Retu, udtHosyo)
+                        Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.KIKAKU).Dan, .Fld(fldId.KIKAKU).Retu, udtHinTanpinFl)
                         ' Editable only when the stock requirement read from field 54 is Need.
                         If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, udtYouhi = FKDef.genmZaikoYouhi.Need)
                         Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_RM).Dan, .Fld(fldId.HIN_SYU_RM).Retu, True)

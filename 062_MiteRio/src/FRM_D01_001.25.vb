@@ -90,17 +90,17 @@ Partial Public Class FRM_D01_001
             Dim intRentalDays As Integer
             Dim curKINGAKU As Decimal
             Dim curGENKA As Decimal
-            Dim curARARI As Decimal
+            Dim curZeioff As Decimal
             Dim curZEI As Decimal
             Dim curKINGAKU_KIHON As Decimal
             Dim curGENKA_KIHON As Decimal
-            Dim curARARI_KIHON As Decimal
+            Dim curKihonZeioff As Decimal
             Dim curZEI_KIHON As Decimal
-            Dim strSesakiNounyuCd As String
-            Dim strSesakiCd As String
-            Dim intSAGYOU_TANKA As Integer
+            Dim strKazeiRm As String
+            Dim strKazeiCd As String
+            Dim intZeirit As Integer
             Dim curJYURYO As Decimal
-            Dim curRYOUKIN As Decimal
+            Dim curSur As Decimal
 
             'WORK
             Dim curSUBTOTAL_GENKA_KIHON As Decimal = 0
@@ -204,17 +204,17 @@ Partial Public Class FRM_D01_001
                                     intRentalDays = GetCellValue_Integer(spd1_Main, i + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu)
                                     curGENKA = GetCellValue_Decimal(spd1_Main, i + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu)
                                     curKINGAKU = GetCellValue_Decimal(spd1_Main, i + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu)
-                                    strSesakiCd = GetCellValue_String(spd1_Main, i + .Fld(fldId.KAZEI_CD).Dan, .Fld(fldId.KAZEI_CD).Retu)
-                                    strSesakiNounyuCd = GetCellValue_String(spd1_Main, i + .Fld(fldId.KAZEI_RM).Dan, .Fld(fldId.KAZEI_RM).Retu)
-                                    intSAGYOU_TANKA = GetCellValue_Integer(spd1_Main, i + .Fld(fldId.ZEIRIT).Dan, .Fld(fldId.ZEIRIT).Retu)
-                                    curARARI = GetCellValue_Decimal(spd1_Main, i + .Fld(fldId.ZEIOFF).Dan, .Fld(fldId.ZEIOFF).Retu)
+                                    strKazeiCd = GetCellValue_String(spd1_Main, i + .Fld(fldId.KAZEI_CD).Dan, .Fld(fldId.KAZEI_CD).Retu)
+                                    strKazeiRm = GetCellValue_String(spd1_Main, i + .Fld(fldId.KAZEI_RM).Dan, .Fld(fldId.KAZEI_RM).Retu)
+                                    intZeirit = GetCellValue_Integer(spd1_Main, i + .Fld(fldId.ZEIRIT).Dan, .Fld(fldId.ZEIRIT).Retu)
+                                    curZeioff = GetCellValue_Decimal(spd1_Main, i + .Fld(fldId.ZEIOFF).Dan, .Fld(fldId.ZEIOFF).Retu)
                                     curZEI = GetCellValue_Decimal(spd1_Main, i + .Fld(fldId.ZEI).Dan, .Fld(fldId.ZEI).Retu)
                                     curGENKA_KIHON = GetCellValue_Decimal(spd1_Main, i + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu)
                                     curKINGAKU_KIHON = GetCellValue_Decimal(spd1_Main, i + .Fld(fldId.KIHON_KIN).Dan, .Fld(fldId.KIHON_KIN).Retu)
-                                    curARARI_KIHON = GetCellValue_Decimal(spd1_Main, i + .Fld(fldId.KIHON_ZEIOFF).Dan, .Fld(fldId.KIHON_ZEIOFF).Retu)
+                                    curKihonZeioff = GetCellValue_Decimal(spd1_Main, i + .Fld(fldId.KIHON_ZEIOFF).Dan, .Fld(fldId.KIHON_ZEIOFF).Retu)
                                     curZEI_KIHON = GetCellValue_Decimal(spd1_Main, i + .Fld(fldId.KIHON_ZEI).Dan, .Fld(fldId.KIHON_ZEI).Retu)
                                     curJYURYO = GetCellValue_Decimal(spd1_Main, i + .Fld(fldId.Hin_TANI_JUR).Dan, .Fld(fldId.Hin_TANI_JUR).Retu)
-                                    curRYOUKIN = GetCellValue_Decimal(spd1_Main, i + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)
+                                    curSur = GetCellValue_Decimal(spd1_Main, i + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)
 
                                     '------------
                                     '各種合計
@@ -224,7 +224,7 @@ Partial Public Class FRM_D01_001
                                         .GENKA += curGENKA + curGENKA_KIHON
                                         '金額
                                         .KIN += curKINGAKU + curKINGAKU_KIHON
-                                        .ZEIOFF += curARARI + curARARI_KIHON
+                                        .ZEIOFF += curZeioff + curKihonZeioff
                                         '消費税額
                                         .ZEI += curZEI + curZEI_KIHON
                                         ' Only the main amount is split into rental or other by
@@ -240,26 +240,26 @@ Partial Public Class FRM_D01_001
                                         ' Tax classes C12 and C13 add no weight times charge to
                                         ' JUR.
                                         If strZeiKbn <> "C12" AndAlso strZeiKbn <> "C13" Then
-                                            .JUR += (curJYURYO * curRYOUKIN)
+                                            .JUR += (curJYURYO * curSur)
                                         End If
                                     End With
 
                                     ' The main and base amounts go in as two separate entries with
                                     ' the same codes and work price.
                                     Call FK22_AddToTotalByZeirit(g_TotalByZeirit,
-                                                                   strSesakiCd,
-                                                                   strSesakiNounyuCd,
-                                                                   intSAGYOU_TANKA,
+                                                                   strKazeiCd,
+                                                                   strKazeiRm,
+                                                                   intZeirit,
                                                                    curKINGAKU,
-                                                                   curARARI,
+                                                                   curZeioff,
                                                                    curZEI)
 
                                     Call FK22_AddToTotalByZeirit(g_TotalByZeirit,
-                                                                   strSesakiCd,
-                                                                   strSesakiNounyuCd,
-                                                                   intSAGYOU_TANKA,
+                                                                   strKazeiCd,
+                                                                   strKazeiRm,
+                                                                   intZeirit,
                                                                    curKINGAKU_KIHON,
-                                                                   curARARI_KIHON,
+                                                                   curKihonZeioff,
                                                                    curZEI_KIHON)
 
                                     ' Each pair adds this row's columns 17, 19, 21 and 23, in that

@@ -174,30 +174,30 @@ Partial Public Class FRM_D06_001
                     blnUpd_Zeirit = False
 
                     Dim blnCancelChk As Boolean = SpdComm.GetCellValue_Boolean(spd1_Main, I + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu)
-                    Dim strHinsyu As String = SpdComm.GetCellValue_String(spd1_Main, I + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
-                    FK07.FK07_GetDenkuIdx(m_DenkuJyuAll, strHinsyu)
+                    Dim strDenkuCd As String = SpdComm.GetCellValue_String(spd1_Main, I + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
+                    FK07.FK07_GetDenkuIdx(m_DenkuJyuAll, strDenkuCd)
 
                     Dim strTKUBUN As String = SpdComm.GetCellValue_String(spd1_Main, I + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
                     Dim intHinSyuBnr As Integer = SpdComm.GetCellValue_Integer(spd1_Main, I + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu)
 
-                    Dim strTblDateYmd As String = SpdComm.GetCellValue_Date(spd1_Main, I + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu)
-                    Dim decNisu As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, I + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu)
-                    Dim decNisuTemp As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, I + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu)
+                    Dim strHenkYmd As String = SpdComm.GetCellValue_Date(spd1_Main, I + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu)
+                    Dim decTukisu As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, I + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu)
+                    Dim decNissu As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, I + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu)
                     Dim strZeiKbn As String = SpdComm.GetCellValue_String(spd1_Main, I + .Fld(fldId.KAZEI_CD).Dan, .Fld(fldId.KAZEI_CD).Retu)
 
                     '日数計算処理
-                    Com06.Com06_CalcYoteiNissu(intHinSyuBnr, PI_StartYmd, strTblDateYmd, decNisu, decNisuTemp, decKihonTanka, MDL_Main.g_Toksk.SIME_YMD1)
+                    Com06.Com06_CalcYoteiNissu(intHinSyuBnr, PI_StartYmd, strHenkYmd, decTukisu, decNissu, decKihonTanka, MDL_Main.g_Toksk.SIME_YMD1)
 
                     ' Months and days are written only when both the start date and the line's
                     ' date are present. Codes 410 and 420 write both fields, while 412 and 422
                     ' write decKihonTanka into the days field; other codes write nothing.
-                    If PI_StartYmd.Trim <> "" And strTblDateYmd.Trim <> "" Then
+                    If PI_StartYmd.Trim <> "" And strHenkYmd.Trim <> "" Then
                         '起算日と日付が設定されている場合
-                        Select Case strHinsyu
+                        Select Case strDenkuCd
                             Case "410", "420"
                                 '月数・日数を更新
-                                SpdComm.SetCellValue_Decimal(spd1_Main, I + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu, decNisu, blnChg_Mon)
-                                SpdComm.SetCellValue_Decimal(spd1_Main, I + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, decNisuTemp, blnChg_Nisu)
+                                SpdComm.SetCellValue_Decimal(spd1_Main, I + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu, decTukisu, blnChg_Mon)
+                                SpdComm.SetCellValue_Decimal(spd1_Main, I + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, decNissu, blnChg_Nisu)
                             Case "412", "422"
                                 '基本品も日数を更新
                                 SpdComm.SetCellValue_Decimal(spd1_Main, I + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu, decKihonTanka, blnChg_Nisu)
@@ -269,7 +269,7 @@ Partial Public Class FRM_D06_001
     '********************************************************************************
     Private Function SpdResetGenTnk_AllLine(ByVal PI_GenkaKjnYmd As String) As Integer
         Dim decGenka As Decimal
-        Dim strHinsyu, strTKUBUN, strSoukoCode As String
+        Dim strDenkuCd, strTKUBUN, strSoukoCode As String
         Dim intHinsyuary As Integer
         Dim decLastSirTnk, decSoukoMovingAvg, decLastGenkaTnk As Decimal
         Dim blnChg_Genka As Boolean
@@ -293,8 +293,8 @@ Partial Public Class FRM_D06_001
                 For I = 0 To intEndRow - m_SpdInfo.DanSuu + 1 Step .DanSuu
                     Dim blnCancelChk As Boolean = SpdComm.GetCellValue_Boolean(spd1_Main, I + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu)
 
-                    strHinsyu = SpdComm.GetCellValue_String(spd1_Main, I + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
-                    intHinsyuary = FK07.FK07_GetDenkuIdx(m_DenkuJyuAll, strHinsyu)
+                    strDenkuCd = SpdComm.GetCellValue_String(spd1_Main, I + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
+                    intHinsyuary = FK07.FK07_GetDenkuIdx(m_DenkuJyuAll, strDenkuCd)
                     strTKUBUN = SpdComm.GetCellValue_String(spd1_Main, I + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
 
                     ' Without warehouse use, the warehouse code is blank and the moving-average
@@ -352,7 +352,7 @@ Partial Public Class FRM_D06_001
                         End Select
 
                         '原価計算ロジックの変更により常に更新処理を行う
-                        If strHinsyu = "410" OrElse strHinsyu = "420" Then
+                        If strDenkuCd = "410" OrElse strDenkuCd = "420" Then
                             ' Classifications at or above Rent_Kihon count as rental in
                             ' SpdResetTanka_AllLine. Their cost price is left unchanged here.
                             If intHinSyuBnr < FKDef.genmHinSyuBnr.Rent_Kihon Then
@@ -394,7 +394,7 @@ Partial Public Class FRM_D06_001
     ''' number of lines whose price cell reported a change.
     ''' </summary>
     Private Function SpdResetTanka_AllLine(ByVal PI_TaxKjnYmd As String) As Integer
-        Dim strHinsyu, strTKUBUN As String
+        Dim strDenkuCd, strTKUBUN As String
         Dim lngHinsyuary As Integer
         Dim intHinSyuBnr As FKDef.genmHinSyuBnr
         Dim blnChg As Boolean
@@ -419,12 +419,12 @@ Partial Public Class FRM_D06_001
 
                     Dim blnCancelChk As Boolean = SpdComm.GetCellValue_Boolean(spd1_Main, I + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu)
 
-                    strHinsyu = SpdComm.GetCellValue_String(spd1_Main, I + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
-                    lngHinsyuary = FK07.FK07_GetDenkuIdx(m_DenkuJyuAll, strHinsyu)
+                    strDenkuCd = SpdComm.GetCellValue_String(spd1_Main, I + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
+                    lngHinsyuary = FK07.FK07_GetDenkuIdx(m_DenkuJyuAll, strDenkuCd)
                     strTKUBUN = SpdComm.GetCellValue_String(spd1_Main, I + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
                     intHinSyuBnr = SpdComm.GetCellValue_Integer(spd1_Main, I + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu)
 
-                    If strHinsyu = "410" OrElse strHinsyu = "420" Then
+                    If strDenkuCd = "410" OrElse strDenkuCd = "420" Then
 
                         Select Case intHinSyuBnr
                             ' A rental line gets two prices. The price for its own classification
@@ -490,7 +490,7 @@ Partial Public Class FRM_D06_001
         Dim strErr As String = ""
         Dim I, intEndRow As Integer
 
-        Dim strHinsyu As String
+        Dim strDenkuCd As String
         Dim intHosyo As Integer
         Dim intHinSyuBnr As FKDef.genmHinSyuBnr
         Dim blnChg As Boolean
@@ -508,8 +508,8 @@ Partial Public Class FRM_D06_001
                 For I = 0 To intEndRow - m_SpdInfo.DanSuu + 1 Step .DanSuu
                     Dim blnCancelChk As Boolean = SpdComm.GetCellValue_Boolean(spd1_Main, I + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu)
 
-                    strHinsyu = SpdComm.GetCellValue_String(spd1_Main, I + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
-                    FK07.FK07_GetDenkuIdx(m_DenkuJyuAll, strHinsyu)
+                    strDenkuCd = SpdComm.GetCellValue_String(spd1_Main, I + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
+                    FK07.FK07_GetDenkuIdx(m_DenkuJyuAll, strDenkuCd)
                     Dim strTKUBUN As String = SpdComm.GetCellValue_String(spd1_Main, I + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
                     intHinSyuBnr = SpdComm.GetCellValue_Integer(spd1_Main, I + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu)
 

@@ -36,9 +36,9 @@ Partial Public Class FRM_D06_001
         Try
 
             Dim I As Integer
-            Dim WW_SakuseiOR As Integer
+            Dim WW_SyukkaCnt As Integer
             Dim WW_DenkuCD As String
-            Dim WW_Strage As String
+            Dim WW_HinCd As String
             Dim WW_Suryo As Decimal
             Dim WW_HinsyuCD As String
             Dim WW_SyoriYmd As String
@@ -52,12 +52,12 @@ Partial Public Class FRM_D06_001
             Dim WW_Teisei_Tanka_G As Decimal
 
             '作成OR項目
-            WW_SakuseiOR = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SyukkaCnt).Dan, m_SpdInfo.Fld(fldId.SyukkaCnt).Retu)
+            WW_SyukkaCnt = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SyukkaCnt).Dan, m_SpdInfo.Fld(fldId.SyukkaCnt).Retu)
             '電区コード
             WW_DenkuCD = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.DENKU_CD).Dan, m_SpdInfo.Fld(fldId.DENKU_CD).Retu)
             I = FK07.FK07_GetDenkuIdx(m_DenkuJyuAll, WW_DenkuCD)
             '貯区コード
-            WW_Strage = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.HIN_CD).Dan, m_SpdInfo.Fld(fldId.HIN_CD).Retu)
+            WW_HinCd = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.HIN_CD).Dan, m_SpdInfo.Fld(fldId.HIN_CD).Retu)
             '数量
             WW_Suryo = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SUR).Dan, m_SpdInfo.Fld(fldId.SUR).Retu)
             '品種コード
@@ -83,7 +83,7 @@ Partial Public Class FRM_D06_001
 
             ' The sign always comes from the category, never from the entered value. Taking Abs
             ' first makes the step repeatable: -5 with SUR_FUGO = -1 stays -5 on every run instead
-            ' of flipping to 5. This runs for every row, before and regardless of the WW_SakuseiOR
+            ' of flipping to 5. This runs for every row, before and regardless of the WW_SyukkaCnt
             ' check.
             WW_Suryo = System.Math.Abs(WW_Suryo) * m_DenkuJyuAll(I).SUR_FUGO
             SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SUR).Dan, m_SpdInfo.Fld(fldId.SUR).Retu, WW_Suryo)  'リビルド 20180710 
@@ -103,20 +103,20 @@ Partial Public Class FRM_D06_001
             WW_Teisei_Tanka_G = System.Math.Abs(WW_Teisei_Tanka_G) * m_DenkuJyuAll(I).TANKA_FUGO
             SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.KIHON_TANKA).Dan, m_SpdInfo.Fld(fldId.KIHON_TANKA).Retu, WW_Teisei_Tanka_G)
 
-            ' Clearing runs only for rows whose WW_SakuseiOR is 0. Other rows keep all their
+            ' Clearing runs only for rows whose WW_SyukkaCnt is 0. Other rows keep all their
             ' fields and only get the signs and the recalculation below.
-            If WW_SakuseiOR = 0 Then
+            If WW_SyukkaCnt = 0 Then
                 Select Case WW_DenkuCD
                     Case "410", "420"
                         ' For 410 and 420, only Fld(4) and Fld(5) are cleared, and only when there
                         ' is no storage code. Product and prices stay.
-                        If WW_Strage = "" Then
+                        If WW_HinCd = "" Then
                             SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.HIN_NM1).Dan, m_SpdInfo.Fld(fldId.HIN_NM1).Retu, "")
                             SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.KIKAKU).Dan, m_SpdInfo.Fld(fldId.KIKAKU).Retu, "")
                         End If
 
                     Case "412", "422"
-                        If WW_Strage = "" Then
+                        If WW_HinCd = "" Then
                             SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.HIN_NM1).Dan, m_SpdInfo.Fld(fldId.HIN_NM1).Retu, "")
                             SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.KIKAKU).Dan, m_SpdInfo.Fld(fldId.KIKAKU).Retu, "")
                             ' Exit Select skips the product substitution and all clearing below.
@@ -181,7 +181,7 @@ Partial Public Class FRM_D06_001
                     ' storage code is present, and it also clears Fld(33) and Fld(6) under the
                     ' gunyUSE_SOUKO check.
                     Case "413", "423"
-                        If WW_Strage = "" Then
+                        If WW_HinCd = "" Then
                             SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.HIN_NM1).Dan, m_SpdInfo.Fld(fldId.HIN_NM1).Retu, "")
                             SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.KIKAKU).Dan, m_SpdInfo.Fld(fldId.KIKAKU).Retu, "")
                             Exit Select
@@ -352,12 +352,12 @@ Partial Public Class FRM_D06_001
                 ' starts at row 8.
                 If PI_FirstRow = spd1_Main.RowCount - m_SpdInfo.DanSuu Then
                     ' A new line is appended only when the last line receives category 490. 490 is
-                    ' not among the listed codes, so with WW_SakuseiOR = 0 the Case Else branch
+                    ' not among the listed codes, so with WW_SyukkaCnt = 0 the Case Else branch
                     ' has already emptied this line.
                     If WW_DenkuCD = "490" Then
                         ' This unlocks Fld(0) on the line just completed, before the new line is
                         ' appended below it.
-                        If m_GamenKyoka.RowDel AndAlso WW_SakuseiOR = 0 Then
+                        If m_GamenKyoka.RowDel AndAlso WW_SyukkaCnt = 0 Then
                             '行を削除してよい場合、　かつ、作成ORが0の1行のみのとき、最終行の削除を可能とする
                             spd1_Main.Cells(PI_FirstRow + m_SpdInfo.Fld(fldId.DelChk).Dan, m_SpdInfo.Fld(fldId.DelChk).Retu).Locked = False
                             SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.DelChk).Dan, m_SpdInfo.Fld(fldId.DelChk).Retu, True)

@@ -29,12 +29,12 @@ Partial Public Class FRM_D06_001
         Dim strDenku_Index As String                            '伝区
         Dim decSuryo As Decimal                                 '数量
         Dim intHinSyuBnryo As FKDef.genmHinSyuBnr
-        Dim dteKyotuSet As String                               '共通設定（当日またはコピー元）
-        Dim decGenkaTanka As Decimal                            '原価単価
-        Dim decKihonGenTanka As Decimal                         '基本原単価
-        Dim decBaika As Decimal                                 '売価
-        Dim decHatYasu_GnrRt As Decimal                         '発注単価/原単価率
-        Dim decSejiGen_GnrRt As Decimal                         '製作原単価/原単価率
+        Dim HenkYmd As String                               '共通設定（当日またはコピー元）
+        Dim decTukisu As Decimal                            '原価単価
+        Dim decNissu As Decimal                         '基本原単価
+        Dim decHosyoNissu As Decimal                                 '売価
+        Dim decGentanka As Decimal                         '発注単価/原単価率
+        Dim decTanka As Decimal                         '製作原単価/原単価率
         Dim decKbnTaniSryo_HinSyu As Decimal
         Dim decKihonTanka As Decimal
 
@@ -60,14 +60,14 @@ Partial Public Class FRM_D06_001
 
                 decSuryo = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)                 '数量
                 intHinSyuBnryo = SpdComm.GetCellValue_Integer(Me.spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu)         '品種分類
-                ' dteKyotuSet is declared String, so the date value is converted implicitly under
+                ' HenkYmd is declared String, so the date value is converted implicitly under
                 ' Option Strict Off.
-                dteKyotuSet = SpdComm.GetCellValue_Date(Me.spd1_Main, PI_FirstRow + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu)               '共通設定（当日またはコピー元）
-                decGenkaTanka = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu)           '原価単価                          
-                decKihonGenTanka = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu)        '基本原単価
-                decBaika = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_NISSU).Dan, .Fld(fldId.HOSYO_NISSU).Retu)                '売価                          
-                decHatYasu_GnrRt = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu)        '発注単価/原単価率
-                decSejiGen_GnrRt = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu)        '製作原単価/原単価率
+                HenkYmd = SpdComm.GetCellValue_Date(Me.spd1_Main, PI_FirstRow + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu)               '共通設定（当日またはコピー元）
+                decTukisu = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu)           '原価単価                          
+                decNissu = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu)        '基本原単価
+                decHosyoNissu = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_NISSU).Dan, .Fld(fldId.HOSYO_NISSU).Retu)                '売価                          
+                decGentanka = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu)        '発注単価/原単価率
+                decTanka = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu)        '製作原単価/原単価率
                 decKbnTaniSryo_HinSyu = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_GENTANKA).Dan, .Fld(fldId.KIHON_GENTANKA).Retu)   '区分単位数量
                 decKihonTanka = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_TANKA).Dan, .Fld(fldId.KIHON_TANKA).Retu)           '基本単価
 
@@ -78,14 +78,14 @@ Partial Public Class FRM_D06_001
             ' The elapsed-period quantity comes from the start-date box and this row's
             ' common-setting date. It must be computed before both cost calculations below, which
             ' take it as input.
-            Com06.Com06_CalcNobeNissu(Me.txtStartYmd.Text, dteKyotuSet, decNobesyuSuryo)
+            Com06.Com06_CalcNobeNissu(Me.txtStartYmd.Text, HenkYmd, decNobesyuSuryo)
 
 
             With Me.m_SpdInfo
 
                 '■原価単価計算
-                FK22.FK22_AutoCalc_Genka(strDenku_Index, intHinSyuBnryo, decSuryo, decHatYasu_GnrRt, decGenkaTanka,
-                                         decKihonGenTanka, decNobesyuSuryo, decBaika, decGenkaHakouTanka, "エラー表示する")
+                FK22.FK22_AutoCalc_Genka(strDenku_Index, intHinSyuBnryo, decSuryo, decGentanka, decTukisu,
+                                         decNissu, decNobesyuSuryo, decHosyoNissu, decGenkaHakouTanka, "エラー表示する")
 
                 ' The flag is checked right after each write, and its follow-up handler runs only
                 ' when it is True. It is never reset to False here, so one True value also
@@ -94,8 +94,8 @@ Partial Public Class FRM_D06_001
                 If bolSetChange_Grid2_IsTrue = True Then Call SpdInput_On_Genka(PI_FirstRow, False)
 
                 '■原価金額計算
-                FK22.FK22_AutoCalc_Kin_Jyu(strDenku_Index, intHinSyuBnryo, decSuryo, decSejiGen_GnrRt, decGenkaTanka,
-                                           decKihonGenTanka, decNobesyuSuryo, decBaika, MDL_Main.g_Toksk.KNG_HSU_FL, decGenkahakouGokeiKin, "エラー表示する")
+                FK22.FK22_AutoCalc_Kin_Jyu(strDenku_Index, intHinSyuBnryo, decSuryo, decTanka, decTukisu,
+                                           decNissu, decNobesyuSuryo, decHosyoNissu, MDL_Main.g_Toksk.KNG_HSU_FL, decGenkahakouGokeiKin, "エラー表示する")
 
                 SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, decGenkahakouGokeiKin, bolSetChange_Grid2_IsTrue)
                 If bolSetChange_Grid2_IsTrue = True Then Call SpdInput_On_Kin(PI_FirstRow, False)

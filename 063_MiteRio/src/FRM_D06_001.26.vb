@@ -17,11 +17,11 @@ Partial Public Class FRM_D06_001
         Dim strMSG As String = ""
 
         Dim strHIN_KBN As String
-        Dim strHIN_CODE As String
+        Dim strDenkuCd As String
         Dim strURI_YMD As String
         Dim strHAI_KBN As String
         Dim intHIN_SYU_KBN As genmHinSyuBnr
-        Dim strGEN_CLSCD As String
+        Dim strIdleValidFlNm As String
         Dim strWork As String
         Dim decSURYO As Decimal
         Dim intDenkuIdx As Integer
@@ -39,11 +39,11 @@ Partial Public Class FRM_D06_001
 
         Dim decRNT_SYOKYA_KIN_NEW As Decimal
         Dim decRNT_RSJ_KIN_NEW As Decimal
-        Dim decRNT_RSJ_ZOG_USU_KIN_NEW As Decimal
-        Dim decRNT_SYOKYA_TOTAL_NEW As Decimal
-        Dim decRNT_GET_USU_KIN_NEW As Decimal
+        Dim decHinHgenTnkNukiRent As Decimal
+        Dim decHinHgenTnkNukiHi As Decimal
+        Dim decHinHgenTnkNukiTuki As Decimal
         Dim decWork As Decimal
-        Dim decRNT_KIHON_GEN_TNK As Decimal
+        Dim decHinHgenTnkNukiKihon As Decimal
         Dim decMESSON_URI_TNK As Decimal
         Dim decMESSON_GEN_TNK As Decimal
 
@@ -54,14 +54,14 @@ Partial Public Class FRM_D06_001
             With m_SpdInfo
 
                 '電区を取得
-                strHIN_CODE = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
+                strDenkuCd = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
                 ' The index is looked up before the product-code check, but it is only used for
                 ' TANKA_FUGO when the four prices are written at the end.
-                intDenkuIdx = FK07.FK07_GetDenkuIdx(m_DenkuJyuAll, strHIN_CODE)
+                intDenkuIdx = FK07.FK07_GetDenkuIdx(m_DenkuJyuAll, strDenkuCd)
 
                 '電柱のみ処理
-                If strHIN_CODE <> "410" AndAlso _
-                   strHIN_CODE <> "420" Then
+                If strDenkuCd <> "410" AndAlso _
+                   strDenkuCd <> "420" Then
                     Exit Sub
                 End If
 
@@ -77,7 +77,7 @@ Partial Public Class FRM_D06_001
                 decSURYO = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)
                 strURI_YMD = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu)
                 strHAI_KBN = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_CD).Dan, .Fld(fldId.HAIT_KBN_CD).Retu)
-                strGEN_CLSCD = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.IDLE_VALID_FL_NM).Dan, .Fld(fldId.IDLE_VALID_FL_NM).Retu)
+                strIdleValidFlNm = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.IDLE_VALID_FL_NM).Dan, .Fld(fldId.IDLE_VALID_FL_NM).Retu)
 
                 decRNT_SYOKYA_KIN_NEW = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu)
                 decRNT_RSJ_KIN_NEW = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu)
@@ -87,11 +87,11 @@ Partial Public Class FRM_D06_001
                 decKIHON_URI_TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_TANKA).Dan, .Fld(fldId.KIHON_TANKA).Retu)
                 strWork = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HIN_NM).Dan, .Fld(fldId.Hin_HIN_NM).Retu)
 
-                decRNT_RSJ_ZOG_USU_KIN_NEW = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HGEN_TNK_NUKI_RENT).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI_RENT).Retu)
-                decRNT_SYOKYA_TOTAL_NEW = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HGEN_TNK_NUKI_HI).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI_HI).Retu)
-                decRNT_GET_USU_KIN_NEW = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HGEN_TNK_NUKI_TUKI).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI_TUKI).Retu)
+                decHinHgenTnkNukiRent = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HGEN_TNK_NUKI_RENT).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI_RENT).Retu)
+                decHinHgenTnkNukiHi = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HGEN_TNK_NUKI_HI).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI_HI).Retu)
+                decHinHgenTnkNukiTuki = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HGEN_TNK_NUKI_TUKI).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI_TUKI).Retu)
                 decWork = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HURI_TNK_NUKI_KIHON).Dan, .Fld(fldId.Hin_HURI_TNK_NUKI_KIHON).Retu)
-                decRNT_KIHON_GEN_TNK = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HGEN_TNK_NUKI_KIHON).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI_KIHON).Retu)
+                decHinHgenTnkNukiKihon = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HGEN_TNK_NUKI_KIHON).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI_KIHON).Retu)
                 decMESSON_URI_TNK = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_MESSON_TNK_NUKI).Dan, .Fld(fldId.Hin_MESSON_TNK_NUKI).Retu)
                 decMESSON_GEN_TNK = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_MESSON_GEN_TNK_NUKI).Dan, .Fld(fldId.Hin_MESSON_GEN_TNK_NUKI).Retu)
 
@@ -134,7 +134,7 @@ Partial Public Class FRM_D06_001
                             Case genmHinSyuBnr.Rent_Higime, _
                                  genmHinSyuBnr.Rent_TukigimeOnly, genmHinSyuBnr.Rent_TukigimeHiwariNew
 
-                                If strGEN_CLSCD.Trim = "" Then
+                                If strIdleValidFlNm.Trim = "" Then
                                     SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.IDLE_VALID_FL).Dan, .Fld(fldId.IDLE_VALID_FL).Retu, 0)
                                     Select Case intHIN_SYU_KBN
                                         Case genmHinSyuBnr.Rent_Higime, _
@@ -182,11 +182,11 @@ Partial Public Class FRM_D06_001
                         ' from the line is replaced here.
                         Select Case intHIN_SYU_KBN
                             Case genmHinSyuBnr.Rent_Ikkatu
-                                decGEN_TANKA = decRNT_RSJ_ZOG_USU_KIN_NEW
+                                decGEN_TANKA = decHinHgenTnkNukiRent
                             Case genmHinSyuBnr.Rent_Higime, genmHinSyuBnr.Rent_HigimeIkkatu
-                                decGEN_TANKA = decRNT_SYOKYA_TOTAL_NEW
+                                decGEN_TANKA = decHinHgenTnkNukiHi
                             Case Else
-                                decGEN_TANKA = decRNT_GET_USU_KIN_NEW
+                                decGEN_TANKA = decHinHgenTnkNukiTuki
                         End Select
 
                         Dim fk08Arg As FK08.gtypFK08UriTnkArg
@@ -198,7 +198,7 @@ Partial Public Class FRM_D06_001
                         ' Base prices are filled only when they are zero, so a base price already
                         ' on the line is kept.
                         If decKIHON_GEN_TANKA = 0 Then
-                            decKIHON_GEN_TANKA = decRNT_KIHON_GEN_TNK
+                            decKIHON_GEN_TANKA = decHinHgenTnkNukiKihon
                         End If
                         If decKIHON_URI_TANKA = 0 Then
                             FK08.GetUriTnk_Rental(fk08Arg, strHIN_KBN, 61, decKIHON_URI_TANKA, FK08.FK08GetUriTnk_SorceTable.None, True)

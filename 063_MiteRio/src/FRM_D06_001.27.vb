@@ -126,7 +126,7 @@ Partial Public Class FRM_D06_001
         Dim WKKISYU_DAI As Decimal
         Dim WKTOUKISU As Decimal
 
-        Dim GENKA_KIKAN_MIN As Decimal
+        Dim HosyoNissu As Decimal
         Dim GENKA_TANKA As Decimal
         Dim GENKA_KINGAKU As Decimal
         Dim DENP_YMD As String
@@ -157,7 +157,7 @@ Partial Public Class FRM_D06_001
                 WKKISYU_DAI = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu)
 
                 '保証日数
-                GENKA_KIKAN_MIN = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_NISSU).Dan, .Fld(fldId.HOSYO_NISSU).Retu)
+                HosyoNissu = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_NISSU).Dan, .Fld(fldId.HOSYO_NISSU).Retu)
 
                 '賃貸原価_単価
                 GENKA_TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu)
@@ -166,9 +166,9 @@ Partial Public Class FRM_D06_001
                 WKTANKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu)
 
                 If HINSYU_BNR = genmHinSyuBnr.Rent_TukigimeHiwariNew Then
-                    ' Only Rent_TukigimeHiwariNew rows whose GENKA_KIKAN_MIN is exactly 30 are
+                    ' Only Rent_TukigimeHiwariNew rows whose HosyoNissu is exactly 30 are
                     ' forced to InValid. All other rows keep their current flag and name.
-                    If GENKA_KIKAN_MIN = 30 Then
+                    If HosyoNissu = 30 Then
                         '■腰替え不可
                         Dim emENUM_KAHI_GENKA As genmIdleValidKbn = genmIdleValidKbn.InValid
                         ' This write shares bln_ChgKin with the cost and sales amount writes
@@ -190,7 +190,7 @@ Partial Public Class FRM_D06_001
                 Com06.Com06_CalcNobeNissu(txtStartYmd.Text, DENP_YMD, WKTOUKISU)
 
                 '賃貸原価の計算
-                Call FK22.FK22_AutoCalc_Genka(DENKU_CD, HINSYU_BNR, SURYO, GENKA_TANKA, WKKIKAN_NISSU, WKKISYU_DAI, WKTOUKISU, GENKA_KIKAN_MIN, GENKA_KINGAKU, "エラー表示する")
+                Call FK22.FK22_AutoCalc_Genka(DENKU_CD, HINSYU_BNR, SURYO, GENKA_TANKA, WKKIKAN_NISSU, WKKISYU_DAI, WKTOUKISU, HosyoNissu, GENKA_KINGAKU, "エラー表示する")
 
                 'セルに結果をセット
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, GENKA_KINGAKU, bln_ChgKin)
@@ -211,7 +211,7 @@ Partial Public Class FRM_D06_001
                                                    WKKIKAN_NISSU,
                                                    WKKISYU_DAI,
                                                    WKTOUKISU,
-                                                   GENKA_KIKAN_MIN,
+                                                   HosyoNissu,
                                                    g_Toksk.KNG_HSU_FL,
                                                    WKKINGAKU, "エラー表示する")
 
@@ -281,7 +281,7 @@ Partial Public Class FRM_D06_001
         Dim WKKISYU_DAI As Decimal
         Dim WKTOUKISU As Decimal
 
-        Dim GENKA_KIKAN_MIN As Decimal
+        Dim HosyoNissu As Decimal
         Dim GENKA_TANKA As Decimal
 
         Dim WKKINGAKU As Decimal
@@ -309,7 +309,7 @@ Partial Public Class FRM_D06_001
                 WKKISYU_DAI = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu)
 
                 '保証日数
-                GENKA_KIKAN_MIN = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_NISSU).Dan, .Fld(fldId.HOSYO_NISSU).Retu)
+                HosyoNissu = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_NISSU).Dan, .Fld(fldId.HOSYO_NISSU).Retu)
 
                 '賃貸原価_単価
                 GENKA_TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu)
@@ -320,7 +320,7 @@ Partial Public Class FRM_D06_001
                 Call Com06.Com06_CalcNobeNissu(txtStartYmd.Text, DENP_YMD, WKTOUKISU)
 
                 '賃貸原価の計算
-                Call FK22.FK22_AutoCalc_Genka(DENKU_CD, HINSYU_BNR, SURYO, GENKA_TANKA, WKKIKAN_NISSU, WKKISYU_DAI, WKTOUKISU, GENKA_KIKAN_MIN, WKKINGAKU, "エラー表示する")
+                Call FK22.FK22_AutoCalc_Genka(DENKU_CD, HINSYU_BNR, SURYO, GENKA_TANKA, WKKIKAN_NISSU, WKKISYU_DAI, WKTOUKISU, HosyoNissu, WKKINGAKU, "エラー表示する")
 
                 'セルに結果をセット
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu, WKKINGAKU, bln_ChgKin)
@@ -374,7 +374,7 @@ Partial Public Class FRM_D06_001
         Dim WKKISYU_DAI As Decimal
         Dim WKTOUKISU As Decimal
 
-        Dim GENKA_KIKAN_MIN As Decimal
+        Dim HosyoNissu As Decimal
         Dim TANKA As Decimal
 
         Dim WKKINGAKU As Decimal
@@ -402,7 +402,7 @@ Partial Public Class FRM_D06_001
                 WKKISYU_DAI = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu)
 
                 '保証日数
-                GENKA_KIKAN_MIN = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_NISSU).Dan, .Fld(fldId.HOSYO_NISSU).Retu)
+                HosyoNissu = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HOSYO_NISSU).Dan, .Fld(fldId.HOSYO_NISSU).Retu)
 
                 '売上単価
                 TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu)
@@ -414,7 +414,7 @@ Partial Public Class FRM_D06_001
 
                 '売上金額の計算
                 Call FK22.FK22_AutoCalc_Kin_Jyu(DENKU_CD, HINSYU_BNR, SURYO,
-                                           TANKA, WKKIKAN_NISSU, WKKISYU_DAI, WKTOUKISU, GENKA_KIKAN_MIN, g_Toksk.KNG_HSU_FL, WKKINGAKU, "エラー表示する")
+                                           TANKA, WKKIKAN_NISSU, WKKISYU_DAI, WKTOUKISU, HosyoNissu, g_Toksk.KNG_HSU_FL, WKKINGAKU, "エラー表示する")
 
                 'セルに結果をセット
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, WKKINGAKU, bln_ChgKin)

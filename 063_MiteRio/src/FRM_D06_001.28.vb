@@ -88,7 +88,7 @@ Partial Public Class FRM_D06_001
             ' first row 10 and Dan 1, the value is read from row 11.
             With m_SpdInfo
                 ' 売上先
-                Dim strUriageSakiCode As String = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
+                Dim strDenkuCd As String = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
 
                 ' 税制コード
                 '-----------------------------------------------------------------------------------------
@@ -96,13 +96,13 @@ Partial Public Class FRM_D06_001
 
                 ' 本体金額
                 '-----------------------------------------------------------------------------------------
-                Dim decHontaiKingaku As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_KIN).Dan, .Fld(fldId.KIHON_KIN).Retu)
+                Dim decKihonKin As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_KIN).Dan, .Fld(fldId.KIHON_KIN).Retu)
 
                 ' 消費税率
                 '-----------------------------------------------------------------------------------------
                 intTaxWari = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.ZEIRIT).Dan, .Fld(fldId.ZEIRIT).Retu)
 
-                Dim decinp_Kin As Decimal = decHontaiKingaku
+                Dim decinp_Kin As Decimal = decKihonKin
                 Dim intinp_TaxRitu As Integer = intTaxWari
 
                 ' The two outputs are written back to this row's columns 38 and 39 below. Any

@@ -202,11 +202,11 @@ Partial Public Class FRM_D06_001
             Dim curWK_ZEIKOMI_KIN As Decimal, curWK_ZEIKOMI_ZEI As Decimal
             Dim lastWK_ZEIKOMI_KIN As Decimal, lastWK_ZEIKOMI_ZEI As Decimal
             Dim strDenku As String
-            Dim strHatYmd As String, strZeirituKbn As String
+            Dim strHenkYmd As String, strZeirituKbn As String
             Dim intZeiritu As Integer
             Dim intMeisaiKbn As Integer
             Dim curSURY As Decimal
-            Dim curMstTanka As Decimal
+            Dim curHinTaniJur As Decimal
 
             With m_SpdInfo
                 For row = 0 To (n - .DanSuu + 1) Step .DanSuu
@@ -225,7 +225,7 @@ Partial Public Class FRM_D06_001
                         lastWK_KIN = SpdComm.GetCellValue_Decimal(spd1_Main, row + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu)
 
                         strZeirituKbn = SpdComm.GetCellValue_String(spd1_Main, row + .Fld(fldId.KAZEI_CD).Dan, .Fld(fldId.KAZEI_CD).Retu)
-                        strHatYmd = SpdComm.GetCellValue_String(spd1_Main, row + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu)
+                        strHenkYmd = SpdComm.GetCellValue_String(spd1_Main, row + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu)
                         intZeiritu = SpdComm.GetCellValue_Integer(spd1_Main, row + .Fld(fldId.ZEIRIT).Dan, .Fld(fldId.ZEIRIT).Retu)
 
                         lastWK_ZEIKOMI_KIN = SpdComm.GetCellValue_Decimal(spd1_Main, row + .Fld(fldId.ZEIOFF).Dan, .Fld(fldId.ZEIOFF).Retu)
@@ -237,7 +237,7 @@ Partial Public Class FRM_D06_001
                         curWK_ZEIKOMI_KIN = SpdComm.GetCellValue_Decimal(spd1_Main, row + .Fld(fldId.KIHON_ZEIOFF).Dan, .Fld(fldId.KIHON_ZEIOFF).Retu)
                         curWK_ZEIKOMI_ZEI = SpdComm.GetCellValue_Decimal(spd1_Main, row + .Fld(fldId.KIHON_ZEI).Dan, .Fld(fldId.KIHON_ZEI).Retu)
 
-                        curMstTanka = SpdComm.GetCellValue_Decimal(spd1_Main, row + .Fld(fldId.Hin_TANI_JUR).Dan, .Fld(fldId.Hin_TANI_JUR).Retu)
+                        curHinTaniJur = SpdComm.GetCellValue_Decimal(spd1_Main, row + .Fld(fldId.Hin_TANI_JUR).Dan, .Fld(fldId.Hin_TANI_JUR).Retu)
                         curSURY = SpdComm.GetCellValue_Decimal(spd1_Main, row + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)
 
                         With m_BdTotal
@@ -267,19 +267,19 @@ Partial Public Class FRM_D06_001
                                 Case "412", "413", "422", "423"
 
                                 Case Else
-                                    .JUR += curMstTanka * curSURY
+                                    .JUR += curHinTaniJur * curSURY
                             End Select
                         End With
 
 
                         '税率ごとの集計
                         FK22.FK22_AddToTotalByZeirit(g_TotalByZeirit, _
-                                   strZeirituKbn, strHatYmd, intZeiritu, _
+                                   strZeirituKbn, strHenkYmd, intZeiritu, _
                                    lastWK_KIN, lastWK_ZEIKOMI_KIN, lastWK_ZEIKOMI_ZEI)
                         ' The last and current amounts go in as two separate calls with the same
                         ' rate class, date and rate.
                         FK22.FK22_AddToTotalByZeirit(g_TotalByZeirit, _
-                                   strZeirituKbn, strHatYmd, intZeiritu, _
+                                   strZeirituKbn, strHenkYmd, intZeiritu, _
                                    curWK_KIN, curWK_ZEIKOMI_KIN, curWK_ZEIKOMI_ZEI)
                     End If
                 Next

@@ -59,7 +59,7 @@ Partial Public Class FRM_D11_001
         Dim W_ErrMsg As String = ""
         Dim W_Tag As Integer = -1
         Dim WK_Dan As Integer  'スプレッド行カウンタ
-        Dim WK_ColIdx As Integer
+        Dim WK_SpdHideFldLstIdx As Integer
         Dim W_typSpdHideFld As typSpdHideFld
         Dim W_Modified As Boolean = False
         Dim W_TextStr As String = ""
@@ -94,9 +94,9 @@ Partial Public Class FRM_D11_001
             ' multiple of DanSuu. For example, with 2 rows per line, row 7 gives 6. The Fld(31)
             ' cell on that line holds the index into m_SpdHideFldLst, so the list is addressed by
             ' that stored value, not by line position.
-            WK_ColIdx = SpdComm.GetCellValue_Integer(spd1_Main, WK_Dan + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
+            WK_SpdHideFldLstIdx = SpdComm.GetCellValue_Integer(spd1_Main, WK_Dan + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
 
-            W_typSpdHideFld = m_SpdHideFldLst(WK_ColIdx)
+            W_typSpdHideFld = m_SpdHideFldLst(WK_SpdHideFldLstIdx)
 
             '編集前に比べて編集後にセル値が変化しているかを確認し、変化している場合のみ値を更新する
             '【変化していない場合、編集前以下の下位行の入力がクリアされてしまうため】
@@ -142,9 +142,9 @@ Partial Public Class FRM_D11_001
                 Exit Sub
             End If
 
-            With m_SpdHideFldLst(WK_ColIdx)
+            With m_SpdHideFldLst(WK_SpdHideFldLstIdx)
 
-                WK_DenkuCd = m_SpdHideFldLst(WK_ColIdx).DENKU_CD
+                WK_DenkuCd = m_SpdHideFldLst(WK_SpdHideFldLstIdx).DENKU_CD
 
                 '伝区分マスタのインデックスを求める
                 FK07.FK07_GetDenkuIdx(m_Denku, WK_DenkuCd)
@@ -163,7 +163,7 @@ Partial Public Class FRM_D11_001
                             ' runs, because that routine derives its items from the hidden data.
                             ' Keep this order here and in the other cases that write back and then
                             ' recalculate.
-                            m_SpdHideFldLst(WK_ColIdx) = W_typSpdHideFld
+                            m_SpdHideFldLst(WK_SpdHideFldLstIdx) = W_typSpdHideFld
 
                             '伝区関連の項目を隠しデータから求めてスプレッドに設定
                             SpdInput_On_Denku(WK_Dan, True, True)
@@ -177,7 +177,7 @@ Partial Public Class FRM_D11_001
                             W_typSpdHideFld.SYUKKA_FL = W_CmbBox_ItemTag
                             SpdComm.SetCellValue_String(spd1_Main, WK_Dan + m_SpdInfo.Fld(fldId.SYUKKA_RM).Dan, m_SpdInfo.Fld(fldId.SYUKKA_RM).Retu, W_CmbBox_ItemText, False)
 
-                            m_SpdHideFldLst(WK_ColIdx) = W_typSpdHideFld
+                            m_SpdHideFldLst(WK_SpdHideFldLstIdx) = W_typSpdHideFld
 
                             '出力Flに連動する項目のスプレッドへの設定（現在は伝区への連動は無し）
                         End If
@@ -255,13 +255,13 @@ Partial Public Class FRM_D11_001
                                         End If
 
                                         '親子フラグをセット
-                                        Dim dWK_ColIdx As Integer = SpdComm.GetCellValue_Integer(spd1_Main, WK_Dan + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
+                                        Dim dSpdHideFldLstIdx As Integer = SpdComm.GetCellValue_Integer(spd1_Main, WK_Dan + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
                                         ' The child line's own hidden index is read from its
                                         ' Fld(31) cell and the line is marked as a set child.
                                         Dim dW_typSpdHideFld As typSpdHideFld = New typSpdHideFld
-                                        dW_typSpdHideFld = m_SpdHideFldLst(dWK_ColIdx)
+                                        dW_typSpdHideFld = m_SpdHideFldLst(dSpdHideFldLstIdx)
                                         dW_typSpdHideFld.SET_OYAKO_FL = FKDef.genmSetOyakoFl.Ko
-                                        m_SpdHideFldLst(dWK_ColIdx) = dW_typSpdHideFld
+                                        m_SpdHideFldLst(dSpdHideFldLstIdx) = dW_typSpdHideFld
 
 
                                     End If
@@ -298,7 +298,7 @@ Partial Public Class FRM_D11_001
                             W_typSpdHideFld.SOUKO_CD = m_MeisaiInput_Souko.SOUKO_CD
                             SpdComm.SetCellValue_String(spd1_Main, WK_Dan + m_SpdInfo.Fld(fldId.SOUKO_RM).Dan, m_SpdInfo.Fld(fldId.SOUKO_RM).Retu, m_MeisaiInput_Souko.SOUKO_RM, False)
 
-                            m_SpdHideFldLst(WK_ColIdx) = W_typSpdHideFld
+                            m_SpdHideFldLst(WK_SpdHideFldLstIdx) = W_typSpdHideFld
 
                             '倉庫コードにより、スプレッドの倉庫名に設定
                             SpdInput_On_Souko(WK_Dan, True, True)
@@ -334,7 +334,7 @@ Partial Public Class FRM_D11_001
                                 W_Changed_HinSyuBnr = True
                             End If
 
-                            m_SpdHideFldLst(WK_ColIdx) = W_typSpdHideFld
+                            m_SpdHideFldLst(WK_SpdHideFldLstIdx) = W_typSpdHideFld
 
                             If W_Changed_HinSyuBnr = True Then
                                 '品種コードにより、接続品名と表示単位に設定
@@ -350,7 +350,7 @@ Partial Public Class FRM_D11_001
                             W_typSpdHideFld.HAIT_KBN_CD = m_HaitKbn(W_CmbBox_SelectedIndex).HAIHEN_CD
                             SpdComm.SetCellValue_String(spd1_Main, WK_Dan + m_SpdInfo.Fld(fldId.HAIT_KBN_NM).Dan, m_SpdInfo.Fld(fldId.HAIT_KBN_NM).Retu, m_HaitKbn(W_CmbBox_SelectedIndex).HAIHEN_NM, False)
 
-                            m_SpdHideFldLst(WK_ColIdx) = W_typSpdHideFld
+                            m_SpdHideFldLst(WK_SpdHideFldLstIdx) = W_typSpdHideFld
 
                             'HaitKbnCdの設定（現在HaitKbnCdに紐づくデータ連動項目が無い）
                         End If
@@ -468,7 +468,7 @@ Partial Public Class FRM_D11_001
                             W_fgCellChange = True
                             W_typSpdHideFld.SIRSK_CD = m_MeisaiInput_Sirsk.SIRSK_CD
                             SpdComm.SetCellValue_String(spd1_Main, WK_Dan + m_SpdInfo.Fld(fldId.SIRSK_RM).Dan, m_SpdInfo.Fld(fldId.SIRSK_RM).Retu, m_MeisaiInput_Sirsk.SIRSK_RM, False)
-                            m_SpdHideFldLst(WK_ColIdx) = W_typSpdHideFld
+                            m_SpdHideFldLst(WK_SpdHideFldLstIdx) = W_typSpdHideFld
                         End If
                     Case 30
                         If W_CmbBox_ItemTag <> W_typSpdHideFld.KAZEI_CD Then
@@ -477,7 +477,7 @@ Partial Public Class FRM_D11_001
                             W_typSpdHideFld.KAZEI_CD = W_CmbBox_ItemTag
                             SpdComm.SetCellValue_String(spd1_Main, WK_Dan + m_SpdInfo.Fld(fldId.KAZEI_RM).Dan, m_SpdInfo.Fld(fldId.KAZEI_RM).Retu, W_CmbBox_ItemText, False)
 
-                            m_SpdHideFldLst(WK_ColIdx) = W_typSpdHideFld
+                            m_SpdHideFldLst(WK_SpdHideFldLstIdx) = W_typSpdHideFld
 
                             '内消費税額と税込金額の表示（本体連動コードは税処理、消費税区分による計算）
                             SpdInput_On_Kazei(WK_Dan, True)

@@ -112,7 +112,7 @@ Partial Public Class FRM_D11_001
         Dim WW_DeleteFlag As Boolean
         Dim WW_ReCalcFlag As Boolean
         Dim WW_ChangeCnt As Integer = 0
-        Dim WW_DataNo_i As Integer
+        Dim WW_SpdHideFldLstIdx As Integer
         Dim i As Integer
         Dim WW_ZeiRit As Integer
         Dim WW_KazeiCd As String
@@ -134,8 +134,8 @@ Partial Public Class FRM_D11_001
 
                     ' Field 31 holds the record's index into m_SpdHideFldLst, not a sheet row
                     ' number. The lookup fails if the cell holds an index outside the list.
-                    WW_DataNo_i = GetCellValue_Integer(spd1_Main, i + .Fld(fldId.SpdHideFldLstIdx).Dan, .Fld(fldId.SpdHideFldLstIdx).Retu)
-                    R_HideFld = m_SpdHideFldLst(WW_DataNo_i)
+                    WW_SpdHideFldLstIdx = GetCellValue_Integer(spd1_Main, i + .Fld(fldId.SpdHideFldLstIdx).Dan, .Fld(fldId.SpdHideFldLstIdx).Retu)
+                    R_HideFld = m_SpdHideFldLst(WW_SpdHideFldLstIdx)
 
                     WW_DeleteFlag = GetCellValue_Boolean(spd1_Main, i + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu)
 
@@ -145,7 +145,7 @@ Partial Public Class FRM_D11_001
                         R_HideFld.ZEIRIT = WW_ZeiRit
                         ' The changed record is written back to the list so that later lookups by
                         ' this index see the new rate.
-                        m_SpdHideFldLst(WW_DataNo_i) = R_HideFld
+                        m_SpdHideFldLst(WW_SpdHideFldLstIdx) = R_HideFld
                         If WW_DeleteFlag = False Then
                             WW_ReCalcFlag = True
                         End If
@@ -196,12 +196,12 @@ Partial Public Class FRM_D11_001
         Dim WW_ChangeCnt As Integer = 0
         Dim WW_Tnk As Decimal
         Dim WW_DeleteFlag As Boolean
-        Dim WW_DataNo_i As Integer
+        Dim WW_SpdHideFldLstIdx As Integer
         Dim i As Integer
         Dim WW_JDataNo As Integer
         Dim WW_JMeiSeq As Integer
         Dim WW_Denku As String
-        Dim WW_SiresakiCd As String
+        Dim WW_HinCd As String
         Dim WW_SoukoCd As String
         Dim WW_GenkaHou As FKDef.genmGenkaHou
         Dim WW_DenkuIdx As Integer
@@ -218,8 +218,8 @@ Partial Public Class FRM_D11_001
             With m_SpdInfo
                 For i = 0 To WW_MaxRow - .DanSuu + 1 Step .DanSuu
 
-                    WW_DataNo_i = GetCellValue_Integer(spd1_Main, i + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
-                    R_HideFld = m_SpdHideFldLst(WW_DataNo_i)
+                    WW_SpdHideFldLstIdx = GetCellValue_Integer(spd1_Main, i + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
+                    R_HideFld = m_SpdHideFldLst(WW_SpdHideFldLstIdx)
 
                     WW_DeleteFlag = GetCellValue_Boolean(spd1_Main, i + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu)
 
@@ -227,7 +227,7 @@ Partial Public Class FRM_D11_001
                     WW_JMeiSeq = R_HideFld.JMEI_SEQ
                     WW_Denku = R_HideFld.DENKU_CD
                     WW_DenkuIdx = FK07.FK07_GetDenkuIdx(m_Denku, WW_Denku)
-                    WW_SiresakiCd = GetCellValue_String(spd1_Main, i + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
+                    WW_HinCd = GetCellValue_String(spd1_Main, i + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
 
                     If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                         WW_SoukoCd = R_HideFld.SOUKO_CD
@@ -244,18 +244,18 @@ Partial Public Class FRM_D11_001
                         ' Only lines with no linked JDATA_NO/JMEI_SEQ have their cost
                         ' recalculated. A line where both are nonzero keeps its cost.
                         If WW_JDataNo = 0 OrElse WW_JMeiSeq = 0 Then
-                            If WW_SiresakiCd <> "" Then
+                            If WW_HinCd <> "" Then
                                 If WW_GenkaHou <> FKDef.genmGenkaHou.MstNothing Then
 
                                     Select Case WW_GenkaHou
                                         Case FKDef.genmGenkaHou.LastSir
-                                            If FK08.FK08_GetLastSirTnk(WW_SiresakiCd, PI_GenkaKjnYmd, R_HideFld.GenTnk_LastSir, WW_ErrSW) <> 0 Then
+                                            If FK08.FK08_GetLastSirTnk(WW_HinCd, PI_GenkaKjnYmd, R_HideFld.GenTnk_LastSir, WW_ErrSW) <> 0 Then
                                                 ' Exit Try leaves WW_ErrSW set, so Finally shows the
                                                 ' message and the count of rows changed so far is
                                                 ' returned. Rows already updated stay updated.
                                                 Exit Try
                                             Else
-                                                m_SpdHideFldLst(WW_DataNo_i) = R_HideFld
+                                                m_SpdHideFldLst(WW_SpdHideFldLstIdx) = R_HideFld
                                                 WW_Tnk = R_HideFld.GenTnk_LastSir
                                             End If
 
@@ -269,11 +269,11 @@ Partial Public Class FRM_D11_001
                                                 Else
                                                     under_data_no = m_UriOld.DATA_NO
                                                 End If
-                                                If FK11.FK11_CalcSoukoAvgTnk(under_data_no, WW_SoukoCd, WW_SiresakiCd,
+                                                If FK11.FK11_CalcSoukoAvgTnk(under_data_no, WW_SoukoCd, WW_HinCd,
                                                                              PI_GenkaKjnYmd, R_HideFld.GenTnk_SoukoAvg, WW_ErrSW) = PROC_ERR Then
                                                     Exit Try
                                                 Else
-                                                    m_SpdHideFldLst(WW_DataNo_i) = R_HideFld
+                                                    m_SpdHideFldLst(WW_SpdHideFldLstIdx) = R_HideFld
                                                     WW_Tnk = R_HideFld.GenTnk_SoukoAvg
                                                     ' A moving average of 0 falls back to the standard
                                                     ' cost.
@@ -345,11 +345,11 @@ Partial Public Class FRM_D11_001
         Dim WW_TnkKh As Decimal
         Dim WW_Denku_cd As String
         Dim i As Integer
-        Dim WW_SiresakiCd As String
+        Dim WW_HinCd As String
         Dim WW_DenkuIdx As Integer
         Dim WW_HinsyuBnr As FKDef.genmHinSyuBnr
         Dim WW_Update As Boolean
-        Dim WW_DataNo_i As Integer
+        Dim WW_SpdHideFldLstIdx As Integer
 
         Try
             Dim WW_MaxRow As Integer = Me.spd1_Main.RowCount - 1
@@ -363,13 +363,13 @@ Partial Public Class FRM_D11_001
                     WW_Update = False
 
                     Dim WW_DeleteFlag As Boolean = GetCellValue_Boolean(spd1_Main, i + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu)
-                    WW_SiresakiCd = GetCellValue_String(spd1_Main, i + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
+                    WW_HinCd = GetCellValue_String(spd1_Main, i + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
 
-                    WW_DataNo_i = GetCellValue_Integer(spd1_Main, i + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
-                    WW_Denku_cd = m_SpdHideFldLst(WW_DataNo_i).DENKU_CD
+                    WW_SpdHideFldLstIdx = GetCellValue_Integer(spd1_Main, i + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
+                    WW_Denku_cd = m_SpdHideFldLst(WW_SpdHideFldLstIdx).DENKU_CD
                     WW_DenkuIdx = FK07.FK07_GetDenkuIdx(m_Denku, WW_Denku_cd)
 
-                    WW_HinsyuBnr = m_SpdHideFldLst(WW_DataNo_i).HIN_SYU_BNR    ' 品種区分
+                    WW_HinsyuBnr = m_SpdHideFldLst(WW_SpdHideFldLstIdx).HIN_SYU_BNR    ' 品種区分
 
                     ' Deleted rows are skipped entirely here, unlike the tax-rate pass.
                     If WW_DeleteFlag = False Then
@@ -385,14 +385,14 @@ Partial Public Class FRM_D11_001
                                 Case Is >= FKDef.genmHinSyuBnr.KotenKstWithoutKyuyo
 
                                     ' 入力情報取得(単価)
-                                    Call FK08.GetUriTnk_Rental(tanka_arg, WW_SiresakiCd, WW_HinsyuBnr, WW_Tnk, FK08.FK08GetUriTnk_SorceTable.None, False)
+                                    Call FK08.GetUriTnk_Rental(tanka_arg, WW_HinCd, WW_HinsyuBnr, WW_Tnk, FK08.FK08GetUriTnk_SorceTable.None, False)
                                     ' 表示数量も反転状態に合わせていることに注意
                                     WW_Tnk = Math.Abs(WW_Tnk) * m_Denku(WW_DenkuIdx).TANKA_FUGO
                                     '' スプレッドシート転記
                                     Call SetCellValue_Decimal(spd1_Main, .Fld(fldId.TANKA).Dan + i, .Fld(fldId.TANKA).Retu, WW_Tnk, WW_Update)
 
                                     ' 入力情報取得(単価:基本)
-                                    Call FK08.GetUriTnk_Rental(tanka_arg, WW_SiresakiCd, FKDef.genmHinSyuBnr.KihonKst, WW_TnkKh, FK08.FK08GetUriTnk_SorceTable.None, True)
+                                    Call FK08.GetUriTnk_Rental(tanka_arg, WW_HinCd, FKDef.genmHinSyuBnr.KihonKst, WW_TnkKh, FK08.FK08GetUriTnk_SorceTable.None, True)
                                     ' Rental lines get two prices: the line price in field 18 and
                                     ' the base-unit price in field 22.
                                     WW_TnkKh = Math.Abs(WW_TnkKh) * m_Denku(WW_DenkuIdx).TANKA_FUGO
@@ -406,7 +406,7 @@ Partial Public Class FRM_D11_001
                                 Case Else
 
                                     '入力情報取得(単価)
-                                    Call FK08.GetUriTnk_Hanbai(tanka_arg, WW_SiresakiCd, WW_Tnk, FK08.FK08GetUriTnk_SorceTable.None)
+                                    Call FK08.GetUriTnk_Hanbai(tanka_arg, WW_HinCd, WW_Tnk, FK08.FK08GetUriTnk_SorceTable.None)
                                     ' 表示数量も反転状態に合わせていることに注意
                                     WW_Tnk = Math.Abs(WW_Tnk) * m_Denku(WW_DenkuIdx).TANKA_FUGO
                                     '' スプレッドシート転記

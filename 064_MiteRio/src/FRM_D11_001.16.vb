@@ -23,7 +23,7 @@ Partial Public Class FRM_D11_001
         Dim I_Idx As Integer
         Dim Idx2 As Integer
         Dim WK_HideFld As typSpdHideFld
-        Dim nBetuDenku As Integer
+        Dim nSpdHideFldLstIdx As Integer
 
         ' Stays -255 unless the whole load finishes.
         SetSpdFromList = -255
@@ -51,8 +51,8 @@ Partial Public Class FRM_D11_001
                     Idx2 = I_Idx * m_SpdInfo.DanSuu
 
                     ' Reads back the hidden-list index that SpdAddNewRow just wrote for this line.
-                    nBetuDenku = GetCellValue_Integer(spd1_Main, Idx2 + .Fld(fldId.SpdHideFldLstIdx).Dan, .Fld(fldId.SpdHideFldLstIdx).Retu)
-                    WK_HideFld = m_SpdHideFldLst.Item(nBetuDenku)
+                    nSpdHideFldLstIdx = GetCellValue_Integer(spd1_Main, Idx2 + .Fld(fldId.SpdHideFldLstIdx).Dan, .Fld(fldId.SpdHideFldLstIdx).Retu)
+                    WK_HideFld = m_SpdHideFldLst.Item(nSpdHideFldLstIdx)
 
                     spd1_Main.RowHeader.Cells(Idx2, 0).Value = PI_Bd(I_Idx).LINE_NO
 
@@ -201,7 +201,7 @@ Partial Public Class FRM_D11_001
 
 
                     ' The filled entry is stored back into the slot this line's Fld(31) points to.
-                    m_SpdHideFldLst.Item(nBetuDenku) = WK_HideFld
+                    m_SpdHideFldLst.Item(nSpdHideFldLstIdx) = WK_HideFld
 
                     With m_SpdInfo
 

@@ -15,8 +15,8 @@ Partial Public Class FRM_D11_001
         Dim strBUMO_CD As String
         Dim strHIN_SYU_CD As String '品種コード
         Dim enmHIN_SYU_BNR As FKDef.genmHinSyuBnr
-        Dim strDate1 As String
-        Dim strDate2 As String
+        Dim strKikanFrom As String
+        Dim strKikanTo As String
         Dim curSURYO As Decimal     '数量
         Dim curSURYO_1 As Decimal
         Dim curSURYO_2 As Decimal
@@ -50,8 +50,8 @@ Partial Public Class FRM_D11_001
                 curSURYO = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)
                 strHIN_SYU_CD = udtSpdHide.HIN_SYU_CD
                 enmHIN_SYU_BNR = udtSpdHide.HIN_SYU_BNR
-                strDate1 = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(fldId.KIKAN_FROM).Dan, .Fld(fldId.KIKAN_FROM).Retu)
-                strDate2 = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(fldId.KIKAN_TO).Dan, .Fld(fldId.KIKAN_TO).Retu)
+                strKikanFrom = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(fldId.KIKAN_FROM).Dan, .Fld(fldId.KIKAN_FROM).Retu)
+                strKikanTo = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(fldId.KIKAN_TO).Dan, .Fld(fldId.KIKAN_TO).Retu)
                 curSURYO_1 = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu)
                 curSURYO_2 = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NISSU).Dan, .Fld(fldId.NISSU).Retu)
                 curGENKA_TNK = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu)

@@ -26,11 +26,11 @@ Partial Public Class FRM_D11_001
 
         Try
             'スプレッド分類列位置
-            Dim WW_Bnr_Ret As Integer = SpdComm.GetCellValue_Integer(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
+            Dim WW_SpdHideFldLstIdx As Integer = SpdComm.GetCellValue_Integer(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
 
             ' The index is read from the grid cell, so a value outside the list range throws. The
             ' Catch turns that into a message and nothing on the line is cleared.
-            WW_idx = WW_Bnr_Ret
+            WW_idx = WW_SpdHideFldLstIdx
             WW_typSpdHideFld = m_SpdHideFldLst(WW_idx)
 
             SpdComm.SetCellValue_String(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.HIN_NM1).Dan, m_SpdInfo.Fld(fldId.HIN_NM1).Retu, "")                    '品コード
@@ -137,9 +137,9 @@ Partial Public Class FRM_D11_001
             Dim WW_SetGenTnk As Decimal
 
             'スプレッド分類列位置
-            Dim WW_Bnr_Ret As Integer = SpdComm.GetCellValue_Integer(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
+            Dim WW_SpdHideFldLstIdx As Integer = SpdComm.GetCellValue_Integer(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
 
-            WW_idx = WW_Bnr_Ret
+            WW_idx = WW_SpdHideFldLstIdx
             WW_typSpdHideFld = m_SpdHideFldLst(WW_idx)
 
             '伝区コード設定保持
@@ -239,8 +239,8 @@ Partial Public Class FRM_D11_001
         Dim WW_SU_RYO As Decimal
         Dim WW_GEN_TNK As Decimal
         Dim WW_KIN_TNK As Decimal
-        Dim WW_BAI_TNK As Decimal
-        Dim WW_TEK_TNK As Decimal
+        Dim WW_Tukisu As Decimal
+        Dim WW_Nissu As Decimal
         Dim WW_KIHON_GEN_TNK As Decimal
         Dim WW_KIHON_BAI_TNK As Decimal
 
@@ -252,9 +252,9 @@ Partial Public Class FRM_D11_001
         Try
 
             'スプレッド分類列位置
-            Dim WW_Bnr_Ret As Integer = SpdComm.GetCellValue_Integer(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
+            Dim WW_SpdHideFldLstIdx As Integer = SpdComm.GetCellValue_Integer(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Dan, m_SpdInfo.Fld(fldId.SpdHideFldLstIdx).Retu)
 
-            WW_idx = WW_Bnr_Ret
+            WW_idx = WW_SpdHideFldLstIdx
             WW_typSpdHideFld = m_SpdHideFldLst(WW_idx)
 
             'スプレッドから値を取得（伝区、品種分類、数量、売上単価、原単価）
@@ -269,8 +269,8 @@ Partial Public Class FRM_D11_001
             Call SpdComm.GetCellValue_Date(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.KIKAN_TO).Dan, m_SpdInfo.Fld(fldId.KIKAN_TO).Retu)
 
             '売上通常
-            WW_BAI_TNK = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.TUKISU).Dan, m_SpdInfo.Fld(fldId.TUKISU).Retu)
-            WW_TEK_TNK = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.NISSU).Dan, m_SpdInfo.Fld(fldId.NISSU).Retu)
+            WW_Tukisu = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.TUKISU).Dan, m_SpdInfo.Fld(fldId.TUKISU).Retu)
+            WW_Nissu = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.NISSU).Dan, m_SpdInfo.Fld(fldId.NISSU).Retu)
             WW_GEN_TNK = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GENTANKA).Dan, m_SpdInfo.Fld(fldId.GENTANKA).Retu)
             WW_KIN_TNK = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.TANKA).Dan, m_SpdInfo.Fld(fldId.TANKA).Retu)
 
@@ -286,8 +286,8 @@ Partial Public Class FRM_D11_001
                                        , WW_HIN_SYU_BNR _
                                        , WW_SU_RYO _
                                        , WW_GEN_TNK _
-                                       , WW_BAI_TNK _
-                                       , WW_TEK_TNK _
+                                       , WW_Tukisu _
+                                       , WW_Nissu _
                                        , WW_GEN_KIN _
                                        , False _
                                        , "エラー表示する")
@@ -308,8 +308,8 @@ Partial Public Class FRM_D11_001
                                      , WW_HIN_SYU_BNR _
                                      , WW_SU_RYO _
                                      , WW_KIN_TNK _
-                                     , WW_BAI_TNK _
-                                     , WW_TEK_TNK _
+                                     , WW_Tukisu _
+                                     , WW_Nissu _
                                      , m_Toksk.KNG_HSU_FL _
                                      , WW_TEK_KIN _
                                      , False _

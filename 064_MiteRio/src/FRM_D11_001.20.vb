@@ -248,7 +248,7 @@ Partial Public Class FRM_D11_001
         Dim rtypSpdHideFld As typSpdHideFld = Nothing
 
         Dim WW_SURYO, WW_TANKA As Decimal
-        Dim WW_NJSSuu, WW_GENKIN As Decimal
+        Dim WW_Tukisu, WW_Nissu As Decimal
         Dim WW_CalcKIN As Decimal
 
         Dim WW_NewKin As Boolean = False
@@ -270,12 +270,12 @@ Partial Public Class FRM_D11_001
 
 
             WW_SURYO = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(C_TyFld.C_Suryo).Dan, Me.m_SpdInfo.Fld(C_TyFld.C_Suryo).Retu)
-            WW_NJSSuu = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(fldId.TUKISU).Dan, Me.m_SpdInfo.Fld(fldId.TUKISU).Retu)
-            WW_GENKIN = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(fldId.NISSU).Dan, Me.m_SpdInfo.Fld(fldId.NISSU).Retu)
+            WW_Tukisu = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(fldId.TUKISU).Dan, Me.m_SpdInfo.Fld(fldId.TUKISU).Retu)
+            WW_Nissu = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(fldId.NISSU).Dan, Me.m_SpdInfo.Fld(fldId.NISSU).Retu)
             WW_TANKA = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(C_TyFld.C_TanKa).Dan, Me.m_SpdInfo.Fld(C_TyFld.C_TanKa).Retu)
 
             ' The customer's KNG_HSU_FL decides how the amount is rounded.
-            Call FK23Uri.AutoCalc_Kin(rtypSpdHideFld.DENKU_CD, rtypSpdHideFld.HIN_SYU_BNR, WW_SURYO, WW_TANKA, WW_NJSSuu, WW_GENKIN, m_Toksk.KNG_HSU_FL, WW_CalcKIN, False, "エラー表示する")
+            Call FK23Uri.AutoCalc_Kin(rtypSpdHideFld.DENKU_CD, rtypSpdHideFld.HIN_SYU_BNR, WW_SURYO, WW_TANKA, WW_Tukisu, WW_Nissu, m_Toksk.KNG_HSU_FL, WW_CalcKIN, False, "エラー表示する")
 
             SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(C_TyFld.C_KIN).Dan, Me.m_SpdInfo.Fld(C_TyFld.C_KIN).Retu, WW_CalcKIN, WW_NewKin)
 
@@ -311,7 +311,7 @@ Partial Public Class FRM_D11_001
         Dim rtypSpdHideFld As typSpdHideFld = Nothing
 
         Dim WW_SURYO, WW_GENTANKA As Decimal
-        Dim WW_NJSSuu, WW_GENKIN As Decimal
+        Dim WW_Tukisu, WW_Nissu As Decimal
         Dim WW_CalcGENKIN As Decimal
 
         Dim WW_NewKin As Boolean = False
@@ -323,12 +323,12 @@ Partial Public Class FRM_D11_001
 
 
             WW_SURYO = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(C_TyFld.C_Suryo).Dan, Me.m_SpdInfo.Fld(C_TyFld.C_Suryo).Retu)
-            WW_NJSSuu = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(fldId.TUKISU).Dan, Me.m_SpdInfo.Fld(fldId.TUKISU).Retu)
-            WW_GENKIN = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(fldId.NISSU).Dan, Me.m_SpdInfo.Fld(fldId.NISSU).Retu)
+            WW_Tukisu = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(fldId.TUKISU).Dan, Me.m_SpdInfo.Fld(fldId.TUKISU).Retu)
+            WW_Nissu = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(fldId.NISSU).Dan, Me.m_SpdInfo.Fld(fldId.NISSU).Retu)
 
             WW_GENTANKA = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(C_TyFld.C_GenTnk).Dan, Me.m_SpdInfo.Fld(C_TyFld.C_GenTnk).Retu)
 
-            Call FK23Uri.AutoCalc_Genka(rtypSpdHideFld.DENKU_CD, rtypSpdHideFld.HIN_SYU_BNR, WW_SURYO, WW_GENTANKA, WW_NJSSuu, WW_GENKIN, WW_CalcGENKIN, False, "エラー表示する")
+            Call FK23Uri.AutoCalc_Genka(rtypSpdHideFld.DENKU_CD, rtypSpdHideFld.HIN_SYU_BNR, WW_SURYO, WW_GENTANKA, WW_Tukisu, WW_Nissu, WW_CalcGENKIN, False, "エラー表示する")
             ' The cost amount goes to column 17. SpdInput_On_Genka then does nothing but refresh
             ' the totals.
             SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(fldId.GENKA).Dan, Me.m_SpdInfo.Fld(fldId.GENKA).Retu, WW_CalcGENKIN, WW_NewKin)
@@ -364,7 +364,7 @@ Partial Public Class FRM_D11_001
         Dim rtypSpdHideFld As typSpdHideFld = Nothing
 
         Dim WW_SURYO, WW_TANKA As Decimal
-        Dim WW_NJSSuu, WW_GENKIN As Decimal
+        Dim WW_Tukisu, WW_Nissu As Decimal
         Dim WW_CalcKIN As Decimal
 
         Dim WW_NewKin As Boolean = False
@@ -376,11 +376,11 @@ Partial Public Class FRM_D11_001
 
 
             WW_SURYO = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(C_TyFld.C_Suryo).Dan, Me.m_SpdInfo.Fld(C_TyFld.C_Suryo).Retu)
-            WW_NJSSuu = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(fldId.TUKISU).Dan, Me.m_SpdInfo.Fld(fldId.TUKISU).Retu)
-            WW_GENKIN = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(fldId.NISSU).Dan, Me.m_SpdInfo.Fld(fldId.NISSU).Retu)
+            WW_Tukisu = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(fldId.TUKISU).Dan, Me.m_SpdInfo.Fld(fldId.TUKISU).Retu)
+            WW_Nissu = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(fldId.NISSU).Dan, Me.m_SpdInfo.Fld(fldId.NISSU).Retu)
             WW_TANKA = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(C_TyFld.C_TanKa).Dan, Me.m_SpdInfo.Fld(C_TyFld.C_TanKa).Retu)
 
-            Call FK23Uri.AutoCalc_Kin(rtypSpdHideFld.DENKU_CD, rtypSpdHideFld.HIN_SYU_BNR, WW_SURYO, WW_TANKA, WW_NJSSuu, WW_GENKIN, m_Toksk.KNG_HSU_FL, WW_CalcKIN, False, "エラー表示する")
+            Call FK23Uri.AutoCalc_Kin(rtypSpdHideFld.DENKU_CD, rtypSpdHideFld.HIN_SYU_BNR, WW_SURYO, WW_TANKA, WW_Tukisu, WW_Nissu, m_Toksk.KNG_HSU_FL, WW_CalcKIN, False, "エラー表示する")
             SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(C_TyFld.C_KIN).Dan, Me.m_SpdInfo.Fld(C_TyFld.C_KIN).Retu, WW_CalcKIN, WW_NewKin)
 
             If WW_NewKin Then
@@ -485,7 +485,7 @@ Partial Public Class FRM_D11_001
         Dim WW_Dbt_LIdx As Integer
         Dim rtypSpdHideFld As typSpdHideFld = Nothing
 
-        Dim WW_SURYO, WW_TANKA As Decimal
+        Dim WW_SURYO, WW_KihonGentanka As Decimal
         Dim WW_KIHONGENKIN As Decimal
 
         Dim WW_NewKin As Boolean = False
@@ -498,11 +498,11 @@ Partial Public Class FRM_D11_001
             WW_SURYO = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(C_TyFld.C_Suryo).Dan, Me.m_SpdInfo.Fld(C_TyFld.C_Suryo).Retu)
             ' Column 20 is read as the unit price here. SpdInput_On_HinSyuBnr writes its basic
             ' amount into this same column.
-            WW_TANKA = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(fldId.KIHON_GENTANKA).Dan, Me.m_SpdInfo.Fld(fldId.KIHON_GENTANKA).Retu)
+            WW_KihonGentanka = SpdComm.GetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + Me.m_SpdInfo.Fld(fldId.KIHON_GENTANKA).Dan, Me.m_SpdInfo.Fld(fldId.KIHON_GENTANKA).Retu)
 
             ' Rounding is fixed to Tikan here, unlike the sale amount, which uses the customer's
             ' KNG_HSU_FL.
-            Call FK22.FK22_AutoCalc_KihonKin(rtypSpdHideFld.DENKU_CD, rtypSpdHideFld.HIN_SYU_BNR, WW_SURYO, WW_TANKA, FKDef.genmKngHsuFl.Tikan, WW_KIHONGENKIN, "エラー表示する")
+            Call FK22.FK22_AutoCalc_KihonKin(rtypSpdHideFld.DENKU_CD, rtypSpdHideFld.HIN_SYU_BNR, WW_SURYO, WW_KihonGentanka, FKDef.genmKngHsuFl.Tikan, WW_KIHONGENKIN, "エラー表示する")
 
             ' The result goes into column 21, and SpdInput_On_KihonGenka runs only when WW_NewKin
             ' is True afterwards.

@@ -35,8 +35,8 @@ Partial Public Class FRM_D11_001
 		Dim bChgFl As Boolean = False
 
 
-		Dim decTankaKijyun As Decimal
-		Dim decKihonSu As Decimal
+		Dim decKihonTanka As Decimal
+		Dim decSur As Decimal
 		Dim decKihonKin As Decimal
 
 
@@ -49,13 +49,13 @@ Partial Public Class FRM_D11_001
 			tHide = m_SpdHideFldLst(intRow)
 
 
-			decKihonSu = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SUR).Dan, m_SpdInfo.Fld(fldId.SUR).Retu)
-			decTankaKijyun = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.KIHON_TANKA).Dan, m_SpdInfo.Fld(fldId.KIHON_TANKA).Retu)
+			decSur = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SUR).Dan, m_SpdInfo.Fld(fldId.SUR).Retu)
+			decKihonTanka = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.KIHON_TANKA).Dan, m_SpdInfo.Fld(fldId.KIHON_TANKA).Retu)
 
 
 
 			' Uses the customer's KNG_HSU_FL and the row's DENKU_CD and HIN_SYU_BNR.
-			FK22.FK22_AutoCalc_KihonKin(tHide.DENKU_CD, tHide.HIN_SYU_BNR, decKihonSu, decTankaKijyun, m_Toksk.KNG_HSU_FL, decKihonKin, "エラー表示する")
+			FK22.FK22_AutoCalc_KihonKin(tHide.DENKU_CD, tHide.HIN_SYU_BNR, decSur, decKihonTanka, m_Toksk.KNG_HSU_FL, decKihonKin, "エラー表示する")
 
 			SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.KIHON_KIN).Dan, m_SpdInfo.Fld(fldId.KIHON_KIN).Retu, decKihonKin, bChgFl)
 			' Only a changed base amount carries on to the line tax and totals. If the computed
@@ -224,11 +224,11 @@ Partial Public Class FRM_D11_001
 			With m_SpdInfo
 
 				Dim strKyoukuCd_ForSyo As String = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.HIN_CD).Dan, m_SpdInfo.Fld(fldId.HIN_CD).Retu)
-				Dim decBetHinKbnKbn_ForSyo As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SUR).Dan, m_SpdInfo.Fld(fldId.SUR).Retu)
-				Dim intKachuKbn_ForSyo As Integer = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.TUKISU).Dan, m_SpdInfo.Fld(fldId.TUKISU).Retu)
+				Dim decSur As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SUR).Dan, m_SpdInfo.Fld(fldId.SUR).Retu)
+				Dim intTukisu As Integer = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.TUKISU).Dan, m_SpdInfo.Fld(fldId.TUKISU).Retu)
 
-				Dim strRiyouSyaKbn_ForSyo As String = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.KIKAN_TO).Dan, m_SpdInfo.Fld(fldId.KIKAN_TO).Retu)
-				strRiyouSyaKbn_ForSyo.Replace("/", "")
+				Dim strKikanTo As String = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.KIKAN_TO).Dan, m_SpdInfo.Fld(fldId.KIKAN_TO).Retu)
+				strKikanTo.Replace("/", "")
 
 				'計上行なので直せない
 				SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.IDLE_NISSU).Dan, m_SpdInfo.Fld(fldId.IDLE_NISSU).Retu, False)
@@ -307,11 +307,11 @@ Partial Public Class FRM_D11_001
 
 				'消費税伝票の場合、全部見えるけど触らせない。
 				Dim strKyoukuCd_ForSyo As String = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.HIN_CD).Dan, m_SpdInfo.Fld(fldId.HIN_CD).Retu)
-				Dim decBetHinKbnKbn_ForSyo As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SUR).Dan, m_SpdInfo.Fld(fldId.SUR).Retu)
-				Dim intKachuKbn_ForSyo As Integer = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.TUKISU).Dan, m_SpdInfo.Fld(fldId.TUKISU).Retu)
+				Dim decSur As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SUR).Dan, m_SpdInfo.Fld(fldId.SUR).Retu)
+				Dim intTukisu As Integer = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.TUKISU).Dan, m_SpdInfo.Fld(fldId.TUKISU).Retu)
 
-				Dim strRiyouSyaKbn_ForSyo As String = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.KIKAN_TO).Dan, m_SpdInfo.Fld(fldId.KIKAN_TO).Retu)
-				strRiyouSyaKbn_ForSyo.Replace("/", "")
+				Dim strKikanTo As String = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.KIKAN_TO).Dan, m_SpdInfo.Fld(fldId.KIKAN_TO).Retu)
+				strKikanTo.Replace("/", "")
 
 				'------------------------------------------------------------------------
 

@@ -19,8 +19,8 @@ Partial Public Class FRM_D11_001
 
         Dim sDenKbn As String
         Dim lSuryo As Decimal
-        Dim lInTankaKISETU As Integer
-        Dim sGENDOMM As String
+        Dim lTukisu As Integer
+        Dim sKikanTo As String
         Dim bNegativeRed As Boolean
 
         ' The result stays -255 unless every step succeeds. On an exception it keeps that value
@@ -38,10 +38,10 @@ Partial Public Class FRM_D11_001
 
                 lSuryo = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)
 
-                lInTankaKISETU = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu)
+                lTukisu = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu)
 
-                sGENDOMM = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.KIKAN_TO).Dan, .Fld(fldId.KIKAN_TO).Retu)
-                sGENDOMM.Replace("/", "")
+                sKikanTo = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.KIKAN_TO).Dan, .Fld(fldId.KIKAN_TO).Retu)
+                sKikanTo.Replace("/", "")
 
                 ' Fields 2, 14 and 20 to 23 are closed in every case, whatever the slip type or
                 ' settlement state.

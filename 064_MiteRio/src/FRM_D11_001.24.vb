@@ -21,12 +21,12 @@ Partial Public Class FRM_D11_001
                 '-----単位フォーマット取得用(表示単位調整)
                 Dim sHacchuuTani As String
                 '-----重量計算用数量
-                Dim dSiyouryou As Decimal
-                Dim nHacchusu As Integer
+                Dim dSur As Decimal
+                Dim nTukisu As Integer
                 '-----
                 sHacchuuTani = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
-                dSiyouryou = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)
-                nHacchusu = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu)
+                dSur = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)
+                nTukisu = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.TUKISU).Dan, .Fld(fldId.TUKISU).Retu)
                 Call SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.KIKAN_TO).Dan, .Fld(fldId.KIKAN_TO).Retu).Replace("/", "")
 
 

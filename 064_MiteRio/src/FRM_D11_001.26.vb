@@ -194,12 +194,12 @@ Partial Public Class FRM_D11_001
         Dim i As Integer, j As Integer
         Dim typHideInfo As typSpdHideFld
         Dim iFirstRow As Integer
-        Dim decGenka, decKin, decZeiOff, decZei As Decimal
-        Dim decSeikyuKin, decSeikyuZeiOff, decSeikyuZei As Decimal
+        Dim decGenka, decSur, decZeiOff, decZei As Decimal
+        Dim decSeikyuKin, decKihonGenka, decSeikyuZei As Decimal
         Dim decArariKin As Decimal
         Dim decArariRitu As Decimal
         Dim bArariMinus As Boolean
-        Dim strZeiRit As String
+        Dim strKazeiRm As String
         Dim intGokeiKin As Integer
 
         Try
@@ -228,18 +228,18 @@ Partial Public Class FRM_D11_001
 
                         decGenka = GetCellValue_Decimal(Me.spd1_Main, i + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu)
                         decSeikyuKin = GetCellValue_Decimal(Me.spd1_Main, i + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu)
-                        decSeikyuZeiOff = GetCellValue_Decimal(Me.spd1_Main, i + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu)
+                        decKihonGenka = GetCellValue_Decimal(Me.spd1_Main, i + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu)
                         decSeikyuZei = GetCellValue_Decimal(Me.spd1_Main, i + .Fld(fldId.KIHON_KIN).Dan, .Fld(fldId.KIHON_KIN).Retu)
 
-                        decKin = GetCellValue_Decimal(Me.spd1_Main, i + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)
-                        strZeiRit = GetCellValue_String(Me.spd1_Main, i + .Fld(fldId.KAZEI_RM).Dan, .Fld(fldId.KAZEI_RM).Retu)
+                        decSur = GetCellValue_Decimal(Me.spd1_Main, i + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)
+                        strKazeiRm = GetCellValue_String(Me.spd1_Main, i + .Fld(fldId.KAZEI_RM).Dan, .Fld(fldId.KAZEI_RM).Retu)
 
                         '必ず行わせる---ここより上で行単位の処理をする
                         With m_BdTotal
                             .LineCnt += 1
                             ' Only rows that are not deleted reach this block. Every running total
                             ' is built here, and row-level values must be read above this point.
-                            .GENKA += decGenka + decSeikyuZeiOff + decArariKin
+                            .GENKA += decGenka + decKihonGenka + decArariKin
                             .KIN += decSeikyuKin + decSeikyuZei + decZei
                             .ZEIOFF += typHideInfo.ZEIOFF + typHideInfo.KIHON_ZEIOFF
                             .ZEI += typHideInfo.ZEI + typHideInfo.KIHON_ZEI
@@ -263,19 +263,19 @@ Partial Public Class FRM_D11_001
                                 Case "512", "513", "522", "523"
                                     '割戻および値引は除外
                                 Case Else
-                                    .JUR += typHideInfo.Hin_TANI_JUR * decKin
+                                    .JUR += typHideInfo.Hin_TANI_JUR * decSur
                             End Select
 
 
                         End With
 
                         '消費税率別に集計
-                        FK22_AddToTotalByZeirit(g_TotalByZeirit, typHideInfo.KAZEI_CD, strZeiRit, typHideInfo.ZEIRIT,
+                        FK22_AddToTotalByZeirit(g_TotalByZeirit, typHideInfo.KAZEI_CD, strKazeiRm, typHideInfo.ZEIRIT,
                                                 decSeikyuKin, typHideInfo.ZEIOFF, typHideInfo.ZEI)
                         ' The same row is added a second time under its tax rate, this time for
                         ' the Fld(23) amount with the KIHON tax fields. One row therefore feeds
                         ' two entries into the per-rate totals.
-                        FK22_AddToTotalByZeirit(g_TotalByZeirit, typHideInfo.KAZEI_CD, strZeiRit, typHideInfo.ZEIRIT,
+                        FK22_AddToTotalByZeirit(g_TotalByZeirit, typHideInfo.KAZEI_CD, strKazeiRm, typHideInfo.ZEIRIT,
                                                 decSeikyuZei, typHideInfo.KIHON_ZEIOFF, typHideInfo.KIHON_ZEI)
 
                     End If
