@@ -76,10 +76,10 @@ Partial Public Class FRM_D01_001 : Inherits FRM_COM01_001
 
                                 '伝区コードインデックス検索
                                 With m_SpdInfo
-                                    sDenku_No = GetCellValue_String(spd1_Main, iRow + .Fld(29).Dan, .Fld(29).Retu)
+                                    sDenku_No = GetCellValue_String(spd1_Main, iRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
                                     iDenku_Idx = FK07_GetDenkuIdx(m_DenkuMit, sDenku_No)
-                                    sHIN_CD = GetCellValue_String(spd1_Main, iRow + .Fld(4).Dan, .Fld(4).Retu)
-                                    typHinSyu = CType(GetCellValue_Integer(spd1_Main, iRow + .Fld(38).Dan, .Fld(38).Retu), FKDef.genmHinSyuBnr)
+                                    sHIN_CD = GetCellValue_String(spd1_Main, iRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
+                                    typHinSyu = CType(GetCellValue_Integer(spd1_Main, iRow + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu), FKDef.genmHinSyuBnr)
                                 End With
 
                                 'デフォルトアーギュメント
@@ -121,12 +121,12 @@ Partial Public Class FRM_D01_001 : Inherits FRM_COM01_001
                                 e.Handled = True
 
                                 '伝区コードインデックス検索
-                                With m_SpdInfo.Fld(29)
+                                With m_SpdInfo.Fld(fldId.DENKU_CD)
                                     sDenku_No = GetCellValue_String(spd1_Main, iRow + .Dan, .Retu)
                                 End With
                                 iDenku_Idx = FK07_GetDenkuIdx(m_DenkuMit, sDenku_No)
 
-                                With m_SpdInfo.Fld(4)
+                                With m_SpdInfo.Fld(fldId.HIN_CD)
                                     sHIN_CD = GetCellValue_String(spd1_Main, iRow + .Dan, .Retu)
                                 End With
 
@@ -160,13 +160,13 @@ Partial Public Class FRM_D01_001 : Inherits FRM_COM01_001
 
                             '伝区コードインデックス検索
                             With m_SpdInfo
-                                sDenku_No = GetCellValue_String(spd1_Main, iRow + .Fld(29).Dan, .Fld(29).Retu)
+                                sDenku_No = GetCellValue_String(spd1_Main, iRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
                                 iDenku_Idx = FK07_GetDenkuIdx(m_DenkuMit, sDenku_No)
-                                sHIN_CD = GetCellValue_String(spd1_Main, iRow + .Fld(4).Dan, .Fld(4).Retu)
+                                sHIN_CD = GetCellValue_String(spd1_Main, iRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
                                 ' F3 also passes the product kind code from field 37, which the
                                 ' Space/F4 path does not read.
-                                sHIN_SYU_CD = GetCellValue_String(spd1_Main, iRow + .Fld(37).Dan, .Fld(37).Retu)
-                                typHinSyu = CType(GetCellValue_Integer(spd1_Main, iRow + .Fld(38).Dan, .Fld(38).Retu), FKDef.genmHinSyuBnr)
+                                sHIN_SYU_CD = GetCellValue_String(spd1_Main, iRow + .Fld(fldId.HIN_SYU_CD).Dan, .Fld(fldId.HIN_SYU_CD).Retu)
+                                typHinSyu = CType(GetCellValue_Integer(spd1_Main, iRow + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu), FKDef.genmHinSyuBnr)
                             End With
 
                             Dim arg As New FK18Uri.gtypFK18UriInfo
@@ -194,9 +194,9 @@ Partial Public Class FRM_D01_001 : Inherits FRM_COM01_001
                             e.Handled = True
 
                             With m_SpdInfo
-                                sDenku_No = GetCellValue_String(spd1_Main, iRow + .Fld(29).Dan, .Fld(29).Retu)
+                                sDenku_No = GetCellValue_String(spd1_Main, iRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
                                 iDenku_Idx = FK07_GetDenkuIdx(m_DenkuMit, sDenku_No)
-                                sHIN_CD = GetCellValue_String(spd1_Main, iRow + .Fld(4).Dan, .Fld(4).Retu)
+                                sHIN_CD = GetCellValue_String(spd1_Main, iRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
                             End With
 
                             ' Tag 22 sends a fixed kind code instead of reading field 37, and it
@@ -383,30 +383,30 @@ Partial Public Class FRM_D01_001 : Inherits FRM_COM01_001
     '-------------------------------------------------------------------
     Private Sub spd1_ButtonClicked(ByVal sender As Object, ByVal e As EditorNotifyEventArgs) Handles spd1.ButtonClicked
 
-        Dim cell_Row As Integer
-        Dim cell_Idx As Integer
+        Dim fldIdx As Integer
+        Dim recRow As Integer
 
-        ' The clicked cell is mapped to a field row and index within the record. Only field rows
-        ' 0, 1, 3 and 26 enable the update button, and row 2 does nothing.
-        GetSpdFldIdx(m_SpdInfo, e.Row, e.Column, cell_Row, cell_Idx)
+        ' The clicked cell is mapped to its field and the first row of its record. Only the delete
+        ' and loss checks, the order-done flag and the check mark enable the update button.
+        GetSpdFldIdx(m_SpdInfo, e.Row, e.Column, fldIdx, recRow)
 
-        Select Case cell_Row
+        Select Case fldIdx
 
-            Case 0
-                SpdInput_On_DelChk(cell_Idx)
+            Case fldId.DelChk
+                SpdInput_On_DelChk(recRow)
                 ChangeKosinBtnStateToCanUse()
 
-            Case 1
-                SpdInput_On_LossChk(cell_Idx)
+            Case fldId.LOSS_FL
+                SpdInput_On_LossChk(recRow)
                 ChangeKosinBtnStateToCanUse()
 
-            Case 3
+            Case fldId.JYU_SUMI_FL
                 ChangeKosinBtnStateToCanUse()
 
-            Case 26
+            Case fldId.CHECK_MK
                 ChangeKosinBtnStateToCanUse()
 
-            Case 2
+            Case fldId.DENKU_RM
 
             Case Else
 
@@ -449,7 +449,7 @@ Partial Public Class FRM_D01_001 : Inherits FRM_COM01_001
             SpdReNumber()
             HideEditor(True)
             ' After renumbering, the editor is reopened on field 4 of the inserted record.
-            ShowEditor(cell_top + m_SpdInfo.Fld(4).Dan, m_SpdInfo.Fld(4).Retu, True, False)
+            ShowEditor(cell_top + m_SpdInfo.Fld(fldId.HIN_CD).Dan, m_SpdInfo.Fld(fldId.HIN_CD).Retu, True, False)
 
             ' Totals are recomputed after each structural change to the rows.
             RefreshTotal(-1)

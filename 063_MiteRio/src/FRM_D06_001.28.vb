@@ -88,21 +88,21 @@ Partial Public Class FRM_D06_001
             ' first row 10 and Dan 1, the value is read from row 11.
             With m_SpdInfo
                 ' 売上先
-                Dim strUriageSakiCode As String = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(32).Dan, .Fld(32).Retu)
+                Dim strDenkuCd As String = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
 
                 ' 税制コード
                 '-----------------------------------------------------------------------------------------
-                Dim intZeiseiCode As Integer = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(41).Dan, .Fld(41).Retu)
+                Dim intZeiseiCode As Integer = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu)
 
                 ' 本体金額
                 '-----------------------------------------------------------------------------------------
-                Dim decHontaiKingaku As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(23).Dan, .Fld(23).Retu)
+                Dim decKihonKin As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_KIN).Dan, .Fld(fldId.KIHON_KIN).Retu)
 
                 ' 消費税率
                 '-----------------------------------------------------------------------------------------
-                intTaxWari = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(35).Dan, .Fld(35).Retu)
+                intTaxWari = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.ZEIRIT).Dan, .Fld(fldId.ZEIRIT).Retu)
 
-                Dim decinp_Kin As Decimal = decHontaiKingaku
+                Dim decinp_Kin As Decimal = decKihonKin
                 Dim intinp_TaxRitu As Integer = intTaxWari
 
                 ' The two outputs are written back to this row's columns 38 and 39 below. Any
@@ -116,10 +116,10 @@ Partial Public Class FRM_D06_001
                                                                                                 , "エラー表示する")
 
                 ' 社員価格
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(38).Dan, .Fld(38).Retu, decKeta_SyainSyu)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_ZEIOFF).Dan, .Fld(fldId.KIHON_ZEIOFF).Retu, decKeta_SyainSyu)
 
                 ' キャンセル計上額（請求前取消額）
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(39).Dan, .Fld(39).Retu, decKeta_Zei)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIHON_ZEI).Dan, .Fld(fldId.KIHON_ZEI).Retu, decKeta_Zei)
 
 
             End With
@@ -165,7 +165,7 @@ Partial Public Class FRM_D06_001
                 ' 課税区分
                 '-----------------------------------------------------------------------------------------
                 strKazeiKbn = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + _
-                                                        .Fld(34).Dan, .Fld(34).Retu)
+                                                        .Fld(fldId.KAZEI_CD).Dan, .Fld(fldId.KAZEI_CD).Retu)
 
                 ' Trimmed so that padding in the cell is not part of the category passed to the
                 ' rate lookup.
@@ -178,7 +178,7 @@ Partial Public Class FRM_D06_001
             ' The rate depends on the tax base date as well as the category. It must be written to
             ' column 35 before SpdInput_On_KihonKin runs, because that method reads the rate back
             ' from this cell.
-            Call SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(35).Dan, m_SpdInfo.Fld(35).Retu, intZeiritsu, blnChange)
+            Call SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.ZEIRIT).Dan, m_SpdInfo.Fld(fldId.ZEIRIT).Retu, intZeiritsu, blnChange)
 
             ' The four recalculations run only when blnChange comes back True from the set call
             ' above. Each is passed False so that the totals are refreshed once, at the end, and

@@ -39,7 +39,7 @@ Partial Public Class FRM_D06_001
         Dim msg As String = ""
         Dim intCurRow As Integer
         Dim bolEditable As Boolean = False
-        Dim TOKSK_CD As String = ""
+        Dim HIN_CD As String = ""
         Dim SOUKO_CD As String = ""
         Dim dispHIN_CD As String = ""
         Dim dispHIN_SYU_CD As String = ""
@@ -67,16 +67,16 @@ Partial Public Class FRM_D06_001
                             e.Handled = True
 
                             ' 得意先コード取得
-                            With m_SpdInfo.Fld(3)
-                                TOKSK_CD = GetCellValue_String(spd1_Main, intCurRow + .Dan, .Retu)
+                            With m_SpdInfo.Fld(fldId.HIN_CD)
+                                HIN_CD = GetCellValue_String(spd1_Main, intCurRow + .Dan, .Retu)
                             End With
 
                             ' 倉庫コード取得
-                            With m_SpdInfo.Fld(33)
+                            With m_SpdInfo.Fld(fldId.SOUKO_CD)
                                 SOUKO_CD = GetCellValue_String(spd1_Main, intCurRow + .Dan, .Retu)
                             End With
 
-                            With m_SpdInfo.Fld(60)
+                            With m_SpdInfo.Fld(fldId.Hin_ZAIKO_YOUHI)
                                 ' When field 60 is 0, F3 does nothing at all. Because e.Handled is
                                 ' already True, the key also skips FncItiranKeyDown, and the
                                 ' Finally block still runs with an empty message.
@@ -84,10 +84,10 @@ Partial Public Class FRM_D06_001
                             End With
                             ' The flag in field 61 chooses which list opens. Only KickHinYoteiLst
                             ' receives the warehouse code.
-                            If GetCellValue_Boolean(spd1_Main, intCurRow + m_SpdInfo.Fld(61).Dan, m_SpdInfo.Fld(61).Retu) Then
-                                KickKizaiLst(TOKSK_CD, txtHaitYmd.Text)
+                            If GetCellValue_Boolean(spd1_Main, intCurRow + m_SpdInfo.Fld(fldId.Hin_TANPIN_FL).Dan, m_SpdInfo.Fld(fldId.Hin_TANPIN_FL).Retu) Then
+                                KickKizaiLst(HIN_CD, txtHaitYmd.Text)
                             Else
-                                KickHinYoteiLst(TOKSK_CD, SOUKO_CD, txtHaitYmd.Text)
+                                KickHinYoteiLst(HIN_CD, SOUKO_CD, txtHaitYmd.Text)
                             End If
                     End Select
 
@@ -95,7 +95,7 @@ Partial Public Class FRM_D06_001
                     Select Case CInt(txtEditorStr_Nm.Tag)
                         Case 4      ' 備考
                             Dim HIN_SYU_CD As String = ""
-                            With m_SpdInfo.Fld(32)
+                            With m_SpdInfo.Fld(fldId.DENKU_CD)
                                 HIN_SYU_CD = GetCellValue_String(spd1_Main, intCurRow + .Dan, .Retu)
                             End With
 
@@ -123,7 +123,7 @@ Partial Public Class FRM_D06_001
 
                                 '' 倉庫選択
                                 '' 倉庫:hidden(33)
-                                With m_SpdInfo.Fld(33)
+                                With m_SpdInfo.Fld(fldId.SOUKO_CD)
                                     SOUKO_CD = GetCellValue_String(spd1_Main, intCurRow + .Dan, .Retu)
                                 End With
 
@@ -179,7 +179,7 @@ Partial Public Class FRM_D06_001
                                 Case 4      ' 備考
 
                                     e.Handled = True
-                                    With m_SpdInfo.Fld(4)
+                                    With m_SpdInfo.Fld(fldId.HIN_NM1)
                                         dispHIN_CD = GetCellValue_String(spd1_Main, intCurRow - m_SpdInfo.DanSuu + .Dan, .Retu)
                                         txtEditorStr_Nm.Text = dispHIN_CD
                                         txtEditorStr_Nm.Modified = True
@@ -191,7 +191,7 @@ Partial Public Class FRM_D06_001
 
                                 Case 25
                                     e.Handled = True
-                                    With m_SpdInfo.Fld(25)
+                                    With m_SpdInfo.Fld(fldId.BIKOU)
                                         dispHIN_SYU_CD = GetCellValue_String(spd1_Main, intCurRow - m_SpdInfo.DanSuu + .Dan, .Retu)
                                         txtEditorStr_Nm.Text = dispHIN_SYU_CD
                                         txtEditorStr_Nm.Modified = True
@@ -287,18 +287,18 @@ Partial Public Class FRM_D06_001
 
                                 With m_SpdInfo
                                     ' 電区コード取得
-                                    With .Fld(32)
+                                    With .Fld(fldId.DENKU_CD)
                                         DENKU_CD = GetCellValue_String(spd1_Main, intCurRow + .Dan, .Retu)
                                         ' The slip type's index picks the TANKA_FUGO that signs
                                         ' the chosen price.
                                         intDENKU_Idx = FK07.FK07_GetDenkuIdx(m_DenkuJyuAll, DENKU_CD)
                                     End With
                                     ' 品名コード取得
-                                    With .Fld(3)
+                                    With .Fld(fldId.HIN_CD)
                                         tmpHIN_CD = GetCellValue_String(spd1_Main, intCurRow + .Dan, .Retu)
                                     End With
                                     ' 品種区分取得
-                                    With .Fld(41)
+                                    With .Fld(fldId.HIN_SYU_BNR)
                                         tmpHIN_SYU_KBN = GetCellValue_Integer(spd1_Main, intCurRow + .Dan, .Retu)
                                     End With
                                 End With
@@ -343,7 +343,7 @@ Partial Public Class FRM_D06_001
                                 e.Handled = True
 
                                 ' 品名コード取得
-                                With m_SpdInfo.Fld(3)
+                                With m_SpdInfo.Fld(fldId.HIN_CD)
                                     tmpHIN_CD = GetCellValue_String(spd1_Main, intCurRow + .Dan, .Retu)
                                 End With
 
@@ -377,23 +377,23 @@ Partial Public Class FRM_D06_001
 
                             With m_SpdInfo
                                 ' 電区コード取得
-                                With .Fld(32)
+                                With .Fld(fldId.DENKU_CD)
                                     DENKU_CD = GetCellValue_String(spd1_Main, intCurRow + .Dan, .Retu)
                                     intDENKU_Idx = FK07.FK07_GetDenkuIdx(m_DenkuJyuAll, DENKU_CD)
                                 End With
 
                                 ' 品名コード取得
-                                With .Fld(3)
+                                With .Fld(fldId.HIN_CD)
                                     tmpHIN_CD = GetCellValue_String(spd1_Main, intCurRow + .Dan, .Retu)
                                 End With
 
                                 ' 品種取得
-                                With .Fld(40)
+                                With .Fld(fldId.HIN_SYU_CD)
                                     tmpHIN_SYU_CD = GetCellValue_String(spd1_Main, intCurRow + .Dan, .Retu)
                                 End With
 
                                 ' 品種区分取得
-                                With .Fld(41)
+                                With .Fld(fldId.HIN_SYU_BNR)
                                     tmpHIN_SYU_KBN = GetCellValue_Integer(spd1_Main, intCurRow + .Dan, .Retu)
                                 End With
                             End With
@@ -430,13 +430,13 @@ Partial Public Class FRM_D06_001
 
                             With m_SpdInfo
                                 '電区コード取得
-                                With .Fld(32)
+                                With .Fld(fldId.DENKU_CD)
                                     DENKU_CD = GetCellValue_String(spd1_Main, intCurRow + .Dan, .Retu)
                                     intDENKU_Idx = FK07.FK07_GetDenkuIdx(m_DenkuJyuAll, DENKU_CD)
                                 End With
 
                                 '品名コード取得
-                                With .Fld(3)
+                                With .Fld(fldId.HIN_CD)
                                     tmpHIN_CD = GetCellValue_String(spd1_Main, intCurRow + .Dan, .Retu)
                                 End With
                             End With
@@ -511,17 +511,17 @@ Partial Public Class FRM_D06_001
     Private Sub spd1_ButtonClicked(ByVal sender As System.Object, ByVal e As FarPoint.Win.Spread.EditorNotifyEventArgs) _
         Handles spd1.ButtonClicked
 
-        Dim retRow As Integer = 0
-        Dim retCol As Integer = 0
+        Dim fldIdx As Integer = 0
+        Dim recRow As Integer = 0
 
         ' GetSpdFldIdx maps the clicked sheet cell to a field index. Field 0 toggles the delete
         ' check, and field 26 only enables the update button.
-        GetSpdFldIdx(m_SpdInfo, e.Row, e.Column, retRow, retCol)
-        Select Case retRow
-            Case 0  '削除チェック
-                SpdInput_On_DelChk(retCol)
+        GetSpdFldIdx(m_SpdInfo, e.Row, e.Column, fldIdx, recRow)
+        Select Case fldIdx
+            Case fldId.DelChk  '削除チェック
+                SpdInput_On_DelChk(recRow)
                 ChangeKosinBtnStateToCanUse()
-            Case 26
+            Case fldId.CHECK_MK
 
                 ChangeKosinBtnStateToCanUse()
         End Select
@@ -676,7 +676,7 @@ Partial Public Class FRM_D06_001
             ' The inserted record takes the position intCurRow, so the editor is reopened on field
             ' 3 of that new, empty record.
             Call HideEditor(True)
-            With m_SpdInfo.Fld(3)
+            With m_SpdInfo.Fld(fldId.HIN_CD)
                 Call ShowEditor(intCurRow + .Dan, .Retu, True, False)
             End With
 

@@ -48,7 +48,7 @@ Partial Public Class InvoicePrintForm
     Private Structure typTotalByZeirit
         Public ZEIRIT As Decimal
         Public TaxClassCode As String
-        Public TaxClassRemark As String
+        Public TaxClassShortName As String
         Public Amount As Decimal
         Public ZEIOFF As Decimal
         Public LumpSumTax As Decimal
@@ -60,7 +60,7 @@ Partial Public Class InvoicePrintForm
         Public Sub Initialize()
             Me.ZEIRIT = 0
             Me.TaxClassCode = ""
-            Me.TaxClassRemark = ""
+            Me.TaxClassShortName = ""
             Me.Amount = 0
             Me.ZEIOFF = 0
             Me.LumpSumTax = 0
@@ -68,9 +68,9 @@ Partial Public Class InvoicePrintForm
     End Structure
     ''' <summary>列インデックス</summary>
     Private Enum enmCol 'チェッカー＞カラム情報
-        SequenceSkipCode
-        SequenceSkipAccount
-        SequenceSkipName
+        SeqskCd
+        SeqskKm
+        SeqskNm
         Zenkai
         KonkaiNyu
         Kurikosi
@@ -80,7 +80,7 @@ Partial Public Class InvoicePrintForm
         KonkaiZan
         LastSeqSimeYmd
         IssueTypeName
-        BusinessRemark
+        JigyouRm
         NyukinGrpKbn
         ''' <summary>
         ''' Keep this entry last: its value, 14, equals the number of columns above it.
