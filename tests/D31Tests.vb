@@ -110,8 +110,7 @@ Public Class D31Tests
             Ui.Find(Of Control)(frm, "txtHtuNo_Fr").Text = "3101"
             Ui.Find(Of Control)(frm, "txtHtuNo_To").Text = "3101"
             Ui.Click(frm, "btnKensaku")
-            Dim t As Date = Now.AddSeconds(20)
-            Do : Application.DoEvents() : Loop Until frm.Enabled OrElse Now > t
+            Ui.Wait(frm)
             Ui.Click(frm, "btnSentaku")
             Ui.Click(frm, "btnSentaku")
             Assert.That(FK03HtuMei.m_SansyoInfo.IsSelected, [Is].True, String.Join("|", ui.Messages))
