@@ -454,6 +454,7 @@ Public Class FRM_LU05_001
             FK01_WriteOpeLog("集計", strTemp & ", 返却日: " & txtHenkYmdFr.Text & " ～ " & txtHenkYmdTo.Text & ", 得意先コード: " & txtTokskCd.Text)
 
             Me.spdMain.Visible = False
+            Call SubChangeMode(MyMode.Init)
             ' On every exit path the progress form is closed in Finally.
             m_frmSyori = New FRM_COM09_001(Me, True, {"データ取得中", "データ表示中"})
             m_frmSyori.SetBarValue(1, 0, 0)
