@@ -401,6 +401,7 @@ Public Class ShippingScheduleForm
             ' The grid is hidden before fetching; it is shown again only by Display mode, after a
             ' search that returns rows.
             Panel2.Visible = False
+            SubChangeMode(MyMode.Init)
 
             ''表示処理----------------------------------------------------------------------------------
             ''進捗状況表示準備
@@ -884,7 +885,7 @@ FncExit:
                 Thread.Sleep(100)
                 nRet = ReadPgHandle(strPgId, errMsg)
                 If nRet = 0 Then Exit Do
-                If nRet = 15 Then nCount += 1 Else Exit Try
+                If nRet = 15 Then nCount += 1 Else errMsg = "" : Exit Try
                 If nCount > 50 Then Exit Do
             Loop
 
@@ -1262,8 +1263,8 @@ FncExit:
 
     ''' <summary>
     ''' Type 0 takes order rows (JDATA_NO &lt;&gt; 0); any other type takes pickup rows (JDATA_NO =
-    ''' 0). HAIHEN_CD '2000' narrows either to deliveries. Both are sorted by date, time and staff
-    ''' code, the same keys the page breaks use.
+    ''' 0). HAIHEN_CD '2000' narrows either to deliveries. Both are sorted by date, staff code and
+    ''' time, so the page-break keys (date and staff) each form one run.
     ''' </summary>
     Private Function PrintData(ByVal PI_PrintType As Integer, _
                                ByVal PI_ForExcel As Boolean) As Integer
@@ -1278,20 +1279,20 @@ FncExit:
                 If Me.chkPrintHaisoOnly.Checked Then
                     drList = m_allData.Select("HAIHEN_CD = '2000' AND " & _
                                              "JDATA_NO <> 0", _
-                                             "YMD ASC, UNSO_TIME ASC, UNSO_TAN_CD ASC")
+                                             "YMD ASC, UNSO_TAN_CD ASC, UNSO_TIME ASC")
                 Else
                     drList = m_allData.Select("JDATA_NO <> 0", _
-                                             "YMD ASC, UNSO_TIME ASC, UNSO_TAN_CD ASC")
+                                             "YMD ASC, UNSO_TAN_CD ASC, UNSO_TIME ASC")
                 End If
                 '出庫リスト
             Else
                 If Me.chkPrintHaisoOnly.Checked Then
                     drList = m_allData.Select("HAIHEN_CD = '2000' AND " & _
                                          "JDATA_NO = 0", _
-                                         "YMD ASC, UNSO_TIME ASC, UNSO_TAN_CD ASC")
+                                         "YMD ASC, UNSO_TAN_CD ASC, UNSO_TIME ASC")
                 Else
                     drList = m_allData.Select("JDATA_NO = 0", _
-                                         "YMD ASC, UNSO_TIME ASC, UNSO_TAN_CD ASC")
+                                         "YMD ASC, UNSO_TAN_CD ASC, UNSO_TIME ASC")
                 End If
                 '引取リスト
 
