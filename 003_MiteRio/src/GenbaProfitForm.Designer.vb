@@ -573,6 +573,7 @@ Partial Class GenbaProfitForm
         Me.spd1_Sheet1.Columns.Get(6).CellType = CurrencyCellType8
         Me.spd1_Sheet1.Columns.Get(6).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Right
         Me.spd1_Sheet1.Columns.Get(6).Label = "粗利金額"
+        Me.spd1_Sheet1.Columns.Get(6).Locked = True
         Me.spd1_Sheet1.Columns.Get(6).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
         Me.spd1_Sheet1.Columns.Get(6).Width = 109.0!
         Me.spd1_Sheet1.Columns.Get(7).CellType = TextCellType7
