@@ -1159,6 +1159,7 @@ ErrorExit:
                 Next
             Next
 
+            rp.Page.End()
             rp.Report.End()
 
             rp = Nothing
