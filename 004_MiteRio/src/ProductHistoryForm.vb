@@ -594,7 +594,8 @@ ExitFunction:
                         Exit Do
                     End If
                 Else
-                    ' Any other result ends the wait.
+                    ' Any other result ends the wait. ReadPgHandle has already shown its message.
+                    strErrMsg = ""
                     Exit Sub
                 End If
             Loop
