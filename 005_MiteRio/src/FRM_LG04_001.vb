@@ -1104,8 +1104,9 @@ ExitPath:
                     .Cell("**残数", 0, nOutRow).Attr.Format = gstrFmtSurSyosuDisp
 
                     ' Supplier heading rows never get a DataNo value, so CInt of the empty cell
-                    ' gives 0. That is how heading rows are told apart from detail rows here.
-                    If CInt(m_shtMain.Cells(r, enmCol.DataNo).Value) = 0 Then
+                    ' gives 0. Extra return rows have no DataNo either, so the heading's column
+                    ' span is what tells heading rows apart from detail rows here.
+                    If CInt(m_shtMain.Cells(r, enmCol.DataNo).Value) = 0 AndAlso m_shtMain.Cells(r, 1).ColumnSpan > 1 Then
                         '仕入先の見出し行
                         .Cell("**商品コード", 0, nOutRow).Value = Me.spdMain_Sheet1.Cells(r, 1).Text
                         ' Supplier heading rows merge columns 1-4 so the code and short name fit,
@@ -1208,9 +1209,9 @@ ExitPath:
                 .Page.Next(True)
                 .Page.Repeat(1, m_Design_PageRow)
 
-                .Cell("**会社コード").Value = gstrKaiCd
-                .Cell("**会社略名").Value = gstrKaiRyk
-                .Cell("**条件").Value = m_prtJoken
+                .Cell("**会社コード").Value = gstrKaiCd & "　" & gstrKaiRyk
+                .Cell("**会社略名").Value = ""
+                .Cell("**条件").Value = m_prtJoken.ToString
                 .Cell("**作成日").Value = Now.ToString("yyyy/MM/dd", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "作成"
 
                 m_xlsOutRowCount = 0
