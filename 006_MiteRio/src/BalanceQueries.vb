@@ -147,6 +147,7 @@ Module BalanceQueries
             Dim strMsg As String = ex.Message() + vbCrLf + vbCrLf _
                 + stFrm.GetMethod().ReflectedType.ToString() + vbCrLf _
                 + stFrm.GetMethod().Name
+            PO_ErrMsg = strMsg
         End Try
 
         Return intRtn
