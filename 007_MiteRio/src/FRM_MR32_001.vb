@@ -529,6 +529,7 @@ Public Class FRM_MR32_001
                 Select Case CType(drBef("LOG_FL"), MstDef.defLogFl)
                     Case MstDef.defLogFl.Del, MstDef.defLogFl.Add
                         '削除データか新規追加データの場合はひとつ前を使用しない
+                        drBef = Nothing
                     Case MstDef.defLogFl.UpdBefore
                         ' When the previous entry is an update, its after-image replaces it. That
                         ' after-image is what the record looked like just before the current
