@@ -744,6 +744,7 @@ Module MDL_D16_001
                         If DR("KAZEI_RM") Is DBNull.Value Then
                             PO_ErrMsg = "消込対象となる売上伝票の中に課税区分が空白の明細があるため" & vbCrLf & _
                                         "消込処理を行えません"
+                            Exit Function
 
 
                         Else
