@@ -18,7 +18,7 @@ Public Class FRM_LG06_001
     Const C_DSN_PAGEROW_HAITIITIRAN As Integer = 40      '帳票データの行数
 
     ''' <summary>
-    ''' wkRow is compared with this value before the placement list's grand-total block is placed.
+    ''' The next slot row is compared with this value before the placement list's grand-total block is placed.
     ''' </summary>
     Const C_DSN_MEISAI_ROW As Integer = 33                      '明細１ページの行数
     Private Enum MyMode
@@ -642,6 +642,19 @@ Public Class FRM_LG06_001
         Finally
             ' This runs even after an early Exit Sub or an exception.
             FK01_SetDefaultPrinter(gstrDefaultPrinterNm)    '標準のプリンタに設定しなおし
+
+            Try
+                If m_frmSyori IsNot Nothing Then
+                    Dim pnt As IntPtr
+                    Dim msg As String = ""
+                    pnt = Me.Handle
+                    FK01_FncToTopGamen(pnt, msg)
+                    m_frmSyori.Close()
+                    m_frmSyori = Nothing
+                End If
+            Catch ex As Exception
+
+            End Try
 
             Me.Enabled = True
             Me.Cursor = System.Windows.Forms.Cursors.Default
@@ -1596,8 +1609,8 @@ Public Class FRM_LG06_001
                 Next
 
                 ' The grand-total block takes the next 11-row slot after the last office. A new
-                ' page is started only when wkRow has reached C_DSN_MEISAI_ROW.
-                If wkRow >= C_DSN_MEISAI_ROW Then
+                ' page is started only when the next slot would reach C_DSN_MEISAI_ROW.
+                If wkRow + 11 >= C_DSN_MEISAI_ROW Then
                     'ページ数インクリメント
                     wkSheetPage += 1
                     Call MakeNewPageHaitiItiran(wkSheetPage)
