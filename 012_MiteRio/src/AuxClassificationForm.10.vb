@@ -26,6 +26,7 @@ Partial Public Class AuxClassificationForm
         Dim dsList As DataSet = Nothing
         Dim intRet As Integer
         Dim ROW As Integer
+        Dim pck As ExcelPackage = Nothing
         MakeExcel_Direct = -255
 
         Try
@@ -80,7 +81,7 @@ Partial Public Class AuxClassificationForm
                 fi.Delete()
                 fi = New FileInfo(PI_FileNm)
             End If
-            Dim pck As ExcelPackage = New ExcelPackage(fi)
+            pck = New ExcelPackage(fi)
 
             Dim WS As ExcelWorksheet = pck.Workbook.Worksheets.Add("Sheet1")
 
@@ -163,6 +164,10 @@ Partial Public Class AuxClassificationForm
                 dsList.Dispose()
                 dsList = Nothing
             End If
+            If pck IsNot Nothing Then
+                pck.Dispose()
+                pck = Nothing
+            End If
         End Try
 
     End Function
@@ -178,6 +183,7 @@ Partial Public Class AuxClassificationForm
         Dim dsList As DataSet = Nothing
         Dim intRet As Integer
         Dim ROW As Integer
+        Dim pck As ExcelPackage = Nothing
         MakeExcel_Direct_HinBnr = -255
 
         Try
@@ -208,7 +214,7 @@ Partial Public Class AuxClassificationForm
                 fi.Delete()
                 fi = New FileInfo(PI_FileNm)
             End If
-            Dim pck As ExcelPackage = New ExcelPackage(fi)
+            pck = New ExcelPackage(fi)
 
             Dim WS As ExcelWorksheet = pck.Workbook.Worksheets.Add("Sheet1")
 
@@ -350,6 +356,10 @@ Partial Public Class AuxClassificationForm
             If dsList IsNot Nothing Then
                 dsList.Dispose()
                 dsList = Nothing
+            End If
+            If pck IsNot Nothing Then
+                pck.Dispose()
+                pck = Nothing
             End If
         End Try
 
