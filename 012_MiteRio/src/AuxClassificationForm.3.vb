@@ -332,6 +332,9 @@ Skip2:
             If _sheet.RowCount <> 0 Then
                 ' スタイル設定
 
+                ' 削除チェック列
+                _sheet.Cells(0, m_delCol, _sheet.RowCount - 1, m_delCol).StyleName = C_STYLENAME_DELCHK
+
                 ' その他すべての列
                 _sheet.Cells(0, m_delCol + 1, _sheet.RowCount - 1, _sheet.ColumnCount - 1).StyleName = C_STYLENAME_TEXT
 
@@ -418,7 +421,8 @@ EndSub:
             e.Result = -255   ' エラーで初期化（これでセット後リターンすればエラー）
 
 
-            If m_clsGotantou.GetGotantou(txtTokskCd.Text, m_gotantouData, strMSG) < 0 Then
+            Dim strTokskCd As String = CStr(Me.Invoke(New Func(Of String)(Function() txtTokskCd.Text)))
+            If m_clsGotantou.GetGotantou(strTokskCd, m_gotantouData, strMSG) < 0 Then
                 ' ｴﾗｰメッセージは呼び出し側でセットされている
                 Exit Sub
             End If
