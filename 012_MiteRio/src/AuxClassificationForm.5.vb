@@ -287,6 +287,7 @@ Partial Public Class AuxClassificationForm
                     CreateKoumokuList(enmTaisyo.Haitatu, m_List)
                 Case enmTaisyo.ReturnType
                     dlgFileW.FileName = "返却区分リスト"
+                    CreateKoumokuList(enmTaisyo.ReturnType, m_List)
                 Case enmTaisyo.EstimateRemark
                     dlgFileW.FileName = "見積摘要リスト"
                     CreateKoumokuList(enmTaisyo.EstimateRemark, m_List)
@@ -590,7 +591,7 @@ Partial Public Class AuxClassificationForm
                             lstCdStr.Add(_sheet.Cells(intRow, m_cdCol).Text)
 
                         End If
-                    Case CInt(_sheet.Cells(intRow, m_delCol).Value) = 1
+                    Case CBool(_sheet.Cells(intRow, m_delCol).Value) = True
 
                     Case CInt(_sheet.Cells(intRow, m_chgCol).Value) = 1
 
