@@ -1279,11 +1279,11 @@ Partial Public Class FRM_LZ11_001
                 End If
             End If
             '単品を表示する場合,桁数指定は無効にする
-            If m_Joken.TanpinOn Then
+            If chkTanpinOn.Checked Then
                 m_Joken.Keta = ""
             End If
             '単品を表示するか倉庫別商品順以外を選択しているか桁数指定がある場合、在庫情報状態のチェックをしない
-            If m_Joken.TanpinOn OrElse m_Joken.Tyohyo <> TyohyoSyu.SoukoHin OrElse m_Joken.Keta <> "" Then
+            If chkTanpinOn.Checked OrElse cboTyohyo.SelectedIndex <> TyohyoSyu.SoukoHin OrElse m_Joken.Keta <> "" Then
                 m_Joken.Zaiko = ZaikoJotai.NoCheck '在庫情報状態
             End If
 
@@ -1425,17 +1425,19 @@ Partial Public Class FRM_LZ11_001
             frmPV = New MiteRio.FRM_COM01_Preview(C_XLS_SHEET_NM, gstrMyTmpDirNm & "\帳簿在庫一覧表", prtrnm, True)
 
 
-            ' プレビューを実行 
-            frmPV.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM))
+            Try
+                ' プレビューを実行 
+                frmPV.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM))
 
-            If chkPreview.Checked Then
-                frmPV.ShowDialog(Me)
-            Else
-                frmPV.PrintDirect()
-            End If
-
-            frmPV.Dispose()
-            frmPV = Nothing
+                If chkPreview.Checked Then
+                    frmPV.ShowDialog(Me)
+                Else
+                    frmPV.PrintDirect()
+                End If
+            Finally
+                frmPV.Dispose()
+                frmPV = Nothing
+            End Try
 
         Catch ex As Exception
             strErrMsg = ex.Message & vbCrLf & vbCrLf & New Diagnostics.StackTrace().GetFrame(0).GetMethod().ReflectedType.ToString _
