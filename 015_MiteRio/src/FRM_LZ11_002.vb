@@ -186,7 +186,7 @@ Public Class FRM_LZ11_002
                 '----------------------------------------------------------------------
                 'オプション情報
                 '----------------------------------------------------------------------
-                cboHinNarabi.SelectedIndex = 0
+                cboHinNarabi.SelectedIndex = CInt(.HinJun)
                 txtHinKbn1.Text = .HinKbn1
                 txtHinKbn2.Text = .HinKbn2
                 txtHinKbn3.Text = .HinKbn3
