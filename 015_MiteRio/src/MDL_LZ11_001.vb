@@ -1061,7 +1061,7 @@ Module MDL_LZ11_001
                 ' so codes sharing a prefix merge only while they sit next to each other in the
                 ' sort order chosen above.
                 If CStr(MDL_LZ11_Main.m_Joken.Keta) <> "" Then
-                    If CInt(MDL_LZ11_Main.m_Joken.Keta) < strHinCd.Length Then
+                    If CInt(MDL_LZ11_Main.m_Joken.Keta) <= strHinCd.Length Then
                         If Not strHinCdPrev = strHinCd.Substring(0, CInt(MDL_LZ11_Main.m_Joken.Keta)).Trim Then
                             If strHinCd.Length <= CInt(MDL_LZ11_Main.m_Joken.Keta) Then
                                 strHinCdPrev = strHinCd
@@ -1094,7 +1094,7 @@ Module MDL_LZ11_001
                             GoTo HinKeiCheck
                         End If
                     Else
-                        ' A code no longer than Keta gets no detail row and no ZAN or KON read.
+                        ' A code shorter than Keta gets no detail row and no ZAN or KON read.
                         GoTo HinKeiCheck
                     End If
                 Else
@@ -1149,10 +1149,10 @@ Module MDL_LZ11_001
                 dr("HIN_CD") = CStr(IIf(MDL_LZ11_Main.m_Joken.HinJun = HinNarabi.Km, strHinKm, strHinCd))
                 dr("HIN_NM") = strHinNm
                 dr("KANRI_NO") = strKanriNo
-                dr("TANA_HOU_NM") = CStr(drHin(ii)("TANA_HOU_NM")).Trim                         '帳票項目（棚卸方法）
+                dr("TANA_HOU_NM") = drHin(ii)("TANA_HOU_NM").ToString.Trim                      '帳票項目（棚卸方法）
                 dr("TANKA") = Tanka                                                             '単価
                 ' SetDr_Meisai fills the row and also adds this product into the group total (and
-                ' into HinKei when TanpinOn). This happens before the exclusion and stock-state
+                ' into HinKei). This happens before the exclusion and stock-state
                 ' checks below, so group and grand totals include products whose rows are never
                 ' added to the table.
                 Call SetDr_Meisai(enmKei.NowKei, dr)
@@ -1293,8 +1293,8 @@ HinKeiCheck:
             m_kinZanKon(PI_keiIdx + 1) += m_kinZanKon(PI_keiIdx)
         End If
 
-        ' HinKei gathers detail rows only while TanpinOn is set.
-        If MDL_LZ11_Main.m_Joken.TanpinOn AndAlso PI_keiIdx = enmKei.NowKei Then
+        ' HinKei gathers every detail row.
+        If PI_keiIdx = enmKei.NowKei Then
             m_surZanZen(enmKei.HinKei) += m_surZanZen(PI_keiIdx)
             m_surUri(enmKei.HinKei) += m_surUri(PI_keiIdx)
             m_surMesson(enmKei.HinKei) += m_surMesson(PI_keiIdx)
@@ -1330,7 +1330,7 @@ HinKeiCheck:
             ' The subtotal is written only when the last row added belongs to the same group and
             ' code. Products that wrote no detail row get no subtotal.
             If CStr(drPn("GROUP_CD")).Trim = PI_GroupCd AndAlso _
-                CStr(drPn("HIN_CD")).Trim = PI_HinCd Then
+                CStr(drPn("HIN_CD_HIHYOJI")).Trim = PI_HinCd Then
                 drHk("GROUP_CD") = PI_GroupCd
                 drHk("GROUP_NM") = drPn("GROUP_NM")
                 drHk("HIN_CD_HIHYOJI") = drPn("HIN_CD_HIHYOJI")
@@ -1374,7 +1374,7 @@ HinKeiCheck:
             ' setting.
             KngHsuFl = CInt(PI_drHin("KNG_HSU_FL"))
 
-            TanaHouNm = CStr(PI_drHin("TANA_HOU_NM"))
+            TanaHouNm = PI_drHin("TANA_HOU_NM").ToString
             ' These names are the literals produced by the CASE in MakeSql_Read_M52_HIN and must
             ' match them exactly. Any other name falls into the stock-unit-price branch.
             If TanaHouNm = "最終仕入" Then
