@@ -158,15 +158,15 @@ Module MDL_LU20_001
                 Do While (i <= (PO_ds.Tables(0).Rows.Count - 1))
 
                     '比較
-                    If L_strGrpCd <> CStr(PO_ds.Tables(0).Rows(i)("GRP_CD")) Then
+                    If L_strGrpCd <> Convert.ToString(PO_ds.Tables(0).Rows(i)("GRP_CD")) Then
                         'コードが変わった
                         'もしくは初回
                         '新しいデータテーブル（コード毎に作ります）
                         L_dtGrp = PO_ds.Tables(0).Clone
                         'コードの変わり目の処理やキャプチャの取得
-                        L_strGrpCd = CStr(PO_ds.Tables(0).Rows(i)("GRP_CD"))
-                        L_strGrpRm = CStr(PO_ds.Tables(0).Rows(i)("GRP_RM"))
-                        While L_strGrpCd = CStr(PO_ds.Tables(0).Rows(i)("GRP_CD"))
+                        L_strGrpCd = Convert.ToString(PO_ds.Tables(0).Rows(i)("GRP_CD"))
+                        L_strGrpRm = Convert.ToString(PO_ds.Tables(0).Rows(i)("GRP_RM"))
+                        While L_strGrpCd = Convert.ToString(PO_ds.Tables(0).Rows(i)("GRP_CD"))
                             '行のコピー
                             L_dtGrp.ImportRow(PO_ds.Tables(0).Rows(i))
                             i = i + 1
@@ -230,7 +230,7 @@ Module MDL_LU20_001
                     ' Values follow the query's column order: GRP_CD, GRP_RM, KAISYU_YMD1,
                     ' SEQSK_CD, SEQSK_NM, KAISYU_YMD2, seven amounts, SIME_YMD. The label goes in
                     ' the SEQSK_CD column.
-                    dt.Rows.Add(CStr(dt.Rows(0)("GRP_CD")), CStr(dt.Rows(0)("GRP_RM")), "", "＊" & dt.TableName & "計＊", "", "", By_Kin(genmKinCol.All), By_Kin(genmKinCol.Furikomi) _
+                    dt.Rows.Add(Convert.ToString(dt.Rows(0)("GRP_CD")), Convert.ToString(dt.Rows(0)("GRP_RM")), "", "＊" & dt.TableName & "計＊", "", "", By_Kin(genmKinCol.All), By_Kin(genmKinCol.Furikomi) _
                                     , By_Kin(genmKinCol.Genkin), By_Kin(genmKinCol.Tegata), By_Kin(genmKinCol.Kogitte), By_Kin(genmKinCol.Koufuri), By_Kin(genmKinCol.Sonota), "")
                 End If
             Next j
@@ -276,7 +276,7 @@ Module MDL_LU20_001
                     ' The grand total row goes only into the last table, after its subtotal.
                     ' GRP_CD and GRP_RM come from that table's first row.
                     If j = PO_ds.Tables.Count - 1 Then
-                        dt.Rows.Add(CStr(dt.Rows(0)("GRP_CD")), CStr(dt.Rows(0)("GRP_RM")), "", "＊" & FK01.gstrKaiRyk & "計＊", "", "", By_Kin(genmKinCol.All), By_Kin(genmKinCol.Furikomi) _
+                        dt.Rows.Add(Convert.ToString(dt.Rows(0)("GRP_CD")), Convert.ToString(dt.Rows(0)("GRP_RM")), "", "＊" & FK01.gstrKaiRyk & "計＊", "", "", By_Kin(genmKinCol.All), By_Kin(genmKinCol.Furikomi) _
                                     , By_Kin(genmKinCol.Genkin), By_Kin(genmKinCol.Tegata), By_Kin(genmKinCol.Kogitte), By_Kin(genmKinCol.Koufuri), By_Kin(genmKinCol.Sonota), "")
                     End If
                 Next j
