@@ -290,7 +290,7 @@ Partial Public Class FRM_C15_001
             e.Result = -255
             Dim tt As Integer = -255
             '設定値更新
-            tt = KousinUnyo(PA_MSG)
+            tt = CInt(Me.Invoke(New Func(Of Integer)(Function() KousinUnyo(PA_MSG))))
             e.Result = tt
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
