@@ -372,9 +372,8 @@ Partial Public Class FRM_C15_001
                 End If
             End If
 
-            ' IsNumeric accepts decimals, e.g. "12.4" passes here and CInt makes it 12, so it also
-            ' passes the range check.
-            If Not IsNumeric(txtOpelogSaveMo.Text) Then
+            ' IsNumeric accepts decimals, so a value with a fractional part is rejected separately.
+            If Not IsNumeric(txtOpelogSaveMo.Text) OrElse CDbl(txtOpelogSaveMo.Text) <> Fix(CDbl(txtOpelogSaveMo.Text)) Then
                 strMsg = "ログ保持期間は1～12の整数で入力してください"
                 Exit Try
             End If
