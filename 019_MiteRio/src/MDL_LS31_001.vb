@@ -364,6 +364,7 @@ FuncEnd:
             ElseIf .Jisya = JisyaSyuturyoku.Nomi Then
                 SbSql.AppendLine(" SK.SIRSK_SYUBETU = '1' AND")
             End If
+            SbSql.AppendLine(" SB.DENKU_CD <>'311' AND")
             SbSql.AppendLine(" SH.SIHSK_CD = SK.SIHSK_CD AND")
             SbSql.AppendLine(" SH.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
         End With
