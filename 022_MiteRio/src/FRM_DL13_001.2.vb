@@ -35,7 +35,7 @@ Partial Public Class FRM_DL13_001
                 ' stored value is compared as a number string, not as the name "Maximized".
                 If sGamenSize = CStr(FormWindowState.Maximized) Then
                     Me.WindowState = FormWindowState.Maximized
-                ElseIf sGamenSize <> CStr(FormWindowState.Normal) Then
+                ElseIf sGamenSize = CStr(FormWindowState.Normal) Then
                     ' sGamenSize is reused for every key, so each read replaces the previous
                     ' value. A blank value leaves that dimension at its designer default.
                     If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", sGamenSize) = 0 And
@@ -103,7 +103,7 @@ Partial Public Class FRM_DL13_001
             txtTokskNm1.Text = ""
             txtTokskNm1.MaxLength = 100
             txtTokskNm2.Text = ""
-            txtTokskNm1.MaxLength = 100
+            txtTokskNm2.MaxLength = 100
 
             '現場 テキストボックス初期化
             txtGenbaCd.Format = FK01.gusrEditerCharSet_MstCd.Format
