@@ -14,12 +14,12 @@ Partial Class FRM_DL13_001
         Dim TextCellType1 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
         Dim FlatScrollBarRenderer2 As FarPoint.Win.Spread.FlatScrollBarRenderer = New FarPoint.Win.Spread.FlatScrollBarRenderer()
         Dim CheckBoxCellType1 As FarPoint.Win.Spread.CellType.CheckBoxCellType = New FarPoint.Win.Spread.CellType.CheckBoxCellType()
-        Dim DateMinuteDisplayField1 As GrapeCity.Win.Editors.Fields.DateMinuteDisplayField = New GrapeCity.Win.Editors.Fields.DateMinuteDisplayField()
+        Dim DateHourDisplayField1 As GrapeCity.Win.Editors.Fields.DateHourDisplayField = New GrapeCity.Win.Editors.Fields.DateHourDisplayField()
         Dim DateLiteralDisplayField1 As GrapeCity.Win.Editors.Fields.DateLiteralDisplayField = New GrapeCity.Win.Editors.Fields.DateLiteralDisplayField()
-        Dim DateSecondDisplayField1 As GrapeCity.Win.Editors.Fields.DateSecondDisplayField = New GrapeCity.Win.Editors.Fields.DateSecondDisplayField()
-        Dim DateMinuteField1 As GrapeCity.Win.Editors.Fields.DateMinuteField = New GrapeCity.Win.Editors.Fields.DateMinuteField()
+        Dim DateMinuteDisplayField1 As GrapeCity.Win.Editors.Fields.DateMinuteDisplayField = New GrapeCity.Win.Editors.Fields.DateMinuteDisplayField()
+        Dim DateHourField1 As GrapeCity.Win.Editors.Fields.DateHourField = New GrapeCity.Win.Editors.Fields.DateHourField()
         Dim DateLiteralField1 As GrapeCity.Win.Editors.Fields.DateLiteralField = New GrapeCity.Win.Editors.Fields.DateLiteralField()
-        Dim DateSecondField1 As GrapeCity.Win.Editors.Fields.DateSecondField = New GrapeCity.Win.Editors.Fields.DateSecondField()
+        Dim DateMinuteField1 As GrapeCity.Win.Editors.Fields.DateMinuteField = New GrapeCity.Win.Editors.Fields.DateMinuteField()
         Me.Panel1 = New System.Windows.Forms.Panel()
         Me.grpMei = New System.Windows.Forms.GroupBox()
         Me.txtItiranStr = New Ctl_GcColorText(Me.components)
@@ -832,13 +832,13 @@ Partial Class FRM_DL13_001
         Me.txtKibouTime.ContentAlignment = System.Drawing.ContentAlignment.MiddleCenter
         Me.txtKibouTime.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
         Me.txtKibouTime.DisabledForeColor = System.Drawing.Color.Black
-        DateMinuteDisplayField1.ShowLeadingZero = True
+        DateHourDisplayField1.ShowLeadingZero = True
         DateLiteralDisplayField1.Text = ":"
-        DateSecondDisplayField1.ShowLeadingZero = True
-        Me.txtKibouTime.DisplayFields.AddRange(New GrapeCity.Win.Editors.Fields.DateDisplayField() {DateMinuteDisplayField1, DateLiteralDisplayField1, DateSecondDisplayField1})
+        DateMinuteDisplayField1.ShowLeadingZero = True
+        Me.txtKibouTime.DisplayFields.AddRange(New GrapeCity.Win.Editors.Fields.DateDisplayField() {DateHourDisplayField1, DateLiteralDisplayField1, DateMinuteDisplayField1})
         Me.txtKibouTime.DropDown.AllowDrop = False
         DateLiteralField1.Text = ":"
-        Me.txtKibouTime.Fields.AddRange(New GrapeCity.Win.Editors.Fields.DateField() {DateMinuteField1, DateLiteralField1, DateSecondField1})
+        Me.txtKibouTime.Fields.AddRange(New GrapeCity.Win.Editors.Fields.DateField() {DateHourField1, DateLiteralField1, DateMinuteField1})
         Me.txtKibouTime.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup
         Me.txtKibouTime.HighlightText = GrapeCity.Win.Editors.HighlightText.All
         Me.txtKibouTime.ImeMode = System.Windows.Forms.ImeMode.Disable
