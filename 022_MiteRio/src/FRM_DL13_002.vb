@@ -87,21 +87,25 @@ Public Class FRM_DL13_002
 
             'プリンター保存
             '下位Form
-            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath,
+            If cboPrinter.SelectedItem IsNot Nothing Then
+                Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath,
                                              Replace(Me.Name, "002", "001"),
                                              m_iniKeyPrinterNm(0),
                                              cboPrinter.SelectedItem.Text)
+            End If
             'HK用
-            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath,
+            If cboPrinter_HK.SelectedItem IsNot Nothing Then
+                Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath,
                                              Replace(Me.Name, "002", "001"),
                                              m_iniKeyPrinterNm(1),
                                              cboPrinter_HK.SelectedItem.Text)
+            End If
 
             '既存Ver踏襲
             Call WriteUnyo_Kyoyu()
 
 
-            ' DialogResult is set to OK only after m_Joken and both printer keys are written.
+            ' DialogResult is set to OK only after m_Joken and the selected printer keys are written.
             Me.DialogResult = Windows.Forms.DialogResult.OK
             Me.Close()
 
