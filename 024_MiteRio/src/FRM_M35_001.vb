@@ -498,9 +498,10 @@ Exit_Function:
                             ' New rows (Cnter -1) are never locked by the close date.
                             If CInt(.Cells(intCnt, enmCol.Cnter).Value) <> -1 Then
                                 ' The compare is string against yyyyMMdd. A To equal to the close
-                                ' date locks the row, and a blank To sorts below any date, so it
-                                ' also locks the row.
-                                If .Cells(intCnt, enmCol.IdleKikanTo).Text.Replace("/", "") <= dtmSeiqKakuteiDate Then
+                                ' date locks the row, and a blank To is an open period and is
+                                ' not locked.
+                                If .Cells(intCnt, enmCol.IdleKikanTo).Text.Replace("/", "") <> "" AndAlso _
+                                   .Cells(intCnt, enmCol.IdleKikanTo).Text.Replace("/", "") <= dtmSeiqKakuteiDate Then
                                     ' Delete through To become read-only and the delete box is
                                     ' locked, so a closed period can be neither edited nor
                                     ' removed.
@@ -1036,7 +1037,7 @@ Exit_Function:
     End Sub
 
     Private Sub txtCd_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtTokskCd.Enter, _
-            btnKakutei.Enter
+            txtGenbaCd.Enter, btnKakutei.Enter
         Select Case DirectCast(sender, Control).Name
             Case "txtTokskCd"
                 Me.lblSetumei.Text = "【得意先】得意先別商品単価を設定する得意先を指定してください"
@@ -1558,9 +1559,9 @@ Exit_Function:
                 ' save time, not the one from display.
                 MDL_M35_Main.m_clsToksk.GetOneToksk(txtTokskCd.Text, strErrInfo, MstDef.defFindSiyoKbn.All)
 
-                ' The last row is treated as the trailing entry row and is not validated. Rows
+                ' With add rights the last row is the trailing entry row and is not validated. Rows
                 ' marked for deletion are skipped entirely.
-                For intCnt = 0 To .RowCount - 2
+                For intCnt = 0 To .RowCount - If(MDL_M35_Main.m_kengenAdd, 2, 1)
 
                     If Not .Cells(intCnt, enmCol.DelBtn).Value Then
 
@@ -1573,7 +1574,7 @@ Exit_Function:
                         If strIdleKikanTo = "" Then strIdleKikanTo = "99999999"
 
                         If CInt(.Cells(intCnt, enmCol.HenkoFlg).Value) = 1 Then
-                            If strIdleKikanTo <> "" Then
+                            If strIdleKikanTo <> "99999999" Then
                                 ' Both dates are 8-digit yyyyMMdd strings, so a plain string
                                 ' compare orders them as dates. For example "20240301" >
                                 ' "20240215" rejects From 2024/03/01 with To 2024/02/15.
@@ -1631,7 +1632,7 @@ Exit_Function:
                         ' 99999999 >= 20240101, so it is an overlap.
                         If CInt(.Cells(intCnt, enmCol.HenkoFlg).Value) = 1 Then
                             Dim intCnt2 As Integer
-                            For intCnt2 = 0 To .RowCount - 2
+                            For intCnt2 = 0 To .RowCount - If(MDL_M35_Main.m_kengenAdd, 2, 1)
                                 If intCnt2 <> intCnt AndAlso Not .Cells(intCnt2, enmCol.DelBtn).Value Then
                                     Dim strIdleKikanFr2 As String = Trim(Com06.Com06_DaySlashOff(.Cells(intCnt2, enmCol.IdleKikanFr).Text))
                                     Dim strIdleKikanTo2 As String = Trim(Com06.Com06_DaySlashOff(.Cells(intCnt2, enmCol.IdleKikanTo).Text))
@@ -2153,6 +2154,7 @@ Exit_Function:
         Dim intOutListcnt As Integer
         Dim intMakeExcel_Direct As Integer = -255
         Dim rowNo As Integer
+        Dim ep As OfficeOpenXml.ExcelPackage = Nothing
 
         Try
             PO_ErrMsg = ""
@@ -2179,7 +2181,7 @@ Exit_Function:
                 exlFile = New System.IO.FileInfo(PI_FileNm)
             End If
 
-            Dim ep As New OfficeOpenXml.ExcelPackage(exlFile)
+            ep = New OfficeOpenXml.ExcelPackage(exlFile)
             Dim sheet As OfficeOpenXml.ExcelWorksheet
 
             sheet = ep.Workbook.Worksheets.Add("Sheet1")
@@ -2253,6 +2255,10 @@ Exit_Function:
             If Not ds Is Nothing Then
                 ds.Dispose()
                 ds = Nothing
+            End If
+            If Not ep Is Nothing Then
+                ep.Dispose()
+                ep = Nothing
             End If
         End Try
 
