@@ -211,7 +211,7 @@ Partial Public Class MaintenanceSalesForm
 
             'Boldと通常のFontオブジェクト作成しておく(行追加の都度、作成すると重いため)
             m_fntBold = New Font(btnMoveFirst.Font, btnMoveFirst.Font.Style Or FontStyle.Bold)
-            m_fntUnBold = New Font(btnMoveFirst.Font, btnMoveFirst.Font.Style Xor FontStyle.Bold)
+            m_fntUnBold = New Font(btnMoveFirst.Font, btnMoveFirst.Font.Style And Not FontStyle.Bold)
 
             m_nDataNo = 0
 
