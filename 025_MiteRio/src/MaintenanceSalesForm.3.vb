@@ -388,9 +388,9 @@ Partial Public Class MaintenanceSalesForm
 
             '枠の高さを調整
             maxbottom = 0
-            ' Hidden panels are measured too, because this loop does not check Visible.
+            ' Only visible panels are measured, so hidden panels do not keep the group tall.
             For Each objCtl In HeaderPanel.Controls
-                If objCtl.GetType.Name = "Panel" Then
+                If objCtl.GetType.Name = "Panel" AndAlso objCtl.Visible Then
                     With objCtl
                         If .Top + .Height > maxbottom Then
                             maxbottom = .Top + .Height
