@@ -443,7 +443,7 @@ Partial Public Class MaintenanceSalesForm
             End If
 
             With m_Rireki(m_nRirekiPos)
-                lblKensyuNo.Text = Com06_DayFmt(.KENSYU_NO)
+                lblKensyuNo.Text = .KENSYU_NO
                 lblTokskCd.Text = .TOKSK_CD
                 lblTokskNm1.Text = .TOKSK_NM1
                 lblTokskNm2.Text = .TOKSK_NM2
