@@ -87,16 +87,15 @@ Partial Public Class MaintenanceSalesForm
             A_strSQL.AppendLine(" SELECT ")
             A_strSQL.AppendLine(" SEIBIURI_DATA_NO, ")
             A_strSQL.AppendLine(" SEIBIURI_MEI_SEQ, ")
-            A_strSQL.AppendLine(" MNT_YMD, ")
             A_strSQL.AppendLine(" SUM(SUR) AS SumSeibiSur ")
             A_strSQL.AppendLine(" FROM ")
-            ' This subquery groups by MNT_YMD as well, so one detail line can come back as several
-            ' rows. The loop below keeps only the first row of each SEIBIURI_MEI_SEQ run.
-            A_strSQL.AppendLine(" DR58_SEIBIURI_BD_SEIBI_LOG ")
+            ' The current slip sums its own maintenance rows, the ones Read_D58_SEIBIURI_BD_SEIBI
+            ' shows, so each detail line gets one total row.
+            A_strSQL.AppendLine(" D58_SEIBIURI_BD_SEIBI ")
             A_strSQL.AppendLine(" WHERE ")
             A_strSQL.AppendLine(" KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' ")
             A_strSQL.AppendLine(" GROUP BY ")
-            A_strSQL.AppendLine(" SEIBIURI_DATA_NO, SEIBIURI_MEI_SEQ, MNT_YMD ")
+            A_strSQL.AppendLine(" SEIBIURI_DATA_NO, SEIBIURI_MEI_SEQ ")
             A_strSQL.AppendLine("  ) AS SBS ON ")
             A_strSQL.AppendLine("  SBS.SEIBIURI_DATA_NO = SB.SEIBIURI_DATA_NO AND ")
             A_strSQL.AppendLine("  SBS.SEIBIURI_MEI_SEQ = SB.SEIBIURI_MEI_SEQ ")
