@@ -60,6 +60,7 @@ Partial Public Class MaintenanceSalesForm
                 ' The summed quantity is checked before the maintenance rows, so a change in the
                 ' total is found without walking the inner rows.
                 If PI_OneHd1.Bd(D).SumSeibiSur <> PI_OneHd2.Bd(D).SumSeibiSur Then : Exit Try : End If
+                If PI_OneHd1.Bd(D).Bd_Seibi.Count <> PI_OneHd2.Bd(D).Bd_Seibi.Count Then : Exit Try : End If
                 For E As Integer = 0 To PI_OneHd1.Bd(D).Bd_Seibi.Count - 1
                     '***** 整備行明細行比較 *****'
                     If PI_OneHd1.Bd(D).Bd_Seibi(E).HIN_CD <> PI_OneHd2.Bd(D).Bd_Seibi(E).HIN_CD Then : Exit Try : End If
