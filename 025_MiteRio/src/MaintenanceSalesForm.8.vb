@@ -113,6 +113,10 @@ Partial Public Class MaintenanceSalesForm
 
                         SetSpd.Initialize()
 
+                        spd1_Main.Cells(nRow, 0).ColumnSpan = 1
+                        spd1_Main.Cells(nRow, 3).ColumnSpan = 1
+                        spd1_Main.Cells(nRow, 5).ColumnSpan = 1
+
                         'スタイル設定
                         spd1_Main.Cells(nRow, 0, nRow, 1).StyleName = C_STYLENAME_CHK
                         spd1_Main.Cells(nRow, 2, nRow, 4).StyleName = C_STYLENAME_TEXT
@@ -178,6 +182,10 @@ Partial Public Class MaintenanceSalesForm
 
                         SetSpd.Initialize()
 
+                        spd1_Main.Cells(nRow, 0).ColumnSpan = 1
+                        spd1_Main.Cells(nRow, 3).ColumnSpan = 1
+                        spd1_Main.Cells(nRow, 5).ColumnSpan = 1
+
                         'スタイル設定
                         spd1_Main.Cells(nRow, 0, nRow, 1).StyleName = C_STYLENAME_CHK
                         spd1_Main.Cells(nRow, 2, nRow, 4).StyleName = C_STYLENAME_TEXT
@@ -238,6 +246,10 @@ Partial Public Class MaintenanceSalesForm
                             nRow = nEdraban * .DanSuu
 
                             SetSpd.Initialize()
+
+                            spd1_Main.Cells(nRow, 0).ColumnSpan = 1
+                            spd1_Main.Cells(nRow, 3).ColumnSpan = 1
+                            spd1_Main.Cells(nRow, 5).ColumnSpan = 1
 
                             'スタイル設定
                             If SeibiCnt = 0 Then
