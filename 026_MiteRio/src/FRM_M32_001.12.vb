@@ -77,10 +77,11 @@ Partial Public Class FRM_M32_001
                             If typWriteData.KousinSiji <> 0 Then
                                 'キー
                                 typWriteData.CD = .Cells(i, 2).Text
+                                typWriteData.JIGYOU_CD = .Cells(i, 23).Text
 
                                 '更新データセット
                                 If typWriteData.KousinSiji = defKousin.Add Or typWriteData.KousinSiji = defKousin.Upd Then
-                                    ' Delete rows carry only CD, because FncDelete receives only
+                                    ' Delete rows carry only the keys read above, because FncDelete receives only
                                     ' the code. Column numbers are fixed grid positions, and the
                                     ' skipped indices are not read here. Any change to the grid
                                     ' layout must be matched in this list.
