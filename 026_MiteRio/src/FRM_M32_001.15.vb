@@ -103,11 +103,13 @@ Partial Public Class FRM_M32_001
                 txtIraininNm.Text = i_typToksk.IRAININ_NM.Trim()
                 chkJidoHikiYouhi.Checked = i_typToksk.JIDO_HIKI_YOUHI = 1
                 radJidoHikiKozaFl_KozaCd.Checked = (i_typToksk.JIDO_HIKI_KOZA_FL = 0)
+                radJidoHikiKozaFl_Toksk.Checked = (i_typToksk.JIDO_HIKI_KOZA_FL <> 0)
                 txtJidoBankCd.Text = i_typToksk.JIDO_BANK_CD.Trim()
                 txtJidoBankNm.Text = i_typToksk.JIDO_BANK_NM.Trim()
                 txtJidoSitenCd.Text = i_typToksk.JIDO_SITEN_CD.Trim()
                 txtJidoSitenNm.Text = i_typToksk.JIDO_SITEN_NM.Trim()
                 radJidoKozaSyu_Futu.Checked = (i_typToksk.JIDO_KOZA_SYU = FKDef.genmKozaSyu.Futu)
+                radJidoKozaSyu_Toza.Checked = (i_typToksk.JIDO_KOZA_SYU <> FKDef.genmKozaSyu.Futu)
                 txtJidoKozaNo.Text = i_typToksk.JIDO_KOZA_NO.Trim()
                 txtJidoMeigi.Text = i_typToksk.JIDO_MEIGI.Trim()
             Else
