@@ -285,8 +285,9 @@ Partial Public Class FRM_M32_001
                 Select Case menuItem.Text
                     ' This must equal subB1.Text exactly, including "(&D)".
                     Case "初期値設定(&D)"
-                        Dim frmSyoki As New FRM_M32_005()
-                        frmSyoki.ShowDialog(Me)
+                        Using frmSyoki As New FRM_M32_005()
+                            frmSyoki.ShowDialog(Me)
+                        End Using
                 End Select
             End If
         Catch ex As Exception
