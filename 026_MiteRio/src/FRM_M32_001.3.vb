@@ -306,7 +306,7 @@ EXITPROC:
 
             Else
                 'すべての列をロック
-                Call SetCellState(spdMaster.ActiveSheet, PI_FirstRow, 1, PI_LastRow, spdMaster.ActiveSheet.ColumnCount - 1, UnEditable_Skip)
+                Call SetCellState(spdMaster.ActiveSheet, PI_FirstRow, 2, PI_LastRow, spdMaster.ActiveSheet.ColumnCount - 1, UnEditable_Skip)
             End If
 
             intRtn = 0
