@@ -639,7 +639,7 @@ Partial Class FRM_M32_001
         Me.txtCd.orgInvalidCdClear = True
         Me.txtCd.orgLabelNm1 = Nothing
         Me.txtCd.orgLabelNm2 = Nothing
-        Me.txtCd.orgLabelRm = Me.lblTanRm
+        Me.txtCd.orgLabelRm = Nothing
         Me.txtCd.orgNeedHinSyokeihiFl = -1
         Me.txtCd.orgNeedKeyDownSansyo = True
         Me.txtCd.orgNeedTanpinFl = FKDef.genmFindTapinFl.All
