@@ -59,6 +59,7 @@ Partial Public Class FRM_M32_001
         txtJidoBankNm.Enter, _
         txtJidoSitenCd.Enter, _
         txtJidoSitenNm.Enter, _
+        radJidoKozaSyu_Toza.Enter, radJidoKozaSyu_Futu.Enter, _
         txtJidoKozaNo.Enter, _
         txtJidoMeigi.Enter, _
         txtYsn_t_day.Enter, _
@@ -72,6 +73,7 @@ Partial Public Class FRM_M32_001
         cboTkaSyuruiRent.Enter, _
         txtTkaKakeRateRent.Enter, _
         cboTkaSyuruiKihon.Enter, _
+        txtTkaKakeRateKihon.Enter, _
         cboNhnPrnFl.Enter, _
         cboNhnSeqPrnFl.Enter, _
         cboHikitoriPrnFl.Enter, _
