@@ -350,7 +350,7 @@ Partial Public Class FRM_M32_001
 
                 ' The search text is trimmed in the box itself, so the screen shows what was
                 ' actually searched. Blank text adds no code, kana or name condition.
-                txtJoken.Text = Trim(txtJoken.Text)
+                Me.Invoke(New MethodInvoker(Sub() txtJoken.Text = Trim(txtJoken.Text)))
                 If txtJoken.Text <> "" Then
                     ' The code radio takes priority, then kana. If neither is checked, the text is
                     ' matched against the name.
