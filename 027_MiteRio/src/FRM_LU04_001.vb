@@ -616,7 +616,7 @@ Partial Public Class FRM_LU04_001
                 '----------------------------------
                 ' データ表示
                 '----------------------------------
-                Me.spdMain.ActiveSheetIndex = 1
+                Me.spdMain.ActiveSheetIndex = 0
                 Me.spdMain.Visible = True
                 ' Column 1 is used to scroll to the top left because column 0 is hidden. The
                 ' active cell is then moved to column 0.
@@ -1832,7 +1832,7 @@ ERR_DISP:
                 .Cell("**その他３", 0, intOutRow).Attr.Format = FK01.gstrFmtSurSyosuDisp                ' その他３
                 Dim maxCol As Integer
                 intExcelRow = m_Design_StartRow + m_xlsOutRowCount - 1        ' EXCEL行データ位置
-                maxCol = C_DSN_COLS
+                maxCol = m_Design_Cols
                 .Pos(1, intExcelRow, maxCol, intExcelRow).Attr.FontStyle = AdvanceSoftware.VBReport.FontStyle.Bold   '太字を設定する
 
                 ' Totals use the same column indexes as the grid's decSumGoukei, and sales lines
