@@ -402,7 +402,7 @@ Partial Public Class FRM_LG05_001
             m_prtJoken.Length = 0
             m_prtJoken.AppendLine("得意先: " & txtTokskCd.Text & " " & lblTokskRm.Text & " ")
             m_prtJoken.AppendLine("商品: " & txtHinCd.Text & " " & lblHinRm.Text & " ")
-            m_prtJoken.AppendLine("開始日:" & Com06.Com06_DayFmt(m_Joken.KikanYmdFr) & "～" & Com06.Com06_DayFmt(m_Joken.KikanYmdFr) & " ")
+            m_prtJoken.AppendLine("開始日:" & Com06.Com06_DayFmt(m_Joken.KikanYmdFr) & "～" & Com06.Com06_DayFmt(m_Joken.KikanYmdTo) & " ")
             If m_Joken.chkMiHenk = True Then
                 m_prtJoken.AppendLine("返却残ありのみ ")
             End If
@@ -458,7 +458,7 @@ Partial Public Class FRM_LG05_001
             m_prtJoken.Length = 0
             m_prtJoken.Append("得意先: " & txtTokskCd.Text & " " & lblTokskRm.Text & " ")
             m_prtJoken.Append("商品: " & txtHinCd.Text & " " & lblHinRm.Text & " ")
-            m_prtJoken.Append("開始日:" & Com06.Com06_DayFmt(m_Joken.KikanYmdFr) & "～" & Com06.Com06_DayFmt(m_Joken.KikanYmdFr) & " ")
+            m_prtJoken.Append("開始日:" & Com06.Com06_DayFmt(m_Joken.KikanYmdFr) & "～" & Com06.Com06_DayFmt(m_Joken.KikanYmdTo) & " ")
             If m_Joken.chkMiHenk = True Then
                 m_prtJoken.Append("返却残ありのみ ")
             End If
@@ -686,11 +686,10 @@ Partial Public Class FRM_LG05_001
                 .Page.Repeat(1, m_Design_PageRow)
 
                 ''ヘッダ情報の再表示
-                .Cell("**会社コード").Value = gstrKaiCd
-                .Cell("**会社略名").Value = gstrKaiRyk
+                .Cell("**会社コード").Value = gstrKaiCd & "　" & gstrKaiRyk
 
                 ''印刷条件
-                .Cell("**条件").Value = m_prtJoken
+                .Cell("**条件").Value = m_prtJoken.ToString()
                 .Cell("**作成日").Value = Now.ToString("yyyy/MM/dd", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "作成"
 
                 ''出力行カウンタのクリア
