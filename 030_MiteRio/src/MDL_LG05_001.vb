@@ -77,7 +77,7 @@ Module MDL_LG05_001
                 If m_Joken.HenkYoteiYmdFr.Trim <> "" Then PORA_Sql.AppendLine(" JB.HENK_YMD >= '" & Replace(.HenkYoteiYmdFr, "'", "''") & "' AND")
                 If m_Joken.HenkYoteiYmdTo.Trim <> "" Then PORA_Sql.AppendLine(" JB.HENK_YMD <= '" & Replace(.HenkYoteiYmdTo, "'", "''") & "' AND")
                 If .JigyouCd <> "" Then PORA_Sql.AppendLine(" JH.JIGYOU_CD = '" & Replace(.JigyouCd, "'", "''") & "' AND")
-                If .SoukoCd <> "" Then PORA_Sql.AppendLine(" JB.SOUKO_CD = '" & Replace(.SoukoCd, "'", "''") & "' AND")
+                If .SoukoCd <> "" Then PORA_Sql.AppendLine(" SYUKKA.SOUKO_CD = '" & Replace(.SoukoCd, "'", "''") & "' AND")
                 If .SirskCd <> "" Then PORA_Sql.AppendLine(" JB.SIRSK_CD = '" & Replace(.SirskCd, "'", "''") & "' AND")
             End With
 
@@ -400,6 +400,7 @@ Module MDL_LG05_001
                     ' 品名区分ブレイク
                     If LOOPA_i = 0 OrElse OldTOKSK_CD.Trim() <> ReadTOKSK_CD.Trim() OrElse _
                        OldGenbaNm12.Trim() <> ReadGENBA_NM12.Trim() OrElse _
+                       OldGenbaCd.Trim() <> ReadGENBA_CD.Trim() OrElse _
                        OldHIN_CD.Trim() <> ReadHIN_CD.Trim() OrElse _
                        OldHIN_NM1.Trim() <> ReadHIN_NM1.Trim() OrElse _
                        OldKikaku.Trim() <> ReadKIKAKU.Trim() Then
@@ -694,6 +695,7 @@ Module MDL_LG05_001
         Public Sub Initialize()
             KikanYmdFr = ""
             KikanYmdTo = ""
+            JyuNo = ""
             TokskCd = ""
             HinCd = ""
             GenbaNm_Like = ""
