@@ -470,7 +470,7 @@ Partial Class CarRentalEntryForm
         Me.txtKariNm.ImeMode = System.Windows.Forms.ImeMode.Hiragana
         Me.txtKariNm.Location = New System.Drawing.Point(91, 22)
         Me.txtKariNm.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Character
-        Me.txtKariNm.MaxLineCount = 40
+        Me.txtKariNm.MaxLength = 40
         Me.txtKariNm.Name = "txtKariNm"
         Me.txtKariNm.Size = New System.Drawing.Size(290, 19)
         Me.txtKariNm.TabIndex = 0
