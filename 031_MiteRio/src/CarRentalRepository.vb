@@ -272,7 +272,7 @@ Public Class CarRentalRepository
         '対応する受注
         strSQL.AppendLine("LEFT JOIN D06_JYU_HD AS D06 ON ")
         strSQL.AppendLine(" D17.JDATA_NO = D06.JDATA_NO AND ")
-        strSQL.AppendLine(" D17.KAISYA_CD = '" & ToSqlText(gstrKaiCd) & "' ")
+        strSQL.AppendLine(" D06.KAISYA_CD = '" & ToSqlText(gstrKaiCd) & "' ")
 
         strSQL.AppendLine("LEFT JOIN D07_JYU_BD AS D07 ON ")
         strSQL.AppendLine(" D17.JDATA_NO = D07.JDATA_NO AND ")
@@ -528,6 +528,7 @@ Public Class CarRentalRepository
             PO_Struct2.M57_CAR_COLOR = PI_Struct1.M57_CAR_COLOR
             PO_Struct2.KASININ_TAN_NM_OUT = PI_Struct1.KASININ_TAN_NM_OUT
             PO_Struct2.KASININ_TAN_NM_IN = PI_Struct1.KASININ_TAN_NM_IN
+            PO_Struct2.INPMAN_RM = PI_Struct1.INPMAN_RM
 
             Return 0
 
