@@ -229,6 +229,9 @@ Public Module UnyoSettings
             ' the value is new, and the lowest free number for PI_KeyNm is taken.
             If intSubRtn < 0 Then
                 Exit Try
+            ElseIf intSubRtn = 0 Then
+                intRtn = 0
+                Exit Try
             ElseIf intSubRtn = 15 Then
                 intSubRtn = GetNewJokenNo(PI_UnyoKey, PI_KeyNm, intUnyoNo, PO_ErrMsg)
                 If intSubRtn < 0 Then
