@@ -1314,6 +1314,7 @@ Public Class CLS_D01_Mit
 
         Dim wResult As Integer
         Dim wExistTrans As Boolean = False
+        Dim wOldCnter As Integer = PI_HdStruct.CNTER
 
         Try
             PO_ErrMsg = ""
@@ -1461,6 +1462,9 @@ Public Class CLS_D01_Mit
             Dim wSF As StackFrame = (New StackTrace).GetFrame(0)
             PO_ErrMsg = ex.Message + vbCrLf + vbCrLf + wSF.GetMethod.ReflectedType.ToString + vbCrLf + wSF.GetMethod.Name
         Finally
+            If UpdateOneDenpyo <> PUBCONST.RTN_OK Then
+                PI_HdStruct.CNTER = wOldCnter
+            End If
             If PI_CanCommit = True Then
                 If wExistTrans = True Then
                     m_Com01.RollBack()
@@ -3141,9 +3145,9 @@ Public Class CLS_D01_Mit
 
                             '過去の行内に同じ消費税率が存在する時
                             For jj As Integer = 0 To wOldBdList.Count - 1
-                                wTmpBD = wOldBdList(jj)
-                                If wTmpBD.KAZEI_CD = wEditZeiCd(ii).KAZEI_CD AndAlso _
-                                        wTmpBD.ZEIRIT = wEditZeiCd(ii).ZEIRIT Then
+                                If wOldBdList(jj).KAZEI_CD = wEditZeiCd(ii).KAZEI_CD AndAlso _
+                                        wOldBdList(jj).ZEIRIT = wEditZeiCd(ii).ZEIRIT Then
+                                    wTmpBD = wOldBdList(jj)
                                     wTaxUpKomiFl = True
                                     Exit For
                                 End If
