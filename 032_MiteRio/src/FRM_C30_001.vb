@@ -42,6 +42,7 @@ Public Class FRM_C30_001
             w_SqlDs = New DataSet
             If gcnnMain.ExecuteAdapter(wkstrSQL, w_SqlDs, "") <> 0 Then
                 w_ErrMsg = "販売年度の取得に失敗しました"
+                Exit Try
             End If
 
             '削除可能な決算年月日の上限（セットされている決算年月日の３年前）
@@ -219,7 +220,9 @@ Public Class FRM_C30_001
             w_frmFRM_C30_002 = New FRM_C30_002
 
             ' Any result other than OK ends the run quietly, with no message.
-            If w_frmFRM_C30_002.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then
+            Dim w_DlgResult As DialogResult = w_frmFRM_C30_002.ShowDialog(Me)
+            w_frmFRM_C30_002.Dispose()
+            If w_DlgResult <> Windows.Forms.DialogResult.OK Then
                 w_ErrMsg = ""
                 Exit Try
             End If
