@@ -92,7 +92,8 @@ Module MDL_C30_002
             ' Each quantity is rounded to gKetaSUR_SYOSU_CALC decimals before summing. With 0
             ' decimals, 0.4 + 0.4 sums to 0, not 1.
             sb.AppendLine("SUM(ROUND(R31.SUR," & gKetaSUR_SYOSU_CALC & ")) AS ZAN_SUR, ")
-            ' This sum is provisional; MakeWK_ZanKin overwrites ZAN_KIN with quantity × TANKA.
+            ' This sum is provisional; MakeWK_ZanKin overwrites ZAN_KIN with quantity × TANKA
+            ' wherever TANKA is known.
             sb.AppendLine("SUM(R31.ZEIOFF) AS ZAN_KIN, ")
             sb.AppendLine("R31.KANRI_NO, ")
             sb.AppendLine("M52.TANA_HOU, ")
@@ -409,7 +410,7 @@ Module MDL_C30_002
             ' The amount is rounded to whole units, and SQL Server's ROUND takes halves away from
             ' zero. So 2.5 × 101 = 252.5 becomes 253, and 3.25 × 101 = 328.25 becomes 328. This
             ' applies to every row, serial rows included.
-            sb.AppendLine(" ZAN_KIN  =　ROUND(ZAN_SUR * TANKA,0) ")
+            sb.AppendLine(" ZAN_KIN  =　ISNULL(ROUND(ZAN_SUR * TANKA,0), ZAN_KIN) ")
             sb.AppendLine("WHERE")
             sb.AppendLine(" KAISYA_CD = '" & gstrKaiCd & "'")
 
@@ -593,16 +594,16 @@ Module MDL_C30_002
 
             '必要な情報はワークテーブルに全て入っているのでワークからインサート
             sb.Length = 0
-            ' This delete removes every Touroku row dated before the cutoff for the company,
+            ' This delete removes every Touroku row dated on or before the cutoff for the company,
             ' serial rows included, because it has no KANRI_NO condition. ReCreateZaikoZan_Tanpin
             ' inserts without deleting and relies on this having run first. Rows with other
             ' HIN_SYU_BNR values are left in place.
             sb.AppendLine("DELETE FROM R31_SOUKO_HIN ")
             sb.AppendLine("WHERE ")
             sb.AppendLine("HIN_SYU_BNR = '" & FKDef.genmHINSYU.Touroku & "' AND ")
-            ' The comparison is strictly before the cutoff, so Touroku rows dated on the cutoff
-            ' itself remain. The new rows inserted below are dated on the cutoff.
-            sb.AppendLine("INOUT_YMD < '" & m_DelSetlYmd & "' AND ")
+            ' The comparison includes the cutoff, so Touroku rows dated on the cutoff itself are
+            ' removed too. The new rows inserted below are dated on the cutoff.
+            sb.AppendLine("INOUT_YMD <= '" & m_DelSetlYmd & "' AND ")
             sb.AppendLine("KAISYA_CD = '" & gstrKaiCd & "' ")
 
             intResult = gcnnMain.RunSql(sb.ToString)
