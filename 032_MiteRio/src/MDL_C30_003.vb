@@ -750,8 +750,8 @@ Module MDL_C30_003
     Private Function DelShaData(ByRef PO_ErrMsg As String) As Integer
         DelShaData = -255
         Dim strSQL As New StringBuilder
-        ' R21_SIRSHA and R22_SIHA get no code test in this path, unlike DelSirData. Any of their
-        ' rows whose DATA_NO is among the '3' rows goes.
+        ' In R21_SIRSHA and R22_SIHA only rows whose own code is '3' go, so ledger rows of other
+        ' slip types that share the number stay.
         Dim aryTblName As String() = {"D81_SHA_HD", "D82_SHA_BD", "DR81_SHA_HD_LOG", "DR82_SHA_BD_LOG", _
                                       "R21_SIRSHA", "R22_SIHA", "D36_SIR_KESI"}
         '基本情報テーブル
@@ -772,6 +772,10 @@ Module MDL_C30_003
                 strSQL.AppendLine("LEFT JOIN WC30_DEL_DENPYO AS WK ON ")
                 strSQL.AppendLine("WK.DEN_BNR_CD ='3' AND  ")
                 strSQL.AppendLine("WK.DATA_NO = SHA.DATA_NO AND  ")
+                Select Case aryTblName(intCnt)
+                    Case "R21_SIRSHA", "R22_SIHA"
+                        strSQL.AppendLine("SHA.DEN_BNR_CD ='3' AND  ")
+                End Select
                 strSQL.AppendLine("WK.KAISYA_CD = '" & gstrKaiCd & "' ")
 
                 strSQL.AppendLine("WHERE  ")
@@ -1024,6 +1028,7 @@ Module MDL_C30_003
             strSQL.AppendLine("WC30.KAISYA_CD = '" & gstrKaiCd & "' ")
 
             strSQL.AppendLine("WHERE  ")
+            strSQL.AppendLine("WC30.KENSYU_DATA_NO IS NOT NULL AND  ")
             strSQL.AppendLine("BD.KAISYA_CD ='" & gstrKaiCd & "' ")
 
             If gcnnMain.RunSql(strSQL.ToString) <> C_OK Then
@@ -1794,7 +1799,7 @@ Module MDL_C30_003
             strSQL.AppendLine("D54.KAISYA_CD = '" & gstrKaiCd & "' ")
             strSQL.AppendLine("--得意先M ")
             strSQL.AppendLine("LEFT JOIN M32_TOKSK AS M32 ON ")
-            strSQL.AppendLine("M32.TOKSK_CD = M32.TOKSK_CD AND ")
+            strSQL.AppendLine("M32.TOKSK_CD = D53.TOKSK_CD AND ")
             strSQL.AppendLine("M32.KAISYA_CD = '" & gstrKaiCd & "' ")
             strSQL.AppendLine("--請求先残高M ")
             strSQL.AppendLine("LEFT JOIN M63_SEQSK_ZAN AS M63 ON ")
