@@ -387,7 +387,7 @@ Public Class CLS_M34_Nounyu
                 SbSql.AppendLine(" NN.POST_NO = '" & Com06_ForSql(.PostNo, False) & "' AND ")
             End If
             If .Adr_Like <> "" Then
-                SbSql.AppendLine(" (NN.ADR1 LIKE '%" & Com06_ForSql(.Adr_Like, False) & "%' OR NN.ADR2 LIKE '%" & Com06_ForSql(.Adr_Like, False) & "%' OR NN.ADR3 LIKE '%" & Com06_ForSql(.Adr_Like, False) & "%' OR NN.ADR4 LIKE '%" & Com06_ForSql(.Adr_Like, False) & "%') AND ")
+                SbSql.AppendLine(" (NN.ADR1 LIKE '%" & Com06_ForSql(.Adr_Like, False) & "%' OR NN.ADR2 LIKE '%" & Com06_ForSql(.Adr_Like, False) & "%') AND ")
             End If
             If .TelNo <> "" Then
                 SbSql.AppendLine(" NN.TELNO = '" & Com06_ForSql(.TelNo, False) & "' AND ")
