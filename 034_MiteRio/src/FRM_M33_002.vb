@@ -527,7 +527,7 @@ Public Class FRM_M33_002
                     strOutput = ""
                     For iCol = 0 To PI_OutList.Count - 1
                         If iCol <> 0 Then
-                            strOutput = strOutput + vbTab
+                            strOutput = strOutput & PI_Kugiri
                         End If
                         strOutput = strOutput & PI_OutList.Item(iCol).JpnColNm
                     Next
@@ -561,8 +561,10 @@ Public Class FRM_M33_002
                                     strOutput = strOutput & Format(.Rows(iRow).Item(wkColNm), PI_OutList.Item(iCol).FormatStr)
                                 Else
                                     ' A null in an xlGeneral column is written as zero formatted
-                                    ' with FormatStr, not left blank.
-                                    strOutput = strOutput & Format(0, PI_OutList.Item(iCol).FormatStr)
+                                    ' with FormatStr, or left blank when FormatStr is empty.
+                                    If PI_OutList.Item(iCol).FormatStr <> "" Then
+                                        strOutput = strOutput & Format(0, PI_OutList.Item(iCol).FormatStr)
+                                    End If
                                 End If
                             Else
                                 If Not .Rows(iRow).IsNull(wkColNm) Then
@@ -641,7 +643,7 @@ Public Class FRM_M33_002
 
         Dim ds As DataSet = Nothing
         Dim iRet As Integer
-        Dim xlBook As OfficeOpenXml.ExcelPackage
+        Dim xlBook As OfficeOpenXml.ExcelPackage = Nothing
         Dim wkWorkSheet As OfficeOpenXml.ExcelWorksheet
         Dim iRow As Integer
         Dim iCol As Integer
@@ -782,6 +784,11 @@ Public Class FRM_M33_002
             If ds IsNot Nothing Then
                 ds.Dispose()
                 ds = Nothing
+            End If
+
+            If xlBook IsNot Nothing Then
+                xlBook.Dispose()
+                xlBook = Nothing
             End If
 
             Try
