@@ -87,7 +87,7 @@ Public Class GenbaDetailForm
                 Me.Close()
             Case Keys.F5
                 e.Handled = True
-                Call btnOk_Click(Nothing, Nothing)
+                If btnOk.Enabled Then Call btnOk_Click(Nothing, Nothing)
         End Select
     End Sub
 
