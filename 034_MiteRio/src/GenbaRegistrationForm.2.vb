@@ -444,7 +444,7 @@ Partial Public Class GenbaRegistrationForm
     Private Sub spdMaster_LeftChange(ByVal sender As Object, ByVal e As FarPoint.Win.Spread.LeftChangeEventArgs) Handles spdMaster.LeftChange
         ' Frozen columns do not move on a horizontal scroll, so the editor is only repositioned
         ' for columns after them.
-        If m_curEditor IsNot Nothing AndAlso m_curCol >= spdMaster.ActiveSheet.FrozenColumnCount Then
+        If m_curCol >= spdMaster.ActiveSheet.FrozenColumnCount Then
             ResizeEditor()
         End If
     End Sub
@@ -460,7 +460,7 @@ Partial Public Class GenbaRegistrationForm
     Private Sub spdMaster_TopChange(ByVal sender As Object, ByVal e As FarPoint.Win.Spread.TopChangeEventArgs) Handles spdMaster.TopChange
         ' Frozen rows do not move on a vertical scroll, so only rows after them need
         ' repositioning.
-        If m_curEditor IsNot Nothing AndAlso m_curRow >= spdMaster.ActiveSheet.FrozenRowCount Then
+        If m_curRow >= spdMaster.ActiveSheet.FrozenRowCount Then
             ResizeEditor()
         End If
     End Sub
@@ -577,10 +577,10 @@ Partial Public Class GenbaRegistrationForm
                 If m_curEditor Is Nothing Then
                     ShowEditor(m_curRow, m_curCol)
                 Else
-                    ' The spreadsheet's own offset on the form is added here, so the editor tracks
-                    ' the cell after a scroll or resize.
-                    m_curEditor.Top = spdMaster.Top + .Top + 2
-                    m_curEditor.Left = spdMaster.Left + .Left + 2
+                    ' The editor is placed as in ShowEditor, so it tracks the cell after a scroll
+                    ' or resize.
+                    m_curEditor.Top = .Top + 2
+                    m_curEditor.Left = .Left + 2
                     m_curEditor.Width = .Width - 4
                     m_curEditor.Height = .Height - 4
                 End If
