@@ -216,7 +216,7 @@ Partial Public Class GenbaRegistrationForm
                         SetCellState(.ActiveSheet, PI_Row, 2, PI_Row, .ActiveSheet.ColumnCount - 1, genmCellState.UnEditable_Skip)
                     End With
                     .Cells(PI_Row, 2, PI_Row, .ColumnCount - 1).BackColor = spdDeathRowBackColor
-                    .RowHeader.Rows(m_curRow).BackColor = gcolorChangeRow
+                    .RowHeader.Rows(PI_Row).BackColor = gcolorChangeRow
                 Else
                     ' An unchecked row gets its normal per-cell locking back. A negative result
                     ' stops here, and the message filled in by SetSpdCellLock is shown in Finally.
