@@ -352,6 +352,7 @@ Partial Public Class GenbaRegistrationForm
             e.Result = -255
 
             '検索条件のセット
+            Me.Invoke(New MethodInvoker(Sub()
             With m_clsGenba.m_Joken
 
                 '初期化(不要かもしれないが、後々の追加を考慮する)
@@ -389,6 +390,7 @@ Partial Public Class GenbaRegistrationForm
                     .SiyoKbn = MstDef.defFindSiyoKbn.SiyoOff
                 End If
             End With
+                                        End Sub))
 
             'gtypGenbaに該当データを返す
             If m_clsGenba.GetGenba(m_genbaData, strErrMsg) < 0 Then
