@@ -181,11 +181,11 @@ Partial Public Class GenbaRegistrationForm
                                 errCol = m_cdCol
                                 Exit Function
                             Else
-                                ' TOKSK_CodeList holds only site codes of earlier new rows, not
-                                ' customer codes, so a repeated site code is rejected even under
-                                ' another customer. The first occurrence passes because it is
+                                ' TOKSK_CodeList holds the customer and site code pairs of earlier
+                                ' new rows, so only a repeated pair is rejected. The first
+                                ' occurrence passes because it is
                                 ' added only after this test.
-                                If TOKSK_CodeList.IndexOf(.Cells(i, m_cdCol).Text) <> -1 Then
+                                If TOKSK_CodeList.IndexOf(.Cells(i, 2).Text & vbTab & .Cells(i, m_cdCol).Text) <> -1 Then
                                     strErrMsg = "指定されたｺｰﾄﾞの前に同じｺｰﾄﾞが指定されてています。" & vbCrLf & _
                                          "同じ得意先に同じ現場ｺｰﾄﾞで登録する事は出来ません。"
                                     errRow = i
@@ -193,7 +193,7 @@ Partial Public Class GenbaRegistrationForm
                                     Exit Function
                                 End If
                             End If
-                            TOKSK_CodeList.Add(.Cells(i, m_cdCol).Text)
+                            TOKSK_CodeList.Add(.Cells(i, 2).Text & vbTab & .Cells(i, m_cdCol).Text)
                         End If
                     Else
                         If CBool(.Cells(i, m_delCol).Value) = True Then                               '削除チェック処理
