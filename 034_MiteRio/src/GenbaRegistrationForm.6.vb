@@ -735,6 +735,13 @@ Partial Public Class GenbaRegistrationForm
 
         Catch ex As Exception
 
+            Dim st As StackFrame = New StackTrace().GetFrame(0)
+
+            '//エラーログの出力
+            StrErrMsg = ex.Message + vbCrLf + vbCrLf + _
+                        st.GetMethod.ReflectedType.ToString + vbCrLf + _
+                        st.GetMethod.Name
+
         Finally
             ' Runs on every outcome, so the form is re-enabled and the progress animation stopped
             ' even when the reload throws.
