@@ -566,6 +566,7 @@ Partial Public Class FRM_F21_001
             With m_Step_MakeXls
                 .StepNo = 0
                 .PbrVal = 0
+                .PbrMax = 0
 
                 ' Both the period array and each Siwake array are counted from index 1. For
                 ' example, Siwake lengths 4 and 6 add 3 + 5 = 8 to PbrMax.
