@@ -148,9 +148,9 @@ Module MDL_LU42_Gokei
             'ORDER 
             Dim sbOrder As New System.Text.StringBuilder
             ' Blank sort slots are skipped. A comma is added only before a non-empty slot after
-            ' the first.
+            ' the first non-empty one.
             For i As Integer = 0 To 3
-                If i <> 0 Then
+                If sbOrder.Length > 0 Then
                     If m_joken.SortItem(i) <> "" Then
                         sbOrder.Append(", ")
                     End If
@@ -160,7 +160,9 @@ Module MDL_LU42_Gokei
                 End If
             Next
 
-            sbSQL.Append("ORDER BY " & sbOrder.ToString)
+            If sbOrder.Length > 0 Then
+                sbSQL.Append("ORDER BY " & sbOrder.ToString)
+            End If
 
             '-- データセット取得
             If ExecuteJoken(sbSQL.ToString, PO_ds, "") < 0 Then
