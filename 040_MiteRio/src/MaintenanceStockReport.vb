@@ -394,7 +394,7 @@ Module MaintenanceStockReport
                     If i <> 0 Then
                         '今回の検収Noと、１行前の検収Noと相違ある場合
                         If iKensyuNo <> CInt(row1("KENSYU_NO")) Then
-                            If bZeroFlg Then            '０だけの検収ならば対象外とする
+                            If bZeroFlg AndAlso (dt.Rows.Count = 0 OrElse CInt(dt.Rows(dt.Rows.Count - 1)("KENSYU_NO")) <> iKensyuNo) Then            '０だけの検収ならば対象外とする
                             Else
                                 '検収Noブレイク行を編集する
                                 Dim rowWk As DataRow    '計用データ行
