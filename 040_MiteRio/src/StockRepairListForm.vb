@@ -1413,7 +1413,7 @@ LABEL_RTN:
                             .Cell("**検収引取数", 0, rowIdx).Attr.Format = gstrFmtSurSyosuDisp
                             .Cell("**検収整備済数", 0, rowIdx).Attr.Format = gstrFmtSurSyosuDisp
                             .Cell("**整備完了数", 0, rowIdx).Attr.Format = gstrFmtSurSyosuDisp
-                            .Cell("**未整備数", 0, rowIdx).Attr.Format = gstrFmtSurSyosuDisp
+                            .Cell("**未整備残数", 0, rowIdx).Attr.Format = gstrFmtSurSyosuDisp
 
                             '検収No.がゼロの場合
                             If CDec(dt.Rows(j)("KENSYU_NO")) <> 0 Then
