@@ -302,7 +302,7 @@ Public Class FRM_D71_004
             End If
 
             '請求先が同一得意先かどうか
-            If typToksk.CD.Trim <> g_CopySetting.Old_SEQSK_CD Then
+            If typToksk.CD.Trim <> g_CopySetting.Old_SEQSK_CD.Trim Then
                 '得意先自身以外の請求先への入金を行う場合の確認メッセージ
                 If typToksk.CD.Trim <> typToksk.SEQSK_CD.Trim Then
                     If MessageBox.Show("入力された請求先は得意先登録時に請求先として設定されていません。" & vbCrLf & vbCrLf & _
