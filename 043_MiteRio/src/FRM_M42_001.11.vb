@@ -65,9 +65,10 @@ Partial Public Class FRM_M42_001
                             End If
                             '変更がある場合
                             If datLine.KousinSiji <> 0 Then
-                                ' For deletions only CD is read from the grid. The other fields
-                                ' keep the values Initialize gave them.
+                                ' For deletions only CD and JIGYOU_CD are read from the grid. The
+                                ' other fields keep the values Initialize gave them.
                                 datLine.CD = .Cells(i, 2).Text
+                                datLine.JIGYOU_CD = .Cells(i, 21).Text
 
                                 If datLine.KousinSiji = MstDef.defKousin.Add Or datLine.KousinSiji = MstDef.defKousin.Upd Then
                                     datLine.NM1 = .Cells(i, 3).Text              '     仕入先名１
