@@ -413,7 +413,10 @@ Partial Public Class FRM_M42_001
 
 #Region "更新"
 
+    Private m_kousinErrMsg As String = ""
+
     Private Sub bgWorkerKousin_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bgWorkerKousin.DoWork
+        m_kousinErrMsg = ""
         Try
             ' Result is preset to -255. If KousinSirsk throws, the Catch leaves it at -255 and the
             ' completed handler treats that as failure. Because the exception is caught here,
@@ -427,7 +430,7 @@ Partial Public Class FRM_M42_001
             e.Result = resultInt
 
         Catch ex As Exception
-
+            m_kousinErrMsg = ex.Message
         End Try
     End Sub
 
@@ -442,6 +445,7 @@ Partial Public Class FRM_M42_001
             ' detail panel, depending on m_curTaisyo.
             If CType(e.Result, Integer) = -255 Then
                 Call FK01_FncToTopGamenEx(Me.Handle, msg)
+                If m_kousinErrMsg <> "" Then msg = m_kousinErrMsg & If(msg <> "", vbCrLf & msg, "")
             Else
                 If m_curTaisyo = enmTaisyo.Itiran Then
                     Call ShowItiranPanel()
