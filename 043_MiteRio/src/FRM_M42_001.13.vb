@@ -463,7 +463,7 @@ Partial Public Class FRM_M42_001
                                                                          ContentAlignment.MiddleLeft,
                                                                          False,
                                                                          True)))
-                    cboItiranCombo.Items(cboItiranCombo.Items.Count - 1).Tag = "0"
+                    cboItiranCombo.Items(0).Tag = "0"
                     cboItiranCombo.SelectedIndex = 0
                     ' Taken after index 0 is selected, so the cell receives the new summary text.
                     .Cells(m_curRow, CInt(enmCol.SimeTypeNm)).Text = cboItiranCombo.Text
