@@ -113,7 +113,11 @@ Partial Public Class FRM_M42_001
                     Else
                         SyoriBtnChg(SyoriBtnIdxCom.F9, SyoriBtnState.OutOfUse)
                     End If
-                    SyoriBtnChg(SyoriBtnIdxCom.F10, SyoriBtnState.CanUse)       '個別表示
+                    If m_kengenHyj = True Then
+                        SyoriBtnChg(SyoriBtnIdxCom.F10, SyoriBtnState.CanUse)       '個別表示
+                    Else
+                        SyoriBtnChg(SyoriBtnIdxCom.F10, SyoriBtnState.OutOfUse)
+                    End If
                     If m_kengenAdd = True Then
                         SyoriBtnChg(SyoriBtnIdxCom.F11, SyoriBtnState.CanUse)
                     Else
