@@ -219,8 +219,8 @@ Partial Public Class FRM_M42_001
             '編集エディタ非表示
             HideEditor(True)
 
-            Me.Enabled = True
-            Me.Cursor = System.Windows.Forms.Cursors.Default
+            Me.Enabled = False
+            Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
             'アニメーション停止
             Ani_ProgressRev1.EndDsp()
 
