@@ -654,7 +654,7 @@ Partial Public Class FRM_M42_001
                     '----------------------------------------------
                     'リスト内の他行と重複がないか確認
                     '----------------------------------------------
-                    WW_HjoIdx = PI_HjoList.FindIndex(AddressOf FindSameHjoIdx)
+                    WW_HjoIdx = PI_HjoList.FindIndex(Function(item) item.rowIdx <> m_targetHjo.rowIdx And spdMaster.ActiveSheet.Cells(item.rowIdx, 49).Text = m_targetHjo.hjoCd)
                     If WW_HjoIdx <> -1 Then
                         WW_SameHjoSirCd = .Cells(PI_HjoList(WW_HjoIdx).rowIdx, 2).Text & " " & .Cells(PI_HjoList(WW_HjoIdx).rowIdx, 6).Text
                         Me.Enabled = True
@@ -760,7 +760,7 @@ Partial Public Class FRM_M42_001
                     '----------------------------------------------
                     'リスト内の他行と重複がないか確認
                     '----------------------------------------------
-                    WW_HjoIdx = PI_HjoList.FindIndex(AddressOf FindSameHjoIdx)
+                    WW_HjoIdx = PI_HjoList.FindIndex(Function(item) item.rowIdx <> m_targetHjo.rowIdx And spdMaster.ActiveSheet.Cells(item.rowIdx, 50).Text = m_targetHjo.hjoCd)
                     If WW_HjoIdx <> -1 Then
                         WW_SameHjoSirCd = .Cells(PI_HjoList(WW_HjoIdx).rowIdx, 2).Text & " " & .Cells(PI_HjoList(WW_HjoIdx).rowIdx, 6).Text
                         Me.Enabled = True
