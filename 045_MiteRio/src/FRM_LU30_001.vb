@@ -1426,18 +1426,21 @@ Exit_Function:
             End If
 
             Dim frmPre As New FRM_COM01_Preview(C_XLS_SHEET_NM_NOR, FK01.gstrMyTmpDirNm & "\売掛残高一覧表", strPrinterNm, True)
-            ' The document is taken by the sheet name given to Report.Start, C_XLS_SHEET_NM_NOR,
-            ' in both layouts.
-            frmPre.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM_NOR))
+            Try
+                ' The document is taken by the sheet name given to Report.Start, C_XLS_SHEET_NM_NOR,
+                ' in both layouts.
+                frmPre.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM_NOR))
 
-            If chkPreview.Checked Then
-                frmPre.ShowDialog(CType(Me, IWin32Window))
+                If chkPreview.Checked Then
+                    frmPre.ShowDialog(CType(Me, IWin32Window))
 
-            Else
-                frmPre.PrintDirect()
-            End If
+                Else
+                    frmPre.PrintDirect()
+                End If
 
-            frmPre.Dispose()
+            Finally
+                frmPre.Dispose()
+            End Try
             frmPre = Nothing
 
         Catch ex As Exception
