@@ -771,6 +771,7 @@ Module MDL_LU30_001
             ' earlier run.
             strSql.AppendLine("DELETE FROM WLU30_URIKAKE_2 WHERE TANID = '" & gstrTanmatu & "' AND KAISYA_CD = '" & gstrKaiCd & "'")
             If gcnnMain.RunSql(strSql.ToString) < 0 Then
+                PO_ErrMsg = "ワークテーブルのクリアに失敗しました"
                 Exit Function
             End If
 
@@ -937,6 +938,8 @@ Module MDL_LU30_001
             strSql.Length = 0
             strSql.AppendLine("DELETE FROM WLU30_URIKAKE_2 ")
             strSql.AppendLine("WHERE ")
+            strSql.AppendLine(" TANID = '" & gstrTanmatu & "' AND ")
+            strSql.AppendLine(" KAISYA_CD ='" & gstrKaiCd & "' AND ")
             strSql.AppendLine(" TOKSK_CD IN ( ")
             strSql.AppendLine(" SELECT WK.TOKSK_CD FROM ")
             '取引先マスタにある相手先を対象にしたいので
