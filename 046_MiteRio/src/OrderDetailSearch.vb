@@ -322,7 +322,12 @@ Public Module OrderDetailSearch
             End If
 
             '画面表示
+            Dim frmShown As OrderDetailSearchForm = m_SansyoForm
             m_SansyoForm.ShowDialog(PI_OwnerForm)
+            ' A form closed and released by EndSansyo during the dialog is disposed here.
+            If m_SansyoForm IsNot frmShown Then
+                frmShown.Dispose()
+            End If
 
             ' On success the caller receives the list held in m_SansyoInfo itself. The next call's
             ' Initialize replaces that list rather than clearing it.
@@ -439,8 +444,8 @@ Public Module OrderDetailSearch
 
             sbSql.AppendLine("SELECT ")
 
-            ' Every generated column ends with a comma. The ISNULL list that follows must come
-            ' next, and its last entry has no comma.
+            ' Every generated column ends with a comma. The ISNULL list and HAIT_YMD that follow
+            ' must come next, and the last entry has no comma.
             For i = 0 To lstURI.Count - 1
 
                 If lstURI.Item(i).StartsWith("D06_") Then
@@ -464,7 +469,8 @@ Public Module OrderDetailSearch
             sbSql.AppendLine(" ISNULL(TK.TOKSK_RM, '') AS TOKSK_RM, ")
             sbSql.AppendLine(" ISNULL(SK.SIRSK_RM, '') AS SIRSK_RM, ")
             sbSql.AppendLine(" ISNULL(TN1.TAN_RM, '') AS TAN_RM, ")
-            sbSql.AppendLine(" ISNULL(TN2.TAN_RM, '') AS INPMAN_RM ")
+            sbSql.AppendLine(" ISNULL(TN2.TAN_RM, '') AS INPMAN_RM, ")
+            sbSql.AppendLine(" JH.HAIT_YMD ")
 
             sbSql.AppendLine("FROM ")
             sbSql.AppendLine(" " + sTbl1 + " AS JH ")
