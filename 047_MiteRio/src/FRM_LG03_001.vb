@@ -534,7 +534,8 @@ Public Class FRM_LG03_001
             ' 処理
             '
             '---------------------------------------------------------------------------
-            Me.pnl2.Visible = False
+            Call SubChangeMode(MyMode.Init)
+            m_shtHin.RowCount = 0
             'プログレスバー
             m_frmSyori = New FRM_COM09_001(Me, True, {"データ取得中", "データ表示中"})
             m_frmSyori.SetBarValue(1, 0, 0)
@@ -542,7 +543,7 @@ Public Class FRM_LG03_001
             '表示処理
             If GetHinYoteiData() < 0 Then Exit Sub
 
-            ' A search with zero results leaves pnl2 hidden and the mode unchanged, so F10 stays
+            ' A search with zero results leaves pnl2 hidden and the mode at Init, so F10 stays
             ' disabled.
             If HinTable.Rows.Count < 1 Then
                 strErrMsg = "集計結果は０件でした。"
