@@ -337,6 +337,9 @@ Module ShipmentReportData
             strSQL.AppendLine("  TP.HIN_CD = UB.HIN_CD AND TP.KANRI_NO = UB.KIKAKU AND TP.KAISYA_CD = '" & gstrKaiCd & "' ")
             strSQL.AppendLine("WHERE ")
             strSQL.AppendLine(" UH.KEIJO_FL = 1 AND ")
+            If (m_Joken.blnKihonKin) Then
+                strSQL.AppendLine(" UB.GYO_SYU_FL = 0 AND ")
+            End If
             ' Only sales dated from the unit's acquisition date up to today count. The report
             ' period does not limit this sum.
             strSQL.AppendLine(" UH.DEN_YMD >= TP.SYUTOKU_YMD AND ")
