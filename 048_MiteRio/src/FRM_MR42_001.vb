@@ -698,12 +698,18 @@ Public Class FRM_MR42_001
             ' Counts above 999 widen the label text.
             lblCounter.Text = String.Format("{0,3}", m_rowIdx + 1) & "/" & String.Format("{0,3}", m_dtMain.Rows.Count)
 
-            ' When LOG_FL is 1, the operator and timestamp come from the after-image row. That row
-            ' is only set above for an entry labelled 変更 that has a matching Sub row.
+            ' When LOG_FL is 1, the operator and timestamp come from the after-image row, and are
+            ' blank when no such row was found. That row is only set above for an entry labelled
+            ' 変更 that has a matching Sub row.
             If CInt(rowMain.Item("LOG_FL")) = 1 Then
-                lblInpman.Text = rowAft.Item("INP_NM").ToString
-                dtm = CDate(rowAft.Item("MNT_YMD"))
-                txtUpdTime.Text = dtm.ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo)
+                If rowAft IsNot Nothing Then
+                    lblInpman.Text = rowAft.Item("INP_NM").ToString
+                    dtm = CDate(rowAft.Item("MNT_YMD"))
+                    txtUpdTime.Text = dtm.ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo)
+                Else
+                    lblInpman.Text = ""
+                    txtUpdTime.Text = ""
+                End If
             Else
 
                 lblInpman.Text = rowMain.Item("INP_NM").ToString
