@@ -969,6 +969,8 @@ Module MDL_LS30_001
             ' when all their amounts and both balances are zero.
             strSQL.Append("DELETE FROM WLS30_KAIKAKE_2 ")
             strSQL.Append("WHERE ")
+            strSQL.Append(" TANID = '" & gstrTanmatu & "' AND ")
+            strSQL.Append(" KAISYA_CD ='" & gstrKaiCd & "' AND ")
             strSQL.Append(" SIRSK_CD IN ( ")
             strSQL.Append(" SELECT WK.SIRSK_CD FROM ")
             strSQL.Append(" WLS30_KAIKAKE_2 AS WK ")
