@@ -890,6 +890,11 @@ Public Class FRM_M57_001
             Case enmCol.StKaznYmd, enmCol.SyutokuYmd, enmCol.JokyakuYmd
                 m_curEditor = txtItiranDate
             Case enmCol.MakerNm, enmCol.ModelNm, enmCol.SerialNo, enmCol.ShopNm
+                With txtItiranStr
+                    .MaxLength = 20
+                    .ImeMode = ImeMode.Hiragana
+                    .Format = ""
+                End With
                 m_curEditor = txtItiranStr
             Case enmCol.SyozokuJigyouCd
                 ' The same code box serves both office and warehouse codes. Its target master is
@@ -2165,9 +2170,10 @@ Public Class FRM_M57_001
                         If .Cells(Row, enmCol.SyutokuYmd).Text.Trim <> "" Then
                             ' Dates are compared as text. This orders correctly only because every
                             ' date cell has the same fixed yyyy/mm/dd width. An empty stock date
-                            ' sorts before any date, so a row with an acquisition date but no
-                            ' stock date stops here.
-                            If .Cells(Row, enmCol.StKaznYmd).Text < .Cells(Row, enmCol.SyutokuYmd).Text Then
+                            ' is compared as the stock start date that the save fills in.
+                            Dim strStKaznYmd As String = .Cells(Row, enmCol.StKaznYmd).Text
+                            If strStKaznYmd.Trim = "" Then strStKaznYmd = Com06_DayFmt(FK01.gunyZAIKO_KAISI_YMD)
+                            If strStKaznYmd < .Cells(Row, enmCol.SyutokuYmd).Text Then
                                 errmsg = "取得日は倉庫登録日以前の日付を指定してください"
                                 ErrRow = Row
                                 ErrCol = enmCol.SyutokuYmd
