@@ -426,7 +426,7 @@ Public Class FRM_M57_002
                 If PI_ColTitle Then
                     strJpnText = ""
                     For intCol = 0 To PI_OutList.Count - 1
-                        If intCol <> 0 Then strJpnText &= vbTab
+                        If intCol <> 0 Then strJpnText &= PI_Kugiri
                         strJpnText &= PI_OutList.Item(intCol).JpnColNm
                     Next
                     sw.WriteLine(strJpnText)
@@ -548,6 +548,7 @@ Public Class FRM_M57_002
         Dim intRet As Integer
 
         Dim strSqlKikaku As String = ""
+        Dim oExcel As OfficeOpenXml.ExcelPackage = Nothing
 
         Try
 
@@ -589,7 +590,7 @@ Public Class FRM_M57_002
                 file1 = New FileInfo(PI_FileNm)
             End If
 
-            Dim oExcel As OfficeOpenXml.ExcelPackage = New OfficeOpenXml.ExcelPackage(file1)
+            oExcel = New OfficeOpenXml.ExcelPackage(file1)
             Dim wsTest As OfficeOpenXml.ExcelWorksheet = oExcel.Workbook.Worksheets.Add("Sheet1")
 
             Dim intRow As Integer = 1
@@ -702,6 +703,10 @@ Public Class FRM_M57_002
             Catch ex As Exception
             End Try
 
+            If oExcel IsNot Nothing Then
+                oExcel.Dispose()
+                oExcel = Nothing
+            End If
 
         End Try
 
