@@ -231,12 +231,6 @@ Public Class FRM_LZ04_002
                       & objStackFrame.GetMethod().ReflectedType.ToString() & vbCrLf _
                       & objStackFrame.GetMethod().Name
 
-        Finally
-
-            If PO_ErrMsg <> "" Then
-                MessageBox.Show(PO_ErrMsg, "整備台帳", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-            End If
-
         End Try
         InitControl = RtnCode
 
