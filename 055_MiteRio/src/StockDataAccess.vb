@@ -167,10 +167,10 @@ Module StockDataAccess
                 If Err < 0 Then
                     If Com01Def.Com01Err.LockErr = Err Then
                         PO_ErrMsg = "他処理で処理中のため、既存在庫登録データの削除に失敗しました。"
-                        PO_ErrMsg = PO_ErrMsg & "（倉庫商品累計　倉庫コード[" & m_Joken.SoukoCd & "]　商品コード[" & strHinCd & "]）"
+                        PO_ErrMsg = PO_ErrMsg & "（倉庫商品累計　倉庫コード[" & CStr(datarowNew.Item("SOUKO_CD")) & "]　商品コード[" & strHinCd & "]）"
                     Else
                         PO_ErrMsg = "既存在庫登録データの削除に失敗しました。"
-                        PO_ErrMsg = PO_ErrMsg & "（倉庫商品累計　倉庫コード[" & m_Joken.SoukoCd & "]　商品コード[" & strHinCd & "]）"
+                        PO_ErrMsg = PO_ErrMsg & "（倉庫商品累計　倉庫コード[" & CStr(datarowNew.Item("SOUKO_CD")) & "]　商品コード[" & strHinCd & "]）"
                     End If
                     Exit Try
                 End If
@@ -222,13 +222,13 @@ Module StockDataAccess
                     If Err < 0 Then
                         If Com01Def.Com01Err.PrKeyErr = Err Then
                             PO_ErrMsg = "他の端末または他の処理で同じ主キーをもつデータが登録されたため登録できませんでした。"
-                            PO_ErrMsg = PO_ErrMsg & "（倉庫商品累計　倉庫コード[" & m_Joken.SoukoCd & "]　商品コード[" & strHinCd & "]）"
+                            PO_ErrMsg = PO_ErrMsg & "（倉庫商品累計　倉庫コード[" & CStr(datarowNew.Item("SOUKO_CD")) & "]　商品コード[" & strHinCd & "]）"
                         ElseIf Com01Def.Com01Err.LockErr = Err Then
                             PO_ErrMsg = "他の端末または他の処理で処理中のため、追加処理ができませんでした。"
-                            PO_ErrMsg = PO_ErrMsg & "（倉庫商品累計　倉庫コード[" & m_Joken.SoukoCd & "]　商品コード[" & strHinCd & "]）"
+                            PO_ErrMsg = PO_ErrMsg & "（倉庫商品累計　倉庫コード[" & CStr(datarowNew.Item("SOUKO_CD")) & "]　商品コード[" & strHinCd & "]）"
                         Else
                             PO_ErrMsg = "在庫登録データの追加に失敗しました。"
-                            PO_ErrMsg = PO_ErrMsg & "（倉庫商品累計　倉庫コード[" & m_Joken.SoukoCd & "]　商品コード[" & strHinCd & "]）"
+                            PO_ErrMsg = PO_ErrMsg & "（倉庫商品累計　倉庫コード[" & CStr(datarowNew.Item("SOUKO_CD")) & "]　商品コード[" & strHinCd & "]）"
                         End If
                         Exit Try
                     End If
