@@ -170,6 +170,7 @@ Partial Public Class FRM_LU31_001
                 Else
                     MDL_LU31_Main.m_Joken.TokJigyouCd = FK01.gstrAddParam(6)
                 End If
+                FK04.FK04_GetComboSelectIndex(cboTokJigyou, MDL_LU31_Main.m_Joken.TokJigyouCd, True, -1, 0)
                 Dim stZeiSyutu As String = FK01.gstrAddParam(7)
                 If stZeiSyutu = "0" Then
                     MDL_LU31_Main.m_Joken.ZeiSyutuHou = FKDef.genmZeiSansyutu.Denpyo
