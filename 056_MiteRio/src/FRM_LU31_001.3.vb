@@ -475,7 +475,9 @@ PROC_EXIT:
 
             'テンプレートシートを隠す
             spdMain.Sheets(0).Visible = False
-            spdMain.ActiveSheetIndex = 1
+            If spdMain.Sheets.Count > 1 Then
+                spdMain.ActiveSheetIndex = 1
+            End If
 
             ShowData_S = 0
 
