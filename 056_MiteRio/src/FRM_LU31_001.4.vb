@@ -63,7 +63,7 @@ Partial Public Class FRM_LU31_001
                     End If
                 End If
 
-                m_denKei.MiKesiKin -= CType(PI_Row("KESI_TAISYO"), Decimal) + CType(PI_Row("KESI_KIN"), Decimal)
+                m_denKei.MiKesiKin -= CType(PI_Row("KESI_TAISYO"), Decimal) - CType(PI_Row("KESI_KIN"), Decimal)
 
                 m_denKei.UriNykKin -= CType(PI_Row("NYK_KIN"), Decimal)
             End If
@@ -275,15 +275,18 @@ Partial Public Class FRM_LU31_001
 
             Dim frmPre As New FRM_COM01_Preview(C_XLS_SHEET_NM, FK01.gstrMyTmpDirNm & "\得意先元帳", strDefaultPrinter, True)
 
-            frmPre.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM))
+            Try
+                frmPre.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM))
 
-            If chkPreview.Checked = True Then
-                frmPre.ShowDialog(Me)
-            Else
-                frmPre.PrintDirect()
-            End If
+                If chkPreview.Checked = True Then
+                    frmPre.ShowDialog(Me)
+                Else
+                    frmPre.PrintDirect()
+                End If
 
-            frmPre.Dispose()
+            Finally
+                frmPre.Dispose()
+            End Try
             frmPre = Nothing
 
         Catch ex As Exception
