@@ -742,7 +742,6 @@ OK_NEXT2:
                     .Cell("**エクセル出力時改シート名", 0, 0).Value = m_tokKei.SeqskCd
                 End If
 
-                m_outPageCount += 1
                 m_xlsOutRowCount = 0
 
             End With
