@@ -81,6 +81,8 @@ Partial Public Class FRM_LU31_001
             KeiNm = ""
             SeqskCd = ""
             SeqskRm = ""
+            TokskNm1 = ""
+            TokskNm2 = ""
             UriZei = 0
             UriKin = 0
             UriZeiOff = 0
