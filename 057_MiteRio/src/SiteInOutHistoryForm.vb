@@ -1426,6 +1426,7 @@ Public Class SiteInOutHistoryForm
     '*********************************************************************************
     Protected Overrides Sub SubF10Syori()
         Dim strErrMsg As String = ""         'エラーメッセージ
+        Dim frmPreview As FRM_COM01_Preview = Nothing
 
         Try
             FK01_WriteOpeLog("印刷", "期間: " & txtKikanFr.Text.Trim & "～" & txtKikanTo.Text.Trim & ", 得意先コード: " & txtCd.Text.Trim & ",  現場コード: " & txtGenbaCd.Text.Trim)
@@ -1461,7 +1462,7 @@ Public Class SiteInOutHistoryForm
             If PrintCommon(False, strErrMsg) < 0 Then Exit Try
 
             '使用するプリンターをWANプリンターでも切り替えられるようにする
-            Dim frmPreview As FRM_COM01_Preview = New FRM_COM01_Preview(C_XLS_SHEET_NM,
+            frmPreview = New FRM_COM01_Preview(C_XLS_SHEET_NM,
                                                                       gstrMyTmpDirNm & "\" & "現場別入出庫履歴",
                                                                       sUsePrinter, True)
             ' The document is read only after PrintData has ended the report.
@@ -1481,6 +1482,10 @@ Public Class SiteInOutHistoryForm
             'デフォルトプリンターへの復帰をアプリから行う
             'Ver1.57 印刷終了後は、必ずデフォルトプリンタに戻しておく
             FK01_SetDefaultPrinter(gstrDefaultPrinterNm)
+            If frmPreview IsNot Nothing Then
+                frmPreview.Dispose()
+                frmPreview = Nothing
+            End If
             Try
                 If m_frmSyori IsNot Nothing Then
                     Dim ret As IntPtr = Me.Handle()
