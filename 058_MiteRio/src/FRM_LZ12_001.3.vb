@@ -498,7 +498,9 @@ Partial Public Class FRM_LZ12_001
             Me.spdMain.Sheets(0).Visible = False
 
             'フォーカスセット
-            spdMain.ActiveSheetIndex = 1
+            If spdMain.Sheets.Count > 1 Then
+                spdMain.ActiveSheetIndex = 1
+            End If
 
             Return 0
 
