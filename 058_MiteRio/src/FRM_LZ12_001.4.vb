@@ -452,6 +452,7 @@ Partial Public Class FRM_LZ12_001
         Dim foundsTanpin As DataRow() = Nothing
         Dim tmpSoukoCd As String = ""
         Dim tmpHinCd As String = ""
+        Dim isFirstHin As Boolean = True
 
 
         Try
@@ -513,14 +514,15 @@ Partial Public Class FRM_LZ12_001
                         m_hinKei.CurrentZan = m_hinKei.StartZan '実在庫初期セット
                         m_hinKei.MiseibiSur = CDec(m_dsZan.Tables(0).Rows(RowCnt).Item("START_MI_SEIBI_SUR"))
 
-                        ' Only the first product row fills the header cells here. Later products
+                        ' Only the first printed product fills the header cells here. Later products
                         ' call KaiPage first.
-                        If RowCnt <> 0 Then
+                        If Not isFirstHin Then
                             '印刷施設の場合は､１品１ページ
                             KaiPage(True, PI_ForExcel)
 
                         Else
                             '初回は、ページを飛ばす。
+                            isFirstHin = False
                             .Cell("**会社コード", 0, 0).Value = FK01.gstrKaiCd
                             .Cell("**会社略名", 0, 0).Value = FK01.gstrKaiRyk
                             .Cell("**倉庫コード", 0, 0).Value = m_hinKei.SoukoCd
