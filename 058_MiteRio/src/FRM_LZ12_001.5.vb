@@ -212,7 +212,7 @@ Exit_:
                 .Cell("**入出庫数量", 0, RowNo).Attr.Format = gstrFmtSurSyosuDisp
                 .Cell("**入出庫数量", 0, RowNo).Value = wKei.NyuSyuSur
 
-                wZan = wKei.StartZan - wKei.KasiSur - wKei.UriSur + wKei.KenSur + wKei.MessonSur + wKei.SirSur + wKei.NyuSyuSur
+                wZan = wKei.StartZan - wKei.KasiSur - wKei.UriSur + wKei.KenSur - wKei.MessonSur + wKei.SirSur + wKei.NyuSyuSur
                 .Cell("**残高数量", 0, RowNo).Attr.Format = gstrFmtSurSyosuDisp
                 .Cell("**残高数量", 0, RowNo).Value = wZan
 
