@@ -2299,15 +2299,14 @@ Module MDL_LZ12_001
             SQL.AppendLine(" M50.SOUKO_RM, ")
             SQL.AppendLine(" M52.HIN_CD, ")
             SQL.AppendLine(" M52.HIN_NM, ")
-            SQL.AppendLine(" M52.HIN_KM, ")
-            SQL.AppendLine(" M52.HIN_RM, ")
-            '2017.07 REQ-359
-            SQL.AppendLine(" '' AS KANRI_NO, ")
             If m_Joken.Tyohyo = TyohyoSyu.Cd Then
                 SQL.AppendLine(" '' AS HIN_KM, ")
             Else
                 SQL.AppendLine(" IsNull(M52.HIN_KM, '') AS HIN_KM, ")
             End If
+            SQL.AppendLine(" M52.HIN_RM, ")
+            '2017.07 REQ-359
+            SQL.AppendLine(" '' AS KANRI_NO, ")
             If m_Joken.ZaikoHyoji = ZaikoHyouji.CyoboZaiko Then
                 ' Book stock uses one row-level join on R31, summed per group. Rows with SUR 4 and
                 ' 6 and MI_SEIBI_SUR 1 and 2 give START_ZAN_SUR 13 and START_MI_SEIBI_SUR 3.
