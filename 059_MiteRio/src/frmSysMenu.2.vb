@@ -650,7 +650,7 @@ Partial Public Class frmSysMenu
                                 C_MSGBOX_TITLE,
                                 MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 
-                If FK01.FK01_FncToTopGamen(objHwnd, strMsg) < 0 Then Exit Try
+                Call FK01.FK01_FncToTopGamen(objHwnd, strMsg)
 
                 ' A shown window is treated like a running program, so the close is cancelled
                 ' below.
