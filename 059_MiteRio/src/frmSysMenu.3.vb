@@ -653,7 +653,7 @@ Partial Public Class frmSysMenu
             Dim strUserName As String = ""
             Dim strPgName As String = ""
             ' Cleared first so that a refused or failed start leaves no ID from an earlier launch.
-            mstrPgid = ""
+            If Not bgWorker.IsBusy Then mstrPgid = ""
 
             'ボタンをすべて使用不可としカーソルを砂時計にする
             Me.Enabled = False
@@ -839,8 +839,9 @@ Partial Public Class frmSysMenu
             '============================================================
             Me.Enabled = True
             Me.Cursor = Cursors.Default
-            ' Only Enabled and Cursor are restored here. On the normal path the progress display
-            ' started above is ended by bgWorker_RunWorkerCompleted.
+            ' When the worker is not running, the progress display is ended here. On the normal
+            ' path the progress display started above is ended by bgWorker_RunWorkerCompleted.
+            If Not bgWorker.IsBusy Then Call Ani_ProgressRev1.EndDsp()
             If strMsg <> "" Then
                 MessageBox.Show(strMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             End If
