@@ -1060,13 +1060,18 @@ Exit_Function:
     ''' <returns></returns>
     Private Function SetM53_SOUKO_HIN(ByVal PI_CopyKaisyaCd As String, ByRef PO_ErrMsg As String) As Integer
         ' Copies the template's warehouse and item pairs under the new company code. Existing rows
-        ' of the new company are not removed first.
+        ' of the new company are removed first.
         Dim Sql As New StringBuilder
         Dim RtnInt As Integer = -255
 
 
         Try
             PO_ErrMsg = ""
+
+            If FK01.gcnnMain.RunSqlPrm("DELETE FROM M53_SOUKO_HIN WHERE KAISYA_CD = @KAISYA_CD", 0, "@KAISYA_CD", m_NewKaisyaCd) <> 0 Then
+                PO_ErrMsg = "テーブル削除に失敗しました"
+                GoTo Exit_Function
+            End If
 
             Sql.Length = 0
             Sql.AppendLine("INSERT INTO M53_SOUKO_HIN( ")
