@@ -2841,8 +2841,8 @@ Public Class CLS_D21_Htu
                             For jj As Integer = 0 To lsZeiRec.Count - 1
                                 ' A stored tax line with the same KAZEI_CD and ZEIRIT is reused,
                                 ' keeping its SEQ.
-                                preBd = lsZeiRec(jj)
-                                If preBd.KAZEI_CD = w_TotalByZeiritSort(ii).KAZEI_CD AndAlso preBd.ZEIRIT = w_TotalByZeiritSort(ii).ZEIRIT Then
+                                If lsZeiRec(jj).KAZEI_CD = w_TotalByZeiritSort(ii).KAZEI_CD AndAlso lsZeiRec(jj).ZEIRIT = w_TotalByZeiritSort(ii).ZEIRIT Then
+                                    preBd = lsZeiRec(jj)
                                     bFind = True
                                     Exit For
                                 End If
