@@ -285,12 +285,16 @@ Partial Public Class CLS_D31_Sir
             strSQL.AppendLine(" '" & Com06.Com06_ForSql(PI_BdStruct.HIN_CD, False) & "', ")                         'HIN_CD, 商品コード
             If PI_GyoSyuFl = FKDef.genmGyoSyuFl.KihonLine Then
                 strSQL.AppendLine(" N'基本料', ")                                            'HIN_NM1, 商品名１
+            Else
+                strSQL.AppendLine(" N'" & Com06.Com06_ForSql(PI_BdStruct.HIN_NM1, False) & "', ")                   'HIN_NM1, 商品名１
             End If
             ' KIKAKU is always written as an empty string for a sub-line, whatever PI_BdStruct
             ' holds.
             strSQL.AppendLine(" '', ")                                                                              'KIKAKU, 規格
             If PI_GyoSyuFl = FKDef.genmGyoSyuFl.KihonLine Then
                 strSQL.AppendLine(" '061', ")                                                'HIN_SYU_CD, 品種種類コード
+            Else
+                strSQL.AppendLine(" '" & Com06.Com06_ForSql(PI_BdStruct.HIN_SYU_CD, False) & "', ")                 'HIN_SYU_CD, 品種種類コード
             End If
             ' From here through the tax amounts, the figures come from PI_Bd2Struct. Keys,
             ' quantity, unit, and the order, shipment, sales and inspection links still come from
