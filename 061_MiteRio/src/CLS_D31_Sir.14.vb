@@ -754,9 +754,9 @@ Partial Public Class CLS_D31_Sir
                             ' On a match, WW_Bd is left holding that old line, so its MEI_SEQ
                             ' and stored fields carry into the update.
                             For ii As Integer = 0 To WW_Bd_old.Count - 1
-                                WW_Bd = WW_Bd_old(ii)
-                                If WW_Bd.KAZEI_CD = WW_ary(i).KAZEI_CD _
-                                 AndAlso WW_Bd.ZEIRIT = WW_ary(i).ZEIRIT Then
+                                If WW_Bd_old(ii).KAZEI_CD = WW_ary(i).KAZEI_CD _
+                                 AndAlso WW_Bd_old(ii).ZEIRIT = WW_ary(i).ZEIRIT Then
+                                    WW_Bd = WW_Bd_old(ii)
                                     WW_IsExistOldLine = True
                                     Exit For
                                 End If
