@@ -631,7 +631,7 @@ Partial Public Class CLS_D31_Sir
             strSQL = strSQL & "WHERE "
             strSQL = strSQL & " HNR.HDATA_NO = " & PI_HDataNo & " AND"
             strSQL = strSQL & " HNR.HMEI_SEQ = " & PI_HMeiSeq & " AND"
-            strSQL = strSQL & " HNR.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' "
+            strSQL = strSQL & " HNR.KAISYA_CD = '" & Replace(PI_KaisyaCd, "'", "''") & "' "
 
             ds = New DataSet()
             eDbErr = gcnnMain.ExecuteAdapter(strSQL, ds, "")
