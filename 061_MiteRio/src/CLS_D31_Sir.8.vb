@@ -306,8 +306,8 @@ Partial Public Class CLS_D31_Sir
             ' used in the insert.
             strSql = strSql & " SIR_DATA_NO = " & PI_SirDataNo & " AND "
             strSql = strSql & " MEI_SEQ = " & PI_SirMeiSeq & " AND "
-            ' The company condition here comes from gstrKaiCd, not from PI_KaisyaCd.
-            strSql = strSql & " KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' "
+            ' The company condition here comes from PI_KaisyaCd.
+            strSql = strSql & " KAISYA_CD = '" & Replace(PI_KaisyaCd, "'", "''") & "' "
 
             '(SQL実行)
             rtn = m_Com01.RunSql(strSql, lngRecsAffected)
