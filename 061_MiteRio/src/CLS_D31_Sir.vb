@@ -218,7 +218,8 @@ _RET_:
                     Dim wk_hd As gtypSirHd = Nothing
                     ' The first row seeds the header, so row 0 never triggers an add. Rows sharing
                     ' a data number collapse into one header. Example: data numbers 5,5,7 give a
-                    ' list of 5 and 7. An empty result makes Rows(0) throw.
+                    ' list of 5 and 7. An empty result leaves the list empty.
+                    If .Rows.Count > 0 Then
                     Call SetToStructHd(.Rows(0), wk_hd)
                     For i As Integer = 0 To .Rows.Count - 1
                         Dim wk_row As DataRow = .Rows(i)
@@ -231,6 +232,7 @@ _RET_:
                     Next
                     ' The last header is never added inside the loop.
                     PO_DataList.Add(wk_hd)
+                    End If
 
 
                 Else
