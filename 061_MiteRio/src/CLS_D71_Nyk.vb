@@ -779,7 +779,7 @@ PROC_EXIT:
             End If
 
             '請求先マスタのロック
-            RetInt = Lock_M32_TOKSK(PI_HdStruct.KAISYA_CD, PI_HdStruct.TOKSK_CD, PI_HdStruct.SIME_YMD, PI_HdStruct.SIME_TYPE, PO_ErrMsg,
+            RetInt = Lock_M32_TOKSK(PI_HdStruct.KAISYA_CD, PI_HdStruct.SEQSK_CD, PI_HdStruct.SIME_YMD, PI_HdStruct.SIME_TYPE, PO_ErrMsg,
                                     PI_HdStruct.M32S_CNTER)
             Select Case RetInt
                 Case 0
@@ -948,7 +948,7 @@ PROC_EXIT:
             End If
 
             '請求先マスタのロック
-            RetInt = Lock_M32_TOKSK(PI_HdStruct.KAISYA_CD, PI_HdStruct.TOKSK_CD, PI_HdStruct.SIME_YMD, PI_HdStruct.SIME_TYPE, PO_ErrMsg,
+            RetInt = Lock_M32_TOKSK(PI_HdStruct.KAISYA_CD, PI_HdStruct.SEQSK_CD, PI_HdStruct.SIME_YMD, PI_HdStruct.SIME_TYPE, PO_ErrMsg,
                                     PI_HdStruct.M32S_CNTER)
             Select Case RetInt
                 Case 0
@@ -1145,7 +1145,7 @@ PROC_EXIT:
             End If
 
             '請求先マスタのロック
-            RetInt = Lock_M32_TOKSK(PI_HdStruct.KAISYA_CD, PI_HdStruct.TOKSK_CD, PI_HdStruct.SIME_YMD, PI_HdStruct.SIME_TYPE, PO_ErrMsg,
+            RetInt = Lock_M32_TOKSK(PI_HdStruct.KAISYA_CD, PI_HdStruct.SEQSK_CD, PI_HdStruct.SIME_YMD, PI_HdStruct.SIME_TYPE, PO_ErrMsg,
                                     PI_HdStruct.M32S_CNTER)
             Select Case RetInt
                 Case 0
