@@ -300,7 +300,7 @@ Public Class CLS_M50_Souko
         ' SIYO_KBN_NM and SOUKO_KBN_NM are display labels built in SQL for reports. Any value
         ' other than the ones listed falls into the ELSE label.
         l_strSQL = l_strSQL & " , CASE SO.SIYO_KBN WHEN 1 THEN '使用する' ELSE '使用しない' END AS SIYO_KBN_NM, "
-        l_strSQL = l_strSQL & " CASE SO.SOUKO_KBN WHEN 1 THEN '自社' WHEN 2 THEN '預け' ELSE '直送等在庫管理不要' END AS SOUKO_KBN_NM "
+        l_strSQL = l_strSQL & " CASE SO.SOUKO_KBN WHEN 1 THEN '自社' WHEN 2 THEN '預け' WHEN 3 THEN '預かり' ELSE '直送等在庫管理不要' END AS SOUKO_KBN_NM "
 
         ' FROM
         l_strSQL = l_strSQL & "FROM "
