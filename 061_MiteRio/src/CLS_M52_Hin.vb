@@ -445,12 +445,14 @@ Public Class CLS_M52_Hin
                     SQL.AppendLine(" HN.HIN_SYU_CD = '" & SqlText(ary(0)) & "' AND ")
                 Else
                     SQL.AppendLine(" ( ")
+                    Dim blnFirst As Boolean = True
                     For i As Integer = 0 To ary.Length - 1
                         If ary(i) <> "" Then
-                            SQL.Append(" HN.HIN_SYU_CD = '" & SqlText(ary(i)) & "' ")
-                            If i <> ary.Length - 1 Then
+                            If Not blnFirst Then
                                 SQL.AppendLine("OR")
                             End If
+                            SQL.Append(" HN.HIN_SYU_CD = '" & SqlText(ary(i)) & "' ")
+                            blnFirst = False
                         End If
                     Next
                     SQL.AppendLine(" ) AND ")
@@ -1540,11 +1542,12 @@ Public Class CLS_M52_Hin
                 dsFind = New DataSet
                 frCom01Err = m_Com01.ExecuteAdapter(strSQL, dsFind, "")
                 ' Ok (0) means at least one row exists, so the product is in use and the check
-                ' ends with C_ERROR.
+                ' ends with C_NOTFOUND.
                 If frCom01Err = 0 Then
-                    ' A product in use and a failed query both leave the result at C_ERROR; the
-                    ' message is the only difference callers see.
+                    ' A product in use returns C_NOTFOUND; a failed query leaves the result at
+                    ' C_ERROR.
                     PO_ErrMsg = "この商品は" & typ.tblJpnNm & "で使用されているため削除できません(商品コード[" & PI_DelCd & "])"
+                    FncDeleteCheck = C_NOTFOUND
                     Exit Try
                 ElseIf frCom01Err <> Com01Def.Com01Err.Inv Then
                     PO_ErrMsg = typ.tblJpnNm & "での使用チェックに失敗しました(商品コード[" & PI_DelCd & "])"
@@ -1958,9 +1961,8 @@ Public Class CLS_M52_Hin
 
         '在庫要否が0の場合は単品管理フラグを落とす
         If PI_Struct.ZAIKO_YOUHI = 0 Then
-            ' This ZAIKO_YOUHI test runs before the SYOKEIHI_FL branch, so a NotNeed value set by
-            ' that branch is not seen here. ZAIKO_YOUHI is compared with the literal 0, not with
-            ' an enum member.
+            ' A NotNeed value set by the SYOKEIHI_FL branch below clears the flag there.
+            ' ZAIKO_YOUHI is compared with the literal 0, not with an enum member.
             PI_Struct.TANPIN_FL = False  '単品管理マスタを使用フラグを落とす
         End If
 
@@ -1968,6 +1970,7 @@ Public Class CLS_M52_Hin
         If PI_Struct.SYOKEIHI_FL = 1 Then
             ' SYOKEIHI_FL = 1 always forces NotNeed, whatever the caller chose.
             PI_Struct.ZAIKO_YOUHI = FKDef.genmZaikoYouhi.NotNeed  '不要
+            PI_Struct.TANPIN_FL = False  '単品管理マスタを使用フラグを落とす
         Else
             ' Any SYOKEIHI_FL other than 1, including 0, clears all nine account fields, so values
             ' entered for them are dropped on save.
