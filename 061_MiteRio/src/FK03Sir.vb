@@ -379,6 +379,22 @@ Public Module FK03Sir
           End If
           sbSelect.AppendLine(" SH.DEN_NO <= " & lngDenNoTo.ToString(CultureInfo.InvariantCulture) & " AND ")
         End If
+        If m_JokenFk03Sir.DATA_NO_from.Trim <> "" Then
+          Dim lngDataNoFrom As Long
+          If Not Long.TryParse(m_JokenFk03Sir.DATA_NO_from.Trim, NumberStyles.Integer, CultureInfo.InvariantCulture, lngDataNoFrom) Then
+            PO_ErrMsg = "データNOの指定が正しくありません。"
+            Exit Try
+          End If
+          sbSelect.AppendLine(" SH.DATA_NO >= " & lngDataNoFrom.ToString(CultureInfo.InvariantCulture) & " AND ")
+        End If
+        If m_JokenFk03Sir.DATA_NO_to.Trim <> "" Then
+          Dim lngDataNoTo As Long
+          If Not Long.TryParse(m_JokenFk03Sir.DATA_NO_to.Trim, NumberStyles.Integer, CultureInfo.InvariantCulture, lngDataNoTo) Then
+            PO_ErrMsg = "データNOの指定が正しくありません。"
+            Exit Try
+          End If
+          sbSelect.AppendLine(" SH.DATA_NO <= " & lngDataNoTo.ToString(CultureInfo.InvariantCulture) & " AND ")
+        End If
         If m_JokenFk03Sir.DEN_YMD_from.Trim <> "" Then
           sbSelect.AppendLine(" SH.DEN_YMD >= '" & m_JokenFk03Sir.DEN_YMD_from.Trim.Replace("'", "''") & "' AND ")
         End If
