@@ -972,6 +972,7 @@ Public Module FK03Uri
         PO_Struct.Initialize()
 
         PO_Struct.DATA_NO = CInt(PI_dr("DATA_NO"))
+        PO_Struct.DEN_YMD = CStr(PI_dr("DEN_YMD")).Trim
         PO_Struct.DEN_NO = CInt(PI_dr("DEN_NO"))
         PO_Struct.TOKSK_CD = CStr(PI_dr("TOKSK_CD")).Trim
         PO_Struct.TOKSK_NM1 = CStr(PI_dr("TOKSK_NM1")).Trim
