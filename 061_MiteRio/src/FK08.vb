@@ -1066,10 +1066,10 @@ Jump1:
                     Case genmHinSyuBnr.Rent_TukigimeOnly, genmHinSyuBnr.Rent_TukigimeHiwariNew ' 月次のみ/月次秤日融通
                         .Initialize(FK08TnkType.Uri_Rental_Tuki)
                     Case genmHinSyuBnr.SystemUse ' 基本
-                        If PI_KihonFl Then
-                            .Initialize(FK08TnkType.Uri_Kihon)
-                        End If
+                        .Initialize(FK08TnkType.Uri_Kihon)
                     Case genmHinSyuBnr.Rent_Ikkatu ' 一括
+                        .Initialize(FK08TnkType.Uri_Rental_Ikkatu)
+                    Case Else
                         .Initialize(FK08TnkType.Uri_Rental_Ikkatu)
                 End Select
 
