@@ -352,7 +352,7 @@ Public Module FK22
     Public Function FK22_AutoCalc_KihonKin(PI_DenkuCd As String, PI_HinSyuBnr As genmHinSyuBnr, PI_Sur As Decimal, PI_KihonTanka As Decimal,
                                            PI_KngHsuFl As genmKngHsuFl, ByRef PO_KihonKin As Decimal, Optional ByRef PO_ErrMsg As String = "エラー表示する") As Integer
 
-        Dim rtn As Integer
+        Dim rtn As Integer = -255
         Dim blnOverFlow As Boolean = False
         Dim dcmKihonKin As Decimal = 0D
         Dim blnIsErrShow As Boolean = False
@@ -390,7 +390,10 @@ Public Module FK22
             If -99999999999D > dcmKihonKin OrElse
                dcmKihonKin > 99999999999D Then
                 blnOverFlow = True
+                Exit Try
             End If
+
+            rtn = 0
 
         Catch ex As OverflowException
             blnOverFlow = True
