@@ -671,7 +671,7 @@ Public Module FK03Htu
                 sb.Length = 0
                 ' The final cap is applied after the union, so the combined result is cut
                 ' again to at most this many rows.
-                sb.AppendLine("SELECT " & If(m_JokenFk03Htu.topN, "TOP 100 ", ""))
+                sb.AppendLine("SELECT " & If(m_JokenFk03Htu.topN, "TOP " & gunyDEN_SEARCH_TOP & " ", ""))
                 sb.AppendLine(" HHA.* ")
                 sb.AppendLine("FROM ")
                 sb.AppendLine(" (")
