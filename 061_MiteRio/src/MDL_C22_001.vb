@@ -962,7 +962,7 @@ Module MDL_C22_001
             PO_ErrMsg = ""
 
             For i As Integer = 0 To PO_TanpinLst.Count - 1
-                If PO_TanpinLst(i).HinCd = PI_ImpCd.Trim Then
+                If PO_TanpinLst(i).HinCd = PI_ImpHinCd.Trim AndAlso PO_TanpinLst(i).KanroNo = PI_ImpCd.Trim Then
                     PO_TanpinLstIdx = i
                     Exit For
                 End If
@@ -970,7 +970,8 @@ Module MDL_C22_001
 
             If PO_TanpinLstIdx = -1 Then
                 stTanpin.Initialize()
-                stTanpin.HinCd = PI_ImpCd.Trim
+                stTanpin.HinCd = PI_ImpHinCd.Trim
+                stTanpin.KanroNo = PI_ImpCd.Trim
                 RtnSts = FK02_Search_Tanpin(PI_ImpHinCd.Trim, PI_ImpCd.Trim, False)
 
                 If RtnSts <> 0 Then
@@ -981,6 +982,8 @@ Module MDL_C22_001
                     End If
                     Exit Function
                 End If
+
+                stTanpin.TanpinMst = gusrFK02_Tanpin
 
                 PO_TanpinLst.Add(stTanpin)
                 PO_TanpinLstIdx = PO_TanpinLst.Count - 1
