@@ -30,11 +30,13 @@ Partial Module MDL_C22_003
                 AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "締切形式が都度の場合、税処理区分が請求時外税での登録できません")
             End If
 
-            With g_TokskLst(PO_newRow("TokskLstIdx")).TokskMst
-                If .SIME_TYPE = FKDef.genmSimeType.Tudo AndAlso CInt(PO_newRow("SIME_TYPE")) = FKDef.genmSimeType.Tuki Then
-                    AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "得意先の締切形式が「都度」の場合、締切形式「月締」は指定できません")
-                End If
-            End With
+            If CInt(PO_newRow("TokskLstIdx")) >= 0 Then
+                With g_TokskLst(PO_newRow("TokskLstIdx")).TokskMst
+                    If .SIME_TYPE = FKDef.genmSimeType.Tudo AndAlso CInt(PO_newRow("SIME_TYPE")) = FKDef.genmSimeType.Tuki Then
+                        AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "得意先の締切形式が「都度」の場合、締切形式「月締」は指定できません")
+                    End If
+                End With
+            End If
 
             If CInt(PO_newRow("SIME_TYPE")) = FKDef.genmSimeType.Tudo AndAlso CInt(PO_newRow("SIME_YMD_FL")) = FKDef.SIME_YMD_FLAG_ON Then
                 AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "締切形式が都度の場合は初回請求締日ﾌﾗｸﾞに 1 (指定する)を指定することはできません")
@@ -115,7 +117,7 @@ Partial Module MDL_C22_003
                         ' Only the monthly closing type is checked against the customer's closing
                         ' settings. Only the return value is used; the code and settlement date it
                         ' outputs are discarded.
-                        l_strChk_SimeYmd = PO_newRow("SIME_YMD").ToString  '仕様上、チェックは締切形式が月締の場合のみ実施
+                        l_strChk_SimeYmd = l_strSimeYmdFirst  '仕様上、チェックは締切形式が月締の場合のみ実施
                         Dim l_strChk_Kaisyu_Cd As String = ""   '締日チェック後得られる、適用された締区分コード
                         Dim l_strChk_KET_MD As String = ""      '締日チェック後得られる、適用された決済日付
                         If FK01.FK01_CheckSimeYmd(l_strChk_SimeYmd, FKDef.genmSimeType.Tuki, g_SimeYmdChkArgs, l_strChk_Kaisyu_Cd, l_strChk_KET_MD, PO_ErrMsg) <> 0 Then
@@ -296,7 +298,7 @@ Partial Module MDL_C22_003
                 If g_HinSyuLst(PO_newRow("HinSyuLstIdx")).HinSyuMst.HIN_SYU_BNR >= 101 Then
                     ' For rental rows whose item has JISYA_TASYA_FL = 0, the supplier code is
                     ' cleared.
-                    If g_HinLst(PO_newRow("HinLstIdx")).HinMst.JISYA_TASYA_FL = 0 Then
+                    If CInt(PO_newRow("HinLstIdx")) >= 0 AndAlso g_HinLst(PO_newRow("HinLstIdx")).HinMst.JISYA_TASYA_FL = 0 Then
                         PO_newRow("SIRSK_CD") = ""
                     End If
                 End If
