@@ -2147,16 +2147,19 @@ PROC_EXIT:
             If PO_newRow("SIME_TYPE") = genmSimeType.Tuki AndAlso
                         PO_newRow("TAX_PROC_FL") = genmTaxProcFl.DenSoto Then
                 AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "締切形式が月締の場合、税処理区分が伝票毎外税での登録できません")
+                PO_blnErrFlg = True
             End If
 
             If PO_newRow("SIME_TYPE") = genmSimeType.Tudo AndAlso
                         PO_newRow("TAX_PROC_FL") = genmTaxProcFl.SeiqSoto Then
                 AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "締切形式が都度の場合、税処理区分が請求時外税での登録できません")
+                PO_blnErrFlg = True
             End If
 
             ' A customer set to Tudo may not be given Tuki in the file.
-            If g_TokskLst(PO_newRow("TokskLstIdx")).TokskMst.SIME_TYPE = genmSimeType.Tudo AndAlso PO_newRow("SIME_TYPE") = genmSimeType.Tuki Then
+            If PO_newRow("TokskLstIdx") >= 0 AndAlso g_TokskLst(PO_newRow("TokskLstIdx")).TokskMst.SIME_TYPE = genmSimeType.Tudo AndAlso PO_newRow("SIME_TYPE") = genmSimeType.Tuki Then
                 AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "得意先の締切形式が「都度」の場合、締切形式「月締」は指定できません")
+                PO_blnErrFlg = True
             End If
 
             '請求締日が指定されているか判定
@@ -2189,6 +2192,7 @@ PROC_EXIT:
             '担当者の事業所チェック
             If gstrInpYaku <> genmYaku.OtherJigyoOK AndAlso
                         gstrInpJigyou.Trim <> "" AndAlso
+                        PO_newRow("TanLstIdx") >= 0 AndAlso
                         g_TanLst(PO_newRow("TanLstIdx")).TanMst.JIGYOU_CD.Trim <> "" Then
                 If gstrInpJigyou.Trim <> g_TanLst(PO_newRow("TanLstIdx")).TanMst.JIGYOU_CD.Trim Then
                     AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "担当者[" & g_TanLst(PO_newRow("TanLstIdx")).TanCd & "]の事業所は、ログイン担当者の事業所と異なるため、この伝票を登録／修正できません。")
@@ -2507,7 +2511,7 @@ PROC_EXIT:
                         End If
 
                         ' A slip with a closing-date, line or total error is not added to
-                        ' m_UriHdLst. Its row goes to the rejected list instead.
+                        ' m_UriHdLst. Its rows go to the rejected list instead.
                         If isOcuurWrningSeiqSimeYmd = True Then
                             'エラーのある伝票は登録せず、未処理分のデータとする
                             For i As Integer = 0 To dtUri.Rows.Count - 1
@@ -2517,13 +2521,10 @@ PROC_EXIT:
                                         AddToImpErrLst(m_ImpDataErrLst, 1, PO_sLineArray(0).ToString)
                                     End If
                                     AddToImpErrLst(m_ImpDataErrLst, dtUri.Rows(i)("RowIdxInTxtFile"), PO_sLineArray(dtUri.Rows(i)("RowIdxInTxtFile") - 1).ToString)
-                                    GoTo BRK_UriKey
                                 End If
                             Next
-                            '次の伝票に移るためのチェック
-                            If Not (m_ImpDataErrLst.Count = 0 OrElse m_joken.TorikomiErrType <> enmTorikomiErrType.AllErr) Then
-                                GoTo BRK_UriKey
-                            End If
+                            '次の伝票に移る
+                            GoTo BRK_UriKey
                         End If
 
                         ' Only fully valid slips reach the insert list.
@@ -2831,7 +2832,7 @@ PROC_EXIT:
             PO_BdStruct.Initialize()
 
             PO_BdStruct.DelChk = False                              '削除用チェック
-            PO_BdStruct.JMEI_SEQ = PI_BodySeq                       '受伝行番号
+            PO_BdStruct.MEI_SEQ = PI_BodySeq                        '明細シーケンス番号
             PO_BdStruct.LINE_NO = PI_BodySeq                        '行番号
             PO_BdStruct.DENKU_CD = PO_ImpData("DENKU_CD").ToString.Trim '伝区コード
             PO_BdStruct.JDATA_NO = 0                                '受入データ番号
@@ -2947,7 +2948,7 @@ PROC_EXIT:
             PO_BdStruct.Initialize()
 
             PO_BdStruct.DelChk = False                              '削除用チェック
-            PO_BdStruct.JMEI_SEQ = PI_BodySeq                       '受伝行番号
+            PO_BdStruct.MEI_SEQ = PI_BodySeq                        '明細シーケンス番号
             PO_BdStruct.LINE_NO = PI_BodySeq                        '行番号
             PO_BdStruct.DENKU_CD = PO_ImpData("DENKU_CD").ToString.Trim '伝区コード
             PO_BdStruct.JDATA_NO = 0                                '受入データ番号
@@ -3055,7 +3056,7 @@ PROC_EXIT:
             PO_BdStruct.Initialize()
 
             PO_BdStruct.DelChk = False                              '削除用チェック
-            PO_BdStruct.JMEI_SEQ = PI_BodySeq                       '受伝行番号
+            PO_BdStruct.MEI_SEQ = PI_BodySeq                        '明細シーケンス番号
             PO_BdStruct.LINE_NO = PI_BodySeq                        '行番号
             PO_BdStruct.DENKU_CD = PO_ImpData("DENKU_CD").ToString.Trim   '伝区コード
             PO_BdStruct.JDATA_NO = 0                                '受入データ番号
