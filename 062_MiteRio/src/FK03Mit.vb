@@ -790,7 +790,9 @@ Public Module FK03Mit
             sMitStateCond_In &= 0
           End If
 
-          sSQL.AppendLine(" HD.MIT_STATE IN (" & sMitStateCond_In & ") AND ")
+          If sMitStateCond_In <> "" Then
+            sSQL.AppendLine(" HD.MIT_STATE IN (" & sMitStateCond_In & ") AND ")
+          End If
         End If
 
         ' Filters only when exactly one of on/off is set. Both set or both cleared adds no
