@@ -386,6 +386,8 @@ Partial Public Class FRM_D01_001
                 If CType(Me.m_curEditor, Ctl_GcColorText).SideButtons.Count > 0 AndAlso _
                    CType(Me.m_curEditor, Ctl_GcColorText).SideButtons(0).Visible <> GrapeCity.Win.Editors.ButtonVisibility.NotShown Then
                     CType(Me.m_curEditor, Ctl_GcColorText).DropDown.AllowDrop = True
+                Else
+                    CType(Me.m_curEditor, Ctl_GcColorText).DropDown.AllowDrop = False
                 End If
             End If
 
