@@ -672,7 +672,9 @@ Partial Public Class FRM_D01_001
             PO_ErrMsg = ""
 
             '事業所／会計期間が未設定の場合にエラーとする
-            Call FK01.FK01_GetUnyoInfoComm(PO_ErrMsg)
+            If FK01.FK01_GetUnyoInfoComm(PO_ErrMsg) <> 0 Then
+                Return RtnInt
+            End If
 
             '採番方法が入力の場合、見積Noの入力チェック
             If m_Saiban.SAIBANHOU = FKDef.genmSaibanHou.Nyuryoku Then
