@@ -56,6 +56,7 @@ Partial Public Class FRM_D01_001
                     decHinGenTnk = SpdComm.GetCellValue_Decimal(spd1_Main, intRow + .Fld(fldId.GenTnk_Standard).Dan, .Fld(fldId.GenTnk_Standard).Retu)
 
                     If strHinCd <> "" AndAlso enmGenkaHou <> 0 Then
+                        decGenTnk = decHinGenTnk
                         Select Case enmGenkaHou
                             Case FKDef.genmGenkaHou.LastSir
                                 If FK08.FK08_GetLastSirTnk(strHinCd, PI_GenkaKjnYmd, decLastSirTnk, strErrMsg) <> 0 Then
