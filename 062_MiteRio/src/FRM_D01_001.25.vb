@@ -468,7 +468,7 @@ Partial Public Class FRM_D01_001
                 ' A positive result is reported as the program being open on another terminal. Any
                 ' other nonzero result returns with whatever is in strErrmsg.
                 If RtnCd > 0 Then
-                    m_BgKick_WithWait.ErrMsg = "他の端末で 『" & strGamenNM & "』 が起動されているため、" & vbCrLf &
+                    strErrmsg = "他の端末で 『" & strGamenNM & "』 が起動されているため、" & vbCrLf &
                     "この端末で 『貸出機材確認表』 を起動することはできません。"
                 End If
                 Return
