@@ -76,7 +76,7 @@ Partial Public Class FRM_D01_001
             If (ret <> 0) Then
                 If (ret > 0) Then
                     '他の端末が登録
-                    m_BgKick_WithWait.ErrMsg = "他の端末で 『" & wkPgid & "』" & " が起動されているため、" & vbCrLf &
+                    strErrMsg = "他の端末で 『" & wkPgid & "』" & " が起動されているため、" & vbCrLf &
                                                 "この端末で 『商品予定表』" & " を起動することはできません。"
                 Else
                     'その他
