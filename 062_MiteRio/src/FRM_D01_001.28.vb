@@ -330,7 +330,7 @@ Partial Public Class FRM_D01_001
                             End If
                         End If
                         ' -- 開始日が課税区分に登録されている施工日(箇所No.1)より古ければエラー
-                        If txtStartYmd.Text < strZeirit Then
+                        If Not txtStartYmd.Value Is Nothing AndAlso txtStartYmd.Text < strZeirit Then
                             PO_ErrRow = R1 + m_SpdInfo.Fld(fldId.KAZEI_RM).Dan : PO_ErrCol = m_SpdInfo.Fld(fldId.KAZEI_RM).Retu
                             PO_ErrMsg = "指定した税区分の施工日(" & Com06.Com06_DayFmt(strZeirit) & ")より" & _
                                         "開始日が古い日付になっているため、登録できません。"
