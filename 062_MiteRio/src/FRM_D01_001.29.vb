@@ -585,6 +585,7 @@ Partial Public Class FRM_D01_001
             End If
 
             bKickOf = True
+            proc.Dispose()
 
             ' バックグラウンドキック
             bgwKick_NoWait.RunWorkerAsync()
