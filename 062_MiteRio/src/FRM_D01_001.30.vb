@@ -578,6 +578,7 @@ Partial Public Class FRM_D01_001
                 ' A return of 15 shows no message box here; any other failure shows strErrMsg.
                 If intRet <> 15 Then
                     MessageBox.Show(strErrMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                    strErrMsg = ""
                 End If
             End If
             Me.txtMitNo.Modified = False
