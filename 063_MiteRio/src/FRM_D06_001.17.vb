@@ -554,7 +554,7 @@ Partial Public Class FRM_D06_001
 
                                 Denku.KihonLine.GENTANKA = .Bd(i).Hin_HGEN_TNK_NUKI_KIHON   '標準原価単価(抜)基本
 
-                                Denku.KihonLine.GENTANKA = CDec(COM07_RoundDecimal(Denku.SUR * Denku.KihonLine.GENTANKA, 0, Com07_RoundKbn.UpDown, False))
+                                Denku.KihonLine.GENKA = CDec(COM07_RoundDecimal(Denku.SUR * Denku.KihonLine.GENTANKA, 0, Com07_RoundKbn.UpDown, False))
 
                             End If
 
