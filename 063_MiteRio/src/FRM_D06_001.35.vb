@@ -40,10 +40,10 @@ Partial Public Class FRM_D06_001
             If (m_BgKousin.Result = bgKousinResult.Success AndAlso m_BgKousin.SaiWrnMsg <> "") _
                     OrElse (m_BgKousin.ResultSyukka = bgKousinResult.Success AndAlso m_BgKousin.SaiWrnMsgUri <> "") Then
                 strSaiWrnMsg = ""
-                If m_BgKousin.SaiWrnMsg <> "" Then
+                If m_BgKousin.Result = bgKousinResult.Success AndAlso m_BgKousin.SaiWrnMsg <> "" Then
                     strSaiWrnMsg = m_BgKousin.SaiWrnMsg
                 End If
-                If m_BgKousin.SaiWrnMsgUri <> "" Then
+                If m_BgKousin.ResultSyukka = bgKousinResult.Success AndAlso m_BgKousin.SaiWrnMsgUri <> "" Then
                     If strSaiWrnMsg <> "" Then
                         strSaiWrnMsg &= ControlChars.CrLf & ControlChars.CrLf
                     End If
