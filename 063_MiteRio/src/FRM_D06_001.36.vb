@@ -121,7 +121,7 @@ Partial Public Class FRM_D06_001
                     If CInt(g_Toksk.NHN_PRN_FL) = 0 Then  'レーバー発行先が指定されていない
                         .Visible = False
                     Else
-                        .Visible = True
+                        .Visible = FK01_Kengen_CanUse(m_nKyokaKbn_SyukkaLst)
                     End If
                     ' A hidden box is always unchecked so a hidden option never prints; when
                     ' PI_check_Init is False a visible box keeps the user's choice.
@@ -138,7 +138,7 @@ Partial Public Class FRM_D06_001
                     If CInt(g_Toksk.NHNSEQ_PRN_FL) = 0 Then  'レーバー発行先が指定されていない
                         .Visible = False
                     Else
-                        .Visible = True
+                        .Visible = FK01_Kengen_CanUse(m_nKyokaKbn_NhnSeqLst) AndAlso CInt(cboSimeType.SelectedItem.Tag) = 2
                     End If
                     If .Visible = False Then
                         .Checked = False
