@@ -487,6 +487,7 @@ StepBtnUnuse:
                     MessageBox.Show(strEM, C_GAMEN_NAME,
                     MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 End If
+                strEM = ""
             End If
             Me.txtJyuNo.Modified = False
             lblJyuNo_Title.Text = "受注No"
