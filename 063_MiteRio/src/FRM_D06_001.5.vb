@@ -224,6 +224,7 @@ Partial Public Class FRM_D06_001
 
                     '外税金額明細 画面表示
                     rtnDialog = ChildForm.ShowDialog(Me)
+                    ChildForm.Dispose()
 
                     ' On cancel the tax total and the update button are left unchanged.
                     If rtnDialog <> Windows.Forms.DialogResult.OK Then
