@@ -325,7 +325,7 @@ Partial Public Class FRM_D06_001
 
                                     ' The cell is only rewritten when the price actually changes,
                                     ' so picking the same price does not mark the row as edited.
-                                    If txtEditorNum.Value.Value <> intTanka Then
+                                    If Not txtEditorNum.Value.HasValue OrElse txtEditorNum.Value.Value <> intTanka Then
                                         txtEditorNum.Value = intTanka
                                         txtEditorNum.Modified = True
                                         ' セルの値更新(→TextChangedイベントを発生させる)
@@ -341,6 +341,12 @@ Partial Public Class FRM_D06_001
 
                             If txtEditorNum.SideButtons(0).Visible <> 0 Then
                                 e.Handled = True
+
+                                ' 電区コード取得
+                                With m_SpdInfo.Fld(fldId.DENKU_CD)
+                                    DENKU_CD = GetCellValue_String(spd1_Main, intCurRow + .Dan, .Retu)
+                                    intDENKU_Idx = FK07.FK07_GetDenkuIdx(m_DenkuJyuAll, DENKU_CD)
+                                End With
 
                                 ' 品名コード取得
                                 With m_SpdInfo.Fld(fldId.HIN_CD)
