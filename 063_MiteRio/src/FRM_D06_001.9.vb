@@ -229,9 +229,11 @@ Partial Public Class FRM_D06_001
                 ' handled. Subclasses of Panel and nested panels are left as they are.
                 If ctlPanel.GetType.Name = "Panel" Then
                     flg_Hoji = False
+                    ctlPanel.Visible = True
                     For Each ctlPanelChild In ctlPanel.Controls
                         ' Control.Visible also reads false while any parent is hidden, so the
-                        ' result depends on the parent chain being shown when this runs.
+                        ' panel is shown first and the result depends on pnlHd and its parents
+                        ' being shown when this runs.
                         If ctlPanelChild.Visible = True Then
                             flg_Hoji = True
                             Exit For
