@@ -1880,7 +1880,9 @@ PROC_EXIT:
                 End If
 
                 ''売上伝票を更新する
-                g_clsUri.UpdateOneDenpyo(UriHdOld, PI_MntYmd, False, UriHdOld.KEIZOKU_FL, UriHdOld.SIME_YMD, PO_ErrMsg, False, False, True)
+                If g_clsUri.UpdateOneDenpyo(UriHdOld, PI_MntYmd, False, UriHdOld.KEIZOKU_FL, UriHdOld.SIME_YMD, PO_ErrMsg, False, False, True) < 0 Then
+                    GoTo PROC_EXIT
+                End If
 
                 '一括・引当一括の場合は倉庫品データを更新する
                 If PI_UriDenType = enmUriDenType.Rental Then
