@@ -455,15 +455,15 @@ Partial Public Class FRM_D11_001
 
                         '採番範囲上下限チェック
                         Dim bSaibanFlag As Boolean = False
-                        ' Same range rule as in edit mode. MAX_NO 0 means no upper bound, but here
-                        ' the number tested is JDATA_NO.
+                        ' Same range rule as in edit mode. MAX_NO 0 means no upper bound, and
+                        ' the number tested is DATA_NO.
                         If m_Saiban.MAX_NO <> 0 Then
-                            If m_Saiban.MIN_NO > m_UriNew.JDATA_NO OrElse m_UriNew.JDATA_NO > m_Saiban.MAX_NO Then
+                            If m_Saiban.MIN_NO > m_UriNew.DATA_NO OrElse m_UriNew.DATA_NO > m_Saiban.MAX_NO Then
                                 'エラーリターン
                                 bSaibanFlag = True
                             End If
                         Else
-                            If m_Saiban.MIN_NO > m_UriNew.JDATA_NO Then
+                            If m_Saiban.MIN_NO > m_UriNew.DATA_NO Then
                                 'エラーリターン
                                 bSaibanFlag = True
                             End If
