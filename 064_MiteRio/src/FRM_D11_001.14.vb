@@ -247,6 +247,7 @@ Partial Public Class FRM_D11_001
                             If WW_HinCd <> "" Then
                                 If WW_GenkaHou <> FKDef.genmGenkaHou.MstNothing Then
 
+                                    WW_Tnk = R_HideFld.GenTnk_Standard
                                     Select Case WW_GenkaHou
                                         Case FKDef.genmGenkaHou.LastSir
                                             If FK08.FK08_GetLastSirTnk(WW_HinCd, PI_GenkaKjnYmd, R_HideFld.GenTnk_LastSir, WW_ErrSW) <> 0 Then
@@ -378,7 +379,7 @@ Partial Public Class FRM_D11_001
                         Call SetFK08UriTnkArg(tanka_arg)
 
                         '売上伝区のみ
-                        If WW_Denku_cd = "410" OrElse WW_Denku_cd = "420" Then
+                        If WW_Denku_cd = "510" OrElse WW_Denku_cd = "520" Then
 
                             Select Case (WW_HinsyuBnr)
                                 ' レンタル品
