@@ -167,8 +167,8 @@ Partial Public Class FRM_D11_001
                     WK_HideFld.SyukkaSur_Other = PI_Bd(I_Idx).SyukkaSur_Other
                     WK_HideFld.JyuHinSyuCd = PI_Bd(I_Idx).JyuHinSyuCd
                     WK_HideFld.JyuSur = PI_Bd(I_Idx).JyuSur
-                    WK_HideFld.JyuGenTanka = PI_Bd(I_Idx).JyuTanka
-                    WK_HideFld.JyuTanka = PI_Bd(I_Idx).JyuGentanka
+                    WK_HideFld.JyuGenTanka = PI_Bd(I_Idx).JyuGentanka
+                    WK_HideFld.JyuTanka = PI_Bd(I_Idx).JyuTanka
                     WK_HideFld.JyuGenka = PI_Bd(I_Idx).JyuGenka
                     WK_HideFld.JyuKin = PI_Bd(I_Idx).JyuKin
                     WK_HideFld.JyuStartYmd = PI_Bd(I_Idx).JyuStartYmd
