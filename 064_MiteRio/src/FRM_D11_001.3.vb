@@ -707,6 +707,7 @@ Partial Public Class FRM_D11_001
                                 Else
                                     txtSeibiUriNo.Text = .SEIBIURI_NO
                                 End If
+                                txtSeibiUriNo.Modified = False
                                 '取引先コード
                                 txtTokskCd.Text = .TOKSK_CD
                                 txtTokskCd.Modified = False
