@@ -32,6 +32,9 @@ Partial Public Class FRM_D11_001
 
             ' Called before the date checks, which read the FK01 operating values.
             Call FK01.FK01_GetUnyoInfoComm(PO_ErrMsg)
+            If PO_ErrMsg <> "" Then
+                GoTo ErrCheckEnd
+            End If
 
             '2013.06.20 New
             If m_Mode = MyMode.Add_2 AndAlso m_Saiban.SAIBANHOU = FKDef.genmSaibanHou.Nyuryoku Then
@@ -750,7 +753,7 @@ Partial Public Class FRM_D11_001
                             Case "510", "520"
                                 '売上／返品
                                 If FK01.gunyCHECK_GENKAWARE <> FKDef.genmCheck3Type.NoCheck AndAlso
-                                   m_UriNew.Bd(index).GENKA > m_UriNew.Bd(index).KIN Then
+                                   Math.Abs(m_UriNew.Bd(index).GENKA) > Math.Abs(m_UriNew.Bd(index).KIN) Then
                                     '売上原価が売上金額を超えている場合
 
                                     If FK01.gunyCHECK_GENKAWARE = FKDef.genmCheck3Type.Warning Then
