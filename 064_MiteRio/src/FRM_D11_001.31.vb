@@ -767,6 +767,7 @@ Partial Public Class FRM_D11_001
                     ' WaitForExit blocks this worker, not the UI, until the started program ends.
                     ' IsKickOk is True only while it runs.
                     p.WaitForExit()
+                    p.Dispose()
                     m_BgKick_WithWait.IsKickOk = False
                     ' Both flags are cleared after a normal exit, so AfterBgwKick does not release
                     ' the program ID for a run that started and ended.
