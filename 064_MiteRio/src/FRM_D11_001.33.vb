@@ -714,11 +714,11 @@ Partial Public Class FRM_D11_001
 
                 m_Target.Initialize()
 
-                ' Code 15 is the one lookup result that skips this box. Any message left in strerr
-                ' is still shown by the Finally block.
+                ' Code 15 is the one lookup result that gets no default message here. Any message
+                ' left in strerr is still shown by the Finally block.
                 If intSerch <> 15 Then
                     'ほかで検索エラーメッセージ出しているので2023/08/07
-                    MessageBox.Show(strerr, Me.C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    If strerr = "" Then strerr = "売上データの読み込みに失敗しました。"
                 End If
 
             End If
