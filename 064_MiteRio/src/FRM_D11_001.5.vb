@@ -356,11 +356,13 @@ Partial Public Class FRM_D11_001
 
                     e.Handled = True
 
-                    Dim fCalc As New FRM_D11_007(m_Target.TAX_PROC_FL)
+                    Using fCalc As New FRM_D11_007(m_Target.TAX_PROC_FL)
 
-                    If fCalc.ShowDialog(Me) <> System.Windows.Forms.DialogResult.OK Then
-                        Exit Sub
-                    End If
+                        If fCalc.ShowDialog(Me) <> System.Windows.Forms.DialogResult.OK Then
+                            Exit Sub
+                        End If
+
+                    End Using
 
                     ' Reset before summing, so an empty g_TotalByZeirit gives 0 rather than adding
                     ' onto the previous value.
@@ -755,7 +757,9 @@ Partial Public Class FRM_D11_001
                             Case 24 '請求先マスタ検索
                                 e.Handled = True
                                 m_MeisaiInput_Sirsk.Initialize()
-                                m_MeisaiInput_Sirsk.SIRSK_CD = m_SpdHideFldLst(INDEX_).SIRSK_CD
+                                With m_SpdInfo.Fld(fldId.SpdHideFldLstIdx)
+                                    m_MeisaiInput_Sirsk.SIRSK_CD = m_SpdHideFldLst(SpdComm.GetCellValue_Integer(spd1_Main, (iRow - m_SpdInfo.DanSuu + .Dan), .Retu)).SIRSK_CD
+                                End With
                                 With m_SpdInfo.Fld(fldId.SIRSK_RM)
                                     ' The name comes from the record one DanSuu above, in field
                                     ' 24.
