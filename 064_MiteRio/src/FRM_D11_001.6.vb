@@ -307,6 +307,8 @@ EXT_KEY:
                             If txtEditorNum.SideButtons(0).Visible <> ButtonVisibility.NotShown Then
                                 e.Handled = True
                                 With m_SpdInfo
+                                    DENKU_CD = m_SpdHideFldLst(WK_SPD_HIDE_FLD_IDX).DENKU_CD
+                                    WK_DENKU_IDX = FK07.FK07_GetDenkuIdx(m_Denku, DENKU_CD)
                                     HIN_CD = GetCellValue_String(spd1_Main, WK_CELL_ROW + .Fld(FLD_HIN_CD).Dan, .Fld(FLD_HIN_CD).Retu)
                                     Dim VoArg As New FK08.gtypFK08UriTnkArg : SetFK08UriTnkArg(VoArg)
                                     WK_RTN = FK08.ShowUriTnkBox_Rental(Me, VoArg, HIN_CD, FKDef.genmHinSyuBnr.SystemUse, WK_UriTanka_After, True)
