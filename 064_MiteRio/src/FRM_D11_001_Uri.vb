@@ -227,8 +227,8 @@ Partial Public Class FRM_D11_001
                                         ' The passes after the first only hide items and never
                                         ' show them. They narrow the first pass, so this order
                                         ' must be kept. Here, with JMEI_SEQ 0, any item with
-                                        ' HIN_SYU_BNR of 100 or more is hidden.
-                                        If m_Hinsyu(HinsyuIdx).HIN_SYU_BNR >= 100 Then
+                                        ' HIN_SYU_BNR below 100 is hidden.
+                                        If m_Hinsyu(HinsyuIdx).HIN_SYU_BNR < 100 Then
                                             CboItem.Visible = False
                                         End If
                                     Next
