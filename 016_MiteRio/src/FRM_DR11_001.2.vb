@@ -174,7 +174,7 @@ Partial Public Class FRM_DR11_001
             End Select
 
             m_fntBold = New Font(Me.btnMoveFirst.Font, Me.btnMoveFirst.Font.Style Or FontStyle.Bold)
-            m_fntUnBold = New Font(Me.btnMoveFirst.Font, Me.btnMoveFirst.Font.Style Xor FontStyle.Bold)
+            m_fntUnBold = New Font(Me.btnMoveFirst.Font, Me.btnMoveFirst.Font.Style And Not FontStyle.Bold)
 
             ' The history index always starts at the first entry of m_Rireki.
             m_nDataNo = 0

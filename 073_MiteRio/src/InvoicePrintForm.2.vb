@@ -44,7 +44,7 @@ Partial Public Class InvoicePrintForm
                 Select Case strTemp
                     Case System.Windows.Forms.FormWindowState.Maximized
                         Me.WindowState = System.Windows.Forms.FormWindowState.Maximized
-                    Case System.Windows.Forms.FormWindowState.Normal
+                    Case System.Windows.Forms.FormWindowState.Minimized
                     Case Else
                         '-----------------------------------------------------------------
                         '画面サイズ

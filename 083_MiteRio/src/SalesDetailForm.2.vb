@@ -57,7 +57,7 @@ Partial Public Class SalesDetailForm
                 If wkData = CStr(FormWindowState.Maximized) Then
                     'ウィンドウサイズ指定 最大化
                     Me.WindowState = FormWindowState.Maximized
-                ElseIf wkData <> CStr(FormWindowState.Normal) Then
+                ElseIf wkData = CStr(FormWindowState.Normal) Then
                     '初期寸法取得
                     If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", wkData) = 0 And wkData <> "" Then
                         ' CInt throws on a non-numeric setting, and the Catch below turns that

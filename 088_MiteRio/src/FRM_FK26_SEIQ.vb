@@ -88,13 +88,12 @@ Public Class FRM_FK26_SEIQ
             strSETTEI_KEY = ""
             strSETTEI_KEY = "WindowState"
             ' The value is written by FormClosing as the integer of FormWindowState, so "2" means
-            ' Maximized and "0" means Normal. Saved size and position are applied only when the
-            ' stored state is neither of these. A non-numeric size value makes CInt throw, and the
-            ' form then ends with Abort.
+            ' Maximized and "0" means Normal. Saved size and position are applied only to Normal. A
+            ' non-numeric size value makes CInt throw, and the form then ends with Abort.
             If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, strSETTEI_KEY, strKENSAKU_KEY) = 0 And strKENSAKU_KEY <> "" Then
                 If strKENSAKU_KEY = CStr(FormWindowState.Maximized) Then
                     Me.WindowState = FormWindowState.Maximized
-                ElseIf strKENSAKU_KEY = CStr(FormWindowState.Normal) Then
+                ElseIf strKENSAKU_KEY = CStr(FormWindowState.Minimized) Then
                 Else
                     strSETTEI_KEY = "GamenWidth"
                     If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, strSETTEI_KEY, strKENSAKU_KEY) = 0 And strKENSAKU_KEY <> "" Then
