@@ -559,7 +559,7 @@ Partial Class MaintenanceSalesForm
         Me.lblHenkYmd_Title.Name = "lblHenkYmd_Title"
         Me.lblHenkYmd_Title.Size = New System.Drawing.Size(90, 19)
         Me.lblHenkYmd_Title.TabIndex = 47
-        Me.lblHenkYmd_Title.Text = "検収日"
+        Me.lblHenkYmd_Title.Text = "返却日"
         Me.lblHenkYmd_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
         'lblTanCd
