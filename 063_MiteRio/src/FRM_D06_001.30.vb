@@ -518,12 +518,10 @@ Partial Public Class FRM_D06_001
 
             If rtn <> 0 Then
 
-                ' When another terminal holds the lock, that message goes to
-                ' m_BgKick_WithWait.ErrMsg, not strErrMsg. Finally shows only what
-                ' FK01_FncEntry_PGID itself returned.
+                ' When another terminal holds the lock, Finally shows that it is open there.
                 If rtn > 0 Then
                     'すでに他の端末で排他中のデータとなっている場合
-                    m_BgKick_WithWait.ErrMsg = "他の端末で 『" + strPgName + "』 が起動されているため、" + vbNewLine + _
+                    strErrMsg = "他の端末で 『" + strPgName + "』 が起動されているため、" + vbNewLine + _
                                   "この端末で 『貸出機材確認表』 を起動することはできません。"
 
                 End If
@@ -662,7 +660,7 @@ Partial Public Class FRM_D06_001
 
                 If rtn > 0 Then
                     'すでに他の端末で排他中のデータとなっている場合
-                    m_BgKick_WithWait.ErrMsg = "他の端末で 『" + strPgName + "』 が起動されているため、" + vbNewLine + _
+                    strErrMsg = "他の端末で 『" + strPgName + "』 が起動されているため、" + vbNewLine + _
                                   "この端末で 『商品予定表』 を起動することはできません。"
 
                 End If

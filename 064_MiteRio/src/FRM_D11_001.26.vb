@@ -504,10 +504,9 @@ Partial Public Class FRM_D11_001
                                             False)
             '重複起動された場合
             If iFnc_ReturnCode <> 0 Then
-                ' A positive return means another terminal holds this PG ID. Its message goes to
-                ' m_BgKick_WithWait.ErrMsg, not strErrMsg.
+                ' A positive return means another terminal holds this PG ID.
                 If iFnc_ReturnCode > 0 Then
-                    m_BgKick_WithWait.ErrMsg = "他の端末で 『" & strEntryTanmatuName & _
+                    strErrMsg = "他の端末で 『" & strEntryTanmatuName & _
                                     "』 が起動されているため、" & vbNewLine & _
                                     "この端末で 『" & "貸出機材確認表" & "』 を起動することはできません。"
                 End If
@@ -646,7 +645,7 @@ Partial Public Class FRM_D11_001
             '重複起動された場合
             If iFnc_ReturnCode <> 0 Then
                 If iFnc_ReturnCode > 0 Then
-                    m_BgKick_WithWait.ErrMsg = "他の端末で 『" & strEntryTanmatuName &
+                    strErrMsg = "他の端末で 『" & strEntryTanmatuName &
                                     "』 が起動されているため、" & vbNewLine &
                                     "この端末で 『" & "商品予定表" & "』 を起動することはできません。"
                 End If
