@@ -710,12 +710,17 @@ Exit_Function:
 
             ' 更新者と更新日時の表示
             If CInt(dr("LOG_FL")) = 1 Then
-                ' Rows with LOG_FL 1 take the updater and timestamp from drAft, so such a row
-                ' needs its matching Sub row.
-                Me.lblInpman.Text = drAft("INP_NM").ToString
-                ' Invariant format info keeps the "/" and ":" literal regardless of the user's
-                ' culture. Example: "2020/01/05 09:03:07".
-                Me.txtUpdTime.Text = CDate(drAft("MNT_YMD")).ToString("yyyy/MM/dd HH:mm:ss", Globalization.DateTimeFormatInfo.InvariantInfo)
+                ' Rows with LOG_FL 1 take the updater and timestamp from drAft, and show them blank
+                ' when its Sub row is missing.
+                If Not drAft Is Nothing Then
+                    Me.lblInpman.Text = drAft("INP_NM").ToString
+                    ' Invariant format info keeps the "/" and ":" literal regardless of the user's
+                    ' culture. Example: "2020/01/05 09:03:07".
+                    Me.txtUpdTime.Text = CDate(drAft("MNT_YMD")).ToString("yyyy/MM/dd HH:mm:ss", Globalization.DateTimeFormatInfo.InvariantInfo)
+                Else
+                    Me.lblInpman.Text = ""
+                    Me.txtUpdTime.Text = ""
+                End If
             Else
                 Me.lblInpman.Text = dr("INP_NM").ToString
                 Me.txtUpdTime.Text = dr("MNT_YMD").ToString
