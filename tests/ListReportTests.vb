@@ -31,7 +31,11 @@ Public Class ListReportTests
             "INSERT INTO D06_JYU_HD (KAISYA_CD, JDATA_NO, JYU_NO, TOKSK_CD, GENBA_NM1, HAIT_YMD, START_YMD, JIGYOU_CD) VALUES ('0001', 1601, '1601', 'T16', N'一六現場', '20261201', '20261205', '01')",
             "INSERT INTO D08_SYUKKA (KAISYA_CD, SYUKKA_DATA_NO, JDATA_NO, JMEI_SEQ, JYU_NO, TOKSK_CD, HIN_CD, HIN_NM1, HIN_SYU_CD, START_YMD, HAIT_YMD, SYUKKA_SUR, HEN_SUMI_SUR) VALUES ('0001', 1601, 1601, 1, '1601', 'T16', 'H16', N'足場板', 'S16', '20261205', '20261205', 30, 10)",
             "INSERT INTO D07_JYU_BD (KAISYA_CD, JDATA_NO, JMEI_SEQ, HIN_CD, SIRSK_CD, GYO_SYU_FL) VALUES ('0001', 1601, 1, 'H16', 'K16', 0)",
-            "INSERT INTO D07_JYU_BD (KAISYA_CD, JDATA_NO, JMEI_SEQ, HIN_CD, HIN_NM1, DENKU_CD, HAIT_KBN, SUR) VALUES ('0001', 1601, 2, 'H16', N'足場板', '410', '1000', 5)")
+            "INSERT INTO D07_JYU_BD (KAISYA_CD, JDATA_NO, JMEI_SEQ, HIN_CD, HIN_NM1, DENKU_CD, HAIT_KBN, SUR) VALUES ('0001', 1601, 2, 'H16', N'足場板', '410', '1000', 5)",
+            "INSERT INTO D07_JYU_BD (KAISYA_CD, JDATA_NO, JMEI_SEQ, HIN_CD, SIRSK_CD, GYO_SYU_FL) VALUES ('0001', 1601, 3, 'H16', 'K17', 0)",
+            "INSERT INTO D08_SYUKKA (KAISYA_CD, SYUKKA_DATA_NO, JDATA_NO, JMEI_SEQ, JYU_NO, TOKSK_CD, HIN_CD, HIN_NM1, HIN_SYU_CD, START_YMD, HAIT_YMD, SYUKKA_SUR, HEN_SUMI_SUR) VALUES ('0001', 1602, 1601, 3, '1601', 'T16', 'H16', N'足場板', 'S16', '20261205', '20261205', 20, 10)",
+            "INSERT INTO D13_HENKYAK (KAISYA_CD, SYUKKA_DATA_NO, JDATA_NO, JMEI_SEQ, JYU_NO, KENSYU_DATA_NO, HENK_YMD, HENK_SUR) VALUES ('0001', 1602, 1601, 3, '1601', 1611, '20261210', 4), ('0001', 1602, 1601, 3, '1601', 1612, '20261215', 6)",
+            "INSERT INTO D53_KENSYU_HD (KAISYA_CD, KENSYU_DATA_NO, KENSYU_NO) VALUES ('0001', 1611, 1611), ('0001', 1612, 1612)")
     End Sub
 
     <Test>
@@ -144,6 +148,15 @@ Public Class ListReportTests
             Assert.That(ui.Messages, [Is].Empty)
             Assert.That(Grid(frm), Does.Contain("1601").And.Contains("H16"))
             Assert.That(ui.Book(frm, "btnF11", "仕入先別貸出一覧表.xlsx"), Does.Contain("H16"))
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub LG04_PrintKeepsTheSecondReturnOfAShipment()
+        Using ui As New Ui, frm As FRM_LG04_001 = Shown(Of FRM_LG04_001)("LG04", "txtKikanFr", #12/1/2026#, "txtKikanTo", #12/31/2026#, "txtSirskCd", "K17")
+            Ui.Click(frm, "btnSearch")
+            Assert.That(ui.Messages, [Is].Empty)
+            Assert.That(ui.Printed(frm, "仕入機材確認表"), Does.Contain("2026/12/15").And.Contains("1612"), String.Join(" / ", ui.Messages))
         End Using
     End Sub
 
