@@ -9,6 +9,7 @@ Public Class M21Tests
     Public Sub Data()
         TestServer.Login("M21")
         Sql("INSERT INTO M31_TOKSK_BNR (KAISYA_CD, TOKSK_BNR_CD, TOKSK_BNR_NM) VALUES ('0001', 'M21C', N'二一得意先')",
+            "INSERT INTO M41_SIRSK_BNR (KAISYA_CD, SIRSK_BNR_CD, SIRSK_BNR_NM) VALUES ('0001', 'M21S', N'二一仕入')",
             "INSERT INTO M21_TANI (KAISYA_CD, TANI_CD, TANI_NM) VALUES ('0001', 'M2A', N'本'), ('0001', 'M2U', N'旧'), ('0001', 'M2D', N'消'), ('0001', 'M2X', N'取')",
             "INSERT INTO M37_HAIHEN (KAISYA_CD, HAIHEN_CD, HAIHEN_FL, HAIHEN_NM, SIYO_KBN, CNTER) VALUES ('0001', 'M2H', 0, N'便', 1, 0), ('0001', 'M2R', 1, N'返', 1, 1)",
             "INSERT INTO M22_KEISYO (KAISYA_CD, KEISYO_CD, KEISYO_NM) VALUES ('0001', 'M2K', N'殿')",
@@ -117,6 +118,19 @@ Public Class M21Tests
             Dim ws = pkg.Workbook.Worksheets(1)
             Assert.That(ws.Cells(1, 1).Text & ws.Cells(1, 2).Text, [Is].EqualTo("単位コード単位名"))
             Assert.That(Enumerable.Range(2, ws.Dimension.End.Row - 1).Select(Function(r) ws.Cells(r, 1).Text & ws.Cells(r, 2).Text), Has.Some.EqualTo("M2A本"))
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub M21_SupplierCategoryTickedForDeletionIsDeletedWithItsNameCleared()
+        Using ui As New Ui, frm = Opened()
+            Pick(frm, "SupplierClassRadio")
+            Dim sh = Sheet(frm), r As Integer = Ui.RowOf(sh, 2, "M21S")
+            Edit(frm, r, 3, "")
+            sh.Cells(r, 1).Value = True
+            Ui.Click(frm, "btnF5")
+            Ui.Wait(frm)
+            Assert.That(Val("SELECT COUNT(*) FROM M41_SIRSK_BNR WHERE SIRSK_BNR_CD = 'M21S'"), [Is].EqualTo("0"), String.Join("|", ui.Messages))
         End Using
     End Sub
 
