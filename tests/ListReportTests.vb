@@ -126,6 +126,19 @@ Public Class ListReportTests
     End Sub
 
     <Test>
+    Public Sub LG02_SearchWithNoRowsAfterOneWithRowsTurnsPrintOff()
+        Using ui As New Ui, frm As ShippingScheduleForm = Shown(Of ShippingScheduleForm)("LG02", "txtKikanFr", #12/1/2026#, "txtKikanTo", #12/31/2026#)
+            Ui.Click(frm, "btnSearch")
+            Assert.That(Ui.Find(Of Control)(frm, "btnF10").Enabled, [Is].True, String.Join(" / ", ui.Messages))
+            Ui.Find(Of GrapeCity.Win.Editors.GcDateTime)(frm, "txtKikanFr").Value = #1/1/2027#
+            Ui.Find(Of GrapeCity.Win.Editors.GcDateTime)(frm, "txtKikanTo").Value = #1/31/2027#
+            Ui.Click(frm, "btnSearch")
+            Assert.That(ui.Messages, Has.Member("集計結果は０件でした。"))
+            Assert.That(Ui.Find(Of Control)(frm, "btnF10").Enabled, [Is].False)
+        End Using
+    End Sub
+
+    <Test>
     Public Sub LG02_ReversedPeriodGetsTheMessage()
         Using ui As New Ui, frm As ShippingScheduleForm = Shown(Of ShippingScheduleForm)("LG02", "txtKikanFr", "20261231", "txtKikanTo", "20261201")
             Ui.Click(frm, "btnSearch")
