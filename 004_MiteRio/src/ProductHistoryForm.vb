@@ -1357,6 +1357,7 @@ Exit_FncErrCheck:
 
             ' データグリッドを非表示にしてクリアする
             spdMain.Visible = False
+            Call Me.SubChangeMode(MyMode.Init)
             ' Sheet 0 is the template and is kept; clearing its rows means an empty result shows
             ' an empty grid.
             spdMain.Sheets(0).RowCount = 0
