@@ -413,6 +413,7 @@ ExitPath:
 
             '画面のクリア
             Me.pnl2.Visible = False
+            SubChangeMode(MyMode.Init)
 
             'ログ出力
             FK01_WriteOpeLog("検索", "期間: " & Me.txtKikanFr.Text.Trim & "～" & Me.txtKikanTo.Text.Trim)
