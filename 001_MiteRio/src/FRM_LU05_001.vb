@@ -958,6 +958,7 @@ Public Class FRM_LU05_001
                     End If
                 Else
                     '異常終了
+                    strErrMsg = ""
                     Exit Try
                 End If
             Loop
