@@ -1429,6 +1429,7 @@ ExitPath:
                     End If
                     Exit Do
                 Else                                        'エラー
+                    strErrMsg = ""
                     Exit Sub
                 End If
             Loop
