@@ -47,6 +47,19 @@ Public Class SalesReportTests
     End Sub
 
     <Test>
+    Public Sub LU20_RepLayoutListsACustomerWhoseRepIsNotInTheMaster()
+        Sql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, SEQSK_CD, TOKSK_NM1, TOKSK_RM, EIG_TNT_CD) VALUES ('0001', 'U20', 'U20', N'二〇商事', N'二〇', 'Z20')",
+            "INSERT INTO R13_KAISYU_YOTEI (KAISYA_CD, DATA_NO, SEQSK_CD, KAISYU_YMD, SIME_YMD, KAISYU_KIN, KAISYU_SYU_FL) VALUES ('0001', 20, 'U20', '20261210', '20261130', 2000, 1)")
+        Using ui As New Ui, frm As FRM_LU20_001 = Ui.Shown(Of FRM_LU20_001)("LU20")
+            Ui.Find(Of Ctl_GcColorCombo)(frm, "cboTyohyo").SelectedIndex = 2
+            Text(frm, "txtSeqskCdFr").Text = "U20" : Text(frm, "txtSeqskCdTo").Text = "U20"
+            Ui.Press(frm, "btnSearch")
+            Assert.That(ui.Messages, [Is].Empty)
+            Assert.That(Ui.Sheet(frm).Cells(0, 2).Text, [Is].EqualTo("U20"))
+        End Using
+    End Sub
+
+    <Test>
     Public Sub LU20_SettingsClosingDateRangeNarrowsTheRows()
         Using ui As New Ui, frm As FRM_LU20_001 = U14(Of FRM_LU20_001)("LU20")
             Using dlg As New FRM_LU20_002
