@@ -35,6 +35,16 @@ Public Class MinimumStockTests
     End Sub
 
     <Test>
+    Public Sub LZ11_DigitCountAsLongAsTheCodeListsTheProduct()
+        Using ui As New Ui, frm As FRM_LZ11_001 = Ui.Shown(Of FRM_LZ11_001)("LZ11")
+            Dim cells As String = Aggregated(ui, frm, "FRM_LZ11_002", Sub(d) Ui.Find(Of Control)(d, "txtKeta").Text = "4",
+                                             Sub(d) Ui.Find(Of Control)(d, "txtKeta").Text = "")
+            Assert.That(ui.Messages, [Is].Empty)
+            Assert.That(cells, Does.Contain("H381").And.Contains("H382"))
+        End Using
+    End Sub
+
+    <Test>
     Public Sub LZ13_UnderMinimumListsOnlyTheProductBelowItsMinimum()
         Using ui As New Ui, frm As FRM_LZ13_001 = Ui.Shown(Of FRM_LZ13_001)("LZ13")
             Dim cells As String = Aggregated(ui, frm, "FRM_LZ13_002", Sub(d) Ui.Find(Of Ctl_GcColorCombo)(d, "cboZaiko").SelectedIndex = 0,
