@@ -24,6 +24,22 @@ Public Class M35M33M62Tests
     End Sub
 
     <Test>
+    Public Sub M35_OpenPeriodOfAClosedCustomerCanBeDeleted()
+        Sql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, SEQSK_CD, TOKSK_NM1, TOKSK_RM, SEIQ_KAKUTEI_YMD) VALUES ('0001', 'T35', 'T35', N'三五商事', N'三五', '20261130')",
+            "INSERT INTO M33_GENBA (KAISYA_CD, TOKSK_CD, GENBA_CD, GENBA_NM1, GENBA_RM, SIYO_KBN) VALUES ('0001', 'T35', 'G35', N'三五現場', N'三五', 1)",
+            "INSERT INTO M35_GENBA_IDLE_KIKAN (KAISYA_CD, TOKSK_CD, GENBA_CD, IDLE_KIKAN_FROM, IDLE_KIKAN_TO) VALUES ('0001', 'T35', 'G35', '20261201', '')")
+        Using ui As New Ui, frm As FRM_M35_001 = Ui.Shown(Of FRM_M35_001)("M35")
+            Ui.Find(Of Control)(frm, "txtTokskCd").Text = "T35"
+            Ui.Find(Of Control)(frm, "txtGenbaCd").Text = "G35"
+            Ui.Click(frm, "btnKakutei")
+            Ui.Wait(frm)
+            Dim sh = Ui.Sheet(frm, "spdMeisai"), r As Integer = Ui.RowOf(sh, FRM_M35_001.enmCol.IdleKikanFr, "2026/12/01")
+            Assert.That(r, [Is].GreaterThanOrEqualTo(0), String.Join("|", ui.Messages))
+            Assert.That(sh.Cells(r, FRM_M35_001.enmCol.DelBtn).Locked, [Is].False)
+        End Using
+    End Sub
+
+    <Test>
     Public Sub M35_DisplayThenDeleteAnIdlePeriod()
         Sql("INSERT INTO M35_GENBA_IDLE_KIKAN (KAISYA_CD, TOKSK_CD, GENBA_CD, IDLE_KIKAN_FROM, IDLE_KIKAN_TO) VALUES ('0001', 'T13', 'G13', '20261201', '20261210')")
         Using ui As New Ui, frm As FRM_M35_001 = Ui.Shown(Of FRM_M35_001)("M35")
