@@ -97,6 +97,19 @@ Public Class ListReportTests
     End Sub
 
     <Test>
+    Public Sub LZ11_ListsAProductWithNoValuationMethod()
+        Dim d As String = Today.ToString("yyyyMMdd")
+        Sql("INSERT INTO M50_SOUKO (KAISYA_CD, SOUKO_CD, SOUKO_NM, SOUKO_RM, SOUKO_KBN, SIYO_KBN) VALUES ('0001', 'S11', N'一一倉庫', N'一一倉庫', 1, 1)",
+            "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, HIN_KM, ZAIKO_YOUHI, SIYO_KBN, JIGYOU_CD, TANA_HOU) VALUES ('0001', 'H11Z', N'一一足場', N'一一足場', 'ｲﾁｲﾁ', 1, 1, '01', 0)",
+            "INSERT INTO R31_SOUKO_HIN (KAISYA_CD, DATA_NO, MEI_SEQ, DENKU_CD, DEN_BNR_CD, DEN_YMD, INOUT_YMD, HIN_CD, HIN_SYU_BNR, SOUKO_CD, SUR) VALUES ('0001', 1101, 1, '110', '1', '" & d & "', '" & d & "', 'H11Z', 1, 'S11', 5)")
+        Using ui As New Ui, frm As FRM_LZ11_001 = Shown(Of FRM_LZ11_001)("LZ11", "txtSoukoCd", "S11", "txtHinCdFr", "H11Z", "txtHinCdTo", "H11Z")
+            Ui.Click(frm, "btnSearch")
+            Assert.That(ui.Messages, [Is].Empty)
+            Assert.That(Grid(frm), Does.Contain("H11Z"))
+        End Using
+    End Sub
+
+    <Test>
     Public Sub LZ15_ListsTheProductsHistoryAndWritesTheWorkbook()
         Using ui As New Ui, frm As ProductHistoryForm = Shown(Of ProductHistoryForm)("LZ15", "txtHinCd", "H16", "txtKikanFr", #12/1/2026#, "txtKikanTo", #12/1/2026#)
             Ui.Click(frm, "btnSearch")
