@@ -52,6 +52,19 @@ Public Class ListReportTests
     End Sub
 
     <Test>
+    Public Sub LG05_TwoSitesOfOneNameEachListTheirShipment()
+        Sql("INSERT INTO D06_JYU_HD (KAISYA_CD, JDATA_NO, JYU_NO, TOKSK_CD, GENBA_CD, GENBA_NM1, START_YMD) VALUES ('0001', 1771, '1771', 'T17', 'G1', N'同名現場', '20261205')",
+            "INSERT INTO D06_JYU_HD (KAISYA_CD, JDATA_NO, JYU_NO, TOKSK_CD, GENBA_CD, GENBA_NM1, START_YMD) VALUES ('0001', 1772, '1772', 'T17', 'G2', N'同名現場', '20261206')",
+            "INSERT INTO D08_SYUKKA (KAISYA_CD, SYUKKA_DATA_NO, JDATA_NO, JMEI_SEQ, JYU_NO, TOKSK_CD, GENBA_CD, HIN_CD, HIN_NM1, HIN_SYU_CD, START_YMD, SYUKKA_SUR) VALUES ('0001', 1771, 1771, 1, '1771', 'T17', 'G1', 'H16', N'足場板', 'S16', '20261205', 7)",
+            "INSERT INTO D08_SYUKKA (KAISYA_CD, SYUKKA_DATA_NO, JDATA_NO, JMEI_SEQ, JYU_NO, TOKSK_CD, GENBA_CD, HIN_CD, HIN_NM1, HIN_SYU_CD, START_YMD, SYUKKA_SUR) VALUES ('0001', 1772, 1772, 1, '1772', 'T17', 'G2', 'H16', N'足場板', 'S16', '20261206', 9)")
+        Using ui As New Ui, frm As FRM_LG05_001 = Shown(Of FRM_LG05_001)("LG05", "txtKikanYmdFr", #12/1/2026#, "txtKikanYmdTo", #12/31/2026#)
+            Ui.Click(frm, "btnSearch")
+            Assert.That(ui.Messages, [Is].Empty)
+            Assert.That(Grid(frm), Does.Contain("1771").And.Contains("1772"))
+        End Using
+    End Sub
+
+    <Test>
     Public Sub LG05_DoubleClickStartsTheOrderEntryWithTheSlip()
         TestServer.Login("LG05")
         Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "lg05exe")
