@@ -50,6 +50,15 @@ Public Class C30Tests
     End Sub
 
     <Test>
+    Public Sub C30_KeepsMaintenanceSalesOfNoDeletableInspection()
+        Sql("INSERT INTO D57_SEIBIURI_HD (KAISYA_CD, SEIBIURI_DATA_NO, SEIBIURI_NO, KENSYU_DATA_NO, URI_YMD) VALUES ('0001', 3101, 3101, 3102, '20261201')",
+            "INSERT INTO D58_SEIBIURI_BD (KAISYA_CD, SEIBIURI_DATA_NO, SEIBIURI_MEI_SEQ, KENSYU_DATA_NO, KENSYU_MEI_SEQ) VALUES ('0001', 3101, 1, 3102, 1)")
+        Dim msgs As List(Of String) = RunC30("btnOK")
+        Assert.That(msgs, Has.Some.Contains("データを削除しました。"), String.Join(";", msgs) & gcnnMain.ErrorMessage)
+        Assert.That(Scalar("SELECT COUNT(*) FROM D57_SEIBIURI_HD WHERE SEIBIURI_DATA_NO = 3101"), [Is].EqualTo(1))
+    End Sub
+
+    <Test>
     Public Sub D41_InsertOneDenpyo_NumbersTheSlipAndPostsStockOutAndIn()
         Dim hd As New CLS_D41_Nsk.gtypNskHd
         hd.Initialize()
