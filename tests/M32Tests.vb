@@ -71,12 +71,12 @@ Public Class M32Tests
     Public Sub F5SavesATemporaryCreditEndBeforeTheNormalOne()
         Sql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, SEQSK_CD, TOKSK_NM1, TOKSK_RM, EIG_TNT_CD, OYA_FL, SIYO_KBN, SIME_YMD1, GENKAKE_FL) VALUES ('0001', 'Y32', 'Y32', N'与信商事', N'与信', '0001', 1, 1, 20, 1)")
         Using ui As New Ui, frm As FRM_M32_001 = Shown("Y32")
-            Ui.Find(Of Control)(frm, "txtYsn_t_day").Text = "2026/12/10"
-            Ui.Find(Of Control)(frm, "txtYsn_r_day").Text = "2026/12/20"
+            Ui.Find(Of Control)(frm, "txtYsn_t_day").Text = "2026/12/20"
+            Ui.Find(Of Control)(frm, "txtYsn_r_day").Text = "2026/12/10"
             ui.Answer = DialogResult.Yes
             Ui.Click(frm, "btnF5")
             Ui.Wait(frm)
-            Assert.That(Val("SELECT YSN_T_DAY FROM M32_TOKSK WHERE TOKSK_CD = 'Y32'"), Does.Contain("10"), String.Join("|", ui.Messages))
+            Assert.That(Val("SELECT YSN_R_DAY FROM M32_TOKSK WHERE TOKSK_CD = 'Y32'"), Does.Contain("10"), String.Join("|", ui.Messages))
         End Using
     End Sub
 
