@@ -59,6 +59,15 @@ Public Class C30Tests
     End Sub
 
     <Test>
+    Public Sub C30_StockOnTheCutoffIsCarriedForwardOnce()
+        Sql("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM) VALUES ('0001', 'H30', N'在庫品', N'在庫品')",
+            "INSERT INTO R31_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD, DEN_YMD, INOUT_YMD, HIN_SYU_BNR, SUR) VALUES ('0001', 'S30', 'H30', '20210331', '20210331', 0, 5)")
+        Dim msgs As List(Of String) = RunC30("btnOK")
+        Assert.That(msgs, Has.Some.Contains("データを削除しました。"), String.Join(";", msgs) & gcnnMain.ErrorMessage)
+        Assert.That(CDec(Scalar("SELECT SUM(SUR) FROM R31_SOUKO_HIN WHERE HIN_CD = 'H30'")), [Is].EqualTo(5D))
+    End Sub
+
+    <Test>
     Public Sub D41_InsertOneDenpyo_NumbersTheSlipAndPostsStockOutAndIn()
         Dim hd As New CLS_D41_Nsk.gtypNskHd
         hd.Initialize()
