@@ -244,4 +244,19 @@ Public Class D01Tests
             Assert.That(MDL_DL01_001.m_dtDenpyo.Rows(0)("MIT_NO").ToString.Trim, [Is].EqualTo(no), String.Join("|", ui.Messages))
         End Using
     End Sub
+
+    <Test>
+    Public Sub ANewTaxRateGetsAFreshTaxLine()
+        TestServer.Login("D01")
+        Dim oldHd As New CLS_D01_Mit.gtypMitHd, newHd As New CLS_D01_Mit.gtypMitHd, tax As New CLS_D01_Mit.gtypMitBd
+        oldHd.Initialize() : newHd.Initialize() : tax.Initialize()
+        oldHd.MDATA_NO = 1 : newHd.MDATA_NO = 1
+        tax.MMEI_SEQ = 2 : tax.LINE_NO = gunyTAX_LAST_LINE_NO : tax.KAZEI_CD = "D1" : tax.ZEIRIT = 10 : tax.KIN = 100 : tax.ZEI = 100
+        oldHd.Bd.Add(tax)
+        Dim rates As New List(Of FKDef.gtypTotalByZeirit) From {New FKDef.gtypTotalByZeirit With {.KAZEI_CD = "D8", .ZEIRIT = 8, .KIN = 500, .ZEIOFF = 500}}
+        Dim msg As String = ""
+        Assert.That(New CLS_D01_Mit(gcnnMain).SetBdList_DenpyoZei(FKDef.genmTaxProcFl.DenSoto, FKDef.genmTaxHsuFl.Down, True, rates, newHd, oldHd, msg), [Is].EqualTo(0), msg)
+        Dim added As CLS_D01_Mit.gtypMitBd = newHd.Bd.Single(Function(b) b.KousinSiji = CLS_D01_Mit.enmKouSiji.Add)
+        Assert.That(added.ZEIRIT & ":" & added.KIN & ":" & added.ZEI, [Is].EqualTo("8:0:0"))
+    End Sub
 End Class
