@@ -810,6 +810,7 @@ Module MDL_LS30_001
             strSQL.Length = 0
             strSQL.Append("DELETE FROM WLS30_KAIKAKE_2 WHERE TANID = '" & gstrTanmatu & "' AND KAISYA_CD = '" & gstrKaiCd & "'")
             If gcnnMain.RunSql(strSQL.ToString, 0) < 0 Then
+                PO_ErrMsg = "ワークテーブルのクリアに失敗しました"
                 Return -255
             End If
 
