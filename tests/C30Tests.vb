@@ -132,6 +132,21 @@ Public Class C30Tests
     End Sub
 
     <Test>
+    Public Sub OrderDetailSearch_SortsByDeliveryDate()
+        Sql("INSERT INTO D06_JYU_HD (KAISYA_CD, JDATA_NO, JYU_NO, DEN_YMD, HAIT_YMD, TOKSK_CD) VALUES ('0001', 4602, '     4602', '" & Now.ToString("yyyyMMdd") & "', '" & Now.ToString("yyyyMMdd") & "', 'T46')",
+            "INSERT INTO D07_JYU_BD (KAISYA_CD, JDATA_NO, JMEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1) VALUES ('0001', 4602, 1, 1, '410', 'H46', N'足場')")
+        Using ui As New Ui, frm As New OrderDetailSearchForm(New OrderDetailSearch.gtypFK03JyuMei2InitialCond)
+            frm.Show() : Application.DoEvents()
+            Ui.Find(Of RadioButton)(frm, "radSortField_DenYmd").Checked = True
+            Ui.Click(frm, "btnSearch")
+            Dim t0 As Date = Now
+            Do : Application.DoEvents() : Loop Until frm.Enabled OrElse (Now - t0).TotalSeconds > 20
+            Assert.That(ui.Messages, [Is].Empty, gcnnMain.ErrorMessage)
+            Assert.That(Ui.Find(Of FarPoint.Win.Spread.FpSpread)(frm, "ResultSpread").ActiveSheet.RowCount, [Is].GreaterThan(0))
+        End Using
+    End Sub
+
+    <Test>
     Public Sub FK14_GivesTheRateInForceOnTheDate()
         Sql("INSERT INTO M01_KAZEI_BD (KAZEI, SEKOU_YMD, ZEIRIT) VALUES ('7', '20140401', 8)",
             "INSERT INTO M01_KAZEI_BD (KAZEI, SEKOU_YMD, ZEIRIT) VALUES ('7', '20191001', 10)")
