@@ -198,6 +198,18 @@ Public Class StockReportTests
     End Sub
 
     <Test>
+    Public Sub LG03_SearchWithNoRowsDisablesF10()
+        Using ui As New Ui, frm As FRM_LG03_001 = Ui.Shown(Of FRM_LG03_001)("LG03")
+            Ui.Press(frm, "btnSearch")
+            Assert.That(Ui.Find(Of Button)(frm, "btnF10").Enabled, [Is].True, String.Join(";", ui.Messages))
+            Ui.Find(Of Control)(frm, "txtHinBnrCd1").Text = "ZZ"
+            Ui.Press(frm, "btnSearch")
+            Assert.That(ui.Messages, Has.Member("集計結果は０件でした。"))
+            Assert.That(Ui.Find(Of Button)(frm, "btnF10").Enabled, [Is].False)
+        End Using
+    End Sub
+
+    <Test>
     Public Sub LZ04_Searches()
         Using ui As New Ui, frm As MaintenanceLedgerForm = Ui.Shown(Of MaintenanceLedgerForm)("LZ04")
             Ui.Find(Of Control)(frm, "txtSoukoCd").Text = "S17"
