@@ -85,6 +85,17 @@ Public Class ChangeHistoryTests
     End Sub
 
     <Test>
+    Public Sub MR42_ShowsAChangeWithoutItsAfterImage()
+        Sql("INSERT INTO MR42_SIRSK_LOG (KAISYA_CD, SIRSK_CD, SIRSK_NM1, LOG_FL, CNTER, NEW_CNTER, INPMAN, MNT_YMD) VALUES ('0001', 'S13', N'一三資材', 1, 0, 1, '0001', '2026-12-02 09:00:00')")
+        Using ui As New Ui, frm As FRM_MR42_001 = Ui.Shown(Of FRM_MR42_001)("MR42")
+            Assert.That(Show(frm, "S13", "SIRSK_NM1"), Does.StartWith("一三資材|"))
+            Assert.That(ui.Messages, [Is].Empty)
+            Assert.That(Lbl(frm, "lblLogFl"), [Is].EqualTo("変更"))
+            Assert.That(Ui.Find(Of Button)(frm, "btnPrev").Enabled, [Is].False)
+        End Using
+    End Sub
+
+    <Test>
     Public Sub MR52_ShowsTheProductChangeBeforeAndAfter()
         Using ui As New Ui, frm As FRM_MR52_001 = Ui.Shown(Of FRM_MR52_001)("MR52")
             Assert.That(Show(frm, "H12", "HIN_NM"), [Is].EqualTo("足場板|足場板Ｌ"))
