@@ -76,4 +76,21 @@ Public Class M35M33M62Tests
         Assert.That(msg, Does.Contain("出荷データ"))
         Assert.That(cls.FncCheck_HenkZan("T13", "NONE", msg), [Is].EqualTo(0))
     End Sub
+
+    <Test>
+    Public Sub M33_OneNewSiteCodeUnderTwoCustomersPassesTheListCheck()
+        Sql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, JIGYOU_CD, SIYO_KBN) VALUES ('0001', 'T331', N'三三一建設', N'三三一', '01', 1)",
+            "INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, JIGYOU_CD, SIYO_KBN) VALUES ('0001', 'T332', N'三三二建設', N'三三二', '01', 1)")
+        Using ui As New Ui, frm As GenbaRegistrationForm = Ui.Shown(Of GenbaRegistrationForm)("M33")
+            Dim sh As FarPoint.Win.Spread.SheetView = Ui.Sheet(frm, "spdMaster")
+            sh.RowCount = 3
+            For r As Integer = 0 To 1
+                sh.Cells(r, 2).Text = If(r = 0, "T331", "T332")
+                sh.Cells(r, 4).Text = "000777"
+                sh.Cells(r, 5).Text = "七七七現場"
+                sh.Cells(r, 7).Text = "七七七"
+            Next
+            Assert.That(Ui.Invoke(frm, "FncErrCheckItiran"), [Is].EqualTo(0), String.Join(";", ui.Messages))
+        End Using
+    End Sub
 End Class
