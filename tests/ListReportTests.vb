@@ -181,6 +181,24 @@ Public Class ListReportTests
     End Sub
 
     <Test>
+    Public Sub LZ03_ReceiptSubtotalIsWrittenWhenItsLastLineIsHidden()
+        Sql("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, ZAIKO_YOUHI, SIYO_KBN) VALUES ('0001', 'HZ03', N'足場03', 1, 1)",
+            "INSERT INTO D53_KENSYU_HD (KAISYA_CD, KENSYU_DATA_NO, KENSYU_NO, SOUKO_CD, KENSYU_YMD) VALUES ('0001', 301, 31, '', '20261210')",
+            "INSERT INTO D53_KENSYU_HD (KAISYA_CD, KENSYU_DATA_NO, KENSYU_NO, SOUKO_CD, KENSYU_YMD) VALUES ('0001', 302, 32, '', '20261211')",
+            "INSERT INTO D54_KENSYU_BD (KAISYA_CD, KENSYU_DATA_NO, KENSYU_MEI_SEQ, HIN_CD, HIN_NM1, SUR) VALUES ('0001', 301, 1, 'HZ03', N'足場03', 5)",
+            "INSERT INTO D54_KENSYU_BD (KAISYA_CD, KENSYU_DATA_NO, KENSYU_MEI_SEQ, HIN_CD, HIN_NM1, SUR) VALUES ('0001', 301, 2, 'HZ03', N'足場03', 0)",
+            "INSERT INTO D54_KENSYU_BD (KAISYA_CD, KENSYU_DATA_NO, KENSYU_MEI_SEQ, HIN_CD, HIN_NM1, SUR) VALUES ('0001', 302, 1, 'HZ03', N'足場03', 2)")
+        TestServer.Login("LZ03")
+        Com05.Com05_IniSet(gstrMyPgIniFullPath, "FRM_LZ03_001", "KensyuKei", "1")
+        Com05.Com05_IniSet(gstrMyPgIniFullPath, "FRM_LZ03_001", "Jogai_Hassei0", "1")
+        Using ui As New Ui, frm As StockRepairListForm = Shown(Of StockRepairListForm)("LZ03", "txtKikanFr", "20261201", "txtKikanTo", "20261231", "txtSoukoCd", "")
+            Ui.Click(frm, "btnSearch")
+            Assert.That(ui.Messages, [Is].Empty)
+            Assert.That(Grid(frm), Does.Contain("＊ 検収No:31  計 ＊|0|5|").And.Contains("＊ 検収No:32  計 ＊|0|2|"))
+        End Using
+    End Sub
+
+    <Test>
     Public Sub LG04_ListsRentalsOfTheSupplierAndWritesTheWorkbook()
         Using ui As New Ui, frm As FRM_LG04_001 = Shown(Of FRM_LG04_001)("LG04", "txtKikanFr", #12/1/2026#, "txtKikanTo", #12/31/2026#, "txtSirskCd", "K16")
             Ui.Click(frm, "btnSearch")
