@@ -358,7 +358,7 @@ Partial Public Class FRM_M42_001
     Private Sub spdMaster_LeftChange(sender As Object, e As LeftChangeEventArgs) Handles spdMaster.LeftChange
         ' Frozen columns do not scroll horizontally, so an editor over a frozen column keeps its
         ' place.
-        If m_curEditor IsNot Nothing AndAlso m_curCol >= spdMaster.ActiveSheet.FrozenColumnCount Then
+        If m_curCol >= spdMaster.ActiveSheet.FrozenColumnCount Then
             ResizeEditor()
         End If
     End Sub
@@ -371,7 +371,7 @@ Partial Public Class FRM_M42_001
     ' 上位置変更
     Private Sub spdMaster_TopChange(sender As Object, e As TopChangeEventArgs) Handles spdMaster.TopChange
         ' Frozen rows do not scroll vertically, so an editor over a frozen row keeps its place.
-        If m_curEditor IsNot Nothing AndAlso m_curRow >= spdMaster.ActiveSheet.FrozenRowCount Then
+        If m_curRow >= spdMaster.ActiveSheet.FrozenRowCount Then
             ResizeEditor()
         End If
     End Sub
