@@ -1113,17 +1113,20 @@ LABEL_RTN:
             Dim frmPreview As FRM_COM01_Preview
             frmPreview = New FRM_COM01_Preview(C_XLS_SHEET_NM, gstrMyTmpDirNm & "\整備一覧表", wksPrinterNm, True)
 
-            frmPreview.SetDocument(Me.XlsxReport1.GetDocument(C_XLS_SHEET_NM))
+            Try
+                frmPreview.SetDocument(Me.XlsxReport1.GetDocument(C_XLS_SHEET_NM))
 
-            ' The same document is either previewed or sent straight to the printer, as the
-            ' preview checkbox decides.
-            If chkPreview.Checked Then
-                frmPreview.ShowDialog(Me)
-            Else
-                frmPreview.PrintDirect()
-            End If
+                ' The same document is either previewed or sent straight to the printer, as the
+                ' preview checkbox decides.
+                If chkPreview.Checked Then
+                    frmPreview.ShowDialog(Me)
+                Else
+                    frmPreview.PrintDirect()
+                End If
 
-            frmPreview.Dispose()
+            Finally
+                frmPreview.Dispose()
+            End Try
             frmPreview = Nothing
 
         Catch ex As Exception
