@@ -145,11 +145,14 @@ Partial Public Class FRM_F21_001
 
             'プレビュー画面表示
             Dim frmPrv As New FRM_COM01_Preview(C_GAMEN_NAME, gstrMyTmpDirNm & "\弥生仕訳作成", "", True)
-            frmPrv.SetDocument(XlsxReport1.GetDocument(C_GAMEN_NAME))
-            frmPrv.ShowDialog(Me)
+            Try
+                frmPrv.SetDocument(XlsxReport1.GetDocument(C_GAMEN_NAME))
+                frmPrv.ShowDialog(Me)
 
-            'メモリ解放
-            frmPrv.Dispose()
+            Finally
+                'メモリ解放
+                frmPrv.Dispose()
+            End Try
 
             'フォームを閉じる
             Frm.Close()
