@@ -1587,9 +1587,12 @@ ProcEnd:
             m_frmSyori = Nothing
 
             Dim oFrmPreview As New FRM_COM01_Preview("貸出機材確認表", PI_FilePath, "", True)
-            oFrmPreview.SetDocument(Me.XlsxReport1.GetDocument("貸出機材確認表"))
-            oFrmPreview.ExcelOutDirect()
-            oFrmPreview.Dispose()
+            Try
+                oFrmPreview.SetDocument(Me.XlsxReport1.GetDocument("貸出機材確認表"))
+                oFrmPreview.ExcelOutDirect()
+            Finally
+                oFrmPreview.Dispose()
+            End Try
             v_rpt = Nothing
 
             'エクセルファイルを表示（保存されているか確認）
