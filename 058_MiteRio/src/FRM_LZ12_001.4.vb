@@ -138,10 +138,10 @@ Partial Public Class FRM_LZ12_001
                 accumKei = 0
                 accumKei2 = 0
 
-                ' Balance in column 13 is StartZan - KasiSur - UriSur + KenSur + MessonSur +
-                ' SirSur + NyuSyuSur. For example, 10 - 2 - 3 + 1 + 0 + 4 + 0 = 10.
+                ' Balance in column 13 is StartZan - KasiSur - UriSur + KenSur - MessonSur +
+                ' SirSur + NyuSyuSur. For example, 10 - 2 - 3 + 1 - 0 + 4 + 0 = 10.
                 accumKei = keiStructObj.StartZan - keiStructObj.KasiSur - keiStructObj.UriSur + _
-                            keiStructObj.KenSur + keiStructObj.MessonSur + keiStructObj.SirSur + keiStructObj.NyuSyuSur
+                            keiStructObj.KenSur - keiStructObj.MessonSur + keiStructObj.SirSur + keiStructObj.NyuSyuSur
 
                 .Cells(nCurRow, 13).Value = accumKei
 
@@ -244,7 +244,7 @@ Partial Public Class FRM_LZ12_001
                 ' Same formulas as on the detail rows. For the same totals, a total row therefore
                 ' repeats the balance of the last detail row above it.
                 accumKei = keiStructObj.StartZan - keiStructObj.KasiSur - keiStructObj.UriSur + _
-                            keiStructObj.KenSur + keiStructObj.MessonSur + keiStructObj.SirSur + keiStructObj.NyuSyuSur
+                            keiStructObj.KenSur - keiStructObj.MessonSur + keiStructObj.SirSur + keiStructObj.NyuSyuSur
 
                 .Cells(nCurRow, 13).Value = accumKei       '在庫数量
 
