@@ -226,15 +226,16 @@ Partial Public Class FRM_LU31_001
 
         FK01.FK01_WriteOpeLog("終了", "")
 
+        Dim rctBounds As System.Drawing.Rectangle = If(Me.WindowState = FormWindowState.Normal, Me.Bounds, Me.RestoreBounds)
         If (Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState)) <> 0) Then
         End If
-        If (Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width)) <> 0) Then
+        If (Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(rctBounds.Width)) <> 0) Then
         End If
-        If (Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height)) <> 0) Then
+        If (Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(rctBounds.Height)) <> 0) Then
         End If
-        If (Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top)) <> 0) Then
+        If (Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(rctBounds.Top)) <> 0) Then
         End If
-        If (Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left)) <> 0) Then
+        If (Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(rctBounds.Left)) <> 0) Then
         End If
         If (chkPreview.Checked = True) Then
             If (Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", "1") <> 0) Then
