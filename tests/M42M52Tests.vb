@@ -160,4 +160,25 @@ Public Class M42M52Tests
             Assert.That(Val("SELECT COUNT(*) FROM M52_HIN WHERE HIN_CD = 'H52D'"), [Is].EqualTo("0"), String.Join("|", ui.Messages))
         End Using
     End Sub
+    <Test>
+    Public Sub M57_NewUnitWithoutStockDateIsSaved()
+        Sql("INSERT INTO M50_SOUKO (KAISYA_CD, SOUKO_CD, SOUKO_NM, SOUKO_RM, SOUKO_KBN, SIYO_KBN) VALUES ('0001', 'S57', N'五七倉庫', N'五七', 1, 1)",
+            "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, ZAIKO_YOUHI, SIYO_KBN, TANPIN_FL) VALUES ('0001', 'H57', N'五七発電機', N'五七', 1, 1, 1)")
+        Using ui As New Ui, frm As FRM_M57_001 = Ui.Shown(Of FRM_M57_001)("M57")
+            Ui.Find(Of Control)(frm, "txtHinCd").Text = "H57"
+            Ui.Click(frm, "btnKakutei")
+            Ui.Wait(frm)
+            Dim enter = Sub(col As Integer, editor As String, text As String)
+                            Ui.Invoke(frm, "ShowEditor", 0, col)
+                            Ui.Find(Of Control)(frm, editor).Text = text
+                            Ui.Invoke(frm, "HideEditor", True)
+                        End Sub
+            enter(FRM_M57_001.enmCol.KanriNo, "txtItiranCd", "N57")
+            enter(FRM_M57_001.enmCol.SoukoCd, "txtItiranMstCd", "S57")
+            enter(FRM_M57_001.enmCol.SyutokuYmd, "txtItiranDate", "20190401")
+            Ui.Press(frm, "btnF5")
+            Ui.Wait(frm)
+            Assert.That(Val("SELECT SYUTOKU_YMD FROM M57_TANPIN WHERE KAISYA_CD = '0001' AND HIN_CD = 'H57' AND KANRI_NO = 'N57'"), [Is].EqualTo("20190401"), String.Join("|", ui.Messages))
+        End Using
+    End Sub
 End Class
