@@ -289,6 +289,29 @@ Public Class StockReportTests
     End Sub
 
     <Test>
+    Public Sub LZ12_LossLowersTheBalanceOnScreenAndInTheTotal()
+        Dim d As String = Today.ToString("yyyyMMdd")
+        Sql("INSERT INTO M50_SOUKO (KAISYA_CD, SOUKO_CD, SOUKO_NM, SOUKO_RM, SOUKO_KBN, SIYO_KBN) VALUES ('0001', 'S1M', N'滅失倉庫', N'滅失倉庫', 1, 1)",
+            "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, ZAIKO_YOUHI, SIYO_KBN) VALUES ('0001', 'H1M', N'滅失足場', N'滅失足場', 1, 1)",
+            "INSERT INTO R31_SOUKO_HIN (KAISYA_CD, DATA_NO, MEI_SEQ, DENKU_CD, DEN_BNR_CD, DEN_YMD, INOUT_YMD, HIN_CD, HIN_SYU_BNR, SOUKO_CD, SUR) VALUES ('0001', 1741, 1, '010', 'D', '" & d & "', '" & d & "', 'H1M', 62, 'S1M', 20)",
+            "INSERT INTO D53_KENSYU_HD (KAISYA_CD, KENSYU_DATA_NO, KENSYU_NO, SOUKO_CD, KENSYU_YMD) VALUES ('0001', 1741, 1741, 'S1M', '" & d & "')",
+            "INSERT INTO D54_KENSYU_BD (KAISYA_CD, KENSYU_DATA_NO, KENSYU_MEI_SEQ, HIN_CD, SUR, MESSON_SUR) VALUES ('0001', 1741, 1, 'H1M', 0, 3)")
+        Try
+            Using ui As New Ui, frm As FRM_LZ12_001 = Ui.Shown(Of FRM_LZ12_001)("LZ12")
+                Ui.Find(Of Control)(frm, "txtSoukoCd").Text = "S1M"
+                Ui.Find(Of Control)(frm, "txtHinCd").Text = "H1M"
+                Ui.Press(frm, "btnSearch")
+                Assert.That(ui.Messages, [Is].Empty, Cells(Ui.Sheet(frm)))
+                Assert.That(Cells(Ui.Sheet(frm)), Does.Contain("|17|").And.Not.Contains("|23|"))
+                Assert.That(ui.Printed(frm, "商品台帳"), Does.Contain("|17|").And.Not.Contains("|23|"))
+            End Using
+        Finally
+            Sql("DELETE FROM D54_KENSYU_BD WHERE KENSYU_DATA_NO = 1741", "DELETE FROM D53_KENSYU_HD WHERE KENSYU_DATA_NO = 1741",
+                "DELETE FROM R31_SOUKO_HIN WHERE HIN_CD = 'H1M'", "DELETE FROM M52_HIN WHERE HIN_CD = 'H1M'", "DELETE FROM M50_SOUKO WHERE SOUKO_CD = 'S1M'")
+        End Try
+    End Sub
+
+    <Test>
     Public Sub LG07_Searches()
         Using ui As New Ui, frm As ProductScheduleForm = Ui.Shown(Of ProductScheduleForm)("LG07")
             Ui.Find(Of Control)(frm, "txtHinCd").Text = "H17"
