@@ -88,4 +88,21 @@ Public Class MenuTests
             gcnnMain.RunSql("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = '0001' AND PG_ID = 'D21'")
         End Try
     End Sub
+    <Test>
+    Public Sub Menu_OperationLogThatCannotStartEndsTheProgressDisplay()
+        Assert.That(gcnnMain.RunSql("INSERT INTO C12_PROGRAM (KAISYA_CD, PG_ID, PG_NM, SIYO_KBN, KYOKA_KBN) VALUES ('0001', 'C16', N'操作ログ', 1, 127)"), [Is].EqualTo(Com01Err.Ok))
+        Try
+            Using ui As New Ui, frm As New frmSysMenu
+                frm.Show()
+                Application.DoEvents()
+                frm.MainMenuStrip.Items.OfType(Of ToolStripMenuItem).SelectMany(Function(t) t.DropDownItems.OfType(Of ToolStripMenuItem)).First(Function(t) t.Text = "操作ログ").PerformClick()
+                Application.DoEvents()
+                Assert.That(ui.Messages.Count, [Is].EqualTo(1))
+                Assert.That(AllControls(frm).OfType(Of Ani_ProgressRev).Single().Visible, [Is].False)
+            End Using
+        Finally
+            gcnnMain.RunSql("DELETE FROM C12_PROGRAM WHERE KAISYA_CD = '0001' AND PG_ID = 'C16'")
+            gcnnMain.RunSql("DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = '0001' AND PG_ID = 'C16'")
+        End Try
+    End Sub
 End Class
