@@ -176,6 +176,32 @@ Public Class SalesReportTests
         End Using
     End Sub
 
+    <Test>
+    Public Sub LU31_ReturnSlipPartlyClearedShowsItsUnclearedAmount()
+        Sql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, SEQSK_CD, TOKSK_NM1, TOKSK_RM, EIG_TNT_CD) VALUES ('0001', 'U1R', 'U1R', N'返品商事', N'返品', '0001')",
+            "INSERT INTO M63_SEQSK_ZAN (KAISYA_CD, SEQSK_CD, ST_URZN_YMD, ST_URZN_KIN) VALUES ('0001', 'U1R', '20260331', 0)",
+            "INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, DEN_BNR_CD, URIK_FUGO, GENKAKE_FL) VALUES ('0001', 'Z5R', N'返品', '5', -1, 1)",
+            "INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, SIME_YMD, TOKSK_CD, SEQSK_CD, KEIJO_FL) VALUES ('0001', 1491, 1491, '20261206', '20261231', 'U1R', 'U1R', 1)",
+            "INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, DENKU_CD, SUR, KIN, ZEIOFF) VALUES ('0001', 1491, 1, 'Z5R', 1, 1000, 1000)",
+            "INSERT INTO D71_NYUKN_HD (KAISYA_CD, DATA_NO, DEN_YMD) VALUES ('0001', 1492, '20261210')",
+            "INSERT INTO D16_URI_KESI (KAISYA_CD, DATA_NO, MEI_SEQ, NYUKN_DATA_NO, KESI_KIN) VALUES ('0001', 1491, 1, 1492, 400)")
+        Try
+            Using ui As New Ui, frm As FRM_LU31_001 = Ui.Shown(Of FRM_LU31_001)("LU31")
+                Dates(frm, "txtKikanFr", "txtKikanTo", #12/1/2026#, #12/31/2026#)
+                Text(frm, "txtSeqskCdFr").Text = "U1R" : Text(frm, "txtSeqskCdTo").Text = "U1R"
+                Ui.Press(frm, "btnSearch")
+                Dim cells As String = String.Join("|", Ui.Find(Of FarPoint.Win.Spread.FpSpread)(frm, "spdMain").Sheets.Cast(Of FarPoint.Win.Spread.SheetView).SelectMany(
+                    Function(sh) Enumerable.Range(0, sh.RowCount).SelectMany(Function(r) Enumerable.Range(0, sh.ColumnCount).Select(Function(c) sh.Cells(r, c).Text))))
+                Assert.That(ui.Messages, [Is].Empty, cells)
+                Assert.That(cells, Does.Contain("|-600|").And.Not.Contains("1400").And.Not.Contains("1,400"))
+            End Using
+        Finally
+            Sql("DELETE FROM D16_URI_KESI WHERE DATA_NO = 1491", "DELETE FROM D71_NYUKN_HD WHERE DATA_NO = 1492", "DELETE FROM D12_URI_BD WHERE DATA_NO = 1491",
+                "DELETE FROM D11_URI_HD WHERE DATA_NO = 1491", "DELETE FROM C06_DENKU WHERE DENKU_CD = 'Z5R'", "DELETE FROM M63_SEQSK_ZAN WHERE SEQSK_CD = 'U1R'",
+                "DELETE FROM M32_TOKSK WHERE TOKSK_CD = 'U1R'")
+        End Try
+    End Sub
+
     ''' <summary>Opens a settings dialog with one printer to pick, lets the test fill it and presses OK.</summary>
     Private Shared Sub Settings(ByVal dlg As Form, ByVal fill As Action)
         Using dlg
