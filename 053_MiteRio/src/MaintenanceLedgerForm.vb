@@ -1248,17 +1248,20 @@ PROC_EXIT:
             '印刷プレビューフォーム
             Dim frmPreView As New FRM_COM01_Preview(C_XLS_SHEET_NM, gstrMyTmpDirNm & "\" & C_XLS_SHEET_NM, strPrinter, True)
 
-            ' The document name must match the one passed to Report.Start in PrintData.
-            frmPreView.SetDocument(Me.XlsxReport1.GetDocument(C_XLS_SHEET_NM))
+            Try
+                ' The document name must match the one passed to Report.Start in PrintData.
+                frmPreView.SetDocument(Me.XlsxReport1.GetDocument(C_XLS_SHEET_NM))
 
-            '印刷プレビューの起動
-            If chkPreview.Checked = True Then
-                frmPreView.ShowDialog(Me)
-            Else
-                frmPreView.PrintDirect()
-            End If
+                '印刷プレビューの起動
+                If chkPreview.Checked = True Then
+                    frmPreView.ShowDialog(Me)
+                Else
+                    frmPreView.PrintDirect()
+                End If
 
-            frmPreView.Dispose()
+            Finally
+                frmPreView.Dispose()
+            End Try
             frmPreView = Nothing
 
         Catch ex As Exception

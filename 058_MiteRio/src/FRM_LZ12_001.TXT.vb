@@ -220,13 +220,16 @@ Partial Public Class FRM_LZ12_001
             End If
 
             Dim frmPrv As New FRM_COM01_Preview("商品台帳", gstrMyTmpDirNm & "\商品台帳", Rtn, True)
-            frmPrv.SetDocument(XlsxReport1.GetDocument("商品台帳"))
-            If chkPreview.Checked Then
-                frmPrv.ShowDialog(Me)
-            Else
-                frmPrv.PrintDirect()
-            End If
-            frmPrv.Dispose()
+            Try
+                frmPrv.SetDocument(XlsxReport1.GetDocument("商品台帳"))
+                If chkPreview.Checked Then
+                    frmPrv.ShowDialog(Me)
+                Else
+                    frmPrv.PrintDirect()
+                End If
+            Finally
+                frmPrv.Dispose()
+            End Try
             frmPrv = Nothing
 
         Catch ex As Exception
