@@ -106,6 +106,25 @@ Public Class F16F71Tests
     End Sub
 
     <Test>
+    Public Sub F16_DeletesAReceiptOfACustomerBilledThroughAnother()
+        If Val("SELECT COUNT(*) FROM M32_TOKSK WHERE TOKSK_CD = 'T16P'") = "0" Then
+            Sql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, SEQSK_CD, TOKSK_NM1, TOKSK_RM, SIYO_KBN) VALUES ('0016', 'T16P', 'T16P', N'親商事', N'親', 1)",
+                "INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, SEQSK_CD, TOKSK_NM1, TOKSK_RM, SIYO_KBN, SEIQ_KAKUTEI_YMD) VALUES ('0016', 'T16C', 'T16P', N'子商事', N'子', 1, '20160131')",
+                "INSERT INTO C12_PROGRAM (KAISYA_CD, PG_ID, PG_NM, SIYO_KBN, KYOKA_KBN, INPMAN) VALUES ('0016', 'D71', N'入金入力', 1, 127, '0001')")
+        End If
+        Sql("DELETE FROM D71_NYUKN_HD WHERE DATA_NO = 916041",
+            "INSERT INTO D71_NYUKN_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, SIME_YMD, TOKSK_CD, SEQSK_CD, JIGYOU_CD, CHG_YMD) VALUES ('0016', 916041, 916041, '20160125', '20160131', 'T16C', 'T16P', '01', '2016-01-25 10:00:00')",
+            "INSERT INTO D72_NYUKN_BD (KAISYA_CD, DATA_NO, LINE_NO, MEI_SEQ, KIN) VALUES ('0016', 916041, 1, 1, 1000)")
+        Using ui As New Ui, frm As BatchDeleteForm = Search("radNyk", "20160101", "20160131")
+            Assert.That(Rows(frm), Has.Some.Contains("916041"), String.Join(",", ui.Messages))
+            Ui.Click(frm, "btnAllSelect")
+            Ui.Click(frm, "btnF5")
+            Assert.That(ui.Messages, [Is].Empty)
+        End Using
+        Assert.That(Val("SELECT COUNT(*) FROM D71_NYUKN_HD WHERE DATA_NO = 916041"), [Is].EqualTo("0"))
+    End Sub
+
+    <Test>
     Public Sub F16_SelectNoneDeletesNothingAndCancelReturnsToTheCriteria()
         Orders()
         Using ui As New Ui, frm As BatchDeleteForm = Search("radJyu", "20160101", "20160131")
