@@ -3319,7 +3319,7 @@ PROC_EXIT:
             SqlTxt = SqlTxt & " MEI_SEQ = " & PI_UriMeiSeq & " AND "                '明細SEQ
             SqlTxt = SqlTxt & " GYO_SYU_FL = " & PI_UriGyoSyuFl & " AND "           '行種類フラグ
             SqlTxt = SqlTxt & " NYUKN_DATA_NO = " & PI_NykDataNo & " AND "          '入金データNo
-            SqlTxt = SqlTxt & " KAISYA_CD = '" & gstrKaiCd & "' "                   '会社コード
+            SqlTxt = SqlTxt & " KAISYA_CD = '" & SqlEsc(PI_KaisyaCd) & "' "         '会社コード
 
             ret = m_Com01.RunSql(SqlTxt, reccnt)
 
