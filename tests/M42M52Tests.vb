@@ -103,6 +103,18 @@ Public Class M42M52Tests
     End Sub
 
     <Test>
+    Public Sub M52_RegisterRefusesSingleItemControlForAProductInUse()
+        Sql("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, HIN_KM, HIN_BNR_CD1, HIN_SYU_CD, ZAIKO_YOUHI, TANA_HOU, SIYO_KBN) VALUES ('0001', 'H52T', N'単品前', N'単品前', N'タン', 'B52', '111', 1, 3, 1)",
+            "INSERT INTO D02_MIT_BD (KAISYA_CD, MDATA_NO, MMEI_SEQ, LINE_NO, HIN_CD, HIN_NM1) VALUES ('0001', 5201, 1, 1, 'H52T', N'単品前')")
+        Dim msgs = Kobetu(Of FRM_M52_001)("M52", "H52T", "単品前", Sub(frm)
+                                                                       M52Fill(frm)
+                                                                       FK04.FK04_GetComboSelectIndex(Ui.Find(Of GrapeCity.Win.Editors.GcComboBox)(frm, "cboTanpinFl"), "1")
+                                                                   End Sub)
+        Assert.That(msgs, Has.Some.EqualTo("この商品は見積データで使用されているため単品管理フラグを変更できません(商品コード[H52T])"), String.Join("|", msgs))
+        Assert.That(Val("SELECT TANPIN_FL FROM M52_HIN WHERE HIN_CD = 'H52T'"), [Is].EqualTo("0"))
+    End Sub
+
+    <Test>
     Public Sub M52_SearchListsTheProduct()
         Using ui As New Ui, frm As FRM_M52_001 = Ui.Shown(Of FRM_M52_001)("M52")
             Dim sh = ListOf(frm, "H52A"), r As Integer = Ui.RowOf(sh, 3, "H52A")
