@@ -24,22 +24,26 @@ Partial Module MDL_C22_003
 
             If CInt(PO_newRow("SIME_TYPE")) = FKDef.genmSimeType.Tuki AndAlso CInt(PO_newRow("TAX_PROC_FL")) = FKDef.genmTaxProcFlag.Dennbi Then
                 AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "締切形式が月締の場合、税処理区分が伝票毎外税での登録できません")
+                PO_blnErrFlg = True
             End If
 
             If CInt(PO_newRow("SIME_TYPE")) = FKDef.genmSimeType.Tudo AndAlso CInt(PO_newRow("TAX_PROC_FL")) = FKDef.genmTaxProcFlag.Seikyuu Then
                 AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "締切形式が都度の場合、税処理区分が請求時外税での登録できません")
+                PO_blnErrFlg = True
             End If
 
             If CInt(PO_newRow("TokskLstIdx")) >= 0 Then
                 With g_TokskLst(PO_newRow("TokskLstIdx")).TokskMst
                     If .SIME_TYPE = FKDef.genmSimeType.Tudo AndAlso CInt(PO_newRow("SIME_TYPE")) = FKDef.genmSimeType.Tuki Then
                         AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "得意先の締切形式が「都度」の場合、締切形式「月締」は指定できません")
+                        PO_blnErrFlg = True
                     End If
                 End With
             End If
 
             If CInt(PO_newRow("SIME_TYPE")) = FKDef.genmSimeType.Tudo AndAlso CInt(PO_newRow("SIME_YMD_FL")) = FKDef.SIME_YMD_FLAG_ON Then
                 AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "締切形式が都度の場合は初回請求締日ﾌﾗｸﾞに 1 (指定する)を指定することはできません")
+                PO_blnErrFlg = True
             End If
 
             '入力等チェック時にセットした
@@ -75,7 +79,7 @@ Partial Module MDL_C22_003
             If FK01.gstrInpYaku <> FKDef.genmYaku.OtherJigyoOK Then '他事業所の伝票を入力出来る役割SWがONでないとき
                 If FK01.gstrInpJigyou.Trim <> "" Then
                     '担当者の事業所とログイン事業所比較（エラーは発生しない仕様だが安全を見て）
-                    If g_TanLst(PO_newRow("TanLstIdx")).TanMst.JIGYOU_CD.Trim <> "" Then
+                    If CInt(PO_newRow("TanLstIdx")) >= 0 AndAlso g_TanLst(PO_newRow("TanLstIdx")).TanMst.JIGYOU_CD.Trim <> "" Then
                         If FK01.gstrInpJigyou.Trim <> g_TanLst(PO_newRow("TanLstIdx")).TanMst.JIGYOU_CD.Trim Then
                             AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "担当者[" & g_TanLst(PO_newRow("TanLstIdx")).TanCd & "]の事業所は、ログイン担当者の事業所と異なるため、この伝票を登録／修正できません。")
                             PO_blnErrFlg = True
