@@ -22,12 +22,12 @@ Partial Module MDL_C22_003
         Try
             '----- 締切形式、税区分   ------------------
 
-            If CInt(PO_newRow("SIME_TYPE")) = FKDef.genmSimeType.Tuki AndAlso CInt(PO_newRow("TAX_PROC_FL")) = FKDef.genmTaxProcFlag.Dennbi Then
+            If CInt(PO_newRow("SIME_TYPE")) = FKDef.genmSimeType.Tuki AndAlso CInt(PO_newRow("TAX_PROC_FL")) = FKDef.genmTaxProcFl.DenSoto Then
                 AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "締切形式が月締の場合、税処理区分が伝票毎外税での登録できません")
                 PO_blnErrFlg = True
             End If
 
-            If CInt(PO_newRow("SIME_TYPE")) = FKDef.genmSimeType.Tudo AndAlso CInt(PO_newRow("TAX_PROC_FL")) = FKDef.genmTaxProcFlag.Seikyuu Then
+            If CInt(PO_newRow("SIME_TYPE")) = FKDef.genmSimeType.Tudo AndAlso CInt(PO_newRow("TAX_PROC_FL")) = FKDef.genmTaxProcFl.SeiqSoto Then
                 AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "締切形式が都度の場合、税処理区分が請求時外税での登録できません")
                 PO_blnErrFlg = True
             End If
