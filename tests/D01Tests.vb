@@ -237,6 +237,20 @@ Public Class D01Tests
     End Sub
 
     <Test>
+    Public Sub F5WithoutAStartDateRegistersTheEstimate()
+        Using ui As New Ui, frm As FRM_D01_001 = Shown()
+            Dim before As String = Val("SELECT COUNT(*) FROM D01_MIT_HD WHERE TOKSK_CD = 'T1D'")
+            Customer(frm)
+            Lines(frm, {0, "H1D", 3D, 200D})
+            Ui.Find(Of GrapeCity.Win.Editors.GcDateTime)(frm, "txtStartYmd").Value = Nothing
+            ui.Answer = DialogResult.Yes
+            Ui.Click(frm, "btnF5")
+            Wait(frm)
+            Assert.That(Val("SELECT COUNT(*) FROM D01_MIT_HD WHERE TOKSK_CD = 'T1D'"), [Is].EqualTo(CStr(CInt(before) + 1)), String.Join("|", ui.Messages))
+        End Using
+    End Sub
+
+    <Test>
     Public Sub F5WithPrintOnHandsTheEstimateToDL01()
         Using ui As New Ui, frm As FRM_D01_001 = Shown()
             ui.CloseForms.Add("FRM_COM01_Preview")
