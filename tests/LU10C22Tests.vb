@@ -9,7 +9,8 @@ Public Class LU10C22Tests
         For Each k As String In {"0", "1", "3", "4", "5", "6"}
             Sql("INSERT INTO C03_SAIBANOYA (KAISYA_CD, DEN_BNR_CD, SAIBANHOU, DATA_NO, DEN_NO, MIN_NO, MAX_NO) SELECT '0001', '" & k & "', 0, 0, 0, 1, 999999 WHERE NOT EXISTS (SELECT 1 FROM C03_SAIBANOYA WHERE KAISYA_CD = '0001' AND DEN_BNR_CD = '" & k & "')")
         Next
-        Sql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, SEQSK_CD, TOKSK_NM1, TOKSK_RM, EIG_TNT_CD, JIGYOU_CD, SIYO_KBN, SIME_YMD1, KAISYU_CD1, TAX_PROC_FL) VALUES ('0001', 'T22', 'T22', N'二十二商事', N'二十二', '0001', '01', 1, 99, 'K22', 1)",
+        Sql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, SEQSK_CD, TOKSK_NM1, TOKSK_RM, EIG_TNT_CD, JIGYOU_CD, SIYO_KBN, SIME_YMD1, KAISYU_CD1, TAX_PROC_FL) VALUES ('0001', 'T22', 'T22', N'二十二商事', N'二十二', '0001', '01', 1, 99, 'K22', 0)",
+            "INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, SEQSK_CD, TOKSK_NM1, TOKSK_RM, EIG_TNT_CD, JIGYOU_CD, SIYO_KBN, SIME_YMD1, KAISYU_CD1, TAX_PROC_FL) VALUES ('0001', 'T22D', 'T22D', N'伝票税商事', N'伝票税', '0001', '01', 1, 99, 'K22', 1)",
             "INSERT INTO M23_KAISYU (KAISYA_CD, KAISYU_CD, KAISYU_NM, LINE_NO, KAISYU_SYU_FL, KAISYU_MON, KAISYU_DAY) VALUES ('0001', 'K22', N'現金', 1, 1, 1, 10)",
             "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, KAZEI_URICD, SIYO_KBN) VALUES ('0001', 'H22', N'二十二号', N'二十二', 'Z22', 1)",
             "INSERT INTO M62_HIN_SYU (KAISYA_CD, HIN_SYU_CD, HIN_SYU_NM, SIYO_KBN) SELECT '0001', '001', N'販売', 1 WHERE NOT EXISTS (SELECT 1 FROM M62_HIN_SYU WHERE KAISYA_CD = '0001' AND HIN_SYU_CD = '001')",
@@ -149,6 +150,15 @@ Public Class LU10C22Tests
         Assert.That(CDec(Val("SELECT SUM(KIN) FROM D12_URI_BD WHERE HIN_CD = 'H22'")), [Is].EqualTo(1500D))
         Assert.That(Import("20260110,T22,20260110,H22,,001,3,200" & vbCrLf, 0), Has.Some.StartsWith("1件の伝票を取込みました。"))
         Assert.That(Val("SELECT COUNT(*) FROM D06_JYU_HD WHERE TOKSK_CD = 'T22' AND IMPORT_FL = 1"), [Is].EqualTo("1"))
+    End Sub
+
+    ''' <summary>T22D closes monthly with tax per slip, a pair the customer master refuses.</summary>
+    <Test>
+    Public Sub C22_RefusesSlipsWhoseClosingAndTaxTypesClash()
+        Assert.That(Import("20260110,T22D,H22,,2,1000" & vbCrLf), Has.Some.StartsWith("取込データにエラーがありました。"))
+        Assert.That(Val("SELECT COUNT(*) FROM D11_URI_HD WHERE TOKSK_CD = 'T22D'"), [Is].EqualTo("0"))
+        Assert.That(Import("20260110,T22D,20260110,H22,,001,3,200" & vbCrLf, 0), Has.Some.StartsWith("取込データにエラーがありました。"))
+        Assert.That(Val("SELECT COUNT(*) FROM D06_JYU_HD WHERE TOKSK_CD = 'T22D'"), [Is].EqualTo("0"))
     End Sub
 
     <Test>
