@@ -510,7 +510,9 @@ Public Module FK03Htu
                         If strHtuStateEnabledVal <> "" Then strHtuStateEnabledVal &= ", "
                         strHtuStateEnabledVal &= CStr(0)
                     End If
-                    sb.AppendLine(" HH.HTU_STATE IN (" & strHtuStateEnabledVal & ") AND ")
+                    If strHtuStateEnabledVal <> "" Then
+                        sb.AppendLine(" HH.HTU_STATE IN (" & strHtuStateEnabledVal & ") AND ")
+                    End If
                 End If
                 '以下、伝票番号の条件はD22(発注明細)でしか発生しないため.bd参照に。
                 If m_JokenFk03Htu.JYU_NO.Trim <> "" Then
