@@ -101,7 +101,7 @@ Partial Public Class FRM_D01_001 : Inherits FRM_COM01_001
                                     ' Nothing is written when the lookup returns the value already
                                     ' shown, so an unchanged price leaves the cell and the update
                                     ' state alone.
-                                    If txtEditorNum.Value.Value <> decTnk Then
+                                    If Not txtEditorNum.Value.HasValue OrElse txtEditorNum.Value.Value <> decTnk Then
                                         txtEditorNum.Value = decTnk
                                         ' Modified is raised only around CellUpdateFromEditor so
                                         ' the new value is treated as an edit and pushed into the
@@ -139,7 +139,7 @@ Partial Public Class FRM_D01_001 : Inherits FRM_COM01_001
 
                                 If ret = 0 Then
                                     decTnk = CDec(System.Math.Abs(decTnk)) * m_DenkuMit(iDenku_Idx).TANKA_FUGO
-                                    If txtEditorNum.Value.Value <> decTnk Then
+                                    If Not txtEditorNum.Value.HasValue OrElse txtEditorNum.Value.Value <> decTnk Then
                                         txtEditorNum.Value = decTnk
                                         txtEditorNum.Modified = True
                                         CellUpdateFromEditor(Nothing)
@@ -182,7 +182,7 @@ Partial Public Class FRM_D01_001 : Inherits FRM_COM01_001
 
                             If ret = 0 Then
                                 decTnk = CDec(System.Math.Abs(decTnk)) * m_DenkuMit(iDenku_Idx).TANKA_FUGO
-                                If txtEditorNum.Value.Value <> decTnk Then
+                                If Not txtEditorNum.Value.HasValue OrElse txtEditorNum.Value.Value <> decTnk Then
                                     txtEditorNum.Value = decTnk
                                     txtEditorNum.Modified = True
                                     CellUpdateFromEditor(Nothing)
@@ -214,7 +214,7 @@ Partial Public Class FRM_D01_001 : Inherits FRM_COM01_001
 
                             If ret = 0 Then
                                 decTnk = CDec(System.Math.Abs(decTnk)) * m_DenkuMit(iDenku_Idx).TANKA_FUGO
-                                If txtEditorNum.Value.Value <> decTnk Then
+                                If Not txtEditorNum.Value.HasValue OrElse txtEditorNum.Value.Value <> decTnk Then
                                     txtEditorNum.Value = decTnk
                                     txtEditorNum.Modified = True
                                     CellUpdateFromEditor(Nothing)
