@@ -46,7 +46,7 @@ Partial Public Class FRM_D01_001
             PO_FocusCtl = Nothing : PO_ErrRow = -1 : PO_ErrCol = -1 : PO_ErrMsg = "" ' 返り値初期化
 
             '-- 共通情報（運用日付等）の取得
-            FK01_GetUnyoInfoComm(PO_ErrMsg)
+            If FK01_GetUnyoInfoComm(PO_ErrMsg) <> 0 Then Exit Try
 
             '-- ヘッダ部のエラーチェック
             If Trim(txtTokskNm1.Text) = "" Then

@@ -26,7 +26,7 @@ Partial Public Class FRM_D01_001
             PO_ErrMsg = ""
 
             'ログインユーザー情報取得
-            FK01_GetUnyoInfoComm(PO_ErrMsg)
+            If FK01_GetUnyoInfoComm(PO_ErrMsg) <> 0 Then Exit Function
 
             If Not PI_IsQuickEdit AndAlso txtMitNo.Text = "" Then
                 PO_FocusCtl = txtMitNo
