@@ -454,7 +454,7 @@ Partial Public Class FRM_D01_001
                             ' 0 turns this check off, Warning asks the user, and any other
                             ' value is a hard error.
                             If gunyCHECK_GENKAWARE <> 0 Then
-                                If m_MitNew.Bd(i).GENKA > m_MitNew.Bd(i).KIN Then
+                                If Math.Abs(m_MitNew.Bd(i).GENKA) > Math.Abs(m_MitNew.Bd(i).KIN) Then
                                     If gunyCHECK_GENKAWARE = FKDef.genmCheck3Type.Warning Then
                                         PO_ErrRow = R1 + m_SpdInfo.Fld(fldId.GENKA).Dan : PO_ErrCol = m_SpdInfo.Fld(fldId.GENKA).Retu
                                         Me.Enabled = True : HideEditor(False) : spd1.Focus()
