@@ -273,4 +273,17 @@ Public Class D01Tests
         Dim added As CLS_D01_Mit.gtypMitBd = newHd.Bd.Single(Function(b) b.KousinSiji = CLS_D01_Mit.enmKouSiji.Add)
         Assert.That(added.ZEIRIT & ":" & added.KIN & ":" & added.ZEI, [Is].EqualTo("8:0:0"))
     End Sub
+
+    <Test>
+    Public Sub F5KeepsTheDeliveryTimeAsHoursAndMinutes()
+        Using ui As New Ui, frm As FRM_D01_001 = Shown()
+            Customer(frm)
+            Lines(frm, {0, "H1D", 3D, 200D})
+            Ui.Find(Of Control)(frm, "txtHaitTime").Text = "7:30"
+            ui.Answer = DialogResult.Yes
+            Ui.Click(frm, "btnF5")
+            Wait(frm)
+            Assert.That(Val("SELECT HAIT_TIME FROM D01_MIT_HD WHERE MIT_NO = '" & Val("SELECT MAX(MIT_NO) FROM D01_MIT_HD WHERE TOKSK_CD = 'T1D'").PadLeft(9) & "'"), [Is].EqualTo("07:30"), String.Join("|", ui.Messages))
+        End Using
+    End Sub
 End Class
