@@ -359,7 +359,7 @@ Partial Public Class FRM_D06_001
                                 If ret = 0 Then
                                     intTanka = System.Math.Abs(intTanka) * m_DenkuJyuAll(intDENKU_Idx).TANKA_FUGO
 
-                                    If txtEditorNum.Value.Value <> intTanka Then
+                                    If Not txtEditorNum.Value.HasValue OrElse txtEditorNum.Value.Value <> intTanka Then
                                         txtEditorNum.Value = intTanka
                                         txtEditorNum.Modified = True
                                         ' セルの値更新(→TextChangedイベントを発生させる)
@@ -421,7 +421,7 @@ Partial Public Class FRM_D06_001
 
                                 intTanka = System.Math.Abs(intTanka) * m_DenkuJyuAll(intDENKU_Idx).TANKA_FUGO
 
-                                If txtEditorNum.Value.Value <> intTanka Then
+                                If Not txtEditorNum.Value.HasValue OrElse txtEditorNum.Value.Value <> intTanka Then
                                     txtEditorNum.Value = intTanka
                                     txtEditorNum.Modified = True
                                     ' セルの値更新(→TextChangedイベントを発生させる)
@@ -464,7 +464,7 @@ Partial Public Class FRM_D06_001
                             If ret = 0 Then
                                 intTanka = System.Math.Abs(intTanka) * m_DenkuJyuAll(intDENKU_Idx).TANKA_FUGO
 
-                                If txtEditorNum.Value.Value <> intTanka Then
+                                If Not txtEditorNum.Value.HasValue OrElse txtEditorNum.Value.Value <> intTanka Then
                                     txtEditorNum.Value = intTanka
                                     txtEditorNum.Modified = True
                                     '' セルの値更新(→TextChangedイベントを発生させる)

@@ -289,7 +289,7 @@ EXT_KEY:
                                         WK_UriTanka_After = System.Math.Abs(WK_UriTanka_After) * m_Denku(WK_DENKU_IDX).TANKA_FUGO
                                         ' An unchanged price is not written back, so the cell and
                                         ' Modified are left alone.
-                                        If txtEditorNum.Value.Value <> WK_UriTanka_After Then
+                                        If Not txtEditorNum.Value.HasValue OrElse txtEditorNum.Value.Value <> WK_UriTanka_After Then
                                             With txtEditorNum
                                                 .Value = WK_UriTanka_After
                                                 .Modified = True
@@ -314,7 +314,7 @@ EXT_KEY:
                                     WK_RTN = FK08.ShowUriTnkBox_Rental(Me, VoArg, HIN_CD, FKDef.genmHinSyuBnr.SystemUse, WK_UriTanka_After, True)
                                     If WK_RTN = RET_NML Then
                                         WK_UriTanka_After = System.Math.Abs(WK_UriTanka_After) * m_Denku(WK_DENKU_IDX).TANKA_FUGO
-                                        If txtEditorNum.Value.Value <> WK_UriTanka_After Then
+                                        If Not txtEditorNum.Value.HasValue OrElse txtEditorNum.Value.Value <> WK_UriTanka_After Then
 
                                             With txtEditorNum
                                                 .Value = WK_UriTanka_After
