@@ -89,7 +89,7 @@ Partial Class FRM_D11_002
         '
         'txtMemo
         '
-        Me.txtMemo.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
+        Me.txtMemo.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.NoControl
         Me.txtMemo.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
         Me.txtMemo.DisabledForeColor = System.Drawing.Color.Black
         Me.txtMemo.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EllipsisEnd
