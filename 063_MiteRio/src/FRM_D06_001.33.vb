@@ -50,6 +50,9 @@ Partial Public Class FRM_D06_001
 
             '-----  参照共通情報取得処理 -----
             Call FK01.FK01_GetUnyoInfoComm(PO_ErrMsg)
+            If PO_ErrMsg <> "" Then
+                GoTo ErrCheck_2_END
+            End If
 
             '---------------------------------------------------
             '　必須、存在、手入力禁止チェック
@@ -881,7 +884,7 @@ NewSaiban_YES:
                         Case "410", "420"
                             ' Applies only to slip codes 410 and 420. None skips the check,
                             ' Warning asks the user, and any other setting is a hard error.
-                            If FK01.gunyCHECK_GENKAWARE <> FKDef.genmCheck3Type.None AndAlso m_JyuNew.Bd(cntSpd).GENKA > m_JyuNew.Bd(cntSpd).KIN Then
+                            If FK01.gunyCHECK_GENKAWARE <> FKDef.genmCheck3Type.None AndAlso Math.Abs(m_JyuNew.Bd(cntSpd).GENKA) > Math.Abs(m_JyuNew.Bd(cntSpd).KIN) Then
                                 If FK01.gunyCHECK_GENKAWARE = FKDef.genmCheck3Type.Warning Then
                                     PO_ErrRow = ii + m_SpdInfo.Fld(fldId.GENKA).Dan
                                     PO_ErrCol = m_SpdInfo.Fld(fldId.GENKA).Retu
