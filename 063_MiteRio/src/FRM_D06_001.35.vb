@@ -429,6 +429,7 @@ exit_proc:
                     objProcess = System.Diagnostics.Process.Start(m_BgKick_WithWait.ExeFullPath, strCmdLine)
                     m_BgKick_WithWait.IsKickOk = True       'この時点で起動完了(他の何処かで起動済みの場合でもTrue)
                     objProcess.WaitForExit()                '閉じるまで終了しない筈
+                    objProcess.Dispose()
                     m_BgKick_WithWait.IsKickOk = False      'ちゃんと終了する
                     m_BgKick_WithWait.IsEntryOk = False     'PGIDだのを消す
 
