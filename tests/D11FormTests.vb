@@ -207,4 +207,20 @@ Public Class D11FormTests
             Assert.That(ui.Messages, [Is].Empty)
         End Using
     End Sub
+
+    <Test>
+    Public Sub D11_F9_DeletesASlipNotMadeFromAnOrderWhenNumbersStartAtOne()
+        Sql("UPDATE C03_SAIBANOYA SET MIN_NO = 1 WHERE KAISYA_CD = '0001' AND DEN_BNR_CD = '5'")
+        Try
+            Using ui As New Ui, frm As FRM_D11_001 = Opened()
+                Dim no As Integer = NewSlip(ui, frm, 1, 500)
+                OpenSlip(frm, "btnF9", no)
+                Assert.That(Ui.Find(Of Control)(frm, "btnF5").Enabled, [Is].True, String.Join("/", ui.Messages))
+                F5(ui, frm)
+                Assert.That(Val("SELECT COUNT(*) FROM D11_URI_HD WHERE DATA_NO = " & no), [Is].EqualTo("0"))
+            End Using
+        Finally
+            Sql("UPDATE C03_SAIBANOYA SET MIN_NO = 0 WHERE KAISYA_CD = '0001' AND DEN_BNR_CD = '5'")
+        End Try
+    End Sub
 End Class
