@@ -193,4 +193,17 @@ Public Class D06FormTests
             Assert.That(ui.Messages, Has.Member("納品書"), String.Join("/", ui.Messages))
         End Using
     End Sub
+
+    <Test>
+    Public Sub D06_QuickPrintBoxIsHiddenWithoutThePrintPermission()
+        Sql("INSERT INTO M30_KENGEN (KAISYA_CD, TAN_CD, PG_ID, KYOKA_KBN) VALUES ('0001', '0001', 'DL10', 0)")
+        Try
+            Using ui As New Ui, frm As Form = D06(ui)
+                NewOrder(frm)
+                Assert.That(Ui.Find(Of CheckBox)(frm, "chkSokudenSyukka").Visible, [Is].False)
+            End Using
+        Finally
+            Sql("DELETE FROM M30_KENGEN WHERE KAISYA_CD = '0001' AND TAN_CD = '0001' AND PG_ID = 'DL10'")
+        End Try
+    End Sub
 End Class
