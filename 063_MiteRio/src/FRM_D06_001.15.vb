@@ -228,6 +228,7 @@ Partial Public Class FRM_D06_001
             '運用制御マスタを更新し、運用制御マスタから最新の情報を読み込む
 
             FK01_GetUnyoInfoComm(PO_ErrMsg)
+            If PO_ErrMsg <> "" Then GoTo ErrCheck_Add_1_Err
 
             '＊必須入力チェック＊
 

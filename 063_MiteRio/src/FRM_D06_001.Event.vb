@@ -16,6 +16,7 @@ Partial Public Class FRM_D06_001
             PO_ErrMsg = ""
 
             FK01_GetUnyoInfoComm(PO_ErrMsg)
+            If PO_ErrMsg <> "" Then Exit Try
 
 
             '//クイック修正の場合は受注番号は過去已に入力済

@@ -24,6 +24,7 @@ Partial Public Class FRM_D11_001
             '【チェック(1)】ログイン連絡用メッセージの受取り
             '------------------------------------------------------------------------
             FK01.FK01_GetUnyoInfoComm(PO_ErrMsg)
+            If PO_ErrMsg <> "" Then Exit Function
 
             ' The slip number is only checked when m_Saiban.SAIBANHOU is Nyuryoku. Otherwise
             ' txtDenNo is not looked at here.
@@ -164,6 +165,7 @@ Partial Public Class FRM_D11_001
             '【チェック(1)】ログイン連絡用メッセージの受取り
             '------------------------------------------------------------------------
             FK01.FK01_GetUnyoInfoComm(PO_ErrMsg)
+            If PO_ErrMsg <> "" Then Exit Function
             '------------------------------------------------------------------------
             '【チェック(2-1)】伝票Noが未入力
             '------------------------------------------------------------------------
