@@ -654,6 +654,7 @@ Partial Public Class FRM_LZ16_001
                                 Exit Do
                             End If
                         Case Else
+                            strMsg = ""
                             Exit Sub
                     End Select
                 Loop
