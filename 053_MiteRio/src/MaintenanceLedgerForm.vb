@@ -522,6 +522,7 @@ PROC_EXIT:
                         If nCount <= 50 Then Continue Do
                 End Select
 
+                strMsg = ""
                 Exit Sub
             Loop
 
