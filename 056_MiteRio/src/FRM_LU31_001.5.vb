@@ -196,6 +196,7 @@ Partial Public Class FRM_LU31_001
                                     Exit Do
                                 End If
                             Case Else
+                                strMSG = ""
                                 Exit Sub
                         End Select
 
@@ -247,6 +248,7 @@ Partial Public Class FRM_LU31_001
                                     Exit Do
                                 End If
                             Case Else
+                                strMSG = ""
                                 Exit Sub
                         End Select
 
