@@ -1673,6 +1673,7 @@ Public Class BatchDeleteForm
 
                     Case Else
                         '異常時
+                        strErrMsg = ""
                         Exit Try
 
                 End Select
