@@ -1026,6 +1026,7 @@ Public Class ProductSchedule
                         Exit Do
                     End If
                 Else
+                    strRtn = ""
                     Exit Sub
                 End If
             Loop
