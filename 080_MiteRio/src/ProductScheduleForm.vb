@@ -1127,6 +1127,7 @@ Public Class ProductScheduleForm
                             Exit Do                     '　あきらめる。ターゲットAだけ起動
                         End If
                     Case Else   '失敗の場合
+                        strMsg = ""
                         Exit Sub    'ターゲットAの起動が失敗したため処理を終了
                 End Select
             Loop
