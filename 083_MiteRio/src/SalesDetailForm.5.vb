@@ -436,6 +436,7 @@ Partial Public Class SalesDetailForm
 
 							Else
 								''エラーだった
+								strMsg = ""
 								Exit Sub
 							End If
 
