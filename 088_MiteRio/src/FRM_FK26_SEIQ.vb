@@ -1214,6 +1214,7 @@ Public Class FRM_FK26_SEIQ
                     End If
                     Exit Do
                 Else
+                    strErr = ""
                     Exit Sub
                 End If
             Loop
