@@ -566,6 +566,7 @@ Public Class FRM_LZ13_001
                         Exit Do
                     End If
                 Else
+                    strErrMsg = ""
                     Exit Sub
                 End If
             Loop
