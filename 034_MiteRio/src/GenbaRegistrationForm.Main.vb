@@ -203,15 +203,15 @@ Partial Public Class GenbaRegistrationForm
         End If
 
         Call FK01_WriteOpeLog("終了", "")
-        ' Size and position are saved for every state. Load reads them back only when the saved
-        ' state is Normal, so sizes written while maximized or minimized are not reapplied.
+        ' When maximized or minimized, the normal size and position are saved.
         Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "SyokiGamen", CInt(Me.m_curTaisyo))
+        Dim rctBounds As System.Drawing.Rectangle = If(Me.WindowState = FormWindowState.Normal, Me.Bounds, Me.RestoreBounds)
         Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "WindowState", CInt(Me.WindowState))
 
-        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", Me.Width)
-        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", Me.Height)
-        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenTop", Me.Top)
-        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", Me.Left)
+        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", rctBounds.Width)
+        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", rctBounds.Height)
+        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenTop", rctBounds.Top)
+        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", rctBounds.Left)
 
     End Sub
 
