@@ -176,11 +176,12 @@ Public Class FRM_F70_001
 
         Call FK01_WriteOpeLog("終了", "")
 
+        Dim rctBounds As System.Drawing.Rectangle = If(Me.WindowState = FormWindowState.Normal, Me.Bounds, Me.RestoreBounds)
         Call Com05_IniSet(gstrMyPgIniFullPath, Me.Name(), "WindowState", Me.WindowState)
-        Call Com05_IniSet(gstrMyPgIniFullPath, Me.Name(), "GamenWidth", Me.Width)
-        Call Com05_IniSet(gstrMyPgIniFullPath, Me.Name(), "GamenHeight", Me.Height)
-        Call Com05_IniSet(gstrMyPgIniFullPath, Me.Name(), "GamenTop", Me.Top)
-        Call Com05_IniSet(gstrMyPgIniFullPath, Me.Name(), "GamenLeft", Me.Left)
+        Call Com05_IniSet(gstrMyPgIniFullPath, Me.Name(), "GamenWidth", rctBounds.Width)
+        Call Com05_IniSet(gstrMyPgIniFullPath, Me.Name(), "GamenHeight", rctBounds.Height)
+        Call Com05_IniSet(gstrMyPgIniFullPath, Me.Name(), "GamenTop", rctBounds.Top)
+        Call Com05_IniSet(gstrMyPgIniFullPath, Me.Name(), "GamenLeft", rctBounds.Left)
 
         ' The Tag (an enmTaisyo value) is stored, not the list index or the text, so the restore
         ' finds the same target even if the list order changes.
