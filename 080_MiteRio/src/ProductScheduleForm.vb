@@ -250,18 +250,18 @@ Public Class ProductScheduleForm
         '------------------------------------------------------------------------------------
         FK01_WriteOpeLog("終了", "")
 
-        ' When maximized, the saved size and position are those of the maximized window; the
-        ' constructor ignores them in that case.
+        ' When maximized or minimized, the normal size and position are saved.
+        Dim rctBounds As System.Drawing.Rectangle = If(Me.WindowState = FormWindowState.Normal, Me.Bounds, Me.RestoreBounds)
         Call Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "WindowState", CType(Me.WindowState, String))
 
         '終了場所
-        Call Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", CType(Me.Width, String))
+        Call Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", CType(rctBounds.Width, String))
 
-        Call Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", CType(Me.Height, String))
+        Call Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", CType(rctBounds.Height, String))
 
-        Call Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenTop", CType(Me.Top, String))
+        Call Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenTop", CType(rctBounds.Top, String))
 
-        Call Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", CType(Me.Left, String))
+        Call Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", CType(rctBounds.Left, String))
 
         If chkPreview.Checked Then
             Call Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "Preview", "1")
