@@ -266,13 +266,14 @@ ExitProc:
             Call SaveColWidth()
 
             '-- ウィンドウ状態を iniファイルに設定 --
+            Dim rctBounds As System.Drawing.Rectangle = If(Me.WindowState = FormWindowState.Normal, Me.Bounds, Me.RestoreBounds)
             Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "WindowState", CInt(Me.WindowState).ToString)
 
             '-- ウィンドウ位置・サイズを iniファイルに設定 --
-            Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", Me.Left.ToString)
-            Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenTop", Me.Top.ToString)
-            Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", Me.Width.ToString)
-            Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", Me.Height.ToString)
+            Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", rctBounds.Left.ToString)
+            Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenTop", rctBounds.Top.ToString)
+            Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", rctBounds.Width.ToString)
+            Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", rctBounds.Height.ToString)
 
             '-- 締年月日 を iniファイルに設定 --
             Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "SimeYmd", Me.txtSimeYmd.Text)
