@@ -276,18 +276,18 @@ Public Class SalesBreakdownForm
     End Sub
 
     Private Sub SalesBreakdownForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        ' Size and position are saved in every window state; on the next start they are used only
-        ' when the saved state was neither maximized nor minimized.
+        ' When maximized or minimized, the normal size and position are saved.
         FK01_WriteOpeLog("終了", "")
 
         '// ウィンドウ状態を「iniファイル」に書き込む
+        Dim rctBounds As System.Drawing.Rectangle = If(Me.WindowState = FormWindowState.Normal, Me.Bounds, Me.RestoreBounds)
         Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "WindowState", CInt(Me.WindowState))
 
         '// ウィンドウ表示位置サイズを「iniファイル」に書き込む
-        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", Me.Width)
-        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", Me.Height)
-        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenTop", Me.Top)
-        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", Me.Left)
+        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", rctBounds.Width)
+        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", rctBounds.Height)
+        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenTop", rctBounds.Top)
+        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", rctBounds.Left)
 
         '// 印刷プレビューの拡大状態を「iniファイル」に書き込む
         If chkPreview.Checked Then
