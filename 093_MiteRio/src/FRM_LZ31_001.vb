@@ -213,8 +213,8 @@ Public Class FRM_LZ31_001
     End Sub
 
     ''' <summary>
-    ''' State, size and position are saved on every close, including while minimized or
-    ''' maximized. The constructor decides which of them to reuse.
+    ''' State, size and position are saved on every close; while minimized or maximized, the
+    ''' normal size and position. The constructor decides which of them to reuse.
     ''' </summary>
     Private Sub FRM_LZ31_001_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
@@ -222,11 +222,12 @@ Public Class FRM_LZ31_001
         FK01_WriteOpeLog("終了", "")
 
         ' ウィンドウサイズ、位置を保持
+        Dim rctBounds As System.Drawing.Rectangle = If(Me.WindowState = FormWindowState.Normal, Me.Bounds, Me.RestoreBounds)
         Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(CInt(Me.WindowState)))
-        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
-        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
-        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
-        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
+        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(rctBounds.Width))
+        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(rctBounds.Height))
+        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(rctBounds.Top))
+        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(rctBounds.Left))
 
         ' プレビューON/OFF
         If Me.chkPreview.Checked Then
