@@ -672,6 +672,7 @@ Partial Public Class FRM_LZ11_001
                             Exit Do
                         End If
                     Case Else
+                        strErrMsg = ""
                         Exit Sub
                 End Select
             Loop

@@ -1203,6 +1203,7 @@ ERR_DISP:
                 If (nRet = Com01Def.Com01Err.Nml) Then   'PGハンドル有り
                     Exit While
                 ElseIf (nRet <> 15) Then   ' 読込み失敗
+                    strSQLerr = ""
                     Exit Sub
                 End If
 

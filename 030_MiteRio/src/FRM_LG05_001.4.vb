@@ -193,6 +193,7 @@ Partial Public Class FRM_LG05_001
                             'なにもしない
                         End If
                     Case Else
+                        strMsg = ""
                         Exit Sub
                 End Select
 

@@ -425,6 +425,7 @@ Public Class StockRepairListForm
                     ElseIf rc = 15 Then
                         '処理なし
                     Else
+                        wrk = ""
                         Exit Sub
                     End If
                     cnt += 1

@@ -1284,6 +1284,7 @@ Exit_Function:
                             Exit Do
                         End If
                     Case Else
+                        strSyori = ""
                         Exit Sub
                 End Select
             Loop

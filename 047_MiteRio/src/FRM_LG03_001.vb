@@ -1222,6 +1222,7 @@ WaitLoop:
                     GoTo WaitLoop
                 End If
             Else
+                strErrMsg = ""
                 Exit Sub
             End If
 WaitEnd:

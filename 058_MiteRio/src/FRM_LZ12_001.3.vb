@@ -161,6 +161,7 @@ Partial Public Class FRM_LZ12_001
                             i = i + 1
                         Case Else
                             '想定外
+                            strErrMsg = ""
                             Exit Sub
                     End Select
                 Loop
