@@ -271,13 +271,14 @@ Public Class FRM_LU05_001
         FK01_WriteOpeLog("終了", "")
 
         'ウィンドウサイズ
+        Dim rctBounds As System.Drawing.Rectangle = If(Me.WindowState = FormWindowState.Normal, Me.Bounds, Me.RestoreBounds)
         Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "WindowState", Me.WindowState)
-        ' Size and position are saved in every state. On the next start they are applied only if
-        ' the saved state is normal.
-        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", Me.Width)
-        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", Me.Height)
-        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenTop", Me.Top)
-        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", Me.Left)
+        ' When minimized or maximized, the normal size and position are saved. On the next start they are applied
+        ' only if the saved state is normal.
+        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", rctBounds.Width)
+        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", rctBounds.Height)
+        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenTop", rctBounds.Top)
+        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", rctBounds.Left)
 
         '印刷プレビュー有無
         If chkPreview.Checked Then

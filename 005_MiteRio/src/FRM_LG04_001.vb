@@ -247,11 +247,12 @@ Public Class FRM_LG04_001
         FK01_WriteOpeLog("終了", "")
 
         '位置保存
+        Dim rctBounds As System.Drawing.Rectangle = If(Me.WindowState = FormWindowState.Normal, Me.Bounds, Me.RestoreBounds)
         Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "WindowState", "" & Me.WindowState)
-        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", "" & Me.Width)
-        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", "" & Me.Height)
-        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenTop", "" & Me.Top)
-        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", "" & Me.Left)
+        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", "" & rctBounds.Width)
+        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", "" & rctBounds.Height)
+        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenTop", "" & rctBounds.Top)
+        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", "" & rctBounds.Left)
 
         If Me.chkPreview.Checked = True Then
             Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "Preview", "1")

@@ -285,13 +285,14 @@ Partial Public Class FRM_LZ11_001
 
         '前回画面サイズをINIファイルへ書き込み
         'iniファイルへ書き込み
+        Dim rctBounds As System.Drawing.Rectangle = If(Me.WindowState = FormWindowState.Normal, Me.Bounds, Me.RestoreBounds)
         Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
-        ' Size and position are saved even when the form is maximized. The constructor uses them
-        ' only when the saved state is normal.
-        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
-        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
-        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
-        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
+        ' When minimized or maximized, the normal size and position are saved. The constructor uses them only
+        ' when the saved state is normal.
+        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(rctBounds.Width))
+        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(rctBounds.Height))
+        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(rctBounds.Top))
+        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(rctBounds.Left))
         If chkPreview.Checked = True Then
             Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "Preview", "1")
         Else

@@ -319,13 +319,14 @@ Partial Public Class MaintenanceSalesForm
             ' *** サイズ・位置を保存
             '   0:標準; 1:最小化; 2:最大化
             '   復元時は、最小化でなければ、標準のサイズと位置に復元する
+            Dim rctBounds As System.Drawing.Rectangle = If(Me.WindowState = FormWindowState.Normal, Me.Bounds, Me.RestoreBounds)
             Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "WindowState", CInt(Me.WindowState))
-            ' The bounds are saved even when minimized or maximized. Loading ignores them in those
+            ' When minimized or maximized, the normal size and position are saved. Loading ignores them in those
             ' states.
-            Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", Me.Left)
-            Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenTop", Me.Top)
-            Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", Me.Width)
-            Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", Me.Height)
+            Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", rctBounds.Left)
+            Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenTop", rctBounds.Top)
+            Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", rctBounds.Width)
+            Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", rctBounds.Height)
 
             ' 0 means there is no calling window to bring back to the front.
             If m_Yobidasimoto_Handle <> 0 Then

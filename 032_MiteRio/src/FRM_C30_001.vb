@@ -172,11 +172,12 @@ Public Class FRM_C30_001
 
 
             '前回アプリケーションを閉じたときのサイズ・位置をiniファイルに書込み
+            Dim rctBounds As System.Drawing.Rectangle = If(Me.WindowState = FormWindowState.Normal, Me.Bounds, Me.RestoreBounds)
             Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "WindowState", CType(Me.WindowState, String))
-            Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", CType(Me.Left, String))
-            Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenTop", CType(Me.Top, String))
-            Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", CType(Me.Width, String))
-            Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", CType(Me.Height, String))
+            Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", CType(rctBounds.Left, String))
+            Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenTop", CType(rctBounds.Top, String))
+            Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", CType(rctBounds.Width, String))
+            Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", CType(rctBounds.Height, String))
 
         Catch ex As Exception
         End Try

@@ -260,18 +260,19 @@ Public Class StockRepairListForm
     End Sub
 
     ''' <summary>
-    ''' Window size and position are saved even when maximized, but the constructor restores them
-    ''' only for a normal state.
+    ''' When minimized or maximized, the normal size and position are saved; the constructor
+    ''' restores them only for a normal state.
     ''' </summary>
     Private Sub StockRepairListForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         FK01_WriteOpeLog("終了", "")
 
         'フォームの現在の状態（起動サイズ）をiniに書き込む
+        Dim rctBounds As System.Drawing.Rectangle = If(Me.WindowState = FormWindowState.Normal, Me.Bounds, Me.RestoreBounds)
         Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "WindowState", Me.WindowState)
-        Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", Me.Width)
-        Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", Me.Height)
-        Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenTop", Me.Top)
-        Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", Me.Left)
+        Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", rctBounds.Width)
+        Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", rctBounds.Height)
+        Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenTop", rctBounds.Top)
+        Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", rctBounds.Left)
 
         If (Me.chkPreview.Checked) Then
             Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "Preview", "1")
