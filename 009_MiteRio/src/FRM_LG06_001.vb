@@ -644,18 +644,7 @@ Public Class FRM_LG06_001
             ' This runs even after an early Exit Sub or an exception.
             FK01_SetDefaultPrinter(gstrDefaultPrinterNm)    '標準のプリンタに設定しなおし
 
-            Try
-                If m_frmSyori IsNot Nothing Then
-                    Dim pnt As IntPtr
-                    Dim msg As String = ""
-                    pnt = Me.Handle
-                    FK01_FncToTopGamen(pnt, msg)
-                    m_frmSyori.Close()
-                    m_frmSyori = Nothing
-                End If
-            Catch ex As Exception
-
-            End Try
+            Call SubCloseSyori()
 
             Me.Enabled = True
             Me.Cursor = System.Windows.Forms.Cursors.Default
@@ -792,22 +781,7 @@ Public Class FRM_LG06_001
                     sf.GetMethod.ReflectedType.ToString & vbCrLf & _
                     sf.GetMethod.Name
         Finally
-            Try
-                ' This closes a progress form that a PrintData function leaves open when it exits
-                ' early on cancel or error. Exceptions from this cleanup are ignored.
-                If m_frmSyori IsNot Nothing Then
-                    Dim pnt As IntPtr
-                    Dim msg As String = ""
-
-
-                    pnt = Me.Handle
-                    FK01_FncToTopGamen(pnt, msg)
-                    m_frmSyori.Close()
-                    m_frmSyori = Nothing
-                End If
-            Catch ex As Exception
-
-            End Try
+            Call SubCloseSyori()
 
             Me.Enabled = True
             Me.Cursor = System.Windows.Forms.Cursors.Default
@@ -818,6 +792,27 @@ Public Class FRM_LG06_001
             End If
         End Try
 
+    End Sub
+
+    ''' <summary>
+    ''' Closes a progress form that a PrintData function leaves open when it exits early on cancel
+    ''' or error. Exceptions from this cleanup are ignored.
+    ''' </summary>
+    Private Sub SubCloseSyori()
+        Try
+            If m_frmSyori IsNot Nothing Then
+                Dim pnt As IntPtr
+                Dim msg As String = ""
+
+
+                pnt = Me.Handle
+                FK01_FncToTopGamen(pnt, msg)
+                m_frmSyori.Close()
+                m_frmSyori = Nothing
+            End If
+        Catch ex As Exception
+
+        End Try
     End Sub
     ''' <summary>
     '''帳票別の使用するプリンタ名称チェック
