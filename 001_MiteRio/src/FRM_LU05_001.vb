@@ -273,8 +273,8 @@ Public Class FRM_LU05_001
         'ウィンドウサイズ
         Dim rctBounds As System.Drawing.Rectangle = If(Me.WindowState = FormWindowState.Normal, Me.Bounds, Me.RestoreBounds)
         Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "WindowState", Me.WindowState)
-        ' When minimized or maximized, the normal size and position are saved. On the next start they are applied
-        ' only if the saved state is normal.
+        ' When minimized or maximized, the normal size and position are saved. On the next start
+        ' they are applied only if the saved state is normal.
         Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", rctBounds.Width)
         Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", rctBounds.Height)
         Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenTop", rctBounds.Top)

@@ -311,8 +311,8 @@ Public Class ProductHistoryForm
     '*  処理概要   :   フォームが閉じられるときの処理
     '*******************************************************************************
     Private Sub ProductHistoryForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-        ' When minimized or maximized, the normal size and position are saved. On the next start, New skips
-        ' restoring the size and position for a minimized state.
+        ' When minimized or maximized, the normal size and position are saved. On the next start,
+        ' New skips restoring the size and position for a minimized state.
         Call FK01.FK01_WriteOpeLog("終了", "")
 
         'ウィンドウサイズ、位置を記録する

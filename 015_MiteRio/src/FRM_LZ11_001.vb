@@ -287,8 +287,8 @@ Partial Public Class FRM_LZ11_001
         'iniファイルへ書き込み
         Dim rctBounds As System.Drawing.Rectangle = If(Me.WindowState = FormWindowState.Normal, Me.Bounds, Me.RestoreBounds)
         Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
-        ' When minimized or maximized, the normal size and position are saved. The constructor uses them only
-        ' when the saved state is normal.
+        ' When minimized or maximized, the normal size and position are saved. The constructor uses
+        ' them only when the saved state is normal.
         Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(rctBounds.Width))
         Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(rctBounds.Height))
         Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(rctBounds.Top))

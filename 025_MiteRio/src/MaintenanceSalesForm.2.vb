@@ -321,8 +321,8 @@ Partial Public Class MaintenanceSalesForm
             '   復元時は、最小化でなければ、標準のサイズと位置に復元する
             Dim rctBounds As System.Drawing.Rectangle = If(Me.WindowState = FormWindowState.Normal, Me.Bounds, Me.RestoreBounds)
             Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "WindowState", CInt(Me.WindowState))
-            ' When minimized or maximized, the normal size and position are saved. Loading ignores them in those
-            ' states.
+            ' When minimized or maximized, the normal size and position are saved. Loading ignores
+            ' them in those states.
             Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", rctBounds.Left)
             Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenTop", rctBounds.Top)
             Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", rctBounds.Width)

@@ -438,8 +438,8 @@ Partial Public Class FRM_M32_001
         Dim rctBounds As System.Drawing.Rectangle = If(Me.WindowState = FormWindowState.Normal, Me.Bounds, Me.RestoreBounds)
         Call Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "WindowState", Me.WindowState)
 
-        ' When minimized or maximized, the normal size and position are saved. Load applies them only when the
-        ' saved state is neither maximized nor minimized.
+        ' When minimized or maximized, the normal size and position are saved. Load applies them
+        ' only when the saved state is neither maximized nor minimized.
         Call Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", rctBounds.Width)
         Call Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", rctBounds.Height)
         Call Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenTop", rctBounds.Top)

@@ -382,7 +382,8 @@ Partial Public Class FRM_D11_001
             '画面状態（大きさ）
             Dim rctBounds As System.Drawing.Rectangle = If(Me.WindowState = FormWindowState.Normal, Me.Bounds, Me.RestoreBounds)
             Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
-            ' When minimized or maximized, the normal size and position are saved. Load ignores them when WindowState is 2.
+            ' When minimized or maximized, the normal size and position are saved. Load ignores them
+            ' when WindowState is 2.
             Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(rctBounds.Left))
             Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(rctBounds.Top))
             Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(rctBounds.Width))
