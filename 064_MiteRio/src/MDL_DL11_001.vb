@@ -767,22 +767,22 @@ Exit_Function:
         Dim strErr As String = ""
 
         Try
-            FK01_WriteUnyoInfo("D11", "", "SUR_INJI_DEC_ZERO", CInt(m_Joken.SurInjiDecZero).ToString, strErr, True, True, "", "", "", "")
+            FK01_WriteUnyoInfo("DL11", "", "SUR_INJI_DEC_ZERO", CInt(m_Joken.SurInjiDecZero).ToString, strErr, True, True, "", "", "", "")
 
-            FK01_WriteUnyoInfo("D11", "", "TANKA_INJI_DEC_ZERO", CInt(m_Joken.TankaInjiDecZero).ToString, strErr, True, True, "", "", "", "")
+            FK01_WriteUnyoInfo("DL11", "", "TANKA_INJI_DEC_ZERO", CInt(m_Joken.TankaInjiDecZero).ToString, strErr, True, True, "", "", "", "")
 
             '消費税欄は記載の有無の運用が可能
             If m_Joken.injiKubunKisai Then
-                FK01_WriteUnyoInfo("D11", "", "INJI_KUBUN_KISAI", "1", strErr, True, True, "", "", "", "")
+                FK01_WriteUnyoInfo("DL11", "", "INJI_KUBUN_KISAI", "1", strErr, True, True, "", "", "", "")
             Else
-                FK01_WriteUnyoInfo("D11", "", "INJI_KUBUN_KISAI", "0", strErr, True, True, "", "", "", "")
+                FK01_WriteUnyoInfo("DL11", "", "INJI_KUBUN_KISAI", "0", strErr, True, True, "", "", "", "")
             End If
 
             'Ver.2021 適格請求書の登録番号を記載できるよう運用化
             If m_Joken.injiTaxInvoiceNo Then
-                FK01_WriteUnyoInfo("D11", "", "INJI_TAXINVOICE_NO", "1", strErr, True, True, "", "", "", "")
+                FK01_WriteUnyoInfo("DL11", "", "INJI_TAXINVOICE_NO", "1", strErr, True, True, "", "", "", "")
             Else
-                FK01_WriteUnyoInfo("D11", "", "INJI_TAXINVOICE_NO", "0", strErr, True, True, "", "", "", "")
+                FK01_WriteUnyoInfo("DL11", "", "INJI_TAXINVOICE_NO", "0", strErr, True, True, "", "", "", "")
             End If
 
             'Ver.2022 電子帳簿保存法連携対応  True:WEBREPの起動をする False:起動しない
@@ -967,12 +967,12 @@ Exit_Function:
                             Else
                                 ' A normal line in a classification of 101 or above prints its own
                                 ' period only when the next line has a different LINE_NO, meaning
-                                ' no attached line follows. The last line of the slip is excluded
-                                ' by the index test.
+                                ' no attached line follows, or when it is the last line of the
+                                ' slip.
                                 If CInt(dr("HIN_SYU_BNR")) >= 101 AndAlso
                                     CInt(dr("GYO_SYU_FL")) = FKDef.genmNormal AndAlso
-                                    lngIx < drMeisai.Length - 1 AndAlso
-                                    CInt(dr("LINE_NO")) <> CInt(drMeisai(lngIx + 1)("LINE_NO")) Then
+                                    (lngIx = drMeisai.Length - 1 OrElse
+                                    CInt(dr("LINE_NO")) <> CInt(drMeisai(lngIx + 1)("LINE_NO"))) Then
                                     Print_RentalKikan(dr, lngCY, lngPageNo)
                                 End If
                             End If
