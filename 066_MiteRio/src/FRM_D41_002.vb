@@ -46,8 +46,10 @@ Public Class FRM_D41_002
 
             Else
                 ' The default count date is the current year and month, combined with the day
-                ' taken from characters 3–4 of gunyKESSAN_MD.
-                txtTanaYmd.Text = Com06.Com06_99toDD(Now.ToString("yyyyMM", System.Globalization.DateTimeFormatInfo.InvariantInfo) & FK01.gunyKESSAN_MD.Substring(2, 2))
+                ' taken from characters 3–4 of gunyKESSAN_MD, limited to the last day of the month.
+                Dim dtNow As DateTime = Now
+                Dim intDay As Integer = Math.Min(CInt(FK01.gunyKESSAN_MD.Substring(2, 2)), DateTime.DaysInMonth(dtNow.Year, dtNow.Month))
+                txtTanaYmd.Text = Com06.Com06_99toDD(dtNow.ToString("yyyyMM", System.Globalization.DateTimeFormatInfo.InvariantInfo) & intDay.ToString("00"))
 
             End If
 
