@@ -753,9 +753,9 @@ LOOP_EXIT:
             sql.AppendLine("WHERE ")
             '2020.09.16 納品書印字可フラグ
             sql.AppendLine(" B.LOSS_FL <> " & 1 & " AND ")
-            ' This line appends to m_JokenSql, not to sql, so it is not part of the query built
-            ' here. SubMakeJokenSql clears that builder on its next call.
-            m_JokenSql.AppendLine(" HN.NOUHIN_PRIN_FL = " & 1 & " AND ")
+            ' Lines whose item has the print flag off are left out. Lines without an item row
+            ' stay.
+            sql.AppendLine(" IsNull(HN.NOUHIN_PRIN_FL, 1) = " & 1 & " AND ")
             ''2020.10.22 選択された発行対象伝票番号の範囲指定（データNo)に変更
             Dim mdtaList As String = ""
             ' The IN list is built from the MDATA_NO values of m_dtPrintOn, unquoted and
