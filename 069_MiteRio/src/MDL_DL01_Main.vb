@@ -68,8 +68,8 @@ Module MDL_DL01_Main
             End If
 
         Catch ex As Exception
-            Dim stkTrace As New StackTrace()
-            ' Frame 0 of a new trace is Main itself, not the method that threw.
+            Dim stkTrace As New StackTrace(ex)
+            ' Frame 0 of the exception's trace is the method that threw.
             Dim stkFrame As StackFrame = stkTrace.GetFrame(0)            '直近の 1 フレームを取得
             strMsg = ex.Message & vbCrLf & vbCrLf & stkFrame.GetMethod().ToString
 
