@@ -316,6 +316,10 @@ Print_Proc:
 
                     m_nowDocNm = Ary_DocTitle(i)
 
+                    If Not m_frmSyori Is Nothing Then
+                        m_frmSyori.Close()
+                        m_frmSyori = Nothing
+                    End If
                     m_frmSyori = New FRM_COM09_001(PI_OwnerForm, True, New String() {Ary_DocTitle(i) & "　出力中"})
                     m_allPageCnt = 0
 
@@ -501,8 +505,8 @@ End_Proc:
                         End If
 
                         ' These are the flags for normal printing, not the _Sd flags used for
-                        ' sokuden uploads. When all four are off, the run ends with -255 and
-                        ' this message, even if some _Sd flag is on.
+                        ' sokuden uploads. When all four are off, this message is shown and
+                        ' printing goes ahead without uploading, even if some _Sd flag is on.
                         If m_Joken.WrNouhinSei = False And
                             m_Joken.WrNouhinHikae = False And
                             m_Joken.WrShippingEnabled = False And
@@ -511,6 +515,9 @@ End_Proc:
                             '速伝でアップロードが実行されなかった場合
                             PO_ErrMsg = "納品書画面にある詳細設定の「WebReport対象」チェックがすべてオフとなっています。アップロードする帳票を選択してから再実行してください" & vbCrLf &
                                         "アップロードはスキップします。"
+                            MessageBox.Show(PO_ErrMsg, C_DOCUMENT_TITLE_NOUHIN_SEI, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                            PO_ErrMsg = ""
+                            RtnSts = 10     'アップロードせずに印刷処理へ
                             GoTo End_Proc
                         End If
 
@@ -932,8 +939,8 @@ End_Proc:
     ' 機能説明   : 
     ' -----------------------------------------------------------------------------
     Public Function Update_DENHA_FL_WRUpload(PI_drPrintOn As DataRow, ByRef PO_ErrMsg As String) As Integer
-        ' Same steps as UpdateFl_DENHA_FL, with its own transaction. It is called after each
-        ' successful WebReport commit.
+        ' Same steps as UpdateFl_DENHA_FL for the order of PI_drPrintOn only, with its own
+        ' transaction. It is called after each successful WebReport commit.
         Dim sql As New System.Text.StringBuilder         'SQL文
         Dim dsRet As DataSet
         Dim RtnSts As Integer = -255
@@ -958,7 +965,7 @@ End_Proc:
                 For i As Integer = 0 To m_dtPrintOn.Rows.Count - 1
                     With m_dtPrintOn.Rows(i)
 
-                        If i = 0 OrElse CInt(.Item("JDATA_NO")) <> CInt(m_dtPrintOn.Rows(i - 1)("JDATA_NO")) Then
+                        If CInt(.Item("JDATA_NO")) = CInt(PI_drPrintOn("JDATA_NO")) AndAlso (i = 0 OrElse CInt(.Item("JDATA_NO")) <> CInt(m_dtPrintOn.Rows(i - 1)("JDATA_NO"))) Then
 
                             '削除されていないか確認
                             sql.Length = 0
@@ -1318,8 +1325,8 @@ End_Proc:
                     ' The delivery note and its copy print every row.
                     If Not ((m_nowDocNm = C_DOCUMENT_TITLE_SYUKKA OrElse m_nowDocNm = C_DOCUMENT_TITLE_JURYO) AndAlso (CStr(drPrintOn("DENKU_CD")).Trim = "412" OrElse CStr(drPrintOn("DENKU_CD")).Trim = "422")) Then
 
-                        ' The first row of the order opens page 1 and resets the weight total.
-                        If i = 0 Then
+                        ' The first printed row of the order opens page 1 and resets the weight total.
+                        If intPage = 0 Then
                             'ループ1回目のNewPage
 
                             intRow = 1
@@ -1469,11 +1476,15 @@ End_Proc:
                     ' The total is written to the current page after every row. Each page
                     ' therefore shows the running total reached by its last row, and the last
                     ' page shows the order total. It stays 0 except on shipping instructions.
-                    .Cell("**総重量", 0, 0).Value = decSumMeisai
+                    If intPage > 0 Then
+                        .Cell("**総重量", 0, 0).Value = decSumMeisai
+                    End If
                 Next
 
                 ' Closes the order's last page, so the next order starts on a new page 1.
-                .Page.End()
+                If intPage > 0 Then
+                    .Page.End()
+                End If
 
             End With
 
@@ -1896,6 +1907,10 @@ End_Proc:
 
             m_nowDocNm = C_DOCUMENT_TITLE_CHUMON
 
+            If Not m_frmSyori Is Nothing Then
+                m_frmSyori.Close()
+                m_frmSyori = Nothing
+            End If
             m_frmSyori = New FRM_COM09_001(PI_OwnerForm, True, New String() {m_nowDocNm & "　出力中"})
             m_allPageCnt = 0
 
@@ -2112,6 +2127,10 @@ End_Proc:
                         End If
                     End If
                 Next
+
+                If m_allPageCnt > 0 Then
+                    .Page.End()
+                End If
 
                 .Report.End()
 
@@ -2645,6 +2664,9 @@ End_Proc:
                                 m_WRUploadTorihikiskNm2 = ""
 
                                 RtnInt = Update_DENHA_FL_WRUpload(drs(j), PO_ErrMsg)
+                                If Not RtnInt = 0 Then
+                                    If Not PO_ErrMsg = "" Then MessageBox.Show(PO_ErrMsg, C_DOCUMENT_TITLE_NOUHIN_SEI, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                                End If
 
                             End If
 
