@@ -92,11 +92,11 @@ Public Class DeliveryNoteSettingsForm
             End If
 
             'プリンタを記録
-            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), DeliveryDocumentPrinter.m_iniKeyPrinterNm(0), Me.cboPrinter_Nouhin.SelectedItem.Text)
-            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), DeliveryDocumentPrinter.m_iniKeyPrinterNm(1), Me.cboPrinter_NouhinHikae.SelectedItem.Text)
-            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), DeliveryDocumentPrinter.m_iniKeyPrinterNm(2), Me.cboPrinter_Syukka.SelectedItem.Text)
-            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), DeliveryDocumentPrinter.m_iniKeyPrinterNm(3), Me.cboPrinter_Juryo.SelectedItem.Text)
-            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), DeliveryDocumentPrinter.m_iniKeyPrinterNm(4), Me.cboPrinter_Chumon.SelectedItem.Text)
+            If Me.cboPrinter_Nouhin.SelectedItem IsNot Nothing Then Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), DeliveryDocumentPrinter.m_iniKeyPrinterNm(0), Me.cboPrinter_Nouhin.SelectedItem.Text)
+            If Me.cboPrinter_NouhinHikae.SelectedItem IsNot Nothing Then Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), DeliveryDocumentPrinter.m_iniKeyPrinterNm(1), Me.cboPrinter_NouhinHikae.SelectedItem.Text)
+            If Me.cboPrinter_Syukka.SelectedItem IsNot Nothing Then Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), DeliveryDocumentPrinter.m_iniKeyPrinterNm(2), Me.cboPrinter_Syukka.SelectedItem.Text)
+            If Me.cboPrinter_Juryo.SelectedItem IsNot Nothing Then Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), DeliveryDocumentPrinter.m_iniKeyPrinterNm(3), Me.cboPrinter_Juryo.SelectedItem.Text)
+            If Me.cboPrinter_Chumon.SelectedItem IsNot Nothing Then Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), DeliveryDocumentPrinter.m_iniKeyPrinterNm(4), Me.cboPrinter_Chumon.SelectedItem.Text)
 
             ' Runs only after SetJoken and all five printer writes succeeded.
             Call DeliveryDocumentPrinter.WriteUnyo_Kyoyu()
