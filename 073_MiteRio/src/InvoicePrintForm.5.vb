@@ -159,6 +159,7 @@ Partial Public Class InvoicePrintForm
                             End If
 
                         Else
+                            If Not blnIsTran Then GoTo UPLOAD_WR_DENPYO_L2
                             ' A later row of the same group joins the report and transaction
                             ' already open. Its code is appended so that one flag update at the
                             ' end of the group covers every invoice in the PDF, e.g.
@@ -320,6 +321,8 @@ UPLOAD_WR_DENPYO_L2:
                         m_WRUploadTorihikiskNm1 = ""
                         m_WRUploadTorihikiskNm2 = ""
                     End If
+                    intErrFlg = 0
+                    If m_frmSyori.CancelClicked Then GoTo UPLOAD_WR_DENPYO_END
 
                 Next
             End With
