@@ -576,12 +576,12 @@ bye:
                         .Cell("**現場内訳", 0, m_SeiqNow.cy).Value = "【" & typTok.TokskNm & "】"
                         .Cell("**現場税抜", 0, m_SeiqNow.cy).Attr.Format = "#,##0"
                         .Cell("**現場税抜", 0, m_SeiqNow.cy).Value = typTok.keiNuki
-                        If Not m_SeiqNow.tokskKeiZei = 0 Then
+                        If Not typTok.keiZei = 0 Then
                             .Cell("**現場消費税", 0, m_SeiqNow.cy).Attr.Format = "#,##0"
                             .Cell("**現場消費税", 0, m_SeiqNow.cy).Value = typTok.keiZei
                         End If
                         .Cell("**現場合計", 0, m_SeiqNow.cy).Attr.Format = "#,##0"
-                        If Not m_SeiqNow.tokskKeiZei = 0 Then
+                        If Not typTok.keiZei = 0 Then
                             .Cell("**現場合計", 0, m_SeiqNow.cy).Value = typTok.keiNuki + typTok.keiZei
                         Else
                             .Cell("**現場合計", 0, m_SeiqNow.cy).Value = typTok.keiNuki
