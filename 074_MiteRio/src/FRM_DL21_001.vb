@@ -447,7 +447,7 @@ Public Class FRM_DL21_001
             Me.spdBody.Visible = False
 
             'スレッドスタート
-            If MDL_DL21_Main.m_frmSyori IsNot Nothing Then
+            If MDL_DL21_Main.m_frmSyori Is Nothing Then
 
                 MDL_DL21_Main.m_frmSyori = New FRM_COM09_001(Me, True, New String() {"データ取得中", "データ表示中"})
 
@@ -690,10 +690,10 @@ Public Class FRM_DL21_001
                            CStr(r1("TELNO")) = CStr(r2("TELNO")) And _
                            CStr(r1("NOUKI_YMD")) = CStr(r2("NOUKI_YMD")) Then
 
-                            ' The removed row's HDATA_NO is appended to the kept row's list. For
+                            ' The removed row's HDATA_NO_CSV list is appended to the kept row's list. For
                             ' example, a kept list "101" and a removed row numbered 102 give
                             ' "101,102". A comma in this list is what later marks a row as merged.
-                            r1("HDATA_NO_CSV") = CStr(r1("HDATA_NO_CSV")) + "," + CStr(r2("HDATA_NO"))
+                            r1("HDATA_NO_CSV") = CStr(r1("HDATA_NO_CSV")) + "," + CStr(r2("HDATA_NO_CSV"))
                             MDL_DL21_Main.m_dtDenpyo.Rows.RemoveAt(i)
                         End If
 
