@@ -670,7 +670,7 @@ Public Class CLS_M57_Tanpin
             strSql.AppendLine(" CNTER = (CNTER + 1) ")
             strSql.AppendLine("WHERE ")
             strSql.AppendLine(" HIN_CD = '" & FncSqlStr(PI_Struct.HIN_CD) & "' AND ")
-            strSql.AppendLine(" KANRI_NO = '" & FncSqlStr(PI_Struct.KANRI_NO) & "' AND ")
+            strSql.AppendLine(" KANRI_NO = N'" & FncSqlStr(PI_Struct.KANRI_NO) & "' AND ")
             strSql.AppendLine(" KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
             'SQL実行：更新処理
@@ -1637,7 +1637,8 @@ Owari_Kousin_R31_SOUKO_HIN:
             ds = New DataSet
             rtn = m_Com01.ExecuteAdapter(strSql.ToString, ds)
             Select Case rtn
-                Case Com01Def.Com01Err.Ok
+                ' Inv (no ledger rows at all in the range) sums to 0 and fails the check below.
+                Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv
                     Dim sumSur As Decimal = 0
                     For vntRow As Integer = 0 To ds.Tables(0).Rows.Count - 1
                         sumSur = sumSur + CDec(ds.Tables(0).Rows(vntRow).Item("SUR"))
@@ -1660,10 +1661,6 @@ Owari_Kousin_R31_SOUKO_HIN:
                         FncZaikoSuCheck = -100
                         Exit Try
                     End If
-                ' No ledger rows at all in the range: the check passes with 0 and
-                ' jokyakuSoukoCd left blank.
-                Case Com01Def.Com01Err.Inv
-
                 Case Else
                     PO_ErrMsg = "在庫数のチェックに失敗しました(商品コード[" & PI_Struct.HIN_CD & "]、単品管理番号[" & PI_Struct.KANRI_NO & "])"
                     Exit Try
