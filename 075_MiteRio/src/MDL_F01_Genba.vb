@@ -339,7 +339,7 @@ Module MDL_F01_Genba
                     If strWK.Substring(0, 1) = """" Then
                         strWK = strWK.Substring(1)
                     End If
-                    If strWK.Substring(strWK.Length - 1, 1) = """" Then
+                    If strWK.Length > 0 AndAlso strWK.Substring(strWK.Length - 1, 1) = """" Then
                         strWK = strWK.Substring(0, strWK.Length - 1)
                     End If
                 End If
@@ -470,7 +470,7 @@ Module MDL_F01_Genba
                         End If
                         '全部数字だったら左ゼロ埋めの6桁にする
                         Try
-                            Dim intCd As Integer = Integer.Parse(strWK)
+                            Dim intCd As Integer = Integer.Parse(strWK, System.Globalization.NumberStyles.None)
                             strWK = strWK.PadLeft(6, "0"c)
                         Catch ex As Exception
                             '何もしない
