@@ -517,15 +517,14 @@ Exit_Function:
                         End If
 
                     Case CInt(MyId.HIN_SYU_CD)
-                        ' The product type class is created only once per module lifetime. Later
-                        ' imports reuse the list loaded by the first import that mapped
-                        ' HIN_SYU_CD.
+                        ' The product type class is created only once per module lifetime. The
+                        ' list is loaded again on every import that maps HIN_SYU_CD.
                         If m_clsHinSyu Is Nothing Then
                             m_clsHinSyu = New CLS_M62_HinSyu(gcnnMain)
-                            If m_clsHinSyu.GetHinSyu(m_lstHinSyu, PO_ErrMsg, False) < C_NORMAL Then
-                                GoTo Exit_Function
+                        End If
+                        If m_clsHinSyu.GetHinSyu(m_lstHinSyu, PO_ErrMsg, False) < C_NORMAL Then
+                            GoTo Exit_Function
 
-                            End If
                         End If
                     Case CInt(MyId.TOKSK_CD)
                         m_clsToksk = New CLS_M32_Toksk(gcnnMain)
@@ -1452,8 +1451,8 @@ Exit_Function:
                             PO_ErrMsg = strMyItemNm & "が数値ではありません     " & "値 = " & strValue
                             GoTo Exit_Function
                         End If
-                        If CInt(strValue) < 0 _
-                                Or CDec(CInt(strValue)) > 9999999D _
+                        If CDec(strValue) < 0 _
+                                Or CDec(strValue) > 9999999D _
                                 Then
                             PO_ErrMsg = strMyItemNm & "が範囲外です(指定可能範囲　0～" & 9999999D & ")     " & "値 = " & strValue
                             GoTo Exit_Function
