@@ -60,10 +60,10 @@ Module MDL_F01_Tanpin
     ''' 単品マスタインポート
     ''' </summary>
     ''' <param name="PI_FilePath">インポートするファイルパス</param>
-    ''' <param name="PI_IdLineNo">インポート項目IDが記載されている行（0開始）</param>
+    ''' <param name="PI_IdLineNo">項目名の行数（この行数分を読み飛ばす）</param>
     ''' <param name="PO_ErrMsg">ERRの場合、set</param>
     ''' <returns>0=OK,-255=ERR</returns>
-    ''' <remarks>PI_IdLineNo行目の次の行～</remarks>
+    ''' <remarks>PI_IdLineNo行目（0開始）～</remarks>
     Public Function Import_Tanpin(ByVal PI_FilePath As String, ByVal PI_IdLineNo As Integer, ByRef PO_ErrMsg As String) As Integer
         ' Starts as failure; only the end of the successful path sets 0.
         Dim FNC_RTN As Integer = -255
@@ -388,7 +388,7 @@ Exit_Sub:
                     If WW_FormatedVal.Substring(0, 1) = """" Then
                         WW_FormatedVal = WW_FormatedVal.Substring(1)
                     End If
-                    If WW_FormatedVal.Substring(WW_FormatedVal.Length - 1, 1) = """" Then
+                    If WW_FormatedVal <> "" AndAlso WW_FormatedVal.Substring(WW_FormatedVal.Length - 1, 1) = """" Then
                         WW_FormatedVal = WW_FormatedVal.Substring(0, WW_FormatedVal.Length - 1)
                     End If
                 End If
@@ -449,7 +449,7 @@ Exit_Sub:
                             GoTo Exit_Sub
                         End If
                         'BYTEチェック 20
-                        If WW_FormatedVal.Length > 20 Then
+                        If WW_Sjis.GetByteCount(WW_FormatedVal) > 20 Then
                             PO_ErrMsg = WW_PrevItem & "が" & 20 & "ﾊﾞｲﾄを超えています" & "     " & "値 = " & WW_FormatedVal
                             GoTo Exit_Sub
                         End If
@@ -492,7 +492,11 @@ Exit_Sub:
                             End If
                         End If
                         '
-                        PO_Struct.ST_KAZN_YMD = WW_FormatedVal
+                        If WW_FormatedVal = "" OrElse WW_FormatedVal < FK01.gunyZAIKO_KAISI_YMD Then
+                            PO_Struct.ST_KAZN_YMD = FK01.gunyZAIKO_KAISI_YMD
+                        Else
+                            PO_Struct.ST_KAZN_YMD = WW_FormatedVal
+                        End If
 
                         '--------------------------------------------------------------------------------------
                     Case CType(MyId.SOUKO_CD, Integer)
