@@ -113,7 +113,7 @@ Module MDL_F01_Toksk
                         If wk.Substring(0, 1) = ControlChars.Quote Then
                             wk = wk.Substring(1)
                         End If
-                        If wk.Substring(wk.Length - 1, 1) = ControlChars.Quote Then
+                        If wk <> "" AndAlso wk.Substring(wk.Length - 1, 1) = ControlChars.Quote Then
                             wk = wk.Substring(0, wk.Length - 1)
                         End If
                     End If
@@ -647,7 +647,7 @@ Module MDL_F01_Toksk
                     If strData.Substring(0, 1) = ControlChars.Quote Then
                         strData = strData.Substring(1)
                     End If
-                    If strData.Substring(strData.Length - 1, 1) = ControlChars.Quote Then
+                    If strData <> "" AndAlso strData.Substring(strData.Length - 1, 1) = ControlChars.Quote Then
                         strData = strData.Substring(0, strData.Length - 1)
                     End If
                 End If
@@ -1011,6 +1011,7 @@ Module MDL_F01_Toksk
                             Dim intDay As Integer = CInt(strData.Substring(2, 2))
                             If intMonth < 1 Or intMonth > 12 Then
                                 PO_ErrMsg = strItemNm & "の月部分が1～12ではありません" & "     値 = " & strData
+                                Exit Try
                             End If
                             ' Valid days are 1 to 27 or 99. For example, "0399" passes and "0331"
                             ' is rejected. An empty value is stored as is.
@@ -1059,6 +1060,7 @@ Module MDL_F01_Toksk
                             Dim intDay As Integer = CInt(strData.Substring(2, 2))
                             If intMonth < 1 Or intMonth > 12 Then
                                 PO_ErrMsg = strItemNm & "の月部分が1～12ではありません" & "     値 = " & strData
+                                Exit Try
                             End If
                             If intDay < 1 Or (intDay > 27 And intDay <> 99) Then
                                 PO_ErrMsg = strItemNm & "の日部分が1～27または99ではありません" & "     値 = " & strData
@@ -1400,7 +1402,7 @@ Module MDL_F01_Toksk
                                 Exit Try
                             End If
                         End If
-                        PO_Struct.JIDO_KOZA_SYU = CInt(strData)
+                        If strData.Trim <> "" Then PO_Struct.JIDO_KOZA_SYU = CInt(strData)
 
                     Case MyId.JIDO_KOZA_NO
                         If strData.Trim <> "" Then
@@ -1450,7 +1452,7 @@ Module MDL_F01_Toksk
                             Exit Try
                         End If
 
-                        If CInt(strData) < 0 Or CInt(strData) > 999999999999 Then
+                        If CDec(strData) < 0 Or CDec(strData) > 999999999999 Then
                             PO_ErrMsg = strItemNm & "が範囲外です(指定可能範囲 0～" & CStr(999999999999) & ")" & "     値 = " & strData
                             Exit Try
                         End If
@@ -1473,7 +1475,7 @@ Module MDL_F01_Toksk
                             PO_ErrMsg = strItemNm & "が数値ではありません" & "     値 = " & strData
                             Exit Try
                         End If
-                        If CInt(strData) < 0 Or CInt(strData) > 999999999999 Then
+                        If CDec(strData) < 0 Or CDec(strData) > 999999999999 Then
                             PO_ErrMsg = strItemNm & "が範囲外です(指定可能範囲 0～" & CStr(999999999999) & ")" & "     値 = " & strData
                             Exit Try
                         End If
