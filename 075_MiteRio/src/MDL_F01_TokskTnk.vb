@@ -325,6 +325,7 @@ Module MDL_F01_TokskTnk
                         Else
                             Exit Try
                         End If
+                        intRet = -255
 
 
                     Case MyId.URI_TNK_NUKI_RENT, MyId.URI_TNK_NUKI_HI, MyId.URI_TNK_NUKI_TUKI, MyId.URI_TNK_NUKI_KIHON, MyId.URI_TNK_NUKI
