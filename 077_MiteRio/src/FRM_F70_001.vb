@@ -371,6 +371,7 @@ Public Class FRM_F70_001
             .AddList(gstrHIN_BNR2 & "コード", enmTaisyo.HinBnrCd2)
             .AddList(gstrHIN_BNR3 & "コード", enmTaisyo.HinBnrCd3)
             .AddList("整備分類コード", enmTaisyo.SeibiBnrCd)
+            .AddList("現場コード", enmTaisyo.GenbaCd)
             .SelectedIndex = 0
         End With
 
