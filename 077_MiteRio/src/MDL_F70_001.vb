@@ -3487,6 +3487,24 @@ Module MDL_F70_001
 
             Next
 
+            ' Product category pairs are held in m_ChgList_HinBnr, so their new codes are checked here.
+            If PI_Taisyo = enmTaisyo.HinBnrCd1 Or PI_Taisyo = enmTaisyo.HinBnrCd2 Or PI_Taisyo = enmTaisyo.HinBnrCd3 Then
+                For i As Integer = 0 To m_ChgList_HinBnr.Count - 1
+                    If EC.GetByteCount(m_ChgList_HinBnr.Item(i).NewCd) <> m_ChgList_HinBnr.Item(i).NewCd.Length Then
+                        PO_ErrMsg = "新コード [ " + m_ChgList_HinBnr.Item(i).NewCd + " ] に全角文字が入っています"
+                        Exit Try
+                    End If
+                    If m_ChgList_HinBnr.Item(i).NewCd.IndexOf("'") >= 0 Then
+                        PO_ErrMsg = "新コード [ " + m_ChgList_HinBnr.Item(i).NewCd + " ] に半角の「'(ｼﾝｸﾞﾙｸｫｰﾃｰｼｮﾝ）」が入っています"
+                        Exit Try
+                    End If
+                    If m_ChgList_HinBnr.Item(i).NewCd.Length > 4 Then
+                        PO_ErrMsg = "新コード [ " + m_ChgList_HinBnr.Item(i).NewCd + " ] の桁数が" & 4 & "桁を超えています"
+                        Exit Try
+                    End If
+                Next
+            End If
+
             RtnVal = 0
 
         Catch ex As Exception
