@@ -334,6 +334,9 @@ Public Class FRM_F71_001
             m_ListPath = sfd.FileName
             'リスト作成
             Call KessanList_Make(strErrMsg)
+            If strErrMsg <> "" Then
+                Exit Try
+            End If
 
             ' m_ListOnly is True here, so SubMainProc builds the list without moving entry dates.
             m_ListOnly = True
@@ -814,7 +817,7 @@ Public Class FRM_F71_001
             If ds.Tables(0).Rows.Count > 0 Then
                 Dim msg As String = "未出荷の受注伝票があります。会社決算処理を続行しますか？"
                 For i As Integer = 0 To ds.Tables(0).Rows.Count - 1
-                    msg &= vbCrLf & CStr(ds.Tables(0).Rows(i)("TOKSK_RM")) & " (得意先コード：" & CStr(ds.Tables(0).Rows(i)("TOKSK_CD")).Trim & ")"
+                    msg &= vbCrLf & ds.Tables(0).Rows(i)("TOKSK_RM").ToString & " (得意先コード：" & CStr(ds.Tables(0).Rows(i)("TOKSK_CD")).Trim & ")"
                 Next
                 ' Any answer but Yes leaves iRetCD at -255 with no message, which the caller
                 ' treats as a quiet cancel.
