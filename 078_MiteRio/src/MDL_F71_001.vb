@@ -109,8 +109,8 @@ Public Module MDL_F71_001
 
                 '①決算売上伝票の物理削除
                 l_intRtn = DeleteKessan_Uriden(l_strSvrDateTime, enmUriType.Kessan, PO_ErrMsg)
-                ' A slip being edited by another user (-150) is skipped inside DeleteKessan_Uriden
-                ' and does not stop this step.
+                ' A slip being edited by another user (-150) stops this step, so the run is
+                ' rolled back.
                 If l_intRtn < 0 Then Exit Try
                 m_frmSyori.CountUp(0)
                 System.Windows.Forms.Application.DoEvents()
@@ -131,7 +131,7 @@ Public Module MDL_F71_001
             End If
 
             '③決算売上伝票作成
-            l_intRtn = MakeKessan_Uriden(l_strSvrDateTime, l_strRenban, PO_ErrMsg)
+            l_intRtn = MakeKessan_Uriden(l_strSvrDateTime, PO_SaiWrnMsg, PO_ErrMsg)
             If l_intRtn < 0 Then Exit Try
 
             m_frmSyori.SetBarValue(2, 0, 0)
@@ -244,10 +244,10 @@ Public Module MDL_F71_001
                                     FK01.gstrKaiCd, _
                                     CInt(.Rows(i)("DATA_NO")), _
                                     PI_MntYmd, PO_ErrMsg)
-                    ' The slip in use is left in place and the loop goes on. The message is
-                    ' cleared so the skip does not surface as an error.
+                    ' On the delete screen, the slip in use is left in place and the loop goes on.
+                    ' The message is cleared so the skip does not surface as an error.
                     If l_Rtn < 0 Then
-                        If l_Rtn = -150 Then
+                        If l_Rtn = -150 AndAlso PI_bDeleteFrm Then
                             '編集中の他のユーザーがいた(スルー)
                             PO_ErrMsg = ""
                         Else
