@@ -541,7 +541,7 @@ Public Class ProductSchedule
             ' Clearing the rows before the day columns are rebuilt drops every cell, note and
             ' colour left from the previous search.
             m_sht.RowCount = 0
-            Call SetColumn_Kikan(sunColList, satColList)
+            If SetColumn_Kikan(sunColList, satColList) < 0 Then Exit Function
 
             m_sht.RowHeader.Visible = False
             ' Order rows come first, and the seven totals rows follow in enmRow_Gokei order. This
@@ -1465,7 +1465,11 @@ Public Class ProductSchedule
                 .Cell("**状況", 0, intStartRow).Value = PI_Data.DATA_SYU
 
                 If PI_rental OrElse (PI_rental = False And PI_Data.KASI_SUR <> 0) Then
-                    .Cell("**貸出数量", 0, intStartRow).Value = PI_Data.KASI_SUR
+                    If PI_Data.DATA_SYU = "出荷遅" Then
+                        .Cell("**貸出数量", 0, intStartRow).Value = PI_Data.JYU_SUR
+                    Else
+                        .Cell("**貸出数量", 0, intStartRow).Value = PI_Data.KASI_SUR
+                    End If
                 End If
                 ' This is the one-based Excel row for the A1 range. The first line (intStartRow 0)
                 ' goes to row 10, so "B10:J10" covers the order columns.
