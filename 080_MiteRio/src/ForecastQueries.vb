@@ -320,7 +320,7 @@ Module ForecastQueries
                         ' example, Feb 10 to Feb 29 is 20.
                         typ.Initialize(dateKikan, DateDiff(DateInterval.Day, dateKikan, dateMonthTo) + 1)
                     Else
-                        typ.Initialize(dateKikan, DateDiff(DateInterval.Day, dateKikan, MDL_LG07_Main.m_Joken.dateKikanTo))
+                        typ.Initialize(dateKikan, DateDiff(DateInterval.Day, dateKikan, MDL_LG07_Main.m_Joken.dateKikanTo) + 1)
                     End If
                     intColSpan = dateKikan.Month
                 Else
@@ -1413,7 +1413,7 @@ Module ForecastQueries
                 Dim drZaiko As DataRow = Nothing
 
                 If PI_SoukoCd <> "" Then
-                    Dim drZaikoArr As DataRow() = m_dtEigyoZai.Select("HIN_CD = '" & strHinCd & "' AND SOUKO_CD = '" & PI_SoukoCd & "'", "")
+                    Dim drZaikoArr As DataRow() = m_dtEigyoZai.Select("HIN_CD = '" & strHinCd & "' AND SOUKO_CD = '" & ToSqlText(PI_SoukoCd) & "'", "")
                     If drZaikoArr.Length > 0 Then
                         drZaiko = drZaikoArr(0)
                     End If
@@ -1667,14 +1667,14 @@ Module ForecastQueries
 
             Dim where_SoukKo As String = ""
             If PI_SoukoCd <> "" Then
-                where_SoukKo = " AND SOUKO_CD = '" & PI_SoukoCd & "' "
+                where_SoukKo = " AND SOUKO_CD = '" & ToSqlText(PI_SoukoCd) & "' "
             End If
             '-------------------
             'レンタルのみ
             drArr = m_dtJyuZan.Select("HIN_CD = '" & PI_HinCd & "' " & where_SoukKo & " AND HIN_SYU_BNR >= 101", "HAIT_YMD ASC")
             For jADD As Integer = 0 To drArr.Length - 1
                 Dim idx As Integer = RetKikanIdx(drArr(jADD)("HAIT_YMD"))
-                If idx >= 0 AndAlso idx < PO_kikanSur.Length - 1 Then
+                If idx >= 0 AndAlso idx < PO_kikanSur.Length Then
                     PO_kikanSur(idx).out_JyuZanRent += drArr(jADD)("SUR")
                 End If
             Next
@@ -1682,7 +1682,7 @@ Module ForecastQueries
             drArr = m_dtJyuZan.Select("HIN_CD = '" & PI_HinCd & "' " & where_SoukKo & " AND HIN_SYU_BNR < 91", "HAIT_YMD ASC")
             For jADD As Integer = 0 To drArr.Length - 1
                 Dim idx As Integer = RetKikanIdx(drArr(jADD)("HAIT_YMD"))
-                If idx >= 0 AndAlso idx < PO_kikanSur.Length - 1 Then
+                If idx >= 0 AndAlso idx < PO_kikanSur.Length Then
                     PO_kikanSur(idx).out_JyuZanSale += drArr(jADD)("SUR")
                 End If
             Next
@@ -1692,7 +1692,7 @@ Module ForecastQueries
             drArr = m_dtSyukka.Select("HIN_CD = '" & PI_HinCd & "' " & where_SoukKo & " AND HIN_SYU_BNR >= 101", "HAIT_YMD ASC")
             For jADD As Integer = 0 To drArr.Length - 1
                 Dim idx As Integer = RetKikanIdx(drArr(jADD)("HAIT_YMD"))
-                If idx >= 0 AndAlso idx < PO_kikanSur.Length - 1 Then
+                If idx >= 0 AndAlso idx < PO_kikanSur.Length Then
                     PO_kikanSur(idx).out_SyukkaRent += drArr(jADD)("SUR")
                 End If
             Next
@@ -1700,7 +1700,7 @@ Module ForecastQueries
             drArr = m_dtSyukka.Select("HIN_CD = '" & PI_HinCd & "' " & where_SoukKo & " AND HIN_SYU_BNR < 91", "HAIT_YMD ASC")
             For jADD As Integer = 0 To drArr.Length - 1
                 Dim idx As Integer = RetKikanIdx(drArr(jADD)("HAIT_YMD"))
-                If idx >= 0 AndAlso idx < PO_kikanSur.Length - 1 Then
+                If idx >= 0 AndAlso idx < PO_kikanSur.Length Then
                     PO_kikanSur(idx).out_SyukkaSale += drArr(jADD)("SUR")
                 End If
             Next
@@ -1708,7 +1708,7 @@ Module ForecastQueries
             drArr = m_dtHanbai.Select("HIN_CD = '" & PI_HinCd & "'" & where_SoukKo & " ", "HAIT_YMD ASC")
             For jADD As Integer = 0 To drArr.Length - 1
                 Dim idx As Integer = RetKikanIdx(drArr(jADD)("HAIT_YMD"))
-                If idx >= 0 AndAlso idx < PO_kikanSur.Length - 1 Then
+                If idx >= 0 AndAlso idx < PO_kikanSur.Length Then
                     PO_kikanSur(idx).out_Hanbai += drArr(jADD)("SUR")
                 End If
             Next
@@ -1717,7 +1717,7 @@ Module ForecastQueries
             drArr = m_dtJyuZan.Select("HIN_CD = '" & PI_HinCd & "'" & where_SoukKo & " ", "HENK_YMD ASC")
             For jADD As Integer = 0 To drArr.Length - 1
                 Dim idx As Integer = RetKikanIdx(drArr(jADD)("HENK_YMD"))
-                If idx >= 0 AndAlso idx < PO_kikanSur.Length - 1 Then
+                If idx >= 0 AndAlso idx < PO_kikanSur.Length Then
                     PO_kikanSur(idx).InOrder += drArr(jADD)("SUR")
                 End If
             Next
@@ -1725,7 +1725,7 @@ Module ForecastQueries
             drArr = m_dtSyukka.Select("HIN_CD = '" & PI_HinCd & "'" & where_SoukKo & " ", "HENK_YMD ASC")
             For jADD As Integer = 0 To drArr.Length - 1
                 Dim idx As Integer = RetKikanIdx(drArr(jADD)("HENK_YMD"))
-                If idx >= 0 AndAlso idx < PO_kikanSur.Length - 1 Then
+                If idx >= 0 AndAlso idx < PO_kikanSur.Length Then
                     ' Only the part still out comes back on the return date. For example, SUR 10
                     ' with LAST_HEN_SUR 4 adds 6 to InShipment on HENK_YMD.
                     PO_kikanSur(idx).InShipment += drArr(jADD)("SUR") - drArr(jADD)("LAST_HEN_SUR")
@@ -1735,7 +1735,7 @@ Module ForecastQueries
             drArr = m_dtKensyu.Select("HIN_CD = '" & PI_HinCd & "'" & where_SoukKo & " ", "HENK_YMD ASC")
             For jADD As Integer = 0 To drArr.Length - 1
                 Dim idx As Integer = RetKikanIdx(drArr(jADD)("HENK_YMD"))
-                If idx >= 0 AndAlso idx < PO_kikanSur.Length - 1 Then
+                If idx >= 0 AndAlso idx < PO_kikanSur.Length Then
                     PO_kikanSur(idx).in_Henk += drArr(jADD)("HENK_SUR")
                 End If
             Next
@@ -1744,7 +1744,7 @@ Module ForecastQueries
             drArr = m_dtKensyu.Select("HIN_CD = '" & PI_HinCd & "'" & where_SoukKo & " ", "KENSYU_YMD ASC")
             For jADD As Integer = 0 To drArr.Length - 1
                 Dim idx As Integer = RetKikanIdx(drArr(jADD)("KENSYU_YMD"))
-                If idx >= 0 AndAlso idx < PO_kikanSur.Length - 1 Then
+                If idx >= 0 AndAlso idx < PO_kikanSur.Length Then
                     ' Lost and totally damaged quantities leave stock on the inspection date.
                     PO_kikanSur(idx).out_Messon += drArr(jADD)("MESSON_SUR") + drArr(jADD)("ZENSON_SUR")
                 End If
@@ -1754,7 +1754,7 @@ Module ForecastQueries
             drArr = m_dtSonota.Select("HIN_CD = '" & PI_HinCd & "'" & where_SoukKo & " ", "DEN_YMD ASC")
             For jADD As Integer = 0 To drArr.Length - 1
                 Dim idx As Integer = RetKikanIdx(drArr(jADD)("DEN_YMD"))
-                If idx >= 0 AndAlso idx < PO_kikanSur.Length - 1 Then
+                If idx >= 0 AndAlso idx < PO_kikanSur.Length Then
                     PO_kikanSur(idx).in_Sonota += drArr(jADD)("SUR")
                 End If
             Next
@@ -1762,7 +1762,7 @@ Module ForecastQueries
             drArr = m_dtSyukko.Select("HIN_CD = '" & PI_HinCd & "'" & where_SoukKo & " ", "DEN_YMD ASC")
             For jADD As Integer = 0 To drArr.Length - 1
                 Dim idx As Integer = RetKikanIdx(drArr(jADD)("DEN_YMD"))
-                If idx >= 0 AndAlso idx < PO_kikanSur.Length - 1 Then
+                If idx >= 0 AndAlso idx < PO_kikanSur.Length Then
                     PO_kikanSur(idx).out_Syukko += drArr(jADD)("SUR")
                 End If
             Next
@@ -1772,7 +1772,7 @@ Module ForecastQueries
             drArr = m_dtJyuZan.Select("HIN_CD = '" & PI_HinCd & "' " & where_SoukKo & " ", "HENK_YMD ASC")
             For jADD As Integer = 0 To drArr.Length - 1
                 Dim idx1 As Integer = RetKikanIdx(drArr(jADD)("HENK_YMD"))
-                If idx1 >= 0 AndAlso idx1 < PO_kikanSur.Length - 1 Then
+                If idx1 >= 0 AndAlso idx1 < PO_kikanSur.Length Then
                     PO_kikanSur(idx1).seibiOut += drArr(jADD)("SUR")
                 End If
             Next
@@ -1781,7 +1781,7 @@ Module ForecastQueries
             drArr = m_dtJyuZan.Select("HIN_CD = '" & PI_HinCd & "' " & where_SoukKo & " ", "SEIBI_YMD ASC")
             For jADD As Integer = 0 To drArr.Length - 1
                 Dim idx As Integer = RetKikanIdx(drArr(jADD)("SEIBI_YMD"))
-                If idx >= 0 AndAlso idx < PO_kikanSur.Length - 1 Then
+                If idx >= 0 AndAlso idx < PO_kikanSur.Length Then
                     PO_kikanSur(idx).seibiIn += drArr(jADD)("SUR")
                 End If
             Next
@@ -1792,7 +1792,7 @@ Module ForecastQueries
             drArr = m_dtSyukka.Select("HIN_CD = '" & PI_HinCd & "' " & where_SoukKo & " ", "HENK_YMD ASC")
             For jADD As Integer = 0 To drArr.Length - 1
                 Dim idx As Integer = RetKikanIdx(drArr(jADD)("HENK_YMD"))
-                If idx >= 0 AndAlso idx < PO_kikanSur.Length - 1 Then
+                If idx >= 0 AndAlso idx < PO_kikanSur.Length Then
                     PO_kikanSur(idx).seibiOut += drArr(jADD)("SUR") - drArr(jADD)("LAST_HEN_SUR")
                 End If
             Next
@@ -1801,7 +1801,7 @@ Module ForecastQueries
             drArr = m_dtSyukka.Select("HIN_CD = '" & PI_HinCd & "' " & where_SoukKo & " ", "SEIBI_YMD ASC")
             For jADD As Integer = 0 To drArr.Length - 1
                 Dim idx As Integer = RetKikanIdx(drArr(jADD)("SEIBI_YMD"))
-                If idx >= 0 AndAlso idx < PO_kikanSur.Length - 1 Then
+                If idx >= 0 AndAlso idx < PO_kikanSur.Length Then
                     PO_kikanSur(idx).seibiIn += drArr(jADD)("SUR") - drArr(jADD)("LAST_HEN_SUR")
                 End If
             Next
@@ -1810,7 +1810,7 @@ Module ForecastQueries
             drArr = m_dtKensyu.Select("HIN_CD = '" & PI_HinCd & "' " & where_SoukKo & " ", "HENK_YMD ASC")
             For jADD As Integer = 0 To drArr.Length - 1
                 Dim idx As Integer = RetKikanIdx(drArr(jADD)("HENK_YMD"))
-                If idx >= 0 AndAlso idx < PO_kikanSur.Length - 1 Then
+                If idx >= 0 AndAlso idx < PO_kikanSur.Length Then
                     PO_kikanSur(idx).seibiOut += drArr(jADD)("HENK_SUR")
                 End If
             Next
@@ -1819,7 +1819,7 @@ Module ForecastQueries
             drArr = m_dtKensyu.Select("HIN_CD = '" & PI_HinCd & "' " & where_SoukKo & " ", "SEIBI_YMD ASC")
             For jADD As Integer = 0 To drArr.Length - 1
                 Dim idx As Integer = RetKikanIdx(drArr(jADD)("SEIBI_YMD"))
-                If idx >= 0 AndAlso idx < PO_kikanSur.Length - 1 Then
+                If idx >= 0 AndAlso idx < PO_kikanSur.Length Then
                     ' Finished, lost and totally damaged quantities all leave maintenance on the
                     ' inspection date.
                     PO_kikanSur(idx).seibiIn += drArr(jADD)("SEIBI_SUMI_SUR") + drArr(jADD)("MESSON_SUR") + drArr(jADD)("ZENSON_SUR")
@@ -1830,7 +1830,7 @@ Module ForecastQueries
             drArr = m_dtSeibiKanryo.Select("HIN_CD = '" & PI_HinCd & "' " & where_SoukKo & " ", "SEIBI_YMD ASC")
             For jADD As Integer = 0 To drArr.Length - 1
                 Dim idx As Integer = RetKikanIdx(drArr(jADD)("SEIBI_YMD"))
-                If idx >= 0 AndAlso idx < PO_kikanSur.Length - 1 Then
+                If idx >= 0 AndAlso idx < PO_kikanSur.Length Then
                     PO_kikanSur(idx).seibiIn += drArr(jADD)("SUR")
                 End If
             Next
@@ -1840,7 +1840,7 @@ Module ForecastQueries
             '帳簿移動
             For jADD As Integer = 0 To drArr.Length - 1
                 Dim idx As Integer = RetKikanIdx(drArr(jADD)("SEIBI_YMD"))
-                If idx >= 0 AndAlso idx < PO_kikanSur.Length - 1 Then
+                If idx >= 0 AndAlso idx < PO_kikanSur.Length Then
                     PO_kikanSur(idx).out_SeiEndChobo += drArr(jADD)("CHOBO_IDOU_SUR")
                 End If
             Next
@@ -1850,7 +1850,7 @@ Module ForecastQueries
             drArr = m_dtSeibiKanryo_Cyobo.Select("HIN_CD = '" & PI_HinCd & "' " & where_SoukKo & " ", "SEIBI_YMD ASC")
             For jADD As Integer = 0 To drArr.Length - 1
                 Dim idx As Integer = RetKikanIdx(drArr(jADD)("SEIBI_YMD"))
-                If idx >= 0 AndAlso idx < PO_kikanSur.Length - 1 Then
+                If idx >= 0 AndAlso idx < PO_kikanSur.Length Then
                     PO_kikanSur(idx).in_SeiEndChobo += drArr(jADD)("SUR")
                 End If
             Next
@@ -1888,7 +1888,7 @@ Module ForecastQueries
             '10/1の時 10/1 の返却は計算に含める　→その分は　HENK_YMD 〜　SubTotalの前日（9/30）でHenk_YMD ASCでスタートする
             Dim where_SoukKo As String = ""
             If PI_SoukoCd <> "" Then
-                where_SoukKo = " AND SOUKO_CD = '" & PI_SoukoCd & "' "
+                where_SoukKo = " AND SOUKO_CD = '" & ToSqlText(PI_SoukoCd) & "' "
             End If
 
             Dim subTotal As Object
@@ -1933,7 +1933,7 @@ Module ForecastQueries
 
             Dim where_SoukKo As String = ""
             If PI_SoukoCd <> "" Then
-                where_SoukKo = " AND SOUKO_CD = '" & PI_SoukoCd & "' "
+                where_SoukKo = " AND SOUKO_CD = '" & ToSqlText(PI_SoukoCd) & "' "
             End If
 
             '出荷のみで計算
