@@ -89,7 +89,7 @@ Partial Module CellDefinitions
                 If m_Joken.Key(3) <> "" AndAlso m_Joken.GokeiOn(2) = True Then
 
                     If CStr(wDrCf("KEY1_CD")).Trim <> wGoukeiKey2.Key1Cd _
-                        Or CStr(wDrCf("KEY2_CD")).Trim <> wGoukeiKey2.Key2Cd Then
+                        Or CStr(wDrCf("KEY2_CD")) <> wGoukeiKey2.Key2Cd Then
 
                         ' No subtotal is written before the first row, because the accumulator has
                         ' no data yet.
@@ -274,7 +274,7 @@ Partial Module CellDefinitions
                 If m_Joken.Key(3) <> "" AndAlso m_Joken.GokeiOn(2) = True Then
 
                     If CStr(wDrCf("KEY1_CD")).Trim <> wGoukeiKey2.Key1Cd _
-                        Or CStr(wDrCf("KEY2_CD")).Trim <> wGoukeiKey2.Key2Cd Then
+                        Or CStr(wDrCf("KEY2_CD")) <> wGoukeiKey2.Key2Cd Then
 
                         If wIntCnt <> 0 Then
                             Dim wDrCfNew As DataRow
