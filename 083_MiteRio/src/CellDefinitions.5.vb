@@ -136,7 +136,7 @@ Partial Module CellDefinitions
 
             ListKey.Add(strKey & "Hanbai")
             ListKeyNm.Add("取得　販売品")
-            If PI_Joken.Rental = True Then
+            If PI_Joken.Hanbai = True Then
                 ListValue.Add("1")
             Else
                 ListValue.Add("0")
