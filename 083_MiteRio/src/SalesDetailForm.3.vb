@@ -499,7 +499,6 @@ Partial Public Class SalesDetailForm
                         AndAlso txtSimeYmdFr.Text > txtSimeYmdTo.Text
                     Me.ActiveControl = txtSimeYmdTo
                     strErrMsg = "請求締日の範囲指定が不正です"
-                    Exit Try
                 Case txtHinCdFr.Text <> "" And txtHinCdTo.Text <> "" _
                         AndAlso txtHinCdFr.Text > txtHinCdTo.Text
                     Me.ActiveControl = txtHinCdTo
