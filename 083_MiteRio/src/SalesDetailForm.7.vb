@@ -104,7 +104,6 @@ Partial Public Class SalesDetailForm
                                     Else
                                         .Cell("**項目", X_Hensyu, Y).Value = Replace(CStr(PI_row(cell.fieldNm)), vbNewLine, " ")
                                     End If
-                                    .Cell("**項目", X_Hensyu, Y).Value = PI_row(cell.fieldNm)
                                 Else
                                     'KIN型、TNK型、SUR型
                                     '非数なら何もなし
