@@ -32,6 +32,7 @@ Module EstimateReport
                             ' In one-line form the second header row is cleared entirely
                             ' whenever a trailing cell is removed.
                             MDL_LU03_Main.m_Joken.Hyoji_2.Clear()
+                            iDel -= 1
                         Else
                             Exit Do
                         End If
@@ -43,11 +44,12 @@ Module EstimateReport
                             '0:１と２行目を削除
                             MDL_LU03_Main.m_Joken.Hyoji_1.RemoveAt(iDel)
                             MDL_LU03_Main.m_Joken.Hyoji_2.RemoveAt(iDel)
+                            iDel -= 1
                         Else
                             Exit Do
                         End If
                     End If
-                Loop
+                Loop While iDel >= 0
             End If
 
             '並べ替え定義を設定
