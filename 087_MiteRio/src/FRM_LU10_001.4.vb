@@ -298,7 +298,7 @@ Partial Public Class FRM_LU10_001
             tmpSb.AppendLine("FROM ")
             tmpSb.AppendLine(" D11_URI_HD AS D11 ")
             tmpSb.AppendLine(" INNER JOIN M32_TOKSK AS M32 ON ")
-            tmpSb.AppendLine("   M32.SEQSK_CD = D11.TOKSK_CD AND ")
+            tmpSb.AppendLine("   M32.TOKSK_CD = D11.TOKSK_CD AND ")
             tmpSb.AppendLine("   M32.KAISYA_CD = '" & gstrKaiCd & "' ")
 
             tmpSb.AppendLine("WHERE ")
@@ -317,7 +317,9 @@ Partial Public Class FRM_LU10_001
             If Trim(txtTokskBnr.Text) <> "" Then               '得意先分類コード
                 tmpSb.AppendLine(" M32.TOKSK_BNR_CD = '" & Replace(txtTokskBnr.Text, "'", "''") & "' AND ")
             End If
-            tmpSb.AppendLine(" M32.JIGYOU_CD = '" & Trim(cboJigyou.SelectedItem.Tag) & "' AND ")
+            If cboJigyou.SelectedIndex > 0 Then
+                tmpSb.AppendLine(" M32.JIGYOU_CD = '" & Trim(cboJigyou.SelectedItem.Tag) & "' AND ")
+            End If
             If Trim(txtTanCd.Text) <> "" Then                  '営業担当者
                 tmpSb.AppendLine(" M32.EIG_TNT_CD = '" & Replace(txtTanCd.Text, "'", "''") & "' AND ")
             End If
