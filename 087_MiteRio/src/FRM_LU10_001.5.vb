@@ -93,6 +93,7 @@ Partial Public Class FRM_LU10_001
 
             ' Q|ฯMIvWFNgฬๆพ
             Dim rangeLists() As CellRange = spd1_Main.GetSelections()
+            Dim lstSelRows As New System.Collections.Generic.List(Of Integer)
 
             ' IๆลAI๐๊ๆพ
             For i = 0 To rangeLists.Length - 1
@@ -101,10 +102,13 @@ Partial Public Class FRM_LU10_001
                 ' IๆึฬJอIvWFNg
                 Dim ii As Integer
                 ' Selected sheet rows are looked up by index in m_Result, so sheet order must
-                ' match m_Result. A row inside two selected ranges is added twice.
+                ' match m_Result. A row inside two selected ranges is added only once.
                 For ii = range.Row To range.Row + range.RowCount - 1
                     ' SAๆs๐ฎ[U[lXgึฦmาถ
-                    m_SelLst.Add(m_Result.Item(ii))
+                    If Not lstSelRows.Contains(ii) Then
+                        lstSelRows.Add(ii)
+                        m_SelLst.Add(m_Result.Item(ii))
+                    End If
                 Next ii
 
                 range = Nothing
