@@ -646,6 +646,7 @@ Partial Class FRM_LU11_001
         Me.spdBody_Sheet1.Columns.Get(7).CellType = CurrencyCellType5
         Me.spdBody_Sheet1.Columns.Get(7).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Right
         Me.spdBody_Sheet1.Columns.Get(7).Label = "消費税額"
+        Me.spdBody_Sheet1.Columns.Get(7).Locked = True
         Me.spdBody_Sheet1.Columns.Get(7).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
         Me.spdBody_Sheet1.Columns.Get(7).Width = 92.0!
         CurrencyCellType6.DecimalPlaces = 0
