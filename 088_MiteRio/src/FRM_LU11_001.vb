@@ -713,6 +713,15 @@ Public Class FRM_LU11_001
             Next
 
             '最後に足す
+            If ExistTableName(m_ds, dtBk.TableName) = True Then
+                '同一テーブル名あり
+                Dim cnt As Integer = 1
+                dtBk.TableName = dtBk.TableName + cnt.ToString("00")
+                Do While ExistTableName(m_ds, dtBk.TableName) = True
+                    cnt += 1
+                    dtBk.TableName = dtBk.TableName + cnt.ToString("00")
+                Loop
+            End If
             m_ds.Tables.Add(dtBk)
 
             m_frmSyori.CountUp(0)
