@@ -19,6 +19,7 @@ Public Class Com01 : Implements IDisposable
     Protected m_da As New SqlDataAdapter
     Protected m_tran As SqlTransaction
     Protected m_InExecuteAdapter As Boolean = False
+    Private ReadOnly m_AdapterLock As New Object
     Protected m_logFileNm As String = ""
     Protected m_errNumber As String = ""
     Protected m_errMsg As String = ""
@@ -135,9 +136,13 @@ Public Class Com01 : Implements IDisposable
             m_udlPath = Trim(PI_UdlPath)
 
             ' m_cnString holds the string with the timeout suffix appended, so the input is
-            ' compared in that form. When the cloud password was appended, the stored string also
-            ' holds it. The match then never succeeds for cloud strings, and each call resets
-            ' them.
+            ' compared in that form. The cloud password is appended first, as the stored string
+            ' set here also holds it.
+            'SQL Azureだった場合、パスワードを設定する
+            If PI_CnString.IndexOf(C_CN_CLOUDDB_STRING) <> -1 Then
+                PI_CnString = PI_CnString & ";Password=" & C_AZURE_PWD
+            End If
+
             If m_cnString = PI_CnString & ";Connection Timeout=" & Com01Def.C_cnnTimeout Then
             Else
                 '接続文字列が異なっている場合
@@ -148,11 +153,6 @@ Public Class Com01 : Implements IDisposable
                 If m_cnn.State = ConnectionState.Open Then
                     ' Close also rolls back any open transaction.
                     Me.Close()
-                End If
-
-                'SQL Azureだった場合、パスワードを設定する
-                If PI_CnString.IndexOf(C_CN_CLOUDDB_STRING) <> -1 Then
-                    PI_CnString = PI_CnString & ";Password=" & C_AZURE_PWD
                 End If
 
                 m_cnn.ConnectionString = PI_CnString & ";Connection Timeout=" & Com01Def.C_cnnTimeout
@@ -550,13 +550,17 @@ Public Class Com01 : Implements IDisposable
             ' Polls every 100 ms until no other ExecuteAdapter call holds the flag. A call made
             ' from inside an ExecuteAdapter on the same thread would wait forever. The flag is
             ' cleared in Finally, so every exit releases it.
-            While m_InExecuteAdapter = True
+            Do
+                SyncLock m_AdapterLock
+                    If m_InExecuteAdapter = False Then
+                        '発行済フラグON
+                        m_InExecuteAdapter = True
+                        Exit Do
+                    End If
+                End SyncLock
                 '他処理でExecuteAdapterを発行している場合、終了を待つ
                 System.Threading.Thread.Sleep(100)
-            End While
-
-            '発行済フラグON
-            m_InExecuteAdapter = True
+            Loop
 
             If Trim(PI_SqlStr) = "" Then
                 m_errMsg = "SQLが指定されていません"
