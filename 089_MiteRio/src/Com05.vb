@@ -85,7 +85,7 @@ Public Module Com05
             Exit Try
 
         Catch ex As Exception
-            m_errCom05 = "------- " & Now.ToString("yyyy/MM/dd hh:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "------- " & vbCrLf
+            m_errCom05 = "------- " & Now.ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "------- " & vbCrLf
             m_errCom05 = m_errCom05 & "[Message]     " & ex.Message & vbCrLf
             m_errCom05 = m_errCom05 & "[Source]      " & ex.Source & vbCrLf
             m_errCom05 = m_errCom05 & "[StackTrace]  " & vbCrLf & ex.StackTrace & vbCrLf
@@ -529,7 +529,7 @@ Public Module Com05
                 strTempArr = Split(strWk, PI_Delimiter)
                 If UBound(strTempArr) < PI_ColCount - 1 Then
                     '要素不足
-                    m_errCom05 = "要素数が足りません (" & iLp & "行目)"
+                    m_errCom05 = "要素数が足りません (" & (iLp + PI_HeaderCount + 1) & "行目)"
                     Com05_ReadTextAll = -80
                     Exit Try
                 End If
