@@ -570,7 +570,7 @@ Public Module Com06
                 Try
                     rtndate = New Date(CInt(Left(PI_Ymd, 4)), CInt(Mid(PI_Ymd, 5, 2)), 1)
                 Catch ex As Exception
-                    Exit Try
+                    Return rtnymd
                 End Try
                 ' The first of the month plus one month minus one day gives the month end:
                 ' 20240299 gives 20240229.
@@ -841,6 +841,8 @@ Public Module Com06
             If PI_Type = 0 Then
                 If PI_ToYmd = "" Then
                     siyoNissu = PI_DefaultNissu
+                    rtn = siyoNissu
+                    Exit Try
                 End If
             Else
                 If PI_ToYmd = "" Then
@@ -1439,11 +1441,11 @@ Public Module Com06
 
         If IsNumeric(objValue) Then
 
-            ' Inserts a comma after each digit run that is followed by a multiple of three digits
-            ' up to a non-digit, so "-1234567" gives "-1,234,567".
+            ' Inserts a comma after each digit run before any decimal point that is followed by a
+            ' multiple of three digits up to a non-digit, so "-1234567" gives "-1,234,567".
             If Not (CStr(objValue) = "") Or IsNothing(objValue) Then
                 'ex:「1234567890」→「1,234,567,890」
-                strCurrency = System.Text.RegularExpressions.Regex.Replace(CStr(objValue), "\d+?(?=(?:\d{3})+(?!\d))", "$&,")
+                strCurrency = System.Text.RegularExpressions.Regex.Replace(CStr(objValue), "(?<!\.\d*)\d+?(?=(?:\d{3})+(?!\d))", "$&,")
             End If
 
         Else
