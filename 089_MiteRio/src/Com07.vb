@@ -91,6 +91,7 @@ Public Module Com07
             ' This is an implicit Double-to-String conversion under Option Strict Off. L_KetaS
             ' counts integer digits and L_KetaB fraction digits, e.g. "2.345" gives 1 and 3.
             L_StrNum = L_Ans
+            If InStr(L_StrNum, "E") > 0 Then L_StrNum = L_Ans.ToString("0." & New String("#"c, 340))
             L_Point = InStrRev(L_StrNum, ".")
             If L_Point > 0 Then
                 L_KetaS = L_Point - 1
@@ -213,6 +214,7 @@ R_Exit:
 
             ''実数を文字列とする
             L_StrNum = L_Num
+            If InStr(L_StrNum, "E") > 0 Then L_StrNum = L_Num.ToString("0." & New String("#"c, 340))
 
             ''小数点の位置取得
             L_Keta = InStrRev(L_StrNum, ".")
