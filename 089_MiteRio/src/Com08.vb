@@ -129,7 +129,9 @@ Public Module Com08
             End Try
 
             ' Cleared so that Finally does not Close or Quit a second time.
+            System.Runtime.InteropServices.Marshal.ReleaseComObject(L_HNTEX)
             L_HNTEX = Nothing
+            System.Runtime.InteropServices.Marshal.ReleaseComObject(L_ExcelAPP)
             L_ExcelAPP = Nothing
             ' If this throws, e.g. because the file does not exist, the macro has already run but
             ' the function still returns -255.
@@ -151,6 +153,7 @@ Public Module Com08
                                                   Nothing, L_HNTEX, Nothing)
                 Catch ex As Exception
                 End Try
+                System.Runtime.InteropServices.Marshal.ReleaseComObject(L_HNTEX)
                 L_HNTEX = Nothing
             End If
 
@@ -162,7 +165,12 @@ Public Module Com08
                                                     Nothing, L_ExcelAPP, Nothing)
                 Catch ex As Exception
                 End Try
+                System.Runtime.InteropServices.Marshal.ReleaseComObject(L_ExcelAPP)
                 L_ExcelAPP = Nothing
+            End If
+            If L_Books IsNot Nothing Then
+                System.Runtime.InteropServices.Marshal.ReleaseComObject(L_Books)
+                L_Books = Nothing
             End If
         End Try
 
@@ -347,7 +355,7 @@ R_Exit:
             sfd.Filter = "エクセルファイル(*.xlsx)|*.xlsx"
 
             'ダイアログボックスのタイトルを指定する
-            sfd.Title = "保存先のファイルを指定してください"
+            sfd.Title = PI_Title
 
             'ダイアログを表示する
             If (sfd.ShowDialog() = Windows.Forms.DialogResult.OK) Then
