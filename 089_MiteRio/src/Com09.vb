@@ -31,22 +31,22 @@ Public Module Com09
 
             Select Case PI_PosH
                 Case Com09_PosH.Left
-                    PI_Form.Left = 0
+                    PI_Form.Left = W_Screen(0).WorkingArea.Left
                 Case Com09_PosH.Right
-                    PI_Form.Left = W_Screen(0).WorkingArea.Width - PI_Form.Width
+                    PI_Form.Left = W_Screen(0).WorkingArea.Right - PI_Form.Width
                 Case Else
-                    ' Only the first screen's size is used, measured from desktop origin; e.g.
-                    ' 1920 and form 801 give 959.5, which CInt rounds to 960.
-                    PI_Form.Left = CInt(W_Screen(0).WorkingArea.Width / 2 - PI_Form.Width / 2)
+                    ' Only the first screen's working area is used, offset by its left edge; e.g.
+                    ' 1920 and form 801 give 559.5, which CInt rounds to 560.
+                    PI_Form.Left = W_Screen(0).WorkingArea.Left + CInt(W_Screen(0).WorkingArea.Width / 2 - PI_Form.Width / 2)
             End Select
 
             Select Case PI_PosV
                 Case Com09_PosV.Top
-                    PI_Form.Top = 0
+                    PI_Form.Top = W_Screen(0).WorkingArea.Top
                 Case Com09_PosV.Bottom
-                    PI_Form.Top = W_Screen(0).WorkingArea.Height - PI_Form.Height
+                    PI_Form.Top = W_Screen(0).WorkingArea.Bottom - PI_Form.Height
                 Case Else
-                    PI_Form.Top = CInt(W_Screen(0).WorkingArea.Height / 2 - PI_Form.Height / 2)
+                    PI_Form.Top = W_Screen(0).WorkingArea.Top + CInt(W_Screen(0).WorkingArea.Height / 2 - PI_Form.Height / 2)
             End Select
 
         Catch ex As Exception
@@ -161,7 +161,8 @@ Public Module Com09
 
                         If W_CtlParent IsNot Nothing AndAlso
                         W_CtlNext.Parent IsNot Nothing Then
-                            If W_CtlNext.Parent.Equals(W_CtlParent) Then Exit Do
+                            If W_CtlNext.Parent.Equals(W_CtlParent) AndAlso
+                            (TypeOf W_CtlNext Is RadioButton OrElse TypeOf W_CtlNext Is Ctl_ColorRadio) Then Exit Do
                         End If
 
                         Select Case True
