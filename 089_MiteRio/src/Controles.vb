@@ -357,7 +357,7 @@ Public Class Ctl_GcColorText
     End Sub
 
     Public Sub New(ByVal container As System.ComponentModel.IContainer)
-        MyBase.New()
+        MyBase.New(container)
 
         '初期処理する
         Me.initializeCollections()
