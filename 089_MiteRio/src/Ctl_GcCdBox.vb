@@ -563,7 +563,7 @@ Public Class Ctl_GcCdBox
         End Select
     End Sub
 
-    Protected m_PreVal As String
+    Protected m_PreVal As String = ""
     Protected m_SansyoSelected As Boolean
 
     ''' <summary>
