@@ -4,7 +4,7 @@ Public Class Ctl_GcColorCombo
 #Region " コンストラクタ "
     ''' <summary>
     ''' Clears the base's side buttons first so the drop-down button added at the end of
-    ''' initialization is the only one. The container overload does not clear.
+    ''' initialization is the only one. The container overload clears them as well.
     ''' </summary>
     Public Sub New()
         Me.SideButtons.Clear()
@@ -15,6 +15,7 @@ Public Class Ctl_GcColorCombo
 
     Public Sub New(ByVal container As System.ComponentModel.IContainer)
         MyBase.New(container)
+        Me.SideButtons.Clear()
 
         ' プロパティを初期化するメソッドを呼ぶ
         Call initializeCollections()
