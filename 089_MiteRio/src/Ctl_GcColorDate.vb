@@ -86,7 +86,8 @@ Public Class Ctl_GcColorDate
                                     , New GrapeCity.Win.Editors.Fields.DateDayField})
         End With
 
-        ' Added after the fields so the side button is the only one left after the clears above.
+        ' Cleared and added after the fields so the side button is the only one left.
+        Me.SideButtons.Clear()
         Me.SideButtons.Add(New GrapeCity.Win.Editors.DropDownButton)
     End Sub
 #End Region
