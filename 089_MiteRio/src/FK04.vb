@@ -1425,11 +1425,15 @@ Public Module FK04
             wText = PO_combo.Text
 
             ' PI_HinCd must not be Nothing. A blank code empties the shared table instead of
-            ' querying. m_dtTanpin must already have been set by an earlier load, and a caller
+            ' querying, or clears the combo's items when no load has set m_dtTanpin yet. A caller
             ' holding it through PO_dtTanpin sees it emptied too.
             If PI_HinCd.Trim = "" Then
-                m_dtTanpin.Rows.Clear()
-                PO_combo.DataSource = m_dtTanpin
+                If m_dtTanpin IsNot Nothing Then
+                    m_dtTanpin.Rows.Clear()
+                    PO_combo.DataSource = m_dtTanpin
+                Else
+                    PO_combo.Items.Clear()
+                End If
                 PO_combo.SelectedIndex = -1
                 Exit Try
             End If
@@ -1532,6 +1536,10 @@ Public Module FK04
         Catch ex As Exception
             Dim objStackFrame As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
 
+            wErrMSG = ex.Message & vbCrLf & vbCrLf & _
+                        objStackFrame.GetMethod.ReflectedType.ToString & vbCrLf & _
+                        objStackFrame.GetMethod.Name
+
         Finally
 
             If wErrMSG <> "" Then
@@ -1567,12 +1575,16 @@ Public Module FK04
             ' Read before rebinding, because the rebinding below resets SelectedIndex to -1.
             wText = PO_combo.Text
 
-            ' PI_SeibiBnrCd must not be Nothing. A blank class clears m_dtSeibiTnk, which must
-            ' have been set by an earlier load. A table handed out through PO_dtSeibiTnk is
-            ' emptied too.
+            ' PI_SeibiBnrCd must not be Nothing. A blank class clears m_dtSeibiTnk, or the
+            ' combo's items when no load has set it yet. A table handed out through PO_dtSeibiTnk
+            ' is emptied too.
             If PI_SeibiBnrCd.Trim = "" Then
-                m_dtSeibiTnk.Rows.Clear()
-                PO_combo.DataSource = m_dtSeibiTnk
+                If m_dtSeibiTnk IsNot Nothing Then
+                    m_dtSeibiTnk.Rows.Clear()
+                    PO_combo.DataSource = m_dtSeibiTnk
+                Else
+                    PO_combo.Items.Clear()
+                End If
                 PO_combo.SelectedIndex = -1
                 Exit Try
             End If
@@ -1698,6 +1710,10 @@ Public Module FK04
 
         Catch ex As Exception
             Dim objStackFrame As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
+
+            wErrMSG = ex.Message & vbCrLf & vbCrLf & _
+                        objStackFrame.GetMethod.ReflectedType.ToString & vbCrLf & _
+                        objStackFrame.GetMethod.Name
 
         Finally
 
