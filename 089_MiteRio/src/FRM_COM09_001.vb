@@ -226,12 +226,12 @@ Public Class FRM_COM09_001
             Next
             ' 進捗バーの設定
             With .ProgressBar1
-                ' A PI_MaxCnt of 0 or less keeps the previous Maximum. The comparison below still
-                ' uses PI_MaxCnt, so any positive count then fills the bar.
+                ' A PI_MaxCnt of 0 or less keeps the previous Maximum. The comparison below
+                ' uses the bar's Maximum, so the count is measured against that.
                 If PI_MaxCnt > 0 Then .Maximum = PI_MaxCnt
                 If PI_Cnt < 0 Then
                     .Value = 0
-                ElseIf PI_Cnt > PI_MaxCnt Then
+                ElseIf PI_Cnt > .Maximum Then
                     .Value = .Maximum
                 Else
                     .Value = PI_Cnt
