@@ -492,7 +492,7 @@ Partial Public Class FRM_FK02_001
         ' Product modes keep the detail group. Every other mode hides it on load.
         If m_iniFK02Mode <> FK02.FK02Mode.Hin And m_iniFK02Mode <> FK02.FK02Mode.Hin_Multi Then
             Me.grpHinSyosai.Visible = False
-            Me.Splitter1.Visible = True
+            Me.Splitter1.Visible = False
         End If
     End Sub
 
