@@ -420,7 +420,8 @@ Partial Public Class FRM_FK02_001
                     Case "cboJigyou" '事業区分
                         e.Handled = True
                         ' Enter order from the business category: the code field if shown,
-                        ' otherwise the checked product-target button, otherwise radBassuiCd.
+                        ' otherwise the checked product-target button, otherwise the checked
+                        ' narrowing button.
                         If txtBassui1_Cd.Visible And txtBassui1_Cd.Enabled Then
                             '荷主が表示されている場合、荷主へ戻る
                             Me.ActiveControl = txtBassui1_Cd
@@ -442,7 +443,13 @@ Partial Public Class FRM_FK02_001
                                 End If
                             Else
                                 '上記以外である場合は、荷主の絞込方法へ移動
-                                Me.ActiveControl = radBassuiCd
+                                If radBassuiCd.Checked = True Then
+                                    Me.ActiveControl = radBassuiCd
+                                ElseIf radBassuiKm.Checked = True Then
+                                    Me.ActiveControl = radBassuiKm
+                                Else
+                                    Me.ActiveControl = radBassuiNm
+                                End If
                             End If
                         End If
                     Case "txtBassui1_Cd" '荷主1
@@ -638,6 +645,9 @@ Partial Public Class FRM_FK02_001
                 ' The sheet row index is used directly as the DataTable row index, so the list
                 ' must keep the same row order as m_ds.Tables(0). Reordering the sheet alone would
                 ' return a different record.
+                If m_ds.Tables.Count = 0 OrElse m_ds.Tables(0).Rows.Count = 0 Then
+                    Exit Sub
+                End If
                 Dim drDetail As DataRow = m_ds.Tables(0).Rows(spdMain.ActiveSheet.ActiveRowIndex)
                 '単品フラグ
                 Dim blnTanpinFL As Boolean = drDetail.Item("TANPIN_FL")
