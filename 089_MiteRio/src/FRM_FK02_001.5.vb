@@ -590,6 +590,7 @@ Partial Public Class FRM_FK02_001
         Dim strCodeBuff As String()
         Dim strMessage As String = ""              '表示メッセージ
 
+        Me.Invoke(New MethodInvoker(Sub()
         Try
             '検索処理初期化----------------------------------
             e.Result = -255           '　エラーバッファ初期化
@@ -666,6 +667,7 @@ Partial Public Class FRM_FK02_001
                 MessageBox.Show(strMessage, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
+        End Sub))
 
     End Sub
 
