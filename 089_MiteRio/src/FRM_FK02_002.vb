@@ -1188,9 +1188,11 @@ Public Class FRM_FK02_002
     '*	備考	 : 
     '********************************************************************************
     Private Sub spdMain_CellDoubleClick(ByVal sender As Object, ByVal e As FarPoint.Win.Spread.CellClickEventArgs) Handles spdMain.CellDoubleClick
-        ' Double-click does the same as OK. In Tanpin mode this returns every selected range, not
-        ' just the clicked row.
-        btnOk_Click(Nothing, Nothing)
+        ' Double-click on a data cell does the same as OK. In Tanpin mode this returns every
+        ' selected range, not just the clicked row.
+        If Not e.ColumnHeader Then
+            btnOk_Click(Nothing, Nothing)
+        End If
     End Sub
 
     '********************************************************************************

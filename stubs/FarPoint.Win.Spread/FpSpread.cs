@@ -21,13 +21,14 @@ namespace FarPoint.Win.Spread
 
     public class CellClickEventArgs : EventArgs
     {
-        public CellClickEventArgs(int row, int column, int x, int y, MouseButtons button, bool rowHeader) { Row = row; Column = column; X = x; Y = y; Button = button; RowHeader = rowHeader; }
+        public CellClickEventArgs(int row, int column, int x, int y, MouseButtons button, bool rowHeader, bool columnHeader = false) { Row = row; Column = column; X = x; Y = y; Button = button; RowHeader = rowHeader; ColumnHeader = columnHeader; }
         public int Row { get; }
         public int Column { get; }
         public int X { get; }
         public int Y { get; }
         public MouseButtons Button { get; }
         public bool RowHeader { get; }
+        public bool ColumnHeader { get; }
         public bool Cancel { get; set; }
     }
     public class EnterCellEventArgs : EventArgs
@@ -352,7 +353,7 @@ namespace FarPoint.Win.Spread
                 var s = S;
                 for (int k = c; ch && k >= Math.Max(0, c - 1); k--) if ((k < FC || k >= L) && Math.Abs(e.X - ColX(k) - s.Columns.Get(k).Width) <= 3 && s.Columns.Get(k).Resizable) { dragCol = k; return; }
                 for (int k = r; rh && !ch && k >= Math.Max(0, r - 1); k--) if ((k < FR || k >= T) && Math.Abs(e.Y - RowY(k) - s.Rows.Get(k).Height) <= 3 && s.Rows.Get(k).Resizable) { dragRow = k; return; }
-                var a = new CellClickEventArgs(r, c, e.X, e.Y, e.Button, rh);
+                var a = new CellClickEventArgs(r, c, e.X, e.Y, e.Button, rh, ch);
                 CellClick?.Invoke(this, a);
                 if (a.Cancel) { base.OnMouseDown(e); return; }
                 if (ch && !rh && c >= 0 && s.Columns.Get(c).AllowAutoSort) { sortAsc = !sortAsc; s.SortRows(c, sortAsc); AutoSortedColumn?.Invoke(this, new AutoSortedColumnEventArgs()); }
@@ -381,7 +382,7 @@ namespace FarPoint.Win.Spread
         {
             if (HitTest(e.Location, out int r, out int c, out bool ch, out bool rh))
             {
-                var a = new CellClickEventArgs(r, c, e.X, e.Y, e.Button, rh);
+                var a = new CellClickEventArgs(r, c, e.X, e.Y, e.Button, rh, ch);
                 CellDoubleClick?.Invoke(this, a);
                 if (!a.Cancel && !ch && !rh) BeginEdit(null);
             }
