@@ -814,14 +814,17 @@ Public Module SpdComm
         With PI_Sheet.Cells(PI_Row, PI_Col)
 
             ' Nothing and an empty string both give an empty result, and so does a value that
-            ' IsDate rejects.
+            ' is neither a date IsDate accepts nor eight digits forming a valid yyyyMMdd date.
             If .Value Is Nothing _
                 Or CType(.Value, String) = "" Then
 
                 'セル値が取得出来ないか空白
             Else
 
-                If IsDate(.Value) = False Then
+                If IsDate(.Value) = False _
+                    AndAlso Not (CType(.Value, String).Length = 8 _
+                        AndAlso IsNumeric(.Value) = True _
+                        AndAlso IsDate(Format(CType(.Value, Integer), "####/##/##")) = True) Then
                     'セル値が日付に変換できない
 
                 Else
