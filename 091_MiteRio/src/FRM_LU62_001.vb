@@ -548,9 +548,11 @@ ExitFunction:
                 Call SetCellStyle_OneLine(intDtlRow)
 
                 ' Product code and name are printed only when they differ from the previous data
-                ' row, so a run of the same product shows them once. On the first row dr2 is
-                ' Nothing, but OrElse stops before it is read.
+                ' row or a new site starts, so a run of the same product within a site shows them
+                ' once. On the first row dr2 is Nothing, but OrElse stops before it is read.
                 If intRow = 0 OrElse _
+                    CStr(dr2("TOKSK_CD")).Trim <> CStr(dr1("TOKSK_CD")).Trim OrElse _
+                    CStr(dr2("GENBA_CD")).Trim <> CStr(dr1("GENBA_CD")).Trim OrElse _
                     CStr(dr2("HIN_CD")).Trim <> CStr(dr1("HIN_CD")).Trim OrElse _
                     CStr(dr2("HIN_NM1")).Trim <> CStr(dr1("HIN_NM1")).Trim Then
                     spd1_Sheet1.Cells(intDtlRow, 0).Text = CStr(dr1("HIN_CD")).Trim
