@@ -337,8 +337,8 @@ Module MDL_LU62_001
             strSQL.AppendLine(" , D13.KENSYU_DATA_NO ")
             strSQL.AppendLine(" , D13.HENK_YMD ")
             strSQL.AppendLine(" , D13.HENK_SUR ")
-            strSQL.AppendLine(" , D53.KENSYU_NO ")
-            strSQL.AppendLine(" , D54.LEASE_END_YMD ")
+            strSQL.AppendLine(" , IsNull(D53.KENSYU_NO, 0) AS KENSYU_NO ")
+            strSQL.AppendLine(" , IsNull(D54.LEASE_END_YMD, D13.HENK_YMD) AS LEASE_END_YMD ")
             strSQL.AppendLine("FROM ")
             strSQL.AppendLine(" D13_HENKYAK AS D13 ")
             ' The customer, site and item filters test SYUKKA columns. When any of them is set, a
