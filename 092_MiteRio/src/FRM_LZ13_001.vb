@@ -714,6 +714,7 @@ Public Class FRM_LZ13_001
                         Xls1.Cell("**貸出数量", 0, intRowStart).Attr.Format = gstrFmtSurSyosuDisp
                         Xls1.Cell("**売上(販売)", 0, intRowStart).Attr.Format = gstrFmtSurSyosuDisp
                         Xls1.Cell("**検収引取数量", 0, intRowStart).Attr.Format = gstrFmtSurSyosuDisp
+                        Xls1.Cell("**滅失全損数量", 0, intRowStart).Attr.Format = gstrFmtSurSyosuDisp
                         Xls1.Cell("**入庫数量", 0, intRowStart).Attr.Format = gstrFmtSurSyosuDisp
                         Xls1.Cell("**出庫数量", 0, intRowStart).Attr.Format = gstrFmtSurSyosuDisp
                         Xls1.Cell("**残高数量", 0, intRowStart).Attr.Format = gstrFmtSurSyosuDisp
@@ -1094,6 +1095,8 @@ Public Class FRM_LZ13_001
             End If
 
             If strErrMsg = "" Then
+                m_Joken.Tyohyo = cboTyohyo.SelectedIndex
+                m_Joken.TanpinOn = Me.chkTanpinOn.Checked
                 If m_Joken.TanpinOn Then
                     m_Joken.Keta = ""
                 End If
@@ -1280,7 +1283,7 @@ Public Class FRM_LZ13_001
         Dim strErrMsg As String = ""
         Dim strPrinterKirikae As String = ""
         Dim strDefaultPrinterNm As String
-        Dim winput As FRM_COM01_Preview
+        Dim winput As FRM_COM01_Preview = Nothing
         Dim strAlterPrinterNm As String
         Dim blnWanPrinter As Boolean
         Dim strScrText As String
@@ -1338,6 +1341,10 @@ Public Class FRM_LZ13_001
             strErrMsg = ex.Message & vbCrLf & vbCrLf & st.GetFrame(0).GetMethod().ReflectedType.ToString() & vbCrLf & st.GetFrame(0).GetMethod().Name
         Finally
             FK01_SetDefaultPrinter(gstrDefaultPrinterNm)
+            If winput IsNot Nothing Then
+                winput.Dispose()
+                winput = Nothing
+            End If
 
             Try
                 If m_frmSyori IsNot Nothing Then
