@@ -1018,8 +1018,8 @@ Module MDL_LZ13_001
 
                 If m_Joken.Keta <> "" Then
                     '先ほど出力した商品コードと今回の商品コードを保存してみる
-                    If strHinCd.Length > CInt(m_Joken.Keta) _
-                        AndAlso strHinPre <> strHinCd.Substring(0, m_Joken.Keta).Trim Then
+                    If strHinPre <> If(strHinCd.Length <= CInt(m_Joken.Keta), strHinCd, _
+                        strHinCd.Substring(0, m_Joken.Keta).Trim) Then
                         If strHinCd.Length <= CInt(m_Joken.Keta) Then
                             strHinPre = strHinCd
                         Else
@@ -1121,7 +1121,6 @@ Module MDL_LZ13_001
 
                 rowNow("HIN_NM") = strHinNm
                 rowNow("KANRI_NO") = strKanriNo
-                Call SetDr_Meisai(enmKei.NowKei, rowNow)
 
                 'Ver0.0.1 追加
                 If m_Joken.Jogai_Hassei0 = True AndAlso
@@ -1183,6 +1182,7 @@ Module MDL_LZ13_001
                 End If
 
                 'データセットに追加
+                Call SetDr_Meisai(enmKei.NowKei, rowNow)
                 rsNow.Rows.Add(rowNow)
 
 ' Skipped and excluded rows also land here, so the subtotal check still runs when a product's last
@@ -1347,7 +1347,7 @@ nextM52:
 
             '商品コードが異なる場合，小計追加
             If CStr(rowPre("GROUP_CD")).Trim() = PI_GroupCd _
-                AndAlso CStr(rowPre("HIN_CD")).Trim() = PI_HinCd Then
+                AndAlso CStr(rowPre("HIN_CD_HIHYOJI")).Trim() = PI_HinCd Then
 
                 rowNow("GROUP_CD") = PI_GroupCd
                 rowNow("GROUP_NM") = rowPre("GROUP_NM")
