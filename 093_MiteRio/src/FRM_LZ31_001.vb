@@ -727,7 +727,7 @@ Public Class FRM_LZ31_001
                                 .Cells(rowIdx, enmCol.JittiSur).Value = dt.Rows(j).Item("JITTI_SUR")
                                 ' The sign of SAI_SUR is flipped for display. For example, a
                                 ' stored -2 shows as 2.
-                                .Cells(rowIdx, enmCol.SaiSur).Value = CInt(dt.Rows(j).Item("SAI_SUR")) * -1
+                                .Cells(rowIdx, enmCol.SaiSur).Value = CDec(dt.Rows(j).Item("SAI_SUR")) * -1
                                 .Cells(rowIdx, enmCol.Bikou).Value = dt.Rows(j).Item("BIKOU")
                                 ' Only the text "1" gives the ○ mark. Every other value,
                                 ' including null, gives a single space.
@@ -900,16 +900,19 @@ Public Class FRM_LZ31_001
             Dim fp As New FRM_COM01_Preview(C_XLS_SHEET_NM_TANA _
                                             , gstrMyTmpDirNm & "\棚卸リスト" _
                                             , strPrinter, True)
-            ' The document name must be the same as the report name passed to Report.Start in
-            ' PrintData.
-            fp.SetDocument(Me.XlsxReport1.GetDocument(C_XLS_SHEET_NM_TANA))
-            If Me.chkPreview.Checked Then
-                fp.ShowDialog(Me)
-            Else
-                fp.PrintDirect()
-            End If
-            Call fp.Dispose()
-            fp = Nothing
+            Try
+                ' The document name must be the same as the report name passed to Report.Start in
+                ' PrintData.
+                fp.SetDocument(Me.XlsxReport1.GetDocument(C_XLS_SHEET_NM_TANA))
+                If Me.chkPreview.Checked Then
+                    fp.ShowDialog(Me)
+                Else
+                    fp.PrintDirect()
+                End If
+            Finally
+                Call fp.Dispose()
+                fp = Nothing
+            End Try
 
         Catch ex As Exception
             Dim objStackTrace As New System.Diagnostics.StackTrace()
@@ -1155,7 +1158,7 @@ Public Class FRM_LZ31_001
                             .Cell("**営業在庫数量", 0, rowIdx).Value = dt.Rows(j).Item("EIGYO_SUR")
                             If m_Joken.ReportType = StocktakeQueries.ReportKind.TanaList Then ' 棚卸リスト
                                 .Cell("**実地棚卸数量", 0, rowIdx).Value = dt.Rows(j).Item("JITTI_SUR")
-                                .Cell("**差異数量", 0, rowIdx).Value = CInt(dt.Rows(j).Item("SAI_SUR")) * -1
+                                .Cell("**差異数量", 0, rowIdx).Value = CDec(dt.Rows(j).Item("SAI_SUR")) * -1
                                 .Cell("**備考", 0, rowIdx).Value = dt.Rows(j).Item("BIKOU")
                                 ' The raw CHECK_MK value is written here, not the ○ shown on
                                 ' screen.
