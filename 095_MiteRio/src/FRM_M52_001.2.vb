@@ -324,27 +324,29 @@ Partial Public Class FRM_M52_001
                     Case "初期値設定(&D)"
                         '成功の場合はOKなので一旦画面を閉じる
 
-                        Dim frm As New FRM_M52_005
+                        Using frm As New FRM_M52_005
 
-                        If frm.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then
-                            Exit Sub
-                        End If
+                            If frm.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then
+                                Exit Sub
+                            End If
+                        End Using
                         '2013/02/08追加
                     Case "一覧表示項目設定(&I)"
 
-                        Dim frm As New FRM_M52_ItiranCol
+                        Using frm As New FRM_M52_ItiranCol
 
-                        'ファイルからデータを読み込み
-                        If m_itiranColSelect Is Nothing Then
-                            ReadSetteiFile()
-                        End If
+                            'ファイルからデータを読み込み
+                            If m_itiranColSelect Is Nothing Then
+                                ReadSetteiFile()
+                            End If
 
-                        ' On OK only, the selection is saved and then applied to the list columns.
-                        ' Cancel changes nothing.
-                        If frm.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-                            WriteSetteiFile()
-                            SetColumnHyoji_Itiran()
-                        End If
+                            ' On OK only, the selection is saved and then applied to the list columns.
+                            ' Cancel changes nothing.
+                            If frm.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+                                WriteSetteiFile()
+                                SetColumnHyoji_Itiran()
+                            End If
+                        End Using
                 End Select
             End If
 
