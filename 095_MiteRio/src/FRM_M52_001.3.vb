@@ -423,7 +423,7 @@ Partial Public Class FRM_M52_001
 
             Else
                 '権限なし：全部Lock
-                SetCellState(Me.spdMaster.ActiveSheet, PI_FirstRow, 2, PI_LastRow, Me.spdMaster.ActiveSheet.ColumnCount - 1, genmCellState.UnEditable_Skip)
+                SetCellState(Me.spdMaster.ActiveSheet, PI_FirstRow, 3, PI_LastRow, Me.spdMaster.ActiveSheet.ColumnCount - 1, genmCellState.UnEditable_Skip)
             End If
 
 
