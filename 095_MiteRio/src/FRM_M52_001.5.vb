@@ -490,7 +490,7 @@ Partial Public Class FRM_M52_001
                 '取消
                 SpdComm.SetCellState(spdMaster.ActiveSheet, PI_Row, 3, PI_Row, spS.ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
                 spS.Cells(PI_Row, 3, PI_Row, spS.ColumnCount - 1).BackColor = SpdComm.spdDeathRowBackColor
-                spS.RowHeader.Rows(m_curRow).BackColor = gcolorChangeRow
+                spS.RowHeader.Rows(PI_Row).BackColor = gcolorChangeRow
             Else
                 '項目制御
                 W_SpdCellLock = SetSpdCellLock(PI_Row, PI_Row, W_ErrMsg)
