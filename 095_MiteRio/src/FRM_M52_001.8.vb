@@ -184,7 +184,7 @@ Partial Public Class FRM_M52_001
 
                 ' The trimmed text is written back to the box, so the user sees what was searched.
                 ' Empty or all-space input adds no text condition.
-                txtJoken.Text = Trim(txtJoken.Text)
+                Me.Invoke(New MethodInvoker(Sub() txtJoken.Text = Trim(txtJoken.Text)))
                 If txtJoken.Text <> "" Then
                     ' When neither radio button is checked, the text is matched against the name.
                     If radSearchCd.Checked = True Then
