@@ -411,7 +411,7 @@ Partial Public Class FRM_M52_001
                             ' Codes entered earlier in this pass are compared ignoring case, so
                             ' "ab" after "AB" is refused as a duplicate within the grid.
                             For ii As Integer = 0 To lstCd.Count - 1
-                                If lstCd(ii).Trim.ToLower = .Cells(intRowItem, m_cdCol).Text.ToLower Then
+                                If lstCd(ii).Trim.ToLower = .Cells(intRowItem, m_cdCol).Text.Trim.ToLower Then
                                     strErrMsg = "指定されたｺｰﾄﾞの前に同じｺｰﾄﾞが指定されています。" & vbNewLine & _
                                                           "同じｺｰﾄﾞで登録する事は出来ません。"
                                     intRow = intRowItem
