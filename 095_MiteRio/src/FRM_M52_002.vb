@@ -1263,7 +1263,7 @@ Public Class FRM_M52_002
                     ' order.
                     For colcnt = 0 To PI_OutList.Count - 1
                         If colcnt <> 0 Then
-                            UtiWk = UtiWk & vbTab
+                            UtiWk = UtiWk & PI_Kugiri
                         End If
                         UtiWk = UtiWk & PI_OutList(colcnt).JpnColNm
                     Next
@@ -1391,6 +1391,7 @@ Public Class FRM_M52_002
         Dim lngRcount As Integer
         Dim dataset As DataSet = Nothing
         Dim i As Integer
+        Dim xlsPack As ExcelPackage = Nothing
 
         ' As in MakeTxt, -255 covers failure, no data and cancel. PO_ErrMsg carries the reason,
         ' which the caller shows.
@@ -1436,7 +1437,7 @@ Public Class FRM_M52_002
                 newFile = New FileInfo(PI_FileNm)
             End If
             ' The single output sheet is named Sheet1.
-            Dim xlsPack = New ExcelPackage(newFile)
+            xlsPack = New ExcelPackage(newFile)
             Dim xlsSheet = xlsPack.Workbook.Worksheets.Add("Sheet1")
 
             Dim ColCount As Integer
@@ -1559,6 +1560,10 @@ Public Class FRM_M52_002
             Catch ex As Exception
 
             End Try
+            If xlsPack IsNot Nothing Then
+                xlsPack.Dispose()
+                xlsPack = Nothing
+            End If
 
         End Try
     End Function
