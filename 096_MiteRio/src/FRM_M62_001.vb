@@ -1910,8 +1910,8 @@ PROC_EXIT:
                             WK_ActiveRow = intI
                             WK_ActiveCol = m_nmCol
                             Exit Try
-                        ' 061 is refused only on rows not yet registered, so the registered 061
-                        ' row can still be saved. 091 is refused on any changed row.
+                        ' 061 and 091 are refused only on rows not yet registered, so the
+                        ' registered 061 and 091 rows can still be saved.
                         ElseIf .Cells(intI, m_cdCol).Text.Trim = "061" _
                                                 AndAlso .Cells(intI, CInt(enmCol.TrkYmd)).Text = "" Then
                             WK_ERR_STATUS = "061はシステムで使用しているため、商品種別コードに指定できません。"
@@ -1919,7 +1919,8 @@ PROC_EXIT:
                             WK_ActiveCol = m_cdCol
                             Exit Try
 
-                        ElseIf .Cells(intI, m_cdCol).Text.Trim = "091" Then
+                        ElseIf .Cells(intI, m_cdCol).Text.Trim = "091" _
+                                                AndAlso .Cells(intI, CInt(enmCol.TrkYmd)).Text = "" Then
                             WK_ERR_STATUS = "091はシステムで使用しているため、商品種別コードに指定できません。"
                             WK_ActiveRow = intI
                             WK_ActiveCol = m_cdCol
@@ -2182,12 +2183,13 @@ PROC_EXIT:
 
     Private Sub bgWorkerKousin_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgWorkerKousin.RunWorkerCompleted
         Dim WK_ERR_STATUS As String = ""
+        Dim WK_ReloadFlg As Boolean = False
 
         Try
             '結果チェック
             If CInt(e.Result) = -255 Then
             Else
-                FncShowItiran()
+                WK_ReloadFlg = (FncShowItiran() = 0)
             End If
             Exit Try
         Catch ex As Exception
@@ -2195,9 +2197,11 @@ PROC_EXIT:
             Dim sf As System.Diagnostics.StackFrame = st.GetFrame(0)
             WK_ERR_STATUS = ex.Message & vbCrLf & vbCrLf & sf.GetMethod.ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
         Finally
-            Me.Enabled = True
-            Cursor = Cursors.Default
-            Ani_ProgressRev1.EndDsp()
+            If WK_ReloadFlg = False Then
+                Me.Enabled = True
+                Cursor = Cursors.Default
+                Ani_ProgressRev1.EndDsp()
+            End If
             If WK_ERR_STATUS <> "" Then
                 MessageBox.Show(WK_ERR_STATUS, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             End If
@@ -2545,6 +2549,10 @@ PROC_EXIT:
             PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod.ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
         Finally
             '終了処理
+            If xlsPACKAGE IsNot Nothing Then
+                xlsPACKAGE.Dispose()
+                xlsPACKAGE = Nothing
+            End If
             If wkSMSTDt IsNot Nothing Then
                 wkSMSTDt.Dispose()
                 wkSMSTDt = Nothing
