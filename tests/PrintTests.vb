@@ -110,6 +110,18 @@ Public Class PrintTests
         End Using
     End Sub
 
+    ''' <summary>The quote leaves out a line whose item has the print flag off and keeps a line without an item code.</summary>
+    <Test>
+    Public Sub DL01_QuoteLeavesOutItemsNotForPrinting()
+        Sql("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, NOUHIN_PRIN_FL) VALUES ('0001', 'H25N', N'二五非印字', N'二五非印字', 0)",
+            "INSERT INTO D01_MIT_HD (KAISYA_CD, MDATA_NO, MIT_NO, DEN_YMD, TOKSK_CD, TOKSK_NM1, GENBA_NM1, JIGYOU_CD, DENHA_FL, MIT_STATE) VALUES ('0001', 2509, '     2509', '20261209', 'T25', N'二五商事', N'二五現場', '" & gstrInpJigyou & "', 0, 1)",
+            "INSERT INTO D02_MIT_BD (KAISYA_CD, MDATA_NO, MMEI_SEQ, MIT_NO, LINE_NO, HIN_CD, HIN_NM1, SUR, TANKA, KIN, LOSS_FL) VALUES ('0001', 2509, 1, '     2509', 1, 'H25', N'二五足場', 2, 1250, 2500, 0), ('0001', 2509, 2, '     2509', 2, 'H25N', N'二五非印字', 1, 300, 300, 0), ('0001', 2509, 3, '     2509', 3, '', N'二五諸経費', 1, 500, 500, 0)")
+        Using ui As New Ui, frm As FRM_DL01_001 = Opened(Of FRM_DL01_001)("DL01", {"txtMitNoFr", "2509", "txtMitNoTo", "2509"}, "btnSearch")
+            Ui.Sheet(frm, "spdBody").AddSelection(0, 0, 1, 1)
+            Assert.That(Printed(ui, frm, False), Does.Contain("二五足場").And.Contains("二五諸経費").And.Not.Contains("二五非印字"))
+        End Using
+    End Sub
+
     ''' <summary>Shows the program's form, sets the texts given as name, value pairs and presses the named buttons.</summary>
     Private Shared Function Opened(Of T As Form)(ByVal pgId As String, ByVal inputs() As String, ParamArray ByVal buttons() As String) As T
         TestServer.Login(pgId)
@@ -136,6 +148,28 @@ Public Class PrintTests
         End Using
     End Sub
 
+    ''' <summary>Shipping instructions for an order whose first line is a 412 line, which they leave out, start their page at the next line.</summary>
+    <Test>
+    Public Sub DL10_ShippingInstructionsAfterA412FirstLine()
+        Sql("INSERT INTO D06_JYU_HD (KAISYA_CD, JDATA_NO, JYU_NO, TOKSK_CD, TOKSK_NM1, GENBA_NM1, JIGYOU_CD, DENHA_FL) VALUES ('0001', 2507, '     2507', 'T25', N'二五商事', N'二五現場', '" & gstrInpJigyou & "', 0)",
+            "INSERT INTO D07_JYU_BD (KAISYA_CD, JDATA_NO, JMEI_SEQ, LINE_NO, GYO_SYU_FL, DENKU_CD, HIN_CD, HIN_NM1, SUR, TANKA) VALUES ('0001', 2507, 1, 1, 0, '412', 'H25', N'二五足場', 6, 100), ('0001', 2507, 2, 2, 0, '', 'H25B', N'二五単管', 4, 100)",
+            "INSERT INTO D08_SYUKKA (KAISYA_CD, SYUKKA_DATA_NO, JDATA_NO, JMEI_SEQ, JYU_NO, TOKSK_CD, HIN_CD, HIN_NM1, HIN_SYU_CD, SYUKKA_SUR, HAIT_YMD) VALUES ('0001', 2507, 2507, 1, '     2507', 'T25', 'H25', N'二五足場', 'R25', 6, '20261207'), ('0001', 2508, 2507, 2, '     2507', 'T25', 'H25B', N'二五単管', 'R25', 4, '20261207')")
+        Using ui As New Ui, frm As DeliveryNoteForm = Opened(Of DeliveryNoteForm)("DL10", {"txtJyuNoFr", "2507", "txtJyuNoTo", "2507"}, "btnSearch")
+            Try
+                ' Only the shipping instructions, index 2 of the printer's documents.
+                For i As Integer = 0 To 4
+                    DeliveryDocumentPrinter.m_chkInsatuOn(i).Checked = (i = 2)
+                Next
+                Ui.Click(frm, "btnAllChoose")
+                Assert.That(Printed(ui, frm, False), Does.Contain("出荷指示書.xlsx").And.Contains("二五単管"))
+            Finally
+                For i As Integer = 0 To 4
+                    DeliveryDocumentPrinter.m_chkInsatuOn(i).Checked = True
+                Next
+            End Try
+        End Using
+    End Sub
+
     <Test>
     Public Sub DL11_F10PrintsTheDeliveryInvoiceDirectAndWithPreview()
         Using ui As New Ui, frm As FRM_DL11_001 = Opened(Of FRM_DL11_001)("DL11", {"txtHaitYmdFr", "20261203", "txtHaitYmdTo", "20261203", "txtTokskCd", "T25"}, "btnSearch")
@@ -143,6 +177,17 @@ Public Class PrintTests
                 Ui.Click(frm, "btnAllChoose")
                 Assert.That(Printed(ui, frm, preview), Does.Contain("二五単管").And.Contains("4,500"))
             Next
+        End Using
+    End Sub
+
+    ''' <summary>A rental line that is the slip's last line prints its rental period.</summary>
+    <Test>
+    Public Sub DL11_LastRentalLinePrintsItsPeriod()
+        Sql("INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, JDATA_NO, DEN_NO, DEN_YMD, HAIT_YMD, TOKSK_CD, TOKSK_NM1, GENBA_NM1, SIME_TYPE, KEIZOKU_FL, CHG_YMD) VALUES ('0001', 2508, 2508, 2508, '20261208', '20261208', 'T25', N'二五商事', N'二五現場', 2, 0, '2026/12/08 09:00:00')",
+            "INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, HIN_CD, HIN_NM1, HIN_SYU_CD, SUR, TANKA, KIN, ZEIOFF, KIKAN_FROM, KIKAN_TO, NISSU) VALUES ('0001', 2508, 1, 1, 'H25', N'二五足場', 'R25', 2, 700, 1400, 1400, '20261201', '20261207', 7)")
+        Using ui As New Ui, frm As FRM_DL11_001 = Opened(Of FRM_DL11_001)("DL11", {"txtHaitYmdFr", "20261208", "txtHaitYmdTo", "20261208", "txtTokskCd", "T25"}, "btnSearch")
+            Ui.Click(frm, "btnAllChoose")
+            Assert.That(Printed(ui, frm, False), Does.Contain("2026/12/01 ～ 2026/12/07 : 7日"))
         End Using
     End Sub
 
@@ -173,6 +218,22 @@ Public Class PrintTests
                 Assert.That(Printed(ui, frm, preview), Does.Contain("二五足場").And.Contains("2,700"))
             Next
         End Using
+    End Sub
+
+    ''' <summary>With slip merging on, three alike purchase orders print as one with the lines of all three.</summary>
+    <Test>
+    Public Sub DL21_ThreeMergedOrdersPrintAllTheirLines()
+        Sql("INSERT INTO C15_UNYO (KAISYA_CD, PG_ID, TAN_CD, UNYO_KEY, KEY_NM, CAPTION, UNYO_VAL, HENKO_OK, HYOJI_OK, INPMAN) VALUES ('0001', 'DL21', '', 'SYUYAKU_ON', 'SYUYAKU_ON', 'SYUYAKU_ON', '1', '1', '1', '0001')",
+            "INSERT INTO D21_HTU_HD (KAISYA_CD, HDATA_NO, HTU_NO, HTU_STATE, DENHA_FL, DEN_YMD, SIRSK_CD, SIRSK_NM1) VALUES ('0001', 2511, '250011', 2, '0', '20261211', 'K25', N'二五工業'), ('0001', 2512, '250012', 2, '0', '20261211', 'K25', N'二五工業'), ('0001', 2513, '250013', 2, '0', '20261211', 'K25', N'二五工業')",
+            "INSERT INTO D22_HTU_BD (KAISYA_CD, HDATA_NO, HMEI_SEQ, HTU_NO, DENKU_CD, HIN_CD, HIN_NM1, SUR, TANKA, KIN) VALUES ('0001', 2511, 1, '250011', '110', 'H25', N'二五足場甲', 1, 300, 300), ('0001', 2512, 1, '250012', '110', 'H25', N'二五足場乙', 2, 300, 600), ('0001', 2513, 1, '250013', '110', 'H25', N'二五足場丙', 3, 300, 900)")
+        Try
+            Using ui As New Ui, frm As FRM_DL21_001 = Opened(Of FRM_DL21_001)("DL21", {"txtHtuNoFr", "250011", "txtHtuNoTo", "250013"}, "rdoHakkoAll", "btnSearch")
+                Ui.Click(frm, "btnAllChoose")
+                Assert.That(Printed(ui, frm, False), Does.Contain("二五足場甲").And.Contains("二五足場乙").And.Contains("二五足場丙"))
+            End Using
+        Finally
+            Sql("DELETE FROM C15_UNYO WHERE PG_ID = 'DL21' AND UNYO_KEY = 'SYUYAKU_ON'")
+        End Try
     End Sub
 
     <Test>
