@@ -202,7 +202,7 @@ Public Class FRM_LU43_002
             End If
 
             '前回印刷で指定されたプリンタ名をIniに保存
-            Com05_IniSet(gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", cboPrinter.SelectedItem.Text)
+            If cboPrinter.SelectedItem IsNot Nothing Then Com05_IniSet(gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", cboPrinter.SelectedItem.Text)
             '集計項目１で改シート（改ページする）
             If chkKaiSheet.Checked = True Then
                 ' The page-break flag is saved as "1"/"0" under this form's own section, unlike
