@@ -109,9 +109,9 @@ Public Class CarRentalSettingsForm
             'プリンタ
             For ii = 0 To 2
                 ' The section name swaps "002" for "001" in the form name. For example,
-                ' "FRM_D17_002" becomes "FRM_D17_001". Each combo needs a selected item here;
-                ' InitPrinter selects one whenever its list is not empty.
-                Com05.Com05_IniSet(gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), m_iniKeyPrinterNm(ii), m_cboPrinter(ii).SelectedItem.Text)
+                ' "FRM_D17_002" becomes "FRM_D17_001". A combo with no selected item (no
+                ' printers installed) is not saved.
+                If m_cboPrinter(ii).SelectedItem IsNot Nothing Then Com05.Com05_IniSet(gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), m_iniKeyPrinterNm(ii), m_cboPrinter(ii).SelectedItem.Text)
             Next
 
             '単価端数処理で小数点以下全て0の場合
