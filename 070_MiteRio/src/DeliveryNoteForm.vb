@@ -400,7 +400,7 @@ Public Class DeliveryNoteForm
 
             Me.spdBody.Visible = False                                  '一覧はクリア時非表示
 
-            If DeliveryDocumentPrinter.m_frmSyori IsNot Nothing Then
+            If DeliveryDocumentPrinter.m_frmSyori Is Nothing Then
                 DeliveryDocumentPrinter.m_frmSyori = New FRM_COM09_001(Me, True, New String() {"データ取得中", "データ表示中"})
                 DeliveryDocumentPrinter.m_frmSyori.SetBarValue(1, 0, 0)
             End If
