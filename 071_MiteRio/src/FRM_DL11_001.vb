@@ -421,7 +421,7 @@ Public Class FRM_DL11_001
             'グリッド部非表示
             spdBody.Visible = False
 
-            If MDL_DL11_001.m_frmSyori IsNot Nothing Then
+            If MDL_DL11_001.m_frmSyori Is Nothing Then
                 MDL_DL11_001.m_frmSyori = New FRM_COM09_001(Me, True, "データ取得中", "データ表示中")
                 MDL_DL11_001.m_frmSyori.SetBarValue(1, 0, 0)
             End If
