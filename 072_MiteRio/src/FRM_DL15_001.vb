@@ -377,7 +377,7 @@ Public Class FRM_DL15_001
 
             Me.spdBody.Visible = False
 
-            If MDL_DL15_001.m_frmSyori IsNot Nothing Then
+            If MDL_DL15_001.m_frmSyori Is Nothing Then
                 ' The form is created with the two stage labels used by the CountUp(0) and
                 ' CountUp(1) calls.
                 MDL_DL15_001.m_frmSyori = New FRM_COM09_001(Me, True, {"データ取得中", "データ表示中"})
