@@ -209,7 +209,7 @@ Partial Public Class InvoicePrintForm
             Me.spdBody.Visible = False
 
             '   プログレスバー表示
-            If m_frmSyori IsNot Nothing Then
+            If m_frmSyori Is Nothing Then
                 m_frmSyori = New FRM_COM09_001(Me, True, New String() {"データ取得中", "データ表示中"})
                 m_frmSyori.SetBarValue(1, 0, 0)
             End If
