@@ -2091,9 +2091,12 @@ LOOP_EXIT:
                                 m_WRUploadTorihikiskNm1 = ""
                                 m_WRUploadTorihikiskNm2 = ""
 
-                                ' The return status is not checked, so a failed flag update does
-                                ' not stop the uploads that follow.
+                                ' A failed flag update is shown and does not stop the uploads that
+                                ' follow.
                                 wrRtn = Update_DENHA_FL_WRUpload(drPrintOn(iRowPrint), PO_ErrMsg)
+                                If wrRtn <> C_OK Then
+                                    If PO_ErrMsg <> "" Then MessageBox.Show(PO_ErrMsg, C_DOCUMENT_TITLE_SEI, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                                End If
 
                             End If
                         End If
