@@ -170,6 +170,26 @@ Public Class PrintTests
         End Using
     End Sub
 
+    ''' <summary>F7 with WebReport on, for two orders of which only one customer is a WebReport user: only the uploaded order is marked issued.</summary>
+    <Test>
+    Public Sub DL10_F7MarksOnlyTheUploadedOrderIssued()
+        Sql("UPDATE C15_UNYO SET UNYO_VAL = '1' WHERE UNYO_KEY = 'WR_OPTION'",
+            "INSERT INTO WR_KEIYAKU (WR_KEIYAKU_ID) VALUES ('K25')", "INSERT INTO WR_STORAGE (WR_KEIYAKU_ID) VALUES ('K25')", "INSERT INTO WR_USER (USER_NAME) VALUES ('wr25')",
+            "INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, SEQSK_CD, TOKSK_NM1, TOKSK_RM, NHN_PRN_FL, WR_USER_NAME) VALUES ('0001', 'T25W', 'T25W', N'二五工務', N'二五工', 1, 'wr26')",
+            "INSERT INTO D06_JYU_HD (KAISYA_CD, JDATA_NO, JYU_NO, TOKSK_CD, TOKSK_NM1, GENBA_NM1, JIGYOU_CD, DENHA_FL) VALUES ('0001', 2514, '     2514', 'T25', N'二五商事', N'二五現場', '" & gstrInpJigyou & "', 0), ('0001', 2515, '     2515', 'T25W', N'二五工務', N'二五現場', '" & gstrInpJigyou & "', 0)",
+            "INSERT INTO D07_JYU_BD (KAISYA_CD, JDATA_NO, JMEI_SEQ, LINE_NO, GYO_SYU_FL, HIN_CD, HIN_NM1, SUR, TANKA) VALUES ('0001', 2514, 1, 1, 0, 'H25', N'二五足場', 6, 100), ('0001', 2515, 1, 1, 0, 'H25', N'二五足場', 5, 100)",
+            "INSERT INTO D08_SYUKKA (KAISYA_CD, SYUKKA_DATA_NO, JDATA_NO, JMEI_SEQ, JYU_NO, TOKSK_CD, HIN_CD, HIN_NM1, HIN_SYU_CD, SYUKKA_SUR, HAIT_YMD) VALUES ('0001', 2514, 2514, 1, '     2514', 'T25', 'H25', N'二五足場', 'R25', 6, '20261214'), ('0001', 2515, 2515, 1, '     2515', 'T25W', 'H25', N'二五足場', 'R25', 5, '20261214')")
+        Try
+            Using ui As New Ui, frm As DeliveryNoteForm = Opened(Of DeliveryNoteForm)("DL10", {"txtJyuNoFr", "2514", "txtJyuNoTo", "2515"}, "btnSearch", "btnAllChoose")
+                Ui.Press(frm, "btnF7")
+                Ui.Wait(frm)
+                Assert.That(Val("SELECT DENHA_FL FROM D06_JYU_HD WHERE JDATA_NO = 2514") & "|" & Val("SELECT DENHA_FL FROM D06_JYU_HD WHERE JDATA_NO = 2515"), [Is].EqualTo("1|0"), String.Join(" / ", ui.Messages))
+            End Using
+        Finally
+            Sql("UPDATE C15_UNYO SET UNYO_VAL = '0' WHERE UNYO_KEY = 'WR_OPTION'", "DELETE FROM WR_KEIYAKU", "DELETE FROM WR_STORAGE", "DELETE FROM WR_USER")
+        End Try
+    End Sub
+
     <Test>
     Public Sub DL11_F10PrintsTheDeliveryInvoiceDirectAndWithPreview()
         Using ui As New Ui, frm As FRM_DL11_001 = Opened(Of FRM_DL11_001)("DL11", {"txtHaitYmdFr", "20261203", "txtHaitYmdTo", "20261203", "txtTokskCd", "T25"}, "btnSearch")
