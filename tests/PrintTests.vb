@@ -195,7 +195,7 @@ Public Class PrintTests
     Public Sub DL10_SokudenWithNormalUploadFlagsOffStillPrints()
         Sql("UPDATE C15_UNYO SET UNYO_VAL = '1' WHERE UNYO_KEY = 'WR_OPTION'",
             "INSERT INTO WR_KEIYAKU (WR_KEIYAKU_ID) VALUES ('K25')", "INSERT INTO WR_STORAGE (WR_KEIYAKU_ID) VALUES ('K25')", "INSERT INTO WR_USER (USER_NAME) VALUES ('wr25')",
-            "INSERT INTO C15_UNYO (KAISYA_CD, PG_ID, TAN_CD, UNYO_KEY, KEY_NM, CAPTION, UNYO_VAL, HENKO_OK, HYOJI_OK, INPMAN) VALUES ('0001', 'DL10', '', 'WrNouhinSei', 'WrNouhinSei', 'WrNouhinSei', '0', '1', '1', '0001'), ('0001', 'DL10', '', 'WrNouhinSei_Sd', 'WrNouhinSei_Sd', 'WrNouhinSei_Sd', '1', '1', '1', '0001')",
+            "DELETE FROM C15_UNYO WHERE PG_ID = 'DL10' AND UNYO_KEY LIKE 'WrNouhinSei%'", "INSERT INTO C15_UNYO (KAISYA_CD, PG_ID, TAN_CD, UNYO_KEY, KEY_NM, CAPTION, UNYO_VAL, HENKO_OK, HYOJI_OK, INPMAN) VALUES ('0001', 'DL10', '', 'WrNouhinSei', 'WrNouhinSei', 'WrNouhinSei', '0', '1', '1', '0001'), ('0001', 'DL10', '', 'WrNouhinSei_Sd', 'WrNouhinSei_Sd', 'WrNouhinSei_Sd', '1', '1', '1', '0001')",
             "INSERT INTO D06_JYU_HD (KAISYA_CD, JDATA_NO, JYU_NO, TOKSK_CD, TOKSK_NM1, GENBA_NM1, JIGYOU_CD, DENHA_FL) VALUES ('0001', 2516, '     2516', 'T25', N'二五商事', N'二五現場', '" & gstrInpJigyou & "', 0)",
             "INSERT INTO D07_JYU_BD (KAISYA_CD, JDATA_NO, JMEI_SEQ, LINE_NO, GYO_SYU_FL, HIN_CD, HIN_NM1, SUR, TANKA) VALUES ('0001', 2516, 1, 1, 0, 'H25B', N'二五単管', 7, 100)",
             "INSERT INTO D08_SYUKKA (KAISYA_CD, SYUKKA_DATA_NO, JDATA_NO, JMEI_SEQ, JYU_NO, TOKSK_CD, HIN_CD, HIN_NM1, HIN_SYU_CD, SYUKKA_SUR, HAIT_YMD) VALUES ('0001', 2516, 2516, 1, '     2516', 'T25', 'H25B', N'二五単管', 'R25', 7, '20261216')")
