@@ -582,14 +582,15 @@ Public Class FRM_FK26_SEIQ
                 strOldGenbaCd(1) = gencode(1)
             Next
 
-            ' Closes the last site and customer, which the loop always leaves open.
+            ' Closes the last site and customer, which the loop always leaves open. As in the
+            ' loop, the site total comes first so that its tax is rolled into the customer.
+            ' With no sales rows, the structures were never initialized and nm is still Nothing.
+            ' No total rows are written and the table stays empty.
+            If genbaGokei.nm IsNot Nothing Then AddRow_genbaKei(genbaGokei, PO_dt)
             tokskGokei.zeioff += genbaGokei.zeioff
             tokskGokei.zeioff_kihon += genbaGokei.zeioff_kihon
             tokskGokei.ikkatuzei += genbaGokei.ikkatuzei
 
-            ' With no sales rows, the structures were never initialized and nm is still Nothing.
-            ' No total rows are written and the table stays empty.
-            If genbaGokei.nm IsNot Nothing Then AddRow_genbaKei(genbaGokei, PO_dt)
             If tokskGokei.nm IsNot Nothing Then AddRow_tokskKei(tokskGokei, PO_dt)
 
             MakeUriDtMeisai = 0
@@ -637,8 +638,8 @@ Public Class FRM_FK26_SEIQ
     End Sub
 
     ''' <summary>
-    ''' Customer total row. Tax is summed from every SeqZei row of the customer, whatever the tax
-    ''' settings are, and added to the ikkatuzei already rolled up from its sites.
+    ''' Customer total row. Tax is summed from every SeqZei row of the customer, unless site tax
+    ''' is summed per site, when the ikkatuzei rolled up from its sites already holds it.
     ''' </summary>
     Private Sub AddRow_tokskKei(ByRef PI_tokskkei As FRM_FK26_SEIQ.typGokei, ByRef PO_dt As DataTable)
 
@@ -649,11 +650,13 @@ Public Class FRM_FK26_SEIQ
         drNew.Item("TitleKbn") = 1
         drNew.Item("UriKin") = PI_tokskkei.zeioff + PI_tokskkei.zeioff_kihon
 
-        Dim drsGenbaZei() As DataRow = MDL_FK26_SEIQ.m_dsFK26_Seqsyo.Tables("SeqZei").Select("TOKSK_CD = '" & PI_tokskkei.tokskCd & "' ", "")
-        If drsGenbaZei.Length > 0 Then
-            For i As Integer = 0 To drsGenbaZei.Length - 1
-                PI_tokskkei.ikkatuzei += CDec(drsGenbaZei(i).Item("IKKATUZEI"))
-            Next
+        If Not (CType(Me.m_seqskInfo.TAX_PROC_FL, FKDef.genmTaxProcFl) = FKDef.genmTaxProcFl.Ikkatu AndAlso Me.m_seqskInfo.TAX_GENBA_BETU = FKDef.genmTaxGenbaBetu.chkOn) Then
+            Dim drsGenbaZei() As DataRow = MDL_FK26_SEIQ.m_dsFK26_Seqsyo.Tables("SeqZei").Select("TOKSK_CD = '" & PI_tokskkei.tokskCd & "' ", "")
+            If drsGenbaZei.Length > 0 Then
+                For i As Integer = 0 To drsGenbaZei.Length - 1
+                    PI_tokskkei.ikkatuzei += CDec(drsGenbaZei(i).Item("IKKATUZEI"))
+                Next
+            End If
         End If
 
         If PI_tokskkei.ikkatuzei <> 0 Then
