@@ -677,6 +677,8 @@ Public Class FRM_FK26_SEIQ
 
         Dim HinKasiList As New List(Of MDL_FK26_SEIQ.typFk26HinKasiInfo)
 
+        AddRow_OneGenba_Uriage = -255
+
         Try
             For iLoop As Integer = 0 To Me.m_dtSeiqMeiBnr.Rows.Count - 1
 
@@ -743,8 +745,16 @@ Public Class FRM_FK26_SEIQ
                 PO_dt.Rows.Add(drNew)
             Next
 
-        Catch ex As Exception
+            AddRow_OneGenba_Uriage = 0
 
+        Catch ex As Exception
+            strErr = ex.Message & ControlChars.CrLf & ControlChars.CrLf & _
+                        New StackTrace().GetFrame(0).GetMethod().ReflectedType.ToString() + ControlChars.CrLf + _
+                        New StackTrace().GetFrame(0).GetMethod().Name
+        Finally
+            If strErr <> "" Then
+                MessageBox.Show(strErr, "請求一覧表", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            End If
         End Try
     End Function
 
@@ -762,6 +772,9 @@ Public Class FRM_FK26_SEIQ
         Dim ret As Integer
         Dim drNew As DataRow
         Dim drsKihon() As DataRow
+        Dim strErr As String = ""
+
+        AddRow_UriageLine = -255
 
         Try
             For i As Integer = 0 To PI_drUriMei.Length - 1
@@ -845,7 +858,16 @@ Public Class FRM_FK26_SEIQ
                 End If
             Next
 
+            AddRow_UriageLine = 0
+
         Catch ex As Exception
+            strErr = ex.Message & ControlChars.CrLf & ControlChars.CrLf & _
+                        New StackTrace().GetFrame(0).GetMethod().ReflectedType.ToString() + ControlChars.CrLf + _
+                        New StackTrace().GetFrame(0).GetMethod().Name
+        Finally
+            If strErr <> "" Then
+                MessageBox.Show(strErr, "請求一覧表", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            End If
         End Try
     End Function
 
