@@ -60,6 +60,24 @@ Public Class LU10C22Tests
     End Sub
 
     <Test>
+    Public Sub LU10_SearchListsABillingCodeDueOnlyThroughASlipOfACustomerItBills()
+        Sql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, SEQSK_CD, TOKSK_NM1, EIG_TNT_CD, JIGYOU_CD, SIYO_KBN, GENKAKE_FL, SIME_YMD1, KAISYU_CD1, SIME_TIME) VALUES ('0001', 'L10S', 'L10S', N'十請求', '0001', '01', 1, 1, 20, 'K22', '2025/12/31 00:00:00')",
+            "INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, SEQSK_CD, TOKSK_NM1, EIG_TNT_CD, JIGYOU_CD, SIYO_KBN, GENKAKE_FL, SIME_YMD1, KAISYU_CD1) VALUES ('0001', 'L10C', 'L10S', N'十得意', '0001', '01', 1, 1, 20, 'K22')",
+            "INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, TOKSK_CD, SEQSK_CD, SIME_YMD, GENKAKE_FL, KEIJO_FL, SIME_TYPE) VALUES ('0001', 91013, 91013, '20260115', 'L10C', 'L10S', '20260199', 1, 1, 0)")
+        TestServer.Login("LU10")
+        Using ui As New Ui, frm As New FRM_LU10_001
+            frm.Show()
+            Application.DoEvents()
+            Ui.Find(Of Control)(frm, "txtSimeYmd").Text = "20260131"
+            Ui.Find(Of Control)(frm, "txtSeqskCd_Fr").Text = "L10S"
+            Ui.Find(Of Control)(frm, "txtSeqskCd_To").Text = "L10S"
+            Ui.Find(Of Ctl_GcColorCombo)(frm, "cboJigyou").SelectedIndex = 0
+            Ui.Click(frm, "btnSearch")
+            Assert.That(Sheet(frm).RowCount, [Is].EqualTo(1), String.Join("/", ui.Messages))
+        End Using
+    End Sub
+
+    <Test>
     Public Sub LU10_ReferenceShowsTheLastBilling()
         Using ui As New Ui, frm As FRM_LU10_001 = Search(ui)
             ui.CloseForms.Add("FRM_LU10_002")
