@@ -126,6 +126,19 @@ Public Class LU53LU62LU11Tests
     End Sub
 
     <Test>
+    Public Sub LU11_GroupsByStaffWhoseNamesAreBothBlank()
+        Sql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, SEQSK_CD, TOKSK_NM1, JIGYOU_CD, EIG_TNT_CD, OYA_FL, GENKAKE_FL, SIME_YMD1, SEK_PRN_FL, SIYO_KBN) VALUES ('0001', 'T11A', 'T11A', N'一一甲', '01', 'X1', 1, 1, 99, 1, 1), ('0001', 'T11B', 'T11B', N'一一乙', '01', 'X2', 1, 1, 99, 1, 1)")
+        Using ui As New Ui, frm As FRM_LU11_001 = Ui.Shown(Of FRM_LU11_001)("LU11")
+            Ui.Find(Of Ctl_GcColorDate)(frm, "txtSimeDate").Value = #12/31/2026#
+            Ui.Find(Of Control)(frm, "txtSeqskCdFr").Text = "T11A" : Ui.Find(Of Control)(frm, "txtSeqskCdTo").Text = "T11B"
+            Ui.Find(Of Ctl_GcColorCombo)(frm, "cboTyohyo").SelectedIndex = 1
+            Ui.Click(frm, "btnSearch")
+            Assert.That(ui.Messages, [Is].Empty)
+            Assert.That(Ui.Find(Of FarPoint.Win.Spread.FpSpread)(frm, "spdBody").Sheets.Count, [Is].EqualTo(3), "the template and one sheet per staff")
+        End Using
+    End Sub
+
+    <Test>
     Public Sub LU11_EmptyClosingDateGetsTheMessage()
         Using ui As New Ui, frm As FRM_LU11_001 = LU11(Nothing)
             Assert.That(ui.Messages, Has.Member("締切日を入力してください"))
