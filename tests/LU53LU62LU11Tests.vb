@@ -112,6 +112,26 @@ Public Class LU53LU62LU11Tests
         End Using
     End Sub
 
+    ''' <summary>T26 takes lump tax per site: tax slips of 100 and 200 on its two sites make its customer tax 300.</summary>
+    <Test>
+    Public Sub LU11_BillingDetailSumsThePerSiteTaxOnceIntoTheCustomer()
+        Sql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, SEQSK_CD, TOKSK_NM1, JIGYOU_CD, EIG_TNT_CD, OYA_FL, GENKAKE_FL, SIME_YMD1, SEK_PRN_FL, SIYO_KBN, TAX_PROC_FL, TAX_GENBA_BETU) VALUES ('0001', 'T26', 'T26', N'二六建設', '01', '0001', 1, 1, 99, 1, 1, 0, 1)",
+            "INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_YMD, SIME_YMD, TOKSK_CD, SEQSK_CD, GENBA_CD, KEIJO_FL) VALUES ('0001', 2601, '20261205', '20261299', 'T26', 'T26', 'G1', 1), ('0001', 2602, '20261205', '20261299', 'T26', 'T26', 'G2', 1), ('0001', 2603, '20261231', '20261299', 'T26', 'T26', 'G1', 1), ('0001', 2604, '20261231', '20261299', 'T26', 'T26', 'G2', 1)",
+            "INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, KIN, ZEIOFF, IKKATUZEI) VALUES ('0001', 2601, 1, 1, 'Z53', 1000, 1000, 0), ('0001', 2602, 1, 1, 'Z53', 2000, 2000, 0), ('0001', 2603, 1, 1, '991', 100, 0, 100), ('0001', 2604, 1, 1, '991', 200, 0, 200)")
+        Using ui As New Ui, frm As FRM_LU11_001 = Ui.Shown(Of FRM_LU11_001)("LU11")
+            Ui.Find(Of Ctl_GcColorDate)(frm, "txtSimeDate").Value = #12/31/2026#
+            Ui.Find(Of Control)(frm, "txtSeqskCdFr").Text = "T26" : Ui.Find(Of Control)(frm, "txtSeqskCdTo").Text = "T26"
+            Ui.Click(frm, "btnSearch")
+            Ui.Sheet(frm, "spdBody").AddSelection(0, 0, 1, 1)
+            Ui.Click(frm, "btnF6")
+            Dim dlg As Form = Application.OpenForms.Cast(Of Form).First(Function(f) TypeOf f Is FRM_FK26_SEIQ)
+            Dim sh As FarPoint.Win.Spread.SheetView = Ui.Sheet(dlg, "spd1")
+            Dim notes As List(Of String) = Enumerable.Range(0, sh.RowCount).Select(Function(r) sh.Cells(r, 18).Text).ToList
+            dlg.Close()
+            Assert.That(notes, Has.Member("(消費税　300)").And.No.Member("(消費税　400)"), String.Join("/", notes) & " " & String.Join("/", ui.Messages))
+        End Using
+    End Sub
+
     <Test>
     Public Sub LU11_SettingsNarrowTheList()
         Using ui As New Ui, frm As FRM_LU11_001 = LU11()
