@@ -112,6 +112,25 @@ Public Class DL18Tests
         Sql("UPDATE M32_TOKSK SET SEIQ_FL = 0 WHERE TOKSK_CD = 'T18'")
     End Sub
 
+    ''' <summary>T18P bills two partners: T18Q with sites of 1,000 + 100 and 2,000 + 200 tax, T18R with 4,000 + 400.</summary>
+    <Test>
+    Public Sub DL18_InvoiceGivesEachPartnerItsTaxIncludedTotal()
+        Sql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, SEQSK_CD, TOKSK_NM1, TOKSK_RM, TOKSK_KM, JIGYOU_CD, GENKAKE_FL, SIME_YMD1, SEK_PRN_FL, SIYO_KBN, SEIQ_SIM_YMD, SIME_TIME) VALUES " &
+                "('0001', 'T18P', 'T18P', N'一八本社', N'本社', 'ﾎﾝｼｬ', '" & gstrInpJigyou & "', 1, 99, 1, 1, '20261299', '2026-12-31 10:00:00'), " &
+                "('0001', 'T18Q', 'T18P', N'一八東', N'東', 'ﾋｶﾞｼ', '" & gstrInpJigyou & "', 1, 99, 1, 1, '20261299', '2026-12-31 10:00:00'), " &
+                "('0001', 'T18R', 'T18P', N'一八西', N'西', 'ﾆｼ', '" & gstrInpJigyou & "', 1, 99, 1, 1, '20261299', '2026-12-31 10:00:00')",
+            "INSERT INTO LU10_SEIQ (KAISYA_CD, SEQSK_CD) VALUES ('0001', 'T18P')",
+            "INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, SIME_YMD, TOKSK_CD, SEQSK_CD, GENBA_CD, KEIJO_FL) VALUES ('0001', 1811, 1811, '20261210', '20261299', 'T18Q', 'T18P', 'G1', 1), ('0001', 1812, 1812, '20261210', '20261299', 'T18Q', 'T18P', 'G2', 1), ('0001', 1813, 1813, '20261210', '20261299', 'T18R', 'T18P', 'G1', 1)",
+            "INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1, SUR, TANKA, KIN, ZEIOFF, IKKATUZEI, ZEIRIT) VALUES ('0001', 1811, 1, 1, 'Z18', 'H18', N'一八足場', 1, 1000, 1000, 1000, 100, 10), ('0001', 1812, 1, 1, 'Z18', 'H18', N'一八足場', 1, 2000, 2000, 2000, 200, 10), ('0001', 1813, 1, 1, 'Z18', 'H18', N'一八足場', 1, 4000, 4000, 4000, 400, 10)")
+        Try
+            Using ui As New Ui, frm As InvoicePrintForm = Searched("T18P")
+                Assert.That(ui.Printed(frm, "請求書"), Does.Contain("【一八東】").And.Contains("3,300"), String.Join("/", ui.Messages))
+            End Using
+        Finally
+            Sql("UPDATE M32_TOKSK SET SEIQ_FL = 0 WHERE TOKSK_CD IN ('T18P', 'T19')")
+        End Try
+    End Sub
+
     <Test>
     Public Sub DL18_F6OpensTheBillingDetail()
         Using ui As New Ui, frm As InvoicePrintForm = Searched("T18")
