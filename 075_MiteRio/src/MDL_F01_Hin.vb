@@ -628,7 +628,7 @@ Exit_Function:
                     If strValue.Substring(0, 1) = """" Then
                         strValue = strValue.Substring(1)
                     End If
-                    If strValue.Substring(strValue.Length - 1, 1) = """" Then
+                    If strValue <> "" AndAlso strValue.Substring(strValue.Length - 1, 1) = """" Then
                         strValue = strValue.Substring(0, strValue.Length - 1)
                     End If
                 End If

@@ -446,7 +446,7 @@ Module MDL_F01_SeibiTnk
                         '頭文字がダブルコーテーションなら、頭文字をカット
                         s = s.Substring(1)
                     End If
-                    If s.Substring(s.Length - 1, 1) = """" Then
+                    If s <> "" AndAlso s.Substring(s.Length - 1, 1) = """" Then
                         '末尾がダブルコーテーションなら、末尾をカット
                         s = s.Substring(0, s.Length - 1)
                     End If

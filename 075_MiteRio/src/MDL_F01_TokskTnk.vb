@@ -259,7 +259,7 @@ Module MDL_F01_TokskTnk
                 ' Strips one leading and one trailing double quote, so "A01" becomes A01.
                 If value <> "" Then
                     If value.Substring(0, 1) = """" Then value = value.Substring(1)
-                    If value.Substring(value.Length - 1, 1) = """" Then value = value.Substring(0, value.Length - 1)
+                    If value <> "" AndAlso value.Substring(value.Length - 1, 1) = """" Then value = value.Substring(0, value.Length - 1)
                 End If
 
                 Dim blnExist As Boolean
