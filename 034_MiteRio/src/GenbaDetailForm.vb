@@ -37,7 +37,7 @@ Public Class GenbaDetailForm
                     Try
                         ' Only numeric input is zero-padded, e.g. "42" becomes "000042"; Parse
                         ' throws for letters, so the text is kept as typed.
-                        Integer.Parse(txtNewGenbaCd.Text.Trim)
+                        Integer.Parse(txtNewGenbaCd.Text.Trim, System.Globalization.NumberStyles.None)
                         txtNewGenbaCd.Text = txtNewGenbaCd.Text.PadLeft(6, "0"c)
                     Catch ex As Exception
                     End Try

@@ -270,7 +270,7 @@ Partial Public Class GenbaRegistrationForm
                                 ' The parse only checks that the code is numeric. A numeric code
                                 ' is padded to six digits, e.g. "42" becomes "000042". A
                                 ' non-numeric code throws here, is caught, and stays as typed.
-                                Dim intPrmtKey As Integer = Integer.Parse(txtCd.Text.Trim())
+                                Dim intPrmtKey As Integer = Integer.Parse(txtCd.Text.Trim(), System.Globalization.NumberStyles.None)
                                 txtCd.Text = txtCd.Text.PadLeft(6, "0"c)
                             Catch ex1 As Exception
 

@@ -460,7 +460,7 @@ Public Class Ctl_GcCdBox
             ' exception is swallowed.
             If Me.Text <> "" Then
                 Try
-                    Integer.Parse(Me.Text.Trim())
+                    Integer.Parse(Me.Text.Trim(), System.Globalization.NumberStyles.None)
                     Me.Text = Me.Text.PadLeft(6, "0"c)
                 Catch ex As Exception
 
