@@ -16,4 +16,16 @@ Public Class F01SecondImportTests
         End Using
         Assert.That(Val("SELECT HIN_NM FROM M52_HIN WHERE HIN_CD = 'H34'"), [Is].EqualTo("三四号機"))
     End Sub
+
+    <Test>
+    Public Sub F01_SecondProductImportKnowsANewProductType()
+        TestServer.Login("F01")
+        Using ui As New Ui, frm As New FRM_F01_001
+            frm.Show()
+            F01Tests.Import(frm, 3, {"code", "H35" & vbTab & "001"}, "商品種別")
+            Sql("INSERT INTO M62_HIN_SYU (KAISYA_CD, HIN_SYU_CD, HIN_SYU_NM, HIN_SYU_RM, HIN_SYU_BNR, SIYO_KBN) VALUES ('0001', '035', N'三五', N'三五', 0, 1)")
+            F01Tests.Import(frm, 3, {"code", "H36" & vbTab & "035"}, "商品種別")
+            Assert.That(ui.Messages, [Is].EqualTo({"インポートが終了しました。" & vbCrLf & "追加 1 件、更新 0 件", "インポートが終了しました。" & vbCrLf & "追加 1 件、更新 0 件"}))
+        End Using
+    End Sub
 End Class

@@ -90,6 +90,35 @@ Public Class F01Tests
     End Sub
 
     <Test>
+    Public Sub Tanpin_ALoneQuoteDateGetsTheStockStartDate()
+        Assert.That(Import(4, {"code", "H6A" & vbTab & "N2" & vbTab & """" & vbTab & "S6"}, "在庫登録日", "初期倉庫コード"), Has.Some.Contains("追加 1 件"))
+        Assert.That(Val("SELECT ST_KAZN_YMD FROM M57_TANPIN WHERE HIN_CD = 'H6A' AND KANRI_NO = 'N2'"), [Is].EqualTo("20200401"))
+    End Sub
+
+    <Test>
+    Public Sub Tanpin_RefusesADisposalDateBeforeTheUnitsStock()
+        Import(4, {"code", "H6A" & vbTab & "N3" & vbTab & "20260401" & vbTab & "S6"}, "在庫登録日", "初期倉庫コード")
+        Assert.That(Import(4, {"code", "H6A" & vbTab & "N3" & vbTab & "20250401"}, "除却日"), Has.Some.Contains("除却日を登録できません"))
+    End Sub
+
+    <Test>
+    Public Sub TokskTnk_RefusesABadPriceForAnExistingRow()
+        Sql("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM) VALUES ('0001', 'H6P', N'六価', N'六価')")
+        Import(5, {"code", "F6T" & vbTab & "H6P" & vbTab & "500"}, "販売単価")
+        Assert.That(Import(5, {"code", "F6T" & vbTab & "H6P" & vbTab & "x"}, "販売単価"), Has.Some.Contains("が数値ではありません"))
+    End Sub
+
+    <Test>
+    Public Sub Toksk_TakesACreditLimitAboveTheIntegerRange()
+        Assert.That(Import(0, {"code", "F6Y" & vbTab & "3000000000"}, "与信常備限度額"), Has.Some.Contains("追加 1 件"))
+    End Sub
+
+    <Test>
+    Public Sub Toksk_RefusesMonth13InTheClosingDate()
+        Assert.That(Import(0, {"code", "F6M" & vbTab & "1320"}, "本決算月日"), Has.Some.Contains("月部分が1～12ではありません"))
+    End Sub
+
+    <Test>
     Public Sub Toksk_RefusesATakenCodeAStaleCounterAndAGoneRow()
         TestServer.Login("F01")
         Dim cls As New CLS_M32_Toksk(gcnnMain), t As New CLS_M32_Toksk.gtypToksk, msg As String = ""

@@ -61,4 +61,29 @@ Public Class F70C15Tests
             Assert.That(Ui.Find(Of Label)(frm, "lblNm1").Text, [Is].EqualTo("三九当座"), String.Join("|", ui.Messages))
         End Using
     End Sub
+
+    <Test>
+    Public Sub F70_ChangesASiteCodeUnderItsCustomer()
+        TestServer.Login("F70")
+        Sql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, SEQSK_CD, TOKSK_NM1, TOKSK_RM) VALUES ('0001', 'T39G', 'T39G', N'三九建設', N'三九')",
+            "INSERT INTO M33_GENBA (KAISYA_CD, TOKSK_CD, GENBA_CD, GENBA_NM1) VALUES ('0001', 'T39G', '000039', N'三九現場')")
+        Using ui As New Ui, frm As New FRM_F70_001
+            ui.Answer = DialogResult.Yes
+            frm.Show()
+            Application.DoEvents()
+            Ui.Find(Of GrapeCity.Win.Editors.GcComboBox)(frm, "cboTaisyo").SelectedIndex = 14 ' 現場コード
+            Ui.Find(Of RadioButton)(frm, "radConvHandInput").Checked = True
+            Ui.Find(Of Control)(frm, "txtTokskCd").Text = "T39G"
+            Ui.Find(Of Control)(frm, "txtOldCd").Text = "000039"
+            Ui.Find(Of Control)(frm, "txtNewCd").Text = "000040"
+            Ui.Click(frm, "btnF5")
+            Assert.That(ui.Messages, Has.Some.Contains("変更しました"), String.Join("|", ui.Messages))
+        End Using
+        Assert.That(Val("SELECT GENBA_CD FROM M33_GENBA WHERE TOKSK_CD = 'T39G'"), [Is].EqualTo("000040"))
+    End Sub
+
+    <Test>
+    Public Sub F70_RefusesATooLongProductCategoryCode()
+        Assert.That(F70LS10Tests.ChangeCode("B39", "B3900", 10), Has.Some.Contains("4桁を超えています")) ' 10: 商品分類1
+    End Sub
 End Class
