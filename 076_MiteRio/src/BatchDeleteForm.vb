@@ -135,6 +135,7 @@ Public Class BatchDeleteForm
             '条件の初期設定-------------------------------------
             If SetSpdDefine() <> 0 Then
                 ' SetSpdDefine shows its own message on failure.
+                Me.DialogResult = DialogResult.Abort
                 Exit Sub
             End If
 
