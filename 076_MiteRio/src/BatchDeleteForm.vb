@@ -790,6 +790,7 @@ Public Class BatchDeleteForm
         Try
 
             If ErrCheck(strErrMsg) < 0 Then
+                strErrMsg = ""
                 Exit Sub
             End If
 
