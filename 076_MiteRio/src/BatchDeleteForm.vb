@@ -1796,9 +1796,9 @@ Public Class BatchDeleteForm
     End Sub
 
     ''' <summary>
-    ''' Checks that each range's start is not after its end, only when both ends are filled. Values
-    ''' are compared as trimmed strings. It returns -255 with the message shown and focus moved to
-    ''' the start field.
+    ''' Checks that each range's start is not after its end, only when both ends are filled. Slip
+    ''' numbers are compared as numbers, dates as trimmed strings. It returns -255 with the message
+    ''' shown and focus moved to the start field.
     ''' </summary>
     Private Function ErrCheck(ByRef PO_ErrMsg As String) As Integer
         ErrCheck = -255
@@ -1808,7 +1808,7 @@ Public Class BatchDeleteForm
             '入力チェック
 
             If txtDenNoFr.Text.Trim <> "" AndAlso txtDenNoTo.Text.Trim <> "" Then
-                If txtDenNoFr.Text.Trim > txtDenNoTo.Text.Trim Then
+                If Val(txtDenNoFr.Text) > Val(txtDenNoTo.Text) Then
                     PO_ErrMsg = "伝票番号の指定が不正です"
                     Me.ActiveControl = txtDenNoFr
                     Exit Function
