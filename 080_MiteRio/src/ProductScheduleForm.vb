@@ -702,7 +702,7 @@ Public Class ProductScheduleForm
 
             Dim ixRowMax As Integer = 0
             For ix As Integer = 0 To m_dtYoteiItiran.Count - 1
-                ixRowMax = m_dtYoteiItiran(ix).Rows.Count
+                ixRowMax += m_dtYoteiItiran(ix).Rows.Count
             Next
             '処理中メッセージの表示
             m_frmSyori.SetBarValue(ixRowMax, 0, 0)
