@@ -1538,7 +1538,7 @@ Public Class ProductScheduleForm
                                     .Cell("B" & ixRowPosition & ":B" & (ixRowPosition + 3)).Attr.MergeCells = True
                                     .Cell("C" & ixRowPosition & ":C" & (ixRowPosition + 3)).Attr.MergeCells = True
                                 End If
-                            Case "貸出中"
+                            Case "貸出中", "整備中"
                                 .Pos(3, ixRowPosition - 1, ixLastMeisaiColEnd, ixRowPosition - 1).Attr.BackColor = Color.PaleTurquoise
                             Case "予定"
                                 .Pos(3, ixRowPosition - 1, ixLastMeisaiColEnd, ixRowPosition - 1).Attr.BackColor = gcolorGokeiBack
