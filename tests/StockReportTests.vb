@@ -323,6 +323,25 @@ Public Class StockReportTests
     End Sub
 
     <Test>
+    Public Sub LG07_CountsTheMovementsOfThePeriodsLastDay()
+        Dim tomorrow As String = Today.AddDays(1).ToString("yyyyMMdd")
+        Sql("INSERT INTO D06_JYU_HD (KAISYA_CD, JDATA_NO, JYU_NO, TOKSK_CD, HAIT_YMD) VALUES ('0001', 1791, 1791, 'T17', '" & tomorrow & "')",
+            "INSERT INTO D07_JYU_BD (KAISYA_CD, JDATA_NO, JMEI_SEQ, HIN_CD, DENKU_CD, HIN_SYU_CD, SOUKO_CD, SUR) VALUES ('0001', 1791, 1, 'H17', '410', 'R17', 'S17', 2)")
+        Try
+            Using ui As New Ui, frm As ProductScheduleForm = Ui.Shown(Of ProductScheduleForm)("LG07")
+                Ui.Find(Of Control)(frm, "txtHinCd").Text = "H17"
+                Ui.Find(Of Control)(frm, "txtKikanTo").Text = tomorrow
+                Ui.Press(frm, "btnSearch")
+                Dim sh = Ui.Sheet(frm, "spdItiran")
+                Assert.That(ui.Messages, [Is].Empty)
+                Assert.That(sh.Cells(Row(sh, "H17"), 6).Text, [Is].EqualTo("2"), Cells(sh))
+            End Using
+        Finally
+            Sql("DELETE FROM D06_JYU_HD WHERE JDATA_NO = 1791", "DELETE FROM D07_JYU_BD WHERE JDATA_NO = 1791")
+        End Try
+    End Sub
+
+    <Test>
     Public Sub LZ13_Searches()
         Using ui As New Ui, frm As FRM_LZ13_001 = Ui.Shown(Of FRM_LZ13_001)("LZ13")
             Ui.Press(frm, "btnSearch")
