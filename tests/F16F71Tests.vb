@@ -150,6 +150,21 @@ Public Class F16F71Tests
         End Using
     End Sub
 
+    <Test>
+    Public Sub F16_SearchesASlipNumberRangeWhoseStartHasFewerDigits()
+        Using ui As New Ui, frm As New BatchDeleteForm
+            frm.Show()
+            Application.DoEvents()
+            Ui.Find(Of RadioButton)(frm, "radUri").Checked = True
+            Ui.Find(Of Control)(frm, "txtDenNoFr").Text = "9"
+            Ui.Find(Of Control)(frm, "txtDenNoTo").Text = "10"
+            Ui.Click(frm, "btnSearch")
+            Ui.Wait(frm)
+            Assert.That(ui.Messages, [Is].Empty)
+            Assert.That(Ui.Find(Of Control)(frm, "spd1").Visible, [Is].True)
+        End Using
+    End Sub
+
     ''' <summary>Presses F71's F-key for the month 2016/03 (closing day 31), answering every question with Yes.</summary>
     Private Shared Function F71(ByVal btn As String, ByVal ym As String) As List(Of String)
         Using ui As New Ui, frm As New FRM_F71_001
