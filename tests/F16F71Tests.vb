@@ -207,6 +207,20 @@ Public Class F16F71Tests
     End Sub
 
     <Test>
+    Public Sub F71_PromptNamesAnUnshippedOrderOfACustomerBilledThroughAnother()
+        If Val("SELECT COUNT(*) FROM M32_TOKSK WHERE TOKSK_CD = 'T16S'") = "0" Then
+            Sql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, SEQSK_CD, TOKSK_NM1, TOKSK_RM, SIYO_KBN) VALUES ('0016', 'T16S', 'T16K', N'支店商事', N'支店', 1)")
+        End If
+        Sql("INSERT INTO D06_JYU_HD (KAISYA_CD, JDATA_NO, JYU_NO, DEN_YMD, HAIT_YMD, START_YMD, TOKSK_CD, JIGYOU_CD) VALUES ('0016', 916022, '   916022', '20160310', '20160310', '20160310', 'T16S', '01')",
+            "INSERT INTO D07_JYU_BD (KAISYA_CD, JDATA_NO, LINE_NO, JMEI_SEQ, HIN_NM1, SUR) VALUES ('0016', 916022, 1, 1, N'足場板', 1)")
+        Try
+            Assert.That(F71("btnF5", "201603"), Has.Some.Contains("(得意先コード：T16S)"))
+        Finally
+            Sql("DELETE FROM D06_JYU_HD WHERE JDATA_NO = 916022", "DELETE FROM D07_JYU_BD WHERE JDATA_NO = 916022")
+        End Try
+    End Sub
+
+    <Test>
     Public Sub F71_ListWritesTheAdjustmentLinesWithoutClosing()
         Shipment()
         MDL_F71_001.m_ListPath = IO.Path.GetTempFileName()
