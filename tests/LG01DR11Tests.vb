@@ -71,6 +71,35 @@ Public Class LG01DR11Tests
     End Sub
 
     <Test>
+    Public Sub LG01_ExcelWritesTheOrderedQuantityOfALateShipment()
+        Sql("INSERT INTO D06_JYU_HD (KAISYA_CD, JDATA_NO, JYU_NO, TOKSK_CD, HAIT_YMD) VALUES ('0001', 7903, '7903', 'T79', '" & Ymd(-2) & "')",
+            "INSERT INTO D07_JYU_BD (KAISYA_CD, JDATA_NO, JMEI_SEQ, HIN_CD, DENKU_CD, HIN_SYU_CD, SOUKO_CD, SUR, HENK_YMD, SYUKKA_FL) VALUES ('0001', 7903, 1, 'H79', '410', 'R79', 'S79', 5, '" & Ymd(4) & "', 0)")
+        Try
+            Using ui As New Ui, frm As ProductSchedule = Ui.Shown(Of ProductSchedule)("LG01")
+                Searched(frm)
+                Dim path As String = IO.Path.Combine(gstrMyTmpDirNm, "商品予定表.xlsx")
+                IO.File.Delete(path)
+                Using t As New Timer With {.Interval = 200}
+                    AddHandler t.Tick, Sub()
+                                           For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType.Name = "DialogForm").ToList()
+                                               f.Controls.OfType(Of Button)().First(Function(x) x.Text.Contains("Save") OrElse x.Text.Contains("保存")).PerformClick()
+                                           Next
+                                       End Sub
+                    t.Start()
+                    Ui.Click(frm, "btnF11")
+                End Using
+                Using pkg As New ExcelPackage(New IO.FileInfo(path))
+                    Dim ws As ExcelWorksheet = pkg.Workbook.Worksheets(1)
+                    Dim r As Integer = Enumerable.Range(10, 3).First(Function(i) ws.Cells("I" & i).Text = "出荷遅")
+                    Assert.That({ws.Cells("B" & r).Text, ws.Cells("J" & r).Text}, [Is].EqualTo({"7903", "5"}))
+                End Using
+            End Using
+        Finally
+            Sql("DELETE FROM D06_JYU_HD WHERE JDATA_NO = 7903", "DELETE FROM D07_JYU_BD WHERE JDATA_NO = 7903")
+        End Try
+    End Sub
+
+    <Test>
     Public Sub LG01_DoubleClickOnAnOrderStartsOrderEntry()
         Using ui As New Ui, frm As ProductSchedule = Ui.Shown(Of ProductSchedule)("LG01")
             Searched(frm)
