@@ -590,9 +590,8 @@ Partial Public Class SalesDetailForm
 			MDL_LU01_Main.m_frmSyori = New FRM_COM09_001(Me, True, New String() {"データ取得中", "データ出力中"})
 			MDL_LU01_Main.m_frmSyori.SetBarValue(1, 0, 0)
 
-			' m_Joken is refreshed from the screen before the export data is fetched. Only the
-			' sort keys, sales dates, customer range and product range are updated here. The
-			' closing-date, site, office and staff conditions keep their earlier values.
+			' m_Joken is refreshed from the screen before the export data is fetched, with the
+			' same conditions as a search.
 			With MDL_LU01_Main.m_Joken
 				.Key(1) = Me.cboKey1.SelectedItem.Text																										'集計単位(1)'
 				.Key(2) = Me.cboKey2.SelectedItem.Text																										'集計単位(2)'
@@ -603,6 +602,11 @@ Partial Public Class SalesDetailForm
 				.TokskCdTo = Me.txtTokskCdTo.Text																												'得意先コードTO'
 				.HinCdFr = Me.txtHinCdFr.Text																													'品目コードFROM'
 				.HinCdTo = Me.txtHinCdTo.Text																													'品目コードTO'
+				.SimeYmdFr = Trim(Me.txtSimeYmdFr.Text)																													'締日FROM'
+				.SimeYmdTo = Trim(Me.txtSimeYmdTo.Text)																													'締日TO'
+				.GenbaNm_Like = Me.txtGenbaNm.Text																												'現場名LIKE'
+				.JigyouCd = CType(Me.cboJigyou.SelectedItem.Tag, String)																													'事業所コード'
+				.TanCd = Me.txtTanCd.Text																															'担当者コード'
 			End With
 
 			''------------------------------------------------------------------
@@ -707,6 +711,7 @@ Partial Public Class SalesDetailForm
 			Try
 				If Not f12 Is Nothing Then
 					f12.Close()
+					f12.Dispose()
 					f12 = Nothing
 				End If
 			Catch ex As Exception
