@@ -47,6 +47,26 @@ Public Class LS31LU62D17Tests
     End Sub
 
     <Test>
+    Public Sub LU62_ListsAReturnNotYetInspected()
+        TestServer.Login("LU62")
+        Sql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, SEQSK_CD, TOKSK_NM1, TOKSK_RM, OYA_FL, SIYO_KBN) VALUES ('0001', 'T62H', 'T62H', N'六二返却', N'六二返', 1, 1)",
+            "INSERT INTO M62_HIN_SYU (KAISYA_CD, HIN_SYU_CD, HIN_SYU_NM, HIN_SYU_RM, HIN_SYU_BNR) VALUES ('0001', 'R62H', N'日極', N'日極', 111)",
+            "INSERT INTO D06_JYU_HD (KAISYA_CD, JDATA_NO, JYU_NO, TOKSK_CD, START_YMD, HAIT_YMD) VALUES ('0001', 6211, '6211', 'T62H', '20261201', '20261201')",
+            "INSERT INTO D07_JYU_BD (KAISYA_CD, JDATA_NO, JMEI_SEQ, LINE_NO, GYO_SYU_FL, HIN_CD, HIN_NM1, HIN_SYU_CD, SUR, TANKA) VALUES ('0001', 6211, 1, 1, 0, 'H62H', N'六二返却足場', 'R62H', 2, 100), ('0001', 6211, 1, 2, 1, '', N'基本料', 'R62H', 2, 500)",
+            "INSERT INTO D08_SYUKKA (KAISYA_CD, SYUKKA_DATA_NO, JDATA_NO, JYU_NO, JMEI_SEQ, SYUKKA_SUR, TANKA, START_YMD, HAIT_YMD, TOKSK_CD, HIN_CD, HIN_SYU_CD) VALUES ('0001', 6211, 6211, '6211', 1, 2, 100, '20261201', '20261201', 'T62H', 'H62H', 'R62H')",
+            "INSERT INTO D13_HENKYAK (KAISYA_CD, HENK_DATA_NO, SYUKKA_DATA_NO, JDATA_NO, JMEI_SEQ, JYU_NO, HENK_YMD, HENK_SUR) VALUES ('0001', 6211, 6211, 6211, 1, '6211', '20261210', 1)")
+        Using ui As New Ui, frm As FRM_LU62_001 = Ui.Shown(Of FRM_LU62_001)("LU62")
+            Ui.Find(Of Ctl_GcColorDate)(frm, "txtKikanFr").Value = #12/1/2026#
+            Ui.Find(Of Ctl_GcColorDate)(frm, "txtKikanTo").Value = #12/31/2026#
+            Ui.Find(Of Control)(frm, "txtTokskCd").Text = "T62H"
+            Ui.Click(frm, "btnSearch")
+            Assert.That(ui.Messages, [Is].Empty)
+            Dim sh = Ui.Sheet(frm, "spd1")
+            Assert.That(Enumerable.Range(0, sh.RowCount).Select(Function(r) sh.Cells(r, 3).Text), Has.Some.Contains("12/10"))
+        End Using
+    End Sub
+
+    <Test>
     Public Sub D17_PreviewFillsTheRentalCertificate()
         Sql("INSERT INTO D17_CAR_RENT (KAISYA_CD, DATA_NO, KARI_NAME, UNTE_NAME, KASI_KIKAN_FROM_YMD) VALUES ('0001', 93001, N'三〇借受', N'三〇運転', '20261201')")
         Using ui As New Ui, frm As CarRentalEntryForm = DL11D17Tests.D17("btnF8", "93001")
