@@ -86,6 +86,41 @@ Public Class LU01Tests
     End Sub
 
     <Test>
+    Public Sub SavedConditionKeepsTheSalesGoodsOption()
+        Using ui As New Ui, frm As SalesDetailForm = Searched()
+            Using dlg As New FRM_LU01_002("八三のレンタル")
+                dlg.Show()
+                Ui.Find(Of CheckBox)(dlg, "chkHanbai").Checked = False
+                Ui.Click(dlg, "btnHozonUwagaki")
+            End Using
+            Pick(frm, "得意先別売上明細表")
+            Pick(frm, "八三のレンタル")
+            Using dlg As New FRM_LU01_002("八三のレンタル")
+                Assert.That(Ui.Find(Of CheckBox)(dlg, "chkRental").Checked And Not Ui.Find(Of CheckBox)(dlg, "chkHanbai").Checked, String.Join(" / ", ui.Messages))
+            End Using
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub BlankSiteGetsOneSubtotal()
+        Using ui As New Ui, frm As SalesDetailForm = Searched()
+            Pick(frm, "売上合計表")
+            Using dlg As New FRM_LU01_002("売上合計表")
+                dlg.Show()
+                Ui.Find(Of CheckBox)(dlg, "chkGokeiOn2").Checked = True
+                Ui.Click(dlg, "btnOk")
+            End Using
+            FK04_GetComboSelectIndex(Ui.Find(Of Ctl_GcColorCombo)(frm, "cboKey1"), "得意先")
+            FK04_GetComboSelectIndex(Ui.Find(Of Ctl_GcColorCombo)(frm, "cboKey2"), "現場")
+            FK04_GetComboSelectIndex(Ui.Find(Of Ctl_GcColorCombo)(frm, "cboKey3"), "伝票No")
+            Ui.Click(frm, "btnSearch")
+            Dim sh As FarPoint.Win.Spread.SheetView = Ui.Find(Of FarPoint.Win.Spread.FpSpread)(frm, "spdMain").ActiveSheet
+            ' One subtotal for the blank site and one for the customer.
+            Assert.That(Enumerable.Range(0, sh.RowCount).Count(Function(r) CStr(sh.Cells(r, 0).Value) = "1"), [Is].EqualTo(2), Cells(frm) & String.Join(" / ", ui.Messages))
+        End Using
+    End Sub
+
+    <Test>
     Public Sub ExcelWritesTheRows()
         Using ui As New Ui, frm As SalesDetailForm = Searched()
             Dim path As String = IO.Path.Combine(gstrMyTmpDirNm, "得意先別売上明細表.xlsx")
@@ -120,6 +155,19 @@ Public Class LU01Tests
             Dim lines As String() = IO.File.ReadAllLines(IO.Path.Combine(gstrMyTmpDirNm, "wk_売上明細表ExpData.txt"), Text.Encoding.GetEncoding("shift_jis"))
             Assert.That(lines(0), [Is].EqualTo("伝票No" & vbTab & "数量"))
             Assert.That(lines, Has.Member("8301" & vbTab & "2").And.Member("8302" & vbTab & "1"))
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub ExportTakesTheSiteFromTheScreen()
+        Using ui As New Ui, frm As SalesDetailForm = Searched()
+            Ui.Find(Of Control)(frm, "txtGenbaNm").Text = "八三にない現場"
+            WithDialog("FRM_FK12_001", Sub(d)
+                                           Dim lst = Ui.Find(Of CheckedListBox)(d, "lstCol")
+                                           lst.SetItemChecked(lst.Items.IndexOf("伝票No"), True)
+                                           Ui.Click(d, "btnOK")
+                                       End Sub, Sub() Ui.Click(frm, "btnF9"))
+            Assert.That(ui.Messages, Has.Member("出力データは０件でした。"))
         End Using
     End Sub
 
