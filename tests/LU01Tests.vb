@@ -102,7 +102,7 @@ Public Class LU01Tests
     End Sub
 
     <Test>
-    Public Sub BlankSiteGetsOneSubtotal()
+    Public Sub BlankOrderNoGetsOneSubtotal()
         Using ui As New Ui, frm As SalesDetailForm = Searched()
             Pick(frm, "売上合計表")
             Using dlg As New FRM_LU01_002("売上合計表")
@@ -111,11 +111,11 @@ Public Class LU01Tests
                 Ui.Click(dlg, "btnOk")
             End Using
             FK04_GetComboSelectIndex(Ui.Find(Of Ctl_GcColorCombo)(frm, "cboKey1"), "得意先")
-            FK04_GetComboSelectIndex(Ui.Find(Of Ctl_GcColorCombo)(frm, "cboKey2"), "現場")
+            FK04_GetComboSelectIndex(Ui.Find(Of Ctl_GcColorCombo)(frm, "cboKey2"), "受注No")
             FK04_GetComboSelectIndex(Ui.Find(Of Ctl_GcColorCombo)(frm, "cboKey3"), "伝票No")
             Ui.Click(frm, "btnSearch")
             Dim sh As FarPoint.Win.Spread.SheetView = Ui.Find(Of FarPoint.Win.Spread.FpSpread)(frm, "spdMain").ActiveSheet
-            ' One subtotal for the blank site and one for the customer.
+            ' One subtotal for the blank order number and one for the customer.
             Assert.That(Enumerable.Range(0, sh.RowCount).Count(Function(r) CStr(sh.Cells(r, 0).Value) = "1"), [Is].EqualTo(2), Cells(frm) & String.Join(" / ", ui.Messages))
         End Using
     End Sub
