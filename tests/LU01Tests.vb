@@ -144,6 +144,15 @@ Public Class LU01Tests
     End Sub
 
     <Test>
+    Public Sub PrintedTextHasNoLineBreak()
+        Sql("INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, SIME_YMD, TOKSK_CD, SEQSK_CD, GENKAKE_FL) VALUES ('0001', 8311, 8311, '20261105', '20261199', 'T83', 'T83', 1)",
+            "INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1, GYO_SYU_FL, SUR, TANKA, KIN, ZEIOFF) VALUES ('0001', 8311, 1, 1, 'D83', 'H83', N'八三" & vbCrLf & "改行足場', 0, 1, 500, 500, 500)")
+        Using ui As New Ui, frm As SalesDetailForm = Searched("20261101", "20261130")
+            Assert.That(ui.Printed(frm, "売上明細表"), Does.Contain("|八三 改行足場|"), String.Join(" / ", ui.Messages))
+        End Using
+    End Sub
+
+    <Test>
     Public Sub ExportWritesTheChosenColumns()
         Using ui As New Ui, frm As SalesDetailForm = Searched()
             WithDialog("FRM_FK12_001", Sub(d)
