@@ -149,7 +149,7 @@ Public Module Com05
 
             'エラー処理
         Catch ex As Exception
-            m_errCom05 = "------- " & Now.ToString("yyyy/MM/dd hh:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "------- " & vbCrLf
+            m_errCom05 = "------- " & Now.ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "------- " & vbCrLf
             m_errCom05 = m_errCom05 & "[Message]     " & ex.Message & vbCrLf
             m_errCom05 = m_errCom05 & "[Source]      " & ex.Source & vbCrLf
             m_errCom05 = m_errCom05 & "[StackTrace]  " & vbCrLf & ex.StackTrace & vbCrLf
@@ -226,7 +226,7 @@ Public Module Com05
 
             'エラー処理
         Catch ex As Exception
-            m_errCom05 = "------- " & Now.ToString("yyyy/MM/dd hh:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "------- " & vbCrLf
+            m_errCom05 = "------- " & Now.ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "------- " & vbCrLf
             m_errCom05 = m_errCom05 & "[Message]     " & ex.Message & vbCrLf
             m_errCom05 = m_errCom05 & "[Source]      " & ex.Source & vbCrLf
             m_errCom05 = m_errCom05 & "[StackTrace]  " & vbCrLf & ex.StackTrace & vbCrLf
@@ -282,7 +282,7 @@ Public Module Com05
 
             'エラー処理
         Catch ex As Exception
-            m_errCom05 = "------- " & Now.ToString("yyyy/MM/dd hh:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "------- " & vbCrLf
+            m_errCom05 = "------- " & Now.ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "------- " & vbCrLf
             m_errCom05 = m_errCom05 & "[Message]     " & ex.Message & vbCrLf
             m_errCom05 = m_errCom05 & "[Source]      " & ex.Source & vbCrLf
             m_errCom05 = m_errCom05 & "[StackTrace]  " & vbCrLf & ex.StackTrace & vbCrLf
@@ -336,7 +336,7 @@ Public Module Com05
 
             'エラー処理
         Catch ex As Exception
-            m_errCom05 = "------- " & Now.ToString("yyyy/MM/dd hh:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "------- " & vbCrLf
+            m_errCom05 = "------- " & Now.ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "------- " & vbCrLf
             m_errCom05 = m_errCom05 & "[Message]     " & ex.Message & vbCrLf
             m_errCom05 = m_errCom05 & "[Source]      " & ex.Source & vbCrLf
             m_errCom05 = m_errCom05 & "[StackTrace]  " & vbCrLf & ex.StackTrace & vbCrLf
@@ -389,7 +389,7 @@ Public Module Com05
 
             'エラー処理
         Catch ex As Exception
-            m_errCom05 = "------- " & Now.ToString("yyyy/MM/dd hh:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "------- " & vbCrLf
+            m_errCom05 = "------- " & Now.ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "------- " & vbCrLf
             m_errCom05 = m_errCom05 & "[Message]     " & ex.Message & vbCrLf
             m_errCom05 = m_errCom05 & "[Source]      " & ex.Source & vbCrLf
             m_errCom05 = m_errCom05 & "[StackTrace]  " & vbCrLf & ex.StackTrace & vbCrLf
@@ -542,7 +542,7 @@ Public Module Com05
 
             'エラー処理
         Catch ex As Exception
-            m_errCom05 = "------- " & Now.ToString("yyyy/MM/dd hh:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "------- " & vbCrLf
+            m_errCom05 = "------- " & Now.ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "------- " & vbCrLf
             m_errCom05 = m_errCom05 & "[Message]     " & ex.Message & vbCrLf
             m_errCom05 = m_errCom05 & "[Source]      " & ex.Source & vbCrLf
             m_errCom05 = m_errCom05 & "[StackTrace]  " & vbCrLf & ex.StackTrace & vbCrLf
