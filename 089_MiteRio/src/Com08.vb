@@ -284,7 +284,9 @@ R_Exit:
             Catch ex As Exception
             End Try
 
+            System.Runtime.InteropServices.Marshal.ReleaseComObject(L_HNTEX)
             L_HNTEX = Nothing
+            System.Runtime.InteropServices.Marshal.ReleaseComObject(L_ExcelAPP)
             L_ExcelAPP = Nothing
             ' 0 here means the book opened and the macro ran. Errors from Close or Quit are
             ' ignored.
@@ -303,6 +305,7 @@ R_Exit:
                                                   Nothing, L_HNTEX, Nothing)
                 Catch ex As Exception
                 End Try
+                System.Runtime.InteropServices.Marshal.ReleaseComObject(L_HNTEX)
                 L_HNTEX = Nothing
             End If
 
@@ -314,7 +317,12 @@ R_Exit:
                                                     Nothing, L_ExcelAPP, Nothing)
                 Catch ex As Exception
                 End Try
+                System.Runtime.InteropServices.Marshal.ReleaseComObject(L_ExcelAPP)
                 L_ExcelAPP = Nothing
+            End If
+            If L_Books IsNot Nothing Then
+                System.Runtime.InteropServices.Marshal.ReleaseComObject(L_Books)
+                L_Books = Nothing
             End If
         End Try
 
