@@ -43,4 +43,28 @@ Public Class FoundationTests
         Assert.That(msg, Does.Contain("9998"))
         TestServer.Login()
     End Sub
+
+    <Test>
+    Public Sub Com07_RoundsValuesBelowATenThousandth()
+        Assert.That(Com07.COM07_RoundDecimal(0.00004, 4, Com07.Com07_RoundKbn.Up), [Is].EqualTo(0.0001).Within(0.000000001))
+        Assert.That(Com07.COM07_MarumeEx(0.0000123, 2, True), [Is].EqualTo(0.000012).Within(0.000000001))
+    End Sub
+
+    <Test>
+    Public Sub Com06_ToCurrencyPutsNoCommasInTheFraction()
+        Assert.That(Com06.ToCurrency("1234.5678"), [Is].EqualTo("1,234.5678"))
+    End Sub
+
+    <Test>
+    Public Sub Com09_EnterOnAnOptionButtonGoesToTheBoxInItsPanel()
+        Using frm As New Form, pnl As New Panel, rad As New RadioButton With {.Checked = True, .TabIndex = 0}, txt As New TextBox With {.TabIndex = 1}
+            pnl.Controls.AddRange({rad, txt})
+            frm.Controls.Add(pnl)
+            frm.Show()
+            rad.Focus()
+            Com09.SetFocusToNextControl(frm, rad, True, True, True)
+            Application.DoEvents()
+            Assert.That(txt.Focused, [Is].True)
+        End Using
+    End Sub
 End Class
