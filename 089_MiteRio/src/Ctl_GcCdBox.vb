@@ -326,7 +326,8 @@ Public Class Ctl_GcCdBox
     End Sub
 
     Public Sub New(ByVal container As System.ComponentModel.IContainer)
-        MyBase.New()
+        MyBase.New(container)
+        Me.SideButtons.Clear()
         initializeCollections()
     End Sub
 
@@ -356,7 +357,7 @@ Public Class Ctl_GcCdBox
         ' Line breaks in pasted text are cut rather than kept.
         Me.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Cut
         Me.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Popup
-        ' This is the only side button on a box built with the default constructor.
+        ' This is the only side button.
         ' DropDownOpening turns its click into a search.
         Me.SideButtons.Add((New GrapeCity.Win.Editors.DropDownButton))
         ' Defaults are validation on, unknown codes replaced with the record's code, Space opens
