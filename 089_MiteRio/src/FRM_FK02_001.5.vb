@@ -566,8 +566,11 @@ Partial Public Class FRM_FK02_001
     End Sub
     'セル ダブルクリック
     Private Sub spdMain_CellDoubleClick(ByVal sender As System.Object, ByVal e As FarPoint.Win.Spread.CellClickEventArgs) Handles spdMain.CellDoubleClick
-        ' Both arguments are Nothing, so btnOk_Click must not use them.
-        btnOk_Click(Nothing, Nothing)
+        ' A double-click on a data cell does the same as OK. Both arguments are Nothing, so
+        ' btnOk_Click must not use them.
+        If Not e.ColumnHeader Then
+            btnOk_Click(Nothing, Nothing)
+        End If
     End Sub
     'スプレッドにフォーカスが入った時
     Private Sub spdMain_Enter(ByVal sender As Object, ByVal e As EventArgs) Handles spdMain.Enter
