@@ -1061,40 +1061,35 @@ Module MDL_LZ11_001
                 ' so codes sharing a prefix merge only while they sit next to each other in the
                 ' sort order chosen above.
                 If CStr(MDL_LZ11_Main.m_Joken.Keta) <> "" Then
-                    If CInt(MDL_LZ11_Main.m_Joken.Keta) <= strHinCd.Length Then
-                        If Not strHinCdPrev = strHinCd.Substring(0, CInt(MDL_LZ11_Main.m_Joken.Keta)).Trim Then
-                            If strHinCd.Length <= CInt(MDL_LZ11_Main.m_Joken.Keta) Then
-                                strHinCdPrev = strHinCd
-                            Else
-                                strHinCdPrev = strHinCd.Substring(0, CInt(MDL_LZ11_Main.m_Joken.Keta)).Trim
-                            End If
-
-                            '変更された商品コードで在庫の残数(ZAN)と今回発生(KON)の絞込み
-                            strHinCd = strHinCdPrev
-                            If PI_GropuCd = "" Then
-                                drZan = m_dsTmp.Tables.Item("ZAN").Select("HIN_CD LIKE '" & _
-                                                                                    strHinCd & "%' AND KANRI_NO = '" & _
-                                                                                    strKanriNo & "'")
-                                drKon = m_dsTmp.Tables.Item("KON").Select("HIN_CD LIKE '" & _
-                                                                                    strHinCd & "%' AND KANRI_NO = '" & _
-                                                                                    strKanriNo & "'")
-                            Else
-                                drZan = m_dsTmp.Tables.Item("ZAN").Select("GROUP_CD = '" & PI_GropuCd & _
-                                                                                    "' AND HIN_CD LIKE '" & _
-                                                                                    strHinCd & "%' AND KANRI_NO = '" & _
-                                                                                    strKanriNo & "'")
-                                drKon = m_dsTmp.Tables.Item("KON").Select("GROUP_CD = '" & PI_GropuCd & _
-                                                                                    "' AND HIN_CD LIKE '" & _
-                                                                                    strHinCd & "%' AND KANRI_NO = '" & _
-                                                                                    strKanriNo & "'")
-                            End If
+                    If Not strHinCdPrev = Left(strHinCd, CInt(MDL_LZ11_Main.m_Joken.Keta)).Trim Then
+                        If strHinCd.Length <= CInt(MDL_LZ11_Main.m_Joken.Keta) Then
+                            strHinCdPrev = strHinCd
                         Else
-                            ' Same prefix as the line already written; its quantities were
-                            ' included by the LIKE read.
-                            GoTo HinKeiCheck
+                            strHinCdPrev = strHinCd.Substring(0, CInt(MDL_LZ11_Main.m_Joken.Keta)).Trim
+                        End If
+
+                        '変更された商品コードで在庫の残数(ZAN)と今回発生(KON)の絞込み
+                        strHinCd = strHinCdPrev
+                        If PI_GropuCd = "" Then
+                            drZan = m_dsTmp.Tables.Item("ZAN").Select("HIN_CD LIKE '" & _
+                                                                                strHinCd & "%' AND KANRI_NO = '" & _
+                                                                                strKanriNo & "'")
+                            drKon = m_dsTmp.Tables.Item("KON").Select("HIN_CD LIKE '" & _
+                                                                                strHinCd & "%' AND KANRI_NO = '" & _
+                                                                                strKanriNo & "'")
+                        Else
+                            drZan = m_dsTmp.Tables.Item("ZAN").Select("GROUP_CD = '" & PI_GropuCd & _
+                                                                                "' AND HIN_CD LIKE '" & _
+                                                                                strHinCd & "%' AND KANRI_NO = '" & _
+                                                                                strKanriNo & "'")
+                            drKon = m_dsTmp.Tables.Item("KON").Select("GROUP_CD = '" & PI_GropuCd & _
+                                                                                "' AND HIN_CD LIKE '" & _
+                                                                                strHinCd & "%' AND KANRI_NO = '" & _
+                                                                                strKanriNo & "'")
                         End If
                     Else
-                        ' A code shorter than Keta gets no detail row and no ZAN or KON read.
+                        ' Same prefix as the line already written; its quantities were
+                        ' included by the LIKE read.
                         GoTo HinKeiCheck
                     End If
                 Else
