@@ -1146,12 +1146,6 @@ Module MDL_LZ11_001
                 dr("KANRI_NO") = strKanriNo
                 dr("TANA_HOU_NM") = drHin(ii)("TANA_HOU_NM").ToString.Trim                      '帳票項目（棚卸方法）
                 dr("TANKA") = Tanka                                                             '単価
-                ' SetDr_Meisai fills the row and also adds this product into the group total (and
-                ' into HinKei). This happens before the exclusion and stock-state
-                ' checks below, so group and grand totals include products whose rows are never
-                ' added to the table.
-                Call SetDr_Meisai(enmKei.NowKei, dr)
-
                 'ZeroUri、ZeroZanKonの条件を満たしていないか判定
 
                 If (MDL_LZ11_Main.m_Joken.Jogai_Hassei0 = False OrElse ( _
@@ -1193,6 +1187,9 @@ Module MDL_LZ11_001
                             GoTo HinKeiCheck
                         End If
                     End If
+                    ' SetDr_Meisai fills the row and also adds this product into the group total (and
+                    ' into HinKei), only for rows that are added.
+                    Call SetDr_Meisai(enmKei.NowKei, dr)
                     dt.Rows.Add(dr)
                 End If
 
