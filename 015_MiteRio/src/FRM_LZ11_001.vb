@@ -906,6 +906,7 @@ Partial Public Class FRM_LZ11_001
                             .Cell("**繰越数量", 0, outRow).Attr.Format = gstrFmtSurSyosuDisp
                             .Cell("**仕入数量", 0, outRow).Attr.Format = gstrFmtSurSyosuDisp
                             .Cell("**売上数量", 0, outRow).Attr.Format = gstrFmtSurSyosuDisp
+                            .Cell("**滅失全損数量", 0, outRow).Attr.Format = gstrFmtSurSyosuDisp
                             .Cell("**入庫数量", 0, outRow).Attr.Format = gstrFmtSurSyosuDisp
                             .Cell("**出庫数量", 0, outRow).Attr.Format = gstrFmtSurSyosuDisp
                             .Cell("**残高数量", 0, outRow).Attr.Format = gstrFmtSurSyosuDisp
