@@ -53,4 +53,28 @@ Public Class MinimumStockTests
             Assert.That(cells, Does.Contain("H381").And.Not.Contains("H382"))
         End Using
     End Sub
+
+    <Test>
+    Public Sub LZ13_DigitCountAsLongAsTheCodeListsTheProduct()
+        Using ui As New Ui, frm As FRM_LZ13_001 = Ui.Shown(Of FRM_LZ13_001)("LZ13")
+            Dim cells As String = Aggregated(ui, frm, "FRM_LZ13_002", Sub(d) Ui.Find(Of Control)(d, "txtKeta").Text = "4",
+                                             Sub(d) Ui.Find(Of Control)(d, "txtKeta").Text = "")
+            Assert.That(ui.Messages, [Is].Empty)
+            Assert.That(cells, Does.Contain("H381").And.Contains("H382"))
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub LZ13_UnderMinimumWarehouseTotalHoldsOnlyTheListedProduct()
+        Using ui As New Ui, frm As FRM_LZ13_001 = Ui.Shown(Of FRM_LZ13_001)("LZ13")
+            Ui.Find(Of Control)(frm, "txtSoukoCd").Text = "S38"
+            Ui.Find(Of Control)(frm, "txtHinCdFr").Text = "H381" : Ui.Find(Of Control)(frm, "txtHinCdTo").Text = "H382"
+            UsableScreenTests.Settings(frm, "FRM_LZ13_002", Sub(d) Ui.Find(Of Ctl_GcColorCombo)(d, "cboZaiko").SelectedIndex = 0)
+            Dim sh As FarPoint.Win.Spread.SheetView = Ui.Sheet(frm)
+            ' The closing stock (column 14) of the warehouse total row is that of the one product listed.
+            Dim total As Integer = Enumerable.Range(0, sh.RowCount).First(Function(r) sh.Cells(r, 4).Text.Contains("三八倉庫計"))
+            Assert.That(sh.Cells(total, 14).Text, [Is].EqualTo(sh.Cells(Ui.RowOf(sh, 0, "H381"), 14).Text), String.Join("|", ui.Messages))
+            UsableScreenTests.Settings(frm, "FRM_LZ13_002", Sub(d) Ui.Find(Of Ctl_GcColorCombo)(d, "cboZaiko").SelectedIndex = 2)
+        End Using
+    End Sub
 End Class

@@ -150,4 +150,13 @@ Public Class SharedClassTests
             TestServer.Login("LU43")
         End Try
     End Sub
+
+    <Test>
+    Public Sub SpdComm_EightDigitDateCellReadsAsThatDateAndIsNoChange()
+        Dim sh As New FarPoint.Win.Spread.SheetView With {.RowCount = 1, .ColumnCount = 1}
+        sh.Cells(0, 0).Value = "20250305"
+        Dim read As String = SpdComm.GetCellValue_Date(sh, 0, 0), upd As Boolean = True
+        SpdComm.SetCellValue_Date(sh, 0, 0, "20250305", upd)
+        Assert.That(read & "|" & upd, [Is].EqualTo("20250305|False"))
+    End Sub
 End Class
