@@ -45,6 +45,30 @@ Public Class MinimumStockTests
     End Sub
 
     <Test>
+    Public Sub LZ11_DigitCountLongerThanTheCodeListsTheProduct()
+        Using ui As New Ui, frm As FRM_LZ11_001 = Ui.Shown(Of FRM_LZ11_001)("LZ11")
+            Dim cells As String = Aggregated(ui, frm, "FRM_LZ11_002", Sub(d) Ui.Find(Of Control)(d, "txtKeta").Text = "5",
+                                             Sub(d) Ui.Find(Of Control)(d, "txtKeta").Text = "")
+            Assert.That(ui.Messages, [Is].Empty)
+            Assert.That(cells, Does.Contain("H381").And.Contains("H382"))
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub LZ11_UnderMinimumWarehouseTotalHoldsOnlyTheListedProduct()
+        Using ui As New Ui, frm As FRM_LZ11_001 = Ui.Shown(Of FRM_LZ11_001)("LZ11")
+            Ui.Find(Of Control)(frm, "txtSoukoCd").Text = "S38"
+            Ui.Find(Of Control)(frm, "txtHinCdFr").Text = "H381" : Ui.Find(Of Control)(frm, "txtHinCdTo").Text = "H382"
+            UsableScreenTests.Settings(frm, "FRM_LZ11_002", Sub(d) Ui.Find(Of RadioButton)(d, "radZaikoWare").Checked = True)
+            Dim sh As FarPoint.Win.Spread.SheetView = Ui.Sheet(frm)
+            ' The closing stock (column 14) of the warehouse total row is that of the one product listed.
+            Dim total As Integer = Enumerable.Range(0, sh.RowCount).First(Function(r) sh.Cells(r, 4).Text.Contains("三八倉庫計"))
+            Assert.That(sh.Cells(total, 14).Text, [Is].EqualTo(sh.Cells(Ui.RowOf(sh, 0, "H381"), 14).Text), String.Join("|", ui.Messages))
+            UsableScreenTests.Settings(frm, "FRM_LZ11_002", Sub(d) Ui.Find(Of RadioButton)(d, "radZaikoNoCheck").Checked = True)
+        End Using
+    End Sub
+
+    <Test>
     Public Sub LZ13_UnderMinimumListsOnlyTheProductBelowItsMinimum()
         Using ui As New Ui, frm As FRM_LZ13_001 = Ui.Shown(Of FRM_LZ13_001)("LZ13")
             Dim cells As String = Aggregated(ui, frm, "FRM_LZ13_002", Sub(d) Ui.Find(Of Ctl_GcColorCombo)(d, "cboZaiko").SelectedIndex = 0,
