@@ -351,6 +351,25 @@ Public Class StockReportTests
     End Sub
 
     <Test>
+    Public Sub LZ31_CountListKeepsAFractionalDifference()
+        Sql("INSERT INTO D41_NYUSYU_HD (KAISYA_CD, DATA_NO, DEN_YMD, SYUSOUKO_CD) VALUES ('0001', 3101, '" & Today.ToString("yyyyMMdd") & "', 'S17')",
+            "INSERT INTO D42_NYUSYU_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, HIN_CD, DENKU_CD, SUR) VALUES ('0001', 3101, 1, 1, 'H18', '713', 2.5)",
+            "UPDATE C15_UNYO SET UNYO_VAL = '1' WHERE KAISYA_CD = '0001' AND UNYO_KEY = 'SUR_SYOSU_DISP'")
+        Try
+            Using ui As New Ui, frm As FRM_LZ31_001 = Ui.Shown(Of FRM_LZ31_001)("LZ31")
+                Ui.Find(Of Control)(frm, "txtSoukoCd").Text = "S17"
+                Ui.Find(Of Ctl_GcColorCombo)(frm, "cboTyohyo").SelectedIndex = 1
+                Ui.Press(frm, "btnSearch")
+                Assert.That(Cells(Ui.Sheet(frm)), Does.Contain("H18").And.Contains("|2.5|"), String.Join("|", ui.Messages))
+                Assert.That(ui.Printed(frm, "棚卸リスト"), Does.Contain("|2.5|"))
+            End Using
+        Finally
+            Sql("DELETE FROM D42_NYUSYU_BD WHERE DATA_NO = 3101", "DELETE FROM D41_NYUSYU_HD WHERE DATA_NO = 3101",
+                "UPDATE C15_UNYO SET UNYO_VAL = '0' WHERE KAISYA_CD = '0001' AND UNYO_KEY = 'SUR_SYOSU_DISP'")
+        End Try
+    End Sub
+
+    <Test>
     Public Sub LZ31_Searches()
         Using ui As New Ui, frm As FRM_LZ31_001 = Ui.Shown(Of FRM_LZ31_001)("LZ31")
             Ui.Find(Of Control)(frm, "txtSoukoCd").Text = "S17"
