@@ -24,6 +24,23 @@ Public Class M35M33M62Tests
     End Sub
 
     <Test>
+    Public Sub M62_RegisteredType091CanBeSaved()
+        Try
+            Using ui As New Ui, frm As FRM_M62_001 = Ui.Shown(Of FRM_M62_001)("M62")
+                Dim sh = Ui.Sheet(frm, "spdMaster"), r As Integer = Ui.RowOf(sh, FRM_M62_001.enmCol.Cd, "091")
+                Assert.That(r, [Is].GreaterThanOrEqualTo(0), String.Join("|", ui.Messages))
+                Ui.Invoke(frm, "ShowEditor", r, CInt(FRM_M62_001.enmCol.Nm))
+                Ui.Find(Of Control)(frm, "txtItiranNm").Text = "出荷改"
+                Ui.Click(frm, "btnF5")
+                Ui.Wait(frm)
+                Assert.That(Val("SELECT HIN_SYU_NM FROM M62_HIN_SYU WHERE KAISYA_CD = '0001' AND HIN_SYU_CD = '091'"), [Is].EqualTo("出荷改"), String.Join("|", ui.Messages))
+            End Using
+        Finally
+            Sql("UPDATE M62_HIN_SYU SET HIN_SYU_NM = '出荷' WHERE KAISYA_CD = '0001' AND HIN_SYU_CD = '091'")
+        End Try
+    End Sub
+
+    <Test>
     Public Sub M35_OpenPeriodOfAClosedCustomerCanBeDeleted()
         Sql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, SEQSK_CD, TOKSK_NM1, TOKSK_RM, SEIQ_KAKUTEI_YMD) VALUES ('0001', 'T35', 'T35', N'三五商事', N'三五', '20261130')",
             "INSERT INTO M33_GENBA (KAISYA_CD, TOKSK_CD, GENBA_CD, GENBA_NM1, GENBA_RM, SIYO_KBN) VALUES ('0001', 'T35', 'G35', N'三五現場', N'三五', 1)",
