@@ -421,7 +421,7 @@ Partial Public Class GenbaRegistrationForm
                 startCol = 22 : endCol = 25
                 SpdComm.SetCellState(Me.spdMaster.ActiveSheet, PI_FirstRow, startCol, PI_LastRow, endCol, SpdComm.genmCellState.UnEditable_Skip)
             Else
-                SpdComm.SetCellState(Me.spdMaster.ActiveSheet, PI_FirstRow, 1, PI_LastRow, Me.spdMaster.ActiveSheet.ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
+                SpdComm.SetCellState(Me.spdMaster.ActiveSheet, PI_FirstRow, 2, PI_LastRow, Me.spdMaster.ActiveSheet.ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
             End If
 
             ret = 0

@@ -653,9 +653,9 @@ Partial Public Class FRM_M42_001
                     End If
 
                 Else
-                    ' Without the needed permission, every column from 1 to the last is locked,
-                    ' overriding the delete check state set above.
-                    SpdComm.SetCellState(.ActiveSheet, PI_FirstRow, 1, PI_LastRow, .ActiveSheet.ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
+                    ' Without the needed permission, every column after the delete check is
+                    ' locked.
+                    SpdComm.SetCellState(.ActiveSheet, PI_FirstRow, 2, PI_LastRow, .ActiveSheet.ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
                 End If
 
             End With
