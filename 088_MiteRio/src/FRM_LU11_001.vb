@@ -678,20 +678,7 @@ Public Class FRM_LU11_001
                             'グループ変わった
                             'コントロールブレイク時集計
 
-                            If ExistTableName(m_ds, dtBk.TableName) = True Then
-                                '同一テーブル名あり
-                                Dim cnt As Integer = 1
-                                ' Each retry appends to the name already suffixed. For example,
-                                ' "X" becomes "X01" and then "X0102". DataSet.Tables.Add would
-                                ' reject a duplicate name.
-                                dtBk.TableName = dtBk.TableName + cnt.ToString("00")
-                                Do While ExistTableName(m_ds, dtBk.TableName) = True
-                                    cnt += 1
-                                    dtBk.TableName = dtBk.TableName + cnt.ToString("00")
-                                Loop
-                            End If
-
-                            m_ds.Tables.Add(dtBk)
+                            Call AddTableWithFreeName(dtBk)
                             '集計を入れる
                             If AddGokeiRow(m_ds.Tables.Count - 1) < 0 Then Exit Function '集計行追加
                             dtBk = gdtFK26_Seqsk.Clone
@@ -713,16 +700,7 @@ Public Class FRM_LU11_001
             Next
 
             '最後に足す
-            If ExistTableName(m_ds, dtBk.TableName) = True Then
-                '同一テーブル名あり
-                Dim cnt As Integer = 1
-                dtBk.TableName = dtBk.TableName + cnt.ToString("00")
-                Do While ExistTableName(m_ds, dtBk.TableName) = True
-                    cnt += 1
-                    dtBk.TableName = dtBk.TableName + cnt.ToString("00")
-                Loop
-            End If
-            m_ds.Tables.Add(dtBk)
+            Call AddTableWithFreeName(dtBk)
 
             m_frmSyori.CountUp(0)
             Application.DoEvents()
@@ -760,6 +738,26 @@ Public Class FRM_LU11_001
 
 
     End Function
+
+    ''' <summary>
+    ''' Adds PI_dt to m_ds, first suffixing its name while m_ds holds a table of that name.
+    ''' </summary>
+    Private Sub AddTableWithFreeName(ByVal PI_dt As DataTable)
+        If ExistTableName(m_ds, PI_dt.TableName) = True Then
+            '同一テーブル名あり
+            Dim cnt As Integer = 1
+            ' Each retry appends to the name already suffixed. For example,
+            ' "X" becomes "X01" and then "X0102". DataSet.Tables.Add would
+            ' reject a duplicate name.
+            PI_dt.TableName = PI_dt.TableName + cnt.ToString("00")
+            Do While ExistTableName(m_ds, PI_dt.TableName) = True
+                cnt += 1
+                PI_dt.TableName = PI_dt.TableName + cnt.ToString("00")
+            Loop
+        End If
+
+        m_ds.Tables.Add(PI_dt)
+    End Sub
 
     '指定テーブル名があればTRUE
     Private Function ExistTableName(ByRef PI_ds As DataSet, PI_TableName As String) As Boolean
