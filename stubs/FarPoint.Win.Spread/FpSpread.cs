@@ -205,47 +205,47 @@ namespace FarPoint.Win.Spread
 
         // Layout: header sizes and the rectangle of a data cell in the current viewport. The frozen columns (rows) stay at the
         // left (top); the rest scroll, from the viewport's left column (top row), which is never a frozen one.
-        SheetView S => activeView?.sheet ?? ActiveSheet;
-        int FC => Math.Min(S.FrozenColumnCount, S.ColumnCount);
-        int FR => Math.Min(S.FrozenRowCount, S.RowCount);
-        int L => Math.Max(left, FC);
-        int T => Math.Max(top, FR);
-        int NextC(int c) => c + 1 < FC ? c + 1 : Math.Max(c + 1, L);
-        int NextR(int r) => r + 1 < FR ? r + 1 : Math.Max(r + 1, T);
+        SheetView Sheet => activeView?.sheet ?? ActiveSheet;
+        int FrozenColumns => Math.Min(Sheet.FrozenColumnCount, Sheet.ColumnCount);
+        int FrozenRows => Math.Min(Sheet.FrozenRowCount, Sheet.RowCount);
+        int ViewportLeft => Math.Max(left, FrozenColumns);
+        int ViewportTop => Math.Max(top, FrozenRows);
+        int NextC(int c) => c + 1 < FrozenColumns ? c + 1 : Math.Max(c + 1, ViewportLeft);
+        int NextR(int r) => r + 1 < FrozenRows ? r + 1 : Math.Max(r + 1, ViewportTop);
         static int Sum<X>(Lines<X> l, int a, int b) where X : Line { int n = 0; for (int i = Math.Min(a, b); i < Math.Max(a, b); i++) if (l.Get(i).Visible) n += (int)l.Get(i).Size; return b < a ? -n : n; }
-        int HeaderH { get { var s = S; int h = 0; for (int i = 0; i < s.ColumnHeader.RowCount; i++) h += (int)s.ColumnHeader.Rows.Get(i).Height; return h; } }
-        int HeaderW { get { var s = S; int w = 0; if (s.RowHeader.Visible) for (int i = 0; i < s.RowHeader.ColumnCount; i++) w += (int)s.RowHeader.Columns.Get(i).Width; return w; } }
-        int ColX(int c) { var s = S; return HeaderW + (c < FC ? Sum(s.Columns, 0, c) : Sum(s.Columns, 0, FC) + Sum(s.Columns, L, c)); }
-        int RowY(int r) { var s = S; return HeaderH + (r < FR ? Sum(s.Rows, 0, r) : Sum(s.Rows, 0, FR) + Sum(s.Rows, T, r)); }
+        int HeaderH { get { var s = Sheet; int h = 0; for (int i = 0; i < s.ColumnHeader.RowCount; i++) h += (int)s.ColumnHeader.Rows.Get(i).Height; return h; } }
+        int HeaderW { get { var s = Sheet; int w = 0; if (s.RowHeader.Visible) for (int i = 0; i < s.RowHeader.ColumnCount; i++) w += (int)s.RowHeader.Columns.Get(i).Width; return w; } }
+        int ColX(int c) { var s = Sheet; return HeaderW + (c < FrozenColumns ? Sum(s.Columns, 0, c) : Sum(s.Columns, 0, FrozenColumns) + Sum(s.Columns, ViewportLeft, c)); }
+        int RowY(int r) { var s = Sheet; return HeaderH + (r < FrozenRows ? Sum(s.Rows, 0, r) : Sum(s.Rows, 0, FrozenRows) + Sum(s.Rows, ViewportTop, r)); }
         Rectangle CellRect(int r, int c)
         {
-            var s = S; var cell = s.Cells.Get(r, c);
+            var s = Sheet; var cell = s.Cells.Get(r, c);
             int w = 0, h = 0;
             for (int j = c; j < Math.Min(s.ColumnCount, c + cell.ColumnSpan); j++) if (s.Columns.Get(j).Visible) w += (int)s.Columns.Get(j).Width;
             for (int i = r; i < Math.Min(s.RowCount, r + cell.RowSpan); i++) if (s.Rows.Get(i).Visible) h += (int)s.Rows.Get(i).Height;
             return new Rectangle(ColX(c), RowY(r), w, h);
         }
-        public Rectangle GetCellRectangle(int rowViewport, int columnViewport, int row, int column) { return S == null ? Rectangle.Empty : CellRect(row, column); }
+        public Rectangle GetCellRectangle(int rowViewport, int columnViewport, int row, int column) { return Sheet == null ? Rectangle.Empty : CellRect(row, column); }
 
         public void SetViewportTopRow(int rowViewport, int columnViewport, int row) { SetTop(row); }
         public void SetViewportLeftColumn(int rowViewport, int columnViewport, int column) { SetLeft(column); }
         public void SetActiveViewport(int sheet, int rowViewport, int columnViewport) { }
-        void SetTop(int r) { r = Math.Max(FR, Math.Min(r, S.RowCount - 1)); if (r == T) return; top = r; Invalidate(); TopChange?.Invoke(this, new TopChangeEventArgs()); }
-        void SetLeft(int c) { c = Math.Max(FC, Math.Min(c, S.ColumnCount - 1)); if (c == L) return; left = c; Invalidate(); LeftChange?.Invoke(this, new LeftChangeEventArgs()); }
+        void SetTop(int r) { r = Math.Max(FrozenRows, Math.Min(r, Sheet.RowCount - 1)); if (r == ViewportTop) return; top = r; Invalidate(); TopChange?.Invoke(this, new TopChangeEventArgs()); }
+        void SetLeft(int c) { c = Math.Max(FrozenColumns, Math.Min(c, Sheet.ColumnCount - 1)); if (c == ViewportLeft) return; left = c; Invalidate(); LeftChange?.Invoke(this, new LeftChangeEventArgs()); }
         public void ShowActiveCell(VerticalPosition v, HorizontalPosition h)
         {
-            var s = S; if (s == null) return;
+            var s = Sheet; if (s == null) return;
             int r = s.ActiveRowIndex, c = s.ActiveColumnIndex;
-            if (v == VerticalPosition.Top || r >= FR && r < T) SetTop(r);
-            else while (T < r && RowY(r + 1) > ClientSize.Height) SetTop(T + 1);
-            if (h == HorizontalPosition.Left || c >= FC && c < L) SetLeft(c);
-            else while (L < c && ColX(c + 1) > ClientSize.Width) SetLeft(L + 1);
+            if (v == VerticalPosition.Top || r >= FrozenRows && r < ViewportTop) SetTop(r);
+            else while (ViewportTop < r && RowY(r + 1) > ClientSize.Height) SetTop(ViewportTop + 1);
+            if (h == HorizontalPosition.Left || c >= FrozenColumns && c < ViewportLeft) SetLeft(c);
+            else while (ViewportLeft < c && ColX(c + 1) > ClientSize.Width) SetLeft(ViewportLeft + 1);
         }
 
         protected override void OnPaint(PaintEventArgs e)
         {
             base.OnPaint(e);
-            var s = S; if (s == null) return;
+            var s = Sheet; if (s == null) return;
             var g = e.Graphics; var grid = s.HorizontalGridLine?.Color ?? Color.Silver;
             using (var pen = new Pen(grid))
             {
@@ -277,7 +277,7 @@ namespace FarPoint.Win.Spread
             foreach (var kv in a.data)
             {
                 int r0 = (int)(kv.Key >> 32), c0 = (int)(uint)kv.Key;
-                if ((r0 != r || c0 != c) && r0 <= r && c0 <= c && kv.Value.G("RowSpan", 1) + r0 > r && kv.Value.G("ColumnSpan", 1) + c0 > c) return true;
+                if ((r0 != r || c0 != c) && r0 <= r && c0 <= c && kv.Value.Setting("RowSpan", 1) + r0 > r && kv.Value.Setting("ColumnSpan", 1) + c0 > c) return true;
             }
             return false;
         }
@@ -314,7 +314,7 @@ namespace FarPoint.Win.Spread
         // Hit test: the data cell or header cell under a point.
         bool HitTest(Point pt, out int row, out int col, out bool colHeader, out bool rowHeader)
         {
-            var s = S; row = col = -1; colHeader = pt.Y < HeaderH; rowHeader = pt.X < HeaderW;
+            var s = Sheet; row = col = -1; colHeader = pt.Y < HeaderH; rowHeader = pt.X < HeaderW;
             if (s == null) return false;
             for (int r = NextR(-1); r < s.RowCount; r = NextR(r)) if (s.Rows.Get(r).Visible && pt.Y >= RowY(r) && pt.Y < RowY(r) + s.Rows.Get(r).Height) { row = r; break; }
             for (int c = NextC(-1); c < s.ColumnCount; c = NextC(c)) if (s.Columns.Get(c).Visible && pt.X >= ColX(c) && pt.X < ColX(c) + s.Columns.Get(c).Width) { col = c; break; }
@@ -326,7 +326,7 @@ namespace FarPoint.Win.Spread
         // ExtendedSelect) adds the row to the selected ones or takes it out again.
         bool MoveTo(int r, int c, bool click = false)
         {
-            var s = S; if (s == null || r < 0 || c < 0 || r >= s.RowCount || c >= s.ColumnCount) return false;
+            var s = Sheet; if (s == null || r < 0 || c < 0 || r >= s.RowCount || c >= s.ColumnCount) return false;
             var om = s.OperationMode; bool moved = r != s.ar || c != s.ac;
             bool rows = om == OperationMode.RowMode || om == OperationMode.SingleSelect || om == OperationMode.MultiSelect || om == OperationMode.ExtendedSelect || s.SelectionUnit == Model.SelectionUnit.Row;
             if (!moved && !(rows && click)) return true;
@@ -350,9 +350,9 @@ namespace FarPoint.Win.Spread
             Focus();
             if (HitTest(e.Location, out int r, out int c, out bool ch, out bool rh))
             {
-                var s = S;
-                for (int k = c; ch && k >= Math.Max(0, c - 1); k--) if ((k < FC || k >= L) && Math.Abs(e.X - ColX(k) - s.Columns.Get(k).Width) <= 3 && s.Columns.Get(k).Resizable) { dragCol = k; return; }
-                for (int k = r; rh && !ch && k >= Math.Max(0, r - 1); k--) if ((k < FR || k >= T) && Math.Abs(e.Y - RowY(k) - s.Rows.Get(k).Height) <= 3 && s.Rows.Get(k).Resizable) { dragRow = k; return; }
+                var s = Sheet;
+                for (int k = c; ch && k >= Math.Max(0, c - 1); k--) if ((k < FrozenColumns || k >= ViewportLeft) && Math.Abs(e.X - ColX(k) - s.Columns.Get(k).Width) <= 3 && s.Columns.Get(k).Resizable) { dragCol = k; return; }
+                for (int k = r; rh && !ch && k >= Math.Max(0, r - 1); k--) if ((k < FrozenRows || k >= ViewportTop) && Math.Abs(e.Y - RowY(k) - s.Rows.Get(k).Height) <= 3 && s.Rows.Get(k).Resizable) { dragRow = k; return; }
                 var a = new CellClickEventArgs(r, c, e.X, e.Y, e.Button, rh, ch);
                 CellClick?.Invoke(this, a);
                 if (a.Cancel) { base.OnMouseDown(e); return; }
@@ -390,7 +390,7 @@ namespace FarPoint.Win.Spread
         }
         protected override void OnMouseMove(MouseEventArgs e)
         {
-            var s = S;
+            var s = Sheet;
             if (dragCol >= 0) s.Columns.Get(dragCol).Width = Math.Max(4, e.X - ColX(dragCol));
             else if (dragRow >= 0) s.Rows.Get(dragRow).Height = Math.Max(4, e.Y - RowY(dragRow));
             else if (HitTest(e.Location, out int r, out int c, out bool ch, out bool rh) && !ch && !rh)
@@ -417,12 +417,12 @@ namespace FarPoint.Win.Spread
             foreach (var ch in t) { if (TextRenderer.MeasureText(line + ch, Font).Width > w) { yield return line; line = ""; } line += ch; }
             yield return line;
         }
-        protected override void OnMouseWheel(MouseEventArgs e) { if (S != null) SetTop(T - Math.Sign(e.Delta) * 3); base.OnMouseWheel(e); }
+        protected override void OnMouseWheel(MouseEventArgs e) { if (Sheet != null) SetTop(ViewportTop - Math.Sign(e.Delta) * 3); base.OnMouseWheel(e); }
         protected override bool IsInputKey(Keys k) { return (k & Keys.KeyCode) is Keys.Up or Keys.Down or Keys.Left or Keys.Right or Keys.Tab or Keys.Enter || base.IsInputKey(k); }
         protected override void OnKeyDown(KeyEventArgs e)
         {
             base.OnKeyDown(e);
-            var s = S; if (e.Handled || s == null || Killed(e.KeyData)) return;
+            var s = Sheet; if (e.Handled || s == null || Killed(e.KeyData)) return;
             int r = s.ar, c = s.ac;
             switch (e.KeyCode)
             {
@@ -447,7 +447,7 @@ namespace FarPoint.Win.Spread
         }
         void BeginEdit(string first)
         {
-            var s = S; if (s == null || s.RowCount == 0 || s.ColumnCount == 0 || !Editable(s, s.ar, s.ac)) return;
+            var s = Sheet; if (s == null || s.RowCount == 0 || s.ColumnCount == 0 || !Editable(s, s.ar, s.ac)) return;
             var ct = s.Cells.Get(s.ar, s.ac).CellType;
             if (ct is ButtonCellType || ct is CheckBoxCellType) return;
             ed = s.ar; ec = s.ac;
@@ -462,7 +462,7 @@ namespace FarPoint.Win.Spread
         {
             if (ed < 0) return;
             int r = ed, c = ec; ed = ec = -1;
-            if (commit && S != null) S.Cells.Get(r, c).Text = editor.Text;
+            if (commit && Sheet != null) Sheet.Cells.Get(r, c).Text = editor.Text;
             editor.Visible = false; if (refocus) Focus();
         }
     }

@@ -68,27 +68,27 @@ namespace FarPoint.Win.Spread
     // A bag of named settings; unset entries fall back to the owner's chain.
     [Serializable] public class Bag
     {
-        internal Dictionary<string, object> p = new Dictionary<string, object>();
-        internal virtual object Raw(string n) { return p.TryGetValue(n, out var v) ? v : null; }
-        internal virtual void S(string n, object v) { p[n] = v; }
-        internal T G<T>(string n, T d = default(T)) { var v = Raw(n); return v is T t ? t : d; }
+        internal Dictionary<string, object> entries = new Dictionary<string, object>();
+        internal virtual object Raw(string n) { return entries.TryGetValue(n, out var v) ? v : null; }
+        internal virtual void Store(string n, object v) { entries[n] = v; }
+        internal T Setting<T>(string n, T d = default(T)) { var v = Raw(n); return v is T t ? t : d; }
     }
 
     [Serializable] public class StyleBase : GrapeCity.Spreadsheet.Win.BaseStyleInfo
     {
-        public CellHorizontalAlignment HorizontalAlignment { get => G<CellHorizontalAlignment>("HorizontalAlignment"); set => S("HorizontalAlignment", value); }
-        public CellVerticalAlignment VerticalAlignment { get => G<CellVerticalAlignment>("VerticalAlignment"); set => S("VerticalAlignment", value); }
-        public ICellType CellType { get => G<ICellType>("CellType"); set => S("CellType", value); }
-        public Color NoteIndicatorColor { get => G<Color>("NoteIndicatorColor"); set => S("NoteIndicatorColor", value); }
-        public VisualStyles VisualStyles { get => G<VisualStyles>("VisualStyles"); set => S("VisualStyles", value); }
-        public string StyleName { get => G<string>("StyleName"); set => S("StyleName", value); }
-        public object Tag { get => Raw("Tag"); set => S("Tag", value); }
+        public CellHorizontalAlignment HorizontalAlignment { get => Setting<CellHorizontalAlignment>("HorizontalAlignment"); set => Store("HorizontalAlignment", value); }
+        public CellVerticalAlignment VerticalAlignment { get => Setting<CellVerticalAlignment>("VerticalAlignment"); set => Store("VerticalAlignment", value); }
+        public ICellType CellType { get => Setting<ICellType>("CellType"); set => Store("CellType", value); }
+        public Color NoteIndicatorColor { get => Setting<Color>("NoteIndicatorColor"); set => Store("NoteIndicatorColor", value); }
+        public VisualStyles VisualStyles { get => Setting<VisualStyles>("VisualStyles"); set => Store("VisualStyles", value); }
+        public string StyleName { get => Setting<string>("StyleName"); set => Store("StyleName", value); }
+        public object Tag { get => Raw("Tag"); set => Store("Tag", value); }
     }
 
     [Serializable] public class StyleInfo : StyleBase
     {
-        public string Parent { get => G<string>("Parent"); set => S("Parent", value); }
-        public IRenderer Renderer { get => G<IRenderer>("Renderer"); set => S("Renderer", value); }
+        public string Parent { get => Setting<string>("Parent"); set => Store("Parent", value); }
+        public IRenderer Renderer { get => Setting<IRenderer>("Renderer"); set => Store("Renderer", value); }
     }
 
     [Serializable] public class NamedStyle : StyleInfo
@@ -117,31 +117,31 @@ namespace FarPoint.Win.Spread
         internal Area a; internal bool row; internal int i; internal Line to;
         internal Line(Area a, bool row, int i) { this.a = a; this.row = row; this.i = i; }
         internal override object Raw(string n) { return i < 0 ? base.Raw(n) : base.Raw(n) ?? (row ? (Line)a.Rows.Default : a.Columns.Default).Raw(n); }
-        internal override void S(string n, object v) { if (to == null) p[n] = v; else for (int k = i; k <= to.i; k++) (row ? (Line)a.Rows.Get(k) : a.Columns.Get(k)).p[n] = v; a.Changed(); }
-        public bool Visible { get => G("Visible", true); set => S("Visible", value); }
-        public bool Resizable { get => G("Resizable", true); set => S("Resizable", value); }
+        internal override void Store(string n, object v) { if (to == null) entries[n] = v; else for (int k = i; k <= to.i; k++) (row ? (Line)a.Rows.Get(k) : a.Columns.Get(k)).entries[n] = v; a.Changed(); }
+        public bool Visible { get => Setting("Visible", true); set => Store("Visible", value); }
+        public bool Resizable { get => Setting("Resizable", true); set => Store("Resizable", value); }
         // A sheet's column label is the text of its last column header row, a row label that of its last row header column.
         public string Label
         {
-            get => a is SheetView sv && i >= 0 ? Header(sv).Value is object v ? Convert.ToString(v) : null : G<string>("Label");
-            set { if (a is SheetView sv && i >= 0) Header(sv).Value = value; else S("Label", value); }
+            get => a is SheetView sv && i >= 0 ? Header(sv).Value is object v ? Convert.ToString(v) : null : Setting<string>("Label");
+            set { if (a is SheetView sv && i >= 0) Header(sv).Value = value; else Store("Label", value); }
         }
         Cell Header(SheetView sv) => row ? sv.RowHeader.Cells.Get(i, sv.RowHeader.ColumnCount - 1) : sv.ColumnHeader.Cells.Get(sv.ColumnHeader.RowCount - 1, i);
-        public string DataField { get => G<string>("DataField"); set => S("DataField", value); }
-        public bool AllowAutoSort { get => G<bool>("AllowAutoSort"); set => S("AllowAutoSort", value); }
-        internal float Size => G<float>(row ? "Height" : "Width", row ? 20f : 60f);
+        public string DataField { get => Setting<string>("DataField"); set => Store("DataField", value); }
+        public bool AllowAutoSort { get => Setting<bool>("AllowAutoSort"); set => Store("AllowAutoSort", value); }
+        internal float Size => Setting<float>(row ? "Height" : "Width", row ? 20f : 60f);
         public float GetPreferredWidth() { return a.Preferred(i, false); }
         public float GetPreferredHeight() { return a.Preferred(i, true); }
     }
     [Serializable] public class Row : Line
     {
         internal Row(Area a, int i) : base(a, true, i) { }
-        public float Height { get => Size; set => S("Height", value); }
+        public float Height { get => Size; set => Store("Height", value); }
     }
     [Serializable] public class Column : Line
     {
         internal Column(Area a, int i) : base(a, false, i) { }
-        public float Width { get => Size; set => S("Width", value); }
+        public float Width { get => Size; set => Store("Width", value); }
     }
 
     [Serializable] public abstract class Lines<T> where T : Line
@@ -156,7 +156,7 @@ namespace FarPoint.Win.Spread
         public T Get(int i) { if (i < 0) return Default; if (i >= l.Count) Fit(Math.Max(i + 1, Count)); return l[i]; }
         public T this[int i] => Get(i);
         // A block of lines from i to i2: setting applies to each, reading takes the first.
-        public T Get(int i, int i2) { var x = Make(Math.Min(i, i2)); x.p = Get(x.i).p; x.to = Get(Math.Max(i, i2)); return x; }
+        public T Get(int i, int i2) { var x = Make(Math.Min(i, i2)); x.entries = Get(x.i).entries; x.to = Get(Math.Max(i, i2)); return x; }
         public T this[int i, int i2] => Get(i, i2);
         public void Remove(int i, int n) { a.Insert(row, i, -n); }
         public void Add(int i, int n) { a.Insert(row, i, n); }
@@ -173,16 +173,16 @@ namespace FarPoint.Win.Spread
         internal Area a; internal int r, c, r2, c2;
         internal Cell(Area a, int r, int c, int r2, int c2) { this.a = a; this.r = r; this.c = c; this.r2 = r2; this.c2 = c2; }
         internal override object Raw(string n) { return a.Eff(r, c, n); }
-        internal override void S(string n, object v) { for (int i = r; i <= r2; i++) for (int j = c; j <= c2; j++) a.Data(i, j).p[n] = v; a.Changed(); }
-        public object Value { get => a.Value(r, c); set => S("Value", value); }
-        public string Text { get => a.Text(r, c); set => S("Value", a.Parse(r, c, value)); }
-        public string Note { get => G<string>("Note"); set => S("Note", value); }
-        public NoteStyle NoteStyle { get => G<NoteStyle>("NoteStyle"); set => S("NoteStyle", value); }
-        public int RowSpan { get => G("RowSpan", 1); set => S("RowSpan", value); }
-        public int ColumnSpan { get => G("ColumnSpan", 1); set => S("ColumnSpan", value); }
-        public IBorder Border { get => G<IBorder>("Border"); set => S("Border", value); }
-        public string ParseFormatString { get => G<string>("ParseFormatString"); set => S("ParseFormatString", value); }
-        public IFormatProvider ParseFormatInfo { get => G<IFormatProvider>("ParseFormatInfo"); set => S("ParseFormatInfo", value); }
+        internal override void Store(string n, object v) { for (int i = r; i <= r2; i++) for (int j = c; j <= c2; j++) a.Data(i, j).entries[n] = v; a.Changed(); }
+        public object Value { get => a.Value(r, c); set => Store("Value", value); }
+        public string Text { get => a.Text(r, c); set => Store("Value", a.Parse(r, c, value)); }
+        public string Note { get => Setting<string>("Note"); set => Store("Note", value); }
+        public NoteStyle NoteStyle { get => Setting<NoteStyle>("NoteStyle"); set => Store("NoteStyle", value); }
+        public int RowSpan { get => Setting("RowSpan", 1); set => Store("RowSpan", value); }
+        public int ColumnSpan { get => Setting("ColumnSpan", 1); set => Store("ColumnSpan", value); }
+        public IBorder Border { get => Setting<IBorder>("Border"); set => Store("Border", value); }
+        public string ParseFormatString { get => Setting<string>("ParseFormatString"); set => Store("ParseFormatString", value); }
+        public IFormatProvider ParseFormatInfo { get => Setting<IFormatProvider>("ParseFormatInfo"); set => Store("ParseFormatInfo", value); }
     }
 
     [Serializable] public class Cells
@@ -223,10 +223,10 @@ namespace FarPoint.Win.Spread
         internal CellData Data(int r, int c) { var k = K(r, c); if (!data.TryGetValue(k, out var d)) data[k] = d = new CellData(); return d; }
         internal object Eff(int r, int c, string n)
         {
-            if (data.TryGetValue(K(r, c), out var d) && d.p.TryGetValue(n, out var v)) return v;
+            if (data.TryGetValue(K(r, c), out var d) && d.entries.TryGetValue(n, out var v)) return v;
             if (n == "Value" || n == "Tag" || n == "Note" || n == "RowSpan" || n == "ColumnSpan" || n == "Border" || n == "NoteStyle") return null;
             // The cell's own named style comes before its row's and column's settings.
-            var sn = d != null && d.p.TryGetValue("StyleName", out var s) ? s as string : null;
+            var sn = d != null && d.entries.TryGetValue("StyleName", out var s) ? s as string : null;
             var x = (sn == null ? null : sheet.Owner?.NamedStyles.Find(sn))?.Raw(n);
             if (x != null) return x;
             x = (r >= 0 && r < Rows.l.Count ? Rows.l[r].Raw(n) : null) ?? (c >= 0 && c < Columns.l.Count ? Columns.l[c].Raw(n) : null);
@@ -292,13 +292,13 @@ namespace FarPoint.Win.Spread
     {
         internal ColumnHeaderArea(SheetView s) : base(s) { rc = 1; Rows.Fit(1); }
         public override int ColumnCount { get => sheet.ColumnCount; set => sheet.ColumnCount = value; }
-        public HeaderAutoText AutoText { get => G<HeaderAutoText>("AutoText", HeaderAutoText.Letters); set => S("AutoText", value); }
+        public HeaderAutoText AutoText { get => Setting<HeaderAutoText>("AutoText", HeaderAutoText.Letters); set => Store("AutoText", value); }
     }
     [Serializable] public class RowHeaderArea : Area
     {
         internal RowHeaderArea(SheetView s) : base(s) { cc = 1; Columns.Fit(1); }
         public override int RowCount { get => sheet.RowCount; set => sheet.RowCount = value; }
-        public bool Visible { get => G("Visible", true); set => S("Visible", value); }
+        public bool Visible { get => Setting("Visible", true); set => Store("Visible", value); }
     }
 
     [Serializable] public class NotesContainer
@@ -334,10 +334,10 @@ namespace FarPoint.Win.Spread
             RowCount = 3; ColumnCount = 3;
         }
         internal override void Changed() { owner?.Invalidate(); }
-        public void Reset() { data.Clear(); p.Clear(); DefaultStyle = new StyleInfo(); Init(); }
+        public void Reset() { data.Clear(); entries.Clear(); DefaultStyle = new StyleInfo(); Init(); }
         public void BeginInit() { }
         public void EndInit() { }
-        public string SheetName { get => G<string>("SheetName") ?? "Sheet1"; set => S("SheetName", value); }
+        public string SheetName { get => Setting<string>("SheetName") ?? "Sheet1"; set => Store("SheetName", value); }
         public ColumnHeaderArea ColumnHeader { get; private set; }
         public RowHeaderArea RowHeader { get; private set; }
         public ColumnHeaderArea ColumnFooter { get; private set; }
@@ -378,8 +378,8 @@ namespace FarPoint.Win.Spread
         public CellRange[] GetSelections() { return Models.Selection.Ranges.ToArray(); }
         public void SetValue(int r, int c, object v) { Cells.Get(r, c).Value = v; }
         public object GetValue(int r, int c) { return Value(r, c); }
-        public void SetNoteBounds(int r, int c, int x, int y, int w, int h) { Cells.Get(r, c).S("NoteBounds", new Rectangle(x, y, w, h)); }
-        public void SetColumnMerge(int c, MergePolicy m) { S("Merge" + c, m); }
+        public void SetNoteBounds(int r, int c, int x, int y, int w, int h) { Cells.Get(r, c).Store("NoteBounds", new Rectangle(x, y, w, h)); }
+        public void SetColumnMerge(int c, MergePolicy m) { Store("Merge" + c, m); }
         public void SetOutlineBorder(CellRange r, IBorder b) { Cells.Get(r.Row, r.Column, r.Row + r.RowCount - 1, r.Column + r.ColumnCount - 1).Border = b; }
         public void SetInsideBorder(CellRange r, IBorder b) { if (r.RowCount > 1 || r.ColumnCount > 1) Cells.Get(r.Row, r.Column, r.Row + r.RowCount - 1, r.Column + r.ColumnCount - 1).Border = b; }
         public int SelectionCount => Models.Selection.Ranges.Count;
@@ -391,8 +391,8 @@ namespace FarPoint.Win.Spread
             for (int i = 0; i < rn; i++) for (int j = 0; j < cn; j++)
                 {
                     var x = Data(r + i, c + j); var y = Data(r2 + i, c2 + j);
-                    if (dataOnly) { var v = x.Raw("Value"); x.p["Value"] = y.Raw("Value"); y.p["Value"] = v; }
-                    else { var t = x.p; x.p = y.p; y.p = t; }
+                    if (dataOnly) { var v = x.Raw("Value"); x.entries["Value"] = y.Raw("Value"); y.entries["Value"] = v; }
+                    else { var t = x.entries; x.entries = y.entries; y.entries = t; }
                 }
             Changed();
         }
@@ -438,7 +438,7 @@ namespace FarPoint.Win.Spread
             for (int j = 0; j < ColumnCount; j++)
             {
                 var f = Columns.Get(j).DataField;
-                if (f != null && dt.Columns.Contains(f)) for (int i = 0; i < dt.Rows.Count; i++) Data(i, j).p["Value"] = dt.Rows[i][f] is DBNull ? null : dt.Rows[i][f];
+                if (f != null && dt.Columns.Contains(f)) for (int i = 0; i < dt.Rows.Count; i++) Data(i, j).entries["Value"] = dt.Rows[i][f] is DBNull ? null : dt.Rows[i][f];
             }
             Changed();
         }
@@ -456,10 +456,10 @@ namespace GrapeCity.Spreadsheet.Win
     // The newer namespace of the grid's style base, which some designer files cast to.
     [Serializable] public class BaseStyleInfo : FarPoint.Win.Spread.Bag
     {
-        public Color BackColor { get => G<Color>("BackColor"); set => S("BackColor", value); }
-        public Color ForeColor { get => G<Color>("ForeColor"); set => S("ForeColor", value); }
-        public Font Font { get => G<Font>("Font"); set => S("Font", value); }
-        public bool Locked { get => G<bool>("Locked"); set => S("Locked", value); }
+        public Color BackColor { get => Setting<Color>("BackColor"); set => Store("BackColor", value); }
+        public Color ForeColor { get => Setting<Color>("ForeColor"); set => Store("ForeColor", value); }
+        public Font Font { get => Setting<Font>("Font"); set => Store("Font", value); }
+        public bool Locked { get => Setting<bool>("Locked"); set => Store("Locked", value); }
     }
 }
 
