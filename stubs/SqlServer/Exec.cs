@@ -10,14 +10,14 @@ partial class Session
     HashSet<string> dates;
 
     // Runs each statement of a batch; returns false after the first error, which ends the batch.
-    bool Exec(string text, Dictionary<string, object> prms, W w, bool rpc)
+    bool Exec(string text, Dictionary<string, object> prms, PacketWriter w, bool rpc)
     {
         var stmts = TSql.Split(text);
         int tok = rpc ? 0xFF : 0xFD;
         for (int i = 0; i < stmts.Count; i++)
         {
             int more = rpc || i < stmts.Count - 1 ? 1 : 0;
-            var body = new W();
+            var body = new PacketWriter();
             try { Statement(stmts[i], prms, body, tok, more); }
             catch (SqlError e)
             {
@@ -25,13 +25,13 @@ partial class Session
                 Done(w, tok, 2 | (rpc ? 1 : 0), 0, 0);
                 return false;
             }
-            w.Bytes(body.M.ToArray());
+            w.Bytes(body.Buffer.ToArray());
         }
         if (stmts.Count == 0 && !rpc) Done(w, tok, 0, 0, 0);
         return true;
     }
 
-    void Statement(List<string> t, Dictionary<string, object> prms, W w, int tok, int more)
+    void Statement(List<string> t, Dictionary<string, object> prms, PacketWriter w, int tok, int more)
     {
         string first = t[0].ToUpperInvariant(), second = t.Count > 1 ? t[1].ToUpperInvariant() : "";
         switch (first)
@@ -203,7 +203,7 @@ partial class Session
         return (vals.Any(v => Funcs.Str(v).Length > 4000) ? K.Max : K.Str, 0);
     }
 
-    static void Cell(W w, K k, int scale, object v)
+    static void Cell(PacketWriter w, K k, int scale, object v)
     {
         if (v is string e && e.Trim() == "" && k is K.Int or K.Big or K.Dec or K.Flt or K.Bit) v = 0L;
         decimal n = 0; DateTime dt = default;

@@ -7,33 +7,33 @@ using SQLitePCL;
 
 class SqlError(int number, string message) : Exception(message) { public int Number = number; }
 
-class W
+class PacketWriter
 {
-    public readonly MemoryStream M = new();
+    public readonly MemoryStream Buffer = new();
     readonly BinaryWriter b;
-    public W() => b = new BinaryWriter(M);
-    public W U8(int v) { b.Write((byte)v); return this; }
-    public W U16(int v) { b.Write((ushort)v); return this; }
-    public W I32(int v) { b.Write(v); return this; }
-    public W I64(long v) { b.Write(v); return this; }
-    public W F64(double v) { b.Write(v); return this; }
-    public W Bytes(byte[] v) { b.Write(v); return this; }
-    public W BStr(string s) => U8(s.Length).Bytes(Encoding.Unicode.GetBytes(s));
-    public W UsStr(string s) => U16(s.Length).Bytes(Encoding.Unicode.GetBytes(s));
-    public W Plp(byte[] v) { if (v == null) return I64(-1); I64(v.Length); if (v.Length > 0) I32(v.Length).Bytes(v); return I32(0); }
+    public PacketWriter() => b = new BinaryWriter(Buffer);
+    public PacketWriter U8(int v) { b.Write((byte)v); return this; }
+    public PacketWriter U16(int v) { b.Write((ushort)v); return this; }
+    public PacketWriter I32(int v) { b.Write(v); return this; }
+    public PacketWriter I64(long v) { b.Write(v); return this; }
+    public PacketWriter F64(double v) { b.Write(v); return this; }
+    public PacketWriter Bytes(byte[] v) { b.Write(v); return this; }
+    public PacketWriter BStr(string s) => U8(s.Length).Bytes(Encoding.Unicode.GetBytes(s));
+    public PacketWriter UsStr(string s) => U16(s.Length).Bytes(Encoding.Unicode.GetBytes(s));
+    public PacketWriter Plp(byte[] v) { if (v == null) return I64(-1); I64(v.Length); if (v.Length > 0) I32(v.Length).Bytes(v); return I32(0); }
 }
 
-class R(byte[] d, int p = 0)
+class PacketReader(byte[] d, int p = 0)
 {
-    public int P = p;
-    public bool More => P < d.Length;
-    public byte Peek => d[P];
-    public byte[] Bytes(int n) { var r = d[P..(P + n)]; P += n; return r; }
-    public int U8() => d[P++];
-    public int U16() { P += 2; return BitConverter.ToUInt16(d, P - 2); }
-    public int I32() { P += 4; return BitConverter.ToInt32(d, P - 4); }
-    public long I64() { P += 8; return BitConverter.ToInt64(d, P - 8); }
-    public long UInt(int n) { long v = 0; for (int i = n - 1; i >= 0; i--) v = v << 8 | d[P + i]; P += n; return v; }
+    public int Position = p;
+    public bool More => Position < d.Length;
+    public byte Peek => d[Position];
+    public byte[] Bytes(int n) { var r = d[Position..(Position + n)]; Position += n; return r; }
+    public int U8() => d[Position++];
+    public int U16() { Position += 2; return BitConverter.ToUInt16(d, Position - 2); }
+    public int I32() { Position += 4; return BitConverter.ToInt32(d, Position - 4); }
+    public long I64() { Position += 8; return BitConverter.ToInt64(d, Position - 8); }
+    public long UInt(int n) { long v = 0; for (int i = n - 1; i >= 0; i--) v = v << 8 | d[Position + i]; Position += n; return v; }
     public string UStr(int n) => Encoding.Unicode.GetString(Bytes(n * 2));
     public byte[] Plp()
     {
@@ -64,7 +64,7 @@ partial class Session(TcpClient client, string dbPath)
             raw.sqlite3_busy_timeout(cn.Handle, 30000);
             for (byte[] msg; (msg = Receive(out byte type, out byte status)) != null;)
             {
-                var w = new W();
+                var w = new PacketWriter();
                 if ((status & 0x18) != 0 && tranCount > 0) Rollback(null);
                 try
                 {
@@ -79,8 +79,8 @@ partial class Session(TcpClient client, string dbPath)
                         default: throw new SqlError(50000, "Unsupported TDS message " + type);
                     }
                 }
-                catch (SqlError e) { w = new W(); Error(w, e.Number, e.Message); Done(w, 0xFD, 2, 0, 0); }
-                Send(4, w.M.ToArray());
+                catch (SqlError e) { w = new PacketWriter(); Error(w, e.Number, e.Message); Done(w, 0xFD, 2, 0, 0); }
+                Send(4, w.Buffer.ToArray());
             }
         }
         catch (IOException) { }
@@ -127,20 +127,20 @@ partial class Session(TcpClient client, string dbPath)
     {
         // VERSION, ENCRYPTION = ENCRYPT_NOT_SUP, INSTOPT, THREADID, MARS
         var opts = new (int tok, byte[] val)[] { (0, new byte[] { 16, 0, 0, 0, 0, 0 }), (1, new byte[] { 2 }), (2, new byte[] { 0 }), (3, new byte[0]), (4, new byte[] { 0 }) };
-        var w = new W(); int off = opts.Length * 5 + 1;
+        var w = new PacketWriter(); int off = opts.Length * 5 + 1;
         foreach (var (tok, val) in opts) { w.U8(tok).U8(off >> 8).U8(off).U8(0).U8(val.Length); off += val.Length; }
         w.U8(0xFF);
         foreach (var o in opts) w.Bytes(o.val);
-        return w.M.ToArray();
+        return w.Buffer.ToArray();
     }
 
-    void Login(byte[] msg, W w)
+    void Login(byte[] msg, PacketWriter w)
     {
-        var r = new R(msg, 4);
+        var r = new PacketReader(msg, 4);
         var ver = r.Bytes(4);
         tds72 = ver[3] >= 0x72;
         packetSize = Math.Clamp(BitConverter.ToInt32(msg, 8), 512, 32767);
-        string dbName = new R(msg, BitConverter.ToUInt16(msg, 68)).UStr(BitConverter.ToUInt16(msg, 70));
+        string dbName = new PacketReader(msg, BitConverter.ToUInt16(msg, 68)).UStr(BitConverter.ToUInt16(msg, 70));
         Tok(w, 0xE3, t => t.U8(1).BStr(dbName == "" ? "master" : dbName).BStr("master"));
         Tok(w, 0xE3, t => t.U8(7).U8(5).Bytes(Collation).U8(0));
         Tok(w, 0xAD, t => t.U8(1).Bytes(ver.Reverse().ToArray()).BStr("Microsoft SQL Server").U8(16).U8(0).U8(0).U8(0));
@@ -148,20 +148,20 @@ partial class Session(TcpClient client, string dbPath)
         Done(w, 0xFD, 0, 0, 0);
     }
 
-    R Body(byte[] msg)
+    PacketReader Body(byte[] msg)
     {
-        var r = new R(msg);
-        if (tds72) r.P = r.I32();
+        var r = new PacketReader(msg);
+        if (tds72) r.Position = r.I32();
         return r;
     }
 
-    void Batch(byte[] msg, W w)
+    void Batch(byte[] msg, PacketWriter w)
     {
         var r = Body(msg);
-        Exec(Encoding.Unicode.GetString(msg, r.P, msg.Length - r.P), null, w, false);
+        Exec(Encoding.Unicode.GetString(msg, r.Position, msg.Length - r.Position), null, w, false);
     }
 
-    void Rpc(byte[] msg, W w)
+    void Rpc(byte[] msg, PacketWriter w)
     {
         var r = Body(msg);
         int nl = r.U16();
@@ -183,7 +183,7 @@ partial class Session(TcpClient client, string dbPath)
         Done(w, 0xFE, ok ? 0 : 2, 0xE0, 0);
     }
 
-    void TransactionManager(byte[] msg, W w)
+    void TransactionManager(byte[] msg, PacketWriter w)
     {
         switch (Body(msg).U16())
         {
@@ -195,7 +195,7 @@ partial class Session(TcpClient client, string dbPath)
         Done(w, 0xFD, 0, 0, 0);
     }
 
-    void Begin(W w)
+    void Begin(PacketWriter w)
     {
         if (tranCount++ > 0) return;
         Raw("BEGIN IMMEDIATE");
@@ -203,7 +203,7 @@ partial class Session(TcpClient client, string dbPath)
         Tok(w, 0xE3, t => t.U8(8).U8(8).Bytes(tranId).U8(0));
     }
 
-    void Commit(W w)
+    void Commit(PacketWriter w)
     {
         if (tranCount > 1) { tranCount--; return; }
         if (tranCount == 1) Raw("COMMIT");
@@ -211,33 +211,33 @@ partial class Session(TcpClient client, string dbPath)
         Tok(w, 0xE3, t => t.U8(9).U8(0).U8(8).Bytes(tranId));
     }
 
-    void Rollback(W w)
+    void Rollback(PacketWriter w)
     {
         if (tranCount > 0) Raw("ROLLBACK");
         tranCount = 0;
         if (w != null) Tok(w, 0xE3, t => t.U8(10).U8(0).U8(8).Bytes(tranId));
     }
 
-    static void Tok(W w, int token, Action<W> body)
+    static void Tok(PacketWriter w, int token, Action<PacketWriter> body)
     {
-        var t = new W(); body(t);
-        w.U8(token).U16((int)t.M.Length).Bytes(t.M.ToArray());
+        var t = new PacketWriter(); body(t);
+        w.U8(token).U16((int)t.Buffer.Length).Bytes(t.Buffer.ToArray());
     }
 
-    void Done(W w, int tok, int status, int cmd, long count)
+    void Done(PacketWriter w, int tok, int status, int cmd, long count)
     {
         w.U8(tok).U16(status).U16(cmd);
         if (tds72) w.I64(count); else w.I32((int)count);
     }
 
-    void Error(W w, int number, string message) => Tok(w, 0xAA, t =>
+    void Error(PacketWriter w, int number, string message) => Tok(w, 0xAA, t =>
     {
         t.I32(number).U8(1).U8(16).UsStr(message.Length > 4000 ? message[..4000] : message).BStr("MiteRio").BStr("");
         if (tds72) t.I32(1); else t.U16(1);
     });
 
     // Reads one RPC parameter's TYPE_INFO and value into long, double, string, byte[] or null.
-    static object Value(R r)
+    static object Value(PacketReader r)
     {
         int ty = r.U8();
         switch (ty)
