@@ -15,10 +15,10 @@ namespace AdvanceSoftware.VBReport7.Xlsx
         internal ExcelPackage pkg;
         internal string docName;
         internal ExcelWorksheet design, sheet;
-        internal int off, r1 = 1, r2;
+        internal int pageOffset, firstDesignRow = 1, lastDesignRow;
         internal Dictionary<string, ExcelCellAddress> marks;
         internal readonly Dictionary<ExcelWorksheet, string> names = new Dictionary<ExcelWorksheet, string>();
-        internal string[] orig;
+        internal string[] templateSheets;
         readonly Dictionary<string, Document> docs = new Dictionary<string, Document>();
         int copied = -1;
 
@@ -54,15 +54,15 @@ namespace AdvanceSoftware.VBReport7.Xlsx
             if (!name.StartsWith("**"))
             {
                 var a = new ExcelAddress(name);
-                return new CellRange(sheet.Cells[a.Start.Row + off + y, a.Start.Column + x, a.End.Row + off + y, a.End.Column + x]);
+                return new CellRange(sheet.Cells[a.Start.Row + pageOffset + y, a.Start.Column + x, a.End.Row + pageOffset + y, a.End.Column + x]);
             }
             if (!marks.TryGetValue(name, out var m)) throw new ArgumentException("セルが見つかりません: " + name);
-            return new CellRange(sheet.Cells[m.Row + off + y, m.Column + x]);
+            return new CellRange(sheet.Cells[m.Row + pageOffset + y, m.Column + x]);
         }
 
         // Columns and rows count from 0 within the current page.
         public CellRange Pos(int c1, int row1, int c2, int row2) =>
-            new CellRange(sheet?.Cells[row1 + 1 + off, c1 + 1, row2 + 1 + off, c2 + 1]);
+            new CellRange(sheet?.Cells[row1 + 1 + pageOffset, c1 + 1, row2 + 1 + pageOffset, c2 + 1]);
 
         public void ColumnCopy(int col) { copied = col; }
 
@@ -80,7 +80,7 @@ namespace AdvanceSoftware.VBReport7.Xlsx
             design = pkg.Workbook.Worksheets[sheetName] ?? throw new ArgumentException("シートが見つかりません: " + sheetName);
             sheet = pkg.Workbook.Worksheets.Add("~" + (names.Count + 1), design);
             names[sheet] = sheetName;
-            off = 0; r1 = 1; r2 = design.Dimension?.End.Row ?? 1;
+            pageOffset = 0; firstDesignRow = 1; lastDesignRow = design.Dimension?.End.Row ?? 1;
             marks = new Dictionary<string, ExcelCellAddress>();
             if (design.Dimension != null)
                 foreach (var c in design.Cells[design.Dimension.Address])
@@ -91,10 +91,10 @@ namespace AdvanceSoftware.VBReport7.Xlsx
         {
             if (sheet == null) return;
             FinishPage(false);
-            sheet.Row(r2 + off).PageBreak = true;
-            off += r2 - r1 + 1;
-            design.Cells[r1, 1, r2, Math.Max(1, design.Dimension?.End.Column ?? 1)].Copy(sheet.Cells[r1 + off, 1]);
-            for (int r = r1; r <= r2; r++) sheet.Row(r + off).Height = design.Row(r).Height;
+            sheet.Row(lastDesignRow + pageOffset).PageBreak = true;
+            pageOffset += lastDesignRow - firstDesignRow + 1;
+            design.Cells[firstDesignRow, 1, lastDesignRow, Math.Max(1, design.Dimension?.End.Column ?? 1)].Copy(sheet.Cells[firstDesignRow + pageOffset, 1]);
+            for (int r = firstDesignRow; r <= lastDesignRow; r++) sheet.Row(r + pageOffset).Height = design.Row(r).Height;
         }
 
         // Marker cells the code left unwritten, and their copies made by ColumnPaste, are emptied when their page is done.
@@ -102,7 +102,7 @@ namespace AdvanceSoftware.VBReport7.Xlsx
         {
             if (sheet == null) return;
             if (sheet.Dimension != null)
-                foreach (var c in sheet.Cells[off == 0 ? 1 : r1 + off, 1, off == 0 ? sheet.Dimension.End.Row : r2 + off, sheet.Dimension.End.Column])
+                foreach (var c in sheet.Cells[pageOffset == 0 ? 1 : firstDesignRow + pageOffset, 1, pageOffset == 0 ? sheet.Dimension.End.Row : lastDesignRow + pageOffset, sheet.Dimension.End.Column])
                     if (c.Value is string s && marks.ContainsKey(s)) c.Value = null;
             if (close) sheet = null;
         }
@@ -114,7 +114,7 @@ namespace AdvanceSoftware.VBReport7.Xlsx
             if (!File.Exists(path)) { Fail(ErrorNo.FileNotFound, "ファイルが見つかりません: " + FileName); return; }
             try { pkg = new ExcelPackage(new FileInfo(path)); }
             catch (IOException e) { Fail(ErrorNo.FileOpenError, e.Message); return; }
-            orig = pkg.Workbook.Worksheets.Select(w => w.Name).ToArray();
+            templateSheets = pkg.Workbook.Worksheets.Select(w => w.Name).ToArray();
         }
 
         internal void Close()
@@ -123,7 +123,7 @@ namespace AdvanceSoftware.VBReport7.Xlsx
             if (pkg == null) return;
             if (names.Count > 0)
             {
-                foreach (var n in orig) pkg.Workbook.Worksheets.Delete(n);
+                foreach (var n in templateSheets) pkg.Workbook.Worksheets.Delete(n);
                 foreach (var p in names)
                 {
                     var n = p.Value; for (int i = 2; pkg.Workbook.Worksheets[n] != null; i++) n = p.Value + "(" + i + ")";
@@ -150,53 +150,53 @@ namespace AdvanceSoftware.VBReport7
 
     public class ReportPart
     {
-        readonly XlsxReport r;
-        internal ReportPart(XlsxReport r) { this.r = r; }
+        readonly XlsxReport report;
+        internal ReportPart(XlsxReport report) { this.report = report; }
         public void Start(string name) => Start(0, name);
-        public void Start(VBReport.ReportMode mode = 0, string name = "") { r.Close(); r.docName = name; }
-        public void File() => r.Open();
-        public void End() => r.Close();
+        public void Start(VBReport.ReportMode mode = 0, string name = "") { report.Close(); report.docName = name; }
+        public void File() => report.Open();
+        public void End() => report.Close();
         // No PDF renderer here: the finished workbook is written where the code asks for the PDF.
-        public void SavePdf(string path) => r.Save(path);
+        public void SavePdf(string path) => report.Save(path);
     }
 
     public class PagePart
     {
-        readonly XlsxReport r;
-        internal PagePart(XlsxReport r) { this.r = r; }
-        public void Start(string sheetName, string key) => r.Begin(sheetName);
-        public void Next(bool copy) => r.NextPage();
+        readonly XlsxReport report;
+        internal PagePart(XlsxReport report) { this.report = report; }
+        public void Start(string sheetName, string key) => report.Begin(sheetName);
+        public void Next(bool copy) => report.NextPage();
         // The page is the design rows first..last (1-based); Next copies that block below the current page.
         public void Repeat(int first, int last = 0)
         {
-            if (r.sheet == null) return;
-            r.r1 = first; r.r2 = last > 0 ? last : r.design.Dimension?.End.Row ?? first;
+            if (report.sheet == null) return;
+            report.firstDesignRow = first; report.lastDesignRow = last > 0 ? last : report.design.Dimension?.End.Row ?? first;
         }
-        public void End() => r.FinishPage();
+        public void End() => report.FinishPage();
         public string Name
         {
-            get => r.sheet != null ? r.names[r.sheet] : "";
-            set { if (r.sheet != null) r.names[r.sheet] = value; }
+            get => report.sheet != null ? report.names[report.sheet] : "";
+            set { if (report.sheet != null) report.names[report.sheet] = value; }
         }
     }
 
     public class CellRange
     {
-        readonly ExcelRange g;
-        internal CellRange(ExcelRange g) { this.g = g; Attr = new CellAttr(g); }
+        readonly ExcelRange range;
+        internal CellRange(ExcelRange range) { this.range = range; Attr = new CellAttr(range); }
         public object Value
         {
-            get => g?.Value;
-            set { if (g != null) g.Value = value is DBNull ? null : value; }
+            get => range?.Value;
+            set { if (range != null) range.Value = value is DBNull ? null : value; }
         }
         public CellAttr Attr { get; }
     }
 
     public class CellAttr
     {
-        readonly ExcelRange g;
-        internal CellAttr(ExcelRange g) { this.g = g; }
-        void Do(Action<ExcelStyle> a) { if (g != null) a(g.Style); }
+        readonly ExcelRange range;
+        internal CellAttr(ExcelRange range) { this.range = range; }
+        void Do(Action<ExcelStyle> a) { if (range != null) a(range.Style); }
 
         public string Format { set => Do(s => s.Numberformat.Format = value); }
         public VBReport.FontStyle FontStyle
@@ -215,13 +215,13 @@ namespace AdvanceSoftware.VBReport7
         public float FontPoint { set => Do(s => s.Font.Size = value); }
         public string FontName { set => Do(s => s.Font.Name = value); }
         public bool WrapText { set => Do(s => s.WrapText = value); }
-        public bool MergeCells { set { if (g != null) g.Merge = value; } }
+        public bool MergeCells { set { if (range != null) range.Merge = value; } }
 
         public void LineTop(VBReport.BorderStyle style, VBReport.xlColor color) => Do(s => Line(s.Border.Top, style, color));
         public void LineBottom(VBReport.BorderStyle style, VBReport.xlColor color) => Do(s => Line(s.Border.Bottom, style, color));
         public void LineLeft(VBReport.BorderStyle style, VBReport.xlColor color) => Do(s => Line(s.Border.Left, style, color));
         public void LineRight(VBReport.BorderStyle style, VBReport.xlColor color) => Do(s => Line(s.Border.Right, style, color));
-        public void Box(VBReport.BoxType type, VBReport.BorderStyle style, VBReport.xlColor color) { if (g != null) g.Style.Border.BorderAround(Kind(style), ToColor(color)); }
+        public void Box(VBReport.BoxType type, VBReport.BorderStyle style, VBReport.xlColor color) { if (range != null) range.Style.Border.BorderAround(Kind(style), ToColor(color)); }
 
         static void Line(ExcelBorderItem b, VBReport.BorderStyle style, VBReport.xlColor color)
         {
