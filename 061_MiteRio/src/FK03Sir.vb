@@ -343,7 +343,7 @@ Public Module FK03Sir
         sbSelect.AppendLine("WHERE ")
         If ilog <> 0 Then
           ' Only history rows whose LOG_FL equals 4 are read.
-          sbSelect.AppendLine(" SH.LOG_FL = " & CStr(4) & " AND ")
+          sbSelect.AppendLine(" SH.LOG_FL = " & genmLogKbn.Sakujyo & " AND ")
         End If
         ' These DENKU_CD values are excluded only when the detail table is joined; searches
         ' without detail conditions do not filter on them.
@@ -493,7 +493,7 @@ Public Module FK03Sir
         If m_JokenFk03Sir.topN AndAlso m_JokenFk03Sir.LogData_Include Then
           sbSelect.AppendLine("ORDER BY ")
           Select Case m_JokenFk03Sir.SortField
-            Case 0
+            Case genmFK03SirSort.DEN_YMD
               If m_JokenFk03Sir.SortAsc = False Then
                 sbSelect.AppendLine(" HIT.DEN_YMD DESC, HIT.DEN_NO DESC ")
               Else
@@ -540,8 +540,7 @@ Public Module FK03Sir
         sbSelect.AppendLine(" ) AS SHA ")
         sbSelect.AppendLine("ORDER BY ")
         Select Case m_JokenFk03Sir.SortField
-          ' Case 0 is genmFK03SirSort.DEN_YMD.
-          Case 0
+          Case genmFK03SirSort.DEN_YMD
             If m_JokenFk03Sir.SortAsc = False Then
               sbSelect.AppendLine(" SHA.DEN_YMD DESC, SHA.DEN_NO DESC ")
             Else
@@ -772,9 +771,6 @@ Public Module FK03Sir
   End Enum
 
   Public Enum genmFK03SirSort
-    ''' <summary>
-    ''' DEN_YMD must keep the value 0, because two sort blocks test Case 0 instead of this name.
-    ''' </summary>
     DEN_YMD
     CHG_YMD
     DEN_NO

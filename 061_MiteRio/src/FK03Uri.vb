@@ -228,7 +228,7 @@ Public Module FK03Uri
             KENMEI = ""
             KEIJO_FL = genmKeijoFl.Mi
             ' 0 is the LOG_FL that every row of the current-data query carries.
-            LOG_FL = CType(0, genmLogKbn)
+            LOG_FL = genmLogKbn.CurRec
         End Sub
     End Structure
 

@@ -450,7 +450,7 @@ Public Module FK03Htu
                 sb.AppendLine("WHERE ")
                 If i <> 0 Then
                     ' Only history rows with LOG_FL 4 are taken.
-                    sb.AppendLine(" HH.LOG_FL = " & CStr(4) & " AND ")
+                    sb.AppendLine(" HH.LOG_FL = " & genmLogKbn.Sakujyo & " AND ")
                 End If
 
                 If m_JokenFk03Htu.IsNeedBdJoin Then
@@ -527,9 +527,9 @@ Public Module FK03Htu
                             ' Credit-return lines (DENKU_CD 090) are dropped only from the
                             ' not-yet-received search.
                             sb.AppendLine(" HB.DENKU_CD <> '090' AND ")  '返品データは除外
-                            sb.AppendLine(" HB.NYUUKA_FL <> " & CStr(1) & " AND ")
+                            sb.AppendLine(" HB.NYUUKA_FL <> " & CInt(FKDef.genmNyuukaFl.All) & " AND ")
                         Case m_JokenFk03Htu.NYUUKA_FL_all  '入荷完了分のみ伝票
-                            sb.AppendLine(" HB.NYUUKA_FL = " & CStr(1) & " AND ")
+                            sb.AppendLine(" HB.NYUUKA_FL = " & CInt(FKDef.genmNyuukaFl.All) & " AND ")
                     End Select
                 End If
 
