@@ -602,7 +602,7 @@ Partial Module MDL_C22_003
                     Else
                         ' Blank or all-space input stores 0 and is not an error. Non-numeric text
                         ' leaves the column unassigned and flags the row.
-                        If CStr(PI_sImpCol.Trim) = "" Then
+                        If PI_sImpCol.Trim = "" Then
                             PO_newRow(PI_OneKmk.ID) = 0
                         Else
                             AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "数量が数値ではないため、インポートできません。")
@@ -636,7 +636,7 @@ Partial Module MDL_C22_003
                             End If
                         End If
                     Else
-                        If CStr(PI_sImpCol.Trim) = "" Then
+                        If PI_sImpCol.Trim = "" Then
                             PO_newRow(PI_OneKmk.ID) = 0
                         Else
                             AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "単価が数値ではないため、インポートできません。")
@@ -664,7 +664,7 @@ Partial Module MDL_C22_003
                             End If
                         End If
                     Else
-                        If CStr(PI_sImpCol.Trim) = "" Then
+                        If PI_sImpCol.Trim = "" Then
                             PO_newRow(PI_OneKmk.ID) = 0
                         Else
                             AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "金額が数値ではないため、インポートできません。")
@@ -691,7 +691,7 @@ Partial Module MDL_C22_003
                             End If
                         End If
                     Else
-                        If CStr(PI_sImpCol.Trim) = "" Then
+                        If PI_sImpCol.Trim = "" Then
                             PO_newRow(PI_OneKmk.ID) = 0
                         Else
                             AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "原単価が数値ではないため、インポートできません。")
@@ -718,7 +718,7 @@ Partial Module MDL_C22_003
                             End If
                         End If
                     Else
-                        If CStr(PI_sImpCol.Trim) = "" Then
+                        If PI_sImpCol.Trim = "" Then
                             PO_newRow(PI_OneKmk.ID) = 0
                         Else
                             AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "原価が数値ではないため、インポートできません。")
@@ -758,7 +758,7 @@ Partial Module MDL_C22_003
                             PO_blnErrFlg = True
                         End If
                     Else
-                        If CStr(PI_sImpCol.Trim) = "" Then
+                        If PI_sImpCol.Trim = "" Then
                             PO_newRow(PI_OneKmk.ID) = 0
                         Else
                             AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "保証日数が数値ではないため、インポートできません。")
@@ -854,7 +854,7 @@ Partial Module MDL_C22_003
                             End If
                         End If
                     Else
-                        If CStr(PI_sImpCol.Trim) = "" Then
+                        If PI_sImpCol.Trim = "" Then
                             PO_newRow(PI_OneKmk.ID) = 0
                         Else
                             AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "基本料単価が数値ではないため、インポートできません。")
@@ -881,7 +881,7 @@ Partial Module MDL_C22_003
                             End If
                         End If
                     Else
-                        If CStr(PI_sImpCol.Trim) = "" Then
+                        If PI_sImpCol.Trim = "" Then
                             PO_newRow(PI_OneKmk.ID) = 0
                         Else
                             AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "基本料金額が数値ではないため、インポートできません。")
@@ -907,7 +907,7 @@ Partial Module MDL_C22_003
                             End If
                         End If
                     Else
-                        If CStr(PI_sImpCol.Trim) = "" Then
+                        If PI_sImpCol.Trim = "" Then
                             PO_newRow(PI_OneKmk.ID) = 0
                         Else
                             AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "基本料原単価が数値ではないため、インポートできません。")
@@ -933,7 +933,7 @@ Partial Module MDL_C22_003
                             End If
                         End If
                     Else
-                        If CStr(PI_sImpCol.Trim) = "" Then
+                        If PI_sImpCol.Trim = "" Then
                             PO_newRow(PI_OneKmk.ID) = 0
                         Else
                             AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "基本料原価が数値ではないため、インポートできません。")
