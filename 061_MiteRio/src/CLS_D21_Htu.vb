@@ -896,8 +896,7 @@ Public Class CLS_D21_Htu
             ' A line holds only value types and strings, so a memberwise copy does not depend on
             ' the source afterwards.
             Dim o As Object = Me.MemberwiseClone
-            Dim ret As gtypHtuBd = If(o Is Nothing, New gtypHtuBd, DirectCast(o, gtypHtuBd))
-            Return ret
+            Return If(o Is Nothing, New gtypHtuBd, DirectCast(o, gtypHtuBd))
         End Function
     End Structure
 
