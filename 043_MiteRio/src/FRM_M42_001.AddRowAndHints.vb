@@ -66,7 +66,7 @@ Partial Public Class FRM_M42_001
             objSheet.Cells(iLastRow, 38).Text = WK_STR
             objSheet.Cells(iLastRow, 39).Text = MstDef.GetValListNm(m_listSirskSyubetu, WK_STR)
             '使用区分（初期値：使用する）
-            WK_STR = CStr(1)
+            WK_STR = CStr(FKDef.genmSiyoKbn.SiyoOn)
             objSheet.Cells(iLastRow, 23).Text = WK_STR
             objSheet.Cells(iLastRow, 24).Text = MstDef.GetValListNm(m_listSihSiyoKbn, WK_STR)
             objSheet.Cells(iLastRow, 26).Text = CStr(0)
@@ -79,20 +79,20 @@ Partial Public Class FRM_M42_001
             objSheet.Cells(iLastRow, 33).Text = WK_STR
             objSheet.Cells(iLastRow, 34).Text = MstDef.GetValListNm(m_listGenkakeFl, WK_STR)
             '手数料負担区分
-            WK_STR = CStr(1)
+            WK_STR = CStr(FKDef.genmTesuuryoFl.Sakihou)
             objSheet.Cells(iLastRow, 35).Text = WK_STR
             objSheet.Cells(iLastRow, 36).Text = MstDef.GetValListNm(m_listTesuuryoFl, WK_STR)
             '手形サイト
             objSheet.Cells(iLastRow, 37).Value = 0
             '金額端数区分
-            WK_STR = CStr(0)
+            WK_STR = CStr(FKDef.genmKngHsuFl.Kirisute)
             objSheet.Cells(iLastRow, 40).Text = WK_STR
             objSheet.Cells(iLastRow, 41).Text = MstDef.GetValListNm(m_listKngHsuFL, WK_STR)
             '税処理区分
             objSheet.Cells(iLastRow, 42).Text = CStr(typSirsk.TAX_PROC_FL)
             objSheet.Cells(iLastRow, 43).Text = MstDef.GetValListNm(m_listTaxProcFl, CInt(typSirsk.TAX_PROC_FL))
             '税端数区分
-            WK_STR = CStr(0)
+            WK_STR = CStr(FKDef.genmTaxHsuFl.Kirisute)
             objSheet.Cells(iLastRow, 44).Text = WK_STR
             objSheet.Cells(iLastRow, 45).Text = MstDef.GetValListNm(m_listTaxHsuFl, WK_STR)
             '単価種類
@@ -106,11 +106,11 @@ Partial Public Class FRM_M42_001
             objSheet.Cells(iLastRow, 56).Text = WK_STR
             objSheet.Cells(iLastRow, 57).Text = MstDef.GetValListNm(m_listChuPrnFl, WK_STR)
             '使用区分
-            WK_STR = CStr(1)
+            WK_STR = CStr(FKDef.genmSiyoKbn.SiyoOn)
             objSheet.Cells(iLastRow, 65).Text = WK_STR
             objSheet.Cells(iLastRow, 66).Text = MstDef.GetValListNm(m_listSiyoKbn, WK_STR)
             'FB作成区分
-            WK_STR = CStr(0)
+            WK_STR = CStr(FKDef.genmFbFl.Sinai)
             objSheet.Cells(iLastRow, 67).Text = WK_STR
             objSheet.Cells(iLastRow, 68).Text = MstDef.GetValListNm(m_listFbFl, WK_STR)
             'FB他行区分
@@ -126,7 +126,7 @@ Partial Public Class FRM_M42_001
             objSheet.Cells(iLastRow, 84).Text = WK_STR
             objSheet.Cells(iLastRow, 85).Text = MstDef.GetValListNm(m_listFbFuriHouFl, WK_STR)
             'FB取引口座種別
-            WK_STR = CStr(2)
+            WK_STR = CStr(FKDef.genmKozaSyu.Toza)
             objSheet.Cells(iLastRow, 76).Text = WK_STR
             objSheet.Cells(iLastRow, 77).Text = MstDef.GetValListNm(m_listFbKozaSyu, WK_STR)
             'FB手数料
@@ -335,13 +335,13 @@ Partial Public Class FRM_M42_001
             ShowSetumei(0, 3)
             ' While txtNm1 has focus, the IME reading of what is typed goes to txtKm. It is set on
             ' each Enter so that whichever name box has focus feeds the same reading field.
-            ImeComp.SetReadingStringOutput(txtNm1, New GrapeCity.Win.Editors.ReadingStringOutput(txtKm, CType(0, GrapeCity.Win.Editors.ReadingStringOutputMode)))
+            ImeComp.SetReadingStringOutput(txtNm1, New GrapeCity.Win.Editors.ReadingStringOutput(txtKm, GrapeCity.Win.Editors.ReadingStringOutputMode.Katakana))
 
         ElseIf sender Is txtNm2 Then
             '名称２
             ShowSetumei(0, 4)
             ' txtNm2 also feeds its reading into txtKm, the same target as txtNm1.
-            ImeComp.SetReadingStringOutput(txtNm2, New GrapeCity.Win.Editors.ReadingStringOutput(txtKm, CType(0, GrapeCity.Win.Editors.ReadingStringOutputMode)))
+            ImeComp.SetReadingStringOutput(txtNm2, New GrapeCity.Win.Editors.ReadingStringOutput(txtKm, GrapeCity.Win.Editors.ReadingStringOutputMode.Katakana))
 
         ElseIf sender Is cboKeisyoNm Then
             '敬称

@@ -487,10 +487,10 @@ Partial Public Class FRM_M42_001
         '消費税処理
         With m_listTaxProcFl
             valList.value = CStr(0) : valList.nm = "支払時外税" : .Add(valList)
-            valList.value = CStr(1) : valList.nm = "伝票毎外税" : .Add(valList)
-            valList.value = CStr(2) : valList.nm = "伝票毎内税" : .Add(valList)
+            valList.value = CStr(FKDef.genmTaxProcFl.DenSoto) : valList.nm = "伝票毎外税" : .Add(valList)
+            valList.value = CStr(FKDef.genmTaxProcFl.DenUti) : valList.nm = "伝票毎内税" : .Add(valList)
             ' Values skip from 2 to 9, so this list cannot be selected by index either.
-            valList.value = CStr(9) : valList.nm = "税計算なし" : .Add(valList)
+            valList.value = CStr(FKDef.genmTaxProcFl.Keisan_Sinai) : valList.nm = "税計算なし" : .Add(valList)
         End With
         '掛・現金
         With m_listGenkakeFl
@@ -499,15 +499,15 @@ Partial Public Class FRM_M42_001
         End With
         '消費税端数処理
         With m_listTaxHsuFl
-            valList.value = CStr(0) : valList.nm = "切り捨て" : .Add(valList)
-            valList.value = CStr(1) : valList.nm = "切り上げ" : .Add(valList)
-            valList.value = CStr(2) : valList.nm = "四捨五入" : .Add(valList)
+            valList.value = CStr(FKDef.genmTaxHsuFl.Kirisute) : valList.nm = "切り捨て" : .Add(valList)
+            valList.value = CStr(FKDef.genmTaxHsuFl.Kiriage) : valList.nm = "切り上げ" : .Add(valList)
+            valList.value = CStr(FKDef.genmTaxHsuFl.Sisyagonyu) : valList.nm = "四捨五入" : .Add(valList)
         End With
         '金額端数処理
         With m_listKngHsuFL
-            valList.value = CStr(0) : valList.nm = "切り捨て" : .Add(valList)
-            valList.value = CStr(1) : valList.nm = "切り上げ" : .Add(valList)
-            valList.value = CStr(2) : valList.nm = "四捨五入" : .Add(valList)
+            valList.value = CStr(FKDef.genmKngHsuFl.Kirisute) : valList.nm = "切り捨て" : .Add(valList)
+            valList.value = CStr(FKDef.genmKngHsuFl.Kiriage) : valList.nm = "切り上げ" : .Add(valList)
+            valList.value = CStr(FKDef.genmKngHsuFl.Sisyagonyu) : valList.nm = "四捨五入" : .Add(valList)
         End With
         '単価種類
         With m_listTkaSyurui
@@ -524,8 +524,8 @@ Partial Public Class FRM_M42_001
         With m_listTesuuryoFl
             ' Items are listed in display order, not value order (1 before 0). Selection must look
             ' up the value, as FK04_GetComboSelectIndex does, and not use it as an index.
-            valList.value = CStr(1) : valList.nm = "先方" : .Add(valList)
-            valList.value = CStr(0) : valList.nm = "当方" : .Add(valList)
+            valList.value = CStr(FKDef.genmTesuuryoFl.Sakihou) : valList.nm = "先方" : .Add(valList)
+            valList.value = CStr(FKDef.genmTesuuryoFl.Touhou) : valList.nm = "当方" : .Add(valList)
         End With
         '使用区分
         With m_listSiyoKbn
@@ -533,27 +533,27 @@ Partial Public Class FRM_M42_001
             ' whatever they already hold.
             .Clear()
             ' Display order is 1, 2, 0, so an item's index differs from its value.
-            valList.value = CStr(1) : valList.nm = "使用する" : .Add(valList)
+            valList.value = CStr(FKDef.genmSiyoKbn.SiyoOn) : valList.nm = "使用する" : .Add(valList)
             valList.value = CStr(2) : valList.nm = "仕入停止" : .Add(valList)
-            valList.value = CStr(0) : valList.nm = "使用しない" : .Add(valList)
+            valList.value = CStr(FKDef.genmSiyoKbn.SiyoOff) : valList.nm = "使用しない" : .Add(valList)
         End With
         '支払使用区分
         With m_listSihSiyoKbn
             .Clear()
-            valList.value = CStr(1) : valList.nm = "使用する" : .Add(valList)
-            valList.value = CStr(0) : valList.nm = "使用しない" : .Add(valList)
+            valList.value = CStr(FKDef.genmSiyoKbn.SiyoOn) : valList.nm = "使用する" : .Add(valList)
+            valList.value = CStr(FKDef.genmSiyoKbn.SiyoOff) : valList.nm = "使用しない" : .Add(valList)
         End With
         'FBフラグ
         With m_listFbFl
             .Clear()
-            valList.value = CStr(0) : valList.nm = "作成しない" : .Add(valList)
-            valList.value = CStr(1) : valList.nm = "作成する" : .Add(valList)
+            valList.value = CStr(FKDef.genmFbFl.Sinai) : valList.nm = "作成しない" : .Add(valList)
+            valList.value = CStr(FKDef.genmFbFl.Suru) : valList.nm = "作成する" : .Add(valList)
         End With
         'FB口座種別
         With m_listFbKozaSyu
             .Clear()
-            valList.value = CStr(1) : valList.nm = "普通" : .Add(valList)
-            valList.value = CStr(2) : valList.nm = "当座" : .Add(valList)
+            valList.value = CStr(FKDef.genmKozaSyu.Futu) : valList.nm = "普通" : .Add(valList)
+            valList.value = CStr(FKDef.genmKozaSyu.Toza) : valList.nm = "当座" : .Add(valList)
         End With
         'FB他行フラグ
         With m_listFbTakoFl
