@@ -322,7 +322,7 @@ bye:
                 whereSearch = whereSearch & " AND SEIQ_MEI_BNR_NO = '" & strBnrNo & "' "
                 ' The same condition filters both the detail and the header table, so the two row
                 ' sets match.
-                whereSearch = whereSearch & " AND GYO_SYU_FL = " & CStr(0) & " "
+                whereSearch = whereSearch & " AND GYO_SYU_FL = " & CInt(FKDef.genmGyoSyuFl.Normal) & " "
 
                 If isRentSyukei Then
                     ' Rows are sorted by HIN_SUM_KEY first so each item group is contiguous for
