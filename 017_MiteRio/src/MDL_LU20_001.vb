@@ -383,14 +383,14 @@ GetData_END:
         ' KAISYU_SYU_FL 1 to 5 map to transfer, cash, bill, cheque and direct debit, and any other
         ' value goes to SONOTA. A NULL flag matches no branch, so its amount counts in KAISYU_KIN
         ' but in none of the six method columns.
-        L_sSQL.AppendLine(" SUM( CASE YOT.KAISYU_SYU_FL WHEN " & CStr(1) & " THEN YOT.KAISYU_KIN ELSE 0 END) AS FURIKOMI, ")
-        L_sSQL.AppendLine(" SUM( CASE YOT.KAISYU_SYU_FL WHEN " & CStr(2) & " THEN YOT.KAISYU_KIN ELSE 0 END) AS GENKIN, ")
-        L_sSQL.AppendLine(" SUM( CASE YOT.KAISYU_SYU_FL WHEN " & CStr(3) & " THEN YOT.KAISYU_KIN ELSE 0 END) AS TEGATA, ")
-        L_sSQL.AppendLine(" SUM( CASE YOT.KAISYU_SYU_FL WHEN " & CStr(4) & " THEN YOT.KAISYU_KIN ELSE 0 END) AS KOGITTE, ")
-        L_sSQL.AppendLine(" SUM( CASE YOT.KAISYU_SYU_FL WHEN " & CStr(5) & " THEN YOT.KAISYU_KIN ELSE 0 END) AS KOUFURI, ")
+        L_sSQL.AppendLine(" SUM( CASE YOT.KAISYU_SYU_FL WHEN " & FKDef.genmKaisyuSyuFl.Furikomi & " THEN YOT.KAISYU_KIN ELSE 0 END) AS FURIKOMI, ")
+        L_sSQL.AppendLine(" SUM( CASE YOT.KAISYU_SYU_FL WHEN " & FKDef.genmKaisyuSyuFl.Genkin & " THEN YOT.KAISYU_KIN ELSE 0 END) AS GENKIN, ")
+        L_sSQL.AppendLine(" SUM( CASE YOT.KAISYU_SYU_FL WHEN " & 3 & " THEN YOT.KAISYU_KIN ELSE 0 END) AS TEGATA, ")
+        L_sSQL.AppendLine(" SUM( CASE YOT.KAISYU_SYU_FL WHEN " & 4 & " THEN YOT.KAISYU_KIN ELSE 0 END) AS KOGITTE, ")
+        L_sSQL.AppendLine(" SUM( CASE YOT.KAISYU_SYU_FL WHEN " & 5 & " THEN YOT.KAISYU_KIN ELSE 0 END) AS KOUFURI, ")
         L_sSQL.AppendLine(" SUM( CASE " & _
-            " WHEN YOT.KAISYU_SYU_FL < " & CStr(1) & " THEN YOT.KAISYU_KIN" & _
-            " WHEN YOT.KAISYU_SYU_FL > " & CStr(5) & " THEN YOT.KAISYU_KIN" & _
+            " WHEN YOT.KAISYU_SYU_FL < " & 1 & " THEN YOT.KAISYU_KIN" & _
+            " WHEN YOT.KAISYU_SYU_FL > " & 5 & " THEN YOT.KAISYU_KIN" & _
             " ELSE 0 END) AS SONOTA, ")
         ' SIME_YMD is grouped too, so one customer on one due date yields a row per closing date.
         L_sSQL.AppendLine(" YOT.SIME_YMD AS SIME_YMD ")
