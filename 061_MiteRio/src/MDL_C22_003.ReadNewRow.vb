@@ -328,9 +328,7 @@ Partial Module MDL_C22_003
                         If iRtn <> 0 Then
                             PO_blnErrFlg = True
                         End If
-                        ' The cut length is the literal 4, while the message shows C_KEN4_LEN.
-                        ' Keep them equal so the reported limit matches the one checked.
-                        If Com06.Com06_StrCut(CStr(PO_newRow(PI_OneKmk.ID)), 4, "L", False) <> CStr(PO_newRow(PI_OneKmk.ID)) Then
+                        If Com06.Com06_StrCut(CStr(PO_newRow(PI_OneKmk.ID)), C_KEN4_LEN, "L", False) <> CStr(PO_newRow(PI_OneKmk.ID)) Then
                             AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "営業担当コードが" & C_KEN4_LEN & "バイトを超えています。")
                             PO_blnErrFlg = True
                         End If
@@ -357,8 +355,7 @@ Partial Module MDL_C22_003
                         If iRtn <> 0 Then
                             PO_blnErrFlg = True
                         End If
-                        ' The cut length here is also the literal 4, reported as C_KEN4_LEN.
-                        If Com06.Com06_StrCut(CStr(PO_newRow(PI_OneKmk.ID)), 4, "L", False) <> CStr(PO_newRow(PI_OneKmk.ID)) Then
+                        If Com06.Com06_StrCut(CStr(PO_newRow(PI_OneKmk.ID)), C_KEN4_LEN, "L", False) <> CStr(PO_newRow(PI_OneKmk.ID)) Then
                             AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "運送担当者コードが" & C_KEN4_LEN & "バイトを超えています。")
                             PO_blnErrFlg = True
                         End If
@@ -441,8 +438,7 @@ Partial Module MDL_C22_003
                         If iRtn <> 0 Then
                             PO_blnErrFlg = True
                         End If
-                        ' The cut length here is also the literal 4, reported as C_KEN4_LEN.
-                        If Com06.Com06_StrCut(CStr(PO_newRow(PI_OneKmk.ID)), 4, "L", False) <> CStr(PO_newRow(PI_OneKmk.ID)) Then
+                        If Com06.Com06_StrCut(CStr(PO_newRow(PI_OneKmk.ID)), C_KEN4_LEN, "L", False) <> CStr(PO_newRow(PI_OneKmk.ID)) Then
                             AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "倉庫コードが" & C_KEN4_LEN & "バイトを超えています。")
                             PO_blnErrFlg = True
                         End If
@@ -611,8 +607,8 @@ Partial Module MDL_C22_003
                     End If
                 Case "TANI_NM"
                     PO_newRow(PI_OneKmk.ID) = PI_sImpCol.Trim
-                    If Com06.Com06_StrCut(CStr(PO_newRow("TANI_NM")), 4, "L", False) <> CStr(PO_newRow("TANI_NM")) Then
-                        AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "単位名称が" & 4 & "バイトを超えています。")
+                    If Com06.Com06_StrCut(CStr(PO_newRow("TANI_NM")), C_KEN4_LEN, "L", False) <> CStr(PO_newRow("TANI_NM")) Then
+                        AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "単位名称が" & C_KEN4_LEN & "バイトを超えています。")
                         PO_blnErrFlg = True
                     End If
                 Case "TANKA"

@@ -1070,8 +1070,8 @@ PROC_EXIT:
                         End If
 
                         '得意先コードの桁数チェック
-                        If Com06_StrCut(PO_newRow("TOKSK_CD"), 14, "L") <> PO_newRow("TOKSK_CD") Then
-                            AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "得意先コードが" & 14 & "バイトを超えています。")
+                        If Com06_StrCut(PO_newRow("TOKSK_CD"), C_KEN14_LEN, "L") <> PO_newRow("TOKSK_CD") Then
+                            AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "得意先コードが" & C_KEN14_LEN & "バイトを超えています。")
                             PO_blnErrFlg = True
                         End If
 
@@ -1106,16 +1106,16 @@ PROC_EXIT:
                     '得意先名1
                 Case "TOKSK_NM1"
                     PO_newRow("TOKSK_NM1") = PI_sImpCol.Trim
-                    If Com06_StrCut(PO_newRow("TOKSK_NM1"), 100, "L") <> PO_newRow("TOKSK_NM1") Then
-                        AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "得意先名１が" & 100 & "バイトを超えています。")
+                    If Com06_StrCut(PO_newRow("TOKSK_NM1"), C_KEN100_LEN, "L") <> PO_newRow("TOKSK_NM1") Then
+                        AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "得意先名１が" & C_KEN100_LEN & "バイトを超えています。")
                         PO_blnErrFlg = True
                     End If
 
                 '得意先名2
                 Case "TOKSK_NM2"
                     PO_newRow("TOKSK_NM2") = PI_sImpCol.Trim
-                    If Com06_StrCut(PO_newRow("TOKSK_NM2"), 100, "L") <> PO_newRow("TOKSK_NM2") Then
-                        AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "得意先名２が" & 100 & "バイトを超えています。")
+                    If Com06_StrCut(PO_newRow("TOKSK_NM2"), C_KEN100_LEN, "L") <> PO_newRow("TOKSK_NM2") Then
+                        AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "得意先名２が" & C_KEN100_LEN & "バイトを超えています。")
                         PO_blnErrFlg = True
                     End If
 
@@ -1128,8 +1128,8 @@ PROC_EXIT:
                         If IntGetCode <> RTN_OK Then
                             PO_blnErrFlg = True
                         End If
-                        If Com06_StrCut(PO_newRow("GENBA_CD"), 6, "L") <> PO_newRow("GENBA_CD") Then
-                            AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "現場コードが" & 6 & "バイトを超えています。")
+                        If Com06_StrCut(PO_newRow("GENBA_CD"), C_KEN6_LEN, "L") <> PO_newRow("GENBA_CD") Then
+                            AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "現場コードが" & C_KEN6_LEN & "バイトを超えています。")
                             PO_blnErrFlg = True
                         End If
                         ' The site is looked up under the TOKSK_CD already stored in this row. It
@@ -1160,40 +1160,40 @@ PROC_EXIT:
                     '現場名1
                 Case "GENBA_NM1"
                     PO_newRow("GENBA_NM1") = PI_sImpCol.Trim
-                    If Com06_StrCut(PO_newRow("GENBA_NM1"), 100, "L") <> PO_newRow("GENBA_NM1") Then
-                        AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "現場名１が" & 100 & "バイトを超えています。")
+                    If Com06_StrCut(PO_newRow("GENBA_NM1"), C_KEN100_LEN, "L") <> PO_newRow("GENBA_NM1") Then
+                        AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "現場名１が" & C_KEN100_LEN & "バイトを超えています。")
                         PO_blnErrFlg = True
                     End If
 
                 '現場名2
                 Case "GENBA_NM2"
                     PO_newRow("GENBA_NM2") = PI_sImpCol.Trim
-                    If Com06_StrCut(PO_newRow("GENBA_NM2"), 100, "L") <> PO_newRow("GENBA_NM2") Then
-                        AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "現場名２が" & 100 & "バイトを超えています。")
+                    If Com06_StrCut(PO_newRow("GENBA_NM2"), C_KEN100_LEN, "L") <> PO_newRow("GENBA_NM2") Then
+                        AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "現場名２が" & C_KEN100_LEN & "バイトを超えています。")
                         PO_blnErrFlg = True
                     End If
 
                 '郵便番号
                 Case "POST_NO"
                     PO_newRow("POST_NO") = PI_sImpCol.Trim
-                    If Com06_StrCut(PO_newRow("POST_NO"), 8, "L") <> PO_newRow("POST_NO") Then
-                        AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "現場郵便番号が" & 8 & "バイトを超えています。")
+                    If Com06_StrCut(PO_newRow("POST_NO"), C_KEN8_LEN, "L") <> PO_newRow("POST_NO") Then
+                        AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "現場郵便番号が" & C_KEN8_LEN & "バイトを超えています。")
                         PO_blnErrFlg = True
                     End If
 
                 '現場住所1
                 Case "ADR1"
                     PO_newRow("ADR1") = PI_sImpCol.Trim
-                    If Com06_StrCut(PO_newRow("ADR1"), 100, "L") <> PO_newRow("ADR1") Then
-                        AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "現場住所１が" & 100 & "バイトを超えています。")
+                    If Com06_StrCut(PO_newRow("ADR1"), C_KEN100_LEN, "L") <> PO_newRow("ADR1") Then
+                        AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "現場住所１が" & C_KEN100_LEN & "バイトを超えています。")
                         PO_blnErrFlg = True
                     End If
 
                 '現場住所2
                 Case "ADR2"
                     PO_newRow("ADR2") = PI_sImpCol.Trim
-                    If Com06_StrCut(PO_newRow("ADR2"), 100, "L") <> PO_newRow("ADR2") Then
-                        AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "現場住所２が" & 100 & "バイトを超えています。")
+                    If Com06_StrCut(PO_newRow("ADR2"), C_KEN100_LEN, "L") <> PO_newRow("ADR2") Then
+                        AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "現場住所２が" & C_KEN100_LEN & "バイトを超えています。")
                         PO_blnErrFlg = True
                     End If
 
@@ -1208,8 +1208,8 @@ PROC_EXIT:
                 '先方担当者
                 Case "GOTANTOU"
                     PO_newRow("GOTANTOU") = PI_sImpCol.Trim
-                    If Com06_StrCut(PO_newRow("GOTANTOU"), 20, "L") <> PO_newRow("GOTANTOU") Then
-                        AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "先方担当者が" & 20 & "バイトを超えています。")
+                    If Com06_StrCut(PO_newRow("GOTANTOU"), C_KEN20_LEN, "L") <> PO_newRow("GOTANTOU") Then
+                        AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "先方担当者が" & C_KEN20_LEN & "バイトを超えています。")
                         PO_blnErrFlg = True
                     End If
 
@@ -1248,8 +1248,8 @@ PROC_EXIT:
                 '先方注文No.
                 Case "TOKSK_TNO"
                     PO_newRow("TOKSK_TNO") = PI_sImpCol.Trim
-                    If Com06_StrCut(PO_newRow("TOKSK_TNO"), 20, "L") <> PO_newRow("TOKSK_TNO") Then
-                        AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "先方注文Noが" & 20 & "バイトを超えています。")
+                    If Com06_StrCut(PO_newRow("TOKSK_TNO"), C_KEN20_LEN, "L") <> PO_newRow("TOKSK_TNO") Then
+                        AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "先方注文Noが" & C_KEN20_LEN & "バイトを超えています。")
                         PO_blnErrFlg = True
                     End If
 
@@ -1268,8 +1268,8 @@ PROC_EXIT:
                         End If
 
                         '担当者コードの桁数チェック
-                        If Com06_StrCut(PO_newRow("TAN_CD"), 4, "L") <> PO_newRow("TAN_CD") Then
-                            AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "営業担当コードが" & 4 & "バイトを超えています。")
+                        If Com06_StrCut(PO_newRow("TAN_CD"), C_KEN4_LEN, "L") <> PO_newRow("TAN_CD") Then
+                            AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "営業担当コードが" & C_KEN4_LEN & "バイトを超えています。")
                             PO_blnErrFlg = True
                         End If
 
@@ -1314,8 +1314,8 @@ PROC_EXIT:
                         End If
 
                         '摘要コードの桁数チェック
-                        If Com06_StrCut(PO_newRow("TEKI_CD"), 7, "L") <> PO_newRow("TEKI_CD") Then
-                            AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "摘要コードが" & 7 & "バイトを超えています。")
+                        If Com06_StrCut(PO_newRow("TEKI_CD"), C_KEN7_LEN, "L") <> PO_newRow("TEKI_CD") Then
+                            AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "摘要コードが" & C_KEN7_LEN & "バイトを超えています。")
                             PO_blnErrFlg = True
                         End If
 
@@ -1345,8 +1345,8 @@ PROC_EXIT:
 
                 Case "MEMO"
                     PO_newRow("MEMO") = PI_sImpCol.Trim
-                    If Com06_StrCut(PO_newRow("MEMO"), 200, "L") <> PO_newRow("MEMO") Then
-                        AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "メモが" & 200 & "バイトを超えています。")
+                    If Com06_StrCut(PO_newRow("MEMO"), C_KEN200_LEN, "L") <> PO_newRow("MEMO") Then
+                        AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "メモが" & C_KEN200_LEN & "バイトを超えています。")
                         PO_blnErrFlg = True
                     End If
 
@@ -1380,8 +1380,8 @@ PROC_EXIT:
                         End If
 
                         '倉庫コードの桁数チェック
-                        If Com06_StrCut(PO_newRow("SOUKO_CD"), 4, "L") <> PO_newRow("SOUKO_CD") Then
-                            AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "倉庫コードが" & 4 & "バイトを超えています。")
+                        If Com06_StrCut(PO_newRow("SOUKO_CD"), C_KEN4_LEN, "L") <> PO_newRow("SOUKO_CD") Then
+                            AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "倉庫コードが" & C_KEN4_LEN & "バイトを超えています。")
                             PO_blnErrFlg = True
                         End If
 
@@ -1423,8 +1423,8 @@ PROC_EXIT:
                         End If
 
                         '商品コードの桁数チェック
-                        If Com06_StrCut(PO_newRow("HIN_CD"), 14, "L") <> PO_newRow("HIN_CD") Then
-                            AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "商品コードが" & 14 & "バイトを超えています。")
+                        If Com06_StrCut(PO_newRow("HIN_CD"), C_KEN14_LEN, "L") <> PO_newRow("HIN_CD") Then
+                            AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "商品コードが" & C_KEN14_LEN & "バイトを超えています。")
                             PO_blnErrFlg = True
                         End If
 
@@ -1462,8 +1462,8 @@ PROC_EXIT:
                     PO_newRow("KIKAKU") = PI_sImpCol.Trim
                     Dim intTanpinLstIdxNew As Integer = -1
                     If PO_newRow("KIKAKU").ToString <> "" Then
-                        If Com06_StrCut(PO_newRow("KIKAKU"), 20, "L") <> PO_newRow("KIKAKU") Then
-                            AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, FK01.gstrKIKAKU_TITLE & "が" & 20 & "バイトを超えています。")
+                        If Com06_StrCut(PO_newRow("KIKAKU"), C_KEN20_LEN, "L") <> PO_newRow("KIKAKU") Then
+                            AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, FK01.gstrKIKAKU_TITLE & "が" & C_KEN20_LEN & "バイトを超えています。")
                             PO_blnErrFlg = True
                         End If
 
@@ -1604,8 +1604,8 @@ PROC_EXIT:
                 '単位
                 Case "TANI_NM"
                     PO_newRow("TANI_NM") = PI_sImpCol.Trim
-                    If Com06_StrCut(PO_newRow("TANI_NM"), 4, "L") <> PO_newRow("TANI_NM") Then
-                        AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "単位名称が" & 4 & "バイトを超えています。")
+                    If Com06_StrCut(PO_newRow("TANI_NM"), C_KEN4_LEN, "L") <> PO_newRow("TANI_NM") Then
+                        AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "単位名称が" & C_KEN4_LEN & "バイトを超えています。")
                         PO_blnErrFlg = True
                     End If
 
@@ -1788,8 +1788,8 @@ PROC_EXIT:
                         End If
 
                         '仕入先コードの桁数チェック
-                        If Com06_StrCut(PO_newRow("SIRSK_CD"), 14, "L") <> PO_newRow("SIRSK_CD") Then
-                            AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "仕入先コードが" & 14 & "バイトを超えています。")
+                        If Com06_StrCut(PO_newRow("SIRSK_CD"), C_KEN14_LEN, "L") <> PO_newRow("SIRSK_CD") Then
+                            AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "仕入先コードが" & C_KEN14_LEN & "バイトを超えています。")
                             PO_blnErrFlg = True
                         End If
 
