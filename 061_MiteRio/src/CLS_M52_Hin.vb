@@ -1960,9 +1960,8 @@ Public Class CLS_M52_Hin
     Public Sub SubKoumokuTyosei(ByRef PI_Struct As gtypHin)
 
         '在庫要否が0の場合は単品管理フラグを落とす
-        If PI_Struct.ZAIKO_YOUHI = 0 Then
+        If PI_Struct.ZAIKO_YOUHI = FKDef.genmZaikoYouhi.NotNeed Then
             ' A NotNeed value set by the SYOKEIHI_FL branch below clears the flag there.
-            ' ZAIKO_YOUHI is compared with the literal 0, not with an enum member.
             PI_Struct.TANPIN_FL = False  '単品管理マスタを使用フラグを落とす
         End If
 
