@@ -194,7 +194,7 @@ namespace MiteRio
                             // Totals include only details whose DENKU_CD is not CA1 to CA4 and
                             // whose LOSS_FL is Normal; excluded details stay in Bd but add nothing
                             // to any sum.
-                            if (wDenkuCD != "CA1" && wDenkuCD != "CA2" && wDenkuCD != "CA3" && wDenkuCD != "CA4" && (int)P_OneHd.Bd[k].LOSS_FL == (int)FKDef.genmLossFl.Normal)
+                            if (wDenkuCD != "CA1" && wDenkuCD != "CA2" && wDenkuCD != "CA3" && wDenkuCD != "CA4" && P_OneHd.Bd[k].LOSS_FL == FKDef.genmLossFl.Normal)
                             {
                                 // 対象伝区以外 & 正常
                                 // ★全明細
@@ -554,7 +554,7 @@ namespace MiteRio
                             string wDenkuCD = P_OneHd.Bd[k].DENKU_CD;
                             // Same exclusions as for the log: CA1 to CA4 details and non-normal
                             // LOSS_FL add nothing to any total.
-                            if (wDenkuCD != "CA1" && wDenkuCD != "CA2" && wDenkuCD != "CA3" && wDenkuCD != "CA4" && (int)P_OneHd.Bd[k].LOSS_FL == (int)FKDef.genmLossFl.Normal)
+                            if (wDenkuCD != "CA1" && wDenkuCD != "CA2" && wDenkuCD != "CA3" && wDenkuCD != "CA4" && P_OneHd.Bd[k].LOSS_FL == FKDef.genmLossFl.Normal)
                             {
                                 // 対象伝区以外 & 正常
                                 // ★全明細
