@@ -323,7 +323,7 @@ Partial Public Class InvoicePrintForm
                         Return -255
                     End If
                 End If
-                .Cell("**明細_合計", 0, m_SeiqNow.cy).Value = "【" & CStr(m_SeiqNow.mstTokskNm) & " 計】"
+                .Cell("**明細_合計", 0, m_SeiqNow.cy).Value = "【" & m_SeiqNow.mstTokskNm & " 計】"
                 ' The customer total is the pre-tax amount plus the pre-tax base fee. For example,
                 ' 10,000 and 2,000 print 12,000. Tax is not printed on this line.
                 .Cell("**明細_金額", 0, m_SeiqNow.cy).Value = ToCurrency(m_SeiqNow.tokskKeiNuki + m_SeiqNow.tokskKeiNuki_Kihon)
