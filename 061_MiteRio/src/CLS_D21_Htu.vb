@@ -482,7 +482,7 @@ Public Class CLS_D21_Htu
             sb.AppendLine("   JB.JDATA_NO = HB.JDATA_NO AND ")
             sb.AppendLine("   JB.JMEI_SEQ = HB.JMEI_SEQ AND ")
             ' Only order lines with GYO_SYU_FL 0 join. Any other row leaves JLINE_NO at 0.
-            sb.AppendLine("   JB.GYO_SYU_FL = " & 0 & " AND ")
+            sb.AppendLine("   JB.GYO_SYU_FL = " & FK_FLAG_OFF & " AND ")
             sb.AppendLine("   JB.KAISYA_CD = '" & gstrKaiCd & "' ")
         End If
         sb.AppendLine(" LEFT JOIN M42_SIRSK AS SR ON ")

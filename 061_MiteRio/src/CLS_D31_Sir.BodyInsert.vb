@@ -93,7 +93,7 @@ Partial Public Class CLS_D31_Sir
             strSQL.AppendLine(" " & PI_DataNo & ", ")                                                               'DATA_NO, データNo
             strSQL.AppendLine(" " & PI_BdStruct.MEI_SEQ & ", ")                                                     'MEI_SEQ, 明細SEQ
             strSQL.AppendLine(" " & PI_BdStruct.LINE_NO & ", ")                                                     'LINE_NO, 行№
-            strSQL.AppendLine(" " & 0 & ", ")                                                                       'GYO_SYU_FL, 行種類フラグ	通常明細追加なので[0]固定
+            strSQL.AppendLine(" " & genmGyoSyuFl.NrmLine & ", ")                                                   'GYO_SYU_FL, 行種類フラグ	通常明細追加なので[0]固定
             strSQL.AppendLine(" '" & Com06.Com06_ForSql(PI_BdStruct.DENKU_CD, False) & "', ")                       'DENKU_CD, 伝区
             strSQL.AppendLine(" " & PI_BdStruct.JDATA_NO & ", ")                                                    'JDATA_NO, 受注データNo
             ' Order numbers are trimmed and then left-padded with spaces to 9 characters, so " 123

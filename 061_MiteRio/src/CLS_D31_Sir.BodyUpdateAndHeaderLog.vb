@@ -96,7 +96,7 @@ Partial Public Class CLS_D31_Sir
             strSQL.AppendLine(" MEI_SEQ = " & PI_BdStruct.MEI_SEQ & " AND ")
             ' Matches only the normal line (flag 0). Sub lines with the same DATA_NO and MEI_SEQ
             ' are left alone; Update_D32_SIR_BD_SubLine handles them.
-            strSQL.AppendLine(" GYO_SYU_FL = " & 0 & " AND ")
+            strSQL.AppendLine(" GYO_SYU_FL = " & genmGyoSyuFl.NrmLine & " AND ")
             strSQL.AppendLine(" KAISYA_CD = '" & Com06_ForSql(PI_KaisyaCd, False) & "' ")
 
             'SQL実行

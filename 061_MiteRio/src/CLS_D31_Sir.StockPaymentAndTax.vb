@@ -136,7 +136,7 @@ Partial Public Class CLS_D31_Sir
             strBUF.AppendLine(" C06.SUR_FUGO <> 0 AND ")                        '伝票区分マスタの数量符号が 0 でないもの
             strBUF.AppendLine(" C06.ZAIK_FUGO <> 0 AND ")                       '伝票区分マスタの在庫符号が 0 でないもの
             ' Only items whose stock-required flag is 1 are posted to the warehouse ledger.
-            strBUF.AppendLine(" M52.ZAIKO_YOUHI = " & 1 & " AND ")              '品マスタの在庫要否が 1 のもの
+            strBUF.AppendLine(" M52.ZAIKO_YOUHI = " & genmZaikoYouhi.Need & " AND ")              '品マスタの在庫要否が 1 のもの
             strBUF.AppendLine(" D31.KAISYA_CD = '" & EscapeSqlText(PI_KaisyaCd) & "' ")
 
             '追加処理

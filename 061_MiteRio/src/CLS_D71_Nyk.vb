@@ -2442,7 +2442,7 @@ PROC_EXIT:
             SqlTxt = SqlTxt & " (SUM(NB.ZEIOFF) * DK.URIK_FUGO) AS ZEIOFF, "
             SqlTxt = SqlTxt & " (SUM(NB.ZEI) * DK.URIK_FUGO) AS ZEI, "
             SqlTxt = SqlTxt & " (SUM(NB.ZEI) * DK.URIK_FUGO) AS IKKATUZEI, "
-            SqlTxt = SqlTxt & " " & 1 & " AS KEIJO_FL, "
+            SqlTxt = SqlTxt & " " & FKDef.genmKeijoFl.Zumi & " AS KEIJO_FL, "
             SqlTxt = SqlTxt & " " & "'C22'" & ", "
             SqlTxt = SqlTxt & " N'" & gstrTanmatuName & "', "
             SqlTxt = SqlTxt & " '" & SqlEsc(PI_MntYmd) & "' AS TRK_YMD, "
@@ -2625,7 +2625,7 @@ PROC_EXIT:
             SqlTxt = SqlTxt & " (SUM(NB.ZEIOFF) * DK.URIK_FUGO) AS ZEIOFF, "
             SqlTxt = SqlTxt & " (SUM(NB.ZEI) * DK.URIK_FUGO) AS ZEI, "
             SqlTxt = SqlTxt & " (SUM(NB.ZEI) * DK.URIK_FUGO) AS IKKATUZEI, "
-            SqlTxt = SqlTxt & " " & 1 & " AS KEIJO_FL, "
+            SqlTxt = SqlTxt & " " & FKDef.genmKeijoFl.Zumi & " AS KEIJO_FL, "
             SqlTxt = SqlTxt & " " & "'C22'" & ", "
             SqlTxt = SqlTxt & " N'" & gstrTanmatuName & "', "
             SqlTxt = SqlTxt & " '" & SqlEsc(PI_MntYmd) & "' AS TRK_YMD, "
@@ -2811,7 +2811,7 @@ PROC_EXIT:
             SqlTxt.AppendLine(" (SUM(D16.KESI_KIN) * C06.URIK_FUGO) AS ZEIOFF, ")
             SqlTxt.AppendLine(" 0 AS ZEI, ")
             SqlTxt.AppendLine(" 0 AS IKKATUZEI, ")
-            SqlTxt.AppendLine(" " & 1 & " AS KEIJO_FL, ")
+            SqlTxt.AppendLine(" " & FKDef.genmKeijoFl.Zumi & " AS KEIJO_FL, ")
             SqlTxt.AppendLine(" " & "'C22'" & ", ")
             SqlTxt.AppendLine(" N'" & gstrTanmatuName & "', ")
             SqlTxt.AppendLine(" '" & SqlEsc(PI_MntYmd) & "' AS TRK_YMD, ")
@@ -2941,7 +2941,7 @@ PROC_EXIT:
             SqlTxt.AppendLine(" (SUM(R11.ZEIOFF) * -1) AS ZEIOFF, ")
             SqlTxt.AppendLine(" 0 AS ZEI, ")
             SqlTxt.AppendLine(" 0 AS IKKATUZEI, ")
-            SqlTxt.AppendLine(" " & 1 & " AS KEIJO_FL, ")
+            SqlTxt.AppendLine(" " & FKDef.genmKeijoFl.Zumi & " AS KEIJO_FL, ")
             SqlTxt.AppendLine(" " & "'C22'" & ", ")
             SqlTxt.AppendLine(" N'" & gstrTanmatuName & "', ")
             SqlTxt.AppendLine(" '" & SqlEsc(PI_MntYmd) & "' AS TRK_YMD, ")

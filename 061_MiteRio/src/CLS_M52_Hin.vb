@@ -2110,7 +2110,7 @@ Public Class CLS_M52_Hin
             'DELETE文の生成
             SQL.AppendLine("DELETE FROM R31_SOUKO_HIN WHERE ")
             SQL.AppendLine(" HIN_CD = '" & SqlText(PI_Cd) & "' AND ")
-            SQL.AppendLine(" HIN_SYU_BNR = " & 62 & " AND ")
+            SQL.AppendLine(" HIN_SYU_BNR = " & FKDef.genmHinSyuBnr.SystemUse_KaisiZai & " AND ")
             SQL.AppendLine(" KAISYA_CD = '" & gstrKaiCd & "' ")
 
             'SQL文の実行
