@@ -172,16 +172,16 @@ Module MDL_LU42_Cross
             If m_joken.Rental = False OrElse m_joken.SaleOther = False Then
                 '商品種類条件が両方ともにチェックされていない場合は区分条件を追加する。
                 If m_joken.Rental = True Then
-                    mSql.AppendLine(" (HNS.HIN_SYU_BNR >= " & 101 & " OR ")
-                    mSql.AppendLine("  HNS.HIN_SYU_BNR = " & 61 & ") AND ")
+                    mSql.AppendLine(" (HNS.HIN_SYU_BNR >= " & CInt(FKDef.genmHinSyuBnr.Rent_Ikkatu) & " OR ")
+                    mSql.AppendLine("  HNS.HIN_SYU_BNR = " & CInt(FKDef.genmHinSyuBnr.SystemUse) & ") AND ")
                 ElseIf m_joken.SaleOther = True Then
-                    mSql.AppendLine(" HNS.HIN_SYU_BNR < " & 101 & " AND ")
-                    mSql.AppendLine(" HNS.HIN_SYU_BNR <> " & 61 & " AND ")
+                    mSql.AppendLine(" HNS.HIN_SYU_BNR < " & CInt(FKDef.genmHinSyuBnr.Rent_Ikkatu) & " AND ")
+                    mSql.AppendLine(" HNS.HIN_SYU_BNR <> " & CInt(FKDef.genmHinSyuBnr.SystemUse) & " AND ")
                 End If
             End If
             Select Case m_joken.TaisyoDen
                 Case ReportSqlBuilder.enmDenpyo.Uri
-                    mSql.AppendLine(" H.KEIJO_FL = " & 1 & " AND ")
+                    mSql.AppendLine(" H.KEIJO_FL = " & CInt(FKDef.genmKeijoFl.Zumi) & " AND ")
             End Select
             ' Every condition above ends in AND, so the company-code test always closes the WHERE
             ' clause.
@@ -444,7 +444,7 @@ Module MDL_LU42_Cross
         mSql.Append("WHERE " & ReportSqlBuilder.MakeJokenSQL(m_joken))
         Select Case m_joken.TaisyoDen
             Case ReportSqlBuilder.enmDenpyo.Uri
-                mSql.AppendLine(" H.KEIJO_FL = " & 1 & " AND ")
+                mSql.AppendLine(" H.KEIJO_FL = " & CInt(FKDef.genmKeijoFl.Zumi) & " AND ")
         End Select
         mSql.AppendLine(" H.KAISYA_CD = '" & mKaiCd & "' ")
 

@@ -120,19 +120,19 @@ Module MDL_LU42_Gokei
                 ' fails either filter.
                 If m_joken.Rental = True Then
                     ' レンタル品のみの場合
-                    sbSQL.AppendLine(" (HNS.HIN_SYU_BNR >= " & 101 & " OR ")
-                    sbSQL.AppendLine("  HNS.HIN_SYU_BNR = " & 61 & ") AND ")
+                    sbSQL.AppendLine(" (HNS.HIN_SYU_BNR >= " & CInt(FKDef.genmHinSyuBnr.Rent_Ikkatu) & " OR ")
+                    sbSQL.AppendLine("  HNS.HIN_SYU_BNR = " & CInt(FKDef.genmHinSyuBnr.SystemUse) & ") AND ")
                 ElseIf m_joken.SaleOther = True Then
                     ' レンタル以外の場合
-                    sbSQL.AppendLine(" HNS.HIN_SYU_BNR < " & 101 & " AND ")
-                    sbSQL.AppendLine(" HNS.HIN_SYU_BNR <> " & 61 & " AND ")
+                    sbSQL.AppendLine(" HNS.HIN_SYU_BNR < " & CInt(FKDef.genmHinSyuBnr.Rent_Ikkatu) & " AND ")
+                    sbSQL.AppendLine(" HNS.HIN_SYU_BNR <> " & CInt(FKDef.genmHinSyuBnr.SystemUse) & " AND ")
                 End If
             End If
 
             '-- 売上の場合は計上フラグ=1のもの
             Select Case m_joken.TaisyoDen
                 Case enmDenpyo.Uri
-                    sbSQL.AppendLine(" H.KEIJO_FL = " & 1 & " AND ")
+                    sbSQL.AppendLine(" H.KEIJO_FL = " & CInt(FKDef.genmKeijoFl.Zumi) & " AND ")
             End Select
 
             ' Every condition appended above ends with AND, so this company filter has to stay
