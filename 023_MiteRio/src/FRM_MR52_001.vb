@@ -546,7 +546,7 @@ Exit_Function:
         Try
             Dim dr As DataRow
             Dim drAft As DataRow = Nothing
-            Dim drBefrog As DataRow = Nothing
+            Dim drBef As DataRow = Nothing
             Dim Fl As MstDef.defLogFl
 
             ' PrevRec and NextRec at an edge only disable their button and return. The grid and
@@ -624,14 +624,14 @@ Exit_Function:
                 Dim dr3() As DataRow
 
                 ' 前レコードを取得
-                drBefrog = m_dtMain.Rows(m_rowIdx - 1)
+                drBef = m_dtMain.Rows(m_rowIdx - 1)
 
                 ' 処理フラグが変更前の場合は変更後レコードを取得
-                Select Case CType(drBefrog("LOG_FL"), MstDef.defLogFl)
+                Select Case CType(drBef("LOG_FL"), MstDef.defLogFl)
                     ' For an Add or Delete predecessor, its own Main row is used as-is.
                     Case MstDef.defLogFl.UpdBefore
-                        dr3 = m_dtSub.Select("CNTER = " & CInt(drBefrog("NEW_CNTER")))
-                        If dr3.Length > 0 Then drBefrog = dr3(0)
+                        dr3 = m_dtSub.Select("CNTER = " & CInt(drBef("NEW_CNTER")))
+                        If dr3.Length > 0 Then drBef = dr3(0)
                 End Select
 
             End If
@@ -685,11 +685,11 @@ Exit_Function:
                         End If
                     End If
 
-                    If Not drBefrog Is Nothing Then
+                    If Not drBef Is Nothing Then
 
                         ' Blue highlights what this entry changed compared with the prior state.
                         ' Red on the after column highlights what the edit changed.
-                        If dr(fl_nm).ToString <> drBefrog(fl_nm).ToString Then
+                        If dr(fl_nm).ToString <> drBef(fl_nm).ToString Then
                             .Cells(iRow, CInt(enmCol.MainVal)).BackColor = Color.LightCyan
                             .Cells(iRow, CInt(enmCol.MainVal)).ForeColor = Color.Blue
                         Else
