@@ -305,11 +305,11 @@ Module MDL_C22_001
 
     Public Structure typTanpin
         Public HinCd As String
-        Public KanroNo As String
+        Public KanriNo As String
         Public TanpinMst As FK02.gtypTanpin_Rec
         Public Sub Initialize()
             Me.HinCd = ""
-            Me.KanroNo = ""
+            Me.KanriNo = ""
             Me.TanpinMst = New FK02.gtypTanpin_Rec
             Me.TanpinMst.Initialize()
         End Sub
@@ -962,7 +962,7 @@ Module MDL_C22_001
             PO_ErrMsg = ""
 
             For i As Integer = 0 To PO_TanpinLst.Count - 1
-                If PO_TanpinLst(i).HinCd = PI_ImpHinCd.Trim AndAlso PO_TanpinLst(i).KanroNo = PI_ImpCd.Trim Then
+                If PO_TanpinLst(i).HinCd = PI_ImpHinCd.Trim AndAlso PO_TanpinLst(i).KanriNo = PI_ImpCd.Trim Then
                     PO_TanpinLstIdx = i
                     Exit For
                 End If
@@ -971,7 +971,7 @@ Module MDL_C22_001
             If PO_TanpinLstIdx = -1 Then
                 stTanpin.Initialize()
                 stTanpin.HinCd = PI_ImpHinCd.Trim
-                stTanpin.KanroNo = PI_ImpCd.Trim
+                stTanpin.KanriNo = PI_ImpCd.Trim
                 RtnSts = FK02_Search_Tanpin(PI_ImpHinCd.Trim, PI_ImpCd.Trim, False)
 
                 If RtnSts <> 0 Then
