@@ -632,7 +632,7 @@ Public Class FRM_MR42_001
 
                 ' If the previous entry was a change, compare against its after-image from the Sub
                 ' table. If no Sub row matches, the previous before-image row is used as it is.
-                If arlogFl <> 0 AndAlso arlogFl = MstDef.defLogFl.UpdBefore Then
+                If arlogFl <> MstDef.defLogFl.Add AndAlso arlogFl = MstDef.defLogFl.UpdBefore Then
                     arRows = m_dtSub.Select("CNTER = " & CInt(rowRel.Item("NEW_CNTER")))
                     If arRows.Length > 0 Then
                         rowRel = arRows(0)
@@ -644,7 +644,7 @@ Public Class FRM_MR42_001
             ' Column 0 of each grid row holds the database field name used as the key. Every such
             ' name must exist as a column in both the Main and Sub tables, or Item throws.
             For i = 0 To spd1_Sheet1.RowCount - 1
-                keyNm = spd1_Sheet1.Cells(i, 0).Text
+                keyNm = spd1_Sheet1.Cells(i, enmCol.FieldNm).Text
                 spd1_Sheet1.Cells(i, enmCol.MainVal).Text = rowMain.Item(keyNm).ToString
 
                 If keyNm = "EIG_TNT_CD" Then
