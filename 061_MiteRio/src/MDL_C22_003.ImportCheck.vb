@@ -205,7 +205,7 @@ Partial Module MDL_C22_003
                         AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "商品種別が指定されていません（またはマスタに登録されていません）。")
                         PO_blnErrFlg = True
 
-                    ElseIf g_HinSyuLst(PO_newRow("HinSyuLstIdx")).HinSyuMst.HIN_SYU_BNR >= 101 Then
+                    ElseIf g_HinSyuLst(PO_newRow("HinSyuLstIdx")).HinSyuMst.HIN_SYU_BNR >= FKDef.genmHinSyuBnr.Rent_Ikkatu Then
                         AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "受注伝区以外ではレンタル系の商品種別を指定できません。")
                         PO_blnErrFlg = True
                     End If
@@ -267,7 +267,7 @@ Partial Module MDL_C22_003
             If CInt(PO_newRow("HinSyuLstIdx")) >= 0 Then
                 ' The return date applies only to rental categories (101 or more) and is cleared
                 ' for the others.
-                If g_HinSyuLst(PO_newRow("HinSyuLstIdx")).HinSyuMst.HIN_SYU_BNR < 101 Then
+                If g_HinSyuLst(PO_newRow("HinSyuLstIdx")).HinSyuMst.HIN_SYU_BNR < FKDef.genmHinSyuBnr.Rent_Ikkatu Then
                     PO_newRow("HENK_YMD") = ""
                 Else
                     If PO_newRow("HENK_YMD").ToString.Trim <> "" Then
@@ -299,10 +299,10 @@ Partial Module MDL_C22_003
 
             '----- 他社の場合　仕入先   ------------------
             If CInt(PO_newRow("HinSyuLstIdx")) >= 0 Then
-                If g_HinSyuLst(PO_newRow("HinSyuLstIdx")).HinSyuMst.HIN_SYU_BNR >= 101 Then
+                If g_HinSyuLst(PO_newRow("HinSyuLstIdx")).HinSyuMst.HIN_SYU_BNR >= FKDef.genmHinSyuBnr.Rent_Ikkatu Then
                     ' For rental rows whose item has JISYA_TASYA_FL = 0, the supplier code is
                     ' cleared.
-                    If CInt(PO_newRow("HinLstIdx")) >= 0 AndAlso g_HinLst(PO_newRow("HinLstIdx")).HinMst.JISYA_TASYA_FL = 0 Then
+                    If CInt(PO_newRow("HinLstIdx")) >= 0 AndAlso g_HinLst(PO_newRow("HinLstIdx")).HinMst.JISYA_TASYA_FL = FKDef.genmJisyaTasyaFl.Jisya Then
                         PO_newRow("SIRSK_CD") = ""
                     End If
                 End If

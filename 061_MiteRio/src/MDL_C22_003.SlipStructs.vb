@@ -92,7 +92,7 @@ Partial Module MDL_C22_003
                 PO_HdStruct.DENHA_FL = 0
 
                 '-取込時追加項目
-                PO_HdStruct.IMPORT_FL = 1
+                PO_HdStruct.IMPORT_FL = Import_FL.ON
 
                 '-共通項目セット
                 PO_HdStruct.INPMAN = FK01.gstrInpMan

@@ -2231,7 +2231,7 @@ PROC_EXIT:
                 If PO_newRow("HinLstIdx") >= 0 AndAlso g_HinLst(PO_newRow("HinLstIdx")).HinMst.TANPIN_FL = True Then
                     If PO_newRow("KIKAKU").ToString.Trim = "" Then
                         ' The spec may be omitted when the product type number is 101 or more.
-                        If (PO_newRow("HinSyuLstIdx") < 0 OrElse (g_HinSyuLst(PO_newRow("HinSyuLstIdx")).HinSyuMst.HIN_SYU_BNR < 101)) Then
+                        If (PO_newRow("HinSyuLstIdx") < 0 OrElse (g_HinSyuLst(PO_newRow("HinSyuLstIdx")).HinSyuMst.HIN_SYU_BNR < FKDef.genmHinSyuBnr.Rent_Ikkatu)) Then
                             AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "単品管理する商品は" & FK01.gstrKIKAKU_TITLE & "を指定してください。")
                             PO_blnErrFlg = True
                         End If
@@ -2304,7 +2304,7 @@ PROC_EXIT:
                 ' warehouse.
                 Case "510", "511", "512", "520", "521", "522"
                     '在庫管理要の商品なのに、倉庫コードが入力されていない
-                    If ((PO_newRow("HinSyuLstIdx") < 0) OrElse (g_HinSyuLst(PO_newRow("HinSyuLstIdx")).HinSyuMst.HIN_SYU_BNR < 101)) AndAlso PO_newRow("HinLstIdx") >= 0 AndAlso g_HinLst(PO_newRow("HinLstIdx")).HinMst.ZAIKO_YOUHI = genmZaikoYouhi.Need AndAlso PO_newRow("SOUKO_CD").ToString = "" Then
+                    If ((PO_newRow("HinSyuLstIdx") < 0) OrElse (g_HinSyuLst(PO_newRow("HinSyuLstIdx")).HinSyuMst.HIN_SYU_BNR < FKDef.genmHinSyuBnr.Rent_Ikkatu)) AndAlso PO_newRow("HinLstIdx") >= 0 AndAlso g_HinLst(PO_newRow("HinLstIdx")).HinMst.ZAIKO_YOUHI = genmZaikoYouhi.Need AndAlso PO_newRow("SOUKO_CD").ToString = "" Then
                         AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "在庫管理要の商品は倉庫の指定が必須です。")
                         PO_blnErrFlg = True
                     End If
@@ -2652,7 +2652,7 @@ PROC_EXIT:
                 PO_HdStruct.CHECK_FL = 0                             'チェックフラグ
 
                 PO_HdStruct.DEN_FL = 0 'default                            '伝票フラグ
-                PO_HdStruct.IMPORT_FL = 1 'default                       '取込フラグ
+                PO_HdStruct.IMPORT_FL = Import_FL.ON 'default                       '取込フラグ
 
                 PO_HdStruct.INPMAN = gstrInpMan                      '入力担当者コード
 
