@@ -183,7 +183,7 @@ Partial Public Class CLS_D31_Sir
             ' The payment schedule rows are deleted for any nonzero AutoMake_KesaiYoteiData. They
             ' are rebuilt further down only when the value is ReMake, so any other nonzero value
             ' leaves the slip with none.
-            If PI_HdStruct.AutoMake_KesaiYoteiData <> 0 Then
+            If PI_HdStruct.AutoMake_KesaiYoteiData <> enmAutoMakeKesaiYotei.None Then
                 WK_ErrSyoriNm = "Delete_R23_KESAI_YOTEI"
                 WK_Ret = Delete_R23_KESAI_YOTEI(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, PO_ErrMsg)
                 If WK_Ret <> 0 Then
@@ -571,7 +571,7 @@ Partial Public Class CLS_D31_Sir
             End If
 
 
-            If PI_HdStruct.AutoMake_KesaiYoteiData <> 0 Then
+            If PI_HdStruct.AutoMake_KesaiYoteiData <> enmAutoMakeKesaiYotei.None Then
                 WK_ErrSyoriNm = "Delete_R23_KESAI_YOTEI"
                 WK_Ret = Delete_R23_KESAI_YOTEI(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, PO_ErrMsg)
                 If WK_Ret <> 0 Then
