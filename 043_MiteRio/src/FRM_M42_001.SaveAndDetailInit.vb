@@ -64,7 +64,7 @@ Partial Public Class FRM_M42_001
                                 End If
                             End If
                             '変更がある場合
-                            If datLine.KousinSiji <> 0 Then
+                            If datLine.KousinSiji <> MstDef.defKousin.Skip Then
                                 ' For deletions only CD and JIGYOU_CD are read from the grid. The
                                 ' other fields keep the values Initialize gave them.
                                 datLine.CD = .Cells(i, 2).Text
