@@ -333,7 +333,7 @@ Partial Public Class FRM_M42_001
         End Try
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles btnMail.Click
+    Private Sub btnMail_Click(sender As Object, e As EventArgs) Handles btnMail.Click
         Try
             If Trim(txtMail.Text) <> "" Then
                 ' The mailto: prefix makes the shell open the default mail client for this
