@@ -403,10 +403,10 @@ UPLOAD_WR_DENPYO_END:
                 Dim strWanPrinterNm As String = ""
                 Dim strPrinterNm As String = ""
                 If m_chkInsatuOn(i).Checked Then
-                    Dim intErr As Boolean = False
+                    Dim blnIsWanPrinter As Boolean = False
                     '印刷プリンタ取得
                     Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, m_iniKeyPrinterNm(i), strPrinterNm)
-                    strRtnPrinterNm = Com02_CheckWanPrinter(strPrinterNm, strWanPrinterNm, intErr)
+                    strRtnPrinterNm = Com02_CheckWanPrinter(strPrinterNm, strWanPrinterNm, blnIsWanPrinter)
 
                     '同じならOK
                     If strRtnPrinterNm = String.Empty Then
