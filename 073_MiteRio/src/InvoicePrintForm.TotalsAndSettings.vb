@@ -77,7 +77,7 @@ Partial Public Class InvoicePrintForm
 
         '請求書用明細のカウントアップは、合計行があるため 単純なカウントアップではない
         Public Sub MeisaiCountUp()
-            Me.cy += 1
+            Me.cy += C_GYOSU
             Me.meisaiCnt += 1
         End Sub
 
@@ -85,7 +85,7 @@ Partial Public Class InvoicePrintForm
         ''' Used by the summary sheet, where one item takes two lines.
         ''' </summary>
         Public Sub MeisaiCountUp_GokeiSeiq()
-            Me.cy += 2
+            Me.cy += C_GYOSU_GOKEI_SEQ
             Me.meisaiCnt += 1
         End Sub
     End Structure
