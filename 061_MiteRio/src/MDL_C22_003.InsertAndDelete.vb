@@ -548,7 +548,7 @@ Partial Module MDL_C22_003
             ' The error list is cleared so the log holds only this run's entries.
             m_ImpErrLst.Clear()
             '処理中フォームを表示
-            frmSyori = New FRM_COM09_001(PI_OwnerForm, True, New String() {"削除データの読み込み", "受注データの削除"})
+            frmSyori = New FRM_COM09_001(PI_OwnerForm, True, New String() {C_NOTICE_READ_DATA, C_NOTICE_DELETE_JYU})
             '処理件数初期化
             frmSyori.ShowProgress(0, 0, 2)
 

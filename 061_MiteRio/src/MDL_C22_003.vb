@@ -448,9 +448,9 @@ Partial Module MDL_C22_003
 
             '処理中画面表示
             frmSyori = New FRM_COM09_001(PI_OwnerForm, True,
-                                        {"インポートファイルの読み込み",
-                                        "登録する伝票データの内容を作成",
-                                        "受注データの登録"})
+                                        {C_NOTICE_READ_TXT,
+                                        C_NOTICE_MAKE_LST,
+                                        C_NOTICE_INSERT_JYU})
 
             ' The whole file is read into memory. UTF-8 uses code page 65001, and every other
             ' setting falls back to Shift-JIS, code page 932.

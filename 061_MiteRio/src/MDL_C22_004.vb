@@ -562,7 +562,7 @@ Module MDL_C22_004
             End If
 
             ' The three captions are stages 0, 1 and 2, used by the read, build and insert steps.
-            frmSyori = New FRM_COM09_001(PI_OwnerForm, True, New String() {"インポートファイルの読み込み", "登録する伝票データの内容を作成", "売上データの登録"})
+            frmSyori = New FRM_COM09_001(PI_OwnerForm, True, New String() {C_NOTICE_READ_TXT, C_NOTICE_MAKE_LST, C_NOTICE_INSERT_URI})
 
 
             '入力されたテキストファイルを配列に格納する
@@ -3429,7 +3429,7 @@ PROC_EXIT:
             'エラーリストのクリア
             m_ImpErrLst.Clear()
 
-            frmSyori = New FRM_COM09_001(PI_OwnerForm, True, New String() {"削除データの読み込み", "売上データの削除"})
+            frmSyori = New FRM_COM09_001(PI_OwnerForm, True, New String() {C_NOTICE_READ_DATA, C_NOTICE_DELETE_URI})
 
             '処理件数表示
             frmSyori.ShowProgress(0, 0, 2)
