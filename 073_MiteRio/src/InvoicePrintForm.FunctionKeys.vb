@@ -259,7 +259,7 @@ Partial Public Class InvoicePrintForm
         Const WW_sheet_Cnt As Integer = 1
         Dim WW_MsgID As String = ""
         ' The upper bound 1 gives two sheets: index 0 is the original and index 1 is the copy.
-        Dim WW_Sheet(WW_sheet_Cnt) As String : WW_Sheet(0) = C_XLS_SHEET_NM_SEI : WW_Sheet(1) = "請求書 控"
+        Dim WW_Sheet(WW_sheet_Cnt) As String : WW_Sheet(0) = C_XLS_SHEET_NM_SEI : WW_Sheet(1) = C_DOCUMENT_TITLE_HIKAE
         Dim WW_PrinterNm(WW_sheet_Cnt) As String : WW_PrinterNm(0) = "" : WW_PrinterNm(1) = ""
         Dim WW_SpRange() As FarPoint.Win.Spread.Model.CellRange
         Try
@@ -427,7 +427,7 @@ Partial Public Class InvoicePrintForm
     Protected Overrides Sub SubF11Syori()
         Const WW_sheet_Cnt As Integer = 1
         Dim WW_MsgID As String = ""
-        Dim WW_Sheet(WW_sheet_Cnt) As String : WW_Sheet(0) = C_XLS_SHEET_NM_SEI : WW_Sheet(1) = "請求書 控"
+        Dim WW_Sheet(WW_sheet_Cnt) As String : WW_Sheet(0) = C_XLS_SHEET_NM_SEI : WW_Sheet(1) = C_DOCUMENT_TITLE_HIKAE
         Dim WW_SpRange() As FarPoint.Win.Spread.Model.CellRange
 
         Dim WW_DirNm As String = ""
