@@ -72,9 +72,8 @@ namespace MiteRio
             }
             finally
             {
-                // The right-hand side is always the empty string, so a null message counts as
-                // empty and only non-empty text triggers the dialog.
-                if ((stMsg ?? "") != (null ?? ""))
+                // A null message counts as empty, so only non-empty text triggers the dialog.
+                if ((stMsg ?? "") != "")
                 {
                     MessageBox.Show(stMsg, "見積参照", MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
                     // Abort is set so the caller can tell the screen failed to initialise, even
