@@ -532,10 +532,10 @@ Public Module MDL_FK26_SEIQ
             .AppendLine(" M32_TOKSK AS M32 ")
             .AppendLine("WHERE ")
             .AppendLine(" M32.SEQSK_CD = M32.TOKSK_CD AND ")                   ' 集約されてれば請求先が等しい
-            .AppendLine(" M32.GENKAKE_FL = " & CInt(1) & " AND ")              ' ３．現掛区分は現掛(1)
+            .AppendLine(" M32.GENKAKE_FL = " & CInt(genmGenKakeFl.Kake) & " AND ")              ' ３．現掛区分は現掛(1)
             ' SIME_TYPE is fixed at 0 here and in every query in this module.
             ' gusrFK26_Joken.SimeType is not read.
-            .AppendLine(" M32.SIME_TYPE = " & CInt(0) & " AND ")              ' 締めタイプ
+            .AppendLine(" M32.SIME_TYPE = " & CInt(genmSimeType.Tuki) & " AND ")              ' 締めタイプ
             .AppendLine(" ((M32.SIME_YMD1 = " & i_DDtoInt_Sime & ") ")         ' 締め日１= 当月の請求締日
             .AppendLine(" OR (M32.CHUKET_MD = '" & str_MMDD_Sime & "')")       ' 月決め = 当月の請求締日
             .AppendLine(" OR (M32.HONKET_MD = '" & str_MMDD_Sime & "')) AND ") ' 本決め = 当月の請求締日
@@ -552,9 +552,9 @@ Public Module MDL_FK26_SEIQ
             .AppendLine(" INNER JOIN M32_TOKSK AS M32 ON ")
             .AppendLine("  (R12.SEQSK_CD = M32.TOKSK_CD AND M32.KAISYA_CD = '" & gstrKaiCd & "') ")
             .AppendLine("WHERE ")
-            .AppendLine(" R12.KEIJO_FL = " & CInt(1) & " AND ")                ' ５．計上済区分=計上済
+            .AppendLine(" R12.KEIJO_FL = " & CInt(genmKeijoFl.Zumi) & " AND ")                ' ５．計上済区分=計上済
             .AppendLine(" R12.SEIQ_YMD = '" & Com06_DDto99(gusrFK26_Joken.SimeYmd) & "' AND ") ' 締め日
-            .AppendLine(" M32.SIME_TYPE = " & CInt(0) & " AND ")              ' 締めタイプ
+            .AppendLine(" M32.SIME_TYPE = " & CInt(genmSimeType.Tuki) & " AND ")              ' 締めタイプ
             .AppendLine(" R12.KAISYA_CD = '" & gstrKaiCd & "' ")
             .AppendLine("GROUP BY ")
             .AppendLine(" R12.KAISYA_CD, R12.SEQSK_CD ")                       ' 集約されてれば請求先が等しい
@@ -768,10 +768,10 @@ Public Module MDL_FK26_SEIQ
         strSQL.AppendLine(" LEFT JOIN C06_DENKU AS DN ON ")
         strSQL.AppendLine("  (DN.DENKU_CD = RUI.DENKU_CD AND DN.KAISYA_CD = '" & gstrKaiCd & "') ")
         strSQL.AppendLine("WHERE ")
-        strSQL.AppendLine(" RUI.KEIJO_FL = " & CInt(1) & " AND ")                       ' ５．計上済区分=計上済
+        strSQL.AppendLine(" RUI.KEIJO_FL = " & CInt(genmKeijoFl.Zumi) & " AND ")                       ' ５．計上済区分=計上済
         strSQL.AppendLine(" RUI.SEIQ_YMD > WK.ST_SEZN_YMD AND ")                        ' 前請求締め日 < 売上伝票
         strSQL.AppendLine(" RUI.SEIQ_YMD < '" & Com06_DDto99(gusrFK26_Joken.SimeYmd) & "' AND ") ' 売上伝票 < 締め日
-        strSQL.AppendLine(" DN.GENKAKE_FL = " & CInt(1) & " AND ")
+        strSQL.AppendLine(" DN.GENKAKE_FL = " & CInt(genmGenKakeFl.Kake) & " AND ")
         strSQL.AppendLine(" WK.TANID = '" & gstrTanmatu & "' AND WK.KAISYA_CD = '" & gstrKaiCd & "' ")
         strSQL.AppendLine("GROUP BY WK.SEQSK_CD ")
         strSQL.AppendLine(") AS A1 ON ")
@@ -805,11 +805,11 @@ Public Module MDL_FK26_SEIQ
         strSQL.AppendLine(" LEFT JOIN C06_DENKU AS DN ON ")
         strSQL.AppendLine("  (DN.DENKU_CD = RUI.DENKU_CD AND DN.KAISYA_CD = '" & gstrKaiCd & "') ")
         strSQL.AppendLine("WHERE ")
-        strSQL.AppendLine(" RUI.KEIJO_FL = " & CInt(1) & " AND ")                       ' ５．計上済区分=計上済
+        strSQL.AppendLine(" RUI.KEIJO_FL = " & CInt(genmKeijoFl.Zumi) & " AND ")                       ' ５．計上済区分=計上済
         strSQL.AppendLine(" RUI.SEIQ_YMD > WK.ST_SEZN_YMD AND ")                        ' 前請求締め日 < 売上伝票
         strSQL.AppendLine(" RUI.SEIQ_YMD = '" & Com06_DDto99(gusrFK26_Joken.SimeYmd) & "' AND ") ' 売上伝票 = 締め日
         strSQL.AppendLine(" RUI.DEN_BNR_CD = '6' AND ")
-        strSQL.AppendLine(" DN.GENKAKE_FL = " & CInt(1) & " AND ")
+        strSQL.AppendLine(" DN.GENKAKE_FL = " & CInt(genmGenKakeFl.Kake) & " AND ")
         strSQL.AppendLine(" WK.TANID = '" & gstrTanmatu & "' AND WK.KAISYA_CD = '" & gstrKaiCd & "' ")
         strSQL.AppendLine("GROUP BY WK.SEQSK_CD ")
 
@@ -835,7 +835,7 @@ Public Module MDL_FK26_SEIQ
         strSQL.AppendLine(" LEFT JOIN R12_SEIQ AS RUI ON ")
         strSQL.AppendLine("  (RUI.SEQSK_CD = WK.SEQSK_CD AND RUI.KAISYA_CD = '" & gstrKaiCd & "') ")
         strSQL.AppendLine("WHERE ")
-        strSQL.AppendLine(" RUI.KEIJO_FL = " & CInt(1) & " AND ")                       ' ５．計上済区分=計上済
+        strSQL.AppendLine(" RUI.KEIJO_FL = " & CInt(genmKeijoFl.Zumi) & " AND ")                       ' ５．計上済区分=計上済
         strSQL.AppendLine(" RUI.SEIQ_YMD > WK.ST_SEZN_YMD AND ")                        ' 前請求締め日 < 売上伝票
         strSQL.AppendLine(" RUI.SEIQ_YMD = '" & Com06_DDto99(gusrFK26_Joken.SimeYmd) & "' AND ") ' 売上伝票 = 締め日
         ' Unlike the other amount queries, this one has no C06_DENKU join, so GENKAKE_FL does not
@@ -872,10 +872,10 @@ Public Module MDL_FK26_SEIQ
         strSQL.AppendLine(" LEFT JOIN C06_DENKU AS DN ON ")
         strSQL.AppendLine("  (DN.DENKU_CD = RUI.DENKU_CD AND DN.KAISYA_CD = '" & gstrKaiCd & "') ")
         strSQL.AppendLine("WHERE ")
-        strSQL.AppendLine(" RUI.KEIJO_FL = " & CInt(1) & " AND ")                       ' ５．計上済区分=計上済
+        strSQL.AppendLine(" RUI.KEIJO_FL = " & CInt(genmKeijoFl.Zumi) & " AND ")                       ' ５．計上済区分=計上済
         strSQL.AppendLine(" RUI.SEIQ_YMD > WK.ST_SEZN_YMD AND ")                        ' 前請求締め日 < 売上伝票
         strSQL.AppendLine(" RUI.SEIQ_YMD = '" & Com06_DDto99(gusrFK26_Joken.SimeYmd) & "' AND ") ' 売上伝票 = 締め日
-        strSQL.AppendLine(" DN.GENKAKE_FL = " & CInt(1) & " AND ")
+        strSQL.AppendLine(" DN.GENKAKE_FL = " & CInt(genmGenKakeFl.Kake) & " AND ")
         strSQL.AppendLine(" (RUI.DEN_BNR_CD = '5' OR ")           '伝票分類コード＝５（売上）'
         strSQL.AppendLine("  RUI.DENKU_CD = '961' OR ")           ' 現金売掛
         strSQL.AppendLine("  RUI.DENKU_CD = '991') AND ")           ' 消費税 2007.05.09
@@ -908,7 +908,7 @@ Public Module MDL_FK26_SEIQ
         strSQL.AppendLine(" LEFT JOIN R12_SEIQ AS RUI ON ")
         strSQL.AppendLine("  (RUI.SEQSK_CD = WK.SEQSK_CD AND RUI.KAISYA_CD = '" & gstrKaiCd & "') ")
         strSQL.AppendLine("WHERE ")
-        strSQL.AppendLine(" RUI.KEIJO_FL = " & CInt(1) & " AND ")                       ' ５．計上済区分=計上済
+        strSQL.AppendLine(" RUI.KEIJO_FL = " & CInt(genmKeijoFl.Zumi) & " AND ")                       ' ５．計上済区分=計上済
         strSQL.AppendLine(" RUI.SEIQ_YMD > WK.ST_SEZN_YMD AND ")                        ' 前請求締め日 < 売上伝票
         strSQL.AppendLine(" RUI.SEIQ_YMD = '" & Com06_DDto99(gusrFK26_Joken.SimeYmd) & "' AND ") ' 売上伝票 = 締め日
         strSQL.AppendLine(" (RUI.DEN_BNR_CD = '5') AND ")         ' 伝票分類コード＝５（売上）
@@ -1090,7 +1090,7 @@ Public Module MDL_FK26_SEIQ
             strSQL.AppendLine(" D11_URI_HD AS H ")
             strSQL.AppendLine(" INNER JOIN D12_URI_BD AS B ON B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & gstrKaiCd & "' ")
             strSQL.AppendLine(" LEFT JOIN D12_URI_BD AS B_Normal ON " & _
-                              " B_Normal.GYO_SYU_FL = " & CInt(0) & " AND " & _
+                              " B_Normal.GYO_SYU_FL = " & CInt(genmGyoSyuFl.Normal) & " AND " & _
                               " B_Normal.DATA_NO = B.DATA_NO AND " & _
                               " B_Normal.MEI_SEQ = B.MEI_SEQ AND " & _
                               " B_Normal.KAISYA_CD = '" & gstrKaiCd & "' ")
@@ -1098,7 +1098,7 @@ Public Module MDL_FK26_SEIQ
             strSQL.AppendLine(" LEFT JOIN M32_TOKSK AS TK ON TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & gstrKaiCd & "' ") 'TOKSK_CDに変更 2017/06/20
             strSQL.AppendLine(" LEFT JOIN M33_GENBA AS GE ON GE.TOKSK_CD = H.TOKSK_CD AND GE.GENBA_CD = H.GENBA_CD AND GE.KAISYA_CD = '" & gstrKaiCd & "' ")
             strSQL.AppendLine(" LEFT JOIN C06_DENKU AS DN ON DN.DENKU_CD = B.DENKU_CD AND DN.KAISYA_CD = '" & gstrKaiCd & "' ")
-            strSQL.AppendLine(" LEFT JOIN M01_KAZEI_HD AS ZE ON ZE.KAZEI = B.KAZEI_CD AND ZE.ZEIBUN = " & CInt(1) & " ")
+            strSQL.AppendLine(" LEFT JOIN M01_KAZEI_HD AS ZE ON ZE.KAZEI = B.KAZEI_CD AND ZE.ZEIBUN = " & CInt(genmZeibun.Uri) & " ")
             strSQL.AppendLine(" LEFT JOIN M52_HIN AS HN ON HN.HIN_CD = B.HIN_CD AND HN.KAISYA_CD = '" & gstrKaiCd & "' ")
             strSQL.AppendLine(" LEFT JOIN M62_HIN_SYU AS HNS ON HNS.HIN_SYU_CD = B.HIN_SYU_CD AND HNS.KAISYA_CD = '" & gstrKaiCd & "' ")
             strSQL.AppendLine(" LEFT JOIN M09_TOKSK_HIN_INSATU AS INS ON INS.TOKSK_CD = H.TOKSK_CD AND INS.HIN_CD = B.HIN_CD AND INS.KAISYA_CD = '" & gstrKaiCd & "' ")
@@ -1127,30 +1127,30 @@ Public Module MDL_FK26_SEIQ
                 strSQL.AppendLine(" SQ.WR_USER_NAME <> '' AND ")
                 strSQL.AppendLine(" SQ.WR_USER_NAME <> '9' AND ")
             End If
-            strSQL.AppendLine(" H.KEIJO_FL = " & CInt(1) & " AND ")              ' ５．計上済区分＝計上(1)
+            strSQL.AppendLine(" H.KEIJO_FL = " & CInt(genmKeijoFl.Zumi) & " AND ")              ' ５．計上済区分＝計上(1)
             strSQL.AppendLine(" H.SIME_YMD = '" & Com06_DDto99(gusrFK26_Joken.SimeYmd) & "' AND ")   ' 締め日
             strSQL.AppendLine(" H.KESSAN_SETL_YMD = '' AND ")
             ' '991' lines are excluded here and are the only lines GetData_Seiqsyo_SeiqZei reads,
             ' so the two tables do not overlap.
             strSQL.AppendLine(" B.DENKU_CD <> '991' AND ")                       ' 伝票区分コードが消費税残高対象伝票
-            strSQL.AppendLine(" H.SIME_TYPE = " & CInt(0) & " AND ")       ' 締めタイプ
-            strSQL.AppendLine(" DN.GENKAKE_FL = " & CInt(1) & " AND ")
+            strSQL.AppendLine(" H.SIME_TYPE = " & CInt(genmSimeType.Tuki) & " AND ")       ' 締めタイプ
+            strSQL.AppendLine(" DN.GENKAKE_FL = " & CInt(genmGenKakeFl.Kake) & " AND ")
             '一括売上返却の場合、継続flg=1の行レコードだけのとき、返却の表示・非表示区分をみて処理
             If gusrFK26_Joken.injiIkkatuKeizoku = False Then
                 ' 印字設定(一括売上返却_前月未返却)を使用しない場合 
-                strSQL.AppendLine(" NOT (IsNull(HNS.HIN_SYU_BNR, 0) IN (" & CInt(101) & "," & CInt(102) & ") AND H.KEIZOKU_FL = 1 AND H.HENK_YMD = '') AND ")  ' 一括売上返却 継続 且つ返却日='' なら印字しない
+                strSQL.AppendLine(" NOT (IsNull(HNS.HIN_SYU_BNR, 0) IN (" & CInt(genmHinSyuBnr.Rent_Ikkatu) & "," & CInt(genmHinSyuBnr.Rent_HigimeIkkatu) & ") AND H.KEIZOKU_FL = 1 AND H.HENK_YMD = '') AND ")  ' 一括売上返却 継続 且つ返却日='' なら印字しない
             End If
             ' IsNull makes lines without an M62 row count as 0, so these two filters never drop
             ' them. With both settings off, every continuing 101/102 line is dropped, returned or
             ' not.
             If gusrFK26_Joken.injiIkkatuHenkyaku = False Then
                 ' 印字設定(一括売上返却_返却済)を使用しない場合 
-                strSQL.AppendLine(" NOT (IsNull(HNS.HIN_SYU_BNR, 0) IN (" & CInt(101) & "," & CInt(102) & ") AND H.KEIZOKU_FL = 1 AND H.HENK_YMD <> '') AND ")  ' 一括売上返却 継続 且つ返却日<>'' なら印字しない
+                strSQL.AppendLine(" NOT (IsNull(HNS.HIN_SYU_BNR, 0) IN (" & CInt(genmHinSyuBnr.Rent_Ikkatu) & "," & CInt(genmHinSyuBnr.Rent_HigimeIkkatu) & ") AND H.KEIZOKU_FL = 1 AND H.HENK_YMD <> '') AND ")  ' 一括売上返却 継続 且つ返却日<>'' なら印字しない
             End If
             ' This uses SQL three-valued logic. If the line has no M52_HIN row, NOUHIN_PRIN_FL is
             ' NULL. With B.KIN = 0 the NOT then yields unknown and the line is dropped. With B.KIN
             ' <> 0 the line is kept.
-            strSQL.AppendLine(" NOT (HN.NOUHIN_PRIN_FL = " & CInt(0) & " AND B.KIN = 0) AND ")
+            strSQL.AppendLine(" NOT (HN.NOUHIN_PRIN_FL = " & CInt(genmNohinPrintFL.fuyou) & " AND B.KIN = 0) AND ")
             strSQL.AppendLine(" H.KAISYA_CD = '" & gstrKaiCd & "' ")
 
             ' 再発行を見込んで前に作ったテーブルを消す
@@ -1253,7 +1253,7 @@ Public Module MDL_FK26_SEIQ
             strSQL.AppendLine(" INNER JOIN M32_TOKSK AS SQ ON SQ.TOKSK_CD = H.SEQSK_CD AND SQ.KAISYA_CD = '" & gstrKaiCd & "' ") 'TOKSK_CDに変更 2008/11/29
             strSQL.AppendLine(" LEFT JOIN M32_TOKSK AS TK ON TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & gstrKaiCd & "' ")
             strSQL.AppendLine(" LEFT JOIN C06_DENKU AS DN ON DN.DENKU_CD = B.DENKU_CD AND DN.KAISYA_CD = '" & gstrKaiCd & "' ")
-            strSQL.AppendLine(" LEFT JOIN M01_KAZEI_HD AS ZE ON ZE.KAZEI = B.KAZEI_CD AND ZE.ZEIBUN = " & CInt(1) & " ")
+            strSQL.AppendLine(" LEFT JOIN M01_KAZEI_HD AS ZE ON ZE.KAZEI = B.KAZEI_CD AND ZE.ZEIBUN = " & CInt(genmZeibun.Uri) & " ")
             strSQL.AppendLine("WHERE ")
             strSQL.AppendLine(" (H.SEQSK_CD IN ('" & ToSqlInList(PI_CSV_SeqskCd) & "')) AND  ")
             '⑧ＷＲ連係した請求先 
@@ -1262,12 +1262,12 @@ Public Module MDL_FK26_SEIQ
                 strSQL.AppendLine(" SQ.WR_USER_NAME <> '' AND ")
                 strSQL.AppendLine(" SQ.WR_USER_NAME <> '9' AND ")
             End If
-            strSQL.AppendLine(" H.KEIJO_FL = " & CInt(1) & " AND ")              ' ５．計上済区分＝計上(1)
+            strSQL.AppendLine(" H.KEIJO_FL = " & CInt(genmKeijoFl.Zumi) & " AND ")              ' ５．計上済区分＝計上(1)
             strSQL.AppendLine(" H.SIME_YMD = '" & Com06_DDto99(gusrFK26_Joken.SimeYmd) & "' AND ")   ' 締め日
             strSQL.AppendLine(" H.KESSAN_SETL_YMD = '' AND ")
             strSQL.AppendLine(" B.DENKU_CD = '991' AND ")                       ' 伝票区分コードが消費税残高対象伝票
-            strSQL.AppendLine(" H.SIME_TYPE = " & CInt(0) & " AND ")       ' 締めタイプ
-            strSQL.AppendLine(" DN.GENKAKE_FL = " & CInt(1) & " AND ")
+            strSQL.AppendLine(" H.SIME_TYPE = " & CInt(genmSimeType.Tuki) & " AND ")       ' 締めタイプ
+            strSQL.AppendLine(" DN.GENKAKE_FL = " & CInt(genmGenKakeFl.Kake) & " AND ")
             strSQL.AppendLine(" H.KAISYA_CD = '" & gstrKaiCd & "' ")
             strSQL.AppendLine(" ORDER BY ")
             strSQL.AppendLine(" H.DEN_YMD ASC, H.DATA_NO DESC, B.LINE_NO ASC ") 'ADD 2013.06.07 消費税伝票の並び順を請求伝票に合わせ
@@ -1366,8 +1366,8 @@ Public Module MDL_FK26_SEIQ
                 strSQL.AppendLine(" SQ.WR_USER_NAME <> '9' AND ")
             End If
             strSQL.AppendLine(" H.SIME_YMD = '" & Com06_DDto99(gusrFK26_Joken.SimeYmd) & "' AND ")
-            strSQL.AppendLine(" DN.GENKAKE_FL = " & CInt(1) & " AND ")
-            strSQL.AppendLine(" H.SIME_TYPE = " & CInt(0) & " AND ")   ' 締めタイプ
+            strSQL.AppendLine(" DN.GENKAKE_FL = " & CInt(genmGenKakeFl.Kake) & " AND ")
+            strSQL.AppendLine(" H.SIME_TYPE = " & CInt(genmSimeType.Tuki) & " AND ")   ' 締めタイプ
             strSQL.AppendLine(" H.KAISYA_CD = '" & gstrKaiCd & "' ")
             strSQL.AppendLine(" ORDER BY ")
             strSQL.AppendLine(" H.DEN_YMD ASC, H.DATA_NO DESC ")
@@ -1651,7 +1651,7 @@ Public Module MDL_FK26_SEIQ
                                 usrHinKasiInfo.henkSur += CDec(drs(intSubLoop).Item("SUR"))
                                 usrHinKasiInfo.konZanSur -= CDec(drs(intSubLoop).Item("SUR"))
                                 '「返却処理返品あり」の場合に二重に品種かしリストが印字されることへの対応'ADD 2013.05.31
-                                drs(intSubLoop).Item("DougetuIkkatuHenk") = CInt(1)
+                                drs(intSubLoop).Item("DougetuIkkatuHenk") = 1
                             Next
 
                         End If
