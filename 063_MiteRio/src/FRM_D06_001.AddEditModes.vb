@@ -55,7 +55,7 @@ Partial Public Class FRM_D06_001
                 MDL_Main.g_SimeYmdChkArgs.Initialize()
                 MDL_Main.g_GenbaRec.Initialize()
                 SetSelectedIndex_CboTaxProcFl(FKDef.genmTaxProcFl.SeiqSoto)
-                FK04.FK04_GetComboSelectIndex(cboSimeType, CStr(0), True, 0, 0)
+                FK04.FK04_GetComboSelectIndex(cboSimeType, CStr(genmSimeType.Tuki), True, 0, 0)
             End If
             ctlFocus = txtJyuNo
             SubChangeMode(PI_Mode)
@@ -115,7 +115,7 @@ Partial Public Class FRM_D06_001
             ResetKjnDate(txtDenYmd.Text, txtStartYmd.Text, txtHaitYmd.Text, False, False, False)
             ' The slip-type list holds types whose GENKAKE_FL equals the order's or is 0. Only a
             ' negative return counts as failure.
-            If FK07.FK07_SetDenkuLst("4", m_DenkuJyuAll, cboEditor_Denku, sErrMsg, 1, "(C06.GENKAKE_FL IN (" & CStr(m_Target.GENKAKE_FL) & ", " & CStr(0) & "))", False) < 0 Then
+            If FK07.FK07_SetDenkuLst("4", m_DenkuJyuAll, cboEditor_Denku, sErrMsg, 1, "(C06.GENKAKE_FL IN (" & CStr(m_Target.GENKAKE_FL) & ", " & CStr(genmGenKakeFl.None) & "))", False) < 0 Then
                 Return
             End If
             ' The initial slip type is "420" for Cash and "410" for every other GENKAKE_FL value.
@@ -180,7 +180,7 @@ Partial Public Class FRM_D06_001
             If SetHd_FromStruct(m_JyuNew, sErrMsg) <> 0 Then
                 Return
             End If
-            If FK07.FK07_SetDenkuLst("4", m_DenkuJyuAll, cboEditor_Denku, sErrMsg, 1, "(C06.GENKAKE_FL IN (" & CStr(m_Target.GENKAKE_FL) & ", " & CStr(0) & "))", False) < 0 Then
+            If FK07.FK07_SetDenkuLst("4", m_DenkuJyuAll, cboEditor_Denku, sErrMsg, 1, "(C06.GENKAKE_FL IN (" & CStr(m_Target.GENKAKE_FL) & ", " & CStr(genmGenKakeFl.None) & "))", False) < 0 Then
                 Return
             End If
             Select Case m_Target.GENKAKE_FL
@@ -322,7 +322,7 @@ Partial Public Class FRM_D06_001
             If nRet <> 0 Then
                 Return
             End If
-            nRet = FK07.FK07_SetDenkuLst("4", m_DenkuJyuAll, cboEditor_Denku, sErrMsg, 1, "(C06.GENKAKE_FL IN (" & CStr(m_Target.GENKAKE_FL) & ", " & CStr(0) & "))", False)
+            nRet = FK07.FK07_SetDenkuLst("4", m_DenkuJyuAll, cboEditor_Denku, sErrMsg, 1, "(C06.GENKAKE_FL IN (" & CStr(m_Target.GENKAKE_FL) & ", " & CStr(genmGenKakeFl.None) & "))", False)
             If nRet < 0 Then
                 Return
             End If

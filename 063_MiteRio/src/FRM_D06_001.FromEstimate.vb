@@ -408,7 +408,7 @@ Partial Public Class FRM_D06_001
                                         ' Classes below 101 take cost from the costing method.
                                         ' Classes 101 and above take it from the Rent_ standard
                                         ' prices, unless the quotation cost is kept.
-                                        Case Is < CType(101, genmHinSyuBnr)
+                                        Case Is < genmHinSyuBnr.Rent_Ikkatu
 
                                             Select Case Denku.Hin_GENKA_HOU
                                                 Case FKDef.genmGenkaHou.LastSir

@@ -50,7 +50,7 @@ Partial Public Class FRM_D06_001
                     ' The tag of 2 is the "都度" entry added in SetNrmCtlProperty, so the combo's
                     ' tag values and this check must change together. This throws if no closing
                     ' type is selected.
-                    If CInt(cboSimeType.SelectedItem.Tag) = 2 Then
+                    If CInt(cboSimeType.SelectedItem.Tag) = genmSimeType.Tudo Then
                         '都度の時は処理へ（未登録or固定化未確定でもOK）
                         Call SubDataUpdate(True, True)
                     ElseIf Com06.Com06_99toDD(g_Toksk.SEIQ_KAKUTEI_YMD) < strSimeYmd OrElse Com06.Com06_99toDD(g_Toksk.SEIQ_KAKUTEI_YMD) < strNextSimeYmd Then

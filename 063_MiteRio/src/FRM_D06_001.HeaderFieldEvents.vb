@@ -378,7 +378,7 @@ Partial Public Class FRM_D06_001
 
     Private Sub Hyoji_LabelSimeBi()
         ' A closing type whose Tag is 2 shows no closing-day label.
-        If CInt(Me.cboSimeType.SelectedItem.Tag) = 2 Then
+        If CInt(Me.cboSimeType.SelectedItem.Tag) = genmSimeType.Tudo Then
             lblTokskSime.Text = ""
         Else
             ' With no customer loaded, the label stays blank.

@@ -400,7 +400,7 @@ Partial Public Class FRM_D06_001
             FK04_GetComboSelectIndex(DirectCast(
                                         cboSimeType,
                                         Object),
-                                        CStr(0), True, 0, 0)
+                                        CStr(genmSimeType.Tuki), True, 0, 0)
 
             '↑↑↑ FK05_C_Dフレームワークより移行 ↓↓↓ --------------------------------------------------
 

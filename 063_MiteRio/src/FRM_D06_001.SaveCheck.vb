@@ -930,12 +930,12 @@ NewSaiban_YES:
             End If
 
             '明細が255行を超える場合、エラー
-            If m_BdTotal.LineCnt > CInt(255) Then
+            If m_BdTotal.LineCnt > 255 Then
                 ' The error row points to the first field of the last line block. Example: 260
                 ' lines with DanSuu 2 give row 518 plus Fld(1).Dan.
                 PO_ErrRow = ((m_JyuNew.Bd.Count) - 1) * m_SpdInfo.DanSuu + m_SpdInfo.Fld(fldId.DENKU_RM).Dan
                 PO_ErrCol = m_SpdInfo.Fld(fldId.DENKU_RM).Retu
-                PO_ErrMsg = "明細が" & CInt(255) & "行を超えています。"
+                PO_ErrMsg = "明細が" & 255 & "行を超えています。"
                 GoTo ErrCheck_2_END
             End If
 

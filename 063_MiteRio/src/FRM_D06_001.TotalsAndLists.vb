@@ -488,7 +488,7 @@ Partial Public Class FRM_D06_001
                      + gstrInpMan + " " _
                      + gstrTanmatu + " " _
                      + gstrTanmatuName + " " _
-                     + CStr(0) + " " _
+                     + "0" + " " _
                      + PI_HinCd.Trim _
                      + "  " _
                      + PI_HaitYmd.Trim
@@ -631,7 +631,7 @@ Partial Public Class FRM_D06_001
                      + gstrInpMan + " " _
                      + gstrTanmatu + " " _
                      + gstrTanmatuName + " " _
-                     + CStr(0) + " " _
+                     + "0" + " " _
                      + PI_HinCd.Trim + " " _
                      + PI_SoukoCd.Trim + " " _
                      + PI_HaitYmd.Trim
