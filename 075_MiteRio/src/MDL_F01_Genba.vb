@@ -407,7 +407,7 @@ Module MDL_F01_Genba
                         '桁数チェック
                         If strWK.Length > 14 Then     '14ﾊﾞｲﾄまで
                             PO_ErrMsg = strMsgKomoku _
-                                        & "が" & CStr(14) & "ﾊﾞｲﾄを超えています" & Space(5) & "値 = " & strWK
+                                        & "が" & 14 & "ﾊﾞｲﾄを超えています" & Space(5) & "値 = " & strWK
                             Exit Try
                         End If
                         PO_Struct.TOKSK_CD = strWK
@@ -465,7 +465,7 @@ Module MDL_F01_Genba
                         '桁数チェック
                         If strWK.Length > 6 Then     '6ﾊﾞｲﾄまで
                             PO_ErrMsg = strMsgKomoku _
-                                        & "が" & CStr(6) & "ﾊﾞｲﾄを超えています" & Space(5) & "値 = " & strWK
+                                        & "が" & 6 & "ﾊﾞｲﾄを超えています" & Space(5) & "値 = " & strWK
                             Exit Try
                         End If
                         '全部数字だったら左ゼロ埋めの6桁にする
@@ -630,10 +630,10 @@ Module MDL_F01_Genba
 
                     Case MyId.SIYO_KBN
                         '使用区分の値の確認
-                        If strWK <> CStr(0) _
-                                    And strWK <> CStr(1) Then
+                        If strWK <> CStr(FKDef.genmSiyoKbn.Siyou_Siyousi) _
+                                    And strWK <> CStr(FKDef.genmSiyoKbn.Siyou_SiyouSaki) Then
                             PO_ErrMsg = "使用区分 (" & CStr(ii + 1) & "列目) に " _
-                                        & CStr(0) & "," & CStr(1) _
+                                        & CStr(FKDef.genmSiyoKbn.Siyou_Siyousi) & "," & CStr(FKDef.genmSiyoKbn.Siyou_SiyouSaki) _
                                         & " 以外の値が指定されています"
                             Exit Try
                         End If
@@ -747,64 +747,64 @@ Module MDL_F01_Genba
                             lstItem.Text = "現場名１"
                             ' The byte limits in these tooltips match the cut lengths in
                             ' CheckDataLine and must change with them.
-                            lstItem.ToolTipText = vbCrLf & CStr(100) & " ﾊﾞｲﾄまで"
+                            lstItem.ToolTipText = vbCrLf & 100 & " ﾊﾞｲﾄまで"
 
                         Case MyId.GENBA_NM2
                             lstItem.Text = "現場名２"
-                            lstItem.ToolTipText = vbCrLf & CStr(100) & " ﾊﾞｲﾄまで"
+                            lstItem.ToolTipText = vbCrLf & 100 & " ﾊﾞｲﾄまで"
 
                         Case MyId.GENBA_RM
                             lstItem.Text = "現場略名"
-                            lstItem.ToolTipText = vbCrLf & CStr(20) & " ﾊﾞｲﾄまで"
+                            lstItem.ToolTipText = vbCrLf & 20 & " ﾊﾞｲﾄまで"
 
 
                         Case MyId.GENBA_KM
                             lstItem.Text = "現場カナ名"
-                            lstItem.ToolTipText = vbCrLf & CStr(100) & " ﾊﾞｲﾄまで"
+                            lstItem.ToolTipText = vbCrLf & 100 & " ﾊﾞｲﾄまで"
 
                         Case MyId.POST_NO
                             lstItem.Text = "郵便番号"
-                            lstItem.ToolTipText &= vbCrLf & CStr(8) & " ﾊﾞｲﾄまで"
+                            lstItem.ToolTipText &= vbCrLf & 8 & " ﾊﾞｲﾄまで"
 
                         Case MyId.ADR1
                             lstItem.Text = "住所１"
-                            lstItem.ToolTipText &= vbCrLf & CStr(100) & " ﾊﾞｲﾄまで"
+                            lstItem.ToolTipText &= vbCrLf & 100 & " ﾊﾞｲﾄまで"
 
                         Case MyId.ADR2
                             lstItem.Text = "住所２"
-                            lstItem.ToolTipText &= vbCrLf & CStr(100) & " ﾊﾞｲﾄまで"
+                            lstItem.ToolTipText &= vbCrLf & 100 & " ﾊﾞｲﾄまで"
 
                         Case MyId.TEL1
                             lstItem.Text = "連絡先１"
-                            lstItem.ToolTipText &= vbCrLf & CStr(15) & " ﾊﾞｲﾄまで"
+                            lstItem.ToolTipText &= vbCrLf & 15 & " ﾊﾞｲﾄまで"
 
                         Case MyId.TEL2
                             lstItem.Text = "連絡先２"
-                            lstItem.ToolTipText &= vbCrLf & CStr(15) & " ﾊﾞｲﾄまで"
+                            lstItem.ToolTipText &= vbCrLf & 15 & " ﾊﾞｲﾄまで"
 
                         Case MyId.TEL3
                             lstItem.Text = "連絡先３"
-                            lstItem.ToolTipText &= vbCrLf & CStr(15) & " ﾊﾞｲﾄまで"
+                            lstItem.ToolTipText &= vbCrLf & 15 & " ﾊﾞｲﾄまで"
 
                         Case MyId.MAIL1
                             lstItem.Text = "メールアドレス１"
-                            lstItem.ToolTipText &= vbCrLf & CStr(50) & " ﾊﾞｲﾄまで"
+                            lstItem.ToolTipText &= vbCrLf & 50 & " ﾊﾞｲﾄまで"
 
                         Case MyId.MAIL2
                             lstItem.Text = "メールアドレス２"
-                            lstItem.ToolTipText &= vbCrLf & CStr(50) & " ﾊﾞｲﾄまで"
+                            lstItem.ToolTipText &= vbCrLf & 50 & " ﾊﾞｲﾄまで"
 
                         Case MyId.MAIL3
                             lstItem.Text = "メールアドレス３"
-                            lstItem.ToolTipText &= vbCrLf & CStr(50) & " ﾊﾞｲﾄまで"
+                            lstItem.ToolTipText &= vbCrLf & 50 & " ﾊﾞｲﾄまで"
 
                         Case MyId.GOTANTOU
                             lstItem.Text = "先方担当者"
-                            lstItem.ToolTipText &= vbCrLf & CStr(20) & " ﾊﾞｲﾄまで"
+                            lstItem.ToolTipText &= vbCrLf & 20 & " ﾊﾞｲﾄまで"
 
                         Case MyId.BIKOU
                             lstItem.Text = "備考"
-                            lstItem.ToolTipText &= vbCrLf & CStr(40) & " ﾊﾞｲﾄまで"
+                            lstItem.ToolTipText &= vbCrLf & 40 & " ﾊﾞｲﾄまで"
 
                         Case MyId.SIYO_KBN
                             lstItem.Text = "使用区分"

@@ -872,10 +872,10 @@ Exit_Function:
                         ' The value must be exactly "0" or "1" after trimming. For example, "01",
                         ' "1.0" and an empty value are all rejected. The same exact-match rule
                         ' applies to every flag column below.
-                        If strValue <> CStr(0) _
-                                And strValue <> CStr(1) Then
+                        If strValue <> CStr(genmKizaiFl.Sonota) _
+                                And strValue <> CStr(genmKizaiFl.Car) Then
                             PO_ErrMsg = "機材タイプ" & "  (" & (i + 1).ToString & "列目)  " _
-                                & "に " & 0 & ", " & 1 & " 以外の値が指定されています" _
+                                & "に " & genmKizaiFl.Sonota & ", " & genmKizaiFl.Car & " 以外の値が指定されています" _
                                 & "     " & "値 = " & strValue
                             GoTo Exit_Function
                         End If
@@ -1107,10 +1107,10 @@ Exit_Function:
                     Case CInt(MyId.TANA_HOU)   ' 棚卸評価法
                         ' Only 1 and 3 are accepted. 3 is the value that the TANPIN_FL rule after
                         ' the loop requires (genmTanaHou.ZaikoTnk).
-                        If strValue <> CStr(1) _
-                                And strValue <> CStr(3) Then
+                        If strValue <> CStr(genmTanaHou.LastSir) _
+                                And strValue <> CStr(genmTanaHou.ZaikoTnk) Then
                             PO_ErrMsg = "棚卸評価法" & "  (" & (i + 1).ToString & "列目)  " _
-                                & "に " & 1 & ", " & 3 & " 以外の値が指定されています" _
+                                & "に " & genmTanaHou.LastSir & ", " & genmTanaHou.ZaikoTnk & " 以外の値が指定されています" _
                                 & "     " & "値 = " & strValue
                             GoTo Exit_Function
                         End If
@@ -1120,8 +1120,8 @@ Exit_Function:
 
 
                     Case CInt(MyId.GENKA_HOU)   ' 原価計算方法
-                        If strValue <> CStr(0) _
-                                And strValue <> CStr(1) Then
+                        If strValue <> "0" _
+                                And strValue <> "1" Then
                             PO_ErrMsg = "販売原価計算法" & "  (" & (i + 1).ToString & "列目)  " _
                                 & "に " & 0 & ", " & 1 & " 以外の値が指定されています" _
                                 & "     " & "値 = " & strValue
@@ -1133,10 +1133,10 @@ Exit_Function:
 
 
                     Case CInt(MyId.JISYA_TASYA_FL)  ' 自社他社フラグ
-                        If strValue <> CStr(0) _
-                                And strValue <> CStr(1) Then
+                        If strValue <> CStr(genmJisyaTasyaFl.Jisya) _
+                                And strValue <> CStr(genmJisyaTasyaFl.Tasya) Then
                             PO_ErrMsg = "Wレンタル" & "  (" & (i + 1).ToString & "列目)  " _
-                                & "に " & 0 & ", " & 1 & " 以外の値が指定されています" _
+                                & "に " & genmJisyaTasyaFl.Jisya & ", " & genmJisyaTasyaFl.Tasya & " 以外の値が指定されています" _
                                 & "     " & "値 = " & strValue
                             GoTo Exit_Function
                         End If
@@ -1165,10 +1165,10 @@ Exit_Function:
                         PO_Struct.HOSYO_NISSU = CInt(strValue)
 
                     Case CInt(MyId.IDLE_VALID_FL)   ' 遊休時有効フラグ
-                        If strValue <> CStr(0) _
-                                And strValue <> CStr(1) Then
+                        If strValue <> CStr(genmIdleValidKbn.Valid) _
+                                And strValue <> CStr(genmIdleValidKbn.InValid) Then
                             PO_ErrMsg = "遊休有効区分" & " (" & (i + 1).ToString & "列目)  " _
-                                & "に " & 0 & ", " & 1 & " 以外の値が指定されています" _
+                                & "に " & genmIdleValidKbn.Valid & ", " & genmIdleValidKbn.InValid & " 以外の値が指定されています" _
                                 & "     " & "値 = " & strValue
                             GoTo Exit_Function
                         End If
@@ -1476,11 +1476,11 @@ Exit_Function:
 
                     ' Three values are accepted here, 0, 1 and 2, unlike the two-value flags.
                     Case CInt(MyId.KNG_HSU_FL)
-                        If strValue <> CStr(0) _
-                                And strValue <> CStr(1) _
-                                And strValue <> CStr(2) Then
+                        If strValue <> CStr(genmKngHsuFl.Kirisute) _
+                                And strValue <> CStr(genmKngHsuFl.Kiriage) _
+                                And strValue <> CStr(genmKngHsuFl.Sisyagonyu) Then
                             PO_ErrMsg = "金額端数区分" & "  (" & (i + 1).ToString & "列目)  " _
-                                & "に " & 0 & ", " & 1 & ", " & 2 & " 以外の値が指定されています" _
+                                & "に " & genmKngHsuFl.Kirisute & ", " & genmKngHsuFl.Kiriage & ", " & genmKngHsuFl.Sisyagonyu & " 以外の値が指定されています" _
                                 & "     " & "値 = " & strValue
                             GoTo Exit_Function
                         End If
@@ -1499,8 +1499,8 @@ Exit_Function:
                         PO_Struct.COMMENT = strValue
 
                     Case CInt(MyId.NOUHIN_PRIN_FL)
-                        If strValue <> CStr(1) _
-                                And strValue <> CStr(0) Then
+                        If strValue <> "1" _
+                                And strValue <> "0" Then
                             PO_ErrMsg = "伝票印刷区分" & "  (" & (i + 1).ToString & "列目)  " _
                                 & "に " & 1 & ", " & 0 & " 以外の値が指定されています" _
                                 & "     " & "値 = " & strValue
@@ -1509,10 +1509,10 @@ Exit_Function:
                         PO_Struct.NOUHIN_PRIN_FL = CType(CInt(strValue), genmSiyoKbn)
 
                     Case CInt(MyId.SIYO_KBN)   ' 使用区分
-                        If strValue <> CStr(0) _
-                                And strValue <> CStr(1) Then
+                        If strValue <> CStr(genmSiyoKbn.Siyou_Siyousi) _
+                                And strValue <> CStr(genmSiyoKbn.Siyou_SiyouSaki) Then
                             PO_ErrMsg = "使用区分" & "  (" & (i + 1).ToString & "列目)  " _
-                                & "に " & 0 & ", " & 1 & " 以外の値が指定されています" _
+                                & "に " & genmSiyoKbn.Siyou_Siyousi & ", " & genmSiyoKbn.Siyou_SiyouSaki & " 以外の値が指定されています" _
                                 & "     " & "値 = " & strValue
                             GoTo Exit_Function
                         End If

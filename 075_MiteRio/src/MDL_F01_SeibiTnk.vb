@@ -557,7 +557,7 @@ Module MDL_F01_SeibiTnk
                             Exit Try
                         End If
                         If CDec(s) < 0 Or CDec(s) > 999999999 Then
-                            PO_ErrMsg = strErr & "が範囲外です(指定可能範囲　0～" & CStr(999999999) & ")     値 = " & s
+                            PO_ErrMsg = strErr & "が範囲外です(指定可能範囲　0～" & 999999999 & ")     値 = " & s
                             Exit Try
                         End If
                         PO_Struct.TANKA = CDec(s)
@@ -570,7 +570,7 @@ Module MDL_F01_SeibiTnk
                             Exit Try
                         End If
                         If CDec(s) < 0 Or CDec(s) > 999999999 Then
-                            PO_ErrMsg = strErr & "が範囲外です(指定可能範囲　0～" & CStr(999999999) & ")     値 = " & s
+                            PO_ErrMsg = strErr & "が範囲外です(指定可能範囲　0～" & 999999999 & ")     値 = " & s
                             Exit Try
                         End If
                         PO_Struct.GENTANKA = CDec(s)
@@ -716,13 +716,13 @@ Module MDL_F01_SeibiTnk
 
                         lvItem.Text = "単価"
                         lvItem.ToolTipText &= vbCrLf & "数値を指定"
-                        lvItem.ToolTipText &= vbCrLf & "0～" & CStr(999999999)
+                        lvItem.ToolTipText &= vbCrLf & "0～" & "999999999"
 
                     Case MyId.GENTANKA
 
                         lvItem.Text = "原単価"
                         lvItem.ToolTipText &= vbCrLf & "数値を指定"
-                        lvItem.ToolTipText &= vbCrLf & "0～" & CStr(999999999)
+                        lvItem.ToolTipText &= vbCrLf & "0～" & "999999999"
 
                     Case MyId.SIRSK_CD
                         lvItem.Text = "仕入先コード"

@@ -605,7 +605,7 @@ ExitPath:
                         ' The byte check above makes length equal bytes, so 14 characters means 14
                         ' bytes.
                         If s.Length() > 14 Then
-                            PO_ErrMsg = errItemName + "が" + CStr(14) + "ﾊﾞｲﾄを超えています" + "     値 = " + s
+                            PO_ErrMsg = errItemName + "が" + "14" + "ﾊﾞｲﾄを超えています" + "     値 = " + s
                             GoTo ExitPath
                         End If
 
@@ -862,8 +862,8 @@ SkipFk02:
                         ' Surrounding blanks are trimmed, but "00" or "0.0" is rejected. This
                         ' makes the CInt below unable to fail. The other flag columns follow the
                         ' same rule.
-                        If s <> CStr(0) And s <> CStr(2) Then
-                            PO_ErrMsg = "締切形式 (" & CStr(i + 1) & "列目) に " & CStr(0) & "," & CStr(2) & " 以外の値が指定されています" + "     値 = " + s
+                        If s <> CStr(FKDef.genmSimeType.Getu) And s <> CStr(FKDef.genmSimeType.Tudo) Then
+                            PO_ErrMsg = "締切形式 (" & CStr(i + 1) & "列目) に " & CStr(FKDef.genmSimeType.Getu) & "," & CStr(FKDef.genmSimeType.Tudo) & " 以外の値が指定されています" + "     値 = " + s
                             GoTo ExitPath
                         End If
                         PO_Struct.SIME_TYPE = CInt(s)
@@ -926,16 +926,16 @@ SkipFk02:
                         Dim errItemName As String
                         errItemName = "現掛区分 (" & CStr(i + 1) & "列目) "
 
-                        If s <> CStr(1) And s <> CStr(2) Then
-                            PO_ErrMsg = errItemName + "に " & CStr(1) & "," & CStr(2) & " 以外の値が指定されています" + "     値 = " + s
+                        If s <> CStr(FKDef.genmGenKakeFl.Kake) And s <> CStr(FKDef.genmGenKakeFl.Genkin) Then
+                            PO_ErrMsg = errItemName + "に " & CStr(FKDef.genmGenKakeFl.Kake) & "," & CStr(FKDef.genmGenKakeFl.Genkin) & " 以外の値が指定されています" + "     値 = " + s
                             GoTo ExitPath
                         End If
                         PO_Struct.GENKAKE_FL = CInt(s)
 
                     Case MyId.TESUURYO_FL
 
-                        If s <> CStr(0) And s <> CStr(1) Then
-                            PO_ErrMsg = "手数料負担区分 (" & CStr(i + 1) & "列目) に " & CStr(0) & "," & CStr(1) & " 以外の値が指定されています" + "     値 = " + s
+                        If s <> CStr(FKDef.genmTesuuryoFl.Touhou) And s <> CStr(FKDef.genmTesuuryoFl.Sakihou) Then
+                            PO_ErrMsg = "手数料負担区分 (" & CStr(i + 1) & "列目) に " & CStr(FKDef.genmTesuuryoFl.Touhou) & "," & CStr(FKDef.genmTesuuryoFl.Sakihou) & " 以外の値が指定されています" + "     値 = " + s
                             GoTo ExitPath
                         End If
                         PO_Struct.TESUURYO_FL = CInt(s)
@@ -961,35 +961,35 @@ SkipFk02:
 
                     Case MyId.SIRSK_SYUBETU
 
-                        If s <> CStr(0) And s <> CStr(1) Then
-                            PO_ErrMsg = "仕入先種別 (" & CStr(i + 1) & "列目) に " & CStr(0) & "," & CStr(1) & " 以外の値が指定されています" + "     値 = " + s
+                        If s <> "0" And s <> "1" Then
+                            PO_ErrMsg = "仕入先種別 (" & CStr(i + 1) & "列目) に " & 0 & "," & 1 & " 以外の値が指定されています" + "     値 = " + s
                             GoTo ExitPath
                         End If
                         PO_Struct.SIRSK_SYUBETU = CInt(s)
 
                     Case MyId.KNG_HSU_FL
 
-                        If s <> CStr(0) And s <> CStr(1) And s <> CStr(2) And _
-                            s <> CStr(11) And s <> CStr(12) Then
+                        If s <> CStr(FKDef.genmKngHsuFl.Kirisute) And s <> CStr(FKDef.genmKngHsuFl.Kiriage) And s <> CStr(FKDef.genmKngHsuFl.Sisyagonyu) And _
+                            s <> "11" And s <> "12" Then
                             PO_ErrMsg = "金額端数区分 (" & CStr(i + 1) & "列目) に " & _
-                                CStr(0) & "," & CStr(1) & "," & CStr(2) & "," & CStr(11) & "," & CStr(12) & " 以外の値が指定されています" + "     値 = " + s
+                                CStr(FKDef.genmKngHsuFl.Kirisute) & "," & CStr(FKDef.genmKngHsuFl.Kiriage) & "," & CStr(FKDef.genmKngHsuFl.Sisyagonyu) & "," & 11 & "," & 12 & " 以外の値が指定されています" + "     値 = " + s
                             GoTo ExitPath
                         End If
                         PO_Struct.KNG_HSU_FL = CInt(s)
 
                     Case MyId.TAX_PROC_FL
 
-                        If s <> CStr(0) And s <> CStr(1) And s <> CStr(2) And s <> CStr(9) Then
+                        If s <> CStr(FKDef.genmTaxProcFl.Seikyu) And s <> CStr(FKDef.genmTaxProcFl.Denpyou) And s <> CStr(FKDef.genmTaxProcFl.DenUti) And s <> CStr(FKDef.genmTaxProcFl.Keisan_Sinai) Then
                             PO_ErrMsg = "税処理区分 (" & CStr(i + 1) & "列目) に " & _
-                                CStr(0) & "," & CStr(1) & "," & CStr(2) & "," & CStr(9) & " 以外の値が指定されています" + "     値 = " + s
+                                CStr(FKDef.genmTaxProcFl.Seikyu) & "," & CStr(FKDef.genmTaxProcFl.Denpyou) & "," & CStr(FKDef.genmTaxProcFl.DenUti) & "," & CStr(FKDef.genmTaxProcFl.Keisan_Sinai) & " 以外の値が指定されています" + "     値 = " + s
                             GoTo ExitPath
                         End If
                         PO_Struct.TAX_PROC_FL = CInt(s)
 
                     Case MyId.TAX_HSU_FL
 
-                        If s <> CStr(0) And s <> CStr(1) And s <> CStr(2) Then
-                            PO_ErrMsg = "税端数区分 (" & CStr(i + 1) & "列目) に " & CStr(0) & "," & CStr(1) & "," & CStr(2) & " 以外の値が指定されています" + "     値 = " + s
+                        If s <> CStr(FKDef.genmTaxHsuFl.Kirisute) And s <> CStr(FKDef.genmTaxHsuFl.Kiriage) And s <> CStr(FKDef.genmTaxHsuFl.Sisyagonyu) Then
+                            PO_ErrMsg = "税端数区分 (" & CStr(i + 1) & "列目) に " & CStr(FKDef.genmTaxHsuFl.Kirisute) & "," & CStr(FKDef.genmTaxHsuFl.Kiriage) & "," & CStr(FKDef.genmTaxHsuFl.Sisyagonyu) & " 以外の値が指定されています" + "     値 = " + s
                             GoTo ExitPath
                         End If
                         PO_Struct.TAX_HSU_FL = CInt(s)
@@ -1149,8 +1149,8 @@ SkipFk02:
 
                     Case MyId.TKA_SYURUI
 
-                        If s <> CStr(0) And s <> CStr(1) And s <> CStr(2) Then
-                            PO_ErrMsg = "販売単価種類 (" & CStr(i + 1) & "列目) に " & CStr(0) & "," & CStr(1) & "," & CStr(2) & " 以外の値が指定されています" + "     値 = " + s
+                        If s <> "0" And s <> "1" And s <> "2" Then
+                            PO_ErrMsg = "販売単価種類 (" & CStr(i + 1) & "列目) に " & 0 & "," & 1 & "," & 2 & " 以外の値が指定されています" + "     値 = " + s
                             GoTo ExitPath
                         End If
                         PO_Struct.TKA_SYURUI = CInt(s)
@@ -1176,8 +1176,8 @@ SkipFk02:
 
                     Case MyId.CHU_PRN_FL
 
-                        If s <> CStr(0) And s <> CStr(1) Then
-                            PO_ErrMsg = "注文書種類 (" & CStr(i + 1) & "列目) に " & CStr(0) & "," & CStr(1) & " 以外の値が指定されています" + "     値 = " + s
+                        If s <> "0" And s <> "1" Then
+                            PO_ErrMsg = "注文書種類 (" & CStr(i + 1) & "列目) に " & 0 & "," & 1 & " 以外の値が指定されています" + "     値 = " + s
                             GoTo ExitPath
                         End If
                         PO_Struct.CHU_PRN_FL = CInt(s)
@@ -1320,16 +1320,16 @@ SkipFk02:
 
                     Case MyId.SIYO_KBN
 
-                        If s <> CStr(0) And s <> CStr(1) And s <> CStr(2) Then
-                            PO_ErrMsg = "使用区分 (" & CStr(i + 1) & "列目) に " & CStr(0) & "," & CStr(1) & "," & CStr(2) & " 以外の値が指定されています"
+                        If s <> CStr(FKDef.genmSiyoKbn.Siyou_Siyousi) And s <> CStr(FKDef.genmSiyoKbn.Siyou_SiyouSaki) And s <> CStr(FKDef.genmSiyoKbn.Siyousi) Then
+                            PO_ErrMsg = "使用区分 (" & CStr(i + 1) & "列目) に " & CStr(FKDef.genmSiyoKbn.Siyou_Siyousi) & "," & CStr(FKDef.genmSiyoKbn.Siyou_SiyouSaki) & "," & CStr(FKDef.genmSiyoKbn.Siyousi) & " 以外の値が指定されています"
                             GoTo ExitPath
                         End If
                         PO_Struct.SIYO_KBN = CInt(s)
 
                     Case MyId.FB_FL
 
-                        If s <> CStr(0) And s <> CStr(1) Then
-                            PO_ErrMsg = "FB作成区分 (" & CStr(i + 1) & "列目) に " & CStr(0) & "," & CStr(1) & " 以外の値が指定されています" + "     値 = " + s
+                        If s <> CStr(FKDef.genmFbFl.Sinai) And s <> CStr(FKDef.genmFbFl.Suru) Then
+                            PO_ErrMsg = "FB作成区分 (" & CStr(i + 1) & "列目) に " & CStr(FKDef.genmFbFl.Sinai) & "," & CStr(FKDef.genmFbFl.Suru) & " 以外の値が指定されています" + "     値 = " + s
                             GoTo ExitPath
                         End If
                         PO_Struct.FB_FL = CInt(s)
@@ -1346,7 +1346,7 @@ SkipFk02:
                         ' once imported. Length is checked before padding.
                         If s.Length > 4 Then
                             PO_ErrMsg = _
-                            "FB取引銀行番号 (" & CStr(i + 1) & "列目) が" & CStr(4) & "文字を超えています" + "     値 = " + s
+                            "FB取引銀行番号 (" & CStr(i + 1) & "列目) が" & 4 & "文字を超えています" + "     値 = " + s
                             GoTo ExitPath
                         End If
 
@@ -1386,7 +1386,7 @@ SkipFk02:
 
                         If s.Length > 3 Then
                             PO_ErrMsg = _
-                            "FB銀行支店番号 (" & CStr(i + 1) & "列目) が" & CStr(3) & "文字を超えています" + "     値 = " + s
+                            "FB銀行支店番号 (" & CStr(i + 1) & "列目) が" & 3 & "文字を超えています" + "     値 = " + s
                             GoTo ExitPath
                         End If
 
@@ -1422,7 +1422,7 @@ SkipFk02:
 
                         If s.Length > 7 Then
                             PO_ErrMsg = _
-                            "FB口座番号 (" & CStr(i + 1) & "列目) が" & CStr(7) & "文字を超えています" + "     値 = " + s
+                            "FB口座番号 (" & CStr(i + 1) & "列目) が" & 7 & "文字を超えています" + "     値 = " + s
                             GoTo ExitPath
                         End If
 
@@ -1432,8 +1432,8 @@ SkipFk02:
 
                     Case MyId.FB_KOZA_SYU
 
-                        If s <> CStr(1) And s <> CStr(2) Then
-                            PO_ErrMsg = "FB口座種別 (" & CStr(i + 1) & "列目) に " & CStr(1) & "," & CStr(2) & " 以外の値が指定されています" + "     値 = " + s
+                        If s <> "1" And s <> "2" Then
+                            PO_ErrMsg = "FB口座種別 (" & CStr(i + 1) & "列目) に " & 1 & "," & 2 & " 以外の値が指定されています" + "     値 = " + s
                             GoTo ExitPath
                         End If
                         PO_Struct.FB_KOZA_SYU = CInt(s)
@@ -1454,21 +1454,21 @@ SkipFk02:
 
                         If s <> "" Then
 
-                            If s <> CStr(0) And s <> CStr(1) And s <> CStr(2) Then
-                                PO_ErrMsg = "自社口座との関係 (" & CStr(i + 1) & "列目) に " & CStr(0) & "," & CStr(1) & "," & CStr(2) & " 以外の値が指定されています" + "     値 = " + s
+                            If s <> "0" And s <> "1" And s <> "2" Then
+                                PO_ErrMsg = "自社口座との関係 (" & CStr(i + 1) & "列目) に " & 0 & "," & 1 & "," & 2 & " 以外の値が指定されています" + "     値 = " + s
                                 GoTo ExitPath
                             End If
                         Else
                             ' A blank cell defaults to 2. Among the FB flag columns, only this one
                             ' accepts a blank cell.
-                            s = CStr(2)
+                            s = "2"
                         End If
                         PO_Struct.FB_TAKO_FL = CInt(s)
 
                     Case MyId.FB_TESURYO_FL
 
-                        If s <> CStr(0) And s <> CStr(1) Then
-                            PO_ErrMsg = "FB手数料計算区分 (" & CStr(i + 1) & "列目) に " & CStr(0) & "," & CStr(1) & " 以外の値が指定されています" + "     値 = " + s
+                        If s <> "0" And s <> "1" Then
+                            PO_ErrMsg = "FB手数料計算区分 (" & CStr(i + 1) & "列目) に " & 0 & "," & 1 & " 以外の値が指定されています" + "     値 = " + s
                             GoTo ExitPath
                         End If
                         PO_Struct.FB_TESURYO_FL = CInt(s)
@@ -1494,8 +1494,8 @@ SkipFk02:
 
                     Case MyId.FB_FURI_HOU_FL
 
-                        If s <> CStr(0) And s <> CStr(1) Then
-                            PO_ErrMsg = "FB振込方法 (" & CStr(i + 1) & "列目) に " & CStr(0) & "," & CStr(1) & " 以外の値が指定されています" + "     値 = " + s
+                        If s <> "0" And s <> "1" Then
+                            PO_ErrMsg = "FB振込方法 (" & CStr(i + 1) & "列目) に " & 0 & "," & 1 & " 以外の値が指定されています" + "     値 = " + s
                             GoTo ExitPath
                         End If
                         PO_Struct.FB_FURI_HOU_FL = CInt(s)
@@ -1609,44 +1609,44 @@ ExitPath:
                         lstItem.Text = "仕入先名１"
                         ' The byte limits in these tooltips repeat the Com06_StrCut lengths in
                         ' CheckDataLine; change both together.
-                        lstItem.ToolTipText = vbCrLf & CStr(100) & " ﾊﾞｲﾄまで"
+                        lstItem.ToolTipText = vbCrLf & 100 & " ﾊﾞｲﾄまで"
                     Case MyId.SIRSK_NM2
                         lstItem.Text = "仕入先名２"
-                        lstItem.ToolTipText = vbCrLf & CStr(100) & " ﾊﾞｲﾄまで"
+                        lstItem.ToolTipText = vbCrLf & 100 & " ﾊﾞｲﾄまで"
                     Case MyId.KEISYO_NM
                         lstItem.Text = "敬称"
-                        lstItem.ToolTipText = vbCrLf & CStr(4) & " ﾊﾞｲﾄまで"
+                        lstItem.ToolTipText = vbCrLf & 4 & " ﾊﾞｲﾄまで"
                     Case MyId.SIRSK_RM
                         lstItem.Text = "仕入先略名"
-                        lstItem.ToolTipText = vbCrLf & CStr(20) & " ﾊﾞｲﾄまで"
+                        lstItem.ToolTipText = vbCrLf & 20 & " ﾊﾞｲﾄまで"
                     Case MyId.POST_NO
                         lstItem.Text = "郵便番号"
-                        lstItem.ToolTipText += vbCrLf & CStr(8) & " ﾊﾞｲﾄまで"
+                        lstItem.ToolTipText += vbCrLf & 8 & " ﾊﾞｲﾄまで"
                     Case MyId.ADR1
                         lstItem.Text = "住所１"
-                        lstItem.ToolTipText += vbCrLf & CStr(100) & " ﾊﾞｲﾄまで"
+                        lstItem.ToolTipText += vbCrLf & 100 & " ﾊﾞｲﾄまで"
                     Case MyId.ADR2
                         lstItem.Text = "住所２"
-                        lstItem.ToolTipText += vbCrLf & CStr(100) & " ﾊﾞｲﾄまで"
+                        lstItem.ToolTipText += vbCrLf & 100 & " ﾊﾞｲﾄまで"
                     Case MyId.TELNO
                         lstItem.Text = "電話番号   "
-                        lstItem.ToolTipText += vbCrLf & CStr(15) & " ﾊﾞｲﾄまで"
+                        lstItem.ToolTipText += vbCrLf & 15 & " ﾊﾞｲﾄまで"
                     Case MyId.FAXNO
                         lstItem.Text = "ＦＡＸ番号"
-                        lstItem.ToolTipText += vbCrLf & CStr(15) & " ﾊﾞｲﾄまで"
+                        lstItem.ToolTipText += vbCrLf & 15 & " ﾊﾞｲﾄまで"
                     Case MyId.MAIL
                         lstItem.Text = "メールアドレス"
-                        lstItem.ToolTipText += vbCrLf & CStr(50) & " ﾊﾞｲﾄまで"
+                        lstItem.ToolTipText += vbCrLf & 50 & " ﾊﾞｲﾄまで"
                     Case MyId.URL
                         lstItem.Text = "URL"
-                        lstItem.ToolTipText += vbCrLf & CStr(50) & " ﾊﾞｲﾄまで"
+                        lstItem.ToolTipText += vbCrLf & 50 & " ﾊﾞｲﾄまで"
 
                     Case MyId.SIRSK_KM
                         lstItem.Text = "仕入先カナ名"
-                        lstItem.ToolTipText = vbCrLf & CStr(100) & " ﾊﾞｲﾄまで"
+                        lstItem.ToolTipText = vbCrLf & 100 & " ﾊﾞｲﾄまで"
                     Case MyId.GOTANTOU
                         lstItem.Text = "先方担当者"
-                        lstItem.ToolTipText += vbCrLf & CStr(20) & " ﾊﾞｲﾄまで"
+                        lstItem.ToolTipText += vbCrLf & 20 & " ﾊﾞｲﾄまで"
 
                     Case MyId.EIG_TNT_CD
                         lstItem.Text = "営業担当コード"
@@ -1660,7 +1660,7 @@ ExitPath:
                     Case MyId.SIME_TYPE
                         lstItem.Text = "締切形式"
                         lstItem.ToolTipText += vbCrLf & "数字を指定"
-                        lstItem.ToolTipText += vbCrLf + CStr(0) & ":月締め　" & CStr(2) & ":都度支払"
+                        lstItem.ToolTipText += vbCrLf + CStr(FKDef.genmSimeType.Getu) & ":月締め　" & CStr(FKDef.genmSimeType.Tudo) & ":都度支払"
                     Case MyId.KAISYU_CD_TUDO
                         lstItem.Text = "決済方法都度支払用コード"
                         lstItem.ToolTipText += vbCrLf + "回収・決済方法マスタに登録済みのコードを指定"
@@ -1674,11 +1674,11 @@ ExitPath:
                     Case MyId.GENKAKE_FL
                         lstItem.Text = "現掛区分"
                         lstItem.ToolTipText += vbCrLf & "数字を指定"
-                        lstItem.ToolTipText += vbCrLf & CStr(1) & ":掛仕入　" & CStr(2) & ":現金仕入"
+                        lstItem.ToolTipText += vbCrLf & CStr(FKDef.genmGenKakeFl.Kake) & ":掛仕入　" & CStr(FKDef.genmGenKakeFl.Genkin) & ":現金仕入"
                     Case MyId.TESUURYO_FL
                         lstItem.Text = "手数料負担区分"
                         lstItem.ToolTipText += vbCrLf & "数字を指定"
-                        lstItem.ToolTipText += vbCrLf + CStr(0) & ":当方　" & CStr(1) & ":先方"
+                        lstItem.ToolTipText += vbCrLf + CStr(FKDef.genmTesuuryoFl.Touhou) & ":当方　" & CStr(FKDef.genmTesuuryoFl.Sakihou) & ":先方"
                     Case MyId.TEGATA_SITE
                         lstItem.Text = "手形サイト"
                         lstItem.ToolTipText += vbCrLf & "数値を指定"
@@ -1686,19 +1686,19 @@ ExitPath:
                     Case MyId.SIRSK_SYUBETU
                         lstItem.Text = "仕入先種別"
                         lstItem.ToolTipText += vbCrLf & "数字を指定"
-                        lstItem.ToolTipText += vbCrLf & CStr(0) & ":通常仕入先　" & CStr(1) & ":自社"
+                        lstItem.ToolTipText += vbCrLf & 0 & ":通常仕入先　" & 1 & ":自社"
                     Case MyId.KNG_HSU_FL
                         lstItem.Text = "金額端数区分"
                         lstItem.ToolTipText += vbCrLf & "数字を指定"
-                        lstItem.ToolTipText += vbCrLf & CStr(0) & ":切捨 " & CStr(1) & ":切上 " & CStr(2) & ":四捨五入"
+                        lstItem.ToolTipText += vbCrLf & CStr(FKDef.genmKngHsuFl.Kirisute) & ":切捨 " & CStr(FKDef.genmKngHsuFl.Kiriage) & ":切上 " & CStr(FKDef.genmKngHsuFl.Sisyagonyu) & ":四捨五入"
                     Case MyId.TAX_PROC_FL
                         lstItem.Text = "税処理区分"
                         lstItem.ToolTipText += vbCrLf & "数値を指定"
-                        lstItem.ToolTipText += vbCrLf + CStr(0) & ":支払時外税　" & CStr(1) & ":伝票毎外税　" & CStr(2) & ":伝票毎内税　" & CStr(3) & ":伝票明細毎外税　" & CStr(9) & ":税計算なし"
+                        lstItem.ToolTipText += vbCrLf + CStr(FKDef.genmTaxProcFl.Seikyu) & ":支払時外税　" & CStr(FKDef.genmTaxProcFl.Denpyou) & ":伝票毎外税　" & CStr(FKDef.genmTaxProcFl.DenUti) & ":伝票毎内税　" & CStr(FKDef.genmTaxProcFl.MeisaiSoto) & ":伝票明細毎外税　" & CStr(FKDef.genmTaxProcFl.Keisan_Sinai) & ":税計算なし"
                     Case MyId.TAX_HSU_FL
                         lstItem.Text = "税端数区分"
                         lstItem.ToolTipText += vbCrLf & "数字を指定"
-                        lstItem.ToolTipText += vbCrLf + CStr(0) & ":切捨 " & CStr(1) & ":切上 " & CStr(2) & ":四捨五入"
+                        lstItem.ToolTipText += vbCrLf + CStr(FKDef.genmTaxHsuFl.Kirisute) & ":切捨 " & CStr(FKDef.genmTaxHsuFl.Kiriage) & ":切上 " & CStr(FKDef.genmTaxHsuFl.Sisyagonyu) & ":四捨五入"
                     Case MyId.KOZA_CD
                         lstItem.Text = "口座コード"
                         lstItem.ToolTipText += vbCrLf + "口座マスタに登録済みのコードを指定"
@@ -1710,7 +1710,7 @@ ExitPath:
                             GoTo NextId
                         End If
                         lstItem.Text = "弥生補助"
-                        lstItem.ToolTipText = vbCrLf & CStr(24) & " ﾊﾞｲﾄまで"
+                        lstItem.ToolTipText = vbCrLf & 24 & " ﾊﾞｲﾄまで"
                         '2017/6/6 IT委員会Mtg決定事項
                         lstItem.ToolTipText += vbCrLf + "弥生補助はシフトJISで入力可能な文字しか設定できません。シフトJIS以外の文字が指定された場合は文字化けする可能性があります"
                     Case MyId.BUGYO_TORISK
@@ -1719,14 +1719,14 @@ ExitPath:
                         End If
                         lstItem.Text = "奉行取引先"
                         lstItem.ToolTipText = vbCrLf & "半角文字のみ"
-                        lstItem.ToolTipText += vbCrLf & CStr(13) & " ﾊﾞｲﾄまで"
+                        lstItem.ToolTipText += vbCrLf & 13 & " ﾊﾞｲﾄまで"
                     Case MyId.DAIJIN_HJO
                         If gunyKAIKEI_SOFT <> FKDef.genmKaikeiSoft.Daijin Then
                             GoTo NextId
                         End If
                         lstItem.Text = "大臣補助"
                         lstItem.ToolTipText = vbCrLf & "半角文字のみ"
-                        lstItem.ToolTipText += vbCrLf & CStr(4) & " ﾊﾞｲﾄまで"
+                        lstItem.ToolTipText += vbCrLf & 4 & " ﾊﾞｲﾄまで"
 
                     Case MyId.SOUSAI_TOKSK_CD
                         lstItem.Text = "相殺得意先コード"
@@ -1734,8 +1734,8 @@ ExitPath:
                     Case MyId.TKA_SYURUI
                         lstItem.Text = "単価種類"
                         lstItem.ToolTipText += vbCrLf + "数字を指定"
-                        lstItem.ToolTipText += vbCrLf + CStr(0) & ":標準売上単価　" & CStr(1) & ":標準仕入単価　" & CStr(2) & _
-                            ":標準原価単価　" & CStr(3) & ":最終仕入単価"
+                        lstItem.ToolTipText += vbCrLf + "0" & ":標準売上単価　" & 1 & ":標準仕入単価　" & 2 & _
+                            ":標準原価単価　" & 3 & ":最終仕入単価"
                     Case MyId.TKA_KAKE_RATE
                         lstItem.Text = "単価掛率"
                         lstItem.ToolTipText += vbCrLf + "数値を指定"
@@ -1743,7 +1743,7 @@ ExitPath:
                     Case MyId.CHU_PRN_FL
                         lstItem.Text = "注文書種類"
                         lstItem.ToolTipText += vbCrLf + "数字を指定"
-                        lstItem.ToolTipText += vbCrLf + CStr(0) & ":不要　" & CStr(1) & ":標準"
+                        lstItem.ToolTipText += vbCrLf + "0" & ":不要　" & 1 & ":標準"
                     Case MyId.SIRSK_BNR_CD
                         lstItem.Text = "仕入先分類コード"
                         lstItem.ToolTipText += vbCrLf + "仕入先分類マスタに登録済みのコードを指定"
@@ -1754,17 +1754,17 @@ ExitPath:
                         lstItem.ToolTipText += vbCrLf & "半角1文字のみ"
                     Case MyId.BIKOU
                         lstItem.Text = "備考"
-                        lstItem.ToolTipText += vbCrLf & CStr(40) & " ﾊﾞｲﾄまで"
+                        lstItem.ToolTipText += vbCrLf & 40 & " ﾊﾞｲﾄまで"
                     Case MyId.BIKOU2
                         lstItem.Text = "備考2"
-                        lstItem.ToolTipText += vbCrLf & CStr(40) & " ﾊﾞｲﾄまで"
+                        lstItem.ToolTipText += vbCrLf & 40 & " ﾊﾞｲﾄまで"
                     Case MyId.BIKOU3
                         lstItem.Text = "備考3"
-                        lstItem.ToolTipText += vbCrLf & CStr(40) & " ﾊﾞｲﾄまで"
+                        lstItem.ToolTipText += vbCrLf & 40 & " ﾊﾞｲﾄまで"
                     Case MyId.SIYO_KBN
                         lstItem.Text = "使用区分"
                         lstItem.ToolTipText += vbCrLf & "数字を指定"
-                        lstItem.ToolTipText += vbCrLf + CStr(0) & ":使用しない　" & CStr(1) & ":使用する　" & CStr(2) & ":仕入停止"
+                        lstItem.ToolTipText += vbCrLf + CStr(FKDef.genmSiyoKbn.Siyou_Siyousi) & ":使用しない　" & CStr(FKDef.genmSiyoKbn.Siyou_SiyouSaki) & ":使用する　" & CStr(FKDef.genmSiyoKbn.Siyousi) & ":仕入停止"
                     Case MyId.FB_FL
                         ' FB columns are listed only when the payment option is Ari. CheckDataLine
                         ' does not check the option.
@@ -1773,75 +1773,75 @@ ExitPath:
                         End If
                         lstItem.Text = "FB作成区分"
                         lstItem.ToolTipText += vbCrLf & "数字を指定"
-                        lstItem.ToolTipText += vbCrLf + CStr(0) & ":作成しない　" & CStr(1) & ":作成する"
+                        lstItem.ToolTipText += vbCrLf + CStr(FKDef.genmFbFl.Sinai) & ":作成しない　" & CStr(FKDef.genmFbFl.Suru) & ":作成する"
                     Case MyId.FB_BANK_CD
                         If gunyMIHARAI_OPTION <> FKDef.genmMiharaiOption.Ari Then
                             GoTo NextId
                         End If
                         lstItem.Text = "FB取引銀行番号"
                         lstItem.ToolTipText += vbCrLf + "数字のみ"
-                        lstItem.ToolTipText += vbCrLf + CStr(4) & " ﾊﾞｲﾄ"
+                        lstItem.ToolTipText += vbCrLf + "4" & " ﾊﾞｲﾄ"
                     Case MyId.FB_BANK_NM
                         If gunyMIHARAI_OPTION <> FKDef.genmMiharaiOption.Ari Then
                             GoTo NextId
                         End If
                         lstItem.Text = "FB銀行名"
-                        lstItem.ToolTipText += vbCrLf & CStr(30) & " ﾊﾞｲﾄまで"
+                        lstItem.ToolTipText += vbCrLf & 30 & " ﾊﾞｲﾄまで"
                     Case MyId.FB_BANK_KN
                         If gunyMIHARAI_OPTION <> FKDef.genmMiharaiOption.Ari Then
                             GoTo NextId
                         End If
                         lstItem.Text = "FB銀行カナ"
                         lstItem.ToolTipText += vbCrLf + "半角ｶﾅのみ"
-                        lstItem.ToolTipText += vbCrLf & CStr(15) & " ﾊﾞｲﾄまで"
+                        lstItem.ToolTipText += vbCrLf & 15 & " ﾊﾞｲﾄまで"
                     Case MyId.FB_SITEN_CD
                         If gunyMIHARAI_OPTION <> FKDef.genmMiharaiOption.Ari Then
                             GoTo NextId
                         End If
                         lstItem.Text = "FB銀行支店番号"
                         lstItem.ToolTipText += vbCrLf + "数字のみ"
-                        lstItem.ToolTipText += vbCrLf + CStr(3) & " ﾊﾞｲﾄ"
+                        lstItem.ToolTipText += vbCrLf + "3" & " ﾊﾞｲﾄ"
                     Case MyId.FB_SITEN_NM
                         If gunyMIHARAI_OPTION <> FKDef.genmMiharaiOption.Ari Then
                             GoTo NextId
                         End If
                         lstItem.Text = "FB銀行支店名"
-                        lstItem.ToolTipText += vbCrLf & CStr(30) & " ﾊﾞｲﾄまで"
+                        lstItem.ToolTipText += vbCrLf & 30 & " ﾊﾞｲﾄまで"
                     Case MyId.FB_SITEN_KN
                         If gunyMIHARAI_OPTION <> FKDef.genmMiharaiOption.Ari Then
                             GoTo NextId
                         End If
                         lstItem.Text = "FB銀行支店カナ"
                         lstItem.ToolTipText += vbCrLf + "半角ｶﾅのみ"
-                        lstItem.ToolTipText += vbCrLf & CStr(15) & " ﾊﾞｲﾄまで"
+                        lstItem.ToolTipText += vbCrLf & 15 & " ﾊﾞｲﾄまで"
                     Case MyId.FB_KOZA_NO
                         If gunyMIHARAI_OPTION <> FKDef.genmMiharaiOption.Ari Then
                             GoTo NextId
                         End If
                         lstItem.Text = "FB口座番号"
                         lstItem.ToolTipText += vbCrLf + "数字のみ"
-                        lstItem.ToolTipText += vbCrLf + CStr(7) & " ﾊﾞｲﾄ"
+                        lstItem.ToolTipText += vbCrLf + "7" & " ﾊﾞｲﾄ"
                     Case MyId.FB_KOZA_SYU
                         If gunyMIHARAI_OPTION <> FKDef.genmMiharaiOption.Ari Then
                             GoTo NextId
                         End If
                         lstItem.Text = "FB口座種別"
                         lstItem.ToolTipText += vbCrLf + "数字を指定"
-                        lstItem.ToolTipText += vbCrLf + CStr(1) & ":当座  " & CStr(2) & ":普通"
+                        lstItem.ToolTipText += vbCrLf + "1" & ":当座  " & 2 & ":普通"
                     Case MyId.FB_KOZA_KN
                         If gunyMIHARAI_OPTION <> FKDef.genmMiharaiOption.Ari Then
                             GoTo NextId
                         End If
                         lstItem.Text = "FB口座名義カナ"
                         lstItem.ToolTipText += vbCrLf + "半角ｶﾅのみ"
-                        lstItem.ToolTipText += vbCrLf & CStr(30) & " ﾊﾞｲﾄまで"
+                        lstItem.ToolTipText += vbCrLf & 30 & " ﾊﾞｲﾄまで"
                     Case MyId.FB_TAKO_FL
                         If gunyMIHARAI_OPTION <> FKDef.genmMiharaiOption.Ari Then
                             GoTo NextId
                         End If
                         lstItem.Text = "自社口座との関係"
                         lstItem.ToolTipText += vbCrLf + "数字を指定"
-                        lstItem.ToolTipText += vbCrLf + CStr(0) & ":同行同店、" & CStr(1) & ":同行他店、" & CStr(2) & ":他行"
+                        lstItem.ToolTipText += vbCrLf + "0" & ":同行同店、" & 1 & ":同行他店、" & 2 & ":他行"
                         lstItem.ToolTipText += vbCrLf + "支払手数料の算出に利用されます。"
                     Case MyId.FB_TESURYO_FL
                         If gunyMIHARAI_OPTION <> FKDef.genmMiharaiOption.Ari Then
@@ -1849,9 +1849,9 @@ ExitPath:
                         End If
                         lstItem.Text = "FB手数料計算区分"
                         lstItem.ToolTipText += vbCrLf + "数字を指定"
-                        lstItem.ToolTipText += vbCrLf + CStr(0) & ":自動、" & CStr(1) & ":固定"
-                        lstItem.ToolTipText += vbCrLf + "手数料負担が「" & CStr(1) & ":先方」の場合のみ設定できます。"
-                        lstItem.ToolTipText += vbCrLf + "「" & CStr(0) & ":当方」の場合にFB手数料計算区分を設定しても無効です（自動になります）"
+                        lstItem.ToolTipText += vbCrLf + "0" & ":自動、" & 1 & ":固定"
+                        lstItem.ToolTipText += vbCrLf + "手数料負担が「" & 1 & ":先方」の場合のみ設定できます。"
+                        lstItem.ToolTipText += vbCrLf + "「" & 0 & ":当方」の場合にFB手数料計算区分を設定しても無効です（自動になります）"
 
                     Case MyId.FB_TESURYO
                         If gunyMIHARAI_OPTION <> FKDef.genmMiharaiOption.Ari Then
@@ -1860,8 +1860,8 @@ ExitPath:
                         lstItem.Text = "FB手数料"
                         lstItem.ToolTipText += vbCrLf & "数値を指定"
                         lstItem.ToolTipText += vbCrLf + "0～999999"
-                        lstItem.ToolTipText += vbCrLf + "FB手数料計算区分が「" & CStr(1) & ":固定」の場合のみ設定できます。"
-                        lstItem.ToolTipText += vbCrLf + "「" & CStr(0) & ":自動」の場合にFB手数料を指定しても無効です（0になります）"
+                        lstItem.ToolTipText += vbCrLf + "FB手数料計算区分が「" & 1 & ":固定」の場合のみ設定できます。"
+                        lstItem.ToolTipText += vbCrLf + "「" & 0 & ":自動」の場合にFB手数料を指定しても無効です（0になります）"
 
                     Case MyId.FB_FURI_HOU_FL
                         If gunyMIHARAI_OPTION <> FKDef.genmMiharaiOption.Ari Then
@@ -1869,7 +1869,7 @@ ExitPath:
                         End If
                         lstItem.Text = "FB振込方法"
                         lstItem.ToolTipText += vbCrLf + "数字を指定"
-                        lstItem.ToolTipText += vbCrLf + CStr(0) & ":電信、" & CStr(1) & ":文書"
+                        lstItem.ToolTipText += vbCrLf + "0" & ":電信、" & 1 & ":文書"
                 End Select
 
                 lstItem.Tag = i

@@ -717,7 +717,7 @@ Module MDL_F01_Toksk
                         ' equals the Shift_JIS byte count here. A limit of 14 characters is
                         ' therefore the 14 bytes named in the message.
                         If strData.Length > 14 Then
-                            PO_ErrMsg = strItemNm & "が" & CStr(14) & "ﾊﾞｲﾄを超えています" & "     値 = " & strData
+                            PO_ErrMsg = strItemNm & "が" & 14 & "ﾊﾞｲﾄを超えています" & "     値 = " & strData
                             Exit Try
                         End If
 
@@ -1346,7 +1346,7 @@ Module MDL_F01_Toksk
                                 Exit Try
                             End If
                             If objSJISEncoding.GetByteCount(strData) <> 4 Then
-                                PO_ErrMsg = "指定された" & strItemNm & "が" & CStr(4) & "桁ではありません" & "     値 = " & strData
+                                PO_ErrMsg = "指定された" & strItemNm & "が" & 4 & "桁ではありません" & "     値 = " & strData
                                 Exit Try
                             End If
                         End If
@@ -1378,7 +1378,7 @@ Module MDL_F01_Toksk
                             End If
                             ' As with the bank code, this means exactly 3 half-width digits.
                             If objSJISEncoding.GetByteCount(strData) <> 3 Then
-                                PO_ErrMsg = "指定された" & strItemNm & "が" & CStr(3) & "桁ではありません" & "     値 = " & strData
+                                PO_ErrMsg = "指定された" & strItemNm & "が" & 3 & "桁ではありません" & "     値 = " & strData
                                 Exit Try
                             End If
                         End If
@@ -1397,8 +1397,8 @@ Module MDL_F01_Toksk
 
                     Case MyId.JIDO_KOZA_SYU
                         If strData.Trim <> "" Then
-                            If strData <> CStr(2) And strData <> CStr(1) Then
-                                PO_ErrMsg = "引落口座種別" & " (" & CStr(index + 1) & "列目) に " & CStr(2) & "," & CStr(1) & " 以外の値が指定されています"
+                            If strData <> CStr(FKDef.genmKozaSyu.Toza) And strData <> CStr(FKDef.genmKozaSyu.Futu) Then
+                                PO_ErrMsg = "引落口座種別" & " (" & CStr(index + 1) & "列目) に " & CStr(FKDef.genmKozaSyu.Toza) & "," & CStr(FKDef.genmKozaSyu.Futu) & " 以外の値が指定されています"
                                 Exit Try
                             End If
                         End If
@@ -1418,7 +1418,7 @@ Module MDL_F01_Toksk
                             End If
                             ' As with the bank code, this means exactly 7 half-width digits.
                             If objSJISEncoding.GetByteCount(strData) <> 7 Then
-                                PO_ErrMsg = "指定された" & strItemNm & "が" & CStr(7) & "桁ではありません" & "     値 = " & strData
+                                PO_ErrMsg = "指定された" & strItemNm & "が" & 7 & "桁ではありません" & "     値 = " & strData
                                 Exit Try
                             End If
                         End If
@@ -1453,7 +1453,7 @@ Module MDL_F01_Toksk
                         End If
 
                         If CDec(strData) < 0 Or CDec(strData) > 999999999999 Then
-                            PO_ErrMsg = strItemNm & "が範囲外です(指定可能範囲 0～" & CStr(999999999999) & ")" & "     値 = " & strData
+                            PO_ErrMsg = strItemNm & "が範囲外です(指定可能範囲 0～" & 999999999999 & ")" & "     値 = " & strData
                             Exit Try
                         End If
 
@@ -1476,7 +1476,7 @@ Module MDL_F01_Toksk
                             Exit Try
                         End If
                         If CDec(strData) < 0 Or CDec(strData) > 999999999999 Then
-                            PO_ErrMsg = strItemNm & "が範囲外です(指定可能範囲 0～" & CStr(999999999999) & ")" & "     値 = " & strData
+                            PO_ErrMsg = strItemNm & "が範囲外です(指定可能範囲 0～" & 999999999999 & ")" & "     値 = " & strData
                             Exit Try
                         End If
                         PO_Struct.YSN_R_GAK = CDec(strData)
@@ -1498,7 +1498,7 @@ Module MDL_F01_Toksk
                         ' The range is tested on the decimal value, then CInt rounds. For example,
                         ' "98.6" passes and is stored as 99, and "99.5" is rejected.
                         If CDec(strData) < 0 Or CDec(strData) > 99 Then
-                            PO_ErrMsg = strItemNm & "が範囲外(0～" & CStr(99) & ")です" & "     値 = " & strData
+                            PO_ErrMsg = strItemNm & "が範囲外(0～" & 99 & ")です" & "     値 = " & strData
                             Exit Try
                         End If
                         PO_Struct.HOSYO_NISSU = CInt(strData)
@@ -1766,17 +1766,17 @@ Module MDL_F01_Toksk
                     ' the stored record and not from the file. The per-column checks above run
                     ' only for columns that are present.
                     If PO_Struct.JIDO_BANK_CD.Trim.Length <> 4 Then
-                        PO_ErrMsg = "引落口座の銀行ｺｰﾄﾞは" & CStr(4) & "桁を指定してください"
+                        PO_ErrMsg = "引落口座の銀行ｺｰﾄﾞは" & 4 & "桁を指定してください"
                         Exit Try
                     End If
 
                     If PO_Struct.JIDO_SITEN_CD.Trim.Length <> 3 Then
-                        PO_ErrMsg = "引落口座の支店ｺｰﾄﾞは" & CStr(3) & "桁を指定してください"
+                        PO_ErrMsg = "引落口座の支店ｺｰﾄﾞは" & 3 & "桁を指定してください"
                         Exit Try
                     End If
 
                     If PO_Struct.JIDO_KOZA_NO.Trim.Length <> 7 Then
-                        PO_ErrMsg = "引落口座の口座番号は" & CStr(7) & "桁を指定してください"
+                        PO_ErrMsg = "引落口座の口座番号は" & 7 & "桁を指定してください"
                         Exit Try
                     End If
                 End If
@@ -1949,55 +1949,55 @@ Module MDL_F01_Toksk
                 Select Case intI
                     Case MyId.TOKSK_NM1
                         listItm.Text = "名称１"
-                        listItm.ToolTipText &= vbCrLf & CStr(100) & " ﾊﾞｲﾄまで"
+                        listItm.ToolTipText &= vbCrLf & 100 & " ﾊﾞｲﾄまで"
 
                     Case MyId.TOKSK_NM2
                         listItm.Text = "名称２"
-                        listItm.ToolTipText &= vbCrLf & CStr(100) & " ﾊﾞｲﾄまで"
+                        listItm.ToolTipText &= vbCrLf & 100 & " ﾊﾞｲﾄまで"
 
                     Case MyId.KEISYO_NM
                         listItm.Text = "敬称"
-                        listItm.ToolTipText &= vbCrLf & CStr(4) & " ﾊﾞｲﾄまで"
+                        listItm.ToolTipText &= vbCrLf & 4 & " ﾊﾞｲﾄまで"
 
                     Case MyId.TOKSK_RM
                         listItm.Text = "略名"
-                        listItm.ToolTipText &= vbCrLf & CStr(20) & " ﾊﾞｲﾄまで"
+                        listItm.ToolTipText &= vbCrLf & 20 & " ﾊﾞｲﾄまで"
 
                     Case MyId.POST_NO
                         listItm.Text = "郵便番号"
-                        listItm.ToolTipText &= vbCrLf & CStr(8) & " ﾊﾞｲﾄまで"
+                        listItm.ToolTipText &= vbCrLf & 8 & " ﾊﾞｲﾄまで"
 
                     Case MyId.ADR1
                         listItm.Text = "住所１"
-                        listItm.ToolTipText &= vbCrLf & CStr(100) & " ﾊﾞｲﾄまで"
+                        listItm.ToolTipText &= vbCrLf & 100 & " ﾊﾞｲﾄまで"
 
                     Case MyId.ADR2
                         listItm.Text = "住所２"
-                        listItm.ToolTipText &= vbCrLf & CStr(100) & " ﾊﾞｲﾄまで"
+                        listItm.ToolTipText &= vbCrLf & 100 & " ﾊﾞｲﾄまで"
 
                     Case MyId.TELNO
                         listItm.Text = "電話番号"
-                        listItm.ToolTipText &= vbCrLf & CStr(15) & " ﾊﾞｲﾄまで"
+                        listItm.ToolTipText &= vbCrLf & 15 & " ﾊﾞｲﾄまで"
 
                     Case MyId.FAXNO
                         listItm.Text = "ＦＡＸ番号"
-                        listItm.ToolTipText &= vbCrLf & CStr(15) & " ﾊﾞｲﾄまで"
+                        listItm.ToolTipText &= vbCrLf & 15 & " ﾊﾞｲﾄまで"
 
                     Case MyId.MAIL
                         listItm.Text = "メールアドレス"
-                        listItm.ToolTipText &= vbCrLf & CStr(50) & " ﾊﾞｲﾄまで"
+                        listItm.ToolTipText &= vbCrLf & 50 & " ﾊﾞｲﾄまで"
 
                     Case MyId.URL
                         listItm.Text = "URL"
-                        listItm.ToolTipText &= vbCrLf & CStr(50) & " ﾊﾞｲﾄまで"
+                        listItm.ToolTipText &= vbCrLf & 50 & " ﾊﾞｲﾄまで"
 
                     Case MyId.TOKSK_KM
                         listItm.Text = "カナ名"
-                        listItm.ToolTipText &= vbCrLf & CStr(100) & " ﾊﾞｲﾄまで"
+                        listItm.ToolTipText &= vbCrLf & 100 & " ﾊﾞｲﾄまで"
 
                     Case MyId.GOTANTOU
                         listItm.Text = "先方担当者"
-                        listItm.ToolTipText &= vbCrLf & CStr(20) & " ﾊﾞｲﾄまで"
+                        listItm.ToolTipText &= vbCrLf & 20 & " ﾊﾞｲﾄまで"
 
                     Case MyId.EIG_TNT_CD
                         listItm.Text = "営業担当コード"
@@ -2013,7 +2013,7 @@ Module MDL_F01_Toksk
 
                     Case MyId.NYUKIN_GRP_KBN
                         listItm.Text = "入金グループ"
-                        listItm.ToolTipText &= vbCrLf & CStr(10) & " ﾊﾞｲﾄまで"
+                        listItm.ToolTipText &= vbCrLf & 10 & " ﾊﾞｲﾄまで"
 
                     Case MyId.SIME_TYPE
                         listItm.Text = "締切形式"
@@ -2096,7 +2096,7 @@ Module MDL_F01_Toksk
                     Case MyId.TEGATA_SITE
                         listItm.Text = "手形サイト"
                         listItm.ToolTipText &= vbCrLf & "数値を指定"
-                        listItm.ToolTipText &= vbCrLf & CStr(0) & "～" & CStr(999)
+                        listItm.ToolTipText &= vbCrLf & 0 & "～" & "999"
 
                     Case MyId.KOZA_CD
                         listItm.Text = "口座コード"
@@ -2111,7 +2111,7 @@ Module MDL_F01_Toksk
                         End If
 
                         listItm.Text = "弥生補助"
-                        listItm.ToolTipText &= vbCrLf & CStr(24) & " ﾊﾞｲﾄまで"
+                        listItm.ToolTipText &= vbCrLf & 24 & " ﾊﾞｲﾄまで"
                         listItm.ToolTipText &= vbCrLf & "弥生補助はシフトJISで入力可能な文字しか設定できません。シフトJIS以外の文字が指定された場合は文字化けする可能性があります"
                     Case MyId.BUGYO_TORISK
                         If FK01.gunyKAIKEI_SOFT <> FKDef.genmKaikeiSoft.Bugyo_i Then
@@ -2120,7 +2120,7 @@ Module MDL_F01_Toksk
 
                         listItm.Text = "奉行取引先"
                         listItm.ToolTipText &= vbCrLf & "半角文字のみ"
-                        listItm.ToolTipText &= vbCrLf & CStr(13) & " ﾊﾞｲﾄまで"
+                        listItm.ToolTipText &= vbCrLf & 13 & " ﾊﾞｲﾄまで"
                     Case MyId.DAIJIN_HJO
                         If FK01.gunyKAIKEI_SOFT <> FKDef.genmKaikeiSoft.Daijin Then
                             Continue For
@@ -2128,7 +2128,7 @@ Module MDL_F01_Toksk
 
                         listItm.Text = "大臣補助"
                         listItm.ToolTipText &= vbCrLf & "半角文字のみ"
-                        listItm.ToolTipText &= vbCrLf & CStr(4) & " ﾊﾞｲﾄまで"
+                        listItm.ToolTipText &= vbCrLf & 4 & " ﾊﾞｲﾄまで"
 
                     Case MyId.SOUSAI_SIRSK_CD
                         listItm.Text = "相殺仕入先コード"
@@ -2146,59 +2146,59 @@ Module MDL_F01_Toksk
                             Case MyId.IRAININ_NM
                                 listItm.Text = "振込依頼人名"
                                 listItm.ToolTipText &= vbCrLf & "振込依頼人名のカナを指定"
-                                listItm.ToolTipText &= vbCrLf & CStr(48) & " ﾊﾞｲﾄまで"
+                                listItm.ToolTipText &= vbCrLf & 48 & " ﾊﾞｲﾄまで"
 
                             Case MyId.JIDO_HIKI_YOUHI
                                 listItm.Text = "FB振替依頼"
                                 listItm.ToolTipText &= vbCrLf & "数字を指定"
-                                listItm.ToolTipText &= vbCrLf & CStr(0) & ":しない " & CStr(1) & ":する"
+                                listItm.ToolTipText &= vbCrLf & 0 & ":しない " & 1 & ":する"
 
                             Case MyId.JIDO_HIKI_KOZA_FL
                                 listItm.Text = "引落口座指定"
                                 listItm.ToolTipText &= vbCrLf & "数字を指定"
-                                listItm.ToolTipText &= vbCrLf & CStr(0) & ":取引口座を使用 " & CStr(1) & ":得意先で設定"
+                                listItm.ToolTipText &= vbCrLf & 0 & ":取引口座を使用 " & 1 & ":得意先で設定"
 
                             Case MyId.JIDO_BANK_CD
                                 listItm.Text = "引落銀行コード"
                                 listItm.ToolTipText &= vbCrLf & "振替依頼する、かつ、引落口座指定が「得意先で設定」の場合は指定必須"
                                 listItm.ToolTipText &= vbCrLf
-                                listItm.ToolTipText &= vbCrLf & "銀行コード（半角数字 " & CStr(4) & " 桁）を指定"
+                                listItm.ToolTipText &= vbCrLf & "銀行コード（半角数字 " & 4 & " 桁）を指定"
 
                             Case MyId.JIDO_BANK_NM
                                 listItm.Text = "引落銀行名"
                                 listItm.ToolTipText &= vbCrLf & "振替依頼する、かつ、引落口座指定が「得意先で設定」の場合は指定必須"
                                 listItm.ToolTipText &= vbCrLf
-                                listItm.ToolTipText &= vbCrLf & "銀行名（半角カナ " & CStr(15) & " 桁まで）を指定"
+                                listItm.ToolTipText &= vbCrLf & "銀行名（半角カナ " & 15 & " 桁まで）を指定"
 
                             Case MyId.JIDO_SITEN_CD
                                 listItm.Text = "引落支店コード"
                                 listItm.ToolTipText &= vbCrLf & "振替依頼する、かつ、引落口座指定が「得意先で設定」の場合は指定必須"
                                 listItm.ToolTipText &= vbCrLf
-                                listItm.ToolTipText &= vbCrLf & "支店コード（半角数字 " & CStr(3) & " 桁）を指定"
+                                listItm.ToolTipText &= vbCrLf & "支店コード（半角数字 " & 3 & " 桁）を指定"
 
                             Case MyId.JIDO_SITEN_NM
                                 listItm.Text = "引落支店名"
                                 listItm.ToolTipText &= vbCrLf & "振替依頼する、かつ、引落口座指定が「得意先で設定」の場合は指定必須"
                                 listItm.ToolTipText &= vbCrLf
-                                listItm.ToolTipText &= vbCrLf & "支店名（半角カナ " & CStr(15) & " 桁まで）を指定"
+                                listItm.ToolTipText &= vbCrLf & "支店名（半角カナ " & 15 & " 桁まで）を指定"
 
                             Case MyId.JIDO_KOZA_SYU
                                 listItm.Text = "引落口座種別"
                                 listItm.ToolTipText &= vbCrLf & "振替依頼する、かつ、引落口座指定が「得意先で設定」の場合は指定必須"
                                 listItm.ToolTipText &= vbCrLf
-                                listItm.ToolTipText &= vbCrLf & CStr(1) & ":普通、" & CStr(2) & ":当座"
+                                listItm.ToolTipText &= vbCrLf & CStr(FKDef.genmKozaSyu.Futu) & ":普通、" & CStr(FKDef.genmKozaSyu.Toza) & ":当座"
 
                             Case MyId.JIDO_KOZA_NO
                                 listItm.Text = "引落口座番号"
                                 listItm.ToolTipText &= vbCrLf & "振替依頼する、かつ、引落口座指定が「得意先で設定」の場合は指定必須"
                                 listItm.ToolTipText &= vbCrLf
-                                listItm.ToolTipText &= vbCrLf & "口座番号（半角数字 " & CStr(7) & " 桁）を指定"
+                                listItm.ToolTipText &= vbCrLf & "口座番号（半角数字 " & 7 & " 桁）を指定"
 
                             Case MyId.JIDO_MEIGI
                                 listItm.Text = "引落口座名義"
                                 listItm.ToolTipText &= vbCrLf & "振替依頼する、かつ、引落口座指定が「得意先で設定」の場合は指定必須"
                                 listItm.ToolTipText &= vbCrLf
-                                listItm.ToolTipText &= vbCrLf & "口座名義（半角カナ " & CStr(30) & " 桁まで）を指定"
+                                listItm.ToolTipText &= vbCrLf & "口座名義（半角カナ " & 30 & " 桁まで）を指定"
 
                             Case Else
                                 Continue For
@@ -2211,7 +2211,7 @@ Module MDL_F01_Toksk
                     Case MyId.YSN_T_GAK
                         listItm.Text = "与信常備限度額"
                         listItm.ToolTipText &= vbCrLf & "数値を指定"
-                        listItm.ToolTipText &= vbCrLf & "0～ " & CStr(999999999999)
+                        listItm.ToolTipText &= vbCrLf & "0～ " & "999999999999"
 
                     Case MyId.YSN_R_DAY
                         listItm.Text = "与信臨時終了日"
@@ -2220,7 +2220,7 @@ Module MDL_F01_Toksk
                     Case MyId.YSN_R_GAK
                         listItm.Text = "与信臨時限度額"
                         listItm.ToolTipText &= vbCrLf & "数値を指定"
-                        listItm.ToolTipText &= vbCrLf & "0～ " & CStr(999999999999)
+                        listItm.ToolTipText &= vbCrLf & "0～ " & "999999999999"
 
                     Case MyId.HOSYO_SEIQ_FL
                         listItm.Text = "保証請求区分"
@@ -2230,7 +2230,7 @@ Module MDL_F01_Toksk
                     Case MyId.HOSYO_NISSU
                         listItm.Text = "保証日数"
                         listItm.ToolTipText &= vbCrLf & "保証日数を指定"
-                        listItm.ToolTipText &= vbCrLf & "範囲（0～" & CStr(99) & "）"
+                        listItm.ToolTipText &= vbCrLf & "範囲（0～" & 99 & "）"
 
                     Case MyId.TKA_SYURUI
                         listItm.Text = "販売単価種類"
@@ -2294,15 +2294,15 @@ Module MDL_F01_Toksk
 
                     Case MyId.BIKOU
                         listItm.Text = "備考"
-                        listItm.ToolTipText &= vbCrLf & CStr(40) & " ﾊﾞｲﾄまで"
+                        listItm.ToolTipText &= vbCrLf & 40 & " ﾊﾞｲﾄまで"
 
                     Case MyId.BIKOU2
                         listItm.Text = "備考2"
-                        listItm.ToolTipText &= vbCrLf & CStr(40) & " ﾊﾞｲﾄまで"
+                        listItm.ToolTipText &= vbCrLf & 40 & " ﾊﾞｲﾄまで"
 
                     Case MyId.BIKOU3
                         listItm.Text = "備考3"
-                        listItm.ToolTipText &= vbCrLf & CStr(40) & " ﾊﾞｲﾄまで"
+                        listItm.ToolTipText &= vbCrLf & 40 & " ﾊﾞｲﾄまで"
 
                     Case MyId.SIYO_KBN
                         listItm.Text = "使用区分"

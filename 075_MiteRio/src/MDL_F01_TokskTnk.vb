@@ -352,7 +352,7 @@ Module MDL_F01_TokskTnk
                         ' Both bounds are inclusive: 0 and 999999999 are accepted, and -1 is
                         ' rejected.
                         If CDec(value) < 0 Or CDec(value) > 999999999 Then
-                            PO_ErrMsg = strItemName & "が範囲外です(指定可能範囲　0～" & CStr(999999999) & ")     値 = " & value
+                            PO_ErrMsg = strItemName & "が範囲外です(指定可能範囲　0～" & 999999999 & ")     値 = " & value
                             Exit Try
                         End If
 
@@ -477,7 +477,7 @@ Module MDL_F01_TokskTnk
                                 item.Text = "販売単価"
                         End Select
                         item.ToolTipText &= vbCrLf & "数値を指定"
-                        item.ToolTipText &= vbCrLf & "0～" & CStr(999999999)
+                        item.ToolTipText &= vbCrLf & "0～" & "999999999"
 
                 End Select
 
