@@ -83,16 +83,16 @@ Partial Public Class FRM_D06_001
 
         Catch ex As Exception
 
-            Dim ex2 As New System.Diagnostics.StackTrace()
+            Dim stTrace As New System.Diagnostics.StackTrace()
             ' Frame 0 of a StackTrace built inside the catch is this method, not the place the
             ' exception was thrown. A failure deep inside FK22 or SpdComm is therefore reported as
             ' the exception text, a blank line, "MiteRio.FRM_D06_001", then the name of the
             ' handler method, e.g. "SpdInput_On_Tukisu_Nissu".
-            Dim ex3 As System.Diagnostics.StackFrame = ex2.GetFrame(0)
+            Dim stFrame As System.Diagnostics.StackFrame = stTrace.GetFrame(0)
 
             WK_Emsg = ex.Message + ControlChars.CrLf + ControlChars.CrLf +
-                        ex3.GetMethod.ReflectedType.ToString + ControlChars.CrLf +
-                        ex3.GetMethod.Name
+                        stFrame.GetMethod.ReflectedType.ToString + ControlChars.CrLf +
+                        stFrame.GetMethod.Name
 
         Finally
 
@@ -243,12 +243,12 @@ Partial Public Class FRM_D06_001
 
         Catch ex As Exception
 
-            Dim ex2 As New System.Diagnostics.StackTrace()
-            Dim ex3 As System.Diagnostics.StackFrame = ex2.GetFrame(0)
+            Dim stTrace As New System.Diagnostics.StackTrace()
+            Dim stFrame As System.Diagnostics.StackFrame = stTrace.GetFrame(0)
 
             WK_Emsg = ex.Message + ControlChars.CrLf + ControlChars.CrLf +
-                        ex3.GetMethod.ReflectedType.ToString + ControlChars.CrLf +
-                        ex3.GetMethod.Name
+                        stFrame.GetMethod.ReflectedType.ToString + ControlChars.CrLf +
+                        stFrame.GetMethod.Name
 
         Finally
 
@@ -338,12 +338,12 @@ Partial Public Class FRM_D06_001
 
         Catch ex As Exception
 
-            Dim ex2 As New System.Diagnostics.StackTrace()
-            Dim ex3 As System.Diagnostics.StackFrame = ex2.GetFrame(0)
+            Dim stTrace As New System.Diagnostics.StackTrace()
+            Dim stFrame As System.Diagnostics.StackFrame = stTrace.GetFrame(0)
 
             WK_Emsg = ex.Message + ControlChars.CrLf + ControlChars.CrLf +
-                        ex3.GetMethod.ReflectedType.ToString + ControlChars.CrLf +
-                        ex3.GetMethod.Name
+                        stFrame.GetMethod.ReflectedType.ToString + ControlChars.CrLf +
+                        stFrame.GetMethod.Name
 
         Finally
 
@@ -432,12 +432,12 @@ Partial Public Class FRM_D06_001
 
         Catch ex As Exception
 
-            Dim ex2 As New System.Diagnostics.StackTrace()
-            Dim ex3 As System.Diagnostics.StackFrame = ex2.GetFrame(0)
+            Dim stTrace As New System.Diagnostics.StackTrace()
+            Dim stFrame As System.Diagnostics.StackFrame = stTrace.GetFrame(0)
 
             WK_Emsg = ex.Message + ControlChars.CrLf + ControlChars.CrLf +
-                        ex3.GetMethod.ReflectedType.ToString + ControlChars.CrLf +
-                        ex3.GetMethod.Name
+                        stFrame.GetMethod.ReflectedType.ToString + ControlChars.CrLf +
+                        stFrame.GetMethod.Name
 
         Finally
 
@@ -471,12 +471,12 @@ Partial Public Class FRM_D06_001
 
         Catch ex As Exception
 
-            Dim ex2 As New System.Diagnostics.StackTrace()
-            Dim ex3 As System.Diagnostics.StackFrame = ex2.GetFrame(0)
+            Dim stTrace As New System.Diagnostics.StackTrace()
+            Dim stFrame As System.Diagnostics.StackFrame = stTrace.GetFrame(0)
 
             WK_Emsg = ex.Message + ControlChars.CrLf + ControlChars.CrLf +
-                        ex3.GetMethod.ReflectedType.ToString + ControlChars.CrLf +
-                        ex3.GetMethod.Name
+                        stFrame.GetMethod.ReflectedType.ToString + ControlChars.CrLf +
+                        stFrame.GetMethod.Name
 
         Finally
 
@@ -549,12 +549,12 @@ Partial Public Class FRM_D06_001
 
         Catch ex As Exception
 
-            Dim ex2 As New System.Diagnostics.StackTrace()
-            Dim ex3 As System.Diagnostics.StackFrame = ex2.GetFrame(0)
+            Dim stTrace As New System.Diagnostics.StackTrace()
+            Dim stFrame As System.Diagnostics.StackFrame = stTrace.GetFrame(0)
 
             WK_Emsg = ex.Message + ControlChars.CrLf + ControlChars.CrLf +
-                        ex3.GetMethod.ReflectedType.ToString + ControlChars.CrLf +
-                        ex3.GetMethod.Name
+                        stFrame.GetMethod.ReflectedType.ToString + ControlChars.CrLf +
+                        stFrame.GetMethod.Name
 
         Finally
 
@@ -617,12 +617,12 @@ Partial Public Class FRM_D06_001
 
         Catch ex As Exception
 
-            Dim ex2 As New System.Diagnostics.StackTrace()
-            Dim ex3 As System.Diagnostics.StackFrame = ex2.GetFrame(0)
+            Dim stTrace As New System.Diagnostics.StackTrace()
+            Dim stFrame As System.Diagnostics.StackFrame = stTrace.GetFrame(0)
 
             WK_Emsg = ex.Message + ControlChars.CrLf + ControlChars.CrLf +
-                        ex3.GetMethod.ReflectedType.ToString + ControlChars.CrLf +
-                        ex3.GetMethod.Name
+                        stFrame.GetMethod.ReflectedType.ToString + ControlChars.CrLf +
+                        stFrame.GetMethod.Name
 
         Finally
 
@@ -686,12 +686,12 @@ Partial Public Class FRM_D06_001
 
         Catch ex As Exception
 
-            Dim ex2 As New System.Diagnostics.StackTrace()
-            Dim ex3 As System.Diagnostics.StackFrame = ex2.GetFrame(0)
+            Dim stTrace As New System.Diagnostics.StackTrace()
+            Dim stFrame As System.Diagnostics.StackFrame = stTrace.GetFrame(0)
 
             WK_Emsg = ex.Message + ControlChars.CrLf + ControlChars.CrLf +
-                        ex3.GetMethod.ReflectedType.ToString + ControlChars.CrLf +
-                        ex3.GetMethod.Name
+                        stFrame.GetMethod.ReflectedType.ToString + ControlChars.CrLf +
+                        stFrame.GetMethod.Name
 
         Finally
 
