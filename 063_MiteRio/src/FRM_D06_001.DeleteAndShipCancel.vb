@@ -445,13 +445,13 @@ Partial Public Class FRM_D06_001
 
                 .MEMO = Me.m_Target.MEMO
 
-                'ADD 2021/01/04 #3930------------------------------------------------------Start
+                'ADD 2021/01/04 ------------------------------------------------------Start
                 If FK01.gunyWEB_REPORT_OPTION = FKDef.genmWebReportOption.Ari AndAlso Me.chkDenchoUpload.Checked = True Then
                     .FILE_PATH = System.IO.Path.GetFileName(Me.lblFilePath.Text.Trim)
                 Else
                     .FILE_PATH = Me.lblFilePath.Text.Trim
                 End If
-                'ADD 2021/01/04 #3930------------------------------------------------------End
+                'ADD 2021/01/04 ------------------------------------------------------End
 
                 .INPMAN = FK01.gstrInpMan
                 ' Every save marks the order as not printed, whatever the stored flag was.

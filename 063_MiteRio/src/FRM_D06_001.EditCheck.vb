@@ -514,7 +514,6 @@ Partial Public Class FRM_D06_001
                             End If
                         End If
 
-                        '요청사항 #21
                         If Not (g_Toksk.SIYO_KBN = genmSiyoKbn.SiyoOn) Or Not (g_GenbaRec.SIYO_KBN = genmSiyoKbn.SiyoOn) Then
                             ' Or locks the slip when either the customer or the site is not in
                             ' use. The message below then picks the text for both, customer only,
@@ -605,7 +604,7 @@ Partial Public Class FRM_D06_001
 
                     End If
 
-                    ' 요청사항 #21
+                    ' A customer or site that is not in use blocks saving.
                     If Not (g_Toksk.SIYO_KBN = genmSiyoKbn.SiyoOn) Or Not (g_GenbaRec.SIYO_KBN = genmSiyoKbn.SiyoOn) Then
                         m_GamenKyoka.DbKousin = False
                         If PI_IsQuickEdit Then

@@ -47,7 +47,7 @@ Module MDL_D06_SYUKKA_2
     Private m_dtUri As DataTable
 #End Region
 
-    '2020/02/07 最新化・仕掛(No.704検収データの処理)
+    '2020/02/07 最新化・仕掛(検収データの処理)
     '----- ここから -----
 #Region "出荷処理"
 
