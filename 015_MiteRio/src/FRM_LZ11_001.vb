@@ -931,8 +931,8 @@ Partial Public Class FRM_LZ11_001
                                     ' example, with start row 9 and 3 records already on the page,
                                     ' it is 9 + 3 - 1 = 11. The bold range covers columns 1 to
                                     ' m_Design_Cols.
-                                    Dim c1dsRow As Integer = m_Design_StartRow + m_xlsOutRowCount - 1
-                                    .Pos(1, c1dsRow, m_Design_Cols, c1dsRow + (m_Design_Rows - 1)).Attr.FontStyle = AdvanceSoftware.VBReport.FontStyle.xgBold
+                                    Dim rowTop As Integer = m_Design_StartRow + m_xlsOutRowCount - 1
+                                    .Pos(1, rowTop, m_Design_Cols, rowTop + (m_Design_Rows - 1)).Attr.FontStyle = AdvanceSoftware.VBReport.FontStyle.xgBold
                                 End If
                             Else
                                 ' This is the same rule as the frozen total rows in ShowData. In
@@ -940,8 +940,8 @@ Partial Public Class FRM_LZ11_001
                                 ' In every other table, only the final row is bold.
                                 If (i = m_ds.Tables.Count - 1 AndAlso n >= dtbCrnt.Rows.Count - 2) _
                                     OrElse (i <> m_ds.Tables.Count - 1 AndAlso n = dtbCrnt.Rows.Count - 1) Then
-                                    Dim c1dsRow As Integer = m_Design_StartRow + m_xlsOutRowCount - 1
-                                    .Pos(1, c1dsRow, m_Design_Cols, c1dsRow + (m_Design_Rows - 1)).Attr.FontStyle = AdvanceSoftware.VBReport.FontStyle.xgBold
+                                    Dim rowTop As Integer = m_Design_StartRow + m_xlsOutRowCount - 1
+                                    .Pos(1, rowTop, m_Design_Cols, rowTop + (m_Design_Rows - 1)).Attr.FontStyle = AdvanceSoftware.VBReport.FontStyle.xgBold
                                 End If
                             End If
 
