@@ -1045,14 +1045,14 @@ Partial Public Class FRM_LZ16_001
 
             '行
 
-            XlsxReport1.Pos(1, m_Design_StartRow + m_xlsOutRowCount - 1, m_Design_Cols, m_Design_StartRow + m_xlsOutRowCount + (m_Design_Rows - 1) - 1).Attr.LineRight(AdvanceSoftware.VBReport.BorderStyle.Thin, CType(1879048200, AdvanceSoftware.VBReport.xlColor)) '縦線
+            XlsxReport1.Pos(1, m_Design_StartRow + m_xlsOutRowCount - 1, m_Design_Cols, m_Design_StartRow + m_xlsOutRowCount + (m_Design_Rows - 1) - 1).Attr.LineRight(AdvanceSoftware.VBReport.BorderStyle.Thin, AdvanceSoftware.VBReport.xlColor.Black) '縦線
 
-            XlsxReport1.Pos(1, m_Design_StartRow + m_xlsOutRowCount - 1, m_Design_Cols, m_Design_StartRow + m_xlsOutRowCount - 1).Attr.LineTop(AdvanceSoftware.VBReport.BorderStyle.Thin, CType(1879048200, AdvanceSoftware.VBReport.xlColor)) '上線
-            XlsxReport1.Pos(1, m_Design_StartRow + m_xlsOutRowCount + (m_Design_Rows - 1) - 1, m_Design_Cols, m_Design_StartRow + m_xlsOutRowCount + (m_Design_Rows - 1) - 1).Attr.LineBottom(AdvanceSoftware.VBReport.BorderStyle.Thin, CType(1879048200, AdvanceSoftware.VBReport.xlColor)) '下線
+            XlsxReport1.Pos(1, m_Design_StartRow + m_xlsOutRowCount - 1, m_Design_Cols, m_Design_StartRow + m_xlsOutRowCount - 1).Attr.LineTop(AdvanceSoftware.VBReport.BorderStyle.Thin, AdvanceSoftware.VBReport.xlColor.Black) '上線
+            XlsxReport1.Pos(1, m_Design_StartRow + m_xlsOutRowCount + (m_Design_Rows - 1) - 1, m_Design_Cols, m_Design_StartRow + m_xlsOutRowCount + (m_Design_Rows - 1) - 1).Attr.LineBottom(AdvanceSoftware.VBReport.BorderStyle.Thin, AdvanceSoftware.VBReport.xlColor.Black) '下線
 
 
-            XlsxReport1.Pos(1, m_Design_StartRow + m_xlsOutRowCount - 1, 1, m_Design_StartRow + m_xlsOutRowCount + (m_Design_Rows - 1) - 1).Attr.LineLeft(AdvanceSoftware.VBReport.BorderStyle.Thin, CType(1879048200, AdvanceSoftware.VBReport.xlColor)) '左端縦線
-            XlsxReport1.Pos(m_Design_Cols, m_Design_StartRow + m_xlsOutRowCount - 1, m_Design_Cols, m_Design_StartRow + m_xlsOutRowCount + (m_Design_Rows - 1) - 1).Attr.LineRight(AdvanceSoftware.VBReport.BorderStyle.Thin, CType(1879048200, AdvanceSoftware.VBReport.xlColor)) '右端縦線
+            XlsxReport1.Pos(1, m_Design_StartRow + m_xlsOutRowCount - 1, 1, m_Design_StartRow + m_xlsOutRowCount + (m_Design_Rows - 1) - 1).Attr.LineLeft(AdvanceSoftware.VBReport.BorderStyle.Thin, AdvanceSoftware.VBReport.xlColor.Black) '左端縦線
+            XlsxReport1.Pos(m_Design_Cols, m_Design_StartRow + m_xlsOutRowCount - 1, m_Design_Cols, m_Design_StartRow + m_xlsOutRowCount + (m_Design_Rows - 1) - 1).Attr.LineRight(AdvanceSoftware.VBReport.BorderStyle.Thin, AdvanceSoftware.VBReport.xlColor.Black) '右端縦線
 
             PrintKeisen = 0
 
