@@ -315,11 +315,11 @@ Partial Public Class FRM_D06_001
                                 spd1_Main, PI_FirstRow + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu, WW_DebutYmd)
 
                             SpdComm.SetCellValue_String(
-                                spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_CD).Dan, .Fld(fldId.HAIT_KBN_CD).Retu, "2000")
+                                spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_CD).Dan, .Fld(fldId.HAIT_KBN_CD).Retu, C_HAIT_KBN_DEF)
 
                             SpdComm.SetCellValue_String(
                                 spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_NM).Dan, .Fld(fldId.HAIT_KBN_NM).Retu,
-                                m_HaitKbn(FK07.FK07_GetHaiHenIdx(m_HaitKbn, "2000", 0)).HAIHEN_NM)
+                                m_HaitKbn(FK07.FK07_GetHaiHenIdx(m_HaitKbn, C_HAIT_KBN_DEF, 0)).HAIHEN_NM)
 
                             ' The idle text is shown only for the three rental categories below.
                             ' Any other IDLE_VALID_FL value leaves it blank.
@@ -439,11 +439,11 @@ Partial Public Class FRM_D06_001
 
                         Else
                             SpdComm.SetCellValue_String(
-                                spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_CD).Dan, .Fld(fldId.HAIT_KBN_CD).Retu, "2000")
+                                spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_CD).Dan, .Fld(fldId.HAIT_KBN_CD).Retu, C_HAIT_KBN_DEF)
 
                             SpdComm.SetCellValue_String(
                                 spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_NM).Dan, .Fld(fldId.HAIT_KBN_NM).Retu,
-                                m_HaitKbn(FK07.FK07_GetHaiHenIdx(m_HaitKbn, "2000", 0)).HAIHEN_NM)
+                                m_HaitKbn(FK07.FK07_GetHaiHenIdx(m_HaitKbn, C_HAIT_KBN_DEF, 0)).HAIHEN_NM)
 
                             Select Case PI_HinStruct.GENKA_HOU
 

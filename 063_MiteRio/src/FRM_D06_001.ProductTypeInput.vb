@@ -122,7 +122,7 @@ Partial Public Class FRM_D06_001
                             SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu, strURI_YMD)
                         End If
                         If strHAI_KBN.Trim = "" Then
-                            strHAI_KBN = "2000"
+                            strHAI_KBN = C_HAIT_KBN_DEF
                             SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_CD).Dan, .Fld(fldId.HAIT_KBN_CD).Retu, strHAI_KBN)
                             ' The delivery name in column 11 is looked up from m_HaitKbn, so it
                             ' stays paired with the code just written to column 42.
@@ -246,7 +246,7 @@ Partial Public Class FRM_D06_001
                         '商品種類区分が規定値からの変更、且つ最初なら計上日数を１にセット
                         SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(fldId.HENK_YMD).Dan, .Fld(fldId.HENK_YMD).Retu, strURI_YMD)
                         If strHAI_KBN.Trim = "" Then
-                            strHAI_KBN = "2000"
+                            strHAI_KBN = C_HAIT_KBN_DEF
                             SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_CD).Dan, .Fld(fldId.HAIT_KBN_CD).Retu, strHAI_KBN)
                             SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HAIT_KBN_NM).Dan, .Fld(fldId.HAIT_KBN_NM).Retu, m_HaitKbn(FK07.FK07_GetHaiHenIdx(m_HaitKbn, strHAI_KBN, 0)).HAIHEN_NM)
                         End If

@@ -32,7 +32,7 @@ Partial Public Class FRM_D06_001
             With m_SpdInfo
                 ' Each record takes two sheet rows. Dan 0 is the upper row and Dan 1 the lower
                 ' row.
-                .DanSuu = 2
+                .DanSuu = C_SPD_DANSUU_ONELINE
                 ' Both column counts start at 0 and are raised to the largest value reached in the
                 ' loops below.
                 .ColCnt_Dsp = 0
