@@ -1551,8 +1551,8 @@ Partial Public Class FRM_LZ16_001
 
             ' The start row and rows per record must match the template layout. With page row 42,
             ' this gives 35 rows per page.
-            m_Design_StartRow = 7
-            m_Design_Rows = 1
+            m_Design_StartRow = C_DSN_START_ROW
+            m_Design_Rows = C_DSN_ROWS
             m_Design_PageRow = C_DSN_PAGEROW
 
             '単品表示する時としない時の表示項目数・シート名
