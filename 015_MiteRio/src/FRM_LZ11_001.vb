@@ -35,8 +35,7 @@ Partial Public Class FRM_LZ11_001
     'スプレッドの列定義 
     Private Enum enmCol
         ''' <summary>
-        ''' These indexes must match the designer's 16 columns and the fixed cell indexes used in
-        ''' ShowData.
+        ''' These indexes must match the designer's 16 columns.
         ''' </summary>
         HinCd_Hihyoji = 0       '非表示コード
         GrpCd = 1               'グループコード
@@ -384,10 +383,10 @@ Partial Public Class FRM_LZ11_001
                 With spdMain.Sheets(0)
 
                     ' Columns 0 to 2 stay hidden. ShowData and the double-click still read their
-                    ' text by fixed index.
-                    .Columns(0).Visible = False  'スプレッドの列定義 enmColで列を固定していることと、このモジュールではグループコードの非表示をサポートしない
-                    .Columns(1).Visible = False  '関連に説明「LZP_Joken.vb」
-                    .Columns(2).Visible = False
+                    ' text.
+                    .Columns(enmCol.HinCd_Hihyoji).Visible = False  'スプレッドの列定義 enmColで列を固定していることと、このモジュールではグループコードの非表示をサポートしない
+                    .Columns(enmCol.GrpCd).Visible = False  '関連に説明「LZP_Joken.vb」
+                    .Columns(enmCol.GrpNm).Visible = False
                     ' Sheet 0 is kept hidden and empty as the template for every result sheet.
                     ' Setting RowCount to 0 removes the sample row from the designer.
                     .Visible = False
@@ -426,18 +425,18 @@ Partial Public Class FRM_LZ11_001
 
                 If m_Joken.HinJun = HinNarabi.Cd Then
                     ' The code column's caption follows the sort order: code or kana.
-                    .ColumnHeader.Cells(0, 3).Text = "商品コード"
+                    .ColumnHeader.Cells(0, enmCol.HinCd).Text = "商品コード"
                 Else
-                    .ColumnHeader.Cells(0, 3).Text = "商品カナ"
+                    .ColumnHeader.Cells(0, enmCol.HinCd).Text = "商品カナ"
                 End If
-                .ColumnHeader.Cells(0, 4).Text = "商品名"
-                .ColumnHeader.Cells(0, 5).Text = gstrKIKAKU_TITLE
+                .ColumnHeader.Cells(0, enmCol.HinNm).Text = "商品名"
+                .ColumnHeader.Cells(0, enmCol.KanriNo).Text = gstrKIKAKU_TITLE
                 ' Column 5 is visible only in single-item display. The double-click reads the
                 ' management number only when it is visible.
                 If m_Joken.TanpinOn Then
-                    .Columns(5).Visible = True
+                    .Columns(enmCol.KanriNo).Visible = True
                 Else
-                    .Columns(5).Visible = False
+                    .Columns(enmCol.KanriNo).Visible = False
                 End If
 
             End With
@@ -483,34 +482,34 @@ Partial Public Class FRM_LZ11_001
 
                             ' Styles are assigned before the values so that each cell already has
                             ' its number type when the value arrives.
-                            .Cells(curRow, 0, curRow, 5).StyleName = C_STYLENAME_TEXT
-                            .Cells(curRow, 6).StyleName = C_STYLENAME_TEXT
-                            .Cells(curRow, 7).StyleName = C_STYLENAME_TANKA
-                            .Cells(curRow, 8, curRow, 14).StyleName = C_STYLENAME_SUR
-                            .Cells(curRow, 15).StyleName = C_STYLENAME_INTEGER
+                            .Cells(curRow, enmCol.HinCd_Hihyoji, curRow, enmCol.KanriNo).StyleName = C_STYLENAME_TEXT
+                            .Cells(curRow, enmCol.TanaHou).StyleName = C_STYLENAME_TEXT
+                            .Cells(curRow, enmCol.Tanka).StyleName = C_STYLENAME_TANKA
+                            .Cells(curRow, enmCol.Sur_Zan_Start, curRow, enmCol.Sur_Zan_End).StyleName = C_STYLENAME_SUR
+                            .Cells(curRow, enmCol.Kin_Zan_End).StyleName = C_STYLENAME_INTEGER
 
-                            .Cells(curRow, 0).Text = dtbCrnt.Rows(i).Item("HIN_CD_HIHYOJI").ToString
-                            .Cells(curRow, 1).Text = dtbCrnt.Rows(i).Item("GROUP_CD").ToString
-                            .Cells(curRow, 2).Text = dtbCrnt.Rows(i).Item("GROUP_NM").ToString
+                            .Cells(curRow, enmCol.HinCd_Hihyoji).Text = dtbCrnt.Rows(i).Item("HIN_CD_HIHYOJI").ToString
+                            .Cells(curRow, enmCol.GrpCd).Text = dtbCrnt.Rows(i).Item("GROUP_CD").ToString
+                            .Cells(curRow, enmCol.GrpNm).Text = dtbCrnt.Rows(i).Item("GROUP_NM").ToString
 
-                            .Cells(curRow, 3).Text = dtbCrnt.Rows(i).Item("HIN_CD").ToString
-                            .Cells(curRow, 4).Text = dtbCrnt.Rows(i).Item("HIN_NM").ToString
+                            .Cells(curRow, enmCol.HinCd).Text = dtbCrnt.Rows(i).Item("HIN_CD").ToString
+                            .Cells(curRow, enmCol.HinNm).Text = dtbCrnt.Rows(i).Item("HIN_NM").ToString
 
-                            .Cells(curRow, 4).Text = dtbCrnt.Rows(i).Item("HIN_NM").ToString
+                            .Cells(curRow, enmCol.HinNm).Text = dtbCrnt.Rows(i).Item("HIN_NM").ToString
 
-                            .Cells(curRow, 5).Text = dtbCrnt.Rows(i).Item("KANRI_NO").ToString
+                            .Cells(curRow, enmCol.KanriNo).Text = dtbCrnt.Rows(i).Item("KANRI_NO").ToString
 
-                            .Cells(curRow, 6).Text = dtbCrnt.Rows(i).Item("TANA_HOU_NM").ToString
+                            .Cells(curRow, enmCol.TanaHou).Text = dtbCrnt.Rows(i).Item("TANA_HOU_NM").ToString
 
-                            .Cells(curRow, 7).Value = dtbCrnt.Rows(i).Item("TANKA")
-                            .Cells(curRow, 8).Value = dtbCrnt.Rows(i).Item("SUR_ZAN_ZEN")
-                            .Cells(curRow, 9).Value = dtbCrnt.Rows(i).Item("SUR_SIR")
-                            .Cells(curRow, 10).Value = dtbCrnt.Rows(i).Item("SUR_URI")
-                            .Cells(curRow, 11).Value = dtbCrnt.Rows(i).Item("SUR_MESSON")
+                            .Cells(curRow, enmCol.Tanka).Value = dtbCrnt.Rows(i).Item("TANKA")
+                            .Cells(curRow, enmCol.Sur_Zan_Start).Value = dtbCrnt.Rows(i).Item("SUR_ZAN_ZEN")
+                            .Cells(curRow, enmCol.Sur_Sir).Value = dtbCrnt.Rows(i).Item("SUR_SIR")
+                            .Cells(curRow, enmCol.Sur_Uri).Value = dtbCrnt.Rows(i).Item("SUR_URI")
+                            .Cells(curRow, enmCol.Sur_Messon).Value = dtbCrnt.Rows(i).Item("SUR_MESSON")
                             .Cells(curRow, enmCol.Sur_Nyuuko).Value = dtbCrnt.Rows(i).Item("SUR_NYU")
                             .Cells(curRow, enmCol.Sur_Syukko).Value = dtbCrnt.Rows(i).Item("SUR_SYU")
-                            .Cells(curRow, 14).Value = dtbCrnt.Rows(i).Item("SUR_ZAN_KON")
-                            .Cells(curRow, 15).Value = dtbCrnt.Rows(i).Item("KIN_ZAN_KON")
+                            .Cells(curRow, enmCol.Sur_Zan_End).Value = dtbCrnt.Rows(i).Item("SUR_ZAN_KON")
+                            .Cells(curRow, enmCol.Kin_Zan_End).Value = dtbCrnt.Rows(i).Item("KIN_ZAN_KON")
 
                             ' In single-item display, rows with an empty HIN_CD are shaded light
                             ' blue.
@@ -593,20 +592,20 @@ Partial Public Class FRM_LZ11_001
                 Case MDL_LZ11_001.TyohyoSyu.SoukoHin
                     ' In warehouse order, column 1 (the group code) is passed as the second code.
                     ' Rows whose hidden product code is empty are not opened.
-                    strBnrCd = Trim(spdMain.ActiveSheet.Cells(e.Row, 1).Text)
-                    strHinCd = Trim(spdMain.ActiveSheet.Cells(e.Row, 0).Text)
+                    strBnrCd = Trim(spdMain.ActiveSheet.Cells(e.Row, enmCol.GrpCd).Text)
+                    strHinCd = Trim(spdMain.ActiveSheet.Cells(e.Row, enmCol.HinCd_Hihyoji).Text)
                     If strHinCd = "" Then Exit Sub
                 Case Else
                     ' For reports other than warehouse order, this puts two quote characters in
                     ' the code slot, so the argument positions after it do not shift.
                     strBnrCd = """"""
-                    strHinCd = Trim(spdMain.ActiveSheet.Cells(e.Row, 0).Text)
+                    strHinCd = Trim(spdMain.ActiveSheet.Cells(e.Row, enmCol.HinCd_Hihyoji).Text)
                     If strHinCd = "" Then Exit Sub
             End Select
             ' The management number is passed only while column 5 is visible, which ShowData ties
             ' to m_Joken.TanpinOn.
-            If spdMain.ActiveSheet.Columns(5).Visible = True Then
-                strKanriNo = Trim(spdMain.ActiveSheet.Cells(e.Row, 5).Text)
+            If spdMain.ActiveSheet.Columns(enmCol.KanriNo).Visible = True Then
+                strKanriNo = Trim(spdMain.ActiveSheet.Cells(e.Row, enmCol.KanriNo).Text)
             End If
 
             ' The form stays disabled while the ledger starts. The Finally re-enables it on every
