@@ -392,7 +392,7 @@ Public Class FRM_LU30_001
             j = enmCol_N.Nyu_Genyokin
             Do
 
-                spdMain.Sheets(0).ColumnHeader.Columns(j).BackColor = FK01.gcolorLightBlue
+                spdMain.Sheets(enmSht.Normal).ColumnHeader.Columns(j).BackColor = FK01.gcolorLightBlue
                 j += 1
 
             Loop Until j > enmCol_N.Nyu_Gokei
@@ -401,18 +401,18 @@ Public Class FRM_LU30_001
             j = enmCol_S.Nyk_Genyokin
             Do
 
-                spdMain.Sheets(1).ColumnHeader.Columns(j).BackColor = FK01.gcolorLightBlue
+                spdMain.Sheets(enmSht.Syosai).ColumnHeader.Columns(j).BackColor = FK01.gcolorLightBlue
                 j += 1
             Loop Until j > enmCol_S.Nyk_Gokei
 
             ' Both designer sheets are hidden and kept only as templates for the group sheets.
-            spdMain.Sheets(0).Visible = False
-            spdMain.Sheets(1).Visible = False
+            spdMain.Sheets(enmSht.Normal).Visible = False
+            spdMain.Sheets(enmSht.Syosai).Visible = False
 
 
             ' Column 0 holds the customer code for lookups and is never shown.
-            spdMain.Sheets(0).Columns(0).Visible = False
-            spdMain.Sheets(1).Columns(0).Visible = False
+            spdMain.Sheets(enmSht.Normal).Columns(enmCol_N.SeqskCd_NoDisp).Visible = False
+            spdMain.Sheets(enmSht.Syosai).Columns(enmCol_S.SeqskCd_NoDisp).Visible = False
 
 
             intRtn = 0
@@ -1030,7 +1030,7 @@ Exit_Function:
 
 
                 ' 見出し上スタイルをデフォルトにする
-                sheet.Cells(nRowIdx, 0, nRowIdx, enmCol_S.TokskRm).StyleName = C_STYLENAME_TEXT
+                sheet.Cells(nRowIdx, enmCol_S.SeqskCd_NoDisp, nRowIdx, enmCol_S.TokskRm).StyleName = C_STYLENAME_TEXT
                 sheet.Cells(nRowIdx, enmCol_S.Zan_Start, nRowIdx, enmCol_S.Zan_End).StyleName = C_STYLENAME_CURRENCY
 
                 '請求先コード
