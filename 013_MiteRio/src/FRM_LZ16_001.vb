@@ -477,7 +477,7 @@ Partial Public Class FRM_LZ16_001
 
                         nRow = sv2.RowCount - 1
 
-                        sv2.Cells(nRow, 0, nRow, 4).StyleName = C_STYLENAME_TEXT
+                        sv2.Cells(nRow, enmCol.GrpCd, nRow, enmCol.KanriNo).StyleName = C_STYLENAME_TEXT
                         ' These cells hold formatted strings, so they get the right-aligned text
                         ' style rather than a numeric one.
                         sv2.Cells(nRow, enmCol.Kado_Ritu).StyleName = C_STYLENAME_TEXT_RIGHT
