@@ -850,7 +850,7 @@ Public Class CLS_D01_Mit
             Call wSb.AppendLine(" ISNULL(C06.DENKU_RM, '') AS DENKU_RM, ")
             Call wSb.AppendLine(" ISNULL(M50.SOUKO_RM, '') AS SOUKO_RM, ")
             Call wSb.AppendLine(" ISNULL(M62.HIN_SYU_RM, '') AS HIN_SYU_RM, ")
-            Call wSb.AppendLine(" ISNULL(M62.HIN_SYU_BNR, " & 0 & ") AS HIN_SYU_BNR, ")
+            Call wSb.AppendLine(" ISNULL(M62.HIN_SYU_BNR, " & genmHinSyuBnr.Hanbai & ") AS HIN_SYU_BNR, ")
             Call wSb.AppendLine(" ISNULL(M01.KAZEI_RM, '') AS KAZEI_RM, ")
             Call wSb.AppendLine(" ISNULL(M42.SIRSK_RM, '') AS SIRSK_RM, ")
 
@@ -859,9 +859,9 @@ Public Class CLS_D01_Mit
             Call wSb.AppendLine(" ISNULL(M52.JIGYOU_CD, '') AS Hin_JIGYOU_CD, ")
             Call wSb.AppendLine(" ISNULL(M52.KAZEI_URICD, '') AS Hin_KAZEI_URICD, ")
             Call wSb.AppendLine(" ISNULL(M52.KAZEI_SIRCD, '') AS Hin_KAZEI_SIRCD, ")
-            Call wSb.AppendLine(" ISNULL(M52.JISYA_TASYA_FL, " & 0 & ") AS Hin_JISYA_TASYA_FL, ")
+            Call wSb.AppendLine(" ISNULL(M52.JISYA_TASYA_FL, " & genmJisyaTasyaFl.Jisya & ") AS Hin_JISYA_TASYA_FL, ")
             Call wSb.AppendLine(" ISNULL(M52.HOSYO_NISSU, 0) AS Hin_HOSYO_NISSU, ")
-            Call wSb.AppendLine(" ISNULL(M52.IDLE_VALID_FL, " & 0 & ") AS Hin_IDLE_VALID_FL, ")
+            Call wSb.AppendLine(" ISNULL(M52.IDLE_VALID_FL, " & genmIdleValidKbn.Valid & ") AS Hin_IDLE_VALID_FL, ")
             Call wSb.AppendLine(" ISNULL(M52.HGEN_TNK_NUKI, 0) AS Hin_HGEN_TNK_NUKI, ")
             Call wSb.AppendLine(" ISNULL(M52.HGEN_TNK_NUKI_RENT, 0) AS Hin_HGEN_TNK_NUKI_RENT, ")
             Call wSb.AppendLine(" ISNULL(M52.HGEN_TNK_NUKI_HI, 0) AS Hin_HGEN_TNK_NUKI_HI, ")
@@ -871,8 +871,8 @@ Public Class CLS_D01_Mit
             Call wSb.AppendLine(" ISNULL(M52.MESSON_TNK_NUKI, 0) AS Hin_MESSON_TNK_NUKI, ")
             Call wSb.AppendLine(" ISNULL(M52.MESSON_GEN_TNK_NUKI, 0) AS Hin_MESSON_GEN_TNK_NUKI, ")
             Call wSb.AppendLine(" ISNULL(M52.TANI_JUR, 0) AS Hin_TANI_JUR, ")
-            Call wSb.AppendLine(" ISNULL(M52.ZAIKO_YOUHI, " & 0 & ") AS Hin_ZAIKO_YOUHI, ")
-            Call wSb.AppendLine(" ISNULL(M52.GENKA_HOU, " & 0 & ") AS Hin_GENKA_HOU, ")
+            Call wSb.AppendLine(" ISNULL(M52.ZAIKO_YOUHI, " & genmZaikoYouhi.NotNeed & ") AS Hin_ZAIKO_YOUHI, ")
+            Call wSb.AppendLine(" ISNULL(M52.GENKA_HOU, " & genmGenkaHou.StandardCost & ") AS Hin_GENKA_HOU, ")
             Call wSb.AppendLine(" ISNULL(M52.TANPIN_FL, 0) AS Hin_TANPIN_FL, ")
 
         End If
@@ -880,8 +880,8 @@ Public Class CLS_D01_Mit
         '得意先情報
         Call wSb.AppendLine(" ISNULL(M32.TOKSK_RM, '') AS M32_TOKSK_RM, ")
         Call wSb.AppendLine(" ISNULL(M32.EIG_TNT_CD, '') AS M32_TAN_CD, ")
-        Call wSb.AppendLine(" ISNULL(M32.KNG_HSU_FL, " & 0 & ") AS M32_KNG_HSU_FL, ")
-        Call wSb.AppendLine(" ISNULL(M32.TAX_HSU_FL, " & 0 & ") AS M32_TAX_HSU_FL, ")
+        Call wSb.AppendLine(" ISNULL(M32.KNG_HSU_FL, " & genmKngHsuFl.Down & ") AS M32_KNG_HSU_FL, ")
+        Call wSb.AppendLine(" ISNULL(M32.TAX_HSU_FL, " & genmTaxHsuFl.Down & ") AS M32_TAX_HSU_FL, ")
         Call wSb.AppendLine(" ISNULL(M32.CNTER, -1) AS M32_CNTER, ")
 
         '受注データより関連数を取得するため、サブクエリで受注ヘッダから集計し結合
