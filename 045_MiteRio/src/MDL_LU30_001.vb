@@ -727,13 +727,13 @@ Module MDL_LU30_001
             ElseIf .Jisya = JisyaSyuturyoku.Nasi Then
                 '自社出力しない
                 ' 相手先種別
-                m_JokenSql.AppendLine(" TK.TOKSK_SYUBETU <> " & 1 & " AND")
+                m_JokenSql.AppendLine(" TK.TOKSK_SYUBETU <> " & FKDef.genmTokskSyubetu.Jisya & " AND")
             ' Ari adds no condition. Nasi excludes and Nomi keeps only customers with
             ' TOKSK_SYUBETU 1.
             ElseIf .Jisya = JisyaSyuturyoku.Nomi Then
                 '自社のみを出力　のとき
                 ' 相手先種別
-                m_JokenSql.AppendLine(" TK.TOKSK_SYUBETU = " & 1 & " AND")
+                m_JokenSql.AppendLine(" TK.TOKSK_SYUBETU = " & FKDef.genmTokskSyubetu.Jisya & " AND")
             End If
 
         End With
@@ -1389,14 +1389,14 @@ Module MDL_LU30_001
                     Case KinKbn.Uriage To KinKbn.UriTotal, KinKbn.ZanUrikake
                         strSql.AppendLine(" INNER JOIN R11_URINYUKN AS TUR ON ")    '売上入金データ
                         ' Only slips with KEIJO_FL = 1 are counted.
-                        strSql.AppendLine(" TUR.KEIJO_FL = " & 1 & " AND ")        ' 仕訳済フラグ 2003.12.25
+                        strSql.AppendLine(" TUR.KEIJO_FL = " & FKDef.genmKeijoFl.Zumi & " AND ")        ' 仕訳済フラグ 2003.12.25
                         strSql.AppendLine(" (TUR.DEN_BNR_CD = '5' OR TUR.DEN_BNR_CD = '9') AND ")
                         strSql.AppendLine(" TUR.SEQSK_CD = TK.TOKSK_CD AND TUR.KAISYA_CD = '" & gstrKaiCd & "'")
                         strSql.AppendLine(" INNER JOIN D11_URI_HD AS UNH ON ")  '請求データ（売上）
                         strSql.AppendLine(" UNH.DATA_NO = TUR.DATA_NO AND UNH.KAISYA_CD = '" & gstrKaiCd & "' ")   '会社コード
                     Case Else
                         strSql.AppendLine(" INNER JOIN R11_URINYUKN AS TUR ON ")    '売上入金データ
-                        strSql.AppendLine(" TUR.KEIJO_FL = " & 1 & " AND ")        ' 仕訳済フラグ 2003.12.25
+                        strSql.AppendLine(" TUR.KEIJO_FL = " & FKDef.genmKeijoFl.Zumi & " AND ")        ' 仕訳済フラグ 2003.12.25
                         strSql.AppendLine(" TUR.DEN_BNR_CD = '6' AND ")
                         strSql.AppendLine(" TUR.SEQSK_CD = TK.TOKSK_CD AND TUR.KAISYA_CD = '" & gstrKaiCd & "'")
                         strSql.AppendLine(" INNER JOIN D71_NYUKN_HD AS UNH ON ")  '入金データ
@@ -1427,11 +1427,11 @@ Module MDL_LU30_001
                     Case KinKbn.Urizei
                         ' The tax and total categories count only slip types with URIK_FUGO 1 and
                         ' exclude GENKAKE_FL 2, the same rule the opening sales amount uses below.
-                        strSql.AppendLine(" DN.GENKAKE_FL <> " & 2 & "AND ")    ' 現金回収分の消費税金額は含まない 2007.09.09
+                        strSql.AppendLine(" DN.GENKAKE_FL <> " & FKDef.genmGenKakeFl.Genkin & "AND ")    ' 現金回収分の消費税金額は含まない 2007.09.09
                         strSql.AppendLine(" DN.URIK_FUGO = " & 1 & " AND ")        ' 売掛高符号 2007.07.03
                     Case KinKbn.UriTotal
                         strSql.AppendLine(" DN.URIK_FUGO = " & 1 & "  AND")        ' 売掛高符号 2007.07.03
-                        strSql.AppendLine(" DN.GENKAKE_FL <> " & 2 & " AND ")    ' 現金回収分の消費税金額は含まない 2007.09.09
+                        strSql.AppendLine(" DN.GENKAKE_FL <> " & FKDef.genmGenKakeFl.Genkin & " AND ")    ' 現金回収分の消費税金額は含まない 2007.09.09
                     Case KinKbn.NyuGenkin
                         strSql.AppendLine(" RTRIM(TUR.DENKU_CD) IN ('612') AND ")
 
@@ -1485,7 +1485,7 @@ Module MDL_LU30_001
                         strSql.AppendLine(") AND ")
                     Case KinKbn.ZanUrikake
                         strSql.AppendLine(" DN.URIK_FUGO = " & 1 & " AND")        ' 売掛高符号 2007.07.03
-                        strSql.AppendLine(" DN.GENKAKE_FL <> " & 2 & " AND ")   ' 現金回収分の消費税金額は含まない 2007.09.09
+                        strSql.AppendLine(" DN.GENKAKE_FL <> " & FKDef.genmGenKakeFl.Genkin & " AND ")   ' 現金回収分の消費税金額は含まない 2007.09.09
                     Case KinKbn.ZanNyukin
                         strSql.AppendLine(" DN.URIK_FUGO = " & -1 & " AND ")        ' 売掛高符号 2007.07.03
                         ' The opening receipt amount includes code 630 but leaves out 631.
