@@ -237,7 +237,7 @@ PROC_EXIT:
             strSQL.AppendLine(" M32.TAX_HSU_FL AS M32_TAX_HSU_FL, ")
             strSQL.AppendLine(" M32.SIYO_KBN AS M32_SIYO_KBN, ")
             '2014/02/26 e-mix現場CD採番対応 Start
-            strSQL.AppendLine(" ISNULL(M33.SIYO_KBN," & 1 & ") AS M33_SIYO_KBN, ")
+            strSQL.AppendLine(" ISNULL(M33.SIYO_KBN," & FKDef.genmSiyoKbn.SiyoOn & ") AS M33_SIYO_KBN, ")
             '2014/02/26 e-mix現場CD採番対応 End
             strSQL.AppendLine(" 0  AS SYUKKA_DATA_NO ")
             strSQL.AppendLine("FROM ")
@@ -309,13 +309,13 @@ PROC_EXIT:
             PO_ErrMsg = ""
 
             '現場の使用区分がNGの場合
-            If Not IsDBNull(m_dtJyu.Rows(0)("M33_SIYO_KBN")) AndAlso CInt(m_dtJyu.Rows(0)("M33_SIYO_KBN")) <> 1 Then
+            If Not IsDBNull(m_dtJyu.Rows(0)("M33_SIYO_KBN")) AndAlso CInt(m_dtJyu.Rows(0)("M33_SIYO_KBN")) <> FKDef.genmSiyoKbn.SiyoOn Then
                 PO_ErrMsg = "現場の使用区分が「使用する」ではないため、出荷できません"
                 GoTo PROC_EXIT
             End If
 
             '得意先の使用区分がNGの場合
-            If CInt(m_dtJyu.Rows(0)("M32_SIYO_KBN")) <> 1 Then
+            If CInt(m_dtJyu.Rows(0)("M32_SIYO_KBN")) <> FKDef.genmSiyoKbn.SiyoOn Then
                 PO_ErrMsg = "得意先の使用区分が「使用する」ではないため、出荷できません"
                 GoTo PROC_EXIT
             End If
