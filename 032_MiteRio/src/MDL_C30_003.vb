@@ -1174,7 +1174,7 @@ Module MDL_C30_003
             ' Lines whose HIN_SYU_BNR is below 91 get 0 here, so they pass the IS NOT NULL filter
             ' without any 検収. Lines at 91 or above pass only if they matched a WC30_KENSYU row.
             ' When no M62 row is found the comparison is unknown, and the ELSE branch is taken.
-            strSQL.AppendLine("CASE WHEN M62.HIN_SYU_BNR < '" & 91 & "' THEN 0 ELSE WK_K.KENSYU_DATA_NO END AS KENSYU_DATA_NO, ")
+            strSQL.AppendLine("CASE WHEN M62.HIN_SYU_BNR < '" & FKDef.genmHinSyuBnr.Syukka & "' THEN 0 ELSE WK_K.KENSYU_DATA_NO END AS KENSYU_DATA_NO, ")
             strSQL.AppendLine("M62.HIN_SYU_BNR ")
             strSQL.AppendLine("FROM WC30_JYU AS WK_J ")
             strSQL.AppendLine("LEFT JOIN ")
@@ -1453,7 +1453,7 @@ Module MDL_C30_003
             strSQL.AppendLine("( ")
             strSQL.AppendLine("SELECT DISTINCT HDATA_NO FROM D22_HTU_BD ")
             strSQL.AppendLine("WHERE  ")
-            strSQL.AppendLine("NYUUKA_FL <>" & 1 & " AND ")
+            strSQL.AppendLine("NYUUKA_FL <>" & FKDef.genmNyuukaFl.All & " AND ")
             strSQL.AppendLine("LINE_NO < " & gunyTAX_LAST_LINE_NO & " AND ")
             strSQL.AppendLine("KAISYA_CD = '" & gstrKaiCd & "' ")
             strSQL.AppendLine(") AS BD ON  ")
