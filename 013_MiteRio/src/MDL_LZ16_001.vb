@@ -819,7 +819,7 @@ Module MDL_LZ16_001
                 strSQL.AppendLine(" D11.DEN_YMD <= '" & CInt(m_Joken.KikanTo.Substring(0, 4)) - 1 & SqlStr(m_Joken.KikanTo.Substring(4, 4)) & "' AND ")
         End Select
 
-        strSQL.AppendLine(" D11.KEIJO_FL = " & "1" & " AND ")
+        strSQL.AppendLine(" D11.KEIJO_FL = " & FKDef.genmKeijoFl.Zumi & " AND ")
 
         If m_Joken.HinCdFr <> "" Then
             strSQL.AppendLine(" D12.HIN_CD >= '" & SqlStr(m_Joken.HinCdFr) & "' AND")
@@ -936,7 +936,7 @@ Module MDL_LZ16_001
         strSQL.AppendLine(" M52.TANPIN_FL = 0 AND ")
         strSQL.AppendLine(" '" & SqlStr(gunyZAIKO_KAISI_YMD) & "' <= D31.DEN_YMD AND ")
         strSQL.AppendLine(" D31.DEN_YMD <= '" & SqlStr(m_Joken.KikanTo) & "' AND ")
-        strSQL.AppendLine(" D31.KEIJO_FL = " & "1" & " AND ")
+        strSQL.AppendLine(" D31.KEIJO_FL = " & FKDef.genmKeijoFl.Zumi & " AND ")
 
         If m_Joken.HinCdFr <> "" Then
             strSQL.AppendLine(" D32.HIN_CD >= '" & SqlStr(m_Joken.HinCdFr) & "' AND")
