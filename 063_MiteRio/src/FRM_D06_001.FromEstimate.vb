@@ -274,7 +274,7 @@ Partial Public Class FRM_D06_001
 
                             '倉庫コード、倉庫略称
                             '商品在庫要否区分により移し変える
-                            If .Bd(i).Hin_ZAIKO_YOUHI = 0 Then
+                            If .Bd(i).Hin_ZAIKO_YOUHI = genmZaikoYouhi.NotNeed Then
 
                                 Denku.SOUKO_CD = ""
                                 Denku.SOUKO_RM = ""

@@ -370,7 +370,7 @@ Partial Public Class FRM_D06_001
             With m_Target
                 ' When TAX_PROC_FL is 0, a cash customer is booked as credit (Kake). Otherwise the
                 ' customer's own cash/credit flag is copied unchanged.
-                If .TAX_PROC_FL = 0 Then
+                If .TAX_PROC_FL = FKDef.genmTaxProcFl.SeiqSoto Then
                     If g_Toksk.GENKAKE_FL = FKDef.genmGenKakeFl.Cash Then
                         .GENKAKE_FL = FKDef.genmGenKakeFl.Kake
                     Else

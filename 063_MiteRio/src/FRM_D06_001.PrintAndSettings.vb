@@ -118,7 +118,7 @@ Partial Public Class FRM_D06_001
             Else
                 With chkSokudenSyukka
                     .Visible = FK01_Kengen_CanUse(m_nKyokaKbn_SyukkaLst)
-                    If CInt(g_Toksk.NHN_PRN_FL) = 0 Then  'レーバー発行先が指定されていない
+                    If g_Toksk.NHN_PRN_FL = genmNhnPrnFl.None Then  'レーバー発行先が指定されていない
                         .Visible = False
                     Else
                         .Visible = FK01_Kengen_CanUse(m_nKyokaKbn_SyukkaLst)
@@ -134,8 +134,8 @@ Partial Public Class FRM_D06_001
                     End If
                 End With 'chkSokudenSyukka
                 With chkSokudenNhnSeq
-                    .Visible = FK01_Kengen_CanUse(m_nKyokaKbn_NhnSeqLst) AndAlso CInt(cboSimeType.SelectedItem.Tag) = 2  '対象が月末締め H13/07/27 Add
-                    If CInt(g_Toksk.NHNSEQ_PRN_FL) = 0 Then  'レーバー発行先が指定されていない
+                    .Visible = FK01_Kengen_CanUse(m_nKyokaKbn_NhnSeqLst) AndAlso CInt(cboSimeType.SelectedItem.Tag) = genmSimeType.Tudo  '対象が月末締め H13/07/27 Add
+                    If g_Toksk.NHNSEQ_PRN_FL = genmNhnSeqPrnFl.None Then  'レーバー発行先が指定されていない
                         .Visible = False
                     Else
                         .Visible = FK01_Kengen_CanUse(m_nKyokaKbn_NhnSeqLst) AndAlso CInt(cboSimeType.SelectedItem.Tag) = 2

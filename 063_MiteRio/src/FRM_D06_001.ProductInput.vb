@@ -303,7 +303,7 @@ Partial Public Class FRM_D06_001
                     Case "410", "420"
 
                         If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
-                            If PI_HinStruct.ZAIKO_YOUHI = 1 Then     '在庫要否が要の時
+                            If PI_HinStruct.ZAIKO_YOUHI = genmZaikoYouhi.Need Then     '在庫要否が要の時
                                 SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_CD).Dan, .Fld(fldId.SOUKO_CD).Retu, Trim(m_Tanto.SOUKO_CD))
                                 SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, Trim(m_Tanto.SOUKO_RM))
                             End If
@@ -491,7 +491,7 @@ Partial Public Class FRM_D06_001
                     Case "412", "422"
 
                         If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
-                            If PI_HinStruct.ZAIKO_YOUHI = 1 Then     '在庫要否が要の時
+                            If PI_HinStruct.ZAIKO_YOUHI = genmZaikoYouhi.Need Then     '在庫要否が要の時
                                 SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_CD).Dan, .Fld(fldId.SOUKO_CD).Retu, Trim(m_Tanto.SOUKO_CD))
                                 SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, Trim(m_Tanto.SOUKO_RM))
                             End If

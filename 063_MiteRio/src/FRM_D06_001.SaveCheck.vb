@@ -588,7 +588,7 @@ NewSaiban_YES:
                     ' No row or column is set here, so the line number in the message is the only
                     ' pointer to the line.
                     If m_JyuNew.Bd(cntSpd).HIN_SYU_BNR >= 101 AndAlso _
-                       m_JyuNew.Bd(cntSpd).Hin_JISYA_TASYA_FL = 0 AndAlso _
+                       m_JyuNew.Bd(cntSpd).Hin_JISYA_TASYA_FL = genmJisyaTasyaFl.Jisya AndAlso _
                        m_JyuNew.Bd(cntSpd).SIRSK_CD.Trim <> "" Then
                         PO_ErrMsg = "Wレンタルではない商品でレンタル種別を選択している場合、" & vbCrLf & _
                                     "仕入先は空白でないと登録できません。（行No＝" & m_JyuNew.Bd(cntSpd).LINE_NO & "）"

@@ -289,7 +289,7 @@ END_PROC:
         PO_HanSimeYmd = ""
         ' 0 means the closing dates are calculated. Otherwise the date typed in txtSimeYmd is used
         ' for both rental and sales.
-        If m_Target.SIME_YMD_FL = 0 Then
+        If m_Target.SIME_YMD_FL = genmSimeYmdFl.Uri Then
             Dim strKEY_YMD As String
             strKEY_YMD = txtStartYmd.Text
             ' The rental closing date always starts from the start date. The closing type combo
