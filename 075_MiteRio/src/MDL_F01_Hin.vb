@@ -1695,7 +1695,7 @@ Exit_Function:
             End If
 
             '在庫管理しない商品は単品管理できない
-            If PO_Struct.ZAIKO_YOUHI = 0 AndAlso _
+            If PO_Struct.ZAIKO_YOUHI = genmZaikoYouhi.NotNeed AndAlso _
                 PO_Struct.TANPIN_FL = True Then
                 ' Rejects ZAIKO_YOUHI = 0 together with TANPIN_FL = True.
                 PO_ErrMsg = "在庫管理しない商品は単品管理できません。" _

@@ -799,7 +799,7 @@ Exit_Sub:
             If PO_Struct.KIZAI_FL = genmKizaiFl.Car Then
 
                 '業務処理チェック 車両なのに車種0:関係なし
-                If PO_Struct.CAR_SYU_FL = 0 Then
+                If PO_Struct.CAR_SYU_FL = genmCarSyuFl.None Then
                     ' Checked after all columns so the final flags are tested, whether they came
                     ' from the HIN_CD defaults, the stored record or the file.
                     PO_ErrMsg = "車両の場合、車種に「0:関係なし」は設定できません"
@@ -807,7 +807,7 @@ Exit_Sub:
                 End If
 
                 '業務処理チェック 車両なのに軽自動車フラグ0:関係なし
-                If PO_Struct.CAR_KEI_FL = 0 Then
+                If PO_Struct.CAR_KEI_FL = genmCarKeiFl.None Then
                     PO_ErrMsg = "車両の場合、軽自動車フラグに「0:関係なし」は設定できません"
                     GoTo Exit_Sub
                 End If
