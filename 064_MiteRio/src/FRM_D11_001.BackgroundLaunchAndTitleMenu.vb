@@ -50,7 +50,7 @@ Partial Public Class FRM_D11_001
             ' The arguments are joined by single spaces without quotes, so a value containing a
             ' space splits into extra arguments. The fifth argument is always 0 and the trimmed
             ' code comes last.
-            strArgs = gstrKaiCd & " " & gstrInpMan & " " & gstrTanmatu & " " & gstrTanmatuName & " " & CStr(0) & " " & PI_Cd.Trim() 'コマンドライン引数
+            strArgs = gstrKaiCd & " " & gstrInpMan & " " & gstrTanmatu & " " & gstrTanmatuName & " " & 0 & " " & PI_Cd.Trim() 'コマンドライン引数
 
             '▼ 排他内で行っていた処理 ----------------------------------------
 
@@ -366,7 +366,7 @@ Partial Public Class FRM_D11_001
                 With chkSokudenNhn
                     'Check表示可？
                     .Visible = FK01_Kengen_CanUse(m_nKyokaKbn_NhnLst) AndAlso
-                                                  CInt(cboSimeType.SelectedItem.Tag) = 2
+                                                  CInt(cboSimeType.SelectedItem.Tag) = genmSimeType.Tudo
                     'Checkオン？
                     If .Visible = False Then
                         .Checked = False                    '非表示のときに、OFF

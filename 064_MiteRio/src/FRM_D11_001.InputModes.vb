@@ -71,7 +71,7 @@ Partial Public Class FRM_D11_001
             End If
 
             '----- 明細部 伝区ドロップダウンリスト設定
-            If FK07.FK07_SetDenkuLst("5", m_Denku, cboEditor_Denku, strErrMsg, 1, "(C06.GENKAKE_FL IN (" & m_Target.GENKAKE_FL & ", " & 0 & "))") < 0 Then
+            If FK07.FK07_SetDenkuLst("5", m_Denku, cboEditor_Denku, strErrMsg, 1, "(C06.GENKAKE_FL IN (" & m_Target.GENKAKE_FL & ", " & genmGenKakeFl.None & "))") < 0 Then
                 Exit Sub
             End If
 
@@ -190,7 +190,7 @@ Partial Public Class FRM_D11_001
             End If
 
             '----- 明細部 伝区ドロップダウンリスト設定
-            If FK07.FK07_SetDenkuLst("5", m_Denku, cboEditor_Denku, strErrMsg, 1, "(C06.GENKAKE_FL IN (" & m_Target.GENKAKE_FL & ", " & 0 & "))") < 0 Then
+            If FK07.FK07_SetDenkuLst("5", m_Denku, cboEditor_Denku, strErrMsg, 1, "(C06.GENKAKE_FL IN (" & m_Target.GENKAKE_FL & ", " & genmGenKakeFl.None & "))") < 0 Then
                 Exit Sub
             End If
 
@@ -212,7 +212,7 @@ Partial Public Class FRM_D11_001
             Hyoji_ZeiSum()
             ' For this slip number the grand total label shows the sum of IKKATUZEI over all
             ' detail lines instead of RefreshTotal.
-            If m_UriNew.DEN_NO = 999999999 Then
+            If m_UriNew.DEN_NO = genmDenMishou Then
                 Dim decKingaku As Decimal
                 For intCnt As Integer = 0 To m_UriNew.Bd.Count - 1
                     decKingaku += (CType(m_UriNew.Bd(intCnt), CLS_D11_Uri.gtypUriBd)).IKKATUZEI
@@ -423,7 +423,7 @@ Partial Public Class FRM_D11_001
             End If
 
             '----- 明細部の伝区ドロップダウンリスト設定
-            ret = FK07.FK07_SetDenkuLst("5", m_Denku, cboEditor_Denku, strErrMsg, 1, "(C06.GENKAKE_FL IN (" & m_Target.GENKAKE_FL & ", " & 0 & "))")
+            ret = FK07.FK07_SetDenkuLst("5", m_Denku, cboEditor_Denku, strErrMsg, 1, "(C06.GENKAKE_FL IN (" & m_Target.GENKAKE_FL & ", " & genmGenKakeFl.None & "))")
             If ret < 0 Then
                 Exit Sub
             End If

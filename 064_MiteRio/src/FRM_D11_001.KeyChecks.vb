@@ -39,7 +39,7 @@ Partial Public Class FRM_D11_001
                 End If
                 ' CInt throws on non-numeric or overflowing text. The Catch then turns that into
                 ' the error message, and the result stays -255.
-                If CInt(txtDenNo.Text) = 999999999 Then
+                If CInt(txtDenNo.Text) = genmDenMishou Then
                     PO_FocusCtl = Me.txtDenNo
                     PO_ErrMsg = "入力された伝票Noは、消費税伝票の伝票Noとしてシステムで使用されています。" & vbCrLf & _
                                 "他の番号を入力して下さい。"
@@ -198,7 +198,7 @@ Partial Public Class FRM_D11_001
                     txtDenNo.Text = m_UriOld.DEN_NO : txtDenNo.Modified = False
                 End If
                 '2016/05/12　請求締時データは入力できない DEV366
-                If m_UriOld.DEN_NO = 999999999 AndAlso m_bGenkaOnlyEdit Then
+                If m_UriOld.DEN_NO = genmDenMishou AndAlso m_bGenkaOnlyEdit Then
                     PO_ErrMsg = "請求時一括消費税伝票では原価の入力はできません。"
                     Exit Function
                 End If
@@ -279,7 +279,7 @@ Partial Public Class FRM_D11_001
 
                 ' Slip 999999999 keeps its tax figures another way, so pulling tax info from the
                 ' detail lines is skipped for it.
-                If m_UriNew.DEN_NO <> 999999999 Then    '請求締時データは消費税情報を抑える仕組みが違うのでスキップ
+                If m_UriNew.DEN_NO <> genmDenMishou Then    '請求締時データは消費税情報を抑える仕組みが違うのでスキップ
                     '消費税情報の抑え
                     iRtn = PullOutTaxInfoFromBdList(PO_ErrMsg)
                     If iRtn <> 0 Then
@@ -376,7 +376,7 @@ Partial Public Class FRM_D11_001
                                                 "　拠点間で採番範囲が重複しないように設定されています。）", C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                             End If
                             'Add 2016/05/12 請求時一括消費税伝票は修正できない
-                            If m_UriNew.DEN_NO = 999999999 Then
+                            If m_UriNew.DEN_NO = genmDenMishou Then
                                 With m_GamenKyoka
                                     .RowAdd = False : .RowDel = False : .RowMov = False : .EditValue = False : .DbKousin = False
                                 End With
@@ -477,7 +477,7 @@ Partial Public Class FRM_D11_001
                                             "　拠点間で採番範囲が重複しないように設定されています。）", C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         End If
                         'Add 2016/05/12 請求時一括消費税伝票の削除時の案内
-                        If m_UriNew.DEN_NO = 999999999 Then
+                        If m_UriNew.DEN_NO = genmDenMishou Then
                             ' This is only a notice. DbKousin is not cleared, so slip 999999999
                             ' can still be deleted.
                             MessageBox.Show("指定されたデータは請求時一括消費税データです。" & vbCrLf & "削除後は再度請求締切処理を行ってください", C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)

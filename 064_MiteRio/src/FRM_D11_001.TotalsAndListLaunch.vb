@@ -481,7 +481,7 @@ Partial Public Class FRM_D11_001
                     " " & gstrInpMan & _
                     " " & gstrTanmatu & _
                     " " & gstrTanmatuName & _
-                    " " & CStr(0) & _
+                    " " & 0 & _
                     " " & PI_HinCd.Trim & _
                     " " & PI_HaitYmd.Trim
 
@@ -620,7 +620,7 @@ Partial Public Class FRM_D11_001
                     " " & gstrInpMan &
                     " " & gstrTanmatu &
                     " " & gstrTanmatuName &
-                    " " & CStr(0) &
+                    " " & 0 &
                     " " & PI_HinCd.Trim &
                     " " & PI_SoukoCd.Trim &
                     " " & PI_HaitYmd.Trim

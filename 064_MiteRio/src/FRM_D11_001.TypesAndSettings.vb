@@ -572,7 +572,7 @@ Partial Public Class FRM_D11_001
                 ' same applies to the company code.
                 sqlcmd.AppendLine("DEN_NO < '" & Replace(SearchDenNo, "'", "''") & "' AND ")
                 ' The placeholder number is concatenated into quotes, giving '999999999'.
-                sqlcmd.AppendLine("DEN_NO <> '" & 999999999 & "' AND ")
+                sqlcmd.AppendLine("DEN_NO <> '" & genmDenMishou & "' AND ")
                 sqlcmd.AppendLine("KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' ")
                 sqlcmd.AppendLine("ORDER BY ")
                 sqlcmd.AppendLine("DEN_NO DESC ")
@@ -603,7 +603,7 @@ Partial Public Class FRM_D11_001
                 sqlcmd.AppendLine("D11_URI_HD ")
                 sqlcmd.AppendLine("WHERE ")
                 sqlcmd.AppendLine("DEN_NO > '" & Replace(SearchDenNo, "'", "''") & "' AND ")
-                sqlcmd.AppendLine("DEN_NO <> '" & 999999999 & "' AND ")
+                sqlcmd.AppendLine("DEN_NO <> '" & genmDenMishou & "' AND ")
                 sqlcmd.AppendLine("KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' ")
                 sqlcmd.AppendLine("ORDER BY ")
                 sqlcmd.AppendLine("DEN_NO ASC ")
@@ -710,7 +710,7 @@ Partial Public Class FRM_D11_001
                 txtTokskNm2.Text = ""
                 ' These defaults match typTarget.Initialize: tax flag SeiqSoto and closing type 0.
                 SetSelectedIndex_CboTaxProcFl(genmTaxProcFl.SeiqSoto)
-                FK04.FK04_GetComboSelectIndex(cboSimeType, CStr(0), True)
+                FK04.FK04_GetComboSelectIndex(cboSimeType, CStr(genmSimeType.Tuki), True)
 
                 m_Target.Initialize()
 
