@@ -795,8 +795,8 @@ namespace MiteRio
             // The customer print flag and the item delivery-print flag apply in every mode.
             // Because HN is joined per line, a slip appears only if one of its items has
             // NOUHIN_PRIN_FL = 1.
-            m_JokenSql.AppendLine(" TK.KENSYU_PRN_FL <> " + 0.ToString() + " AND ");  //検収プリント
-            m_JokenSql.AppendLine(" HN.NOUHIN_PRIN_FL = " + 1.ToString() + " AND "); //納品プリント
+            m_JokenSql.AppendLine(" TK.KENSYU_PRN_FL <> " + ((int)FKDef.genmKensyuPrnFl.None).ToString() + " AND ");  //検収プリント
+            m_JokenSql.AppendLine(" HN.NOUHIN_PRIN_FL = " + ((int)FKDef.genmNohinPrintFL.eisei).ToString() + " AND "); //納品プリント
 
             //速印データ指定があれば速印指定はそれのみ
             if (Joken.SokudenDataNo != 0)
@@ -1077,7 +1077,7 @@ namespace MiteRio
                 strSql.AppendLine(" (H.KENSYU_DATA_NO IN (" + PrintJouken + ")) AND  ");
                 // Lines whose item is not flagged for delivery printing are left out of the detail
                 // rows.
-                strSql.AppendLine(" HN.NOUHIN_PRIN_FL = " + 1.ToString() + " AND "); //納品プリント
+                strSql.AppendLine(" HN.NOUHIN_PRIN_FL = " + ((int)FKDef.genmNohinPrintFL.eisei).ToString() + " AND "); //納品プリント
                 strSql.AppendLine(" H.KAISYA_CD = '" + FK01.gstrKaiCd + "' ");
 
                 strSql.AppendLine(" ORDER BY ");
@@ -1274,7 +1274,7 @@ namespace MiteRio
 
                 // 1 matches enmMeisaiDataType.Seibi and marks these rows as coming from sales
                 // data.
-                strSql.AppendLine(" " + 1 + " AS DATA_TYPE, ");
+                strSql.AppendLine(" " + (int)enmMeisaiDataType.Seibi + " AS DATA_TYPE, ");
 
                 strSql.AppendLine(" UH.TOKSK_CD, ");
                 strSql.AppendLine(" UH.TOKSK_NM1, ");
@@ -1323,7 +1323,7 @@ namespace MiteRio
                 strSql.AppendLine(0 + " AS HIN_SYU_BNR, ");
 
                 strSql.AppendLine(" IsNull(HNS_uri.HIN_SYU_RM,'') AS HIN_SYU_RM_uri, ");
-                strSql.AppendLine(" IsNull(HNS_uri.HIN_SYU_BNR, " + 111 + ") AS HIN_SYU_BNR_uri, ");
+                strSql.AppendLine(" IsNull(HNS_uri.HIN_SYU_BNR, " + (int)FKDef.genmHinSyuBnr.Rent_Higime + ") AS HIN_SYU_BNR_uri, ");
 
 
                 strSql.AppendLine(" IsNull(TN.TAN_NM,'') AS TAN_NM, ");
@@ -1382,13 +1382,13 @@ namespace MiteRio
                 strSql.AppendLine(" LEFT JOIN M52_HIN AS HN ON HN.HIN_CD = B.HIN_CD AND HN.KAISYA_CD = '" + FK01.gstrKaiCd + "' ");
                 strSql.AppendLine(" LEFT JOIN M20_JIGYOUSYO AS JG ON JG.JIGYOU_CD = H.JIGYOU_CD AND JG.KAISYA_CD = '" + FK01.gstrKaiCd + "' ");
                 strSql.AppendLine(" LEFT JOIN M09_TOKSK_HIN_INSATU AS INS ON INS.TOKSK_CD = H.TOKSK_CD AND INS.HIN_CD = B.HIN_CD AND INS.KAISYA_CD = '" + FK01.gstrKaiCd + "' ");
-                strSql.AppendLine(" LEFT JOIN M01_KAZEI_HD AS ZE ON ZE.KAZEI = UB.KAZEI_CD AND ZE.ZEIBUN = " + 1 + " ");
+                strSql.AppendLine(" LEFT JOIN M01_KAZEI_HD AS ZE ON ZE.KAZEI = UB.KAZEI_CD AND ZE.ZEIBUN = " + (int)FKDef.genmZeibun.Uri + " ");
 
 
                 strSql.AppendLine("WHERE ");
                 // Rows with a non-zero JDATA_NO are left out.
                 strSql.AppendLine(" UH.JDATA_NO = 0 AND "); //'入金データじゃないもの
-                strSql.AppendLine(" HN_uri.NOUHIN_PRIN_FL = " + 1.ToString() + " AND "); //納品プリント
+                strSql.AppendLine(" HN_uri.NOUHIN_PRIN_FL = " + ((int)FKDef.genmNohinPrintFL.eisei).ToString() + " AND "); //納品プリント
 
                 string PrintJouken = "";
                 int Printcnt;
