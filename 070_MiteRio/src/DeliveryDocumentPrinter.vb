@@ -606,7 +606,7 @@ End_Proc:
                 ' A missing customer row gives 1 here. The WHERE test on TK.NHN_PRN_FL reads
                 ' the raw column, though, and NULL <> 0 is not true, so such rows drop out
                 ' anyway.
-                sb.AppendLine(" IsNull(TK.NHN_PRN_FL, " & 1 & ") AS NHN_PRN_FL, ")
+                sb.AppendLine(" IsNull(TK.NHN_PRN_FL, " & FKDef.genmNhnPrnFl.Normal & ") AS NHN_PRN_FL, ")
                 sb.AppendLine(" IsNull(TK.KEISYO_NM, '') AS TOKSK_KEISYO_NM, ")
                 sb.AppendLine(" IsNull(TK.ADR1, '') AS TOKSK_ADR1, ")
                 sb.AppendLine(" IsNull(TK.ADR2, '') AS TOKSK_ADR2, ")
@@ -665,10 +665,10 @@ End_Proc:
                 sb.AppendLine(" D08_SYUKKA AS SYUKKA ")
                 sb.AppendLine(" LEFT JOIN M32_TOKSK AS TK ON SYUKKA.TOKSK_CD = TK.TOKSK_CD AND TK.KAISYA_CD = '" & gstrKaiCd & "' ")
                 If i = 0 Then
-                    sb.AppendLine(" LEFT JOIN D07_JYU_BD AS JB ON SYUKKA.JDATA_NO = JB.JDATA_NO AND SYUKKA.JMEI_SEQ = JB.JMEI_SEQ AND  JB.GYO_SYU_FL = " & 0 & " AND JB.KAISYA_CD = '" & gstrKaiCd & "' ")
-                    sb.AppendLine(" LEFT JOIN D07_JYU_BD AS JB_Kihon ON SYUKKA.JDATA_NO = JB_Kihon.JDATA_NO AND SYUKKA.JMEI_SEQ = JB_Kihon.JMEI_SEQ AND  JB_Kihon.GYO_SYU_FL = " & 1 & " AND JB_Kihon.KAISYA_CD = '" & gstrKaiCd & "' ")
+                    sb.AppendLine(" LEFT JOIN D07_JYU_BD AS JB ON SYUKKA.JDATA_NO = JB.JDATA_NO AND SYUKKA.JMEI_SEQ = JB.JMEI_SEQ AND  JB.GYO_SYU_FL = " & FKDef.genmGyoSyuFl.Meisai & " AND JB.KAISYA_CD = '" & gstrKaiCd & "' ")
+                    sb.AppendLine(" LEFT JOIN D07_JYU_BD AS JB_Kihon ON SYUKKA.JDATA_NO = JB_Kihon.JDATA_NO AND SYUKKA.JMEI_SEQ = JB_Kihon.JMEI_SEQ AND  JB_Kihon.GYO_SYU_FL = " & FKDef.genmGyoSyuFl.KihonLine & " AND JB_Kihon.KAISYA_CD = '" & gstrKaiCd & "' ")
                 Else
-                    sb.AppendLine(" LEFT JOIN D07_JYU_BD AS JB ON SYUKKA.JDATA_NO = JB.JDATA_NO AND  JB.GYO_SYU_FL = " & 0 & " AND JB.DENKU_CD = '490' AND JB.KAISYA_CD = '" & gstrKaiCd & "' ")
+                    sb.AppendLine(" LEFT JOIN D07_JYU_BD AS JB ON SYUKKA.JDATA_NO = JB.JDATA_NO AND  JB.GYO_SYU_FL = " & FKDef.genmGyoSyuFl.Meisai & " AND JB.DENKU_CD = '490' AND JB.KAISYA_CD = '" & gstrKaiCd & "' ")
                 End If
                 sb.AppendLine(" LEFT JOIN D06_JYU_HD AS JH ON JB.JDATA_NO = JH.JDATA_NO AND JH.KAISYA_CD = '" & gstrKaiCd & "' ")
                 sb.AppendLine(" LEFT JOIN M02_KAISYA AS CO ON CO.KAISYA_CD = '" & gstrKaiCd & "' ")
@@ -688,7 +688,7 @@ End_Proc:
                 sb.AppendLine("WHERE ")
                 sb.Append(m_JokenSql)
 
-                sb.AppendLine(" TK.NHN_PRN_FL <> " & 0 & " AND ")
+                sb.AppendLine(" TK.NHN_PRN_FL <> " & FKDef.genmNhnPrnFl.None & " AND ")
                 sb.AppendLine(" SYUKKA.KAISYA_CD = '" & gstrKaiCd & "' ")
                 sb.AppendLine(")")
             Next
@@ -751,7 +751,7 @@ End_Proc:
 
             ' Always present, so the fragment is never empty. Comparing HN in the WHERE also
             ' drops shipments whose product has no master row.
-            m_JokenSql.AppendLine(" HN.NOUHIN_PRIN_FL = " & 1 & " AND ")
+            m_JokenSql.AppendLine(" HN.NOUHIN_PRIN_FL = " & FKDef.genmNohinPrintFL.eisei & " AND ")
 
             ' In sokuden mode the order number is the only filter. Issue status is not
             ' checked, so an order already issued prints again.
@@ -1314,7 +1314,7 @@ End_Proc:
 
                 Dim drs() As DataRow = m_dtPrintOn.Select("JDATA_NO =" & PI_JDataNo, "LINE_NO ASC")
 
-                m_WRUploadKin = CDec(0)
+                m_WRUploadKin = 0
                 m_WRUploadKaiNm = ""
 
                 For i As Integer = 0 To drs.Length - 1
@@ -1330,12 +1330,12 @@ End_Proc:
                             'ループ1回目のNewPage
 
                             intRow = 1
-                            decSumMeisai = CDec(0)
+                            decSumMeisai = 0
                             intPage = 1
 
                             MakeNewPage(intPage, drPrintOn)
                             intLine = 0
-                            m_WRUploadKin = CDec(0)
+                            m_WRUploadKin = 0
                             m_WRUploadKaiNm = CStr(drPrintOn("KAISYA_NM")).Trim
 
                         ElseIf intLine >= intMaxLine Then
@@ -2308,13 +2308,13 @@ End_Proc:
             sb.AppendLine(" D06_JYU_HD AS H  ")
 
             sb.AppendLine(" LEFT JOIN D07_JYU_BD AS B ON ")
-            sb.AppendLine("  B.GYO_SYU_FL = " & 0 & " ")
+            sb.AppendLine("  B.GYO_SYU_FL = " & FKDef.genmGyoSyuFl.Meisai & " ")
             sb.AppendLine("  AND B.JDATA_NO = H.JDATA_NO ")
             sb.AppendLine("  AND B.KAISYA_CD = '" & gstrKaiCd & "' ")
 
             sb.AppendLine(" LEFT JOIN D07_JYU_BD AS B_Kihon ON ")   '20231121 原単価0空白にならない不具合対応
             ' Matched on JMEI_SEQ, so each detail line gets its own base-fee cost.
-            sb.AppendLine("  B_Kihon.GYO_SYU_FL = " & 1 & " ")
+            sb.AppendLine("  B_Kihon.GYO_SYU_FL = " & FKDef.genmGyoSyuFl.KihonLine & " ")
             sb.AppendLine("  AND B_Kihon.JDATA_NO = B.JDATA_NO ")
             sb.AppendLine("  AND B_Kihon.JMEI_SEQ = B.JMEI_SEQ ")
             sb.AppendLine("  AND B_Kihon.KAISYA_CD = '" & gstrKaiCd & "' ")
@@ -2350,7 +2350,7 @@ End_Proc:
             ' The conditions on B and SK below leave out lines with no supplier and suppliers
             ' whose purchase-order flag is 0, as an inner join would.
             sb.AppendLine(" H.JDATA_NO IN (" & PI_JdataNo_CSV & ") AND ")
-            sb.AppendLine(" B.GYO_SYU_FL = " & 0 & " AND ")
+            sb.AppendLine(" B.GYO_SYU_FL = " & FKDef.genmGyoSyuFl.Meisai & " AND ")
             sb.AppendLine(" B.SIRSK_CD <> '' AND ")
             '当社仕入
             '----------------------------------------------------------------------------------------------
@@ -2553,7 +2553,7 @@ End_Proc:
                                 m_WRUploadTorihikiskNm1 = ""
                                 m_WRUploadTorihikiskNm2 = ""
 
-                                m_WRUploadKin = CDec(0)
+                                m_WRUploadKin = 0
                                 m_WRUploadKaiNm = ""
 
 

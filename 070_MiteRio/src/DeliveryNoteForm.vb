@@ -1126,7 +1126,7 @@ Public Class DeliveryNoteForm
         txtJyuNoFr.Text = VB.Trim(txtJyuNoFr.Text)
         ' Pads to nine characters, the box's MaxLength, so string comparison orders numbers. "45"
         ' becomes seven spaces followed by "45".
-        txtJyuNoFr.Text = String.Format("{0, " & CStr(9) & "}", txtJyuNoFr.Text)
+        txtJyuNoFr.Text = String.Format("{0, " & 9 & "}", txtJyuNoFr.Text)
         ' An empty To compares lower than the padded From. Leaving To blank therefore turns the
         ' range into that single order number.
         If txtJyuNoTo.Text < txtJyuNoFr.Text Then
@@ -1138,7 +1138,7 @@ Public Class DeliveryNoteForm
         txtJyuNoTo.Text = VB.Trim(txtJyuNoTo.Text)
         ' A blank To becomes nine spaces. FncErrCheck and ReadData trim it, so it still counts as
         ' empty.
-        txtJyuNoTo.Text = String.Format("{0, " & CStr(9) & "}", txtJyuNoTo.Text)
+        txtJyuNoTo.Text = String.Format("{0, " & 9 & "}", txtJyuNoTo.Text)
     End Sub
     '画面のドラック＆ドロップ操作を親画面に伝える
     Private Sub InitChildCtrlAllowDrop(ParamArray PI_Container() As Control)
