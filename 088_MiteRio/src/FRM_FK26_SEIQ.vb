@@ -827,7 +827,7 @@ Public Class FRM_FK26_SEIQ
                     End If
 
                     ' 基本料金額行検索
-                    drsKihon = MDL_FK26_SEIQ.m_dsFK26_Seqsyo.Tables("SeqUriage").Select("DATA_NO = " & CInt(dr.Item("DATA_NO")) & " AND MEI_SEQ = " & CInt(dr.Item("MEI_SEQ")) & " AND GYO_SYU_FL = " & 1, "")
+                    drsKihon = MDL_FK26_SEIQ.m_dsFK26_Seqsyo.Tables("SeqUriage").Select("DATA_NO = " & CInt(dr.Item("DATA_NO")) & " AND MEI_SEQ = " & CInt(dr.Item("MEI_SEQ")) & " AND GYO_SYU_FL = " & FKDef.genmGyoSyuFl.KihonLine, "")
                     If drsKihon.Length <> 0 Then
                         ret = Me.ArrRow_MeisaiUriLease(dr, drsKihon(0), PI_isRentSyukei, drNew, HinKasiInfo)
                     Else
