@@ -560,7 +560,7 @@ Partial Public Class FRM_D11_001
                     Case 0
                         Exit Do
 
-                    Case 15
+                    Case genmKidoSts.PG_Hyoji
                         '表示中の場合 リトライ
 
                         If FK01.FK01_FncToTopGamen(lngHwnd, PO_ErrMsg) < 0 Then

@@ -125,7 +125,7 @@ Partial Public Class FRM_D11_001
             With m_Target
                 ' When TAX_PROC_FL is 0, a Cash customer is stored as Kake. Any other customer
                 ' setting, or any other tax flag, takes the customer's value as is.
-                If .TAX_PROC_FL = 0 Then
+                If .TAX_PROC_FL = genmTaxProcFl.SeiqSoto Then
                     If m_Toksk.GENKAKE_FL = FKDef.genmGenKakeFl.Cash Then
                         .GENKAKE_FL = FKDef.genmGenKakeFl.Kake
                     Else
@@ -295,7 +295,7 @@ Partial Public Class FRM_D11_001
                 '------------------------------------------------------------------------
                 '【チェック(3)】相手先ー締年月日上限チェック(請求済みの伝票の場合)
                 '------------------------------------------------------------------------
-                If Trim(m_Seqsk.SEIQ_KAKUTEI_YMD) <> "" AndAlso m_UriOld.SIME_TYPE = 0 Then
+                If Trim(m_Seqsk.SEIQ_KAKUTEI_YMD) <> "" AndAlso m_UriOld.SIME_TYPE = genmSimeType.NotSettle Then
                     Dim sTmpSeiq_YMD As String = Com06_99toDD(m_Seqsk.SEIQ_KAKUTEI_YMD)
                     Dim sTmpUriOldSime_YMD As String = Com06_99toDD(m_UriNew.SIME_YMD)
                     Dim sTmpDispUriOldSime_YMD As String = ToYMDFormat(sTmpUriOldSime_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD)

@@ -52,7 +52,7 @@ Partial Public Class FRM_D11_001
                         ' TAX_PROC_FL 0 takes ZEI per rate, any other value takes IKKATUZEI;
                         ' ZEIOFF is added either way. Example: UrikkZan_Other 10000 and one rate
                         ' with ZEI 800 and ZEIOFF 8000 give 18800.
-                        If m_Target.TAX_PROC_FL = 0 Then
+                        If m_Target.TAX_PROC_FL = genmTaxProcFl.SeiqSoto Then
 
                             TargetSaiken.UrikkZan = TargetSaiken.UrikkZan + (g_TotalByZeirit(iCnt).ZEI + g_TotalByZeirit(iCnt).ZEIOFF)
 

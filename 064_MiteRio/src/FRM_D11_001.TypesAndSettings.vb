@@ -710,7 +710,7 @@ Partial Public Class FRM_D11_001
                 txtTokskNm2.Text = ""
                 ' These defaults match typTarget.Initialize: tax flag SeiqSoto and closing type 0.
                 SetSelectedIndex_CboTaxProcFl(genmTaxProcFl.SeiqSoto)
-                FK04.FK04_GetComboSelectIndex(cboSimeType, CStr(genmSimeType.Tuki), True)
+                FK04.FK04_GetComboSelectIndex(cboSimeType, CStr(genmSimeType.Getu), True)
 
                 m_Target.Initialize()
 
