@@ -12,7 +12,7 @@ Partial Public Class FRM_D11_001
     Private Function SpdSetCellState_OneLine_Ikkatu(ByVal PI_FirstRow As Integer, _
                                                 PI_tSpdHideFld As typSpdHideFld, _
                                                 ByRef PO_sErrMsg As String) As Integer
-        Dim IPPR As Boolean
+        Dim blnGenkaHyoji As Boolean
         ' Stays -255 unless every step below completes, so a partly prepared line still reports
         ' failure.
         SpdSetCellState_OneLine_Ikkatu = -255
@@ -74,16 +74,16 @@ Partial Public Class FRM_D11_001
                 End If
 
                 ' Read once so that fields 16, 17, 20 and 21 are always shown or hidden together.
-                IPPR = g_Settei.Hyoji_ItemValue(8)  '値渡し
+                blnGenkaHyoji = g_Settei.Hyoji_ItemValue(8)  '値渡し
                 ' NegativeRed follows the same flag so that hidden negative amounts are not shown
                 ' in red. The cast throws if the cell is not a currency cell, and the catch below
                 ' then reports it.
-                CType(spd1_Main.Cells(PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu).CellType, CurrencyCellType).NegativeRed = IPPR
-                spd1_Main.Cells(PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu).ForeColor = If(IPPR, Color.Black, Color.Transparent)
-                CType(spd1_Main.Cells(PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu).CellType, CurrencyCellType).NegativeRed = IPPR
-                spd1_Main.Cells(PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu).ForeColor = If(IPPR, Color.Black, Color.Transparent)
-                spd1_Main.Cells(PI_FirstRow + .Fld(fldId.KIHON_GENTANKA).Dan, .Fld(fldId.KIHON_GENTANKA).Retu).ForeColor = If(IPPR, Color.Black, Color.Transparent)
-                spd1_Main.Cells(PI_FirstRow + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu).ForeColor = If(IPPR, Color.Black, Color.Transparent)
+                CType(spd1_Main.Cells(PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu).CellType, CurrencyCellType).NegativeRed = blnGenkaHyoji
+                spd1_Main.Cells(PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu).ForeColor = If(blnGenkaHyoji, Color.Black, Color.Transparent)
+                CType(spd1_Main.Cells(PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu).CellType, CurrencyCellType).NegativeRed = blnGenkaHyoji
+                spd1_Main.Cells(PI_FirstRow + .Fld(fldId.GENKA).Dan, .Fld(fldId.GENKA).Retu).ForeColor = If(blnGenkaHyoji, Color.Black, Color.Transparent)
+                spd1_Main.Cells(PI_FirstRow + .Fld(fldId.KIHON_GENTANKA).Dan, .Fld(fldId.KIHON_GENTANKA).Retu).ForeColor = If(blnGenkaHyoji, Color.Black, Color.Transparent)
+                spd1_Main.Cells(PI_FirstRow + .Fld(fldId.KIHON_GENKA).Dan, .Fld(fldId.KIHON_GENKA).Retu).ForeColor = If(blnGenkaHyoji, Color.Black, Color.Transparent)
 
                 SpdSetCellState_OneLine_Ikkatu = 0
             End With

@@ -39,7 +39,7 @@ Partial Public Class FRM_D11_001
     ''' </summary>
     Private Sub txtEditorStr_Nm_KeyDown(sender As Object, e As KeyEventArgs) Handles txtEditorStr_Nm.KeyDown
         Dim WK_ERR_MSG As String = "", WK_SOUKO_CD As String = "", WK_CELL_ROW As Integer, WK_SPD_HIDE_FLD_IDX As Integer
-        Dim canRaku As Boolean = False, HIN_CD As String = ""
+        Dim canEdit As Boolean = False, HIN_CD As String = ""
         Dim TEKI_NM As String = "", HIN_NM As String = ""
         Try
             ' Each slip line spans DanSuu sheet rows, and this is the first row of the current
@@ -48,7 +48,7 @@ Partial Public Class FRM_D11_001
             ' The hidden index cell holds the line's index into m_SpdHideFldLst. Because it is
             ' kept in the sheet, it travels with the line when rows are swapped.
             WK_SPD_HIDE_FLD_IDX = GetCellValue_Integer(spd1_Main, WK_CELL_ROW + m_SpdInfo.Fld(FLD_HIDE_IDX).Dan, m_SpdInfo.Fld(FLD_HIDE_IDX).Retu)
-            canRaku = GetCellState_Editable(spd1_Main, WK_CELL_ROW + m_SpdInfo.Fld(CType(txtEditorStr_Nm.Tag, Integer)).Dan, m_SpdInfo.Fld(CType(txtEditorStr_Nm.Tag, Integer)).Retu)
+            canEdit = GetCellState_Editable(spd1_Main, WK_CELL_ROW + m_SpdInfo.Fld(CType(txtEditorStr_Nm.Tag, Integer)).Dan, m_SpdInfo.Fld(CType(txtEditorStr_Nm.Tag, Integer)).Retu)
             Select Case e.KeyCode
                 Case Keys.F3        '照会
                     Select Case CType(txtEditorStr_Nm.Tag, Integer)
@@ -101,7 +101,7 @@ Partial Public Class FRM_D11_001
                         Case FLD_SOUKO_NM '倉庫
                             ' The lookup runs only when the warehouse cell is editable. Otherwise
                             ' the key goes on to FncItiranKeyDown.
-                            If canRaku = True Then
+                            If canEdit = True Then
                                 e.Handled = True
                                 WK_SOUKO_CD = m_SpdHideFldLst(WK_SPD_HIDE_FLD_IDX).SOUKO_CD
                                 'FK02画面呼び出し
@@ -132,7 +132,7 @@ Partial Public Class FRM_D11_001
                             ' Delete or Backspace clears the whole warehouse at once rather than
                             ' one character. On an empty or read-only cell, the key goes to
                             ' FncItiranKeyDown.
-                            If canRaku = True AndAlso txtEditorStr_Nm.Text <> "" Then
+                            If canEdit = True AndAlso txtEditorStr_Nm.Text <> "" Then
                                 e.Handled = True
                                 ' The kept warehouse record is reset as well, so it does not
                                 ' outlive the cleared name.
