@@ -321,7 +321,7 @@ Partial Public Class frmSysMenu
             If intRtn < 0 Then
                 MessageBox.Show(strMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
-            ElseIf intRtn = 15 Then
+            ElseIf intRtn = genmKidoSts.PG_Hyoji Then
                 ' Return 15 means a screen is still open. Company maintenance is refused until
                 ' every screen is closed.
                 MessageBox.Show("表示中の画面があります。" & vbCrLf & "先に全ての画面を閉じてください。", C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -489,7 +489,7 @@ Partial Public Class frmSysMenu
             If intRtn < 0 Then
                 '<エラー>
                 Exit Sub
-            ElseIf intRtn = 15 Then
+            ElseIf intRtn = genmKidoSts.PG_Hyoji Then
                 MessageBox.Show("会社データ作成表示中です。先に閉じてください", C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Exit Sub
             End If
@@ -670,7 +670,7 @@ Partial Public Class frmSysMenu
 
             sender.GetType()
             Dim strPG_Name As String
-            Dim dblPg_id As String
+            Dim strExeNm As String
 
             ' DataRowCollection.Find needs a primary key on the table. Without one it throws
             ' MissingPrimaryKeyException, which the outer handler shows.
@@ -683,7 +683,7 @@ Partial Public Class frmSysMenu
             strPG_Name = Trim(dr("PG_NM"))
             ' For example, a PG_ID of C16 gives FkHb_C16.exe. The same name without ".exe" is used
             ' below to look up running processes.
-            dblPg_id = "FkHb_" & dr("PG_ID") & ".exe"
+            strExeNm = "FkHb_" & dr("PG_ID") & ".exe"
 
             '========================================================================================
             '自己プログラムチェック（自己プログラムが起動中なら、自己プログラムは複数起動できない仕様とする）
@@ -692,7 +692,7 @@ Partial Public Class frmSysMenu
             intRtn = FK01.FK01_FncCheckHyojiPG("C16", ptrHandle, strMsg)
             ' Return 15 means this program's screen is already shown. It is brought to the front
             ' instead of being started a second time.
-            If intRtn = 15 Then
+            If intRtn = genmKidoSts.PG_Hyoji Then
                 If FK01.FK01_FncToTopGamen(ptrHandle, strMsg) < 0 Then Exit Sub
                 '============================================================
                 'この画面の全てのボタンを使用可能にする
@@ -708,7 +708,7 @@ Partial Public Class frmSysMenu
             '============================================================
             '実行するexeファイルのパスを作成
             '============================================================
-            Com05.Com05_PathBuild(FK01.gstrExeDirNm, dblPg_id, strExecFileName)
+            Com05.Com05_PathBuild(FK01.gstrExeDirNm, strExeNm, strExecFileName)
 
             '============================================================
             'すでに起動している場合、そのウィンドウをアクティブにする
@@ -717,7 +717,7 @@ Partial Public Class frmSysMenu
             Try
                 ' A second check against the OS process list. A process only counts when its full
                 ' executable path equals strExecFileName exactly.
-                Dim pList() As Process = System.Diagnostics.Process.GetProcessesByName(dblPg_id.Replace(".exe", ""))
+                Dim pList() As Process = System.Diagnostics.Process.GetProcessesByName(strExeNm.Replace(".exe", ""))
                 Dim p As Process
                 Dim strPath As String
                 For Each p In pList
