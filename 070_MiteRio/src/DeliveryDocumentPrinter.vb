@@ -1699,7 +1699,7 @@ End_Proc:
     Public Function ReadIni_DL10() As Integer
         ' Loads the per-PC ini settings and the sokuden upload flags. Any error is shown in a
         ' message box.
-        Dim onm As String = ""
+        Dim strErrMsg As String = ""
         Dim wkValue As String = ""
         Dim RtnSts As Integer = -255
 
@@ -1742,28 +1742,28 @@ End_Proc:
             wkValue = ""
             ' Loads the same keys as ReadUnyo_Kyoyu, so the sokuden upload flags are current
             ' even when only this routine runs.
-            FK01_GetUnyoInfoOne("DL10", "", "WrNouhinSei_Sd", wkValue, onm, "", "", "")
+            FK01_GetUnyoInfoOne("DL10", "", "WrNouhinSei_Sd", wkValue, strErrMsg, "", "", "")
             m_Joken.WrNouhinSei_Sd = Not wkValue = "0"
 
             wkValue = ""
-            FK01_GetUnyoInfoOne("DL10", "", "WrNouhinHikae_Sd", wkValue, onm, "", "", "")
+            FK01_GetUnyoInfoOne("DL10", "", "WrNouhinHikae_Sd", wkValue, strErrMsg, "", "", "")
             m_Joken.WrNouhinHikae_Sd = Not wkValue = "0"
 
             wkValue = ""
-            FK01_GetUnyoInfoOne("DL10", "", "WrSyukka_Sd", wkValue, onm, "", "", "")
+            FK01_GetUnyoInfoOne("DL10", "", "WrSyukka_Sd", wkValue, strErrMsg, "", "", "")
             m_Joken.WrShippingSd = Not wkValue = "0"
 
             wkValue = ""
-            FK01_GetUnyoInfoOne("DL10", "", "WrJuryo_Sd", wkValue, onm, "", "", "")
+            FK01_GetUnyoInfoOne("DL10", "", "WrJuryo_Sd", wkValue, strErrMsg, "", "", "")
             m_Joken.WrJuryo_Sd = Not wkValue = "0"
 
             RtnSts = 0
         Catch ex As Exception
             Dim stACT As New StackFrame(0) 'デバッグ用
-            onm = ex.Message & vbCrLf & vbCrLf & stACT.GetMethod.ReflectedType.ToString & vbCrLf & stACT.GetMethod().Name
+            strErrMsg = ex.Message & vbCrLf & vbCrLf & stACT.GetMethod.ReflectedType.ToString & vbCrLf & stACT.GetMethod().Name
         Finally
 
-            If onm <> "" Then MessageBox.Show(onm, C_DOCUMENT_TITLE_NOUHIN_SEI, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            If strErrMsg <> "" Then MessageBox.Show(strErrMsg, C_DOCUMENT_TITLE_NOUHIN_SEI, MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
 
         Return RtnSts
@@ -1777,7 +1777,7 @@ End_Proc:
     ' -----------------------------------------------------------------------------
     Public Function WriteIni_DL10() As Integer
         ' Writes "1" or "0", the values ReadIni_DL10 tests for.
-        Dim onm As String = ""
+        Dim strErrMsg As String = ""
         Dim RtnSts As Integer = -255
         Dim i As Integer
 
@@ -1811,10 +1811,10 @@ End_Proc:
             RtnSts = 0
         Catch ex As Exception
             Dim stACT As New StackFrame(0) 'デバッグ用
-            onm = ex.Message & vbCrLf & vbCrLf & stACT.GetMethod.ReflectedType.ToString & vbCrLf & stACT.GetMethod().Name
+            strErrMsg = ex.Message & vbCrLf & vbCrLf & stACT.GetMethod.ReflectedType.ToString & vbCrLf & stACT.GetMethod().Name
         Finally
 
-            If onm <> "" Then MessageBox.Show(onm, C_DOCUMENT_TITLE_NOUHIN_SEI, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            If strErrMsg <> "" Then MessageBox.Show(strErrMsg, C_DOCUMENT_TITLE_NOUHIN_SEI, MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
 
         Return RtnSts
