@@ -1190,7 +1190,7 @@ Public Class FRM_FK26_SEIQ
             ' 15 means the entry program is already shown on this terminal.
             If iRet < 0 Then
                 Exit Sub
-            ElseIf iRet = 15 Then
+            ElseIf iRet = FKDef.genmKidoSts.PG_Hyoji Then
                 MessageBox.Show(strName & "入力画面は表示中です。先に" & strName & "入力画面を閉じてください", "請求一覧表", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Exit Sub
             End If
