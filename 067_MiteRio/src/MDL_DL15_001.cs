@@ -3319,19 +3319,19 @@ namespace MiteRio
                 {
                     // In batch mode, the upload stops unless at least one selected customer has a
                     // usable user. A return of 15 or anything negative does not count.
-                    int utagaitor = 0;
-                    int utagaicnt;
-                    for (utagaicnt = 0; utagaicnt <= dr.Length - 1; utagaicnt++)
+                    int isExistsWRTokskDen = 0;
+                    int wrIdx;
+                    for (wrIdx = 0; wrIdx <= dr.Length - 1; wrIdx++)
                     {
-                        RetRc = MDL_FK30_WebReport.GetWRUser(dr[utagaicnt]["WR_USER_NAME"].ToString(), ref PO_ErrMsg);
+                        RetRc = MDL_FK30_WebReport.GetWRUser(dr[wrIdx]["WR_USER_NAME"].ToString(), ref PO_ErrMsg);
                         if ((RetRc != 15 & RetRc >= 0))
                         {
-                            utagaitor = 1;
+                            isExistsWRTokskDen = 1;
                             break;
                         }
                     }
 
-                    if ((utagaitor == 0))
+                    if ((isExistsWRTokskDen == 0))
                     {
                         MessageBox.Show("電子帳簿アップロードの対象となる得意先が選択されていません。" + "\r\n" + "アップロード処理を終了します。", "検収入力", MessageBoxButtons.OK, MessageBoxIcon.Exclamation);
                         PO_UploadFl = 0;
