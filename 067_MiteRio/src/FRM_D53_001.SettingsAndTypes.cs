@@ -500,7 +500,7 @@ namespace MiteRio
 			int RetCd;
 			var lstKensyu = new List<CLS_D53_Kensyu.gtypKensyuHd>();
 			var DbSQL = new StringBuilder();
-			DataSet dsATLCND = null;
+			DataSet dsKensyuNo = null;
 
 			string KensyuNo;
 			string TargetKensyuNo = "";
@@ -532,15 +532,15 @@ namespace MiteRio
 					DbSQL.AppendLine("ORDER BY ");
 					DbSQL.AppendLine("KENSYU_NO DESC ");
 
-					dsATLCND = new DataSet();
+					dsKensyuNo = new DataSet();
 					// Only the first row of the sorted result is used; DESC here and ASC below
 					// make that row the nearest neighbour. Inv is taken to mean no row in that
 					// direction, so the message says this is the end of the list.
-					switch (FK01.gcnnMain.ExecuteAdapter(DbSQL.ToString(), ref dsATLCND, ""))
+					switch (FK01.gcnnMain.ExecuteAdapter(DbSQL.ToString(), ref dsKensyuNo, ""))
 					{
 						case Com01Def.Com01Err.Ok:
 							{
-								TargetKensyuNo = System.Convert.ToString(dsATLCND.Tables[0].Rows[0]["KENSYU_NO"]);
+								TargetKensyuNo = System.Convert.ToString(dsKensyuNo.Tables[0].Rows[0]["KENSYU_NO"]);
 								break;
 							}
 
@@ -571,12 +571,12 @@ namespace MiteRio
 					DbSQL.AppendLine("ORDER BY ");
 					DbSQL.AppendLine("KENSYU_NO ASC ");
 
-					dsATLCND = new DataSet();
-					switch (FK01.gcnnMain.ExecuteAdapter(DbSQL.ToString(), ref dsATLCND, ""))
+					dsKensyuNo = new DataSet();
+					switch (FK01.gcnnMain.ExecuteAdapter(DbSQL.ToString(), ref dsKensyuNo, ""))
 					{
 						case Com01Def.Com01Err.Ok:
 							{
-								TargetKensyuNo = System.Convert.ToString(dsATLCND.Tables[0].Rows[0]["KENSYU_NO"]);
+								TargetKensyuNo = System.Convert.ToString(dsKensyuNo.Tables[0].Rows[0]["KENSYU_NO"]);
 								break;
 							}
 
@@ -800,9 +800,9 @@ namespace MiteRio
 				StrErrMsg = "";
 
 				//呼出すデータ＝伝票ナンバーの条件
-				ref CLS_D11_Uri.gtypSearch CndtJDD_Harai = ref this.m_clsUri.m_Joken;
-				CndtJDD_Harai.Initialize();
-				CndtJDD_Harai.SyukkaDataNo = PI_SyukkaDataNo;
+				ref CLS_D11_Uri.gtypSearch uri_joken = ref this.m_clsUri.m_Joken;
+				uri_joken.Initialize();
+				uri_joken.SyukkaDataNo = PI_SyukkaDataNo;
 
 				var lstUri = new List<CLS_D11_Uri.gtypUriHd>();
 
