@@ -215,7 +215,7 @@ namespace MiteRio
                             // The limits allow up to 7 integer digits of either sign. The number
                             // of decimal places comes from FK01.gKetaSUR_SYOSU_DISP and is used
                             // for both input and display.
-                            txtEditorNum.MinValue = (decimal)-9999999L;
+                            txtEditorNum.MinValue = -9999999L;
                             txtEditorNum.MaxValue = 9999999L;
                             txtEditorNum.SetInputFields(7, FK01.gKetaSUR_SYOSU_DISP, "");
                             txtEditorNum.SetDisplayFields(FK01.gKetaSUR_SYOSU_DISP, ",");
@@ -305,7 +305,7 @@ namespace MiteRio
                     {
                         // The note number and the line number below get the same settings:
                         // integers up to 4 digits, with no decimals.
-                        txtEditorNum.MinValue = (decimal)-9999L;
+                        txtEditorNum.MinValue = -9999L;
                         txtEditorNum.MaxValue = 9999L;
                         txtEditorNum.SetInputFields(4, 0, "");
                         txtEditorNum.SetDisplayFields(0, ",");
@@ -318,7 +318,7 @@ namespace MiteRio
                 case (int)FldId.spd_GyouNo:
                     if (EditableFl == true)
                     {
-                        txtEditorNum.MinValue = (decimal)-9999L;
+                        txtEditorNum.MinValue = -9999L;
                         txtEditorNum.MaxValue = 9999L;
                         txtEditorNum.SetInputFields(4, 0, "");
                         txtEditorNum.SetDisplayFields(0, ",");
@@ -333,7 +333,7 @@ namespace MiteRio
                     {
                         // The unit price allows 9 integer digits and has its side button shown.
                         // The invoice amount below uses the same limits with the button hidden.
-                        txtEditorNum.MinValue = (decimal)-999999999L;
+                        txtEditorNum.MinValue = -999999999L;
                         txtEditorNum.MaxValue = 999999999L;
                         txtEditorNum.SetInputFields(9, FK01.gKetaTANKA_SYOSU_DISP, "");
                         txtEditorNum.SetDisplayFields(FK01.gKetaTANKA_SYOSU_DISP, ",");
@@ -361,7 +361,7 @@ namespace MiteRio
                 case (int)FldId.spd_SeikyuusyoKingaku:
                     if (EditableFl == true)
                     {
-                        txtEditorNum.MinValue = (decimal)-999999999L;
+                        txtEditorNum.MinValue = -999999999L;
                         txtEditorNum.MaxValue = 999999999L;
                         txtEditorNum.SetInputFields(9, FK01.gKetaTANKA_SYOSU_DISP, "");
                         txtEditorNum.SetDisplayFields(FK01.gKetaTANKA_SYOSU_DISP, ",");
