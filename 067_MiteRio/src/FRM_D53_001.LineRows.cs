@@ -300,7 +300,7 @@ namespace MiteRio
 				// In C#, | binds tighter than &&, so this reads as DIRECT_URI == 0 && (any of the
 				// three SEIBIURI numbers > 0). If any sales data number already exists, the
 				// arrival date is locked.
-				if (FK01.gunyKENSYU_DIRECT_URI == 0 && typSpdHideFldWk.MESSON_SEIBIURI_DATA_NO > 0 | typSpdHideFldWk.ZENSON_SEIBIURI_DATA_NO > 0 | typSpdHideFldWk.SEIBI_SEIBIURI_DATA_NO > 0)
+				if (FK01.gunyKENSYU_DIRECT_URI == FKDef.genmKyokaKbn.Nashi && typSpdHideFldWk.MESSON_SEIBIURI_DATA_NO > 0 | typSpdHideFldWk.ZENSON_SEIBIURI_DATA_NO > 0 | typSpdHideFldWk.SEIBI_SEIBIURI_DATA_NO > 0)
 				{
 					wkSpd = spd1_Main;
 					SpdComm.SetCellState_Editable(ref wkSpd, PI_FirstRow + m_SpdInfo.Fld[1].Dan, m_SpdInfo.Fld[1].Retu, false);
@@ -451,7 +451,7 @@ namespace MiteRio
 					spd1_Main = wkSpd;
 					// Once measured-loss sales data exists, and direct sale is off, the
 					// measured-loss quantity can no longer be changed.
-					if (FK01.gunyKENSYU_DIRECT_URI == 0 && typSpdHideFldWk.MESSON_SEIBIURI_DATA_NO > 0)
+					if (FK01.gunyKENSYU_DIRECT_URI == FKDef.genmKyokaKbn.Nashi && typSpdHideFldWk.MESSON_SEIBIURI_DATA_NO > 0)
 					{
 						wkSpd = spd1_Main;
 						SpdComm.SetCellState_Editable(ref wkSpd, PI_FirstRow + m_SpdInfo.Fld[13].Dan, m_SpdInfo.Fld[13].Retu, false);
@@ -466,7 +466,7 @@ namespace MiteRio
 					wkSpd = spd1_Main;
 					SpdComm.SetCellState_Editable(ref wkSpd, PI_FirstRow + m_SpdInfo.Fld[14].Dan, m_SpdInfo.Fld[14].Retu, DbD_ZenSonSur != 0);
 					spd1_Main = wkSpd;
-					if (FK01.gunyKENSYU_DIRECT_URI == 0 && typSpdHideFldWk.ZENSON_SEIBIURI_DATA_NO > 0)
+					if (FK01.gunyKENSYU_DIRECT_URI == FKDef.genmKyokaKbn.Nashi && typSpdHideFldWk.ZENSON_SEIBIURI_DATA_NO > 0)
 					{
 						wkSpd = spd1_Main;
 						SpdComm.SetCellState_Editable(ref wkSpd, PI_FirstRow + m_SpdInfo.Fld[15].Dan, m_SpdInfo.Fld[15].Retu, false);
