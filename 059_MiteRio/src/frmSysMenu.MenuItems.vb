@@ -226,7 +226,7 @@ Partial Public Class frmSysMenu
                     End If
                     ' Visible is only ever set to False in this method. Running it again after a
                     ' licence change does not show items again.
-                    If obj_kouMenu.Text = "仕入管理帳票" AndAlso FK01.gunyOPTION_SIR_KANRI = 0 Then
+                    If obj_kouMenu.Text = "仕入管理帳票" AndAlso FK01.gunyOPTION_SIR_KANRI = FKDef.genmKyokaKbn.Nashi Then
                         '仕入管理を未導入の場合、仕入管理帳票は見えない
                         obj_kouMenu.Visible = False
                     End If
