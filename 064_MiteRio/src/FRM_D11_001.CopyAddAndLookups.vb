@@ -354,7 +354,7 @@ Partial Public Class FRM_D11_001
             I_Com01Err = FK01.gcnnMain.ExecuteAdapter(SQL, IDs, "")
 
             Select Case I_Com01Err
-                Case 0 : '正常
+                Case Com01Def.Com01Err.Ok : '正常
 
                 ' A missing header (Com01Err.Inv) returns 15 and leaves PO_ErrMsg empty. Any other
                 ' failure returns -255 with a message.

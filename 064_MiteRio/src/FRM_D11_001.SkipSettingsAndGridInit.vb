@@ -36,7 +36,7 @@ Partial Public Class FRM_D11_001
             '検索
             dsList = New DataSet
             Select Case gcnnMain.ExecuteAdapter(s_Str, dsList, "")
-                Case 0
+                Case Com01Def.Com01Err.Ok
                     ' 行ループ
                     For i As Integer = 0 To dsList.Tables(0).Rows.Count - 1
                         Select Case Trim(dsList.Tables(0).Rows(i)("KOUMOKU"))
