@@ -244,7 +244,7 @@ Partial Public Class FRM_D11_001
                         If Trim(m_Seqsk.SEIQ_SIM_YMD) <> "" Then
 
                             Dim strSIME_YMD_Old_Seiq = Com06.Com06_99toDD(m_Seqsk.SEIQ_SIM_YMD)   '締日の旧値
-                            Dim strSIME_YMD As String = Com06.Com06_99toDD(CStr(m_UriOld.SIME_YMD))
+                            Dim strSIME_YMD As String = Com06.Com06_99toDD(m_UriOld.SIME_YMD)
                             Dim strSimeYMD_Seiq_Disp As String = Com06.ToYMDFormat(strSIME_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
                             Dim strSIME_YMD_New As String = txtSimeYmd.Text  '締日の新値
                             Dim strSimeYMD_New_Seiq_Disp As String = DirectCast(txtSimeYmd, GrapeCity.Win.Editors.FieldsEditorControl).DisplayText
@@ -456,7 +456,7 @@ Partial Public Class FRM_D11_001
             If Trim(m_Seqsk.SEIQ_SIM_YMD) <> "" Then
 
                 Dim strSIME_YMD_Old_Seiq = Com06.Com06_99toDD(m_Seqsk.SEIQ_SIM_YMD)   '締日の旧値
-                Dim strSIME_YMD As String = Com06.Com06_99toDD(CStr(m_UriOld.SIME_YMD))
+                Dim strSIME_YMD As String = Com06.Com06_99toDD(m_UriOld.SIME_YMD)
                 Dim strSimeYMD_Seiq_Disp As String = Com06.ToYMDFormat(strSIME_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
 
                 Select Case strSIME_YMD_Old_Seiq
@@ -600,7 +600,7 @@ Partial Public Class FRM_D11_001
             If m_UriOld.SIME_TYPE <> genmSimeType.Tudo AndAlso Trim(m_Seqsk.SEIQ_SIM_YMD) <> "" Then
 
                 Dim strSIME_YMD_Old_Seiq = Com06.Com06_99toDD(m_Seqsk.SEIQ_SIM_YMD)   '締日の旧値
-                Dim strSIME_YMD As String = Com06.Com06_99toDD(CStr(m_UriOld.SIME_YMD))
+                Dim strSIME_YMD As String = Com06.Com06_99toDD(m_UriOld.SIME_YMD)
                 Dim strSimeYMD_Seiq_Disp As String = Com06.ToYMDFormat(strSIME_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
 
                 Select Case strSIME_YMD_Old_Seiq
