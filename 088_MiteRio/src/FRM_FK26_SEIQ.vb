@@ -1290,8 +1290,8 @@ Public Class FRM_FK26_SEIQ
             strSQL = strSQL & " WHERE"
             strSQL = strSQL & "   HWND <> 0 AND "
             strSQL = strSQL & "   PG_ID = '" & PI_PgId.Replace("'", "''") & "' AND "
-            strSQL = strSQL & "   TANID = '" & CStr(FK01.gstrTanmatu).Replace("'", "''") & "' AND "
-            strSQL = strSQL & "   KAISYA_CD = '" & CStr(FK01.gstrKaiCd).Replace("'", "''") & "' "
+            strSQL = strSQL & "   TANID = '" & FK01.gstrTanmatu.Replace("'", "''") & "' AND "
+            strSQL = strSQL & "   KAISYA_CD = '" & FK01.gstrKaiCd.Replace("'", "''") & "' "
 
             objDs = New DataSet
             objERR = FK01.gcnnMain.ExecuteAdapter(strSQL, objDs, "")
