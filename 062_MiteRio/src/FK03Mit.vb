@@ -678,7 +678,7 @@ Public Module FK03Mit
           'A-2-1-2(8) FROM区を作成
           sSQL.AppendLine(" INNER JOIN " & sPfxBdSubTbl & " AS BD ON ")
           sSQL.AppendLine("   BD.MDATA_NO = HD.MDATA_NO AND ")
-          sSQL.AppendLine("   BD.GYO_SYU_FL = " & 0 & " AND ")
+          sSQL.AppendLine("   BD.GYO_SYU_FL = " & genmGyoSyuFl.tuujyou & " AND ")
           ' A log header joins only the detail lines with its own MNT_YMD. Without this, detail
           ' lines of every logged version of the same MDATA_NO would match.
           If TargetDtNo <> 0 Then
@@ -709,7 +709,7 @@ Public Module FK03Mit
         If TargetDtNo <> 0 Then
           ' Log rows are limited to LOG_FL 4. Live rows always report LOG_FL 0 through the
           ' literal above.
-          sSQL.AppendLine(" HD.LOG_FL = " & 4 & " AND ")
+          sSQL.AppendLine(" HD.LOG_FL = " & genmLogKbn.Sakujyo & " AND ")
         End If
 
         ' 仮見積に紐づく発注データを含めない
@@ -801,9 +801,9 @@ Public Module FK03Mit
           '中継受注オン(off,onのどちらかだけ選択されている場合に有効になる)
           Select Case m_JokenFK03Mit.JYU_RELAY_FL_on
             Case False
-              sSQL.AppendLine(" HD.JYU_RELAY_FL = " & 0 & " AND ")
+              sSQL.AppendLine(" HD.JYU_RELAY_FL = " & FKDef.genmJyuRelayFl.Nasi & " AND ")
             Case True
-              sSQL.AppendLine(" HD.JYU_RELAY_FL = " & 1 & " AND ")
+              sSQL.AppendLine(" HD.JYU_RELAY_FL = " & FKDef.genmJyuRelayFl.Ari & " AND ")
           End Select
         End If
 
@@ -913,7 +913,7 @@ Public Module FK03Mit
         '明細1行目
         sSQL.AppendLine(" LEFT JOIN " & sPfxBdSubTbl & " AS LINE_1 ON ")
         sSQL.AppendLine("   LINE_1.LINE_NO = 1 AND ")
-        sSQL.AppendLine("   LINE_1.GYO_SYU_FL = " & 0 & " AND ")
+        sSQL.AppendLine("   LINE_1.GYO_SYU_FL = " & genmGyoSyuFl.tuujyou & " AND ")
         sSQL.AppendLine("   LINE_1.MDATA_NO = HIT2.MDATA_NO AND ")
         ' HIT2.MNT_YMD exists only because D01_MNT_YMD is in colIdx_FK03Mit. Removing that
         ' member breaks these log joins.
@@ -926,7 +926,7 @@ Public Module FK03Mit
         '明細2行目
         sSQL.AppendLine(" LEFT JOIN " & sPfxBdSubTbl & " AS LINE_2 ON ")
         sSQL.AppendLine("   LINE_2.LINE_NO = 2 AND ")
-        sSQL.AppendLine("   LINE_2.GYO_SYU_FL = " & 0 & " AND ")
+        sSQL.AppendLine("   LINE_2.GYO_SYU_FL = " & genmGyoSyuFl.tuujyou & " AND ")
         sSQL.AppendLine("   LINE_2.MDATA_NO = HIT2.MDATA_NO AND ")
         If TargetDtNo <> 0 Then
           '見積履歴参照時はテーブル結合時に履歴データの月日に合わせて行数も合わせる。
