@@ -291,7 +291,7 @@ Module MDL_LU04_001
                     SB_SQL.AppendLine(" LEFT JOIN D07_JYU_BD AS D07 ON ")
                     SB_SQL.AppendLine(" D07.JDATA_NO = B.JDATA_NO AND ")
                     SB_SQL.AppendLine(" D07.JMEI_SEQ = B.JMEI_SEQ AND ")
-                    SB_SQL.AppendLine(" D07.GYO_SYU_FL = " & 0 & " AND ")
+                    SB_SQL.AppendLine(" D07.GYO_SYU_FL = " & FKDef.genmGyoSyuFl.Normal & " AND ")
                     SB_SQL.AppendLine(" D07.KAISYA_CD = '" & gstrKaiCd & "' ")
 
                     SB_SQL.AppendLine(" LEFT JOIN D54_KENSYU_BD_SEIBI AS B_Seibi ON ")
