@@ -176,7 +176,7 @@ Module InventoryReportData
         If m_Joken.ZaikoYou_All = False Then
             ' When not all stock-need settings are chosen, only items with ZAIKO_YOUHI = 1 are
             ' listed.
-            sql.AppendLine(" M52.ZAIKO_YOUHI = " & 1 & " AND ")
+            sql.AppendLine(" M52.ZAIKO_YOUHI = " & FKDef.genmZaikoYouhi.Need & " AND ")
         End If
 
         ' Every optional condition ends in AND, so this company condition must stay last to close
@@ -652,7 +652,7 @@ Module InventoryReportData
         If m_Joken.ItemKindCode5 <> "" Then sql.AppendLine(" M52.HIN_KBN5 = '" & SqlEsc(m_Joken.ItemKindCode5) & "' AND")
 
         If m_Joken.ZaikoYou_All = False Then
-            sql.AppendLine(" M52.ZAIKO_YOUHI = " & 1 & " AND ")
+            sql.AppendLine(" M52.ZAIKO_YOUHI = " & FKDef.genmZaikoYouhi.Need & " AND ")
         End If
 
         sql.AppendLine(" D53.KAISYA_CD = '" & gstrKaiCd & "'")
@@ -769,7 +769,7 @@ Module InventoryReportData
         If m_Joken.ItemKindCode5 <> "" Then sql.AppendLine(" M52.HIN_KBN5 = '" & SqlEsc(m_Joken.ItemKindCode5) & "' AND")
 
         If m_Joken.ZaikoYou_All = False Then
-            sql.AppendLine(" M52.ZAIKO_YOUHI = " & 1 & " AND ")
+            sql.AppendLine(" M52.ZAIKO_YOUHI = " & FKDef.genmZaikoYouhi.Need & " AND ")
         End If
 
         sql.AppendLine(" D55.KAISYA_CD = '" & gstrKaiCd & "'")
