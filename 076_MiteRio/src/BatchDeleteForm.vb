@@ -576,7 +576,7 @@ Public Class BatchDeleteForm
 
                         ' Rows with this DEN_NO go to the separate IkkatuZei delete. ShowData
                         ' locks them out only when gunyUSE_ZEIDENPYU is Yes.
-                        If CInt(m_tblSelected.Rows(RowIdx).Item("DEN_NO")) = 999999999 Then
+                        If CInt(m_tblSelected.Rows(RowIdx).Item("DEN_NO")) = FKDef.genmDenMishou Then
                             If m_clsUri.DeleteOneDenpyo_IkkatuZei(typUriHdDEL, gcnnMain.GetSvrTime(False), False, strErrMsg, True) < 0 Then
                                 Exit Sub
                             End If
@@ -640,7 +640,7 @@ Public Class BatchDeleteForm
 
                         ' Same DEN_NO split as for sales. ShowData does not lock these rows out
                         ' for purchases.
-                        If CInt(m_tblSelected.Rows(RowIdx).Item("DEN_NO")) = 999999999 Then
+                        If CInt(m_tblSelected.Rows(RowIdx).Item("DEN_NO")) = FKDef.genmDenMishou Then
                             If m_clsSir.DeleteOneDenpyo_IkkatuZei(typSirHdDEL, gcnnMain.GetSvrTime(False), False, strErrMsg, True) < 0 Then
                                 Exit Sub
                             End If
@@ -1324,7 +1324,7 @@ Public Class BatchDeleteForm
                                         .Cells(rowIdx, C_COL_DEL).StyleName = C_STYLENAME_TEXT
                                         .Cells(rowIdx, colIdx_COMMENT).Text = "一括の出荷時売上伝票のため削除できません"
 
-                                    ElseIf CInt(rowData("DEN_NO")) = 999999999 AndAlso gunyUSE_ZEIDENPYU = genmUseZeiDenpyu.Yes Then
+                                    ElseIf CInt(rowData("DEN_NO")) = FKDef.genmDenMishou AndAlso gunyUSE_ZEIDENPYU = genmUseZeiDenpyu.Yes Then
                                         .Cells(rowIdx, C_COL_DEL).StyleName = C_STYLENAME_TEXT
                                         .Cells(rowIdx, colIdx_COMMENT).Text = "請求時一括消費税データのため削除できません"
 

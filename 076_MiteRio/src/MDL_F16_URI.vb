@@ -46,8 +46,8 @@ Module MDL_F16_URI
             strSQL.AppendLine(" D11_URI_HD AS H ")
             strSQL.AppendLine(" LEFT JOIN D12_URI_BD AS B ON  ")
             strSQL.AppendLine(" B.KAISYA_CD ='" & gstrKaiCd & "' ")
-            strSQL.AppendLine(" AND ((H.DEN_NO <> " & 999999999 & " AND B.LINE_NO = 1) OR ")
-            strSQL.AppendLine("      (H.DEN_NO = " & 999999999 & " AND B.LINE_NO = " & gunyTAX_LAST_LINE_NO & ")) ")
+            strSQL.AppendLine(" AND ((H.DEN_NO <> " & FKDef.genmDenMishou & " AND B.LINE_NO = 1) OR ")
+            strSQL.AppendLine("      (H.DEN_NO = " & FKDef.genmDenMishou & " AND B.LINE_NO = " & gunyTAX_LAST_LINE_NO & ")) ")
             strSQL.AppendLine(" AND B.GYO_SYU_FL = " & genmGyoSyuFl.Normal & " ")
             strSQL.AppendLine(" AND B.DATA_NO = H.DATA_NO ")
 
@@ -87,7 +87,7 @@ Module MDL_F16_URI
             strSQL.AppendLine(" H.KAISYA_CD ='" & gstrKaiCd & "' ")
             ' When tax slips are not in use, slip 999999999 is left out of the list.
             If gunyUSE_ZEIDENPYU = genmUseZeiDenpyu.No Then
-                strSQL.AppendLine("AND H.DEN_NO <> " & 999999999 & " ")
+                strSQL.AppendLine("AND H.DEN_NO <> " & FKDef.genmDenMishou & " ")
             End If
 
 

@@ -34,9 +34,9 @@ Module PurchaseDataQuery
             strSQL.AppendLine(" D31_SIR_HD AS H ")
             strSQL.AppendLine(" LEFT JOIN D32_SIR_BD AS B ON  ")
             strSQL.AppendLine(" B.KAISYA_CD ='" & gstrKaiCd & "' ")
-            strSQL.AppendLine(" AND ((H.DEN_NO <> " & 999999999 & " AND B.LINE_NO = 1) OR ")
-            strSQL.AppendLine("      (H.DEN_NO = " & 999999999 & " AND B.LINE_NO = " & gunyTAX_LAST_LINE_NO & ")) ")
-            strSQL.AppendLine(" AND B.GYO_SYU_FL = " & 0 & " ")
+            strSQL.AppendLine(" AND ((H.DEN_NO <> " & FKDef.genmDenMishou & " AND B.LINE_NO = 1) OR ")
+            strSQL.AppendLine("      (H.DEN_NO = " & FKDef.genmDenMishou & " AND B.LINE_NO = " & gunyTAX_LAST_LINE_NO & ")) ")
+            strSQL.AppendLine(" AND B.GYO_SYU_FL = " & genmGyoSyuFl.Normal & " ")
             strSQL.AppendLine(" AND B.DATA_NO = H.DATA_NO ")
             strSQL.AppendLine(" LEFT JOIN M42_SIRSK AS M42 ON ")
             strSQL.AppendLine(" M42.KAISYA_CD ='" & gstrKaiCd & "' ")
@@ -56,7 +56,7 @@ Module PurchaseDataQuery
             ' Under this setting, slips numbered 999999999 are left out of the result
             ' entirely.
             If gunyUSE_ZEIDENPYU = genmUseZeiDenpyu.No Then
-                strSQL.AppendLine("AND H.DEN_NO <> " & 999999999 & " ")
+                strSQL.AppendLine("AND H.DEN_NO <> " & FKDef.genmDenMishou & " ")
             End If
 
             With m_Joken

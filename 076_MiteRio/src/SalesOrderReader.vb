@@ -53,7 +53,7 @@ Module SalesOrderReader
             l_sbSQL.AppendLine(" LEFT JOIN D07_JYU_BD AS B ON  ")
             l_sbSQL.AppendLine(" B.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
             l_sbSQL.AppendLine(" AND B.LINE_NO = 1 ")
-            l_sbSQL.AppendLine(" AND B.GYO_SYU_FL = " & 0 & " ")
+            l_sbSQL.AppendLine(" AND B.GYO_SYU_FL = " & genmGyoSyuFl.Normal & " ")
             l_sbSQL.AppendLine(" AND B.JDATA_NO = H.JDATA_NO ")
             l_sbSQL.AppendLine(" LEFT JOIN ")
             l_sbSQL.AppendLine("  (")
