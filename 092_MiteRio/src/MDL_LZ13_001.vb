@@ -412,7 +412,7 @@ Module MDL_LZ13_001
 
         strSql.AppendLine("WHERE ")
         If m_Joken.ZaikoYou_All = False Then
-            strSql.AppendLine(" M52.ZAIKO_YOUHI = " & 1 & " AND ")
+            strSql.AppendLine(" M52.ZAIKO_YOUHI = " & genmZaikoYouhi.Need & " AND ")
         End If
         If m_Joken.HinCdFr <> "" Then
             strSql.AppendLine(" M52.HIN_CD >= '" & SqlEsc(m_Joken.HinCdFr) & "' AND")
@@ -508,7 +508,7 @@ Module MDL_LZ13_001
             strSql.AppendLine(" R31.DENKU_CD <> 'E12' AND ")
 
             If m_Joken.ZaikoYou_All = False Then
-                strSql.AppendLine(" M52.ZAIKO_YOUHI = " & 1 & " AND ")
+                strSql.AppendLine(" M52.ZAIKO_YOUHI = " & genmZaikoYouhi.Need & " AND ")
             End If
             If m_Joken.HinCdFr <> "" Then
                 strSql.AppendLine(" R31.HIN_CD >= '" & SqlEsc(m_Joken.HinCdFr) & "' AND")
@@ -547,19 +547,19 @@ Module MDL_LZ13_001
                 Dim strSoukoKbnSql As New System.Text.StringBuilder
                 strSoukoKbnSql.Length = 0
                 If m_Joken.SoukoKbn_Jisya = True Then
-                    strSoukoKbnSql.AppendLine(" M50.SOUKO_KBN = " & 1 & " ")
+                    strSoukoKbnSql.AppendLine(" M50.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Jisya) & " ")
                 End If
                 If m_Joken.SoukoKbn_ZaikoNotNeed = True Then
                     If strSoukoKbnSql.Length <> 0 Then strSoukoKbnSql.Append(" OR ")
-                    strSoukoKbnSql.AppendLine(" M50.SOUKO_KBN = " & 0 & " ")
+                    strSoukoKbnSql.AppendLine(" M50.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.ZaikoNotNeed) & " ")
                 End If
                 If m_Joken.SoukoKbn_Azuke = True Then
                     If strSoukoKbnSql.Length <> 0 Then strSoukoKbnSql.Append(" OR ")
-                    strSoukoKbnSql.AppendLine(" M50.SOUKO_KBN = " & 2 & " ")
+                    strSoukoKbnSql.AppendLine(" M50.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Azuke) & " ")
                 End If
                 If m_Joken.SoukoKbn_Azukari = True Then
                     If strSoukoKbnSql.Length <> 0 Then strSoukoKbnSql.Append(" OR ")
-                    strSoukoKbnSql.AppendLine(" M50.SOUKO_KBN = " & 3 & " ")
+                    strSoukoKbnSql.AppendLine(" M50.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Azukari) & " ")
                 End If
 
 
@@ -598,17 +598,17 @@ Module MDL_LZ13_001
 
                 Case 0
                     '◆貸出分
-                    strSql.AppendLine("R31.HIN_SYU_BNR = " & 62 & "  AND  ")
+                    strSql.AppendLine("R31.HIN_SYU_BNR = " & FKDef.genmHinSyuBnr.SystemUse_KaisiZai & "  AND  ")
 
                 Case 1
                     '◆売上分(通常品)
-                    strSql.AppendLine("R31.HIN_SYU_BNR <> " & 62 & " AND  ")
-                    strSql.AppendLine("R31.HIN_SYU_BNR < '" & 91 & "' AND  ")
+                    strSql.AppendLine("R31.HIN_SYU_BNR <> " & FKDef.genmHinSyuBnr.SystemUse_KaisiZai & " AND  ")
+                    strSql.AppendLine("R31.HIN_SYU_BNR < '" & FKDef.genmHinSyuBnr.Syukka & "' AND  ")
 
                 Case 2
                     '◆売上分(登記品)
                     strSql.AppendLine("R31.DEN_BNR_CD <> '' AND DATA_NO <> 0 AND  ")
-                    strSql.AppendLine("R31.HIN_SYU_BNR >= '" & 91 & "' AND  ")
+                    strSql.AppendLine("R31.HIN_SYU_BNR >= '" & FKDef.genmHinSyuBnr.Syukka & "' AND  ")
 
             End Select
 
@@ -663,7 +663,7 @@ Module MDL_LZ13_001
         strSql.AppendLine(" /* --- 貸出 --- マイナスする */")
         strSql.AppendLine(" (SUM( CASE ")
         strSql.AppendLine(" WHEN (R31.DEN_BNR_CD = 'B' AND ")
-        strSql.AppendLine("       R31.HIN_SYU_BNR >= " & 101 & ") ")
+        strSql.AppendLine("       R31.HIN_SYU_BNR >= " & FKDef.genmHinSyuBnr.Rental & ") ")
         strSql.AppendLine(" THEN R31.SUR ")
         strSql.AppendLine(" ELSE 0 END)* -1) AS SUR_URI_REN, ")
         strSql.AppendLine("")
@@ -672,7 +672,7 @@ Module MDL_LZ13_001
         strSql.AppendLine(" /* --- 売上(販売) --- マイナスする */")
         strSql.AppendLine(" (SUM( CASE ")
         strSql.AppendLine(" WHEN ((R31.DEN_BNR_CD = '5' OR R31.DEN_BNR_CD = 'B') AND ")
-        strSql.AppendLine("       R31.HIN_SYU_BNR < " & 101 & ") ")
+        strSql.AppendLine("       R31.HIN_SYU_BNR < " & FKDef.genmHinSyuBnr.Rental & ") ")
         strSql.AppendLine("  THEN R31.SUR ")
         strSql.AppendLine(" ELSE 0 END)* -1) AS SUR_URI_URI, ")
         strSql.AppendLine("")
@@ -713,7 +713,7 @@ Module MDL_LZ13_001
         strSql.AppendLine(" SUM( CASE ")
         strSql.AppendLine(" WHEN (R31.DENKU_CD = '711' OR ")
         strSql.AppendLine("       R31.DENKU_CD = 'F12' OR ")
-        strSql.AppendLine("       R31.HIN_SYU_BNR = " & 62 & ") ")
+        strSql.AppendLine("       R31.HIN_SYU_BNR = " & FKDef.genmHinSyuBnr.SystemUse_KaisiZai & ") ")
         strSql.AppendLine("  THEN R31.SUR ")
         strSql.AppendLine(" ELSE 0 END) AS SUR_NYU, ")
         strSql.AppendLine("")
@@ -723,7 +723,7 @@ Module MDL_LZ13_001
         strSql.AppendLine(" WHEN (R31.DENKU_CD = '712' OR ")
         strSql.AppendLine("       R31.DENKU_CD = '713' OR ")
         strSql.AppendLine("       R31.DENKU_CD = 'F13' OR ")
-        strSql.AppendLine("       R31.HIN_SYU_BNR = " & 63 & ") ")
+        strSql.AppendLine("       R31.HIN_SYU_BNR = " & FKDef.genmHinSyuBnr.SystemUse_Jokyaku & ") ")
         strSql.AppendLine("  THEN R31.SUR ")
         strSql.AppendLine(" ELSE 0 END)* -1) AS SUR_SYU, ")
         strSql.AppendLine("")
@@ -779,19 +779,19 @@ Module MDL_LZ13_001
             Dim strSoukoKbnSql As New System.Text.StringBuilder
             strSoukoKbnSql.Length = 0
             If m_Joken.SoukoKbn_Jisya = True Then
-                strSoukoKbnSql.AppendLine(" M50.SOUKO_KBN = " & 1 & " ")
+                strSoukoKbnSql.AppendLine(" M50.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Jisya) & " ")
             End If
             If m_Joken.SoukoKbn_ZaikoNotNeed = True Then
                 If strSoukoKbnSql.Length <> 0 Then strSoukoKbnSql.Append(" OR ")
-                strSoukoKbnSql.AppendLine(" M50.SOUKO_KBN = " & 0 & " ")
+                strSoukoKbnSql.AppendLine(" M50.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.ZaikoNotNeed) & " ")
             End If
             If m_Joken.SoukoKbn_Azuke = True Then
                 If strSoukoKbnSql.Length <> 0 Then strSoukoKbnSql.Append(" OR ")
-                strSoukoKbnSql.AppendLine(" M50.SOUKO_KBN = " & 2 & " ")
+                strSoukoKbnSql.AppendLine(" M50.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Azuke) & " ")
             End If
             If m_Joken.SoukoKbn_Azukari = True Then
                 If strSoukoKbnSql.Length <> 0 Then strSoukoKbnSql.Append(" OR ")
-                strSoukoKbnSql.AppendLine(" M50.SOUKO_KBN = " & 3 & " ")
+                strSoukoKbnSql.AppendLine(" M50.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Azukari) & " ")
             End If
 
 
@@ -856,19 +856,19 @@ Module MDL_LZ13_001
             Dim strSoukoKbnSql As New System.Text.StringBuilder
             strSoukoKbnSql.Length = 0
             If m_Joken.SoukoKbn_Jisya = True Then
-                strSoukoKbnSql.AppendLine(" SOUKO_KBN = " & 1 & " ")
+                strSoukoKbnSql.AppendLine(" SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Jisya) & " ")
             End If
             If m_Joken.SoukoKbn_ZaikoNotNeed = True Then
                 If strSoukoKbnSql.Length <> 0 Then strSoukoKbnSql.Append(" OR ")
-                strSoukoKbnSql.AppendLine(" SOUKO_KBN = " & 0 & " ")
+                strSoukoKbnSql.AppendLine(" SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.ZaikoNotNeed) & " ")
             End If
             If m_Joken.SoukoKbn_Azuke = True Then
                 If strSoukoKbnSql.Length <> 0 Then strSoukoKbnSql.Append(" OR ")
-                strSoukoKbnSql.AppendLine(" SOUKO_KBN = " & 2 & " ")
+                strSoukoKbnSql.AppendLine(" SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Azuke) & " ")
             End If
             If m_Joken.SoukoKbn_Azukari = True Then
                 If strSoukoKbnSql.Length <> 0 Then strSoukoKbnSql.Append(" OR ")
-                strSoukoKbnSql.AppendLine(" SOUKO_KBN = " & 3 & " ")
+                strSoukoKbnSql.AppendLine(" SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Azukari) & " ")
             End If
 
             If strSoukoKbnSql.Length <> 0 Then
@@ -877,7 +877,7 @@ Module MDL_LZ13_001
         End If
 
 
-        strSql.AppendLine(" SIYO_KBN = " & 1 & " AND ")
+        strSql.AppendLine(" SIYO_KBN = " & genmSiyoKbn.SiyoOn & " AND ")
         strSql.AppendLine(" KAISYA_CD = '" & gstrKaiCd & "'")
         strSql.AppendLine("ORDER BY SOUKO_CD ")
 
