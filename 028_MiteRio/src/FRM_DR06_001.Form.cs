@@ -125,7 +125,7 @@ namespace MiteRio
                 " LEFT JOIN M37_HAIHEN AS H2 ON H2.HAIHEN_FL = 1 AND H2.HAIHEN_CD = JB.HENK_KBN AND H2.KAISYA_CD = JB.KAISYA_CD LEFT JOIN M01_KAZEI_HD AS KZ ON KZ.KAZEI = JB.KAZEI_CD" +
                 " LEFT JOIN M42_SIRSK AS SR ON SR.SIRSK_CD = JB.SIRSK_CD AND SR.KAISYA_CD = JB.KAISYA_CD LEFT JOIN M52_HIN AS HN ON HN.HIN_CD = JB.HIN_CD AND HN.KAISYA_CD = JB.KAISYA_CD" +
                 " WHERE JB.JDATA_NO = @NO AND JB.KAISYA_CD = @KAI ORDER BY JB.LINE_NO, JB.JMEI_SEQ, JB.GYO_SYU_FL", ref ds, "@NO", P_OneHd.JDATA_NO, "@KAI", P_OneHd.KAISYA_CD);
-            if (rc == Com01Def.Com01Err.Inv) return 15;
+            if (rc == Com01Def.Com01Err.Inv) return (int)Com01Def.Com01Err.Inv;
             if (rc != Com01Def.Com01Err.Ok) { PO_ErrMsg = "受注データボディの読み込みに失敗しました。"; return -255; }
             foreach (DataRow row in ds.Tables[0].Rows)
             {

@@ -235,7 +235,7 @@ namespace MiteRio {
 				{
 					// 15 means the live header was not found. The order is then searched among
 					// deleted log rows only, LOG_FL 4, so a deleted order can still be displayed.
-					if (nResult == 15)
+					if (nResult == (int)Com01Def.Com01Err.Inv)
 					{
 						// D06_JYU_HD に存在しないなら DR06_JYU_HD_LOG から（削除FL＝'4'で捜す）
 						nResult = Read_DR06_JYU_HD_LOG(m_nDataNo, ref PO_ErrMsg, true);
@@ -245,7 +245,7 @@ namespace MiteRio {
 						}
 						else
 						{
-							if (nResult == 15)
+							if (nResult == (int)Com01Def.Com01Err.Inv)
 							{
 								PO_ErrMsg = "指定された受注伝票は存在しません。" + "\r\n（受注データヘッダ　データNo[" + Conversions.ToString(m_nDataNo) + "]" + "）";
 							}
@@ -354,7 +354,7 @@ namespace MiteRio {
 					{
 						// 15 is this file's not-found code. It is returned without a message so
 						// that callers can choose their own wording.
-						nErrSts = 15;
+						nErrSts = (int)Com01Def.Com01Err.Inv;
 						goto EndSub;
 					}
 					else
@@ -477,7 +477,7 @@ namespace MiteRio {
 				{
 					if (enuErrSts == Com01Def.Com01Err.Inv)
 					{
-						nErrSts = 15;
+						nErrSts = (int)Com01Def.Com01Err.Inv;
 						goto EndSub;
 					}
 					else
@@ -714,7 +714,7 @@ namespace MiteRio {
 				{
 					if (enuErrSts == Com01Def.Com01Err.Inv)
 					{
-						nErrSts = 15;
+						nErrSts = (int)Com01Def.Com01Err.Inv;
 						goto EndSub;
 					}
 					else
