@@ -54,12 +54,12 @@ Partial Public Class FRM_D01_001
                 Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_RM).Dan, .Fld(fldId.DENKU_RM).Retu, True)
                 Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.BIKOU).Dan, .Fld(fldId.BIKOU).Retu, True)
 
-                ' 2016/02/05 ③売上不具合対応:STR
+                ' 2016/02/05 check mark made editable: STR
                 spd1_Main.Cells(PI_FirstRow + .Fld(fldId.CHECK_MK).Dan, .Fld(fldId.CHECK_MK).Retu).Locked = False
                 ' The Locked flag is cleared directly as well as through the helper. The same
                 ' pairing is used for fields 1 and 3, while other fields rely on the helper alone.
                 Call SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.CHECK_MK).Dan, .Fld(fldId.CHECK_MK).Retu, True)
-                ' 2016/02/05 ③売上不具合対応:END
+                ' 2016/02/05 check mark made editable: END
 
 
                 If Trim(strHinsyuBnr) = "" Then

@@ -221,7 +221,7 @@ Partial Public Class FRM_D01_001
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.NISSU, False)
                 End With
 
-                ' #345 レンタルの時、保証日数取得　2018/10/11
+                ' レンタルの時、保証日数取得　2018/10/11
                 With .Fld(fldId.HOSYO_NISSU)
                     ' The guarantee days column shows the stored HOSYO_NISSU only for the two
                     ' rental kinds listed. Every other HIN_SYU_BNR shows 0, whatever the stored
@@ -254,7 +254,7 @@ Partial Public Class FRM_D01_001
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.KIN, False)
                 End With
 
-                ' #535 2021/9/8 税抜き単価など　追加
+                ' 2021/9/8 税抜き単価など　追加
                 ' 現単価
                 With .Fld(fldId.KIHON_GENTANKA)
                     ' Fields 20 to 23 come from KihonLine, while fields 16 to 19 come from the
@@ -324,7 +324,7 @@ Partial Public Class FRM_D01_001
                 With .Fld(fldId.ZEI)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.ZEI, False)
                 End With
-                ' #535 2021/9/8 非課税額　消費税額　追加
+                ' 2021/9/8 非課税額　消費税額　追加
                 ' 非課税額
                 With .Fld(fldId.KIHON_ZEIOFF)
                     ' Fields 35 and 36 are the KihonLine counterparts of the tax amounts in fields
@@ -336,7 +336,7 @@ Partial Public Class FRM_D01_001
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.KihonLine.ZEI, False)
                 End With
 
-                'd)#359 2019/3/18
+                '2019/3/18
                 ' 販売先品番
                 With .Fld(fldId.Hin_HIN_NM)
                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.Hin_HIN_NM, False)
@@ -395,7 +395,7 @@ Partial Public Class FRM_D01_001
                     SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_OneBd.Hin_GENKA_HOU, False)
                 End With
 
-                'u)#359 Add 2019/4/5 見積在庫原価に仮設定
+                'Add 2019/4/5 見積在庫原価に仮設定
                 With .Fld(fldId.GenTnk_Standard)
                     ' Fields 57 to 59 receive the standard, last purchase and warehouse average
                     ' cost bases in that order.

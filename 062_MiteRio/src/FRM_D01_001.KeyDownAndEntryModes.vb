@@ -203,9 +203,9 @@ Partial Public Class FRM_D01_001
                 lblSetumei.Text = "【見積No】新規時は自動採番されます。修正・削除時は対象の見積Noを入力します"
 
             Case txtTokskCd.Name
-                'No3635 2018.11.15 START 得意先が入力可能である旨を追記
+                '2018.11.15 START 得意先が入力可能である旨を追記
                 lblSetumei.Text = "【得意先】新規時のみ必須項目です。伝票登録後の変更はできません。F3=得意先登録"
-                'No3635 2018.11.15 END
+                '2018.11.15 END
 
             Case txtTokskNm1.Name, txtTokskNm2.Name
                 lblSetumei.Text = "【得意先名１～２】得意先コード入力時にマスタの内容で自動設定されます。伝票削除時以外は訂正入力も可能です"
@@ -262,9 +262,9 @@ Partial Public Class FRM_D01_001
                 lblSetumei.Text = "【先方注文No】先方(得意先)側で管理している注文番号を入力します"
 
             Case txtTekiCd.Name
-                'No.3357 2018.11.15 ADD Strat
+                '2018.11.15 ADD Strat
                 lblSetumei.Text = "【摘要コード】事前に摘要マスタで登録しておいたコードを入力することで摘要文の入力の手間を省きます"
-                'No.3357 2018.11.15 ADD End
+                '2018.11.15 ADD End
 
             Case txtTekiNm.Name
                 lblSetumei.Text = "【摘要名】摘要コード入力時にマスタの内容で自動設定されます"
@@ -315,18 +315,18 @@ Partial Public Class FRM_D01_001
                     Case fldId.LOSS_FL
                         lblSetumei.Text = "【失注】この行を失注扱いにする場合はチェックをつけて下さい"
 
-                    'No3452 2018.10.30 START 伝票区分の説明文変更
+                    '2018.10.30 START 伝票区分の説明文変更
                     Case fldId.DENKU_RM
                         lblSetumei.Text = "【伝区】リストから選択して下さい"
-                    'No3452 2018.10.30 End
+                    '2018.10.30 End
 
                     Case fldId.JYU_SUMI_FL
                         lblSetumei.Text = "【受注済】受注リレーされると自動的にONになります"
 
-                    'No3675 2018.11.15 START 設定によって項目名を変更
+                    '2018.11.15 START 設定によって項目名を変更
                     Case fldId.HIN_CD
                         lblSetumei.Text = "【商品コード】摘要以外の伝区で必須入力です。入力することで他の項目を入力できるようになります"
-                    'No3675 2018.11.15 END
+                    '2018.11.15 END
 
                     Case fldId.HIN_NM1
                         lblSetumei.Text = "【品名】商品コード入力時にマスタの品名が自動設定されます"
@@ -352,10 +352,10 @@ Partial Public Class FRM_D01_001
                     Case fldId.HENK_YMD
                         lblSetumei.Text = "【返却予定日】貸出期間の返却予定日です"
 
-                    'No3452 2018.10.30 START 配送区分名への条件分岐削除、説明文変更
+                    '2018.10.30 START 配送区分名への条件分岐削除、説明文変更
                     Case fldId.HAIT_KBN_NM
                         lblSetumei.Text = "【配達区分】リストから選択して下さい"
-                    'No3452 2018.10.30 End
+                    '2018.10.30 End
 
                     Case fldId.TUKISU
                         lblSetumei.Text = "【月数】貸出期間の月数が自動表示されます"
@@ -364,7 +364,7 @@ Partial Public Class FRM_D01_001
                         lblSetumei.Text = "【日数】貸出期間の日数が自動表示されます"
 
                     Case fldId.HOSYO_NISSU
-                        'No3675 2018.11.15 START 設定によって項目名を変更
+                        '2018.11.15 START 設定によって項目名を変更
                         If FK01.gunyHOSYO_TOUROKUSAKI = FKDef.genmHOSYO_TOUROKUSAKI.Toksk Then
                             lblSetumei.Text = "【保証日数】保証日数を設定します。月極日割は0～27または30（30の場合は30日ではなく１ヶ月分を請求）、日極は0～99の範囲を指定できます。" & _
                                  "新規入力時の初期値は得意先マスタの保証日数が表示されます。" & ControlChars.NewLine & "            " & _
@@ -473,10 +473,10 @@ Partial Public Class FRM_D01_001
                 .Modified = False
             End With
 
-            'No3452 2018.10.30 START VISIBLE追加
+            '2018.10.30 START VISIBLE追加
             'リレーファイル区分ラベルを非表示にする
             lblJyuRelayFl.Visible = False
-            'No3452 2018.10.30 END
+            '2018.10.30 END
 
 
             '得意先コード
@@ -551,10 +551,10 @@ Partial Public Class FRM_D01_001
                     .Modified = False
                 End With
 
-                'No3452 2018.10.30 START VISIBLE追加
+                '2018.10.30 START VISIBLE追加
                 'リレーファイル区分ラベルを非表示にする
                 lblJyuRelayFl.Visible = False
-                'No3452 2018.10.30 END
+                '2018.10.30 END
 
                 '得意先コード
                 With txtTokskCd
