@@ -846,7 +846,7 @@ AddRow:
         cRC = SpdComm.GetCellRectangle(spdMaster, Me._sheet, m_curRow, m_curCol)
 
         ' 相対位置指定であるから、Empty の場合の入力者への導き方としては
-        ' 左上位置で現在のセル値が見えるスクロール位置にした上で（#47）、解放するしかない
+        ' 左上位置で現在のセル値が見えるスクロール位置にした上で、解放するしかない
         If cRC.Left <= 0 Or _
            cRC.Top <= 0 _
         Then

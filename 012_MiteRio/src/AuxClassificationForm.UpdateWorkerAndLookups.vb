@@ -595,7 +595,7 @@ Partial Public Class AuxClassificationForm
         ' ItemCategory2 needs a level 1 code before the list is shown. The code box is made read
         ' only only after that check passes.
         If m_curTaisyo = enmTaisyo.ItemCategory2 Then
-            '2017/6/9 No.171
+            '2017/6/9
             If Trim(txtHinBnrCd1.Text) = "" Then
                 MessageBox.Show(lblHinBnr1Title.Text & "を入力して下さい。", "補助分類登録", _
                                             MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -603,12 +603,12 @@ Partial Public Class AuxClassificationForm
                 Exit Sub
             End If
             txtHinBnrCd1.ReadOnly = True
-            '2017/6/9 No.171 END
+            '2017/6/9 END
         End If
         ' ItemCategory3 needs both the level 1 and level 2 codes. Level 1 is checked first, so focus
         ' goes to the first empty one, and both boxes are locked only when both are filled.
         If m_curTaisyo = enmTaisyo.ItemCategory3 Then
-            '2017/6/9 No.171 START
+            '2017/6/9 START
             If Trim(txtHinBnrCd1.Text) = "" Then
                 MessageBox.Show(lblHinBnr1Title.Text & "を入力して下さい。", "補助分類登録", _
                                             MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -623,7 +623,7 @@ Partial Public Class AuxClassificationForm
             End If
             txtHinBnrCd1.ReadOnly = True
             txtHinBnrCd2.ReadOnly = True
-            '2017/6/9 No.171 END
+            '2017/6/9 END
         End If
 
         ' Logged only after validation passes, so a refused display leaves no log entry.
@@ -660,7 +660,7 @@ Partial Public Class AuxClassificationForm
     '----------------------------------------------------------
     Private Sub txtHinBnrCd1_KeyDown(sender As Object, e As KeyEventArgs) _
     Handles txtHinBnrCd1.KeyDown
-        '2017/6/9 No.171
+        '2017/6/9
         If e.KeyCode() = Keys.Enter Then
             ' Enter on a filled code moves to the next control. On an empty code it opens the
             ' lookup as F4 would.
@@ -689,7 +689,7 @@ Partial Public Class AuxClassificationForm
     '----------------------------------------------------------
     Private Sub txtHinBnrCd2_KeyDown(sender As Object, e As KeyEventArgs) _
     Handles txtHinBnrCd2.KeyDown
-        '2017/6/9 No.171
+        '2017/6/9
         If e.KeyCode() = Keys.Enter Then
             If txtHinBnrCd2.Text <> "" Then
                 SelectNextControl(txtHinBnrCd2, True, True, True, True)

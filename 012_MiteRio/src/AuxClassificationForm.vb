@@ -327,11 +327,9 @@ Partial Public Class AuxClassificationForm
             For j As Integer = 0 To spdMaster.Sheets.Count - 1
                 '//カレント行の色変更する→しない
                 With spdMaster.Sheets(j).Models.Selection
-                    'Mod開始 ベトナムフェーズI 不具合No.191(1)
                     'Modify Start 2021/06/29
                     .SelectionPolicy = FarPoint.Win.Spread.Model.SelectionPolicy.Single
                     'Modify End 2021/06/29
-                    'Mod終了 ベトナムフェーズI 不具合No.191(1)
                     .SelectionUnit = FarPoint.Win.Spread.Model.SelectionUnit.Cell
                 End With
 
@@ -341,14 +339,14 @@ Partial Public Class AuxClassificationForm
             '//コーリングスタイルのチェックボックスのスタイルを定義
             If SpdComm.AddNamedStyle_CheckBox(spdMaster, C_STYLENAME_DELCHK, strMsg, False, FarPoint.Win.Spread.CellHorizontalAlignment.Center, FarPoint.Win.Spread.CellVerticalAlignment.Center) = 0 Then
 
-                'Mod開始 ベトナムフェーズI 不具合No.169(1) 2020.04.14
+                'Mod開始 2020.04.14
                 'テキスト項目のスタイルを定義
                 If SpdComm.AddNamedStyle_Text(spdMaster, C_STYLENAME_TEXT, strMsg, 255, True, FarPoint.Win.Spread.CellHorizontalAlignment.Left, FarPoint.Win.Spread.CellVerticalAlignment.Center, "") = 0 Then
-                    'Mod終了 ベトナムフェーズI 不具合No.169(1) 2020.04.14
+                    'Mod終了 2020.04.14
                     '//年月日のスタイルを定義
                     If SpdComm.AddNamedStyle_DateTime(spdMaster, C_STYLENAME_YMD, strMsg, FarPoint.Win.Spread.CellType.DateTimeFormat.LongDate, True, FarPoint.Win.Spread.CellHorizontalAlignment.Center, FarPoint.Win.Spread.CellVerticalAlignment.Center) = 0 Then
                         '//数値のスタイルを定義
-                        'Mod 2020/3/10 BIKOU No.23 数値にIMEをかけない
+                        'Mod 2020/3/10 数値にIMEをかけない
                         If SpdComm.AddNamedStyle_Currency(spdMaster, C_STYLENAME_INTEGER, 0, 0, 999999999, True, strMsg, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.No) = 0 Then
                             'Mod 2020/3/10
                             '//hide
