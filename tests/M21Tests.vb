@@ -178,7 +178,7 @@ Public Class M21Tests
     <Test>
     Public Sub M21_BillingDetailCategoryIsRenamed()
         Using ui As New Ui, frm = Opened()
-            Pick(frm, "BillingNameBannerRadio")
+            Pick(frm, "radSeiqMeiBnr")
             Edit(frm, Ui.RowOf(Sheet(frm), 2, "21"), 3, "二一改")
             Ui.Click(frm, "btnF5")
             Ui.Wait(frm)

@@ -213,7 +213,7 @@ Partial Public Class AuxClassificationForm
                 Exit Try
             End If
 
-            If _customerCategoryService.m_Com01.BeginTrans() <> 0 Then
+            If m_clsTokskBnr.m_Com01.BeginTrans() <> 0 Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Try
             End If
@@ -229,26 +229,26 @@ Partial Public Class AuxClassificationForm
                         ' Each log line is written before its delete, insert or update call, so an
                         ' entry is written even for the row whose write then fails.
                         FK01.FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & typBnr.CD)
-                        intSts = _customerCategoryService.FncDelete(typBnr.CD, False, PO_ErrMsg)
+                        intSts = m_clsTokskBnr.FncDelete(typBnr.CD, False, PO_ErrMsg)
                         If intSts <> 0 Then
                             Exit Try
                         End If
                     Case MstDef.defKousin.Add
                         FK01.FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & typBnr.CD)
-                        intSts = _customerCategoryService.FncInsert(typBnr, False, PO_ErrMsg)
+                        intSts = m_clsTokskBnr.FncInsert(typBnr, False, PO_ErrMsg)
                         If intSts <> 0 Then
                             Exit Try
                         End If
                     Case MstDef.defKousin.Upd
                         FK01.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & typBnr.CD)
-                        intSts = _customerCategoryService.FncUpdate(typBnr, False, PO_ErrMsg)
+                        intSts = m_clsTokskBnr.FncUpdate(typBnr, False, PO_ErrMsg)
                         If intSts <> 0 Then
                             Exit Try
                         End If
                 End Select
             Next
 
-            _customerCategoryService.m_Com01.Commit()
+            m_clsTokskBnr.m_Com01.Commit()
             blnTrans = False
 
             intRet = 0
@@ -262,7 +262,7 @@ Partial Public Class AuxClassificationForm
             ' Rollback runs only when a transaction was opened and success was not reached. After
             ' Commit, blnTrans is False, so a committed save is never rolled back.
             If intRet <> 0 And blnTrans Then
-                _customerCategoryService.m_Com01.RollBack()
+                m_clsTokskBnr.m_Com01.RollBack()
                 blnTrans = False
             End If
         End Try
@@ -346,7 +346,7 @@ Partial Public Class AuxClassificationForm
                 Exit Try
             End If
 
-            If _contactClassDataAccess.m_Com01.BeginTrans() <> 0 Then
+            If m_clsSirskBnr.m_Com01.BeginTrans() <> 0 Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Try
             End If
@@ -357,26 +357,26 @@ Partial Public Class AuxClassificationForm
                 Select Case typBnr.KousinSiji
                     Case MstDef.defKousin.Del
                         FK01.FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & typBnr.CD)
-                        intSts = _contactClassDataAccess.FncDelete(typBnr.CD, False, PO_ErrMsg)
+                        intSts = m_clsSirskBnr.FncDelete(typBnr.CD, False, PO_ErrMsg)
                         If intSts <> 0 Then
                             Exit Try
                         End If
                     Case MstDef.defKousin.Add
                         FK01.FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & typBnr.CD)
-                        intSts = _contactClassDataAccess.FncInsert(typBnr, False, PO_ErrMsg)
+                        intSts = m_clsSirskBnr.FncInsert(typBnr, False, PO_ErrMsg)
                         If intSts <> 0 Then
                             Exit Try
                         End If
                     Case MstDef.defKousin.Upd
                         FK01.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & typBnr.CD)
-                        intSts = _contactClassDataAccess.FncUpdate(typBnr, False, PO_ErrMsg)
+                        intSts = m_clsSirskBnr.FncUpdate(typBnr, False, PO_ErrMsg)
                         If intSts <> 0 Then
                             Exit Try
                         End If
                 End Select
             Next
 
-            _contactClassDataAccess.m_Com01.Commit()
+            m_clsSirskBnr.m_Com01.Commit()
             blnTrans = False
 
             intRet = 0
@@ -388,7 +388,7 @@ Partial Public Class AuxClassificationForm
             Exit Try
         Finally
             If intRet <> 0 And blnTrans Then
-                _contactClassDataAccess.m_Com01.RollBack()
+                m_clsSirskBnr.m_Com01.RollBack()
                 blnTrans = False
             End If
         End Try
@@ -474,7 +474,7 @@ Partial Public Class AuxClassificationForm
                 Exit Try
             End If
 
-            If _itemCategoryLogic.m_Com01.BeginTrans() <> 0 Then
+            If m_clsHinBnr.m_Com01.BeginTrans() <> 0 Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Try
             End If
@@ -488,26 +488,26 @@ Partial Public Class AuxClassificationForm
                         ' The two classification codes are read from the text boxes at save time
                         ' and passed on every delete, insert and update, so they must still hold
                         ' the codes the grid rows belong to when saving.
-                        intSts = _itemCategoryLogic.FncDelete(PI_Kbn, typBnr.CD, Trim(txtHinBnrCd1.Text), Trim(txtHinBnrCd2.Text), False, PO_ErrMsg)
+                        intSts = m_clsHinBnr.FncDelete(PI_Kbn, typBnr.CD, Trim(txtHinBnrCd1.Text), Trim(txtHinBnrCd2.Text), False, PO_ErrMsg)
                         If intSts <> 0 Then
                             Exit Try
                         End If
                     Case MstDef.defKousin.Add
                         FK01.FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & typBnr.CD & ", 品分類１コード：" & Trim(txtHinBnrCd1.Text) & ", 品分類２コード：" & Trim(txtHinBnrCd2.Text))
-                        intSts = _itemCategoryLogic.FncInsert(typBnr, Trim(txtHinBnrCd1.Text), Trim(txtHinBnrCd2.Text), False, PO_ErrMsg)
+                        intSts = m_clsHinBnr.FncInsert(typBnr, Trim(txtHinBnrCd1.Text), Trim(txtHinBnrCd2.Text), False, PO_ErrMsg)
                         If intSts <> 0 Then
                             Exit Try
                         End If
                     Case MstDef.defKousin.Upd
                         FK01.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & typBnr.CD & ", 品分類１コード：" & Trim(txtHinBnrCd1.Text) & ", 品分類２コード：" & Trim(txtHinBnrCd2.Text))
-                        intSts = _itemCategoryLogic.FncUpdate(typBnr, Trim(txtHinBnrCd1.Text), Trim(txtHinBnrCd2.Text), False, PO_ErrMsg)
+                        intSts = m_clsHinBnr.FncUpdate(typBnr, Trim(txtHinBnrCd1.Text), Trim(txtHinBnrCd2.Text), False, PO_ErrMsg)
                         If intSts <> 0 Then
                             Exit Try
                         End If
                 End Select
             Next
 
-            _itemCategoryLogic.m_Com01.Commit()
+            m_clsHinBnr.m_Com01.Commit()
             blnTrans = False
 
             intRet = 0
@@ -519,7 +519,7 @@ Partial Public Class AuxClassificationForm
             Exit Try
         Finally
             If intRet <> 0 And blnTrans Then
-                _itemCategoryLogic.m_Com01.RollBack()
+                m_clsHinBnr.m_Com01.RollBack()
                 blnTrans = False
             End If
         End Try

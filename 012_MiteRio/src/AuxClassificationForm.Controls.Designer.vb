@@ -31,10 +31,10 @@ Partial Class AuxClassificationForm
     Friend WithEvents lblHinBnrNm2 As System.Windows.Forms.Label
     Friend WithEvents lblHinBnr1Title As System.Windows.Forms.Label
     Friend WithEvents DisplayButton As System.Windows.Forms.Button
-    Friend WithEvents NotApplicableRadio As System.Windows.Forms.RadioButton
-    Friend WithEvents ApplicableRadio As System.Windows.Forms.RadioButton
+    Friend WithEvents radMitTekiyo As System.Windows.Forms.RadioButton
+    Friend WithEvents radTekiyou As System.Windows.Forms.RadioButton
     Friend WithEvents radSeibiBnr As System.Windows.Forms.RadioButton
-    Friend WithEvents BillingNameBannerRadio As System.Windows.Forms.RadioButton
+    Friend WithEvents radSeiqMeiBnr As System.Windows.Forms.RadioButton
     Friend WithEvents spdMaster_Sheet2 As FarPoint.Win.Spread.SheetView
     Friend WithEvents pnlHinBnr As System.Windows.Forms.Panel
     Friend WithEvents pnlGotantou As System.Windows.Forms.Panel

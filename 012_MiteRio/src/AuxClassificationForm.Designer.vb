@@ -46,9 +46,9 @@ Partial Public Class AuxClassificationForm
         Me.radSeibiBnr = New System.Windows.Forms.RadioButton
         Me.ProductClass3Radio = New System.Windows.Forms.RadioButton
         Me.ProductClass2Radio = New System.Windows.Forms.RadioButton
-        Me.ApplicableRadio = New System.Windows.Forms.RadioButton
-        Me.BillingNameBannerRadio = New System.Windows.Forms.RadioButton
-        Me.NotApplicableRadio = New System.Windows.Forms.RadioButton
+        Me.radTekiyou = New System.Windows.Forms.RadioButton
+        Me.radSeiqMeiBnr = New System.Windows.Forms.RadioButton
+        Me.radMitTekiyo = New System.Windows.Forms.RadioButton
         Me.radKeisyo = New System.Windows.Forms.RadioButton
         Me.radTani = New System.Windows.Forms.RadioButton
         Me.ReturnClassRadio = New System.Windows.Forms.RadioButton
@@ -812,9 +812,9 @@ Partial Public Class AuxClassificationForm
         Me.pnl2.Controls.Add(Me.radSeibiBnr)
         Me.pnl2.Controls.Add(Me.ProductClass3Radio)
         Me.pnl2.Controls.Add(Me.ProductClass2Radio)
-        Me.pnl2.Controls.Add(Me.ApplicableRadio)
-        Me.pnl2.Controls.Add(Me.BillingNameBannerRadio)
-        Me.pnl2.Controls.Add(Me.NotApplicableRadio)
+        Me.pnl2.Controls.Add(Me.radTekiyou)
+        Me.pnl2.Controls.Add(Me.radSeiqMeiBnr)
+        Me.pnl2.Controls.Add(Me.radMitTekiyo)
         Me.pnl2.Controls.Add(Me.radKeisyo)
         Me.pnl2.Controls.Add(Me.radTani)
         Me.pnl2.Controls.Add(Me.ReturnClassRadio)
@@ -888,50 +888,50 @@ Partial Public Class AuxClassificationForm
         Me.ProductClass2Radio.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         Me.ProductClass2Radio.UseVisualStyleBackColor = False
         '
-        'ApplicableRadio
+        'radTekiyou
         '
-        Me.ApplicableRadio.Appearance = System.Windows.Forms.Appearance.Button
-        Me.ApplicableRadio.BackColor = System.Drawing.Color.FromArgb(CType(CType(51, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer))
-        Me.ApplicableRadio.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.ApplicableRadio.ForeColor = System.Drawing.Color.White
-        Me.ApplicableRadio.Location = New System.Drawing.Point(114, 33)
-        Me.ApplicableRadio.Name = "ApplicableRadio"
-        Me.ApplicableRadio.Size = New System.Drawing.Size(100, 25)
-        Me.ApplicableRadio.TabIndex = 7
-        Me.ApplicableRadio.Tag = "3"
-        Me.ApplicableRadio.Text = "摘要"
-        Me.ApplicableRadio.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-        Me.ApplicableRadio.UseVisualStyleBackColor = False
+        Me.radTekiyou.Appearance = System.Windows.Forms.Appearance.Button
+        Me.radTekiyou.BackColor = System.Drawing.Color.FromArgb(CType(CType(51, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer))
+        Me.radTekiyou.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.radTekiyou.ForeColor = System.Drawing.Color.White
+        Me.radTekiyou.Location = New System.Drawing.Point(114, 33)
+        Me.radTekiyou.Name = "radTekiyou"
+        Me.radTekiyou.Size = New System.Drawing.Size(100, 25)
+        Me.radTekiyou.TabIndex = 7
+        Me.radTekiyou.Tag = "3"
+        Me.radTekiyou.Text = "摘要"
+        Me.radTekiyou.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.radTekiyou.UseVisualStyleBackColor = False
         '
-        'BillingNameBannerRadio
+        'radSeiqMeiBnr
         '
-        Me.BillingNameBannerRadio.Appearance = System.Windows.Forms.Appearance.Button
-        Me.BillingNameBannerRadio.BackColor = System.Drawing.Color.FromArgb(CType(CType(51, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer))
-        Me.BillingNameBannerRadio.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.BillingNameBannerRadio.ForeColor = System.Drawing.Color.White
-        Me.BillingNameBannerRadio.Location = New System.Drawing.Point(518, 33)
-        Me.BillingNameBannerRadio.Name = "BillingNameBannerRadio"
-        Me.BillingNameBannerRadio.Size = New System.Drawing.Size(100, 25)
-        Me.BillingNameBannerRadio.TabIndex = 11
-        Me.BillingNameBannerRadio.Tag = "3"
-        Me.BillingNameBannerRadio.Text = "請求明細分類"
-        Me.BillingNameBannerRadio.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-        Me.BillingNameBannerRadio.UseVisualStyleBackColor = False
+        Me.radSeiqMeiBnr.Appearance = System.Windows.Forms.Appearance.Button
+        Me.radSeiqMeiBnr.BackColor = System.Drawing.Color.FromArgb(CType(CType(51, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer))
+        Me.radSeiqMeiBnr.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.radSeiqMeiBnr.ForeColor = System.Drawing.Color.White
+        Me.radSeiqMeiBnr.Location = New System.Drawing.Point(518, 33)
+        Me.radSeiqMeiBnr.Name = "radSeiqMeiBnr"
+        Me.radSeiqMeiBnr.Size = New System.Drawing.Size(100, 25)
+        Me.radSeiqMeiBnr.TabIndex = 11
+        Me.radSeiqMeiBnr.Tag = "3"
+        Me.radSeiqMeiBnr.Text = "請求明細分類"
+        Me.radSeiqMeiBnr.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.radSeiqMeiBnr.UseVisualStyleBackColor = False
         '
-        'NotApplicableRadio
+        'radMitTekiyo
         '
-        Me.NotApplicableRadio.Appearance = System.Windows.Forms.Appearance.Button
-        Me.NotApplicableRadio.BackColor = System.Drawing.Color.FromArgb(CType(CType(51, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer))
-        Me.NotApplicableRadio.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.NotApplicableRadio.ForeColor = System.Drawing.Color.White
-        Me.NotApplicableRadio.Location = New System.Drawing.Point(417, 33)
-        Me.NotApplicableRadio.Name = "NotApplicableRadio"
-        Me.NotApplicableRadio.Size = New System.Drawing.Size(100, 25)
-        Me.NotApplicableRadio.TabIndex = 10
-        Me.NotApplicableRadio.Tag = "3"
-        Me.NotApplicableRadio.Text = "見積摘要"
-        Me.NotApplicableRadio.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
-        Me.NotApplicableRadio.UseVisualStyleBackColor = False
+        Me.radMitTekiyo.Appearance = System.Windows.Forms.Appearance.Button
+        Me.radMitTekiyo.BackColor = System.Drawing.Color.FromArgb(CType(CType(51, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer))
+        Me.radMitTekiyo.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.radMitTekiyo.ForeColor = System.Drawing.Color.White
+        Me.radMitTekiyo.Location = New System.Drawing.Point(417, 33)
+        Me.radMitTekiyo.Name = "radMitTekiyo"
+        Me.radMitTekiyo.Size = New System.Drawing.Size(100, 25)
+        Me.radMitTekiyo.TabIndex = 10
+        Me.radMitTekiyo.Tag = "3"
+        Me.radMitTekiyo.Text = "見積摘要"
+        Me.radMitTekiyo.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.radMitTekiyo.UseVisualStyleBackColor = False
         '
         'radKeisyo
         '

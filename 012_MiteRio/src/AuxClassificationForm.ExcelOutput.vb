@@ -38,16 +38,16 @@ Partial Public Class AuxClassificationForm
             ' MakeExcel_Direct_HinBnr.
             Select Case m_curTaisyo
                 Case enmTaisyo.CustomerCategory
-                    intRet = _customerCategoryService.GetTokskBnr(dsList, "", PO_ErrMsg)
+                    intRet = m_clsTokskBnr.GetTokskBnr(dsList, "", PO_ErrMsg)
                 Case enmTaisyo.ShiiresakiCategory
-                    intRet = _contactClassDataAccess.GetSirskBnr(dsList, "", PO_ErrMsg)
+                    intRet = m_clsSirskBnr.GetSirskBnr(dsList, "", PO_ErrMsg)
                 Case enmTaisyo.SeibiBnr
                     intRet = m_clsSeibiBnr.GetSeibiBnr(dsList, "", PO_ErrMsg)
                 Case enmTaisyo.Haitatu
                     ' Only delivery kinds are read here, selected by the Haitatu flag.
-                    intRet = _deliveryLogic.GetHaihen(FKDef.genmHaihenFl.Haitatu, dsList, "", PO_ErrMsg)
+                    intRet = m_clsHaihen.GetHaihen(FKDef.genmHaihenFl.Haitatu, dsList, "", PO_ErrMsg)
                 Case enmTaisyo.Remark
-                    intRet = _remarkService.GetTekiyou(dsList, "", PO_ErrMsg)
+                    intRet = m_clsTekiyou.GetTekiyou(dsList, "", PO_ErrMsg)
                 Case enmTaisyo.Tani
                     intRet = m_clsTani.GetTani(dsList, "", PO_ErrMsg)
                 Case enmTaisyo.Keisyo
@@ -55,7 +55,7 @@ Partial Public Class AuxClassificationForm
                 Case enmTaisyo.EstimateRemark
                     intRet = m_clsMiTeki.GetMitTekiyo(dsList, "", PO_ErrMsg)
                 Case enmTaisyo.BillingDetailCategory
-                    intRet = _billingDetailLogic.GetSeiqMeiBnr(dsList, "", PO_ErrMsg)
+                    intRet = m_clsSeiqMeiBnr.GetSeiqMeiBnr(dsList, "", PO_ErrMsg)
                 Case enmTaisyo.Gotantou
                     ' Contacts are read only for the customer code currently in txtTokskCd.
                     intRet = m_clsGotantou.GetGotantou(txtTokskCd.Text, dsList, "", PO_ErrMsg)
@@ -194,18 +194,18 @@ Partial Public Class AuxClassificationForm
             ' Only level 1 being empty stops the export. Empty level 2 or 3 tables just give
             ' parents with no child rows. All three levels go into the same DataSet under the
             ' table names Bnr1, Bnr2 and Bnr3.
-            intRet = _itemCategoryLogic.GetHinBnr("1", dsList, "", "", "Bnr1", PO_ErrMsg)
+            intRet = m_clsHinBnr.GetHinBnr("1", dsList, "", "", "Bnr1", PO_ErrMsg)
             If intRet < 0 Then Exit Try
             If intRet = 15 Then
                 PO_ErrMsg = "出力するデータがありません"
                 Exit Try
             End If
 
-            intRet = _itemCategoryLogic.GetHinBnr("2", dsList, "", "", "Bnr2", PO_ErrMsg)
+            intRet = m_clsHinBnr.GetHinBnr("2", dsList, "", "", "Bnr2", PO_ErrMsg)
             If intRet < 0 Then Exit Try
 
 
-            intRet = _itemCategoryLogic.GetHinBnr("3", dsList, "", "", "Bnr3", PO_ErrMsg)
+            intRet = m_clsHinBnr.GetHinBnr("3", dsList, "", "", "Bnr3", PO_ErrMsg)
             If intRet < 0 Then Exit Try
 
             'ワークシートオープン

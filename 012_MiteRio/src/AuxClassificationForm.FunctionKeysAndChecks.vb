@@ -182,8 +182,8 @@ Partial Public Class AuxClassificationForm
 
             If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
                 ' The switch is made only by checking the matching radio button, and only when a
-                ' different category was picked. EstimateRemark maps to NotApplicableRadio and
-                ' Remark to ApplicableRadio.
+                ' different category was picked. EstimateRemark maps to radMitTekiyo and
+                ' Remark to radTekiyou.
                 If frm.m_Taisyo <> m_curTaisyo Then
                     Select Case frm.m_Taisyo
                         Case enmTaisyo.CustomerCategory
@@ -203,13 +203,13 @@ Partial Public Class AuxClassificationForm
                         Case enmTaisyo.ReturnType
                             Me.ReturnClassRadio.Checked = True
                         Case enmTaisyo.EstimateRemark
-                            Me.NotApplicableRadio.Checked = True
+                            Me.radMitTekiyo.Checked = True
                         Case enmTaisyo.BillingDetailCategory
-                            Me.BillingNameBannerRadio.Checked = True
+                            Me.radSeiqMeiBnr.Checked = True
                         Case enmTaisyo.Gotantou
                             Me.radGotantou.Checked = True
                         Case enmTaisyo.Remark
-                            Me.ApplicableRadio.Checked = True
+                            Me.radTekiyou.Checked = True
                         Case enmTaisyo.Tani
                             Me.radTani.Checked = True
                         Case enmTaisyo.Keisyo
@@ -430,7 +430,7 @@ Partial Public Class AuxClassificationForm
                                 Exit Try
                             End If
 
-                            intRtn = _customerCategoryService.GetOneTokskBnr(_sheet.Cells(intRow, m_cdCol).Text _
+                            intRtn = m_clsTokskBnr.GetOneTokskBnr(_sheet.Cells(intRow, m_cdCol).Text _
                                                                , typTksk, strMSG)
                             ' Below 0 means the lookup failed and its text is left in strMSG. 0
                             ' means the code already exists. Any other value lets the row pass.
@@ -562,7 +562,7 @@ Partial Public Class AuxClassificationForm
                                 Exit Try
                             End If
 
-                            intRtn = _contactClassDataAccess.GetOneSirskBnr(_sheet.Cells(intRow, m_cdCol).Text _
+                            intRtn = m_clsSirskBnr.GetOneSirskBnr(_sheet.Cells(intRow, m_cdCol).Text _
                                                                , typSksk, strMSG)
                             If intRtn < 0 Then
                                 '異常
@@ -693,7 +693,7 @@ Partial Public Class AuxClassificationForm
                                 Exit Try
                             End If
 
-                            intRtn = _itemCategoryLogic.GetOneHinBnr(PI_Kbn, _sheet.Cells(intRow, m_cdCol).Text, Trim(txtHinBnrCd1.Text), Trim(txtHinBnrCd2.Text), typHinBnr, strMSG)
+                            intRtn = m_clsHinBnr.GetOneHinBnr(PI_Kbn, _sheet.Cells(intRow, m_cdCol).Text, Trim(txtHinBnrCd1.Text), Trim(txtHinBnrCd2.Text), typHinBnr, strMSG)
 
                             If intRtn < 0 Then
                                 '異常

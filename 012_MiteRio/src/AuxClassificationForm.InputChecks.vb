@@ -230,7 +230,7 @@ Partial Public Class AuxClassificationForm
                         Exit Try
                     Else
                         '   配達返却区分ｺｰﾄﾞが存在するかチェック
-                        iRet = _deliveryLogic.GetOneHaihen(_sheet.Cells(i, m_cdCol).Text,
+                        iRet = m_clsHaihen.GetOneHaihen(_sheet.Cells(i, m_cdCol).Text,
                                                         CType(If(m_curTaisyo = enmTaisyo.Haitatu, 0, 1), FKDef.genmHaihenFl), typHaihenRow, strMsg)
                         ' The existence test passes a kind flag: 0 when m_curTaisyo is Haitatu, 1
                         ' for any other target. The same code can therefore be judged free or
@@ -564,7 +564,7 @@ Partial Public Class AuxClassificationForm
                         Exit Try
                     Else
                         '   コードが存在するかチェック
-                        iRet = _remarkService.GetOneTekiyou(sht.Cells(i, m_cdCol).Text, typTekiyou, strMsg)
+                        iRet = m_clsTekiyou.GetOneTekiyou(sht.Cells(i, m_cdCol).Text, typTekiyou, strMsg)
                         If iRet < 0 Then
                             Exit Try
                         ElseIf iRet = 0 Then

@@ -222,7 +222,7 @@ Partial Public Class AuxClassificationForm
                 radTani.CheckedChanged, radKeisyo.CheckedChanged, _
                 ProductClass1Radio.CheckedChanged, ProductClass2Radio.CheckedChanged, ProductClass3Radio.CheckedChanged, _
                 radHaitatu.CheckedChanged, ReturnClassRadio.CheckedChanged, _
-                ApplicableRadio.CheckedChanged, NotApplicableRadio.CheckedChanged, BillingNameBannerRadio.CheckedChanged, radGotantou.CheckedChanged
+                radTekiyou.CheckedChanged, radMitTekiyo.CheckedChanged, radSeiqMeiBnr.CheckedChanged, radGotantou.CheckedChanged
         Const THIS_METHOD_NAME As String = "radTaisyo1_CheckedChanged"
 
         Dim strMsg As String = ""
@@ -242,7 +242,7 @@ Partial Public Class AuxClassificationForm
             If btnF5.Enabled = True Then
                 '保存ボタンの状態
 
-                If _bannerRadios(m_curTaisyo) Is clkRad Then
+                If m_radTaisyo(m_curTaisyo) Is clkRad Then
                     'クリックされたのは現在のオプションボタンなら何もしない
                     Exit Sub
                 Else
@@ -259,7 +259,7 @@ Partial Public Class AuxClassificationForm
                         ' Rechecking the previous radio raises this handler again for that radio.
                         ' It then exits at the same-radio check, so the prompt is not shown a
                         ' second time.
-                        _bannerRadios(m_curTaisyo).Checked = True
+                        m_radTaisyo(m_curTaisyo).Checked = True
                         ShowEditor(_sheet.ActiveRowIndex, _sheet.ActiveColumnIndex)
                         Exit Sub
                     End If
@@ -267,11 +267,11 @@ Partial Public Class AuxClassificationForm
             End If
 
             'オプションボタンの色を設定する
-            For ii As Integer = 0 To _bannerRadios.Length - 1
-                If _bannerRadios(ii) Is clkRad Then
-                    _bannerRadios(ii).BackColor = m_colorSelected
+            For ii As Integer = 0 To m_radTaisyo.Length - 1
+                If m_radTaisyo(ii) Is clkRad Then
+                    m_radTaisyo(ii).BackColor = m_colorSelected
                 Else
-                    _bannerRadios(ii).BackColor = gcolorButtonBack
+                    m_radTaisyo(ii).BackColor = gcolorButtonBack
                 End If
             Next ii
 
@@ -536,31 +536,31 @@ Partial Public Class AuxClassificationForm
             Select Case m_curTaisyo
 
                 Case enmTaisyo.CustomerCategory
-                    If _customerCategoryService.GetTokskBnr(m_bnrData, strMsg) < 0 Then
+                    If m_clsTokskBnr.GetTokskBnr(m_bnrData, strMsg) < 0 Then
                         Exit Sub
                     End If
 
                 Case enmTaisyo.ShiiresakiCategory
-                    If _contactClassDataAccess.GetSirskBnr(m_bnrData, strMsg) < 0 Then
+                    If m_clsSirskBnr.GetSirskBnr(m_bnrData, strMsg) < 0 Then
                         Exit Sub
                     End If
 
                 Case enmTaisyo.ItemCategory1
-                    If _itemCategoryLogic.GetHinBnr("1", m_bnrData, "", "", strMsg) < 0 Then
+                    If m_clsHinBnr.GetHinBnr("1", m_bnrData, "", "", strMsg) < 0 Then
                         Exit Sub
                     End If
 
                 ' Category 2 is filtered by parent code 1. Category 3 is filtered by codes 1 and
                 ' 2. Both codes are trimmed, and an empty code is passed as "".
                 Case enmTaisyo.ItemCategory2
-                    If _itemCategoryLogic.GetHinBnr("2", m_bnrData, _
+                    If m_clsHinBnr.GetHinBnr("2", m_bnrData, _
                                             Trim(txtHinBnrCd1.Text), _
                                             "", strMsg) < 0 Then
                         Exit Sub
                     End If
 
                 Case enmTaisyo.ItemCategory3
-                    If _itemCategoryLogic.GetHinBnr("3", m_bnrData, _
+                    If m_clsHinBnr.GetHinBnr("3", m_bnrData, _
                                             Trim(txtHinBnrCd1.Text), _
                                             Trim(txtHinBnrCd2.Text), strMsg) < 0 Then
                         Exit Sub
@@ -574,12 +574,12 @@ Partial Public Class AuxClassificationForm
 
                 Case enmTaisyo.Haitatu
                     ' Delivery and return types share one query and differ only by the flag.
-                    If _deliveryLogic.GetHaihen(genmHaihenFl.UriHaitatu, m_bnrData, strMsg) < 0 Then
+                    If m_clsHaihen.GetHaihen(genmHaihenFl.UriHaitatu, m_bnrData, strMsg) < 0 Then
                         Exit Sub
                     End If
 
                 Case enmTaisyo.ReturnType
-                    If _deliveryLogic.GetHaihen(genmHaihenFl.UriHenkyaku, m_bnrData, strMsg) < 0 Then
+                    If m_clsHaihen.GetHaihen(genmHaihenFl.UriHenkyaku, m_bnrData, strMsg) < 0 Then
                         Exit Sub
                     End If
 
@@ -592,12 +592,12 @@ Partial Public Class AuxClassificationForm
                 Case enmTaisyo.BillingDetailCategory
                     ' Billing detail categories fill their own list. Every other category shares
                     ' m_bnrData, so only the last loaded category is held there.
-                    If _billingDetailLogic.GetSeiqMeiBnr(m_Data_SeiqMeiBnrData, strMsg) < 0 Then
+                    If m_clsSeiqMeiBnr.GetSeiqMeiBnr(m_Data_SeiqMeiBnrData, strMsg) < 0 Then
                         Exit Sub
                     End If
 
                 Case enmTaisyo.Remark
-                    If _remarkService.GetTekiyou(m_bnrData, strMsg) < 0 Then
+                    If m_clsTekiyou.GetTekiyou(m_bnrData, strMsg) < 0 Then
                         Exit Sub
                     End If
 

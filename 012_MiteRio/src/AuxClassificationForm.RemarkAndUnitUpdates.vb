@@ -160,7 +160,7 @@ Partial Public Class AuxClassificationForm
         '   -----------------------------------------
         Try
             'トランザクション開始
-            If _deliveryLogic.m_Com01.BeginTrans <> 0 Then
+            If m_clsHaihen.m_Com01.BeginTrans <> 0 Then
                 ' blnDBBegin is still False here, so Finally attempts no rollback for a
                 ' transaction that never began.
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
@@ -179,19 +179,19 @@ Partial Public Class AuxClassificationForm
                         FK01.FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & aUDTWriteData.CD)
                         ' A nonzero result leaves the return value at -255, and Finally then rolls
                         ' back every record already written in this batch, not just this one.
-                        intRtn = _deliveryLogic.FncDelete(aUDTWriteData.CD, aUDTWriteData.HAIHEN_FL, False, PO_ErrMsg)
+                        intRtn = m_clsHaihen.FncDelete(aUDTWriteData.CD, aUDTWriteData.HAIHEN_FL, False, PO_ErrMsg)
                         If intRtn <> 0 Then
                             Exit Function
                         End If
                     Case MstDef.defKousin.Add
                         FK01.FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & aUDTWriteData.CD)
-                        intRtn = _deliveryLogic.FncInsert(aUDTWriteData, False, PO_ErrMsg)
+                        intRtn = m_clsHaihen.FncInsert(aUDTWriteData, False, PO_ErrMsg)
                         If intRtn <> 0 Then
                             Exit Function
                         End If
                     Case MstDef.defKousin.Upd
                         FK01.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & aUDTWriteData.CD)
-                        intRtn = _deliveryLogic.FncUpdate(aUDTWriteData, False, PO_ErrMsg)
+                        intRtn = m_clsHaihen.FncUpdate(aUDTWriteData, False, PO_ErrMsg)
                         If intRtn <> 0 Then
                             Exit Function
                         End If
@@ -199,7 +199,7 @@ Partial Public Class AuxClassificationForm
             Next
 
             'トランザクション終了
-            _deliveryLogic.m_Com01.Commit()
+            m_clsHaihen.m_Com01.Commit()
 
             'End Trans
             blnDBBegin = False
@@ -219,7 +219,7 @@ Partial Public Class AuxClassificationForm
             ' Function or an exception.
             If WriteList_HaihenKbn <> 0 And blnDBBegin = True Then
                 'RollBack
-                _deliveryLogic.m_Com01.RollBack()
+                m_clsHaihen.m_Com01.RollBack()
                 blnDBBegin = False
             End If
         End Try
@@ -475,7 +475,7 @@ Partial Public Class AuxClassificationForm
                                     ByRef PI_WriteData As List(Of BillingDetailCategoryStore.BillingDetailCategoryRecord), _
                                     ByRef PO_ErrMsg As String _
                                     ) As Integer
-        ' Same transaction rules as WriteList_HaihenKbn, through _billingDetailLogic.Database;
+        ' Same transaction rules as WriteList_HaihenKbn, through m_clsSeiqMeiBnr.Database;
         ' only Upd records are acted on and any other KousinSiji is passed over.
         Dim blnDBBegin As Boolean                           'トランザクション区分
         Dim aIntRow As Integer                              '処理対象行
@@ -502,7 +502,7 @@ Partial Public Class AuxClassificationForm
         '   -----------------------------------------
         Try
             'トランザクション開始
-            If _billingDetailLogic.Database.BeginTrans <> 0 Then
+            If m_clsSeiqMeiBnr.Database.BeginTrans <> 0 Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Function
             End If
@@ -514,7 +514,7 @@ Partial Public Class AuxClassificationForm
                     Case MstDef.defKousin.Upd
                         ' The log uses CategoryNo as the code.
                         FK01.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & aUDTWriteData.CategoryNo)
-                        intRtn = _billingDetailLogic.FncUpdate(aUDTWriteData, False, PO_ErrMsg)
+                        intRtn = m_clsSeiqMeiBnr.FncUpdate(aUDTWriteData, False, PO_ErrMsg)
                         If intRtn <> 0 Then
                             Exit Function
                         End If
@@ -522,7 +522,7 @@ Partial Public Class AuxClassificationForm
             Next
 
             'トランザクション終了
-            _billingDetailLogic.Database.Commit()
+            m_clsSeiqMeiBnr.Database.Commit()
 
             'End Trans
             blnDBBegin = False
@@ -537,7 +537,7 @@ Partial Public Class AuxClassificationForm
         Finally
             If SeiqMeiBnrWriteList <> 0 And blnDBBegin = True Then
                 'RollBack
-                _billingDetailLogic.Database.RollBack()
+                m_clsSeiqMeiBnr.Database.RollBack()
                 blnDBBegin = False
             End If
         End Try
@@ -548,7 +548,7 @@ Partial Public Class AuxClassificationForm
     ''' <returns>0=正常終了  0以外=異常、処理中断</returns>
     ''' <remarks></remarks>
     Private Function KousinTekiyou() As Integer
-        ' Same flow as KousinMitTekiyo, for the remark master through _remarkService.
+        ' Same flow as KousinMitTekiyo, for the remark master through m_clsTekiyou.
         Dim aIntRow As Integer                              'ループカウンタ
         Dim strErrMsg As String = ""                        'エラーメッセージ
         Dim udtWriteData As MstDef.gtypBnr                  '書き込みデータ
@@ -626,7 +626,7 @@ Partial Public Class AuxClassificationForm
                                     ByRef PI_WriteData As List(Of MstDef.gtypBnr), _
                                     ByRef PO_ErrMsg As String _
                                     ) As Integer
-        ' Same transaction rules as WriteList_HaihenKbn, through _remarkService; a delete is by
+        ' Same transaction rules as WriteList_HaihenKbn, through m_clsTekiyou; a delete is by
         ' code alone.
         Dim blnDBBegin As Boolean                           'トランザクション区分
         Dim aIntRow As Integer                              '処理対象行
@@ -653,7 +653,7 @@ Partial Public Class AuxClassificationForm
         '   -----------------------------------------
         Try
             'トランザクション開始
-            If _remarkService.m_Com01.BeginTrans <> 0 Then
+            If m_clsTekiyou.m_Com01.BeginTrans <> 0 Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Function
             End If
@@ -664,19 +664,19 @@ Partial Public Class AuxClassificationForm
                 Select Case aUDTWriteData.KousinSiji
                     Case MstDef.defKousin.Del
                         FK01.FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & aUDTWriteData.CD)
-                        intRtn = _remarkService.FncDelete(aUDTWriteData.CD, False, PO_ErrMsg)
+                        intRtn = m_clsTekiyou.FncDelete(aUDTWriteData.CD, False, PO_ErrMsg)
                         If intRtn <> 0 Then
                             Exit Function
                         End If
                     Case MstDef.defKousin.Add
                         FK01.FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & aUDTWriteData.CD)
-                        intRtn = _remarkService.FncInsert(aUDTWriteData, False, PO_ErrMsg)
+                        intRtn = m_clsTekiyou.FncInsert(aUDTWriteData, False, PO_ErrMsg)
                         If intRtn <> 0 Then
                             Exit Function
                         End If
                     Case MstDef.defKousin.Upd
                         FK01.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & ReturnTaisyoName() & ", コード：" & aUDTWriteData.CD)
-                        intRtn = _remarkService.FncUpdate(aUDTWriteData, False, PO_ErrMsg)
+                        intRtn = m_clsTekiyou.FncUpdate(aUDTWriteData, False, PO_ErrMsg)
                         If intRtn <> 0 Then
                             Exit Function
                         End If
@@ -684,7 +684,7 @@ Partial Public Class AuxClassificationForm
             Next
 
             'トランザクション終了
-            _remarkService.m_Com01.Commit()
+            m_clsTekiyou.m_Com01.Commit()
 
             'End Trans
             blnDBBegin = False
@@ -699,7 +699,7 @@ Partial Public Class AuxClassificationForm
         Finally
             If TekiyouWriteList <> 0 And blnDBBegin = True Then
                 'RollBack
-                _remarkService.m_Com01.RollBack()
+                m_clsTekiyou.m_Com01.RollBack()
                 blnDBBegin = False
             End If
         End Try

@@ -309,7 +309,7 @@ Partial Public Class AuxClassificationForm
     ''' line.
     ''' </summary>
     Private Sub btnF5_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnF5.Enter, btnF6.Enter, btnF7.Enter, btnF8.Enter, btnF9.Enter, btnF10.Enter, btnF11.Enter, btnF12.Enter _
-                                                , SupplierClassRadio.Enter, CustomerClassRadio.Enter, ProductClass1Radio.Enter, ProductClass2Radio.Enter, ProductClass3Radio.Enter, NotApplicableRadio.Enter, radSeibiBnr.Enter, BillingNameBannerRadio.Enter, radTani.Enter, radKeisyo.Enter, ApplicableRadio.Enter _
+                                                , SupplierClassRadio.Enter, CustomerClassRadio.Enter, ProductClass1Radio.Enter, ProductClass2Radio.Enter, ProductClass3Radio.Enter, radMitTekiyo.Enter, radSeibiBnr.Enter, radSeiqMeiBnr.Enter, radTani.Enter, radKeisyo.Enter, radTekiyou.Enter _
                                                 , ReturnClassRadio.Enter, radHaitatu.Enter
         Dim objRdoTmp As RadioButton
         Dim wkCtlName As String = CType(sender, Control).Name
@@ -331,7 +331,7 @@ Partial Public Class AuxClassificationForm
             Case "btnF12"
                 lblSetumei.Text = "【終了】入力/変更内容を破棄してこの画面を終了します"
             Case "CustomerClassRadio", "SupplierClassRadio", "ProductClass1Radio", "ProductClass2Radio", "ProductClass3Radio", "radSeibiBnr", "radSoBnr" _
-                        , "radTani", "radKeisyo", "NotApplicableRadio", "BillingNameBannerRadio", "radGotantou"
+                        , "radTani", "radKeisyo", "radMitTekiyo", "radSeiqMeiBnr", "radGotantou"
                 objRdoTmp = CType(sender, RadioButton)
                 lblSetumei.Text = "【" & objRdoTmp.Text & "】" & objRdoTmp.Text & "を編集します"
             Case Else

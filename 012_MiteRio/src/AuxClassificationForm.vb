@@ -43,23 +43,23 @@ Partial Public Class AuxClassificationForm
     Private m_gotantouData As List(Of CLS_M81_Gotantou.gtypGotantou_Rec)
 
     ''' <summary>得意先区分クラス</summary>
-    Private _customerCategoryService As CLS_M31_TokskBnr
+    Private m_clsTokskBnr As CLS_M31_TokskBnr
     ''' <summary>仕入先区分クラス</summary>
-    Private _contactClassDataAccess As CLS_M41_SirskBnr
+    Private m_clsSirskBnr As CLS_M41_SirskBnr
     ''' <summary>品区分クラス</summary>
-    Private _itemCategoryLogic As CLS_M51_HinBnr
+    Private m_clsHinBnr As CLS_M51_HinBnr
     Private m_clsSeibiBnr As CLS_M72_SeibiBnr
-    Private _deliveryLogic As CLS_M37_Haihen
+    Private m_clsHaihen As CLS_M37_Haihen
     ''' <summary>見積摘要クラス</summary>
     Private m_clsMiTeki As EstimateSummaryStore
     ''' <summary>摘要クラス</summary>
-    Private _remarkService As SummaryStore
+    Private m_clsTekiyou As SummaryStore
     ''' <summary>単位クラス</summary>
     Private m_clsTani As CLS_M21_Tani
     ''' <summary>形状クラス</summary>
     Private m_clsKeisyo As CLS_M22_Keisyo
     ''' <summary>請求名一括登録クラス</summary>
-    Private _billingDetailLogic As BillingDetailCategoryStore
+    Private m_clsSeiqMeiBnr As BillingDetailCategoryStore
     ''' <summary>後単統品名クラス</summary>
     Private m_clsGotantou As CLS_M81_Gotantou
 
@@ -95,7 +95,7 @@ Partial Public Class AuxClassificationForm
     ''' <summary>
     ''' Declared with upper bound 13, so it holds 14 buttons, filled in the constructor.
     ''' </summary>
-    Private _bannerRadios(13) As RadioButton
+    Private m_radTaisyo(13) As RadioButton
 
     Private _sheet As FarPoint.Win.Spread.SheetView
 
@@ -164,14 +164,14 @@ Partial Public Class AuxClassificationForm
                 Exit Sub
             End If
 
-            _customerCategoryService = New CLS_M31_TokskBnr(FK01.gcnnMain)
-            _contactClassDataAccess = New CLS_M41_SirskBnr(FK01.gcnnMain)
-            _itemCategoryLogic = New CLS_M51_HinBnr(FK01.gcnnMain)
+            m_clsTokskBnr = New CLS_M31_TokskBnr(FK01.gcnnMain)
+            m_clsSirskBnr = New CLS_M41_SirskBnr(FK01.gcnnMain)
+            m_clsHinBnr = New CLS_M51_HinBnr(FK01.gcnnMain)
             m_clsSeibiBnr = New CLS_M72_SeibiBnr(FK01.gcnnMain)
-            _deliveryLogic = New CLS_M37_Haihen(FK01.gcnnMain)
+            m_clsHaihen = New CLS_M37_Haihen(FK01.gcnnMain)
             m_clsMiTeki = New EstimateSummaryStore(FK01.gcnnMain)
-            _billingDetailLogic = New BillingDetailCategoryStore(FK01.gcnnMain)
-            _remarkService = New SummaryStore(FK01.gcnnMain)
+            m_clsSeiqMeiBnr = New BillingDetailCategoryStore(FK01.gcnnMain)
+            m_clsTekiyou = New SummaryStore(FK01.gcnnMain)
             m_clsTani = New CLS_M21_Tani(FK01.gcnnMain)
             m_clsKeisyo = New CLS_M22_Keisyo(FK01.gcnnMain)
             m_clsGotantou = New CLS_M81_Gotantou(FK01.gcnnMain)
@@ -183,20 +183,20 @@ Partial Public Class AuxClassificationForm
             ' The array index is the position used to look up each category radio button.
             ' Inserting a button means shifting every later index and enlarging the array above
             ' (upper bound 13, 14 slots).
-            _bannerRadios(0) = CustomerClassRadio
-            _bannerRadios(1) = SupplierClassRadio
-            _bannerRadios(2) = ProductClass1Radio
-            _bannerRadios(3) = ProductClass2Radio
-            _bannerRadios(4) = ProductClass3Radio
-            _bannerRadios(5) = radSeibiBnr
-            _bannerRadios(6) = radHaitatu
-            _bannerRadios(7) = ReturnClassRadio
-            _bannerRadios(8) = NotApplicableRadio
-            _bannerRadios(9) = BillingNameBannerRadio
-            _bannerRadios(10) = radGotantou
-            _bannerRadios(11) = ApplicableRadio
-            _bannerRadios(12) = radTani
-            _bannerRadios(13) = radKeisyo
+            m_radTaisyo(0) = CustomerClassRadio
+            m_radTaisyo(1) = SupplierClassRadio
+            m_radTaisyo(2) = ProductClass1Radio
+            m_radTaisyo(3) = ProductClass2Radio
+            m_radTaisyo(4) = ProductClass3Radio
+            m_radTaisyo(5) = radSeibiBnr
+            m_radTaisyo(6) = radHaitatu
+            m_radTaisyo(7) = ReturnClassRadio
+            m_radTaisyo(8) = radMitTekiyo
+            m_radTaisyo(9) = radSeiqMeiBnr
+            m_radTaisyo(10) = radGotantou
+            m_radTaisyo(11) = radTekiyou
+            m_radTaisyo(12) = radTani
+            m_radTaisyo(13) = radKeisyo
 
         Catch ex As Exception
             Dim stFrame As StackFrame = New StackTrace().GetFrame(0)
