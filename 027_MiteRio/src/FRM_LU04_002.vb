@@ -9,23 +9,23 @@ Public Class FRM_LU04_002
         Dim strInitMsg As String = ""
         Dim strPrinterName As String = ""
         Try
-            Dim strNoUsed14_2 As String = ""
+            Dim strWanDefaultPrinterNm As String = ""
             '全ての操作ボタンのショートカットキー設定
             CtlDef.SetShortcuts(Me, Me.GcShortcut1, Nothing, True)
 
             'プリンタコンボ設定
             Dim strDefaultPrinterName As String
             Dim cmbObj As Object
-            Dim strPrinterstrNoUsed As String = ""
-            Dim strPrinterstrNameWork As String = ""
+            Dim strHyojunPrinterNm As String = ""
+            Dim strZenkaiPrinterNm As String = ""
 
             '全体設定にプリンタ設定が存在しない場合、INIを見る
             If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", strPrinterName) = 0 And strPrinterName <> "" Then
                 'INIにデータあり
-                strPrinterstrNameWork = Trim(strPrinterName)
+                strZenkaiPrinterNm = Trim(strPrinterName)
             End If
-            strDefaultPrinterName = Com02.Com02_CheckWanPrinter(strPrinterstrNameWork, strNoUsed14_2, False)
-            Dim arrPrinterList() As String = FK04.FK04_GetPrinter(strPrinterstrNoUsed)
+            strDefaultPrinterName = Com02.Com02_CheckWanPrinter(strZenkaiPrinterNm, strWanDefaultPrinterNm, False)
+            Dim arrPrinterList() As String = FK04.FK04_GetPrinter(strHyojunPrinterNm)
             Dim Idx As Integer
             For Idx = 0 To arrPrinterList.Length - 1
                 cboPrinter.AddList(arrPrinterList(Idx), arrPrinterList(Idx))
@@ -36,7 +36,7 @@ Public Class FRM_LU04_002
                 FK04.FK04_GetComboSelectIndex(cmbObj, strDefaultPrinterName, True, 0, 1)
             Else
                 cmbObj = cboPrinter
-                FK04.FK04_GetComboSelectIndex(cmbObj, strPrinterstrNoUsed, True, 0, 1)
+                FK04.FK04_GetComboSelectIndex(cmbObj, strHyojunPrinterNm, True, 0, 1)
                 ' When nothing matched and the list is not empty, the first printer is taken. An
                 ' empty list leaves nothing selected.
                 If cboPrinter.SelectedIndex = -1 And cboPrinter.Items.Count > 0 Then
