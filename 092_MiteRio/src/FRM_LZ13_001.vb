@@ -175,7 +175,7 @@ Public Class FRM_LZ13_001
     End Sub
 
 #Region "フォームロード時処理"
-    Private Sub FRM_LZ11_001_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub FRM_LZ13_001_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
         Dim strErrMsg As String = ""
         Try
             ' A negative result skips the mode change. A message returned through strErrMsg is
@@ -198,7 +198,7 @@ Public Class FRM_LZ13_001
 #End Region
 
 #Region "フォームクロース時処理"
-    Private Sub FRM_LZ11_001_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub FRM_LZ13_001_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
 
         FK01_WriteOpeLog("終了", "")
 
@@ -223,7 +223,7 @@ Public Class FRM_LZ13_001
 #End Region
 
 #Region "キーダウン処理"
-    Private Sub FRM_LZ11_001_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub FRM_LZ13_001_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         ' F1 is ignored while a drop-down is open, so the key stays with the list. It is also
         ' ignored while the form is disabled during a search or print.
         If GetCustomControlIsDroppedDown(Me.ActiveControl) Then
