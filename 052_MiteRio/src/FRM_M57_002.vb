@@ -29,7 +29,7 @@ Public Class FRM_M57_002
     ''' </summary>
     Private m_frmSyori As FRM_COM09_001 = Nothing
 
-    Private Sub FRM_M57_003_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FRM_M57_002_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Dim strErrMsg As String = ""
 
@@ -69,7 +69,7 @@ Public Class FRM_M57_002
     End Sub
 
     'フォームキイダウン
-    Private Sub FRM_M57_003_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
+    Private Sub FRM_M57_002_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
 
         Select Case e.KeyCode
             Case Keys.Escape
