@@ -67,7 +67,7 @@ Partial Public Class AuxClassificationForm
 
             ' A return of 15 is treated as "no rows": the message is set and the result stays
             ' -255, so no file is created or deleted.
-            If intRet = 15 Then
+            If intRet = C_NOTFOUND Then
                 PO_ErrMsg = "出力するデータがありません"
                 Exit Try
             End If
@@ -196,7 +196,7 @@ Partial Public Class AuxClassificationForm
             ' table names Bnr1, Bnr2 and Bnr3.
             intRet = m_clsHinBnr.GetHinBnr("1", dsList, "", "", "Bnr1", PO_ErrMsg)
             If intRet < 0 Then Exit Try
-            If intRet = 15 Then
+            If intRet = C_NOTFOUND Then
                 PO_ErrMsg = "出力するデータがありません"
                 Exit Try
             End If

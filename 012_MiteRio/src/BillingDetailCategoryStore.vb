@@ -64,7 +64,7 @@ Public Class BillingDetailCategoryStore
 				' Inv means zero rows; the list was already cleared above, so it is returned empty
 				' with 15.
 				Case Com01Def.Com01Err.Inv ' データが無い
-					GetSeiqMeiBnr = 15 ' 該当データ無し
+					GetSeiqMeiBnr = C_NOTFOUND ' 該当データ無し
 					rtnDs.Dispose()
 					rtnDs = Nothing
 					Exit Function
@@ -167,7 +167,7 @@ Public Class BillingDetailCategoryStore
 					PO_ErrMsg = "請求明細分類マスタの読み込みに失敗しました。"
 					Exit Function
 				Case Com01Def.Com01Err.Inv ' データが無い
-					GetSeiqMeiBnr = 15 ' 該当データ無し
+					GetSeiqMeiBnr = C_NOTFOUND ' 該当データ無し
 					Exit Function
 			End Select
 
@@ -274,7 +274,7 @@ Public Class BillingDetailCategoryStore
 					PO_ErrMsg = "請求明細分類マスタの読み込みに失敗しました。"
 					Exit Function
 				Case Com01Def.Com01Err.Inv	'該当レコードなし
-					GetOneSeiqMeiBnr = 15
+					GetOneSeiqMeiBnr = C_NOTFOUND
 					RS.Dispose()
 					RS = Nothing
 					Exit Function

@@ -84,7 +84,7 @@ Public Class CLS_M81_Gotantou
                 Exit Try
             ElseIf Com01Erc = Com01Def.Com01Err.Inv Then
                 ' No matching rows gives 15, with the list left empty.
-                rtn = 15
+                rtn = C_NOTFOUND
                 Ds.Dispose() : Ds = Nothing
                 Exit Try
             Else
@@ -193,7 +193,7 @@ Public Class CLS_M81_Gotantou
                 PO_ErrMsg = "先方担当者マスタの読み込みに失敗しました。"
                 Exit Try
             ElseIf Com01Erc = Com01Def.Com01Err.Inv Then
-                rtn = 15
+                rtn = C_NOTFOUND
                 Exit Try
             End If
 
