@@ -51,8 +51,7 @@ Public Class FRM_LG03_001
         Hyoji = 2
     End Enum
     ''' <summary>
-    ''' Columns 0 to 7 are fixed. ListEnd, 8, is the first day column, and the code uses 8 directly
-    ''' for it.
+    ''' Columns 0 to 7 are fixed. ListEnd, 8, is the first day column.
     ''' </summary>
     Private Enum enmColHin
         HinCd = 0
@@ -729,11 +728,11 @@ CheckErr:
             m_shtHin.RowCount = 0
 
             '期間用のcolumnを用意する
-            If m_shtHin.Columns.Count > 8 Then
-                m_shtHin.Columns.Remove(8, m_shtHin.Columns.Count - 8)
+            If m_shtHin.Columns.Count > enmColHin.ListEnd Then
+                m_shtHin.Columns.Remove(enmColHin.ListEnd, m_shtHin.Columns.Count - enmColHin.ListEnd)
             End If
-            m_shtHin.Columns.Add(8, m_kikanList.Count)
-            m_shtHin.Columns(8, intColTo).Width = 30
+            m_shtHin.Columns.Add(enmColHin.ListEnd, m_kikanList.Count)
+            m_shtHin.Columns(enmColHin.ListEnd, intColTo).Width = 30
 
             '取得日～回収率の列の表示切替
             If m_Joken.blnHyoji Then
@@ -750,29 +749,29 @@ CheckErr:
                 ' a header merged across ColSpan day columns. A one-day span gets only "MM月"
                 ' because a 30-wide column cannot hold the year.
                 If m_kikanList(f_intTargetIdx).ColSpan <> -1 Then
-                    m_shtHin.ColumnHeader.Cells(0, f_intTargetIdx + 8).ColumnSpan = CInt(m_kikanList(f_intTargetIdx).ColSpan)
+                    m_shtHin.ColumnHeader.Cells(0, f_intTargetIdx + enmColHin.ListEnd).ColumnSpan = CInt(m_kikanList(f_intTargetIdx).ColSpan)
                     If m_kikanList(f_intTargetIdx).ColSpan > 1 Then
-                        m_shtHin.ColumnHeader.Cells(0, f_intTargetIdx + 8).Text = m_kikanList(f_intTargetIdx).dateYmd.ToString("yyyy年MM月", System.Globalization.DateTimeFormatInfo.InvariantInfo)
+                        m_shtHin.ColumnHeader.Cells(0, f_intTargetIdx + enmColHin.ListEnd).Text = m_kikanList(f_intTargetIdx).dateYmd.ToString("yyyy年MM月", System.Globalization.DateTimeFormatInfo.InvariantInfo)
                     Else
-                        m_shtHin.ColumnHeader.Cells(0, f_intTargetIdx + 8).Text = m_kikanList(f_intTargetIdx).dateYmd.ToString("MM月", System.Globalization.DateTimeFormatInfo.InvariantInfo)
+                        m_shtHin.ColumnHeader.Cells(0, f_intTargetIdx + enmColHin.ListEnd).Text = m_kikanList(f_intTargetIdx).dateYmd.ToString("MM月", System.Globalization.DateTimeFormatInfo.InvariantInfo)
                     End If
                 End If
-                m_shtHin.ColumnHeader.Cells(1, f_intTargetIdx + 8).Text = m_kikanList(f_intTargetIdx).dateYmd.ToString("dd")
-                m_shtHin.ColumnHeader.Cells(2, f_intTargetIdx + 8).Text = m_kikanList(f_intTargetIdx).WeekdayLabel
+                m_shtHin.ColumnHeader.Cells(1, f_intTargetIdx + enmColHin.ListEnd).Text = m_kikanList(f_intTargetIdx).dateYmd.ToString("dd")
+                m_shtHin.ColumnHeader.Cells(2, f_intTargetIdx + enmColHin.ListEnd).Text = m_kikanList(f_intTargetIdx).WeekdayLabel
 
                 Select Case m_kikanList(f_intTargetIdx).WeekdayLabel
                     Case "日"
-                        m_shtHin.ColumnHeader.Cells(2, f_intTargetIdx + 8).ForeColor = Color.Red
+                        m_shtHin.ColumnHeader.Cells(2, f_intTargetIdx + enmColHin.ListEnd).ForeColor = Color.Red
                     Case "土"
-                        m_shtHin.ColumnHeader.Cells(2, f_intTargetIdx + 8).ForeColor = Color.Blue
+                        m_shtHin.ColumnHeader.Cells(2, f_intTargetIdx + enmColHin.ListEnd).ForeColor = Color.Blue
                 End Select
 
                 ' Sunday and Saturday column indexes are collected for the coloured left borders
                 ' drawn after the rows.
                 If m_kikanList(f_intTargetIdx).WeekdayLabel = "日" Then
-                    lstYouBiUni.Add(f_intTargetIdx + 8)
+                    lstYouBiUni.Add(f_intTargetIdx + enmColHin.ListEnd)
                 ElseIf m_kikanList(f_intTargetIdx).WeekdayLabel = "土" Then
-                    lstYouBiSat.Add(f_intTargetIdx + 8)
+                    lstYouBiSat.Add(f_intTargetIdx + enmColHin.ListEnd)
                 End If
 
             Next
@@ -1538,9 +1537,9 @@ ProcEnd:
 
                 End If
                 '期間の貸し出し状況
-                For col As Integer = 8 To m_shtHin.ColumnCount - 1
+                For col As Integer = enmColHin.ListEnd To m_shtHin.ColumnCount - 1
                     '期間は8列目より右にあるので8引いてインデックスをエクセル列インデックスに合わせる
-                    Dim intColIdx As Integer = col - 8
+                    Dim intColIdx As Integer = col - enmColHin.ListEnd
                     v_rpt.Cell("**貸出状況", intColIdx, i).Value = m_shtHin.Cells(index, col).Text
                     ' Only cells painted by SetSpdHin_UriSide carry a colour. Empty ones keep the
                     ' template's background.
