@@ -442,42 +442,42 @@ Partial Public Class FRM_LU04_001
             End If
 
             ' Column 0 stays hidden; it carries KENSYU_DATA_NO for the double-click.
-            Me.spdMain.Sheets(0).Columns(0).Visible = False
+            Me.spdMain.Sheets(0).Columns(enmCol.KensyuDataNo).Visible = False
 
             ' 整備項目名変更
             With Me.spdMain.Sheets(0)
                 ' A blank title hides that in-house column.
                 If FK01.gstrSYANAI_SEIBI1_TITLE = "" Then
-                    .Columns(19).Visible = False
+                    .Columns(enmCol.Syanai1).Visible = False
                 Else
-                    .ColumnHeader.Cells(2, 19).Text = FK01.gstrSYANAI_SEIBI1_TITLE
+                    .ColumnHeader.Cells(2, enmCol.Syanai1).Text = FK01.gstrSYANAI_SEIBI1_TITLE
 
                     ' タイトルが12バイトを越える場合、列幅を拡張
                     If System.Text.Encoding.GetEncoding("Shift_JIS").GetByteCount(FK01.gstrSYANAI_SEIBI1_TITLE) > 12 Then
-                        .Columns(19).Width = 80.0F
+                        .Columns(enmCol.Syanai1).Width = 80.0F
                     End If
                 End If
 
                 If FK01.gstrSYANAI_SEIBI2_TITLE = "" Then
-                    .Columns(20).Visible = False
+                    .Columns(enmCol.Syanai2).Visible = False
                 Else
-                    .ColumnHeader.Cells(2, 20).Text = FK01.gstrSYANAI_SEIBI2_TITLE
+                    .ColumnHeader.Cells(2, enmCol.Syanai2).Text = FK01.gstrSYANAI_SEIBI2_TITLE
 
                     ' Example: a title of 7 full-width characters is 14 Shift_JIS bytes and widens
                     ' the column to 80.
                     If System.Text.Encoding.GetEncoding("Shift_JIS").GetByteCount(FK01.gstrSYANAI_SEIBI2_TITLE) > 12 Then
-                        .Columns(20).Width = 80.0F
+                        .Columns(enmCol.Syanai2).Width = 80.0F
                     End If
                 End If
 
-                ' C_DSN_COLS_SYANAI (21) serves here as the grid's last column index.
+                ' enmCol.Syanai3 (21) is the grid's last column.
                 If FK01.gstrSYANAI_SEIBI3_TITLE = "" Then
-                    .Columns(C_DSN_COLS_SYANAI).Visible = False
+                    .Columns(enmCol.Syanai3).Visible = False
                 Else
-                    .ColumnHeader.Cells(2, C_DSN_COLS_SYANAI).Text = FK01.gstrSYANAI_SEIBI3_TITLE
+                    .ColumnHeader.Cells(2, enmCol.Syanai3).Text = FK01.gstrSYANAI_SEIBI3_TITLE
 
                     If System.Text.Encoding.GetEncoding("Shift_JIS").GetByteCount(FK01.gstrSYANAI_SEIBI3_TITLE) > 12 Then
-                        .Columns(C_DSN_COLS_SYANAI).Width = 80.0F
+                        .Columns(enmCol.Syanai3).Width = 80.0F
                     End If
                 End If
             End With
