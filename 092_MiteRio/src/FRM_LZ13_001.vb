@@ -379,34 +379,34 @@ Public Class FRM_LZ13_001
                             For nRow As Integer = 0 To .Rows.Count - 1
                                 spdMain.Sheets(wintFncRtn).AddRows(spdMain.Sheets(wintFncRtn).RowCount, 1)
                                 intRowCnt = spdMain.Sheets(wintFncRtn).RowCount - 1
-                                ' The literal column numbers 0 to 16 follow the enmCol order, and
-                                ' ListEnd matches the 17 columns set in the designer.
-                                spdMain.Sheets(wintFncRtn).Cells(intRowCnt, 0, intRowCnt, 4).StyleName = C_STYLENAME_TEXT
-                                spdMain.Sheets(wintFncRtn).Cells(intRowCnt, 5).StyleName = C_STYLENAME_TEXT
-                                spdMain.Sheets(wintFncRtn).Cells(intRowCnt, 6, intRowCnt, 16).StyleName = C_STYLENAME_SUR
+                                ' The cells are set in enmCol order, and ListEnd matches the 17
+                                ' columns set in the designer.
+                                spdMain.Sheets(wintFncRtn).Cells(intRowCnt, enmCol.HinCd_Hihyoji, intRowCnt, enmCol.HinNm).StyleName = C_STYLENAME_TEXT
+                                spdMain.Sheets(wintFncRtn).Cells(intRowCnt, enmCol.KanriNo).StyleName = C_STYLENAME_TEXT
+                                spdMain.Sheets(wintFncRtn).Cells(intRowCnt, enmCol.Sur_Zan_Start, intRowCnt, enmCol.Sur_KasiKanou).StyleName = C_STYLENAME_SUR
 
-                                spdMain.Sheets(wintFncRtn).Cells(intRowCnt, 0).Text = .Rows(nRow).Item("HIN_CD_HIHYOJI").ToString
-                                spdMain.Sheets(wintFncRtn).Cells(intRowCnt, 1).Text = .Rows(nRow).Item("GROUP_CD").ToString
-                                spdMain.Sheets(wintFncRtn).Cells(intRowCnt, 2).Text = .Rows(nRow).Item("GROUP_NM").ToString
-                                spdMain.Sheets(wintFncRtn).Cells(intRowCnt, 3).Text = .Rows(nRow).Item("HIN_CD").ToString
-                                spdMain.Sheets(wintFncRtn).Cells(intRowCnt, 4).Text = .Rows(nRow).Item("HIN_NM").ToString
-                                spdMain.Sheets(wintFncRtn).Cells(intRowCnt, 5).Text = .Rows(nRow).Item("KANRI_NO").ToString
-                                spdMain.Sheets(wintFncRtn).Cells(intRowCnt, 6).Value = .Rows(nRow).Item("SUR_ZAN_ZEN")
-                                spdMain.Sheets(wintFncRtn).Cells(intRowCnt, 7).Value = .Rows(nRow).Item("SUR_URI_REN")
-                                spdMain.Sheets(wintFncRtn).Cells(intRowCnt, 8).Value = .Rows(nRow).Item("SUR_URI_URI")
-                                spdMain.Sheets(wintFncRtn).Cells(intRowCnt, 9).Value = .Rows(nRow).Item("SUR_KENSYU")
-                                spdMain.Sheets(wintFncRtn).Cells(intRowCnt, 10).Value = .Rows(nRow).Item("SUR_MESSON")
-                                spdMain.Sheets(wintFncRtn).Cells(intRowCnt, 11).Value = .Rows(nRow).Item("SUR_SIR")
-                                spdMain.Sheets(wintFncRtn).Cells(intRowCnt, 12).Value = .Rows(nRow).Item("SUR_NYU")
-                                spdMain.Sheets(wintFncRtn).Cells(intRowCnt, 13).Value = .Rows(nRow).Item("SUR_SYU")
-                                spdMain.Sheets(wintFncRtn).Cells(intRowCnt, 14).Value = .Rows(nRow).Item("SUR_ZAN_KON")
-                                spdMain.Sheets(wintFncRtn).Cells(intRowCnt, 15).Value = .Rows(nRow).Item("SUR_MISEIBI")
+                                spdMain.Sheets(wintFncRtn).Cells(intRowCnt, enmCol.HinCd_Hihyoji).Text = .Rows(nRow).Item("HIN_CD_HIHYOJI").ToString
+                                spdMain.Sheets(wintFncRtn).Cells(intRowCnt, enmCol.GrpCd).Text = .Rows(nRow).Item("GROUP_CD").ToString
+                                spdMain.Sheets(wintFncRtn).Cells(intRowCnt, enmCol.GrpNm).Text = .Rows(nRow).Item("GROUP_NM").ToString
+                                spdMain.Sheets(wintFncRtn).Cells(intRowCnt, enmCol.HinCd).Text = .Rows(nRow).Item("HIN_CD").ToString
+                                spdMain.Sheets(wintFncRtn).Cells(intRowCnt, enmCol.HinNm).Text = .Rows(nRow).Item("HIN_NM").ToString
+                                spdMain.Sheets(wintFncRtn).Cells(intRowCnt, enmCol.KanriNo).Text = .Rows(nRow).Item("KANRI_NO").ToString
+                                spdMain.Sheets(wintFncRtn).Cells(intRowCnt, enmCol.Sur_Zan_Start).Value = .Rows(nRow).Item("SUR_ZAN_ZEN")
+                                spdMain.Sheets(wintFncRtn).Cells(intRowCnt, enmCol.Sur_Rental).Value = .Rows(nRow).Item("SUR_URI_REN")
+                                spdMain.Sheets(wintFncRtn).Cells(intRowCnt, enmCol.Sur_Sales).Value = .Rows(nRow).Item("SUR_URI_URI")
+                                spdMain.Sheets(wintFncRtn).Cells(intRowCnt, enmCol.Sur_Kensyu).Value = .Rows(nRow).Item("SUR_KENSYU")
+                                spdMain.Sheets(wintFncRtn).Cells(intRowCnt, enmCol.Sur_Messon).Value = .Rows(nRow).Item("SUR_MESSON")
+                                spdMain.Sheets(wintFncRtn).Cells(intRowCnt, enmCol.Sur_Sir).Value = .Rows(nRow).Item("SUR_SIR")
+                                spdMain.Sheets(wintFncRtn).Cells(intRowCnt, enmCol.Sur_Nyuuko).Value = .Rows(nRow).Item("SUR_NYU")
+                                spdMain.Sheets(wintFncRtn).Cells(intRowCnt, enmCol.Sur_Syukko).Value = .Rows(nRow).Item("SUR_SYU")
+                                spdMain.Sheets(wintFncRtn).Cells(intRowCnt, enmCol.Sur_Zan_End).Value = .Rows(nRow).Item("SUR_ZAN_KON")
+                                spdMain.Sheets(wintFncRtn).Cells(intRowCnt, enmCol.Sur_Miseibi).Value = .Rows(nRow).Item("SUR_MISEIBI")
                                 ' Rentable stock is worked out here rather than read from the
                                 ' query: balance minus unserviced, for example 120 - 15 = 105. A
                                 ' null in either column makes CDec throw, and the display ends
                                 ' with the error message. PrintData repeats the same formula and
                                 ' must stay in step with it.
-                                spdMain.Sheets(wintFncRtn).Cells(intRowCnt, 16).Value = CDec(.Rows(nRow).Item("SUR_ZAN_KON")) - CDec(.Rows(nRow).Item("SUR_MISEIBI"))
+                                spdMain.Sheets(wintFncRtn).Cells(intRowCnt, enmCol.Sur_KasiKanou).Value = CDec(.Rows(nRow).Item("SUR_ZAN_KON")) - CDec(.Rows(nRow).Item("SUR_MISEIBI"))
 
                                 If m_Joken.TanpinOn Then
                                     ' In single-item mode, rows with an empty product code are
