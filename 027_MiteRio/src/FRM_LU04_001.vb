@@ -32,8 +32,8 @@ Partial Public Class FRM_LU04_001
     End Enum
 
     ''' <summary>
-    ''' Grid column order. ShowData, SetSpdDefine and the totals array use these positions as
-    ''' literal numbers. ListEnd (22) equals the designer's ColumnCount.
+    ''' Grid column order. ShowData and the totals array use these positions as literal
+    ''' numbers. ListEnd (22) equals the designer's ColumnCount.
     ''' </summary>
     Private Enum enmCol
         KensyuDataNo = 0   ' 検収データNo
