@@ -113,7 +113,7 @@ Partial Public Class FRM_D01_001
                     Case 0
                         Exit Do
 
-                    Case 15
+                    Case genmKidoSts.PG_Hyoji
                         'XX画面は表示中です。
 
                         If FK01.FK01_FncToTopGamen(WhWnd, PO_ErrMsg) < 0 Then
