@@ -1165,7 +1165,7 @@ ERR_DISP:
                 Exit Sub
             End If
 
-            If (nRet = 15) Then  ' PG起動有り
+            If (nRet = FKDef.genmKidoSts.PG_Hyoji) Then  ' PG起動有り
                 MessageBox.Show("検収入力は表示中です。先に閉じてください", C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Exit Sub
             End If
