@@ -478,11 +478,11 @@ PROC_EXIT:
 
             '子画面起動前に子画面が表示中でないか確認する
             nRtn = FK01_FncCheckHyojiPG(strPgId, intHwnd, strMsg)
-            ' 15 means the child program is already displayed and must be closed before another
+            ' PG_Hyoji means the child program is already displayed and must be closed before another
             ' record is opened.
             If nRtn < 0 Then
                 Exit Sub
-            ElseIf nRtn = 15 Then
+            ElseIf nRtn = FKDef.genmKidoSts.PG_Hyoji Then
                 MessageBox.Show(strPgNm & "は表示中です。先に閉じてください", C_XLS_SHEET_NM,
                                                     MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Exit Sub
