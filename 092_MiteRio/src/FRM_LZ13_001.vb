@@ -521,11 +521,11 @@ Public Class FRM_LZ13_001
                         """" & strKanriNo & """ " & _
                         m_Joken.KikanFr & " " & m_Joken.KikanTo & " " & CInt(m_Joken.HinJun) & "  LZ13"
 
-            ' A result of 15 means the ledger is already open, so a second copy is not started.
+            ' PG_Hyoji means the ledger is already open, so a second copy is not started.
             wintFncRtn = FK01_FncCheckHyojiPG(C_URIDAI_PGID, wHwnd, strErrMsg)
             If wintFncRtn < 0 Then
                 Exit Sub
-            ElseIf wintFncRtn = 15 Then
+            ElseIf wintFncRtn = genmKidoSts.PG_Hyoji Then
                 MessageBox.Show("商品台帳は表示中です。先に閉じてください", C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Exit Sub
             End If
