@@ -1606,7 +1606,7 @@ Public Class BatchDeleteForm
             lngRtn = FK01_FncCheckHyojiPG(m_pgid, hWnd_M6, strErrMsg)
             If lngRtn < 0 Then
                 Exit Try
-            ElseIf lngRtn = 15 Then
+            ElseIf lngRtn = genmKidoSts.PG_Hyoji Then
 
                 MessageBox.Show(m_pgNm & "画面は表示中です。先に" & m_pgNm & "画面を閉じてください", "伝票一括削除", MessageBoxButtons.OK, MessageBoxIcon.Warning)
 
