@@ -44,9 +44,9 @@ Partial Module CellDefinitions
             ' Rental and Hanbai are off, the Else branch applies, so the sales filter is used
             ' rather than an empty result.
             If m_Joken.Rental = True Then
-                pStr.AppendLine(" (HNS.HIN_SYU_BNR >= " & 101 & ") AND ")
+                pStr.AppendLine(" (HNS.HIN_SYU_BNR >= " & CInt(genmHinSyuBnr.Rental) & ") AND ")
             Else
-                pStr.AppendLine(" (HNS.HIN_SYU_BNR < " & 101 & ") AND ")
+                pStr.AppendLine(" (HNS.HIN_SYU_BNR < " & CInt(genmHinSyuBnr.Rental) & ") AND ")
             End If
         End If
 
@@ -220,9 +220,9 @@ Partial Module CellDefinitions
             If jk.SimeType_Tuki Then
                 ' Tuki maps to SIME_TYPE 0 and Tudo maps to 2. Both set, or neither, adds no
                 ' filter.
-                pStr.AppendLine("H.SIME_TYPE = " & 0 & " AND ")
+                pStr.AppendLine("H.SIME_TYPE = " & CInt(genmSimeType.Tuki) & " AND ")
             ElseIf jk.SimeType_Tudo Then
-                pStr.AppendLine("H.SIME_TYPE = " & 2 & " AND ")
+                pStr.AppendLine("H.SIME_TYPE = " & CInt(genmSimeType.Tudo) & " AND ")
             End If
         End If
 
@@ -487,13 +487,13 @@ Partial Module CellDefinitions
         If jk.ZeiKomi = False Then
             ' Without tax-inclusive amounts, slip types flagged ZEIDEN_FL = 1 are excluded here.
             ' The DN join also adds ZEIDEN_FL = 0 in the same case.
-            pStr.AppendLine(" NOT DN.ZEIDEN_FL = " & 1 & " AND ")
+            pStr.AppendLine(" NOT DN.ZEIDEN_FL = " & genmZeidenFl.ZeideenAri & " AND ")
         Else '税込使用
             '税抜使用(B.での控除込も線を引く必要がある）
             If jk.ZeiSyutuHou = FKDef.genmZeiSansyutu.Gyou Then
                 ' With tax-inclusive amounts and per-row tax calculation, only tax slip rows whose
                 ' ZEIOFF and ZEI are both zero are dropped.
-                pStr.AppendLine(" NOT (DN.ZEIDEN_FL = " & 1 & " AND B.ZEIOFF = 0 AND B.ZEI = 0 ) AND ")
+                pStr.AppendLine(" NOT (DN.ZEIDEN_FL = " & genmZeidenFl.ZeideenAri & " AND B.ZEIOFF = 0 AND B.ZEI = 0 ) AND ")
             End If
         End If
 
@@ -530,7 +530,7 @@ Partial Module CellDefinitions
         pStr.AppendLine("LEFT JOIN D06_JYU_HD AS JH ON ")
         pStr.AppendLine(" JH.JDATA_NO = B.JDATA_NO AND JH.KAISYA_CD = '" & gstrKaiCd & "' ")
         pStr.AppendLine("LEFT JOIN D07_JYU_BD AS JB ON ")
-        pStr.AppendLine(" JB.GYO_SYU_FL = " & 0 & "AND ")
+        pStr.AppendLine(" JB.GYO_SYU_FL = " & genmGyoSyuFl.Meisai & "AND ")
         pStr.AppendLine(" JB.JDATA_NO = B.JDATA_NO AND JB.JMEI_SEQ = B.JMEI_SEQ AND JB.KAISYA_CD = '" & gstrKaiCd & "' ")
 
         ' TK and DN are inner joins, so slip rows with no matching customer or slip type never
@@ -542,7 +542,7 @@ Partial Module CellDefinitions
         pStr.AppendLine(" DN.DENKU_CD = B.DENKU_CD AND DN.KAISYA_CD = '" & gstrKaiCd & "' ")
         '20060104-メニュー消費税内税対応
         If m_Joken.ZeiKomi = False Then
-            pStr.AppendLine(" AND DN.ZEIDEN_FL = " & 0 & " ")
+            pStr.AppendLine(" AND DN.ZEIDEN_FL = " & genmZeidenFl.NrmLine & " ")
         End If
 
         ' The KESI work rows are keyed by terminal id as well as company, so each terminal reads
@@ -557,7 +557,7 @@ Partial Module CellDefinitions
         ' in MakeJokenSQL refers to.
         pStr.AppendLine("LEFT JOIN M29_TANTO AS TN ON TN.TAN_CD = H.TAN_CD AND TN.KAISYA_CD = '" & gstrKaiCd & "' ")
         pStr.AppendLine("LEFT JOIN M20_JIGYOUSYO AS JG ON JG.JIGYOU_CD = H.JIGYOU_CD AND JG.KAISYA_CD = '" & gstrKaiCd & "' ")
-        pStr.AppendLine("LEFT JOIN M37_HAIHEN AS HaitKB ON  HaitKB.HAIHEN_FL =  " & 0 & " AND  HaitKB.HAIHEN_CD = B.HAIT_KBN AND HaitKB.KAISYA_CD = '" & gstrKaiCd & "' ")
+        pStr.AppendLine("LEFT JOIN M37_HAIHEN AS HaitKB ON  HaitKB.HAIHEN_FL =  " & genmKB_HAIHEN.Haisya & " AND  HaitKB.HAIHEN_CD = B.HAIT_KBN AND HaitKB.KAISYA_CD = '" & gstrKaiCd & "' ")
         pStr.AppendLine("LEFT JOIN M01_KAZEI_HD AS KZ ON  KZ.KAZEI = B.KAZEI_CD ")
 
         pStr.AppendLine("LEFT JOIN M62_HIN_SYU AS HNS ON  HNS.HIN_SYU_CD = B.HIN_SYU_CD AND HNS.KAISYA_CD = '" & gstrKaiCd & "' ")

@@ -18,9 +18,9 @@ Partial Module CellDefinitions
         BldSQL.AppendLine("  IsNull(Kihon.GENKA, 0) AS KIHON_GENKA, ")
         BldSQL.AppendLine("  Normal.* ")
         BldSQL.AppendLine(" FROM ")
-        BldSQL.AppendLine("  (SELECT * FROM D12_URI_BD WHERE GYO_SYU_FL = " & 0 & ") AS Normal ")
+        BldSQL.AppendLine("  (SELECT * FROM D12_URI_BD WHERE GYO_SYU_FL = " & genmGyoSyuFl.Meisai & ") AS Normal ")
         BldSQL.AppendLine(" LEFT JOIN ")
-        BldSQL.AppendLine("  (SELECT * FROM D12_URI_BD WHERE GYO_SYU_FL = " & 1 & ") AS Kihon ON ")
+        BldSQL.AppendLine("  (SELECT * FROM D12_URI_BD WHERE GYO_SYU_FL = " & genmGyoSyuFl.KihonLine & ") AS Kihon ON ")
         ' Only flag-1 rows are matched here, so they never form result rows of their own. A flag-0
         ' line without one keeps zero KIHON_ amounts through IsNull. Two flag-1 rows for the same
         ' DATA_NO and MEI_SEQ would repeat the flag-0 row and double it in any sum.
@@ -97,7 +97,7 @@ Partial Module CellDefinitions
             udtSQL.AppendLine(" B.MEI_SEQ, ")
             ' Header flag 2 takes KIN as stored. Any other value rebuilds the amount as ZEIOFF
             ' plus IKKATUZEI.
-            udtSQL.AppendLine(" (CASE H.TAX_PROC_FL WHEN " & 2 & " THEN SUM(B.KIN) ELSE (SUM(B.ZEIOFF)+SUM(B.IKKATUZEI)) END) AS KIN ")
+            udtSQL.AppendLine(" (CASE H.TAX_PROC_FL WHEN " & CInt(genmTaxProcFl.DenUti) & " THEN SUM(B.KIN) ELSE (SUM(B.ZEIOFF)+SUM(B.IKKATUZEI)) END) AS KIN ")
             udtSQL.AppendLine("FROM ")
             udtSQL.AppendLine("D12_URI_BD AS B ")
             udtSQL.AppendLine("INNER JOIN D11_URI_HD AS H ON " & " H.DATA_NO = B.DATA_NO AND H.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
@@ -322,8 +322,8 @@ Partial Module CellDefinitions
                 BldSQL.AppendLine(" (B.ZEIOFF + B.ZEI) AS NORMAL_KIN, ")
                 BldSQL.AppendLine(" (B.KIHON_ZEIOFF + B.KIHON_ZEI) AS KIHON_KIN,")
             Else
-                BldSQL.AppendLine("CASE H.TAX_PROC_FL WHEN " & 2 & " THEN B.KIN ELSE (B.ZEIOFF+B.IKKATUZEI) END AS NORMAL_KIN,")
-                BldSQL.AppendLine("CASE H.TAX_PROC_FL WHEN " & 2 & " THEN B.KIHON_KIN ELSE (B.KIHON_ZEIOFF+B.KIHON_IKKATUZEI) END AS KIHON_KIN,")
+                BldSQL.AppendLine("CASE H.TAX_PROC_FL WHEN " & CInt(genmTaxProcFl.DenUti) & " THEN B.KIN ELSE (B.ZEIOFF+B.IKKATUZEI) END AS NORMAL_KIN,")
+                BldSQL.AppendLine("CASE H.TAX_PROC_FL WHEN " & CInt(genmTaxProcFl.DenUti) & " THEN B.KIHON_KIN ELSE (B.KIHON_ZEIOFF+B.KIHON_IKKATUZEI) END AS KIHON_KIN,")
             End If
         Else
             BldSQL.AppendLine(" (B.ZEIOFF) AS NORMAL_KIN, ")

@@ -96,13 +96,13 @@ Partial Module CellDefinitions
                 ' IKKATUZEI 100 gives KIN 1100.
                 If m_Joken.ZeiSyutuHou = FKDef.genmZeiSansyutu.Gyou Then
                     selFieldList.Add(" (B.ZEIOFF + B.ZEI) AS KIN")
-                    selFieldList.Add("CASE H.TAX_PROC_FL WHEN " & CStr(2) & " THEN B.KIHON_KIN" &
+                    selFieldList.Add("CASE H.TAX_PROC_FL WHEN " & CInt(genmTaxProcFl.DenUti) & " THEN B.KIHON_KIN" &
                                 " ELSE (B.KIHON_ZEIOFF+B.KIHON_ZEI) END AS KIHON_KIN")
 
                 Else
-                    selFieldList.Add("CASE H.TAX_PROC_FL WHEN " & CStr(2) & " THEN B.KIN" &
+                    selFieldList.Add("CASE H.TAX_PROC_FL WHEN " & CInt(genmTaxProcFl.DenUti) & " THEN B.KIN" &
                                 " ELSE (B.ZEIOFF+B.IKKATUZEI) END AS KIN")
-                    selFieldList.Add("CASE H.TAX_PROC_FL WHEN " & CStr(2) & " THEN B.KIHON_KIN" &
+                    selFieldList.Add("CASE H.TAX_PROC_FL WHEN " & CInt(genmTaxProcFl.DenUti) & " THEN B.KIHON_KIN" &
                                 " ELSE (B.KIHON_ZEIOFF+B.KIHON_IKKATUZEI) END AS KIHON_KIN")
                 End If
             Else
@@ -119,7 +119,7 @@ Partial Module CellDefinitions
             End If
             ' A NULL flag, meaning no matching HNS row, is reported as 6. The 内訳区分 Sort_SQL uses
             ' the same ISNULL default, so the sort order and the exported value agree.
-            selFieldList.Add(" ISNULL(HNS.HIN_SYU_UTIWAKE_FL, " & CStr(6) & ") AS HIN_SYU_UTIWAKE_FL")
+            selFieldList.Add(" ISNULL(HNS.HIN_SYU_UTIWAKE_FL, " & CInt(genmHinSyuUtiwakeFl.Sonota) & ") AS HIN_SYU_UTIWAKE_FL")
             ' Empty placeholder so the result table already has this column for
             ' SetMeisai_UtiwakeNm to fill with names.
             selFieldList.Add("'' AS HIN_SYU_UTIWAKE_FL_NM")   '内訳区分名は後で名称にするために取得フラグだけは取っておく
@@ -387,7 +387,7 @@ Partial Module CellDefinitions
                     ' name.
                     sortDef.KeyCd_SQL = ""
                     sortDef.KeyNm_SQL = ""
-                    sortDef.Sort_SQL = "ISNULL(HNS.HIN_SYU_UTIWAKE_FL, " & CStr(6) & ")"
+                    sortDef.Sort_SQL = "ISNULL(HNS.HIN_SYU_UTIWAKE_FL, " & CInt(genmHinSyuUtiwakeFl.Sonota) & ")"
                     sortDef.KeyCd_FieldNm = "HIN_SYU_UTIWAKE_FL"
                     sortDef.KeyNm_FieldNm = "HIN_SYU_UTIWAKE_FL_NM"
                     '2022/11/07

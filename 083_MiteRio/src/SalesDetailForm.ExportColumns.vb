@@ -282,14 +282,14 @@ Partial Public Class SalesDetailForm
         col.JpnColNm = "税処理区分"
         ' The CStr calls only build the literals 0, 1 and 2 into the SQL text. Any TAX_PROC_FL
         ' outside 0–2, including NULL, falls to '税計算無'.
-        col.SqlColNm = "(CASE H.TAX_PROC_FL WHEN " & CStr(0) & " THEN '請求時外税' WHEN " & CStr(1) & " THEN '伝票毎外税' WHEN " & CStr(2) & " THEN '伝票毎内税' ELSE '税計算無' END) AS TAX_PROC_NM "
+        col.SqlColNm = "(CASE H.TAX_PROC_FL WHEN " & CInt(Keta_TaxProcFl.Seikyu) & " THEN '請求時外税' WHEN " & CInt(Keta_TaxProcFl.Denpyo) & " THEN '伝票毎外税' WHEN " & CInt(genmTaxProcFl.DenUti) & " THEN '伝票毎内税' ELSE '税計算無' END) AS TAX_PROC_NM "
         col.SaveColNm = "TAX_PROC_NM"
         col.XlsDataType = FK12.enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(col)
         col = New gtypExpCol
         col.JpnColNm = "締切形式"
         ' Only SIME_TYPE = 2 shows '都度'. Every other value, including NULL, shows '月締'.
-        col.SqlColNm = "(CASE H.SIME_TYPE WHEN " & CStr(2) & " THEN '都度'  ELSE '月締' END) AS SIME_TYPE_NM "
+        col.SqlColNm = "(CASE H.SIME_TYPE WHEN " & CInt(genmSimeType.Tudo) & " THEN '都度'  ELSE '月締' END) AS SIME_TYPE_NM "
         col.SaveColNm = "SIME_TYPE_NM"
         col.XlsDataType = FK12.enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(col)
@@ -701,7 +701,7 @@ Partial Public Class SalesDetailForm
         col.JpnColNm = "保証請求区分"
         ' HOSYO_SEIQ_FL 0 shows '出庫時' and 1 shows '入庫時'. Any other value, including NULL, shows
         ' '無効'.
-        col.SqlColNm = "(CASE TK.HOSYO_SEIQ_FL WHEN " & CStr(0) & " THEN '出庫時' WHEN " & CStr(1) & " THEN '入庫時' ELSE '無効' END) AS HOSYO_SEIQ_NM "
+        col.SqlColNm = "(CASE TK.HOSYO_SEIQ_FL WHEN " & CInt(Keta_HosyoSeiqFl.SYUKO) & " THEN '出庫時' WHEN " & CInt(Keta_HosyoSeiqFl.NYUKO) & " THEN '入庫時' ELSE '無効' END) AS HOSYO_SEIQ_NM "
         col.SaveColNm = "HOSYO_SEIQ_NM"
         col.XlsDataType = FK12.enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(col)

@@ -264,9 +264,9 @@ Partial Public Class SalesDetailForm
         ' The numbers are joined into the text, so the SQL reads WHEN 0, WHEN 1 and WHEN 2. Any
         ' other value, including NULL, falls to 税計算無.
         typCol.SqlColNm = "(CASE H.TAX_PROC_FL " &
-                            "WHEN " & 0 & " THEN '請求時外税' " &
-                            "WHEN " & 1 & " THEN '伝票毎外税' " &
-                            "WHEN " & 2 & " THEN '伝票毎内税' " &
+                            "WHEN " & CInt(Keta_TaxProcFl.Seikyu) & " THEN '請求時外税' " &
+                            "WHEN " & CInt(Keta_TaxProcFl.Denpyo) & " THEN '伝票毎外税' " &
+                            "WHEN " & CInt(genmTaxProcFl.DenUti) & " THEN '伝票毎内税' " &
                             "ELSE '税計算無' END) AS TAX_PROC_NM "
         typCol.SaveColNm = "TAX_PROC_NM"
         typCol.XlsDataType = enmExpExcelFormat.xlText
@@ -275,7 +275,7 @@ Partial Public Class SalesDetailForm
         typCol = New gtypExpCol
         typCol.JpnColNm = "締切形式"
         ' Only type 2 is shown as 都度; every other value, including NULL, is shown as 月締.
-        typCol.SqlColNm = "(CASE H.SIME_TYPE WHEN " & 2 & " THEN '都度' " &
+        typCol.SqlColNm = "(CASE H.SIME_TYPE WHEN " & CInt(genmSimeType.Tudo) & " THEN '都度' " &
                             " ELSE '月締' END) AS SIME_TYPE_NM "
         typCol.SaveColNm = "SIME_TYPE_NM"
         typCol.XlsDataType = enmExpExcelFormat.xlText
@@ -665,8 +665,8 @@ Partial Public Class SalesDetailForm
         typCol.JpnColNm = "保証請求区分"
         ' 0 reads 出庫時 and 1 reads 入庫時. Any other value, including NULL, reads 無効.
         typCol.SqlColNm = "(CASE TK.HOSYO_SEIQ_FL " &
-                            "WHEN " & 0 & " THEN '出庫時' " &
-                            "WHEN " & 1 & " THEN '入庫時' " &
+                            "WHEN " & CInt(Keta_HosyoSeiqFl.SYUKO) & " THEN '出庫時' " &
+                            "WHEN " & CInt(Keta_HosyoSeiqFl.NYUKO) & " THEN '入庫時' " &
                             "ELSE '無効' END) AS HOSYO_SEIQ_NM "
         typCol.SaveColNm = "HOSYO_SEIQ_NM"
         typCol.XlsDataType = enmExpExcelFormat.xlText
