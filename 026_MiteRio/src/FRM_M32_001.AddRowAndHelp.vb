@@ -37,23 +37,23 @@ Partial Public Class FRM_M32_001
 
                 Dim I As Integer = .RowCount - 1
 
-                .Cells(I, 1).StyleName = C_STYLENAME_DELCHK         '削除チェックボックス
+                .Cells(I, enmCol.DelBtn).StyleName = C_STYLENAME_DELCHK         '削除チェックボックス
                 ' Every column from 2 to the last gets the text style first; the per-column styles
                 ' below must stay after this line or this range assignment would overwrite them.
                 .Cells(I, 2, I, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT            'あらかじめ入力可能
-                .Cells(I, 75).StyleName = C_STYLENAME_INTEGER           '与信常備限度額
-                .Cells(I, 77).StyleName = C_STYLENAME_INTEGER           '与信臨時限度額
-                .Cells(I, 54).StyleName = C_STYLENAME_INTEGER           '手形ｻｲﾄ
-                .Cells(I, 83).StyleName = C_STYLENAME_INTEGER           '販売単価掛率
-                .Cells(I, 110).StyleName = C_STYLENAME_INTEGER          '更新回数
-                .Cells(I, 80).StyleName = C_STYLENAME_INTEGER           '保証日数
+                .Cells(I, enmCol.Ysn_t_gak).StyleName = C_STYLENAME_INTEGER           '与信常備限度額
+                .Cells(I, enmCol.Ysn_r_gak).StyleName = C_STYLENAME_INTEGER           '与信臨時限度額
+                .Cells(I, enmCol.TegataSite).StyleName = C_STYLENAME_INTEGER           '手形ｻｲﾄ
+                .Cells(I, enmCol.TkaKakeRate).StyleName = C_STYLENAME_INTEGER           '販売単価掛率
+                .Cells(I, enmCol.Cnter).StyleName = C_STYLENAME_INTEGER          '更新回数
+                .Cells(I, enmCol.HosyoNissu).StyleName = C_STYLENAME_INTEGER           '保証日数
 
-                .Cells(I, 60).StyleName = C_STYLENAME_TEXT_RIGHT        '弥生補助
-                .Cells(I, 61).StyleName = C_STYLENAME_TEXT_RIGHT        '奉行取引先
+                .Cells(I, enmCol.BugyoTorisk).StyleName = C_STYLENAME_TEXT_RIGHT        '弥生補助
+                .Cells(I, enmCol.DaijinHjo).StyleName = C_STYLENAME_TEXT_RIGHT        '奉行取引先
 
-                .Cells(I, 63).StyleName = C_STYLENAME_DELCHK        'ＦＢ振替依頼
+                .Cells(I, enmCol.JidoHikiYouhi).StyleName = C_STYLENAME_DELCHK        'ＦＢ振替依頼
 
-                .Cells(I, 5).Text = "御中"      '敬称
+                .Cells(I, enmCol.KeisyoNm).Text = "御中"      '敬称
 
                 Dim strDef As String
 
@@ -61,133 +61,133 @@ Partial Public Class FRM_M32_001
                 ' next column, which gets the display name looked up with the same code from the
                 ' matching list; change both together.
                 strDef = 0
-                .Cells(I, 50).Text = strDef
-                .Cells(I, 51).Text = GetValListNm(m_listTokskSyubetu, strDef)    '得意先種別＝得意先
+                .Cells(I, enmCol.TokskSyubetu).Text = strDef
+                .Cells(I, enmCol.TokskSyubetuNm).Text = GetValListNm(m_listTokskSyubetu, strDef)    '得意先種別＝得意先
 
                 strDef = 1
-                .Cells(I, 25).Text = strDef
-                .Cells(I, 26).Text = GetValListNm(m_listSeqSiyoKbn, strDef)      '帳票集約フラグ
+                .Cells(I, enmCol.OyaFl).Text = strDef
+                .Cells(I, enmCol.OyaFlNm).Text = GetValListNm(m_listSeqSiyoKbn, strDef)      '帳票集約フラグ
 
-                .Cells(I, 28).Text = CStr(0)            '請求先
+                .Cells(I, enmCol.SimeType).Text = CStr(0)            '請求先
                 ' Closing day 99 stands for month-end, as the help text for column 30 in
                 ' ShowSetumei states.
-                .Cells(I, 30).Text = "99"
-                .Cells(I, 31).Text = "    " '得意先ｸﾞﾙｰﾌﾟｺｰﾄﾞ
-                .Cells(I, 32).Text = "    " '与信ｸﾞﾙｰﾌﾟｺｰﾄﾞ
+                .Cells(I, enmCol.SimeYmd1).Text = "99"
+                .Cells(I, enmCol.ChuketMd).Text = "    " '得意先ｸﾞﾙｰﾌﾟｺｰﾄﾞ
+                .Cells(I, enmCol.HonketMd).Text = "    " '与信ｸﾞﾙｰﾌﾟｺｰﾄﾞ
 
-                .Cells(I, 29).Text = CreateSimeTypeString(I)
+                .Cells(I, enmCol.SimeTypeNm).Text = CreateSimeTypeString(I)
 
                 '一覧に表示されている営業所コードをセット
                 If cboItiranJigyou.SelectedItem.Text = "" Then
                     ' When the selected entry's text is empty, the second list entry (index 1)
                     ' supplies the office code from Tag and the name from Text, so the list must
                     ' hold at least two entries.
-                    .Cells(I, 23).Text = cboItiranJigyou.Items(1).Tag.ToString()
-                    .Cells(I, 24).Text = cboItiranJigyou.Items(1).Text
+                    .Cells(I, enmCol.JigyouCd).Text = cboItiranJigyou.Items(1).Tag.ToString()
+                    .Cells(I, enmCol.JigyouRm).Text = cboItiranJigyou.Items(1).Text
                 Else
-                    .Cells(I, 23).Text = cboItiranJigyou.SelectedItem.Tag.ToString()
-                    .Cells(I, 24).Text = cboItiranJigyou.SelectedItem.Text
+                    .Cells(I, enmCol.JigyouCd).Text = cboItiranJigyou.SelectedItem.Tag.ToString()
+                    .Cells(I, enmCol.JigyouRm).Text = cboItiranJigyou.SelectedItem.Text
                 End If
 
                 strDef = 1
-                .Cells(I, 38).Text = strDef
-                .Cells(I, 39).Text = GetValListNm(m_listSekPrnFl, strDef)       '請求書印刷区分
+                .Cells(I, enmCol.SekPrnFl).Text = strDef
+                .Cells(I, enmCol.SekPrnFlNm).Text = GetValListNm(m_listSekPrnFl, strDef)       '請求書印刷区分
 
                 strDef = 0
-                .Cells(I, 40).Text = strDef
-                .Cells(I, 41).Text = GetValListNm(m_listKngHsuFl, strDef)       '金額端数区分
+                .Cells(I, enmCol.KngHsuFl).Text = strDef
+                .Cells(I, enmCol.KngHsuFlNm).Text = GetValListNm(m_listKngHsuFl, strDef)       '金額端数区分
 
                 ' Columns 42/43 set here, like 5, 40/41 and 44 to 47, are written again after
                 ' gType.Initialize(True) below, and those later values are what the new row keeps;
                 ' change their defaults there, not here.
-                .Cells(I, 42).Text = CStr(gType.TAX_PROC_FL)
-                .Cells(I, 43).Text = GetValListNm(m_listTaxProcFl, gType.TAX_PROC_FL)
+                .Cells(I, enmCol.TaxProcFl).Text = CStr(gType.TAX_PROC_FL)
+                .Cells(I, enmCol.TaxProcFlNm).Text = GetValListNm(m_listTaxProcFl, gType.TAX_PROC_FL)
 
                 strDef = 0
-                .Cells(I, 44).Text = strDef
-                .Cells(I, 45).Text = GetValListNm(m_listTaxGenbaBetu, strDef)       '現場別請求時外税区分
+                .Cells(I, enmCol.TaxGenbaBetu).Text = strDef
+                .Cells(I, enmCol.TaxGenbaBetuNm).Text = GetValListNm(m_listTaxGenbaBetu, strDef)       '現場別請求時外税区分
 
                 strDef = 0
-                .Cells(I, 46).Text = strDef
-                .Cells(I, 47).Text = GetValListNm(m_listTaxHsuFl, strDef)       '消費税端数区分
+                .Cells(I, enmCol.TaxHsuFl).Text = strDef
+                .Cells(I, enmCol.TaxHsuFlNm).Text = GetValListNm(m_listTaxHsuFl, strDef)       '消費税端数区分
 
                 strDef = 1
-                .Cells(I, 48).Text = strDef
-                .Cells(I, 49).Text = GetValListNm(m_listGenkakeFl, strDef)       '現掛区分
+                .Cells(I, enmCol.GenkakeFl).Text = strDef
+                .Cells(I, enmCol.GenkakeFlNm).Text = GetValListNm(m_listGenkakeFl, strDef)       '現掛区分
 
                 strDef = 0
-                .Cells(I, 52).Text = strDef
-                .Cells(I, 53).Text = GetValListNm(m_listTesuuryoFl, strDef)       '手数料奉担区分
+                .Cells(I, enmCol.TesuuryoFl).Text = strDef
+                .Cells(I, enmCol.TesuuryoFlNm).Text = GetValListNm(m_listTesuuryoFl, strDef)       '手数料奉担区分
 
-                .Cells(I, 54).Value = 0              '手形サイト
+                .Cells(I, enmCol.TegataSite).Value = 0              '手形サイト
 
-                .Cells(I, 74).Text = "        "          '与信常備終了日
-                .Cells(I, 75).Value = 0            '与信常備限度額
-                .Cells(I, 76).Text = "        "          '与信臨時終了日
-                .Cells(I, 77).Value = 0            '与信臨時限度額
+                .Cells(I, enmCol.Ysn_t_day).Text = "        "          '与信常備終了日
+                .Cells(I, enmCol.Ysn_t_gak).Value = 0            '与信常備限度額
+                .Cells(I, enmCol.Ysn_r_day).Text = "        "          '与信臨時終了日
+                .Cells(I, enmCol.Ysn_r_gak).Value = 0            '与信臨時限度額
 
                 strDef = FK01.gunyHOSYO_SEQ_KBN_INI
-                .Cells(I, 78).Text = strDef
-                .Cells(I, 79).Text = GetValListNm(m_listHosyoSeqFl, strDef)       '保証請求区分
-                .Cells(I, 80).Value = 0            '保証日数
+                .Cells(I, enmCol.HosyoSeqKbn).Text = strDef
+                .Cells(I, enmCol.HosyoSeqKbnNm).Text = GetValListNm(m_listHosyoSeqFl, strDef)       '保証請求区分
+                .Cells(I, enmCol.HosyoNissu).Value = 0            '保証日数
 
                 strDef = 0
-                .Cells(I, 81).Text = strDef
-                .Cells(I, 82).Text = GetValListNm(m_listTkaSyurui, strDef)       '販売単価種類
+                .Cells(I, enmCol.TkaSyurui).Text = strDef
+                .Cells(I, enmCol.TkaSyuruiNm).Text = GetValListNm(m_listTkaSyurui, strDef)       '販売単価種類
 
                 ' Value stores the number itself in these integer-styled cells; 100 is the default
                 ' rate for sales, rental and basic-fee prices.
-                .Cells(I, 83).Value = 100             '販売単価掛率
+                .Cells(I, enmCol.TkaKakeRate).Value = 100             '販売単価掛率
 
                 strDef = 0
-                .Cells(I, 84).Text = strDef
-                .Cells(I, 85).Text = GetValListNm(m_listTkaSyuruiRent, strDef)       'レンタル単価種類
+                .Cells(I, enmCol.TkaSyuruiRent).Text = strDef
+                .Cells(I, enmCol.TkaSyuruiRentNm).Text = GetValListNm(m_listTkaSyuruiRent, strDef)       'レンタル単価種類
 
-                .Cells(I, 86).Value = 100            'レンタル単価掛率
+                .Cells(I, enmCol.TkaKakeRateRent).Value = 100            'レンタル単価掛率
 
                 strDef = 0
-                .Cells(I, 87).Text = strDef
-                .Cells(I, 88).Text = GetValListNm(m_listTkaSyuruiKihon, strDef)       '基本料単価種類
+                .Cells(I, enmCol.TkaSyuruiKihon).Text = strDef
+                .Cells(I, enmCol.TkaSyuruiKihonNm).Text = GetValListNm(m_listTkaSyuruiKihon, strDef)       '基本料単価種類
 
-                .Cells(I, 89).Value = 100            '基本料単価掛率
-
-                strDef = 1
-                .Cells(I, 90).Text = strDef
-                .Cells(I, 91).Text = GetValListNm(m_listNhnPrnFl, strDef)       '納品書印刷区分
+                .Cells(I, enmCol.TkaKakeRateKihon).Value = 100            '基本料単価掛率
 
                 strDef = 1
-                .Cells(I, 92).Text = strDef
-                .Cells(I, 93).Text = GetValListNm(m_listNhnSeqPrnFl, strDef)       '納品請求書印刷区分
+                .Cells(I, enmCol.NhnPrnFl).Text = strDef
+                .Cells(I, enmCol.NhnPrnFlNm).Text = GetValListNm(m_listNhnPrnFl, strDef)       '納品書印刷区分
 
                 strDef = 1
-                .Cells(I, 94).Text = strDef
-                .Cells(I, 95).Text = GetValListNm(m_listHikitoriPrnFl, strDef)       '引取書印刷区分
+                .Cells(I, enmCol.NhnSeqPrnFl).Text = strDef
+                .Cells(I, enmCol.NhnSeqPrnFlNm).Text = GetValListNm(m_listNhnSeqPrnFl, strDef)       '納品請求書印刷区分
 
                 strDef = 1
-                .Cells(I, 96).Text = strDef
-                .Cells(I, 97).Text = GetValListNm(m_listKensyuPrnFl, strDef)       '検収報告書印刷区分
+                .Cells(I, enmCol.HikitoriPrnFl).Text = strDef
+                .Cells(I, enmCol.HikitoriPrnFlNm).Text = GetValListNm(m_listHikitoriPrnFl, strDef)       '引取書印刷区分
+
+                strDef = 1
+                .Cells(I, enmCol.KensyuPrnFl).Text = strDef
+                .Cells(I, enmCol.KensyuPrnFlNm).Text = GetValListNm(m_listKensyuPrnFl, strDef)       '検収報告書印刷区分
 
                 ' Column 63 carries the checkbox style, so it takes a Boolean, unchecked for a new
                 ' customer.
-                .Cells(I, 63).Value = False
+                .Cells(I, enmCol.JidoHikiYouhi).Value = False
 
                 strDef = "1"
-                .Cells(I, 64).Value = strDef
-                .Cells(I, 65).Text = GetValListNm(m_listJidoHikiKozaFl, strDef)       '自動引落区分
+                .Cells(I, enmCol.JidoHikiKozaFl).Value = strDef
+                .Cells(I, enmCol.JidoHikiKozaFlNm).Text = GetValListNm(m_listJidoHikiKozaFl, strDef)       '自動引落区分
 
                 strDef = 1
-                .Cells(I, 70).Value = strDef
-                .Cells(I, 71).Text = GetValListNm(m_listJidoKozaSyu, strDef)       '口座種別
+                .Cells(I, enmCol.JidoKozaSyu).Value = strDef
+                .Cells(I, enmCol.JidoKozaSyuNm).Text = GetValListNm(m_listJidoKozaSyu, strDef)       '口座種別
 
                 strDef = 1
-                .Cells(I, 19).Text = strDef
-                .Cells(I, 20).Text = GetValListNm(m_listSiyoKbn, strDef)       '使用区分
+                .Cells(I, enmCol.SiyoKbn).Text = strDef
+                .Cells(I, enmCol.SiyoKbnNm).Text = GetValListNm(m_listSiyoKbn, strDef)       '使用区分
 
-                .Cells(I, 105).Text = CreateSeiqSimString("", 0)    '最終請求締切日
-                .Cells(I, 106).Text = CreateSeiqKakuteiString("")    '最終請求確定日
+                .Cells(I, enmCol.SeiqSimYmd).Text = CreateSeiqSimString("", 0)    '最終請求締切日
+                .Cells(I, enmCol.SeiqKakuteiYmd).Text = CreateSeiqKakuteiString("")    '最終請求確定日
                 ' A new row starts at zero updates.
-                .Cells(I, 110).Text = "0"    '更新回数
-                .Cells(I, 111).Text = ""    '前回来場日
+                .Cells(I, enmCol.Cnter).Text = "0"    '更新回数
+                .Cells(I, enmCol.PreJigyouCd).Text = ""    '前回来場日
 
                 '----------------------'
                 ' 処理区分に応じた設定 '
@@ -195,17 +195,17 @@ Partial Public Class FRM_M32_001
                 gType.Initialize(True)
 
                 ' 得意先の設定
-                .Cells(I, 5).Text = gType.KEISYO_NM                         '敬称
+                .Cells(I, enmCol.KeisyoNm).Text = gType.KEISYO_NM                         '敬称
 
                 ' 請求書の設定
-                .Cells(I, 42).Text = CStr(gType.TAX_PROC_FL)                             '税処理区分
-                .Cells(I, 43).Text = GetValListNm(m_listTaxProcFl, gType.TAX_PROC_FL)                             '税処理区分
-                .Cells(I, 44).Text = CStr(gType.TAX_GENBA_BETU)                             '現場別請求時外税区分
-                .Cells(I, 45).Text = GetValListNm(m_listTaxGenbaBetu, gType.TAX_GENBA_BETU)                             '現場別請求時外税区分
-                .Cells(I, 46).Text = CStr(gType.TAX_HSU_FL)                             '消費税端数区分
-                .Cells(I, 47).Text = GetValListNm(m_listTaxHsuFl, gType.TAX_HSU_FL)                             '消費税端数区分
-                .Cells(I, 40).Text = CStr(gType.KNG_HSU_FL)                             '金額端数区分
-                .Cells(I, 41).Text = GetValListNm(m_listKngHsuFl, gType.KNG_HSU_FL)                             '金額端数区分
+                .Cells(I, enmCol.TaxProcFl).Text = CStr(gType.TAX_PROC_FL)                             '税処理区分
+                .Cells(I, enmCol.TaxProcFlNm).Text = GetValListNm(m_listTaxProcFl, gType.TAX_PROC_FL)                             '税処理区分
+                .Cells(I, enmCol.TaxGenbaBetu).Text = CStr(gType.TAX_GENBA_BETU)                             '現場別請求時外税区分
+                .Cells(I, enmCol.TaxGenbaBetuNm).Text = GetValListNm(m_listTaxGenbaBetu, gType.TAX_GENBA_BETU)                             '現場別請求時外税区分
+                .Cells(I, enmCol.TaxHsuFl).Text = CStr(gType.TAX_HSU_FL)                             '消費税端数区分
+                .Cells(I, enmCol.TaxHsuFlNm).Text = GetValListNm(m_listTaxHsuFl, gType.TAX_HSU_FL)                             '消費税端数区分
+                .Cells(I, enmCol.KngHsuFl).Text = CStr(gType.KNG_HSU_FL)                             '金額端数区分
+                .Cells(I, enmCol.KngHsuFlNm).Text = GetValListNm(m_listKngHsuFl, gType.KNG_HSU_FL)                             '金額端数区分
 
                 '行ロック処理
                 If SetSpdCellLock(I, I, errMsg) < 0 Then

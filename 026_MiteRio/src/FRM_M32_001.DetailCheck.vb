@@ -44,7 +44,7 @@ Partial Public Class FRM_M32_001
                 ' the question is shown; on Yes it is disabled again, but on No it stays enabled
                 ' with the editor left open.
                 Me.ActiveControl = spdMaster
-                Call ShowEditor(PI_RowIdx, 60)
+                Call ShowEditor(PI_RowIdx, enmCol.BugyoTorisk)
                 ' Button2 makes No the default, so pressing Enter rejects the shared code.
                 If MessageBox.Show("奉行取引先「" & m_targetHjo.hjoCd & "」は他の得意先「" & strArySetTok & "」で既に使用されていますがよろしいですか？", "得意先登録", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.No Then
                     Exit Function
@@ -62,7 +62,7 @@ Partial Public Class FRM_M32_001
 
                     Me.Enabled = True
                     Me.ActiveControl = spdMaster
-                    Call ShowEditor(PI_RowIdx, 60)
+                    Call ShowEditor(PI_RowIdx, enmCol.BugyoTorisk)
                     If MessageBox.Show("奉行取引先「" & m_targetHjo.hjoCd & "」は他の得意先「" & strArySetTok & "」で既に使用されていますがよろしいですか？", "得意先登録", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.No Then
                         Exit Function
                     End If
@@ -129,7 +129,7 @@ Partial Public Class FRM_M32_001
                 Me.ActiveControl = spdMaster
                 ' On No the form stays enabled and the editor stays open on this cell; on Yes both
                 ' are put back.
-                Call ShowEditor(PI_RowIdx, 61)
+                Call ShowEditor(PI_RowIdx, enmCol.DaijinHjo)
                 If MessageBox.Show("大蔵大臣補助「" & m_targetHjo.hjoCd & "」は他の得意先「" & strArySetTok & "」で既に使用されていますがよろしいですか？", "得意先登録", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.No Then
                     Exit Function
                 End If
@@ -146,7 +146,7 @@ Partial Public Class FRM_M32_001
 
                     Me.Enabled = True
                     Me.ActiveControl = spdMaster
-                    Call ShowEditor(PI_RowIdx, 61)
+                    Call ShowEditor(PI_RowIdx, enmCol.DaijinHjo)
                     If MessageBox.Show("大蔵大臣補助「" & m_targetHjo.hjoCd & "」は他の得意先「" & strArySetTok & "」で既に使用されていますがよろしいですか？", "得意先登録", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.No Then
                         Exit Function
                     End If

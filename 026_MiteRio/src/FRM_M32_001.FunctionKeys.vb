@@ -56,123 +56,123 @@ Partial Public Class FRM_M32_001
                     ' the list order one to one.
                     For lngRow As Integer = 0 To Me.m_tokskData.Count - 1
                         '変更なし
-                        .Cells(lngRow, 2).Text = Trim(Me.m_tokskData(lngRow).CD)
-                        .Cells(lngRow, 3).Text = Trim(Me.m_tokskData(lngRow).NM1)
-                        .Cells(lngRow, 4).Text = Trim(Me.m_tokskData(lngRow).NM2)
-                        .Cells(lngRow, 5).Text = Trim(Me.m_tokskData(lngRow).KEISYO_NM)
-                        .Cells(lngRow, 6).Text = Trim(Me.m_tokskData(lngRow).RM)
-                        .Cells(lngRow, 7).Text = Trim(Me.m_tokskData(lngRow).POST_NO)
-                        .Cells(lngRow, 8).Text = Trim(Me.m_tokskData(lngRow).ADR1)
-                        .Cells(lngRow, 9).Text = Trim(Me.m_tokskData(lngRow).ADR2)
-                        .Cells(lngRow, 10).Text = Trim(Me.m_tokskData(lngRow).TELNO)
-                        .Cells(lngRow, 11).Text = Trim(Me.m_tokskData(lngRow).FAXNO)
-                        .Cells(lngRow, 12).Text = Trim(Me.m_tokskData(lngRow).MAIL)
-                        .Cells(lngRow, 13).Text = Trim(Me.m_tokskData(lngRow).URL)
-                        .Cells(lngRow, 14).Text = Trim(Me.m_tokskData(lngRow).KM)
-                        .Cells(lngRow, 15).Text = Trim(Me.m_tokskData(lngRow).BIKOU)
-                        .Cells(lngRow, 16).Text = Trim(Me.m_tokskData(lngRow).BIKOU2)
-                        .Cells(lngRow, 17).Text = Trim(Me.m_tokskData(lngRow).BIKOU3)
-                        .Cells(lngRow, 18).Text = Trim(Me.m_tokskData(lngRow).GOTANTOU)
-                        .Cells(lngRow, 21).Text = Trim(Me.m_tokskData(lngRow).EIG_TNT_CD)
-                        .Cells(lngRow, 22).Text = Trim(Me.m_tokskData(lngRow).EIG_TNT_RM)
-                        .Cells(lngRow, 23).Text = Trim(Me.m_tokskData(lngRow).JIGYOU_CD)
-                        .Cells(lngRow, 24).Text = Trim(Me.m_tokskData(lngRow).JIGYOU_RM)
+                        .Cells(lngRow, enmCol.Cd).Text = Trim(Me.m_tokskData(lngRow).CD)
+                        .Cells(lngRow, enmCol.Nm1).Text = Trim(Me.m_tokskData(lngRow).NM1)
+                        .Cells(lngRow, enmCol.Nm2).Text = Trim(Me.m_tokskData(lngRow).NM2)
+                        .Cells(lngRow, enmCol.KeisyoNm).Text = Trim(Me.m_tokskData(lngRow).KEISYO_NM)
+                        .Cells(lngRow, enmCol.Rm).Text = Trim(Me.m_tokskData(lngRow).RM)
+                        .Cells(lngRow, enmCol.PostNo).Text = Trim(Me.m_tokskData(lngRow).POST_NO)
+                        .Cells(lngRow, enmCol.Adr1).Text = Trim(Me.m_tokskData(lngRow).ADR1)
+                        .Cells(lngRow, enmCol.Adr2).Text = Trim(Me.m_tokskData(lngRow).ADR2)
+                        .Cells(lngRow, enmCol.Telno).Text = Trim(Me.m_tokskData(lngRow).TELNO)
+                        .Cells(lngRow, enmCol.Faxno).Text = Trim(Me.m_tokskData(lngRow).FAXNO)
+                        .Cells(lngRow, enmCol.Mail).Text = Trim(Me.m_tokskData(lngRow).MAIL)
+                        .Cells(lngRow, enmCol.Url).Text = Trim(Me.m_tokskData(lngRow).URL)
+                        .Cells(lngRow, enmCol.Km).Text = Trim(Me.m_tokskData(lngRow).KM)
+                        .Cells(lngRow, enmCol.Bikou).Text = Trim(Me.m_tokskData(lngRow).BIKOU)
+                        .Cells(lngRow, enmCol.Bikou2).Text = Trim(Me.m_tokskData(lngRow).BIKOU2)
+                        .Cells(lngRow, enmCol.Bikou3).Text = Trim(Me.m_tokskData(lngRow).BIKOU3)
+                        .Cells(lngRow, enmCol.Gotantou).Text = Trim(Me.m_tokskData(lngRow).GOTANTOU)
+                        .Cells(lngRow, enmCol.EigTntCd).Text = Trim(Me.m_tokskData(lngRow).EIG_TNT_CD)
+                        .Cells(lngRow, enmCol.EigTntRm).Text = Trim(Me.m_tokskData(lngRow).EIG_TNT_RM)
+                        .Cells(lngRow, enmCol.JigyouCd).Text = Trim(Me.m_tokskData(lngRow).JIGYOU_CD)
+                        .Cells(lngRow, enmCol.JigyouRm).Text = Trim(Me.m_tokskData(lngRow).JIGYOU_RM)
                         ' A code column is followed by a name column looked up in the matching
                         ' value list, e.g. the code in 25 and its name in 26.
-                        .Cells(lngRow, 25).Text = Me.m_tokskData(lngRow).OYA_FL
-                        .Cells(lngRow, 26).Text = MstDef.GetValListNm(MDL_M32_Main.m_listSeqSiyoKbn, Me.m_tokskData(lngRow).OYA_FL)
-                        .Cells(lngRow, 27).Text = Trim(Me.m_tokskData(lngRow).SEQSK_CD)
-                        .Cells(lngRow, 33).Text = Trim(Me.m_tokskData(lngRow).NYUKIN_GRP_KBN)
-                        .Cells(lngRow, 28).Value = Me.m_tokskData(lngRow).SIME_TYPE
-                        .Cells(lngRow, 30).Value = Me.m_tokskData(lngRow).SIME_YMD1
-                        .Cells(lngRow, 31).Value = Me.m_tokskData(lngRow).CHUKET_MD
-                        .Cells(lngRow, 32).Value = Me.m_tokskData(lngRow).HONKET_MD
-                        .Cells(lngRow, 29).Text = Me.CreateSimeTypeString(lngRow)
+                        .Cells(lngRow, enmCol.OyaFl).Text = Me.m_tokskData(lngRow).OYA_FL
+                        .Cells(lngRow, enmCol.OyaFlNm).Text = MstDef.GetValListNm(MDL_M32_Main.m_listSeqSiyoKbn, Me.m_tokskData(lngRow).OYA_FL)
+                        .Cells(lngRow, enmCol.SeqskCd).Text = Trim(Me.m_tokskData(lngRow).SEQSK_CD)
+                        .Cells(lngRow, enmCol.NyukinGrpKbn).Text = Trim(Me.m_tokskData(lngRow).NYUKIN_GRP_KBN)
+                        .Cells(lngRow, enmCol.SimeType).Value = Me.m_tokskData(lngRow).SIME_TYPE
+                        .Cells(lngRow, enmCol.SimeYmd1).Value = Me.m_tokskData(lngRow).SIME_YMD1
+                        .Cells(lngRow, enmCol.ChuketMd).Value = Me.m_tokskData(lngRow).CHUKET_MD
+                        .Cells(lngRow, enmCol.HonketMd).Value = Me.m_tokskData(lngRow).HONKET_MD
+                        .Cells(lngRow, enmCol.SimeTypeNm).Text = Me.CreateSimeTypeString(lngRow)
                         ' The String.Trim member is used here, not the Trim function. Unlike
                         ' Trim(), it needs a value that is not Nothing, so these fields must
                         ' always be set.
-                        .Cells(lngRow, 34).Text = Me.m_tokskData(lngRow).KAISYU_CD1.Trim
-                        .Cells(lngRow, 35).Text = Me.m_tokskData(lngRow).KAISYU_CD_TUDO.Trim
-                        .Cells(lngRow, 36).Text = Me.m_tokskData(lngRow).CHUKET_KAISYU_CD.Trim
-                        .Cells(lngRow, 37).Text = Me.m_tokskData(lngRow).HONKET_KAISYU_CD.Trim
-                        .Cells(lngRow, 38).Text = Me.m_tokskData(lngRow).SEK_PRN_FL
-                        .Cells(lngRow, 39).Text = MstDef.GetValListNm(MDL_M32_Main.m_listSekPrnFl, Me.m_tokskData(lngRow).SEK_PRN_FL)
-                        .Cells(lngRow, 40).Text = Me.m_tokskData(lngRow).KNG_HSU_FL
-                        .Cells(lngRow, 41).Text = MstDef.GetValListNm(MDL_M32_Main.m_listKngHsuFl, Me.m_tokskData(lngRow).KNG_HSU_FL)
-                        .Cells(lngRow, 42).Text = Me.m_tokskData(lngRow).TAX_PROC_FL
-                        .Cells(lngRow, 43).Text = MstDef.GetValListNm(MDL_M32_Main.m_listTaxProcFl, Me.m_tokskData(lngRow).TAX_PROC_FL)
-                        .Cells(lngRow, 44).Text = Me.m_tokskData(lngRow).TAX_GENBA_BETU
-                        .Cells(lngRow, 45).Text = MstDef.GetValListNm(MDL_M32_Main.m_listTaxGenbaBetu, Me.m_tokskData(lngRow).TAX_GENBA_BETU)
-                        .Cells(lngRow, 46).Text = Me.m_tokskData(lngRow).TAX_HSU_FL
-                        .Cells(lngRow, 47).Text = MstDef.GetValListNm(MDL_M32_Main.m_listTaxHsuFl, Me.m_tokskData(lngRow).TAX_HSU_FL)
+                        .Cells(lngRow, enmCol.KaisyuCd1).Text = Me.m_tokskData(lngRow).KAISYU_CD1.Trim
+                        .Cells(lngRow, enmCol.KaisyuCdTudo).Text = Me.m_tokskData(lngRow).KAISYU_CD_TUDO.Trim
+                        .Cells(lngRow, enmCol.ChuketKaisyuCd).Text = Me.m_tokskData(lngRow).CHUKET_KAISYU_CD.Trim
+                        .Cells(lngRow, enmCol.HonketKaisyuCd).Text = Me.m_tokskData(lngRow).HONKET_KAISYU_CD.Trim
+                        .Cells(lngRow, enmCol.SekPrnFl).Text = Me.m_tokskData(lngRow).SEK_PRN_FL
+                        .Cells(lngRow, enmCol.SekPrnFlNm).Text = MstDef.GetValListNm(MDL_M32_Main.m_listSekPrnFl, Me.m_tokskData(lngRow).SEK_PRN_FL)
+                        .Cells(lngRow, enmCol.KngHsuFl).Text = Me.m_tokskData(lngRow).KNG_HSU_FL
+                        .Cells(lngRow, enmCol.KngHsuFlNm).Text = MstDef.GetValListNm(MDL_M32_Main.m_listKngHsuFl, Me.m_tokskData(lngRow).KNG_HSU_FL)
+                        .Cells(lngRow, enmCol.TaxProcFl).Text = Me.m_tokskData(lngRow).TAX_PROC_FL
+                        .Cells(lngRow, enmCol.TaxProcFlNm).Text = MstDef.GetValListNm(MDL_M32_Main.m_listTaxProcFl, Me.m_tokskData(lngRow).TAX_PROC_FL)
+                        .Cells(lngRow, enmCol.TaxGenbaBetu).Text = Me.m_tokskData(lngRow).TAX_GENBA_BETU
+                        .Cells(lngRow, enmCol.TaxGenbaBetuNm).Text = MstDef.GetValListNm(MDL_M32_Main.m_listTaxGenbaBetu, Me.m_tokskData(lngRow).TAX_GENBA_BETU)
+                        .Cells(lngRow, enmCol.TaxHsuFl).Text = Me.m_tokskData(lngRow).TAX_HSU_FL
+                        .Cells(lngRow, enmCol.TaxHsuFlNm).Text = MstDef.GetValListNm(MDL_M32_Main.m_listTaxHsuFl, Me.m_tokskData(lngRow).TAX_HSU_FL)
                         ' Column 111 receives the same JIGYOU_CD as column 23.
-                        .Cells(lngRow, 48).Text = Me.m_tokskData(lngRow).GENKAKE_FL
-                        .Cells(lngRow, 49).Text = MstDef.GetValListNm(MDL_M32_Main.m_listGenkakeFl, Me.m_tokskData(lngRow).GENKAKE_FL)
-                        .Cells(lngRow, 50).Text = Me.m_tokskData(lngRow).TOKSK_SYUBETU
-                        .Cells(lngRow, 51).Text = MstDef.GetValListNm(MDL_M32_Main.m_listTokskSyubetu, Me.m_tokskData(lngRow).TOKSK_SYUBETU)
-                        .Cells(lngRow, 52).Text = Me.m_tokskData(lngRow).TESUURYO_FL
-                        .Cells(lngRow, 53).Text = MstDef.GetValListNm(MDL_M32_Main.m_listTesuuryoFl, Me.m_tokskData(lngRow).TESUURYO_FL)
-                        .Cells(lngRow, 54).Value = Me.m_tokskData(lngRow).TEGATA_SITE
-                        .Cells(lngRow, 55).Text = Trim(Me.m_tokskData(lngRow).KOZA_CD)
-                        .Cells(lngRow, 56).Text = Trim(Me.m_tokskData(lngRow).KOZA_NM)
-                        .Cells(lngRow, 57).Text = Trim(Me.m_tokskData(lngRow).SOUSAI_SIRSK_CD)
-                        .Cells(lngRow, 58).Text = Trim(Me.m_tokskData(lngRow).SOUSAI_SIRSK_RM)
-                        .Cells(lngRow, 62).Text = Trim(Me.m_tokskData(lngRow).IRAININ_NM)
-                        .Cells(lngRow, 63).Value = Me.m_tokskData(lngRow).JIDO_HIKI_YOUHI
-                        .Cells(lngRow, 64).Value = Me.m_tokskData(lngRow).JIDO_HIKI_KOZA_FL
-                        .Cells(lngRow, 65).Text = MstDef.GetValListNm(MDL_M32_Main.m_listJidoHikiKozaFl, Me.m_tokskData(lngRow).JIDO_HIKI_KOZA_FL)
-                        .Cells(lngRow, 66).Text = Me.m_tokskData(lngRow).JIDO_BANK_CD.Trim
-                        .Cells(lngRow, 67).Text = Me.m_tokskData(lngRow).JIDO_BANK_NM.Trim
-                        .Cells(lngRow, 68).Text = Me.m_tokskData(lngRow).JIDO_SITEN_CD.Trim
-                        .Cells(lngRow, 69).Text = Me.m_tokskData(lngRow).JIDO_SITEN_NM.Trim
-                        .Cells(lngRow, 70).Text = Me.m_tokskData(lngRow).JIDO_KOZA_SYU
-                        .Cells(lngRow, 71).Text = MstDef.GetValListNm(MDL_M32_Main.m_listJidoKozaSyu, Me.m_tokskData(lngRow).JIDO_KOZA_SYU)
-                        .Cells(lngRow, 72).Text = Me.m_tokskData(lngRow).JIDO_KOZA_NO.Trim
-                        .Cells(lngRow, 73).Text = Me.m_tokskData(lngRow).JIDO_MEIGI.Trim
-                        .Cells(lngRow, 59).Text = Me.m_tokskData(lngRow).YAYOI_HJO
-                        .Cells(lngRow, 60).Text = Trim(Me.m_tokskData(lngRow).BUGYO_TORISK)
-                        .Cells(lngRow, 61).Text = Me.m_tokskData(lngRow).DAIJIN_HJO
-                        .Cells(lngRow, 74).Text = Com06_DayFmt(Trim(Me.m_tokskData(lngRow).YSN_T_DAY))
-                        .Cells(lngRow, 75).Value = Me.m_tokskData(lngRow).YSN_T_GAK
-                        .Cells(lngRow, 76).Text = Com06_DayFmt(Trim(Me.m_tokskData(lngRow).YSN_R_DAY))
-                        .Cells(lngRow, 77).Value = Me.m_tokskData(lngRow).YSN_R_GAK
-                        .Cells(lngRow, 78).Text = Me.m_tokskData(lngRow).HOSYO_SEIQ_FL
-                        .Cells(lngRow, 79).Text = MstDef.GetValListNm(MDL_M32_Main.m_listHosyoSeqFl, Me.m_tokskData(lngRow).HOSYO_SEIQ_FL)
-                        .Cells(lngRow, 80).Value = Me.m_tokskData(lngRow).HOSYO_NISSU
-                        .Cells(lngRow, 81).Text = Me.m_tokskData(lngRow).TKA_SYURUI
-                        .Cells(lngRow, 82).Text = MstDef.GetValListNm(MDL_M32_Main.m_listTkaSyurui, Me.m_tokskData(lngRow).TKA_SYURUI)
-                        .Cells(lngRow, 83).Value = Me.m_tokskData(lngRow).TKA_KAKE_RATE
-                        .Cells(lngRow, 84).Text = Me.m_tokskData(lngRow).TKA_SYURUI_RENT
-                        .Cells(lngRow, 85).Text = MstDef.GetValListNm(MDL_M32_Main.m_listTkaSyuruiRent, Me.m_tokskData(lngRow).TKA_SYURUI_RENT)
-                        .Cells(lngRow, 86).Value = Me.m_tokskData(lngRow).TKA_KAKE_RATE_RENT
-                        .Cells(lngRow, 87).Text = Me.m_tokskData(lngRow).TKA_SYURUI_KIHON
-                        .Cells(lngRow, 88).Text = MstDef.GetValListNm(MDL_M32_Main.m_listTkaSyuruiKihon, Me.m_tokskData(lngRow).TKA_SYURUI_KIHON)
-                        .Cells(lngRow, 89).Value = Me.m_tokskData(lngRow).TKA_KAKE_RATE_KIHON
-                        .Cells(lngRow, 90).Text = Me.m_tokskData(lngRow).NHN_PRN_FL
-                        .Cells(lngRow, 91).Text = MstDef.GetValListNm(MDL_M32_Main.m_listNhnPrnFl, Me.m_tokskData(lngRow).NHN_PRN_FL)
-                        .Cells(lngRow, 92).Text = Me.m_tokskData(lngRow).NHNSEQ_PRN_FL
-                        .Cells(lngRow, 93).Text = MstDef.GetValListNm(MDL_M32_Main.m_listNhnSeqPrnFl, Me.m_tokskData(lngRow).NHNSEQ_PRN_FL)
-                        .Cells(lngRow, 94).Text = Me.m_tokskData(lngRow).HIKITORI_PRN_FL
-                        .Cells(lngRow, 95).Text = MstDef.GetValListNm(MDL_M32_Main.m_listHikitoriPrnFl, Me.m_tokskData(lngRow).HIKITORI_PRN_FL)
-                        .Cells(lngRow, 96).Text = Me.m_tokskData(lngRow).KENSYU_PRN_FL
-                        .Cells(lngRow, 97).Text = MstDef.GetValListNm(MDL_M32_Main.m_listKensyuPrnFl, Me.m_tokskData(lngRow).KENSYU_PRN_FL)
-                        .Cells(lngRow, 98).Text = Trim(Me.m_tokskData(lngRow).TOKSK_BNR_CD)
-                        .Cells(lngRow, 99).Text = Trim(Me.m_tokskData(lngRow).TOKSK_BNR_NM)
-                        .Cells(lngRow, 100).Text = Trim(Me.m_tokskData(lngRow).TOKSK_KBN1)
-                        .Cells(lngRow, 101).Text = Trim(Me.m_tokskData(lngRow).TOKSK_KBN2)
-                        .Cells(lngRow, 102).Text = Trim(Me.m_tokskData(lngRow).TOKSK_KBN3)
-                        .Cells(lngRow, 103).Text = Trim(Me.m_tokskData(lngRow).TOKSK_KBN4)
-                        .Cells(lngRow, 104).Text = Trim(Me.m_tokskData(lngRow).TOKSK_KBN5)
-                        .Cells(lngRow, 19).Text = Me.m_tokskData(lngRow).SIYO_KBN
-                        .Cells(lngRow, 20).Text = MstDef.GetValListNm(MDL_M32_Main.m_listSiyoKbn, Me.m_tokskData(lngRow).SIYO_KBN)
-                        .Cells(lngRow, 105).Text = Me.CreateSeiqSimString(Me.m_tokskData(lngRow).SEIQ_SIM_YMD, Me.m_tokskData(lngRow).SEIQ_FL)
-                        .Cells(lngRow, 106).Text = Me.CreateSeiqKakuteiString(Me.m_tokskData(lngRow).SEIQ_KAKUTEI_YMD)
+                        .Cells(lngRow, enmCol.GenkakeFl).Text = Me.m_tokskData(lngRow).GENKAKE_FL
+                        .Cells(lngRow, enmCol.GenkakeFlNm).Text = MstDef.GetValListNm(MDL_M32_Main.m_listGenkakeFl, Me.m_tokskData(lngRow).GENKAKE_FL)
+                        .Cells(lngRow, enmCol.TokskSyubetu).Text = Me.m_tokskData(lngRow).TOKSK_SYUBETU
+                        .Cells(lngRow, enmCol.TokskSyubetuNm).Text = MstDef.GetValListNm(MDL_M32_Main.m_listTokskSyubetu, Me.m_tokskData(lngRow).TOKSK_SYUBETU)
+                        .Cells(lngRow, enmCol.TesuuryoFl).Text = Me.m_tokskData(lngRow).TESUURYO_FL
+                        .Cells(lngRow, enmCol.TesuuryoFlNm).Text = MstDef.GetValListNm(MDL_M32_Main.m_listTesuuryoFl, Me.m_tokskData(lngRow).TESUURYO_FL)
+                        .Cells(lngRow, enmCol.TegataSite).Value = Me.m_tokskData(lngRow).TEGATA_SITE
+                        .Cells(lngRow, enmCol.KozaCd).Text = Trim(Me.m_tokskData(lngRow).KOZA_CD)
+                        .Cells(lngRow, enmCol.KozaNm).Text = Trim(Me.m_tokskData(lngRow).KOZA_NM)
+                        .Cells(lngRow, enmCol.SousaiSirskCd).Text = Trim(Me.m_tokskData(lngRow).SOUSAI_SIRSK_CD)
+                        .Cells(lngRow, enmCol.SousaiSirskRm).Text = Trim(Me.m_tokskData(lngRow).SOUSAI_SIRSK_RM)
+                        .Cells(lngRow, enmCol.IraininNm).Text = Trim(Me.m_tokskData(lngRow).IRAININ_NM)
+                        .Cells(lngRow, enmCol.JidoHikiYouhi).Value = Me.m_tokskData(lngRow).JIDO_HIKI_YOUHI
+                        .Cells(lngRow, enmCol.JidoHikiKozaFl).Value = Me.m_tokskData(lngRow).JIDO_HIKI_KOZA_FL
+                        .Cells(lngRow, enmCol.JidoHikiKozaFlNm).Text = MstDef.GetValListNm(MDL_M32_Main.m_listJidoHikiKozaFl, Me.m_tokskData(lngRow).JIDO_HIKI_KOZA_FL)
+                        .Cells(lngRow, enmCol.JidoBankCd).Text = Me.m_tokskData(lngRow).JIDO_BANK_CD.Trim
+                        .Cells(lngRow, enmCol.JidoBankNm).Text = Me.m_tokskData(lngRow).JIDO_BANK_NM.Trim
+                        .Cells(lngRow, enmCol.JidoSitenCd).Text = Me.m_tokskData(lngRow).JIDO_SITEN_CD.Trim
+                        .Cells(lngRow, enmCol.JidoSitenNm).Text = Me.m_tokskData(lngRow).JIDO_SITEN_NM.Trim
+                        .Cells(lngRow, enmCol.JidoKozaSyu).Text = Me.m_tokskData(lngRow).JIDO_KOZA_SYU
+                        .Cells(lngRow, enmCol.JidoKozaSyuNm).Text = MstDef.GetValListNm(MDL_M32_Main.m_listJidoKozaSyu, Me.m_tokskData(lngRow).JIDO_KOZA_SYU)
+                        .Cells(lngRow, enmCol.JidoKozaNo).Text = Me.m_tokskData(lngRow).JIDO_KOZA_NO.Trim
+                        .Cells(lngRow, enmCol.JidoMeigi).Text = Me.m_tokskData(lngRow).JIDO_MEIGI.Trim
+                        .Cells(lngRow, enmCol.YayoiHjo).Text = Me.m_tokskData(lngRow).YAYOI_HJO
+                        .Cells(lngRow, enmCol.BugyoTorisk).Text = Trim(Me.m_tokskData(lngRow).BUGYO_TORISK)
+                        .Cells(lngRow, enmCol.DaijinHjo).Text = Me.m_tokskData(lngRow).DAIJIN_HJO
+                        .Cells(lngRow, enmCol.Ysn_t_day).Text = Com06_DayFmt(Trim(Me.m_tokskData(lngRow).YSN_T_DAY))
+                        .Cells(lngRow, enmCol.Ysn_t_gak).Value = Me.m_tokskData(lngRow).YSN_T_GAK
+                        .Cells(lngRow, enmCol.Ysn_r_day).Text = Com06_DayFmt(Trim(Me.m_tokskData(lngRow).YSN_R_DAY))
+                        .Cells(lngRow, enmCol.Ysn_r_gak).Value = Me.m_tokskData(lngRow).YSN_R_GAK
+                        .Cells(lngRow, enmCol.HosyoSeqKbn).Text = Me.m_tokskData(lngRow).HOSYO_SEIQ_FL
+                        .Cells(lngRow, enmCol.HosyoSeqKbnNm).Text = MstDef.GetValListNm(MDL_M32_Main.m_listHosyoSeqFl, Me.m_tokskData(lngRow).HOSYO_SEIQ_FL)
+                        .Cells(lngRow, enmCol.HosyoNissu).Value = Me.m_tokskData(lngRow).HOSYO_NISSU
+                        .Cells(lngRow, enmCol.TkaSyurui).Text = Me.m_tokskData(lngRow).TKA_SYURUI
+                        .Cells(lngRow, enmCol.TkaSyuruiNm).Text = MstDef.GetValListNm(MDL_M32_Main.m_listTkaSyurui, Me.m_tokskData(lngRow).TKA_SYURUI)
+                        .Cells(lngRow, enmCol.TkaKakeRate).Value = Me.m_tokskData(lngRow).TKA_KAKE_RATE
+                        .Cells(lngRow, enmCol.TkaSyuruiRent).Text = Me.m_tokskData(lngRow).TKA_SYURUI_RENT
+                        .Cells(lngRow, enmCol.TkaSyuruiRentNm).Text = MstDef.GetValListNm(MDL_M32_Main.m_listTkaSyuruiRent, Me.m_tokskData(lngRow).TKA_SYURUI_RENT)
+                        .Cells(lngRow, enmCol.TkaKakeRateRent).Value = Me.m_tokskData(lngRow).TKA_KAKE_RATE_RENT
+                        .Cells(lngRow, enmCol.TkaSyuruiKihon).Text = Me.m_tokskData(lngRow).TKA_SYURUI_KIHON
+                        .Cells(lngRow, enmCol.TkaSyuruiKihonNm).Text = MstDef.GetValListNm(MDL_M32_Main.m_listTkaSyuruiKihon, Me.m_tokskData(lngRow).TKA_SYURUI_KIHON)
+                        .Cells(lngRow, enmCol.TkaKakeRateKihon).Value = Me.m_tokskData(lngRow).TKA_KAKE_RATE_KIHON
+                        .Cells(lngRow, enmCol.NhnPrnFl).Text = Me.m_tokskData(lngRow).NHN_PRN_FL
+                        .Cells(lngRow, enmCol.NhnPrnFlNm).Text = MstDef.GetValListNm(MDL_M32_Main.m_listNhnPrnFl, Me.m_tokskData(lngRow).NHN_PRN_FL)
+                        .Cells(lngRow, enmCol.NhnSeqPrnFl).Text = Me.m_tokskData(lngRow).NHNSEQ_PRN_FL
+                        .Cells(lngRow, enmCol.NhnSeqPrnFlNm).Text = MstDef.GetValListNm(MDL_M32_Main.m_listNhnSeqPrnFl, Me.m_tokskData(lngRow).NHNSEQ_PRN_FL)
+                        .Cells(lngRow, enmCol.HikitoriPrnFl).Text = Me.m_tokskData(lngRow).HIKITORI_PRN_FL
+                        .Cells(lngRow, enmCol.HikitoriPrnFlNm).Text = MstDef.GetValListNm(MDL_M32_Main.m_listHikitoriPrnFl, Me.m_tokskData(lngRow).HIKITORI_PRN_FL)
+                        .Cells(lngRow, enmCol.KensyuPrnFl).Text = Me.m_tokskData(lngRow).KENSYU_PRN_FL
+                        .Cells(lngRow, enmCol.KensyuPrnFlNm).Text = MstDef.GetValListNm(MDL_M32_Main.m_listKensyuPrnFl, Me.m_tokskData(lngRow).KENSYU_PRN_FL)
+                        .Cells(lngRow, enmCol.TokskBnrCd).Text = Trim(Me.m_tokskData(lngRow).TOKSK_BNR_CD)
+                        .Cells(lngRow, enmCol.TokskBnrNm).Text = Trim(Me.m_tokskData(lngRow).TOKSK_BNR_NM)
+                        .Cells(lngRow, enmCol.TokskKbn1).Text = Trim(Me.m_tokskData(lngRow).TOKSK_KBN1)
+                        .Cells(lngRow, enmCol.TokskKbn2).Text = Trim(Me.m_tokskData(lngRow).TOKSK_KBN2)
+                        .Cells(lngRow, enmCol.TokskKbn3).Text = Trim(Me.m_tokskData(lngRow).TOKSK_KBN3)
+                        .Cells(lngRow, enmCol.TokskKbn4).Text = Trim(Me.m_tokskData(lngRow).TOKSK_KBN4)
+                        .Cells(lngRow, enmCol.TokskKbn5).Text = Trim(Me.m_tokskData(lngRow).TOKSK_KBN5)
+                        .Cells(lngRow, enmCol.SiyoKbn).Text = Me.m_tokskData(lngRow).SIYO_KBN
+                        .Cells(lngRow, enmCol.SiyoKbnNm).Text = MstDef.GetValListNm(MDL_M32_Main.m_listSiyoKbn, Me.m_tokskData(lngRow).SIYO_KBN)
+                        .Cells(lngRow, enmCol.SeiqSimYmd).Text = Me.CreateSeiqSimString(Me.m_tokskData(lngRow).SEIQ_SIM_YMD, Me.m_tokskData(lngRow).SEIQ_FL)
+                        .Cells(lngRow, enmCol.SeiqKakuteiYmd).Text = Me.CreateSeiqKakuteiString(Me.m_tokskData(lngRow).SEIQ_KAKUTEI_YMD)
 
-                        .Cells(lngRow, 107).Text = Me.m_tokskData(lngRow).TRK_YMD
-                        .Cells(lngRow, 108).Text = Me.m_tokskData(lngRow).MNT_YMD
-                        .Cells(lngRow, 109).Text = Me.m_tokskData(lngRow).INPMAN
-                        .Cells(lngRow, 110).Value = Me.m_tokskData(lngRow).CNTER
-                        .Cells(lngRow, 111).Text = Trim(Me.m_tokskData(lngRow).JIGYOU_CD)
+                        .Cells(lngRow, enmCol.TrkYmd).Text = Me.m_tokskData(lngRow).TRK_YMD
+                        .Cells(lngRow, enmCol.MntYmd).Text = Me.m_tokskData(lngRow).MNT_YMD
+                        .Cells(lngRow, enmCol.Inpman).Text = Me.m_tokskData(lngRow).INPMAN
+                        .Cells(lngRow, enmCol.Cnter).Value = Me.m_tokskData(lngRow).CNTER
+                        .Cells(lngRow, enmCol.PreJigyouCd).Text = Trim(Me.m_tokskData(lngRow).JIGYOU_CD)
                     Next lngRow
                     '背景色設定
                     If Me.SetSpdCellLock(0, .RowCount - 1, wstrMsg) < 0 Then
@@ -198,7 +198,7 @@ Partial Public Class FRM_M32_001
             Me.SetCurrentName(Me.spdMaster.ActiveSheet.ActiveRowIndex)
 
             'マウスクリック時の位置を保存
-            Me.spdMaster.ActiveSheet.SetActiveCell(0, 4)
+            Me.spdMaster.ActiveSheet.SetActiveCell(0, enmCol.Nm2)
             ' This takes two steps. First row 0 is scrolled to the top with column 4 at the left,
             ' then the active cell moves to (0,1) with Nearest, which scrolls only as far as
             ' needed to show it.
@@ -206,14 +206,14 @@ Partial Public Class FRM_M32_001
                                         FarPoint.Win.Spread.HorizontalPosition.Left)
             '(0,1)へ移動
             '前回選択位置の復元
-            Me.spdMaster.ActiveSheet.SetActiveCell(0, 1)
+            Me.spdMaster.ActiveSheet.SetActiveCell(0, enmCol.DelBtn)
             Me.spdMaster.ShowActiveCell(FarPoint.Win.Spread.VerticalPosition.Nearest,
                                         FarPoint.Win.Spread.HorizontalPosition.Nearest)
             'エディタ表示
-            Me.ShowEditor(0, 1)
+            Me.ShowEditor(0, enmCol.DelBtn)
 
             '操作説明表示
-            Me.ShowSetumei(0, 1)
+            Me.ShowSetumei(0, enmCol.DelBtn)
 
             'モード変更
             SubChangeMode(MyMode.ItiranInit)
@@ -336,7 +336,7 @@ Partial Public Class FRM_M32_001
                             ' With no row under edit, the editor reopens at (0,2) instead of the
                             ' last edited cell.
                             If Me.m_curRow < 0 Then
-                                Me.ShowEditor(0, 2)
+                                Me.ShowEditor(0, enmCol.Cd)
                             Else
                                 Me.ShowEditor(Me.m_curRow, Me.m_curCol)
                             End If
@@ -349,16 +349,16 @@ Partial Public Class FRM_M32_001
                     Me.SpdAddRow()
 
                     'マウスクリック時の位置を保存
-                    Me.spdMaster.ActiveSheet.SetActiveCell(0, 4)
+                    Me.spdMaster.ActiveSheet.SetActiveCell(0, enmCol.Nm2)
                     Me.spdMaster.ShowActiveCell(FarPoint.Win.Spread.VerticalPosition.Top,
                                                 FarPoint.Win.Spread.HorizontalPosition.Left)
                     '(0,1)へ移動
                     '前回選択位置の復元
-                    Me.spdMaster.ActiveSheet.SetActiveCell(0, 1)
+                    Me.spdMaster.ActiveSheet.SetActiveCell(0, enmCol.DelBtn)
                     Me.spdMaster.ShowActiveCell(FarPoint.Win.Spread.VerticalPosition.Nearest,
                                                 FarPoint.Win.Spread.HorizontalPosition.Nearest)
                     'エディタ表示
-                    Me.ShowEditor(0, 1)
+                    Me.ShowEditor(0, enmCol.DelBtn)
 
                     '表示中の説明をクリア
                     Me.lblSetumei.Text = ""

@@ -250,7 +250,7 @@ EXITPROC:
             PO_ErrMsg = ""
 
             '削除フラグ列ロック
-            If m_kengenDel = True Or spdMaster.ActiveSheet.Cells(PI_FirstRow, 107).Text = "" Then
+            If m_kengenDel = True Or spdMaster.ActiveSheet.Cells(PI_FirstRow, enmCol.TrkYmd).Text = "" Then
                 Call SetCellState(spdMaster.ActiveSheet, PI_FirstRow, 1, PI_LastRow, 1, Editable_Skip)
                 spdMaster.ActiveSheet.Cells(PI_FirstRow, 1, PI_LastRow, 1).Locked = False
             Else
@@ -262,14 +262,14 @@ EXITPROC:
             ' column) of PI_FirstRow. The result is applied to the whole range, so callers should
             ' pass ranges whose rows are either all new or all saved. Add rights cover new rows
             ' and edit rights cover saved ones.
-            If (m_kengenAdd = True And spdMaster.ActiveSheet.Cells(PI_FirstRow, 107).Text = "") _
-                    Or (m_kengenEdt = True And spdMaster.ActiveSheet.Cells(PI_FirstRow, 107).Text <> "") Then
+            If (m_kengenAdd = True And spdMaster.ActiveSheet.Cells(PI_FirstRow, enmCol.TrkYmd).Text = "") _
+                    Or (m_kengenEdt = True And spdMaster.ActiveSheet.Cells(PI_FirstRow, enmCol.TrkYmd).Text <> "") Then
                 ' This broad unlock of columns 2 to the last column must run before the column
                 ' locks below and before SetSpdCellLock_ByLine. Each later call overrides the
                 ' state it sets on the same cells.
                 Call SetCellState(spdMaster.ActiveSheet, PI_FirstRow, 2, PI_LastRow, spdMaster.ActiveSheet.ColumnCount - 1, Editable_NoSkip)
                 ' Saved rows keep their code fixed; only new rows may enter one.
-                If spdMaster.ActiveSheet.Cells(PI_FirstRow, 107).Text <> "" Then
+                If spdMaster.ActiveSheet.Cells(PI_FirstRow, enmCol.TrkYmd).Text <> "" Then
                     'ロックする列　コード列
                     Call SetCellState(spdMaster.ActiveSheet, PI_FirstRow, 2, PI_LastRow, 2, UnEditable_Skip)
                 End If
@@ -349,7 +349,7 @@ EXITPROC:
                 ' 27. It also locks every billing, tax, account, accounting-link and credit
                 ' column. Any other value does the reverse. Text that is not numeric throws, and
                 ' the method returns -255.
-                If CInt(spdMaster.ActiveSheet.Cells(r, 25).Value) = 0 Then
+                If CInt(spdMaster.ActiveSheet.Cells(r, enmCol.OyaFl).Value) = 0 Then
                     unLockCells.Add(New Point(27, r))               '請求先コード
                     LockCells.Add(New Point(33, r))                 '得意先入金グループコード
                     LockCells.Add(New Point(28, r))                 '締日算出方法区分
@@ -385,7 +385,7 @@ EXITPROC:
                     LockCells.Add(New Point(62, r))                 '振込依頼人名
                     ' Column 63 has Locked set directly here, and its SetCellState entry is
                     ' applied later in the loop after the row scan.
-                    spdMaster.ActiveSheet.Cells(r, 63).Locked = True
+                    spdMaster.ActiveSheet.Cells(r, enmCol.JidoHikiYouhi).Locked = True
                     LockCells.Add(New Point(63, r))                 'FB振込区分
                     LockCells.Add(New Point(65, r))                 '引落口座指定
                     LockCells.Add(New Point(66, r))                 '引落銀行ｺｰﾄﾞ
@@ -419,7 +419,7 @@ EXITPROC:
                     unLockCells.Add(New Point(43, r))                 '消費税課税区分
                     ' Columns 44 and 45 are editable only when hidden column 42 shows exactly "0".
                     ' Any other text, including an empty cell, locks them.
-                    If CStr(spdMaster.ActiveSheet.Cells(r, 42).Text) = CStr(0) Then
+                    If CStr(spdMaster.ActiveSheet.Cells(r, enmCol.TaxProcFl).Text) = CStr(genmTaxProcFl.SeiqSoto) Then
                         unLockCells.Add(New Point(44, r))                 '現場別請求時外税区分
                         unLockCells.Add(New Point(45, r))                 '現場別請求時外税区分
                     Else
@@ -446,14 +446,14 @@ EXITPROC:
                     unLockCells.Add(New Point(77, r))                 '与信臨時予算(追加)限度額
 
                     unLockCells.Add(New Point(62, r))                 '振込依頼人名
-                    spdMaster.ActiveSheet.Cells(r, 63).Locked = False
+                    spdMaster.ActiveSheet.Cells(r, enmCol.JidoHikiYouhi).Locked = False
                     unLockCells.Add(New Point(63, r))                 'FB振込区分
                     '事業所別
                     unLockCells.Add(New Point(65, r))                 '引落口座指定
                     ' The debit bank and account columns 66 to 73 are editable only when hidden
                     ' column 64 is non-zero. When it is zero or empty they stay locked, even
                     ' though column 65 stays editable.
-                    If CInt(spdMaster.ActiveSheet.Cells(r, 64).Value) = 0 Then
+                    If CInt(spdMaster.ActiveSheet.Cells(r, enmCol.JidoHikiKozaFl).Value) = 0 Then
                         '事業所ごとでない場合
                         LockCells.Add(New Point(66, r))                 '引落銀行ｺｰﾄﾞ
                         LockCells.Add(New Point(67, r))                 '引落銀行名

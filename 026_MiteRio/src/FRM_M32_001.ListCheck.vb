@@ -32,13 +32,13 @@ Partial Public Class FRM_M32_001
                     ' The active cell first moves to column 6 with Top/Left so the grid scrolls
                     ' the new row into view. It then moves to column 1 with Nearest so the grid
                     ' does not jump sideways again.
-                    spdMaster.ActiveSheet.SetActiveCell(motoRowIdx, 6)
+                    spdMaster.ActiveSheet.SetActiveCell(motoRowIdx, enmCol.Rm)
                     spdMaster.ShowActiveCell(FarPoint.Win.Spread.VerticalPosition.Top, FarPoint.Win.Spread.HorizontalPosition.Left)
-                    spdMaster.ActiveSheet.SetActiveCell(motoRowIdx, 1)
+                    spdMaster.ActiveSheet.SetActiveCell(motoRowIdx, enmCol.DelBtn)
                     spdMaster.ShowActiveCell(FarPoint.Win.Spread.VerticalPosition.Nearest, FarPoint.Win.Spread.HorizontalPosition.Nearest)
-                    ShowEditor(motoRowIdx, 2)
+                    ShowEditor(motoRowIdx, enmCol.Cd)
                     '説明欄表示
-                    ShowSetumei(motoRowIdx, 2)
+                    ShowSetumei(motoRowIdx, enmCol.Cd)
                     spdSheet = Nothing
                     Me.SubChangeMode(MyMode.ItiranChanged)
                 Case enmTaisyo.Kobetu
@@ -210,11 +210,11 @@ Partial Public Class FRM_M32_001
                         If m_canUseYayoi Or m_canUseBugyo_i Or m_canUseDaijin Then
                             Dim hjo As New hjoCheck
                             If m_canUseYayoi Then
-                                hjo.hjoCd = spdSheet.Cells(j, 59).Text
+                                hjo.hjoCd = spdSheet.Cells(j, enmCol.YayoiHjo).Text
                             ElseIf m_canUseBugyo_i Then
-                                hjo.hjoCd = spdSheet.Cells(j, 60).Text
+                                hjo.hjoCd = spdSheet.Cells(j, enmCol.BugyoTorisk).Text
                             Else
-                                hjo.hjoCd = spdSheet.Cells(j, 61).Text
+                                hjo.hjoCd = spdSheet.Cells(j, enmCol.DaijinHjo).Text
                             End If
                             hjo.rowIdx = j
                             hjoList.Add(hjo)
@@ -226,8 +226,8 @@ Partial Public Class FRM_M32_001
                         '別の使用事業ならば削除不可
                         If gstrInpYaku <> FKDef.genmYaku.OtherJigyoOK _
                             AndAlso spdSheet.Cells(j, m_trkCol).Text <> "" _
-                            AndAlso spdSheet.Cells(j, 111).Text.Trim() <> "" _
-                             AndAlso gstrInpJigyou.Trim() <> spdSheet.Cells(j, 111).Text.Trim() Then
+                            AndAlso spdSheet.Cells(j, enmCol.PreJigyouCd).Text.Trim() <> "" _
+                             AndAlso gstrInpJigyou.Trim() <> spdSheet.Cells(j, enmCol.PreJigyouCd).Text.Trim() Then
 
                             msgText = "他事業所データの変更権限がないので削除できません"
                             errRow = j
@@ -243,7 +243,7 @@ Partial Public Class FRM_M32_001
                             ' The balance check runs unless column 19 is 1. A return of
                             ' GENKI_CHK_ERR (15) is a validation failure on the code cell, and any
                             ' other value of 0 or more passes.
-                            If CInt(spdSheet.Cells(j, 19).Text) <> 1 Then
+                            If CInt(spdSheet.Cells(j, enmCol.SiyoKbn).Text) <> 1 Then
                                 RetInt = m_clsToksk.FncCheck_HenkZan(
                                     spdSheet.Cells(j, Me.m_cdCol).Text,
                                     msgText)
@@ -256,10 +256,10 @@ Partial Public Class FRM_M32_001
                             End If
 
                             '請求先として使用しない場合、他の得意先から請求先に指定されていないかチェック
-                            If CInt(spdSheet.Cells(j, 25).Value) = 0 Then
+                            If CInt(spdSheet.Cells(j, enmCol.OyaFl).Value) = 0 Then
                                 Dim tmpOyaCdList As String = ""
                                 RetInt = m_clsToksk.FncCheckOyaSiyo(
-                                    spdSheet.Cells(j, 2).Text,
+                                    spdSheet.Cells(j, enmCol.Cd).Text,
                                     tmpOyaCdList,
                                     msgText)
                                 If RetInt < 0 Then
@@ -276,11 +276,11 @@ Partial Public Class FRM_M32_001
                             If m_canUseYayoi Or m_canUseBugyo_i Or m_canUseDaijin Then
                                 Dim hjo As New hjoCheck
                                 If m_canUseYayoi Then
-                                    hjo.hjoCd = spdSheet.Cells(j, 59).Text
+                                    hjo.hjoCd = spdSheet.Cells(j, enmCol.YayoiHjo).Text
                                 ElseIf m_canUseBugyo_i Then
-                                    hjo.hjoCd = spdSheet.Cells(j, 60).Text
+                                    hjo.hjoCd = spdSheet.Cells(j, enmCol.BugyoTorisk).Text
                                 ElseIf m_canUseDaijin Then
-                                    hjo.hjoCd = spdSheet.Cells(j, 61).Text
+                                    hjo.hjoCd = spdSheet.Cells(j, enmCol.DaijinHjo).Text
                                 End If
                                 hjo.rowIdx = j
                                 hjoList.Add(hjo)
@@ -306,7 +306,7 @@ jump:
                         Exit Try
                     End If
 
-                    If spdSheet.Cells(j, 21).Text = "" Then
+                    If spdSheet.Cells(j, enmCol.EigTntCd).Text = "" Then
                         '営業担当者
                         msgText = "営業担当者を入力して下さい。"
                         errRow = j
@@ -316,42 +316,42 @@ jump:
 
                     ' Blank collection-method codes default to "0000", so every checked row is
                     ' saved with a value in columns 34 to 37.
-                    If spdSheet.Cells(j, 34).Text = "" Then
+                    If spdSheet.Cells(j, enmCol.KaisyuCd1).Text = "" Then
                         '締日１の回収方法
-                        spdSheet.Cells(j, 34).Text = "0000"
+                        spdSheet.Cells(j, enmCol.KaisyuCd1).Text = "0000"
                     End If
 
-                    If spdSheet.Cells(j, 35).Text = "" Then
+                    If spdSheet.Cells(j, enmCol.KaisyuCdTudo).Text = "" Then
                         '都度用回収方法
-                        spdSheet.Cells(j, 35).Text = "0000"
+                        spdSheet.Cells(j, enmCol.KaisyuCdTudo).Text = "0000"
                     End If
 
-                    If spdSheet.Cells(j, 36).Text = "" Then
+                    If spdSheet.Cells(j, enmCol.ChuketKaisyuCd).Text = "" Then
                         '現場入金掛
-                        spdSheet.Cells(j, 36).Text = "0000"
+                        spdSheet.Cells(j, enmCol.ChuketKaisyuCd).Text = "0000"
                     End If
 
-                    If spdSheet.Cells(j, 37).Text = "" Then
+                    If spdSheet.Cells(j, enmCol.HonketKaisyuCd).Text = "" Then
                         '現場入金現金が未記入ならば0000をセット
-                        spdSheet.Cells(j, 37).Text = "0000"
+                        spdSheet.Cells(j, enmCol.HonketKaisyuCd).Text = "0000"
                     End If
 
                     ' A billing target bills itself, so column 27 is set to its own code (column
                     ' 2). A non-target must name a different customer.
-                    If CInt(spdSheet.Cells(j, 25).Value) = 1 Then
+                    If CInt(spdSheet.Cells(j, enmCol.OyaFl).Value) = 1 Then
                         'ここでは得意先が請求先として使用する場合
                         '請求先をコード自身にしておく
                         'クラスでのチェックを通過させるため
-                        spdSheet.Cells(j, 27).Text = spdSheet.Cells(j, 2).Text
+                        spdSheet.Cells(j, enmCol.SeqskCd).Text = spdSheet.Cells(j, enmCol.Cd).Text
                     Else
-                        If spdSheet.Cells(j, 27).Text = "" Then
+                        If spdSheet.Cells(j, enmCol.SeqskCd).Text = "" Then
                             msgText = "請求先を指定してください。"
                             errRow = j
                             errCol = 27
                             Exit Try
                         End If
 
-                        If spdSheet.Cells(j, 2).Text = spdSheet.Cells(j, 27).Text Then
+                        If spdSheet.Cells(j, enmCol.Cd).Text = spdSheet.Cells(j, enmCol.SeqskCd).Text Then
                             msgText = "請求先として使用する場合は「請求先として使用」で「使用する」を選択してください" & vbCrLf &
                                 "別の得意先を請求先にする場合は別コードの得意先を請求先に指定してください"
                             errRow = j
@@ -364,8 +364,8 @@ jump:
                     ' is the tax handling (0 = tax added at billing, 1 = tax per slip), and column
                     ' 48 = 2 is cash. Focus goes to the column one to the right of the value read,
                     ' for example 43 for 42.
-                    If CInt(spdSheet.Cells(j, 28).Value) = 2 _
-                        And CInt(spdSheet.Cells(j, 42).Value) = 0 Then
+                    If CInt(spdSheet.Cells(j, enmCol.SimeType).Value) = 2 _
+                        And CInt(spdSheet.Cells(j, enmCol.TaxProcFl).Value) = 0 Then
 
                         msgText = "都度請求の場合、税処理区分で請求時外税は選択できません"
                         errRow = j
@@ -373,8 +373,8 @@ jump:
                         Exit Try
                     End If
 
-                    If CInt(spdSheet.Cells(j, 42).Value) = 0 _
-                        And CInt(spdSheet.Cells(j, 48).Value) = 2 Then
+                    If CInt(spdSheet.Cells(j, enmCol.TaxProcFl).Value) = 0 _
+                        And CInt(spdSheet.Cells(j, enmCol.GenkakeFl).Value) = 2 Then
 
                         msgText = "税処理区分が請求時一括の場合、現掛区分に現金は設定できません"
                         errRow = j
@@ -382,8 +382,8 @@ jump:
                         Exit Try
                     End If
 
-                    If CInt(spdSheet.Cells(j, 42).Value) <> 0 _
-                        And CInt(spdSheet.Cells(j, 44).Value) = 1 Then
+                    If CInt(spdSheet.Cells(j, enmCol.TaxProcFl).Value) <> 0 _
+                        And CInt(spdSheet.Cells(j, enmCol.TaxGenbaBetu).Value) = 1 Then
 
                         msgText = "税処理区分が請求時一括ではない場合、現場別請求時外税を「する」にはできません"
                         errRow = j
@@ -391,8 +391,8 @@ jump:
                         Exit Try
                     End If
 
-                    If CInt(spdSheet.Cells(j, 42).Value) <> 0 _
-                    And CInt(spdSheet.Cells(j, 44).Value) = 1 Then
+                    If CInt(spdSheet.Cells(j, enmCol.TaxProcFl).Value) <> 0 _
+                    And CInt(spdSheet.Cells(j, enmCol.TaxGenbaBetu).Value) = 1 Then
 
                         msgText = "税処理区分が請求時一括ではない場合、現場別請求時外税を「する」にはできません"
                         errRow = j
@@ -400,24 +400,24 @@ jump:
                         Exit Try
                     End If
 
-                    If (CInt(spdSheet.Cells(j, 28).Value) = 2) AndAlso
-                        (CInt(spdSheet.Cells(j, 42).Value) = 0) Then
+                    If (CInt(spdSheet.Cells(j, enmCol.SimeType).Value) = 2) AndAlso
+                        (CInt(spdSheet.Cells(j, enmCol.TaxProcFl).Value) = 0) Then
                         msgText = "締切＝都度請求の場合、「請求時外税」は登録できません。「伝票毎外税」または「税計算なし」を指定してください"
                         errRow = j
                         errCol = 43
                         Exit Try
                     End If
 
-                    If (CInt(spdSheet.Cells(j, 28).Value) = 0) AndAlso
-                        (CInt(spdSheet.Cells(j, 48).Value) = 2) Then
+                    If (CInt(spdSheet.Cells(j, enmCol.SimeType).Value) = 0) AndAlso
+                        (CInt(spdSheet.Cells(j, enmCol.GenkakeFl).Value) = 2) Then
                         msgText = "締切＝月締の場合、現掛区分に「現金売上」は登録できません。「掛売上」を指定してください"
                         errRow = j
                         errCol = 49 '「現掛区分」の列にフォーカスするため使用
                         Exit Try
                     End If
 
-                    If (CInt(spdSheet.Cells(j, 28).Value) = 0) AndAlso
-                        (CInt(spdSheet.Cells(j, 42).Value) = 1) Then
+                    If (CInt(spdSheet.Cells(j, enmCol.SimeType).Value) = 0) AndAlso
+                        (CInt(spdSheet.Cells(j, enmCol.TaxProcFl).Value) = 1) Then
                         msgText = "締切＝月締の場合、「伝票毎外税」は登録できません。「請求時外税」または「税計算なし」を指定してください"
                         errRow = j
                         errCol = 43
@@ -430,8 +430,8 @@ jump:
                     ' rows. A blank office passes.
                     If gstrInpYaku <> FKDef.genmYaku.OtherJigyoOK Then
                         If spdSheet.Cells(j, m_trkCol).Text = "" _
-                            AndAlso spdSheet.Cells(j, 23).Text.Trim <> "" _
-                            AndAlso gstrInpJigyou.Trim() <> spdSheet.Cells(j, 23).Text.Trim Then
+                            AndAlso spdSheet.Cells(j, enmCol.JigyouCd).Text.Trim <> "" _
+                            AndAlso gstrInpJigyou.Trim() <> spdSheet.Cells(j, enmCol.JigyouCd).Text.Trim Then
 
                             msgText = "他事業所データの変更権限がないので登録できません"
                             errRow = j
@@ -440,8 +440,8 @@ jump:
                         End If
 
                         If spdSheet.Cells(j, m_trkCol).Text <> "" _
-                            AndAlso spdSheet.Cells(j, 111).Text.Trim <> "" _
-                            AndAlso gstrInpJigyou.Trim() <> spdSheet.Cells(j, 111).Text.Trim Then
+                            AndAlso spdSheet.Cells(j, enmCol.PreJigyouCd).Text.Trim <> "" _
+                            AndAlso gstrInpJigyou.Trim() <> spdSheet.Cells(j, enmCol.PreJigyouCd).Text.Trim Then
 
                             msgText = "他事業所データの変更権限がないので変更できません"
                             errRow = j
@@ -451,9 +451,9 @@ jump:
 
                     End If
 
-                    If CInt(spdSheet.Cells(j, 25).Value) = 1 Then
+                    If CInt(spdSheet.Cells(j, enmCol.OyaFl).Value) = 1 Then
 
-                        If CInt(spdSheet.Cells(j, 28).Value) = 0 And spdSheet.Cells(j, 34).Text = "" Then
+                        If CInt(spdSheet.Cells(j, enmCol.SimeType).Value) = 0 And spdSheet.Cells(j, enmCol.KaisyuCd1).Text = "" Then
 
                             msgText = "締日１の回収方法を指定してください"
                             errRow = j
@@ -461,7 +461,7 @@ jump:
                             Exit Try
                         End If
 
-                        If CInt(spdSheet.Cells(j, 28).Value) = 2 And spdSheet.Cells(j, 35).Text = "" Then
+                        If CInt(spdSheet.Cells(j, enmCol.SimeType).Value) = 2 And spdSheet.Cells(j, enmCol.KaisyuCdTudo).Text = "" Then
 
                             msgText = "都度請求用の回収方法を指定してください"
                             errRow = j
@@ -470,7 +470,7 @@ jump:
                         End If
 
                         '取引先が弥生補助を取り扱う場合
-                        If m_canUseYayoi And Trim(spdSheet.Cells(j, 59).Text) <> "" Then
+                        If m_canUseYayoi And Trim(spdSheet.Cells(j, enmCol.YayoiHjo).Text) <> "" Then
 
                             '弥生補助コードの存在チェック
                             RetInt = ErrCheckItiranYayoiHjo(j, hjoList)
@@ -480,14 +480,14 @@ jump:
 
                         End If
 
-                        If m_canUseBugyo_i And Trim(spdSheet.Cells(j, 60).Text) <> "" Then
+                        If m_canUseBugyo_i And Trim(spdSheet.Cells(j, enmCol.BugyoTorisk).Text) <> "" Then
                             RetInt = ErrCheckItiranBugyoTorisk(j, hjoList)
                             If RetInt < 0 Then
                                 Exit Try
                             End If
                         End If
 
-                        If m_canUseDaijin And Trim(spdSheet.Cells(j, 61).Text) <> "" Then
+                        If m_canUseDaijin And Trim(spdSheet.Cells(j, enmCol.DaijinHjo).Text) <> "" Then
                             RetInt = ErrCheckItiranDaijinHjo(j, hjoList)
                             If RetInt < 0 Then
                                 Exit Try
@@ -497,9 +497,9 @@ jump:
                         ' The dates are compared as trimmed strings. This follows date order only
                         ' when both use the same zero-padded, year-first format. Equal dates are
                         ' rejected, because the temporary end must come first.
-                        If Trim(spdSheet.Cells(j, 74).Text) <> "" AndAlso
-                            Trim(spdSheet.Cells(j, 76).Text) <> "" AndAlso
-                            Trim(spdSheet.Cells(j, 74).Text) <= Trim(spdSheet.Cells(j, 76).Text) Then
+                        If Trim(spdSheet.Cells(j, enmCol.Ysn_t_day).Text) <> "" AndAlso
+                            Trim(spdSheet.Cells(j, enmCol.Ysn_r_day).Text) <> "" AndAlso
+                            Trim(spdSheet.Cells(j, enmCol.Ysn_t_day).Text) <= Trim(spdSheet.Cells(j, enmCol.Ysn_r_day).Text) Then
 
                             msgText = "与信臨時終了日には、与信通常終了日より前の日付を指定してください"
                             errRow = j
@@ -510,11 +510,11 @@ jump:
                         ' For direct debit, column 64 = 0 takes the trade account in column 55.
                         ' Otherwise columns 66 to 73 hold the debit account, and columns 70 and 71
                         ' are not required.
-                        If CBool(spdSheet.Cells(j, 63).Value) Then
+                        If CBool(spdSheet.Cells(j, enmCol.JidoHikiYouhi).Value) Then
 
-                            If CInt(spdSheet.Cells(j, 64).Value) = 0 Then
+                            If CInt(spdSheet.Cells(j, enmCol.JidoHikiKozaFl).Value) = 0 Then
 
-                                If spdSheet.Cells(j, 55).Text.Trim = "" Then
+                                If spdSheet.Cells(j, enmCol.KozaCd).Text.Trim = "" Then
                                     msgText = "振替依頼で引落の口座に取引口座を使用する場合は取引口座を指定してください"
                                     errRow = j
                                     errCol = 55
@@ -522,12 +522,12 @@ jump:
                                 End If
                             Else
 
-                                If spdSheet.Cells(j, 66).Text.Trim = "" OrElse
-                                    spdSheet.Cells(j, 67).Text.Trim = "" OrElse
-                                    spdSheet.Cells(j, 68).Text.Trim = "" OrElse
-                                    spdSheet.Cells(j, 69).Text.Trim = "" OrElse
-                                    spdSheet.Cells(j, 72).Text.Trim = "" OrElse
-                                    spdSheet.Cells(j, 73).Text.Trim = "" Then
+                                If spdSheet.Cells(j, enmCol.JidoBankCd).Text.Trim = "" OrElse
+                                    spdSheet.Cells(j, enmCol.JidoBankNm).Text.Trim = "" OrElse
+                                    spdSheet.Cells(j, enmCol.JidoSitenCd).Text.Trim = "" OrElse
+                                    spdSheet.Cells(j, enmCol.JidoSitenNm).Text.Trim = "" OrElse
+                                    spdSheet.Cells(j, enmCol.JidoKozaNo).Text.Trim = "" OrElse
+                                    spdSheet.Cells(j, enmCol.JidoMeigi).Text.Trim = "" Then
 
                                     msgText = "引落口座の情報が抜けています。銀行コード～口座名義まで全て指定してください"
                                     errRow = j
@@ -538,21 +538,21 @@ jump:
                                 ' Only the length after trimming is checked, for example "0001"
                                 ' (4), "001" (3) and "1234567" (7). The characters themselves are
                                 ' not checked.
-                                If spdSheet.Cells(j, 66).Text.Trim.Length <> 4 Then
+                                If spdSheet.Cells(j, enmCol.JidoBankCd).Text.Trim.Length <> 4 Then
                                     msgText = "引落口座の銀行ｺｰﾄﾞは" & 4 & "桁を指定してください"
                                     errRow = j
                                     errCol = 66
                                     Exit Try
                                 End If
 
-                                If spdSheet.Cells(j, 68).Text.Trim.Length <> 3 Then
+                                If spdSheet.Cells(j, enmCol.JidoSitenCd).Text.Trim.Length <> 3 Then
                                     msgText = "引落口座の支店ｺｰﾄﾞは" & 3 & "桁を指定してください"
                                     errRow = j
                                     errCol = 68
                                     Exit Try
                                 End If
 
-                                If spdSheet.Cells(j, 72).Text.Trim.Length <> 7 Then
+                                If spdSheet.Cells(j, enmCol.JidoKozaNo).Text.Trim.Length <> 7 Then
                                     msgText = "引落口座の口座番号は" & 7 & "桁を指定してください"
                                     errRow = j
                                     errCol = 72
@@ -566,7 +566,7 @@ jump:
                                 Select Case i
                                     Case 0
                                         '締日1
-                                        If CInt(spdSheet.Cells(j, 30).Value) = 0 Then
+                                        If CInt(spdSheet.Cells(j, enmCol.SimeYmd1).Value) = 0 Then
                                             Continue For
                                         End If
 
@@ -577,7 +577,7 @@ jump:
                                         Continue For
                                     Case 3
                                         '現場入金掛
-                                        If spdSheet.Cells(j, 31).Text.Trim = "" Then
+                                        If spdSheet.Cells(j, enmCol.ChuketMd).Text.Trim = "" Then
                                             Continue For
 
                                         End If
@@ -585,14 +585,14 @@ jump:
                                         respos = 36
                                     Case 4
                                         '現場入金現金
-                                        If spdSheet.Cells(j, 32).Text.Trim = "" Then
+                                        If spdSheet.Cells(j, enmCol.HonketMd).Text.Trim = "" Then
                                             Continue For
                                         End If
 
                                         respos = 37
                                     Case 5
                                         '都度請求時回収方法
-                                        If CInt(spdSheet.Cells(j, 28).Value) <> 2 Then
+                                        If CInt(spdSheet.Cells(j, enmCol.SimeType).Value) <> 2 Then
                                             Continue For
                                         End If
                                         respos = 35
@@ -683,7 +683,7 @@ jump:
             ' The target is kept in a field because the predicate given to FindIndex through
             ' AddressOf takes only the list item. FindSameHjoIdx reads the target from here.
             m_targetHjo = New hjoCheck
-            m_targetHjo.hjoCd = spdSheet.Cells(PI_RowIdx, 59).Text
+            m_targetHjo.hjoCd = spdSheet.Cells(PI_RowIdx, enmCol.YayoiHjo).Text
             m_targetHjo.rowIdx = PI_RowIdx
             RetInt = m_clsToksk.FncCheckYayoiHjo(
                 spdSheet.Cells(PI_RowIdx, m_cdCol).Text,
@@ -697,7 +697,7 @@ jump:
             If RetInt = -100 Then
                 Me.Enabled = True
                 Me.ActiveControl = spdMaster
-                ShowEditor(PI_RowIdx, 59)
+                ShowEditor(PI_RowIdx, enmCol.YayoiHjo)
                 If MessageBox.Show("弥生補助「" & m_targetHjo.hjoCd & "」は他の得意先「" & rYayoiHjo & "」で既に使用されていますがよろしいですか？",
                                            "得意先登録",
                                            MessageBoxButtons.YesNo,
@@ -723,7 +723,7 @@ jump:
                     rYayoiHjo = spdSheet.Cells(PI_HjoList(sameHjoIdx).rowIdx, 2).Text & " " & spdSheet.Cells(PI_HjoList(sameHjoIdx).rowIdx, 6).Text
                     Me.Enabled = True
                     Me.ActiveControl = spdMaster
-                    ShowEditor(PI_RowIdx, 59)
+                    ShowEditor(PI_RowIdx, enmCol.YayoiHjo)
                     If MessageBox.Show("弥生補助「" & m_targetHjo.hjoCd & "」は他の得意先「" & rYayoiHjo & "」で既に使用されていますがよろしいですか？",
                                                "得意先登録",
                                                MessageBoxButtons.YesNo,

@@ -32,7 +32,7 @@ Partial Public Class FRM_M32_001
         Select Case m_curCol
             Case enmCol.Cd
                 ' The code column gets an editor only while column 107 of the row is empty.
-                If spdMaster.ActiveSheet.Cells(m_curRow, 107).Text = "" Then
+                If spdMaster.ActiveSheet.Cells(m_curRow, enmCol.TrkYmd).Text = "" Then
                     m_curEditor = txtItiranCd
                 Else
                     m_curEditor = Nothing
@@ -482,8 +482,8 @@ Partial Public Class FRM_M32_001
                             ' CdCheck is skipped when column 27 repeats this row's own code from
                             ' column 2 on a row whose column 107 is empty.
                             If Not (m_curCol = 27 And
-                                            .Cells(m_curRow, 107).Text = "" And
-                                            .Cells(m_curRow, 2).Text = m_curEditor.Text) Then
+                                            .Cells(m_curRow, enmCol.TrkYmd).Text = "" And
+                                            .Cells(m_curRow, enmCol.Cd).Text = m_curEditor.Text) Then
 
                                 txtItiranMstCd.CdCheck()
                                 ' The name from the check goes into the next column: m_Nm1 for
@@ -527,8 +527,8 @@ Partial Public Class FRM_M32_001
                     Select Case m_curCol
                         Case enmCol.Cd
                             ' While column 25 is 1, column 27 follows the code in column 2.
-                            If CInt(.Cells(m_curRow, 25).Value) = 1 Then
-                                .Cells(m_curRow, 27).Text = m_curEditor.Text
+                            If CInt(.Cells(m_curRow, enmCol.OyaFl).Value) = 1 Then
+                                .Cells(m_curRow, enmCol.SeqskCd).Text = m_curEditor.Text
                             End If
 
                         Case enmCol.Nm1
@@ -542,13 +542,13 @@ Partial Public Class FRM_M32_001
 
                             ' The new reading is appended to the existing column 14 text rather
                             ' than replacing it.
-                            txtItiranKm.Text = .Cells(m_curRow, 14).Text & txtItiranKm.Text
-                            .Cells(m_curRow, 14).Text = txtItiranKm.Text
+                            txtItiranKm.Text = .Cells(m_curRow, enmCol.Km).Text & txtItiranKm.Text
+                            .Cells(m_curRow, enmCol.Km).Text = txtItiranKm.Text
 
                             ' Column 59 is copied from the name only while column 107 is empty.
-                            If .Cells(m_curRow, 107).Text = "" Then
+                            If .Cells(m_curRow, enmCol.TrkYmd).Text = "" Then
                                 txtYayoiHjo.Text = Trim(m_curEditor.Text)
-                                .Cells(m_curRow, 59).Text = txtYayoiHjo.Text
+                                .Cells(m_curRow, enmCol.YayoiHjo).Text = txtYayoiHjo.Text
                             End If
                         Case enmCol.OyaFlNm
                             ' Locks for the row are recomputed before dependent cells change. On
@@ -559,24 +559,24 @@ Partial Public Class FRM_M32_001
                             Else
                                 ' A column 25 value of 0 clears columns 27, 57 and 58. Otherwise
                                 ' column 27 takes the row's own code from column 2.
-                                If CInt(.Cells(m_curRow, 25).Value) = 0 Then
-                                    spdMaster.ActiveSheet.Cells.Item(m_curRow, 27).Text = ""
-                                    spdMaster.ActiveSheet.Cells.Item(m_curRow, 57).Text = ""
-                                    spdMaster.ActiveSheet.Cells.Item(m_curRow, 58).Text = ""
+                                If CInt(.Cells(m_curRow, enmCol.OyaFl).Value) = 0 Then
+                                    spdMaster.ActiveSheet.Cells.Item(m_curRow, enmCol.SeqskCd).Text = ""
+                                    spdMaster.ActiveSheet.Cells.Item(m_curRow, enmCol.SousaiSirskCd).Text = ""
+                                    spdMaster.ActiveSheet.Cells.Item(m_curRow, enmCol.SousaiSirskRm).Text = ""
                                 Else
-                                    spdMaster.ActiveSheet.Cells.Item(m_curRow, 27).Text = spdMaster.ActiveSheet.Cells.Item(m_curRow, 2).Text
+                                    spdMaster.ActiveSheet.Cells.Item(m_curRow, enmCol.SeqskCd).Text = spdMaster.ActiveSheet.Cells.Item(m_curRow, enmCol.Cd).Text
                                 End If
                             End If
 
 
                         Case enmCol.SeqskCd
-                            If .Cells(m_curRow, 27).Text <> "" Then
+                            If .Cells(m_curRow, enmCol.SeqskCd).Text <> "" Then
                                 ' Dependent fields are read for the column 27 code, then column 29
                                 ' is rebuilt from the row. A failure leaves column 29 as it was.
-                                If ReadOyaIzonKoumoku(.Cells(m_curRow, 27).Text, m_curRow, msg) < 0 Then
+                                If ReadOyaIzonKoumoku(.Cells(m_curRow, enmCol.SeqskCd).Text, m_curRow, msg) < 0 Then
                                     Exit Sub
                                 Else
-                                    .Cells(m_curRow, 29).Text = CreateSimeTypeString(m_curRow)
+                                    .Cells(m_curRow, enmCol.SimeTypeNm).Text = CreateSimeTypeString(m_curRow)
                                 End If
                             End If
 
@@ -586,14 +586,14 @@ Partial Public Class FRM_M32_001
                             Else
                                 ' A column 64 value of 0 clears columns 66 to 69, 72 and 73.
                                 ' Columns 70 and 71 are left as they are.
-                                If CInt(.Cells(m_curRow, 64).Value) = 0 Then
+                                If CInt(.Cells(m_curRow, enmCol.JidoHikiKozaFl).Value) = 0 Then
 
-                                    spdMaster.ActiveSheet.Cells.Item(m_curRow, 66).Text = ""
-                                    spdMaster.ActiveSheet.Cells.Item(m_curRow, 67).Text = ""
-                                    spdMaster.ActiveSheet.Cells.Item(m_curRow, 68).Text = ""
-                                    spdMaster.ActiveSheet.Cells.Item(m_curRow, 69).Text = ""
-                                    spdMaster.ActiveSheet.Cells.Item(m_curRow, 72).Text = ""
-                                    spdMaster.ActiveSheet.Cells.Item(m_curRow, 73).Text = ""
+                                    spdMaster.ActiveSheet.Cells.Item(m_curRow, enmCol.JidoBankCd).Text = ""
+                                    spdMaster.ActiveSheet.Cells.Item(m_curRow, enmCol.JidoBankNm).Text = ""
+                                    spdMaster.ActiveSheet.Cells.Item(m_curRow, enmCol.JidoSitenCd).Text = ""
+                                    spdMaster.ActiveSheet.Cells.Item(m_curRow, enmCol.JidoSitenNm).Text = ""
+                                    spdMaster.ActiveSheet.Cells.Item(m_curRow, enmCol.JidoKozaNo).Text = ""
+                                    spdMaster.ActiveSheet.Cells.Item(m_curRow, enmCol.JidoMeigi).Text = ""
                                 End If
                             End If
                         Case enmCol.TaxProcFlNm
@@ -603,9 +603,9 @@ Partial Public Class FRM_M32_001
 
                             ' Any column 42 text other than "0" forces column 44 to 0 and column
                             ' 45 to しない.
-                            If spdMaster.ActiveSheet.Cells.Item(m_curRow, 42).Text <> CStr(0) Then
-                                spdMaster.ActiveSheet.Cells.Item(m_curRow, 44).Text = CStr(0)
-                                spdMaster.ActiveSheet.Cells.Item(m_curRow, 45).Text = "しない"
+                            If spdMaster.ActiveSheet.Cells.Item(m_curRow, enmCol.TaxProcFl).Text <> CStr(genmTaxProcFl.SeiqSoto) Then
+                                spdMaster.ActiveSheet.Cells.Item(m_curRow, enmCol.TaxGenbaBetu).Text = CStr(0)
+                                spdMaster.ActiveSheet.Cells.Item(m_curRow, enmCol.TaxGenbaBetuNm).Text = "しない"
 
                             End If
 
@@ -666,7 +666,7 @@ Partial Public Class FRM_M32_001
                 ' When column 1 is true, columns 2 to the last are locked and painted with
                 ' spdDeathRowBackColor. Column 1 stays outside that range, so it can still be
                 ' changed.
-                If CBool(.Cells(PI_Row, 1).Value) = True Then
+                If CBool(.Cells(PI_Row, enmCol.DelBtn).Value) = True Then
                     SpdComm.SetCellState(spdMaster.ActiveSheet, PI_Row, 2, PI_Row, .ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
                     .Cells(PI_Row, 2, PI_Row, .ColumnCount - 1).BackColor = SpdComm.spdDeathRowBackColor
                     .RowHeader.Rows(PI_Row).BackColor = gcolorChangeRow

@@ -225,13 +225,13 @@ Partial Public Class FRM_M32_001
         With spdMaster.ActiveSheet
             Select Case m_curCol
                 Case enmCol.EigTntCd
-                    .Cells(m_curRow, 22).Text = txtItiranMstCd.m_Rm
+                    .Cells(m_curRow, enmCol.EigTntRm).Text = txtItiranMstCd.m_Rm
                 Case enmCol.TokskBnrCd
-                    .Cells(m_curRow, 99).Text = txtItiranMstCd.m_Rm
+                    .Cells(m_curRow, enmCol.TokskBnrNm).Text = txtItiranMstCd.m_Rm
                 Case enmCol.KozaCd
-                    .Cells(m_curRow, 56).Text = txtItiranMstCd.m_Nm1
+                    .Cells(m_curRow, enmCol.KozaNm).Text = txtItiranMstCd.m_Nm1
                 Case enmCol.SousaiSirskCd
-                    .Cells(m_curRow, 58).Text = txtItiranMstCd.m_Rm
+                    .Cells(m_curRow, enmCol.SousaiSirskRm).Text = txtItiranMstCd.m_Rm
             End Select
         End With
     End Sub

@@ -197,9 +197,9 @@ Partial Public Class FRM_M32_001
             ' Activating (0,4) with Top/Left first resets the scroll position. Moving to (0,1)
             ' with Nearest then activates column 1 without scrolling back. m_curRow is then set to
             ' -1, so the next ShowEditor treats any row as a change of row.
-            Me.spdMaster.ActiveSheet.SetActiveCell(0, 4)
+            Me.spdMaster.ActiveSheet.SetActiveCell(0, enmCol.Nm2)
             Me.spdMaster.ShowActiveCell(FarPoint.Win.Spread.VerticalPosition.Top, FarPoint.Win.Spread.HorizontalPosition.Left)
-            Me.spdMaster.ActiveSheet.SetActiveCell(0, 1)
+            Me.spdMaster.ActiveSheet.SetActiveCell(0, enmCol.DelBtn)
             Me.spdMaster.ShowActiveCell(FarPoint.Win.Spread.VerticalPosition.Nearest, FarPoint.Win.Spread.HorizontalPosition.Nearest)
 
             '現在行

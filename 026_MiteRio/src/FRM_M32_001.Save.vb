@@ -76,8 +76,8 @@ Partial Public Class FRM_M32_001
                             ' Rows with no instruction are neither logged nor written.
                             If typWriteData.KousinSiji <> 0 Then
                                 'キー
-                                typWriteData.CD = .Cells(i, 2).Text
-                                typWriteData.JIGYOU_CD = .Cells(i, 23).Text
+                                typWriteData.CD = .Cells(i, enmCol.Cd).Text
+                                typWriteData.JIGYOU_CD = .Cells(i, enmCol.JigyouCd).Text
 
                                 '更新データセット
                                 If typWriteData.KousinSiji = defKousin.Add Or typWriteData.KousinSiji = defKousin.Upd Then
@@ -85,92 +85,92 @@ Partial Public Class FRM_M32_001
                                     ' the code. Column numbers are fixed grid positions, and the
                                     ' skipped indices are not read here. Any change to the grid
                                     ' layout must be matched in this list.
-                                    typWriteData.NM1 = .Cells(i, 3).Text
-                                    typWriteData.NM2 = .Cells(i, 4).Text
-                                    typWriteData.KEISYO_NM = .Cells(i, 5).Text
-                                    typWriteData.RM = .Cells(i, 6).Text
-                                    typWriteData.POST_NO = .Cells(i, 7).Text
-                                    typWriteData.ADR1 = .Cells(i, 8).Text
-                                    typWriteData.ADR2 = .Cells(i, 9).Text
-                                    typWriteData.TELNO = .Cells(i, 10).Text
-                                    typWriteData.FAXNO = .Cells(i, 11).Text
-                                    typWriteData.MAIL = .Cells(i, 12).Text
-                                    typWriteData.URL = .Cells(i, 13).Text
-                                    typWriteData.KM = .Cells(i, 14).Text
-                                    typWriteData.BIKOU = .Cells(i, 15).Text
-                                    typWriteData.BIKOU2 = .Cells(i, 16).Text
-                                    typWriteData.BIKOU3 = .Cells(i, 17).Text
-                                    typWriteData.GOTANTOU = .Cells(i, 18).Text '得意先毎の御担当者 2018.10.22 仕様追加
-                                    typWriteData.SIYO_KBN = .Cells(i, 19).Value
-                                    typWriteData.EIG_TNT_CD = .Cells(i, 21).Text
-                                    typWriteData.JIGYOU_CD = .Cells(i, 23).Text
-                                    typWriteData.OYA_FL = .Cells(i, 25).Value
-                                    typWriteData.SEQSK_CD = .Cells(i, 27).Text
-                                    typWriteData.NYUKIN_GRP_KBN = .Cells(i, 33).Text    '入金グループ区分 2018.12.14 仕様追加
-                                    typWriteData.SIME_TYPE = .Cells(i, 28).Value
+                                    typWriteData.NM1 = .Cells(i, enmCol.Nm1).Text
+                                    typWriteData.NM2 = .Cells(i, enmCol.Nm2).Text
+                                    typWriteData.KEISYO_NM = .Cells(i, enmCol.KeisyoNm).Text
+                                    typWriteData.RM = .Cells(i, enmCol.Rm).Text
+                                    typWriteData.POST_NO = .Cells(i, enmCol.PostNo).Text
+                                    typWriteData.ADR1 = .Cells(i, enmCol.Adr1).Text
+                                    typWriteData.ADR2 = .Cells(i, enmCol.Adr2).Text
+                                    typWriteData.TELNO = .Cells(i, enmCol.Telno).Text
+                                    typWriteData.FAXNO = .Cells(i, enmCol.Faxno).Text
+                                    typWriteData.MAIL = .Cells(i, enmCol.Mail).Text
+                                    typWriteData.URL = .Cells(i, enmCol.Url).Text
+                                    typWriteData.KM = .Cells(i, enmCol.Km).Text
+                                    typWriteData.BIKOU = .Cells(i, enmCol.Bikou).Text
+                                    typWriteData.BIKOU2 = .Cells(i, enmCol.Bikou2).Text
+                                    typWriteData.BIKOU3 = .Cells(i, enmCol.Bikou3).Text
+                                    typWriteData.GOTANTOU = .Cells(i, enmCol.Gotantou).Text '得意先毎の御担当者 2018.10.22 仕様追加
+                                    typWriteData.SIYO_KBN = .Cells(i, enmCol.SiyoKbn).Value
+                                    typWriteData.EIG_TNT_CD = .Cells(i, enmCol.EigTntCd).Text
+                                    typWriteData.JIGYOU_CD = .Cells(i, enmCol.JigyouCd).Text
+                                    typWriteData.OYA_FL = .Cells(i, enmCol.OyaFl).Value
+                                    typWriteData.SEQSK_CD = .Cells(i, enmCol.SeqskCd).Text
+                                    typWriteData.NYUKIN_GRP_KBN = .Cells(i, enmCol.NyukinGrpKbn).Text    '入金グループ区分 2018.12.14 仕様追加
+                                    typWriteData.SIME_TYPE = .Cells(i, enmCol.SimeType).Value
 
-                                    typWriteData.KAISYU_CD_TUDO = .Cells(i, 35).Text '回収コード
-                                    typWriteData.SIME_YMD1 = .Cells(i, 30).Value
-                                    typWriteData.KAISYU_CD1 = .Cells(i, 34).Text
-                                    typWriteData.CHUKET_MD = .Cells(i, 31).Text
-                                    typWriteData.CHUKET_KAISYU_CD = .Cells(i, 36).Text
-                                    typWriteData.HONKET_MD = .Cells(i, 32).Text
-                                    typWriteData.HONKET_KAISYU_CD = .Cells(i, 37).Text
+                                    typWriteData.KAISYU_CD_TUDO = .Cells(i, enmCol.KaisyuCdTudo).Text '回収コード
+                                    typWriteData.SIME_YMD1 = .Cells(i, enmCol.SimeYmd1).Value
+                                    typWriteData.KAISYU_CD1 = .Cells(i, enmCol.KaisyuCd1).Text
+                                    typWriteData.CHUKET_MD = .Cells(i, enmCol.ChuketMd).Text
+                                    typWriteData.CHUKET_KAISYU_CD = .Cells(i, enmCol.ChuketKaisyuCd).Text
+                                    typWriteData.HONKET_MD = .Cells(i, enmCol.HonketMd).Text
+                                    typWriteData.HONKET_KAISYU_CD = .Cells(i, enmCol.HonketKaisyuCd).Text
 
-                                    typWriteData.SEK_PRN_FL = .Cells(i, 38).Value
-                                    typWriteData.KNG_HSU_FL = .Cells(i, 40).Value
-                                    typWriteData.TAX_PROC_FL = .Cells(i, 42).Value
-                                    typWriteData.TAX_GENBA_BETU = .Cells(i, 44).Value '税計算 現場別 2018.10.22 仕様追加
-                                    typWriteData.TAX_HSU_FL = .Cells(i, 46).Value '消費税端数処理
-                                    typWriteData.GENKAKE_FL = .Cells(i, 48).Value
-                                    typWriteData.TOKSK_SYUBETU = .Cells(i, 50).Value
-                                    typWriteData.TESUURYO_FL = .Cells(i, 52).Value
-                                    typWriteData.TEGATA_SITE = .Cells(i, 54).Value
-                                    typWriteData.KOZA_CD = .Cells(i, 55).Text
-                                    typWriteData.SOUSAI_SIRSK_CD = .Cells(i, 57).Text
-                                    typWriteData.IRAININ_NM = .Cells(i, 62).Text    '※依頼人名
-                                    typWriteData.JIDO_HIKI_YOUHI = If(CBool(.Cells(i, 63).Value), 1, 0) '自動引き落とし 2018.11.27 仕様変更
-                                    typWriteData.JIDO_HIKI_KOZA_FL = .Cells(i, 64).Value '口座引落区分（ﾗｼﾞｵ）
-                                    typWriteData.JIDO_BANK_CD = .Cells(i, 66).Text
-                                    typWriteData.JIDO_BANK_NM = .Cells(i, 67).Text
-                                    typWriteData.JIDO_SITEN_CD = .Cells(i, 68).Text
-                                    typWriteData.JIDO_SITEN_NM = .Cells(i, 69).Text
-                                    typWriteData.JIDO_KOZA_SYU = .Cells(i, 70).Value
-                                    typWriteData.JIDO_KOZA_NO = .Cells(i, 72).Text
-                                    typWriteData.JIDO_MEIGI = .Cells(i, 73).Text
-                                    typWriteData.YAYOI_HJO = .Cells(i, 59).Text
-                                    typWriteData.BUGYO_TORISK = .Cells(i, 60).Text
-                                    typWriteData.DAIJIN_HJO = .Cells(i, 61).Text
+                                    typWriteData.SEK_PRN_FL = .Cells(i, enmCol.SekPrnFl).Value
+                                    typWriteData.KNG_HSU_FL = .Cells(i, enmCol.KngHsuFl).Value
+                                    typWriteData.TAX_PROC_FL = .Cells(i, enmCol.TaxProcFl).Value
+                                    typWriteData.TAX_GENBA_BETU = .Cells(i, enmCol.TaxGenbaBetu).Value '税計算 現場別 2018.10.22 仕様追加
+                                    typWriteData.TAX_HSU_FL = .Cells(i, enmCol.TaxHsuFl).Value '消費税端数処理
+                                    typWriteData.GENKAKE_FL = .Cells(i, enmCol.GenkakeFl).Value
+                                    typWriteData.TOKSK_SYUBETU = .Cells(i, enmCol.TokskSyubetu).Value
+                                    typWriteData.TESUURYO_FL = .Cells(i, enmCol.TesuuryoFl).Value
+                                    typWriteData.TEGATA_SITE = .Cells(i, enmCol.TegataSite).Value
+                                    typWriteData.KOZA_CD = .Cells(i, enmCol.KozaCd).Text
+                                    typWriteData.SOUSAI_SIRSK_CD = .Cells(i, enmCol.SousaiSirskCd).Text
+                                    typWriteData.IRAININ_NM = .Cells(i, enmCol.IraininNm).Text    '※依頼人名
+                                    typWriteData.JIDO_HIKI_YOUHI = If(CBool(.Cells(i, enmCol.JidoHikiYouhi).Value), 1, 0) '自動引き落とし 2018.11.27 仕様変更
+                                    typWriteData.JIDO_HIKI_KOZA_FL = .Cells(i, enmCol.JidoHikiKozaFl).Value '口座引落区分（ﾗｼﾞｵ）
+                                    typWriteData.JIDO_BANK_CD = .Cells(i, enmCol.JidoBankCd).Text
+                                    typWriteData.JIDO_BANK_NM = .Cells(i, enmCol.JidoBankNm).Text
+                                    typWriteData.JIDO_SITEN_CD = .Cells(i, enmCol.JidoSitenCd).Text
+                                    typWriteData.JIDO_SITEN_NM = .Cells(i, enmCol.JidoSitenNm).Text
+                                    typWriteData.JIDO_KOZA_SYU = .Cells(i, enmCol.JidoKozaSyu).Value
+                                    typWriteData.JIDO_KOZA_NO = .Cells(i, enmCol.JidoKozaNo).Text
+                                    typWriteData.JIDO_MEIGI = .Cells(i, enmCol.JidoMeigi).Text
+                                    typWriteData.YAYOI_HJO = .Cells(i, enmCol.YayoiHjo).Text
+                                    typWriteData.BUGYO_TORISK = .Cells(i, enmCol.BugyoTorisk).Text
+                                    typWriteData.DAIJIN_HJO = .Cells(i, enmCol.DaijinHjo).Text
                                     'データエラーもしくは手動での編集や削除を考慮して、データの中の´/´除去 2018.11.07
-                                    typWriteData.YSN_T_DAY = Replace(.Cells(i, 74).Text, "/", "")
-                                    typWriteData.YSN_T_GAK = .Cells(i, 75).Value
+                                    typWriteData.YSN_T_DAY = Replace(.Cells(i, enmCol.Ysn_t_day).Text, "/", "")
+                                    typWriteData.YSN_T_GAK = .Cells(i, enmCol.Ysn_t_gak).Value
                                     ' This works the same as the line above: YYYY/MM/DD becomes
                                     ' YYYYMMDD, and text without slashes passes through. The form
                                     ' path below only trims.
-                                    typWriteData.YSN_R_DAY = Replace(.Cells(i, 76).Text, "/", "")
-                                    typWriteData.YSN_R_GAK = .Cells(i, 77).Value
-                                    typWriteData.HOSYO_SEIQ_FL = .Cells(i, 78).Value
-                                    typWriteData.HOSYO_NISSU = .Cells(i, 80).Value
-                                    typWriteData.TKA_SYURUI = .Cells(i, 81).Value
-                                    typWriteData.TKA_KAKE_RATE = .Cells(i, 83).Value
-                                    typWriteData.TKA_SYURUI_RENT = .Cells(i, 84).Value
-                                    typWriteData.TKA_KAKE_RATE_RENT = .Cells(i, 86).Value
-                                    typWriteData.TKA_SYURUI_KIHON = .Cells(i, 87).Value
-                                    typWriteData.TKA_KAKE_RATE_KIHON = .Cells(i, 89).Value
-                                    typWriteData.NHN_PRN_FL = .Cells(i, 90).Value
-                                    typWriteData.NHNSEQ_PRN_FL = .Cells(i, 92).Value
-                                    typWriteData.HIKITORI_PRN_FL = .Cells(i, 94).Value
-                                    typWriteData.KENSYU_PRN_FL = .Cells(i, 96).Value
-                                    typWriteData.TOKSK_BNR_CD = .Cells(i, 98).Text
-                                    typWriteData.TOKSK_KBN1 = .Cells(i, 100).Text
-                                    typWriteData.TOKSK_KBN2 = .Cells(i, 101).Text
-                                    typWriteData.TOKSK_KBN3 = .Cells(i, 102).Text
-                                    typWriteData.TOKSK_KBN4 = .Cells(i, 103).Text
-                                    typWriteData.TOKSK_KBN5 = .Cells(i, 104).Text
+                                    typWriteData.YSN_R_DAY = Replace(.Cells(i, enmCol.Ysn_r_day).Text, "/", "")
+                                    typWriteData.YSN_R_GAK = .Cells(i, enmCol.Ysn_r_gak).Value
+                                    typWriteData.HOSYO_SEIQ_FL = .Cells(i, enmCol.HosyoSeqKbn).Value
+                                    typWriteData.HOSYO_NISSU = .Cells(i, enmCol.HosyoNissu).Value
+                                    typWriteData.TKA_SYURUI = .Cells(i, enmCol.TkaSyurui).Value
+                                    typWriteData.TKA_KAKE_RATE = .Cells(i, enmCol.TkaKakeRate).Value
+                                    typWriteData.TKA_SYURUI_RENT = .Cells(i, enmCol.TkaSyuruiRent).Value
+                                    typWriteData.TKA_KAKE_RATE_RENT = .Cells(i, enmCol.TkaKakeRateRent).Value
+                                    typWriteData.TKA_SYURUI_KIHON = .Cells(i, enmCol.TkaSyuruiKihon).Value
+                                    typWriteData.TKA_KAKE_RATE_KIHON = .Cells(i, enmCol.TkaKakeRateKihon).Value
+                                    typWriteData.NHN_PRN_FL = .Cells(i, enmCol.NhnPrnFl).Value
+                                    typWriteData.NHNSEQ_PRN_FL = .Cells(i, enmCol.NhnSeqPrnFl).Value
+                                    typWriteData.HIKITORI_PRN_FL = .Cells(i, enmCol.HikitoriPrnFl).Value
+                                    typWriteData.KENSYU_PRN_FL = .Cells(i, enmCol.KensyuPrnFl).Value
+                                    typWriteData.TOKSK_BNR_CD = .Cells(i, enmCol.TokskBnrCd).Text
+                                    typWriteData.TOKSK_KBN1 = .Cells(i, enmCol.TokskKbn1).Text
+                                    typWriteData.TOKSK_KBN2 = .Cells(i, enmCol.TokskKbn2).Text
+                                    typWriteData.TOKSK_KBN3 = .Cells(i, enmCol.TokskKbn3).Text
+                                    typWriteData.TOKSK_KBN4 = .Cells(i, enmCol.TokskKbn4).Text
+                                    typWriteData.TOKSK_KBN5 = .Cells(i, enmCol.TokskKbn5).Text
                                     ' The operator is taken from gstrInpMan in both paths, never
                                     ' from the grid or the form.
                                     typWriteData.INPMAN = gstrInpMan
-                                    typWriteData.CNTER = .Cells(i, 110).Value
+                                    typWriteData.CNTER = .Cells(i, enmCol.Cnter).Value
                                 End If
 
                                 'ログ出力

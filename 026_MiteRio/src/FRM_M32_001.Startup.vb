@@ -378,7 +378,7 @@ Partial Public Class FRM_M32_001
                 ' The value read here is the m_curTaisyo written at closing. Only "0" opens the
                 ' list; any other value, or a missing key, opens an empty single-record view.
                 If Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "SyokiGamen", sIniVal) = 0 And sIniVal <> "" Then
-                    If sIniVal = CStr(0) Then
+                    If sIniVal = CStr(enmTaisyo.Itiran) Then
                         If ShowItiranPanel(True) < 0 Then
                             Exit Sub
                         End If
@@ -417,7 +417,7 @@ Partial Public Class FRM_M32_001
                         ' With no current row, focus goes back to row 0, column 2 instead of an
                         ' invalid cell.
                         If m_curRow < 0 Then
-                            ShowEditor(0, 2)
+                            ShowEditor(0, enmCol.Cd)
                         Else
                             ShowEditor(m_curRow, m_curCol)
                         End If
