@@ -348,7 +348,7 @@ Partial Public Class SalesDetailForm
 
 		Try
 			''伝票明細表 以外の場合、処理抜ける
-			If spdMain.ActiveSheetIndex = 1 OrElse spdMain.ActiveSheetIndex = 2 Then Exit Sub
+			If spdMain.ActiveSheetIndex = enmSht.Sum OrElse spdMain.ActiveSheetIndex = enmSht.SumZei Then Exit Sub
 
 			''売上入力画面に対する権限がなければ、処理を抜ける
 			If (FK01_Kengen_CanEdit(m_nKyokaKbn_UriInp) Or FK01_Kengen_CanSyokai(m_nKyokaKbn_UriInp)) Then

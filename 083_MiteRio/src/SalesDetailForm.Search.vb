@@ -67,26 +67,26 @@ Partial Public Class SalesDetailForm
         Try
             ' Sheet 0 is the detail sheet, 1 the total and 2 the total with tax. The search
             ' display relies on these indexes.
-            _detailSheet = spdMain.Sheets(0)
-            m_shtSum = spdMain.Sheets(1)
-            m_shtSum_Zei = spdMain.Sheets(2)
+            _detailSheet = spdMain.Sheets(enmSht.Hyo)
+            m_shtSum = spdMain.Sheets(enmSht.Sum)
+            m_shtSum_Zei = spdMain.Sheets(enmSht.SumZei)
 
             spdMain.TabStripPolicy = FarPoint.Win.Spread.TabStripPolicy.Always
 
             Call SetFocusIndicator(spdMain)
             Call ChangeInputmap(spdMain)
 
-            spdMain.Sheets(0).ReferenceStyle = FarPoint.Win.Spread.Model.ReferenceStyle.R1C1
-            spdMain.Sheets(1).ReferenceStyle = FarPoint.Win.Spread.Model.ReferenceStyle.R1C1
-            spdMain.Sheets(2).ReferenceStyle = FarPoint.Win.Spread.Model.ReferenceStyle.R1C1
+            spdMain.Sheets(enmSht.Hyo).ReferenceStyle = FarPoint.Win.Spread.Model.ReferenceStyle.R1C1
+            spdMain.Sheets(enmSht.Sum).ReferenceStyle = FarPoint.Win.Spread.Model.ReferenceStyle.R1C1
+            spdMain.Sheets(enmSht.SumZei).ReferenceStyle = FarPoint.Win.Spread.Model.ReferenceStyle.R1C1
 
-            spdMain.Sheets(0).OperationMode = FarPoint.Win.Spread.OperationMode.Normal
-            spdMain.Sheets(1).OperationMode = FarPoint.Win.Spread.OperationMode.Normal
-            spdMain.Sheets(2).OperationMode = FarPoint.Win.Spread.OperationMode.Normal
+            spdMain.Sheets(enmSht.Hyo).OperationMode = FarPoint.Win.Spread.OperationMode.Normal
+            spdMain.Sheets(enmSht.Sum).OperationMode = FarPoint.Win.Spread.OperationMode.Normal
+            spdMain.Sheets(enmSht.SumZei).OperationMode = FarPoint.Win.Spread.OperationMode.Normal
 
-            spdMain.Sheets(0).RowHeader.Visible = False
-            spdMain.Sheets(1).RowHeader.Visible = False
-            spdMain.Sheets(2).RowHeader.Visible = False
+            spdMain.Sheets(enmSht.Hyo).RowHeader.Visible = False
+            spdMain.Sheets(enmSht.Sum).RowHeader.Visible = False
+            spdMain.Sheets(enmSht.SumZei).RowHeader.Visible = False
 
             If AddNamedStyle_Text(spdMain, C_STYLENAME_TEXT, strErrMsg, 255, True,
                                   FarPoint.Win.Spread.CellHorizontalAlignment.Left,
@@ -128,9 +128,9 @@ Partial Public Class SalesDetailForm
             End If
 
             ' Column 0 is hidden on all three sheets.
-            spdMain.Sheets(0).Columns(0).Visible = False
-            spdMain.Sheets(1).Columns(0).Visible = False
-            With spdMain.Sheets(1)
+            spdMain.Sheets(enmSht.Hyo).Columns(0).Visible = False
+            spdMain.Sheets(enmSht.Sum).Columns(0).Visible = False
+            With spdMain.Sheets(enmSht.Sum)
                 ' On the summary sheets, adjacent equal values in columns 1 to 6 merge, so a
                 ' repeated group key shows once.
                 .SetColumnMerge(1, FarPoint.Win.Spread.Model.MergePolicy.Always)
@@ -140,8 +140,8 @@ Partial Public Class SalesDetailForm
                 .SetColumnMerge(5, FarPoint.Win.Spread.Model.MergePolicy.Always)
                 .SetColumnMerge(6, FarPoint.Win.Spread.Model.MergePolicy.Always)
             End With
-            spdMain.Sheets(2).Columns(0).Visible = False
-            With spdMain.Sheets(2)
+            spdMain.Sheets(enmSht.SumZei).Columns(0).Visible = False
+            With spdMain.Sheets(enmSht.SumZei)
                 .SetColumnMerge(1, FarPoint.Win.Spread.Model.MergePolicy.Always)
                 .SetColumnMerge(2, FarPoint.Win.Spread.Model.MergePolicy.Always)
                 .SetColumnMerge(3, FarPoint.Win.Spread.Model.MergePolicy.Always)
@@ -327,23 +327,23 @@ Partial Public Class SalesDetailForm
             Select Case m_Joken.SyukeiGokei
                 Case SummaryType.Total
                     spdMain.ActiveSheet = m_shtSum
-                    spdMain.Sheets(0).Visible = False
-                    spdMain.Sheets(1).Visible = True
-                    spdMain.Sheets(2).Visible = False
+                    spdMain.Sheets(enmSht.Hyo).Visible = False
+                    spdMain.Sheets(enmSht.Sum).Visible = True
+                    spdMain.Sheets(enmSht.SumZei).Visible = False
                     If ShowDataGokei() < 0 Then Exit Try
 
                 Case SummaryType.TotalWithTax
                     spdMain.ActiveSheet = m_shtSum_Zei
-                    spdMain.Sheets(0).Visible = False
-                    spdMain.Sheets(1).Visible = False
-                    spdMain.Sheets(2).Visible = True
+                    spdMain.Sheets(enmSht.Hyo).Visible = False
+                    spdMain.Sheets(enmSht.Sum).Visible = False
+                    spdMain.Sheets(enmSht.SumZei).Visible = True
                     If ShowDataGokei_Zei() < 0 Then Exit Try
 
                 Case Else
                     spdMain.ActiveSheet = _detailSheet
-                    spdMain.Sheets(0).Visible = True
-                    spdMain.Sheets(1).Visible = False
-                    spdMain.Sheets(2).Visible = False
+                    spdMain.Sheets(enmSht.Hyo).Visible = True
+                    spdMain.Sheets(enmSht.Sum).Visible = False
+                    spdMain.Sheets(enmSht.SumZei).Visible = False
                     If ShowDataHyo() < 0 Then Exit Try
 
             End Select
