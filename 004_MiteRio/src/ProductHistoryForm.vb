@@ -67,8 +67,7 @@ Public Class ProductHistoryForm
     ' スプレッドカラム
     Private Enum enmCol
         ''' <summary>
-        ''' Column order must match the 14 columns of the designer sheet and the fixed indices used
-        ''' in PrintRowMeisai (0 to 11) and spdMain_CellDoubleClick (13). ListEnd equals the column
+        ''' Column order must match the 14 columns of the designer sheet. ListEnd equals the column
         ''' count.
         ''' </summary>
         StartYmd = 0
@@ -534,8 +533,8 @@ ExitFunction:
             Me.Enabled = False
             Me.Cursor = Cursors.WaitCursor
 
-            ' Column 13 is enmCol.DataNo. An empty or zero number opens nothing.
-            Dim sr As String = spdMain.ActiveSheet.Cells(e.Row, 13).Text
+            ' An empty or zero number opens nothing.
+            Dim sr As String = spdMain.ActiveSheet.Cells(e.Row, CInt(enmCol.DataNo)).Text
 
             If sr = "" Or sr = "0" Then Exit Sub
 
@@ -1036,21 +1035,21 @@ Exit_ReadPgHandle:
 
             intRow = m_xlsOutRowCount
 
-            xlsRpt.Cell("**開始日", 0, intRow).Value = PI_nowSht.Cells(PI_spdRow, 0).Text
-            xlsRpt.Cell("**得意先", 0, intRow).Value = PI_nowSht.Cells(PI_spdRow, 1).Text
-            xlsRpt.Cell("**最終検収日", 0, intRow).Value = PI_nowSht.Cells(PI_spdRow, 2).Text
-            xlsRpt.Cell("**返却済", 0, intRow).Value = PI_nowSht.Cells(PI_spdRow, 3).Text
-            xlsRpt.Cell("**商品種別", 0, intRow).Value = PI_nowSht.Cells(PI_spdRow, 4).Text
+            xlsRpt.Cell("**開始日", 0, intRow).Value = PI_nowSht.Cells(PI_spdRow, CInt(enmCol.StartYmd)).Text
+            xlsRpt.Cell("**得意先", 0, intRow).Value = PI_nowSht.Cells(PI_spdRow, CInt(enmCol.SakiRm)).Text
+            xlsRpt.Cell("**最終検収日", 0, intRow).Value = PI_nowSht.Cells(PI_spdRow, CInt(enmCol.HenkYmd)).Text
+            xlsRpt.Cell("**返却済", 0, intRow).Value = PI_nowSht.Cells(PI_spdRow, CInt(enmCol.HenkState)).Text
+            xlsRpt.Cell("**商品種別", 0, intRow).Value = PI_nowSht.Cells(PI_spdRow, CInt(enmCol.Syubetu)).Text
             xlsRpt.Cell("**単価", 0, intRow).Attr.Format = FK01.gstrFmtTankaSyosuDisp
-            xlsRpt.Cell("**単価", 0, intRow).Value = PI_nowSht.Cells(PI_spdRow, 5).Value
+            xlsRpt.Cell("**単価", 0, intRow).Value = PI_nowSht.Cells(PI_spdRow, CInt(enmCol.Tanka)).Value
             xlsRpt.Cell("**数量", 0, intRow).Attr.Format = FK01.gstrFmtSurSyosuDisp
-            xlsRpt.Cell("**数量", 0, intRow).Value = PI_nowSht.Cells(PI_spdRow, 6).Value
+            xlsRpt.Cell("**数量", 0, intRow).Value = PI_nowSht.Cells(PI_spdRow, CInt(enmCol.Sur)).Value
             xlsRpt.Cell("**金額", 0, intRow).Attr.Format = "#,##0"
-            xlsRpt.Cell("**金額", 0, intRow).Value = PI_nowSht.Cells(PI_spdRow, 7).Value
-            xlsRpt.Cell("**現場名１", 0, intRow).Value = PI_nowSht.Cells(PI_spdRow, 8).Text
-            xlsRpt.Cell("**備考", 0, intRow).Value = PI_nowSht.Cells(PI_spdRow, 9).Text
-            xlsRpt.Cell("**受注No", 0, intRow).Value = PI_nowSht.Cells(PI_spdRow, 10).Text
-            xlsRpt.Cell("**売上No", 0, intRow).Value = PI_nowSht.Cells(PI_spdRow, 11).Text
+            xlsRpt.Cell("**金額", 0, intRow).Value = PI_nowSht.Cells(PI_spdRow, CInt(enmCol.Kin)).Value
+            xlsRpt.Cell("**現場名１", 0, intRow).Value = PI_nowSht.Cells(PI_spdRow, CInt(enmCol.GenbaNm1)).Text
+            xlsRpt.Cell("**備考", 0, intRow).Value = PI_nowSht.Cells(PI_spdRow, CInt(enmCol.Bikou)).Text
+            xlsRpt.Cell("**受注No", 0, intRow).Value = PI_nowSht.Cells(PI_spdRow, CInt(enmCol.JyuNo)).Text
+            xlsRpt.Cell("**売上No", 0, intRow).Value = PI_nowSht.Cells(PI_spdRow, CInt(enmCol.UriNo)).Text
 
             ' The last spread row is always the group total from AddRowHinKei, so it is set in
             ' bold.

@@ -125,7 +125,7 @@ Module RentalSalesQueries
             strSql.AppendLine(" FROM ")
             strSql.AppendLine(" D08_SYUKKA AS SYUKKA ")
             strSql.AppendLine(" LEFT JOIN D07_JYU_BD AS JB ON ")
-            strSql.AppendLine("  JB.GYO_SYU_FL = " & CStr(0) & " AND ")
+            strSql.AppendLine("  JB.GYO_SYU_FL = " & genmGyoSyuFl.Meisai & " AND ")
             strSql.AppendLine("  JB.JDATA_NO = SYUKKA.JDATA_NO AND ")
             strSql.AppendLine("  JB.JMEI_SEQ = SYUKKA.JMEI_SEQ AND ")
             strSql.AppendLine("  JB.KAISYA_CD = '" & gstrKaiCd & "' ")
@@ -149,7 +149,7 @@ Module RentalSalesQueries
             ' The value 101 splits the two queries: rental takes classifications 101 and above,
             ' and Read_Hanbai takes those below. HNS is left-joined but tested here, so shipments
             ' whose product type has no M62_HIN_SYU row are left out.
-            strSql.AppendLine(" HNS.HIN_SYU_BNR >= " & CStr(101) & " AND ")
+            strSql.AppendLine(" HNS.HIN_SYU_BNR >= " & genmHinSyuBnr.Rental & " AND ")
             strSql.AppendLine(" (")
             ' A shipment is listed when it started in the period, or started by the period's end
             ' and is still out (HEN_SUMI_FL = 0), or was returned within the period. Unlike
@@ -157,7 +157,7 @@ Module RentalSalesQueries
             strSql.AppendLine(" (JH.START_YMD >= '" & Replace(m_Joken.KikanFr, "'", "''") & "' AND")
             strSql.AppendLine("  JH.START_YMD <= '" & Replace(m_Joken.KikanTo, "'", "''") & "' ) OR ")
             strSql.AppendLine(" (JH.START_YMD <= '" & Replace(m_Joken.KikanTo, "'", "''") & "' AND")
-            strSql.AppendLine("  SYUKKA.HEN_SUMI_FL = " & CStr(0) & " ) OR ")
+            strSql.AppendLine("  SYUKKA.HEN_SUMI_FL = " & genmHenSumiFl.Mi & " ) OR ")
             strSql.AppendLine(" (SYUKKA.HEN_SUMI_YMD >= '" & Replace(m_Joken.KikanFr, "'", "''") & "' AND")
             strSql.AppendLine("  SYUKKA.HEN_SUMI_YMD <= '" & Replace(m_Joken.KikanTo, "'", "''") & "' ) ")
             strSql.AppendLine(") AND ")
@@ -240,11 +240,11 @@ Module RentalSalesQueries
             strSql.AppendLine("FROM ")
             strSql.AppendLine(" D11_URI_HD AS H ")
             strSql.AppendLine(" LEFT JOIN D12_URI_BD AS B ON ")
-            strSql.AppendLine("  B.GYO_SYU_FL = " & CStr(0) & " AND  ")
+            strSql.AppendLine("  B.GYO_SYU_FL = " & genmGyoSyuFl.Meisai & " AND  ")
             strSql.AppendLine("  B.DATA_NO = H.DATA_NO AND  ")
             strSql.AppendLine("  B.KAISYA_CD = '" & gstrKaiCd & "' ")
             strSql.AppendLine(" LEFT JOIN D12_URI_BD AS B_Kihon ON ")
-            strSql.AppendLine("  B_Kihon.GYO_SYU_FL = " & CStr(1) & " AND  ")
+            strSql.AppendLine("  B_Kihon.GYO_SYU_FL = " & genmGyoSyuFl.KihonLine & " AND  ")
             strSql.AppendLine("  B_Kihon.DATA_NO = H.DATA_NO AND  ")
             strSql.AppendLine("  B_Kihon.KAISYA_CD = '" & gstrKaiCd & "' ")
             strSql.AppendLine(" LEFT JOIN M52_HIN AS HN ON  ")
@@ -258,7 +258,7 @@ Module RentalSalesQueries
             strSql.AppendLine("  HNS.KAISYA_CD = '" & gstrKaiCd & "' ")
             strSql.AppendLine("WHERE")
             ' As in Read_Rental, testing HNS in WHERE drops lines whose product type has no match.
-            strSql.AppendLine(" HNS.HIN_SYU_BNR < " & CStr(101) & " AND ")
+            strSql.AppendLine(" HNS.HIN_SYU_BNR < " & genmHinSyuBnr.Rental & " AND ")
             strSql.AppendLine("( B.DENKU_CD = '510' OR ")
             strSql.AppendLine(" B.DENKU_CD = '520' ) AND ")            'URIAGE, HENPIN
             If m_Joken.KikanFr <> "" Then
@@ -328,12 +328,12 @@ Module RentalSalesQueries
             strSql.AppendLine(" FROM ")
             strSql.AppendLine(" D08_SYUKKA AS SYUKKA ")
             strSql.AppendLine(" INNER JOIN D12_URI_BD AS B ON  ")
-            strSql.AppendLine(" B.GYO_SYU_FL = " & CStr(0) & " AND ")
+            strSql.AppendLine(" B.GYO_SYU_FL = " & genmGyoSyuFl.Meisai & " AND ")
             strSql.AppendLine(" B.SYUKKA_DATA_NO = SYUKKA.SYUKKA_DATA_NO AND B.KAISYA_CD = '" & gstrKaiCd & "' ")
             strSql.AppendLine(" INNER JOIN D11_URI_HD AS H ON  ")
             strSql.AppendLine(" H.DATA_NO = B.DATA_NO AND H.KAISYA_CD = '" & gstrKaiCd & "' ")
             strSql.AppendLine(" INNER JOIN M52_HIN AS HN ON  ")
-            strSql.AppendLine(" HN.SIYO_KBN = " & CStr(1) & " AND ")
+            strSql.AppendLine(" HN.SIYO_KBN = " & genmSiyoKbn.SiyoOn & " AND ")
             strSql.AppendLine(" HN.HIN_CD = SYUKKA.HIN_CD AND HN.KAISYA_CD = '" & gstrKaiCd & "' ")
 
             ' The company condition is always appended last, so WHERE is never left empty and any
