@@ -657,8 +657,8 @@ ExitPath:
                     m_shtMain.Rows(r).BackColor = Color.Khaki
 
                     ' The supplier heading spans columns 1 to 6, from product code to site name.
-                    m_shtMain.Cells(r, 1).ColumnSpan = 6
-                    m_shtMain.Cells(r, 1).Text = CStr(wkJyu.Item("SIRSK_CD")) & " " & CStr(wkJyu.Item("SIRSK_RM"))
+                    m_shtMain.Cells(r, enmCol.HinCd).ColumnSpan = 6
+                    m_shtMain.Cells(r, enmCol.HinCd).Text = CStr(wkJyu.Item("SIRSK_CD")) & " " & CStr(wkJyu.Item("SIRSK_RM"))
                 End If
 
                 r = m_shtMain.RowCount
@@ -1108,24 +1108,24 @@ ExitPath:
                     ' Supplier heading rows never get a DataNo value, so CInt of the empty cell
                     ' gives 0. Extra return rows have no DataNo either, so the heading's column
                     ' span is what tells heading rows apart from detail rows here.
-                    If CInt(m_shtMain.Cells(r, enmCol.DataNo).Value) = 0 AndAlso m_shtMain.Cells(r, 1).ColumnSpan > 1 Then
+                    If CInt(m_shtMain.Cells(r, enmCol.DataNo).Value) = 0 AndAlso m_shtMain.Cells(r, enmCol.HinCd).ColumnSpan > 1 Then
                         '仕入先の見出し行
-                        .Cell("**商品コード", 0, nOutRow).Value = Me.spdMain_Sheet1.Cells(r, 1).Text
+                        .Cell("**商品コード", 0, nOutRow).Value = Me.spdMain_Sheet1.Cells(r, enmCol.HinCd).Text
                         ' Supplier heading rows merge columns 1-4 so the code and short name fit,
                         ' matching the six-column span used on screen.
                         .Pos(1, nXlsRow, 4, nXlsRow).Attr.MergeCells = True
                     Else
-                        .Cell("**商品コード", 0, nOutRow).Value = Me.spdMain_Sheet1.Cells(r, 1).Text
-                        .Cell("**品名", 0, nOutRow).Value = Me.spdMain_Sheet1.Cells(r, 2).Text
-                        .Cell("**受注No", 0, nOutRow).Value = Me.spdMain_Sheet1.Cells(r, 3).Text
-                        .Cell("**得意先コード", 0, nOutRow).Value = Me.spdMain_Sheet1.Cells(r, 4).Text
-                        .Cell("**得意先略名", 0, nOutRow).Value = Me.spdMain_Sheet1.Cells(r, 5).Text
-                        .Cell("**現場名", 0, nOutRow).Value = Me.spdMain_Sheet1.Cells(r, 6).Text
-                        .Cell("**開始日", 0, nOutRow).Value = Me.spdMain_Sheet1.Cells(r, 7).Text
-                        .Cell("**繰越数", 0, nOutRow).Value = Me.spdMain_Sheet1.Cells(r, 8).Value
-                        .Cell("**返却日", 0, nOutRow).Value = Me.spdMain_Sheet1.Cells(r, 9).Text
-                        .Cell("**返却数", 0, nOutRow).Value = Me.spdMain_Sheet1.Cells(r, 10).Value
-                        .Cell("**検収No", 0, nOutRow).Value = Me.spdMain_Sheet1.Cells(r, 11).Text
+                        .Cell("**商品コード", 0, nOutRow).Value = Me.spdMain_Sheet1.Cells(r, enmCol.HinCd).Text
+                        .Cell("**品名", 0, nOutRow).Value = Me.spdMain_Sheet1.Cells(r, enmCol.HinNm1).Text
+                        .Cell("**受注No", 0, nOutRow).Value = Me.spdMain_Sheet1.Cells(r, enmCol.JyuNo).Text
+                        .Cell("**得意先コード", 0, nOutRow).Value = Me.spdMain_Sheet1.Cells(r, enmCol.TokskCd).Text
+                        .Cell("**得意先略名", 0, nOutRow).Value = Me.spdMain_Sheet1.Cells(r, enmCol.TokskRm).Text
+                        .Cell("**現場名", 0, nOutRow).Value = Me.spdMain_Sheet1.Cells(r, enmCol.GenbaNm).Text
+                        .Cell("**開始日", 0, nOutRow).Value = Me.spdMain_Sheet1.Cells(r, enmCol.StartYmd).Text
+                        .Cell("**繰越数", 0, nOutRow).Value = Me.spdMain_Sheet1.Cells(r, enmCol.KurikosiSur).Value
+                        .Cell("**返却日", 0, nOutRow).Value = Me.spdMain_Sheet1.Cells(r, enmCol.HenkYmd).Text
+                        .Cell("**返却数", 0, nOutRow).Value = Me.spdMain_Sheet1.Cells(r, enmCol.HenkSur).Value
+                        .Cell("**検収No", 0, nOutRow).Value = Me.spdMain_Sheet1.Cells(r, enmCol.KensyuNo).Text
                         .Cell("**残数", 0, nOutRow).Value = Me.spdMain_Sheet1.Cells(r, C_DSN_COLS).Value
                     End If
 
