@@ -817,9 +817,8 @@ FncExit:
 
         Dim jamp As enmJamp = enmJamp.Nashi
         Try
-            ' Column 1 is the hidden JDataNo. Header rows (empty) and pickup rows ("0") do not
-            ' open order entry.
-            strJyuNo = Trim(spd1_Sheet1.Cells(e.Row, 1).Text)
+            ' Header rows (empty) and pickup rows ("0") do not open order entry.
+            strJyuNo = Trim(spd1_Sheet1.Cells(e.Row, enmCol.JDataNo).Text)
             If Not (strJyuNo = "" OrElse strJyuNo = "0") Then
                 jamp = enmJamp.Order
             End If
