@@ -617,7 +617,7 @@ PROC_EXIT:
             e.Result = -255
 
             '商品種別一覧内容と権限設定を行う
-            If FK01.gunyKAIKEI_SOFT <> 0 AndAlso FK01.gunySIWAKE_HIN_SYU_KIHON = FKDef.genmKyokaKbn.Ari Then
+            If FK01.gunyKAIKEI_SOFT <> FKDef.genmKaikeiSoft.Nashi AndAlso FK01.gunySIWAKE_HIN_SYU_KIHON = FKDef.genmKyokaKbn.Ari Then
                 '仕訳品種基本    許可区分あり
                 If m_clsHinSyu.GetHinSyu(m_hinSyuData, WK_ERR_STATUS, True) < 0 Then
                     Exit Sub
@@ -1264,7 +1264,7 @@ PROC_EXIT:
                 ' billing category "1" and update count "0". Each name column is looked up from
                 ' its list so the pair stays consistent.
                 WK_Col = CInt(enmCol.HinSyuBnr)
-                WK_Val = CStr(0)  '商品種別分類区分
+                WK_Val = CStr(FKDef.genmHinSyuBnr.Hanbai)  '商品種別分類区分
                 .Cells(WK_Row, WK_Col).Text = WK_Val
 
                 WK_Col = CInt(enmCol.HinSyuBnrNm)
@@ -2218,28 +2218,28 @@ PROC_EXIT:
         ' These lists live in MDL_M62_Main. Clear keeps them from growing each time the screen is
         ' built.
         WK_List.Clear()
-        WK_valList.value = CStr(0)
+        WK_valList.value = CStr(FKDef.genmHinSyuBnr.Hanbai)
         WK_valList.nm = "販売"
         WK_List.Add(WK_valList)
         WK_valList.value = CStr(41)
         WK_valList.nm = "整備"
         WK_List.Add(WK_valList)
-        WK_valList.value = CStr(51)
+        WK_valList.value = CStr(FKDef.genmHinSyuBnr.Messon)
         WK_valList.nm = "滅失・全損"
         WK_List.Add(WK_valList)
-        WK_valList.value = CStr(101)
+        WK_valList.value = CStr(FKDef.genmHinSyuBnr.Rent_Ikkatu)
         WK_valList.nm = "一括"
         WK_List.Add(WK_valList)
-        WK_valList.value = CStr(102)
+        WK_valList.value = CStr(FKDef.genmHinSyuBnr.Rent_HigimeIkkatu)
         WK_valList.nm = "日極一括"
         WK_List.Add(WK_valList)
-        WK_valList.value = CStr(111)
+        WK_valList.value = CStr(FKDef.genmHinSyuBnr.Rent_Higime)
         WK_valList.nm = "日極"
         WK_List.Add(WK_valList)
-        WK_valList.value = CStr(121)
+        WK_valList.value = CStr(FKDef.genmHinSyuBnr.Rent_Tukigime)
         WK_valList.nm = "月極"
         WK_List.Add(WK_valList)
-        WK_valList.value = CStr(141)
+        WK_valList.value = CStr(FKDef.genmHinSyuBnr.Rent_TukigimeHiwariNew)
         WK_valList.nm = "月極日割"
         WK_List.Add(WK_valList)
 
