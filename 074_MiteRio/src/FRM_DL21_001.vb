@@ -1730,7 +1730,7 @@ Public Class FRM_DL21_001
         txtHtuNoFr.Text = Trim(txtHtuNoFr.Text)
         ' Right-aligns to nine characters, so "42" becomes seven spaces plus "42". String
         ' comparisons then follow numeric order for numbers of up to nine digits.
-        txtHtuNoFr.Text = String.Format("{0, " & CStr(9) & "}", txtHtuNoFr.Text)
+        txtHtuNoFr.Text = String.Format("{0, " & 9 & "}", txtHtuNoFr.Text)
 
         ' An empty To compares lower than any padded From, so it is filled with From and the
         ' search covers that single number.
@@ -1744,7 +1744,7 @@ Public Class FRM_DL21_001
     Private Sub txtHtuNoTo_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtHtuNoTo.Validated
 
         txtHtuNoTo.Text = Trim(txtHtuNoTo.Text)
-        txtHtuNoTo.Text = String.Format("{0, " & CStr(9) & "}", txtHtuNoTo.Text)
+        txtHtuNoTo.Text = String.Format("{0, " & 9 & "}", txtHtuNoTo.Text)
 
     End Sub
 

@@ -279,25 +279,25 @@ Module MDL_DL21_001
                     ' UpdateFl_DENHA_FL and UpdateFl_CHECK_FL set these flags to 1.
                     Case enmHakkoKbn.Yet
                         If .Tyohyo = enmTyohyo.Chyumon Then
-                            m_JokenSql.AppendLine(" H.HTU_STATE = " & 2 & " AND ")
+                            m_JokenSql.AppendLine(" H.HTU_STATE = " & CInt(FKDef.genmHtuState.SiharaiMisyori) & " AND ")
                             m_JokenSql.AppendLine(" H.DENHA_FL = '0' AND ")
                         Else
-                            m_JokenSql.AppendLine(" H.HTU_STATE = " & 1 & " AND ")
+                            m_JokenSql.AppendLine(" H.HTU_STATE = " & CInt(FKDef.genmHtuState.Mitumori) & " AND ")
                             m_JokenSql.AppendLine(" H.CHECK_FL = '0' AND ")
                         End If
                     Case enmHakkoKbn.Already
                         If .Tyohyo = enmTyohyo.Chyumon Then
-                            m_JokenSql.AppendLine(" H.HTU_STATE = " & 2 & " AND ")
+                            m_JokenSql.AppendLine(" H.HTU_STATE = " & CInt(FKDef.genmHtuState.SiharaiMisyori) & " AND ")
                             m_JokenSql.AppendLine(" H.DENHA_FL = '1' AND ")
                         Else
-                            m_JokenSql.AppendLine(" H.HTU_STATE = " & 1 & " AND ")
+                            m_JokenSql.AppendLine(" H.HTU_STATE = " & CInt(FKDef.genmHtuState.Mitumori) & " AND ")
                             m_JokenSql.AppendLine(" H.CHECK_FL = '1' AND ")
                         End If
                     Case Else '未発行または済の場合は、上記条件を使うので、未選択時は帳票の指定のみ
                         If .Tyohyo = enmTyohyo.Chyumon Then
-                            m_JokenSql.AppendLine(" H.HTU_STATE = " & 2 & " AND ")
+                            m_JokenSql.AppendLine(" H.HTU_STATE = " & CInt(FKDef.genmHtuState.SiharaiMisyori) & " AND ")
                         Else
-                            m_JokenSql.AppendLine(" H.HTU_STATE = " & 1 & " AND ")
+                            m_JokenSql.AppendLine(" H.HTU_STATE = " & CInt(FKDef.genmHtuState.Mitumori) & " AND ")
                         End If
 
                 End Select
