@@ -631,7 +631,7 @@ Err4Exit:
         sbSelect.AppendLine("WHERE ")
         ' This test on M52 also removes M57 rows with no matching M52 row, because their KIZAI_FL
         ' is NULL.
-        sbSelect.AppendLine(" M52.KIZAI_FL = " & 1 & " AND ")
+        sbSelect.AppendLine(" M52.KIZAI_FL = " & CInt(FKDef.genmKizaiFl.Car) & " AND ")
         ' A vehicle counts as held on KikanTo when it was acquired on or before that date and not
         ' disposed of until after it. An empty disposal date means it is still held. With KikanTo
         ' 20230630, a disposal on 20230630 is not counted and one on 20230701 is. The dates are
@@ -642,7 +642,7 @@ Err4Exit:
             sbSelect.AppendLine(" M57.SYOZOKU_JIGYOU_CD = '' AND ")
         End If
         If PI_KeiFl Then
-            sbSelect.AppendLine(" M57.CAR_KEI_FL = " & 2 & " AND ")
+            sbSelect.AppendLine(" M57.CAR_KEI_FL = " & CInt(FKDef.genmCarKeiFl.Kei) & " AND ")
         End If
         sbSelect.AppendLine(" M57.CAR_SYU_FL = " & CInt(PI_CarSyuFl) & " AND ")
         sbSelect.AppendLine(" M57.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
@@ -711,9 +711,9 @@ Err4Exit:
             sbSelect.AppendLine(" D17.SIYO_IN_YMD <= '" & Replace(m_Joken.KikanTo, "'", "''") & "' AND ")
         End If
         If PI_Kei Then
-            sbSelect.AppendLine(" M57.CAR_KEI_FL = " & 2 & " AND ")
+            sbSelect.AppendLine(" M57.CAR_KEI_FL = " & CInt(FKDef.genmCarKeiFl.Kei) & " AND ")
         End If
-        sbSelect.AppendLine(" M52.KIZAI_FL = " & 1 & " AND ")
+        sbSelect.AppendLine(" M52.KIZAI_FL = " & CInt(FKDef.genmKizaiFl.Car) & " AND ")
         sbSelect.AppendLine(" M57.CAR_SYU_FL = " & CInt(PI_CarSyuFl) & " AND ")
         sbSelect.AppendLine(" D17.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
 
