@@ -419,7 +419,7 @@ EXITPROC:
                     unLockCells.Add(New Point(43, r))                 '消費税課税区分
                     ' Columns 44 and 45 are editable only when hidden column 42 shows exactly "0".
                     ' Any other text, including an empty cell, locks them.
-                    If CStr(spdMaster.ActiveSheet.Cells(r, enmCol.TaxProcFl).Text) = CStr(genmTaxProcFl.SeiqSoto) Then
+                    If spdMaster.ActiveSheet.Cells(r, enmCol.TaxProcFl).Text = CStr(genmTaxProcFl.SeiqSoto) Then
                         unLockCells.Add(New Point(44, r))                 '現場別請求時外税区分
                         unLockCells.Add(New Point(45, r))                 '現場別請求時外税区分
                     Else
