@@ -842,8 +842,7 @@ EXIT_TRY:
                     ' This relies on grid row i being m_dtDenpyo row i, as ShowData fills them one
                     ' to one. Rows are added in the order the ranges were selected, not in grid
                     ' order.
-                    Dim targetRowIndex As Int32 = listSelectedRange(i).Row + j
-                    MDL_DL15_001.m_dtPrintOn.ImportRow(MDL_DL15_001.m_dtDenpyo.Rows.Item(targetRowIndex))
+                    MDL_DL15_001.m_dtPrintOn.ImportRow(MDL_DL15_001.m_dtDenpyo.Rows.Item(listSelectedRange(i).Row + j))
                 Next
             Next
 
@@ -929,8 +928,7 @@ EXIT_TRY:
                 For j As Int32 = 0 To listSelectedRange(i).RowCount - 1
                     ' This relies on the same one-to-one row mapping as the upload. Rows follow
                     ' the order of the selection ranges.
-                    Dim targetRowIndex As Int32 = listSelectedRange(i).Row + j
-                    MDL_DL15_001.m_dtPrintOn.ImportRow(MDL_DL15_001.m_dtDenpyo.Rows.Item(targetRowIndex))
+                    MDL_DL15_001.m_dtPrintOn.ImportRow(MDL_DL15_001.m_dtDenpyo.Rows.Item(listSelectedRange(i).Row + j))
                 Next
             Next
 
