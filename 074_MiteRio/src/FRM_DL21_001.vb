@@ -924,8 +924,7 @@ Public Class FRM_DL21_001
                 For j As Integer = 0 To sprRange(i).RowCount - 1
                     ' Sheet row numbers index m_dtDenpyo directly. This relies on ShowData writing
                     ' table row r to sheet row r.
-                    Dim dRow As Integer = sprRange(i).Row + j
-                    MDL_DL21_Main.m_dtPrintOn.ImportRow(MDL_DL21_Main.m_dtDenpyo.Rows(dRow))
+                    MDL_DL21_Main.m_dtPrintOn.ImportRow(MDL_DL21_Main.m_dtDenpyo.Rows(sprRange(i).Row + j))
                 Next
             Next
             ' Rows(0) exists here because an empty selection has already left the method.
