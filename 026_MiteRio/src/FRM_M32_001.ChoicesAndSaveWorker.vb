@@ -59,7 +59,7 @@ Partial Public Class FRM_M32_001
     End Sub
 
     'Mailボタン　押下時処理
-    Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles btnMail.Click
+    Private Sub btnMail_Click(sender As System.Object, e As System.EventArgs) Handles btnMail.Click
 
         If Trim(Me.txtMail.Text) <> "" Then
             ' The mailto: prefix makes the shell hand the address to the default mail handler.

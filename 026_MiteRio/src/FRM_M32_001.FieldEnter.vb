@@ -8,7 +8,7 @@ Partial Public Class FRM_M32_001
 
     ''' <summary>
     ''' Shows the help line for the detail field that just got focus. Most fields use ShowSetumei(0,
-    ''' n) with a fixed n per field.
+    ''' col) with the field's own enmCol column.
     ''' </summary>
     Private Sub txtCd_Enter(sender As Object, e As EventArgs) Handles _
         txtCd.Enter, _

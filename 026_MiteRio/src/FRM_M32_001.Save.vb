@@ -82,8 +82,7 @@ Partial Public Class FRM_M32_001
                                 '更新データセット
                                 If typWriteData.KousinSiji = defKousin.Add Or typWriteData.KousinSiji = defKousin.Upd Then
                                     ' Delete rows carry only the keys read above, because FncDelete receives only
-                                    ' the code. Column numbers are fixed grid positions, and the
-                                    ' skipped indices are not read here. Any change to the grid
+                                    ' the code. Columns not named below are not read here. Any change to the grid
                                     ' layout must be matched in this list.
                                     typWriteData.NM1 = .Cells(i, enmCol.Nm1).Text
                                     typWriteData.NM2 = .Cells(i, enmCol.Nm2).Text
