@@ -579,7 +579,7 @@ Module MDL_DL21_001
         Try
             PO_ErrMsg = ""
             gcnErr = gcnnMain.BeginTrans
-            If gcnErr <> 0 Then
+            If gcnErr <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Function
             End If
@@ -598,7 +598,7 @@ Module MDL_DL21_001
                 JyutyuHd_DS = New DataSet
                 gcnErr = gcnnMain.ExecuteAdapter(strSQL.ToString, JyutyuHd_DS, "")
                 Select Case gcnErr
-                    Case 0
+                    Case Com01Def.Com01Err.Ok
                     Case Com01Def.Com01Err.LockErr
                         PO_ErrMsg = "他の端末または他の処理で処理中のため更新できません（受注データNo= " & HDataNoCSV & "）"
                         Exit Function
@@ -616,7 +616,7 @@ Module MDL_DL21_001
                 strSQL.Length = 0
                 strSQL.AppendLine("UPDATE D21_HTU_HD SET CHECK_FL = 1 WHERE HDATA_NO IN (" & HDataNoCSV & ") AND KAISYA_CD = '" & gstrKaiCd & "'")
                 gcnErr = gcnnMain.RunSql(strSQL.ToString, 0)
-                If gcnErr <> 0 Then
+                If gcnErr <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "見積依頼書発行ﾌﾗｸﾞの更新に失敗しました"
                     Exit Function
                 End If
@@ -669,7 +669,7 @@ Module MDL_DL21_001
         Try
             PO_ErrMsg = ""
             gcnErr = gcnnMain.BeginTrans
-            If gcnErr <> 0 Then
+            If gcnErr <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Function
             End If
@@ -689,7 +689,7 @@ Module MDL_DL21_001
                 JyutyuHd_DS = New DataSet
                 gcnErr = gcnnMain.ExecuteAdapter(strSQL.ToString, JyutyuHd_DS, "")
                 Select Case gcnErr
-                    Case 0
+                    Case Com01Def.Com01Err.Ok
                     Case Com01Def.Com01Err.LockErr
                         PO_ErrMsg = "他の端末または他の処理で処理中のため更新できません（受注データNo= " & HDataNoCSV & "）"
                         Exit Function
@@ -707,7 +707,7 @@ Module MDL_DL21_001
                 strSQL.Length = 0
                 strSQL.AppendLine("UPDATE D21_HTU_HD SET DENHA_FL = 1 WHERE HDATA_NO IN (" & HDataNoCSV & ") AND KAISYA_CD = '" & gstrKaiCd & "'")
                 gcnErr = gcnnMain.RunSql(strSQL.ToString, 0)
-                If gcnErr <> 0 Then
+                If gcnErr <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "注文書発行ﾌﾗｸﾞの更新に失敗しました"
                     Exit Function
                 End If
