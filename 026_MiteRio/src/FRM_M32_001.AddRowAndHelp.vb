@@ -40,7 +40,7 @@ Partial Public Class FRM_M32_001
                 .Cells(I, enmCol.DelBtn).StyleName = C_STYLENAME_DELCHK         '削除チェックボックス
                 ' Every column from 2 to the last gets the text style first; the per-column styles
                 ' below must stay after this line or this range assignment would overwrite them.
-                .Cells(I, 2, I, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT            'あらかじめ入力可能
+                .Cells(I, enmCol.Cd, I, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT            'あらかじめ入力可能
                 .Cells(I, enmCol.Ysn_t_gak).StyleName = C_STYLENAME_INTEGER           '与信常備限度額
                 .Cells(I, enmCol.Ysn_r_gak).StyleName = C_STYLENAME_INTEGER           '与信臨時限度額
                 .Cells(I, enmCol.TegataSite).StyleName = C_STYLENAME_INTEGER           '手形ｻｲﾄ

@@ -33,24 +33,24 @@ Partial Public Class FRM_M32_001
                 ' This guard is needed because with no records RowCount - 1 is -1, and the ranges
                 ' below would run from row 0 to row -1.
                 If .RowCount <> 0 Then
-                    .Cells(0, 1, .RowCount - 1, 1).StyleName = Me.C_STYLENAME_DELCHK
+                    .Cells(0, enmCol.DelBtn, .RowCount - 1, enmCol.DelBtn).StyleName = Me.C_STYLENAME_DELCHK
                     ' This blanket text style covers columns 2 to the last. The integer,
                     ' right-aligned and checkbox ranges below override it, so they must stay after
                     ' this line.
-                    .Cells(0, 2, .RowCount - 1, .ColumnCount - 1).StyleName = Me.C_STYLENAME_TEXT
+                    .Cells(0, enmCol.Cd, .RowCount - 1, .ColumnCount - 1).StyleName = Me.C_STYLENAME_TEXT
 
-                    .Cells(0, 75, .RowCount - 1, 75).StyleName = C_STYLENAME_INTEGER
-                    .Cells(0, 77, .RowCount - 1, 77).StyleName = C_STYLENAME_INTEGER
-                    .Cells(0, 54, .RowCount - 1, 54).StyleName = C_STYLENAME_INTEGER
-                    .Cells(0, 83, .RowCount - 1, 83).StyleName = C_STYLENAME_INTEGER
-                    .Cells(0, 110, .RowCount - 1, 110).StyleName = C_STYLENAME_INTEGER
-                    .Cells(0, 80, .RowCount - 1, 80).StyleName = C_STYLENAME_INTEGER
-                    .Cells(0, 60, .RowCount - 1, 60).StyleName = C_STYLENAME_TEXT_RIGHT
-                    .Cells(0, 61, .RowCount - 1, 61).StyleName = C_STYLENAME_TEXT_RIGHT
+                    .Cells(0, enmCol.Ysn_t_gak, .RowCount - 1, enmCol.Ysn_t_gak).StyleName = C_STYLENAME_INTEGER
+                    .Cells(0, enmCol.Ysn_r_gak, .RowCount - 1, enmCol.Ysn_r_gak).StyleName = C_STYLENAME_INTEGER
+                    .Cells(0, enmCol.TegataSite, .RowCount - 1, enmCol.TegataSite).StyleName = C_STYLENAME_INTEGER
+                    .Cells(0, enmCol.TkaKakeRate, .RowCount - 1, enmCol.TkaKakeRate).StyleName = C_STYLENAME_INTEGER
+                    .Cells(0, enmCol.Cnter, .RowCount - 1, enmCol.Cnter).StyleName = C_STYLENAME_INTEGER
+                    .Cells(0, enmCol.HosyoNissu, .RowCount - 1, enmCol.HosyoNissu).StyleName = C_STYLENAME_INTEGER
+                    .Cells(0, enmCol.BugyoTorisk, .RowCount - 1, enmCol.BugyoTorisk).StyleName = C_STYLENAME_TEXT_RIGHT
+                    .Cells(0, enmCol.DaijinHjo, .RowCount - 1, enmCol.DaijinHjo).StyleName = C_STYLENAME_TEXT_RIGHT
 
                     ' Column 63 takes the checkbox style in place of the text style set above, and
                     ' it holds JIDO_HIKI_YOUHI.
-                    .Cells(0, 63, .RowCount - 1, 63).StyleName = Me.C_STYLENAME_DELCHK
+                    .Cells(0, enmCol.JidoHikiYouhi, .RowCount - 1, enmCol.JidoHikiYouhi).StyleName = Me.C_STYLENAME_DELCHK
 
                     ' The grid row index is also the index into m_tokskData, so grid rows follow
                     ' the list order one to one.

@@ -668,7 +668,7 @@ Partial Public Class FRM_M32_001
                 ' changed.
                 If CBool(.Cells(PI_Row, enmCol.DelBtn).Value) = True Then
                     SpdComm.SetCellState(spdMaster.ActiveSheet, PI_Row, 2, PI_Row, .ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
-                    .Cells(PI_Row, 2, PI_Row, .ColumnCount - 1).BackColor = SpdComm.spdDeathRowBackColor
+                    .Cells(PI_Row, enmCol.Cd, PI_Row, .ColumnCount - 1).BackColor = SpdComm.spdDeathRowBackColor
                     .RowHeader.Rows(PI_Row).BackColor = gcolorChangeRow
                 Else
 
