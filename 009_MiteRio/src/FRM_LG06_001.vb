@@ -377,9 +377,9 @@ Public Class FRM_LG06_001
             Dim o As Object
             Dim outList() As String
             Dim defPrinter As String
-            Dim inix As Ctl_GcColorCombo
+            Dim wkCboPrinter As Ctl_GcColorCombo
 
-            inix = cboPrinter      'Ctl_GcColorCombo
+            wkCboPrinter = cboPrinter      'Ctl_GcColorCombo
             defPrinter = ""
             wkPrinterNm = ""
             '   復元　PrinterNm
@@ -397,19 +397,19 @@ Public Class FRM_LG06_001
             outList = FK04_GetPrinter(wkPrinterNm)
             Dim i As Integer
             For i = 0 To outList.Length - 1
-                inix.AddList(outList(i), outList(i))
+                wkCboPrinter.AddList(outList(i), outList(i))
             Next
 
             If wkChkPrinterNm <> "" Then
-                o = inix
+                o = wkCboPrinter
                 FK04_GetComboSelectIndex(o, wkChkPrinterNm, True, 0, 1)
             Else
-                o = inix
+                o = wkCboPrinter
                 FK04_GetComboSelectIndex(o, wkPrinterNm, True, 0, 1)
                 ' This keeps a printer selected whenever any are listed. FormClosing and
                 ' CheckZenkaiPritner both read SelectedItem.Text.
-                If (inix.SelectedIndex = -1 And inix.Items.Count > 0) Then
-                    inix.SelectedIndex = 0
+                If (wkCboPrinter.SelectedIndex = -1 And wkCboPrinter.Items.Count > 0) Then
+                    wkCboPrinter.SelectedIndex = 0
                 End If
             End If
             '2014.02.17 s2
