@@ -185,8 +185,8 @@ Partial Module CellDefinitions
         End If
 
         '取引区分
-        If jk.Torihiki <> 0 Then
-            ' Torihiki is numeric and appended unquoted. 0 means no filter.
+        If jk.Torihiki <> enmJokenTorihiki.All Then
+            ' Torihiki is numeric and appended unquoted. All means no filter.
             pStr.AppendLine("H.GENKAKE_FL = " & jk.Torihiki & " And ")
         End If
 
