@@ -68,7 +68,7 @@ Partial Public Class FRM_M32_001
                 .Cells(I, enmCol.OyaFl).Text = strDef
                 .Cells(I, enmCol.OyaFlNm).Text = GetValListNm(m_listSeqSiyoKbn, strDef)      '帳票集約フラグ
 
-                .Cells(I, enmCol.SimeType).Text = CStr(0)            '請求先
+                .Cells(I, enmCol.SimeType).Text = CStr(genmSimeType.Tuki)            '請求先
                 ' Closing day 99 stands for month-end, as the help text for column 30 in
                 ' ShowSetumei states.
                 .Cells(I, enmCol.SimeYmd1).Text = "99"

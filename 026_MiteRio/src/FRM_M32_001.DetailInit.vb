@@ -41,7 +41,7 @@ Partial Public Class FRM_M32_001
             Me.txtCd.ReadOnly = False
             Me.txtCd.TabStop = True
             FK04_GetComboSelectIndex(Me.cboKeisyoNm, "御中", True, 0, 1)
-            Me.cboSiyoKbn.SelectedIndex = MstDef.GetValListIdx(m_listSiyoKbn, CStr(1))
+            Me.cboSiyoKbn.SelectedIndex = MstDef.GetValListIdx(m_listSiyoKbn, CStr(genmSiyoKbn.SiyoOn))
 
             Me.chkOyaFl.Checked = False
             ' Setting False first makes sure the True assignment is a real change, so
@@ -62,7 +62,7 @@ Partial Public Class FRM_M32_001
             Me.txtKaisyuCdTudo.Text = "0000"
             Me.txtChuketKaisyuCd.Text = "0000"
             Me.txtHonketKaisyuCd.Text = "0000"
-            Me.cboSiyoKbn.SelectedIndex = MstDef.GetValListIdx(m_listSiyoKbn, CStr(1))
+            Me.cboSiyoKbn.SelectedIndex = MstDef.GetValListIdx(m_listSiyoKbn, CStr(genmSiyoKbn.SiyoOn))
 
             '事業初期化
             If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
@@ -81,10 +81,10 @@ Partial Public Class FRM_M32_001
             radSimeTuki_CheckedChanged(Me.radSimeTuki, Nothing)
 
             '請求書出力区分
-            Me.cboSekPrnFl.SelectedIndex = MstDef.GetValListIdx(m_listSekPrnFl, CStr(1))
+            Me.cboSekPrnFl.SelectedIndex = MstDef.GetValListIdx(m_listSekPrnFl, CStr(genmSekPrnFl.Normal))
 
             '消費税処理区分
-            Me.cboTaxProcFl.SelectedIndex = MstDef.GetValListIdx(m_listTaxProcFl, CStr(0))
+            Me.cboTaxProcFl.SelectedIndex = MstDef.GetValListIdx(m_listTaxProcFl, CStr(genmTaxProcFl.SeiqSoto))
 
             '消費税現場別
             Me.chkTaxGenbaBetu.Checked = False
@@ -95,34 +95,34 @@ Partial Public Class FRM_M32_001
             lblSousaiSirskRm.Text = ""
 
             '得意先種別
-            Me.cboTokskSyubetu.SelectedIndex = MstDef.GetValListIdx(m_listTokskSyubetu, CStr(0))
+            Me.cboTokskSyubetu.SelectedIndex = MstDef.GetValListIdx(m_listTokskSyubetu, CStr(genmTokskSyubetu.Normal))
 
             '請求書保証シーケンス
             Me.cboHosyoSeq.SelectedIndex = MstDef.GetValListIdx(m_listHosyoSeqFl, CStr(gunyHOSYO_SEQ_KBN_INI))
 
             '単価種類
-            Me.cboTkaSyurui.SelectedIndex = MstDef.GetValListIdx(m_listTkaSyurui, CStr(0))
+            Me.cboTkaSyurui.SelectedIndex = MstDef.GetValListIdx(m_listTkaSyurui, CStr(genmTokskTkaSyurui.HyojunUri))
             ' InitContainer zeroed this number, so the rate is set back to 100 here. The same
             ' applies to the rental and basic-fee rates below.
             Me.txtTkaKakeRate.Value = 100
 
             '単価種類_ﾃﾞﾌｫﾙﾄ単価レンタル用
-            Me.cboTkaSyuruiRent.SelectedIndex = MstDef.GetValListIdx(m_listTkaSyuruiRent, CStr(0))
+            Me.cboTkaSyuruiRent.SelectedIndex = MstDef.GetValListIdx(m_listTkaSyuruiRent, CStr(genmTokskTkaSyurui.HyojunUri))
             Me.txtTkaKakeRateRent.Value = 100
 
             '単価種類_ﾃﾞﾌｫﾙﾄ単価基本料用
-            Me.cboTkaSyuruiKihon.SelectedIndex = MstDef.GetValListIdx(m_listTkaSyuruiKihon, CStr(0))
+            Me.cboTkaSyuruiKihon.SelectedIndex = MstDef.GetValListIdx(m_listTkaSyuruiKihon, CStr(genmTokskTkaSyurui.HyojunUri))
             Me.txtTkaKakeRateKihon.Value = 100
 
             '荷主情報
             '荷主Ｐ
-            Me.cboNhnPrnFl.SelectedIndex = MstDef.GetValListIdx(m_listNhnPrnFl, CStr(1))
+            Me.cboNhnPrnFl.SelectedIndex = MstDef.GetValListIdx(m_listNhnPrnFl, CStr(genmNhnPrnFl.Normal))
             '明細行連番
-            Me.cboNhnSeqPrnFl.SelectedIndex = MstDef.GetValListIdx(m_listNhnSeqPrnFl, CStr(1))
+            Me.cboNhnSeqPrnFl.SelectedIndex = MstDef.GetValListIdx(m_listNhnSeqPrnFl, CStr(genmNhnSeqPrnFl.Normal))
             '引取
-            Me.cboHikitoriPrnFl.SelectedIndex = MstDef.GetValListIdx(m_listHikitoriPrnFl, CStr(1))
+            Me.cboHikitoriPrnFl.SelectedIndex = MstDef.GetValListIdx(m_listHikitoriPrnFl, CStr(genmHikitoriPrnFl.Normal))
             '検収書
-            Me.cboKensyuPrnFl.SelectedIndex = MstDef.GetValListIdx(m_listKensyuPrnFl, CStr(1))
+            Me.cboKensyuPrnFl.SelectedIndex = MstDef.GetValListIdx(m_listKensyuPrnFl, CStr(genmKensyuPrnFl.Normal))
 
             '得意先分類
             Me.lblTokskBnrNm.Text = ""
