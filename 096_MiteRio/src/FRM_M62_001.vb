@@ -1282,7 +1282,7 @@ PROC_EXIT:
                 .Cells(WK_Row, WK_Col).Value = 255    '表示順　
 
                 WK_Col = CInt(enmCol.SiyoKbn)
-                WK_Val = CStr(1)    '使用区分　1:使用する 0:使用しない
+                WK_Val = CStr(FKDef.genmHinSyuSiyo.SiyoOn)    '使用区分　1:使用する 0:使用しない
                 .Cells(WK_Row, WK_Col).Text = WK_Val
 
                 WK_Col = CInt(enmCol.SiyoKbnNm)
@@ -2267,10 +2267,10 @@ PROC_EXIT:
         WK_List = MDL_M62_Main.m_listHinSyuSiyo     '使用区分
         WK_List.Clear()
         ' Order here is the order in the combo, so value 1 comes first.
-        WK_valList.value = CStr(1)
+        WK_valList.value = CStr(FKDef.genmHinSyuSiyo.SiyoOn)
         WK_valList.nm = "使用する"
         WK_List.Add(WK_valList)
-        WK_valList.value = CStr(0)
+        WK_valList.value = CStr(FKDef.genmSiyoKbn.SiyoOff)
         WK_valList.nm = "使用しない"
         WK_List.Add(WK_valList)
 
