@@ -604,7 +604,7 @@ Partial Public Class FRM_M32_001
                             ' Any column 42 text other than "0" forces column 44 to 0 and column
                             ' 45 to しない.
                             If spdMaster.ActiveSheet.Cells.Item(m_curRow, enmCol.TaxProcFl).Text <> CStr(genmTaxProcFl.SeiqSoto) Then
-                                spdMaster.ActiveSheet.Cells.Item(m_curRow, enmCol.TaxGenbaBetu).Text = CStr(0)
+                                spdMaster.ActiveSheet.Cells.Item(m_curRow, enmCol.TaxGenbaBetu).Text = "0"
                                 spdMaster.ActiveSheet.Cells.Item(m_curRow, enmCol.TaxGenbaBetuNm).Text = "しない"
 
                             End If
