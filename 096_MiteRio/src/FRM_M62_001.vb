@@ -1271,7 +1271,7 @@ PROC_EXIT:
                 .Cells(WK_Row, WK_Col).Text = MstDef.GetValListNm(MDL_M62_Main.m_listHinSyuBnr, WK_Val)
 
                 WK_Col = CInt(enmCol.HinSyuUtiwakeFl)
-                WK_Val = CStr(4)   '商品種別内訳区分　販売
+                WK_Val = "4"   '商品種別内訳区分　販売
                 .Cells(WK_Row, WK_Col).Text = WK_Val
 
                 WK_Col = CInt(enmCol.HinSyuUtiwakeFlNm)
@@ -2221,7 +2221,7 @@ PROC_EXIT:
         WK_valList.value = CStr(FKDef.genmHinSyuBnr.Hanbai)
         WK_valList.nm = "販売"
         WK_List.Add(WK_valList)
-        WK_valList.value = CStr(41)
+        WK_valList.value = "41"
         WK_valList.nm = "整備"
         WK_List.Add(WK_valList)
         WK_valList.value = CStr(FKDef.genmHinSyuBnr.Messon)
@@ -2245,22 +2245,22 @@ PROC_EXIT:
 
         WK_List = MDL_M62_Main.m_listUtiwakeFl  '商品種別内訳フラグ
         WK_List.Clear()
-        WK_valList.value = CStr(0)
+        WK_valList.value = "0"
         WK_valList.nm = "ﾚﾝﾀﾙ"
         WK_List.Add(WK_valList)
-        WK_valList.value = CStr(2)
+        WK_valList.value = "2"
         WK_valList.nm = "運賃"
         WK_List.Add(WK_valList)
-        WK_valList.value = CStr(3)
+        WK_valList.value = "3"
         WK_valList.nm = "燃料"
         WK_List.Add(WK_valList)
-        WK_valList.value = CStr(4)
+        WK_valList.value = "4"
         WK_valList.nm = "販売"
         WK_List.Add(WK_valList)
-        WK_valList.value = CStr(5)
+        WK_valList.value = "5"
         WK_valList.nm = "整備"
         WK_List.Add(WK_valList)
-        WK_valList.value = CStr(6)
+        WK_valList.value = "6"
         WK_valList.nm = "その他"
         WK_List.Add(WK_valList)
 
