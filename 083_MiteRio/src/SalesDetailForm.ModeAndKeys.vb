@@ -46,44 +46,44 @@ Partial Public Class SalesDetailForm
 			m_shtSum_Zei.ColumnHeader.Rows(0).Height = 21
 
 
-			m_shtSum_Zei.ColumnHeader.Cells(0, 1).Text = MDL_LU01_Main.m_Joken.Key(1)				''Key(1)
+			m_shtSum_Zei.ColumnHeader.Cells(0, enmGokeiZei.Key1Cd).Text = MDL_LU01_Main.m_Joken.Key(1)				''Key(1)
 			' An empty Key(2) or Key(3) hides that key's name and code columns. Their header text
 			' is set only when the key is present.
 			If MDL_LU01_Main.m_Joken.Key(2) = "" Then																						'Key(2)と(3)に入力がある場合だけ項目名を設定する
-				m_shtSum_Zei.Columns(3).Visible = False																					''Key(2)項目名
-				m_shtSum_Zei.Columns(4).Visible = False																					''Key(2)コード
+				m_shtSum_Zei.Columns(enmGokeiZei.Key2Cd).Visible = False																					''Key(2)項目名
+				m_shtSum_Zei.Columns(enmGokeiZei.Key2Rm).Visible = False																					''Key(2)コード
 			Else
-				m_shtSum_Zei.Columns(3).Visible = True																					''Key(2)項目名
-				m_shtSum_Zei.Columns(4).Visible = True																					''Key(2)コード
-				m_shtSum_Zei.ColumnHeader.Cells(0, 3).Text = MDL_LU01_Main.m_Joken.Key(2)				'Key(2)項目名
+				m_shtSum_Zei.Columns(enmGokeiZei.Key2Cd).Visible = True																					''Key(2)項目名
+				m_shtSum_Zei.Columns(enmGokeiZei.Key2Rm).Visible = True																					''Key(2)コード
+				m_shtSum_Zei.ColumnHeader.Cells(0, enmGokeiZei.Key2Cd).Text = MDL_LU01_Main.m_Joken.Key(2)				'Key(2)項目名
 			End If
 			If MDL_LU01_Main.m_Joken.Key(3) = "" Then																						'Key(2)と(3)に入力がある場合だけ項目名を設定する
-				m_shtSum_Zei.Columns(5).Visible = False																					''Key(3)項目名
-				m_shtSum_Zei.Columns(6).Visible = False																					''Key(3)コード
+				m_shtSum_Zei.Columns(enmGokeiZei.Key3Cd).Visible = False																					''Key(3)項目名
+				m_shtSum_Zei.Columns(enmGokeiZei.Key3Rm).Visible = False																					''Key(3)コード
 			Else
-				m_shtSum_Zei.Columns(5).Visible = True																					''Key(3)項目名
-				m_shtSum_Zei.Columns(6).Visible = True																					''Key(3)コード
-				m_shtSum_Zei.ColumnHeader.Cells(0, 5).Text = MDL_LU01_Main.m_Joken.Key(3)				'Key(3)項目名
+				m_shtSum_Zei.Columns(enmGokeiZei.Key3Cd).Visible = True																					''Key(3)項目名
+				m_shtSum_Zei.Columns(enmGokeiZei.Key3Rm).Visible = True																					''Key(3)コード
+				m_shtSum_Zei.ColumnHeader.Cells(0, enmGokeiZei.Key3Cd).Text = MDL_LU01_Main.m_Joken.Key(3)				'Key(3)項目名
 			End If
 			' The widths are computed after the header texts are set, because the preferred width
 			' depends on them.
 			For CNT01 As Integer = 1 To 6																											'項目名の大きさに合わせて幅を変更
 				m_shtSum_Zei.Columns(CNT01).Width = m_shtSum_Zei.Columns(CNT01).GetPreferredWidth		'項目名の大きさに合わせてCOLUMNの幅を変更する
 			Next CNT01
-			m_shtSum_Zei.Columns(7).Width = 50
-			m_shtSum_Zei.Columns(8, 9).Width = 95
-			m_shtSum_Zei.Columns(10).Width = 95
-			m_shtSum_Zei.Columns(11).Width = 95
-			m_shtSum_Zei.Columns(12).Width = 60
-			m_shtSum_Zei.Cells(0, 1, m_shtSum_Zei.RowCount - 1, 6).StyleName = C_STYLENAME_TEXT
-			m_shtSum_Zei.Cells(0, 12, m_shtSum_Zei.RowCount - 1, 12).StyleName = C_STYLENAME_TEXT_RIGHT
-			m_shtSum_Zei.Cells(0, 7, m_shtSum_Zei.RowCount - 1, 7).StyleName = C_STYLENAME_SUR
-			m_shtSum_Zei.Cells(0, 8, m_shtSum_Zei.RowCount - 1, 11).StyleName = C_STYLENAME_CURRENCY
+			m_shtSum_Zei.Columns(enmGokeiZei.Sur).Width = 50
+			m_shtSum_Zei.Columns(enmGokeiZei.Kin, enmGokeiZei.Zei).Width = 95
+			m_shtSum_Zei.Columns(enmGokeiZei.Genka).Width = 95
+			m_shtSum_Zei.Columns(enmGokeiZei.Arari).Width = 95
+			m_shtSum_Zei.Columns(enmGokeiZei.ArariRitu).Width = 60
+			m_shtSum_Zei.Cells(0, enmGokeiZei.Key1Cd, m_shtSum_Zei.RowCount - 1, enmGokeiZei.Key3Rm).StyleName = C_STYLENAME_TEXT
+			m_shtSum_Zei.Cells(0, enmGokeiZei.ArariRitu, m_shtSum_Zei.RowCount - 1, enmGokeiZei.ArariRitu).StyleName = C_STYLENAME_TEXT_RIGHT
+			m_shtSum_Zei.Cells(0, enmGokeiZei.Sur, m_shtSum_Zei.RowCount - 1, enmGokeiZei.Sur).StyleName = C_STYLENAME_SUR
+			m_shtSum_Zei.Cells(0, enmGokeiZei.Kin, m_shtSum_Zei.RowCount - 1, enmGokeiZei.Arari).StyleName = C_STYLENAME_CURRENCY
 
 			For cntScan As Integer = 0 To m_shtSum_Zei.RowCount - 1
 				' Column 0 holds a numeric flag, and rows where it equals 1 are tinted light blue
 				' across every column. A non-numeric value throws and ends up in the message box.
-				If CInt(m_shtSum_Zei.Cells(cntScan, 0).Value) = 1 Then
+				If CInt(m_shtSum_Zei.Cells(cntScan, enmGokeiZei.KeyKeiFl).Value) = 1 Then
 					m_shtSum_Zei.Cells(cntScan, 0, cntScan, m_shtSum_Zei.ColumnCount - 1).BackColor = gcolorLightBlue
 				End If
 			Next cntScan

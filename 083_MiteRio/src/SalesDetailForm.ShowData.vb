@@ -476,29 +476,29 @@ ExitPara:
 
             WW_tbl = _dataSet.Tables(0)
             ' The sheet is bound to the table, so its rows come from the binding. The layout below
-            ' assumes at least 14 columns in fixed positions.
+            ' assumes the table's columns in enmGokei order.
             m_shtSum.DataSource = _dataSet.Tables(0)
 
             m_shtSum.ColumnHeader.Rows(0).Height = 21
 
-            m_shtSum.ColumnHeader.Cells(0, 1).Text = MDL_LU01_Main.m_Joken.Key(1)
+            m_shtSum.ColumnHeader.Cells(0, enmGokei.Key1Cd).Text = MDL_LU01_Main.m_Joken.Key(1)
             ' Columns 3-4 belong to key 2 and 5-6 to key 3, and each pair is hidden when its key
             ' is not set.
             If MDL_LU01_Main.m_Joken.Key(2) = "" Then
-                m_shtSum.Columns(3).Visible = False
-                m_shtSum.Columns(4).Visible = False
+                m_shtSum.Columns(enmGokei.Key2Cd).Visible = False
+                m_shtSum.Columns(enmGokei.Key2Rm).Visible = False
             Else
-                m_shtSum.Columns(3).Visible = True
-                m_shtSum.Columns(4).Visible = True
-                m_shtSum.ColumnHeader.Cells(0, 3).Text = MDL_LU01_Main.m_Joken.Key(2)
+                m_shtSum.Columns(enmGokei.Key2Cd).Visible = True
+                m_shtSum.Columns(enmGokei.Key2Rm).Visible = True
+                m_shtSum.ColumnHeader.Cells(0, enmGokei.Key2Cd).Text = MDL_LU01_Main.m_Joken.Key(2)
             End If
             If MDL_LU01_Main.m_Joken.Key(3) = "" Then
-                m_shtSum.Columns(5).Visible = False
-                m_shtSum.Columns(6).Visible = False
+                m_shtSum.Columns(enmGokei.Key3Cd).Visible = False
+                m_shtSum.Columns(enmGokei.Key3Rm).Visible = False
             Else
-                m_shtSum.Columns(5).Visible = True
-                m_shtSum.Columns(6).Visible = True
-                m_shtSum.ColumnHeader.Cells(0, 5).Text = MDL_LU01_Main.m_Joken.Key(3)
+                m_shtSum.Columns(enmGokei.Key3Cd).Visible = True
+                m_shtSum.Columns(enmGokei.Key3Rm).Visible = True
+                m_shtSum.ColumnHeader.Cells(0, enmGokei.Key3Cd).Text = MDL_LU01_Main.m_Joken.Key(3)
             End If
 
             For i = 1 To 6
@@ -506,22 +506,22 @@ ExitPara:
                 ' fit both.
                 m_shtSum.Columns(i).Width = m_shtSum.Columns(i).GetPreferredWidth()
             Next
-            m_shtSum.Columns(7).Width = 50
-            m_shtSum.Columns(8, 10).Width = 95
-            m_shtSum.Columns(11).Width = 95
-            m_shtSum.Columns(12).Width = 95
-            m_shtSum.Columns(13).Width = 60
+            m_shtSum.Columns(enmGokei.Sur).Width = 50
+            m_shtSum.Columns(enmGokei.NormalKin, enmGokei.Kin).Width = 95
+            m_shtSum.Columns(enmGokei.Genka).Width = 95
+            m_shtSum.Columns(enmGokei.Arari).Width = 95
+            m_shtSum.Columns(enmGokei.ArariRitu).Width = 60
 
             'セルのスタイルを一括設定
-            m_shtSum.Cells(0, 1, m_shtSum.RowCount - 1, 6).StyleName = C_STYLENAME_TEXT
-            m_shtSum.Cells(0, 13, m_shtSum.RowCount - 1, 13).StyleName = C_STYLENAME_TEXT_RIGHT
-            m_shtSum.Cells(0, 7, m_shtSum.RowCount - 1, 7).StyleName = C_STYLENAME_SUR
-            m_shtSum.Cells(0, 8, m_shtSum.RowCount - 1, 12).StyleName = C_STYLENAME_CURRENCY
+            m_shtSum.Cells(0, enmGokei.Key1Cd, m_shtSum.RowCount - 1, enmGokei.Key3Rm).StyleName = C_STYLENAME_TEXT
+            m_shtSum.Cells(0, enmGokei.ArariRitu, m_shtSum.RowCount - 1, enmGokei.ArariRitu).StyleName = C_STYLENAME_TEXT_RIGHT
+            m_shtSum.Cells(0, enmGokei.Sur, m_shtSum.RowCount - 1, enmGokei.Sur).StyleName = C_STYLENAME_SUR
+            m_shtSum.Cells(0, enmGokei.NormalKin, m_shtSum.RowCount - 1, enmGokei.Arari).StyleName = C_STYLENAME_CURRENCY
 
             For i = 0 To m_shtSum.RowCount - 1
                 ' A row whose column 0 value is 1 is shaded light blue. CInt throws on a value
                 ' that cannot convert.
-                If CInt(m_shtSum.Cells(i, 0).Value) = 1 Then m_shtSum.Cells(i, 0, i, m_shtSum.ColumnCount - 1).BackColor = FK01.gcolorLightBlue
+                If CInt(m_shtSum.Cells(i, enmGokei.KeyKeiFl).Value) = 1 Then m_shtSum.Cells(i, 0, i, m_shtSum.ColumnCount - 1).BackColor = FK01.gcolorLightBlue
 
                 'プログレスバーカウント＆キャンセルチェック
                 MDL_LU01_Main.m_frmSyori.CountUp(1)
