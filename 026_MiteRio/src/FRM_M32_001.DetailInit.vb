@@ -424,7 +424,7 @@ Partial Public Class FRM_M32_001
 
                     ' SIME_TYPE 0 selects monthly cut-off. Any other value selects the other
                     ' radio.
-                    If wData.SIME_TYPE = 0 Then
+                    If wData.SIME_TYPE = genmSimeType.Tuki Then
                         Me.radSimeTuki.Checked = True
                     Else
                         Me.radSimeTudo.Checked = True

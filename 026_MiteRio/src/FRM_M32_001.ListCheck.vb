@@ -123,7 +123,7 @@ Partial Public Class FRM_M32_001
         Dim clsToksk As New CLS_M32_Toksk(FK01.gcnnMain)
         Dim hjoList As New List(Of hjoCheck)
 
-        Dim respos As Integer
+        Dim kaisyuCol As Integer
         Dim i As Integer
 
         Dim retVal As Integer = -255
@@ -364,7 +364,7 @@ jump:
                     ' is the tax handling (0 = tax added at billing, 1 = tax per slip), and column
                     ' 48 = 2 is cash. Focus goes to the column one to the right of the value read,
                     ' for example 43 for 42.
-                    If CInt(spdSheet.Cells(j, enmCol.SimeType).Value) = 2 _
+                    If CInt(spdSheet.Cells(j, enmCol.SimeType).Value) = genmSimeType.Tudo _
                         And CInt(spdSheet.Cells(j, enmCol.TaxProcFl).Value) = 0 Then
 
                         msgText = "都度請求の場合、税処理区分で請求時外税は選択できません"
@@ -400,7 +400,7 @@ jump:
                         Exit Try
                     End If
 
-                    If (CInt(spdSheet.Cells(j, enmCol.SimeType).Value) = 2) AndAlso
+                    If (CInt(spdSheet.Cells(j, enmCol.SimeType).Value) = genmSimeType.Tudo) AndAlso
                         (CInt(spdSheet.Cells(j, enmCol.TaxProcFl).Value) = 0) Then
                         msgText = "締切＝都度請求の場合、「請求時外税」は登録できません。「伝票毎外税」または「税計算なし」を指定してください"
                         errRow = j
@@ -408,7 +408,7 @@ jump:
                         Exit Try
                     End If
 
-                    If (CInt(spdSheet.Cells(j, enmCol.SimeType).Value) = 0) AndAlso
+                    If (CInt(spdSheet.Cells(j, enmCol.SimeType).Value) = genmSimeType.Tuki) AndAlso
                         (CInt(spdSheet.Cells(j, enmCol.GenkakeFl).Value) = 2) Then
                         msgText = "締切＝月締の場合、現掛区分に「現金売上」は登録できません。「掛売上」を指定してください"
                         errRow = j
@@ -416,7 +416,7 @@ jump:
                         Exit Try
                     End If
 
-                    If (CInt(spdSheet.Cells(j, enmCol.SimeType).Value) = 0) AndAlso
+                    If (CInt(spdSheet.Cells(j, enmCol.SimeType).Value) = genmSimeType.Tuki) AndAlso
                         (CInt(spdSheet.Cells(j, enmCol.TaxProcFl).Value) = 1) Then
                         msgText = "締切＝月締の場合、「伝票毎外税」は登録できません。「請求時外税」または「税計算なし」を指定してください"
                         errRow = j
@@ -453,7 +453,7 @@ jump:
 
                     If CInt(spdSheet.Cells(j, enmCol.OyaFl).Value) = 1 Then
 
-                        If CInt(spdSheet.Cells(j, enmCol.SimeType).Value) = 0 And spdSheet.Cells(j, enmCol.KaisyuCd1).Text = "" Then
+                        If CInt(spdSheet.Cells(j, enmCol.SimeType).Value) = genmSimeType.Tuki And spdSheet.Cells(j, enmCol.KaisyuCd1).Text = "" Then
 
                             msgText = "締日１の回収方法を指定してください"
                             errRow = j
@@ -461,7 +461,7 @@ jump:
                             Exit Try
                         End If
 
-                        If CInt(spdSheet.Cells(j, enmCol.SimeType).Value) = 2 And spdSheet.Cells(j, enmCol.KaisyuCdTudo).Text = "" Then
+                        If CInt(spdSheet.Cells(j, enmCol.SimeType).Value) = genmSimeType.Tudo And spdSheet.Cells(j, enmCol.KaisyuCdTudo).Text = "" Then
 
                             msgText = "都度請求用の回収方法を指定してください"
                             errRow = j
@@ -570,7 +570,7 @@ jump:
                                             Continue For
                                         End If
 
-                                        respos = 34
+                                        kaisyuCol = enmCol.KaisyuCd1
                                     Case 1
                                         Continue For
                                     Case 2
@@ -582,24 +582,24 @@ jump:
 
                                         End If
 
-                                        respos = 36
+                                        kaisyuCol = enmCol.ChuketKaisyuCd
                                     Case 4
                                         '現場入金現金
                                         If spdSheet.Cells(j, enmCol.HonketMd).Text.Trim = "" Then
                                             Continue For
                                         End If
 
-                                        respos = 37
+                                        kaisyuCol = enmCol.HonketKaisyuCd
                                     Case 5
                                         '都度請求時回収方法
-                                        If CInt(spdSheet.Cells(j, enmCol.SimeType).Value) <> 2 Then
+                                        If CInt(spdSheet.Cells(j, enmCol.SimeType).Value) <> genmSimeType.Tudo Then
                                             Continue For
                                         End If
-                                        respos = 35
+                                        kaisyuCol = enmCol.KaisyuCdTudo
                                 End Select
                                 '回収方法マスタチェック
                                 Dim kaisyuList As New List(Of CLS_M23_Kaisyu.gtypKaisyu)
-                                RetInt = m_clsKaisyu.GetKaisyu(kaisyuList, msgText, spdSheet.Cells(j, respos).Text.Trim, 0D)
+                                RetInt = m_clsKaisyu.GetKaisyu(kaisyuList, msgText, spdSheet.Cells(j, kaisyuCol).Text.Trim, 0D)
 
                                 If RetInt <> 0 Then
                                     msgText = "回収方法マスタのチェックに失敗しました"
