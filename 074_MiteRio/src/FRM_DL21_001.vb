@@ -748,8 +748,8 @@ Public Class FRM_DL21_001
                     ' -1.
                     .RowCount = MDL_DL21_Main.m_dtDenpyo.Rows.Count  '行数設定
                     .Cells(0, 0, .RowCount - 1, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT
-                    .Cells(0, 0, .RowCount - 1, 0).StyleName = C_STYLENAME_TEXT_RIGHT
-                    .Cells(0, 2, .RowCount - 1, 2).StyleName = C_STYLENAME_TEXT_RIGHT
+                    .Cells(0, enmCol.HtuNo, .RowCount - 1, enmCol.HtuNo).StyleName = C_STYLENAME_TEXT_RIGHT
+                    .Cells(0, enmCol.JyuNo, .RowCount - 1, enmCol.JyuNo).StyleName = C_STYLENAME_TEXT_RIGHT
 
                     '表示
                     For r As Integer = 0 To MDL_DL21_Main.m_dtDenpyo.Rows.Count - 1
