@@ -335,9 +335,8 @@ Public Class FRM_LG04_001
                 GoTo ExitPath
             End If
 
-            ' Column 0 holds the data number used to open order entry and to spot heading rows. It
-            ' is never shown.
-            m_shtMain.Columns(0).Visible = False            'デフォルトで非表示の列(列No列)
+            ' The data number column opens order entry and spots heading rows. It is never shown.
+            m_shtMain.Columns(enmCol.DataNo).Visible = False            'デフォルトで非表示の列(列No列)
 
             nRet = 0
 ' The GoTo jumps here when a style fails to register, leaving nRet at -255.
