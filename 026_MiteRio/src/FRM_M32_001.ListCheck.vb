@@ -310,7 +310,7 @@ jump:
                         '営業担当者
                         msgText = "営業担当者を入力して下さい。"
                         errRow = j
-                        errCol = 21
+                        errCol = enmCol.EigTntCd
                         Exit Try
                     End If
 
@@ -347,7 +347,7 @@ jump:
                         If spdSheet.Cells(j, enmCol.SeqskCd).Text = "" Then
                             msgText = "請求先を指定してください。"
                             errRow = j
-                            errCol = 27
+                            errCol = enmCol.SeqskCd
                             Exit Try
                         End If
 
@@ -355,7 +355,7 @@ jump:
                             msgText = "請求先として使用する場合は「請求先として使用」で「使用する」を選択してください" & vbCrLf &
                                 "別の得意先を請求先にする場合は別コードの得意先を請求先に指定してください"
                             errRow = j
-                            errCol = 26
+                            errCol = enmCol.OyaFlNm
                             Exit Try
                         End If
                     End If
@@ -369,7 +369,7 @@ jump:
 
                         msgText = "都度請求の場合、税処理区分で請求時外税は選択できません"
                         errRow = j
-                        errCol = 43
+                        errCol = enmCol.TaxProcFlNm
                         Exit Try
                     End If
 
@@ -378,7 +378,7 @@ jump:
 
                         msgText = "税処理区分が請求時一括の場合、現掛区分に現金は設定できません"
                         errRow = j
-                        errCol = 49
+                        errCol = enmCol.GenkakeFlNm
                         Exit Try
                     End If
 
@@ -387,7 +387,7 @@ jump:
 
                         msgText = "税処理区分が請求時一括ではない場合、現場別請求時外税を「する」にはできません"
                         errRow = j
-                        errCol = 45
+                        errCol = enmCol.TaxGenbaBetuNm
                         Exit Try
                     End If
 
@@ -396,7 +396,7 @@ jump:
 
                         msgText = "税処理区分が請求時一括ではない場合、現場別請求時外税を「する」にはできません"
                         errRow = j
-                        errCol = 45
+                        errCol = enmCol.TaxGenbaBetuNm
                         Exit Try
                     End If
 
@@ -404,7 +404,7 @@ jump:
                         (CInt(spdSheet.Cells(j, enmCol.TaxProcFl).Value) = 0) Then
                         msgText = "締切＝都度請求の場合、「請求時外税」は登録できません。「伝票毎外税」または「税計算なし」を指定してください"
                         errRow = j
-                        errCol = 43
+                        errCol = enmCol.TaxProcFlNm
                         Exit Try
                     End If
 
@@ -412,7 +412,7 @@ jump:
                         (CInt(spdSheet.Cells(j, enmCol.GenkakeFl).Value) = 2) Then
                         msgText = "締切＝月締の場合、現掛区分に「現金売上」は登録できません。「掛売上」を指定してください"
                         errRow = j
-                        errCol = 49 '「現掛区分」の列にフォーカスするため使用
+                        errCol = enmCol.GenkakeFlNm '「現掛区分」の列にフォーカスするため使用
                         Exit Try
                     End If
 
@@ -420,7 +420,7 @@ jump:
                         (CInt(spdSheet.Cells(j, enmCol.TaxProcFl).Value) = 1) Then
                         msgText = "締切＝月締の場合、「伝票毎外税」は登録できません。「請求時外税」または「税計算なし」を指定してください"
                         errRow = j
-                        errCol = 43
+                        errCol = enmCol.TaxProcFlNm
                         Exit Try
                     End If
 
@@ -435,7 +435,7 @@ jump:
 
                             msgText = "他事業所データの変更権限がないので登録できません"
                             errRow = j
-                            errCol = 24
+                            errCol = enmCol.JigyouRm
                             Exit Try
                         End If
 
@@ -445,7 +445,7 @@ jump:
 
                             msgText = "他事業所データの変更権限がないので変更できません"
                             errRow = j
-                            errCol = 24
+                            errCol = enmCol.JigyouRm
                             Exit Try
                         End If
 
@@ -457,7 +457,7 @@ jump:
 
                             msgText = "締日１の回収方法を指定してください"
                             errRow = j
-                            errCol = 34
+                            errCol = enmCol.KaisyuCd1
                             Exit Try
                         End If
 
@@ -465,7 +465,7 @@ jump:
 
                             msgText = "都度請求用の回収方法を指定してください"
                             errRow = j
-                            errCol = 35
+                            errCol = enmCol.KaisyuCdTudo
                             Exit Try
                         End If
 
@@ -503,7 +503,7 @@ jump:
 
                             msgText = "与信臨時終了日には、与信通常終了日より前の日付を指定してください"
                             errRow = j
-                            errCol = 76
+                            errCol = enmCol.Ysn_r_day
                             Exit Try
                         End If
 
@@ -517,7 +517,7 @@ jump:
                                 If spdSheet.Cells(j, enmCol.KozaCd).Text.Trim = "" Then
                                     msgText = "振替依頼で引落の口座に取引口座を使用する場合は取引口座を指定してください"
                                     errRow = j
-                                    errCol = 55
+                                    errCol = enmCol.KozaCd
                                     Exit Try
                                 End If
                             Else
@@ -531,7 +531,7 @@ jump:
 
                                     msgText = "引落口座の情報が抜けています。銀行コード～口座名義まで全て指定してください"
                                     errRow = j
-                                    errCol = 66
+                                    errCol = enmCol.JidoBankCd
                                     Exit Try
                                 End If
 
@@ -541,21 +541,21 @@ jump:
                                 If spdSheet.Cells(j, enmCol.JidoBankCd).Text.Trim.Length <> 4 Then
                                     msgText = "引落口座の銀行ｺｰﾄﾞは" & 4 & "桁を指定してください"
                                     errRow = j
-                                    errCol = 66
+                                    errCol = enmCol.JidoBankCd
                                     Exit Try
                                 End If
 
                                 If spdSheet.Cells(j, enmCol.JidoSitenCd).Text.Trim.Length <> 3 Then
                                     msgText = "引落口座の支店ｺｰﾄﾞは" & 3 & "桁を指定してください"
                                     errRow = j
-                                    errCol = 68
+                                    errCol = enmCol.JidoSitenCd
                                     Exit Try
                                 End If
 
                                 If spdSheet.Cells(j, enmCol.JidoKozaNo).Text.Trim.Length <> 7 Then
                                     msgText = "引落口座の口座番号は" & 7 & "桁を指定してください"
                                     errRow = j
-                                    errCol = 72
+                                    errCol = enmCol.JidoKozaNo
                                     Exit Try
                                 End If
 
@@ -604,7 +604,7 @@ jump:
                                 If RetInt <> 0 Then
                                     msgText = "回収方法マスタのチェックに失敗しました"
                                     errRow = j
-                                    errCol = 29
+                                    errCol = enmCol.SimeTypeNm
                                     Exit Try
                                 End If
 
@@ -613,14 +613,14 @@ jump:
                                 If kaisyuList.Count > 1 Then
                                     msgText = "口座振替をする得意先の場合、回収方法コードには回収方法が１行のみのコードを指定してください"
                                     errRow = j
-                                    errCol = 29
+                                    errCol = enmCol.SimeTypeNm
                                     Exit Try
                                 End If
 
                                 If kaisyuList(0).KAISYU_SYU_FL_1 <> FKDef.genmKaisyuSyuFl.Koufuri Then
                                     msgText = "口座振替をする得意先の場合、回収種別が「口振」の回収方法コードを指定してください"
                                     errRow = j
-                                    errCol = 29
+                                    errCol = enmCol.SimeTypeNm
                                     Exit Try
 
                                 End If

@@ -481,7 +481,7 @@ Partial Public Class FRM_M32_001
 
                             ' CdCheck is skipped when column 27 repeats this row's own code from
                             ' column 2 on a row whose column 107 is empty.
-                            If Not (m_curCol = 27 And
+                            If Not (m_curCol = enmCol.SeqskCd And
                                             .Cells(m_curRow, enmCol.TrkYmd).Text = "" And
                                             .Cells(m_curRow, enmCol.Cd).Text = m_curEditor.Text) Then
 
@@ -621,7 +621,7 @@ Partial Public Class FRM_M32_001
 
                     ' The name display is refreshed through SetCurrentName only for the code and
                     ' name columns.
-                    If m_curCol = 2 Or m_curCol = 3 Or m_curCol = 4 Then
+                    If m_curCol = enmCol.Cd Or m_curCol = enmCol.Nm1 Or m_curCol = enmCol.Nm2 Then
                         SetCurrentName(m_curRow)
 
                     End If

@@ -308,7 +308,7 @@ Partial Public Class FRM_M32_001
     ''' </summary>
     Private Sub spdMaster_CellDoubleClick(sender As Object, e As FarPoint.Win.Spread.CellClickEventArgs) Handles spdMaster.CellDoubleClick
         ' Only a double click on column 2 opens the single-record view.
-        If e.Column = 2 Then
+        If e.Column = enmCol.Cd Then
             Call SubF8Syori()
         End If
     End Sub
@@ -318,7 +318,7 @@ Partial Public Class FRM_M32_001
 
         ' The column 63 button flags the row as changed ("1" in m_chgCol) and colours its header.
         ' Buttons in other columns only recolour the line.
-        If spdSht.ActiveColumnIndex = 63 Then
+        If spdSht.ActiveColumnIndex = enmCol.JidoHikiYouhi Then
             spdSht.Cells(Me.spdMaster.ActiveSheet.ActiveRowIndex, Me.m_chgCol).Value = "1"
             spdSht.RowHeader.Rows(Me.m_curRow).BackColor = FK01.gcolorChangeRow
         Else

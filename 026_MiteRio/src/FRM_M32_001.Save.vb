@@ -466,7 +466,7 @@ Partial Public Class FRM_M32_001
 
 
         '収集日時間選択画面表示処理はDROPDOWN処理でなくてCLOSED処理で問題なしを確認した為変更
-        If m_curCol = 29 Then
+        If m_curCol = enmCol.SimeTypeNm Then
             '収集日時処理
             If cboItiranCombo.SelectedIndex = 1 Then
                 ' The sub screen opens only in column 29 and only for the second item (index 1).
