@@ -97,8 +97,8 @@ Module MDL_LZ12_001
     '伝票種別 ※表示順
     Enum denTypeNo
         ''' <summary>
-        ''' Members take positions 0 to 10 in this order, and every reader writes its DENPYO_TYPE as
-        ''' a bare number: ReadKaisi 0, ReadSir 1, ReadNsk_Nyuko 2, ReadKensyu 3, ReadKensyu_Cyobo
+        ''' Members take positions 0 to 10 in this order, and every reader writes its DENPYO_TYPE from
+        ''' its member: ReadKaisi 0, ReadSir 1, ReadNsk_Nyuko 2, ReadKensyu 3, ReadKensyu_Cyobo
         ''' 4, ReadSeibi 5, ReadSeibi_Cyobo 6, ReadUri_Syukka 7, ReadUri_Hanbai 8, ReadNsk_Syukko 9
         ''' and ReadJokyaku 10. Inserting or reordering a member changes what those numbers mean.
         ''' </summary>
@@ -256,7 +256,7 @@ Module MDL_LZ12_001
             ' to change the same way in every other reader, and on both sides of the UNION ALL in
             ' ReadKensyu.
             SQL.AppendLine("SELECT")
-            SQL.AppendLine(" " & CStr(0) & " AS DENPYO_TYPE,")
+            SQL.AppendLine(" " & CInt(denTypeNo.KaisiZaiko) & " AS DENPYO_TYPE,")
             SQL.AppendLine(" '' AS DATA_TYPE,")
             SQL.AppendLine(" R31.SOUKO_CD, ")
             SQL.AppendLine(" R31.HIN_CD, ")
@@ -307,7 +307,7 @@ Module MDL_LZ12_001
             SQL.AppendLine(" SO.SOUKO_CD = R31.SOUKO_CD AND SO.KAISYA_CD = '" & gstrKaiCd & "' ")
 
             SQL.AppendLine("WHERE")
-            SQL.AppendLine(" R31.HIN_SYU_BNR  = " & CStr(62) & " AND")
+            SQL.AppendLine(" R31.HIN_SYU_BNR  = " & CInt(FKDef.genmHinSyuBnr.SystemUse_KaisiZai) & " AND")
             If m_Joken.Hiduke = FKDef.genmZaikoKjn.HaitYmd Then
                 SQL.AppendLine(" (R31.INOUT_YMD BETWEEN '" & SqlEsc(m_Joken.KikanFr) & "' AND '" & SqlEsc(m_Joken.KikanTo) & "') AND")
             Else
@@ -344,7 +344,7 @@ Module MDL_LZ12_001
             ' The ZAIKO_YOUHI = 1 test is added only when ZaikoYou_All is False. True lists items
             ' of every ZAIKO_YOUHI value.
             If m_Joken.ZaikoYou_All = False Then        '在庫用全件の場合、在庫用商品のみ
-                SQL.AppendLine(" HN.ZAIKO_YOUHI = " & CStr(1) & " AND ")
+                SQL.AppendLine(" HN.ZAIKO_YOUHI = " & CInt(FKDef.genmZaikoYouhi.Need) & " AND ")
             End If
             ' The group is built only when at least one flag is off. Each flag that is on adds one
             ' SOUKO_KBN equality: Jisya 1, ZaikoNotNeed 0, Azuke 2, Azukari 3. They are joined by
@@ -362,25 +362,25 @@ Module MDL_LZ12_001
                 SoukoSb.Length = 0
 
                 If m_Joken.SoukoKbn_Jisya = True Then
-                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CStr(1) & " ")
+                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Jisya) & " ")
                 End If
                 If m_Joken.SoukoKbn_ZaikoNotNeed = True Then
                     If SoukoSb.Length <> 0 Then
                         SoukoSb.Append(" OR ")
                     End If
-                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CStr(0) & " ")
+                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.ZaikoNotNeed) & " ")
                 End If
                 If m_Joken.SoukoKbn_Azuke = True Then
                     If SoukoSb.Length <> 0 Then
                         SoukoSb.Append(" OR ")
                     End If
-                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CStr(2) & " ")
+                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Azuke) & " ")
                 End If
                 If m_Joken.SoukoKbn_Azukari = True Then
                     If SoukoSb.Length <> 0 Then
                         SoukoSb.Append(" OR ")
                     End If
-                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CStr(3) & " ")
+                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Azukari) & " ")
                 End If
 
                 ' Uses Append, not AppendLine. The trailing AND is followed directly by the next
@@ -433,7 +433,7 @@ Module MDL_LZ12_001
 
             SQL.Length = 0
             SQL.AppendLine("SELECT")
-            SQL.AppendLine(" " & CStr(1) & " AS DENPYO_TYPE,")
+            SQL.AppendLine(" " & CInt(denTypeNo.Sir) & " AS DENPYO_TYPE,")
             SQL.AppendLine(" '1' AS DATA_TYPE,")
             SQL.AppendLine(" B.SOUKO_CD, ")
             SQL.AppendLine(" B.HIN_CD, ")
@@ -485,7 +485,7 @@ Module MDL_LZ12_001
 
             'ここから2015/06/18
 
-            SQL.AppendLine("LEFT JOIN D07_JYU_BD AS JB ON JB.JDATA_NO = B.JDATA_NO AND JB.JMEI_SEQ = B.JMEI_SEQ AND JB.GYO_SYU_FL = " & CStr(0) & " AND JB.KAISYA_CD = '" & gstrKaiCd & "' ")
+            SQL.AppendLine("LEFT JOIN D07_JYU_BD AS JB ON JB.JDATA_NO = B.JDATA_NO AND JB.JMEI_SEQ = B.JMEI_SEQ AND JB.GYO_SYU_FL = " & CInt(FKDef.genmGyoSyuFl.NormalLine) & " AND JB.KAISYA_CD = '" & gstrKaiCd & "' ")
             SQL.AppendLine("LEFT JOIN D21_HTU_HD AS HH ON HH.HDATA_NO = H.HDATA_NO AND HH.KAISYA_CD = '" & gstrKaiCd & "' ")
             SQL.AppendLine("LEFT JOIN D22_HTU_BD AS HB ON HB.HDATA_NO = B.HDATA_NO AND HB.HMEI_SEQ = B.HMEI_SEQ AND HB.KAISYA_CD = '" & gstrKaiCd & "' ")
 
@@ -542,7 +542,7 @@ Module MDL_LZ12_001
                 SQL.AppendLine(" HN.HIN_KBN5 = '" & SqlEsc(m_Joken.HinKbn5) & "' AND")
             End If
             If m_Joken.ZaikoYou_All = False Then        '在庫用全件の場合、在庫用商品のみ
-                SQL.AppendLine(" HN.ZAIKO_YOUHI = " & CStr(1) & " AND ")
+                SQL.AppendLine(" HN.ZAIKO_YOUHI = " & CInt(FKDef.genmZaikoYouhi.Need) & " AND ")
             End If
             If m_Joken.SoukoKbn_Jisya = False OrElse
                m_Joken.SoukoKbn_ZaikoNotNeed = False OrElse
@@ -554,25 +554,25 @@ Module MDL_LZ12_001
                 SoukoSb.Length = 0
 
                 If m_Joken.SoukoKbn_Jisya = True Then
-                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CStr(1) & " ")
+                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Jisya) & " ")
                 End If
                 If m_Joken.SoukoKbn_ZaikoNotNeed = True Then
                     If SoukoSb.Length <> 0 Then
                         SoukoSb.Append(" OR ")
                     End If
-                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CStr(0) & " ")
+                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.ZaikoNotNeed) & " ")
                 End If
                 If m_Joken.SoukoKbn_Azuke = True Then
                     If SoukoSb.Length <> 0 Then
                         SoukoSb.Append(" OR ")
                     End If
-                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CStr(2) & " ")
+                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Azuke) & " ")
                 End If
                 If m_Joken.SoukoKbn_Azukari = True Then
                     If SoukoSb.Length <> 0 Then
                         SoukoSb.Append(" OR ")
                     End If
-                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CStr(3) & " ")
+                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Azukari) & " ")
                 End If
 
                 If SoukoSb.Length <> 0 Then
@@ -621,7 +621,7 @@ Module MDL_LZ12_001
 
             SQL.Length = 0
             SQL.AppendLine("SELECT")
-            SQL.AppendLine(" " & CStr(7) & " AS DENPYO_TYPE,")
+            SQL.AppendLine(" " & CInt(denTypeNo.Kasi) & " AS DENPYO_TYPE,")
             SQL.AppendLine(" 'B' AS DATA_TYPE,")
             SQL.AppendLine(" SYUKKA.SOUKO_CD, ")
             SQL.AppendLine(" SYUKKA.HIN_CD, ")
@@ -665,7 +665,7 @@ Module MDL_LZ12_001
             ' and BIKOU come from that order line.
             SQL.AppendLine("INNER JOIN D07_JYU_BD AS JB ON")
             SQL.AppendLine(" JB.JDATA_NO = SYUKKA.JDATA_NO AND JB.JMEI_SEQ = SYUKKA.JMEI_SEQ AND ")
-            SQL.AppendLine(" JB.GYO_SYU_FL = " & CStr(0) & " AND JB.KAISYA_CD = '" & gstrKaiCd & "' ")
+            SQL.AppendLine(" JB.GYO_SYU_FL = " & CInt(FKDef.genmGyoSyuFl.NormalLine) & " AND JB.KAISYA_CD = '" & gstrKaiCd & "' ")
 
             SQL.AppendLine("LEFT JOIN D06_JYU_HD AS JH ON")
             SQL.AppendLine(" JH.JDATA_NO = SYUKKA.JDATA_NO AND JH.KAISYA_CD = '" & gstrKaiCd & "' ")
@@ -693,7 +693,7 @@ Module MDL_LZ12_001
             SQL.AppendLine("WHERE")
 
             '2019/07/19 売上出荷は期待どおり出荷で出力されるだけなので、出荷日に直すべき
-            SQL.AppendLine("SB.HIN_SYU_BNR >= " & CStr(101) & " AND")
+            SQL.AppendLine("SB.HIN_SYU_BNR >= " & CInt(FKDef.genmHinSyuBnr.Rental) & " AND")
 
             '売上出荷の場合はサ区分に関係なくすべてB10である
             SQL.AppendLine("SYUKKA.DENKU_CD = 'B10' AND")
@@ -725,7 +725,7 @@ Module MDL_LZ12_001
                 SQL.AppendLine(" HN.HIN_KBN5 = '" & SqlEsc(m_Joken.HinKbn5) & "' AND")
             End If
             If m_Joken.ZaikoYou_All = False Then        '在庫用全件の場合、在庫用商品のみ
-                SQL.AppendLine(" HN.ZAIKO_YOUHI = " & CStr(1) & " AND ")
+                SQL.AppendLine(" HN.ZAIKO_YOUHI = " & CInt(FKDef.genmZaikoYouhi.Need) & " AND ")
             End If
             If m_Joken.SoukoKbn_Jisya = False OrElse
                m_Joken.SoukoKbn_ZaikoNotNeed = False OrElse
@@ -737,25 +737,25 @@ Module MDL_LZ12_001
                 SoukoSb.Length = 0
 
                 If m_Joken.SoukoKbn_Jisya = True Then
-                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CStr(1) & " ")
+                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Jisya) & " ")
                 End If
                 If m_Joken.SoukoKbn_ZaikoNotNeed = True Then
                     If SoukoSb.Length <> 0 Then
                         SoukoSb.Append(" OR ")
                     End If
-                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CStr(0) & " ")
+                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.ZaikoNotNeed) & " ")
                 End If
                 If m_Joken.SoukoKbn_Azuke = True Then
                     If SoukoSb.Length <> 0 Then
                         SoukoSb.Append(" OR ")
                     End If
-                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CStr(2) & " ")
+                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Azuke) & " ")
                 End If
                 If m_Joken.SoukoKbn_Azukari = True Then
                     If SoukoSb.Length <> 0 Then
                         SoukoSb.Append(" OR ")
                     End If
-                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CStr(3) & " ")
+                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Azukari) & " ")
                 End If
 
                 If SoukoSb.Length <> 0 Then
@@ -803,7 +803,7 @@ Module MDL_LZ12_001
 
             SQL.Length = 0
             SQL.AppendLine("SELECT")
-            SQL.AppendLine(" " & CStr(8) & " AS DENPYO_TYPE,")
+            SQL.AppendLine(" " & CInt(denTypeNo.Uri) & " AS DENPYO_TYPE,")
             SQL.AppendLine(" '5' AS DATA_TYPE,")
             SQL.AppendLine(" B.SOUKO_CD, ")
             SQL.AppendLine(" B.HIN_CD, ")
@@ -846,12 +846,12 @@ Module MDL_LZ12_001
             SQL.AppendLine("FROM ")
             SQL.AppendLine(" D11_URI_HD AS H ")
 
-            SQL.AppendLine(" INNER JOIN D12_URI_BD AS B ON  B.DATA_NO = H.DATA_NO AND B.GYO_SYU_FL = " & CStr(0) & " AND B.KAISYA_CD = '" & gstrKaiCd & "' ")
+            SQL.AppendLine(" INNER JOIN D12_URI_BD AS B ON  B.DATA_NO = H.DATA_NO AND B.GYO_SYU_FL = " & CInt(FKDef.genmGyoSyuFl.NormalLine) & " AND B.KAISYA_CD = '" & gstrKaiCd & "' ")
 
             SQL.AppendLine(" LEFT JOIN M52_HIN AS HN ON  HN.HIN_CD = B.HIN_CD AND HN.KAISYA_CD = '" & gstrKaiCd & "' ")
 
             SQL.AppendLine("LEFT JOIN D06_JYU_HD AS JH ON JH.JDATA_NO = H.JDATA_NO AND JH.KAISYA_CD = '" & gstrKaiCd & "' ")
-            SQL.AppendLine("LEFT JOIN D07_JYU_BD AS JB ON JB.JDATA_NO = B.JDATA_NO AND JB.JMEI_SEQ = B.JMEI_SEQ AND JB.GYO_SYU_FL = " & CStr(0) & " AND JB.KAISYA_CD = '" & gstrKaiCd & "' ")
+            SQL.AppendLine("LEFT JOIN D07_JYU_BD AS JB ON JB.JDATA_NO = B.JDATA_NO AND JB.JMEI_SEQ = B.JMEI_SEQ AND JB.GYO_SYU_FL = " & CInt(FKDef.genmGyoSyuFl.NormalLine) & " AND JB.KAISYA_CD = '" & gstrKaiCd & "' ")
 
             SQL.AppendLine(" LEFT JOIN M32_TOKSK AS TK ON ")
             SQL.AppendLine(" TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & gstrKaiCd & "' ")
@@ -868,7 +868,7 @@ Module MDL_LZ12_001
 
             SQL.AppendLine("WHERE")
             ' This is the lower half of the 101 split with ReadUri_Syukka.
-            SQL.AppendLine(" SB.HIN_SYU_BNR < " & CStr(101) & " AND ")
+            SQL.AppendLine(" SB.HIN_SYU_BNR < " & CInt(FKDef.genmHinSyuBnr.Rental) & " AND ")
 
             If m_Joken.Hiduke = FKDef.genmZaikoKjn.HaitYmd Then
                 ' Same HAIT_YMD-or-DEN_YMD rule as ReadSir, matching the YMD expression above.
@@ -901,7 +901,7 @@ Module MDL_LZ12_001
                 SQL.AppendLine(" HN.HIN_KBN5 = '" & SqlEsc(m_Joken.HinKbn5) & "' AND")
             End If
             If m_Joken.ZaikoYou_All = False Then        '在庫用全件の場合、在庫用商品のみ
-                SQL.AppendLine(" HN.ZAIKO_YOUHI = " & CStr(1) & " AND ")
+                SQL.AppendLine(" HN.ZAIKO_YOUHI = " & CInt(FKDef.genmZaikoYouhi.Need) & " AND ")
             End If
             If m_Joken.SoukoKbn_Jisya = False OrElse
                m_Joken.SoukoKbn_ZaikoNotNeed = False OrElse
@@ -913,25 +913,25 @@ Module MDL_LZ12_001
                 SoukoSb.Length = 0
 
                 If m_Joken.SoukoKbn_Jisya = True Then
-                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CStr(1) & " ")
+                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Jisya) & " ")
                 End If
                 If m_Joken.SoukoKbn_ZaikoNotNeed = True Then
                     If SoukoSb.Length <> 0 Then
                         SoukoSb.Append(" OR ")
                     End If
-                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CStr(0) & " ")
+                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.ZaikoNotNeed) & " ")
                 End If
                 If m_Joken.SoukoKbn_Azuke = True Then
                     If SoukoSb.Length <> 0 Then
                         SoukoSb.Append(" OR ")
                     End If
-                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CStr(2) & " ")
+                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Azuke) & " ")
                 End If
                 If m_Joken.SoukoKbn_Azukari = True Then
                     If SoukoSb.Length <> 0 Then
                         SoukoSb.Append(" OR ")
                     End If
-                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CStr(3) & " ")
+                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Azukari) & " ")
                 End If
 
                 If SoukoSb.Length <> 0 Then
@@ -984,7 +984,7 @@ Module MDL_LZ12_001
             ' text starts directly at the E15 SELECT and is still one complete query.
             If m_Joken.ZaikoHyoji = ZaikoHyouji.EigyoZaiko Then    '帳票区分=0（営業在庫）の場合　検収移動について
                 SQL.AppendLine("SELECT")
-                SQL.AppendLine(" " & CStr(3) & " AS DENPYO_TYPE,")
+                SQL.AppendLine(" " & CInt(denTypeNo.Kensyu) & " AS DENPYO_TYPE,")
                 SQL.AppendLine(" 'E11' AS DATA_TYPE,")
                 SQL.AppendLine(" H.SOUKO_CD, ")
                 SQL.AppendLine(" B.HIN_CD, ")
@@ -1065,7 +1065,7 @@ Module MDL_LZ12_001
                     SQL.AppendLine(" HN.HIN_KBN5 = '" & SqlEsc(m_Joken.HinKbn5) & "' AND")
                 End If
                 If m_Joken.ZaikoYou_All = False Then        '在庫用全件の場合、在庫用商品のみ
-                    SQL.AppendLine(" HN.ZAIKO_YOUHI = " & CStr(1) & " AND ")
+                    SQL.AppendLine(" HN.ZAIKO_YOUHI = " & CInt(FKDef.genmZaikoYouhi.Need) & " AND ")
                 End If
 
                 If m_Joken.SoukoKbn_Jisya = False OrElse
@@ -1078,25 +1078,25 @@ Module MDL_LZ12_001
                     SoukoSb.Length = 0
 
                     If m_Joken.SoukoKbn_Jisya = True Then
-                        SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CStr(1) & " ")
+                        SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Jisya) & " ")
                     End If
                     If m_Joken.SoukoKbn_ZaikoNotNeed = True Then
                         If SoukoSb.Length <> 0 Then
                             SoukoSb.Append(" OR ")
                         End If
-                        SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CStr(0) & " ")
+                        SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.ZaikoNotNeed) & " ")
                     End If
                     If m_Joken.SoukoKbn_Azuke = True Then
                         If SoukoSb.Length <> 0 Then
                             SoukoSb.Append(" OR ")
                         End If
-                        SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CStr(2) & " ")
+                        SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Azuke) & " ")
                     End If
                     If m_Joken.SoukoKbn_Azukari = True Then
                         If SoukoSb.Length <> 0 Then
                             SoukoSb.Append(" OR ")
                         End If
-                        SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CStr(3) & " ")
+                        SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Azukari) & " ")
                     End If
 
                     If SoukoSb.Length <> 0 Then
@@ -1112,7 +1112,7 @@ Module MDL_LZ12_001
             End If
 
             SQL.AppendLine("SELECT")
-            SQL.AppendLine(" " & CStr(3) & " AS DENPYO_TYPE,")
+            SQL.AppendLine(" " & CInt(denTypeNo.Kensyu) & " AS DENPYO_TYPE,")
             SQL.AppendLine(" 'E15' AS DATA_TYPE,")
             SQL.AppendLine(" H.SOUKO_CD, ")
             SQL.AppendLine(" B.HIN_CD, ")
@@ -1191,7 +1191,7 @@ Module MDL_LZ12_001
                 SQL.AppendLine(" HN.HIN_KBN5 = '" & SqlEsc(m_Joken.HinKbn5) & "' AND")
             End If
             If m_Joken.ZaikoYou_All = False Then        '在庫用全件の場合、在庫用商品のみ
-                SQL.AppendLine(" HN.ZAIKO_YOUHI = " & CStr(1) & " AND ")
+                SQL.AppendLine(" HN.ZAIKO_YOUHI = " & CInt(FKDef.genmZaikoYouhi.Need) & " AND ")
             End If
 
             If m_Joken.SoukoKbn_Jisya = False OrElse
@@ -1204,25 +1204,25 @@ Module MDL_LZ12_001
                 SoukoSb.Length = 0
 
                 If m_Joken.SoukoKbn_Jisya = True Then
-                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CStr(1) & " ")
+                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Jisya) & " ")
                 End If
                 If m_Joken.SoukoKbn_ZaikoNotNeed = True Then
                     If SoukoSb.Length <> 0 Then
                         SoukoSb.Append(" OR ")
                     End If
-                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CStr(0) & " ")
+                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.ZaikoNotNeed) & " ")
                 End If
                 If m_Joken.SoukoKbn_Azuke = True Then
                     If SoukoSb.Length <> 0 Then
                         SoukoSb.Append(" OR ")
                     End If
-                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CStr(2) & " ")
+                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Azuke) & " ")
                 End If
                 If m_Joken.SoukoKbn_Azukari = True Then
                     If SoukoSb.Length <> 0 Then
                         SoukoSb.Append(" OR ")
                     End If
-                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CStr(3) & " ")
+                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Azukari) & " ")
                 End If
 
                 If SoukoSb.Length <> 0 Then
@@ -1272,7 +1272,7 @@ Module MDL_LZ12_001
 
             SQL.Length = 0
             SQL.AppendLine("SELECT")
-            SQL.AppendLine(" " & CStr(4) & " AS DENPYO_TYPE,")
+            SQL.AppendLine(" " & CInt(denTypeNo.KensyuChobo) & " AS DENPYO_TYPE,")
             SQL.AppendLine(" 'E12' AS DATA_TYPE,")
             SQL.AppendLine(" R31.SOUKO_CD, ")
             SQL.AppendLine(" R31.HIN_CD, ")
@@ -1380,7 +1380,7 @@ Module MDL_LZ12_001
                 SQL.AppendLine(" HN.HIN_KBN5 = '" & SqlEsc(m_Joken.HinKbn5) & "' AND")
             End If
             If m_Joken.ZaikoYou_All = False Then        '在庫用全件の場合、在庫用商品のみ
-                SQL.AppendLine(" HN.ZAIKO_YOUHI = " & CStr(1) & " AND ")
+                SQL.AppendLine(" HN.ZAIKO_YOUHI = " & CInt(FKDef.genmZaikoYouhi.Need) & " AND ")
             End If
 
             If m_Joken.SoukoKbn_Jisya = False OrElse
@@ -1393,25 +1393,25 @@ Module MDL_LZ12_001
                 SoukoSb.Length = 0
 
                 If m_Joken.SoukoKbn_Jisya = True Then
-                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CStr(1) & " ")
+                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Jisya) & " ")
                 End If
                 If m_Joken.SoukoKbn_ZaikoNotNeed = True Then
                     If SoukoSb.Length <> 0 Then
                         SoukoSb.Append(" OR ")
                     End If
-                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CStr(0) & " ")
+                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.ZaikoNotNeed) & " ")
                 End If
                 If m_Joken.SoukoKbn_Azuke = True Then
                     If SoukoSb.Length <> 0 Then
                         SoukoSb.Append(" OR ")
                     End If
-                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CStr(2) & " ")
+                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Azuke) & " ")
                 End If
                 If m_Joken.SoukoKbn_Azukari = True Then
                     If SoukoSb.Length <> 0 Then
                         SoukoSb.Append(" OR ")
                     End If
-                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CStr(3) & " ")
+                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Azukari) & " ")
                 End If
 
                 If SoukoSb.Length <> 0 Then
@@ -1460,7 +1460,7 @@ Module MDL_LZ12_001
 
             SQL.Length = 0
             SQL.AppendLine("SELECT")
-            SQL.AppendLine(" " & CStr(5) & " AS DENPYO_TYPE,")
+            SQL.AppendLine(" " & CInt(denTypeNo.SeibiEnd) & " AS DENPYO_TYPE,")
             SQL.AppendLine(" 'F10' AS DATA_TYPE,")
             ' The warehouse shown is that of the linked inspection header. It is "" when the
             ' servicing slip has no matching D53_KENSYU_HD row.
@@ -1538,7 +1538,7 @@ Module MDL_LZ12_001
                 SQL.AppendLine(" HN.HIN_KBN5 = '" & SqlEsc(m_Joken.HinKbn5) & "' AND")
             End If
             If m_Joken.ZaikoYou_All = False Then        '在庫用全件の場合、在庫用商品のみ
-                SQL.AppendLine(" HN.ZAIKO_YOUHI = " & CStr(1) & " AND ")
+                SQL.AppendLine(" HN.ZAIKO_YOUHI = " & CInt(FKDef.genmZaikoYouhi.Need) & " AND ")
             End If
 
             If m_Joken.SoukoKbn_Jisya = False OrElse
@@ -1551,25 +1551,25 @@ Module MDL_LZ12_001
                 SoukoSb.Length = 0
 
                 If m_Joken.SoukoKbn_Jisya = True Then
-                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CStr(1) & " ")
+                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Jisya) & " ")
                 End If
                 If m_Joken.SoukoKbn_ZaikoNotNeed = True Then
                     If SoukoSb.Length <> 0 Then
                         SoukoSb.Append(" OR ")
                     End If
-                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CStr(0) & " ")
+                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.ZaikoNotNeed) & " ")
                 End If
                 If m_Joken.SoukoKbn_Azuke = True Then
                     If SoukoSb.Length <> 0 Then
                         SoukoSb.Append(" OR ")
                     End If
-                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CStr(2) & " ")
+                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Azuke) & " ")
                 End If
                 If m_Joken.SoukoKbn_Azukari = True Then
                     If SoukoSb.Length <> 0 Then
                         SoukoSb.Append(" OR ")
                     End If
-                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CStr(3) & " ")
+                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Azukari) & " ")
                 End If
 
                 If SoukoSb.Length <> 0 Then
@@ -1617,7 +1617,7 @@ Module MDL_LZ12_001
 
             SQL.Length = 0
             SQL.AppendLine("SELECT")
-            SQL.AppendLine(" " & CStr(6) & " AS DENPYO_TYPE,")
+            SQL.AppendLine(" " & CInt(denTypeNo.SeibiEndChobo) & " AS DENPYO_TYPE,")
             SQL.AppendLine(" 'F12' AS DATA_TYPE,")
             SQL.AppendLine(" R31.SOUKO_CD, ")
             SQL.AppendLine(" R31.HIN_CD, ")
@@ -1720,7 +1720,7 @@ Module MDL_LZ12_001
                 SQL.AppendLine(" HN.HIN_KBN5 = '" & SqlEsc(m_Joken.HinKbn5) & "' AND")
             End If
             If m_Joken.ZaikoYou_All = False Then        '在庫用全件の場合、在庫用商品のみ
-                SQL.AppendLine(" HN.ZAIKO_YOUHI = " & CStr(1) & " AND ")
+                SQL.AppendLine(" HN.ZAIKO_YOUHI = " & CInt(FKDef.genmZaikoYouhi.Need) & " AND ")
             End If
 
             If m_Joken.SoukoKbn_Jisya = False OrElse
@@ -1733,25 +1733,25 @@ Module MDL_LZ12_001
                 SoukoSb.Length = 0
 
                 If m_Joken.SoukoKbn_Jisya = True Then
-                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CStr(1) & " ")
+                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Jisya) & " ")
                 End If
                 If m_Joken.SoukoKbn_ZaikoNotNeed = True Then
                     If SoukoSb.Length <> 0 Then
                         SoukoSb.Append(" OR ")
                     End If
-                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CStr(0) & " ")
+                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.ZaikoNotNeed) & " ")
                 End If
                 If m_Joken.SoukoKbn_Azuke = True Then
                     If SoukoSb.Length <> 0 Then
                         SoukoSb.Append(" OR ")
                     End If
-                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CStr(2) & " ")
+                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Azuke) & " ")
                 End If
                 If m_Joken.SoukoKbn_Azukari = True Then
                     If SoukoSb.Length <> 0 Then
                         SoukoSb.Append(" OR ")
                     End If
-                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CStr(3) & " ")
+                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Azukari) & " ")
                 End If
 
                 If SoukoSb.Length <> 0 Then
@@ -1799,7 +1799,7 @@ Module MDL_LZ12_001
 
             SQL.Length = 0
             SQL.AppendLine("SELECT")
-            SQL.AppendLine(" " & CStr(2) & " AS DENPYO_TYPE,")
+            SQL.AppendLine(" " & CInt(denTypeNo.Nyuko) & " AS DENPYO_TYPE,")
             SQL.AppendLine(" '711' AS DATA_TYPE,")
             ' A header with code 714 takes the line's own warehouse, and every other header takes
             ' the receiving warehouse. The SoukoCd filter repeats this CASE, so the filter and the
@@ -1889,7 +1889,7 @@ Module MDL_LZ12_001
                 SQL.AppendLine(" HN.HIN_KBN5 = '" & SqlEsc(m_Joken.HinKbn5) & "' AND")
             End If
             If m_Joken.ZaikoYou_All = False Then        '在庫用全件の場合、在庫用商品のみ
-                SQL.AppendLine(" HN.ZAIKO_YOUHI = " & CStr(1) & " AND ")
+                SQL.AppendLine(" HN.ZAIKO_YOUHI = " & CInt(FKDef.genmZaikoYouhi.Need) & " AND ")
             End If
 
             If m_Joken.SoukoKbn_Jisya = False OrElse
@@ -1902,25 +1902,25 @@ Module MDL_LZ12_001
                 SoukoSb.Length = 0
 
                 If m_Joken.SoukoKbn_Jisya = True Then
-                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CStr(1) & " ")
+                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Jisya) & " ")
                 End If
                 If m_Joken.SoukoKbn_ZaikoNotNeed = True Then
                     If SoukoSb.Length <> 0 Then
                         SoukoSb.Append(" OR ")
                     End If
-                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CStr(0) & " ")
+                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.ZaikoNotNeed) & " ")
                 End If
                 If m_Joken.SoukoKbn_Azuke = True Then
                     If SoukoSb.Length <> 0 Then
                         SoukoSb.Append(" OR ")
                     End If
-                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CStr(2) & " ")
+                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Azuke) & " ")
                 End If
                 If m_Joken.SoukoKbn_Azukari = True Then
                     If SoukoSb.Length <> 0 Then
                         SoukoSb.Append(" OR ")
                     End If
-                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CStr(3) & " ")
+                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Azukari) & " ")
                 End If
 
                 If SoukoSb.Length <> 0 Then
@@ -1969,7 +1969,7 @@ Module MDL_LZ12_001
 
             SQL.Length = 0
             SQL.AppendLine("SELECT")
-            SQL.AppendLine(" " & CStr(9) & " AS DENPYO_TYPE,")
+            SQL.AppendLine(" " & CInt(denTypeNo.Syukko) & " AS DENPYO_TYPE,")
             SQL.AppendLine(" '712' AS DATA_TYPE,")
             ' Mirror of the receipt rule: header 714 takes the line warehouse, and all others take
             ' the issuing warehouse. The SoukoCd filter repeats the same CASE.
@@ -2057,7 +2057,7 @@ Module MDL_LZ12_001
                 SQL.AppendLine(" HN.HIN_KBN5 = '" & SqlEsc(m_Joken.HinKbn5) & "' AND")
             End If
             If m_Joken.ZaikoYou_All = False Then        '在庫用全件の場合、在庫用商品のみ
-                SQL.AppendLine(" HN.ZAIKO_YOUHI = " & CStr(1) & " AND ")
+                SQL.AppendLine(" HN.ZAIKO_YOUHI = " & CInt(FKDef.genmZaikoYouhi.Need) & " AND ")
             End If
             If m_Joken.SoukoKbn_Jisya = False OrElse
                m_Joken.SoukoKbn_ZaikoNotNeed = False OrElse
@@ -2069,25 +2069,25 @@ Module MDL_LZ12_001
                 SoukoSb.Length = 0
 
                 If m_Joken.SoukoKbn_Jisya = True Then
-                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CStr(1) & " ")
+                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Jisya) & " ")
                 End If
                 If m_Joken.SoukoKbn_ZaikoNotNeed = True Then
                     If SoukoSb.Length <> 0 Then
                         SoukoSb.Append(" OR ")
                     End If
-                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CStr(0) & " ")
+                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.ZaikoNotNeed) & " ")
                 End If
                 If m_Joken.SoukoKbn_Azuke = True Then
                     If SoukoSb.Length <> 0 Then
                         SoukoSb.Append(" OR ")
                     End If
-                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CStr(2) & " ")
+                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Azuke) & " ")
                 End If
                 If m_Joken.SoukoKbn_Azukari = True Then
                     If SoukoSb.Length <> 0 Then
                         SoukoSb.Append(" OR ")
                     End If
-                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CStr(3) & " ")
+                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Azukari) & " ")
                 End If
 
                 If SoukoSb.Length <> 0 Then
@@ -2135,7 +2135,7 @@ Module MDL_LZ12_001
             SQL.Length = 0
 
             SQL.AppendLine("SELECT")
-            SQL.AppendLine(" " & CStr(10) & " AS DENPYO_TYPE,")
+            SQL.AppendLine(" " & CInt(denTypeNo.Jokyaku) & " AS DENPYO_TYPE,")
             SQL.AppendLine(" '' AS DATA_TYPE,")
             SQL.AppendLine(" R31.SOUKO_CD, ")
             SQL.AppendLine(" R31.HIN_CD, ")
@@ -2182,7 +2182,7 @@ Module MDL_LZ12_001
             SQL.AppendLine(" SO.SOUKO_CD = R31.SOUKO_CD AND SO.KAISYA_CD = '" & gstrKaiCd & "' ")
 
             SQL.AppendLine("WHERE")
-            SQL.AppendLine(" R31.HIN_SYU_BNR  = " & CStr(63) & " AND")
+            SQL.AppendLine(" R31.HIN_SYU_BNR  = " & CInt(FKDef.genmHinSyuBnr.SystemUse_Jokyaku) & " AND")
             If m_Joken.Hiduke = FKDef.genmZaikoKjn.HaitYmd Then
                 SQL.AppendLine(" (R31.INOUT_YMD BETWEEN '" & SqlEsc(m_Joken.KikanFr) & "' AND '" & SqlEsc(m_Joken.KikanTo) & "') AND")
             Else
@@ -2213,7 +2213,7 @@ Module MDL_LZ12_001
                 SQL.AppendLine(" HN.HIN_KBN5 = '" & SqlEsc(m_Joken.HinKbn5) & "' AND")
             End If
             If m_Joken.ZaikoYou_All = False Then        '在庫用全件の場合、在庫用商品のみ
-                SQL.AppendLine(" HN.ZAIKO_YOUHI = " & CStr(1) & " AND ")
+                SQL.AppendLine(" HN.ZAIKO_YOUHI = " & CInt(FKDef.genmZaikoYouhi.Need) & " AND ")
             End If
             If m_Joken.SoukoKbn_Jisya = False OrElse
                m_Joken.SoukoKbn_ZaikoNotNeed = False OrElse
@@ -2225,25 +2225,25 @@ Module MDL_LZ12_001
                 SoukoSb.Length = 0
 
                 If m_Joken.SoukoKbn_Jisya = True Then
-                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CStr(1) & " ")
+                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Jisya) & " ")
                 End If
                 If m_Joken.SoukoKbn_ZaikoNotNeed = True Then
                     If SoukoSb.Length <> 0 Then
                         SoukoSb.Append(" OR ")
                     End If
-                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CStr(0) & " ")
+                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.ZaikoNotNeed) & " ")
                 End If
                 If m_Joken.SoukoKbn_Azuke = True Then
                     If SoukoSb.Length <> 0 Then
                         SoukoSb.Append(" OR ")
                     End If
-                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CStr(2) & " ")
+                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Azuke) & " ")
                 End If
                 If m_Joken.SoukoKbn_Azukari = True Then
                     If SoukoSb.Length <> 0 Then
                         SoukoSb.Append(" OR ")
                     End If
-                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CStr(3) & " ")
+                    SoukoSb.AppendLine(" SO.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Azukari) & " ")
                 End If
 
                 If SoukoSb.Length <> 0 Then
@@ -2373,7 +2373,7 @@ Module MDL_LZ12_001
                 If m_Joken.KanriNo <> "" Then
                     SQL.AppendLine(" R31.KANRI_NO = N'" & SqlEsc(m_Joken.KanriNo) & "' AND")
                 End If
-                SQL.AppendLine(" R31.HIN_SYU_BNR < " & CStr(91) & " AND ")
+                SQL.AppendLine(" R31.HIN_SYU_BNR < " & CInt(FKDef.genmHinSyuBnr.Syukka) & " AND ")
                 SQL.AppendLine(" R31.SOUKO_CD = M50.SOUKO_CD AND ")
                 SQL.AppendLine(" R31.KAISYA_CD = '" & gstrKaiCd & "' ")
             Else
@@ -2397,7 +2397,7 @@ Module MDL_LZ12_001
                     SQL.AppendLine(" R31.INOUT_YMD < '" & SqlEsc(m_Joken.KikanFr) & "' AND ") '開始年月に制限
                 End If
                 ' Opening rows with HIN_SYU_BNR 62 have no lower date bound.
-                SQL.AppendLine(" R31.HIN_SYU_BNR = " & CStr(62) & " AND  ")
+                SQL.AppendLine(" R31.HIN_SYU_BNR = " & CInt(FKDef.genmHinSyuBnr.SystemUse_KaisiZai) & " AND  ")
                 If m_Joken.HinCd <> "" Then
                     SQL.AppendLine(" R31.HIN_CD = '" & SqlEsc(m_Joken.HinCd) & "' AND")
                 End If
@@ -2437,8 +2437,8 @@ Module MDL_LZ12_001
                 '販売系データ
                 SQL.AppendLine(" R31.DENKU_CD <> 'E13' AND ")
                 SQL.AppendLine(" R31.DENKU_CD <> 'E12' AND ")
-                SQL.AppendLine(" R31.HIN_SYU_BNR <> " & CStr(62) & " AND  ")
-                SQL.AppendLine(" R31.HIN_SYU_BNR < '" & CStr(91) & "' AND  ")
+                SQL.AppendLine(" R31.HIN_SYU_BNR <> " & CInt(FKDef.genmHinSyuBnr.SystemUse_KaisiZai) & " AND  ")
+                SQL.AppendLine(" R31.HIN_SYU_BNR < '" & CInt(FKDef.genmHinSyuBnr.Syukka) & "' AND  ")
                 SQL.AppendLine(" R31.DEN_BNR_CD <>'' AND R31.DATA_NO <> 0 AND  ")
                 SQL.AppendLine(" R31.KAISYA_CD = '" & gstrKaiCd & "' ")
                 SQL.AppendLine(" GROUP BY R31.SOUKO_CD ,R31.HIN_CD ")
@@ -2471,7 +2471,7 @@ Module MDL_LZ12_001
                 'レンタル系データ
                 SQL.AppendLine(" R31.DENKU_CD <> 'E13' AND ")
                 SQL.AppendLine(" R31.DENKU_CD <> 'E12' AND ")
-                SQL.AppendLine(" R31.HIN_SYU_BNR >= '" & CStr(91) & "' AND ")
+                SQL.AppendLine(" R31.HIN_SYU_BNR >= '" & CInt(FKDef.genmHinSyuBnr.Syukka) & "' AND ")
                 SQL.AppendLine(" R31.DEN_BNR_CD <>'' AND R31.DATA_NO <> 0 AND  ")
                 SQL.AppendLine(" R31.KAISYA_CD = '" & gstrKaiCd & "' ")
                 SQL.AppendLine(" GROUP BY R31.SOUKO_CD ,R31.HIN_CD ")
@@ -2482,7 +2482,7 @@ Module MDL_LZ12_001
             SQL.AppendLine("WHERE ")
             ' This ZAIKO_YOUHI test is unconditional. Only items with ZAIKO_YOUHI 1 get a balance,
             ' whatever ZaikoYou_All is.
-            SQL.AppendLine("M52.ZAIKO_YOUHI = " & CStr(1) & " AND ")
+            SQL.AppendLine("M52.ZAIKO_YOUHI = " & CInt(FKDef.genmZaikoYouhi.Need) & " AND ")
             If m_Joken.SoukoCd <> "" Then
                 SQL.AppendLine(" M50.SOUKO_CD = '" & SqlEsc(m_Joken.SoukoCd) & "' AND")
             End If
@@ -2505,7 +2505,7 @@ Module MDL_LZ12_001
                 SQL.AppendLine(" M52.HIN_KBN5 = '" & SqlEsc(m_Joken.HinKbn5) & "' AND")
             End If
             If m_Joken.ZaikoYou_All = False Then        '在庫用全件の場合、在庫用商品のみ
-                SQL.AppendLine(" M52.ZAIKO_YOUHI = " & CStr(1) & " AND ")
+                SQL.AppendLine(" M52.ZAIKO_YOUHI = " & CInt(FKDef.genmZaikoYouhi.Need) & " AND ")
             End If
             If m_Joken.SoukoKbn_Jisya = False OrElse
                m_Joken.SoukoKbn_ZaikoNotNeed = False OrElse
@@ -2517,25 +2517,25 @@ Module MDL_LZ12_001
                 SoukoSb.Length = 0
 
                 If m_Joken.SoukoKbn_Jisya = True Then
-                    SoukoSb.AppendLine(" M50.SOUKO_KBN = " & CStr(1) & " ")
+                    SoukoSb.AppendLine(" M50.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Jisya) & " ")
                 End If
                 If m_Joken.SoukoKbn_ZaikoNotNeed = True Then
                     If SoukoSb.Length <> 0 Then
                         SoukoSb.Append(" OR ")
                     End If
-                    SoukoSb.AppendLine(" M50.SOUKO_KBN = " & CStr(0) & " ")
+                    SoukoSb.AppendLine(" M50.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.ZaikoNotNeed) & " ")
                 End If
                 If m_Joken.SoukoKbn_Azuke = True Then
                     If SoukoSb.Length <> 0 Then
                         SoukoSb.Append(" OR ")
                     End If
-                    SoukoSb.AppendLine(" M50.SOUKO_KBN = " & CStr(2) & " ")
+                    SoukoSb.AppendLine(" M50.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Azuke) & " ")
                 End If
                 If m_Joken.SoukoKbn_Azukari = True Then
                     If SoukoSb.Length <> 0 Then
                         SoukoSb.Append(" OR ")
                     End If
-                    SoukoSb.AppendLine(" M50.SOUKO_KBN = " & CStr(3) & " ")
+                    SoukoSb.AppendLine(" M50.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Azukari) & " ")
                 End If
 
                 If SoukoSb.Length <> 0 Then
@@ -2672,7 +2672,7 @@ Module MDL_LZ12_001
                     SQL.AppendLine(" R31.SOUKO_CD = '" & SqlEsc(m_Joken.SoukoCd) & "' AND")
                 End If
                 If m_Joken.ZaikoYou_All = False Then        '在庫用全件の場合、在庫用商品のみ
-                    SQL.AppendLine(" M52.ZAIKO_YOUHI = " & CStr(1) & " AND ")
+                    SQL.AppendLine(" M52.ZAIKO_YOUHI = " & CInt(FKDef.genmZaikoYouhi.Need) & " AND ")
                 End If
                 If m_Joken.SoukoKbn_Jisya = False OrElse
                    m_Joken.SoukoKbn_ZaikoNotNeed = False OrElse
@@ -2684,25 +2684,25 @@ Module MDL_LZ12_001
                     SoukoSb.Length = 0
 
                     If m_Joken.SoukoKbn_Jisya = True Then
-                        SoukoSb.AppendLine(" M50.SOUKO_KBN = " & CStr(1) & " ")
+                        SoukoSb.AppendLine(" M50.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Jisya) & " ")
                     End If
                     If m_Joken.SoukoKbn_ZaikoNotNeed = True Then
                         If SoukoSb.Length <> 0 Then
                             SoukoSb.Append(" OR ")
                         End If
-                        SoukoSb.AppendLine(" M50.SOUKO_KBN = " & CStr(0) & " ")
+                        SoukoSb.AppendLine(" M50.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.ZaikoNotNeed) & " ")
                     End If
                     If m_Joken.SoukoKbn_Azuke = True Then
                         If SoukoSb.Length <> 0 Then
                             SoukoSb.Append(" OR ")
                         End If
-                        SoukoSb.AppendLine(" M50.SOUKO_KBN = " & CStr(2) & " ")
+                        SoukoSb.AppendLine(" M50.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Azuke) & " ")
                     End If
                     If m_Joken.SoukoKbn_Azukari = True Then
                         If SoukoSb.Length <> 0 Then
                             SoukoSb.Append(" OR ")
                         End If
-                        SoukoSb.AppendLine(" M50.SOUKO_KBN = " & CStr(3) & " ")
+                        SoukoSb.AppendLine(" M50.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Azukari) & " ")
                     End If
 
                     If SoukoSb.Length <> 0 Then
@@ -2826,7 +2826,7 @@ Module MDL_LZ12_001
                         End If
 
                         '検収移動分（期首在庫振替も含む）を取り出す
-                        SQL.AppendLine("R31.HIN_SYU_BNR = " & CStr(62) & " AND  ")
+                        SQL.AppendLine("R31.HIN_SYU_BNR = " & CInt(FKDef.genmHinSyuBnr.SystemUse_KaisiZai) & " AND  ")
 
                     Case 2
                         If m_Joken.Hiduke = 0 Then
@@ -2838,8 +2838,8 @@ Module MDL_LZ12_001
                         End If
 
                         '売上以外すべて
-                        SQL.AppendLine(" R31.HIN_SYU_BNR <> " & CStr(62) & " AND  ")
-                        SQL.AppendLine(" R31.HIN_SYU_BNR < '" & CStr(91) & "' AND  ")
+                        SQL.AppendLine(" R31.HIN_SYU_BNR <> " & CInt(FKDef.genmHinSyuBnr.SystemUse_KaisiZai) & " AND  ")
+                        SQL.AppendLine(" R31.HIN_SYU_BNR < '" & CInt(FKDef.genmHinSyuBnr.Syukka) & "' AND  ")
 
                     Case Else
                         If m_Joken.Hiduke = 0 Then
@@ -2849,7 +2849,7 @@ Module MDL_LZ12_001
                         End If
 
                         'レンタル以外すべて
-                        SQL.AppendLine(" R31.HIN_SYU_BNR >= '" & CStr(91) & "' AND ")
+                        SQL.AppendLine(" R31.HIN_SYU_BNR >= '" & CInt(FKDef.genmHinSyuBnr.Syukka) & "' AND ")
                         ' Only this pass skips rows with an empty DEN_BNR_CD or DATA_NO 0.
                         SQL.AppendLine(" R31.DEN_BNR_CD <>'' AND R31.DATA_NO <> 0 AND  ")
                 End Select
@@ -2867,7 +2867,7 @@ Module MDL_LZ12_001
                     SQL.AppendLine(" R31.SOUKO_CD = '" & SqlEsc(m_Joken.SoukoCd) & "' AND")
                 End If
                 If m_Joken.ZaikoYou_All = False Then        '在庫用全件の場合、在庫用商品のみ
-                    SQL.AppendLine(" M52.ZAIKO_YOUHI = " & CStr(1) & " AND ")
+                    SQL.AppendLine(" M52.ZAIKO_YOUHI = " & CInt(FKDef.genmZaikoYouhi.Need) & " AND ")
                 End If
                 If m_Joken.SoukoKbn_Jisya = False OrElse
                    m_Joken.SoukoKbn_ZaikoNotNeed = False OrElse
@@ -2879,25 +2879,25 @@ Module MDL_LZ12_001
                     SoukoSb.Length = 0
 
                     If m_Joken.SoukoKbn_Jisya = True Then
-                        SoukoSb.AppendLine(" M50.SOUKO_KBN = " & CStr(1) & " ")
+                        SoukoSb.AppendLine(" M50.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Jisya) & " ")
                     End If
                     If m_Joken.SoukoKbn_ZaikoNotNeed = True Then
                         If SoukoSb.Length <> 0 Then
                             SoukoSb.Append(" OR ")
                         End If
-                        SoukoSb.AppendLine(" M50.SOUKO_KBN = " & CStr(0) & " ")
+                        SoukoSb.AppendLine(" M50.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.ZaikoNotNeed) & " ")
                     End If
                     If m_Joken.SoukoKbn_Azuke = True Then
                         If SoukoSb.Length <> 0 Then
                             SoukoSb.Append(" OR ")
                         End If
-                        SoukoSb.AppendLine(" M50.SOUKO_KBN = " & CStr(2) & " ")
+                        SoukoSb.AppendLine(" M50.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Azuke) & " ")
                     End If
                     If m_Joken.SoukoKbn_Azukari = True Then
                         If SoukoSb.Length <> 0 Then
                             SoukoSb.Append(" OR ")
                         End If
-                        SoukoSb.AppendLine(" M50.SOUKO_KBN = " & CStr(3) & " ")
+                        SoukoSb.AppendLine(" M50.SOUKO_KBN = " & CInt(FKDef.genmSoukoKbn.Azukari) & " ")
                     End If
 
                     If SoukoSb.Length <> 0 Then
