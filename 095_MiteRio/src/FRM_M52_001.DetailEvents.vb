@@ -572,15 +572,15 @@ Partial Public Class FRM_M52_001
         w_KazeiLst.Clear()
 
         '0:切り捨て
-        typVal.value = CStr(0)
+        typVal.value = CStr(FKDef.genmKngHsuFl.Kirisute)
         typVal.nm = "切り捨て"
         w_KazeiLst.Add(typVal)
         '1:切り上げ
-        typVal.value = CStr(1)
+        typVal.value = CStr(FKDef.genmKngHsuFl.Kiriage)
         typVal.nm = "切り上げ"
         w_KazeiLst.Add(typVal)
         '2:四捨五入
-        typVal.value = CStr(2)
+        typVal.value = CStr(FKDef.genmKngHsuFl.Sisyagonyu)
         typVal.nm = "四捨五入"
         w_KazeiLst.Add(typVal)
 
@@ -589,11 +589,11 @@ Partial Public Class FRM_M52_001
         w_KazeiLst.Clear()
 
         '0:不要
-        typVal.value = CStr(0)
+        typVal.value = CStr(FKDef.genmKakerituYouhi.NotNeed)
         typVal.nm = "不要"
         w_KazeiLst.Add(typVal)
         '1:必要
-        typVal.value = CStr(1)
+        typVal.value = CStr(FKDef.genmKakerituYouhi.Need)
         typVal.nm = "必要"
         w_KazeiLst.Add(typVal)
 
@@ -602,11 +602,11 @@ Partial Public Class FRM_M52_001
         w_KazeiLst.Clear()
 
         '0:不要
-        typVal.value = CStr(0)
+        typVal.value = CStr(FKDef.genmZaikoYouhi.NotNeed)
         typVal.nm = "不要"
         w_KazeiLst.Add(typVal)
         '1:必要
-        typVal.value = CStr(1)
+        typVal.value = CStr(FKDef.genmZaikoYouhi.Need)
         typVal.nm = "必要"
         w_KazeiLst.Add(typVal)
 
@@ -616,12 +616,12 @@ Partial Public Class FRM_M52_001
         w_KazeiLst.Clear()
 
         '0:標準原価
-        typVal.value = CStr(0)
+        typVal.value = CStr(FKDef.genmGenkaHou.StandardCost)
         typVal.nm = "標準原価"
         w_KazeiLst.Add(typVal)
 
         '1:最終仕入原価
-        typVal.value = CStr(1)
+        typVal.value = CStr(FKDef.genmGenkaHou.LastSir)
         typVal.nm = "最終仕入"
         w_KazeiLst.Add(typVal)
 
@@ -631,12 +631,12 @@ Partial Public Class FRM_M52_001
         ' Only 1 and 3 are offered. A stored TANA_HOU of any other value finds no entry.
         w_KazeiLst.Clear()
         '1:最終仕入原価
-        typVal.value = CStr(1)
+        typVal.value = CStr(FKDef.genmTanaHou.LastSir)
         typVal.nm = "最終仕入"
         w_KazeiLst.Add(typVal)
 
         '3:在庫単価の場合
-        typVal.value = CStr(3)
+        typVal.value = CStr(FKDef.genmTanaHou.ZaikoTnk)
         typVal.nm = "在庫単価"
         w_KazeiLst.Add(typVal)
 
@@ -670,11 +670,11 @@ Partial Public Class FRM_M52_001
         w_KazeiLst.Clear()
 
         '0:しない
-        typVal.value = CStr(0)
+        typVal.value = "0"
         typVal.nm = "しない"
         w_KazeiLst.Add(typVal)
         '1:する
-        typVal.value = CStr(1)
+        typVal.value = "1"
         typVal.nm = "する"
         w_KazeiLst.Add(typVal)
 
@@ -683,11 +683,11 @@ Partial Public Class FRM_M52_001
         w_KazeiLst = m_listIdleValidKbn
         w_KazeiLst.Clear()
         '0:有効
-        typVal.value = CStr(0)
+        typVal.value = CStr(FKDef.genmIdleValidKbn.Valid)
         typVal.nm = "有効"
         w_KazeiLst.Add(typVal)
         '1:無効
-        typVal.value = CStr(1)
+        typVal.value = CStr(FKDef.genmIdleValidKbn.InValid)
         typVal.nm = "無効"
         w_KazeiLst.Add(typVal)
 
@@ -730,11 +730,11 @@ Partial Public Class FRM_M52_001
         w_KazeiLst.Clear()
 
         '0:仮設資材、その他
-        typVal.value = CStr(0)
+        typVal.value = CStr(FKDef.genmKizaiFl.Sonota)
         typVal.nm = "仮設資材、その他"
         w_KazeiLst.Add(typVal)
         '1:車両
-        typVal.value = CStr(1)
+        typVal.value = CStr(FKDef.genmKizaiFl.Car)
         typVal.nm = "車両"
         w_KazeiLst.Add(typVal)
 
@@ -745,11 +745,11 @@ Partial Public Class FRM_M52_001
         w_KazeiLst.Clear()
 
         '1:する
-        typVal.value = CStr(1)
+        typVal.value = "1"
         typVal.nm = "する"
         w_KazeiLst.Add(typVal)
         '0:しない
-        typVal.value = CStr(0)
+        typVal.value = "0"
         typVal.nm = "しない"
         w_KazeiLst.Add(typVal)
 
@@ -759,11 +759,11 @@ Partial Public Class FRM_M52_001
         w_KazeiLst.Clear()
 
         '1:する
-        typVal.value = CStr(1)
+        typVal.value = CStr(FKDef.genmSiyoKbn.SiyoOn)
         typVal.nm = "使用する"
         w_KazeiLst.Add(typVal)
         '0:しない
-        typVal.value = CStr(0)
+        typVal.value = CStr(FKDef.genmSiyoKbn.SiyoOff)
         typVal.nm = "使用しない"
         w_KazeiLst.Add(typVal)
     End Sub

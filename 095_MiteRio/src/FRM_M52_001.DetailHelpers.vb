@@ -380,7 +380,7 @@ Partial Public Class FRM_M52_001
                 spdMaster.ActiveSheet.Cells(PI_spdRow, 65).Locked = False
                 ' With column 61 on, columns 14 and 16 are forced to "0", and their name columns
                 ' 15 and 17 show the matching list name and are locked.
-                Dim strValue As String = CStr(0)
+                Dim strValue As String = CStr(FKDef.genmZaikoYouhi.NotNeed)
                 spdMaster.ActiveSheet.Cells(PI_spdRow, 14).Text = strValue
                 spdMaster.ActiveSheet.Cells(PI_spdRow, 15).Text = MstDef.GetValListNm(m_listZaikoYouhi, strValue)
                 SetCellState(spdMaster.ActiveSheet, PI_spdRow, 15, SpdComm.genmCellState.UnEditable_Skip)
@@ -439,7 +439,7 @@ Partial Public Class FRM_M52_001
             chkKariHjoFl.BackColor = Color.Transparent
             ' Stock use is forced to the list entry for "0" and made read-only. The unit combo is
             ' set by index 1, not by value.
-            cboZaikoYouhi.SelectedIndex = MstDef.GetValListIdx(m_listZaikoYouhi, CStr(0))
+            cboZaikoYouhi.SelectedIndex = MstDef.GetValListIdx(m_listZaikoYouhi, CStr(FKDef.genmZaikoYouhi.NotNeed))
             Me.cboZaikoYouhi.ReadOnly = True
             Me.cboZaikoYouhi.TabStop = False
             Me.cboTanpinFl.SelectedIndex = 1
@@ -520,7 +520,7 @@ Partial Public Class FRM_M52_001
             strSQL = strSQL + " AND D08.HEN_SUMI_FL = 0 "
             ' This condition on M62 in WHERE makes the LEFT JOIN behave like an inner join:
             ' shipments with no matching product type are not counted.
-            strSQL = strSQL + " AND M62.HIN_SYU_BNR >= " & CStr(101)
+            strSQL = strSQL + " AND M62.HIN_SYU_BNR >= " & CInt(FKDef.genmHinSyuBnr.Rental)
             strSQL = strSQL + " AND D08.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' "
 
             ds = New DataSet

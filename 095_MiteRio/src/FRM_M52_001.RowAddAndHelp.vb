@@ -86,7 +86,7 @@ Partial Public Class FRM_M52_001
             sheet.Cells(intNewRow, 30).Text = cboItiranJigyou.SelectedItem.Text
 
             '在庫要否コード,名
-            strData = CStr(1)
+            strData = CStr(FKDef.genmZaikoYouhi.Need)
             sheet.Cells(intNewRow, 14).Text = strData
             ' Each code column n has its display name in column n+1, taken from the matching value
             ' list. This pattern repeats for every code/name pair below.
@@ -96,26 +96,26 @@ Partial Public Class FRM_M52_001
             sheet.Cells(intNewRow, 24).Value = 0
 
             '金額計算区分,名
-            strData = CStr(2)
+            strData = CStr(FKDef.genmKngHsuFl.Sisyagonyu)
             ' Columns 36/37 are overwritten later from hin, so this value only stands until
             ' hin.Initialize runs.
             sheet.Cells(intNewRow, 36).Text = strData
             sheet.Cells(intNewRow, 37).Text = MstDef.GetValListNm(m_listKngHsuFl, strData)
 
             '掛率使用要否
-            strData = CStr(1)
+            strData = CStr(FKDef.genmKakerituYouhi.Need)
             sheet.Cells(intNewRow, 38).Text = strData
             sheet.Cells(intNewRow, 39).Text = MstDef.GetValListNm(m_listKakerituYouhi, strData)
 
             '販売原価計算法
-            strData = CStr(0)
+            strData = CStr(FKDef.genmGenkaHou.StandardCost)
             ' Columns 40/41 are overwritten later from hin.
             sheet.Cells(intNewRow, 40).Text = strData
             sheet.Cells(intNewRow, 41).Text = MstDef.GetValListNm(m_listGenkaHou, strData)
 
 
             '棚卸評価法
-            strData = CStr(3)
+            strData = CStr(FKDef.genmTanaHou.ZaikoTnk)
             ' Columns 42/43 are overwritten later from hin.
             sheet.Cells(intNewRow, 42).Text = strData
             sheet.Cells(intNewRow, 43).Text = MstDef.GetValListNm(m_listTanaHou, strData)
@@ -131,7 +131,7 @@ Partial Public Class FRM_M52_001
             sheet.Cells(intNewRow, 47).Text = MstDef.GetValListNm(m_listKazeiSir, strData)
 
             'W レンタル品フラグ
-            strData = CStr(0)
+            strData = "0"
             sheet.Cells(intNewRow, 48).Text = strData
             sheet.Cells(intNewRow, 49).Text = MstDef.GetValListNm(m_listJisyaTasyaFl, strData)
 
@@ -139,7 +139,7 @@ Partial Public Class FRM_M52_001
             sheet.Cells(intNewRow, 50).Value = 0
 
             '遊休有効区分
-            strData = CStr(0)
+            strData = CStr(FKDef.genmIdleValidKbn.Valid)
             sheet.Cells(intNewRow, 51).Text = strData
             sheet.Cells(intNewRow, 52).Text = MstDef.GetValListNm(m_listIdleValidKbn, strData)
 
@@ -166,13 +166,13 @@ Partial Public Class FRM_M52_001
             SetComboItem(m_listTanpinFl, cboTanpinFl)
 
             '機材タイプ
-            strData = CStr(0) '"0"
+            strData = CStr(FKDef.genmKizaiFl.Sonota) '"0"
             sheet.Cells(intNewRow, 12).Text = strData
             sheet.Cells(intNewRow, 13).Text = MstDef.GetValListNm(m_listKizaiFl, strData)
             SetComboItem(m_listKizaiFl, cboKizaiFl)
 
             '伝票印字
-            strData = CStr(1)
+            strData = "1"
             sheet.Cells(intNewRow, 27).Text = strData
             sheet.Cells(intNewRow, 28).Text = MstDef.GetValListNm(m_listNouhinPrinFl, strData)
             SetComboItem(m_listNouhinPrinFl, cboNouhinPrinFl)
@@ -184,7 +184,7 @@ Partial Public Class FRM_M52_001
             sheet.Cells(intNewRow, 65).Value = False
 
             'フラグ
-            strData = CStr(1) '"1"
+            strData = CStr(FKDef.genmSiyoKbn.SiyoOn) '"1"
             sheet.Cells(intNewRow, 103).Text = strData
             sheet.Cells(intNewRow, 104).Text = MstDef.GetValListNm(m_listSiyoKbn, strData)
 
