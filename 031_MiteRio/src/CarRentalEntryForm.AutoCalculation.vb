@@ -22,7 +22,7 @@ Partial Public Class CarRentalEntryForm
     ''' <param name="e"></param>
     Private Sub txtKinGas_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles txtKinGasTanka.Validating, txtKinGasLiter.Validating
         Dim MW_RtnSts As String = ""
-        Dim wRyoExcZ As Decimal = CDec(0)
+        Dim wRyoExcZ As Decimal = 0
 
         Try
 

@@ -259,7 +259,7 @@ Public Class CarRentalRepository
 
         '車マスタ
         strSQL.AppendLine(" ISNULL(M57.CAR_LISENCE_NO, '') AS M57_CAR_LISENCE_NO, ")
-        strSQL.AppendLine(" (CASE WHEN M57.CAR_SYU_FL IS NULL THEN '' WHEN M57.CAR_SYU_FL = " & 1 & " THEN '乗用車' WHEN M57.CAR_SYU_FL = " & 2 & " THEN 'マイクロバス' WHEN M57.CAR_SYU_FL = " & 3 & " THEN 'トラック' WHEN M57.CAR_SYU_FL = " & 4 & " THEN '特殊用途車' WHEN M57.CAR_SYU_FL = " & 5 & " THEN '二輪車' ELSE '' END) AS  M57_CAR_SYU_NM, ")
+        strSQL.AppendLine(" (CASE WHEN M57.CAR_SYU_FL IS NULL THEN '' WHEN M57.CAR_SYU_FL = " & CInt(FKDef.genmCarSyuFl.Normal) & " THEN '乗用車' WHEN M57.CAR_SYU_FL = " & CInt(FKDef.genmCarSyuFl.Bus) & " THEN 'マイクロバス' WHEN M57.CAR_SYU_FL = " & CInt(FKDef.genmCarSyuFl.Truck) & " THEN 'トラック' WHEN M57.CAR_SYU_FL = " & CInt(FKDef.genmCarSyuFl.SpecialCar) & " THEN '特殊用途車' WHEN M57.CAR_SYU_FL = " & CInt(FKDef.genmCarSyuFl.Bike) & " THEN '二輪車' ELSE '' END) AS  M57_CAR_SYU_NM, ")
         strSQL.AppendLine(" ISNULL(M57.CAR_NAME, '') AS M57_CAR_NAME, ")
         strSQL.AppendLine(" ISNULL(M57.CAR_COLOR, '') AS M57_CAR_COLOR, ")
 
@@ -277,7 +277,7 @@ Public Class CarRentalRepository
         strSQL.AppendLine("LEFT JOIN D07_JYU_BD AS D07 ON ")
         strSQL.AppendLine(" D17.JDATA_NO = D07.JDATA_NO AND ")
         strSQL.AppendLine(" D17.JMEI_SEQ = D07.JMEI_SEQ AND ")
-        strSQL.AppendLine(" D07.GYO_SYU_FL = " & 0 & " AND ")
+        strSQL.AppendLine(" D07.GYO_SYU_FL = " & CInt(FKDef.genmGyoSyuFl.NormalLine) & " AND ")
         strSQL.AppendLine(" D07.KAISYA_CD = '" & ToSqlText(gstrKaiCd) & "' ")
 
         '車マスタ
