@@ -259,10 +259,10 @@ Module MDL_LU53_001
                 ' All SIME_TYPE 2 lines of the month are reported under a pseudo date of KikanYm &
                 ' "99". That gives one row per customer, sorted after every real closing date. The
                 ' same CASE must appear in GROUP BY.
-                strSQL.AppendLine(" (CASE WHEN  UH.SIME_TYPE = " & 2 & " THEN '" & SqlStr(m_Joken.KikanYm) & "99' " & _
+                strSQL.AppendLine(" (CASE WHEN  UH.SIME_TYPE = " & CInt(FKDef.genmSimeType.Tudo) & " THEN '" & SqlStr(m_Joken.KikanYm) & "99' " & _
                                   " ELSE UH.SIME_YMD END ) AS SIME_YMD,")
                 strSQL.AppendLine(" UH.TOKSK_CD,")
-                strSQL.AppendLine(" (CASE WHEN  UH.SIME_TYPE = " & 2 & " THEN (IsNull(TK.TOKSK_RM, '') + '(都度)') " & _
+                strSQL.AppendLine(" (CASE WHEN  UH.SIME_TYPE = " & CInt(FKDef.genmSimeType.Tudo) & " THEN (IsNull(TK.TOKSK_RM, '') + '(都度)') " & _
                                       " ELSE IsNull(TK.TOKSK_RM, '') END ) AS TOKSK_RM,")
                 If intIdx <> CInt(UtiwakeItem.Zei) Then
                     strSQL.AppendLine(" SUM(UB.ZEIOFF) AS " & m_ColNm(intIdx) & " ")
@@ -288,17 +288,17 @@ Module MDL_LU53_001
                 strSQL.AppendLine("  HNS.HIN_SYU_CD = UB.HIN_SYU_CD AND HNS.KAISYA_CD = '" & gstrKaiCd & "'")
 
                 strSQL.AppendLine("WHERE ")
-                strSQL.AppendLine(" UH.KEIJO_FL = " & 1 & " AND ")
+                strSQL.AppendLine(" UH.KEIJO_FL = " & CInt(FKDef.genmKeijoFl.Keijo) & " AND ")
                 '品種内訳コード絞込み
                 Select Case intIdx
                     ' Rental and Kihon take only JISYA_TASYA_FL = 0. Lines of the same types with
                     ' JISYA_TASYA_FL = 1 go to W_Rental instead, so no line is counted twice.
                     Case CInt(UtiwakeItem.Rental)
                         strSQL.AppendLine(" HNS.HIN_SYU_UTIWAKE_FL = " & CInt(FKDef.genmHinUtiFl.Rental) & " AND ")
-                        strSQL.AppendLine(" HN.JISYA_TASYA_FL = " & 0 & " AND ")
+                        strSQL.AppendLine(" HN.JISYA_TASYA_FL = " & CInt(FKDef.genmJisyaTasyaFl.Jisya) & " AND ")
                     Case CInt(UtiwakeItem.Kihon)
                         strSQL.AppendLine(" HNS.HIN_SYU_UTIWAKE_FL = " & CInt(FKDef.genmHinUtiFl.Kihon) & " AND ")
-                        strSQL.AppendLine(" HN.JISYA_TASYA_FL = " & 0 & " AND ")
+                        strSQL.AppendLine(" HN.JISYA_TASYA_FL = " & CInt(FKDef.genmJisyaTasyaFl.Jisya) & " AND ")
                     Case CInt(UtiwakeItem.Untin)          '運賃･雑運賃
                         strSQL.AppendLine(" HNS.HIN_SYU_UTIWAKE_FL = " & CInt(FKDef.genmHinUtiFl.Untin) & " AND ")
                     Case CInt(UtiwakeItem.Seibi)          '整備費
@@ -321,7 +321,7 @@ Module MDL_LU53_001
                     Case CInt(UtiwakeItem.W_Rental)       'WRental
                         strSQL.AppendLine(" (HNS.HIN_SYU_UTIWAKE_FL = " & CInt(FKDef.genmHinUtiFl.Rental) & " OR ")
                         strSQL.AppendLine(" HNS.HIN_SYU_UTIWAKE_FL = " & CInt(FKDef.genmHinUtiFl.Kihon) & ") AND ")
-                        strSQL.AppendLine(" HN.JISYA_TASYA_FL = " & 1 & " AND ")
+                        strSQL.AppendLine(" HN.JISYA_TASYA_FL = " & CInt(FKDef.genmJisyaTasyaFl.Tasya) & " AND ")
                 End Select
 
                 '年月、その他条件指定
@@ -369,7 +369,7 @@ Module MDL_LU53_001
                 End Select
                 ' Must match the SELECT expression exactly, or SQL Server rejects the
                 ' non-aggregated SIME_YMD column.
-                strSQL.Append(" (CASE WHEN  UH.SIME_TYPE = " & 2 & " THEN '" & SqlStr(m_Joken.KikanYm) & "99' " & _
+                strSQL.Append(" (CASE WHEN  UH.SIME_TYPE = " & CInt(FKDef.genmSimeType.Tudo) & " THEN '" & SqlStr(m_Joken.KikanYm) & "99' " & _
                                " ELSE UH.SIME_YMD END ),")
                 strSQL.AppendLine(" UH.TOKSK_CD, IsNull(TK.TOKSK_RM, ''), UH.SIME_TYPE ")
                 ' GetData re-sorts the merged rows, so it does not rely on this order.
