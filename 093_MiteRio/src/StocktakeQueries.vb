@@ -354,7 +354,7 @@ PROC_EXIT:
         lodaTxt.AppendLine(" R31.SOUKO_CD = '" & SqlEscape(m_Joken.SoukoCd) & "' AND")
         lodaTxt.AppendLine(" M52.ZAIKO_YOUHI = " & genmZaikoYouhi.Need & " AND ")   'M52_HIN
         ' Book stock only counts rows whose HIN_SYU_BNR is below 91.
-        lodaTxt.AppendLine(" R31.HIN_SYU_BNR < " & 91 & " AND ")          '小口除外
+        lodaTxt.AppendLine(" R31.HIN_SYU_BNR < " & genmHinSyuBnr.Syukka & " AND ")          '小口除外
         lodaTxt.AppendLine(" M52.SIYO_KBN = " & genmSiyoKbn.SiyoOn & " AND")      'M52_HIN
         If m_Joken.ProductGroupCode1 <> "" Then
             lodaTxt.AppendLine(" M52.HIN_BNR_CD1 = '" & SqlEscape(m_Joken.ProductGroupCode1) & "' AND")
@@ -486,10 +486,10 @@ PROC_EXIT:
                     lodaTxt.AppendLine("R31.DEN_BNR_CD = '' AND DATA_NO = 0 AND  ")
                 Case 1      '通常時の在庫　コード品
                     lodaTxt.AppendLine("R31.DEN_BNR_CD <> '' AND DATA_NO <> 0 AND  ")
-                    lodaTxt.AppendLine("R31.HIN_SYU_BNR < '" & 91 & "' AND  ")
+                    lodaTxt.AppendLine("R31.HIN_SYU_BNR < '" & genmHinSyuBnr.Syukka & "' AND  ")
                 Case 2      '通常時の在庫　その他
                     lodaTxt.AppendLine("R31.DEN_BNR_CD <> '' AND DATA_NO <> 0 AND  ")
-                    lodaTxt.AppendLine("R31.HIN_SYU_BNR >= '" & 91 & "' AND  ")
+                    lodaTxt.AppendLine("R31.HIN_SYU_BNR >= '" & genmHinSyuBnr.Syukka & "' AND  ")
             End Select
 
             'ダミー伝票は台帳に含まれない。
