@@ -407,7 +407,7 @@ PR_EXIT:
         sqlVic.AppendLine("   D08.TOKSK_CD = '" & EscapeSql(m_Joken.TokskCd) & "' AND ")
         ' The HIN_SYU_BNR filter is repeated in every part. Changing one copy alone makes the
         ' carry-over and the daily figures disagree.
-        sqlVic.AppendLine("   HNS.HIN_SYU_BNR >= '" & 101 & "' AND ")
+        sqlVic.AppendLine("   HNS.HIN_SYU_BNR >= '" & CInt(FKDef.genmHinSyuBnr.Rental) & "' AND ")
         sqlVic.AppendLine("   D08.GENBA_CD= '" & EscapeSql(PI_GenbaCd) & "' AND ")
         sqlVic.AppendLine("   D08.KAISYA_CD = '" & EscapeSql(gstrKaiCd) & "' ) AS HN ")
 
@@ -422,7 +422,7 @@ PR_EXIT:
         sqlVic.AppendLine("  WHERE ")
         sqlVic.AppendLine("   D08.TOKSK_CD = '" & EscapeSql(m_Joken.TokskCd) & "' AND ")
         sqlVic.AppendLine("   D08.GENBA_CD= '" & EscapeSql(PI_GenbaCd) & "' AND ")
-        sqlVic.AppendLine("   HNS.HIN_SYU_BNR >= '" & 101 & "' AND ")
+        sqlVic.AppendLine("   HNS.HIN_SYU_BNR >= '" & CInt(FKDef.genmHinSyuBnr.Rental) & "' AND ")
         ' Both ends of the period are inclusive.
         sqlVic.AppendLine("  (D08.HAIT_YMD >= '" & EscapeSql(m_Joken.KikanFr) & "' AND D08.HAIT_YMD <= '" & EscapeSql(m_Joken.KikanTo) & "' )AND")
         sqlVic.AppendLine("   D08.KAISYA_CD = '" & EscapeSql(gstrKaiCd) & "' ")
@@ -450,7 +450,7 @@ PR_EXIT:
         sqlVic.AppendLine("   HNS.HIN_SYU_CD = D08.HIN_SYU_CD AND HNS.KAISYA_CD = '" & EscapeSql(gstrKaiCd) & "' ")
         sqlVic.AppendLine("  WHERE")
         sqlVic.AppendLine("   D08.TOKSK_CD = '" & EscapeSql(m_Joken.TokskCd) & "' AND ")
-        sqlVic.AppendLine("   HNS.HIN_SYU_BNR >= '" & 101 & "' AND ")
+        sqlVic.AppendLine("   HNS.HIN_SYU_BNR >= '" & CInt(FKDef.genmHinSyuBnr.Rental) & "' AND ")
         sqlVic.AppendLine("   D08.GENBA_CD= '" & EscapeSql(PI_GenbaCd) & "' AND ")
         sqlVic.AppendLine("   D08.KAISYA_CD = '" & EscapeSql(gstrKaiCd) & "' ) AS HN ")
 
@@ -469,7 +469,7 @@ PR_EXIT:
         sqlVic.AppendLine("  WHERE ")
         sqlVic.AppendLine("   D08.TOKSK_CD = '" & EscapeSql(m_Joken.TokskCd) & "' AND ")
         sqlVic.AppendLine("   D08.GENBA_CD= '" & EscapeSql(PI_GenbaCd) & "' AND ")
-        sqlVic.AppendLine("   HNS.HIN_SYU_BNR >= '" & 101 & "' AND ")
+        sqlVic.AppendLine("   HNS.HIN_SYU_BNR >= '" & CInt(FKDef.genmHinSyuBnr.Rental) & "' AND ")
         sqlVic.AppendLine("  (D13.HENK_YMD >= '" & EscapeSql(m_Joken.KikanFr) & "' AND D13.HENK_YMD <= '" & EscapeSql(m_Joken.KikanTo) & "' )AND")
         sqlVic.AppendLine("   D13.KAISYA_CD = '" & EscapeSql(gstrKaiCd) & "' ")
         sqlVic.AppendLine("  GROUP BY D13.HENK_YMD, D08.HIN_CD, D08.HIN_NM1, D08.KIKAKU) AS HNK ON  ")
@@ -495,7 +495,7 @@ PR_EXIT:
         sqlVic.AppendLine("   HNS.HIN_SYU_CD = D08.HIN_SYU_CD AND HNS.KAISYA_CD = '" & EscapeSql(gstrKaiCd) & "' ")
         sqlVic.AppendLine("  WHERE")
         sqlVic.AppendLine("   D08.TOKSK_CD = '" & EscapeSql(m_Joken.TokskCd) & "' AND ")
-        sqlVic.AppendLine("   HNS.HIN_SYU_BNR >= '" & 101 & "' AND ")
+        sqlVic.AppendLine("   HNS.HIN_SYU_BNR >= '" & CInt(FKDef.genmHinSyuBnr.Rental) & "' AND ")
         sqlVic.AppendLine("   D08.GENBA_CD= '" & EscapeSql(PI_GenbaCd) & "' AND ")
         sqlVic.AppendLine("   D08.KAISYA_CD = '" & EscapeSql(gstrKaiCd) & "' ) AS HN ")
 
@@ -532,7 +532,7 @@ PR_EXIT:
         sqlVic.AppendLine("WHERE ")
         sqlVic.AppendLine(" D08.TOKSK_CD = '" & EscapeSql(m_Joken.TokskCd) & "' AND ")
         sqlVic.AppendLine(" D08.GENBA_CD= '" & EscapeSql(PI_GenbaCd) & "' AND ")
-        sqlVic.AppendLine(" HNS.HIN_SYU_BNR >= '" & 101 & "' AND ")
+        sqlVic.AppendLine(" HNS.HIN_SYU_BNR >= '" & CInt(FKDef.genmHinSyuBnr.Rental) & "' AND ")
         sqlVic.AppendLine(" D08.HAIT_YMD < '" & EscapeSql(m_Joken.KikanFr) & "' AND")
         sqlVic.AppendLine(" D08.KAISYA_CD = '" & EscapeSql(gstrKaiCd) & "' ")
         sqlVic.AppendLine("GROUP BY ")
