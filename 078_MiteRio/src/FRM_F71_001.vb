@@ -800,7 +800,7 @@ Public Class FRM_F71_001
             ' The WHERE tests body columns, so headers with no matching D07 row drop out even
             ' though the join is LEFT. Only lines not flagged as shipped, with DENKU_CD other than
             ' '490' and HAIT_YMD on or before the closing date, are listed.
-            sqlBuf.AppendLine(" B.SYUKKA_FL <> " & 1 & " AND ")
+            sqlBuf.AppendLine(" B.SYUKKA_FL <> " & FKDef.genmSyukkaFl.All & " AND ")
             sqlBuf.AppendLine(" B.DENKU_CD <> '490' AND ")
             sqlBuf.AppendLine(" H.HAIT_YMD <= '" & PI_sKessanYmd & "' AND ")
             sqlBuf.AppendLine(" H.KAISYA_CD = '" & FK01.gstrKaiCd & "'")
