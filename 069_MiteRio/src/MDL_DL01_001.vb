@@ -515,7 +515,7 @@ LOOP_EXIT:
             If m_Joken.MitNoTo.Trim <> "" Then
                 sql.AppendLine(" MIT_NO <= '" & SqlEscape(m_Joken.MitNoTo) & "' AND ")
             End If
-            sql.AppendLine("  LOSS_FL  = " & 0 & " AND ")
+            sql.AppendLine("  LOSS_FL  = " & genmLossFl.Normal & " AND ")
             sql.AppendLine("  KAISYA_CD = '" & gstrKaiCd & "' ")
             sql.AppendLine(" GROUP BY MDATA_NO ")
             sql.AppendLine(" ) AS NOT_LOSS ON  ")  ' INNER JOINだと、データ明細がすべてlossの時に明細内容をD02から取ろうとするとエラーになる
