@@ -635,8 +635,8 @@ Public Class FRM_DL11_001
             MDL_DL11_001.m_Joken.DenNoTo = txtDenNoTo.Text.Trim              ' 伝票TO
             ' This pads to width 9 exactly as the Validated handlers do, so "123" becomes "
             ' 123". Slip and inspection numbers are only trimmed.
-            MDL_DL11_001.m_Joken.JyuNoFr = String.Format("{0, " & CStr(9) & "}", txtJyuNoFr.Text.Trim)          ' 受注FROM
-            MDL_DL11_001.m_Joken.JyuNoTo = String.Format("{0, " & CStr(9) & "}", txtJyuNoTo.Text.Trim)          ' 受注TO
+            MDL_DL11_001.m_Joken.JyuNoFr = String.Format("{0, " & 9 & "}", txtJyuNoFr.Text.Trim)          ' 受注FROM
+            MDL_DL11_001.m_Joken.JyuNoTo = String.Format("{0, " & 9 & "}", txtJyuNoTo.Text.Trim)          ' 受注TO
             MDL_DL11_001.m_Joken.KensyuNoFr = txtKensyuNoFr.Text.Trim        ' 検収FROM
             MDL_DL11_001.m_Joken.KensyuNoTo = txtKensyuNoTo.Text.Trim        ' 検収TO
             ' This raises when nothing is selected, and the catch reports it.
@@ -1123,7 +1123,7 @@ Public Class FRM_DL11_001
     Private Sub txtJyuNoFr_Validated(sender As Object, e As EventArgs) Handles txtJyuNoFr.Validated
 
         txtJyuNoFr.Text = Trim(txtJyuNoFr.Text)
-        txtJyuNoFr.Text = String.Format("{0, " & CStr(9) & "}", txtJyuNoFr.Text)
+        txtJyuNoFr.Text = String.Format("{0, " & 9 & "}", txtJyuNoFr.Text)
 
         ' Both boxes are right-aligned to width 9, so comparing them as strings follows
         ' numeric order. For example, "99" and "100" become "       99" and "      100", and
@@ -1135,7 +1135,7 @@ Public Class FRM_DL11_001
     'ゼロサプレス
     Private Sub txtJyuNoTo_Validated(sender As Object, e As EventArgs) Handles txtJyuNoTo.Validated
         txtJyuNoTo.Text = Trim(txtJyuNoTo.Text)
-        txtJyuNoTo.Text = String.Format("{0, " & CStr(9) & "}", txtJyuNoTo.Text)
+        txtJyuNoTo.Text = String.Format("{0, " & 9 & "}", txtJyuNoTo.Text)
     End Sub
     '検収NoのFROMからTOへの値の設定
     Private Sub txtKensyuNoFr_Validated(sender As Object, e As EventArgs) Handles txtKensyuNoFr.Validated
