@@ -1435,17 +1435,17 @@ Public Class SiteInOutHistoryForm
             '使用するプリンタの選択=====================================================
             '１．前回選択したプリンタを取得し、選択するプリンタの候補とする
             Dim sZenkaiPrinter As String = ""
-            Dim bip As Boolean = False
-            Dim sWanErr As String = ""
+            Dim bWanPrinter As Boolean = False
+            Dim sDefaultPrinter As String = ""
             Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", sZenkaiPrinter)
             'ワンポイントかもしれないプリンタ名を取得
             Dim sUsePrinter As String = ""
 
-            sUsePrinter = Com02_CheckWanPrinter(sZenkaiPrinter, sWanErr, bip)
+            sUsePrinter = Com02_CheckWanPrinter(sZenkaiPrinter, sDefaultPrinter, bWanPrinter)
             '使うプリンタの決定
             If sUsePrinter = "" Then
                 'ワンポイントプリンタがない場合、指定のプリンタを取得する
-                sUsePrinter = sWanErr
+                sUsePrinter = sDefaultPrinter
                 'ワンポイントもデフォルトプリンタもない場合
                 If chkPreview.Checked = False And sUsePrinter = "" Then
                     MessageBox.Show("使えるプリンタがありませんでした。印刷を中止します" & vbCrLf &
