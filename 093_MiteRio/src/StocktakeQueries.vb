@@ -100,7 +100,6 @@ Module StocktakeQueries
     ''' <remarks></remarks>
     Public Function GetData_TanaList(ByRef PO_ds As DataSet, ByRef PO_ErrMsg As String) As Integer
         '
-        Dim lodaErrorTrap As New Text.StringBuilder
 
         ' -255 is the default result, so every early exit through PROC_EXIT and every caught
         ' exception reports failure. Only the assignment after the table is handed over returns 0.
@@ -271,61 +270,61 @@ PROC_EXIT:
     ''' <remarks></remarks>
     Public Function MakeSql_Read_HinM() As String
         '
-        Dim lodaTxt As New Text.StringBuilder
+        Dim sbSql As New Text.StringBuilder
 
-        lodaTxt.Length = 0
+        sbSql.Length = 0
         ' Products flagged with TANPIN_FL = 1 get one row per lot from M57 whose JOKYAKU_YMD is
         ' empty. Other products get one row with KANRI_NO '' from IsNull.
-        lodaTxt.AppendLine("SELECT ")
-        lodaTxt.AppendLine(" M52.HIN_CD, ")
-        lodaTxt.AppendLine(" M52.HIN_NM, ")
-        lodaTxt.AppendLine(" IsNull(M57.KANRI_NO, '') AS KANRI_NO ")
-        lodaTxt.AppendLine("FROM ")
-        lodaTxt.AppendLine(" M52_HIN AS M52 ")
-        lodaTxt.AppendLine(" LEFT JOIN M57_TANPIN AS M57 ON ")
-        lodaTxt.AppendLine("  M57.HIN_CD = M52.HIN_CD AND M57.KAISYA_CD = '" & SqlEscape(gstrKaiCd) & "'")
+        sbSql.AppendLine("SELECT ")
+        sbSql.AppendLine(" M52.HIN_CD, ")
+        sbSql.AppendLine(" M52.HIN_NM, ")
+        sbSql.AppendLine(" IsNull(M57.KANRI_NO, '') AS KANRI_NO ")
+        sbSql.AppendLine("FROM ")
+        sbSql.AppendLine(" M52_HIN AS M52 ")
+        sbSql.AppendLine(" LEFT JOIN M57_TANPIN AS M57 ON ")
+        sbSql.AppendLine("  M57.HIN_CD = M52.HIN_CD AND M57.KAISYA_CD = '" & SqlEscape(gstrKaiCd) & "'")
         '
-        lodaTxt.AppendLine("WHERE ")
-        lodaTxt.AppendLine(" M52.ZAIKO_YOUHI = " & genmZaikoYouhi.Need & " AND ")   'M52_HIN
-        lodaTxt.AppendLine(" M52.SIYO_KBN = " & genmSiyoKbn.SiyoOn & " AND")      'M52_HIN
+        sbSql.AppendLine("WHERE ")
+        sbSql.AppendLine(" M52.ZAIKO_YOUHI = " & genmZaikoYouhi.Need & " AND ")   'M52_HIN
+        sbSql.AppendLine(" M52.SIYO_KBN = " & genmSiyoKbn.SiyoOn & " AND")      'M52_HIN
         ' This test on M57 sits in WHERE, so a TANPIN_FL = 1 product with no M57 row is dropped.
-        lodaTxt.AppendLine(" (M52.TANPIN_FL = 0 OR (M52.TANPIN_FL = 1 AND M57.JOKYAKU_YMD = '')) AND")  'M52_HIN
+        sbSql.AppendLine(" (M52.TANPIN_FL = 0 OR (M52.TANPIN_FL = 1 AND M57.JOKYAKU_YMD = '')) AND")  'M52_HIN
 
         ' Each optional filter ends in AND. The KAISYA_CD clause has no AND, so it must stay the
         ' last WHERE line.
         If m_Joken.ProductGroupCode1 <> "" Then
-            lodaTxt.AppendLine(" M52.HIN_BNR_CD1 = '" & SqlEscape(m_Joken.ProductGroupCode1) & "' AND")
+            sbSql.AppendLine(" M52.HIN_BNR_CD1 = '" & SqlEscape(m_Joken.ProductGroupCode1) & "' AND")
         End If
         If m_Joken.ProductCodeFrom <> "" Then
-            lodaTxt.AppendLine(" M52.HIN_CD >= '" & SqlEscape(m_Joken.ProductCodeFrom) & "' AND")
+            sbSql.AppendLine(" M52.HIN_CD >= '" & SqlEscape(m_Joken.ProductCodeFrom) & "' AND")
         End If
         If m_Joken.ProductCodeTo <> "" Then
-            lodaTxt.AppendLine(" M52.HIN_CD <= '" & SqlEscape(m_Joken.ProductCodeTo) & "' AND")
+            sbSql.AppendLine(" M52.HIN_CD <= '" & SqlEscape(m_Joken.ProductCodeTo) & "' AND")
         End If
         If m_Joken.ProductCategory1 <> "" Then
-            lodaTxt.AppendLine(" M52.HIN_KBN1 = '" & SqlEscape(m_Joken.ProductCategory1) & "' AND")
+            sbSql.AppendLine(" M52.HIN_KBN1 = '" & SqlEscape(m_Joken.ProductCategory1) & "' AND")
         End If
         If m_Joken.ProductCategory2 <> "" Then
-            lodaTxt.AppendLine(" M52.HIN_KBN2 = '" & SqlEscape(m_Joken.ProductCategory2) & "' AND")
+            sbSql.AppendLine(" M52.HIN_KBN2 = '" & SqlEscape(m_Joken.ProductCategory2) & "' AND")
         End If
         If m_Joken.ProductCategory3 <> "" Then
-            lodaTxt.AppendLine(" M52.HIN_KBN3 = '" & SqlEscape(m_Joken.ProductCategory3) & "' AND")
+            sbSql.AppendLine(" M52.HIN_KBN3 = '" & SqlEscape(m_Joken.ProductCategory3) & "' AND")
         End If
         If m_Joken.ProductCategory4 <> "" Then
-            lodaTxt.AppendLine(" M52.HIN_KBN4 = '" & SqlEscape(m_Joken.ProductCategory4) & "' AND")
+            sbSql.AppendLine(" M52.HIN_KBN4 = '" & SqlEscape(m_Joken.ProductCategory4) & "' AND")
         End If
         If m_Joken.ProductCategory5 <> "" Then
-            lodaTxt.AppendLine(" M52.HIN_KBN5 = '" & SqlEscape(m_Joken.ProductCategory5) & "' AND")
+            sbSql.AppendLine(" M52.HIN_KBN5 = '" & SqlEscape(m_Joken.ProductCategory5) & "' AND")
         End If
-        lodaTxt.AppendLine(" M52.KAISYA_CD = '" & SqlEscape(gstrKaiCd) & "'")
+        sbSql.AppendLine(" M52.KAISYA_CD = '" & SqlEscape(gstrKaiCd) & "'")
 
         '
-        lodaTxt.AppendLine("GROUP BY ")
+        sbSql.AppendLine("GROUP BY ")
         ' GROUP BY removes duplicate product and lot pairs that the join can produce.
-        lodaTxt.AppendLine(" M52.HIN_CD, M52.HIN_NM, M57.KANRI_NO ")
-        lodaTxt.AppendLine("ORDER BY ")
-        lodaTxt.AppendLine(" M52.HIN_CD, M57.KANRI_NO ")
-        Return lodaTxt.ToString
+        sbSql.AppendLine(" M52.HIN_CD, M52.HIN_NM, M57.KANRI_NO ")
+        sbSql.AppendLine("ORDER BY ")
+        sbSql.AppendLine(" M52.HIN_CD, M57.KANRI_NO ")
+        Return sbSql.ToString
 
     End Function
 
@@ -336,66 +335,66 @@ PROC_EXIT:
     ''' <remarks></remarks>
     Public Function MakeSql_Read_ZenZan_Chobo() As String
         '
-        Dim lodaTxt As New Text.StringBuilder
+        Dim sbSql As New Text.StringBuilder
 
-        lodaTxt.Length = 0
-        lodaTxt.AppendLine("SELECT ")
-        lodaTxt.AppendLine(" R31.HIN_CD, ")
-        lodaTxt.AppendLine(" R31.KANRI_NO, ")
-        lodaTxt.AppendLine(" SUM(R31.SUR) AS ZAN_SUR ")
-        lodaTxt.AppendLine("FROM ")
-        lodaTxt.AppendLine(" R31_SOUKO_HIN AS R31 ")
+        sbSql.Length = 0
+        sbSql.AppendLine("SELECT ")
+        sbSql.AppendLine(" R31.HIN_CD, ")
+        sbSql.AppendLine(" R31.KANRI_NO, ")
+        sbSql.AppendLine(" SUM(R31.SUR) AS ZAN_SUR ")
+        sbSql.AppendLine("FROM ")
+        sbSql.AppendLine(" R31_SOUKO_HIN AS R31 ")
         ' The WHERE tests on M52 columns discard R31 rows without a matching product, so this LEFT
         ' JOIN behaves as an inner join.
-        lodaTxt.AppendLine(" LEFT JOIN M52_HIN AS M52 ON ")
-        lodaTxt.AppendLine("  M52.HIN_CD = R31.HIN_CD AND M52.KAISYA_CD = '" & SqlEscape(gstrKaiCd) & "'")
+        sbSql.AppendLine(" LEFT JOIN M52_HIN AS M52 ON ")
+        sbSql.AppendLine("  M52.HIN_CD = R31.HIN_CD AND M52.KAISYA_CD = '" & SqlEscape(gstrKaiCd) & "'")
         '
-        lodaTxt.AppendLine("WHERE ")
-        lodaTxt.AppendLine(" R31.SOUKO_CD = '" & SqlEscape(m_Joken.SoukoCd) & "' AND")
-        lodaTxt.AppendLine(" M52.ZAIKO_YOUHI = " & genmZaikoYouhi.Need & " AND ")   'M52_HIN
+        sbSql.AppendLine("WHERE ")
+        sbSql.AppendLine(" R31.SOUKO_CD = '" & SqlEscape(m_Joken.SoukoCd) & "' AND")
+        sbSql.AppendLine(" M52.ZAIKO_YOUHI = " & genmZaikoYouhi.Need & " AND ")   'M52_HIN
         ' Book stock only counts rows whose HIN_SYU_BNR is below 91.
-        lodaTxt.AppendLine(" R31.HIN_SYU_BNR < " & genmHinSyuBnr.Syukka & " AND ")          '小口除外
-        lodaTxt.AppendLine(" M52.SIYO_KBN = " & genmSiyoKbn.SiyoOn & " AND")      'M52_HIN
+        sbSql.AppendLine(" R31.HIN_SYU_BNR < " & genmHinSyuBnr.Syukka & " AND ")          '小口除外
+        sbSql.AppendLine(" M52.SIYO_KBN = " & genmSiyoKbn.SiyoOn & " AND")      'M52_HIN
         If m_Joken.ProductGroupCode1 <> "" Then
-            lodaTxt.AppendLine(" M52.HIN_BNR_CD1 = '" & SqlEscape(m_Joken.ProductGroupCode1) & "' AND")
+            sbSql.AppendLine(" M52.HIN_BNR_CD1 = '" & SqlEscape(m_Joken.ProductGroupCode1) & "' AND")
         End If
         If m_Joken.ProductCodeFrom <> "" Then
-            lodaTxt.AppendLine(" R31.HIN_CD >= '" & SqlEscape(m_Joken.ProductCodeFrom) & "' AND")
+            sbSql.AppendLine(" R31.HIN_CD >= '" & SqlEscape(m_Joken.ProductCodeFrom) & "' AND")
         End If
         If m_Joken.ProductCodeTo <> "" Then
-            lodaTxt.AppendLine(" R31.HIN_CD <= '" & SqlEscape(m_Joken.ProductCodeTo) & "' AND")
+            sbSql.AppendLine(" R31.HIN_CD <= '" & SqlEscape(m_Joken.ProductCodeTo) & "' AND")
         End If
         If m_Joken.ProductCategory1 <> "" Then
-            lodaTxt.AppendLine(" M52.HIN_KBN1 = '" & SqlEscape(m_Joken.ProductCategory1) & "' AND")
+            sbSql.AppendLine(" M52.HIN_KBN1 = '" & SqlEscape(m_Joken.ProductCategory1) & "' AND")
         End If
         If m_Joken.ProductCategory2 <> "" Then
-            lodaTxt.AppendLine(" M52.HIN_KBN2 = '" & SqlEscape(m_Joken.ProductCategory2) & "' AND")
+            sbSql.AppendLine(" M52.HIN_KBN2 = '" & SqlEscape(m_Joken.ProductCategory2) & "' AND")
         End If
         If m_Joken.ProductCategory3 <> "" Then
-            lodaTxt.AppendLine(" M52.HIN_KBN3 = '" & SqlEscape(m_Joken.ProductCategory3) & "' AND")
+            sbSql.AppendLine(" M52.HIN_KBN3 = '" & SqlEscape(m_Joken.ProductCategory3) & "' AND")
         End If
         If m_Joken.ProductCategory4 <> "" Then
-            lodaTxt.AppendLine(" M52.HIN_KBN4 = '" & SqlEscape(m_Joken.ProductCategory4) & "' AND")
+            sbSql.AppendLine(" M52.HIN_KBN4 = '" & SqlEscape(m_Joken.ProductCategory4) & "' AND")
         End If
         If m_Joken.ProductCategory5 <> "" Then
-            lodaTxt.AppendLine(" M52.HIN_KBN5 = '" & SqlEscape(m_Joken.ProductCategory5) & "' AND")
+            sbSql.AppendLine(" M52.HIN_KBN5 = '" & SqlEscape(m_Joken.ProductCategory5) & "' AND")
         End If
         '
         If gunyZAIKO_KJN = genmZaikoKjn.HaitYmd Then                 '在庫基準　ST:配通日　NM:伝票日付
-            lodaTxt.AppendLine(" R31.INOUT_YMD >= '" & SqlEscape(gunyZAIKO_KAISI_YMD) & "' AND ") '在庫締日
-            lodaTxt.AppendLine(" R31.INOUT_YMD <= '" & SqlEscape(m_Joken.TanaYmd) & "' AND ")
+            sbSql.AppendLine(" R31.INOUT_YMD >= '" & SqlEscape(gunyZAIKO_KAISI_YMD) & "' AND ") '在庫締日
+            sbSql.AppendLine(" R31.INOUT_YMD <= '" & SqlEscape(m_Joken.TanaYmd) & "' AND ")
         Else
-            lodaTxt.AppendLine(" R31.DEN_YMD >= '" & SqlEscape(gunyZAIKO_KAISI_YMD) & "' AND ") '在庫締日
-            lodaTxt.AppendLine(" R31.DEN_YMD <= '" & SqlEscape(m_Joken.TanaYmd) & "' AND ")
+            sbSql.AppendLine(" R31.DEN_YMD >= '" & SqlEscape(gunyZAIKO_KAISI_YMD) & "' AND ") '在庫締日
+            sbSql.AppendLine(" R31.DEN_YMD <= '" & SqlEscape(m_Joken.TanaYmd) & "' AND ")
         End If
-        lodaTxt.AppendLine(" R31.KAISYA_CD = '" & SqlEscape(gstrKaiCd) & "'")
+        sbSql.AppendLine(" R31.KAISYA_CD = '" & SqlEscape(gstrKaiCd) & "'")
 
         '
-        lodaTxt.AppendLine("GROUP BY ")
-        lodaTxt.AppendLine(" R31.HIN_CD, R31.KANRI_NO ")
+        sbSql.AppendLine("GROUP BY ")
+        sbSql.AppendLine(" R31.HIN_CD, R31.KANRI_NO ")
 
 
-        Return lodaTxt.ToString
+        Return sbSql.ToString
 
     End Function
 
@@ -407,74 +406,74 @@ PROC_EXIT:
     ''' <remarks></remarks>
     Public Function MakeSql_Read_ZenZan_Eigyo() As String
         '
-        Dim lodaTxt As New Text.StringBuilder
+        Dim sbSql As New Text.StringBuilder
 
-        lodaTxt.Length = 0
+        sbSql.Length = 0
         ' Three SELECTs, one per lngType, are joined by UNION ALL and summed per product and lot.
         ' UNION ALL keeps identical rows, so equal movements are not collapsed before SUM.
-        lodaTxt.AppendLine("SELECT A.HIN_CD,A.KANRI_NO,SUM(A.SUR) AS ZAN_SUR ")
-        lodaTxt.AppendLine("FROM( ")
+        sbSql.AppendLine("SELECT A.HIN_CD,A.KANRI_NO,SUM(A.SUR) AS ZAN_SUR ")
+        sbSql.AppendLine("FROM( ")
 
         Dim lngType As Integer
         lngType = 0
         Do
-            lodaTxt.AppendLine("SELECT ")
-            lodaTxt.AppendLine(" R31.HIN_CD, ")
-            lodaTxt.AppendLine(" R31.KANRI_NO, ")
-            lodaTxt.AppendLine(" R31.SUR ")
-            lodaTxt.AppendLine("FROM ")
-            lodaTxt.AppendLine(" R31_SOUKO_HIN AS R31 ")
-            lodaTxt.AppendLine(" LEFT JOIN M52_HIN AS M52 ON ")
-            lodaTxt.AppendLine("  M52.HIN_CD = R31.HIN_CD AND M52.KAISYA_CD = '" & SqlEscape(gstrKaiCd) & "'")
+            sbSql.AppendLine("SELECT ")
+            sbSql.AppendLine(" R31.HIN_CD, ")
+            sbSql.AppendLine(" R31.KANRI_NO, ")
+            sbSql.AppendLine(" R31.SUR ")
+            sbSql.AppendLine("FROM ")
+            sbSql.AppendLine(" R31_SOUKO_HIN AS R31 ")
+            sbSql.AppendLine(" LEFT JOIN M52_HIN AS M52 ON ")
+            sbSql.AppendLine("  M52.HIN_CD = R31.HIN_CD AND M52.KAISYA_CD = '" & SqlEscape(gstrKaiCd) & "'")
             '
-            lodaTxt.AppendLine("WHERE ")
-            lodaTxt.AppendLine(" R31.SOUKO_CD = '" & SqlEscape(m_Joken.SoukoCd) & "' AND")
-            lodaTxt.AppendLine(" M52.ZAIKO_YOUHI = " & genmZaikoYouhi.Need & " AND ")   'M52_HIN
+            sbSql.AppendLine("WHERE ")
+            sbSql.AppendLine(" R31.SOUKO_CD = '" & SqlEscape(m_Joken.SoukoCd) & "' AND")
+            sbSql.AppendLine(" M52.ZAIKO_YOUHI = " & genmZaikoYouhi.Need & " AND ")   'M52_HIN
             ' Slips with DENKU_CD E12 and E13 never count toward sales stock.
-            lodaTxt.AppendLine(" R31.DENKU_CD <> 'E12' AND ")
-            lodaTxt.AppendLine(" R31.DENKU_CD <> 'E13' AND ")
+            sbSql.AppendLine(" R31.DENKU_CD <> 'E12' AND ")
+            sbSql.AppendLine(" R31.DENKU_CD <> 'E13' AND ")
             '
-            lodaTxt.AppendLine(" M52.SIYO_KBN = " & genmSiyoKbn.SiyoOn & " AND")      'M52_HIN
+            sbSql.AppendLine(" M52.SIYO_KBN = " & genmSiyoKbn.SiyoOn & " AND")      'M52_HIN
             If m_Joken.ProductGroupCode1 <> "" Then
-                lodaTxt.AppendLine(" M52.HIN_BNR_CD1 = '" & SqlEscape(m_Joken.ProductGroupCode1) & "' AND")
+                sbSql.AppendLine(" M52.HIN_BNR_CD1 = '" & SqlEscape(m_Joken.ProductGroupCode1) & "' AND")
             End If
             If m_Joken.ProductCodeFrom <> "" Then
-                lodaTxt.AppendLine(" R31.HIN_CD >= '" & SqlEscape(m_Joken.ProductCodeFrom) & "' AND")
+                sbSql.AppendLine(" R31.HIN_CD >= '" & SqlEscape(m_Joken.ProductCodeFrom) & "' AND")
             End If
             If m_Joken.ProductCodeTo <> "" Then
-                lodaTxt.AppendLine(" R31.HIN_CD <= '" & SqlEscape(m_Joken.ProductCodeTo) & "' AND")
+                sbSql.AppendLine(" R31.HIN_CD <= '" & SqlEscape(m_Joken.ProductCodeTo) & "' AND")
             End If
             If m_Joken.ProductCategory1 <> "" Then
-                lodaTxt.AppendLine(" M52.HIN_KBN1 = '" & SqlEscape(m_Joken.ProductCategory1) & "' AND")
+                sbSql.AppendLine(" M52.HIN_KBN1 = '" & SqlEscape(m_Joken.ProductCategory1) & "' AND")
             End If
             If m_Joken.ProductCategory2 <> "" Then
-                lodaTxt.AppendLine(" M52.HIN_KBN2 = '" & SqlEscape(m_Joken.ProductCategory2) & "' AND")
+                sbSql.AppendLine(" M52.HIN_KBN2 = '" & SqlEscape(m_Joken.ProductCategory2) & "' AND")
             End If
             If m_Joken.ProductCategory3 <> "" Then
-                lodaTxt.AppendLine(" M52.HIN_KBN3 = '" & SqlEscape(m_Joken.ProductCategory3) & "' AND")
+                sbSql.AppendLine(" M52.HIN_KBN3 = '" & SqlEscape(m_Joken.ProductCategory3) & "' AND")
             End If
             If m_Joken.ProductCategory4 <> "" Then
-                lodaTxt.AppendLine(" M52.HIN_KBN4 = '" & SqlEscape(m_Joken.ProductCategory4) & "' AND")
+                sbSql.AppendLine(" M52.HIN_KBN4 = '" & SqlEscape(m_Joken.ProductCategory4) & "' AND")
             End If
             If m_Joken.ProductCategory5 <> "" Then
-                lodaTxt.AppendLine(" M52.HIN_KBN5 = '" & SqlEscape(m_Joken.ProductCategory5) & "' AND")
+                sbSql.AppendLine(" M52.HIN_KBN5 = '" & SqlEscape(m_Joken.ProductCategory5) & "' AND")
             End If
             '
             If gunyZAIKO_KJN = genmZaikoKjn.HaitYmd Then        '在庫基準　ST:配通日　NM:伝票日付
                 ' Types 0 and 2 have no start date and take every movement up to the stocktake
                 ' date. Type 1 is limited to the period from gunyZAIKO_KAISI_YMD.
                 If lngType = 0 OrElse lngType = 2 Then
-                    lodaTxt.AppendLine(" R31.INOUT_YMD <= '" & SqlEscape(m_Joken.TanaYmd) & "' AND ")  '棚卸日
+                    sbSql.AppendLine(" R31.INOUT_YMD <= '" & SqlEscape(m_Joken.TanaYmd) & "' AND ")  '棚卸日
                 Else
-                    lodaTxt.AppendLine(" R31.INOUT_YMD >= '" & SqlEscape(gunyZAIKO_KAISI_YMD) & "' AND ") '在庫締日
-                    lodaTxt.AppendLine(" R31.INOUT_YMD <= '" & SqlEscape(m_Joken.TanaYmd) & "' AND ")  '棚卸日
+                    sbSql.AppendLine(" R31.INOUT_YMD >= '" & SqlEscape(gunyZAIKO_KAISI_YMD) & "' AND ") '在庫締日
+                    sbSql.AppendLine(" R31.INOUT_YMD <= '" & SqlEscape(m_Joken.TanaYmd) & "' AND ")  '棚卸日
                 End If
             Else
                 If lngType = 0 OrElse lngType = 2 Then
-                    lodaTxt.AppendLine(" R31.DEN_YMD <= '" & SqlEscape(m_Joken.TanaYmd) & "' AND ")    '棚卸日
+                    sbSql.AppendLine(" R31.DEN_YMD <= '" & SqlEscape(m_Joken.TanaYmd) & "' AND ")    '棚卸日
                 Else
-                    lodaTxt.AppendLine(" R31.DEN_YMD >= '" & SqlEscape(gunyZAIKO_KAISI_YMD) & "' AND ") '在庫締日
-                    lodaTxt.AppendLine(" R31.DEN_YMD <= '" & SqlEscape(m_Joken.TanaYmd) & "' AND ")    '棚卸日
+                    sbSql.AppendLine(" R31.DEN_YMD >= '" & SqlEscape(gunyZAIKO_KAISI_YMD) & "' AND ") '在庫締日
+                    sbSql.AppendLine(" R31.DEN_YMD <= '" & SqlEscape(m_Joken.TanaYmd) & "' AND ")    '棚卸日
                 End If
             End If
 
@@ -483,37 +482,37 @@ PROC_EXIT:
             ' with only one of the two filled are taken by none.
             Select Case lngType
                 Case 0      'データ平行の営業
-                    lodaTxt.AppendLine("R31.DEN_BNR_CD = '' AND DATA_NO = 0 AND  ")
+                    sbSql.AppendLine("R31.DEN_BNR_CD = '' AND DATA_NO = 0 AND  ")
                 Case 1      '通常時の在庫　コード品
-                    lodaTxt.AppendLine("R31.DEN_BNR_CD <> '' AND DATA_NO <> 0 AND  ")
-                    lodaTxt.AppendLine("R31.HIN_SYU_BNR < '" & genmHinSyuBnr.Syukka & "' AND  ")
+                    sbSql.AppendLine("R31.DEN_BNR_CD <> '' AND DATA_NO <> 0 AND  ")
+                    sbSql.AppendLine("R31.HIN_SYU_BNR < '" & genmHinSyuBnr.Syukka & "' AND  ")
                 Case 2      '通常時の在庫　その他
-                    lodaTxt.AppendLine("R31.DEN_BNR_CD <> '' AND DATA_NO <> 0 AND  ")
-                    lodaTxt.AppendLine("R31.HIN_SYU_BNR >= '" & genmHinSyuBnr.Syukka & "' AND  ")
+                    sbSql.AppendLine("R31.DEN_BNR_CD <> '' AND DATA_NO <> 0 AND  ")
+                    sbSql.AppendLine("R31.HIN_SYU_BNR >= '" & genmHinSyuBnr.Syukka & "' AND  ")
             End Select
 
             'ダミー伝票は台帳に含まれない。
-            lodaTxt.AppendLine(" NOT (R31.DENKU_CD = '713' AND " & _
+            sbSql.AppendLine(" NOT (R31.DENKU_CD = '713' AND " & _
                                      "INOUT_YMD = '" & SqlEscape(m_Joken.TanaYmd) & "') AND ")
 
-            lodaTxt.AppendLine(" R31.KAISYA_CD = '" & SqlEscape(gstrKaiCd) & "'")
+            sbSql.AppendLine(" R31.KAISYA_CD = '" & SqlEscape(gstrKaiCd) & "'")
 
             ' Types 0 and 1 are followed by UNION ALL. Only the last pass closes the derived
             ' table, so the loop count and this Case must change together.
             Select Case lngType
                 Case 0 To 1
-                    lodaTxt.AppendLine("UNION ALL ")
+                    sbSql.AppendLine("UNION ALL ")
                 Case Else
-                    lodaTxt.AppendLine(") AS A ")
-                    lodaTxt.AppendLine("GROUP BY ")
-                    lodaTxt.AppendLine(" A.HIN_CD, A.KANRI_NO ")
+                    sbSql.AppendLine(") AS A ")
+                    sbSql.AppendLine("GROUP BY ")
+                    sbSql.AppendLine(" A.HIN_CD, A.KANRI_NO ")
             End Select
 
             '
             lngType += 1
         Loop While lngType < 3
 
-        Return lodaTxt.ToString
+        Return sbSql.ToString
 
     End Function
 
@@ -524,46 +523,46 @@ PROC_EXIT:
     ''' <remarks></remarks>
     Public Function MakeSql_Read_Sai() As String
         '
-        Dim lodaTxt As New Text.StringBuilder
-        lodaTxt.AppendLine("SELECT ")
-        lodaTxt.AppendLine(" D42.DATA_NO, ")
-        lodaTxt.AppendLine(" D42.LINE_NO, ")
-        lodaTxt.AppendLine(" D42.HIN_CD, ")
-        lodaTxt.AppendLine(" D42.KIKAKU, ")
-        lodaTxt.AppendLine(" D42.SUR, ")
-        lodaTxt.AppendLine(" D42.BIKOU,  ")
-        lodaTxt.AppendLine(" D42.CHECK_MK ")
+        Dim sbSql As New Text.StringBuilder
+        sbSql.AppendLine("SELECT ")
+        sbSql.AppendLine(" D42.DATA_NO, ")
+        sbSql.AppendLine(" D42.LINE_NO, ")
+        sbSql.AppendLine(" D42.HIN_CD, ")
+        sbSql.AppendLine(" D42.KIKAKU, ")
+        sbSql.AppendLine(" D42.SUR, ")
+        sbSql.AppendLine(" D42.BIKOU,  ")
+        sbSql.AppendLine(" D42.CHECK_MK ")
 
-        lodaTxt.AppendLine("FROM ")
-        lodaTxt.AppendLine(" D42_NYUSYU_BD AS D42 ")
+        sbSql.AppendLine("FROM ")
+        sbSql.AppendLine(" D42_NYUSYU_BD AS D42 ")
 
         ' The header carries the stocktake date and warehouse, so lines without a header are never
         ' counted.
-        lodaTxt.AppendLine(" INNER JOIN D41_NYUSYU_HD AS D41 ON ")
-        lodaTxt.AppendLine(" D41.DATA_NO = D42.DATA_NO AND D41.KAISYA_CD = '" & SqlEscape(gstrKaiCd) & "' ")
-        lodaTxt.AppendLine(" LEFT JOIN M52_HIN AS M52 ON ")
-        lodaTxt.AppendLine("  M52.HIN_CD = D42.HIN_CD AND M52.KAISYA_CD = '" & SqlEscape(gstrKaiCd) & "'")
+        sbSql.AppendLine(" INNER JOIN D41_NYUSYU_HD AS D41 ON ")
+        sbSql.AppendLine(" D41.DATA_NO = D42.DATA_NO AND D41.KAISYA_CD = '" & SqlEscape(gstrKaiCd) & "' ")
+        sbSql.AppendLine(" LEFT JOIN M52_HIN AS M52 ON ")
+        sbSql.AppendLine("  M52.HIN_CD = D42.HIN_CD AND M52.KAISYA_CD = '" & SqlEscape(gstrKaiCd) & "'")
 
-        lodaTxt.AppendLine("WHERE ")
-        lodaTxt.AppendLine(" D41.DEN_YMD = '" & SqlEscape(m_Joken.TanaYmd) & "' AND ")   '棚卸日で抽出
-        lodaTxt.AppendLine(" D41.SYUSOUKO_CD = '" & SqlEscape(m_Joken.SoukoCd) & "' AND ")
+        sbSql.AppendLine("WHERE ")
+        sbSql.AppendLine(" D41.DEN_YMD = '" & SqlEscape(m_Joken.TanaYmd) & "' AND ")   '棚卸日で抽出
+        sbSql.AppendLine(" D41.SYUSOUKO_CD = '" & SqlEscape(m_Joken.SoukoCd) & "' AND ")
 
-        lodaTxt.AppendLine(" D42.DENKU_CD ='713' AND ")
+        sbSql.AppendLine(" D42.DENKU_CD ='713' AND ")
 
         'オプション条件
         If m_Joken.ProductGroupCode1 <> "" Then
-            lodaTxt.AppendLine(" M52.HIN_BNR_CD1 = '" & SqlEscape(m_Joken.ProductGroupCode1) & "' AND")
+            sbSql.AppendLine(" M52.HIN_BNR_CD1 = '" & SqlEscape(m_Joken.ProductGroupCode1) & "' AND")
         End If
         If m_Joken.ProductCodeFrom <> "" Then
-            lodaTxt.AppendLine(" D42.HIN_CD >= '" & SqlEscape(m_Joken.ProductCodeFrom) & "' AND")
+            sbSql.AppendLine(" D42.HIN_CD >= '" & SqlEscape(m_Joken.ProductCodeFrom) & "' AND")
         End If
         If m_Joken.ProductCodeTo <> "" Then
-            lodaTxt.AppendLine(" D42.HIN_CD <= '" & SqlEscape(m_Joken.ProductCodeTo) & "' AND")
+            sbSql.AppendLine(" D42.HIN_CD <= '" & SqlEscape(m_Joken.ProductCodeTo) & "' AND")
         End If
 
-        lodaTxt.AppendLine(" D42.KAISYA_CD = '" & SqlEscape(gstrKaiCd) & "'")
+        sbSql.AppendLine(" D42.KAISYA_CD = '" & SqlEscape(gstrKaiCd) & "'")
 
-        Return lodaTxt.ToString
+        Return sbSql.ToString
         '
     End Function
 
