@@ -1064,7 +1064,7 @@ PROC_EXIT:
         Dim lngFncRtn As Integer = RTN_ERR
         Dim lngRtn As Integer
         Dim sirbd As New CLS_D31_Sir.gtypSirBd
-        Dim REIrems As String = ""
+        Dim strLeaseBikou As String = ""
 
         Try
             PO_ErrMsg = ""
@@ -1148,7 +1148,7 @@ PROC_EXIT:
                 ' For a returned quantity, the lease end date from the inspection join ends the
                 ' range. Without a return, the range runs to this closing date.
                 sirbd.KIKAN_TO = CType(PI_drHenk("LEASE_END_YMD"), String)
-                REIrems = "ﾘｰｽ止=" + Com06_DayFmt(CType(PI_drHenk("LEASE_END_YMD"), String))
+                strLeaseBikou = "ﾘｰｽ止=" + Com06_DayFmt(CType(PI_drHenk("LEASE_END_YMD"), String))
             End If
 
             '-- 月数、日数を取得
@@ -1202,7 +1202,7 @@ PROC_EXIT:
 
             '-- 備考作成
             sirbd.BIKOU = "開始日=" + Com06_DayFmt(CType(PI_drSyukka("START_YMD"), String).Trim)
-            sirbd.BIKOU += " " + REIrems
+            sirbd.BIKOU += " " + strLeaseBikou
 
             sirbd.INPMAN = FK01.gstrInpMan
 
