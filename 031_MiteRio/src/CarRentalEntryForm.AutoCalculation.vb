@@ -22,7 +22,7 @@ Partial Public Class CarRentalEntryForm
     ''' <param name="e"></param>
     Private Sub txtKinGas_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles txtKinGasTanka.Validating, txtKinGasLiter.Validating
         Dim MW_RtnSts As String = ""
-        Dim wRyoExcZ As Decimal = 0
+        Dim wGasKin As Decimal = 0
 
         Try
 
@@ -38,8 +38,8 @@ Partial Public Class CarRentalEntryForm
                 ' at 150 gives 1,875. The inputs allow up to 9,999 × 999,999,999 =
                 ' 9,998,999,990,001, which is wider than the 11-digit amount field, so this check
                 ' can fire.
-                wRyoExcZ = CDec(Com07.COM07_RoundDecimal(txtKinGasLiter.Value.Value * txtKinGasTanka.Value.Value, 0, Com07.Com07_RoundKbn.UpDown, False))
-                If wRyoExcZ > 99999999999D Or wRyoExcZ < -99999999999D Then
+                wGasKin = CDec(Com07.COM07_RoundDecimal(txtKinGasLiter.Value.Value * txtKinGasTanka.Value.Value, 0, Com07.Com07_RoundKbn.UpDown, False))
+                If wGasKin > 99999999999D Or wGasKin < -99999999999D Then
                     MW_RtnSts = "燃料代金の自動計算でオーバーフローしました。"
                     txtKinGasKin.Value = 0
                     txtKinGasKin.Modified = False
@@ -48,7 +48,7 @@ Partial Public Class CarRentalEntryForm
                     Return
                 Else
 
-                    txtKinGasKin.Value = wRyoExcZ
+                    txtKinGasKin.Value = wGasKin
                     ' Clearing Modified stops txtKin_Validating from recomputing again when focus
                     ' later leaves txtKinGasKin.
                     txtKinGasKin.Modified = False
