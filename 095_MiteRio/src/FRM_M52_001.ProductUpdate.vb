@@ -232,7 +232,7 @@ Partial Public Class FRM_M52_001
 
                     ' Only the exact label text "新規" means a new record. Any other text is treated
                     ' as an update, and this form never produces a delete.
-                    If CStr(lblMode.Text) = "新規" Then
+                    If lblMode.Text = "新規" Then
                         typHin.KousinSiji = defKousin.Add
                     Else
                         typHin.KousinSiji = defKousin.Upd

@@ -115,8 +115,8 @@ Public Class FRM_M52_005
             End With
         Catch ex As Exception
             Dim st As System.Diagnostics.StackTrace = New System.Diagnostics.StackTrace()
-            Dim mye As System.Diagnostics.StackFrame = st.GetFrame(0)
-            strMsg = ex.Message + vbCrLf + vbCrLf + mye.GetMethod().ReflectedType.ToString() + vbCrLf + mye.GetMethod().Name
+            Dim sf As System.Diagnostics.StackFrame = st.GetFrame(0)
+            strMsg = ex.Message + vbCrLf + vbCrLf + sf.GetMethod().ReflectedType.ToString() + vbCrLf + sf.GetMethod().Name
         Finally
             If strMsg <> "" Then
                 MessageBox.Show(strMsg, "商品登録", MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -177,8 +177,8 @@ Public Class FRM_M52_005
 
         Catch ex As Exception
             Dim st As System.Diagnostics.StackTrace = New System.Diagnostics.StackTrace()
-            Dim mye As System.Diagnostics.StackFrame = st.GetFrame(0)
-            strMsg = ex.Message + vbCrLf + vbCrLf + mye.GetMethod().ReflectedType.ToString() + vbCrLf + mye.GetMethod().Name
+            Dim sf As System.Diagnostics.StackFrame = st.GetFrame(0)
+            strMsg = ex.Message + vbCrLf + vbCrLf + sf.GetMethod().ReflectedType.ToString() + vbCrLf + sf.GetMethod().Name
         Finally
             Try
                 If ds IsNot Nothing Then
@@ -290,8 +290,8 @@ Public Class FRM_M52_005
 
         Catch ex As Exception
             Dim st As System.Diagnostics.StackTrace = New System.Diagnostics.StackTrace()
-            Dim mye As System.Diagnostics.StackFrame = st.GetFrame(0)
-            strMsg = ex.Message + vbCrLf + vbCrLf + mye.GetMethod().ReflectedType.ToString() + vbCrLf + mye.GetMethod().Name
+            Dim sf As System.Diagnostics.StackFrame = st.GetFrame(0)
+            strMsg = ex.Message + vbCrLf + vbCrLf + sf.GetMethod().ReflectedType.ToString() + vbCrLf + sf.GetMethod().Name
         Finally
             If MoveCurCtl IsNot Nothing Then
                 If MoveCurCtl.Enabled Then
