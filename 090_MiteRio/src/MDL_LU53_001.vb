@@ -601,7 +601,7 @@ Module MDL_LU53_001
 
             ' ReDim discards any previous array, so Initialize also resets a total between blocks.
             ReDim UtiwakeKin(CInt(UtiwakeItem.ListEnd) - 1)
-            For intIdx As Integer = 0 To CInt(UtiwakeKin.Length) - 1
+            For intIdx As Integer = 0 To UtiwakeKin.Length - 1
                 UtiwakeKin(intIdx) = 0
             Next
         End Sub
@@ -616,7 +616,7 @@ Module MDL_LU53_001
             GROUP_CD = CStr(PI_dr("GROUP_CD"))
             GROUP_RM = CStr(PI_dr("GROUP_RM"))
             SIME_YMD = CStr(PI_dr("SIME_YMD"))
-            For intIdx = 0 To CInt(UtiwakeKin.Length) - 1
+            For intIdx = 0 To UtiwakeKin.Length - 1
                 ' Merged rows found in only some item tables hold DBNull for the others, and those
                 ' count as 0.
                 If Not IsDBNull(PI_dr(m_ColNm(intIdx))) Then
