@@ -1762,7 +1762,7 @@ Exit_Function:
 
             ' The follow-up message depends on the customer's close type. SIME_TYPE 0 gets the
             ' billing-close wording, and any other value gets the inspection-entry wording.
-            If CInt(MDL_M35_Main.m_clsToksk.myData.SIME_TYPE) = 0 Then
+            If MDL_M35_Main.m_clsToksk.myData.SIME_TYPE = FKDef.genmSimeType.Tuki Then
                 MessageBox.Show("遊休期間を更新しました。" & vbCrLf & _
                                 "既に請求締切処理を行った期間が含まれる場合は、請求締切処理を実行して下さい。", "現場別遊休期間登録", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Else
