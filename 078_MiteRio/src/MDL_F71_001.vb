@@ -494,7 +494,7 @@ Public Module MDL_F71_001
                         '・決算日付と得意先の締日が同日の場合
                         '・決算日付と中間決算日が同じ場合
                         '・決算日付と本決算日が同じ場合
-                        If l_JyuDen.SIME_TYPE <> 0 _
+                        If l_JyuDen.SIME_TYPE <> FKDef.genmSimeType.Tuki _
                             OrElse Com06.Com06_99toDD(m_KessanYmd.Substring(0, 6) & m_TargetToksk.SIME_YMD1) _
                                  <> m_KessanYmd _
                             AndAlso Com06.Com06_99toDD(m_KessanYmd.Substring(0, 4) & m_TargetToksk.CHUKET_MD) _
@@ -857,7 +857,7 @@ Public Module MDL_F71_001
                     ' Idle days are deducted only when IDLE_VALID_FL is 0 and the class is daily,
                     ' monthly or monthly-prorated. If the site has no idle periods, the IDLE
                     ' fields keep their initialized values.
-                    If l_intIdleValidKbn = 0 AndAlso _
+                    If l_intIdleValidKbn = FKDef.genmIdleValidKbn.Valid AndAlso _
                         (l_bd.HIN_SYU_BNR = FKDef.genmHinSyuBnr.Rent_Higime Or _
                          l_bd.HIN_SYU_BNR = FKDef.genmHinSyuBnr.Rent_TukigimeHiwariNew Or _
                          l_bd.HIN_SYU_BNR = FKDef.genmHinSyuBnr.Rent_TukigimeOnly) Then
