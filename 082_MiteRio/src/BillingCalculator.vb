@@ -70,7 +70,7 @@ Module BillingCalculator
                                 ' ignored.
                                 If (PI_Tukisu = 0 And PI_Nissu <> 0) Then
                                     ' 数量×月数×単価
-                                    If (FK01.gunyHIWARI_TNK_HSU_HOU = 0) Then    ' 日割単価端数処理方法=月
+                                    If (FK01.gunyHIWARI_TNK_HSU_HOU = FKDef.genmHiwariTnkHou.Hsu30) Then    ' 日割単価端数処理方法=月
                                         ' The daily price is the monthly price divided by 30,
                                         ' rounded to the display decimals first. For example,
                                         ' 1000 / 30 at 2 decimals gives 33.33, so quantity 2
@@ -94,7 +94,7 @@ Module BillingCalculator
                             End If
                         Case FKDef.genmHinSyuBnr.Rent_TukigimeHiwariNew
                             ' 2-3.品種分類判定
-                            If (FK01.gunyHIWARI_TNK_HSU_HOU = 0) Then    ' 日割単価端数処理方法=月 の時は単価の少数を丸めてから計算
+                            If (FK01.gunyHIWARI_TNK_HSU_HOU = FKDef.genmHiwariTnkHou.Hsu30) Then    ' 日割単価端数処理方法=月 の時は単価の少数を丸めてから計算
                                 Dim Hiwari_Tanka As Decimal = Com07.COM07_RoundDecimal(PI_Tanka / 30, FK01.gKetaTANKA_SYOSU_DISP, PI_KngHsuFl, False)
                                 ' Whole months at the monthly price plus leftover days at the
                                 ' daily price are added together and rounded once, not per
