@@ -222,7 +222,7 @@ Partial Public Class FRM_M52_001
                 txtSeibiNissu.Value = CDec(w_typData.SEIBI_NISSU)
 
                 '自社他社フラグ
-                If w_typData.JISYA_TASYA_FL = 0 Then
+                If w_typData.JISYA_TASYA_FL = FKDef.genmJisyaTasyaFl.Jisya Then
                     ' Any nonzero JISYA_TASYA_FL checks the box, not only 1.
                     chkWrentalFl.Checked = False
                 Else

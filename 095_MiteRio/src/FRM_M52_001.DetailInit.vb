@@ -233,7 +233,7 @@ Partial Public Class FRM_M52_001
             ' use either. This applies the unchecked state without waiting for an event.
             chkSyokeihiFl_CheckedChanged(Nothing, Nothing)
             '会計ソフト該当の場合
-            If gunyKAIKEI_SOFT <> 0 Then
+            If gunyKAIKEI_SOFT <> FKDef.genmKaikeiSoft.Nashi Then
                 pnlKobetu4_Kamoku.Visible = True
                 Select Case gunyKAIKEI_SOFT
                     Case FKDef.genmKaikeiSoft.Yayoi
