@@ -350,7 +350,7 @@ Partial Public Class CarRentalEntryForm
                         m_BgKousin.Result = bgKousinResult.Ok
                     ' The update and delete calls return -150 or -100, which are reported as
                     ' Warikomi rather than Err. The insert call has only Ok and Err.
-                    Case (-150), (-100)
+                    Case Com01Def.DEF_LOCK_ERR_150, Com01Def.DEF_LOCK_ERR_100
                         m_BgKousin.Result = bgKousinResult.Warikomi
                     Case Else
                         m_BgKousin.Result = bgKousinResult.Err
@@ -361,7 +361,7 @@ Partial Public Class CarRentalEntryForm
                 Select Case iRtn
                     Case 0
                         m_BgKousin.Result = bgKousinResult.Ok
-                    Case (-150), (-100)
+                    Case Com01Def.DEF_LOCK_ERR_150, Com01Def.DEF_LOCK_ERR_100
                         m_BgKousin.Result = bgKousinResult.Warikomi
                     Case Else
                         m_BgKousin.Result = bgKousinResult.Err

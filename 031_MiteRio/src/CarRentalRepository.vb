@@ -640,7 +640,7 @@ Public Class CarRentalRepository
             wkInt = Lock_D17_CAR_RENT(PI_Struct.KAISYA_CD, PI_Struct.DATA_NO, PO_ErrMsg, PI_Struct.CNTER)
 
             'ロック時にエラーか、もしくは他端末などにより、データが消されていればここで終了
-            If wkInt = -150 OrElse wkInt = -100 Then
+            If wkInt = Com01Def.DEF_LOCK_ERR_150 OrElse wkInt = Com01Def.DEF_LOCK_ERR_100 Then
                 Return wkInt
             ElseIf wkInt <> 0 Then
                 Exit Function
@@ -704,7 +704,7 @@ Public Class CarRentalRepository
             wkInt = Lock_D17_CAR_RENT(PI_Struct.KAISYA_CD, PI_Struct.DATA_NO, PO_ErrMsg, PI_Struct.CNTER)
 
             'ロック時にエラーか、もしくは他端末などにより、データが消されていればここで終了
-            If wkInt = -150 OrElse wkInt = -100 Then
+            If wkInt = Com01Def.DEF_LOCK_ERR_150 OrElse wkInt = Com01Def.DEF_LOCK_ERR_100 Then
                 Return wkInt
             ElseIf wkInt <> 0 Then
                 Exit Function
@@ -779,7 +779,7 @@ Public Class CarRentalRepository
                     If PI_OldCnter <> -1 AndAlso CInt(wkds.Tables(0).Rows(0)("CNTER")) <> PI_OldCnter Then
                         PO_ErrMsg = "対象の自動車貸渡データに対して他端末もしくは自端末により更新処理が行われています。" & vbNewLine &
                             "(自動車貸渡データ　データNo[" & PI_DataNo & "])"
-                        Return -100
+                        Return Com01Def.DEF_LOCK_ERR_100
 
                     End If
                     Return 0
@@ -787,7 +787,7 @@ Public Class CarRentalRepository
                 Case Com01Def.Com01Err.Inv
                     PO_ErrMsg = "対象の自動車貸渡データは他端末もしくは自端末により削除されています。" & vbNewLine &
                         "(自動車貸渡データ　データNo[" & PI_DataNo & "])"
-                    Return -150
+                    Return Com01Def.DEF_LOCK_ERR_150
 
                 Case Else
                     PO_ErrMsg = "対象の自動車貸渡データのロックに失敗しました。" & vbNewLine &
