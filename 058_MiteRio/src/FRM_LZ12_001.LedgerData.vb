@@ -179,7 +179,7 @@ Partial Public Class FRM_LZ12_001
             If m_Joken.Tyohyo = TyohyoSyu.CdTanpin Then
                 ' Only the single-item report loads per-management-number balances. The loader is
                 ' chosen by the selected stock basis.
-                If m_Joken.ZaikoHyoji = 0 Then
+                If m_Joken.ZaikoHyoji = ZaikoHyouji.EigyoZaiko Then
                     If GetZandaka_Tanpin_Eigyo(m_dsZan, strErrMsg) < 0 Then
                         Exit Try
                     End If
