@@ -724,7 +724,7 @@ Public Class SalesBreakdownForm
 
             ' Customer-code order (index 0) always shows the tab strip, even with one tab. The
             ' grouped orders show it only as needed.
-            If m_Joken.Tyohyo = 0 Then
+            If m_Joken.Tyohyo = TyohyoSyu.Cd Then
                 spdMain.TabStripPolicy = TabStripPolicy.Always
             Else
                 spdMain.TabStripPolicy = TabStripPolicy.AsNeeded
@@ -847,7 +847,7 @@ Public Class SalesBreakdownForm
                                 .Cells(.RowCount - 1, 0, .RowCount - 1, .ColumnCount - 1).BackColor = gcolorGokeiBack
                                 .Cells(.RowCount - 1, 0, .RowCount - 1, .ColumnCount - 1).ForeColor = gcolorGokeiFore
                             End If
-                            If m_Joken.Tyohyo <> 0 And CInt(dr.Item("GOKEI_ROW_FL")) = 3 Then
+                            If m_Joken.Tyohyo <> TyohyoSyu.Cd And CInt(dr.Item("GOKEI_ROW_FL")) = 3 Then
                                 ' In the office and rep orders, a row with GOKEI_ROW_FL 3 pins two
                                 ' trailing rows instead of one.
                                 .FrozenTrailingRowCount = 2
