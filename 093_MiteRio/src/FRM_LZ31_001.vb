@@ -639,7 +639,7 @@ Public Class FRM_LZ31_001
                 .Visible = False
 
                 ' 列の非表示
-                If m_Joken.ReportType = 0 Then
+                If m_Joken.ReportType = StocktakeQueries.ReportKind.TanaMaeList Then
                     ' チェックリストでは
                     .Columns(enmCol.JittiSur).Visible = False
                     .Columns(enmCol.SaiSur).Visible = False
@@ -677,7 +677,7 @@ Public Class FRM_LZ31_001
                     End If
 
                     ' 棚卸前リストか棚卸リストか
-                    If m_Joken.ReportType = 0 Then
+                    If m_Joken.ReportType = StocktakeQueries.ReportKind.TanaMaeList Then
                         nSheet.SheetName = SpdComm.CheckSameSheetNm(Me.spdMain, C_XLS_SHEET_NM_TANAMAE, False, 0)
                     Else
                         nSheet.SheetName = SpdComm.CheckSameSheetNm(Me.spdMain, C_XLS_SHEET_NM_TANA, False, 0)
@@ -1039,7 +1039,7 @@ Public Class FRM_LZ31_001
             ' a page has 44 rows. The after-count list is 10 columns wide and the before-count
             ' list 9.
             m_Design_StartRow = C_DSN_START_ROW
-            If m_Joken.ReportType = 0 Then
+            If m_Joken.ReportType = StocktakeQueries.ReportKind.TanaMaeList Then
                 m_Design_ShtNm = C_XLS_SHEET_NM_TANAMAE
                 m_Design_Cols = C_DSN_COLS_TANAMAE
             Else
