@@ -55,9 +55,9 @@ Public Class FRM_F71_001
             m_clsKaisyu = New CLS_M23_Kaisyu(FK01.gcnnMain)
         Catch ex As Exception
             ' Frame 0 is this method, so the message names the handler, not the method that threw.
-            Dim Err As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
+            Dim sf As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
 
-            strErrMsg = ex.Message & vbCrLf & vbCrLf & Err.GetMethod.ReflectedType.ToString & vbCrLf & Err.GetMethod.Name
+            strErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod.ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
         Finally
             ' Abort tells the caller the form could not start. Without permission the instances
             ' are never created.
@@ -161,9 +161,9 @@ Public Class FRM_F71_001
 
             bInitOK = True '初期表示が正常終了した。
         Catch ex As Exception
-            Dim Err As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
+            Dim sf As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
 
-            strErrMsg = ex.Message & vbCrLf & vbCrLf & Err.GetMethod.ReflectedType.ToString & vbCrLf & Err.GetMethod.Name
+            strErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod.ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
         Finally
             'エラーメッセージがあった場合の処理
             If bInitOK = False Then
@@ -285,9 +285,9 @@ Public Class FRM_F71_001
             Call SubMainProc(strKessanYmd)
 
         Catch ex As Exception
-            Dim Err As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
+            Dim sf As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
 
-            strErrMsg = ex.Message & vbCrLf & vbCrLf & Err.GetMethod.ReflectedType.ToString & vbCrLf & Err.GetMethod.Name
+            strErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod.ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
         Finally
             If strErrMsg <> "" Then
                 MessageBox.Show(strErrMsg, Me.C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -345,8 +345,8 @@ Public Class FRM_F71_001
             Process.Start("NotePad.exe", m_ListPath)
 
         Catch ex As Exception
-            Dim Err As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
-            strErrMsg = ex.Message & vbCrLf & vbCrLf & Err.GetMethod.ReflectedType.ToString & vbCrLf & Err.GetMethod.Name
+            Dim sf As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
+            strErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod.ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
         Finally
             If strErrMsg <> "" Then
                 MessageBox.Show(strErrMsg, Me.C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -418,9 +418,9 @@ Public Class FRM_F71_001
             Call SubDeleteProc(strKessanYmd)
 
         Catch ex As Exception
-            Dim Err As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
+            Dim sf As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
 
-            strErrMsg = ex.Message & vbCrLf & vbCrLf & Err.GetMethod.ReflectedType.ToString & vbCrLf & Err.GetMethod.Name
+            strErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod.ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
         Finally
             If strErrMsg <> "" Then
                 MessageBox.Show(strErrMsg, Me.C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -466,8 +466,8 @@ Public Class FRM_F71_001
 
             iRetCD = 0
         Catch ex As Exception
-            Dim Err As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
-            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & Err.GetMethod.ReflectedType.ToString & vbCrLf & Err.GetMethod.Name
+            Dim sf As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod.ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
         End Try
         Return iRetCD
     End Function
@@ -518,8 +518,8 @@ Public Class FRM_F71_001
             Me.m_Mode = PI_Mode
 
         Catch ex As Exception
-            Dim Err As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
-            strErrMsg = ex.Message & vbCrLf & vbCrLf & Err.GetMethod.ReflectedType.ToString & vbCrLf & Err.GetMethod.Name
+            Dim sf As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
+            strErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod.ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
         Finally
             If strErrMsg <> "" Then
                 MessageBox.Show(strErrMsg, Me.C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -675,8 +675,8 @@ Public Class FRM_F71_001
             MessageBox.Show("会社決算処理が終了しました。", Me.C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Information)
 
         Catch ex As Exception
-            Dim Err As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
-            strErrMsg = ex.Message & vbCrLf & vbCrLf & Err.GetMethod.ReflectedType.ToString & vbCrLf & Err.GetMethod.Name
+            Dim sf As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
+            strErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod.ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
         Finally
             Me.Enabled = True
             If strErrMsg <> "" Then
@@ -710,8 +710,8 @@ Public Class FRM_F71_001
             MessageBox.Show("終了しました。", Me.C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Information)
 
         Catch ex As Exception
-            Dim Err As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
-            strErrMsg = ex.Message & vbCrLf & vbCrLf & Err.GetMethod.ReflectedType.ToString & vbCrLf & Err.GetMethod.Name
+            Dim sf As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
+            strErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod.ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
         Finally
             Me.Enabled = True
 
@@ -828,8 +828,8 @@ Public Class FRM_F71_001
 
             iRetCD = 0
         Catch ex As Exception
-            Dim Err As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
-            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & Err.GetMethod.ReflectedType.ToString & vbCrLf & Err.GetMethod.Name
+            Dim sf As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod.ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
         End Try
 
 Exit_fnc:
