@@ -33,14 +33,14 @@ Partial Public Class FRM_M52_001
         End If
 
         ' Column 14's text is converted to the enum and used to filter the column 17 combo items.
-        vc = spdMaster.ActiveSheet.Cells(m_curRow, 14).Text
+        vc = spdMaster.ActiveSheet.Cells(m_curRow, enmCol.ZaikoYouhi).Text
 
         Select Case m_curCol
             'コード
             Case enmCol.Cd
                 ' The code can be entered only while column 125 is blank, i.e. on rows with no
                 ' stored data.
-                If spdMaster.ActiveSheet.Cells(m_curRow, 125).Text = "" Then 'データなし
+                If spdMaster.ActiveSheet.Cells(m_curRow, enmCol.TrkYmd).Text = "" Then 'データなし
                     'コード
                     m_curEditor = txtItiranCd
                 Else
@@ -73,24 +73,24 @@ Partial Public Class FRM_M52_001
             '商品分類表示
             Case enmCol.HinSyuCdNm
                 SetComboItem(m_listHinSyu, cboItiranCombo)
-                SetItemHyoji_HinSyu(spdMaster.ActiveSheet.Cells(m_curRow, 9).Text, cboItiranCombo)
+                SetItemHyoji_HinSyu(spdMaster.ActiveSheet.Cells(m_curRow, enmCol.HinSyuCd).Text, cboItiranCombo)
                 'セルの値から該当する項目を表示
-                FK04_GetComboSelectIndex(cboItiranCombo, spdMaster.ActiveSheet.Cells(m_curRow, 9).Text, True)
+                FK04_GetComboSelectIndex(cboItiranCombo, spdMaster.ActiveSheet.Cells(m_curRow, enmCol.HinSyuCd).Text, True)
                 m_curEditor = cboItiranCombo
             'ひん区分名称
             Case enmCol.HinBnrCd1
                 ' The three category code boxes each get the row's other two codes from columns 4,
                 ' 18 and 20 before one of them becomes the editor.
-                txtItiranHinBnr2.Text = spdMaster.ActiveSheet.Cells(m_curRow, 18).Text
-                txtItiranHinBnr3.Text = spdMaster.ActiveSheet.Cells(m_curRow, 20).Text
+                txtItiranHinBnr2.Text = spdMaster.ActiveSheet.Cells(m_curRow, enmCol.HinBnrCd2).Text
+                txtItiranHinBnr3.Text = spdMaster.ActiveSheet.Cells(m_curRow, enmCol.HinBnrCd3).Text
                 m_curEditor = txtItiranHinBnr1
             Case enmCol.HinBnrCd2 'ひん区分名称
-                txtItiranHinBnr1.Text = spdMaster.ActiveSheet.Cells(m_curRow, 4).Text
-                txtItiranHinBnr3.Text = spdMaster.ActiveSheet.Cells(m_curRow, 20).Text
+                txtItiranHinBnr1.Text = spdMaster.ActiveSheet.Cells(m_curRow, enmCol.HinBnrCd1).Text
+                txtItiranHinBnr3.Text = spdMaster.ActiveSheet.Cells(m_curRow, enmCol.HinBnrCd3).Text
                 m_curEditor = txtItiranHinBnr2
             Case enmCol.HinBnrCd3 'ひん区分名称
-                txtItiranHinBnr1.Text = spdMaster.ActiveSheet.Cells(m_curRow, 4).Text
-                txtItiranHinBnr2.Text = spdMaster.ActiveSheet.Cells(m_curRow, 18).Text
+                txtItiranHinBnr1.Text = spdMaster.ActiveSheet.Cells(m_curRow, enmCol.HinBnrCd1).Text
+                txtItiranHinBnr2.Text = spdMaster.ActiveSheet.Cells(m_curRow, enmCol.HinBnrCd2).Text
                 m_curEditor = txtItiranHinBnr3
 
             '主整備分類
@@ -153,9 +153,9 @@ Partial Public Class FRM_M52_001
                 '処理場所・モードで変わる
                 '他事業モードで選択されていなく、IDが空ではない場合、かつIDが現ユーザーｘprjでない場合は変更不可
                 If gstrInpYaku <> FKDef.genmYaku.OtherJigyoOK AndAlso
-                   spdMaster.ActiveSheet.Cells(m_curRow, 125).Text <> "" AndAlso
-                   spdMaster.ActiveSheet.Cells(m_curRow, 129).Text.Trim <> "" AndAlso
-                   spdMaster.ActiveSheet.Cells(m_curRow, 129).Text.Trim <> gstrInpJigyou Then
+                   spdMaster.ActiveSheet.Cells(m_curRow, enmCol.TrkYmd).Text <> "" AndAlso
+                   spdMaster.ActiveSheet.Cells(m_curRow, enmCol.PreJigyouCd).Text.Trim <> "" AndAlso
+                   spdMaster.ActiveSheet.Cells(m_curRow, enmCol.PreJigyouCd).Text.Trim <> gstrInpJigyou Then
                     cboItiranCombo.ReadOnly = True
                 End If
 
@@ -347,7 +347,7 @@ Partial Public Class FRM_M52_001
                         ' The unit column stores only display text; every other combo column keeps
                         ' the item Tag code one column to the left, so editing column 17 also
                         ' writes column 16.
-                        If m_curCol = 11 Then
+                        If m_curCol = enmCol.TaniNm Then
                             If spS.Cells(m_curRow, m_curCol).Text <> Trim(.Text) Then
                                 chgFlg = True
                                 spS.Cells(m_curRow, m_curCol).Text = Trim(m_curEditor.Text)
@@ -402,8 +402,8 @@ Partial Public Class FRM_M52_001
                             ' The IME reading captured while name 1 was typed is appended to
                             ' column 7's existing text. It was cleared when the editor opened, so
                             ' only this edit's reading is added.
-                            txtItiranKm.Text = spS.Cells(m_curRow, 7).Text + txtItiranKm.Text
-                            spS.Cells(m_curRow, 7).Text = txtItiranKm.Text
+                            txtItiranKm.Text = spS.Cells(m_curRow, enmCol.Km).Text + txtItiranKm.Text
+                            spS.Cells(m_curRow, enmCol.Km).Text = txtItiranKm.Text
                         End If
 
 
@@ -449,8 +449,8 @@ Partial Public Class FRM_M52_001
                         ' preValue holds the selected Tag here. When column 15's code becomes 0,
                         ' columns 16 and 17 are reset to code "0" and its name.
                         If CType(preValue, Integer) = 0 Then
-                            spS.Cells(m_curRow, 16).Text = "0"
-                            spS.Cells(m_curRow, 17).Text = GetValListNm(m_listTanpinFl, "0")
+                            spS.Cells(m_curRow, enmCol.TanpinFl).Text = "0"
+                            spS.Cells(m_curRow, enmCol.TanpinFlNm).Text = GetValListNm(m_listTanpinFl, "0")
                         End If
                 End Select
 
@@ -486,10 +486,10 @@ Partial Public Class FRM_M52_001
 
             ' Column 2 is the cancel flag. An empty value converts to False, so the row is treated
             ' as active.
-            If CType(spS.Cells(PI_Row, 2).Value, Boolean) Then
+            If CType(spS.Cells(PI_Row, enmCol.DelBtn).Value, Boolean) Then
                 '取消
-                SpdComm.SetCellState(spdMaster.ActiveSheet, PI_Row, 3, PI_Row, spS.ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
-                spS.Cells(PI_Row, 3, PI_Row, spS.ColumnCount - 1).BackColor = SpdComm.spdDeathRowBackColor
+                SpdComm.SetCellState(spdMaster.ActiveSheet, PI_Row, enmCol.Cd, PI_Row, spS.ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
+                spS.Cells(PI_Row, enmCol.Cd, PI_Row, spS.ColumnCount - 1).BackColor = SpdComm.spdDeathRowBackColor
                 spS.RowHeader.Rows(PI_Row).BackColor = gcolorChangeRow
             Else
                 '項目制御

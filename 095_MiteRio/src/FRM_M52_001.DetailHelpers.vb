@@ -228,7 +228,7 @@ Partial Public Class FRM_M52_001
 
     Private Sub SetCurrentName(ByVal PI_Row As Integer)
         ' Joins the text of columns 3 and 6 with one space.
-        lblCurrentName.Text = spdMaster.ActiveSheet.Cells(PI_Row, 3).Text + " " + spdMaster.ActiveSheet.Cells(PI_Row, 6).Text
+        lblCurrentName.Text = spdMaster.ActiveSheet.Cells(PI_Row, enmCol.Cd).Text + " " + spdMaster.ActiveSheet.Cells(PI_Row, enmCol.Nm1).Text
     End Sub
 
     ''' <summary>
@@ -364,65 +364,65 @@ Partial Public Class FRM_M52_001
         If gunyMIHARAI_OPTION = genmMiharaiOption.Ari Then
 
             '２重計上の場合は、操作不可
-            If CInt(spdMaster.ActiveSheet.Cells(PI_spdRow, 1).Value) > 0 Then
+            If CInt(spdMaster.ActiveSheet.Cells(PI_spdRow, enmCol.denCount).Value) > 0 Then
                 ' Column 61 is locked here, but its current value still decides columns 62-65
                 ' below.
-                SetCellState(spdMaster.ActiveSheet, PI_spdRow, 61, SpdComm.genmCellState.UnEditable_Skip)
-                spdMaster.ActiveSheet.Cells(PI_spdRow, 61).Locked = True
+                SetCellState(spdMaster.ActiveSheet, PI_spdRow, enmCol.SyokeihiFl, SpdComm.genmCellState.UnEditable_Skip)
+                spdMaster.ActiveSheet.Cells(PI_spdRow, enmCol.SyokeihiFl).Locked = True
             End If
 
-            If CBool(spdMaster.ActiveSheet.Cells(PI_spdRow, 61).Value) = True Then
+            If CBool(spdMaster.ActiveSheet.Cells(PI_spdRow, enmCol.SyokeihiFl).Value) = True Then
                 '諸経費扱い＝１：ON
-                SetCellState(spdMaster.ActiveSheet, PI_spdRow, 62, SpdComm.genmCellState.Editable_NoSkip)
-                SetCellState(spdMaster.ActiveSheet, PI_spdRow, 63, SpdComm.genmCellState.Editable_NoSkip)
-                SetCellState(spdMaster.ActiveSheet, PI_spdRow, 64, SpdComm.genmCellState.Editable_NoSkip)
-                SetCellState(spdMaster.ActiveSheet, PI_spdRow, 65, SpdComm.genmCellState.Editable_NoSkip)
-                spdMaster.ActiveSheet.Cells(PI_spdRow, 65).Locked = False
+                SetCellState(spdMaster.ActiveSheet, PI_spdRow, enmCol.BugyoKariKmk, SpdComm.genmCellState.Editable_NoSkip)
+                SetCellState(spdMaster.ActiveSheet, PI_spdRow, enmCol.DaijinKariKmk, SpdComm.genmCellState.Editable_NoSkip)
+                SetCellState(spdMaster.ActiveSheet, PI_spdRow, enmCol.YayoiKariKmk, SpdComm.genmCellState.Editable_NoSkip)
+                SetCellState(spdMaster.ActiveSheet, PI_spdRow, enmCol.KariHjoFl, SpdComm.genmCellState.Editable_NoSkip)
+                spdMaster.ActiveSheet.Cells(PI_spdRow, enmCol.KariHjoFl).Locked = False
                 ' With column 61 on, columns 14 and 16 are forced to "0", and their name columns
                 ' 15 and 17 show the matching list name and are locked.
                 Dim strValue As String = CStr(FKDef.genmZaikoYouhi.NotNeed)
-                spdMaster.ActiveSheet.Cells(PI_spdRow, 14).Text = strValue
-                spdMaster.ActiveSheet.Cells(PI_spdRow, 15).Text = MstDef.GetValListNm(m_listZaikoYouhi, strValue)
-                SetCellState(spdMaster.ActiveSheet, PI_spdRow, 15, SpdComm.genmCellState.UnEditable_Skip)
-                spdMaster.ActiveSheet.Cells(PI_spdRow, 15).Locked = True
+                spdMaster.ActiveSheet.Cells(PI_spdRow, enmCol.ZaikoYouhi).Text = strValue
+                spdMaster.ActiveSheet.Cells(PI_spdRow, enmCol.ZaikoYouhiNm).Text = MstDef.GetValListNm(m_listZaikoYouhi, strValue)
+                SetCellState(spdMaster.ActiveSheet, PI_spdRow, enmCol.ZaikoYouhiNm, SpdComm.genmCellState.UnEditable_Skip)
+                spdMaster.ActiveSheet.Cells(PI_spdRow, enmCol.ZaikoYouhiNm).Locked = True
                 strValue = "0"
-                spdMaster.ActiveSheet.Cells(PI_spdRow, 16).Text = strValue
-                spdMaster.ActiveSheet.Cells(PI_spdRow, 17).Text = MstDef.GetValListNm(m_listTanpinFl, strValue)
-                SetCellState(spdMaster.ActiveSheet, PI_spdRow, 17, SpdComm.genmCellState.UnEditable_Skip)
-                spdMaster.ActiveSheet.Cells(PI_spdRow, 17).Locked = True
+                spdMaster.ActiveSheet.Cells(PI_spdRow, enmCol.TanpinFl).Text = strValue
+                spdMaster.ActiveSheet.Cells(PI_spdRow, enmCol.TanpinFlNm).Text = MstDef.GetValListNm(m_listTanpinFl, strValue)
+                SetCellState(spdMaster.ActiveSheet, PI_spdRow, enmCol.TanpinFlNm, SpdComm.genmCellState.UnEditable_Skip)
+                spdMaster.ActiveSheet.Cells(PI_spdRow, enmCol.TanpinFlNm).Locked = True
             Else
                 ' With column 61 off, columns 62-64 and 66-68 are cleared and 65 is locked. The
                 ' value of 65 itself is not cleared.
-                SetCellState(spdMaster.ActiveSheet, PI_spdRow, 62, SpdComm.genmCellState.UnEditable_Skip)
-                spdMaster.ActiveSheet.Cells(PI_spdRow, 62).Text = ""
-                SetCellState(spdMaster.ActiveSheet, PI_spdRow, 63, SpdComm.genmCellState.UnEditable_Skip)
-                spdMaster.ActiveSheet.Cells(PI_spdRow, 63).Text = ""
-                SetCellState(spdMaster.ActiveSheet, PI_spdRow, 64, SpdComm.genmCellState.UnEditable_Skip)
-                spdMaster.ActiveSheet.Cells(PI_spdRow, 64).Text = ""
-                SetCellState(spdMaster.ActiveSheet, PI_spdRow, 65, SpdComm.genmCellState.UnEditable_Skip)
-                spdMaster.ActiveSheet.Cells(PI_spdRow, 65).Locked = True
-                spdMaster.ActiveSheet.Cells(PI_spdRow, 66).Text = ""
-                spdMaster.ActiveSheet.Cells(PI_spdRow, 67).Text = ""
-                spdMaster.ActiveSheet.Cells(PI_spdRow, 68).Text = ""
-                SetCellState(spdMaster.ActiveSheet, PI_spdRow, 15, SpdComm.genmCellState.Editable_NoSkip)
-                spdMaster.ActiveSheet.Cells(PI_spdRow, 15).Locked = False
-                SetCellState(spdMaster.ActiveSheet, PI_spdRow, 17, SpdComm.genmCellState.Editable_NoSkip)
-                spdMaster.ActiveSheet.Cells(PI_spdRow, 17).Locked = False
+                SetCellState(spdMaster.ActiveSheet, PI_spdRow, enmCol.BugyoKariKmk, SpdComm.genmCellState.UnEditable_Skip)
+                spdMaster.ActiveSheet.Cells(PI_spdRow, enmCol.BugyoKariKmk).Text = ""
+                SetCellState(spdMaster.ActiveSheet, PI_spdRow, enmCol.DaijinKariKmk, SpdComm.genmCellState.UnEditable_Skip)
+                spdMaster.ActiveSheet.Cells(PI_spdRow, enmCol.DaijinKariKmk).Text = ""
+                SetCellState(spdMaster.ActiveSheet, PI_spdRow, enmCol.YayoiKariKmk, SpdComm.genmCellState.UnEditable_Skip)
+                spdMaster.ActiveSheet.Cells(PI_spdRow, enmCol.YayoiKariKmk).Text = ""
+                SetCellState(spdMaster.ActiveSheet, PI_spdRow, enmCol.KariHjoFl, SpdComm.genmCellState.UnEditable_Skip)
+                spdMaster.ActiveSheet.Cells(PI_spdRow, enmCol.KariHjoFl).Locked = True
+                spdMaster.ActiveSheet.Cells(PI_spdRow, enmCol.BugyoKariHjo).Text = ""
+                spdMaster.ActiveSheet.Cells(PI_spdRow, enmCol.DaijinKariHjo).Text = ""
+                spdMaster.ActiveSheet.Cells(PI_spdRow, enmCol.YayoiKariHjo).Text = ""
+                SetCellState(spdMaster.ActiveSheet, PI_spdRow, enmCol.ZaikoYouhiNm, SpdComm.genmCellState.Editable_NoSkip)
+                spdMaster.ActiveSheet.Cells(PI_spdRow, enmCol.ZaikoYouhiNm).Locked = False
+                SetCellState(spdMaster.ActiveSheet, PI_spdRow, enmCol.TanpinFlNm, SpdComm.genmCellState.Editable_NoSkip)
+                spdMaster.ActiveSheet.Cells(PI_spdRow, enmCol.TanpinFlNm).Locked = False
             End If
 
             ' Runs after the block above, so columns 66-68 depend only on the current value of
             ' column 65.
-            If CBool(spdMaster.ActiveSheet.Cells(PI_spdRow, 65).Value) = True Then
-                SetCellState(spdMaster.ActiveSheet, PI_spdRow, 66, SpdComm.genmCellState.Editable_NoSkip)
-                SetCellState(spdMaster.ActiveSheet, PI_spdRow, 67, SpdComm.genmCellState.Editable_NoSkip)
-                SetCellState(spdMaster.ActiveSheet, PI_spdRow, 68, SpdComm.genmCellState.Editable_NoSkip)
+            If CBool(spdMaster.ActiveSheet.Cells(PI_spdRow, enmCol.KariHjoFl).Value) = True Then
+                SetCellState(spdMaster.ActiveSheet, PI_spdRow, enmCol.BugyoKariHjo, SpdComm.genmCellState.Editable_NoSkip)
+                SetCellState(spdMaster.ActiveSheet, PI_spdRow, enmCol.DaijinKariHjo, SpdComm.genmCellState.Editable_NoSkip)
+                SetCellState(spdMaster.ActiveSheet, PI_spdRow, enmCol.YayoiKariHjo, SpdComm.genmCellState.Editable_NoSkip)
             Else
-                SetCellState(spdMaster.ActiveSheet, PI_spdRow, 66, SpdComm.genmCellState.UnEditable_Skip)
-                spdMaster.ActiveSheet.Cells(PI_spdRow, 66).Text = ""
-                SetCellState(spdMaster.ActiveSheet, PI_spdRow, 67, SpdComm.genmCellState.UnEditable_Skip)
-                spdMaster.ActiveSheet.Cells(PI_spdRow, 67).Text = ""
-                SetCellState(spdMaster.ActiveSheet, PI_spdRow, 68, SpdComm.genmCellState.UnEditable_Skip)
-                spdMaster.ActiveSheet.Cells(PI_spdRow, 68).Text = ""
+                SetCellState(spdMaster.ActiveSheet, PI_spdRow, enmCol.BugyoKariHjo, SpdComm.genmCellState.UnEditable_Skip)
+                spdMaster.ActiveSheet.Cells(PI_spdRow, enmCol.BugyoKariHjo).Text = ""
+                SetCellState(spdMaster.ActiveSheet, PI_spdRow, enmCol.DaijinKariHjo, SpdComm.genmCellState.UnEditable_Skip)
+                spdMaster.ActiveSheet.Cells(PI_spdRow, enmCol.DaijinKariHjo).Text = ""
+                SetCellState(spdMaster.ActiveSheet, PI_spdRow, enmCol.YayoiKariHjo, SpdComm.genmCellState.UnEditable_Skip)
+                spdMaster.ActiveSheet.Cells(PI_spdRow, enmCol.YayoiKariHjo).Text = ""
             End If
         End If
     End Sub

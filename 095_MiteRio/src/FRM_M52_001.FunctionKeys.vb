@@ -433,8 +433,8 @@ Partial Public Class FRM_M52_001
                             ' the user's office.
                             If gstrInpYaku = genmYaku.OtherJigyoOK OrElse _
                                .Cells(intRowItem, m_trkCol).Text = "" OrElse _
-                               .Cells(intRowItem, 129).Text.Trim = "" OrElse _
-                               gstrInpJigyou.Trim = .Cells(intRowItem, 129).Text.Trim Then
+                               .Cells(intRowItem, enmCol.PreJigyouCd).Text.Trim = "" OrElse _
+                               gstrInpJigyou.Trim = .Cells(intRowItem, enmCol.PreJigyouCd).Text.Trim Then
                                 'OK
                             Else
                                 strErrMsg = "他事業所データの変更権限がないので削除できません"
@@ -472,26 +472,26 @@ Partial Public Class FRM_M52_001
                             Exit Try
                         End If
 
-                        If .Cells(intRowItem, 4).Text = "" Then
+                        If .Cells(intRowItem, enmCol.HinBnrCd1).Text = "" Then
                             strErrMsg = gstrHIN_BNR1 & "を入力して下さい。"
                             intRow = intRowItem
-                            intCol = 4
+                            intCol = enmCol.HinBnrCd1
                             Exit Try
                         End If
 
                         ' A product with single-item management (column 16 = "1") must use
                         ' valuation method 3 in column 42.
-                        If .Cells(intRowItem, 16).Text = "1" AndAlso
-                           CType(.Cells(intRowItem, 42).Value, Integer) <> 3 Then
+                        If .Cells(intRowItem, enmCol.TanpinFl).Text = "1" AndAlso
+                           CType(.Cells(intRowItem, enmCol.TanaHou).Value, Integer) <> 3 Then
                             strErrMsg = "単品管理する商品は棚卸評価法＝在庫単価のみ指定可能です"
                             intRow = intRowItem
-                            intCol = 42
+                            intCol = enmCol.TanaHou
                             Exit Try
                         End If
 
                         If Not .Cells(intRowItem, m_trkCol).Text = "" AndAlso _
-                           m_hinData(intRowItem).ZAIKO_YOUHI <> CType(.Cells(intRowItem, 14).Value, Integer) Then
-                            intErrSIRI = FncKasiCheck(.Cells(intRowItem, 3).Text, strErrMsg)
+                           m_hinData(intRowItem).ZAIKO_YOUHI <> CType(.Cells(intRowItem, enmCol.ZaikoYouhi).Value, Integer) Then
+                            intErrSIRI = FncKasiCheck(.Cells(intRowItem, enmCol.Cd).Text, strErrMsg)
                             If intErrSIRI <> 0 Then
                                 ' -255 keeps the message FncKasiCheck wrote. Any other non-zero
                                 ' result means items are on loan, so the flag may not change.
@@ -499,30 +499,30 @@ Partial Public Class FRM_M52_001
                                     strErrMsg = "貸出中のデータが存在する商品は在庫管理要否を変更できません"
                                 End If
                                 intRow = intRowItem
-                                intCol = 15
+                                intCol = enmCol.ZaikoYouhiNm
                                 Exit Try
                             End If
                         End If
 
                         If Not .Cells(intRowItem, m_trkCol).Text = "" AndAlso _
-                           m_hinData(intRowItem).JISYA_TASYA_FL <> CType(.Cells(intRowItem, 48).Value, Integer) Then
-                            intErrSIRI = FncKasiCheck(.Cells(intRowItem, 3).Text, strErrMsg)
+                           m_hinData(intRowItem).JISYA_TASYA_FL <> CType(.Cells(intRowItem, enmCol.JisyaTasyaFl).Value, Integer) Then
+                            intErrSIRI = FncKasiCheck(.Cells(intRowItem, enmCol.Cd).Text, strErrMsg)
                             If intErrSIRI <> 0 Then
                                 If intErrSIRI <> -255 Then
                                     strErrMsg = "貸出中のデータが存在する商品はWレンタルフラグを変更できません"
                                 End If
                                 intRow = intRowItem
-                                intCol = 49
+                                intCol = enmCol.JisyaTasyaFlNm
                                 Exit Try
                             End If
                         End If
 
                         ' Column 48 = 1 together with column 14 = 1 is refused for both new and
                         ' saved rows.
-                        If CType(.Cells(intRowItem, 48).Value, Integer) = 1 AndAlso CType(.Cells(intRowItem, 14).Value, Integer) = 1 Then
+                        If CType(.Cells(intRowItem, enmCol.JisyaTasyaFl).Value, Integer) = 1 AndAlso CType(.Cells(intRowItem, enmCol.ZaikoYouhi).Value, Integer) = 1 Then
                             strErrMsg = "Wレンタル品として使用する商品は在庫管理できません。在庫管理＝不要に変更してください"
                             intRow = intRowItem
-                            intCol = 15
+                            intCol = enmCol.ZaikoYouhiNm
                             Exit Try
                         End If
 
@@ -532,20 +532,20 @@ Partial Public Class FRM_M52_001
                         If Not gstrInpYaku = genmYaku.OtherJigyoOK Then
 
                             If .Cells(intRowItem, m_trkCol).Text = "" AndAlso _
-                               Not .Cells(intRowItem, 29).Text.Trim = "" AndAlso _
-                               gstrInpJigyou.Trim <> .Cells(intRowItem, 29).Text.Trim Then
+                               Not .Cells(intRowItem, enmCol.JigyouCd).Text.Trim = "" AndAlso _
+                               gstrInpJigyou.Trim <> .Cells(intRowItem, enmCol.JigyouCd).Text.Trim Then
                                 strErrMsg = "他事業所データの変更権限がないので登録できません"
                                 intRow = intRowItem
-                                intCol = 30
+                                intCol = enmCol.JigyouRm
                                 Exit Try
                             End If
 
                             If Not .Cells(intRowItem, m_trkCol).Text = "" AndAlso _
-                               Not .Cells(intRowItem, 129).Text.Trim = "" AndAlso _
-                               gstrInpJigyou.Trim <> .Cells(intRowItem, 129).Text.Trim Then
+                               Not .Cells(intRowItem, enmCol.PreJigyouCd).Text.Trim = "" AndAlso _
+                               gstrInpJigyou.Trim <> .Cells(intRowItem, enmCol.PreJigyouCd).Text.Trim Then
                                 strErrMsg = "他事業所データの変更権限がないので変更できません"
                                 intRow = intRowItem
-                                intCol = 30
+                                intCol = enmCol.JigyouRm
                                 Exit Try
                             End If
                         End If
@@ -553,27 +553,27 @@ Partial Public Class FRM_M52_001
                         ' The debit subject is required only when column 61 is checked. The column
                         ' that holds it depends on the accounting software: 62, 63 or 64. Any
                         ' other software setting skips the check.
-                        If CInt(IIf(CType(.Cells(intRowItem, 61).Value, Boolean) = True, 1, 0)) = 1 Then
+                        If CInt(IIf(CType(.Cells(intRowItem, enmCol.SyokeihiFl).Value, Boolean) = True, 1, 0)) = 1 Then
                             Select Case gunyKAIKEI_SOFT
                                 Case genmKaikeiSoft.Bugyo_i
-                                    If .Cells(intRowItem, 62).Text.Trim = "" Then
+                                    If .Cells(intRowItem, enmCol.BugyoKariKmk).Text.Trim = "" Then
                                         strErrMsg = "借方科目を指定してください"
                                         intRow = intRowItem
-                                        intCol = 62
+                                        intCol = enmCol.BugyoKariKmk
                                         Exit Try
                                     End If
                                 Case genmKaikeiSoft.Daijin
-                                    If .Cells(intRowItem, 63).Text.Trim = "" Then
+                                    If .Cells(intRowItem, enmCol.DaijinKariKmk).Text.Trim = "" Then
                                         strErrMsg = "借方科目を指定してください"
                                         intRow = intRowItem
-                                        intCol = 63
+                                        intCol = enmCol.DaijinKariKmk
                                         Exit Try
                                     End If
                                 Case genmKaikeiSoft.Yayoi
-                                    If .Cells(intRowItem, 64).Text.Trim = "" Then
+                                    If .Cells(intRowItem, enmCol.YayoiKariKmk).Text.Trim = "" Then
                                         strErrMsg = "借方科目を指定してください"
                                         intRow = intRowItem
-                                        intCol = 64
+                                        intCol = enmCol.YayoiKariKmk
                                         Exit Try
                                     End If
 
@@ -582,27 +582,27 @@ Partial Public Class FRM_M52_001
 
                         ' The sub subject follows the same rule, using columns 66 to 68 when
                         ' column 65 is checked.
-                        If CInt(IIf(CType(.Cells(intRowItem, 65).Value, Boolean) = True, 1, 0)) = 1 Then
+                        If CInt(IIf(CType(.Cells(intRowItem, enmCol.KariHjoFl).Value, Boolean) = True, 1, 0)) = 1 Then
                             Select Case gunyKAIKEI_SOFT
                                 Case genmKaikeiSoft.Bugyo_i
-                                    If .Cells(intRowItem, 66).Text.Trim = "" Then
+                                    If .Cells(intRowItem, enmCol.BugyoKariHjo).Text.Trim = "" Then
                                         strErrMsg = "補助科目を指定してください"
                                         intRow = intRowItem
-                                        intCol = 66
+                                        intCol = enmCol.BugyoKariHjo
                                         Exit Try
                                     End If
                                 Case genmKaikeiSoft.Daijin
-                                    If .Cells(intRowItem, 67).Text.Trim = "" Then
+                                    If .Cells(intRowItem, enmCol.DaijinKariHjo).Text.Trim = "" Then
                                         strErrMsg = "補助科目を指定してください"
                                         intRow = intRowItem
-                                        intCol = 67
+                                        intCol = enmCol.DaijinKariHjo
                                         Exit Try
                                     End If
                                 Case genmKaikeiSoft.Yayoi
-                                    If .Cells(intRowItem, 68).Text.Trim = "" Then
+                                    If .Cells(intRowItem, enmCol.YayoiKariHjo).Text.Trim = "" Then
                                         strErrMsg = "補助科目を指定してください"
                                         intRow = intRowItem
-                                        intCol = 68
+                                        intCol = enmCol.YayoiKariHjo
                                         Exit Try
                                     End If
 

@@ -778,17 +778,17 @@ Partial Public Class FRM_M52_001
 
         Select Case m_curCol
             Case enmCol.HinBnrCd1
-                obj.Cells(m_curRow, 5).Text = Me.txtItiranMstCd.m_Rm   '自社商品分類
+                obj.Cells(m_curRow, enmCol.HinBnrNm1).Text = Me.txtItiranMstCd.m_Rm   '自社商品分類
             Case enmCol.HinBnrCd2
-                obj.Cells(m_curRow, 19).Text = Me.txtItiranMstCd.m_Rm    '商品分類２
+                obj.Cells(m_curRow, enmCol.HinBnrNm2).Text = Me.txtItiranMstCd.m_Rm    '商品分類２
             Case enmCol.HinBnrCd3
-                obj.Cells(m_curRow, 21).Text = Me.txtItiranMstCd.m_Rm    '商品分類３
+                obj.Cells(m_curRow, enmCol.HinBnrNm3).Text = Me.txtItiranMstCd.m_Rm    '商品分類３
             Case enmCol.SeibiBnrCd
-                obj.Cells(m_curRow, 23).Text = Me.txtItiranMstCd.m_Rm    '製品分類
+                obj.Cells(m_curRow, enmCol.SeibiBnrNm).Text = Me.txtItiranMstCd.m_Rm    '製品分類
             Case enmCol.TokskCd
-                obj.Cells(m_curRow, 55).Text = Me.txtItiranMstCd.m_Rm    '得意先
+                obj.Cells(m_curRow, enmCol.TokskRm).Text = Me.txtItiranMstCd.m_Rm    '得意先
             Case enmCol.SirskCd
-                obj.Cells(m_curRow, 57).Text = Me.txtItiranMstCd.m_Rm    '仕入先
+                obj.Cells(m_curRow, enmCol.SirskRm).Text = Me.txtItiranMstCd.m_Rm    '仕入先
         End Select
         ' Only the local reference is dropped; the sheet itself is unaffected.
         obj = Nothing

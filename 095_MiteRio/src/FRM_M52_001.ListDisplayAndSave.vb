@@ -250,187 +250,187 @@ Partial Public Class FRM_M52_001
                 ' With zero rows, the ranges below would end at row -1, so styling and filling are
                 ' skipped. The entry row is still added afterwards.
                 If .RowCount <> 0 Then
-                    .Cells(0, 2, .RowCount - 1, 2).StyleName = C_STYLENAME_DELCHK '行削除チェック
+                    .Cells(0, enmCol.DelBtn, .RowCount - 1, enmCol.DelBtn).StyleName = C_STYLENAME_DELCHK '行削除チェック
 
                     ' The general text style is applied first across all data columns. The
                     ' specific column styles after it override parts of that range, so this line
                     ' must stay first.
-                    .Cells(0, 3, .RowCount - 1, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT
+                    .Cells(0, enmCol.Cd, .RowCount - 1, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT
 
-                    .Cells(0, 26, .RowCount - 1, 26).StyleName = C_STYLENAME_TEXT_MULTILINE
-                    .Cells(0, 24, .RowCount - 1, 24).StyleName = C_STYLENAME_JUR
-                    .Cells(0, 53, .RowCount - 1, 53).StyleName = C_STYLENAME_INTEGER
+                    .Cells(0, enmCol.Comment, .RowCount - 1, enmCol.Comment).StyleName = C_STYLENAME_TEXT_MULTILINE
+                    .Cells(0, enmCol.TaniJur, .RowCount - 1, enmCol.TaniJur).StyleName = C_STYLENAME_JUR
+                    .Cells(0, enmCol.SeibiNissu, .RowCount - 1, enmCol.SeibiNissu).StyleName = C_STYLENAME_INTEGER
 
-                    .Cells(0, 50, .RowCount - 1, 50).StyleName = C_STYLENAME_INTEGER
-                    .Cells(0, 61, .RowCount - 1, 61).StyleName = C_STYLENAME_DELCHK
+                    .Cells(0, enmCol.HosyoNissu, .RowCount - 1, enmCol.HosyoNissu).StyleName = C_STYLENAME_INTEGER
+                    .Cells(0, enmCol.SyokeihiFl, .RowCount - 1, enmCol.SyokeihiFl).StyleName = C_STYLENAME_DELCHK
 
-                    .Cells(0, 62, .RowCount - 1, 62).StyleName = C_STYLENAME_TEXT_RIGHT
-                    .Cells(0, 63, .RowCount - 1, 63).StyleName = C_STYLENAME_TEXT_RIGHT
-                    .Cells(0, 65, .RowCount - 1, 65).StyleName = C_STYLENAME_DELCHK
+                    .Cells(0, enmCol.BugyoKariKmk, .RowCount - 1, enmCol.BugyoKariKmk).StyleName = C_STYLENAME_TEXT_RIGHT
+                    .Cells(0, enmCol.DaijinKariKmk, .RowCount - 1, enmCol.DaijinKariKmk).StyleName = C_STYLENAME_TEXT_RIGHT
+                    .Cells(0, enmCol.KariHjoFl, .RowCount - 1, enmCol.KariHjoFl).StyleName = C_STYLENAME_DELCHK
 
-                    .Cells(0, 66, .RowCount - 1, 66).StyleName = C_STYLENAME_TEXT_RIGHT
-                    .Cells(0, 67, .RowCount - 1, 67).StyleName = C_STYLENAME_TEXT_RIGHT
+                    .Cells(0, enmCol.BugyoKariHjo, .RowCount - 1, enmCol.BugyoKariHjo).StyleName = C_STYLENAME_TEXT_RIGHT
+                    .Cells(0, enmCol.DaijinKariHjo, .RowCount - 1, enmCol.DaijinKariHjo).StyleName = C_STYLENAME_TEXT_RIGHT
                     ' Columns 69 to 102 are all the unit price columns: the base, KIHON, RENT, HI
                     ' and TUKI sets, then MESSON and ZAIKO.
-                    .Cells(0, 69, .RowCount - 1, 102).StyleName = C_STYLENAME_TANKA
-                    .Cells(0, 128, .RowCount - 1, 128).StyleName = C_STYLENAME_INTEGER
+                    .Cells(0, enmCol.HgenTnkNuki, .RowCount - 1, enmCol.ZaikoTnkNuki).StyleName = C_STYLENAME_TANKA
+                    .Cells(0, enmCol.Cnter, .RowCount - 1, enmCol.Cnter).StyleName = C_STYLENAME_INTEGER
 
                     For rowIdx As Integer = 0 To m_hinData.Count - 1
                         ' Column 1 gets a raw value, not text; it is the only populated column
                         ' left of the delete checkbox.
-                        .Cells(rowIdx, 1).Value = m_hinData(rowIdx).denCount
-                        .Cells(rowIdx, 3).Text = Trim(m_hinData(rowIdx).CD)
+                        .Cells(rowIdx, enmCol.denCount).Value = m_hinData(rowIdx).denCount
+                        .Cells(rowIdx, enmCol.Cd).Text = Trim(m_hinData(rowIdx).CD)
 
-                        .Cells(rowIdx, 6).Text = Trim(m_hinData(rowIdx).NM1)
-                        .Cells(rowIdx, 7).Text = Trim(m_hinData(rowIdx).KM)
-                        .Cells(rowIdx, 8).Text = Trim(m_hinData(rowIdx).RM)
-                        .Cells(rowIdx, 9).Text = Trim(m_hinData(rowIdx).HIN_SYU_CD)
-                        .Cells(rowIdx, 10).Text = Trim(m_hinData(rowIdx).HIN_SYU_RM)
-                        .Cells(rowIdx, 4).Text = Trim(m_hinData(rowIdx).HIN_BNR_CD1)
-                        .Cells(rowIdx, 5).Text = Trim(m_hinData(rowIdx).HIN_BNR_NM1)
-                        .Cells(rowIdx, 18).Text = Trim(m_hinData(rowIdx).HIN_BNR_CD2)
-                        .Cells(rowIdx, 19).Text = Trim(m_hinData(rowIdx).HIN_BNR_NM2)
-                        .Cells(rowIdx, 20).Text = Trim(m_hinData(rowIdx).HIN_BNR_CD3)
-                        .Cells(rowIdx, 21).Text = Trim(m_hinData(rowIdx).HIN_BNR_NM3)
-                        .Cells(rowIdx, 22).Text = Trim(m_hinData(rowIdx).SEIBI_BNR_CD)
-                        .Cells(rowIdx, 23).Text = Trim(m_hinData(rowIdx).SEIBI_BNR_NM)
-                        .Cells(rowIdx, 11).Text = Trim(m_hinData(rowIdx).TANI_NM)
-                        .Cells(rowIdx, 24).Value = m_hinData(rowIdx).TANI_JUR
-                        .Cells(rowIdx, 25).Text = Trim(m_hinData(rowIdx).GAZO_PATH)
-                        .Cells(rowIdx, 26).Text = Trim(m_hinData(rowIdx).COMMENT)
+                        .Cells(rowIdx, enmCol.Nm1).Text = Trim(m_hinData(rowIdx).NM1)
+                        .Cells(rowIdx, enmCol.Km).Text = Trim(m_hinData(rowIdx).KM)
+                        .Cells(rowIdx, enmCol.Rm).Text = Trim(m_hinData(rowIdx).RM)
+                        .Cells(rowIdx, enmCol.HinSyuCd).Text = Trim(m_hinData(rowIdx).HIN_SYU_CD)
+                        .Cells(rowIdx, enmCol.HinSyuCdNm).Text = Trim(m_hinData(rowIdx).HIN_SYU_RM)
+                        .Cells(rowIdx, enmCol.HinBnrCd1).Text = Trim(m_hinData(rowIdx).HIN_BNR_CD1)
+                        .Cells(rowIdx, enmCol.HinBnrNm1).Text = Trim(m_hinData(rowIdx).HIN_BNR_NM1)
+                        .Cells(rowIdx, enmCol.HinBnrCd2).Text = Trim(m_hinData(rowIdx).HIN_BNR_CD2)
+                        .Cells(rowIdx, enmCol.HinBnrNm2).Text = Trim(m_hinData(rowIdx).HIN_BNR_NM2)
+                        .Cells(rowIdx, enmCol.HinBnrCd3).Text = Trim(m_hinData(rowIdx).HIN_BNR_CD3)
+                        .Cells(rowIdx, enmCol.HinBnrNm3).Text = Trim(m_hinData(rowIdx).HIN_BNR_NM3)
+                        .Cells(rowIdx, enmCol.SeibiBnrCd).Text = Trim(m_hinData(rowIdx).SEIBI_BNR_CD)
+                        .Cells(rowIdx, enmCol.SeibiBnrNm).Text = Trim(m_hinData(rowIdx).SEIBI_BNR_NM)
+                        .Cells(rowIdx, enmCol.TaniNm).Text = Trim(m_hinData(rowIdx).TANI_NM)
+                        .Cells(rowIdx, enmCol.TaniJur).Value = m_hinData(rowIdx).TANI_JUR
+                        .Cells(rowIdx, enmCol.GazoPath).Text = Trim(m_hinData(rowIdx).GAZO_PATH)
+                        .Cells(rowIdx, enmCol.Comment).Text = Trim(m_hinData(rowIdx).COMMENT)
                         ' The Boolean is stored as "1" or "0" so the code column and its display
                         ' name in column 17 use the same value list.
-                        .Cells(rowIdx, 16).Text = If(m_hinData(rowIdx).TANPIN_FL, "1", "0")
-                        .Cells(rowIdx, 17).Text = GetValListNm(m_listTanpinFl, If(m_hinData(rowIdx).TANPIN_FL, "1", "0"))
+                        .Cells(rowIdx, enmCol.TanpinFl).Text = If(m_hinData(rowIdx).TANPIN_FL, "1", "0")
+                        .Cells(rowIdx, enmCol.TanpinFlNm).Text = GetValListNm(m_listTanpinFl, If(m_hinData(rowIdx).TANPIN_FL, "1", "0"))
                         ' Coded fields follow the same pattern: the raw code goes in one column
                         ' and its looked-up display name in the next.
-                        .Cells(rowIdx, 12).Text = m_hinData(rowIdx).KIZAI_FL
-                        .Cells(rowIdx, 13).Text = GetValListNm(m_listKizaiFl, m_hinData(rowIdx).KIZAI_FL)
-                        .Cells(rowIdx, 27).Text = m_hinData(rowIdx).NOUHIN_PRIN_FL
-                        .Cells(rowIdx, 28).Text = GetValListNm(m_listNouhinPrinFl, m_hinData(rowIdx).NOUHIN_PRIN_FL)
+                        .Cells(rowIdx, enmCol.KizaiFl).Text = m_hinData(rowIdx).KIZAI_FL
+                        .Cells(rowIdx, enmCol.KizaiFlNm).Text = GetValListNm(m_listKizaiFl, m_hinData(rowIdx).KIZAI_FL)
+                        .Cells(rowIdx, enmCol.NouhinPrinFl).Text = m_hinData(rowIdx).NOUHIN_PRIN_FL
+                        .Cells(rowIdx, enmCol.NouhinPrinFlNm).Text = GetValListNm(m_listNouhinPrinFl, m_hinData(rowIdx).NOUHIN_PRIN_FL)
 
-                        .Cells(rowIdx, 31).Text = Trim(m_hinData(rowIdx).HIN_KBN1)
-                        .Cells(rowIdx, 32).Text = Trim(m_hinData(rowIdx).HIN_KBN2)
-                        .Cells(rowIdx, 33).Text = Trim(m_hinData(rowIdx).HIN_KBN3)
-                        .Cells(rowIdx, 34).Text = Trim(m_hinData(rowIdx).HIN_KBN4)
-                        .Cells(rowIdx, 35).Text = Trim(m_hinData(rowIdx).HIN_KBN5)
+                        .Cells(rowIdx, enmCol.HinKbn1).Text = Trim(m_hinData(rowIdx).HIN_KBN1)
+                        .Cells(rowIdx, enmCol.HinKbn2).Text = Trim(m_hinData(rowIdx).HIN_KBN2)
+                        .Cells(rowIdx, enmCol.HinKbn3).Text = Trim(m_hinData(rowIdx).HIN_KBN3)
+                        .Cells(rowIdx, enmCol.HinKbn4).Text = Trim(m_hinData(rowIdx).HIN_KBN4)
+                        .Cells(rowIdx, enmCol.HinKbn5).Text = Trim(m_hinData(rowIdx).HIN_KBN5)
 
-                        .Cells(rowIdx, 29).Text = Trim(m_hinData(rowIdx).JIGYOU_CD)
-                        .Cells(rowIdx, 30).Text = Trim(m_hinData(rowIdx).JIGYOU_RM)
-                        .Cells(rowIdx, 14).Text = m_hinData(rowIdx).ZAIKO_YOUHI
-                        .Cells(rowIdx, 15).Text = GetValListNm(m_listZaikoYouhi, m_hinData(rowIdx).ZAIKO_YOUHI)
-                        .Cells(rowIdx, 44).Text = Trim(m_hinData(rowIdx).KAZEI_URICD)
-                        .Cells(rowIdx, 45).Text = Trim(m_hinData(rowIdx).KAZEI_URIRM)
+                        .Cells(rowIdx, enmCol.JigyouCd).Text = Trim(m_hinData(rowIdx).JIGYOU_CD)
+                        .Cells(rowIdx, enmCol.JigyouRm).Text = Trim(m_hinData(rowIdx).JIGYOU_RM)
+                        .Cells(rowIdx, enmCol.ZaikoYouhi).Text = m_hinData(rowIdx).ZAIKO_YOUHI
+                        .Cells(rowIdx, enmCol.ZaikoYouhiNm).Text = GetValListNm(m_listZaikoYouhi, m_hinData(rowIdx).ZAIKO_YOUHI)
+                        .Cells(rowIdx, enmCol.KazeiUriCd).Text = Trim(m_hinData(rowIdx).KAZEI_URICD)
+                        .Cells(rowIdx, enmCol.KazeiUriRm).Text = Trim(m_hinData(rowIdx).KAZEI_URIRM)
 
-                        .Cells(rowIdx, 46).Text = Trim(m_hinData(rowIdx).KAZEI_SIRCD)
-                        .Cells(rowIdx, 47).Text = Trim(m_hinData(rowIdx).KAZEI_SIRRM)
+                        .Cells(rowIdx, enmCol.KazeiSirCd).Text = Trim(m_hinData(rowIdx).KAZEI_SIRCD)
+                        .Cells(rowIdx, enmCol.KazeiSirRm).Text = Trim(m_hinData(rowIdx).KAZEI_SIRRM)
 
-                        .Cells(rowIdx, 36).Text = m_hinData(rowIdx).KNG_HSU_FL
-                        .Cells(rowIdx, 37).Text = GetValListNm(m_listKngHsuFl, m_hinData(rowIdx).KNG_HSU_FL)
+                        .Cells(rowIdx, enmCol.KngHsuFl).Text = m_hinData(rowIdx).KNG_HSU_FL
+                        .Cells(rowIdx, enmCol.KngHsuFlNm).Text = GetValListNm(m_listKngHsuFl, m_hinData(rowIdx).KNG_HSU_FL)
 
-                        .Cells(rowIdx, 38).Text = m_hinData(rowIdx).KAKERITU_YOUHI
-                        .Cells(rowIdx, 39).Text = GetValListNm(m_listKakerituYouhi, m_hinData(rowIdx).KAKERITU_YOUHI)
-                        .Cells(rowIdx, 40).Text = m_hinData(rowIdx).GENKA_HOU
-                        .Cells(rowIdx, 41).Text = GetValListNm(m_listGenkaHou, m_hinData(rowIdx).GENKA_HOU)
-                        .Cells(rowIdx, 42).Text = m_hinData(rowIdx).TANA_HOU
-                        .Cells(rowIdx, 43).Text = GetValListNm(m_listTanaHou, m_hinData(rowIdx).TANA_HOU)
+                        .Cells(rowIdx, enmCol.KakerituYouhi).Text = m_hinData(rowIdx).KAKERITU_YOUHI
+                        .Cells(rowIdx, enmCol.KakerituYouhiNm).Text = GetValListNm(m_listKakerituYouhi, m_hinData(rowIdx).KAKERITU_YOUHI)
+                        .Cells(rowIdx, enmCol.GenkaHou).Text = m_hinData(rowIdx).GENKA_HOU
+                        .Cells(rowIdx, enmCol.GenkaHouNm).Text = GetValListNm(m_listGenkaHou, m_hinData(rowIdx).GENKA_HOU)
+                        .Cells(rowIdx, enmCol.TanaHou).Text = m_hinData(rowIdx).TANA_HOU
+                        .Cells(rowIdx, enmCol.TanaHouNm).Text = GetValListNm(m_listTanaHou, m_hinData(rowIdx).TANA_HOU)
 
-                        .Cells(rowIdx, 48).Text = m_hinData(rowIdx).JISYA_TASYA_FL
-                        .Cells(rowIdx, 49).Text = GetValListNm(m_listJisyaTasyaFl, m_hinData(rowIdx).JISYA_TASYA_FL)
-                        .Cells(rowIdx, 50).Value = m_hinData(rowIdx).HOSYO_NISSU
-                        .Cells(rowIdx, 51).Text = m_hinData(rowIdx).IDLE_VALID_FL
-                        .Cells(rowIdx, 52).Text = GetValListNm(m_listIdleValidKbn, m_hinData(rowIdx).IDLE_VALID_FL)
+                        .Cells(rowIdx, enmCol.JisyaTasyaFl).Text = m_hinData(rowIdx).JISYA_TASYA_FL
+                        .Cells(rowIdx, enmCol.JisyaTasyaFlNm).Text = GetValListNm(m_listJisyaTasyaFl, m_hinData(rowIdx).JISYA_TASYA_FL)
+                        .Cells(rowIdx, enmCol.HosyoNissu).Value = m_hinData(rowIdx).HOSYO_NISSU
+                        .Cells(rowIdx, enmCol.IdleValidKbn).Text = m_hinData(rowIdx).IDLE_VALID_FL
+                        .Cells(rowIdx, enmCol.IdleValidKbnNm).Text = GetValListNm(m_listIdleValidKbn, m_hinData(rowIdx).IDLE_VALID_FL)
 
-                        .Cells(rowIdx, 53).Value = m_hinData(rowIdx).SEIBI_NISSU
-                        .Cells(rowIdx, 54).Text = Trim(m_hinData(rowIdx).TOKSK_CD)
-                        .Cells(rowIdx, 55).Text = Trim(m_hinData(rowIdx).TOKSK_RM)
-                        .Cells(rowIdx, 56).Text = Trim(m_hinData(rowIdx).SIRSK_CD)
-                        .Cells(rowIdx, 57).Text = Trim(m_hinData(rowIdx).SIRSK_RM)
-                        .Cells(rowIdx, 58).Text = Trim(m_hinData(rowIdx).BIKOU)
-                        .Cells(rowIdx, 59).Text = Trim(m_hinData(rowIdx).BIKOU2)
-                        .Cells(rowIdx, 60).Text = Trim(m_hinData(rowIdx).BIKOU3)
+                        .Cells(rowIdx, enmCol.SeibiNissu).Value = m_hinData(rowIdx).SEIBI_NISSU
+                        .Cells(rowIdx, enmCol.TokskCd).Text = Trim(m_hinData(rowIdx).TOKSK_CD)
+                        .Cells(rowIdx, enmCol.TokskRm).Text = Trim(m_hinData(rowIdx).TOKSK_RM)
+                        .Cells(rowIdx, enmCol.SirskCd).Text = Trim(m_hinData(rowIdx).SIRSK_CD)
+                        .Cells(rowIdx, enmCol.SirskRm).Text = Trim(m_hinData(rowIdx).SIRSK_RM)
+                        .Cells(rowIdx, enmCol.Bikou).Text = Trim(m_hinData(rowIdx).BIKOU)
+                        .Cells(rowIdx, enmCol.Bikou2).Text = Trim(m_hinData(rowIdx).BIKOU2)
+                        .Cells(rowIdx, enmCol.Bikou3).Text = Trim(m_hinData(rowIdx).BIKOU3)
 
-                        .Cells(rowIdx, 61).Value = m_hinData(rowIdx).SYOKEIHI_FL
-                        .Cells(rowIdx, 62).Text = Trim(m_hinData(rowIdx).BUGYO_KARI_KMK)
-                        .Cells(rowIdx, 63).Text = Trim(m_hinData(rowIdx).DAIJIN_KARI_KMK)
-                        .Cells(rowIdx, 64).Text = Trim(m_hinData(rowIdx).YAYOI_KARI_KMK)
-                        .Cells(rowIdx, 65).Value = m_hinData(rowIdx).YAYOI_KARI_HJO_FL
-                        .Cells(rowIdx, 66).Text = Trim(m_hinData(rowIdx).BUGYO_KARI_HJO)
-                        .Cells(rowIdx, 67).Text = Trim(m_hinData(rowIdx).DAIJIN_KARI_HJO)
-                        .Cells(rowIdx, 68).Text = Trim(m_hinData(rowIdx).YAYOI_KARI_HJO)
-
-
-                        .Cells(rowIdx, 69).Value = m_hinData(rowIdx).HGEN_TNK_NUKI
-                        .Cells(rowIdx, 70).Value = m_hinData(rowIdx).HURI_TNK_NUKI
-                        .Cells(rowIdx, 71).Value = m_hinData(rowIdx).URI_TNK1_NUKI
-                        .Cells(rowIdx, 72).Value = m_hinData(rowIdx).URI_TNK2_NUKI
-                        .Cells(rowIdx, 73).Value = m_hinData(rowIdx).URI_TNK3_NUKI
-                        .Cells(rowIdx, 74).Value = m_hinData(rowIdx).URI_TNK4_NUKI
-                        .Cells(rowIdx, 75).Value = m_hinData(rowIdx).HSIR_TNK_NUKI
-
-                        .Cells(rowIdx, 76).Value = m_hinData(rowIdx).HGEN_TNK_NUKI_KIHON
-                        .Cells(rowIdx, 77).Value = m_hinData(rowIdx).HURI_TNK_NUKI_KIHON
-                        .Cells(rowIdx, 78).Value = m_hinData(rowIdx).URI_TNK1_NUKI_KIHON
-                        .Cells(rowIdx, 79).Value = m_hinData(rowIdx).URI_TNK2_NUKI_KIHON
-                        .Cells(rowIdx, 80).Value = m_hinData(rowIdx).URI_TNK3_NUKI_KIHON
-                        .Cells(rowIdx, 81).Value = m_hinData(rowIdx).URI_TNK4_NUKI_KIHON
-
-                        .Cells(rowIdx, 82).Value = m_hinData(rowIdx).HGEN_TNK_NUKI_RENT
-                        .Cells(rowIdx, 83).Value = m_hinData(rowIdx).HURI_TNK_NUKI_RENT
-                        .Cells(rowIdx, 84).Value = m_hinData(rowIdx).URI_TNK1_NUKI_RENT
-                        .Cells(rowIdx, 85).Value = m_hinData(rowIdx).URI_TNK2_NUKI_RENT
-                        .Cells(rowIdx, 86).Value = m_hinData(rowIdx).URI_TNK3_NUKI_RENT
-                        .Cells(rowIdx, 87).Value = m_hinData(rowIdx).URI_TNK4_NUKI_RENT
-
-                        .Cells(rowIdx, 88).Value = m_hinData(rowIdx).HGEN_TNK_NUKI_HI 'ＮＹデフォルトで初期表示用
-                        .Cells(rowIdx, 89).Value = m_hinData(rowIdx).HURI_TNK_NUKI_HI
-                        .Cells(rowIdx, 90).Value = m_hinData(rowIdx).URI_TNK1_NUKI_HI
-                        .Cells(rowIdx, 91).Value = m_hinData(rowIdx).URI_TNK2_NUKI_HI
-                        .Cells(rowIdx, 92).Value = m_hinData(rowIdx).URI_TNK3_NUKI_HI
-                        .Cells(rowIdx, 93).Value = m_hinData(rowIdx).URI_TNK4_NUKI_HI
-
-                        .Cells(rowIdx, 94).Value = m_hinData(rowIdx).HGEN_TNK_NUKI_TUKI
-                        .Cells(rowIdx, 95).Value = m_hinData(rowIdx).HURI_TNK_NUKI_TUKI
-                        .Cells(rowIdx, 96).Value = m_hinData(rowIdx).URI_TNK1_NUKI_TUKI
-                        .Cells(rowIdx, 97).Value = m_hinData(rowIdx).URI_TNK2_NUKI_TUKI
-                        .Cells(rowIdx, 98).Value = m_hinData(rowIdx).URI_TNK3_NUKI_TUKI
-                        .Cells(rowIdx, 99).Value = m_hinData(rowIdx).URI_TNK4_NUKI_TUKI
+                        .Cells(rowIdx, enmCol.SyokeihiFl).Value = m_hinData(rowIdx).SYOKEIHI_FL
+                        .Cells(rowIdx, enmCol.BugyoKariKmk).Text = Trim(m_hinData(rowIdx).BUGYO_KARI_KMK)
+                        .Cells(rowIdx, enmCol.DaijinKariKmk).Text = Trim(m_hinData(rowIdx).DAIJIN_KARI_KMK)
+                        .Cells(rowIdx, enmCol.YayoiKariKmk).Text = Trim(m_hinData(rowIdx).YAYOI_KARI_KMK)
+                        .Cells(rowIdx, enmCol.KariHjoFl).Value = m_hinData(rowIdx).YAYOI_KARI_HJO_FL
+                        .Cells(rowIdx, enmCol.BugyoKariHjo).Text = Trim(m_hinData(rowIdx).BUGYO_KARI_HJO)
+                        .Cells(rowIdx, enmCol.DaijinKariHjo).Text = Trim(m_hinData(rowIdx).DAIJIN_KARI_HJO)
+                        .Cells(rowIdx, enmCol.YayoiKariHjo).Text = Trim(m_hinData(rowIdx).YAYOI_KARI_HJO)
 
 
-                        .Cells(rowIdx, 100).Value = m_hinData(rowIdx).MESSON_TNK_NUKI
-                        .Cells(rowIdx, 101).Value = m_hinData(rowIdx).MESSON_GEN_TNK_NUKI
-                        .Cells(rowIdx, 102).Value = m_hinData(rowIdx).ZAIKO_TNK_NUKI
-                        .Cells(rowIdx, 103).Text = m_hinData(rowIdx).SIYO_KBN
-                        .Cells(rowIdx, 104).Text = GetValListNm(m_listSiyoKbn, m_hinData(rowIdx).SIYO_KBN)
+                        .Cells(rowIdx, enmCol.HgenTnkNuki).Value = m_hinData(rowIdx).HGEN_TNK_NUKI
+                        .Cells(rowIdx, enmCol.HuriTnkNuki).Value = m_hinData(rowIdx).HURI_TNK_NUKI
+                        .Cells(rowIdx, enmCol.UriTnk1_Nuki).Value = m_hinData(rowIdx).URI_TNK1_NUKI
+                        .Cells(rowIdx, enmCol.UriTnk2_Nuki).Value = m_hinData(rowIdx).URI_TNK2_NUKI
+                        .Cells(rowIdx, enmCol.UriTnk3_Nuki).Value = m_hinData(rowIdx).URI_TNK3_NUKI
+                        .Cells(rowIdx, enmCol.UriTnk4_Nuki).Value = m_hinData(rowIdx).URI_TNK4_NUKI
+                        .Cells(rowIdx, enmCol.HsirTnkNuki).Value = m_hinData(rowIdx).HSIR_TNK_NUKI
 
-                        .Cells(rowIdx, 105).Text = m_hinData(rowIdx).HIN_CD_ACCESSORY_1
-                        .Cells(rowIdx, 106).Text = m_hinData(rowIdx).HIN_CD_ACCESSORY_2
-                        .Cells(rowIdx, 107).Text = m_hinData(rowIdx).HIN_CD_ACCESSORY_3
-                        .Cells(rowIdx, 108).Text = m_hinData(rowIdx).HIN_CD_ACCESSORY_4
-                        .Cells(rowIdx, 109).Text = m_hinData(rowIdx).HIN_CD_ACCESSORY_5
-                        .Cells(rowIdx, 110).Text = m_hinData(rowIdx).HIN_CD_ACCESSORY_6
-                        .Cells(rowIdx, 111).Text = m_hinData(rowIdx).HIN_CD_ACCESSORY_7
-                        .Cells(rowIdx, 112).Text = m_hinData(rowIdx).HIN_CD_ACCESSORY_8
-                        .Cells(rowIdx, 113).Text = m_hinData(rowIdx).HIN_CD_ACCESSORY_9
-                        .Cells(rowIdx, 114).Text = m_hinData(rowIdx).HIN_CD_ACCESSORY_10
-                        .Cells(rowIdx, 115).Value = m_hinData(rowIdx).SUR_ACCESSORY_1
-                        .Cells(rowIdx, 116).Value = m_hinData(rowIdx).SUR_ACCESSORY_2
-                        .Cells(rowIdx, 117).Value = m_hinData(rowIdx).SUR_ACCESSORY_3
-                        .Cells(rowIdx, 118).Value = m_hinData(rowIdx).SUR_ACCESSORY_4
-                        .Cells(rowIdx, 119).Value = m_hinData(rowIdx).SUR_ACCESSORY_5
-                        .Cells(rowIdx, 120).Value = m_hinData(rowIdx).SUR_ACCESSORY_6
-                        .Cells(rowIdx, 121).Value = m_hinData(rowIdx).SUR_ACCESSORY_7
-                        .Cells(rowIdx, 122).Value = m_hinData(rowIdx).SUR_ACCESSORY_8
-                        .Cells(rowIdx, 123).Value = m_hinData(rowIdx).SUR_ACCESSORY_9
-                        .Cells(rowIdx, 124).Value = m_hinData(rowIdx).SUR_ACCESSORY_10
-                        .Cells(rowIdx, 125).Text = m_hinData(rowIdx).TRK_YMD
-                        .Cells(rowIdx, 126).Text = m_hinData(rowIdx).MNT_YMD
-                        .Cells(rowIdx, 127).Text = m_hinData(rowIdx).INPMAN
-                        .Cells(rowIdx, 128).Value = m_hinData(rowIdx).CNTER
+                        .Cells(rowIdx, enmCol.HgenTnkNukiKihon).Value = m_hinData(rowIdx).HGEN_TNK_NUKI_KIHON
+                        .Cells(rowIdx, enmCol.HuriTnkNukiKihon).Value = m_hinData(rowIdx).HURI_TNK_NUKI_KIHON
+                        .Cells(rowIdx, enmCol.UriTnk1_NukiKihon).Value = m_hinData(rowIdx).URI_TNK1_NUKI_KIHON
+                        .Cells(rowIdx, enmCol.UriTnk2_NukiKihon).Value = m_hinData(rowIdx).URI_TNK2_NUKI_KIHON
+                        .Cells(rowIdx, enmCol.UriTnk3_NukiKihon).Value = m_hinData(rowIdx).URI_TNK3_NUKI_KIHON
+                        .Cells(rowIdx, enmCol.UriTnk4_NukiKihon).Value = m_hinData(rowIdx).URI_TNK4_NUKI_KIHON
+
+                        .Cells(rowIdx, enmCol.HgenTnkNukiRent).Value = m_hinData(rowIdx).HGEN_TNK_NUKI_RENT
+                        .Cells(rowIdx, enmCol.HuriTnkNukiRent).Value = m_hinData(rowIdx).HURI_TNK_NUKI_RENT
+                        .Cells(rowIdx, enmCol.UriTnk1_NukiRent).Value = m_hinData(rowIdx).URI_TNK1_NUKI_RENT
+                        .Cells(rowIdx, enmCol.UriTnk2_NukiRent).Value = m_hinData(rowIdx).URI_TNK2_NUKI_RENT
+                        .Cells(rowIdx, enmCol.UriTnk3_NukiRent).Value = m_hinData(rowIdx).URI_TNK3_NUKI_RENT
+                        .Cells(rowIdx, enmCol.UriTnk4_NukiRent).Value = m_hinData(rowIdx).URI_TNK4_NUKI_RENT
+
+                        .Cells(rowIdx, enmCol.HgenTnkNukiHi).Value = m_hinData(rowIdx).HGEN_TNK_NUKI_HI 'ＮＹデフォルトで初期表示用
+                        .Cells(rowIdx, enmCol.HuriTnkNukiHi).Value = m_hinData(rowIdx).HURI_TNK_NUKI_HI
+                        .Cells(rowIdx, enmCol.UriTnk1_NukiHi).Value = m_hinData(rowIdx).URI_TNK1_NUKI_HI
+                        .Cells(rowIdx, enmCol.UriTnk2_NukiHi).Value = m_hinData(rowIdx).URI_TNK2_NUKI_HI
+                        .Cells(rowIdx, enmCol.UriTnk3_NukiHi).Value = m_hinData(rowIdx).URI_TNK3_NUKI_HI
+                        .Cells(rowIdx, enmCol.UriTnk4_NukiHi).Value = m_hinData(rowIdx).URI_TNK4_NUKI_HI
+
+                        .Cells(rowIdx, enmCol.HgenTnkNukiTuki).Value = m_hinData(rowIdx).HGEN_TNK_NUKI_TUKI
+                        .Cells(rowIdx, enmCol.HuriTnkNukiTuki).Value = m_hinData(rowIdx).HURI_TNK_NUKI_TUKI
+                        .Cells(rowIdx, enmCol.UriTnk1_NukiTuki).Value = m_hinData(rowIdx).URI_TNK1_NUKI_TUKI
+                        .Cells(rowIdx, enmCol.UriTnk2_NukiTuki).Value = m_hinData(rowIdx).URI_TNK2_NUKI_TUKI
+                        .Cells(rowIdx, enmCol.UriTnk3_NukiTuki).Value = m_hinData(rowIdx).URI_TNK3_NUKI_TUKI
+                        .Cells(rowIdx, enmCol.UriTnk4_NukiTuki).Value = m_hinData(rowIdx).URI_TNK4_NUKI_TUKI
+
+
+                        .Cells(rowIdx, enmCol.MessonTnkNuki).Value = m_hinData(rowIdx).MESSON_TNK_NUKI
+                        .Cells(rowIdx, enmCol.MessonGenTnkNuki).Value = m_hinData(rowIdx).MESSON_GEN_TNK_NUKI
+                        .Cells(rowIdx, enmCol.ZaikoTnkNuki).Value = m_hinData(rowIdx).ZAIKO_TNK_NUKI
+                        .Cells(rowIdx, enmCol.SiyoKbn).Text = m_hinData(rowIdx).SIYO_KBN
+                        .Cells(rowIdx, enmCol.SiyoKbnNm).Text = GetValListNm(m_listSiyoKbn, m_hinData(rowIdx).SIYO_KBN)
+
+                        .Cells(rowIdx, enmCol.HinCd_Accessory_1).Text = m_hinData(rowIdx).HIN_CD_ACCESSORY_1
+                        .Cells(rowIdx, enmCol.HinCd_Accessory_2).Text = m_hinData(rowIdx).HIN_CD_ACCESSORY_2
+                        .Cells(rowIdx, enmCol.HinCd_Accessory_3).Text = m_hinData(rowIdx).HIN_CD_ACCESSORY_3
+                        .Cells(rowIdx, enmCol.HinCd_Accessory_4).Text = m_hinData(rowIdx).HIN_CD_ACCESSORY_4
+                        .Cells(rowIdx, enmCol.HinCd_Accessory_5).Text = m_hinData(rowIdx).HIN_CD_ACCESSORY_5
+                        .Cells(rowIdx, enmCol.HinCd_Accessory_6).Text = m_hinData(rowIdx).HIN_CD_ACCESSORY_6
+                        .Cells(rowIdx, enmCol.HinCd_Accessory_7).Text = m_hinData(rowIdx).HIN_CD_ACCESSORY_7
+                        .Cells(rowIdx, enmCol.HinCd_Accessory_8).Text = m_hinData(rowIdx).HIN_CD_ACCESSORY_8
+                        .Cells(rowIdx, enmCol.HinCd_Accessory_9).Text = m_hinData(rowIdx).HIN_CD_ACCESSORY_9
+                        .Cells(rowIdx, enmCol.HinCd_Accessory_10).Text = m_hinData(rowIdx).HIN_CD_ACCESSORY_10
+                        .Cells(rowIdx, enmCol.Sur_Accessory_1).Value = m_hinData(rowIdx).SUR_ACCESSORY_1
+                        .Cells(rowIdx, enmCol.Sur_Accessory_2).Value = m_hinData(rowIdx).SUR_ACCESSORY_2
+                        .Cells(rowIdx, enmCol.Sur_Accessory_3).Value = m_hinData(rowIdx).SUR_ACCESSORY_3
+                        .Cells(rowIdx, enmCol.Sur_Accessory_4).Value = m_hinData(rowIdx).SUR_ACCESSORY_4
+                        .Cells(rowIdx, enmCol.Sur_Accessory_5).Value = m_hinData(rowIdx).SUR_ACCESSORY_5
+                        .Cells(rowIdx, enmCol.Sur_Accessory_6).Value = m_hinData(rowIdx).SUR_ACCESSORY_6
+                        .Cells(rowIdx, enmCol.Sur_Accessory_7).Value = m_hinData(rowIdx).SUR_ACCESSORY_7
+                        .Cells(rowIdx, enmCol.Sur_Accessory_8).Value = m_hinData(rowIdx).SUR_ACCESSORY_8
+                        .Cells(rowIdx, enmCol.Sur_Accessory_9).Value = m_hinData(rowIdx).SUR_ACCESSORY_9
+                        .Cells(rowIdx, enmCol.Sur_Accessory_10).Value = m_hinData(rowIdx).SUR_ACCESSORY_10
+                        .Cells(rowIdx, enmCol.TrkYmd).Text = m_hinData(rowIdx).TRK_YMD
+                        .Cells(rowIdx, enmCol.MntYmd).Text = m_hinData(rowIdx).MNT_YMD
+                        .Cells(rowIdx, enmCol.Inpman).Text = m_hinData(rowIdx).INPMAN
+                        .Cells(rowIdx, enmCol.Cnter).Value = m_hinData(rowIdx).CNTER
 
                         ' Column 129 keeps the office code as loaded, separate from the editable
                         ' column 29.
-                        .Cells(rowIdx, 129).Value = m_hinData(rowIdx).JIGYOU_CD '隠し項目の事業所コードを退避
+                        .Cells(rowIdx, enmCol.PreJigyouCd).Value = m_hinData(rowIdx).JIGYOU_CD '隠し項目の事業所コードを退避
 
                     Next
                     ' Locking runs after every value is written for rows 0 to RowCount-1. If it

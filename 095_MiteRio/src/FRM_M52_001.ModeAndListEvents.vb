@@ -304,7 +304,7 @@ Partial Public Class FRM_M52_001
     Private Sub spdMaster_CellDoubleClick(ByVal sender As System.Object, ByVal e As FarPoint.Win.Spread.CellClickEventArgs) Handles spdMaster.CellDoubleClick
 
         ' Only a double-click in column 3 opens the single-product view.
-        If e.Column <> 3 Then
+        If e.Column <> enmCol.Cd Then
         Else
             Call SubF8Syori()
         End If
@@ -323,16 +323,16 @@ Partial Public Class FRM_M52_001
             ' Column 61 is checked before 65 on purpose: turning 61 off also unchecks 65, so the
             ' second test then clears 66 to 68 too. Unchecking only 65 clears just 66 to 68.
             Case enmCol.SyokeihiFl, enmCol.KariHjoFl 'マージンチェック、軽減後計算元単価
-                If CBool(spdMaster.ActiveSheet.Cells(e.Row, 61).Value) = False Then
-                    spdMaster.ActiveSheet.Cells(e.Row, 62).Text = "" '軽減前販売価格
-                    spdMaster.ActiveSheet.Cells(e.Row, 64).Text = ""
-                    spdMaster.ActiveSheet.Cells(e.Row, 63).Text = "" '軽減後販売価格
-                    spdMaster.ActiveSheet.Cells(e.Row, 65).Value = False '軽減後計算元単価
+                If CBool(spdMaster.ActiveSheet.Cells(e.Row, enmCol.SyokeihiFl).Value) = False Then
+                    spdMaster.ActiveSheet.Cells(e.Row, enmCol.BugyoKariKmk).Text = "" '軽減前販売価格
+                    spdMaster.ActiveSheet.Cells(e.Row, enmCol.YayoiKariKmk).Text = ""
+                    spdMaster.ActiveSheet.Cells(e.Row, enmCol.DaijinKariKmk).Text = "" '軽減後販売価格
+                    spdMaster.ActiveSheet.Cells(e.Row, enmCol.KariHjoFl).Value = False '軽減後計算元単価
                 End If
-                If CBool(spdMaster.ActiveSheet.Cells(e.Row, 65).Value) = False Then
-                    spdMaster.ActiveSheet.Cells(e.Row, 66).Text = "" '軽減前売掛単価
-                    spdMaster.ActiveSheet.Cells(e.Row, 68).Text = "" '軽減前売掛率
-                    spdMaster.ActiveSheet.Cells(e.Row, 67).Text = "" '軽減後売掛単価
+                If CBool(spdMaster.ActiveSheet.Cells(e.Row, enmCol.KariHjoFl).Value) = False Then
+                    spdMaster.ActiveSheet.Cells(e.Row, enmCol.BugyoKariHjo).Text = "" '軽減前売掛単価
+                    spdMaster.ActiveSheet.Cells(e.Row, enmCol.YayoiKariHjo).Text = "" '軽減前売掛率
+                    spdMaster.ActiveSheet.Cells(e.Row, enmCol.DaijinKariHjo).Text = "" '軽減後売掛単価
                 End If
                 ' Runs after the clears so the locked state matches the checkboxes as they now
                 ' stand.

@@ -73,132 +73,132 @@ Partial Public Class FRM_M52_001
                             End If
 
                             'キー値は常に読み込み
-                            typHin.CD = .Cells(rowCnt, 3).Text
+                            typHin.CD = .Cells(rowCnt, enmCol.Cd).Text
 
                             ' Delete rows carry only CD. Every other field, JIGYOU_CD in the
                             ' delete log included, keeps the value Initialize gave it.
                             If typHin.KousinSiji = defKousin.Add Or typHin.KousinSiji = defKousin.Upd Then
                                 'パラメータセット
-                                typHin.NM1 = .Cells(rowCnt, 6).Text
-                                typHin.KM = .Cells(rowCnt, 7).Text
-                                typHin.RM = .Cells(rowCnt, 8).Text
-                                typHin.HIN_SYU_CD = .Cells(rowCnt, 9).Text
+                                typHin.NM1 = .Cells(rowCnt, enmCol.Nm1).Text
+                                typHin.KM = .Cells(rowCnt, enmCol.Km).Text
+                                typHin.RM = .Cells(rowCnt, enmCol.Rm).Text
+                                typHin.HIN_SYU_CD = .Cells(rowCnt, enmCol.HinSyuCd).Text
                                 ' Column indexes are not in field order. Any change to the grid
                                 ' layout must be mirrored in every index here.
-                                typHin.HIN_BNR_CD1 = .Cells(rowCnt, 4).Text
-                                typHin.HIN_BNR_CD2 = .Cells(rowCnt, 18).Text
-                                typHin.HIN_BNR_CD3 = .Cells(rowCnt, 20).Text
-                                typHin.SEIBI_BNR_CD = .Cells(rowCnt, 22).Text
-                                typHin.GAZO_PATH = .Cells(rowCnt, 25).Text
-                                typHin.COMMENT = .Cells(rowCnt, 26).Text
-                                typHin.TANI_NM = .Cells(rowCnt, 11).Text
+                                typHin.HIN_BNR_CD1 = .Cells(rowCnt, enmCol.HinBnrCd1).Text
+                                typHin.HIN_BNR_CD2 = .Cells(rowCnt, enmCol.HinBnrCd2).Text
+                                typHin.HIN_BNR_CD3 = .Cells(rowCnt, enmCol.HinBnrCd3).Text
+                                typHin.SEIBI_BNR_CD = .Cells(rowCnt, enmCol.SeibiBnrCd).Text
+                                typHin.GAZO_PATH = .Cells(rowCnt, enmCol.GazoPath).Text
+                                typHin.COMMENT = .Cells(rowCnt, enmCol.Comment).Text
+                                typHin.TANI_NM = .Cells(rowCnt, enmCol.TaniNm).Text
                                 ' CDec and CInt turn an empty cell value (Nothing) into 0. Text
                                 ' that is not a number throws and ends the whole save.
-                                typHin.TANI_JUR = CDec(.Cells(rowCnt, 24).Value)
+                                typHin.TANI_JUR = CDec(.Cells(rowCnt, enmCol.TaniJur).Value)
                                 ' True only when the cell value's string form is exactly "1". Any
                                 ' other value, including empty, gives False.
-                                typHin.TANPIN_FL = CStr(.Cells(rowCnt, 16).Value) = "1"
-                                typHin.KIZAI_FL = CType(.Cells(rowCnt, 12).Value, FKDef.genmKizaiFl)
-                                typHin.NOUHIN_PRIN_FL = CType(.Cells(rowCnt, 27).Value, FKDef.genmSiyoKbn)
-                                typHin.HIN_KBN1 = .Cells(rowCnt, 31).Text
-                                typHin.HIN_KBN2 = .Cells(rowCnt, 32).Text
-                                typHin.HIN_KBN3 = .Cells(rowCnt, 33).Text
-                                typHin.HIN_KBN4 = .Cells(rowCnt, 34).Text
-                                typHin.HIN_KBN5 = .Cells(rowCnt, 35).Text
-                                typHin.JIGYOU_CD = .Cells(rowCnt, 29).Text
-                                typHin.ZAIKO_YOUHI = CType(.Cells(rowCnt, 14).Value, FKDef.genmZaikoYouhi)
-                                typHin.KAZEI_URICD = .Cells(rowCnt, 44).Text
-                                typHin.KAZEI_SIRCD = .Cells(rowCnt, 46).Text
-                                typHin.KNG_HSU_FL = CType(.Cells(rowCnt, 36).Value, FKDef.genmKngHsuFl)
-                                typHin.KAKERITU_YOUHI = CType(.Cells(rowCnt, 38).Value, FKDef.genmKakerituYouhi)
-                                typHin.TANA_HOU = CType(.Cells(rowCnt, 42).Value, FKDef.genmTanaHou)
-                                typHin.GENKA_HOU = CType(.Cells(rowCnt, 40).Value, FKDef.genmGenkaHou)
-                                typHin.JISYA_TASYA_FL = CType(.Cells(rowCnt, 48).Value, FKDef.genmJisyaTasyaFl)
-                                typHin.HOSYO_NISSU = CInt(.Cells(rowCnt, 50).Value)
-                                typHin.IDLE_VALID_FL = CType(.Cells(rowCnt, 51).Value, FKDef.genmIdleValidKbn)
-                                typHin.SEIBI_NISSU = CInt(.Cells(rowCnt, 53).Value)
-                                typHin.TOKSK_CD = .Cells(rowCnt, 54).Text
-                                typHin.SIRSK_CD = .Cells(rowCnt, 56).Text
-                                typHin.BIKOU = .Cells(rowCnt, 58).Text
+                                typHin.TANPIN_FL = CStr(.Cells(rowCnt, enmCol.TanpinFl).Value) = "1"
+                                typHin.KIZAI_FL = CType(.Cells(rowCnt, enmCol.KizaiFl).Value, FKDef.genmKizaiFl)
+                                typHin.NOUHIN_PRIN_FL = CType(.Cells(rowCnt, enmCol.NouhinPrinFl).Value, FKDef.genmSiyoKbn)
+                                typHin.HIN_KBN1 = .Cells(rowCnt, enmCol.HinKbn1).Text
+                                typHin.HIN_KBN2 = .Cells(rowCnt, enmCol.HinKbn2).Text
+                                typHin.HIN_KBN3 = .Cells(rowCnt, enmCol.HinKbn3).Text
+                                typHin.HIN_KBN4 = .Cells(rowCnt, enmCol.HinKbn4).Text
+                                typHin.HIN_KBN5 = .Cells(rowCnt, enmCol.HinKbn5).Text
+                                typHin.JIGYOU_CD = .Cells(rowCnt, enmCol.JigyouCd).Text
+                                typHin.ZAIKO_YOUHI = CType(.Cells(rowCnt, enmCol.ZaikoYouhi).Value, FKDef.genmZaikoYouhi)
+                                typHin.KAZEI_URICD = .Cells(rowCnt, enmCol.KazeiUriCd).Text
+                                typHin.KAZEI_SIRCD = .Cells(rowCnt, enmCol.KazeiSirCd).Text
+                                typHin.KNG_HSU_FL = CType(.Cells(rowCnt, enmCol.KngHsuFl).Value, FKDef.genmKngHsuFl)
+                                typHin.KAKERITU_YOUHI = CType(.Cells(rowCnt, enmCol.KakerituYouhi).Value, FKDef.genmKakerituYouhi)
+                                typHin.TANA_HOU = CType(.Cells(rowCnt, enmCol.TanaHou).Value, FKDef.genmTanaHou)
+                                typHin.GENKA_HOU = CType(.Cells(rowCnt, enmCol.GenkaHou).Value, FKDef.genmGenkaHou)
+                                typHin.JISYA_TASYA_FL = CType(.Cells(rowCnt, enmCol.JisyaTasyaFl).Value, FKDef.genmJisyaTasyaFl)
+                                typHin.HOSYO_NISSU = CInt(.Cells(rowCnt, enmCol.HosyoNissu).Value)
+                                typHin.IDLE_VALID_FL = CType(.Cells(rowCnt, enmCol.IdleValidKbn).Value, FKDef.genmIdleValidKbn)
+                                typHin.SEIBI_NISSU = CInt(.Cells(rowCnt, enmCol.SeibiNissu).Value)
+                                typHin.TOKSK_CD = .Cells(rowCnt, enmCol.TokskCd).Text
+                                typHin.SIRSK_CD = .Cells(rowCnt, enmCol.SirskCd).Text
+                                typHin.BIKOU = .Cells(rowCnt, enmCol.Bikou).Text
                                 ' Accessory codes fill columns 105 to 114 and their quantities
                                 ' columns 115 to 124, paired by position: code 1 with quantity 1.
-                                typHin.BIKOU2 = .Cells(rowCnt, 59).Text
-                                typHin.BIKOU3 = .Cells(rowCnt, 60).Text
+                                typHin.BIKOU2 = .Cells(rowCnt, enmCol.Bikou2).Text
+                                typHin.BIKOU3 = .Cells(rowCnt, enmCol.Bikou3).Text
                                 ' Boolean cells are stored as 1 or 0. An empty cell gives 0.
-                                typHin.SYOKEIHI_FL = CInt(IIf(CType(.Cells(rowCnt, 61).Value, Boolean), 1, 0))
-                                typHin.BUGYO_KARI_KMK = .Cells(rowCnt, 62).Text
-                                typHin.DAIJIN_KARI_KMK = .Cells(rowCnt, 63).Text
-                                typHin.YAYOI_KARI_KMK = .Cells(rowCnt, 64).Text
+                                typHin.SYOKEIHI_FL = CInt(IIf(CType(.Cells(rowCnt, enmCol.SyokeihiFl).Value, Boolean), 1, 0))
+                                typHin.BUGYO_KARI_KMK = .Cells(rowCnt, enmCol.BugyoKariKmk).Text
+                                typHin.DAIJIN_KARI_KMK = .Cells(rowCnt, enmCol.DaijinKariKmk).Text
+                                typHin.YAYOI_KARI_KMK = .Cells(rowCnt, enmCol.YayoiKariKmk).Text
                                 ' All three HJO flags read the same column 65, matching the single
                                 ' chkKariHjoFl checkbox in the entry form.
-                                typHin.BUGYO_KARI_HJO_FL = CInt(IIf(CType(.Cells(rowCnt, 65).Value, Boolean), 1, 0))
-                                typHin.DAIJIN_KARI_HJO_FL = CInt(IIf(CType(.Cells(rowCnt, 65).Value, Boolean), 1, 0))
-                                typHin.YAYOI_KARI_HJO_FL = CInt(IIf(CType(.Cells(rowCnt, 65).Value, Boolean), 1, 0))
-                                typHin.BUGYO_KARI_HJO = .Cells(rowCnt, 66).Text
-                                typHin.DAIJIN_KARI_HJO = .Cells(rowCnt, 67).Text
-                                typHin.YAYOI_KARI_HJO = .Cells(rowCnt, 68).Text
-                                typHin.HGEN_TNK_NUKI = CDec(.Cells(rowCnt, 69).Value)
-                                typHin.HURI_TNK_NUKI = CDec(.Cells(rowCnt, 70).Value)
-                                typHin.URI_TNK1_NUKI = CDec(.Cells(rowCnt, 71).Value)
-                                typHin.URI_TNK2_NUKI = CDec(.Cells(rowCnt, 72).Value)
-                                typHin.URI_TNK3_NUKI = CDec(.Cells(rowCnt, 73).Value)
-                                typHin.URI_TNK4_NUKI = CDec(.Cells(rowCnt, 74).Value)
-                                typHin.HSIR_TNK_NUKI = CDec(.Cells(rowCnt, 75).Value)
-                                typHin.HGEN_TNK_NUKI_KIHON = CDec(.Cells(rowCnt, 76).Value)
-                                typHin.HURI_TNK_NUKI_KIHON = CDec(.Cells(rowCnt, 77).Value)
-                                typHin.URI_TNK1_NUKI_KIHON = CDec(.Cells(rowCnt, 78).Value)
-                                typHin.URI_TNK2_NUKI_KIHON = CDec(.Cells(rowCnt, 79).Value)
-                                typHin.URI_TNK3_NUKI_KIHON = CDec(.Cells(rowCnt, 80).Value)
-                                typHin.URI_TNK4_NUKI_KIHON = CDec(.Cells(rowCnt, 81).Value)
-                                typHin.HGEN_TNK_NUKI_RENT = CDec(.Cells(rowCnt, 82).Value)
-                                typHin.HURI_TNK_NUKI_RENT = CDec(.Cells(rowCnt, 83).Value)
-                                typHin.URI_TNK1_NUKI_RENT = CDec(.Cells(rowCnt, 84).Value)
-                                typHin.URI_TNK2_NUKI_RENT = CDec(.Cells(rowCnt, 85).Value)
-                                typHin.URI_TNK3_NUKI_RENT = CDec(.Cells(rowCnt, 86).Value)
-                                typHin.URI_TNK4_NUKI_RENT = CDec(.Cells(rowCnt, 87).Value)
-                                typHin.HGEN_TNK_NUKI_HI = CDec(.Cells(rowCnt, 88).Value)
-                                typHin.HURI_TNK_NUKI_HI = CDec(.Cells(rowCnt, 89).Value)
-                                typHin.URI_TNK1_NUKI_HI = CDec(.Cells(rowCnt, 90).Value)
-                                typHin.URI_TNK2_NUKI_HI = CDec(.Cells(rowCnt, 91).Value)
-                                typHin.URI_TNK3_NUKI_HI = CDec(.Cells(rowCnt, 92).Value)
-                                typHin.URI_TNK4_NUKI_HI = CDec(.Cells(rowCnt, 93).Value)
-                                typHin.HGEN_TNK_NUKI_TUKI = CDec(.Cells(rowCnt, 94).Value)
-                                typHin.HURI_TNK_NUKI_TUKI = CDec(.Cells(rowCnt, 95).Value)
-                                typHin.URI_TNK1_NUKI_TUKI = CDec(.Cells(rowCnt, 96).Value)
-                                typHin.URI_TNK2_NUKI_TUKI = CDec(.Cells(rowCnt, 97).Value)
-                                typHin.URI_TNK3_NUKI_TUKI = CDec(.Cells(rowCnt, 98).Value)
-                                typHin.URI_TNK4_NUKI_TUKI = CDec(.Cells(rowCnt, 99).Value)
-                                typHin.MESSON_TNK_NUKI = CDec(.Cells(rowCnt, 100).Value)
-                                typHin.MESSON_GEN_TNK_NUKI = CDec(.Cells(rowCnt, 101).Value)
-                                typHin.ZAIKO_TNK_NUKI = CDec(.Cells(rowCnt, 102).Value)
-                                typHin.HIN_CD_ACCESSORY_1 = .Cells(rowCnt, 105).Text
-                                typHin.HIN_CD_ACCESSORY_2 = .Cells(rowCnt, 106).Text
-                                typHin.HIN_CD_ACCESSORY_3 = .Cells(rowCnt, 107).Text
-                                typHin.HIN_CD_ACCESSORY_4 = .Cells(rowCnt, 108).Text
-                                typHin.HIN_CD_ACCESSORY_5 = .Cells(rowCnt, 109).Text
-                                typHin.HIN_CD_ACCESSORY_6 = .Cells(rowCnt, 110).Text
-                                typHin.HIN_CD_ACCESSORY_7 = .Cells(rowCnt, 111).Text
-                                typHin.HIN_CD_ACCESSORY_8 = .Cells(rowCnt, 112).Text
-                                typHin.HIN_CD_ACCESSORY_9 = .Cells(rowCnt, 113).Text
-                                typHin.HIN_CD_ACCESSORY_10 = .Cells(rowCnt, 114).Text
-                                typHin.SUR_ACCESSORY_1 = CDec(.Cells(rowCnt, 115).Value)
-                                typHin.SUR_ACCESSORY_2 = CDec(.Cells(rowCnt, 116).Value)
-                                typHin.SUR_ACCESSORY_3 = CDec(.Cells(rowCnt, 117).Value)
-                                typHin.SUR_ACCESSORY_4 = CDec(.Cells(rowCnt, 118).Value)
-                                typHin.SUR_ACCESSORY_5 = CDec(.Cells(rowCnt, 119).Value)
-                                typHin.SUR_ACCESSORY_6 = CDec(.Cells(rowCnt, 120).Value)
-                                typHin.SUR_ACCESSORY_7 = CDec(.Cells(rowCnt, 121).Value)
-                                typHin.SUR_ACCESSORY_8 = CDec(.Cells(rowCnt, 122).Value)
-                                typHin.SUR_ACCESSORY_9 = CDec(.Cells(rowCnt, 123).Value)
-                                typHin.SUR_ACCESSORY_10 = CDec(.Cells(rowCnt, 124).Value)
+                                typHin.BUGYO_KARI_HJO_FL = CInt(IIf(CType(.Cells(rowCnt, enmCol.KariHjoFl).Value, Boolean), 1, 0))
+                                typHin.DAIJIN_KARI_HJO_FL = CInt(IIf(CType(.Cells(rowCnt, enmCol.KariHjoFl).Value, Boolean), 1, 0))
+                                typHin.YAYOI_KARI_HJO_FL = CInt(IIf(CType(.Cells(rowCnt, enmCol.KariHjoFl).Value, Boolean), 1, 0))
+                                typHin.BUGYO_KARI_HJO = .Cells(rowCnt, enmCol.BugyoKariHjo).Text
+                                typHin.DAIJIN_KARI_HJO = .Cells(rowCnt, enmCol.DaijinKariHjo).Text
+                                typHin.YAYOI_KARI_HJO = .Cells(rowCnt, enmCol.YayoiKariHjo).Text
+                                typHin.HGEN_TNK_NUKI = CDec(.Cells(rowCnt, enmCol.HgenTnkNuki).Value)
+                                typHin.HURI_TNK_NUKI = CDec(.Cells(rowCnt, enmCol.HuriTnkNuki).Value)
+                                typHin.URI_TNK1_NUKI = CDec(.Cells(rowCnt, enmCol.UriTnk1_Nuki).Value)
+                                typHin.URI_TNK2_NUKI = CDec(.Cells(rowCnt, enmCol.UriTnk2_Nuki).Value)
+                                typHin.URI_TNK3_NUKI = CDec(.Cells(rowCnt, enmCol.UriTnk3_Nuki).Value)
+                                typHin.URI_TNK4_NUKI = CDec(.Cells(rowCnt, enmCol.UriTnk4_Nuki).Value)
+                                typHin.HSIR_TNK_NUKI = CDec(.Cells(rowCnt, enmCol.HsirTnkNuki).Value)
+                                typHin.HGEN_TNK_NUKI_KIHON = CDec(.Cells(rowCnt, enmCol.HgenTnkNukiKihon).Value)
+                                typHin.HURI_TNK_NUKI_KIHON = CDec(.Cells(rowCnt, enmCol.HuriTnkNukiKihon).Value)
+                                typHin.URI_TNK1_NUKI_KIHON = CDec(.Cells(rowCnt, enmCol.UriTnk1_NukiKihon).Value)
+                                typHin.URI_TNK2_NUKI_KIHON = CDec(.Cells(rowCnt, enmCol.UriTnk2_NukiKihon).Value)
+                                typHin.URI_TNK3_NUKI_KIHON = CDec(.Cells(rowCnt, enmCol.UriTnk3_NukiKihon).Value)
+                                typHin.URI_TNK4_NUKI_KIHON = CDec(.Cells(rowCnt, enmCol.UriTnk4_NukiKihon).Value)
+                                typHin.HGEN_TNK_NUKI_RENT = CDec(.Cells(rowCnt, enmCol.HgenTnkNukiRent).Value)
+                                typHin.HURI_TNK_NUKI_RENT = CDec(.Cells(rowCnt, enmCol.HuriTnkNukiRent).Value)
+                                typHin.URI_TNK1_NUKI_RENT = CDec(.Cells(rowCnt, enmCol.UriTnk1_NukiRent).Value)
+                                typHin.URI_TNK2_NUKI_RENT = CDec(.Cells(rowCnt, enmCol.UriTnk2_NukiRent).Value)
+                                typHin.URI_TNK3_NUKI_RENT = CDec(.Cells(rowCnt, enmCol.UriTnk3_NukiRent).Value)
+                                typHin.URI_TNK4_NUKI_RENT = CDec(.Cells(rowCnt, enmCol.UriTnk4_NukiRent).Value)
+                                typHin.HGEN_TNK_NUKI_HI = CDec(.Cells(rowCnt, enmCol.HgenTnkNukiHi).Value)
+                                typHin.HURI_TNK_NUKI_HI = CDec(.Cells(rowCnt, enmCol.HuriTnkNukiHi).Value)
+                                typHin.URI_TNK1_NUKI_HI = CDec(.Cells(rowCnt, enmCol.UriTnk1_NukiHi).Value)
+                                typHin.URI_TNK2_NUKI_HI = CDec(.Cells(rowCnt, enmCol.UriTnk2_NukiHi).Value)
+                                typHin.URI_TNK3_NUKI_HI = CDec(.Cells(rowCnt, enmCol.UriTnk3_NukiHi).Value)
+                                typHin.URI_TNK4_NUKI_HI = CDec(.Cells(rowCnt, enmCol.UriTnk4_NukiHi).Value)
+                                typHin.HGEN_TNK_NUKI_TUKI = CDec(.Cells(rowCnt, enmCol.HgenTnkNukiTuki).Value)
+                                typHin.HURI_TNK_NUKI_TUKI = CDec(.Cells(rowCnt, enmCol.HuriTnkNukiTuki).Value)
+                                typHin.URI_TNK1_NUKI_TUKI = CDec(.Cells(rowCnt, enmCol.UriTnk1_NukiTuki).Value)
+                                typHin.URI_TNK2_NUKI_TUKI = CDec(.Cells(rowCnt, enmCol.UriTnk2_NukiTuki).Value)
+                                typHin.URI_TNK3_NUKI_TUKI = CDec(.Cells(rowCnt, enmCol.UriTnk3_NukiTuki).Value)
+                                typHin.URI_TNK4_NUKI_TUKI = CDec(.Cells(rowCnt, enmCol.UriTnk4_NukiTuki).Value)
+                                typHin.MESSON_TNK_NUKI = CDec(.Cells(rowCnt, enmCol.MessonTnkNuki).Value)
+                                typHin.MESSON_GEN_TNK_NUKI = CDec(.Cells(rowCnt, enmCol.MessonGenTnkNuki).Value)
+                                typHin.ZAIKO_TNK_NUKI = CDec(.Cells(rowCnt, enmCol.ZaikoTnkNuki).Value)
+                                typHin.HIN_CD_ACCESSORY_1 = .Cells(rowCnt, enmCol.HinCd_Accessory_1).Text
+                                typHin.HIN_CD_ACCESSORY_2 = .Cells(rowCnt, enmCol.HinCd_Accessory_2).Text
+                                typHin.HIN_CD_ACCESSORY_3 = .Cells(rowCnt, enmCol.HinCd_Accessory_3).Text
+                                typHin.HIN_CD_ACCESSORY_4 = .Cells(rowCnt, enmCol.HinCd_Accessory_4).Text
+                                typHin.HIN_CD_ACCESSORY_5 = .Cells(rowCnt, enmCol.HinCd_Accessory_5).Text
+                                typHin.HIN_CD_ACCESSORY_6 = .Cells(rowCnt, enmCol.HinCd_Accessory_6).Text
+                                typHin.HIN_CD_ACCESSORY_7 = .Cells(rowCnt, enmCol.HinCd_Accessory_7).Text
+                                typHin.HIN_CD_ACCESSORY_8 = .Cells(rowCnt, enmCol.HinCd_Accessory_8).Text
+                                typHin.HIN_CD_ACCESSORY_9 = .Cells(rowCnt, enmCol.HinCd_Accessory_9).Text
+                                typHin.HIN_CD_ACCESSORY_10 = .Cells(rowCnt, enmCol.HinCd_Accessory_10).Text
+                                typHin.SUR_ACCESSORY_1 = CDec(.Cells(rowCnt, enmCol.Sur_Accessory_1).Value)
+                                typHin.SUR_ACCESSORY_2 = CDec(.Cells(rowCnt, enmCol.Sur_Accessory_2).Value)
+                                typHin.SUR_ACCESSORY_3 = CDec(.Cells(rowCnt, enmCol.Sur_Accessory_3).Value)
+                                typHin.SUR_ACCESSORY_4 = CDec(.Cells(rowCnt, enmCol.Sur_Accessory_4).Value)
+                                typHin.SUR_ACCESSORY_5 = CDec(.Cells(rowCnt, enmCol.Sur_Accessory_5).Value)
+                                typHin.SUR_ACCESSORY_6 = CDec(.Cells(rowCnt, enmCol.Sur_Accessory_6).Value)
+                                typHin.SUR_ACCESSORY_7 = CDec(.Cells(rowCnt, enmCol.Sur_Accessory_7).Value)
+                                typHin.SUR_ACCESSORY_8 = CDec(.Cells(rowCnt, enmCol.Sur_Accessory_8).Value)
+                                typHin.SUR_ACCESSORY_9 = CDec(.Cells(rowCnt, enmCol.Sur_Accessory_9).Value)
+                                typHin.SUR_ACCESSORY_10 = CDec(.Cells(rowCnt, enmCol.Sur_Accessory_10).Value)
                                 ' SIYO_KBN is read from column 103, between the prices and the
                                 ' accessories.
-                                typHin.SIYO_KBN = CType(.Cells(rowCnt, 103).Value, FKDef.genmSiyoKbn)
+                                typHin.SIYO_KBN = CType(.Cells(rowCnt, enmCol.SiyoKbn).Value, FKDef.genmSiyoKbn)
                                 ' INPMAN always comes from the logged-in user, not from the grid.
                                 typHin.INPMAN = FK01.gstrInpMan
                                 ' The counter shown in the grid is passed on unchanged to the
                                 ' write.
-                                typHin.CNTER = CInt(.Cells(rowCnt, 128).Value)
+                                typHin.CNTER = CInt(.Cells(rowCnt, enmCol.Cnter).Value)
                             End If
 
                             ' Log entries are written while the list is built, before HinWriteList

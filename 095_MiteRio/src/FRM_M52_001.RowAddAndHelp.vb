@@ -43,29 +43,29 @@ Partial Public Class FRM_M52_001
             Dim intNewRow As Integer = sheet.RowCount - 1
 
             'スタイル
-            sheet.Cells(intNewRow, 2).StyleName = C_STYLENAME_DELCHK '削除チェックボックス
+            sheet.Cells(intNewRow, enmCol.DelBtn).StyleName = C_STYLENAME_DELCHK '削除チェックボックス
 
             '文字列（最終列まで）
-            sheet.Cells(intNewRow, 3, intNewRow, sheet.ColumnCount - 1).StyleName = C_STYLENAME_TEXT '文字列
+            sheet.Cells(intNewRow, enmCol.Cd, intNewRow, sheet.ColumnCount - 1).StyleName = C_STYLENAME_TEXT '文字列
 
             'その他
-            sheet.Cells(intNewRow, 26).StyleName = C_STYLENAME_TEXT_MULTILINE
+            sheet.Cells(intNewRow, enmCol.Comment).StyleName = C_STYLENAME_TEXT_MULTILINE
             ' These per-column styles must come after the text style range that runs from column 3
             ' to the last column, or that range would overwrite them.
-            sheet.Cells(intNewRow, 24).StyleName = C_STYLENAME_JUR
-            sheet.Cells(intNewRow, 50).StyleName = C_STYLENAME_INTEGER
-            sheet.Cells(intNewRow, 53).StyleName = C_STYLENAME_INTEGER
-            sheet.Cells(intNewRow, 61).StyleName = C_STYLENAME_DELCHK
-            sheet.Cells(intNewRow, 62).StyleName = C_STYLENAME_TEXT_RIGHT
-            sheet.Cells(intNewRow, 63).StyleName = C_STYLENAME_TEXT_RIGHT
-            sheet.Cells(intNewRow, 65).StyleName = C_STYLENAME_DELCHK
-            sheet.Cells(intNewRow, 66).StyleName = C_STYLENAME_TEXT_RIGHT
-            sheet.Cells(intNewRow, 67).StyleName = C_STYLENAME_TEXT_RIGHT
+            sheet.Cells(intNewRow, enmCol.TaniJur).StyleName = C_STYLENAME_JUR
+            sheet.Cells(intNewRow, enmCol.HosyoNissu).StyleName = C_STYLENAME_INTEGER
+            sheet.Cells(intNewRow, enmCol.SeibiNissu).StyleName = C_STYLENAME_INTEGER
+            sheet.Cells(intNewRow, enmCol.SyokeihiFl).StyleName = C_STYLENAME_DELCHK
+            sheet.Cells(intNewRow, enmCol.BugyoKariKmk).StyleName = C_STYLENAME_TEXT_RIGHT
+            sheet.Cells(intNewRow, enmCol.DaijinKariKmk).StyleName = C_STYLENAME_TEXT_RIGHT
+            sheet.Cells(intNewRow, enmCol.KariHjoFl).StyleName = C_STYLENAME_DELCHK
+            sheet.Cells(intNewRow, enmCol.BugyoKariHjo).StyleName = C_STYLENAME_TEXT_RIGHT
+            sheet.Cells(intNewRow, enmCol.DaijinKariHjo).StyleName = C_STYLENAME_TEXT_RIGHT
             ' This range covers rows 0 to the last row, so every existing row is restyled as a
             ' price cell, not only the new one. It matches the price columns zeroed below (69 to
             ' 99 and 100 to 102).
-            sheet.Cells(0, 69, sheet.RowCount - 1, 102).StyleName = C_STYLENAME_TANKA
-            sheet.Cells(intNewRow, 128).StyleName = C_STYLENAME_INTEGER
+            sheet.Cells(0, enmCol.HgenTnkNuki, sheet.RowCount - 1, enmCol.ZaikoTnkNuki).StyleName = C_STYLENAME_TANKA
+            sheet.Cells(intNewRow, enmCol.Cnter).StyleName = C_STYLENAME_INTEGER
 
             '初期データ
             Dim strData As String
@@ -74,77 +74,77 @@ Partial Public Class FRM_M52_001
             strData = m_DefaultHinBnrCd1
             ' The code goes into both the grid and txtHinBnrCd1 so that the text box's code check
             ' can resolve the category name.
-            sheet.Cells(intNewRow, 4).Text = strData
+            sheet.Cells(intNewRow, enmCol.HinBnrCd1).Text = strData
             txtHinBnrCd1.Text = strData
             ' Must run before the name is copied on the next line, because CdCheck is what fills
             ' lblHinBnrNm1.
             txtHinBnrCd1.CdCheck() '変更イベント呼び出し（名称を取得して表示する）
-            sheet.Cells(intNewRow, 5).Text = lblHinBnrNm1.Text
+            sheet.Cells(intNewRow, enmCol.HinBnrNm1).Text = lblHinBnrNm1.Text
 
             '事業所ｺｰﾄﾞ,名
-            sheet.Cells(intNewRow, 29).Text = CType(cboItiranJigyou.SelectedItem.Tag, String)
-            sheet.Cells(intNewRow, 30).Text = cboItiranJigyou.SelectedItem.Text
+            sheet.Cells(intNewRow, enmCol.JigyouCd).Text = CType(cboItiranJigyou.SelectedItem.Tag, String)
+            sheet.Cells(intNewRow, enmCol.JigyouRm).Text = cboItiranJigyou.SelectedItem.Text
 
             '在庫要否コード,名
             strData = CStr(FKDef.genmZaikoYouhi.Need)
-            sheet.Cells(intNewRow, 14).Text = strData
+            sheet.Cells(intNewRow, enmCol.ZaikoYouhi).Text = strData
             ' Each code column n has its display name in column n+1, taken from the matching value
             ' list. This pattern repeats for every code/name pair below.
-            sheet.Cells(intNewRow, 15).Text = MstDef.GetValListNm(m_listZaikoYouhi, strData)
+            sheet.Cells(intNewRow, enmCol.ZaikoYouhiNm).Text = MstDef.GetValListNm(m_listZaikoYouhi, strData)
 
             '単位重量
-            sheet.Cells(intNewRow, 24).Value = 0
+            sheet.Cells(intNewRow, enmCol.TaniJur).Value = 0
 
             '金額計算区分,名
             strData = CStr(FKDef.genmKngHsuFl.Sisyagonyu)
             ' Columns 36/37 are overwritten later from hin, so this value only stands until
             ' hin.Initialize runs.
-            sheet.Cells(intNewRow, 36).Text = strData
-            sheet.Cells(intNewRow, 37).Text = MstDef.GetValListNm(m_listKngHsuFl, strData)
+            sheet.Cells(intNewRow, enmCol.KngHsuFl).Text = strData
+            sheet.Cells(intNewRow, enmCol.KngHsuFlNm).Text = MstDef.GetValListNm(m_listKngHsuFl, strData)
 
             '掛率使用要否
             strData = CStr(FKDef.genmKakerituYouhi.Need)
-            sheet.Cells(intNewRow, 38).Text = strData
-            sheet.Cells(intNewRow, 39).Text = MstDef.GetValListNm(m_listKakerituYouhi, strData)
+            sheet.Cells(intNewRow, enmCol.KakerituYouhi).Text = strData
+            sheet.Cells(intNewRow, enmCol.KakerituYouhiNm).Text = MstDef.GetValListNm(m_listKakerituYouhi, strData)
 
             '販売原価計算法
             strData = CStr(FKDef.genmGenkaHou.StandardCost)
             ' Columns 40/41 are overwritten later from hin.
-            sheet.Cells(intNewRow, 40).Text = strData
-            sheet.Cells(intNewRow, 41).Text = MstDef.GetValListNm(m_listGenkaHou, strData)
+            sheet.Cells(intNewRow, enmCol.GenkaHou).Text = strData
+            sheet.Cells(intNewRow, enmCol.GenkaHouNm).Text = MstDef.GetValListNm(m_listGenkaHou, strData)
 
 
             '棚卸評価法
             strData = CStr(FKDef.genmTanaHou.ZaikoTnk)
             ' Columns 42/43 are overwritten later from hin.
-            sheet.Cells(intNewRow, 42).Text = strData
-            sheet.Cells(intNewRow, 43).Text = MstDef.GetValListNm(m_listTanaHou, strData)
+            sheet.Cells(intNewRow, enmCol.TanaHou).Text = strData
+            sheet.Cells(intNewRow, enmCol.TanaHouNm).Text = MstDef.GetValListNm(m_listTanaHou, strData)
 
             '課税区分売上
             strData = FK01.gunyKAZEI_URI_CD
-            sheet.Cells(intNewRow, 44).Text = strData
-            sheet.Cells(intNewRow, 45).Text = MstDef.GetValListNm(m_listKazeiUri, strData)
+            sheet.Cells(intNewRow, enmCol.KazeiUriCd).Text = strData
+            sheet.Cells(intNewRow, enmCol.KazeiUriRm).Text = MstDef.GetValListNm(m_listKazeiUri, strData)
 
             '課税区分仕入
             strData = FK01.gunyKAZEI_SIR_CD
-            sheet.Cells(intNewRow, 46).Text = strData
-            sheet.Cells(intNewRow, 47).Text = MstDef.GetValListNm(m_listKazeiSir, strData)
+            sheet.Cells(intNewRow, enmCol.KazeiSirCd).Text = strData
+            sheet.Cells(intNewRow, enmCol.KazeiSirRm).Text = MstDef.GetValListNm(m_listKazeiSir, strData)
 
             'W レンタル品フラグ
             strData = "0"
-            sheet.Cells(intNewRow, 48).Text = strData
-            sheet.Cells(intNewRow, 49).Text = MstDef.GetValListNm(m_listJisyaTasyaFl, strData)
+            sheet.Cells(intNewRow, enmCol.JisyaTasyaFl).Text = strData
+            sheet.Cells(intNewRow, enmCol.JisyaTasyaFlNm).Text = MstDef.GetValListNm(m_listJisyaTasyaFl, strData)
 
             '保証日数
-            sheet.Cells(intNewRow, 50).Value = 0
+            sheet.Cells(intNewRow, enmCol.HosyoNissu).Value = 0
 
             '遊休有効区分
             strData = CStr(FKDef.genmIdleValidKbn.Valid)
-            sheet.Cells(intNewRow, 51).Text = strData
-            sheet.Cells(intNewRow, 52).Text = MstDef.GetValListNm(m_listIdleValidKbn, strData)
+            sheet.Cells(intNewRow, enmCol.IdleValidKbn).Text = strData
+            sheet.Cells(intNewRow, enmCol.IdleValidKbnNm).Text = MstDef.GetValListNm(m_listIdleValidKbn, strData)
 
             '標準整備日数
-            sheet.Cells(intNewRow, 53).Value = 0
+            sheet.Cells(intNewRow, enmCol.SeibiNissu).Value = 0
 
             '標準単価(69～99)
             For intCol As Integer = 69 To 99
@@ -153,56 +153,56 @@ Partial Public Class FRM_M52_001
             Next
 
             '滅失・全損単価、滅失・全損原単価、在庫単価
-            sheet.Cells(intNewRow, 100).Value = 0
-            sheet.Cells(intNewRow, 101).Value = 0
-            sheet.Cells(intNewRow, 102).Value = 0
+            sheet.Cells(intNewRow, enmCol.MessonTnkNuki).Value = 0
+            sheet.Cells(intNewRow, enmCol.MessonGenTnkNuki).Value = 0
+            sheet.Cells(intNewRow, enmCol.ZaikoTnkNuki).Value = 0
 
             '単品管理
             strData = "0"
-            sheet.Cells(intNewRow, 16).Text = strData
-            sheet.Cells(intNewRow, 17).Text = MstDef.GetValListNm(m_listTanpinFl, strData)
+            sheet.Cells(intNewRow, enmCol.TanpinFl).Text = strData
+            sheet.Cells(intNewRow, enmCol.TanpinFlNm).Text = MstDef.GetValListNm(m_listTanpinFl, strData)
             ' The combo is filled from the same list used for the name lookup, so its choices line
             ' up with the codes written to the grid.
             SetComboItem(m_listTanpinFl, cboTanpinFl)
 
             '機材タイプ
             strData = CStr(FKDef.genmKizaiFl.Sonota) '"0"
-            sheet.Cells(intNewRow, 12).Text = strData
-            sheet.Cells(intNewRow, 13).Text = MstDef.GetValListNm(m_listKizaiFl, strData)
+            sheet.Cells(intNewRow, enmCol.KizaiFl).Text = strData
+            sheet.Cells(intNewRow, enmCol.KizaiFlNm).Text = MstDef.GetValListNm(m_listKizaiFl, strData)
             SetComboItem(m_listKizaiFl, cboKizaiFl)
 
             '伝票印字
             strData = "1"
-            sheet.Cells(intNewRow, 27).Text = strData
-            sheet.Cells(intNewRow, 28).Text = MstDef.GetValListNm(m_listNouhinPrinFl, strData)
+            sheet.Cells(intNewRow, enmCol.NouhinPrinFl).Text = strData
+            sheet.Cells(intNewRow, enmCol.NouhinPrinFlNm).Text = MstDef.GetValListNm(m_listNouhinPrinFl, strData)
             SetComboItem(m_listNouhinPrinFl, cboNouhinPrinFl)
 
             '諸経費区分
-            sheet.Cells(intNewRow, 61).Value = False
+            sheet.Cells(intNewRow, enmCol.SyokeihiFl).Value = False
 
             '補助科目
-            sheet.Cells(intNewRow, 65).Value = False
+            sheet.Cells(intNewRow, enmCol.KariHjoFl).Value = False
 
             'フラグ
             strData = CStr(FKDef.genmSiyoKbn.SiyoOn) '"1"
-            sheet.Cells(intNewRow, 103).Text = strData
-            sheet.Cells(intNewRow, 104).Text = MstDef.GetValListNm(m_listSiyoKbn, strData)
+            sheet.Cells(intNewRow, enmCol.SiyoKbn).Text = strData
+            sheet.Cells(intNewRow, enmCol.SiyoKbnNm).Text = MstDef.GetValListNm(m_listSiyoKbn, strData)
 
             '単位関連のみ入力
             hin.Initialize(True)
             ' Values from hin win over the constants written earlier for columns 14/15, 36/37,
             ' 40/41 and 42/43, because these assignments come later.
-            sheet.Cells(intNewRow, 11).Text = hin.TANI_NM '単位
-            sheet.Cells(intNewRow, 36).Text = CStr(hin.KNG_HSU_FL) '金額計算区分,名
-            sheet.Cells(intNewRow, 37).Text = MstDef.GetValListNm(m_listKngHsuFl, hin.KNG_HSU_FL)
-            sheet.Cells(intNewRow, 42).Text = CStr(hin.TANA_HOU) '棚卸評価法,名
-            sheet.Cells(intNewRow, 43).Text = MstDef.GetValListNm(m_listTanaHou, hin.TANA_HOU)
-            sheet.Cells(intNewRow, 40).Text = CStr(hin.GENKA_HOU) '販売原価計算法,名
-            sheet.Cells(intNewRow, 41).Text = MstDef.GetValListNm(m_listGenkaHou, hin.GENKA_HOU)
-            sheet.Cells(intNewRow, 9).Text = hin.HIN_SYU_CD '商品種別,名
-            sheet.Cells(intNewRow, 10).Text = MstDef.GetValListNm(m_listHinSyu, hin.HIN_SYU_CD)
-            sheet.Cells(intNewRow, 14).Text = CStr(hin.ZAIKO_YOUHI) '在庫要否,名
-            sheet.Cells(intNewRow, 15).Text = MstDef.GetValListNm(m_listZaikoYouhi, hin.ZAIKO_YOUHI)
+            sheet.Cells(intNewRow, enmCol.TaniNm).Text = hin.TANI_NM '単位
+            sheet.Cells(intNewRow, enmCol.KngHsuFl).Text = CStr(hin.KNG_HSU_FL) '金額計算区分,名
+            sheet.Cells(intNewRow, enmCol.KngHsuFlNm).Text = MstDef.GetValListNm(m_listKngHsuFl, hin.KNG_HSU_FL)
+            sheet.Cells(intNewRow, enmCol.TanaHou).Text = CStr(hin.TANA_HOU) '棚卸評価法,名
+            sheet.Cells(intNewRow, enmCol.TanaHouNm).Text = MstDef.GetValListNm(m_listTanaHou, hin.TANA_HOU)
+            sheet.Cells(intNewRow, enmCol.GenkaHou).Text = CStr(hin.GENKA_HOU) '販売原価計算法,名
+            sheet.Cells(intNewRow, enmCol.GenkaHouNm).Text = MstDef.GetValListNm(m_listGenkaHou, hin.GENKA_HOU)
+            sheet.Cells(intNewRow, enmCol.HinSyuCd).Text = hin.HIN_SYU_CD '商品種別,名
+            sheet.Cells(intNewRow, enmCol.HinSyuCdNm).Text = MstDef.GetValListNm(m_listHinSyu, hin.HIN_SYU_CD)
+            sheet.Cells(intNewRow, enmCol.ZaikoYouhi).Text = CStr(hin.ZAIKO_YOUHI) '在庫要否,名
+            sheet.Cells(intNewRow, enmCol.ZaikoYouhiNm).Text = MstDef.GetValListNm(m_listZaikoYouhi, hin.ZAIKO_YOUHI)
 
             'セルロック（クリア後に実施）
             If SetSpdCellLock(intNewRow, intNewRow, strMsg) < 0 Then

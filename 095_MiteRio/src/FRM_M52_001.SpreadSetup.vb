@@ -83,103 +83,103 @@ Partial Public Class FRM_M52_001
                 .RowCount = 0
 
                 '非表示項目
-                .Columns(0).Visible = False
-                .Columns(1).Visible = False
+                .Columns(enmCol.HenkoFlg).Visible = False
+                .Columns(enmCol.denCount).Visible = False
 
-                .Columns(3).Label = ("ｺｰﾄﾞ") : .Columns(3).Width = 110
-                .Columns(6).Label = ("品名") : .Columns(6).Width = 300
-                .Columns(7).Label = ("カナ") : .Columns(7).Width = 300
-                .Columns(8).Label = ("略名") : .Columns(8).Width = 150
+                .Columns(enmCol.Cd).Label = ("ｺｰﾄﾞ") : .Columns(enmCol.Cd).Width = 110
+                .Columns(enmCol.Nm1).Label = ("品名") : .Columns(enmCol.Nm1).Width = 300
+                .Columns(enmCol.Km).Label = ("カナ") : .Columns(enmCol.Km).Width = 300
+                .Columns(enmCol.Rm).Label = ("略名") : .Columns(enmCol.Rm).Width = 150
 
-                .Columns(9).Visible = False
+                .Columns(enmCol.HinSyuCd).Visible = False
 
-                .Columns(10).Label = ("商品種別") : .Columns(10).Width = 90
+                .Columns(enmCol.HinSyuCdNm).Label = ("商品種別") : .Columns(enmCol.HinSyuCdNm).Width = 90
 
-                .Columns(58).Label = ("備考") : .Columns(58).Width = 290
-                .Columns(59).Label = ("備考2") : .Columns(59).Width = 290
-                .Columns(60).Label = ("備考3") : .Columns(60).Width = 290
+                .Columns(enmCol.Bikou).Label = ("備考") : .Columns(enmCol.Bikou).Width = 290
+                .Columns(enmCol.Bikou2).Label = ("備考2") : .Columns(enmCol.Bikou2).Width = 290
+                .Columns(enmCol.Bikou3).Label = ("備考3") : .Columns(enmCol.Bikou3).Width = 290
 
-                .ColumnHeader.Cells(0, 4).Text = gstrHIN_BNR1
+                .ColumnHeader.Cells(0, enmCol.HinBnrCd1).Text = gstrHIN_BNR1
                 ' A span of 2 puts code column 4 and name column 5 under one header cell. The
                 ' spans at 18, 20, 22, 54 and 56 pair columns the same way.
-                .ColumnHeader.Cells(0, 4).ColumnSpan = 2
-                .Columns(4).Width = 50
-                .Columns(5).Label = gstrHIN_BNR1 & ("名称") : .Columns(5).Width = 120
-                .ColumnHeader.Cells(0, 18).ColumnSpan = 2
-                .Columns(18).Label = (gstrHIN_BNR2) : .Columns(18).Width = 50
-                .Columns(19).Label = gstrHIN_BNR2 & ("名称") : .Columns(19).Width = 120
-                .ColumnHeader.Cells(0, 20).ColumnSpan = 2
-                .Columns(20).Label = (gstrHIN_BNR3) : .Columns(20).Width = 50
-                .Columns(21).Label = gstrHIN_BNR3 & ("名称") : .Columns(21).Width = 100
-                .ColumnHeader.Cells(0, 22).ColumnSpan = 2
-                .Columns(22).Label = ("整備分類") : .Columns(22).Width = 50
-                .Columns(23).Label = ("整備分類名") : .Columns(23).Width = 150
-                .Columns(11).Label = ("単位") : .Columns(11).Width = 60
-                .Columns(24).Label = ("単位重量") : .Columns(24).Width = 90
-                .Columns(25).Label = ("画像パス") : .Columns(25).Width = 150
-                .Columns(26).Label = ("コメント") : .Columns(26).Width = 170
+                .ColumnHeader.Cells(0, enmCol.HinBnrCd1).ColumnSpan = 2
+                .Columns(enmCol.HinBnrCd1).Width = 50
+                .Columns(enmCol.HinBnrNm1).Label = gstrHIN_BNR1 & ("名称") : .Columns(enmCol.HinBnrNm1).Width = 120
+                .ColumnHeader.Cells(0, enmCol.HinBnrCd2).ColumnSpan = 2
+                .Columns(enmCol.HinBnrCd2).Label = (gstrHIN_BNR2) : .Columns(enmCol.HinBnrCd2).Width = 50
+                .Columns(enmCol.HinBnrNm2).Label = gstrHIN_BNR2 & ("名称") : .Columns(enmCol.HinBnrNm2).Width = 120
+                .ColumnHeader.Cells(0, enmCol.HinBnrCd3).ColumnSpan = 2
+                .Columns(enmCol.HinBnrCd3).Label = (gstrHIN_BNR3) : .Columns(enmCol.HinBnrCd3).Width = 50
+                .Columns(enmCol.HinBnrNm3).Label = gstrHIN_BNR3 & ("名称") : .Columns(enmCol.HinBnrNm3).Width = 100
+                .ColumnHeader.Cells(0, enmCol.SeibiBnrCd).ColumnSpan = 2
+                .Columns(enmCol.SeibiBnrCd).Label = ("整備分類") : .Columns(enmCol.SeibiBnrCd).Width = 50
+                .Columns(enmCol.SeibiBnrNm).Label = ("整備分類名") : .Columns(enmCol.SeibiBnrNm).Width = 150
+                .Columns(enmCol.TaniNm).Label = ("単位") : .Columns(enmCol.TaniNm).Width = 60
+                .Columns(enmCol.TaniJur).Label = ("単位重量") : .Columns(enmCol.TaniJur).Width = 90
+                .Columns(enmCol.GazoPath).Label = ("画像パス") : .Columns(enmCol.GazoPath).Width = 150
+                .Columns(enmCol.Comment).Label = ("コメント") : .Columns(enmCol.Comment).Width = 170
 
-                .Columns(16).Visible = False
+                .Columns(enmCol.TanpinFl).Visible = False
 
-                .Columns(17).Label = ("単品管理") : .Columns(17).Width = 80
+                .Columns(enmCol.TanpinFlNm).Label = ("単品管理") : .Columns(enmCol.TanpinFlNm).Width = 80
 
-                .Columns(12).Visible = False
+                .Columns(enmCol.KizaiFl).Visible = False
 
-                .Columns(13).Label = ("機材タイプ") : .Columns(13).Width = 120
+                .Columns(enmCol.KizaiFlNm).Label = ("機材タイプ") : .Columns(enmCol.KizaiFlNm).Width = 120
 
-                .Columns(27).Visible = False
-                .Columns(28).Label = ("伝票印刷") : .Columns(28).Width = 80
+                .Columns(enmCol.NouhinPrinFl).Visible = False
+                .Columns(enmCol.NouhinPrinFlNm).Label = ("伝票印刷") : .Columns(enmCol.NouhinPrinFlNm).Width = 80
 
                 ' A span of 5 puts columns 31 to 35 under the single label set on column 31.
-                .ColumnHeader.Cells(0, 31).ColumnSpan = 5
-                .Columns(31).Label = ("商品区分1～5") : .Columns(31).Width = 25
-                .Columns(32).Width = 25
-                .Columns(33).Width = 25
-                .Columns(34).Width = 25
-                .Columns(35).Width = 25
-                .Columns(29).Visible = False
-                .Columns(30).Label = ("事業所") : .Columns(30).Width = 100
-                .Columns(14).Visible = False
-                .Columns(15).Label = ("在庫管理要否") : .Columns(15).Width = 95
-                .Columns(36).Visible = False
-                .Columns(37).Label = ("金額端数区分") : .Columns(37).Width = 95
-                .Columns(38).Visible = False
-                .Columns(39).Label = ("掛率使用要否") : .Columns(39).Width = 95
-                .Columns(40).Visible = False
-                .Columns(41).Label = ("販売原価計算法") : .Columns(41).Width = 130
-                .Columns(42).Visible = False
-                .Columns(43).Label = ("棚卸評価法") : .Columns(43).Width = 130
+                .ColumnHeader.Cells(0, enmCol.HinKbn1).ColumnSpan = 5
+                .Columns(enmCol.HinKbn1).Label = ("商品区分1～5") : .Columns(enmCol.HinKbn1).Width = 25
+                .Columns(enmCol.HinKbn2).Width = 25
+                .Columns(enmCol.HinKbn3).Width = 25
+                .Columns(enmCol.HinKbn4).Width = 25
+                .Columns(enmCol.HinKbn5).Width = 25
+                .Columns(enmCol.JigyouCd).Visible = False
+                .Columns(enmCol.JigyouRm).Label = ("事業所") : .Columns(enmCol.JigyouRm).Width = 100
+                .Columns(enmCol.ZaikoYouhi).Visible = False
+                .Columns(enmCol.ZaikoYouhiNm).Label = ("在庫管理要否") : .Columns(enmCol.ZaikoYouhiNm).Width = 95
+                .Columns(enmCol.KngHsuFl).Visible = False
+                .Columns(enmCol.KngHsuFlNm).Label = ("金額端数区分") : .Columns(enmCol.KngHsuFlNm).Width = 95
+                .Columns(enmCol.KakerituYouhi).Visible = False
+                .Columns(enmCol.KakerituYouhiNm).Label = ("掛率使用要否") : .Columns(enmCol.KakerituYouhiNm).Width = 95
+                .Columns(enmCol.GenkaHou).Visible = False
+                .Columns(enmCol.GenkaHouNm).Label = ("販売原価計算法") : .Columns(enmCol.GenkaHouNm).Width = 130
+                .Columns(enmCol.TanaHou).Visible = False
+                .Columns(enmCol.TanaHouNm).Label = ("棚卸評価法") : .Columns(enmCol.TanaHouNm).Width = 130
 
-                .Columns(44).Visible = False
-                .Columns(45).Label = "課税区分" & vbCrLf & "(売上)" : .Columns(45).Width = 70
-                .Columns(46).Visible = False
-                .Columns(47).Label = "課税区分" & vbCrLf & "(仕入)" : .Columns(47).Width = 70
-                .Columns(48).Visible = False
-                .Columns(49).Label = "Wﾚﾝﾀﾙ品" & vbCrLf & "として使用" : .Columns(49).Width = 80
-                .Columns(50).Label = ("保証日数") : .Columns(50).Width = 60
-                .Columns(51).Visible = False
-                .Columns(52).Label = "遊休有効区分" : .Columns(52).Width = 80
-                .Columns(53).Label = "標準整備日数" : .Columns(53).Width = 60
-                .ColumnHeader.Cells(0, 54).ColumnSpan = 2
-                .Columns(54).Label = "得意先" : .Columns(54).Width = 125
-                .Columns(55).Label = "得意先略名" : .Columns(55).Width = 160
-                .ColumnHeader.Cells(0, 56).ColumnSpan = 2
-                .Columns(56).Label = "仕入先" : .Columns(56).Width = 125
-                .Columns(57).Label = "仕入先略名" : .Columns(57).Width = 160
-                .Columns(61).Label = "諸経費区分" : .Columns(61).Width = 50
-                .Columns(62).Label = "借方科目" : .Columns(62).Width = 60
-                .Columns(63).Label = "借方科目" : .Columns(63).Width = 60
-                .Columns(64).Label = "借方科目" : .Columns(64).Width = 160
-                .Columns(65).Label = "借方補助使用" : .Columns(65).Width = 60
-                .Columns(66).Label = "借方補助" : .Columns(66).Width = 60
-                .Columns(67).Label = "借方補助" : .Columns(67).Width = 60
-                .Columns(68).Label = "借方補助" : .Columns(68).Width = 160
+                .Columns(enmCol.KazeiUriCd).Visible = False
+                .Columns(enmCol.KazeiUriRm).Label = "課税区分" & vbCrLf & "(売上)" : .Columns(enmCol.KazeiUriRm).Width = 70
+                .Columns(enmCol.KazeiSirCd).Visible = False
+                .Columns(enmCol.KazeiSirRm).Label = "課税区分" & vbCrLf & "(仕入)" : .Columns(enmCol.KazeiSirRm).Width = 70
+                .Columns(enmCol.JisyaTasyaFl).Visible = False
+                .Columns(enmCol.JisyaTasyaFlNm).Label = "Wﾚﾝﾀﾙ品" & vbCrLf & "として使用" : .Columns(enmCol.JisyaTasyaFlNm).Width = 80
+                .Columns(enmCol.HosyoNissu).Label = ("保証日数") : .Columns(enmCol.HosyoNissu).Width = 60
+                .Columns(enmCol.IdleValidKbn).Visible = False
+                .Columns(enmCol.IdleValidKbnNm).Label = "遊休有効区分" : .Columns(enmCol.IdleValidKbnNm).Width = 80
+                .Columns(enmCol.SeibiNissu).Label = "標準整備日数" : .Columns(enmCol.SeibiNissu).Width = 60
+                .ColumnHeader.Cells(0, enmCol.TokskCd).ColumnSpan = 2
+                .Columns(enmCol.TokskCd).Label = "得意先" : .Columns(enmCol.TokskCd).Width = 125
+                .Columns(enmCol.TokskRm).Label = "得意先略名" : .Columns(enmCol.TokskRm).Width = 160
+                .ColumnHeader.Cells(0, enmCol.SirskCd).ColumnSpan = 2
+                .Columns(enmCol.SirskCd).Label = "仕入先" : .Columns(enmCol.SirskCd).Width = 125
+                .Columns(enmCol.SirskRm).Label = "仕入先略名" : .Columns(enmCol.SirskRm).Width = 160
+                .Columns(enmCol.SyokeihiFl).Label = "諸経費区分" : .Columns(enmCol.SyokeihiFl).Width = 50
+                .Columns(enmCol.BugyoKariKmk).Label = "借方科目" : .Columns(enmCol.BugyoKariKmk).Width = 60
+                .Columns(enmCol.DaijinKariKmk).Label = "借方科目" : .Columns(enmCol.DaijinKariKmk).Width = 60
+                .Columns(enmCol.YayoiKariKmk).Label = "借方科目" : .Columns(enmCol.YayoiKariKmk).Width = 160
+                .Columns(enmCol.KariHjoFl).Label = "借方補助使用" : .Columns(enmCol.KariHjoFl).Width = 60
+                .Columns(enmCol.BugyoKariHjo).Label = "借方補助" : .Columns(enmCol.BugyoKariHjo).Width = 60
+                .Columns(enmCol.DaijinKariHjo).Label = "借方補助" : .Columns(enmCol.DaijinKariHjo).Width = 60
+                .Columns(enmCol.YayoiKariHjo).Label = "借方補助" : .Columns(enmCol.YayoiKariHjo).Width = 160
 
 
                 '諸経費関連列設定
                 If gunyMIHARAI_OPTION = FKDef.genmMiharaiOption.Ari Then
                     '未払い計上　採用時
-                    .Columns(61).Visible = True
+                    .Columns(enmCol.SyokeihiFl).Visible = True
 
                     ' Each accounting package keeps one of the three debit account columns 62, 63,
                     ' 64 and the matching sub-account column 66, 67, 68. Bugyo_i keeps 62/66,
@@ -189,95 +189,95 @@ Partial Public Class FRM_M52_001
                         Case FKDef.genmKaikeiSoft.Non
                             ' Columns(62, 68) is an inclusive range, so all seven columns are
                             ' hidden.
-                            .Columns(62, 68).Visible = False
+                            .Columns(enmCol.BugyoKariKmk, enmCol.YayoiKariHjo).Visible = False
                         Case FKDef.genmKaikeiSoft.Bugyo_i
-                            .Columns(64).Visible = False
-                            .Columns(68).Visible = False
-                            .Columns(63).Visible = False
-                            .Columns(67).Visible = False
+                            .Columns(enmCol.YayoiKariKmk).Visible = False
+                            .Columns(enmCol.YayoiKariHjo).Visible = False
+                            .Columns(enmCol.DaijinKariKmk).Visible = False
+                            .Columns(enmCol.DaijinKariHjo).Visible = False
                         Case FKDef.genmKaikeiSoft.Daijin
-                            .Columns(64).Visible = False
-                            .Columns(68).Visible = False
-                            .Columns(62).Visible = False
-                            .Columns(66).Visible = False
+                            .Columns(enmCol.YayoiKariKmk).Visible = False
+                            .Columns(enmCol.YayoiKariHjo).Visible = False
+                            .Columns(enmCol.BugyoKariKmk).Visible = False
+                            .Columns(enmCol.BugyoKariHjo).Visible = False
                         Case FKDef.genmKaikeiSoft.Yayoi
-                            .Columns(62).Visible = False
-                            .Columns(66).Visible = False
-                            .Columns(63).Visible = False
-                            .Columns(67).Visible = False
+                            .Columns(enmCol.BugyoKariKmk).Visible = False
+                            .Columns(enmCol.BugyoKariHjo).Visible = False
+                            .Columns(enmCol.DaijinKariKmk).Visible = False
+                            .Columns(enmCol.DaijinKariHjo).Visible = False
                     End Select
 
                 Else
                     '未払い計上　不採用時
-                    .Columns(61, 68).Visible = False
+                    .Columns(enmCol.SyokeihiFl, enmCol.YayoiKariHjo).Visible = False
                 End If
 
                 '価格入力
-                .Columns(69, 102).Width = 100
-                .Columns(69).Label = ("[販売]" & vbCrLf & "標準原価単価")
-                .Columns(70).Label = ("[販売]" & vbCrLf & "標準売上単価")
-                .Columns(71).Label = ("[販売]" & vbCrLf & "売上単価１")
-                .Columns(72).Label = ("[販売]" & vbCrLf & "売上単価２")
-                .Columns(73).Label = ("[販売]" & vbCrLf & "売上単価３")
-                .Columns(74).Label = ("[販売]" & vbCrLf & "売上単価４")
-                .Columns(75).Label = ("[販売]" & vbCrLf & "標準仕入単価")
+                .Columns(enmCol.HgenTnkNuki, enmCol.ZaikoTnkNuki).Width = 100
+                .Columns(enmCol.HgenTnkNuki).Label = ("[販売]" & vbCrLf & "標準原価単価")
+                .Columns(enmCol.HuriTnkNuki).Label = ("[販売]" & vbCrLf & "標準売上単価")
+                .Columns(enmCol.UriTnk1_Nuki).Label = ("[販売]" & vbCrLf & "売上単価１")
+                .Columns(enmCol.UriTnk2_Nuki).Label = ("[販売]" & vbCrLf & "売上単価２")
+                .Columns(enmCol.UriTnk3_Nuki).Label = ("[販売]" & vbCrLf & "売上単価３")
+                .Columns(enmCol.UriTnk4_Nuki).Label = ("[販売]" & vbCrLf & "売上単価４")
+                .Columns(enmCol.HsirTnkNuki).Label = ("[販売]" & vbCrLf & "標準仕入単価")
 
-                .Columns(76).Label = ("[基本料]" & vbCrLf & "標準原価単価")
-                .Columns(77).Label = ("[基本料]" & vbCrLf & "標準売上単価")
-                .Columns(78).Label = ("[基本料]" & vbCrLf & "売上単価１")
-                .Columns(79).Label = ("[基本料]" & vbCrLf & "売上単価２")
-                .Columns(80).Label = ("[基本料]" & vbCrLf & "売上単価３")
-                .Columns(81).Label = ("[基本料]" & vbCrLf & "売上単価４")
+                .Columns(enmCol.HgenTnkNukiKihon).Label = ("[基本料]" & vbCrLf & "標準原価単価")
+                .Columns(enmCol.HuriTnkNukiKihon).Label = ("[基本料]" & vbCrLf & "標準売上単価")
+                .Columns(enmCol.UriTnk1_NukiKihon).Label = ("[基本料]" & vbCrLf & "売上単価１")
+                .Columns(enmCol.UriTnk2_NukiKihon).Label = ("[基本料]" & vbCrLf & "売上単価２")
+                .Columns(enmCol.UriTnk3_NukiKihon).Label = ("[基本料]" & vbCrLf & "売上単価３")
+                .Columns(enmCol.UriTnk4_NukiKihon).Label = ("[基本料]" & vbCrLf & "売上単価４")
 
-                .Columns(82).Label = ("[ﾚﾝﾀﾙ_一括]" & vbCrLf & "標準原価単価")
-                .Columns(83).Label = ("[ﾚﾝﾀﾙ_一括]" & vbCrLf & "標準売上単価")
-                .Columns(84).Label = ("[ﾚﾝﾀﾙ_一括]" & vbCrLf & "売上単価１")
-                .Columns(85).Label = ("[ﾚﾝﾀﾙ_一括]" & vbCrLf & "売上単価２")
-                .Columns(86).Label = ("[ﾚﾝﾀﾙ_一括]" & vbCrLf & "売上単価３")
-                .Columns(87).Label = ("[ﾚﾝﾀﾙ_一括]" & vbCrLf & "売上単価４")
+                .Columns(enmCol.HgenTnkNukiRent).Label = ("[ﾚﾝﾀﾙ_一括]" & vbCrLf & "標準原価単価")
+                .Columns(enmCol.HuriTnkNukiRent).Label = ("[ﾚﾝﾀﾙ_一括]" & vbCrLf & "標準売上単価")
+                .Columns(enmCol.UriTnk1_NukiRent).Label = ("[ﾚﾝﾀﾙ_一括]" & vbCrLf & "売上単価１")
+                .Columns(enmCol.UriTnk2_NukiRent).Label = ("[ﾚﾝﾀﾙ_一括]" & vbCrLf & "売上単価２")
+                .Columns(enmCol.UriTnk3_NukiRent).Label = ("[ﾚﾝﾀﾙ_一括]" & vbCrLf & "売上単価３")
+                .Columns(enmCol.UriTnk4_NukiRent).Label = ("[ﾚﾝﾀﾙ_一括]" & vbCrLf & "売上単価４")
 
-                .Columns(88).Label = ("[ﾚﾝﾀﾙ_日]" & vbCrLf & "標準原価単価")
-                .Columns(89).Label = ("[ﾚﾝﾀﾙ_日]" & vbCrLf & "標準売上単価")
-                .Columns(90).Label = ("[ﾚﾝﾀﾙ_日]" & vbCrLf & "売上単価１")
-                .Columns(91).Label = ("[ﾚﾝﾀﾙ_日]" & vbCrLf & "売上単価２")
-                .Columns(92).Label = ("[ﾚﾝﾀﾙ_日]" & vbCrLf & "売上単価３")
-                .Columns(93).Label = ("[ﾚﾝﾀﾙ_日]" & vbCrLf & "売上単価４")
+                .Columns(enmCol.HgenTnkNukiHi).Label = ("[ﾚﾝﾀﾙ_日]" & vbCrLf & "標準原価単価")
+                .Columns(enmCol.HuriTnkNukiHi).Label = ("[ﾚﾝﾀﾙ_日]" & vbCrLf & "標準売上単価")
+                .Columns(enmCol.UriTnk1_NukiHi).Label = ("[ﾚﾝﾀﾙ_日]" & vbCrLf & "売上単価１")
+                .Columns(enmCol.UriTnk2_NukiHi).Label = ("[ﾚﾝﾀﾙ_日]" & vbCrLf & "売上単価２")
+                .Columns(enmCol.UriTnk3_NukiHi).Label = ("[ﾚﾝﾀﾙ_日]" & vbCrLf & "売上単価３")
+                .Columns(enmCol.UriTnk4_NukiHi).Label = ("[ﾚﾝﾀﾙ_日]" & vbCrLf & "売上単価４")
 
-                .Columns(94).Label = ("[ﾚﾝﾀﾙ_月]" & vbCrLf & "標準原価単価")
-                .Columns(95).Label = ("[ﾚﾝﾀﾙ_月]" & vbCrLf & "標準売上単価")
-                .Columns(96).Label = ("[ﾚﾝﾀﾙ_月]" & vbCrLf & "売上単価１")
-                .Columns(97).Label = ("[ﾚﾝﾀﾙ_月]" & vbCrLf & "売上単価２")
-                .Columns(98).Label = ("[ﾚﾝﾀﾙ_月]" & vbCrLf & "売上単価３")
-                .Columns(99).Label = ("[ﾚﾝﾀﾙ_月]" & vbCrLf & "売上単価４")
+                .Columns(enmCol.HgenTnkNukiTuki).Label = ("[ﾚﾝﾀﾙ_月]" & vbCrLf & "標準原価単価")
+                .Columns(enmCol.HuriTnkNukiTuki).Label = ("[ﾚﾝﾀﾙ_月]" & vbCrLf & "標準売上単価")
+                .Columns(enmCol.UriTnk1_NukiTuki).Label = ("[ﾚﾝﾀﾙ_月]" & vbCrLf & "売上単価１")
+                .Columns(enmCol.UriTnk2_NukiTuki).Label = ("[ﾚﾝﾀﾙ_月]" & vbCrLf & "売上単価２")
+                .Columns(enmCol.UriTnk3_NukiTuki).Label = ("[ﾚﾝﾀﾙ_月]" & vbCrLf & "売上単価３")
+                .Columns(enmCol.UriTnk4_NukiTuki).Label = ("[ﾚﾝﾀﾙ_月]" & vbCrLf & "売上単価４")
 
-                .Columns(100).Label = ("滅失・全損単価")
-                .Columns(101).Label = ("滅失・全損原単価")
-                .Columns(102).Label = ("在庫単価")
+                .Columns(enmCol.MessonTnkNuki).Label = ("滅失・全損単価")
+                .Columns(enmCol.MessonGenTnkNuki).Label = ("滅失・全損原単価")
+                .Columns(enmCol.ZaikoTnkNuki).Label = ("在庫単価")
 
                 '非表示項目
-                .Columns(105, 124).Visible = False
-                .Columns(103).Visible = False
+                .Columns(enmCol.HinCd_Accessory_1, enmCol.Sur_Accessory_10).Visible = False
+                .Columns(enmCol.SiyoKbn).Visible = False
 
-                .Columns(104).Label = ("使用区分") : .Columns(104).Width = 100
+                .Columns(enmCol.SiyoKbnNm).Label = ("使用区分") : .Columns(enmCol.SiyoKbnNm).Width = 100
 
                 '監査列
-                .Columns(125).Label = ("登録日時") : .Columns(125).Width = 140
-                .Columns(126).Label = ("更新日時") : .Columns(126).Width = 140
-                .Columns(127).Label = ("入力担当者") : .Columns(127).Width = 95
-                .Columns(128).Label = ("更新回数") : .Columns(128).Width = 70
+                .Columns(enmCol.TrkYmd).Label = ("登録日時") : .Columns(enmCol.TrkYmd).Width = 140
+                .Columns(enmCol.MntYmd).Label = ("更新日時") : .Columns(enmCol.MntYmd).Width = 140
+                .Columns(enmCol.Inpman).Label = ("入力担当者") : .Columns(enmCol.Inpman).Width = 95
+                .Columns(enmCol.Cnter).Label = ("更新回数") : .Columns(enmCol.Cnter).Width = 70
 
-                .Columns(129).Visible = False
+                .Columns(enmCol.PreJigyouCd).Visible = False
 
             End With
 
             'フォーカスを当てておく列札を設定(初回便宜上)
-            m_chgCol = 0            'データ変更FLGの列位置
-            m_delCol = 2           '削除ﾁｪｯｸﾎﾞｯｸｽの列位置
-            m_cdCol = 3   'コードの列位置
-            m_nmCol = 6   '品名
-            m_rmCol = 8   '略名
+            m_chgCol = enmCol.HenkoFlg            'データ変更FLGの列位置
+            m_delCol = enmCol.DelBtn           '削除ﾁｪｯｸﾎﾞｯｸｽの列位置
+            m_cdCol = enmCol.Cd   'コードの列位置
+            m_nmCol = enmCol.Nm1   '品名
+            m_rmCol = enmCol.Rm   '略名
 
-            m_trkCol = 125   '登録日時の列位置
+            m_trkCol = enmCol.TrkYmd   '登録日時の列位置
 
             'クリア
             '一覧表表示列・非表示列設定
@@ -355,60 +355,60 @@ Partial Public Class FRM_M52_001
             II_EndColumn = 0
 
             '削除チェックボックス列
-            If m_kengenDel Or spdMaster.ActiveSheet.Cells(PI_FirstRow, 125).Text = "" Then
-                SetCellState(Me.spdMaster.ActiveSheet, PI_FirstRow, 2, PI_LastRow, 2, genmCellState.Editable_Skip)    'UnLock
-                spdMaster.ActiveSheet.Cells(PI_FirstRow, 2, PI_LastRow, 2).Locked = False
+            If m_kengenDel Or spdMaster.ActiveSheet.Cells(PI_FirstRow, enmCol.TrkYmd).Text = "" Then
+                SetCellState(Me.spdMaster.ActiveSheet, PI_FirstRow, enmCol.DelBtn, PI_LastRow, enmCol.DelBtn, genmCellState.Editable_Skip)    'UnLock
+                spdMaster.ActiveSheet.Cells(PI_FirstRow, enmCol.DelBtn, PI_LastRow, enmCol.DelBtn).Locked = False
             Else
-                SetCellState(Me.spdMaster.ActiveSheet, PI_FirstRow, 2, PI_LastRow, 2, genmCellState.UnEditable_Skip)
-                spdMaster.ActiveSheet.Cells(PI_FirstRow, 2, PI_LastRow, 2).Locked = True
+                SetCellState(Me.spdMaster.ActiveSheet, PI_FirstRow, enmCol.DelBtn, PI_LastRow, enmCol.DelBtn, genmCellState.UnEditable_Skip)
+                spdMaster.ActiveSheet.Cells(PI_FirstRow, enmCol.DelBtn, PI_LastRow, enmCol.DelBtn).Locked = True
             End If
 
             ' VB evaluates And before Or, so this reads as (add right And new row) Or (edit right
             ' And saved row). An empty column 125 marks an unsaved row. Only the first row's value
             ' is checked, and it decides the state of the whole range.
-            If m_kengenAdd And spdMaster.ActiveSheet.Cells(PI_FirstRow, 125).Text = "" _
-                Or m_kengenEdt And spdMaster.ActiveSheet.Cells(PI_FirstRow, 125).Text <> "" Then
+            If m_kengenAdd And spdMaster.ActiveSheet.Cells(PI_FirstRow, enmCol.TrkYmd).Text = "" _
+                Or m_kengenEdt And spdMaster.ActiveSheet.Cells(PI_FirstRow, enmCol.TrkYmd).Text <> "" Then
 
                 ' This broad unlock runs first on purpose. The SetCellState calls below lock
                 ' single columns again, so moving it after them would undo those locks.
-                SetCellState(Me.spdMaster.ActiveSheet, PI_FirstRow, 3, PI_LastRow, spdMaster.ActiveSheet.ColumnCount - 1, genmCellState.Editable_NoSkip)   'UnLock
+                SetCellState(Me.spdMaster.ActiveSheet, PI_FirstRow, enmCol.Cd, PI_LastRow, spdMaster.ActiveSheet.ColumnCount - 1, genmCellState.Editable_NoSkip)   'UnLock
 
                 ' The code column can be edited only on new rows. Once a row has a registration
                 ' time, its code stays locked.
-                If spdMaster.ActiveSheet.Cells(PI_FirstRow, 125).Text <> "" Then
+                If spdMaster.ActiveSheet.Cells(PI_FirstRow, enmCol.TrkYmd).Text <> "" Then
                     'コード 編集モード
-                    SetCellState(Me.spdMaster.ActiveSheet, PI_FirstRow, 3, PI_LastRow, 3, genmCellState.UnEditable_Skip)               'Lock
+                    SetCellState(Me.spdMaster.ActiveSheet, PI_FirstRow, enmCol.Cd, PI_LastRow, enmCol.Cd, genmCellState.UnEditable_Skip)               'Lock
                 End If
 
                 Dim PL_col As Integer = 0
 
                 '分類１名称
-                PL_col = 5
+                PL_col = enmCol.HinBnrNm1
                 SetCellState(Me.spdMaster.ActiveSheet, PI_FirstRow, PL_col, PI_LastRow, PL_col, genmCellState.UnEditable_Skip)
 
                 '分類２名称
-                PL_col = 19
+                PL_col = enmCol.HinBnrNm2
                 SetCellState(Me.spdMaster.ActiveSheet, PI_FirstRow, PL_col, PI_LastRow, PL_col, genmCellState.UnEditable_Skip)
 
                 '分類３名称
-                PL_col = 21
+                PL_col = enmCol.HinBnrNm3
                 SetCellState(Me.spdMaster.ActiveSheet, PI_FirstRow, PL_col, PI_LastRow, PL_col, genmCellState.UnEditable_Skip)
 
                 '整備分類名
-                PL_col = 23
+                PL_col = enmCol.SeibiBnrNm
                 SetCellState(Me.spdMaster.ActiveSheet, PI_FirstRow, PL_col, PI_LastRow, PL_col, genmCellState.UnEditable_Skip)
 
                 '得意先略名
-                PL_col = 55
+                PL_col = enmCol.TokskRm
                 SetCellState(Me.spdMaster.ActiveSheet, PI_FirstRow, PL_col, PI_LastRow, PL_col, genmCellState.UnEditable_Skip)
 
                 '仕入先略名
-                PL_col = 57
+                PL_col = enmCol.SirskRm
                 SetCellState(Me.spdMaster.ActiveSheet, PI_FirstRow, PL_col, PI_LastRow, PL_col, genmCellState.UnEditable_Skip)
 
                 '監査列
-                II_StartColumn = 125
-                II_EndColumn = 128
+                II_StartColumn = enmCol.TrkYmd
+                II_EndColumn = enmCol.Cnter
                 SetCellState(Me.spdMaster.ActiveSheet, PI_FirstRow, II_StartColumn, PI_LastRow, II_EndColumn, genmCellState.UnEditable_Skip)
 
                 Dim II_Loop As Integer
@@ -423,7 +423,7 @@ Partial Public Class FRM_M52_001
 
             Else
                 '権限なし：全部Lock
-                SetCellState(Me.spdMaster.ActiveSheet, PI_FirstRow, 3, PI_LastRow, Me.spdMaster.ActiveSheet.ColumnCount - 1, genmCellState.UnEditable_Skip)
+                SetCellState(Me.spdMaster.ActiveSheet, PI_FirstRow, enmCol.Cd, PI_LastRow, Me.spdMaster.ActiveSheet.ColumnCount - 1, genmCellState.UnEditable_Skip)
             End If
 
 
