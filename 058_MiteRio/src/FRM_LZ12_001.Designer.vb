@@ -259,7 +259,7 @@ Partial Class FRM_LZ12_001
         Me.lblTikuTitle.Location = New System.Drawing.Point(28, 67)
         Me.lblTikuTitle.Name = "lblTikuTitle"
         Me.lblTikuTitle.Size = New System.Drawing.Size(77, 19)
-        Me.lblTikuTitle.TabIndex = C_DSN_PAGEROW
+        Me.lblTikuTitle.TabIndex = 32
         Me.lblTikuTitle.Text = "倉庫"
         Me.lblTikuTitle.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
@@ -330,7 +330,7 @@ Partial Class FRM_LZ12_001
         Me.txtHinCd.HighlightText = True
         Me.txtHinCd.ImeMode = System.Windows.Forms.ImeMode.Disable
         Me.txtHinCd.Location = New System.Drawing.Point(105, 89)
-        Me.txtHinCd.MaxLength = C_DSN_COLS_TYOBO
+        Me.txtHinCd.MaxLength = 14
         Me.txtHinCd.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte
         Me.txtHinCd.Name = "txtHinCd"
         Me.txtHinCd.orgGenbaCdText = Nothing
@@ -520,10 +520,10 @@ Partial Class FRM_LZ12_001
         CType(Me.spdMain_Sheet1.Cells.Get(0, 13).ParseFormatInfo, System.Globalization.NumberFormatInfo).NumberDecimalDigits = 0
         Me.spdMain_Sheet1.Cells.Get(0, 13).ParseFormatString = "n"
         Me.spdMain_Sheet1.Cells.Get(0, 13).Value = 99999
-        Me.spdMain_Sheet1.Cells.Get(0, Me.C_DSN_COLS_TYOBO).ParseFormatInfo = CType(CultureInfo1.NumberFormat.Clone, System.Globalization.NumberFormatInfo)
-        CType(Me.spdMain_Sheet1.Cells.Get(0, Me.C_DSN_COLS_TYOBO).ParseFormatInfo, System.Globalization.NumberFormatInfo).NumberDecimalDigits = 0
-        Me.spdMain_Sheet1.Cells.Get(0, Me.C_DSN_COLS_TYOBO).ParseFormatString = "n"
-        Me.spdMain_Sheet1.Cells.Get(0, Me.C_DSN_COLS_TYOBO).Value = 99999
+        Me.spdMain_Sheet1.Cells.Get(0, 14).ParseFormatInfo = CType(CultureInfo1.NumberFormat.Clone, System.Globalization.NumberFormatInfo)
+        CType(Me.spdMain_Sheet1.Cells.Get(0, 14).ParseFormatInfo, System.Globalization.NumberFormatInfo).NumberDecimalDigits = 0
+        Me.spdMain_Sheet1.Cells.Get(0, 14).ParseFormatString = "n"
+        Me.spdMain_Sheet1.Cells.Get(0, 14).Value = 99999
         Me.spdMain_Sheet1.Cells.Get(0, 15).ParseFormatInfo = CType(CultureInfo1.NumberFormat.Clone, System.Globalization.NumberFormatInfo)
         CType(Me.spdMain_Sheet1.Cells.Get(0, 15).ParseFormatInfo, System.Globalization.NumberFormatInfo).NumberDecimalDigits = 0
         Me.spdMain_Sheet1.Cells.Get(0, 15).ParseFormatString = "n"
@@ -559,7 +559,7 @@ Partial Class FRM_LZ12_001
         Me.spdMain_Sheet1.ColumnHeader.Cells.Get(0, 12).Value = "入出庫数"
         Me.spdMain_Sheet1.ColumnHeader.Cells.Get(0, 13).BackColor = System.Drawing.Color.FromArgb(CType(CType(188, Byte), Integer), CType(CType(248, Byte), Integer), CType(CType(233, Byte), Integer))
         Me.spdMain_Sheet1.ColumnHeader.Cells.Get(0, 13).Value = "残高数"
-        Me.spdMain_Sheet1.ColumnHeader.Cells.Get(0, Me.C_DSN_COLS_TYOBO).Value = "検収整備"
+        Me.spdMain_Sheet1.ColumnHeader.Cells.Get(0, 14).Value = "検収整備"
         Me.spdMain_Sheet1.ColumnHeader.Cells.Get(0, 15).Value = "整備完了"
         Me.spdMain_Sheet1.ColumnHeader.Cells.Get(0, 16).BackColor = System.Drawing.Color.FromArgb(CType(CType(188, Byte), Integer), CType(CType(248, Byte), Integer), CType(CType(233, Byte), Integer))
         Me.spdMain_Sheet1.ColumnHeader.Cells.Get(0, 16).Value = "未整備数"
@@ -567,7 +567,7 @@ Partial Class FRM_LZ12_001
         Me.spdMain_Sheet1.ColumnHeader.Cells.Get(0, 17).Value = "貸出可能数"
         Me.spdMain_Sheet1.ColumnHeader.Cells.Get(0, 18).Value = "開始日"
         Me.spdMain_Sheet1.ColumnHeader.Cells.Get(0, 19).Value = "備考"
-        Me.spdMain_Sheet1.ColumnHeader.Cells.Get(0, Me.C_DSN_COLS_EIGYO).Value = "DATA_TYPE"
+        Me.spdMain_Sheet1.ColumnHeader.Cells.Get(0, 20).Value = "DATA_TYPE"
         Me.spdMain_Sheet1.ColumnHeader.Cells.Get(0, 21).Value = "DATA_NO"
         Me.spdMain_Sheet1.ColumnHeader.Cells.Get(0, 22).Value = "MEI_SEQ"
         Me.spdMain_Sheet1.ColumnHeader.Columns.Default.VisualStyles = FarPoint.Win.VisualStyles.Off
@@ -604,8 +604,8 @@ Partial Class FRM_LZ12_001
         Me.spdMain_Sheet1.Columns.Get(12).Width = 50.0!
         Me.spdMain_Sheet1.Columns.Get(13).Label = "残高数"
         Me.spdMain_Sheet1.Columns.Get(13).Width = 50.0!
-        Me.spdMain_Sheet1.Columns.Get(Me.C_DSN_COLS_TYOBO).Label = "検収整備"
-        Me.spdMain_Sheet1.Columns.Get(Me.C_DSN_COLS_TYOBO).Width = 50.0!
+        Me.spdMain_Sheet1.Columns.Get(14).Label = "検収整備"
+        Me.spdMain_Sheet1.Columns.Get(14).Width = 50.0!
         Me.spdMain_Sheet1.Columns.Get(15).Label = "整備完了"
         Me.spdMain_Sheet1.Columns.Get(15).Width = 50.0!
         Me.spdMain_Sheet1.Columns.Get(16).Label = "未整備数"

@@ -45,13 +45,13 @@ Partial Public Class FRM_LZ12_001
                 nCurRow = .RowCount - m_spdRows  'データは最終行に２行追加されている
 
                 'Spreadに表示
-                If PI_IsPrintYmd Then .Cells(nCurRow, 0).Text = Com06_DayFmt(PI_row.Item("YMD"))    '納品日の表示
+                If PI_IsPrintYmd Then .Cells(nCurRow, enmCol.Ymd).Text = Com06_DayFmt(PI_row.Item("YMD"))    '納品日の表示
 
                 'Mokuji用に先方名を格納 
                 If CStr(PI_row("SAKI_NM2")).Trim = "" Then
-                    .Cells(nCurRow, 1).Text = CStr(PI_row("SAKI_NM")).Trim
+                    .Cells(nCurRow, enmCol.SakiRm).Text = CStr(PI_row("SAKI_NM")).Trim
                 Else
-                    .Cells(nCurRow, 1).Text = CStr(PI_row("SAKI_NM")).Trim & "(" & CStr(PI_row("SAKI_NM2")).Trim & ")"  '先方名
+                    .Cells(nCurRow, enmCol.SakiRm).Text = CStr(PI_row("SAKI_NM")).Trim & "(" & CStr(PI_row("SAKI_NM2")).Trim & ")"  '先方名
                 End If
 
                 If PI_IsPrintDenNo Then
@@ -61,75 +61,74 @@ Partial Public Class FRM_LZ12_001
                         Case MDL_LZ12_001.denTypeNo.KaisiZaiko, MDL_LZ12_001.denTypeNo.Jokyaku
                             '開始残高行、次行への消極はアドレスを出さない
                         Case MDL_LZ12_001.denTypeNo.Kasi
-                            .Cells(nCurRow, 2).Text = "受 " & CStr(PI_row("JYU_NO")).Trim    '伝票番号に受注№
+                            .Cells(nCurRow, enmCol.DenNo).Text = "受 " & CStr(PI_row("JYU_NO")).Trim    '伝票番号に受注№
                         Case Else
-                            .Cells(nCurRow, 2).Text = CStr(PI_row("DEN_NO")) '伝票番号
+                            .Cells(nCurRow, enmCol.DenNo).Text = CStr(PI_row("DEN_NO")) '伝票番号
                     End Select
                 End If
 
-                .Cells(nCurRow, 3).Text = CStr(PI_row("DENKU_RM"))      '伝票区分
-                .Cells(nCurRow, 4).Text = CStr(PI_row("HIN_SYU_RM"))    '品種
-                .Cells(nCurRow, 5).Value = CStr(PI_row("KANRI_NO"))     '単品管理番号
+                .Cells(nCurRow, enmCol.DenkuRm).Text = CStr(PI_row("DENKU_RM"))      '伝票区分
+                .Cells(nCurRow, enmCol.Syubetu).Text = CStr(PI_row("HIN_SYU_RM"))    '品種
+                .Cells(nCurRow, enmCol.KanriNo).Value = CStr(PI_row("KANRI_NO"))     '単品管理番号
 
                 '各伝票区分に合わせた列に数量をセット
                 Select Case CType(PI_row("DENPYO_TYPE"), MDL_LZ12_001.denTypeNo)
                     Case MDL_LZ12_001.denTypeNo.Kasi      '仮入庫
-                        .Cells(nCurRow, 6).Value = PI_row("TANKA")
-                        .Cells(nCurRow, 7).Value = PI_row("KASI_SUR")
+                        .Cells(nCurRow, enmCol.Tanka).Value = PI_row("TANKA")
+                        .Cells(nCurRow, enmCol.KasiSur).Value = PI_row("KASI_SUR")
 
                     Case MDL_LZ12_001.denTypeNo.Uri      '売上
-                        .Cells(nCurRow, 6).Value = PI_row("TANKA")
-                        .Cells(nCurRow, 8).Value = PI_row("URI_SUR")
+                        .Cells(nCurRow, enmCol.Tanka).Value = PI_row("TANKA")
+                        .Cells(nCurRow, enmCol.UriSur).Value = PI_row("URI_SUR")
 
                     Case MDL_LZ12_001.denTypeNo.Kensyu      '検収
-                        .Cells(nCurRow, 9).Value = PI_row("KEN_SUR")
-                        .Cells(nCurRow, 10).Value = PI_row("MESSON_SUR")
-                        ' C_DSN_COLS_TYOBO is 14 and serves here as the column index.
-                        .Cells(nCurRow, C_DSN_COLS_TYOBO).Value = PI_row("KEN_SEB_SUR")
-                        .Cells(nCurRow, 15).Value = PI_row("SEB_SUR")
+                        .Cells(nCurRow, enmCol.KenSur).Value = PI_row("KEN_SUR")
+                        .Cells(nCurRow, enmCol.MessonSur).Value = PI_row("MESSON_SUR")
+                        .Cells(nCurRow, enmCol.KenSebSur).Value = PI_row("KEN_SEB_SUR")
+                        .Cells(nCurRow, enmCol.SebSur).Value = PI_row("SEB_SUR")
 
                     Case MDL_LZ12_001.denTypeNo.KensyuChobo      '検収（帳票専用）
                         '２行目（戻し行）の数量を表示
                         If CDec(PI_row("NYU_SUR")) = 0 Then
                             ' Column 12 holds either the in or the out quantity. When NYU_SUR is
                             ' 0, the out quantity SYU_SUR is shown.
-                            .Cells(nCurRow, 12).Value = PI_row("SYU_SUR")
+                            .Cells(nCurRow, enmCol.NyuSyuSur).Value = PI_row("SYU_SUR")
                         Else
-                            .Cells(nCurRow, 12).Value = PI_row("NYU_SUR")
+                            .Cells(nCurRow, enmCol.NyuSyuSur).Value = PI_row("NYU_SUR")
                         End If
 
                     Case MDL_LZ12_001.denTypeNo.SeibiEnd
-                        .Cells(nCurRow, 15).Value = PI_row("SEB_SUR")
+                        .Cells(nCurRow, enmCol.SebSur).Value = PI_row("SEB_SUR")
 
                     Case MDL_LZ12_001.denTypeNo.SeibiEndChobo
                         '２行目（戻し行）の数量を表示
                         If CDec(PI_row("NYU_SUR")) = 0 Then
                             ' Same rule as the inspection form row: when NYU_SUR is 0, SYU_SUR is
                             ' shown.
-                            .Cells(nCurRow, 12).Value = PI_row("SYU_SUR")
+                            .Cells(nCurRow, enmCol.NyuSyuSur).Value = PI_row("SYU_SUR")
                         Else
-                            .Cells(nCurRow, 12).Value = PI_row("NYU_SUR")
+                            .Cells(nCurRow, enmCol.NyuSyuSur).Value = PI_row("NYU_SUR")
                         End If
 
                     Case MDL_LZ12_001.denTypeNo.Sir      '支給品
-                        .Cells(nCurRow, 6).Value = PI_row("TANKA")
-                        .Cells(nCurRow, 11).Value = PI_row("SIR_SUR")
+                        .Cells(nCurRow, enmCol.Tanka).Value = PI_row("TANKA")
+                        .Cells(nCurRow, enmCol.SirSur).Value = PI_row("SIR_SUR")
 
                     Case MDL_LZ12_001.denTypeNo.KaisiZaiko      '開始残高
                         '「入数量欄」に表示
-                        .Cells(nCurRow, 12).Value = PI_row("NYU_SUR")
+                        .Cells(nCurRow, enmCol.NyuSyuSur).Value = PI_row("NYU_SUR")
 
                     Case MDL_LZ12_001.denTypeNo.Nyuko
                         '「入数量欄」に表示
-                        .Cells(nCurRow, 12).Value = PI_row("NYU_SUR")
+                        .Cells(nCurRow, enmCol.NyuSyuSur).Value = PI_row("NYU_SUR")
 
                     Case MDL_LZ12_001.denTypeNo.Syukko
                         '「出数量欄」に表示
-                        .Cells(nCurRow, 12).Value = PI_row("SYU_SUR")
+                        .Cells(nCurRow, enmCol.NyuSyuSur).Value = PI_row("SYU_SUR")
 
                     Case MDL_LZ12_001.denTypeNo.Jokyaku      '消極
                         '「出数量欄」に表示
-                        .Cells(nCurRow, 12).Value = PI_row("SYU_SUR")
+                        .Cells(nCurRow, enmCol.NyuSyuSur).Value = PI_row("SYU_SUR")
 
                 End Select
 
@@ -143,31 +142,31 @@ Partial Public Class FRM_LZ12_001
                 accumKei = keiStructObj.StartZan - keiStructObj.KasiSur - keiStructObj.UriSur + _
                             keiStructObj.KenSur - keiStructObj.MessonSur + keiStructObj.SirSur + keiStructObj.NyuSyuSur
 
-                .Cells(nCurRow, 13).Value = accumKei
+                .Cells(nCurRow, enmCol.ZanSur).Value = accumKei
 
                 ' Column 16 is MiseibiSur + KenSebSur - SebSur, e.g. 5 + 2 - 3 = 4. Column 17 is
                 ' then the balance minus this, e.g. 10 - 4 = 6.
                 accumKei2 = keiStructObj.MiseibiSur + keiStructObj.KenSebSur - keiStructObj.SebSur  '2021/4/26
 
-                .Cells(nCurRow, 16).Value = accumKei2
+                .Cells(nCurRow, enmCol.ZanMiseibi).Value = accumKei2
 
-                .Cells(nCurRow, 17).Value = accumKei - accumKei2
+                .Cells(nCurRow, enmCol.KasiKanou).Value = accumKei - accumKei2
                 'add start 20181219
                 If Trim(CStr(PI_row("START_YMD"))) <> "" Then
                     ' The start date is set only when START_YMD is not blank. Otherwise column 18
                     ' stays empty.
-                    .Cells(nCurRow, 18).Text = Com06_DayFmt(PI_row("START_YMD")) '開始日
+                    .Cells(nCurRow, enmCol.StartYmd).Text = Com06_DayFmt(PI_row("START_YMD")) '開始日
                 End If
                 'add end 20181219
 
-                .Cells(nCurRow, 19).Text = PI_row("BIKOU")   '備考
+                .Cells(nCurRow, enmCol.Bikou).Text = PI_row("BIKOU")   '備考
                 'データタイプ、伝票データNo、明細SEQをデータ行数分表示 
                 For i As Integer = 0 To m_spdRows - 1
                     ' Columns 20 to 22 are written on every added row, so each of the m_spdRows
                     ' rows points back to the same slip.
-                    .Cells(nCurRow + i, C_DSN_COLS_EIGYO).Value = PI_row("DATA_TYPE") 'データタイプ
-                    .Cells(nCurRow + i, 21).Value = PI_row("DATA_NO")   '伝票データNo
-                    .Cells(nCurRow + i, 22).Value = PI_row("MEI_SEQ")   '明細SEQ
+                    .Cells(nCurRow + i, enmCol.DataType).Value = PI_row("DATA_TYPE") 'データタイプ
+                    .Cells(nCurRow + i, enmCol.DataNo).Value = PI_row("DATA_NO")   '伝票データNo
+                    .Cells(nCurRow + i, enmCol.MeiSeq).Value = PI_row("MEI_SEQ")   '明細SEQ
                 Next
             End With
 
@@ -228,37 +227,37 @@ Partial Public Class FRM_LZ12_001
                 '表示データを計算した合計を算出
                 If m_Joken.Tyohyo = MDL_LZ12_001.TyohyoSyu.CdTanpin Then
                     ' In per-item mode the label uses KanriNo, otherwise the product abbreviation.
-                    .Cells(nCurRow, 1).Value = "＊　" & keiStructObj.KanriNo & "計　＊"
+                    .Cells(nCurRow, enmCol.SakiRm).Value = "＊　" & keiStructObj.KanriNo & "計　＊"
                 Else
-                    .Cells(nCurRow, 1).Value = "＊　" & keiStructObj.HinRm & "計　＊"
+                    .Cells(nCurRow, enmCol.SakiRm).Value = "＊　" & keiStructObj.HinRm & "計　＊"
                 End If
-                .Cells(nCurRow, 7).Value = keiStructObj.KasiSur                 '仮入庫数量
-                .Cells(nCurRow, 11).Value = keiStructObj.SirSur                 '支給数量
-                .Cells(nCurRow, 8).Value = keiStructObj.UriSur                 '売上数量
-                .Cells(nCurRow, 9).Value = keiStructObj.KenSur                 'add 20130626検収数量   2021/3/8 無償を検収の中に加えた。
-                .Cells(nCurRow, 10).Value = keiStructObj.MessonSur                 'add 20130626 未成品数量  　２行目
-                .Cells(nCurRow, C_DSN_COLS_TYOBO).Value = keiStructObj.KenSebSur            '検収(帳票用)      1行目
-                .Cells(nCurRow, 15).Value = keiStructObj.SebSur                 '制品数量 2020/8/13 
-                .Cells(nCurRow, 12).Value = keiStructObj.NyuSyuSur                 '入出庫数量
+                .Cells(nCurRow, enmCol.KasiSur).Value = keiStructObj.KasiSur                 '仮入庫数量
+                .Cells(nCurRow, enmCol.SirSur).Value = keiStructObj.SirSur                 '支給数量
+                .Cells(nCurRow, enmCol.UriSur).Value = keiStructObj.UriSur                 '売上数量
+                .Cells(nCurRow, enmCol.KenSur).Value = keiStructObj.KenSur                 'add 20130626検収数量   2021/3/8 無償を検収の中に加えた。
+                .Cells(nCurRow, enmCol.MessonSur).Value = keiStructObj.MessonSur                 'add 20130626 未成品数量  　２行目
+                .Cells(nCurRow, enmCol.KenSebSur).Value = keiStructObj.KenSebSur            '検収(帳票用)      1行目
+                .Cells(nCurRow, enmCol.SebSur).Value = keiStructObj.SebSur                 '制品数量 2020/8/13 
+                .Cells(nCurRow, enmCol.NyuSyuSur).Value = keiStructObj.NyuSyuSur                 '入出庫数量
 
                 ' Same formulas as on the detail rows. For the same totals, a total row therefore
                 ' repeats the balance of the last detail row above it.
                 accumKei = keiStructObj.StartZan - keiStructObj.KasiSur - keiStructObj.UriSur + _
                             keiStructObj.KenSur - keiStructObj.MessonSur + keiStructObj.SirSur + keiStructObj.NyuSyuSur
 
-                .Cells(nCurRow, 13).Value = accumKei       '在庫数量
+                .Cells(nCurRow, enmCol.ZanSur).Value = accumKei       '在庫数量
 
                 accumKei2 = keiStructObj.MiseibiSur + keiStructObj.KenSebSur - keiStructObj.SebSur  '2021/4/26
 
-                .Cells(nCurRow, 16).Value = accumKei2         '未精算数（ただし現在庫数に含まれているもの）
-                .Cells(nCurRow, 17).Value = accumKei - accumKei2        '現在庫数量
+                .Cells(nCurRow, enmCol.ZanMiseibi).Value = accumKei2         '未精算数（ただし現在庫数に含まれているもの）
+                .Cells(nCurRow, enmCol.KasiKanou).Value = accumKei - accumKei2        '現在庫数量
 
                 'データタイプ、伝票データNo、明細SEQの表示
-                .Cells(nCurRow, C_DSN_COLS_EIGYO).Value = ""            'データタイプ
+                .Cells(nCurRow, enmCol.DataType).Value = ""            'データタイプ
                 ' Slip number and line sequence 0 mark a row with no source slip. Only the first
                 ' added row gets these values.
-                .Cells(nCurRow, 21).Value = 0                           '伝票データNo
-                .Cells(nCurRow, 22).Value = 0                           '明細SEQ
+                .Cells(nCurRow, enmCol.DataNo).Value = 0                           '伝票データNo
+                .Cells(nCurRow, enmCol.MeiSeq).Value = 0                           '明細SEQ
 
             End With
             ret = 0
@@ -308,21 +307,21 @@ Partial Public Class FRM_LZ12_001
                 If PI_IsTanpin Then
                     ' Only item carry-forward rows are shown in blue.
                     .Rows(nCurRow).ForeColor = Color.Blue
-                    .Cells(nCurRow, 1).Value = "【繰越 " & m_tanpinKei.KanriNo & "】"
-                    .Cells(nCurRow, 13).Value = m_tanpinKei.StartZan
-                    .Cells(nCurRow, 16).Value = m_tanpinKei.MiseibiSur
-                    .Cells(nCurRow, 17).Value = m_tanpinKei.StartZan - m_tanpinKei.MiseibiSur
+                    .Cells(nCurRow, enmCol.SakiRm).Value = "【繰越 " & m_tanpinKei.KanriNo & "】"
+                    .Cells(nCurRow, enmCol.ZanSur).Value = m_tanpinKei.StartZan
+                    .Cells(nCurRow, enmCol.ZanMiseibi).Value = m_tanpinKei.MiseibiSur
+                    .Cells(nCurRow, enmCol.KasiKanou).Value = m_tanpinKei.StartZan - m_tanpinKei.MiseibiSur
                 Else
-                    .Cells(nCurRow, 1).Value = "【繰越】"
-                    .Cells(nCurRow, 13).Value = m_hinKei.StartZan
-                    .Cells(nCurRow, 16).Value = m_hinKei.MiseibiSur
-                    .Cells(nCurRow, 17).Value = m_hinKei.StartZan - m_hinKei.MiseibiSur
+                    .Cells(nCurRow, enmCol.SakiRm).Value = "【繰越】"
+                    .Cells(nCurRow, enmCol.ZanSur).Value = m_hinKei.StartZan
+                    .Cells(nCurRow, enmCol.ZanMiseibi).Value = m_hinKei.MiseibiSur
+                    .Cells(nCurRow, enmCol.KasiKanou).Value = m_hinKei.StartZan - m_hinKei.MiseibiSur
                 End If
 
                 'データタイプ、伝票データNo、明細SEQをデータ行数分表示 
-                .Cells(nCurRow, C_DSN_COLS_EIGYO).Value = ""            'データタイプ
-                .Cells(nCurRow, 21).Value = 0                           '伝票データNo
-                .Cells(nCurRow, 22).Value = 0                           '明細SEQ
+                .Cells(nCurRow, enmCol.DataType).Value = ""            'データタイプ
+                .Cells(nCurRow, enmCol.DataNo).Value = 0                           '伝票データNo
+                .Cells(nCurRow, enmCol.MeiSeq).Value = 0                           '明細SEQ
             End With
 
             ret = 0

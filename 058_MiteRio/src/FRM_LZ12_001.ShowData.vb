@@ -36,7 +36,7 @@ Partial Public Class FRM_LZ12_001
 
             ' Column 20 holds the business kind code and column 21 the record number; SetSpdDefine
             ' hides both. Codes not listed below make the double-click do nothing.
-            Dim strEigyo As String = spdMain.ActiveSheet.Cells(e.Row, C_DSN_COLS_EIGYO).Text
+            Dim strEigyo As String = spdMain.ActiveSheet.Cells(e.Row, enmCol.DataType).Text
 
             Select Case strEigyo
                 Case "B"
@@ -95,7 +95,7 @@ Partial Public Class FRM_LZ12_001
 
             ' Rows without a record number, empty or "0", open nothing. This is checked after the
             ' form is disabled, which Finally undoes.
-            Dim strHassei_No As String = spdMain.ActiveSheet.Cells(e.Row, 21).Text
+            Dim strHassei_No As String = spdMain.ActiveSheet.Cells(e.Row, enmCol.DataNo).Text
             If strHassei_No = "" Or strHassei_No = "0" Then
                 Exit Sub
             End If
@@ -348,23 +348,23 @@ Partial Public Class FRM_LZ12_001
                         ' active before any row is added.
                         spdMain.ActiveSheet = spdMain.Sheets(spdMain.Sheets.Count - 1)
 
-                        spdMain.ActiveSheet.Columns(5).Label = FK01.gstrKIKAKU_TITLE
+                        spdMain.ActiveSheet.Columns(enmCol.KanriNo).Label = FK01.gstrKIKAKU_TITLE
 
                         '行削除
                         spdMain.ActiveSheet.RowCount = 0
 
                         If CInt(MDL_LZ12_Main.m_Joken.ZaikoHyoji) = 0 Then
                             '在庫ありのみ on の場合、実在庫、代表誤差を非表示
-                            spdMain.ActiveSheet.Columns(6).Visible = False
+                            spdMain.ActiveSheet.Columns(enmCol.Tanka).Visible = False
                         Else
                             'すべて表示の場合、月初、現在数量,最終検収日列を非表示にする
-                            spdMain.ActiveSheet.Columns(7).Visible = False
-                            spdMain.ActiveSheet.Columns(9).Visible = False
-                            spdMain.ActiveSheet.Columns(C_DSN_COLS_TYOBO).Visible = False
-                            spdMain.ActiveSheet.Columns(15).Visible = False
-                            spdMain.ActiveSheet.Columns(16).Visible = False
-                            spdMain.ActiveSheet.Columns(17).Visible = False
-                            spdMain.ActiveSheet.Columns(18).Visible = False
+                            spdMain.ActiveSheet.Columns(enmCol.KasiSur).Visible = False
+                            spdMain.ActiveSheet.Columns(enmCol.KenSur).Visible = False
+                            spdMain.ActiveSheet.Columns(enmCol.KenSebSur).Visible = False
+                            spdMain.ActiveSheet.Columns(enmCol.SebSur).Visible = False
+                            spdMain.ActiveSheet.Columns(enmCol.ZanMiseibi).Visible = False
+                            spdMain.ActiveSheet.Columns(enmCol.KasiKanou).Visible = False
+                            spdMain.ActiveSheet.Columns(enmCol.StartYmd).Visible = False
                         End If
 
                         '前残り行出力
@@ -561,14 +561,14 @@ Partial Public Class FRM_LZ12_001
 
             ' Hides columns 20 to 22; the double-click handler reads the kind code from column 20
             ' and the record number from column 21.
-            spdMain.Sheets(0).Columns(C_DSN_COLS_EIGYO, C_DSN_COLS_EIGYO + 2).Visible = False
+            spdMain.Sheets(0).Columns(enmCol.DataType, enmCol.MeiSeq).Visible = False
             ' vbCr & vbLf splits the header into two lines.
-            spdMain.Sheets(0).Columns(9).Label = "検収" & vbCr & vbLf & "引取"
-            spdMain.Sheets(0).Columns(10).Label = "滅失" & vbCr & vbLf & "全損"
-            spdMain.Sheets(0).Columns(C_DSN_COLS_TYOBO).Label = "検収" & vbCr & vbLf & "整備"
-            spdMain.Sheets(0).Columns(15).Label = "整備" & vbCr & vbLf & "完了"
+            spdMain.Sheets(0).Columns(enmCol.KenSur).Label = "検収" & vbCr & vbLf & "引取"
+            spdMain.Sheets(0).Columns(enmCol.MessonSur).Label = "滅失" & vbCr & vbLf & "全損"
+            spdMain.Sheets(0).Columns(enmCol.KenSebSur).Label = "検収" & vbCr & vbLf & "整備"
+            spdMain.Sheets(0).Columns(enmCol.SebSur).Label = "整備" & vbCr & vbLf & "完了"
 
-            spdMain.Sheets(0).Columns(17).Label = "貸出" & vbCr & vbLf & "可能数"
+            spdMain.Sheets(0).Columns(enmCol.KasiKanou).Label = "貸出" & vbCr & vbLf & "可能数"
 
 
 
@@ -620,20 +620,20 @@ Partial Public Class FRM_LZ12_001
             ' rows.
             Dim iRow As Integer = csMain.RowCount - m_spdRows
 
-            csMain.Cells(iRow, 2).StyleName = C_STYLENAME_TEXT_RIGHT
-            csMain.Cells(iRow, 6).StyleName = C_STYLENAME_TANKA
-            csMain.Cells(iRow, 7).StyleName = C_STYLENAME_SUR
-            csMain.Cells(iRow, 8).StyleName = C_STYLENAME_SUR
-            csMain.Cells(iRow, 9).StyleName = C_STYLENAME_SUR '検収数-引取
-            csMain.Cells(iRow, 10).StyleName = C_STYLENAME_SUR '検収数-滅失全損
-            csMain.Cells(iRow, C_DSN_COLS_TYOBO).StyleName = C_STYLENAME_SUR '検収数-整備
-            csMain.Cells(iRow, 15).StyleName = C_STYLENAME_SUR '整備完了数
+            csMain.Cells(iRow, enmCol.DenNo).StyleName = C_STYLENAME_TEXT_RIGHT
+            csMain.Cells(iRow, enmCol.Tanka).StyleName = C_STYLENAME_TANKA
+            csMain.Cells(iRow, enmCol.KasiSur).StyleName = C_STYLENAME_SUR
+            csMain.Cells(iRow, enmCol.UriSur).StyleName = C_STYLENAME_SUR
+            csMain.Cells(iRow, enmCol.KenSur).StyleName = C_STYLENAME_SUR '検収数-引取
+            csMain.Cells(iRow, enmCol.MessonSur).StyleName = C_STYLENAME_SUR '検収数-滅失全損
+            csMain.Cells(iRow, enmCol.KenSebSur).StyleName = C_STYLENAME_SUR '検収数-整備
+            csMain.Cells(iRow, enmCol.SebSur).StyleName = C_STYLENAME_SUR '整備完了数
 
-            csMain.Cells(iRow, 11).StyleName = C_STYLENAME_SUR
-            csMain.Cells(iRow, 12).StyleName = C_STYLENAME_SUR
-            csMain.Cells(iRow, 13).StyleName = C_STYLENAME_SUR
-            csMain.Cells(iRow, 16).StyleName = C_STYLENAME_SUR
-            csMain.Cells(iRow, 17).StyleName = C_STYLENAME_SUR '貸出可能数
+            csMain.Cells(iRow, enmCol.SirSur).StyleName = C_STYLENAME_SUR
+            csMain.Cells(iRow, enmCol.NyuSyuSur).StyleName = C_STYLENAME_SUR
+            csMain.Cells(iRow, enmCol.ZanSur).StyleName = C_STYLENAME_SUR
+            csMain.Cells(iRow, enmCol.ZanMiseibi).StyleName = C_STYLENAME_SUR
+            csMain.Cells(iRow, enmCol.KasiKanou).StyleName = C_STYLENAME_SUR '貸出可能数
 
             '罫線描画
 
