@@ -652,7 +652,7 @@ Partial Class CarRentalEntryForm
         Me.lblKinZeiritu_Title.Name = "lblKinZeiritu_Title"
         Me.lblKinZeiritu_Title.Size = New System.Drawing.Size(80, 19)
         Me.lblKinZeiritu_Title.TabIndex = 81
-        Me.lblKinZeiritu_Title.Text = C_URI_DENPYOUZEI_HINMEI
+        Me.lblKinZeiritu_Title.Text = "消費税"
         Me.lblKinZeiritu_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
         'lblNoUsed29
