@@ -555,54 +555,54 @@ ExitFunction:
                     CStr(dr2("GENBA_CD")).Trim <> CStr(dr1("GENBA_CD")).Trim OrElse _
                     CStr(dr2("HIN_CD")).Trim <> CStr(dr1("HIN_CD")).Trim OrElse _
                     CStr(dr2("HIN_NM1")).Trim <> CStr(dr1("HIN_NM1")).Trim Then
-                    spd1_Sheet1.Cells(intDtlRow, 0).Text = CStr(dr1("HIN_CD")).Trim
-                    spd1_Sheet1.Cells(intDtlRow, 1).Text = CStr(dr1("HIN_NM1")).Trim
+                    spd1_Sheet1.Cells(intDtlRow, enmCol.HinCd).Text = CStr(dr1("HIN_CD")).Trim
+                    spd1_Sheet1.Cells(intDtlRow, enmCol.HinNm1).Text = CStr(dr1("HIN_NM1")).Trim
                 End If
 
 
-                spd1_Sheet1.Cells(intDtlRow, 2).Text = CStr(dr1("HIN_SYU_RM")).Trim
+                spd1_Sheet1.Cells(intDtlRow, enmCol.HinSyuRm).Text = CStr(dr1("HIN_SYU_RM")).Trim
 
                 ' An empty end date shows only the start date, with no range separator.
                 If CStr(dr1("KIKAN_TO")) = "" Then
-                    spd1_Sheet1.Cells(intDtlRow, 3).Text = Com06_DayFmt(CStr(dr1("KIKAN_FROM")))
+                    spd1_Sheet1.Cells(intDtlRow, enmCol.Kikan).Text = Com06_DayFmt(CStr(dr1("KIKAN_FROM")))
                 Else
-                    spd1_Sheet1.Cells(intDtlRow, 3).Text = Com06_DayFmt(CStr(dr1("KIKAN_FROM"))) & " ～ " & _
+                    spd1_Sheet1.Cells(intDtlRow, enmCol.Kikan).Text = Com06_DayFmt(CStr(dr1("KIKAN_FROM"))) & " ～ " & _
                                                             Com06_DayFmt(CStr(dr1("KIKAN_TO")))
                 End If
 
                 ' Days are shown only when REN_URI is 0. The start date column follows the same
                 ' rule.
                 If CInt(dr1("REN_URI")) = 0 Then
-                    spd1_Sheet1.Cells(intDtlRow, 4).Value = CDec(dr1("NISSU"))
+                    spd1_Sheet1.Cells(intDtlRow, enmCol.Nissu).Value = CDec(dr1("NISSU"))
                 End If
-                spd1_Sheet1.Cells(intDtlRow, 5).Value = CDec(dr1("SUR"))
-                spd1_Sheet1.Cells(intDtlRow, 6).Value = CDec(dr1("TANKA"))
-                spd1_Sheet1.Cells(intDtlRow, 7).Value = CDec(dr1("KIN"))
+                spd1_Sheet1.Cells(intDtlRow, enmCol.Sur).Value = CDec(dr1("SUR"))
+                spd1_Sheet1.Cells(intDtlRow, enmCol.Tanka).Value = CDec(dr1("TANKA"))
+                spd1_Sheet1.Cells(intDtlRow, enmCol.Kin).Value = CDec(dr1("KIN"))
 
                 ' Base unit price and base fee are shown only when the start date is on or after
                 ' the period start. The dates are compared as strings, so both values must use the
                 ' same fixed-width date layout for the order to hold.
                 If CStr(dr1("START_YMD")) >= m_Joken.KikanFr Then
-                    spd1_Sheet1.Cells(intDtlRow, 8).Value = CDec(dr1("KIHON_TANKA"))
-                    spd1_Sheet1.Cells(intDtlRow, 9).Value = CDec(dr1("KIHON_KIN"))
+                    spd1_Sheet1.Cells(intDtlRow, enmCol.KihonTanka).Value = CDec(dr1("KIHON_TANKA"))
+                    spd1_Sheet1.Cells(intDtlRow, enmCol.KihonKin).Value = CDec(dr1("KIHON_KIN"))
                 End If
 
-                spd1_Sheet1.Cells(intDtlRow, 10).Text = CStr(dr1("SIRSK_RM")).Trim
-                spd1_Sheet1.Cells(intDtlRow, 11).Text = CStr(dr1("JYU_NO")).Trim
+                spd1_Sheet1.Cells(intDtlRow, enmCol.SirskRm).Text = CStr(dr1("SIRSK_RM")).Trim
+                spd1_Sheet1.Cells(intDtlRow, enmCol.JyuNo).Text = CStr(dr1("JYU_NO")).Trim
                 If CInt(dr1("REN_URI")) = 0 Then
-                    spd1_Sheet1.Cells(intDtlRow, 12).Text = Com06_DayFmt(CStr(dr1("START_YMD")))
+                    spd1_Sheet1.Cells(intDtlRow, enmCol.StartYmd).Text = Com06_DayFmt(CStr(dr1("START_YMD")))
                 End If
                 If CInt(dr1("KENSYU_NO")) <> 0 Then
-                    spd1_Sheet1.Cells(intDtlRow, 13).Text = CStr(dr1("KENSYU_NO")).Trim
+                    spd1_Sheet1.Cells(intDtlRow, enmCol.KensyuNo).Text = CStr(dr1("KENSYU_NO")).Trim
                 End If
                 If CInt(dr1("AKA")) = 1 Then
-                    spd1_Sheet1.Cells(intDtlRow, 14).Text = "赤"
+                    spd1_Sheet1.Cells(intDtlRow, enmCol.Aka).Text = "赤"
                 Else
-                    spd1_Sheet1.Cells(intDtlRow, 14).Text = ""
+                    spd1_Sheet1.Cells(intDtlRow, enmCol.Aka).Text = ""
                 End If
 
                 If CInt(dr1("URI_NO")) <> 0 Then
-                    spd1_Sheet1.Cells(intDtlRow, 15).Text = CStr(dr1("URI_NO")).Trim
+                    spd1_Sheet1.Cells(intDtlRow, enmCol.UriNo).Text = CStr(dr1("URI_NO")).Trim
                 End If
 
                 ' The site total adds KIN and KIHON_KIN for every row, including rows where the
@@ -669,7 +669,7 @@ ExitFunction:
         spd1_Sheet1.Cells(intSpdRow, 6).StyleName = C_STYLENAME_TEXT_CENTER
         spd1_Sheet1.Cells(intSpdRow, 6, intSpdRow, 7).BackColor = gcolorLightBlue
         spd1_Sheet1.Cells(intSpdRow, 6).Value = "合　計"
-        spd1_Sheet1.Cells(intSpdRow, 7).Value = PI_gokeiKin
+        spd1_Sheet1.Cells(intSpdRow, enmCol.Kin).Value = PI_gokeiKin
 
     End Sub
 
