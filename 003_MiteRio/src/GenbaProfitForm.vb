@@ -549,22 +549,22 @@ NormalExit:
 
                     For index1 As Integer = 0 To ProfitReportData.ReportDataSet.Tables(index0).Rows.Count - 1
                         Dim dr As DataRow = ProfitReportData.ReportDataSet.Tables(index0).Rows(index1)
-                        .Cells(index1, 0).Value = CStr(dr.Item("TOKSK_RM")).Trim
-                        .Cells(index1, 1).Value = CStr(dr.Item("GENBA_NM1")).Trim
+                        .Cells(index1, enmCol.TokskRm).Value = CStr(dr.Item("TOKSK_RM")).Trim
+                        .Cells(index1, enmCol.GenbaNm).Value = CStr(dr.Item("GENBA_NM1")).Trim
                         '売上金額
-                        .Cells(index1, 2).Value = CDec(dr.Item("URI_ZEIOFF"))
+                        .Cells(index1, enmCol.UriKin).Value = CDec(dr.Item("URI_ZEIOFF"))
                         '仕入金額
-                        .Cells(index1, 3).Value = CDec(dr.Item("SIR_ZEIOFF"))
+                        .Cells(index1, enmCol.SirKin).Value = CDec(dr.Item("SIR_ZEIOFF"))
                         '売上原価
-                        .Cells(index1, 4).Value = CDec(dr.Item("GENKA"))
+                        .Cells(index1, enmCol.UriGenka).Value = CDec(dr.Item("GENKA"))
                         '原価計
-                        .Cells(index1, 5).Value = CDec(dr.Item("SIR_ZEIOFF")) + CDec(dr.Item("GENKA"))
+                        .Cells(index1, enmCol.GenkaKei).Value = CDec(dr.Item("SIR_ZEIOFF")) + CDec(dr.Item("GENKA"))
                         '粗利金額
                         Dim dec_ArariKin As Decimal = CDec(dr.Item("URI_ZEIOFF")) -
                                 (CDec(dr.Item("SIR_ZEIOFF")) + CDec(dr.Item("GENKA")))
                         ' Same profit formula as PrintData: sales minus the cost total in column
                         ' 5.
-                        .Cells(index1, 6).Value = dec_ArariKin
+                        .Cells(index1, enmCol.ArariKin).Value = dec_ArariKin
 
                         '粗利率
                         If CDec(dr.Item("URI_ZEIOFF")) <> 0 Then
@@ -573,7 +573,7 @@ NormalExit:
                             ' Same rounding and format as PrintData; change both together so
                             ' screen and paper agree.
                             decArariRitu = CDec(Com07.COM07_RoundDecimal(dec_ArariKin / CDec(dr.Item("URI_ZEIOFF")), 3, Com07.Com07_RoundKbn.UpDown, False))
-                            .Cells(index1, 7).Value = decArariRitu.ToString("#,##0.0%")
+                            .Cells(index1, enmCol.ArariRitu).Value = decArariRitu.ToString("#,##0.0%")
                         End If
 
                         ' GOKEI_FL 0 is a detail row and keeps the default colors. 1 is Lavender
