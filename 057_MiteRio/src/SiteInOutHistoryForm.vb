@@ -642,21 +642,21 @@ Public Class SiteInOutHistoryForm
                             dst.Cells(DstRow, 2, rowIdx_Sita, ymdColIdxStart).StyleName = C_STYLENAME_SUR
 
                             '商品名の結合
-                            dst.Cells(rowIdx_Sita, 0).ColumnSpan = 2
+                            dst.Cells(rowIdx_Sita, enmCol.HinCdNm).ColumnSpan = 2
                             '商品コード
-                            dst.Cells(rowIdx_Ue, 0).Text = dt.Rows(colIdx).Item("HinCd").ToString
+                            dst.Cells(rowIdx_Ue, enmCol.HinCdNm).Text = dt.Rows(colIdx).Item("HinCd").ToString
                             '商品名
-                            dst.Cells(rowIdx_Sita, 0).Text = dt.Rows(colIdx).Item("HinNm").ToString
+                            dst.Cells(rowIdx_Sita, enmCol.HinCdNm).Text = dt.Rows(colIdx).Item("HinNm").ToString
                             '単品管理番号
-                            dst.Cells(rowIdx_Ue, 1).Text = dt.Rows(colIdx).Item("KanriNo").ToString
+                            dst.Cells(rowIdx_Ue, enmCol.KanriNo).Text = dt.Rows(colIdx).Item("KanriNo").ToString
 
                             'SUR　繰越
-                            dst.Cells(rowIdx_Sita, 2).Value = dt.Rows(colIdx).Item("Kurikoshi")
+                            dst.Cells(rowIdx_Sita, enmCol.Kurikoshi).Value = dt.Rows(colIdx).Item("Kurikoshi")
                             If CDec(dt.Rows(colIdx).Item("Kurikoshi")) <> 0 Then
                                 ' Nonzero carry-over is shown in the totals colors; zero stays
                                 ' plain.
-                                dst.Cells(rowIdx_Sita, 2).BackColor = gcolorGokeiBack
-                                dst.Cells(rowIdx_Sita, 2).ForeColor = gcolorGokeiFore
+                                dst.Cells(rowIdx_Sita, enmCol.Kurikoshi).BackColor = gcolorGokeiBack
+                                dst.Cells(rowIdx_Sita, enmCol.Kurikoshi).ForeColor = gcolorGokeiFore
                             End If
 
                             ' Day column c reads the fields suffixed c - 3, so the literal 3 must
