@@ -711,9 +711,9 @@ Public Class FRM_LZ31_001
                             .Cells(rowIdx, enmCol.JittiSur).StyleName = C_STYLENAME_SUR
                             .Cells(rowIdx, enmCol.SaiSur).StyleName = C_STYLENAME_SUR
 
-                            .Cells(rowIdx, 0).Text = dt.Rows(j).Item("HIN_CD").ToString
-                            .Cells(rowIdx, 1).Text = dt.Rows(j).Item("HIN_NM").ToString
-                            .Cells(rowIdx, 2).Text = dt.Rows(j).Item("KANRI_NO").ToString
+                            .Cells(rowIdx, enmCol.HinCd).Text = dt.Rows(j).Item("HIN_CD").ToString
+                            .Cells(rowIdx, enmCol.HinNm).Text = dt.Rows(j).Item("HIN_NM").ToString
+                            .Cells(rowIdx, enmCol.KanriNo).Text = dt.Rows(j).Item("KANRI_NO").ToString
 
                             .Cells(rowIdx, enmCol.TyoboSur).Value = dt.Rows(j).Item("TYOBO_SUR")
                             ' The lent quantity is book minus sales stock. For example,
