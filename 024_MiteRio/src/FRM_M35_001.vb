@@ -888,7 +888,7 @@ Exit_Function:
                 ' rows.
                 If blDataChg Then
                     '変更行の色設定
-                    .Cells(m_curRow, 0).Value = 1
+                    .Cells(m_curRow, enmCol.HenkoFlg).Value = 1
                     .RowHeader.Rows(m_curRow).BackColor = FK01.gcolorChangeRow
                     ' Editing the last row appends a new blank row, so with add rights there is
                     ' always one empty entry row at the bottom.
@@ -919,7 +919,7 @@ Exit_Function:
                 .RowHeader.Rows(PI_Row).BackColor = FK01.gcolorChangeRow
                 ' The string "1" is stored here while CellUpdateFromEditor stores integer 1. Both
                 ' read back as 1 through CInt.
-                .Cells(PI_Row, 0).Value = "1"
+                .Cells(PI_Row, enmCol.HenkoFlg).Value = "1"
 
                 ' A ticked row becomes read-only and grey. An unticked row gets its normal locks
                 ' re-applied through SetSpdCellLock.
