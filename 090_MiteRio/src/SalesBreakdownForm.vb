@@ -790,8 +790,8 @@ Public Class SalesBreakdownForm
                     intRowCount = .RowCount - 1
 
                     '書式を設定
-                    .Cells(intRowCount, 0, intRowCount, 4).StyleName = C_STYLENAME_TEXT
-                    .Cells(intRowCount, 5, intRowCount, 15).StyleName = C_STYLENAME_CURRENCY
+                    .Cells(intRowCount, enmCol.SeqskCd_NoDisp, intRowCount, enmCol.TokskRm).StyleName = C_STYLENAME_TEXT
+                    .Cells(intRowCount, enmCol.Rental, intRowCount, enmCol.Sum_Zeikomi).StyleName = C_STYLENAME_CURRENCY
 
                     ' 明細用セットする情報
                     decWkSyaTotal = 0
