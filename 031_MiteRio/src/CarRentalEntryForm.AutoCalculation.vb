@@ -88,7 +88,7 @@ Partial Public Class CarRentalEntryForm
                                                                                                        txtKinOtherKin2.Validating, txtKinOtherKin3.Validating
 
         '消費税率のオーバーフローチェック
-        If DirectCast(sender, Control).Name = "txtKinZeiRitu" AndAlso (txtKinZeiRitu.Value.Value < 0 Or txtKinZeiRitu.Value.Value > 255) Then
+        If DirectCast(sender, Control).Name = "txtKinZeiRitu" AndAlso (txtKinZeiRitu.Value.Value < C_ZEIRITU_MIN Or txtKinZeiRitu.Value.Value > C_ZEIRITU_MAX) Then
             ' Outside 0–255 the totals are not refreshed and Modified stays set, so the next
             ' Validating of this field still recomputes.
             Exit Sub
@@ -380,9 +380,9 @@ Partial Public Class CarRentalEntryForm
         End With
 
         With txtKasiNinzu                   '貸出人数
-            .orgMinValue = 1
-            .orgMaxValue = 99
-            .SetInputFields(2, 0, "")
+            .orgMinValue = C_NINZU_MIN
+            .orgMaxValue = C_NINZU_MAX
+            .SetInputFields(C_NINZU_KETA_MAX, 0, "")
             .SetDisplayFields(0, ",")
             .ValueSign = ValueSignControl.Positive
         End With
@@ -423,9 +423,9 @@ Partial Public Class CarRentalEntryForm
         End With
 
         With txtSiyoOutKyori               '使用期間　出庫距離
-            .orgMinValue = 0
-            .orgMaxValue = 9999999
-            .SetInputFields(7, 0, "")
+            .orgMinValue = C_SIYO_KYORI_MIN
+            .orgMaxValue = C_SIYO_KYORI_MAX
+            .SetInputFields(C_SIYO_KYORI_KETA_MAX, 0, "")
             .SetDisplayFields(0, ",")
             .ValueSign = ValueSignControl.Positive
         End With
@@ -436,25 +436,25 @@ Partial Public Class CarRentalEntryForm
         End With
 
         With txtSiyoInKyori               '使用期間　入庫距離
-            .orgMinValue = 0
-            .orgMaxValue = 9999999
-            .SetInputFields(7, 0, "")
+            .orgMinValue = C_SIYO_KYORI_MIN
+            .orgMaxValue = C_SIYO_KYORI_MAX
+            .SetInputFields(C_SIYO_KYORI_KETA_MAX, 0, "")
             .SetDisplayFields(0, ",")
             .ValueSign = ValueSignControl.Positive
         End With
 
         With txtSiyoDiffHour                '使用期間差　時間
-            .orgMinValue = 0
-            .orgMaxValue = 99999
-            .SetInputFields(5, 0, "")
+            .orgMinValue = C_SIYO_HOUR_MIN
+            .orgMaxValue = C_SIYO_HOUR_MAX
+            .SetInputFields(C_SIYO_HOUR_KETA_MAX, 0, "")
             .SetDisplayFields(0, ",")
             .ValueSign = ValueSignControl.Positive
         End With
 
         With txtSiyoDiffMinute               '使用期間差　分
-            .orgMinValue = 0
-            .orgMaxValue = 59
-            .SetInputFields(2, 0, "")
+            .orgMinValue = C_SIYO_MINUTE_MIN
+            .orgMaxValue = C_SIYO_MINUTE_MAX
+            .SetInputFields(C_SIYO_MINUTE_KETA_MAX, 0, "")
             .SetDisplayFields(0, ",")
             .ValueSign = ValueSignControl.Positive
         End With
@@ -468,9 +468,9 @@ Partial Public Class CarRentalEntryForm
         End With
 
         With txtKinKihonHour              '基本料金　時間
-            .orgMinValue = 0
-            .orgMaxValue = 999
-            .SetInputFields(3, 0, "")
+            .orgMinValue = C_KIHON_HOUR_MIN
+            .orgMaxValue = C_KIHON_HOUR_MAX
+            .SetInputFields(C_KIHON_HOUR_KETA_MAX, 0, "")
             .SetDisplayFields(0, ",")
             .ValueSign = ValueSignControl.Positive
         End With
@@ -490,10 +490,10 @@ Partial Public Class CarRentalEntryForm
         End With
 
         With txtKinOverHour               '超過料金　時間
-            .orgMinValue = 0
-            .orgMaxValue = 999
-            .SetInputFields(3, 2, "")
-            .SetDisplayFields(2, ",")
+            .orgMinValue = C_OVER_HOUR_MIN
+            .orgMaxValue = C_OVER_HOUR_MAX
+            .SetInputFields(C_OVER_HOUR_KETA_MAX, C_OVER_HOUR_KETA_SYOSU, "")
+            .SetDisplayFields(C_OVER_HOUR_KETA_SYOSU, ",")
             .ValueSign = ValueSignControl.Positive
         End With
 
@@ -512,9 +512,9 @@ Partial Public Class CarRentalEntryForm
         End With
 
         With txtKinOverKmKm               '超過距離料金　距離
-            .orgMinValue = 0
-            .orgMaxValue = 999
-            .SetInputFields(3, 0, "")
+            .orgMinValue = C_OVER_KYORI_MIN
+            .orgMaxValue = C_OVER_KYORI_MAX
+            .SetInputFields(C_OVER_KYORI_KETA_MAX, 0, "")
             .SetDisplayFields(0, ",")
             .ValueSign = ValueSignControl.Positive
         End With
@@ -536,10 +536,10 @@ Partial Public Class CarRentalEntryForm
         ' Four whole digits and two decimals. The fuel amount is recomputed from this and
         ' txtKinGasTanka whenever either changes.
         With txtKinGasLiter               '燃料代　数量
-            .orgMinValue = 0
-            .orgMaxValue = 9999
-            .SetInputFields(4, 2, "")
-            .SetDisplayFields(2, ",")
+            .orgMinValue = C_GAS_MIN
+            .orgMaxValue = C_GAS_MAX
+            .SetInputFields(C_GAS_KETA_MAX, C_GAS_KETA_SYOSU, "")
+            .SetDisplayFields(C_GAS_KETA_SYOSU, ",")
             .ValueSign = ValueSignControl.Positive
         End With
 
@@ -650,9 +650,9 @@ Partial Public Class CarRentalEntryForm
         End With
 
         With txtKinZeiRitu                  '料金　消費税率
-            .orgMinValue = 0
-            .orgMaxValue = 255
-            .SetInputFields(3, 0, "")
+            .orgMinValue = C_ZEIRITU_MIN
+            .orgMaxValue = C_ZEIRITU_MAX
+            .SetInputFields(C_ZEIRITU_KETA_MAX, 0, "")
             .SetDisplayFields(0, ",")
             .ValueSign = ValueSignControl.Positive
 
