@@ -283,7 +283,7 @@ Partial Public Class FRM_LZ12_001
 
             ' AddSpdRow appends m_spdRows rows per call, and the same count later sets how many
             ' trailing rows stay frozen.
-            m_spdRows = 1
+            m_spdRows = C_SPD_ROWS
 
             Dim spdSheet As SheetView = Me.spdMain.ActiveSheet
 
