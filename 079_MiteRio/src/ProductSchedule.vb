@@ -318,15 +318,15 @@ Public Class ProductSchedule
             End If
 
             With spdMain.Sheets(0)
-                ' TokskRm + 6 is column 9, KasiSur. The header text is split over three lines to
+                ' The header text of the KasiSur column is split over three lines to
                 ' fit the narrow column.
-                .ColumnHeader.Cells(0, enmCol.TokskRm + 6).Text = "本日" _
+                .ColumnHeader.Cells(0, enmCol.KasiSur).Text = "本日" _
                     & vbCrLf & "貸出中" _
                     & vbCrLf & "数量"
 
                 ' Seven trailing frozen rows keep the C_LINES_GOKEI totals rows visible while
                 ' scrolling.
-                .FrozenTrailingRowCount = 7
+                .FrozenTrailingRowCount = C_LINES_GOKEI
                 ' JDataNo holds the order key read on double-click and is never shown.
                 .Columns(enmCol.JDataNo).Visible = False
             End With
@@ -544,12 +544,11 @@ Public Class ProductSchedule
             If SetColumn_Kikan(sunColList, satColList) < 0 Then Exit Function
 
             m_sht.RowHeader.Visible = False
-            ' Order rows come first, and the seven totals rows follow in enmRow_Gokei order. This
-            ' 7 must stay equal to C_LINES_GOKEI and FrozenTrailingRowCount so the totals stay
-            ' pinned at the bottom.
-            m_sht.RowCount = RentalForecastModule.m_meiRent.Count + 7
+            ' Order rows come first, and the C_LINES_GOKEI totals rows follow in enmRow_Gokei order,
+            ' as many as FrozenTrailingRowCount, so the totals stay pinned at the bottom.
+            m_sht.RowCount = RentalForecastModule.m_meiRent.Count + C_LINES_GOKEI
 
-            m_sht.Cells(0, (enmCol.TokskCd), m_sht.RowCount - 1, enmCol.TokskCd).StyleName = C_STYLENAME_TEXT
+            m_sht.Cells(0, enmCol.TokskCd, m_sht.RowCount - 1, enmCol.TokskCd).StyleName = C_STYLENAME_TEXT
             m_sht.Cells(0, enmCol.TokskRm, m_sht.RowCount - 1, enmCol.TokskRm).StyleName = C_STYLENAME_TEXT
             m_sht.Cells(0, enmCol.HaitYmd, m_sht.RowCount - 1, enmCol.HaitYmd).StyleName = C_STYLENAME_TEXT
             m_sht.Cells(0, enmCol.HaitTime, m_sht.RowCount - 1, enmCol.HaitTime).StyleName = C_STYLENAME_TEXT
