@@ -67,8 +67,7 @@ Module PurchaseSlipBuilder
             ' The day after the previous closing is the first billable day and is the lower bound
             ' for rental periods.
             Dim DtPre As Date = Com06_ToDate(m_PreSimeYmd, False)
-            Dim DtPre2 As Date = DtPre.AddDays(1)
-            m_PreSimeYmd_NextDay = DtPre2.ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo)
+            m_PreSimeYmd_NextDay = DtPre.AddDays(1).ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo)
             '-- 仕入処理対象の取引先データ取得
             lngRtn = Read_WLS10_SIHA_SIME_2(ds_UriDef, PO_ErrMsg)
             If lngRtn < RTN_OK Then
