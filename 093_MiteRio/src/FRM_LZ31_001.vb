@@ -435,11 +435,9 @@ Public Class FRM_LZ31_001
                 Call Me.spdMain.Sheets.RemoveAt(1)
             Next
 
-            '20101020 障害番号46対応 begin -------------------------------------------------------------------
             '全集計開始前に処理小窓を表示する
             m_frmSyori = New FRM_COM09_001(Me, True, New String() {"データ取得中", "データ表示中"})
             m_frmSyori.SetBarValue(1, 0, 0)
-            '20101020 障害番号46対応 end ---------------------------------------------------------------------
 
             ' データ取得
             If GetTanaListData() < 0 Then Exit Sub
