@@ -1658,7 +1658,7 @@ Module MDL_LZ12_001
             SQL.AppendLine(" '' AS HIN_SYU_CD,")
             SQL.AppendLine(" '' AS START_YMD,")
             SQL.AppendLine(" '' AS HIN_SYU_RM,")
-            SQL.AppendLine(" '' AS JYU_NO,") '2017/08/04追加 No.318（整備完了伝票では冗長だが表示が壊れないように合わせる)
+            SQL.AppendLine(" '' AS JYU_NO,") '2017/08/04追加（整備完了伝票では冗長だが表示が壊れないように合わせる)
             SQL.AppendLine(" '' AS BIKOU ")
 
             SQL.AppendLine("FROM ")
