@@ -65,8 +65,8 @@ Module EstimateReport
             ' tax-exclusive amount is used.
             If MDL_LU03_Main.m_Joken.ZeiKomi Then
                 '税込の場合のSQL
-                fldList.Add("CASE H.TAX_PROC_FL WHEN " & CStr(2) & " THEN B.KIN ELSE (B.ZEIOFF+B.IKKATUZEI) END AS KIN")
-                fldList.Add("CASE H.TAX_PROC_FL WHEN " & CStr(2) & " THEN B.KIHON_KIN ELSE (B.KIHON_ZEIOFF+B.KIHON_IKKATUZEI) END AS KIHON_KIN")
+                fldList.Add("CASE H.TAX_PROC_FL WHEN " & FKDef.genmTaxProcFl.DenUti & " THEN B.KIN ELSE (B.ZEIOFF+B.IKKATUZEI) END AS KIN")
+                fldList.Add("CASE H.TAX_PROC_FL WHEN " & FKDef.genmTaxProcFl.DenUti & " THEN B.KIHON_KIN ELSE (B.KIHON_ZEIOFF+B.KIHON_IKKATUZEI) END AS KIHON_KIN")
             Else
                 '税抜の場合のSQL
                 fldList.Add(" (B.ZEIOFF) AS KIN")
@@ -252,9 +252,9 @@ Exit_Function:
                     sdf.KeyCd_SQL = "H.MIT_STATE"
                     ' 10, 1 and 0 map to the same labels as the 状況 header cell and the status
                     ' filter; any other value gives an empty name.
-                    sdf.KeyNm_SQL = "CASE H.MIT_STATE WHEN " & CStr(10) & " THEN '仮見積'"
-                    sdf.KeyNm_SQL &= "WHEN " & CStr(1) & " THEN '見積' "
-                    sdf.KeyNm_SQL &= "WHEN " & CStr(0) & " THEN '失注' ELSE '' END AS MIT_STATE_NM"
+                    sdf.KeyNm_SQL = "CASE H.MIT_STATE WHEN " & FKDef.genmMitState.KariMitumori & " THEN '仮見積'"
+                    sdf.KeyNm_SQL &= "WHEN " & FKDef.genmMitState.Mitumori & " THEN '見積' "
+                    sdf.KeyNm_SQL &= "WHEN " & FKDef.genmMitState.Sittyu & " THEN '失注' ELSE '' END AS MIT_STATE_NM"
                     sdf.Sort_SQL = "H.MIT_STATE"
                     sdf.KeyCd_FieldNm = "MIT_STATE"
                     sdf.KeyNm_FieldNm = "MIT_STATE_NM"
@@ -376,7 +376,7 @@ Exit_Function:
             sql.AppendLine(" B.DENKU_CD <> 'C90' AND ") '注意
             ' Lines with LOSS_FL 1 are left out unless MeisaiLoss is set.
             If .MeisaiLoss = False Then
-                sql.AppendLine(" B.LOSS_FL <> " & CStr(1) & " AND ")
+                sql.AppendLine(" B.LOSS_FL <> " & FKDef.genmMitLossFl.Sittyu & " AND ")
             End If
             ' Lines with DENKU_CD CA1 to CA4 are left out unless MeisaiKei is set.
             If .MeisaiKei = False Then
@@ -392,11 +392,11 @@ Exit_Function:
                 If .JyuRelay_Ari = True Then
                     sql.AppendLine( _
                         " H.JYU_RELAY_FL <> " & _
-                            CStr(0) & " AND ")
+                            FKDef.genmJyuRelayFl.Nasi & " AND ")
                 ElseIf .JyuRelay_Nasi = True Then
                     sql.AppendLine( _
                         " H.JYU_RELAY_FL <> " & _
-                        CStr(1) & " AND ")
+                        FKDef.genmJyuRelayFl.Ari & " AND ")
                 End If
             End If
             ' Rental selects HIN_SYU_BNR 101 and above; otherwise the below-101 condition is
@@ -406,11 +406,11 @@ Exit_Function:
                 If MDL_LU03_Main.m_Joken.Rental = True Then
                     sql.AppendLine( _
                         " (HNS.HIN_SYU_BNR >= " & _
-                        CStr(101) & ") AND ")
+                        FKDef.genmHinSyuBnr.Rental & ") AND ")
                 Else
                     sql.AppendLine( _
                         " (HNS.HIN_SYU_BNR < " & _
-                        CStr(101) & ") AND ")
+                        FKDef.genmHinSyuBnr.Rental & ") AND ")
                 End If
             End If
             ' Each bound is applied only when set, so a range can be open at either end.
@@ -426,13 +426,13 @@ Exit_Function:
             If Not (.MitStateKari And .MitStateMitumori And .MitStateSittyu) Then
                 Dim subCondition As New List(Of String)
                 If .MitStateKari Then
-                    subCondition.Add("H.MIT_STATE = " & CStr(10))
+                    subCondition.Add("H.MIT_STATE = " & FKDef.genmMitState.KariMitumori)
                 End If
                 If .MitStateMitumori Then
-                    subCondition.Add("H.MIT_STATE = " & CStr(1))
+                    subCondition.Add("H.MIT_STATE = " & FKDef.genmMitState.Mitumori)
                 End If
                 If .MitStateSittyu Then
-                    subCondition.Add("H.MIT_STATE = " & CStr(0))
+                    subCondition.Add("H.MIT_STATE = " & FKDef.genmMitState.Sittyu)
                 End If
                 ' A single status is written without parentheses; two or more are wrapped so
                 ' the OR does not bind across the surrounding ANDs.
@@ -461,13 +461,13 @@ Exit_Function:
             If Not (.NyukojiChk And .SyukkojiChk And .MukouCk) Then
                 Dim subCondition As New List(Of String)
                 If .NyukojiChk Then
-                    subCondition.Add("TK.HOSYO_SEIQ_FL = " & CStr(1))
+                    subCondition.Add("TK.HOSYO_SEIQ_FL = " & FKDef.genmHosyoSeqFl.Nyu)
                 End If
                 If .SyukkojiChk Then
-                    subCondition.Add("TK.HOSYO_SEIQ_FL  = " & CStr(0))
+                    subCondition.Add("TK.HOSYO_SEIQ_FL  = " & FKDef.genmHosyoSeqFl.Syu)
                 End If
                 If .MukouCk Then
-                    subCondition.Add("TK.HOSYO_SEIQ_FL  = " & CStr(2))
+                    subCondition.Add("TK.HOSYO_SEIQ_FL  = " & FKDef.genmHosyoSeqFl.Mukou)
                 End If
                 If subCondition.Count = 1 Then
                     sql.AppendLine(subCondition(0) & " AND ")
@@ -582,7 +582,7 @@ Exit_Function:
             ' ZEIDEN_FL 1 are left out.
             If .ZeiKomi = False Then
                 '税抜き チェックが外れているときは、税込の伝票を除く
-                sql.AppendLine(" NOT DN.ZEIDEN_FL = " & CStr(1) & " AND ")
+                sql.AppendLine(" NOT DN.ZEIDEN_FL = " & FKDef.genmZeidenFl.Denpyou & " AND ")
             End If
 
         End With
@@ -628,12 +628,12 @@ Exit_Function:
                             "JG.KAISYA_CD = '" & gstrKaiCd & "' ")
         '配達区分
         sql.AppendLine("LEFT JOIN M37_HAIHEN AS HaitKB ON " & _
-                            " HaitKB.HAIHEN_FL =  " & CStr(0) & " AND " & _
+                            " HaitKB.HAIHEN_FL =  " & FKDef.genmKB_HAIHEN.Haisya & " AND " & _
                             " HaitKB.HAIHEN_CD = B.HAIT_KBN AND " & _
                             "HaitKB.KAISYA_CD = '" & gstrKaiCd & "' ")
         '返却区分
         sql.AppendLine("LEFT JOIN M37_HAIHEN AS HenkKB ON " & _
-                            " HenkKB.HAIHEN_FL =  " & CStr(1) & " AND " & _
+                            " HenkKB.HAIHEN_FL =  " & FKDef.genmKB_HAIHEN.Henpin & " AND " & _
                             " HenkKB.HAIHEN_CD = B.HENK_KBN AND " & _
                             "HenkKB.KAISYA_CD = '" & gstrKaiCd & "' ")
         '課税区分
@@ -702,11 +702,11 @@ Exit_Function:
         sql.AppendLine("  IsNull(Kihon.GENKA, 0) AS KIHON_GENKA, ")
         sql.AppendLine("  Normal.* ")
         sql.AppendLine(" FROM ")
-        sql.AppendLine("  (SELECT * FROM D02_MIT_BD WHERE GYO_SYU_FL = " & CStr(0) & ") AS Normal ")
+        sql.AppendLine("  (SELECT * FROM D02_MIT_BD WHERE GYO_SYU_FL = " & FKDef.genmGyoSyuFl.Meisai & ") AS Normal ")
         sql.AppendLine(" LEFT JOIN ")
         ' Assumes at most one basic-charge line per MDATA_NO and MMEI_SEQ; each extra match
         ' repeats the normal line and its amounts.
-        sql.AppendLine("  (SELECT * FROM D02_MIT_BD WHERE GYO_SYU_FL = " & CStr(1) & ") AS Kihon ON ")
+        sql.AppendLine("  (SELECT * FROM D02_MIT_BD WHERE GYO_SYU_FL = " & FKDef.genmGyoSyuFl.KihonLine & ") AS Kihon ON ")
         sql.AppendLine("  Kihon.MDATA_NO = Normal.MDATA_NO And Kihon.MMEI_SEQ = Normal.MMEI_SEQ AND Kihon.KAISYA_CD = '" & gstrKaiCd & "'")
         ' The company code on B is tested in this outer ON; the normal-line subquery itself
         ' reads every company.
@@ -822,9 +822,9 @@ Exit_Function:
                     ' Cast to text; SetOtherValue reads every KEYn_CD with CStr and compares
                     ' the strings.
                     keyCdSQL = "CAST(H.MIT_STATE AS varchar)"
-                    keyNmSQL = "(CASE H.MIT_STATE WHEN " & CStr(10) & " " & _
+                    keyNmSQL = "(CASE H.MIT_STATE WHEN " & FKDef.genmMitState.KariMitumori & " " & _
                                             "THEN '仮見積' " & _
-                                            "WHEN " & CStr(1) & " " & _
+                                            "WHEN " & FKDef.genmMitState.Mitumori & " " & _
                                             "THEN '見積' " & _
                                             "ELSE '失注' END)"
                 Case "受注確度"
@@ -877,8 +877,8 @@ Exit_Function:
         sql.AppendLine(" (B.SUR) AS SUR, ")
         If m_Joken.ZeiKomi Then
             '税込の場合のSQL
-            sql.AppendLine("CASE H.TAX_PROC_FL WHEN " & CStr(2) & " THEN B.KIN ELSE (B.ZEIOFF+B.IKKATUZEI) END AS NORMAL_KIN,")
-            sql.AppendLine("CASE H.TAX_PROC_FL WHEN " & CStr(2) & " THEN B.KIHON_KIN ELSE (B.KIHON_ZEIOFF+B.KIHON_IKKATUZEI) END AS KIHON_KIN,")
+            sql.AppendLine("CASE H.TAX_PROC_FL WHEN " & FKDef.genmTaxProcFl.DenUti & " THEN B.KIN ELSE (B.ZEIOFF+B.IKKATUZEI) END AS NORMAL_KIN,")
+            sql.AppendLine("CASE H.TAX_PROC_FL WHEN " & FKDef.genmTaxProcFl.DenUti & " THEN B.KIHON_KIN ELSE (B.KIHON_ZEIOFF+B.KIHON_IKKATUZEI) END AS KIHON_KIN,")
         Else
             sql.AppendLine(" (B.ZEIOFF) AS NORMAL_KIN, ")
             sql.AppendLine(" (B.KIHON_ZEIOFF) AS KIHON_KIN, ")
@@ -2104,8 +2104,8 @@ Exit_Function:
                 celDef.cellWidth = 70
             Case "税処理区分"
                 celDef.fieldSQL = "(CASE H.TAX_PROC_FL "
-                celDef.fieldSQL &= " WHEN " & CStr(0) & " THEN '請求時外税' "
-                celDef.fieldSQL &= " WHEN " & CStr(1) & " THEN '伝票毎外税' "
+                celDef.fieldSQL &= " WHEN " & FKDef.genmTaxProcFl.SeiqSoto & " THEN '請求時外税' "
+                celDef.fieldSQL &= " WHEN " & FKDef.genmTaxProcFl.DenSoto & " THEN '伝票毎外税' "
                 celDef.fieldSQL &= " ELSE '税計算なし' END) AS TAX_PROC_FL_NM"
                 celDef.fieldNm = "TAX_PROC_FL_NM"
                 celDef.cellWidth = 100
@@ -2217,9 +2217,9 @@ Exit_Function:
                 celDef.fieldNm = "YUKOKIGEN_NM"
                 celDef.cellWidth = 150
             Case "状況"
-                celDef.fieldSQL = "CASE H.MIT_STATE WHEN " & CStr(10) & " THEN '仮見積' "
-                celDef.fieldSQL &= "WHEN " & CStr(1) & " THEN '見積' "
-                celDef.fieldSQL &= "WHEN " & CStr(0) & " THEN '失注' ELSE '' END AS MIT_STATE_NM"
+                celDef.fieldSQL = "CASE H.MIT_STATE WHEN " & FKDef.genmMitState.KariMitumori & " THEN '仮見積' "
+                celDef.fieldSQL &= "WHEN " & FKDef.genmMitState.Mitumori & " THEN '見積' "
+                celDef.fieldSQL &= "WHEN " & FKDef.genmMitState.Sittyu & " THEN '失注' ELSE '' END AS MIT_STATE_NM"
                 celDef.fieldNm = "MIT_STATE_NM"
                 celDef.cellWidth = 50
             Case "受注確度"
@@ -2232,11 +2232,11 @@ Exit_Function:
                 celDef.cellType = enmCellType.RightTxt
                 celDef.cellWidth = 54
             Case "失注"
-                celDef.fieldSQL = "CASE B.LOSS_FL WHEN " & CStr(1) & " THEN '失注' ELSE '' END AS LOSS_FL_NM"
+                celDef.fieldSQL = "CASE B.LOSS_FL WHEN " & FKDef.genmMitLossFl.Sittyu & " THEN '失注' ELSE '' END AS LOSS_FL_NM"
                 celDef.fieldNm = "LOSS_FL_NM"
                 celDef.cellWidth = 54
             Case "受注済"
-                celDef.fieldSQL = "CASE B.JYU_SUMI_FL WHEN " & CStr(1) & " THEN '受注済' ELSE '' END AS JYU_SUMI_FL_NM"
+                celDef.fieldSQL = "CASE B.JYU_SUMI_FL WHEN " & FKDef.genmJyuSumiFl.JyutyuZumi & " THEN '受注済' ELSE '' END AS JYU_SUMI_FL_NM"
                 celDef.fieldNm = "JYU_SUMI_FL_NM"
                 celDef.cellWidth = 70
             Case "伝区"
@@ -2373,7 +2373,7 @@ Exit_Function:
                 celDef.fieldNm = "CHG_YMD"
                 celDef.cellWidth = 84
             Case "付属品"
-                celDef.fieldSQL = "(CASE B.SET_OYAKO_FL WHEN " & CStr(2) & " THEN '■' ELSE '' END) AS SET_OYAKO_FL"
+                celDef.fieldSQL = "(CASE B.SET_OYAKO_FL WHEN " & 2 & " THEN '■' ELSE '' END) AS SET_OYAKO_FL"
                 celDef.fieldNm = "SET_OYAKO_FL"
                 celDef.cellWidth = 70
                 celDef.cellType = enmCellType.CenterTxt
@@ -2384,8 +2384,8 @@ Exit_Function:
                 celDef.cellType = enmCellType.RightTxt
             Case "保証請求区"
                 celDef.fieldSQL = " (CASE TK.HOSYO_SEIQ_FL "
-                celDef.fieldSQL &= "WHEN " & CStr(0) & " THEN '出庫時'"
-                celDef.fieldSQL &= "WHEN " & CStr(1) & " THEN '入庫時'"
+                celDef.fieldSQL &= "WHEN " & FKDef.genmHosyoSeqFl.Syu & " THEN '出庫時'"
+                celDef.fieldSQL &= "WHEN " & FKDef.genmHosyoSeqFl.Nyu & " THEN '入庫時'"
                 celDef.fieldSQL &= "ELSE '無効'END) AS HOSYO_SEIQ_NM"
                 celDef.fieldNm = "HOSYO_SEIQ_NM"
                 celDef.cellWidth = 120
@@ -2704,12 +2704,12 @@ Exit_Function:
                                 "GE.KAISYA_CD = '" & gstrKaiCd & "' ")
             '配区
             sql.AppendLine("LEFT JOIN M37_HAIHEN AS HaitKB ON " & _
-                             " HaitKB.HAIHEN_FL =  " & CStr(0) & " AND " & _
+                             " HaitKB.HAIHEN_FL =  " & FKDef.genmKB_HAIHEN.Haisya & " AND " & _
                              " HaitKB.HAIHEN_CD = B.HAIT_KBN AND " & _
                              "HaitKB.KAISYA_CD = '" & gstrKaiCd & "' ")
             '返区
             sql.AppendLine("LEFT JOIN M37_HAIHEN AS HenkKB ON " & _
-                             " HenkKB.HAIHEN_FL =  " & CStr(1) & " AND " & _
+                             " HenkKB.HAIHEN_FL =  " & FKDef.genmKB_HAIHEN.Henpin & " AND " & _
                              " HenkKB.HAIHEN_CD = B.HENK_KBN AND " & _
                              "HenkKB.KAISYA_CD = '" & gstrKaiCd & "' ")
             '伝区
