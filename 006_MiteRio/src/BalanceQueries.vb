@@ -304,14 +304,14 @@ Module BalanceQueries
             .AppendLine("TUR.DEN_YMD <= '" & SqlStr(m_Joken.Kikan) & "' AND ")
             .AppendLine("TUR.SEQSK_CD = ZAN.SEQSK_CD AND ")
             ' Only rows with KEIJO_FL = 1 are counted.
-            .AppendLine(" TUR.KEIJO_FL = " & CInt(1) & " AND ")
+            .AppendLine(" TUR.KEIJO_FL = " & CInt(genmKeijoFl.Zumi) & " AND ")
             .AppendLine(" TUR.KAISYA_CD = '" & SqlStr(gstrKaiCd) & "' ")
 
             ' The inner join drops any slip whose DENKU_CD has no C06_DENKU row with a non-zero
             ' URIK_FUGO and GENKAKE_FL = 1.
             .AppendLine(" INNER JOIN C06_DENKU AS DN ON ")
-            .AppendLine(" DN.URIK_FUGO <> " & CInt(0) & " AND ")
-            .AppendLine(" DN.GENKAKE_FL =" & CInt(1) & " AND ")
+            .AppendLine(" DN.URIK_FUGO <> " & 0 & " AND ")
+            .AppendLine(" DN.GENKAKE_FL =" & CInt(genmGenKakeFl.Kake) & " AND ")
             .AppendLine(" DN.DENKU_CD = TUR.DENKU_CD AND DN.KAISYA_CD = '" & SqlStr(gstrKaiCd) & "' ")
             .AppendLine(") AS RUI ")
             .AppendLine("GROUP BY SEQSK_CD ")
@@ -346,12 +346,12 @@ Module BalanceQueries
             .AppendLine("TUR.DEN_YMD > ZAN.ST_URZN_YMD AND ")
             .AppendLine("TUR.DEN_YMD <= '" & SqlStr(m_Joken.Kikan) & "' AND ")
             .AppendLine("TUR.SEQSK_CD = ZAN.SEQSK_CD AND ")
-            .AppendLine(" TUR.KEIJO_FL = " & CInt(1) & " AND ")
+            .AppendLine(" TUR.KEIJO_FL = " & CInt(genmKeijoFl.Zumi) & " AND ")
             .AppendLine(" TUR.KAISYA_CD = '" & SqlStr(gstrKaiCd) & "' ")
 
             .AppendLine(" INNER JOIN C06_DENKU AS DN ON ")
-            .AppendLine(" DN.URIK_FUGO <> " & CInt(0) & " AND ")
-            .AppendLine(" DN.GENKAKE_FL =" & CInt(1) & " AND ")
+            .AppendLine(" DN.URIK_FUGO <> " & 0 & " AND ")
+            .AppendLine(" DN.GENKAKE_FL =" & CInt(genmGenKakeFl.Kake) & " AND ")
             .AppendLine(" DN.DENKU_CD = TUR.DENKU_CD AND DN.KAISYA_CD = '" & SqlStr(gstrKaiCd) & "' ")
             .AppendLine(") AS RUI ")
             .AppendLine("GROUP BY SEQSK_CD ")
