@@ -53,7 +53,7 @@ Partial Public Class FRM_LU10_001
                 .Initialize()
 
                 'D11_URI_HDの検索条件(更新対象のHEADER取得用)
-                .DenNo_Fr = CStr(999999999)
+                .DenNo_Fr = "999999999"
                 .DenNo_To = .DenNo_Fr
                 .GenkakeFl = FKDef.genmGenKakeFl.Kake
 

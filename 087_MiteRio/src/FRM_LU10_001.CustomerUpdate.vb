@@ -118,7 +118,7 @@ Partial Public Class FRM_LU10_001
             strSql.AppendLine(" KEIZOKU_TIME = '" & PI_MntYmd & "', ")
             strSql.AppendLine(" KEIZOKU_GO_HENKO_FL = 0, ")
             strSql.AppendLine(" SEIQ_SIM_YMD = '" & Com06_DDto99(txtSimeYmd.Text) & "', ")
-            strSql.AppendLine(" SEIQ_FL = " & CStr(0) & ", ")
+            strSql.AppendLine(" SEIQ_FL = " & 0 & ", ")
             strSql.AppendLine(" SIME_TIME = '" & PI_MntYmd & "', ")
             strSql.AppendLine(" SIME_GO_HENKO_FL = 0, ")
             strSql.AppendLine(" MNT_YMD = '" & PI_MntYmd & "', ")
@@ -333,7 +333,7 @@ Partial Public Class FRM_LU10_001
             strSql.AppendLine("  M32.TOKSK_CD = M32.SEQSK_CD AND ")
             strSql.AppendLine("  M32.TOKSK_CD = H.TOKSK_CD AND M32.KAISYA_CD = '" & gstrKaiCd & "'")
             strSql.AppendLine("WHERE ")
-            strSql.AppendLine(" B.SYUKKA_FL <> " & CStr(1) & " AND ")
+            strSql.AppendLine(" B.SYUKKA_FL <> " & FKDef.genmSyukkaFl.All & " AND ")
             strSql.AppendLine(" B.DENKU_CD <> '490' AND ")
             ' Only order headers dated on or before the entered cutoff date count. The WHERE tests
             ' B's columns, so a header with no matching body row drops out despite the LEFT JOIN.

@@ -182,9 +182,9 @@ Partial Public Class FRM_LU10_001
             tmpSb.AppendLine(" M32_TOKSK AS M32 ")
 
             tmpSb.AppendLine("WHERE ")
-            tmpSb.AppendLine(" M32.SIYO_KBN <> " & 0 & " AND ")
-            tmpSb.AppendLine(" M32.GENKAKE_FL = " & 1 & " AND ")
-            tmpSb.AppendLine(" M32.SIME_TYPE = " & 0 & " AND ")
+            tmpSb.AppendLine(" M32.SIYO_KBN <> " & FKDef.genmSiyoKbn.SiyoOff & " AND ")
+            tmpSb.AppendLine(" M32.GENKAKE_FL = " & FKDef.genmGenKakeFl.Kake & " AND ")
+            tmpSb.AppendLine(" M32.SIME_TYPE = " & FKDef.genmSimeType.Tuki & " AND ")
 
             ' The three closing-date tests are ORed, so they are bracketed; without the
             ' parentheses AND binds tighter and the other filters would apply to only one of them.
@@ -302,10 +302,10 @@ Partial Public Class FRM_LU10_001
             tmpSb.AppendLine("   M32.KAISYA_CD = '" & gstrKaiCd & "' ")
 
             tmpSb.AppendLine("WHERE ")
-            tmpSb.AppendLine(" D11.GENKAKE_FL = " & 1 & " AND ")
-            tmpSb.AppendLine(" D11.KEIJO_FL = " & 1 & " AND ")
+            tmpSb.AppendLine(" D11.GENKAKE_FL = " & FKDef.genmGenKakeFl.Kake & " AND ")
+            tmpSb.AppendLine(" D11.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND ")
             tmpSb.AppendLine(" D11.SIME_YMD = '" & Com06.Com06_DDto99(txtSimeYmd.Text) & "' AND ")
-            tmpSb.AppendLine(" D11.SIME_TYPE = " & 0 & " AND ")
+            tmpSb.AppendLine(" D11.SIME_TYPE = " & FKDef.genmSimeType.Tuki & " AND ")
 
             '入力された条件をwhere句に追記
             If Trim(txtSeqskCd_Fr.Text) <> "" Then            '請求書コード(自)
