@@ -364,9 +364,9 @@ Partial Public Class FRM_DL13_001
             ' out, and every grouped SUR is above zero.
             SQL.AppendLine(" (D08.SYUKKA_SUR - IsNull(HEN.HENK_SUR, 0)) > 0 AND ")
             '商品種別
-            SQL.AppendLine(" M62.HIN_SYU_BNR >= " & 101 & " AND ")
+            SQL.AppendLine(" M62.HIN_SYU_BNR >= " & FKDef.genmHinSyuBnr.Rental & " AND ")
             '納品時の引き取る商品
-            SQL.AppendLine(" M52.NOUHIN_PRIN_FL = " & 1 & " AND ")
+            SQL.AppendLine(" M52.NOUHIN_PRIN_FL = " & FKDef.genmNohinPrintFL.eisei & " AND ")
             SQL.AppendLine(" D08.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             SQL.AppendLine(" GROUP BY ")
             SQL.AppendLine("  D08.HIN_CD, ")

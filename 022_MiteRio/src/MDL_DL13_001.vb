@@ -415,10 +415,10 @@ Module MDL_DL13_001
 
             '------------------------------------------------------------------------------------------------
             '引取書（伝票、確認書）印字フラグが０以外
-            m_JokenSql.AppendLine(" TK.HIKITORI_PRN_FL <> " & CStr(0) & " AND ")
+            m_JokenSql.AppendLine(" TK.HIKITORI_PRN_FL <> " & FKDef.genmHikitoriPrnFl.None & " AND ")
 
             '納品書印字フラグ（引取書印字時）
-            m_JokenSql.AppendLine(" HN.NOUHIN_PRIN_FL = " & CStr(1) & " AND ")
+            m_JokenSql.AppendLine(" HN.NOUHIN_PRIN_FL = " & FKDef.genmNohinPrintFL.eisei & " AND ")
 
             '------------------------------------------------------------------------------------------------
 
