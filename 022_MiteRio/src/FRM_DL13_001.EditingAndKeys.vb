@@ -47,8 +47,8 @@ Partial Public Class FRM_DL13_001
                     txtItiranNum.SetInputFields(7, FK01.gKetaSUR_SYOSU_DISP, "")
                     ' The accepted range is -9999999 to 9999999, which is at most seven integer
                     ' digits.
-                    txtItiranNum.orgMaxValue = CDec(9999999)
-                    txtItiranNum.orgMinValue = CDec(-9999999)
+                    txtItiranNum.orgMaxValue = 9999999
+                    txtItiranNum.orgMinValue = -9999999
                     m_curEditor = txtItiranNum
                 Case 4  '英数カナ20
                     ' Column 4 holds up to 20 characters. The format is cleared so no input rule
