@@ -501,13 +501,13 @@ EXIT_FUNC:
         ' The dropdown itself never opens. Its button runs the same lookup as F4.
         e.Cancel = True
 
-        Dim M_KYi As New KeyEventArgs(System.Windows.Forms.Keys.F4)
+        Dim keyF4 As New KeyEventArgs(System.Windows.Forms.Keys.F4)
 
         Select Case CType(sender, Control).Name
             Case txtTokskCd.Name                        '取引先CD
-                txtTokskCd_KeyDown(sender, M_KYi)
+                txtTokskCd_KeyDown(sender, keyF4)
             Case txtGenbaCd.Name                        '現場CD
-                txtGenbaCd_KeyDown(sender, M_KYi)
+                txtGenbaCd_KeyDown(sender, keyF4)
         End Select
     End Sub
 
@@ -518,13 +518,13 @@ EXIT_FUNC:
             e.Handled = True
 
             ' A synthetic Space KeyDown reuses the lookup branch of the code's KeyDown handler.
-            Dim M_KYi As New KeyEventArgs(System.Windows.Forms.Keys.Space)
+            Dim keySpace As New KeyEventArgs(System.Windows.Forms.Keys.Space)
             Select Case CType(sender, Control).Name
                 Case txtTokskCd.Name
-                    txtTokskCd_KeyDown(sender, M_KYi)
+                    txtTokskCd_KeyDown(sender, keySpace)
                     '取引先CD
                 Case txtGenbaCd.Name
-                    txtGenbaCd_KeyDown(sender, M_KYi)
+                    txtGenbaCd_KeyDown(sender, keySpace)
                     '現場CD
             End Select
         End If
