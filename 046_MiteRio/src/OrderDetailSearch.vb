@@ -479,7 +479,7 @@ Public Module OrderDetailSearch
 
             sbSql.AppendLine("   JB.JDATA_NO = JH.JDATA_NO AND ")
 
-            sbSql.AppendLine("   JB.GYO_SYU_FL = " & 0 & " AND ")
+            sbSql.AppendLine("   JB.GYO_SYU_FL = " & FKDef.genmGyoSyuFl.Normal & " AND ")
             sbSql.AppendLine("   JB.KAISYA_CD = '" & EscapeSqlText(gstrKaiCd) & "'")
 
             sbSql.AppendLine(" LEFT JOIN M32_TOKSK AS TK ON ")
@@ -504,7 +504,7 @@ Public Module OrderDetailSearch
             ' chain, so it must stay last.
             sbSql.AppendLine(" JB.DENKU_CD NOT IN ('961', '971', '490') AND ")
 
-            sbSql.AppendLine(" JB.GYO_SYU_FL = " & 0 & " AND ")
+            sbSql.AppendLine(" JB.GYO_SYU_FL = " & FKDef.genmGyoSyuFl.Normal & " AND ")
 
             '＜検索条件＞
             If m_JokenFk03JyuMei2.TOKSK_CD.Trim <> "" Then
@@ -557,7 +557,7 @@ Public Module OrderDetailSearch
             ' Requiring HN.KIZAI_FL = 1 also drops lines that have no product master row, because
             ' the LEFT JOIN leaves HN.KIZAI_FL NULL for them. This is on by default in Initialize.
             If m_JokenFk03JyuMei2.chkOnlyCar Then
-                sbSql.AppendLine(" HN.KIZAI_FL = " & 1 & " AND ")
+                sbSql.AppendLine(" HN.KIZAI_FL = " & FKDef.genmKizaiFl.Car & " AND ")
             End If
 
             If m_JokenFk03JyuMei2.LastChgYmd_from.Trim <> "" Then
@@ -587,9 +587,9 @@ Public Module OrderDetailSearch
             If (m_JokenFk03JyuMei2.ShipmentPartialFlag <> m_JokenFk03JyuMei2.SYUKKA_FL_all) Then
                 Select Case True
                     Case m_JokenFk03JyuMei2.ShipmentPartialFlag
-                        sbSql.AppendLine(" JB.SYUKKA_FL <> " & 1 & " AND ")
+                        sbSql.AppendLine(" JB.SYUKKA_FL <> " & FKDef.genmSyukkaFl.All & " AND ")
                     Case m_JokenFk03JyuMei2.SYUKKA_FL_all
-                        sbSql.AppendLine(" JB.SYUKKA_FL = " & 1 & " AND ")
+                        sbSql.AppendLine(" JB.SYUKKA_FL = " & FKDef.genmSyukkaFl.All & " AND ")
                 End Select
             End If
 
