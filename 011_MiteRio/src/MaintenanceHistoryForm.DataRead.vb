@@ -66,7 +66,7 @@ Partial Public Class MaintenanceHistoryForm
             ' Only rows whose LOG_FL is 4 are returned when PI_DelOnly is set; otherwise every
             ' logged version of the record is returned.
             If PI_DelOnly = True Then
-                WW_Sql &= " HL.LOG_FL = " & 4 & " AND "
+                WW_Sql &= " HL.LOG_FL = " & FKDef.genmLogKbn.Delete & " AND "
             End If
             WW_Sql &= " HL.KAISYA_CD = '" & FK01.gstrKaiCd & "' "
             WW_Sql &= "ORDER BY "
