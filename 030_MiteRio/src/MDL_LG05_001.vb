@@ -32,7 +32,7 @@ Module MDL_LG05_001
             PORA_Sql.AppendLine(" SYUKKA.HIN_NM1, ")
             PORA_Sql.AppendLine(" SYUKKA.KIKAKU, ")
             ' SYUKKA_FL is the constant 1 on every row.
-            PORA_Sql.AppendLine(" " & 1 & " AS SYUKKA_FL, ")
+            PORA_Sql.AppendLine(" " & FKDef.genmSyukkaFl.All & " AS SYUKKA_FL, ")
             PORA_Sql.AppendLine(" SUM(SYUKKA.SYUKKA_SUR) AS SUM_SYUKKA_SUR, ")
             PORA_Sql.AppendLine(" SUM(SYUKKA.HEN_SUMI_SUR) AS SUM_HENK_SUR ")
             PORA_Sql.AppendLine("FROM ")
@@ -40,7 +40,7 @@ Module MDL_LG05_001
             PORA_Sql.AppendLine("LEFT JOIN D06_JYU_HD AS JH ON ")
             PORA_Sql.AppendLine(" SYUKKA.JDATA_NO = JH.JDATA_NO AND JH.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' ")
             PORA_Sql.AppendLine("LEFT JOIN D07_JYU_BD AS JB ON ")
-            PORA_Sql.AppendLine(" JB.GYO_SYU_FL = " & 0 & " AND ")
+            PORA_Sql.AppendLine(" JB.GYO_SYU_FL = " & FKDef.genmGyoSyuFl.Normal & " AND ")
             PORA_Sql.AppendLine(" SYUKKA.JDATA_NO = JB.JDATA_NO AND SYUKKA.JMEI_SEQ = JB.JMEI_SEQ AND JB.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' ")
             PORA_Sql.AppendLine("LEFT JOIN M32_TOKSK AS TK ON ")
             PORA_Sql.AppendLine(" TK.TOKSK_CD = SYUKKA.TOKSK_CD AND TK.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' ")
@@ -54,14 +54,14 @@ Module MDL_LG05_001
             ' HNS is left-joined, but this filter is on one of its columns. Shipments with no
             ' matching product-type row have NULL here and fail the comparison, so the join acts
             ' as an inner join.
-            PORA_Sql.AppendLine(" HNS.HIN_SYU_BNR >= " & 101 & " AND ")
+            PORA_Sql.AppendLine(" HNS.HIN_SYU_BNR >= " & FKDef.genmHinSyuBnr.Rental & " AND ")
 
             ' Each optional condition ends in AND, and the company condition after the block
             ' closes the chain, so that condition has to stay last. An empty condition adds no
             ' filter. A summary row whose shipments are all filtered out of Meisai is still shown
             ' as a product row without details.
             With m_Joken
-                If m_Joken.chkMiHenk Then PORA_Sql.AppendLine(" SYUKKA.HEN_SUMI_FL = " & 0 & " AND")
+                If m_Joken.chkMiHenk Then PORA_Sql.AppendLine(" SYUKKA.HEN_SUMI_FL = " & FKDef.genmHenSumiFl.Mi & " AND")
                 If .JyuNo.Trim <> "" Then PORA_Sql.AppendLine(" SYUKKA.JYU_NO = '" & Replace(.JyuNo, "'", "''") & "' AND")
                 ' Dates are compared as strings, and both bounds are inclusive.
                 If .KikanYmdFr.Trim <> "" Then PORA_Sql.AppendLine(" SYUKKA.START_YMD >= '" & Replace(.KikanYmdFr, "'", "''") & "' AND")
@@ -141,7 +141,7 @@ Module MDL_LG05_001
             PORA_Sql.AppendLine(" SYUKKA.HIN_CD, ")
             PORA_Sql.AppendLine(" SYUKKA.HIN_NM1, ")
             PORA_Sql.AppendLine(" SYUKKA.KIKAKU, ")
-            PORA_Sql.AppendLine(" " & 1 & " AS SYUKKA_FL, ")
+            PORA_Sql.AppendLine(" " & FKDef.genmSyukkaFl.All & " AS SYUKKA_FL, ")
             PORA_Sql.AppendLine(" SYUKKA.JDATA_NO, ")
             PORA_Sql.AppendLine(" SYUKKA.JYU_NO, ")
             PORA_Sql.AppendLine(" SYUKKA.JMEI_SEQ, ")
@@ -161,7 +161,7 @@ Module MDL_LG05_001
             PORA_Sql.AppendLine("LEFT JOIN D06_JYU_HD AS JH ON ")
             PORA_Sql.AppendLine(" SYUKKA.JDATA_NO = JH.JDATA_NO AND JH.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' ")
             PORA_Sql.AppendLine("LEFT JOIN D07_JYU_BD AS JB ON ")
-            PORA_Sql.AppendLine(" JB.GYO_SYU_FL = " & 0 & " AND ")
+            PORA_Sql.AppendLine(" JB.GYO_SYU_FL = " & FKDef.genmGyoSyuFl.Normal & " AND ")
             PORA_Sql.AppendLine(" SYUKKA.JDATA_NO = JB.JDATA_NO AND SYUKKA.JMEI_SEQ = JB.JMEI_SEQ AND ")
             PORA_Sql.AppendLine(" JB.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' ")
             PORA_Sql.AppendLine("LEFT JOIN M62_HIN_SYU AS HNS ON ")
@@ -181,8 +181,8 @@ Module MDL_LG05_001
             ' shipment row and its quantities.
             PORA_Sql.AppendLine(" SELECT SYUKKA_DATA_NO, SUM(ZEIOFF) AS ZEIOFF FROM D12_URI_BD  ")
             PORA_Sql.AppendLine("  WHERE ")
-            PORA_Sql.AppendLine("   GYO_SYU_FL = " & 0 & " AND ")
-            PORA_Sql.AppendLine("   SEIBI_FL = " & 0 & " AND ")
+            PORA_Sql.AppendLine("   GYO_SYU_FL = " & FKDef.genmGyoSyuFl.Normal & " AND ")
+            PORA_Sql.AppendLine("   SEIBI_FL = " & FKDef.genmSeibiFl.Normal & " AND ")
             PORA_Sql.AppendLine("   KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' ")
             PORA_Sql.AppendLine("  GROUP BY SYUKKA_DATA_NO ")
             PORA_Sql.AppendLine(" ---------------------------------------------------< 売上集計サブクエリ")
@@ -191,10 +191,10 @@ Module MDL_LG05_001
 
             PORA_Sql.AppendLine("WHERE ")
 
-            PORA_Sql.AppendLine(" HNS.HIN_SYU_BNR >= " & 101 & " AND ")
+            PORA_Sql.AppendLine(" HNS.HIN_SYU_BNR >= " & FKDef.genmHinSyuBnr.Rental & " AND ")
 
             With m_Joken
-                If m_Joken.chkMiHenk Then PORA_Sql.AppendLine(" SYUKKA.HEN_SUMI_FL = " & 0 & " AND")
+                If m_Joken.chkMiHenk Then PORA_Sql.AppendLine(" SYUKKA.HEN_SUMI_FL = " & FKDef.genmHenSumiFl.Mi & " AND")
                 If m_Joken.KikanYmdFr.Trim <> "" Then PORA_Sql.AppendLine(" SYUKKA.START_YMD >= '" & Replace(.KikanYmdFr, "'", "''") & "' AND")
                 If m_Joken.KikanYmdTo.Trim <> "" Then PORA_Sql.AppendLine(" SYUKKA.START_YMD <= '" & Replace(.KikanYmdTo, "'", "''") & "' AND")
                 If .JyuNo.Trim <> "" Then PORA_Sql.AppendLine(" SYUKKA.JYU_NO = '" & Replace(.JyuNo, "'", "''") & "' AND")
