@@ -655,7 +655,7 @@ Module MDL_LS30_001
                 strSQL.AppendLine(" INNER JOIN M64_SIHSK_ZAN AS ZAN ON ")
                 strSQL.AppendLine(" ZAN.SIHSK_CD = SK.SIRSK_CD AND ZAN.KAISYA_CD = '" & gstrKaiCd & "' ")
                 strSQL.AppendLine(" INNER JOIN R21_SIRSHA AS TUR ON ")
-                strSQL.AppendLine(" TUR.KEIJO_FL = " & 1 & " AND ")
+                strSQL.AppendLine(" TUR.KEIJO_FL = " & FKDef.genmKeijoFl.Zumi & " AND ")
                 strSQL.AppendLine(" TUR.SIHSK_CD = SK.SIRSK_CD AND TUR.KAISYA_CD = '" & gstrKaiCd & "' ")
                 strSQL.AppendLine(" INNER JOIN C06_DENKU AS DN ON ")
                 strSQL.AppendLine(" DN.DENKU_CD = TUR.DENKU_CD AND DN.KAISYA_CD = '" & gstrKaiCd & "' ")
@@ -675,11 +675,11 @@ Module MDL_LS30_001
                         strSQL.AppendLine(" RTRIM(TUR.DENKU_CD) IN (")
                         strSQL.AppendLine("'113') AND ")
                     Case KinKbn.Sirzei '仕入消費税
-                        strSQL.AppendLine(" DN.GENKAKE_FL <> " & 2 & " AND ")
+                        strSQL.AppendLine(" DN.GENKAKE_FL <> " & FKDef.genmGenKakeFl.Genkin & " AND ")
                         strSQL.AppendLine(" DN.KAIK_FUGO = " & 1 & " AND ")
                     Case KinKbn.SirTotal     '仕入計
                         strSQL.AppendLine(" DN.KAIK_FUGO = " & 1 & "  AND ")
-                        strSQL.AppendLine(" DN.GENKAKE_FL <> " & 2 & " AND ")
+                        strSQL.AppendLine(" DN.GENKAKE_FL <> " & FKDef.genmGenKakeFl.Genkin & " AND ")
                     Case KinKbn.ShaGenkin '現金
                         strSQL.AppendLine(" RTRIM(TUR.DENKU_CD) IN ('312') AND ")
                     Case KinKbn.ShaKogitte '小切手
@@ -707,7 +707,7 @@ Module MDL_LS30_001
                         strSQL.AppendLine(") AND ")
                     Case KinKbn.ZanKaikake '前残
                         strSQL.AppendLine(" DN.KAIK_FUGO = " & 1 & " AND")
-                        strSQL.AppendLine(" DN.GENKAKE_FL <> " & 2 & " AND ")
+                        strSQL.AppendLine(" DN.GENKAKE_FL <> " & FKDef.genmGenKakeFl.Genkin & " AND ")
                     Case KinKbn.ZanSiharai '前残
                         strSQL.AppendLine(" DN.KAIK_FUGO = " & -1 & " AND ")
                 End Select
