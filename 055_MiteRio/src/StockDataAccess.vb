@@ -73,7 +73,7 @@ Module StockDataAccess
                 ' Each optional condition below ends with AND. The company condition closes the
                 ' chain, so it must stay last.
                 strSQL.AppendLine("WHERE ")
-                strSQL.AppendLine(" M52.ZAIKO_YOUHI = " & 1 & " AND ")
+                strSQL.AppendLine(" M52.ZAIKO_YOUHI = " & FKDef.genmZaikoYouhi.Need & " AND ")
                 strSQL.AppendLine(" M52.TANPIN_FL = " & 0 & " AND ")
 
                 ' Any other SiyoKbn value adds no condition.
@@ -159,7 +159,7 @@ Module StockDataAccess
                 strSQL.AppendLine("WHERE ")
                 ' The delete matches HIN_SYU_BNR 62, the same value the insert writes, so saving
                 ' again replaces the earlier row.
-                strSQL.AppendLine(" HIN_SYU_BNR = " & 62 & " AND ")
+                strSQL.AppendLine(" HIN_SYU_BNR = " & FKDef.genmHinSyuBnr.SystemUse_KaisiZai & " AND ")
                 strSQL.AppendLine(" HIN_CD = '" & Replace(strHinCd, "'", "''") & "' AND ")
                 strSQL.AppendLine(" SOUKO_CD = '" & Replace(CStr(datarowNew.Item("SOUKO_CD")), "'", "''") & "' AND ")
                 strSQL.AppendLine(" KAISYA_CD = '" & gstrKaiCd & "' ")
@@ -210,7 +210,7 @@ Module StockDataAccess
                     strSQL.AppendLine(" 0, ")
                     strSQL.AppendLine(" '', ")
                     strSQL.AppendLine(" '', ")
-                    strSQL.AppendLine(" " & 62 & ", ")
+                    strSQL.AppendLine(" " & FKDef.genmHinSyuBnr.SystemUse_KaisiZai & ", ")
                     strSQL.AppendLine(" " & CDec(datarowNew.Item("SUR")) & ", ")
                     strSQL.AppendLine(" '" & gcnnMain.GetSvrTime(False) & "' , ")
                     strSQL.AppendLine(" '" & gcnnMain.GetSvrTime(False) & "' , ")
@@ -278,7 +278,7 @@ Module StockDataAccess
             strSQL.AppendLine(" M52_HIN AS M52 ")
 
             strSQL.AppendLine("WHERE ")
-            strSQL.AppendLine(" M52.ZAIKO_YOUHI = " & 1 & " AND ")
+            strSQL.AppendLine(" M52.ZAIKO_YOUHI = " & FKDef.genmZaikoYouhi.Need & " AND ")
             strSQL.AppendLine(" M52.TANPIN_FL = " & 0 & " AND ")
             strSQL.AppendLine(" M52.KAISYA_CD = '" & gstrKaiCd & "' ")
 
