@@ -113,9 +113,9 @@ Module NyukinGroupModule
                 Else
                     strSQL.AppendLine(" M32.SEQSK_CD <> '" & Com06.Com06_ForSql(MDL_D72_Main.m_Joken.SeqskCd_Moto, False) & "' AND ")
                 End If
-                strSQL.AppendLine(" M32.OYA_FL = " & 1 & " AND ")
+                strSQL.AppendLine(" M32.OYA_FL = " & FKDef.genmOyaFl.Oya & " AND ")
                 strSQL.AppendLine(" M32.NYUKIN_GRP_KBN = '" & Com06.Com06_ForSql(MDL_D72_Main.m_Joken.NyukinGrpKbn, False) & "' AND ")
-                strSQL.AppendLine(" (M32.SIYO_KBN = " & 1 & " OR M32.SIYO_KBN = " & 2 & ") AND ")
+                strSQL.AppendLine(" (M32.SIYO_KBN = " & FKDef.genmSiyoKbn.SiyoOn & " OR M32.SIYO_KBN = " & FKDef.genmSiyoKbn.Siyousi & ") AND ")
                 strSQL.AppendLine(" M32.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
                 strSQL.AppendLine("/* 請求先コードで集約　=*=*=*=*=*=*=*=*=*=*=*=*=*=*=*=*=*=*=ここまで */")
                 strSQL.AppendLine(" ) AS A ")
@@ -224,11 +224,11 @@ Module NyukinGroupModule
                 strSQL.AppendLine("  RUI.DEN_BNR_CD = '5' OR ")
                 strSQL.AppendLine("  RUI.DENKU_CD = '961' OR ")
                 strSQL.AppendLine("  RUI.DENKU_CD = '991') AND ")
-                strSQL.AppendLine(" RUI.KEIJO_FL = " & 1 & " AND ")
-                strSQL.AppendLine(" RUI.KEIJO_FL = " & 1 & " AND ")
+                strSQL.AppendLine(" RUI.KEIJO_FL = " & FKDef.genmKeijoFl.Zumi & " AND ")
+                strSQL.AppendLine(" RUI.KEIJO_FL = " & FKDef.genmKeijoFl.Zumi & " AND ")
                 ' Because this condition is in WHERE, R12 rows with no matching C06 entry are
                 ' excluded just as if the join were inner.
-                strSQL.AppendLine(" DN.GENKAKE_FL = " & 1 & " AND ") '修正位置 
+                strSQL.AppendLine(" DN.GENKAKE_FL = " & FKDef.genmGenKakeFl.Kake & " AND ") '修正位置 
                 strSQL.AppendLine(" RUI.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
                 strSQL.AppendLine("GROUP BY RUI.SEQSK_CD ")
 
