@@ -683,7 +683,7 @@ Partial Public Class GenbaRegistrationForm
 
             ' Preset to -255 so that if KousinGenba throws, the empty Catch leaves -255 as the
             ' result, and RunWorkerCompleted treats that as a failed update rather than a success.
-            e.Result = CInt(-255)
+            e.Result = -255
 
             Dim intReturn As Integer = -255
 

@@ -274,7 +274,7 @@ Partial Public Class GenbaRegistrationForm
                 .Cells(selRow, 25).StyleName = C_STYLENAME_INTEGER
 
                 ' 使用区分にデフォルト表示
-                Dim defVal As String = CStr(1)
+                Dim defVal As String = CStr(FKDef.genmSiyoKbn.SiyoOn)
                 ' A new row defaults to usage code 1 in column 20, with its name from the usage
                 ' list in column 21.
                 .Cells(selRow, 20).Text = defVal
