@@ -27,10 +27,10 @@ Module MDL_M33_Main
     Public Sub Main()
         Dim stMsg As String = ""
         Dim strMutex As String
-        Dim blnMytex As Boolean = False
+        Dim blnMutex As Boolean = False
 
         Try
-            blnMytex = False
+            blnMutex = False
             ' Backslash is reserved in mutex names for the Global\ or Local\ prefix, so it is
             ' removed. No separator is added: "C:\App" and "M33" give "C:AppM33.exe", one copy per
             ' install folder.
@@ -40,14 +40,14 @@ Module MDL_M33_Main
             'ミューテックスの所有権を要求する
             If m_mutex.WaitOne(0, False) = False Then
                 'メッセージを表示する
-                blnMytex = False
+                blnMutex = False
                 MessageBox.Show("このアプリケーションを複数起動することはできません", C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Application.Exit()
                 Return
             Else
                 ' Ownership is recorded so that Finally releases only a mutex this process holds,
                 ' since releasing an unowned one throws.
-                blnMytex = True
+                blnMutex = True
             End If
 
             System.Windows.Forms.Application.EnableVisualStyles()
@@ -83,7 +83,7 @@ Module MDL_M33_Main
             If stMsg <> "" Then
                 MessageBox.Show(stMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
-            If blnMytex = True Then
+            If blnMutex = True Then
                 m_mutex.ReleaseMutex()
             End If
 
