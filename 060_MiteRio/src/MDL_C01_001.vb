@@ -421,7 +421,7 @@ Exit_Function:
         ' Returns the SELECT-list expression for one column. It is either the bare column name,
         ' which copies the source value, or a literal with an alias. Returns "" if an exception
         ' occurs.
-        Dim sReaValue As String = ""
+        Dim sReadValue As String = ""
         Dim sTmp As String = ""
 
         Try
@@ -464,14 +464,14 @@ Exit_Function:
             End Select
 
 Exit_Function:
-            sReaValue = sTmp
+            sReadValue = sTmp
         Catch ex As Exception
             Dim MyStackTrace As New StackTrace
             Dim sf As StackFrame = MyStackTrace.GetFrame(0)
             PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod.ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
         End Try
 
-        Return sReaValue
+        Return sReadValue
 
     End Function
 
@@ -485,7 +485,7 @@ Exit_Function:
         ' A reference column keeps the source value only if the master it points to is in the copy
         ' list. Otherwise it gets a fallback: '0000' for collection codes, the template's lowest
         ' code for office and staff, and '' for the rest.
-        Dim sReaValue As String = ""
+        Dim sReadValue As String = ""
         Dim sTmp As String = ""
         Dim ListCopyMst As New List(Of typeCopyMst)
 
@@ -573,14 +573,14 @@ Exit_Function:
             End Select
 
 Exit_Function:
-            sReaValue = sTmp
+            sReadValue = sTmp
         Catch ex As Exception
             Dim MyStackTrace As New StackTrace
             Dim sf As StackFrame = MyStackTrace.GetFrame(0)
             PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod.ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
         End Try
 
-        Return sReaValue
+        Return sReadValue
 
     End Function
 
@@ -593,7 +593,7 @@ Exit_Function:
     Private Function MakeSql_M42_SIRSK(ByVal PI_ListCopyMst As List(Of typeCopyMst), ByVal PI_ColNm As String, ByVal PO_ErrMsg As String) As String
         ' Applies the same keep-or-fallback rule as the customer builder, here to supplier rows,
         ' with the offsetting code pointing back to M32_TOKSK.
-        Dim sReaValue As String = ""
+        Dim sReadValue As String = ""
         Dim sTmp As String = ""
         Dim ListCopyMst As New List(Of typeCopyMst)
 
@@ -673,14 +673,14 @@ Exit_Function:
             End Select
 
 Exit_Function:
-            sReaValue = sTmp
+            sReadValue = sTmp
         Catch ex As Exception
             Dim MyStackTrace As New StackTrace
             Dim sf As StackFrame = MyStackTrace.GetFrame(0)
             PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod.ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
         End Try
 
-        Return sReaValue
+        Return sReadValue
     End Function
 
     ''' <summary>
@@ -692,7 +692,7 @@ Exit_Function:
     Private Function MakeSql_M52_HIN(ByVal PI_ListCopyMst As List(Of typeCopyMst), ByVal PI_ColNm As String, ByVal PO_ErrMsg As String) As String
         ' For item rows, level 1 classification falls back to the template's lowest level 1 code,
         ' and levels 2 and 3 fall back to ''.
-        Dim sReaValue As String = ""
+        Dim sReadValue As String = ""
         Dim sTmp As String = ""
         Dim ListCopyMst As New List(Of typeCopyMst)
 
@@ -759,14 +759,14 @@ Exit_Function:
             End Select
 
 Exit_Function:
-            sReaValue = sTmp
+            sReadValue = sTmp
         Catch ex As Exception
             Dim MyStackTrace As New StackTrace
             Dim sf As StackFrame = MyStackTrace.GetFrame(0)
             PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod.ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
         End Try
 
-        Return sReaValue
+        Return sReadValue
 
     End Function
 
@@ -777,7 +777,7 @@ Exit_Function:
     ''' <param name="PI_ColNm">出力内容を制御するカラムの列名</param>
     ''' <returns></returns>
     Private Function MakeSql_M20_JIGYOUSYO(ByVal PI_ListCopyMst As List(Of typeCopyMst), ByVal PI_ColNm As String, ByVal PO_ErrMsg As String) As String
-        Dim sReaValue As String = ""
+        Dim sReadValue As String = ""
         Dim sTmp As String = ""
         Dim ListCopyMst As New List(Of typeCopyMst)
 
@@ -832,14 +832,14 @@ Exit_Function:
 
 
 Exit_Function:
-            sReaValue = sTmp
+            sReadValue = sTmp
         Catch ex As Exception
             Dim MyStackTrace As New StackTrace
             Dim sf As StackFrame = MyStackTrace.GetFrame(0)
             PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod.ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
         End Try
 
-        Return sReaValue
+        Return sReadValue
 
     End Function
 
@@ -850,7 +850,7 @@ Exit_Function:
     ''' <param name="PI_ColNm">出力内容を制御するカラムの列名</param>
     ''' <returns></returns>
     Private Function MakeSql_M28_BUKA(ByVal PI_ListCopyMst As List(Of typeCopyMst), ByVal PI_ColNm As String, ByVal PO_ErrMsg As String) As String
-        Dim sReaValue As String = ""
+        Dim sReadValue As String = ""
         Dim sTmp As String = ""
         Dim ListCopyMst As New List(Of typeCopyMst)
 
@@ -875,14 +875,14 @@ Exit_Function:
             End Select
 
 Exit_Function:
-            sReaValue = sTmp
+            sReadValue = sTmp
         Catch ex As Exception
             Dim MyStackTrace As New StackTrace
             Dim sf As StackFrame = MyStackTrace.GetFrame(0)
             PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod.ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
         End Try
 
-        Return sReaValue
+        Return sReadValue
 
     End Function
 
@@ -893,7 +893,7 @@ Exit_Function:
     ''' <param name="PI_ColNm">出力内容を制御するカラムの列名</param>
     ''' <returns></returns>
     Private Function MakeSql_M29_TANTO(ByVal PI_ListCopyMst As List(Of typeCopyMst), ByVal PI_ColNm As String, ByVal PO_ErrMsg As String) As String
-        Dim sReaValue As String = ""
+        Dim sReadValue As String = ""
         Dim sTmp As String = ""
         Dim ListCopyMst As New List(Of typeCopyMst)
 
@@ -918,14 +918,14 @@ Exit_Function:
             End Select
 
 Exit_Function:
-            sReaValue = sTmp
+            sReadValue = sTmp
         Catch ex As Exception
             Dim MyStackTrace As New StackTrace
             Dim sf As StackFrame = MyStackTrace.GetFrame(0)
             PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod.ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
         End Try
 
-        Return sReaValue
+        Return sReadValue
     End Function
 
     ''' <summary>
@@ -935,7 +935,7 @@ Exit_Function:
     ''' <param name="PI_ColNm">出力内容を制御するカラムの列名</param>
     ''' <returns></returns>
     Private Function MakeSql_M71_SEIBI_TANKA(ByVal PI_ListCopyMst As List(Of typeCopyMst), ByVal PI_ColNm As String, ByVal PO_ErrMsg As String) As String
-        Dim sReaValue As String = ""
+        Dim sReadValue As String = ""
         Dim sTmp As String = ""
         Dim ListCopyMst As New List(Of typeCopyMst)
 
@@ -959,14 +959,14 @@ Exit_Function:
             End Select
 
 Exit_Function:
-            sReaValue = sTmp
+            sReadValue = sTmp
         Catch ex As Exception
             Dim MyStackTrace As New StackTrace
             Dim sf As StackFrame = MyStackTrace.GetFrame(0)
             PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod.ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
         End Try
 
-        Return sReaValue
+        Return sReadValue
 
     End Function
 
