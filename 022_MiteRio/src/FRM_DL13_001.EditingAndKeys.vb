@@ -169,7 +169,7 @@ Partial Public Class FRM_DL13_001
     ''' Key presses from every grid editor, including number arrow keys, go through
     ''' FncItiranKeyDown.
     ''' </summary>
-    Private Sub txtJigyouCd_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles txtItiranStr.KeyDown, txtItiranNum.KeyDown, txtItiranNum.KeyDownArrow, txtItiranDate.KeyDown
+    Private Sub txtItiran_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles txtItiranStr.KeyDown, txtItiranNum.KeyDown, txtItiranNum.KeyDownArrow, txtItiranDate.KeyDown
         FncItiranKeyDown(sender, e)
     End Sub
 
