@@ -48,7 +48,7 @@ Partial Public Class OrderDetailSearchForm
     '------------------------------------------------------------------------------------------------------
     '　画面イベント
     '------------------------------------------------------------------------------------------------------
-    Private Sub FRM_FK03_JYU_MEI_2_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub OrderDetailSearchForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim sErrMsg As String = ""
         Dim sValue As String = ""
 
@@ -122,7 +122,7 @@ Partial Public Class OrderDetailSearchForm
     ''' Disabling the form is the busy signal, showing a wait cursor and the progress animation.
     ''' Re-enabling ends both, so long work should toggle Enabled rather than drive these directly.
     ''' </summary>
-    Private Sub FRM_FK03_JYU_MEI_2_EnabledChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.EnabledChanged
+    Private Sub OrderDetailSearchForm_EnabledChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.EnabledChanged
         If Me.Enabled Then
             Me.Cursor = Cursors.Default
             Ani_ProgressRev1.EndDsp()
@@ -138,7 +138,7 @@ Partial Public Class OrderDetailSearchForm
     ''' to the button first, as a click would, so the field being edited loses focus before the
     ''' action runs.
     ''' </summary>
-    Private Sub FRM_FK03_JYU_MEI_2_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub OrderDetailSearchForm_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         Select Case e.KeyCode
             Case Keys.F1
                 If btnSearch.Enabled Then
@@ -174,7 +174,7 @@ Partial Public Class OrderDetailSearchForm
     ''' instance, its data and its conditions survive for the next show. Shutdown, MDI-parent, Task
     ''' Manager and owner closes always close for real.
     ''' </summary>
-    Private Sub FRM_FK03_JYU_MEI_2_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub OrderDetailSearchForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Select Case e.CloseReason
             Case CloseReason.WindowsShutDown, CloseReason.MdiFormClosing, CloseReason.TaskManagerClosing, CloseReason.FormOwnerClosing
                 'そのまま閉じる
@@ -199,7 +199,7 @@ Partial Public Class OrderDetailSearchForm
     ''' Settings are saved only when the first Load ran, since m_sIniSectionNm is empty until then.
     ''' Any exception is swallowed so disposal itself never fails on an ini write.
     ''' </summary>
-    Private Sub FRM_FK03_JYU_MEI_2_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+    Private Sub OrderDetailSearchForm_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
         Try
             If _dataSet IsNot Nothing Then
                 _dataSet.Dispose()
@@ -289,7 +289,7 @@ Partial Public Class OrderDetailSearchForm
         End If
     End Sub
 
-    Private Sub spd1_CellDoubleClick(ByVal sender As Object, ByVal e As CellClickEventArgs) Handles ResultSpread.CellDoubleClick
+    Private Sub ResultSpread_CellDoubleClick(ByVal sender As Object, ByVal e As CellClickEventArgs) Handles ResultSpread.CellDoubleClick
         If btnSelect.Enabled Then
             SelectData()
         End If
@@ -299,7 +299,7 @@ Partial Public Class OrderDetailSearchForm
     ''' A visible column dragged below 5 is pushed back to 5 so it cannot vanish. This is the same
     ''' floor RestoreColWidth applies.
     ''' </summary>
-    Private Sub spd1_ColumnWidthChanged(ByVal sender As Object, ByVal e As ColumnWidthChangedEventArgs) Handles ResultSpread.ColumnWidthChanged
+    Private Sub ResultSpread_ColumnWidthChanged(ByVal sender As Object, ByVal e As ColumnWidthChangedEventArgs) Handles ResultSpread.ColumnWidthChanged
         With spd1_Main
             For Each ext As ColumnWidthChangeExtents In e.ColumnList
                 For i As Integer = ext.FirstColumn To ext.LastColumn
@@ -313,7 +313,7 @@ Partial Public Class OrderDetailSearchForm
         End With
     End Sub
 
-    Private Sub spd1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ResultSpread.KeyDown
+    Private Sub ResultSpread_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ResultSpread.KeyDown
         If e.KeyCode = Keys.Enter AndAlso btnSelect.Enabled Then
             e.Handled = True
             SelectData()
@@ -429,7 +429,7 @@ Partial Public Class OrderDetailSearchForm
         Try
             ' Columns 0 to 13 are fixed. The ini key uses the colIdx_FK03JyuMei2 member name, so
             ' renaming a member orphans its saved width. Stored values under 5 are ignored,
-            ' matching the minimum in spd1_ColumnWidthChanged. Hidden columns are skipped here.
+            ' matching the minimum in ResultSpread_ColumnWidthChanged. Hidden columns are skipped here.
             For i As Integer = 0 To 13
                 With spd1_Main.Columns(i)
                     If .Visible Then

@@ -357,7 +357,7 @@ Partial Class OrderDetailSearchForm
     ''' Runs on the worker thread, so it touches no controls. It reports back only through e.Result
     ''' and m_sBgErrMsg, which RunWorkerCompleted reads on the UI thread.
     ''' </summary>
-    Private Sub bgwKnsk_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles SearchWorker.DoWork
+    Private Sub SearchWorker_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles SearchWorker.DoWork
         Try
             ' The result starts as Err, so an exception or an unexpected return code leaves it
             ' there. Only Ok and Inv are passed through.
@@ -378,11 +378,11 @@ Partial Class OrderDetailSearchForm
         End Try
     End Sub
 
-    Private Sub bgwKnsk_ProgressChanged(sender As Object, e As System.ComponentModel.ProgressChangedEventArgs) Handles SearchWorker.ProgressChanged
+    Private Sub SearchWorker_ProgressChanged(sender As Object, e As System.ComponentModel.ProgressChangedEventArgs) Handles SearchWorker.ProgressChanged
 
     End Sub
 
-    Private Sub bgwKnsk_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles SearchWorker.RunWorkerCompleted
+    Private Sub SearchWorker_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles SearchWorker.RunWorkerCompleted
         Dim sErrMsg As String = ""
         Dim bIsSuccess As Boolean = False
 
