@@ -302,7 +302,7 @@ Partial Public Class FRM_DL13_001
             Call FK02.FK02_Search_Toksk(Me.txtTokskCd.Text, False, FK02.FK02Siyokbn.SiyoAll, "")
             ' A customer whose HIKITORI_PRN_FL is 0 is rejected, even when all the fields are
             ' filled in.
-            If FK02.gusrFK02_Toksk.HIKITORI_PRN_FL = 0 Then
+            If FK02.gusrFK02_Toksk.HIKITORI_PRN_FL = FKDef.genmHikitoriPrnFl.None Then
                 MessageBox.Show("指定された得意先は引取書種類が「不要」に設定されています", "引取書", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Me.ActiveControl = txtTokskCd
                 Exit Function
