@@ -286,7 +286,7 @@ Public Class FRM_D71_004
             iRtn = m_clsToksk.GetOneToksk(txtSeqskCd_New.Text, sMsg, MstDef.defFindSiyoKbn.All)
             If iRtn = 0 Then
                 typToksk = m_clsToksk.myData
-                If typToksk.SIYO_KBN = 0 Then
+                If typToksk.SIYO_KBN = FKDef.genmSiyoKbn.SiyoOff Then
                     ctlFocus = txtSeqskCd_New
                     sMsg = "入力された請求先コードは使用区分が「使用しない」に設定されているため、指定できません。"
                     Return
