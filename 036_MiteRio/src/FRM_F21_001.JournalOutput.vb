@@ -454,10 +454,10 @@ Partial Public Class FRM_F21_001
             End Select
 
             '全ての転記種類が「出力なし」の場合
-            If CInt(g_nUriTenkiKbn) = 0 AndAlso _
-                CInt(g_nNykTenkiKbn) = 0 AndAlso _
-                CInt(g_nSirTenkiKbn) = 0 AndAlso _
-                CInt(g_nShaTenkiKbn) = 0 Then
+            If g_nUriTenkiKbn = genmTenkiKbn.None AndAlso _
+                g_nNykTenkiKbn = genmTenkiKbn.None AndAlso _
+                g_nSirTenkiKbn = genmTenkiKbn.None AndAlso _
+                g_nShaTenkiKbn = genmTenkiKbn.None Then
                 ' A value of 0 counts as 「出力なし」 for each kind, and focus goes to the sales kind's
                 ' None option.
                 PO_FocusCtl = radUriTenkiKbn_None
