@@ -729,7 +729,7 @@ Partial Public Class MaintenanceHistoryForm
             End If
 
             '最後のリストが削除データの時は、1つ前のリストと比較して変更点が無いか確認する
-            If m_Rireki.Count > 1 AndAlso m_Rireki(m_Rireki.Count - 1).LOG_FL = 0 Then
+            If m_Rireki.Count > 1 AndAlso m_Rireki(m_Rireki.Count - 1).LOG_FL = FKDef.genmLogKbn.CurRec Then
                 iRtn = CompareDataList(m_Rireki(m_Rireki.Count - 1),
                                        m_Rireki(m_Rireki.Count - 2),
                                        PO_ErrMsg)

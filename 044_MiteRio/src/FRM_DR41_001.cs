@@ -68,7 +68,7 @@ namespace MiteRio
                     // Only the live record carries LOG_FL 0 (set as a constant in the header
                     // query), and it is appended after the log rows, so it is the last entry. The
                     // entry before it is the most recent logged version.
-                    if (m_Rireki[m_Rireki.Count - 1].LOG_FL == 0)
+                    if (m_Rireki[m_Rireki.Count - 1].LOG_FL == FKDef.genmLogKbn.CurRec)
                     {
                         // typHd is passed by ref and written back afterward, so the copies are
                         // taken out of the list and put back to keep any changes CompareDataList
