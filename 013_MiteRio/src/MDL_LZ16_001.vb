@@ -33,7 +33,7 @@ Module MDL_LZ16_001
         KaisyuRitu_Desc
     End Enum
 
-    '2025/10/21 - No.4459 追加。
+    '2025/10/21 追加。
     Public Enum enmKei
         ''' <summary>
         ''' Used as the index into the total arrays, so the values must stay 0 and 1.

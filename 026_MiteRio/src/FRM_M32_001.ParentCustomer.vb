@@ -578,17 +578,17 @@ Partial Public Class FRM_M32_001
         ' A height of 20 is the collapsed state.
         If grpJokenSyosai.Height = 20 Then
             grpJokenSyosai.Height = m_grpSyosaiHeight
-            '2024/09/25 ADD Start システムリニューアル_No.295 マスタメンテナンス共通化対応
+            '2024/09/25 ADD Start システムリニューアル マスタメンテナンス共通化対応
             pnlItiranHead.Height += (m_grpSyosaiHeight - 20)
             pnlItiranJoken.Height += (m_grpSyosaiHeight - 20)
-            '2024/09/25 ADD End  システムリニューアル_No.295 マスタメンテナンス共通化対応
+            '2024/09/25 ADD End  システムリニューアル マスタメンテナンス共通化対応
 
         Else
             grpJokenSyosai.Height = 20
-            '2024/09/25 ADD Start システムリニューアル_No.295 マスタメンテナンス共通化対応
+            '2024/09/25 ADD Start システムリニューアル マスタメンテナンス共通化対応
             pnlItiranHead.Height -= (m_grpSyosaiHeight - 20)
             pnlItiranJoken.Height -= (m_grpSyosaiHeight - 20)
-            '2024/09/25 ADD End  システムリニューアル_No.295 マスタメンテナンス共通化対応
+            '2024/09/25 ADD End  システムリニューアル マスタメンテナンス共通化対応
 
         End If
 

@@ -139,7 +139,7 @@ Partial Public Class FRM_M42_001
                     End With
                     m_curEditor = txtItiranStr
                 Case enmCol.Bikou
-                    With txtBikou                   '機能追加No.02のため追加
+                    With txtBikou                   '機能追加のため追加
                         txtItiranStr.MaxLength = .MaxLength
                         txtItiranStr.ImeMode = .ImeMode
                         txtItiranStr.Format = .Format
@@ -259,7 +259,7 @@ Partial Public Class FRM_M42_001
                     End With
                     m_curEditor = txtItiranMstCd
                 Case enmCol.SirskKbn1 To enmCol.SirskKbn5  '仕入先分類分類値コード / 仕入先分類分類値名称 / 仕入先分類分類値短縮名 / 仕入先分類分類値カナ / 仕入先分類分類値経理呼称
-                    With txtSirskKbn1   '機能追加No.02のため追加
+                    With txtSirskKbn1   '機能追加のため追加
                         txtItiranStr.MaxLength = .MaxLength
                         txtItiranStr.ImeMode = .ImeMode
                         txtItiranStr.Format = .Format

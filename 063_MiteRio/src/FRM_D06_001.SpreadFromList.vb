@@ -138,7 +138,7 @@ Partial Public Class FRM_D06_001
                     SetCellValue_Decimal(spd1_Main, wDan + .Fld(fldId.KIHON_ZEIOFF).Dan, .Fld(fldId.KIHON_ZEIOFF).Retu, PI_Bd(i).KihonLine.ZEIOFF)
                     SetCellValue_Decimal(spd1_Main, wDan + .Fld(fldId.KIHON_ZEI).Dan, .Fld(fldId.KIHON_ZEI).Retu, PI_Bd(i).KihonLine.ZEI)
 
-                    '2010/01/13 No85対応 出荷列に出荷件数をセット
+                    '2010/01/13 出荷列に出荷件数をセット
                     SetCellValue_Integer(spd1_Main, wDan + .Fld(fldId.SyukkaCnt).Dan, .Fld(fldId.SyukkaCnt).Retu, PI_Bd(i).SyukkaCnt)      '出荷件数
                     '2014/05/26 品名変更対応
                     SetCellValue_String(spd1_Main, wDan + .Fld(fldId.Hin_HIN_NM).Dan, .Fld(fldId.Hin_HIN_NM).Retu, PI_Bd(i).Hin_HIN_NM)      '品目名(規格含まず)

@@ -106,7 +106,7 @@ Partial Public Class FRM_D11_001
                 End Select
             End If
             '-----------------------------
-            '_#4487 転記済みの伝票入力の警告メッセージの変更 Mar.19 2021 START
+            '転記済みの伝票入力の警告メッセージの変更 Mar.19 2021 START
             If m_UriOld.TENSO_FL = FKDef.genmTensoFl.Sumi Then
                 '転記済みのデータを削除しようとしている
                 strAddMsg += "転記済みのデータを削除しようとしています。" + vbNewLine
@@ -121,7 +121,7 @@ Partial Public Class FRM_D11_001
                 strAddMsg += vbNewLine
             End If
             '-----------------------------
-            '_#4487 転記済みの伝票入力の警告メッセージの変更 Mar.19 2021 END
+            '転記済みの伝票入力の警告メッセージの変更 Mar.19 2021 END
 
             If MessageBox.Show(strAddMsg & _
                         "この伝票を削除してもよろしいですか？", _

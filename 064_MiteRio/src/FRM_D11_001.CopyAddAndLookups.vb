@@ -454,7 +454,7 @@ Seek_D31_SIR_HD_Exit:
 
                     Dim Denpyou_No As Integer = 0
 
-                    'Mode 課題No.1462
+                    'Mode
                     Select Case m_Mode
 
                         '追加の場合は伝票Noを0とする

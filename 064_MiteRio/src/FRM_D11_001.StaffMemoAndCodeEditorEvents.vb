@@ -414,7 +414,7 @@ Partial Public Class FRM_D11_001
                 Select Case m_Target.TAX_PROC_FL
 
                     Case FKDef.genmTaxProcFl.DenSoto
-                        ' ''        BUGNo1923    txtZeiSum_Validating()の外税が入力された時にも金額を変えて欲しいと要望
+                        ' ''        txtZeiSum_Validating()の外税が入力された時にも金額を変えて欲しいと要望
                         SetNumericLabelText(lblGokeiKin, m_BdTotal.KIN + CType(txtZeiSum.Value, Decimal))
 
                 End Select
@@ -429,7 +429,7 @@ Partial Public Class FRM_D11_001
 
             txtZeiSum.Value = 0
 
-            ' ''        BUGNo1923 追加
+            ' ''        追加
             SetNumericLabelText(lblGokeiKin, m_BdTotal.KIN + CType(txtZeiSum.Value, Decimal))
 
             ' e is Nothing when this is called from txtZeiSum_KeyDown, so focus is only held on a
@@ -523,7 +523,7 @@ Partial Public Class FRM_D11_001
 
             Case 3 '商品マスタ検索
 
-                'BUGNo1236 商品マスターを起動します
+                '商品マスターを起動します
                 If FK01.FK01_Kengen_CanUse(m_nKyokaKbn_HinMst) = True Then
                     Call KickMstExe_NoWait("商品登録", C_HINMST_PGID, C_HINMST_EXENAME, txtEditorStr_Cd.Text.Trim)
                 End If
@@ -557,7 +557,7 @@ Partial Public Class FRM_D11_001
                     Select Case CInt(txtEditorStr_Cd.Tag)
                         Case 3 '商品マスタ検索
 
-                            'BUGNo1236 商品マスターを起動します
+                            '商品マスターを起動します
                             If FK01.FK01_Kengen_CanUse(m_nKyokaKbn_HinMst) = True Then
                                 ' Handled only when the user may use the product master; otherwise
                                 ' F3 goes on to FncItiranKeyDown.

@@ -138,7 +138,7 @@ Partial Public Class FRM_D11_001
                             .ContentAlignment = Drawing.ContentAlignment.MiddleLeft
                             .Format = ""
                             .AllowSpace = AllowSpace.Both
-                            .ImeMode = ImeMode.Off                              'MOD 2013/09/17 No.20130909-00011
+                            .ImeMode = ImeMode.Off                              'MOD 2013/09/17
                             .SideButtons(0).Visible = GrapeCity.Win.Editors.ButtonVisibility.ShowAlways
                             .ReadOnly = False
                             ' The choices are reloaded on every entry from field 3 of this record

@@ -1254,7 +1254,7 @@ End_Proc:
             Dim stACT As New StackFrame(0) 'デバッグ用
             PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & stACT.GetMethod.ReflectedType.ToString & vbCrLf & stACT.GetMethod().Name
         Finally
-            '2021/09/27 リクエストNo.7893
+            '2021/09/27
             '終了処理（＝Bottom Up）
             Try
                 ' These calls may run when no page or report is open, for example with zero
@@ -2142,7 +2142,7 @@ End_Proc:
             Dim stACT As New StackFrame(0) 'デバッグ用
             PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & stACT.GetMethod.ReflectedType.ToString & vbCrLf & stACT.GetMethod().Name
         Finally
-            '2021/09/27　リクエストNo.7893
+            '2021/09/27
             '終了処理（＝Bottom Up）
             Try
                 m_XlsxReport1.Page.End()

@@ -656,7 +656,7 @@ Public Class CLS_M72_SeibiBnr
                     Exit Function
 
                 Case Com01Def.Com01Err.Ok
-                    ''---- No.042  upd start ---------------------------------
+                    ''---- upd start ---------------------------------
                     'レコード更新カウンタがPI_OldCnterと異なる場合は、他の端末で更新されているためエラー
                     If PI_OldCnter <> -1 Then
                         ' Compares the stored counter with the value the caller read. A mismatch
@@ -668,7 +668,7 @@ Public Class CLS_M72_SeibiBnr
                             Exit Function
                         End If
                     End If
-                    ''---- No.042  upd end -----------------------------------
+                    ''---- upd end -----------------------------------
 
                 Case Com01Def.Com01Err.Inv
                     PO_ErrMsg = "他の端末または他の処理により削除されています。"

@@ -29,7 +29,7 @@ Module MDL_LG07_Main
     ' 2015/07/09 OUT-------------------------------------------------------------------
 
     '2017/10/10 項目追加 出荷日時イメージ／整備日時イメージ 背景色変更（検索結果一覧）
-    '                    No1951:商品予定一覧表_日付範囲指定時の一覧色分けの変更
+    '                    商品予定一覧表_日付範囲指定時の一覧色分けの変更
     Public m_colorItiran_Syukko As System.Drawing.Color = Drawing.Color.Pink
     Public m_colorItiran_Seibi As System.Drawing.Color = Drawing.Color.Lavender
 
