@@ -928,11 +928,11 @@ Public Module FK02
             ' Each optional condition ends in " AND", and the KAISYA_CD test always closes the
             ' chain. A new condition must also end in " AND" and be added before that line.
             If PI_SiyoKbnCond = FK02Siyokbn.SiyoOn Then
-                sqlSELECT = sqlSELECT & " TK.SIYO_KBN = " & 1 & " AND"
+                sqlSELECT = sqlSELECT & " TK.SIYO_KBN = " & genmSiyoKbn.SiyoOn & " AND"
             ElseIf PI_SiyoKbnCond = FK02Siyokbn.SiyoOff Then
-                sqlSELECT = sqlSELECT & " TK.SIYO_KBN = " & 0 & " AND"
+                sqlSELECT = sqlSELECT & " TK.SIYO_KBN = " & genmSiyoKbn.SiyoOff & " AND"
             ElseIf PI_SiyoKbnCond = FK02Siyokbn.SiyoOnTeisi Then
-                sqlSELECT = sqlSELECT & " (TK.SIYO_KBN = " & 1 & " OR TK.SIYO_KBN = " & 2 & ") AND"
+                sqlSELECT = sqlSELECT & " (TK.SIYO_KBN = " & genmSiyoKbn.SiyoOn & " OR TK.SIYO_KBN = " & genmSiyoKbn.Siyousi & ") AND"
             End If
             sqlSELECT = sqlSELECT & " TK.KAISYA_CD = '" & gstrKaiCd & "' "
 
@@ -1102,7 +1102,7 @@ Public Module FK02
             sqlSELECT = sqlSELECT & "WHERE"
 
             ' 請求先の場合は 親FLが1
-            sqlSELECT = sqlSELECT & " TK.OYA_FL = " & 1 & " AND"
+            sqlSELECT = sqlSELECT & " TK.OYA_FL = " & genmOyaFl.Oya & " AND"
 
             If PI_ShowDisp Then
             Else
@@ -1112,11 +1112,11 @@ Public Module FK02
             End If
 
             If PI_SiyoKbnCond = FK02Siyokbn.SiyoOn Then
-                sqlSELECT = sqlSELECT & " TK.SIYO_KBN = " & 1 & " AND"
+                sqlSELECT = sqlSELECT & " TK.SIYO_KBN = " & genmSiyoKbn.SiyoOn & " AND"
             ElseIf PI_SiyoKbnCond = FK02Siyokbn.SiyoOff Then
-                sqlSELECT = sqlSELECT & " TK.SIYO_KBN = " & 0 & " AND"
+                sqlSELECT = sqlSELECT & " TK.SIYO_KBN = " & genmSiyoKbn.SiyoOff & " AND"
             ElseIf PI_SiyoKbnCond = FK02Siyokbn.SiyoOnTeisi Then
-                sqlSELECT = sqlSELECT & " (TK.SIYO_KBN = " & 1 & " OR TK.SIYO_KBN = " & 2 & ") AND"
+                sqlSELECT = sqlSELECT & " (TK.SIYO_KBN = " & genmSiyoKbn.SiyoOn & " OR TK.SIYO_KBN = " & genmSiyoKbn.Siyousi & ") AND"
             End If
             sqlSELECT = sqlSELECT & " TK.KAISYA_CD = '" & gstrKaiCd & "' "
 
@@ -1270,11 +1270,11 @@ Public Module FK02
             End If
 
             If PI_SiyoKbnCond = FK02Siyokbn.SiyoOn Then
-                sqlSELECT = sqlSELECT & " GE.SIYO_KBN = " & 1 & " AND"
+                sqlSELECT = sqlSELECT & " GE.SIYO_KBN = " & genmSiyoKbn.SiyoOn & " AND"
             ElseIf PI_SiyoKbnCond = FK02Siyokbn.SiyoOff Then
-                sqlSELECT = sqlSELECT & " GE.SIYO_KBN = " & 0 & " AND"
+                sqlSELECT = sqlSELECT & " GE.SIYO_KBN = " & genmSiyoKbn.SiyoOff & " AND"
             ElseIf PI_SiyoKbnCond = FK02Siyokbn.SiyoOnTeisi Then
-                sqlSELECT = sqlSELECT & " (GE.SIYO_KBN = " & 1 & " OR GE.SIYO_KBN = " & 2 & ") AND"
+                sqlSELECT = sqlSELECT & " (GE.SIYO_KBN = " & genmSiyoKbn.SiyoOn & " OR GE.SIYO_KBN = " & genmSiyoKbn.Siyousi & ") AND"
             End If
             sqlSELECT = sqlSELECT & " GE.KAISYA_CD = '" & gstrKaiCd & "' "
 
@@ -1545,11 +1545,11 @@ Public Module FK02
             End If
 
             If PI_SiyoKbnCond = FK02Siyokbn.SiyoOn Then
-                sqlSELECT = sqlSELECT & " SK.SIYO_KBN = " & 1 & " AND"
+                sqlSELECT = sqlSELECT & " SK.SIYO_KBN = " & genmSiyoKbn.SiyoOn & " AND"
             ElseIf PI_SiyoKbnCond = FK02Siyokbn.SiyoOff Then
-                sqlSELECT = sqlSELECT & " SK.SIYO_KBN = " & 0 & " AND"
+                sqlSELECT = sqlSELECT & " SK.SIYO_KBN = " & genmSiyoKbn.SiyoOff & " AND"
             ElseIf PI_SiyoKbnCond = FK02Siyokbn.SiyoOnTeisi Then
-                sqlSELECT = sqlSELECT & " (SK.SIYO_KBN = " & 1 & " OR SK.SIYO_KBN = " & 2 & ") AND"
+                sqlSELECT = sqlSELECT & " (SK.SIYO_KBN = " & genmSiyoKbn.SiyoOn & " OR SK.SIYO_KBN = " & genmSiyoKbn.Siyousi & ") AND"
             End If
             sqlSELECT = sqlSELECT & " SK.KAISYA_CD = '" & gstrKaiCd & "' "
 
@@ -1694,7 +1694,7 @@ Public Module FK02
             sqlSELECT = sqlSELECT & "WHERE"
 
             ' 支払先の場合は 親FLが1
-            sqlSELECT = sqlSELECT & " SK.OYA_FL = " & 1 & " AND"
+            sqlSELECT = sqlSELECT & " SK.OYA_FL = " & genmOyaFl.Oya & " AND"
 
             If PI_ShowDisp Then
             Else
@@ -1703,11 +1703,11 @@ Public Module FK02
             End If
 
             If PI_SiyoKbnCond = FK02Siyokbn.SiyoOn Then
-                sqlSELECT = sqlSELECT & " SK.SIYO_KBN = " & 1 & " AND"
+                sqlSELECT = sqlSELECT & " SK.SIYO_KBN = " & genmSiyoKbn.SiyoOn & " AND"
             ElseIf PI_SiyoKbnCond = FK02Siyokbn.SiyoOff Then
-                sqlSELECT = sqlSELECT & " SK.SIYO_KBN = " & 0 & " AND"
+                sqlSELECT = sqlSELECT & " SK.SIYO_KBN = " & genmSiyoKbn.SiyoOff & " AND"
             ElseIf PI_SiyoKbnCond = FK02Siyokbn.SiyoOnTeisi Then
-                sqlSELECT = sqlSELECT & " (SK.SIYO_KBN = " & 1 & " OR SK.SIYO_KBN = " & 2 & ") AND"
+                sqlSELECT = sqlSELECT & " (SK.SIYO_KBN = " & genmSiyoKbn.SiyoOn & " OR SK.SIYO_KBN = " & genmSiyoKbn.Siyousi & ") AND"
             End If
             sqlSELECT = sqlSELECT & " SK.KAISYA_CD = '" & gstrKaiCd & "' "
 
@@ -1910,9 +1910,9 @@ Public Module FK02
 
             ' SiyoOnTeisi has no branch here, so it filters nothing, like SiyoAll.
             If PI_SiyoKbnCond = FK02Siyokbn.SiyoOn Then
-                sqlSELECT = sqlSELECT & " NN.SIYO_KBN = " & 1 & " AND"
+                sqlSELECT = sqlSELECT & " NN.SIYO_KBN = " & genmSiyoKbn.SiyoOn & " AND"
             ElseIf PI_SiyoKbnCond = FK02Siyokbn.SiyoOff Then
-                sqlSELECT = sqlSELECT & " NN.SIYO_KBN = " & 0 & " AND"
+                sqlSELECT = sqlSELECT & " NN.SIYO_KBN = " & genmSiyoKbn.SiyoOff & " AND"
             End If
             sqlSELECT = sqlSELECT & " NN.KAISYA_CD = '" & gstrKaiCd & "' "
 
@@ -2156,9 +2156,9 @@ Public Module FK02
 
             ' SiyoOnTeisi has no branch here, so it filters nothing.
             If PI_SiyoKbnCond = FK02Siyokbn.SiyoOn Then
-                sqlSELECT = sqlSELECT & " HN.SIYO_KBN = " & 1 & " AND"
+                sqlSELECT = sqlSELECT & " HN.SIYO_KBN = " & genmSiyoKbn.SiyoOn & " AND"
             ElseIf PI_SiyoKbnCond = FK02Siyokbn.SiyoOff Then
-                sqlSELECT = sqlSELECT & " HN.SIYO_KBN = " & 0 & " AND"
+                sqlSELECT = sqlSELECT & " HN.SIYO_KBN = " & genmSiyoKbn.SiyoOff & " AND"
             End If
 
             ' Only Need adds a condition. Every other ZaikoYou value leaves stock-managed and
@@ -2486,9 +2486,9 @@ Public Module FK02
             sql.AppendLine("WHERE ")
 
             If PI_SiyoKbnCond = FK02Siyokbn.SiyoOn Then
-                sql.AppendLine(" HN.SIYO_KBN = " & 1 & " AND")
+                sql.AppendLine(" HN.SIYO_KBN = " & genmSiyoKbn.SiyoOn & " AND")
             ElseIf PI_SiyoKbnCond = FK02Siyokbn.SiyoOff Then
-                sql.AppendLine(" HN.SIYO_KBN = " & 0 & " AND")
+                sql.AppendLine(" HN.SIYO_KBN = " & genmSiyoKbn.SiyoOff & " AND")
             End If
 
             If (gusrFK02_SearchCondHin.ZaikoYou = genmFindZaikoYouhi.Need) Then
@@ -2755,9 +2755,9 @@ Public Module FK02
 
             ' SiyoOnTeisi has no branch here, so it filters nothing.
             If PI_SiyoKbnCond = FK02Siyokbn.SiyoOn Then
-                sqlSELECT = sqlSELECT & " SIYO_KBN = " & 1 & " AND"
+                sqlSELECT = sqlSELECT & " SIYO_KBN = " & genmSiyoKbn.SiyoOn & " AND"
             ElseIf PI_SiyoKbnCond = FK02Siyokbn.SiyoOff Then
-                sqlSELECT = sqlSELECT & " SIYO_KBN = " & 0 & " AND"
+                sqlSELECT = sqlSELECT & " SIYO_KBN = " & genmSiyoKbn.SiyoOff & " AND"
             End If
             sqlSELECT = sqlSELECT & " KAISYA_CD = '" & gstrKaiCd & "' "
 
@@ -2943,9 +2943,9 @@ Public Module FK02
 
             ' SiyoOnTeisi has no branch here, so it filters nothing.
             If PI_SiyoKbnCond = FK02Siyokbn.SiyoOn Then
-                sqlSELECT = sqlSELECT & " TN.SIYO_KBN = " & 1 & " AND"
+                sqlSELECT = sqlSELECT & " TN.SIYO_KBN = " & genmSiyoKbn.SiyoOn & " AND"
             ElseIf PI_SiyoKbnCond = FK02Siyokbn.SiyoOff Then
-                sqlSELECT = sqlSELECT & " TN.SIYO_KBN = " & 0 & " AND"
+                sqlSELECT = sqlSELECT & " TN.SIYO_KBN = " & genmSiyoKbn.SiyoOff & " AND"
             End If
 
             sqlSELECT = sqlSELECT & " TN.KAISYA_CD = '" & gstrKaiCd & "' "
@@ -3396,16 +3396,16 @@ Public Module FK02
 
             ' SiyoOnTeisi has no branch here, so it filters nothing.
             If PI_SiyoKbnCond = FK02Siyokbn.SiyoOn Then
-                sqlSELECT = sqlSELECT & " SO.SIYO_KBN = " & 1 & " AND"
+                sqlSELECT = sqlSELECT & " SO.SIYO_KBN = " & genmSiyoKbn.SiyoOn & " AND"
             ElseIf PI_SiyoKbnCond = FK02Siyokbn.SiyoOff Then
-                sqlSELECT = sqlSELECT & " SO.SIYO_KBN = " & 0 & " AND"
+                sqlSELECT = sqlSELECT & " SO.SIYO_KBN = " & genmSiyoKbn.SiyoOff & " AND"
             End If
 
             ' With the default True every SOUKO_KBN is kept. False adds SOUKO_KBN <> 0 to both
             ' the dialog and the direct lookup.
             If PI_Fukumu_SoukoKbn_ZaikoNotNeed Then
             Else
-                sqlSELECT = sqlSELECT & " SO.SOUKO_KBN <> " & 0 & " AND"
+                sqlSELECT = sqlSELECT & " SO.SOUKO_KBN <> " & genmSoukoKbn.ZaikoNotNeed & " AND"
             End If
 
             sqlSELECT = sqlSELECT & " SO.KAISYA_CD = '" & gstrKaiCd & "' "

@@ -538,7 +538,7 @@ Public Module FK04
             wSQL &= "WHERE"
             ' Only kinds with SIYO_KBN = 1 are listed. FK04_SetCombo_HinSyu_IncludeSiyoOff runs
             ' the same query without this filter.
-            wSQL &= " A.SIYO_KBN = " & 1 & " AND "
+            wSQL &= " A.SIYO_KBN = " & genmSiyoKbn.SiyoOn & " AND "
             wSQL &= " A.KAISYA_CD = '" & FK04_EscSql(FK01.gstrKaiCd) & "' "
             ' Ordered by JUNJO, not by code, so without a blank entry the first kind in JUNJO
             ' order is selected.
