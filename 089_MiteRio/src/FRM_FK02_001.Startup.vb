@@ -76,9 +76,9 @@ Partial Public Class FRM_FK02_001
             ' FormClosing writes. Any other value falls back to name search.
             If intRtn = 0 And strIniVal <> "" Then
                 Select Case strIniVal
-                    Case CStr(0)
+                    Case CStr(enmAimai.Cd)
                         radBassuiCd.Checked = True
-                    Case CStr(1)
+                    Case CStr(enmAimai.Km)
                         radBassuiKm.Checked = True
                     Case Else
                         radBassuiNm.Checked = True
@@ -517,11 +517,11 @@ Partial Public Class FRM_FK02_001
 
         '部分一致
         If radBassuiCd.Checked Then
-            Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Bassui_" & CStr(m_iniFK02Mode), CStr(0))
+            Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Bassui_" & CStr(m_iniFK02Mode), CStr(enmAimai.Cd))
         ElseIf radBassuiKm.Checked Then
-            Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Bassui_" & CStr(m_iniFK02Mode), CStr(1))
+            Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Bassui_" & CStr(m_iniFK02Mode), CStr(enmAimai.Km))
         Else
-            Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Bassui_" & CStr(m_iniFK02Mode), CStr(2))
+            Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Bassui_" & CStr(m_iniFK02Mode), CStr(enmAimai.Nm))
         End If
 
         'ソート（キー）
