@@ -212,7 +212,7 @@ GetData_Err:
             sb_Sql.AppendLine("WHERE ")
             ' Each WHERE fragment ends with "AND ". The company condition closes the chain, so it
             ' must stay last, and any new fragment must also end with "AND ".
-            sb_Sql.AppendLine(" H.KEIJO_FL = " & 1 & " AND ")                                  ' 経理状況フラグ
+            sb_Sql.AppendLine(" H.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND ")                                  ' 経理状況フラグ
 
             If PI_KikanNo = 1 Then
 
