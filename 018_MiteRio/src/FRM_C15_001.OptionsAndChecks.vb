@@ -385,7 +385,7 @@ Partial Public Class FRM_C15_001
 
 
             ' Web Report 使用する場合
-            If CStr(cboWEB_REPORT_OPTION.SelectedItem.Tag) = CStr(1) Then
+            If CStr(cboWEB_REPORT_OPTION.SelectedItem.Tag) = "1" Then
 
                 ' Web Report 契約IDの 入力チェック
                 If txtWEB_REPORT_OP_KeiyakuId.Text.Trim.Length <> 3 Then

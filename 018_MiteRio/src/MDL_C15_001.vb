@@ -623,7 +623,7 @@ Module MDL_C15_001
             strSql &= "WHERE "
             strSql &= " INOUT_YMD < '" & Replace(PI_ZaikoKaisiYmd, "'", "''") & "' AND "
             strSql &= " KANRI_NO <> '' AND "
-            strSql &= " HIN_SYU_BNR = '" & 62 & "' AND "
+            strSql &= " HIN_SYU_BNR = '" & FKDef.genmHinSyuBnr.SystemUse_KaisiZai & "' AND "
             strSql &= " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
             If FK01.gcnnMain.RunSql(strSql, lngAffRecCnt) < 0 Then
@@ -681,7 +681,7 @@ Module MDL_C15_001
             ' The WHERE test on M52.TANPIN_FL excludes rows with no M52_HIN match, because their
             ' TANPIN_FL is NULL. The LEFT JOIN therefore acts as an inner join.
             strSql &= " M52.TANPIN_FL = " & 0 & " AND "
-            strSql &= " R31.HIN_SYU_BNR = " & 62 & " AND "
+            strSql &= " R31.HIN_SYU_BNR = " & FKDef.genmHinSyuBnr.SystemUse_KaisiZai & " AND "
             strSql &= " R31.KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
             rec = New DataSet()
@@ -711,7 +711,7 @@ Module MDL_C15_001
             strSql &= " M52.KAISYA_CD = '" & FK01.gstrKaiCd & "' "
             strSql &= "WHERE "
             strSql &= " M52.TANPIN_FL = " & 0 & " AND "
-            strSql &= " R31.HIN_SYU_BNR = " & 62 & " AND "
+            strSql &= " R31.HIN_SYU_BNR = " & FKDef.genmHinSyuBnr.SystemUse_KaisiZai & " AND "
             strSql &= " R31.KAISYA_CD = '" & FK01.gstrKaiCd & "' "
             If FK01.gcnnMain.RunSql(strSql, lngAffRecCnt) < 0 Then
                 PO_ErrMsg = "在庫開始日の更新に失敗しました"
