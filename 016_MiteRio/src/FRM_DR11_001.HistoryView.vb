@@ -491,7 +491,7 @@ Partial Public Class FRM_DR11_001
                         .Text = "削除前"
                         .ForeColor = Color.Red
                     ' Log flag 0 is treated as the current record rather than a logged change.
-                    Case CType(0, FKDef.genmLogKbn) '現在
+                    Case FKDef.genmLogKbn.CurRec '現在
                         .Text = "現在"
                         .ForeColor = Color.Black
                     Case Else
