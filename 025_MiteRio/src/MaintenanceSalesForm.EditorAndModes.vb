@@ -699,7 +699,7 @@ Partial Public Class MaintenanceSalesForm
                 ' When there are several entries and the last has LOG_FL 0, it is compared with
                 ' the one before it. Result 0 drops the last entry, 50 keeps it, and any other
                 ' value fails the check with the message CompareDataList set.
-                If (m_Rireki.Count > 1) AndAlso (.Item(.Count - 1).LOG_FL = 0) Then
+                If (m_Rireki.Count > 1) AndAlso (.Item(.Count - 1).LOG_FL = FKDef.genmLogKbn.CurRec) Then
                     nRes = CompareDataList(.Item(.Count - 1), .Item(.Count - 2), PO_ErrMsg)
 
                     Select Case nRes

@@ -142,7 +142,7 @@ ErrCheckQD_Exit:
             strSQL.AppendLine(" SHL.SEIBIURI_DATA_NO = " & CStr(PI_DataNo) & " AND ")
             If PI_DelOnly = True Then
                 'ログフラグが「削除」のデータを取得
-                strSQL.AppendLine(" SHL.LOG_FL = " & CStr(4) & " AND ")
+                strSQL.AppendLine(" SHL.LOG_FL = " & FKDef.genmLogKbn.Delete & " AND ")
             End If
             strSQL.AppendLine(" SHL.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
