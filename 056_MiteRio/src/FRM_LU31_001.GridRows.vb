@@ -535,7 +535,7 @@ Partial Public Class FRM_LU31_001
                         .Cells(intMotorow + 1, 8).Value = CDec(PI_row("URI_ZEIOFF")) + CDec(PI_row("URI_ZEI"))
 
                     End If
-                    If m_denKei.Genkake_Fl = 1 Then
+                    If m_denKei.Genkake_Fl = FKDef.genmGenKakeFl.Kake Then
                         ' For cash-basis customers, the uncleared remainder is shown only when
                         ' non-zero, e.g. 5000 − 3000 = 2000.
                         If CDec(PI_row("KESI_TAISYO")) - CDec(PI_row("KESI_KIN")) <> 0 Then

@@ -182,7 +182,7 @@ Partial Public Class FRM_LU31_001
                     ' The unmatched amount is KESI_TAISYO - KESI_KIN, for example 5,000 - 3,000 =
                     ' 2,000. It prints only for vouchers with Genkake_Fl = 1 and stays blank when
                     ' the difference is zero.
-                    If Me.m_denKei.Genkake_Fl = 1 AndAlso CDec(PI_row("KESI_TAISYO")) - CDec(PI_row("KESI_KIN")) <> 0 Then
+                    If Me.m_denKei.Genkake_Fl = FKDef.genmGenKakeFl.Kake AndAlso CDec(PI_row("KESI_TAISYO")) - CDec(PI_row("KESI_KIN")) <> 0 Then
                         '未消込額
                         .Cell("**未消込額", , iRow).Attr.Format = "#,##0"
                         .Cell("**未消込額", , iRow).Value = CDec(PI_row("KESI_TAISYO")) - CDec(PI_row("KESI_KIN"))

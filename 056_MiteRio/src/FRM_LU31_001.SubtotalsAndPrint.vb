@@ -85,7 +85,7 @@ Partial Public Class FRM_LU31_001
 
                     ' For Genkake_Fl = 1 the clearing date goes in the upper row. The "他" suffix
                     ' marks that other clearing dates exist.
-                    If wKei.Genkake_Fl = 1 Then
+                    If wKei.Genkake_Fl = FKDef.genmGenKakeFl.Kake Then
                         '現掛
                         '消込予定日が他にある場合は"他"をつける
                         If wKei.ExistOtherKesiYmd Then

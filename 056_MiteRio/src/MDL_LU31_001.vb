@@ -210,7 +210,7 @@ Module MDL_LU31_001
         strSQL.AppendLine(" IsNull(KESI.MAX_KESI_YMD, '') AS MAX_KESI_YMD, ")    '消込日時(Max)
         strSQL.AppendLine(" IsNull(KESI.KESI_KIN, 0 ) AS KESI_KIN, ")    ' 消込金額
         ' 消込対象金額
-        strSQL.AppendLine(" CASE UH.TAX_PROC_FL  WHEN " & 2 & " THEN UB.KIN " & _
+        strSQL.AppendLine(" CASE UH.TAX_PROC_FL  WHEN " & FKDef.genmTaxProcFl.DenUti & " THEN UB.KIN " & _
                           " ELSE (UB.KIN + UB.IKKATUZEI) END AS KESI_TAISYO, ")
         strSQL.AppendLine(" 0 AS NYK_KIN,")              '入金額
 
@@ -269,10 +269,10 @@ Module MDL_LU31_001
 
         '------------------------------------------------------------------------------------------------------------------------
         strSQL.AppendLine("WHERE")
-        strSQL.AppendLine(" UH.KEIJO_FL = " & 1 & " AND ")
+        strSQL.AppendLine(" UH.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND ")
         ' Drops lines with a non-zero row type and a zero amount; lines with GYO_SYU_FL 0 are kept
         ' even at zero.
-        strSQL.AppendLine(" NOT (UB.GYO_SYU_FL <> " & 0 & _
+        strSQL.AppendLine(" NOT (UB.GYO_SYU_FL <> " & FKDef.genmGyoSyuFl.NormalLine & _
         " AND UB.KIN = 0) AND ")
 
         ' 集計方法が伝票日付の時
@@ -383,10 +383,10 @@ Module MDL_LU31_001
 
             ' 自社出力が「なし」の場合
             If .Jisya = JisyaSyuturyoku.Nasi Then    '2015/07/09
-                strSQL.AppendLine(" SQ.TOKSK_SYUBETU <> '" & 1 & "' AND")
+                strSQL.AppendLine(" SQ.TOKSK_SYUBETU <> '" & FKDef.genmTokskSyubetu.Jisya & "' AND")
                 ' 自社出力が「のみ」の場合
             ElseIf .Jisya = JisyaSyuturyoku.Nomi Then
-                strSQL.AppendLine(" SQ.TOKSK_SYUBETU = '" & 1 & "' AND")
+                strSQL.AppendLine(" SQ.TOKSK_SYUBETU = '" & FKDef.genmTokskSyubetu.Jisya & "' AND")
 
             End If
 
@@ -544,9 +544,9 @@ Module MDL_LU31_001
 
             '得意先の自社出力
             If .Jisya = JisyaSyuturyoku.Nasi Then
-                strSQL.AppendLine(" SQ.TOKSK_SYUBETU <> '" & 1 & "' AND")
+                strSQL.AppendLine(" SQ.TOKSK_SYUBETU <> '" & FKDef.genmTokskSyubetu.Jisya & "' AND")
             ElseIf .Jisya = JisyaSyuturyoku.Nomi Then
-                strSQL.AppendLine(" SQ.TOKSK_SYUBETU = '" & 1 & "' AND")
+                strSQL.AppendLine(" SQ.TOKSK_SYUBETU = '" & FKDef.genmTokskSyubetu.Jisya & "' AND")
             End If
 
         End With
@@ -632,9 +632,9 @@ Module MDL_LU31_001
 
                 '得意先の自社出力
                 If .Jisya = JisyaSyuturyoku.Nasi Then
-                    strSQL.AppendLine(" SQ.TOKSK_SYUBETU <> '" & 1 & "' AND ")
+                    strSQL.AppendLine(" SQ.TOKSK_SYUBETU <> '" & FKDef.genmTokskSyubetu.Jisya & "' AND ")
                 ElseIf .Jisya = JisyaSyuturyoku.Nomi Then
-                    strSQL.AppendLine(" SQ.TOKSK_SYUBETU = '" & 1 & "' AND ")
+                    strSQL.AppendLine(" SQ.TOKSK_SYUBETU = '" & FKDef.genmTokskSyubetu.Jisya & "' AND ")
                 End If
 
             End With
@@ -705,7 +705,7 @@ Module MDL_LU31_001
                         "  RTRIM(TUR.DENKU_CD) = '961' OR " & _
                         "  RTRIM(TUR.DENKU_CD) = '991' ) AND ") '売上
         strSQL.AppendLine(" TUR.SEQSK_CD = ZAN.SEQSK_CD AND ")
-        strSQL.AppendLine(" TUR.KEIJO_FL = " & 1 & " AND ")
+        strSQL.AppendLine(" TUR.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND ")
         strSQL.AppendLine(" TUR.KAISYA_CD = '" & gstrKaiCd & "' ")
 
         strSQL.AppendLine(" INNER JOIN D11_URI_HD AS UNH ON ")
@@ -714,7 +714,7 @@ Module MDL_LU31_001
         strSQL.AppendLine(" INNER JOIN C06_DENKU AS DN ON ")
         ' Only voucher kinds with a non-zero URIK_FUGO and GENKAKE_FL 1 count toward the balance.
         strSQL.AppendLine(" DN.URIK_FUGO <> " & 0 & " AND ")
-        strSQL.AppendLine(" DN.GENKAKE_FL =" & 1 & " AND ") '元掛区分あり
+        strSQL.AppendLine(" DN.GENKAKE_FL =" & FKDef.genmGenKakeFl.Kake & " AND ") '元掛区分あり
         strSQL.AppendLine(" DN.DENKU_CD = TUR.DENKU_CD AND DN.KAISYA_CD = '" & gstrKaiCd & "' ") '伝票区分
 
         strSQL.AppendLine(" WHERE ")
@@ -775,7 +775,7 @@ Module MDL_LU31_001
         strSQL.AppendLine(" INNER JOIN R11_URINYUKN AS TUR ON ")
         strSQL.AppendLine(" (TUR.DEN_BNR_CD = '6') AND ")       '入金
         strSQL.AppendLine(" TUR.TOKSK_CD = ZAN.SEQSK_CD AND ")
-        strSQL.AppendLine(" TUR.KEIJO_FL = " & 1 & " AND ")
+        strSQL.AppendLine(" TUR.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND ")
         strSQL.AppendLine(" TUR.KAISYA_CD = '" & gstrKaiCd & "' ")
 
         strSQL.AppendLine(" INNER JOIN D71_NYUKN_HD AS UNH ON ")
@@ -788,7 +788,7 @@ Module MDL_LU31_001
         strSQL.AppendLine("  DN.DENKU_CD <> '631') AND ")                   '2015/04/29現金のみ除く
 
         strSQL.AppendLine(" DN.URIK_FUGO <> " & 0 & " AND ")
-        strSQL.AppendLine(" DN.GENKAKE_FL =" & 1 & " AND ") '元掛区分あり
+        strSQL.AppendLine(" DN.GENKAKE_FL =" & FKDef.genmGenKakeFl.Kake & " AND ") '元掛区分あり
         strSQL.AppendLine(" DN.DENKU_CD = TUR.DENKU_CD AND DN.KAISYA_CD = '" & gstrKaiCd & "' ") '伝票区分
 
         strSQL.AppendLine(" WHERE ")
