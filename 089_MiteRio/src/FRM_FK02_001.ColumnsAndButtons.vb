@@ -108,33 +108,33 @@ Partial Public Class FRM_FK02_001
     ''' </summary>
     Private Sub SetColToksk()
         With spdMain.ActiveSheet
-            .ColumnCount = 5
+            .ColumnCount = enmToksk.ColEnd
             .Columns(0, 2).Visible = True
-            If .ColumnCount > 5 Then
-                .Columns(5, .ColumnCount - 1).Visible = False
+            If .ColumnCount > enmToksk.ColEnd Then
+                .Columns(enmToksk.ColEnd, .ColumnCount - 1).Visible = False
             End If
 
-            With .Columns(0)
+            With .Columns(enmToksk.Cd)
                 .Label = "ｺｰﾄﾞ"
                 .Width = 110
             End With
 
-            With .Columns(1)
+            With .Columns(enmToksk.Nm1)
                 .Label = "名称１"
                 .Width = 220
             End With
 
-            With .Columns(2)
+            With .Columns(enmToksk.Nm2)
                 .Label = "名称２"
                 .Width = 110
             End With
 
-            With .Columns(3)
+            With .Columns(enmToksk.Adr1)
                 .Label = "住所１"
                 .Width = 220
             End With
 
-            With .Columns(4)
+            With .Columns(enmToksk.Adr2)
                 .Label = "住所２"
                 .Width = 110
             End With
@@ -149,23 +149,23 @@ Partial Public Class FRM_FK02_001
 
     Private Sub SetColSeqsk()
         With spdMain.ActiveSheet
-            .ColumnCount = 3
+            .ColumnCount = enmSeqsk.ColEnd
             .Columns(0, 2).Visible = True
-            If .ColumnCount > 3 Then
-                .Columns(3, .ColumnCount - 1).Visible = False
+            If .ColumnCount > enmSeqsk.ColEnd Then
+                .Columns(enmSeqsk.ColEnd, .ColumnCount - 1).Visible = False
             End If
 
-            With .Columns(0)
+            With .Columns(enmSeqsk.Cd)
                 .Label = "請求先ｺｰﾄﾞ"
                 .Width = 110
             End With
 
-            With .Columns(1)
+            With .Columns(enmSeqsk.Nm1)
                 .Label = "名称１"
                 .Width = 220
             End With
 
-            With .Columns(2)
+            With .Columns(enmSeqsk.Nm2)
                 .Label = "名称２"
                 .Width = 220
             End With
@@ -178,38 +178,38 @@ Partial Public Class FRM_FK02_001
 
     Private Sub SetColGenba()
         With spdMain.ActiveSheet
-            .ColumnCount = 6
+            .ColumnCount = enmGenba.ColEnd
             .Columns(0, 3).Visible = True
-            If .ColumnCount > 6 Then
-                .Columns(6, .ColumnCount - 1).Visible = False
+            If .ColumnCount > enmGenba.ColEnd Then
+                .Columns(enmGenba.ColEnd, .ColumnCount - 1).Visible = False
             End If
 
-            With .Columns(0)
+            With .Columns(enmGenba.TokskCd)
                 .Label = "得意先"
                 .Width = 110
             End With
 
-            With .Columns(1)
+            With .Columns(enmGenba.GenbaCd)
                 .Label = "現場"
                 .Width = 55
             End With
 
-            With .Columns(2)
+            With .Columns(enmGenba.Nm1)
                 .Label = "名称１"
                 .Width = 220
             End With
 
-            With .Columns(3)
+            With .Columns(enmGenba.Nm2)
                 .Label = "名称２"
                 .Width = 110
             End With
 
-            With .Columns(4)
+            With .Columns(enmGenba.Adr1)
                 .Label = "住所１"
                 .Width = 220
             End With
 
-            With .Columns(5)
+            With .Columns(enmGenba.Adr2)
                 .Label = "住所２"
                 .Width = 110
             End With
@@ -222,23 +222,23 @@ Partial Public Class FRM_FK02_001
 
     Private Sub SetColSirsk()
         With spdMain.ActiveSheet
-            .ColumnCount = 3
+            .ColumnCount = enmSirsk.ColEnd
             .Columns(0, 2).Visible = True
-            If .ColumnCount > 3 Then
-                .Columns(3, .ColumnCount - 1).Visible = False
+            If .ColumnCount > enmSirsk.ColEnd Then
+                .Columns(enmSirsk.ColEnd, .ColumnCount - 1).Visible = False
             End If
 
-            With .Columns(0)
+            With .Columns(enmSirsk.Cd)
                 .Label = "仕入先ｺｰﾄﾞ"
                 .Width = 110
             End With
 
-            With .Columns(1)
+            With .Columns(enmSirsk.Nm1)
                 .Label = "名称１"
                 .Width = 220
             End With
 
-            With .Columns(2)
+            With .Columns(enmSirsk.Nm2)
                 .Label = "名称２"
                 .Width = 220
             End With
@@ -251,23 +251,23 @@ Partial Public Class FRM_FK02_001
 
     Private Sub SetColSihsk()
         With spdMain.ActiveSheet
-            .ColumnCount = 3
+            .ColumnCount = enmSihsk.ColEnd
             .Columns(0, 2).Visible = True
-            If .ColumnCount > 3 Then
-                .Columns(3, .ColumnCount - 1).Visible = False
+            If .ColumnCount > enmSihsk.ColEnd Then
+                .Columns(enmSihsk.ColEnd, .ColumnCount - 1).Visible = False
             End If
 
-            With .Columns(0)
+            With .Columns(enmSihsk.Cd)
                 .Label = "支払先ｺｰﾄﾞ"
                 .Width = 110
             End With
 
-            With .Columns(1)
+            With .Columns(enmSihsk.Nm1)
                 .Label = "名称１"
                 .Width = 220
             End With
 
-            With .Columns(2)
+            With .Columns(enmSihsk.Nm2)
                 .Label = "名称２"
                 .Width = 220
             End With
@@ -280,23 +280,23 @@ Partial Public Class FRM_FK02_001
 
     Private Sub SetColNounyu()
         With spdMain.ActiveSheet
-            .ColumnCount = 3
+            .ColumnCount = enmNounyu.ColEnd
             .Columns(0, 2).Visible = True
-            If .ColumnCount > 3 Then
-                .Columns(3, .ColumnCount - 1).Visible = False
+            If .ColumnCount > enmNounyu.ColEnd Then
+                .Columns(enmNounyu.ColEnd, .ColumnCount - 1).Visible = False
             End If
 
-            With .Columns(0)
+            With .Columns(enmNounyu.Cd)
                 .Label = "納入先ｺｰﾄﾞ"
                 .Width = 110
             End With
 
-            With .Columns(1)
+            With .Columns(enmNounyu.Nm1)
                 .Label = "名称１"
                 .Width = 220
             End With
 
-            With .Columns(2)
+            With .Columns(enmNounyu.Nm2)
                 .Label = "名称２"
                 .Width = 220
             End With
@@ -309,23 +309,23 @@ Partial Public Class FRM_FK02_001
 
     Private Sub SetColHin()
         With spdMain.ActiveSheet
-            .ColumnCount = 3
+            .ColumnCount = enmHin.ColEnd
             .Columns(0, 2).Visible = True
-            If .ColumnCount > 3 Then
-                .Columns(3, .ColumnCount - 1).Visible = False
+            If .ColumnCount > enmHin.ColEnd Then
+                .Columns(enmHin.ColEnd, .ColumnCount - 1).Visible = False
             End If
 
-            With .Columns(0)
+            With .Columns(enmHin.Cd)
                 .Label = "商品ｺｰﾄﾞ"
                 .Width = 110
             End With
 
-            With .Columns(1)
+            With .Columns(enmHin.Km)
                 .Label = "カナ"
                 .Width = 73.333336F
             End With
 
-            With .Columns(2)
+            With .Columns(enmHin.Nm)
                 .Label = "品名"
                 .Width = 220
             End With
@@ -338,18 +338,18 @@ Partial Public Class FRM_FK02_001
 
     Private Sub SetColTekiyou()
         With spdMain.ActiveSheet
-            .ColumnCount = 2
+            .ColumnCount = enmTeki.ColEnd
             .Columns(0, 1).Visible = True
-            If .ColumnCount > 2 Then
-                .Columns(2, .ColumnCount - 1).Visible = False
+            If .ColumnCount > enmTeki.ColEnd Then
+                .Columns(enmTeki.ColEnd, .ColumnCount - 1).Visible = False
             End If
 
-            With .Columns(0)
+            With .Columns(enmTeki.Cd)
                 .Label = "摘要ｺｰﾄﾞ"
                 .Width = 110
             End With
 
-            With .Columns(1)
+            With .Columns(enmTeki.Nm)
                 .Label = "摘要名"
                 .Width = 330
             End With
@@ -362,29 +362,29 @@ Partial Public Class FRM_FK02_001
 
     Private Sub SetColKoza()
         With spdMain.ActiveSheet
-            .ColumnCount = 4
+            .ColumnCount = enmKoza.ColEnd
             .Columns(0, 3).Visible = True
-            If .ColumnCount > 4 Then
-                .Columns(4, .ColumnCount - 1).Visible = False
+            If .ColumnCount > enmKoza.ColEnd Then
+                .Columns(enmKoza.ColEnd, .ColumnCount - 1).Visible = False
             End If
 
-            With .Columns(0)
+            With .Columns(enmKoza.Cd)
                 .Label = "口座ｺｰﾄﾞ"
                 ' The four widths come to 80, 220, 70 and 220.
                 .Width = 8 * 10.0
             End With
 
-            With .Columns(1)
+            With .Columns(enmKoza.Nm)
                 .Label = "取引口座"
                 .Width = 22 * 10.0
             End With
 
-            With .Columns(2)
+            With .Columns(enmKoza.KozaSyuNm)
                 .Label = "口座種別"
                 .Width = 7 * 10.0
             End With
 
-            With .Columns(3)
+            With .Columns(enmKoza.Kanameigi)
                 .Label = "カナ名義"
                 .Width = 22 * 10.0
             End With

@@ -138,55 +138,55 @@ Partial Public Class FRM_FK02_001
                 Case FK02.FK02Mode.Toksk
                     With spdMain.ActiveSheet
                         .DataSource = m_ds.Tables(0)
-                        .BindDataColumn(0, "TOKSK_CD")
-                        .BindDataColumn(1, "TOKSK_NM1")
-                        .BindDataColumn(2, "TOKSK_NM2")
-                        .BindDataColumn(3, "ADR1")
-                        .BindDataColumn(4, "ADR2")
+                        .BindDataColumn(enmToksk.Cd, "TOKSK_CD")
+                        .BindDataColumn(enmToksk.Nm1, "TOKSK_NM1")
+                        .BindDataColumn(enmToksk.Nm2, "TOKSK_NM2")
+                        .BindDataColumn(enmToksk.Adr1, "ADR1")
+                        .BindDataColumn(enmToksk.Adr2, "ADR2")
                         SetColToksk()
                     End With
                 Case FK02.FK02Mode.Toksk_2
                 Case FK02.FK02Mode.Seqsk
                     With spdMain.ActiveSheet
                         .DataSource = m_ds.Tables(0)
-                        .BindDataColumn(0, "SEQSK_CD")
-                        .BindDataColumn(1, "TOKSK_NM1")
-                        .BindDataColumn(2, "TOKSK_NM2")
+                        .BindDataColumn(enmSeqsk.Cd, "SEQSK_CD")
+                        .BindDataColumn(enmSeqsk.Nm1, "TOKSK_NM1")
+                        .BindDataColumn(enmSeqsk.Nm2, "TOKSK_NM2")
                         SetColSeqsk()
                     End With
                 Case FK02.FK02Mode.Genba
                     With spdMain.ActiveSheet
                         .DataSource = m_ds.Tables(0)
-                        .BindDataColumn(0, "TOKSK_CD")
-                        .BindDataColumn(1, "GENBA_CD")
-                        .BindDataColumn(2, "GENBA_NM1")
-                        .BindDataColumn(3, "GENBA_NM2")
-                        .BindDataColumn(4, "ADR1")
-                        .BindDataColumn(5, "ADR2")
+                        .BindDataColumn(enmGenba.TokskCd, "TOKSK_CD")
+                        .BindDataColumn(enmGenba.GenbaCd, "GENBA_CD")
+                        .BindDataColumn(enmGenba.Nm1, "GENBA_NM1")
+                        .BindDataColumn(enmGenba.Nm2, "GENBA_NM2")
+                        .BindDataColumn(enmGenba.Adr1, "ADR1")
+                        .BindDataColumn(enmGenba.Adr2, "ADR2")
                         SetColGenba()
                     End With
                 Case FK02.FK02Mode.Sirsk
                     With spdMain.ActiveSheet
                         .DataSource = m_ds.Tables(0)
-                        .BindDataColumn(0, "SIRSK_CD")
-                        .BindDataColumn(1, "SIRSK_NM1")
-                        .BindDataColumn(2, "SIRSK_NM2")
+                        .BindDataColumn(enmSirsk.Cd, "SIRSK_CD")
+                        .BindDataColumn(enmSirsk.Nm1, "SIRSK_NM1")
+                        .BindDataColumn(enmSirsk.Nm2, "SIRSK_NM2")
                         SetColSirsk()
                     End With
                 Case FK02.FK02Mode.Sihsk
                     With spdMain.ActiveSheet
                         .DataSource = m_ds.Tables(0)
-                        .BindDataColumn(0, "SIRSK_CD")
-                        .BindDataColumn(1, "SIRSK_NM1")
-                        .BindDataColumn(2, "SIRSK_NM2")
+                        .BindDataColumn(enmSihsk.Cd, "SIRSK_CD")
+                        .BindDataColumn(enmSihsk.Nm1, "SIRSK_NM1")
+                        .BindDataColumn(enmSihsk.Nm2, "SIRSK_NM2")
                         SetColSirsk()
                     End With
                 Case FK02.FK02Mode.Nounyu
                     With spdMain.ActiveSheet
                         .DataSource = m_ds.Tables(0)
-                        .BindDataColumn(0, "NOUNYU_CD")
-                        .BindDataColumn(1, "NOUNYU_NM1")
-                        .BindDataColumn(2, "NOUNYU_NM2")
+                        .BindDataColumn(enmNounyu.Cd, "NOUNYU_CD")
+                        .BindDataColumn(enmNounyu.Nm1, "NOUNYU_NM1")
+                        .BindDataColumn(enmNounyu.Nm2, "NOUNYU_NM2")
                         SetColNounyu()
                     End With
                 Case FK02.FK02Mode.Hin
@@ -194,8 +194,8 @@ Partial Public Class FRM_FK02_001
                         .DataSource = m_ds.Tables(0)
                         ' Column 2 matches enmHin.Nm. Column 1 (enmHin.Km) is not bound by this
                         ' call.
-                        .BindDataColumn(0, "HIN_CD")
-                        .BindDataColumn(2, "HIN_NM")
+                        .BindDataColumn(enmHin.Cd, "HIN_CD")
+                        .BindDataColumn(enmHin.Nm, "HIN_NM")
                         SetColHin()
                     End With
                     ' Only single-product mode refreshes the picture for the first active row
@@ -204,24 +204,24 @@ Partial Public Class FRM_FK02_001
                 Case FK02.FK02Mode.Hin_Multi
                     With spdMain.ActiveSheet
                         .DataSource = m_ds.Tables(0)
-                        .BindDataColumn(0, "HIN_CD")
-                        .BindDataColumn(2, "HIN_NM")
+                        .BindDataColumn(enmHin.Cd, "HIN_CD")
+                        .BindDataColumn(enmHin.Nm, "HIN_NM")
                         SetColHin()
                     End With
                 Case FK02.FK02Mode.Tekiyou
                     With spdMain.ActiveSheet
                         .DataSource = m_ds.Tables(0)
-                        .BindDataColumn(0, "TEKI_CD")
-                        .BindDataColumn(1, "TEKI_NM")
+                        .BindDataColumn(enmTeki.Cd, "TEKI_CD")
+                        .BindDataColumn(enmTeki.Nm, "TEKI_NM")
                         SetColTekiyou()
                     End With
                 Case FK02.FK02Mode.Koza
                     With spdMain.ActiveSheet
                         .DataSource = m_ds.Tables(0)
-                        .BindDataColumn(0, "KOZA_CD")
-                        .BindDataColumn(1, "KOZA_NM")
-                        .BindDataColumn(2, "KOZA_SYU_NM")
-                        .BindDataColumn(3, "KANAMEIGI")
+                        .BindDataColumn(enmKoza.Cd, "KOZA_CD")
+                        .BindDataColumn(enmKoza.Nm, "KOZA_NM")
+                        .BindDataColumn(enmKoza.KozaSyuNm, "KOZA_SYU_NM")
+                        .BindDataColumn(enmKoza.Kanameigi, "KANAMEIGI")
                         SetColKoza()
                     End With
             End Select
@@ -565,9 +565,9 @@ Partial Public Class FRM_FK02_001
             spdSub_Sheet1.RowCount = m_dtHinMulti.Rows.Count
             With spdSub_Sheet1
                 For j = intStartRow To intEndRow
-                    .Cells(j, 0).Text = CStr(m_dtHinMulti.Rows(j)("HIN_CD")).Trim()
-                    .Cells(j, 1).Text = CStr(m_dtHinMulti.Rows(j)("HIN_NM")).Trim()
-                    .Cells(j, 2).Text = CStr(m_dtHinMulti.Rows(j)("KANRI_NO")).Trim()
+                    .Cells(j, enmHinSub.HinCd).Text = CStr(m_dtHinMulti.Rows(j)("HIN_CD")).Trim()
+                    .Cells(j, enmHinSub.HinNm).Text = CStr(m_dtHinMulti.Rows(j)("HIN_NM")).Trim()
+                    .Cells(j, enmHinSub.KanriNo).Text = CStr(m_dtHinMulti.Rows(j)("KANRI_NO")).Trim()
                 Next
             End With
         Catch ex As Exception
