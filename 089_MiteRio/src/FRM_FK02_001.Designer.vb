@@ -1625,9 +1625,9 @@ Partial Class FRM_FK02_001
         Me.KeyPreview = True
         Me.MinimizeBox = False
         Me.MinimumSize = New System.Drawing.Size(836, 600)
-        Me.Name = C_MODULE_NAME
+        Me.Name = "FRM_FK02_001"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
-        Me.Text = C_MODULE_NAME
+        Me.Text = "FRM_FK02_001"
         CType(Me.spdMain, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.spdMain_Sheet1, System.ComponentModel.ISupportInitialize).EndInit()
         Me.pnlHinTaisyo.ResumeLayout(False)
