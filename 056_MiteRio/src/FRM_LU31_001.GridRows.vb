@@ -71,7 +71,7 @@ Partial Public Class FRM_LU31_001
 
             ' The hidden column holds DATA_TYPE on the first row of a pair and DATA_NO on the
             ' second. The double-click handler reads both, so the column must stay at this index.
-            spdMain.Sheets(0).Columns(C_DSN_COLS).Visible = False
+            spdMain.Sheets(0).Columns(enmCol1.DataType).Visible = False
 
             SetSpdDefine = 0
 
@@ -118,7 +118,7 @@ Partial Public Class FRM_LU31_001
             End If
 
             '表示対象のEXEを決定（入力or売上訂正or入金訂正）
-            Select Case spdMain.ActiveSheet.Cells(intDataRow, C_DSN_COLS).Text
+            Select Case spdMain.ActiveSheet.Cells(intDataRow, enmCol1.DataType).Text
                 ' Only sales (5) and payment (6) lines open an entry program. Either edit or view
                 ' permission is enough; without both, the click does nothing.
                 Case "5"
@@ -129,7 +129,7 @@ Partial Public Class FRM_LU31_001
                     Exit Sub
             End Select
 
-            strDenNO = spdMain.ActiveSheet.Cells(intParamsRow, C_DSN_COLS).Text
+            strDenNO = spdMain.ActiveSheet.Cells(intParamsRow, enmCol2.DataNo).Text
             ' An empty slip number or "0" means there is no slip to open.
             If strDenNO = "" Or strDenNO = "0" Then Exit Sub
 
@@ -142,15 +142,14 @@ Partial Public Class FRM_LU31_001
             '表示対象のEXEを起動するための引数を準備
             strEXE = gstrKaiCd & " " & gstrInpMan & " " & gstrTanmatu & " " & gstrTanmatuName & " 0 即時修正 " & strDenNO
 
-            Select Case spdMain.ActiveSheet.Cells(intDataRow, C_DSN_COLS).Text
+            Select Case spdMain.ActiveSheet.Cells(intDataRow, enmCol1.DataType).Text
                 Case "5"
                     '表示中かチェック（多重起動しない）
                     intRtn = FK01_FncCheckHyojiPG(C_URIINP_PGID, intTargetPGHandle, strMSG)
                     If intRtn < 0 Then Exit Sub
-                    ' A result equal to 15 from the display check is treated as the sales entry
-                    ' program already being open on this terminal, so a second copy is never
-                    ' started.
-                    If intRtn = C_DSN_COLS Then
+                    ' PG_Hyoji means the sales entry program is already open on this terminal, so
+                    ' a second copy is never started.
+                    If intRtn = FKDef.genmKidoSts.PG_Hyoji Then
                         MessageBox.Show("売上入力画面は表示中です。先に閉じてください", C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         Exit Sub
                     End If
@@ -189,7 +188,7 @@ Partial Public Class FRM_LU31_001
                         Select Case intRtn
                             Case 0
                                 Exit Do
-                            Case C_DSN_COLS
+                            Case Com01Def.Com01Err.Inv
 
                                 intWait += 1
                                 If intWait > 50 Then
@@ -208,7 +207,7 @@ Partial Public Class FRM_LU31_001
                     '表示中かチェック（多重起動しない）
                     intRtn = FK01_FncCheckHyojiPG(C_NYKINP_PGID, intTargetPGHandle, strMSG)
                     If intRtn < 0 Then Exit Sub
-                    If intRtn = C_DSN_COLS Then
+                    If intRtn = FKDef.genmKidoSts.PG_Hyoji Then
                         MessageBox.Show("入金入力画面は表示中です。先に閉じてください", C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         Exit Sub
                     End If
@@ -241,7 +240,7 @@ Partial Public Class FRM_LU31_001
                         Select Case intRtn
                             Case 0
                                 Exit Do
-                            Case C_DSN_COLS
+                            Case Com01Def.Com01Err.Inv
 
                                 intWait += 1
                                 If intWait > 50 Then
@@ -315,10 +314,9 @@ Partial Public Class FRM_LU31_001
             End If
 
             If nRtn = Com01Def.Com01Err.Inv Then
-                ' The value 15 is reused here as a status code, not as a column. It means no row
-                ' with a non-zero HWND exists yet, and callers treat it as "started but not
-                ' ready".
-                ReadPgHandle = C_DSN_COLS   'データ無（起動完了していない）
+                ' No row with a non-zero HWND exists yet, and callers treat this as "started but
+                ' not ready".
+                ReadPgHandle = Com01Def.Com01Err.Inv   'データ無（起動完了していない）
                 Exit Try
             End If
 
@@ -362,27 +360,27 @@ Partial Public Class FRM_LU31_001
 
                 ' スタイル設定
                 nowRow = .RowCount - 2
-                .Cells(nowRow, 4).StyleName = C_STYLENAME_TEXT_RIGHT
-                .Cells(nowRow, 6).StyleName = C_STYLENAME_TEXT_RIGHT
-                .Cells(nowRow, 7).StyleName = C_STYLENAME_TEXT_RIGHT
-                .Cells(nowRow + 1, 0).StyleName = C_STYLENAME_TEXT_RIGHT
-                .Cells(nowRow + 1, 3).StyleName = C_STYLENAME_TEXT_RIGHT
-                .Cells(nowRow + 1, 6).StyleName = C_STYLENAME_TEXT_RIGHT
-                .Cells(nowRow + 1, 4).StyleName = C_STYLENAME_SUR
-                .Cells(nowRow + 1, 5).StyleName = C_STYLENAME_TANKA
-                .Cells(nowRow + 1, 7).StyleName = C_STYLENAME_CURRENCY
-                .Cells(nowRow + 1, 8).StyleName = C_STYLENAME_CURRENCY
+                .Cells(nowRow, enmCol1.TaniNm).StyleName = C_STYLENAME_TEXT_RIGHT
+                .Cells(nowRow, enmCol1.Tukisu).StyleName = C_STYLENAME_TEXT_RIGHT
+                .Cells(nowRow, enmCol1.Zei).StyleName = C_STYLENAME_TEXT_RIGHT
+                .Cells(nowRow + 1, enmCol2.DenNo).StyleName = C_STYLENAME_TEXT_RIGHT
+                .Cells(nowRow + 1, enmCol2.KikanTo).StyleName = C_STYLENAME_TEXT_RIGHT
+                .Cells(nowRow + 1, enmCol2.Nissu).StyleName = C_STYLENAME_TEXT_RIGHT
+                .Cells(nowRow + 1, enmCol2.Sur).StyleName = C_STYLENAME_SUR
+                .Cells(nowRow + 1, enmCol2.Tanka).StyleName = C_STYLENAME_TANKA
+                .Cells(nowRow + 1, enmCol2.UriKin).StyleName = C_STYLENAME_CURRENCY
+                .Cells(nowRow + 1, enmCol2.UriZeikomi).StyleName = C_STYLENAME_CURRENCY
                 ' 現金消費税額（商品単位）
-                .Cells(nowRow + 1, 12).StyleName = C_STYLENAME_CURRENCY
+                .Cells(nowRow + 1, enmCol2.MiKesiKin).StyleName = C_STYLENAME_CURRENCY
                 ' 残高金額（商品単位）
-                .Cells(nowRow + 1, 10).StyleName = C_STYLENAME_CURRENCY
+                .Cells(nowRow + 1, enmCol2.NykKin).StyleName = C_STYLENAME_CURRENCY
                 ' 残高額（伝票単位）
-                .Cells(nowRow + 1, 11).StyleName = C_STYLENAME_CURRENCY
+                .Cells(nowRow + 1, enmCol2.UriZandaka).StyleName = C_STYLENAME_CURRENCY
                 ' On the first row, columns 13 and 14 merge for the site name. On the second row,
                 ' columns 1–2 (item name) and 8–9 (tax-included amount) merge.
-                .Cells(nowRow, C_DSN_COLS_KESI_ZANNASI).ColumnSpan = 2
-                .Cells(nowRow + 1, 1).ColumnSpan = 2
-                .Cells(nowRow + 1, 8).ColumnSpan = 2
+                .Cells(nowRow, enmCol1.GenbaNm).ColumnSpan = 2
+                .Cells(nowRow + 1, enmCol2.HinNm).ColumnSpan = 2
+                .Cells(nowRow + 1, enmCol2.UriZeikomi).ColumnSpan = 2
                 ' 配色
                 ' キーブレークの1行目はKMデータじゃなく前残（金額、消費税）データのため隙間正しい
                 If intMotorow = 0 Then
@@ -435,29 +433,29 @@ Partial Public Class FRM_LU31_001
                         Case 0
                             ' 最初の行のみ伝票日付
                             If m_denKei.LineSu = 1 Then
-                                .Cells(intMotorow, 0).Text = Com06_DayFmt(PI_row("DEN_YMD"))
+                                .Cells(intMotorow, enmCol1.DenYmd).Text = Com06_DayFmt(PI_row("DEN_YMD"))
                             End If
-                            .Cells(intMotorow, 1).Text = CStr(PI_row("HIN_CD"))
-                            .Cells(intMotorow, 2).Text = CStr(PI_row("KIKAKU"))
-                            .Cells(intMotorow, 4).Text = CStr(PI_row("TANI_NM"))
+                            .Cells(intMotorow, enmCol1.HinCd).Text = CStr(PI_row("HIN_CD"))
+                            .Cells(intMotorow, enmCol1.Kikaku).Text = CStr(PI_row("KIKAKU"))
+                            .Cells(intMotorow, enmCol1.TaniNm).Text = CStr(PI_row("TANI_NM"))
 
                             If CInt(PI_row("TUKISU")) <> 0 Then
-                                .Cells(intMotorow, 6).Value = CStr(PI_row("TUKISU"))
+                                .Cells(intMotorow, enmCol1.Tukisu).Value = CStr(PI_row("TUKISU"))
                             End If
                             If CInt(PI_row("LINE_NO")) = 1 AndAlso CInt(PI_row("GYO_SYU_FL")) = 0 Then
-                                .Cells(intMotorow, C_DSN_COLS_KESI_ZANNASI).Text = Trim(CStr(PI_row("GENBA_NM1"))) & Trim(CStr(PI_row("GENBA_NM2")))
+                                .Cells(intMotorow, enmCol1.GenbaNm).Text = Trim(CStr(PI_row("GENBA_NM1"))) & Trim(CStr(PI_row("GENBA_NM2")))
                             End If
 
                     End Select
                     Select Case CInt(PI_row("GYO_SYU_FL"))
                         Case 0
-                            .Cells(intMotorow, 3).Text = Com06_DayFmt(PI_row("KIKAN_FROM"))
+                            .Cells(intMotorow, enmCol1.KikanFrom).Text = Com06_DayFmt(PI_row("KIKAN_FROM"))
                     End Select
-                    .Cells(intMotorow, 5).Value = CStr(PI_row("HIN_SYU_RM"))
+                    .Cells(intMotorow, enmCol1.HinSyuRm).Value = CStr(PI_row("HIN_SYU_RM"))
                     ' With TAX_PROC_FL 2 or 9, only the amount is shown on the second row. The tax
                     ' cell, tax category and slip category on the first row stay empty.
                     If CInt(PI_row("TAX_PROC_FL")) = 2 Or CInt(PI_row("TAX_PROC_FL")) = 9 Then
-                        .Cells(intMotorow + 1, 7).Value = PI_row("URI_KIN")
+                        .Cells(intMotorow + 1, enmCol2.UriKin).Value = PI_row("URI_KIN")
                     Else
                         If m_Joken.ZeiSyutuHou = Com06JogaiZeiSyutuHou.IkkatuZeikomiSyutu Then
                             ' rev022 ↓
@@ -465,74 +463,74 @@ Partial Public Class FRM_LU31_001
                                 ' "#,##0" turns the value into a text string, e.g. 1234 becomes
                                 ' "1,234". The cell uses the right-aligned text style, not a
                                 ' currency style.
-                                .Cells(intMotorow, 7).Value = Format(PI_row("URI_IKKATUZEI"), "#,##0")
+                                .Cells(intMotorow, enmCol1.Zei).Value = Format(PI_row("URI_IKKATUZEI"), "#,##0")
                             Else
-                                .Cells(intMotorow + 1, 7).Value = PI_row("URI_KIN")
+                                .Cells(intMotorow + 1, enmCol2.UriKin).Value = PI_row("URI_KIN")
                             End If
                             ' rev022 ↑
 
                         ElseIf CDbl(PI_row("LINE_NO")) >= gunyTAX_LAST_LINE_NO Then
                             If CInt(PI_row("TAX_PROC_FL")) = 0 Then
-                                .Cells(intMotorow, 7).Value = Format(PI_row("URI_ZEI"), "#,##0")
+                                .Cells(intMotorow, enmCol1.Zei).Value = Format(PI_row("URI_ZEI"), "#,##0")
                             Else
-                                .Cells(intMotorow, 7).Value = Format(PI_row("URI_ZEI"), "#,##0")
+                                .Cells(intMotorow, enmCol1.Zei).Value = Format(PI_row("URI_ZEI"), "#,##0")
                             End If
                         Else
-                            .Cells(intMotorow, 7).Value = Format(PI_row("URI_ZEI"), "#,##0")
-                            .Cells(intMotorow + 1, 7).Value = PI_row("URI_KIN")
+                            .Cells(intMotorow, enmCol1.Zei).Value = Format(PI_row("URI_ZEI"), "#,##0")
+                            .Cells(intMotorow + 1, enmCol2.UriKin).Value = PI_row("URI_KIN")
                         End If
                         ' The tax rate is appended with "%" only when it is non-zero, e.g. "課税
                         ' 10%". A zero rate leaves just the category name and a trailing space.
-                        .Cells(intMotorow, 8).Value = CStr(PI_row("URI_KAZEI_RM")) & " " & If(CInt(PI_row("URI_ZEIRIT")) = 0, "", CStr(PI_row("URI_ZEIRIT")) & "%")
-                        .Cells(intMotorow, 9).Text = CStr(PI_row("DENKU_RM"))
+                        .Cells(intMotorow, enmCol1.Zeirit).Value = CStr(PI_row("URI_KAZEI_RM")) & " " & If(CInt(PI_row("URI_ZEIRIT")) = 0, "", CStr(PI_row("URI_ZEIRIT")) & "%")
+                        .Cells(intMotorow, enmCol1.DenkuRm).Text = CStr(PI_row("DENKU_RM"))
                     End If
-                    .Cells(intMotorow, C_DSN_COLS).Value = PI_row("DATA_TYPE")
+                    .Cells(intMotorow, enmCol1.DataType).Value = PI_row("DATA_TYPE")
 
                     Select Case CInt(PI_row("GYO_SYU_FL"))
                         Case 0
                             If m_denKei.LineSu = 1 Then
-                                .Cells(intMotorow + 1, 0).Text = CStr(PI_row("DEN_NO"))
+                                .Cells(intMotorow + 1, enmCol2.DenNo).Text = CStr(PI_row("DEN_NO"))
                             End If
-                            .Cells(intMotorow + 1, 1).Text = CStr(PI_row("HIN_NM1"))
-                            .Cells(intMotorow + 1, C_DSN_COLS_KESI_ZANNASI).Text = CStr(PI_row("BIKOU"))
+                            .Cells(intMotorow + 1, enmCol2.HinNm).Text = CStr(PI_row("HIN_NM1"))
+                            .Cells(intMotorow + 1, enmCol2.Bikou).Text = CStr(PI_row("BIKOU"))
                             ' The billing destination is shown only when it differs from the
                             ' delivery destination after trimming.
                             If CStr(PI_row("SEQSK_RM")).Trim <> CStr(PI_row("TOKSK_RM")).Trim Then
-                                .Cells(intMotorow + 1, 14).Text = CStr(PI_row("TOKSK_RM"))
+                                .Cells(intMotorow + 1, enmCol2.TokskRm_Ko).Text = CStr(PI_row("TOKSK_RM"))
                             End If
                     End Select
                     Select Case CInt(PI_row("GYO_SYU_FL"))
                         Case 0
-                            .Cells(intMotorow + 1, 3).Text = Com06_DayFmt(PI_row("KIKAN_TO"))
+                            .Cells(intMotorow + 1, enmCol2.KikanTo).Text = Com06_DayFmt(PI_row("KIKAN_TO"))
                     End Select
-                    .Cells(intMotorow + 1, 4).Value = PI_row("SUR")
-                    .Cells(intMotorow + 1, 5).Value = PI_row("TANKA")
+                    .Cells(intMotorow + 1, enmCol2.Sur).Value = PI_row("SUR")
+                    .Cells(intMotorow + 1, enmCol2.Tanka).Value = PI_row("TANKA")
                     Select Case CInt(PI_row("GYO_SYU_FL"))
                         Case 0
                             If CInt(PI_row("NISSU")) <> 0 Then
-                                .Cells(intMotorow + 1, 6).Value = CStr(PI_row("NISSU"))
+                                .Cells(intMotorow + 1, enmCol2.Nissu).Value = CStr(PI_row("NISSU"))
                             End If
                     End Select
                     If CInt(PI_row("TAX_PROC_FL")) = 2 Or CInt(PI_row("TAX_PROC_FL")) = 9 Then
-                        .Cells(intMotorow + 1, 7).Value = PI_row("URI_KIN")
+                        .Cells(intMotorow + 1, enmCol2.UriKin).Value = PI_row("URI_KIN")
                     ElseIf m_Joken.ZeiSyutuHou = Com06JogaiZeiSyutuHou.IkkatuZeikomiSyutu Then
                         ' rev022 ↓
                         If CDbl(PI_row("LINE_NO")) < gunyTAX_LAST_LINE_NO Then
-                            .Cells(intMotorow + 1, 7).Value = PI_row("URI_KIN")
+                            .Cells(intMotorow + 1, enmCol2.UriKin).Value = PI_row("URI_KIN")
                         End If
                         ' rev022 ↑
                     ElseIf CDbl(PI_row("LINE_NO")) < gunyTAX_LAST_LINE_NO Then
-                        .Cells(intMotorow + 1, 7).Value = PI_row("URI_KIN")
+                        .Cells(intMotorow + 1, enmCol2.UriKin).Value = PI_row("URI_KIN")
                     End If
                     ' Column 8 holds the tax-included amount: tax-exclusive amount plus tax, e.g.
                     ' 1000 + 100 = 1100. Bulk tax-included output uses the bulk tax field instead
                     ' of the line tax.
                     If m_Joken.ZeiSyutuHou = Com06JogaiZeiSyutuHou.IkkatuZeikomiSyutu Then
                         ' rev022 ↓
-                        .Cells(intMotorow + 1, 8).Value = CDec(PI_row("URI_ZEIOFF")) + CDec(PI_row("URI_IKKATUZEI"))
+                        .Cells(intMotorow + 1, enmCol2.UriZeikomi).Value = CDec(PI_row("URI_ZEIOFF")) + CDec(PI_row("URI_IKKATUZEI"))
                         ' rev022 ↑
                     Else
-                        .Cells(intMotorow + 1, 8).Value = CDec(PI_row("URI_ZEIOFF")) + CDec(PI_row("URI_ZEI"))
+                        .Cells(intMotorow + 1, enmCol2.UriZeikomi).Value = CDec(PI_row("URI_ZEIOFF")) + CDec(PI_row("URI_ZEI"))
 
                     End If
                     If m_denKei.Genkake_Fl = FKDef.genmGenKakeFl.Kake Then
@@ -540,39 +538,39 @@ Partial Public Class FRM_LU31_001
                         ' non-zero, e.g. 5000 − 3000 = 2000.
                         If CDec(PI_row("KESI_TAISYO")) - CDec(PI_row("KESI_KIN")) <> 0 Then
 
-                            .Cells(intMotorow + 1, 12).Value = CDec(PI_row("KESI_TAISYO")) - CDec(PI_row("KESI_KIN"))
+                            .Cells(intMotorow + 1, enmCol2.MiKesiKin).Value = CDec(PI_row("KESI_TAISYO")) - CDec(PI_row("KESI_KIN"))
                         End If
                     End If
 
 
                     ' The second row's hidden cell gets DATA_NO. The double-click handler passes
                     ' this value as the slip number.
-                    .Cells(intMotorow + 1, C_DSN_COLS).Value = PI_row("DATA_NO")
+                    .Cells(intMotorow + 1, enmCol2.DataNo).Value = PI_row("DATA_NO")
 
                 Else
                     '-------------------------------------------------------------------------
                     '消費税の行
                     '-------------------------------------------------------------------------
                     If m_denKei.LineSu = 1 Then
-                        .Cells(intMotorow, 0).Text = Com06_DayFmt(PI_row("DEN_YMD"))
+                        .Cells(intMotorow, enmCol1.DenYmd).Text = Com06_DayFmt(PI_row("DEN_YMD"))
                     End If
-                    .Cells(intMotorow, 1).Text = CStr(PI_row("HIN_CD"))
-                    .Cells(intMotorow, 2).Text = CStr(PI_row("KIKAKU"))
-                    .Cells(intMotorow, 9).Text = CStr(PI_row("DENKU_RM"))
+                    .Cells(intMotorow, enmCol1.HinCd).Text = CStr(PI_row("HIN_CD"))
+                    .Cells(intMotorow, enmCol1.Kikaku).Text = CStr(PI_row("KIKAKU"))
+                    .Cells(intMotorow, enmCol1.DenkuRm).Text = CStr(PI_row("DENKU_RM"))
 
-                    .Cells(intMotorow, C_DSN_COLS).Value = PI_row("DATA_TYPE")
+                    .Cells(intMotorow, enmCol1.DataType).Value = PI_row("DATA_TYPE")
 
                     If m_denKei.LineSu = 1 Then
-                        .Cells(intMotorow + 1, 0).Text = CStr(PI_row("DEN_NO"))
+                        .Cells(intMotorow + 1, enmCol2.DenNo).Text = CStr(PI_row("DEN_NO"))
                     End If
                     ' 得意先コード
-                    .Cells(intMotorow + 1, 1).Text = CStr(PI_row("HIN_NM1"))
-                    .Cells(intMotorow + 1, 10).Value = PI_row("NYK_KIN")
+                    .Cells(intMotorow + 1, enmCol2.HinNm).Text = CStr(PI_row("HIN_NM1"))
+                    .Cells(intMotorow + 1, enmCol2.NykKin).Value = PI_row("NYK_KIN")
                     '担当者コード
-                    .Cells(intMotorow + 1, C_DSN_COLS_KESI_ZANNASI).Text = CStr(PI_row("BIKOU"))
+                    .Cells(intMotorow + 1, enmCol2.Bikou).Text = CStr(PI_row("BIKOU"))
 
 
-                    .Cells(intMotorow + 1, C_DSN_COLS).Value = PI_row("DATA_NO")
+                    .Cells(intMotorow + 1, enmCol2.DataNo).Value = PI_row("DATA_NO")
 
                 End If
                 ' Zei is built the same way as column 8 above, so the balance matches the
@@ -594,11 +592,11 @@ Partial Public Class FRM_LU31_001
                         ' the last two terms instead, and any other sign shows only the start
                         ' balance.
                         If CInt(PI_row("URIK_FUGO")) = 1 Then
-                            .Cells(intMotorow + 1, 11).Value = m_denKei.UriStartZan + m_denKei.UriZeikomi + m_denKei.UriNykKin + Zei + CDec(PI_row("NYK_KIN"))
+                            .Cells(intMotorow + 1, enmCol2.UriZandaka).Value = m_denKei.UriStartZan + m_denKei.UriZeikomi + m_denKei.UriNykKin + Zei + CDec(PI_row("NYK_KIN"))
                         ElseIf CInt(PI_row("URIK_FUGO")) = -1 Then
-                            .Cells(intMotorow + 1, 11).Value = m_denKei.UriStartZan + m_denKei.UriZeikomi + m_denKei.UriNykKin - Zei - CDec(PI_row("NYK_KIN"))
+                            .Cells(intMotorow + 1, enmCol2.UriZandaka).Value = m_denKei.UriStartZan + m_denKei.UriZeikomi + m_denKei.UriNykKin - Zei - CDec(PI_row("NYK_KIN"))
                         Else
-                            .Cells(intMotorow + 1, 11).Value = m_denKei.UriStartZan
+                            .Cells(intMotorow + 1, enmCol2.UriZandaka).Value = m_denKei.UriStartZan
                         End If
                     End If
                 End If

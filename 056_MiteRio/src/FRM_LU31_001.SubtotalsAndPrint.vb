@@ -60,7 +60,7 @@ Partial Public Class FRM_LU31_001
                     wKei = m_denKei   '得意先内小計
                 End If
 
-                .Cells(wRowIdx, C_DSN_COLS).Value = wKei.DataType  '05 は日付の"目"で"06"は日付の無い"合"
+                .Cells(wRowIdx, enmCol1.DataType).Value = wKei.DataType  '05 は日付の"目"で"06"は日付の無い"合"
 
                 ' Sales and tax columns are written for the customer total and for DataType "5"
                 ' only. DataType "6" gets the payment column further down instead.
@@ -72,15 +72,15 @@ Partial Public Class FRM_LU31_001
                         ' "1,234".
                         If wKei.TaxProcFl = genmTaxProcFl.DenUti Then
                             '伝票内課税の場合()で囲う
-                            .Cells(wRowIdx, 7).Value = "(" & Format(wKei.UriZei + wKei.GenZei, "#,##0") & ")"
+                            .Cells(wRowIdx, enmCol1.Zei).Value = "(" & Format(wKei.UriZei + wKei.GenZei, "#,##0") & ")"
                         Else
-                            .Cells(wRowIdx, 7).Value = Format(wKei.UriZei + wKei.GenZei, "#,##0")
+                            .Cells(wRowIdx, enmCol1.Zei).Value = Format(wKei.UriZei + wKei.GenZei, "#,##0")
                         End If
                     End If
 
                     ' A zero uncleared amount leaves the cell empty rather than showing 0.
                     If wKei.MiKesiKin <> 0 Then
-                        .Cells(wRowIdx + 1, 12).Value = wKei.MiKesiKin
+                        .Cells(wRowIdx + 1, enmCol2.MiKesiKin).Value = wKei.MiKesiKin
                     End If
 
                     ' For Genkake_Fl = 1 the clearing date goes in the upper row. The "他" suffix
@@ -89,17 +89,17 @@ Partial Public Class FRM_LU31_001
                         '現掛
                         '消込予定日が他にある場合は"他"をつける
                         If wKei.ExistOtherKesiYmd Then
-                            .Cells(wRowIdx, 12).Value = Com06.Com06_DayFmt(wKei.KesiYmd) & "他"
+                            .Cells(wRowIdx, enmCol1.KesiYmd).Value = Com06.Com06_DayFmt(wKei.KesiYmd) & "他"
                         Else
-                            .Cells(wRowIdx, 12).Value = Com06.Com06_DayFmt(wKei.KesiYmd)
+                            .Cells(wRowIdx, enmCol1.KesiYmd).Value = Com06.Com06_DayFmt(wKei.KesiYmd)
                         End If
                     End If
                 End If
 
                 If Not PI_AllKei Then
-                    .Cells(wRowIdx + 1, 1).Value = ChrW(&HFF0A) & ChrW(&H3000) & wKei.KeiNm & " (" & wKei.DenNo & ")計" & ChrW(&H3000) & ChrW(&HFF0A)
+                    .Cells(wRowIdx + 1, enmCol2.HinNm).Value = ChrW(&HFF0A) & ChrW(&H3000) & wKei.KeiNm & " (" & wKei.DenNo & ")計" & ChrW(&H3000) & ChrW(&HFF0A)
                 Else
-                    .Cells(wRowIdx + 1, 1).Value = ChrW(&HFF0A) & ChrW(&H3000) & wKei.KeiNm & "計" & ChrW(&H3000) & ChrW(&HFF0A)
+                    .Cells(wRowIdx + 1, enmCol2.HinNm).Value = ChrW(&HFF0A) & ChrW(&H3000) & wKei.KeiNm & "計" & ChrW(&H3000) & ChrW(&HFF0A)
                 End If
 
                 If PI_AllKei Or wKei.DataType = "5" Then  '日付の"目"
@@ -108,15 +108,15 @@ Partial Public Class FRM_LU31_001
                     ' 1,000 - 100 = 9,900.
                     If wKei.TaxProcFl = genmTaxProcFl.DenUti Then    '伝票内課税
 
-                        .Cells(wRowIdx + 1, 7).Value = wKei.UriZeikomi + wKei.GenZeikomi
+                        .Cells(wRowIdx + 1, enmCol2.UriKin).Value = wKei.UriZeikomi + wKei.GenZeikomi
 
                     Else
 
-                        .Cells(wRowIdx + 1, 7).Value = wKei.UriZeiOff + wKei.GenZeiOff
+                        .Cells(wRowIdx + 1, enmCol2.UriKin).Value = wKei.UriZeiOff + wKei.GenZeiOff
 
                     End If
 
-                    .Cells(wRowIdx + 1, 8).Value = (wKei.UriZeiOff + wKei.GenZeiOff) + (wKei.UriZei + wKei.GenZei)
+                    .Cells(wRowIdx + 1, enmCol2.UriZeikomi).Value = (wKei.UriZeiOff + wKei.GenZeiOff) + (wKei.UriZei + wKei.GenZei)
 
                 End If
 
@@ -125,15 +125,15 @@ Partial Public Class FRM_LU31_001
                 ' 11,000, UriNykKin -20,000 give a balance of 41,000 and a payment of 20,000.
                 If PI_AllKei Or wKei.DataType = "6" Then  '日付の"合"
                     '入金額
-                    .Cells(wRowIdx + 1, 10).Value = wKei.UriNykKin * -1
+                    .Cells(wRowIdx + 1, enmCol2.NykKin).Value = wKei.UriNykKin * -1
                 End If
 
                 '売掛残高
-                .Cells(wRowIdx + 1, 11).Value = wKei.UriStartZan + wKei.UriZeikomi + wKei.UriNykKin
+                .Cells(wRowIdx + 1, enmCol2.UriZandaka).Value = wKei.UriStartZan + wKei.UriZeikomi + wKei.UriNykKin
 
                 'データNo
                 'ワーク出力項目
-                .Cells(wRowIdx + 1, C_DSN_COLS).Value = wKei.DataNo
+                .Cells(wRowIdx + 1, enmCol2.DataNo).Value = wKei.DataNo
 
             End With
 
@@ -174,16 +174,16 @@ Partial Public Class FRM_LU31_001
                 wRowIdx = .RowCount - 2
 
                 'ワーク出力項目
-                .Cells(wRowIdx, C_DSN_COLS).Value = ""
+                .Cells(wRowIdx, enmCol1.DataType).Value = ""
 
-                .Cells(wRowIdx + 1, 1).Value = ChrW(&H3000) & ChrW(&H3000) & ChrW(&H3000) & ChrW(&H3000) & ChrW(&H3000) & ChrW(&H3000) & ChrW(&H3000) _
+                .Cells(wRowIdx + 1, enmCol2.HinNm).Value = ChrW(&H3000) & ChrW(&H3000) & ChrW(&H3000) & ChrW(&H3000) & ChrW(&H3000) & ChrW(&H3000) & ChrW(&H3000) _
                     & ChrW(&H3000) & ChrW(&H3000) & ChrW(&H3000) & ChrW(&H3000) & ChrW(&H3000) & ChrW(&H3000) & ChrW(&H3000) & "【繰越】"
 
-                .Cells(wRowIdx + 1, 11).Value = m_tokKei.UriStartZan
+                .Cells(wRowIdx + 1, enmCol2.UriZandaka).Value = m_tokKei.UriStartZan
 
                 'データNo
                 'ワーク出力項目
-                .Cells(wRowIdx + 1, C_DSN_COLS).Value = 0
+                .Cells(wRowIdx + 1, enmCol2.DataNo).Value = 0
 
             End With
 
@@ -221,7 +221,7 @@ Partial Public Class FRM_LU31_001
                 '線を定義する
                 If PI_LineTop Then
                     If PI_Kei Then
-                        TopBorder = New FarPoint.Win.ComplexBorderSide(CType(C_DSN_COLS_KESI_ZANNASI, FarPoint.Win.ComplexBorderSideStyle))
+                        TopBorder = New FarPoint.Win.ComplexBorderSide(CType(13, FarPoint.Win.ComplexBorderSideStyle))
                     Else
                         TopBorder = New FarPoint.Win.ComplexBorderSide(CType(1, FarPoint.Win.ComplexBorderSideStyle))
                     End If
@@ -234,7 +234,7 @@ Partial Public Class FRM_LU31_001
                 End If
                 If PI_LineBottom Then
                     If PI_Kei Then
-                        BottomBorder = New FarPoint.Win.ComplexBorderSide(CType(C_DSN_COLS_KESI_ZANNASI, FarPoint.Win.ComplexBorderSideStyle))
+                        BottomBorder = New FarPoint.Win.ComplexBorderSide(CType(13, FarPoint.Win.ComplexBorderSideStyle))
                     Else
                         BottomBorder = New FarPoint.Win.ComplexBorderSide(CType(6, FarPoint.Win.ComplexBorderSideStyle))
                     End If
