@@ -180,7 +180,7 @@ Partial Class FRM_LU31_001
         Me.Panel3.Controls.Add(Me.Label4)
         Me.Panel3.Controls.Add(Me.radSimeKikan_Nyu)
         Me.Panel3.Controls.Add(Me.radUriKikan_Nyu)
-        Me.Panel3.Location = New System.Drawing.Point(669, C_DSN_MAISAI_CNT)
+        Me.Panel3.Location = New System.Drawing.Point(669, 26)
         Me.Panel3.Name = "Panel3"
         Me.Panel3.Size = New System.Drawing.Size(228, 19)
         Me.Panel3.TabIndex = 3
@@ -190,7 +190,7 @@ Partial Class FRM_LU31_001
         Me.Label4.AutoSize = True
         Me.Label4.Location = New System.Drawing.Point(3, 3)
         Me.Label4.Name = "Label4"
-        Me.Label4.Size = New System.Drawing.Size(35, C_DSN_COLS_KESI_ZANNASI)
+        Me.Label4.Size = New System.Drawing.Size(35, 13)
         Me.Label4.TabIndex = 0
         Me.Label4.Text = "入金"
         '
@@ -256,7 +256,7 @@ Partial Class FRM_LU31_001
         Me.Panel2.Controls.Add(Me.Label3)
         Me.Panel2.Controls.Add(Me.radSimeKikan_Uri)
         Me.Panel2.Controls.Add(Me.radUriKikan_Uri)
-        Me.Panel2.Location = New System.Drawing.Point(435, C_DSN_MAISAI_CNT)
+        Me.Panel2.Location = New System.Drawing.Point(435, 26)
         Me.Panel2.Name = "Panel2"
         Me.Panel2.Size = New System.Drawing.Size(228, 19)
         Me.Panel2.TabIndex = 2
@@ -266,7 +266,7 @@ Partial Class FRM_LU31_001
         Me.Label3.AutoSize = True
         Me.Label3.Location = New System.Drawing.Point(3, 3)
         Me.Label3.Name = "Label3"
-        Me.Label3.Size = New System.Drawing.Size(35, C_DSN_COLS_KESI_ZANNASI)
+        Me.Label3.Size = New System.Drawing.Size(35, 13)
         Me.Label3.TabIndex = 0
         Me.Label3.Text = "売上"
         '
@@ -317,7 +317,7 @@ Partial Class FRM_LU31_001
         Me.Label10.AutoSize = True
         Me.Label10.Location = New System.Drawing.Point(369, 50)
         Me.Label10.Name = "Label10"
-        Me.Label10.Size = New System.Drawing.Size(21, C_DSN_COLS_KESI_ZANNASI)
+        Me.Label10.Size = New System.Drawing.Size(21, 13)
         Me.Label10.TabIndex = 28
         Me.Label10.Text = "～"
         '
@@ -326,7 +326,7 @@ Partial Class FRM_LU31_001
         Me.lblSeqskRmTo.AutoSize = True
         Me.lblSeqskRmTo.Location = New System.Drawing.Point(524, 50)
         Me.lblSeqskRmTo.Name = "lblSeqskRmTo"
-        Me.lblSeqskRmTo.Size = New System.Drawing.Size(147, C_DSN_COLS_KESI_ZANNASI)
+        Me.lblSeqskRmTo.Size = New System.Drawing.Size(147, 13)
         Me.lblSeqskRmTo.TabIndex = 27
         Me.lblSeqskRmTo.Text = "得意先略名ＫＫＫＫＱ"
         '
@@ -371,7 +371,7 @@ Partial Class FRM_LU31_001
         Me.lblSeqskRmFr.AutoSize = True
         Me.lblSeqskRmFr.Location = New System.Drawing.Point(220, 50)
         Me.lblSeqskRmFr.Name = "lblSeqskRmFr"
-        Me.lblSeqskRmFr.Size = New System.Drawing.Size(147, C_DSN_COLS_KESI_ZANNASI)
+        Me.lblSeqskRmFr.Size = New System.Drawing.Size(147, 13)
         Me.lblSeqskRmFr.TabIndex = 25
         Me.lblSeqskRmFr.Text = "得意先略名ＫＫＫＫＱ"
         '
@@ -490,7 +490,7 @@ Partial Class FRM_LU31_001
         'chkPreview
         '
         Me.chkPreview.AutoSize = True
-        Me.chkPreview.Location = New System.Drawing.Point(C_DSN_COLS, 115)
+        Me.chkPreview.Location = New System.Drawing.Point(15, 115)
         Me.chkPreview.Name = "chkPreview"
         Me.chkPreview.Size = New System.Drawing.Size(152, 17)
         Me.chkPreview.TabIndex = 8
@@ -502,7 +502,7 @@ Partial Class FRM_LU31_001
         Me.Label5.AutoSize = True
         Me.Label5.Location = New System.Drawing.Point(194, 28)
         Me.Label5.Name = "Label5"
-        Me.Label5.Size = New System.Drawing.Size(21, C_DSN_COLS_KESI_ZANNASI)
+        Me.Label5.Size = New System.Drawing.Size(21, 13)
         Me.Label5.TabIndex = 8
         Me.Label5.Text = "～"
         '
@@ -521,7 +521,7 @@ Partial Class FRM_LU31_001
         Me.Label1.AutoSize = True
         Me.Label1.Location = New System.Drawing.Point(12, 10)
         Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(63, C_DSN_COLS_KESI_ZANNASI)
+        Me.Label1.Size = New System.Drawing.Size(63, 13)
         Me.Label1.TabIndex = 0
         Me.Label1.Text = "出力条件"
         '
@@ -558,8 +558,8 @@ Partial Class FRM_LU31_001
         Me.spdMain_Sheet1.Cells.Get(0, 8).Value = "(課売10%)"
         Me.spdMain_Sheet1.Cells.Get(0, 9).Value = "ＫＫＫ"
         Me.spdMain_Sheet1.Cells.Get(0, 12).Value = "9999/99/99"
-        Me.spdMain_Sheet1.Cells.Get(0, C_DSN_COLS_KESI_ZANNASI).ColumnSpan = 2
-        Me.spdMain_Sheet1.Cells.Get(0, C_DSN_COLS_KESI_ZANNASI).Value = "ＫＫＫＫＱＫＫＫＫＱＫＫＫＫＱＫＫＫＫＱＫＫＫＫＱ"
+        Me.spdMain_Sheet1.Cells.Get(0, 13).ColumnSpan = 2
+        Me.spdMain_Sheet1.Cells.Get(0, 13).Value = "ＫＫＫＫＱＫＫＫＫＱＫＫＫＫＱＫＫＫＫＱＫＫＫＫＱ"
         Me.spdMain_Sheet1.Cells.Get(1, 0).Value = "99999999X"
         Me.spdMain_Sheet1.Cells.Get(1, 1).ColumnSpan = 2
         Me.spdMain_Sheet1.Cells.Get(1, 1).Value = "ＫＫＫＫＱＫＫＫＫＱＫＫＫＫＱＫＫＫＫＱ"
@@ -574,7 +574,7 @@ Partial Class FRM_LU31_001
         Me.spdMain_Sheet1.Cells.Get(1, 10).Value = 99999999999
         Me.spdMain_Sheet1.Cells.Get(1, 11).Value = 99999999999
         Me.spdMain_Sheet1.Cells.Get(1, 12).Value = 99999999999
-        Me.spdMain_Sheet1.Cells.Get(1, C_DSN_COLS_KESI_ZANNASI).Value = "ＫＫＫＫＱＫＫＫＫＱ"
+        Me.spdMain_Sheet1.Cells.Get(1, 13).Value = "ＫＫＫＫＱＫＫＫＫＱ"
         Me.spdMain_Sheet1.Cells.Get(1, 14).Value = "ＫＫＫＫＱＫＫＫＫＱ"
         Me.spdMain_Sheet1.ColumnFooter.Columns.Default.VisualStyles = FarPoint.Win.VisualStyles.[Auto]
         Me.spdMain_Sheet1.ColumnFooter.DefaultStyle.BackColor = System.Drawing.Color.Empty
@@ -608,10 +608,10 @@ Partial Class FRM_LU31_001
         Me.spdMain_Sheet1.ColumnHeader.Cells.Get(0, 11).RowSpan = 2
         Me.spdMain_Sheet1.ColumnHeader.Cells.Get(0, 11).Value = "売掛残高"
         Me.spdMain_Sheet1.ColumnHeader.Cells.Get(0, 12).Value = "消込入金日"
-        Me.spdMain_Sheet1.ColumnHeader.Cells.Get(0, C_DSN_COLS_KESI_ZANNASI).ColumnSpan = 2
-        Me.spdMain_Sheet1.ColumnHeader.Cells.Get(0, C_DSN_COLS_KESI_ZANNASI).Value = "現場名"
+        Me.spdMain_Sheet1.ColumnHeader.Cells.Get(0, 13).ColumnSpan = 2
+        Me.spdMain_Sheet1.ColumnHeader.Cells.Get(0, 13).Value = "現場名"
         Me.spdMain_Sheet1.ColumnHeader.Cells.Get(0, 14).Value = "　"
-        Me.spdMain_Sheet1.ColumnHeader.Cells.Get(0, C_DSN_COLS).Value = "DATA_TYPE"
+        Me.spdMain_Sheet1.ColumnHeader.Cells.Get(0, 15).Value = "DATA_TYPE"
         Me.spdMain_Sheet1.ColumnHeader.Cells.Get(1, 0).Value = "伝票No"
         Me.spdMain_Sheet1.ColumnHeader.Cells.Get(1, 1).ColumnSpan = 2
         Me.spdMain_Sheet1.ColumnHeader.Cells.Get(1, 1).Value = "品名"
@@ -624,10 +624,10 @@ Partial Class FRM_LU31_001
         Me.spdMain_Sheet1.ColumnHeader.Cells.Get(1, 8).Value = "税込額"
         Me.spdMain_Sheet1.ColumnHeader.Cells.Get(1, 9).Value = "税込額"
         Me.spdMain_Sheet1.ColumnHeader.Cells.Get(1, 12).Value = "未消込額"
-        Me.spdMain_Sheet1.ColumnHeader.Cells.Get(1, C_DSN_COLS_KESI_ZANNASI).Value = "備考"
-        Me.spdMain_Sheet1.ColumnHeader.Cells.Get(1, C_DSN_COLS_KESI_ZANNASI).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Top
+        Me.spdMain_Sheet1.ColumnHeader.Cells.Get(1, 13).Value = "備考"
+        Me.spdMain_Sheet1.ColumnHeader.Cells.Get(1, 13).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Top
         Me.spdMain_Sheet1.ColumnHeader.Cells.Get(1, 14).Value = "得意先略名"
-        Me.spdMain_Sheet1.ColumnHeader.Cells.Get(1, C_DSN_COLS).Value = "DATA_NO"
+        Me.spdMain_Sheet1.ColumnHeader.Cells.Get(1, 15).Value = "DATA_NO"
         Me.spdMain_Sheet1.ColumnHeader.Columns.Default.VisualStyles = FarPoint.Win.VisualStyles.[On]
         Me.spdMain_Sheet1.ColumnHeader.DefaultStyle.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
         Me.spdMain_Sheet1.ColumnHeader.DefaultStyle.ForeColor = System.Drawing.Color.Black
@@ -663,8 +663,8 @@ Partial Class FRM_LU31_001
         Me.spdMain_Sheet1.Columns.Get(11).Width = 90.0!
         Me.spdMain_Sheet1.Columns.Get(12).Label = "未消込額"
         Me.spdMain_Sheet1.Columns.Get(12).Width = 80.0!
-        Me.spdMain_Sheet1.Columns.Get(C_DSN_COLS_KESI_ZANNASI).Label = "備考"
-        Me.spdMain_Sheet1.Columns.Get(C_DSN_COLS_KESI_ZANNASI).Width = 164.0!
+        Me.spdMain_Sheet1.Columns.Get(13).Label = "備考"
+        Me.spdMain_Sheet1.Columns.Get(13).Width = 164.0!
         Me.spdMain_Sheet1.Columns.Get(14).Label = "得意先略名"
         Me.spdMain_Sheet1.Columns.Get(14).Width = 150.0!
         Me.spdMain_Sheet1.DefaultStyle.BackColor = System.Drawing.Color.White
