@@ -151,7 +151,7 @@ Partial Public Class FRM_C15_001
         ' editor type.
         If SpdComm.GetCellState_Editable(spdMain.ActiveSheet, m_curRow, m_curCol) = True AndAlso m_curCol = 3 Then
             '１カラム目を抽出する
-            wkName = spdMain.ActiveSheet.Cells(m_curRow, 0).Text
+            wkName = spdMain.ActiveSheet.Cells(m_curRow, enmCol.UnyoKey).Text
             Select Case wkName
                 '----------------------------------------------------------
                 '開始年月日
@@ -390,25 +390,25 @@ Partial Public Class FRM_C15_001
             If TypeOf (m_curEditor) Is GrapeCity.Win.Editors.GcComboBox Then
                 '   値をコピー
                 Dim combo As GrapeCity.Win.Editors.GcComboBox = CType(m_curEditor, GrapeCity.Win.Editors.GcComboBox)
-                mySheet.Cells(m_curRow, 3).Text = Trim(m_curEditor.Text)
+                mySheet.Cells(m_curRow, enmCol.UnyoValHyoji).Text = Trim(m_curEditor.Text)
                 ' The list item's Tag, not its text, is stored in column 4. If no item is
                 ' selected, reading it raises an error that ends up as a warning.
-                mySheet.Cells(m_curRow, 4).Text = CStr(combo.SelectedItem.Tag)
+                mySheet.Cells(m_curRow, enmCol.UnyoValNew).Text = CStr(combo.SelectedItem.Tag)
             ElseIf TypeOf (m_curEditor) Is GrapeCity.Win.Editors.GcDateTime Then
 
                 ' Column 3 gets the formatted date for display, and column 4 keeps the trimmed
                 ' digits.
-                mySheet.Cells(m_curRow, 3).Text = Com06_DayFmt(Trim(m_curEditor.Text))
-                mySheet.Cells(m_curRow, 4).Text = Trim(m_curEditor.Text)
+                mySheet.Cells(m_curRow, enmCol.UnyoValHyoji).Text = Com06_DayFmt(Trim(m_curEditor.Text))
+                mySheet.Cells(m_curRow, enmCol.UnyoValNew).Text = Trim(m_curEditor.Text)
 
             ElseIf TypeOf (m_curEditor) Is Ctl_GcColorNum Then
                 ' Value.Value raises an error when the editor holds no value.
-                mySheet.Cells(m_curRow, 3).Text = CStr(CType(m_curEditor, Ctl_GcColorNum).Value.Value)
-                mySheet.Cells(m_curRow, 4).Text = CStr(CType(m_curEditor, Ctl_GcColorNum).Value.Value)
+                mySheet.Cells(m_curRow, enmCol.UnyoValHyoji).Text = CStr(CType(m_curEditor, Ctl_GcColorNum).Value.Value)
+                mySheet.Cells(m_curRow, enmCol.UnyoValNew).Text = CStr(CType(m_curEditor, Ctl_GcColorNum).Value.Value)
             ElseIf TypeOf (m_curEditor) Is Ctl_GcCdBox Then
                 '2019/11/01　品物コードマスターチェックとタグ保存
                 Dim wkColumn0 As String
-                wkColumn0 = mySheet.Cells(m_curRow, 0).Text
+                wkColumn0 = mySheet.Cells(m_curRow, enmCol.UnyoKey).Text
 
                 If wkColumn0 = "SEIBI_HIN_CD" Then
                     '整備品コード
@@ -423,25 +423,25 @@ Partial Public Class FRM_C15_001
                     ' blank.
                     Dim retCode As Integer = FK02.FK02_Search_Hin(wkSeibiCode, wkSeibiChk, wkHinOut, FK02.FK02Siyokbn.SiyoOn)
                     If retCode = 0 Then
-                        mySheet.Cells(m_curRow, 3).Text = Trim(m_curEditor.Text)
-                        mySheet.Cells(m_curRow, 4).Text = Trim(m_curEditor.Text)
+                        mySheet.Cells(m_curRow, enmCol.UnyoValHyoji).Text = Trim(m_curEditor.Text)
+                        mySheet.Cells(m_curRow, enmCol.UnyoValNew).Text = Trim(m_curEditor.Text)
                     Else
-                        mySheet.Cells(m_curRow, 3).Text = ""
-                        mySheet.Cells(m_curRow, 4).Text = ""
+                        mySheet.Cells(m_curRow, enmCol.UnyoValHyoji).Text = ""
+                        mySheet.Cells(m_curRow, enmCol.UnyoValNew).Text = ""
                     End If
                 Else                '----2020/02/02 ADD
-                    mySheet.Cells(m_curRow, 3).Text = Trim(m_curEditor.Text)
-                    mySheet.Cells(m_curRow, 4).Text = Trim(m_curEditor.Text)
+                    mySheet.Cells(m_curRow, enmCol.UnyoValHyoji).Text = Trim(m_curEditor.Text)
+                    mySheet.Cells(m_curRow, enmCol.UnyoValNew).Text = Trim(m_curEditor.Text)
                 End If
             Else
-                mySheet.Cells(m_curRow, 3).Text = Trim(m_curEditor.Text)
-                mySheet.Cells(m_curRow, 4).Text = Trim(m_curEditor.Text)
+                mySheet.Cells(m_curRow, enmCol.UnyoValHyoji).Text = Trim(m_curEditor.Text)
+                mySheet.Cells(m_curRow, enmCol.UnyoValNew).Text = Trim(m_curEditor.Text)
             End If
 
             ' Column 2 is compared with the stored value in column 4, and the row header is marked
             ' when they differ. This method only sets the mark and does not clear it when the two
             ' match again.
-            If mySheet.Cells(m_curRow, 2).Text <> mySheet.Cells(m_curRow, 4).Text Then
+            If mySheet.Cells(m_curRow, enmCol.UnyoVal).Text <> mySheet.Cells(m_curRow, enmCol.UnyoValNew).Text Then
                 mySheet.RowHeader.Rows(m_curRow).BackColor = FK01.gcolorChangeRow
             End If
             mySheet = Nothing

@@ -59,32 +59,32 @@ Partial Public Class FRM_C15_001
             For intRow As Integer = 0 To LodSpdMain.Rows.Count - 1
                 ' Column 0 holds the UNYO_KEY. Rows whose key is not in the table are left as they
                 ' are.
-                strKey = LodSpdMain.Cells(intRow, 0).Text
+                strKey = LodSpdMain.Cells(intRow, enmCol.UnyoKey).Text
                 '行から、ID(キーでFindする)
                 drFind = dtb.Rows.Find(strKey)
                 If Not drFind Is Nothing Then
                     '表示名
-                    LodSpdMain.Cells(intRow, 1).Text = Trim(drFind.Item("KEY_NM"))
+                    LodSpdMain.Cells(intRow, enmCol.KeyNm).Text = Trim(drFind.Item("KEY_NM"))
                     '設定値
-                    LodSpdMain.Cells(intRow, 2).Text = Trim(drFind.Item("UNYO_VAL"))
+                    LodSpdMain.Cells(intRow, enmCol.UnyoVal).Text = Trim(drFind.Item("UNYO_VAL"))
                     ' Column 2 keeps the loaded value and column 4 starts equal to it. KousinUnyo
                     ' saves a row only when these two differ.
-                    LodSpdMain.Cells(intRow, 4).Text = Trim(drFind.Item("UNYO_VAL"))
+                    LodSpdMain.Cells(intRow, enmCol.UnyoValNew).Text = Trim(drFind.Item("UNYO_VAL"))
 
                     'キャプション
-                    LodSpdMain.Cells(intRow, 5).Text = Trim(drFind.Item("CAPTION"))
+                    LodSpdMain.Cells(intRow, enmCol.Caption).Text = Trim(drFind.Item("CAPTION"))
                     ' Only the text "1" allows changes after the start date. Any other value,
                     ' including empty, locks the row once that date is reached.
-                    LodSpdMain.Cells(intRow, 6).Text = Trim(drFind.Item("HENKO_OK"))
-                    LodSpdMain.Cells(intRow, 7).Text = Trim(drFind.Item("HYOJI_OK"))
+                    LodSpdMain.Cells(intRow, enmCol.HenkoOk).Text = Trim(drFind.Item("HENKO_OK"))
+                    LodSpdMain.Cells(intRow, enmCol.HyojiOk).Text = Trim(drFind.Item("HYOJI_OK"))
 
                     'キャプションに合わせて値を設定
                     Call SetUnyoValHyoji(spdMain.ActiveSheet, strKey, Trim(CStr(drFind.Item("UNYO_VAL"))), intRow)
 
                     '値変更を可能にするか(値の設定が終わってから 入金データなしの場合に使用不可に変更する)
-                    If strKaisiYmd <> "" And strKaisiYmd <= Now.ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo) And LodSpdMain.Cells(intRow, 6).Text <> "1" Then
+                    If strKaisiYmd <> "" And strKaisiYmd <= Now.ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo) And LodSpdMain.Cells(intRow, enmCol.HenkoOk).Text <> "1" Then
                         SpdComm.SetCellState(spdMain.ActiveSheet, intRow, 3, SpdComm.genmCellState.UnEditable_Skip)
-                        LodSpdMain.Cells(intRow, 3).Locked = True
+                        LodSpdMain.Cells(intRow, enmCol.UnyoValHyoji).Locked = True
                     Else
                         SpdComm.SetCellState(spdMain.ActiveSheet, intRow, 3, SpdComm.genmCellState.Editable_NoSkip)
                     End If
@@ -100,7 +100,7 @@ Partial Public Class FRM_C15_001
                     End Select
 
                     '表示可否 値が1以外なら非表示
-                    If LodSpdMain.Cells(intRow, 7).Text <> "1" Then
+                    If LodSpdMain.Cells(intRow, enmCol.HyojiOk).Text <> "1" Then
                         ' This check runs after the option check, so HYOJI_OK can only hide a row,
                         ' never show one the option hid.
                         LodSpdMain.Rows(intRow).Visible = False
@@ -382,11 +382,11 @@ Partial Public Class FRM_C15_001
                 ' A row counts as changed when its current value in column 4 differs from the
                 ' loaded value in column 2. Column 0 is saved as the key and column 1 is used for
                 ' the log text.
-                If sheet.Cells(intRow, 2).Text = sheet.Cells(intRow, 4).Text Then
+                If sheet.Cells(intRow, enmCol.UnyoVal).Text = sheet.Cells(intRow, enmCol.UnyoValNew).Text Then
                 Else
-                    lstKey.Add(Trim(sheet.Cells(intRow, 0).Text))       'KEY
-                    lstValue.Add(Trim(sheet.Cells(intRow, 4).Text))     '値
-                    lstKey3.Add(Trim(sheet.Cells(intRow, 1).Text))
+                    lstKey.Add(Trim(sheet.Cells(intRow, enmCol.UnyoKey).Text))       'KEY
+                    lstValue.Add(Trim(sheet.Cells(intRow, enmCol.UnyoValNew).Text))     '値
+                    lstKey3.Add(Trim(sheet.Cells(intRow, enmCol.KeyNm).Text))
                 End If
             Next
             sheet = Nothing

@@ -172,7 +172,7 @@ Partial Public Class FRM_C15_001
             End If
 
             'コンボリストのコントロール名を渡し、添え字を取得して返します。
-            FK04_GetComboSelectIndex(cboItiranCombo, spdMain.ActiveSheet.Cells(PI_Row, 4).Text, True, 0, 0)
+            FK04_GetComboSelectIndex(cboItiranCombo, spdMain.ActiveSheet.Cells(PI_Row, enmCol.UnyoValNew).Text, True, 0, 0)
 
         Catch ex As Exception
             ' Frame 0 is this method, so the message names this class and method rather than the

@@ -193,16 +193,16 @@ Partial Public Class FRM_C15_001
                     ' The range values are collected in a first pass so that a change to either
                     ' end is checked against the other end's current value, whichever row comes
                     ' first in the grid.
-                    strKeyValue = .Cells(intLoopCnt, 0).Text
+                    strKeyValue = .Cells(intLoopCnt, enmCol.UnyoKey).Text
                     Select Case strKeyValue
                         Case "INP_MIN_YMD"
-                            strInp_min_ymd = .Cells(intLoopCnt, 4).Text
+                            strInp_min_ymd = .Cells(intLoopCnt, enmCol.UnyoValNew).Text
                         Case "INP_MAX_YMD"
-                            strInp_max_ymd = .Cells(intLoopCnt, 4).Text
+                            strInp_max_ymd = .Cells(intLoopCnt, enmCol.UnyoValNew).Text
                         Case "INP_MIN_YMD_JYUHTU"
-                            strInp_min_ymd_jyuhtu = .Cells(intLoopCnt, 4).Text
+                            strInp_min_ymd_jyuhtu = .Cells(intLoopCnt, enmCol.UnyoValNew).Text
                         Case "INP_MAX_YMD_JYUHTU"
-                            strInp_max_ymd_jyuhtu = .Cells(intLoopCnt, 4).Text
+                            strInp_max_ymd_jyuhtu = .Cells(intLoopCnt, enmCol.UnyoValNew).Text
                     End Select
                 Next
 
@@ -210,11 +210,11 @@ Partial Public Class FRM_C15_001
                 For intLoopCnt = 0 To .RowCount - 1
                     ' Only rows whose column 4 text differs from column 2 are checked. An
                     ' untouched row is never validated, even if its stored value would fail.
-                    If .Cells(intLoopCnt, 2).Text <> .Cells(intLoopCnt, 4).Text Then
+                    If .Cells(intLoopCnt, enmCol.UnyoVal).Text <> .Cells(intLoopCnt, enmCol.UnyoValNew).Text Then
 
                         '変更されている場合	
-                        strKeyValue = .Cells(intLoopCnt, 0).Text    'キー値	
-                        strCndVal = .Cells(intLoopCnt, 4).Text  '対象値	
+                        strKeyValue = .Cells(intLoopCnt, enmCol.UnyoKey).Text    'キー値	
+                        strCndVal = .Cells(intLoopCnt, enmCol.UnyoValNew).Text  '対象値	
 
                         Select Case strKeyValue '項目によってチェック処理を分岐	
                             Case "KESSAN_MD"
@@ -269,11 +269,11 @@ Partial Public Class FRM_C15_001
                                 ' The default is written into column 2, not into the new value in
                                 ' column 4.
                                 If strCndVal = "" Then
-                                    .Cells(intLoopCnt, 2).Text = "ZEIKIN"
+                                    .Cells(intLoopCnt, enmCol.UnyoVal).Text = "ZEIKIN"
                                 End If
                             Case "TAX_LAST_LINE_NO"
                                 If strCndVal = "" Then
-                                    .Cells(intLoopCnt, 2).Text = "256"
+                                    .Cells(intLoopCnt, enmCol.UnyoVal).Text = "256"
                                 End If
                             Case "INP_MIN_YMD"
                                 ' The dates are compared as strings, so the order is only right

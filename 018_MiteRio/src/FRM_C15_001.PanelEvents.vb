@@ -100,8 +100,7 @@ Partial Public Class FRM_C15_001
     End Sub
     Private Sub ShowSetumei(ByVal PI_Row As Integer, ByVal PI_Col As Integer)
 
-        ' Columns 1 and 5 are enmCol.KeyNm and enmCol.Caption.
-        lblSetumei.Text = "【" + spdMain.ActiveSheet.Cells(PI_Row, 1).Text + "】" + spdMain.ActiveSheet.Cells(PI_Row, 5).Text
+        lblSetumei.Text = "【" + spdMain.ActiveSheet.Cells(PI_Row, enmCol.KeyNm).Text + "】" + spdMain.ActiveSheet.Cells(PI_Row, enmCol.Caption).Text
 
     End Sub
 

@@ -255,13 +255,13 @@ Partial Public Class FRM_C15_001
             With Me.spdMain.ActiveSheet
                 .Cells(0, 0, .RowCount - 1, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT
                 ' Of the 8 columns, only columns 1 and 3 stay visible in spdMain.
-                .ColumnCount = 8
-                .Columns(0).Visible = False
-                .Columns(2).Visible = False
-                .Columns(4).Visible = False
-                .Columns(6).Visible = False
-                .Columns(7).Visible = False
-                .Columns(5).Visible = False
+                .ColumnCount = enmCol.ColEnd
+                .Columns(enmCol.UnyoKey).Visible = False
+                .Columns(enmCol.UnyoVal).Visible = False
+                .Columns(enmCol.UnyoValNew).Visible = False
+                .Columns(enmCol.HenkoOk).Visible = False
+                .Columns(enmCol.HyojiOk).Visible = False
+                .Columns(enmCol.Caption).Visible = False
             End With
             iRet = 0
         Catch ex As Exception
@@ -313,12 +313,12 @@ Partial Public Class FRM_C15_001
             With Me.spdHyoji.ActiveSheet
                 .Cells(0, 0, .RowCount - 1, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT
                 ' In spdHyoji, column 5 stays visible as well, so columns 1, 3 and 5 show.
-                .ColumnCount = 8
-                .Columns(0).Visible = False
-                .Columns(2).Visible = False
-                .Columns(4).Visible = False
-                .Columns(6).Visible = False
-                .Columns(7).Visible = False
+                .ColumnCount = enmCol.ColEnd
+                .Columns(enmCol.UnyoKey).Visible = False
+                .Columns(enmCol.UnyoVal).Visible = False
+                .Columns(enmCol.UnyoValNew).Visible = False
+                .Columns(enmCol.HenkoOk).Visible = False
+                .Columns(enmCol.HyojiOk).Visible = False
             End With
             iRet = 0
         Catch ex As Exception

@@ -33,103 +33,103 @@ Partial Public Class FRM_C15_001
                     ' Date keys go through Com06_DayFmt. The other plain keys are shown exactly as
                     ' stored, with no formatting.
                     Case "KAISI_YMD", "ZAIKO_KAISI_YMD"
-                        .Cells(PI_Row, 3).Text = Com06_DayFmt(PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = Com06_DayFmt(PI_UnyoVal)
                     ' Written as stored and not passed through Com06_DayFmt, unlike the full-date
                     ' keys above.
                     Case "KESSAN_MD"
-                        .Cells(PI_Row, 3).Text = PI_UnyoVal
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = PI_UnyoVal
                     Case "INP_MIN_YMD", "INP_MAX_YMD"
-                        .Cells(PI_Row, 3).Text = Com06_DayFmt(PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = Com06_DayFmt(PI_UnyoVal)
                     Case "INP_MIN_YMD_JYUHTU", "INP_MAX_YMD_JYUHTU"
-                        .Cells(PI_Row, 3).Text = Com06_DayFmt(PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = Com06_DayFmt(PI_UnyoVal)
                     Case "ZEI_SANSYUTU"
                         ' Coded settings show the display name that GetValListNm finds for the
                         ' stored code in the list for that key.
-                        .Cells(PI_Row, 3).Text = GetValListNm(m_listZeiSansyutu, PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = GetValListNm(m_listZeiSansyutu, PI_UnyoVal)
                     Case "TAX_LAST_LINE_NO"
-                        .Cells(PI_Row, 3).Text = PI_UnyoVal
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = PI_UnyoVal
                     Case "KAZEI_URI_CD"
-                        .Cells(PI_Row, 3).Text = GetValListNm(m_listKazeiUriCd, PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = GetValListNm(m_listKazeiUriCd, PI_UnyoVal)
                     Case "KAZEI_SIR_CD"
-                        .Cells(PI_Row, 3).Text = GetValListNm(m_listKazeiSirCd, PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = GetValListNm(m_listKazeiSirCd, PI_UnyoVal)
                     Case "HIKAZEI_URI_CD"
-                        .Cells(PI_Row, 3).Text = GetValListNm(m_listHikazeiUriCd, PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = GetValListNm(m_listHikazeiUriCd, PI_UnyoVal)
                     Case "HIKAZEI_SIR_CD"
-                        .Cells(PI_Row, 3).Text = GetValListNm(m_listHikazeiSirCd, PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = GetValListNm(m_listHikazeiSirCd, PI_UnyoVal)
                     Case "INP_TAN_KBN"
-                        .Cells(PI_Row, 3).Text = GetValListNm(m_listInpTanKbn, PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = GetValListNm(m_listInpTanKbn, PI_UnyoVal)
                     Case "TOKHIN_TANKA_KBN"
-                        .Cells(PI_Row, 3).Text = GetValListNm(m_listTokhinTankaKbn, PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = GetValListNm(m_listTokhinTankaKbn, PI_UnyoVal)
                     Case "SIRHIN_TANKA_KBN"
-                        .Cells(PI_Row, 3).Text = GetValListNm(m_listSirhinTankaKbn, PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = GetValListNm(m_listSirhinTankaKbn, PI_UnyoVal)
                     Case "TANA_HOU"
-                        .Cells(PI_Row, 3).Text = GetValListNm(m_listTanaHou, PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = GetValListNm(m_listTanaHou, PI_UnyoVal)
                     Case "GENKA_HOU"
-                        .Cells(PI_Row, 3).Text = GetValListNm(m_listGenkaHou, PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = GetValListNm(m_listGenkaHou, PI_UnyoVal)
                     Case "ZAIKO_KJN"
-                        .Cells(PI_Row, 3).Text = GetValListNm(m_listZaikoKjn, PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = GetValListNm(m_listZaikoKjn, PI_UnyoVal)
                     Case "KNSK_INIT_JIGYOU"
-                        .Cells(PI_Row, 3).Text = GetValListNm(m_listKnskInitJigyou, PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = GetValListNm(m_listKnskInitJigyou, PI_UnyoVal)
                     Case "KNSK_INIT_URI_HIN"
-                        .Cells(PI_Row, 3).Text = GetValListNm(m_listKnskInitUriHin, PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = GetValListNm(m_listKnskInitUriHin, PI_UnyoVal)
                     Case "KNSK_INIT_SIR_HIN"
-                        .Cells(PI_Row, 3).Text = GetValListNm(m_listKnskInitSirHin, PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = GetValListNm(m_listKnskInitSirHin, PI_UnyoVal)
                     ' m_listSuruSinai is shared by every on/off style key from here down to
                     ' HYOJI_SETTEI_TANTO, and also by FB_NYUKIN_TESURYO_AUTO. Changing its entries
                     ' changes the text for all of them.
                     Case "DENPYO_KENSAKU_INIT_ON"
-                        .Cells(PI_Row, 3).Text = GetValListNm(m_listSuruSinai, PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = GetValListNm(m_listSuruSinai, PI_UnyoVal)
                     Case "SIME_DOUJI_KAKUTEI"
-                        .Cells(PI_Row, 3).Text = GetValListNm(m_listSuruSinai, PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = GetValListNm(m_listSuruSinai, PI_UnyoVal)
                     Case "USE_RELAY_SOUKO_HENKO"
-                        .Cells(PI_Row, 3).Text = GetValListNm(m_listSuruSinai, PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = GetValListNm(m_listSuruSinai, PI_UnyoVal)
                     Case "USE_NYUKN_KESI"
-                        .Cells(PI_Row, 3).Text = GetValListNm(m_listSuruSinai, PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = GetValListNm(m_listSuruSinai, PI_UnyoVal)
                     Case "USE_SHA_KESI"
-                        .Cells(PI_Row, 3).Text = GetValListNm(m_listSuruSinai, PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = GetValListNm(m_listSuruSinai, PI_UnyoVal)
                     Case "SEIQKYOKA_KBN"
-                        .Cells(PI_Row, 3).Text = GetValListNm(m_listSuruSinai, PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = GetValListNm(m_listSuruSinai, PI_UnyoVal)
                     Case "SIHAKYOKA_KBN"
-                        .Cells(PI_Row, 3).Text = GetValListNm(m_listSuruSinai, PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = GetValListNm(m_listSuruSinai, PI_UnyoVal)
                     Case "KNSK_SIYO_HAJIMARU"
-                        .Cells(PI_Row, 3).Text = GetValListNm(m_listSuruSinai, PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = GetValListNm(m_listSuruSinai, PI_UnyoVal)
                     Case "KENSYU_DIRECT_URI"
-                        .Cells(PI_Row, 3).Text = GetValListNm(m_listSuruSinai, PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = GetValListNm(m_listSuruSinai, PI_UnyoVal)
                     Case "USE_GENKA_TO_TANKA"
-                        .Cells(PI_Row, 3).Text = GetValListNm(m_listSuruSinai, PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = GetValListNm(m_listSuruSinai, PI_UnyoVal)
                     Case "SIR_HISSU_HTUNO"
-                        .Cells(PI_Row, 3).Text = GetValListNm(m_listSuruSinai, PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = GetValListNm(m_listSuruSinai, PI_UnyoVal)
                     Case "USE_ZEIDENPYU"
-                        .Cells(PI_Row, 3).Text = GetValListNm(m_listSuruSinai, PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = GetValListNm(m_listSuruSinai, PI_UnyoVal)
                     Case "URI_AUTO_SYUKKAKBN"
-                        .Cells(PI_Row, 3).Text = GetValListNm(m_listSuruSinai, PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = GetValListNm(m_listSuruSinai, PI_UnyoVal)
                     Case "SIR_AUTO_SYUKKAKBN"
-                        .Cells(PI_Row, 3).Text = GetValListNm(m_listSuruSinai, PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = GetValListNm(m_listSuruSinai, PI_UnyoVal)
                     Case "JYU_USE_MITGENKA"
-                        .Cells(PI_Row, 3).Text = GetValListNm(m_listSuruSinai, PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = GetValListNm(m_listSuruSinai, PI_UnyoVal)
                     Case "KENSYU_SEIBI_SUMI_SUR"
-                        .Cells(PI_Row, 3).Text = GetValListNm(m_listSuruSinai, PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = GetValListNm(m_listSuruSinai, PI_UnyoVal)
                     Case "KENSYU_INIT_KENSYU_YMD_BLANK"
-                        .Cells(PI_Row, 3).Text = GetValListNm(m_listSuruSinai, PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = GetValListNm(m_listSuruSinai, PI_UnyoVal)
                     Case "HYOJI_SETTEI_TANTO"
-                        .Cells(PI_Row, 3).Text = GetValListNm(m_listSuruSinai, PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = GetValListNm(m_listSuruSinai, PI_UnyoVal)
                     Case "SYUKKA_URI_YMD"
-                        .Cells(PI_Row, 3).Text = GetValListNm(m_listSyukkaUriYmd, PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = GetValListNm(m_listSyukkaUriYmd, PI_UnyoVal)
                     Case "CHECK_GENKAWARE"
                         ' The three CHECK_ keys share one list, so they always show the same names
                         ' for the same codes.
-                        .Cells(PI_Row, 3).Text = GetValListNm(m_listCheck3Type, PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = GetValListNm(m_listCheck3Type, PI_UnyoVal)
                     Case "CHECK_ZAIKO"
-                        .Cells(PI_Row, 3).Text = GetValListNm(m_listCheck3Type, PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = GetValListNm(m_listCheck3Type, PI_UnyoVal)
                     Case "CHECK_YOSINGAKU"
-                        .Cells(PI_Row, 3).Text = GetValListNm(m_listCheck3Type, PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = GetValListNm(m_listCheck3Type, PI_UnyoVal)
                     Case "TANKA_SYOSU_DISP"
                         ' The three decimal-digit display keys share m_listSyosuKeta.
-                        .Cells(PI_Row, 3).Text = GetValListNm(m_listSyosuKeta, PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = GetValListNm(m_listSyosuKeta, PI_UnyoVal)
                     Case "SUR_SYOSU_DISP"
-                        .Cells(PI_Row, 3).Text = GetValListNm(m_listSyosuKeta, PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = GetValListNm(m_listSyosuKeta, PI_UnyoVal)
                     Case "JUR_SYOSU_DISP"
-                        .Cells(PI_Row, 3).Text = GetValListNm(m_listSyosuKeta, PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = GetValListNm(m_listSyosuKeta, PI_UnyoVal)
                     ' Free-text titles, codes and paths are shown as stored. A key placed here
                     ' must not also appear in an earlier Case, because only the first matching
                     ' Case runs.
@@ -153,40 +153,40 @@ Partial Public Class FRM_C15_001
                        , "HIN_BNR1" _
                        , "HIN_BNR2" _
                        , "HIN_BNR3"
-                        .Cells(PI_Row, 3).Text = PI_UnyoVal
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = PI_UnyoVal
                     ' Cutoff and deletion dates use the same formatting as the other date keys.
                     Case "SEIQ_SIM_YMD" _
                        , "SHA_SIM_YMD" _
                        , "DLT_LOG_YMD" _
                        , "DLT_SETL_YMD"
-                        .Cells(PI_Row, 3).Text = Com06_DayFmt(PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = Com06_DayFmt(PI_UnyoVal)
                     Case "HIWARI_TNK_HSU_HOU"
-                        .Cells(PI_Row, 3).Text = GetValListNm(m_listHiwariTnkHasuHou, PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = GetValListNm(m_listHiwariTnkHasuHou, PI_UnyoVal)
                     Case "HOSYO_TOUROKUSAKI"
-                        .Cells(PI_Row, 3).Text = GetValListNm(m_listHosyoTourokusaki, PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = GetValListNm(m_listHosyoTourokusaki, PI_UnyoVal)
                     Case "HOSYO_SEQ_KBN_INI"
-                        .Cells(PI_Row, 3).Text = GetValListNm(m_listHosyoSeqKbnIni, PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = GetValListNm(m_listHosyoSeqKbnIni, PI_UnyoVal)
                     Case "SEIBI_HIN_CD"
-                        .Cells(PI_Row, 3).Text = PI_UnyoVal
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = PI_UnyoVal
                     Case "SYANAI_SEIBI1_TITLE" _
                        , "SYANAI_SEIBI2_TITLE" _
                        , "SYANAI_SEIBI3_TITLE"
-                        .Cells(PI_Row, 3).Text = PI_UnyoVal
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = PI_UnyoVal
                     Case "MST_SEARCH_TOP" _
                         , "DEN_SEARCH_TOP"
-                        .Cells(PI_Row, 3).Text = PI_UnyoVal
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = PI_UnyoVal
 
                     ' The FB_NYUKIN format and search keys each use their own list. The fee
                     ' minimum and maximum below are shown as stored numbers, with no formatting.
                     Case "FB_NYUKIN_FORMAT"
-                        .Cells(PI_Row, 3).Text = GetValListNm(m_listFbNyukinFormat, PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = GetValListNm(m_listFbNyukinFormat, PI_UnyoVal)
                     Case "FB_NYUKIN_SEARCH_SEQSK"
-                        .Cells(PI_Row, 3).Text = GetValListNm(m_listFbNyukinSearch, PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = GetValListNm(m_listFbNyukinSearch, PI_UnyoVal)
                     Case "FB_NYUKIN_TESURYO_AUTO"
-                        .Cells(PI_Row, 3).Text = GetValListNm(m_listSuruSinai, PI_UnyoVal)
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = GetValListNm(m_listSuruSinai, PI_UnyoVal)
                     Case "FB_NYUKIN_TESURYO_MIN" _
                       , "FB_NYUKIN_TESURYO_MAX"
-                        .Cells(PI_Row, 3).Text = PI_UnyoVal
+                        .Cells(PI_Row, enmCol.UnyoValHyoji).Text = PI_UnyoVal
                 End Select
 
             End With
