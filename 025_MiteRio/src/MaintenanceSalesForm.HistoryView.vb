@@ -33,44 +33,44 @@ Partial Public Class MaintenanceSalesForm
             If PI_OneHd1.TAN_CD <> PI_OneHd2.TAN_CD Then : Exit Try : End If
             If PI_OneHd1.JIGYOU_CD <> PI_OneHd2.JIGYOU_CD Then : Exit Try : End If
             If PI_OneHd1.MEMO <> PI_OneHd2.MEMO Then : Exit Try : End If
-            ' Checking the line counts first keeps the index D valid for PI_OneHd2.Bd in the loop
+            ' Checking the line counts first keeps the index intBdCnt valid for PI_OneHd2.Bd in the loop
             ' below.
             If PI_OneHd1.Bd.Count <> PI_OneHd2.Bd.Count Then : Exit Try : End If
-            For D As Integer = 0 To PI_OneHd1.Bd.Count - 1
+            For intBdCnt As Integer = 0 To PI_OneHd1.Bd.Count - 1
                 '***** 明細行比較 *****'
-                If PI_OneHd1.Bd(D).HIN_CD <> PI_OneHd2.Bd(D).HIN_CD Then : Exit Try : End If
-                If PI_OneHd1.Bd(D).KIKAKU <> PI_OneHd2.Bd(D).KIKAKU Then : Exit Try : End If
-                If PI_OneHd1.Bd(D).SIRSK_CD <> PI_OneHd2.Bd(D).SIRSK_CD Then : Exit Try : End If
-                If PI_OneHd1.Bd(D).LEASE_END_YMD <> PI_OneHd2.Bd(D).LEASE_END_YMD Then : Exit Try : End If
-                If PI_OneHd1.Bd(D).SUR <> PI_OneHd2.Bd(D).SUR Then : Exit Try : End If
-                If PI_OneHd1.Bd(D).MESSON_SUR <> PI_OneHd2.Bd(D).MESSON_SUR Then : Exit Try : End If
-                If PI_OneHd1.Bd(D).MESSON_HIN_CD <> PI_OneHd2.Bd(D).MESSON_HIN_CD Then : Exit Try : End If
-                If PI_OneHd1.Bd(D).MESSON_HIN_NM <> PI_OneHd2.Bd(D).MESSON_HIN_NM Then : Exit Try : End If
-                If PI_OneHd1.Bd(D).MESSON_TANKA <> PI_OneHd2.Bd(D).MESSON_TANKA Then : Exit Try : End If
-                If PI_OneHd1.Bd(D).MESSON_GENTANKA <> PI_OneHd2.Bd(D).MESSON_GENTANKA Then : Exit Try : End If
-                If PI_OneHd1.Bd(D).MESSON_BIKOU <> PI_OneHd2.Bd(D).MESSON_BIKOU Then : Exit Try : End If
-                If PI_OneHd1.Bd(D).MESSON_SIRSK_CD <> PI_OneHd2.Bd(D).MESSON_SIRSK_CD Then : Exit Try : End If
-                If PI_OneHd1.Bd(D).ZENSON_SUR <> PI_OneHd2.Bd(D).ZENSON_SUR Then : Exit Try : End If
-                If PI_OneHd1.Bd(D).ZENSON_HIN_CD <> PI_OneHd2.Bd(D).ZENSON_HIN_CD Then : Exit Try : End If
-                If PI_OneHd1.Bd(D).ZENSON_HIN_NM <> PI_OneHd2.Bd(D).ZENSON_HIN_NM Then : Exit Try : End If
-                If PI_OneHd1.Bd(D).ZENSON_TANKA <> PI_OneHd2.Bd(D).ZENSON_TANKA Then : Exit Try : End If
-                If PI_OneHd1.Bd(D).ZENSON_GENTANKA <> PI_OneHd2.Bd(D).ZENSON_GENTANKA Then : Exit Try : End If
-                If PI_OneHd1.Bd(D).ZENSON_BIKOU <> PI_OneHd2.Bd(D).ZENSON_BIKOU Then : Exit Try : End If
-                If PI_OneHd1.Bd(D).ZENSON_SIRSK_CD <> PI_OneHd2.Bd(D).ZENSON_SIRSK_CD Then : Exit Try : End If
+                If PI_OneHd1.Bd(intBdCnt).HIN_CD <> PI_OneHd2.Bd(intBdCnt).HIN_CD Then : Exit Try : End If
+                If PI_OneHd1.Bd(intBdCnt).KIKAKU <> PI_OneHd2.Bd(intBdCnt).KIKAKU Then : Exit Try : End If
+                If PI_OneHd1.Bd(intBdCnt).SIRSK_CD <> PI_OneHd2.Bd(intBdCnt).SIRSK_CD Then : Exit Try : End If
+                If PI_OneHd1.Bd(intBdCnt).LEASE_END_YMD <> PI_OneHd2.Bd(intBdCnt).LEASE_END_YMD Then : Exit Try : End If
+                If PI_OneHd1.Bd(intBdCnt).SUR <> PI_OneHd2.Bd(intBdCnt).SUR Then : Exit Try : End If
+                If PI_OneHd1.Bd(intBdCnt).MESSON_SUR <> PI_OneHd2.Bd(intBdCnt).MESSON_SUR Then : Exit Try : End If
+                If PI_OneHd1.Bd(intBdCnt).MESSON_HIN_CD <> PI_OneHd2.Bd(intBdCnt).MESSON_HIN_CD Then : Exit Try : End If
+                If PI_OneHd1.Bd(intBdCnt).MESSON_HIN_NM <> PI_OneHd2.Bd(intBdCnt).MESSON_HIN_NM Then : Exit Try : End If
+                If PI_OneHd1.Bd(intBdCnt).MESSON_TANKA <> PI_OneHd2.Bd(intBdCnt).MESSON_TANKA Then : Exit Try : End If
+                If PI_OneHd1.Bd(intBdCnt).MESSON_GENTANKA <> PI_OneHd2.Bd(intBdCnt).MESSON_GENTANKA Then : Exit Try : End If
+                If PI_OneHd1.Bd(intBdCnt).MESSON_BIKOU <> PI_OneHd2.Bd(intBdCnt).MESSON_BIKOU Then : Exit Try : End If
+                If PI_OneHd1.Bd(intBdCnt).MESSON_SIRSK_CD <> PI_OneHd2.Bd(intBdCnt).MESSON_SIRSK_CD Then : Exit Try : End If
+                If PI_OneHd1.Bd(intBdCnt).ZENSON_SUR <> PI_OneHd2.Bd(intBdCnt).ZENSON_SUR Then : Exit Try : End If
+                If PI_OneHd1.Bd(intBdCnt).ZENSON_HIN_CD <> PI_OneHd2.Bd(intBdCnt).ZENSON_HIN_CD Then : Exit Try : End If
+                If PI_OneHd1.Bd(intBdCnt).ZENSON_HIN_NM <> PI_OneHd2.Bd(intBdCnt).ZENSON_HIN_NM Then : Exit Try : End If
+                If PI_OneHd1.Bd(intBdCnt).ZENSON_TANKA <> PI_OneHd2.Bd(intBdCnt).ZENSON_TANKA Then : Exit Try : End If
+                If PI_OneHd1.Bd(intBdCnt).ZENSON_GENTANKA <> PI_OneHd2.Bd(intBdCnt).ZENSON_GENTANKA Then : Exit Try : End If
+                If PI_OneHd1.Bd(intBdCnt).ZENSON_BIKOU <> PI_OneHd2.Bd(intBdCnt).ZENSON_BIKOU Then : Exit Try : End If
+                If PI_OneHd1.Bd(intBdCnt).ZENSON_SIRSK_CD <> PI_OneHd2.Bd(intBdCnt).ZENSON_SIRSK_CD Then : Exit Try : End If
                 ' The summed quantity is checked before the maintenance rows, so a change in the
                 ' total is found without walking the inner rows.
-                If PI_OneHd1.Bd(D).SumSeibiSur <> PI_OneHd2.Bd(D).SumSeibiSur Then : Exit Try : End If
-                If PI_OneHd1.Bd(D).Bd_Seibi.Count <> PI_OneHd2.Bd(D).Bd_Seibi.Count Then : Exit Try : End If
-                For E As Integer = 0 To PI_OneHd1.Bd(D).Bd_Seibi.Count - 1
+                If PI_OneHd1.Bd(intBdCnt).SumSeibiSur <> PI_OneHd2.Bd(intBdCnt).SumSeibiSur Then : Exit Try : End If
+                If PI_OneHd1.Bd(intBdCnt).Bd_Seibi.Count <> PI_OneHd2.Bd(intBdCnt).Bd_Seibi.Count Then : Exit Try : End If
+                For intSeibiCnt As Integer = 0 To PI_OneHd1.Bd(intBdCnt).Bd_Seibi.Count - 1
                     '***** 整備行明細行比較 *****'
-                    If PI_OneHd1.Bd(D).Bd_Seibi(E).HIN_CD <> PI_OneHd2.Bd(D).Bd_Seibi(E).HIN_CD Then : Exit Try : End If
-                    If PI_OneHd1.Bd(D).Bd_Seibi(E).HIN_NM <> PI_OneHd2.Bd(D).Bd_Seibi(E).HIN_NM Then : Exit Try : End If
-                    If PI_OneHd1.Bd(D).Bd_Seibi(E).SUR <> PI_OneHd2.Bd(D).Bd_Seibi(E).SUR Then : Exit Try : End If
-                    If PI_OneHd1.Bd(D).Bd_Seibi(E).TANI_NM <> PI_OneHd2.Bd(D).Bd_Seibi(E).TANI_NM Then : Exit Try : End If
-                    If PI_OneHd1.Bd(D).Bd_Seibi(E).TANKA <> PI_OneHd2.Bd(D).Bd_Seibi(E).TANKA Then : Exit Try : End If
-                    If PI_OneHd1.Bd(D).Bd_Seibi(E).GENTANKA <> PI_OneHd2.Bd(D).Bd_Seibi(E).GENTANKA Then : Exit Try : End If
-                    If PI_OneHd1.Bd(D).Bd_Seibi(E).BIKOU <> PI_OneHd2.Bd(D).Bd_Seibi(E).BIKOU Then : Exit Try : End If
-                    If PI_OneHd1.Bd(D).Bd_Seibi(E).SIRSK_CD <> PI_OneHd2.Bd(D).Bd_Seibi(E).SIRSK_CD Then : Exit Try : End If
+                    If PI_OneHd1.Bd(intBdCnt).Bd_Seibi(intSeibiCnt).HIN_CD <> PI_OneHd2.Bd(intBdCnt).Bd_Seibi(intSeibiCnt).HIN_CD Then : Exit Try : End If
+                    If PI_OneHd1.Bd(intBdCnt).Bd_Seibi(intSeibiCnt).HIN_NM <> PI_OneHd2.Bd(intBdCnt).Bd_Seibi(intSeibiCnt).HIN_NM Then : Exit Try : End If
+                    If PI_OneHd1.Bd(intBdCnt).Bd_Seibi(intSeibiCnt).SUR <> PI_OneHd2.Bd(intBdCnt).Bd_Seibi(intSeibiCnt).SUR Then : Exit Try : End If
+                    If PI_OneHd1.Bd(intBdCnt).Bd_Seibi(intSeibiCnt).TANI_NM <> PI_OneHd2.Bd(intBdCnt).Bd_Seibi(intSeibiCnt).TANI_NM Then : Exit Try : End If
+                    If PI_OneHd1.Bd(intBdCnt).Bd_Seibi(intSeibiCnt).TANKA <> PI_OneHd2.Bd(intBdCnt).Bd_Seibi(intSeibiCnt).TANKA Then : Exit Try : End If
+                    If PI_OneHd1.Bd(intBdCnt).Bd_Seibi(intSeibiCnt).GENTANKA <> PI_OneHd2.Bd(intBdCnt).Bd_Seibi(intSeibiCnt).GENTANKA Then : Exit Try : End If
+                    If PI_OneHd1.Bd(intBdCnt).Bd_Seibi(intSeibiCnt).BIKOU <> PI_OneHd2.Bd(intBdCnt).Bd_Seibi(intSeibiCnt).BIKOU Then : Exit Try : End If
+                    If PI_OneHd1.Bd(intBdCnt).Bd_Seibi(intSeibiCnt).SIRSK_CD <> PI_OneHd2.Bd(intBdCnt).Bd_Seibi(intSeibiCnt).SIRSK_CD Then : Exit Try : End If
                 Next
             Next
 
@@ -170,30 +170,30 @@ Partial Public Class MaintenanceSalesForm
             '-----------------------
             With DspData
                 .Clear()
-                For D As Integer = 0 To PI_DataLst.Count - 1
+                For intCnt As Integer = 0 To PI_DataLst.Count - 1
 
                     '-- Itemの初期化
                     OneData.Initialize()
 
                     '-- データセット
-                    OneData.Fld_0 = PI_DataLst(D).SEIBIURI_DATA_NO
+                    OneData.Fld_0 = PI_DataLst(intCnt).SEIBIURI_DATA_NO
                     ' Only deleted slips get the filled mark, so deleted and live slips can be
                     ' told apart in the list.
-                    If PI_DataLst(D).LOG_FL = FKDef.genmLogKbn.Delete Then
+                    If PI_DataLst(intCnt).LOG_FL = FKDef.genmLogKbn.Delete Then
                         OneData.Fld_1 = "■"
                     Else
                         OneData.Fld_1 = "□"
                     End If
-                    OneData.Fld_2 = PI_DataLst(D).SEIBIURI_NO
-                    OneData.Fld_3 = PI_DataLst(D).URI_YMD
+                    OneData.Fld_2 = PI_DataLst(intCnt).SEIBIURI_NO
+                    OneData.Fld_3 = PI_DataLst(intCnt).URI_YMD
                     ' Only an 8-character date is reformatted with slashes; any other length is
                     ' shown as stored.
                     If OneData.Fld_3.Length = 8 Then
                         OneData.Fld_3 = Com06.ToYMDFormat(OneData.Fld_3, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
                     End If
-                    OneData.Fld_4 = PI_DataLst(D).TOKSK_NM1
-                    OneData.Fld_5 = PI_DataLst(D).GENBA_NM1
-                    OneData.Fld_6 = PI_DataLst(D).TAN_RM
+                    OneData.Fld_4 = PI_DataLst(intCnt).TOKSK_NM1
+                    OneData.Fld_5 = PI_DataLst(intCnt).GENBA_NM1
+                    OneData.Fld_6 = PI_DataLst(intCnt).TAN_RM
 
                     .Add(OneData)
                 Next
