@@ -362,7 +362,7 @@ Partial Public Class FRM_DR11_001
             With m_SpdInfo
                 ' Each record takes two sheet rows. Dan is 0 or 1 throughout, and the hidden-field
                 ' loop wraps after row 1.
-                .DanSuu = 2
+                .DanSuu = C_SPD_DANSUU_ONELINE
                 .ColCnt_Dsp = 0
                 .ColCnt_All = 0
                 .FldCnt_Dsp = 29
