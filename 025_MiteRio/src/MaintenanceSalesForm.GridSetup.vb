@@ -98,7 +98,7 @@ Partial Public Class MaintenanceSalesForm
             '------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------
             '①
             With m_SpdInfo
-                .DanSuu = 1
+                .DanSuu = C_SPD_SINGLE_ONELINE
                 .ColCnt_Dsp = 0
                 .ColCnt_All = 0
                 ' This relies on the ColumnId order: TypeCheck through Roots are the visible
