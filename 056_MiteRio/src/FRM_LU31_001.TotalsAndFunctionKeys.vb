@@ -412,31 +412,31 @@ Partial Public Class FRM_LU31_001
             m_prtJoken.Append("入金_集計方法: " & If(m_Joken.SyukeiHou_Nyu = FKDef.genmSyukeiHou.DenYmd, "伝票日付", "請求締切日") & " ")
             m_prtJoken.Append("税表示: " & If(m_Joken.ZeiSyutuHou = FKDef.genmZeiSansyutu.Gyou, "調整税", "一括税") & " ")
 
-            m_Design_StartRow = 9
-            m_Design_Rows = 2
+            m_Design_StartRow = C_DSN_START_ROW
+            m_Design_Rows = C_DSN_ROWS
 
             ' Kesikomi with Toksk_Out uses ZANNASI with 14 columns. Kesikomi alone uses the main
             ' sheet with 15. Toksk_Out alone uses KESI_ZANNASI with 13. Neither uses KESINASI with
             ' 14. All four layouts start at row 9, use 2 rows per entry and 61 rows per page.
             If MDL_LU31_Main.m_Joken.chkKesikomi = True Then
                 If MDL_LU31_Main.m_Joken.chkToksk_Out = True Then
-                    m_Design_PageRow = 61
+                    m_Design_PageRow = C_DSN_PAGEROW_ZANNASI
                     m_Design_ShtNm = C_XLS_SHEET_NM_ZANNASI
-                    m_Design_Cols = 14
+                    m_Design_Cols = C_DSN_COLS_ZANNASI
                 Else
-                    m_Design_PageRow = 61
+                    m_Design_PageRow = C_DSN_PAGEROW
                     m_Design_ShtNm = C_XLS_SHEET_NM
                     m_Design_Cols = C_DSN_COLS
                 End If
             Else
                 If MDL_LU31_Main.m_Joken.chkToksk_Out = True Then
-                    m_Design_PageRow = 61
+                    m_Design_PageRow = C_DSN_PAGEROW_KESI_ZANNASI
                     m_Design_ShtNm = C_XLS_SHEET_NM_KESI_ZANNASI
                     m_Design_Cols = C_DSN_COLS_KESI_ZANNASI
                 Else
-                    m_Design_PageRow = 61
+                    m_Design_PageRow = C_DSN_PAGEROW_KESINASI
                     m_Design_ShtNm = C_XLS_SHEET_NM_KESINASI
-                    m_Design_Cols = 14
+                    m_Design_Cols = C_DSN_COLS_KESINASI
                 End If
             End If
 
