@@ -352,14 +352,14 @@ Partial Public Class FRM_LU31_001
                 intMotorow = .RowCount
 
                 '消費税明細行含めて2行
-                .RowCount = .RowCount + 2
+                .RowCount = .RowCount + C_SPD_ROWS
                 ' Every new cell first gets the left-aligned text style. The lines below override
                 ' only the cells that need other alignment or number formats.
                 .Cells(intMotorow, 0, .RowCount - 1, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT
                 .Cells(intMotorow, 0, .RowCount - 1, .ColumnCount - 1).NoteStyle = FarPoint.Win.Spread.NoteStyle.NoDisplay
 
                 ' スタイル設定
-                nowRow = .RowCount - 2
+                nowRow = .RowCount - C_SPD_ROWS
                 .Cells(nowRow, enmCol1.TaniNm).StyleName = C_STYLENAME_TEXT_RIGHT
                 .Cells(nowRow, enmCol1.Tukisu).StyleName = C_STYLENAME_TEXT_RIGHT
                 .Cells(nowRow, enmCol1.Zei).StyleName = C_STYLENAME_TEXT_RIGHT
@@ -421,7 +421,7 @@ Partial Public Class FRM_LU31_001
             With spdMain.ActiveSheet
 
                 If AddSpdRow(PO_ErrMsg) < 0 Then Exit Try
-                intMotorow = .RowCount - 2
+                intMotorow = .RowCount - C_SPD_ROWS
                 '2行目設定前に改行
 
                 m_denKei.LineSu += 1

@@ -44,7 +44,7 @@ Partial Public Class FRM_LU31_001
 
                 ' The pair is taken as the last two rows, wRowIdx and wRowIdx + 1, so this relies
                 ' on AddSpdRow having just appended both.
-                wRowIdx = .RowCount - 2
+                wRowIdx = .RowCount - C_SPD_ROWS
 
                 '小計行色つけ
                 If PI_AllKei Then
@@ -171,7 +171,7 @@ Partial Public Class FRM_LU31_001
                     Exit Try
                 End If
 
-                wRowIdx = .RowCount - 2
+                wRowIdx = .RowCount - C_SPD_ROWS
 
                 'ワーク出力項目
                 .Cells(wRowIdx, enmCol1.DataType).Value = ""
