@@ -595,7 +595,7 @@ Public Class FRM_FK02_002
                     For i = 0 To .RowCount - 1
                         ' Matches the trimmed text of column 0 against the initial key. The first
                         ' match becomes active. With no match the active row is left as it was.
-                        If Trim(.Cells(i, 0).Text) = Trim(gblnFK02_initCd) Then
+                        If Trim(.Cells(i, enmTanto.Cd).Text) = Trim(gblnFK02_initCd) Then
                             .ActiveRowIndex = i
                             ' Scrolls the preselected row to the top so it is visible when the
                             ' dialog opens.
@@ -653,7 +653,7 @@ Public Class FRM_FK02_002
                 If gblnFK02_initCd <> "" Then
                     Dim i As Integer
                     For i = 0 To .RowCount - 1
-                        If Trim(.Cells(i, 0).Text) = Trim(gblnFK02_initCd) Then
+                        If Trim(.Cells(i, enmBuka.Cd).Text) = Trim(gblnFK02_initCd) Then
                             .ActiveRowIndex = i
                             spdMain.ShowActiveCell(VerticalPosition.Top, HorizontalPosition.Left)
                             Exit For
@@ -709,7 +709,7 @@ Public Class FRM_FK02_002
                 If gblnFK02_initCd <> "" Then
                     Dim i As Integer
                     For i = 0 To .RowCount - 1
-                        If Trim(.Cells(i, 0).Text) = Trim(gblnFK02_initCd) Then
+                        If Trim(.Cells(i, enmJigyou.Cd).Text) = Trim(gblnFK02_initCd) Then
                             .ActiveRowIndex = i
                             spdMain.ShowActiveCell(VerticalPosition.Top, HorizontalPosition.Left)
                             Exit For
@@ -765,7 +765,7 @@ Public Class FRM_FK02_002
                 If gblnFK02_initCd <> "" Then
                     Dim i As Integer
                     For i = 0 To .RowCount - 1
-                        If Trim(.Cells(i, 0).Text) = Trim(gblnFK02_initCd) Then
+                        If Trim(.Cells(i, enmSouko.Cd).Text) = Trim(gblnFK02_initCd) Then
                             .ActiveRowIndex = i
                             spdMain.ShowActiveCell(VerticalPosition.Top, HorizontalPosition.Left)
                             Exit For
@@ -822,7 +822,7 @@ Public Class FRM_FK02_002
                 If gblnFK02_initCd <> "" Then
                     Dim i As Integer
                     For i = 0 To .RowCount - 1
-                        If Trim(.Cells(i, 0).Text) = Trim(gblnFK02_initCd) Then
+                        If Trim(.Cells(i, enmBnr.Cd).Text) = Trim(gblnFK02_initCd) Then
                             .ActiveRowIndex = i
                             spdMain.ShowActiveCell(VerticalPosition.Top, HorizontalPosition.Left)
                             Exit For
@@ -878,7 +878,7 @@ Public Class FRM_FK02_002
                 If gblnFK02_initCd <> "" Then
                     Dim i As Integer
                     For i = 0 To .RowCount - 1
-                        If Trim(.Cells(i, 0).Text) = Trim(gblnFK02_initCd) Then
+                        If Trim(.Cells(i, enmBnr.Cd).Text) = Trim(gblnFK02_initCd) Then
                             .ActiveRowIndex = i
                             spdMain.ShowActiveCell(VerticalPosition.Top, HorizontalPosition.Left)
                             Exit For
@@ -934,7 +934,7 @@ Public Class FRM_FK02_002
                 If gblnFK02_initCd <> "" Then
                     Dim i As Integer
                     For i = 0 To .RowCount - 1
-                        If Trim(.Cells(i, 0).Text) = Trim(gblnFK02_initCd) Then
+                        If Trim(.Cells(i, enmBnr.Cd).Text) = Trim(gblnFK02_initCd) Then
                             .ActiveRowIndex = i
                             spdMain.ShowActiveCell(VerticalPosition.Top, HorizontalPosition.Left)
                             Exit For
@@ -990,7 +990,7 @@ Public Class FRM_FK02_002
                 If gblnFK02_initCd <> "" Then
                     Dim i As Integer
                     For i = 0 To .RowCount - 1
-                        If Trim(.Cells(i, 0).Text) = Trim(gblnFK02_initCd) Then
+                        If Trim(.Cells(i, enmBnr.Cd).Text) = Trim(gblnFK02_initCd) Then
                             .ActiveRowIndex = i
                             spdMain.ShowActiveCell(VerticalPosition.Top, HorizontalPosition.Left)
                             Exit For
@@ -1046,7 +1046,7 @@ Public Class FRM_FK02_002
                 If gblnFK02_initCd <> "" Then
                     Dim i As Integer
                     For i = 0 To .RowCount - 1
-                        If Trim(.Cells(i, 0).Text) = Trim(gblnFK02_initCd) Then
+                        If Trim(.Cells(i, enmBnr.Cd).Text) = Trim(gblnFK02_initCd) Then
                             .ActiveRowIndex = i
                             spdMain.ShowActiveCell(VerticalPosition.Top, HorizontalPosition.Left)
                             Exit For
@@ -1102,7 +1102,7 @@ Public Class FRM_FK02_002
                 If gblnFK02_initCd <> "" Then
                     Dim i As Integer
                     For i = 0 To .RowCount - 1
-                        If Trim(.Cells(i, 0).Text) = Trim(gblnFK02_initCd) Then
+                        If Trim(.Cells(i, enmBnr.Cd).Text) = Trim(gblnFK02_initCd) Then
                             .ActiveRowIndex = i
                             spdMain.ShowActiveCell(VerticalPosition.Top, HorizontalPosition.Left)
                             Exit For
