@@ -192,8 +192,7 @@ Partial Public Class FRM_FK02_001
                 Case FK02.FK02Mode.Hin
                     With spdMain.ActiveSheet
                         .DataSource = m_ds.Tables(0)
-                        ' Column 2 matches enmHin.Nm. Column 1 (enmHin.Km) is not bound by this
-                        ' call.
+                        ' The kana column (enmHin.Km) is not bound by this call.
                         .BindDataColumn(enmHin.Cd, "HIN_CD")
                         .BindDataColumn(enmHin.Nm, "HIN_NM")
                         SetColHin()
