@@ -72,7 +72,7 @@ Public Module FK02
     Public gblnFK02_Select As Boolean
 
     ''' <summary>検索対象のコード初期値を参照します</summary>
-    Public gblnFK02_initCd As String
+    Public gstrFK02_initCd As String
 
     ''' <summary>検索のSQL文を参照します</summary>
     Public gstrFK02_Sql As String
@@ -2957,9 +2957,9 @@ Public Module FK02
                 ' DB検索をSQL文せっていSQL文して検索ダイアログの表示
                 gblnFK02_Select = False
                 gstrFK02_Sql = sqlSELECT
-                ' The typed code is handed to the dialog through gblnFK02_initCd, and the
+                ' The typed code is handed to the dialog through gstrFK02_initCd, and the
                 ' department and office are preset on the freshly initialized record.
-                gblnFK02_initCd = PI_TanCd
+                gstrFK02_initCd = PI_TanCd
                 gusrFK02_Tanto.BUKA_CD = PI_BukaCd
                 gusrFK02_Tanto.JIGYOU_CD = PI_JigyouCd
                 frmFK02_002 = New FRM_FK02_002
@@ -3114,7 +3114,7 @@ Public Module FK02
                 gstrFK02_Sql = sqlSELECT
                 ' The typed code goes to the dialog as its initial value, and the office is
                 ' preset on the record.
-                gblnFK02_initCd = PI_BukaCd
+                gstrFK02_initCd = PI_BukaCd
                 gusrFK02_Buka.JIGYOU_CD = PI_JigyouCd
                 frmFK02_002 = New FRM_FK02_002
                 frmFK02_002.ShowDialog()
@@ -3257,7 +3257,7 @@ Public Module FK02
                 gblnFK02_Select = False
                 gstrFK02_Sql = sqlSELECT
                 ' Passes the typed code to the dialog as its initial value.
-                gblnFK02_initCd = PI_JigyouCd
+                gstrFK02_initCd = PI_JigyouCd
                 frmFK02_002 = New FRM_FK02_002
                 frmFK02_002.ShowDialog()
                 frmFK02_002.Dispose()
@@ -3417,7 +3417,7 @@ Public Module FK02
                 ' DB検索をSQL文せっていSQL文して検索ダイアログの表示
                 gblnFK02_Select = False
                 gstrFK02_Sql = sqlSELECT
-                gblnFK02_initCd = PI_SoukoCd
+                gstrFK02_initCd = PI_SoukoCd
                 frmFK02_002 = New FRM_FK02_002
                 frmFK02_002.ShowDialog()
                 frmFK02_002.Dispose()
@@ -3558,7 +3558,7 @@ Public Module FK02
                 gblnFK02_Select = False
                 gstrFK02_Sql = sqlSELECT
                 ' Passes the typed code to the dialog as its initial value.
-                gblnFK02_initCd = PI_TokskBnrCd
+                gstrFK02_initCd = PI_TokskBnrCd
                 frmFK02_002 = New FRM_FK02_002
                 frmFK02_002.ShowDialog()
                 frmFK02_002.Dispose()
@@ -3698,7 +3698,7 @@ Public Module FK02
                 ' DB検索をSQL文せっていSQL文して検索ダイアログの表示
                 gblnFK02_Select = False
                 gstrFK02_Sql = sqlSELECT
-                gblnFK02_initCd = PI_SirskBnrCd
+                gstrFK02_initCd = PI_SirskBnrCd
                 frmFK02_002 = New FRM_FK02_002
                 frmFK02_002.ShowDialog()
                 frmFK02_002.Dispose()
@@ -3838,7 +3838,7 @@ Public Module FK02
                 ' DB検索をSQL文せっていSQL文して検索ダイアログの表示
                 gblnFK02_Select = False
                 gstrFK02_Sql = sqlSELECT
-                gblnFK02_initCd = PI_HinBnrCd1
+                gstrFK02_initCd = PI_HinBnrCd1
                 frmFK02_002 = New FRM_FK02_002
                 frmFK02_002.ShowDialog()
                 frmFK02_002.Dispose()
@@ -3999,7 +3999,7 @@ Public Module FK02
                 ' DB検索をSQL文せっていSQL文して検索ダイアログの表示
                 gblnFK02_Select = False
                 gstrFK02_Sql = sqlSELECT
-                gblnFK02_initCd = PI_HinBnrCd2
+                gstrFK02_initCd = PI_HinBnrCd2
                 frmFK02_002 = New FRM_FK02_002
                 frmFK02_002.ShowDialog()
                 frmFK02_002.Dispose()
@@ -4163,7 +4163,7 @@ Public Module FK02
                 ' DB検索をSQL文せっていSQL文して検索ダイアログの表示
                 gblnFK02_Select = False
                 gstrFK02_Sql = sqlSELECT
-                gblnFK02_initCd = PI_HinBnrCd3
+                gstrFK02_initCd = PI_HinBnrCd3
                 frmFK02_002 = New FRM_FK02_002
                 frmFK02_002.ShowDialog()
                 frmFK02_002.Dispose()
@@ -4309,7 +4309,7 @@ Public Module FK02
                 gblnFK02_Select = False
                 gstrFK02_Sql = sqlSELECT
                 ' Passes the typed code to the dialog as its initial value.
-                gblnFK02_initCd = PI_KaisyuCd
+                gstrFK02_initCd = PI_KaisyuCd
                 frmFK02_002 = New FRM_FK02_002
                 frmFK02_002.ShowDialog()
                 frmFK02_002.Dispose()
@@ -4445,7 +4445,7 @@ Public Module FK02
                 gblnFK02_Select = False
                 gstrFK02_Sql = sqlSELECT
                 ' Passes the typed code to the dialog as its initial value.
-                gblnFK02_initCd = PI_MitTekiCd
+                gstrFK02_initCd = PI_MitTekiCd
                 frmFK02_002 = New FRM_FK02_002
                 frmFK02_002.ShowDialog()
                 frmFK02_002.Dispose()
@@ -4615,7 +4615,7 @@ Public Module FK02
                 gstrFK02_Sql = sbSQL.ToString()
                 ' Cleared so that an initial code left by an earlier FRM_FK02_002 search does
                 ' not carry into this dialog.
-                gblnFK02_initCd = ""
+                gstrFK02_initCd = ""
 
                 frmFK02_002 = New FRM_FK02_002
                 frmFK02_002.ShowDialog()
@@ -4786,7 +4786,7 @@ Public Module FK02
                 gblnFK02_Select = False
                 gstrFK02_Sql = sqlSELECT
                 ' Passes the typed code to the dialog as its initial value.
-                gblnFK02_initCd = PI_SeibiBnrCd
+                gstrFK02_initCd = PI_SeibiBnrCd
                 frmFK02_002 = New FRM_FK02_002
                 frmFK02_002.ShowDialog()
                 frmFK02_002.Dispose()

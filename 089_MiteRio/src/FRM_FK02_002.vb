@@ -590,12 +590,12 @@ Public Class FRM_FK02_002
                 .Columns(enmTanto.BukaRm).Width = 70                    'VS080 Add 横幅を変更する
 
                 '初期検索キーが設定されていれば、該当項目をアクティブにする
-                If gblnFK02_initCd <> "" Then
+                If gstrFK02_initCd <> "" Then
                     Dim i As Integer
                     For i = 0 To .RowCount - 1
                         ' Matches the trimmed text of column 0 against the initial key. The first
                         ' match becomes active. With no match the active row is left as it was.
-                        If Trim(.Cells(i, enmTanto.Cd).Text) = Trim(gblnFK02_initCd) Then
+                        If Trim(.Cells(i, enmTanto.Cd).Text) = Trim(gstrFK02_initCd) Then
                             .ActiveRowIndex = i
                             ' Scrolls the preselected row to the top so it is visible when the
                             ' dialog opens.
@@ -650,10 +650,10 @@ Public Class FRM_FK02_002
                 End If
 
                 '初期検索キーが設定されていれば、該当項目をアクティブにする
-                If gblnFK02_initCd <> "" Then
+                If gstrFK02_initCd <> "" Then
                     Dim i As Integer
                     For i = 0 To .RowCount - 1
-                        If Trim(.Cells(i, enmBuka.Cd).Text) = Trim(gblnFK02_initCd) Then
+                        If Trim(.Cells(i, enmBuka.Cd).Text) = Trim(gstrFK02_initCd) Then
                             .ActiveRowIndex = i
                             spdMain.ShowActiveCell(VerticalPosition.Top, HorizontalPosition.Left)
                             Exit For
@@ -706,10 +706,10 @@ Public Class FRM_FK02_002
                 End If
 
                 '初期検索キーが設定されていれば、該当項目をアクティブにする
-                If gblnFK02_initCd <> "" Then
+                If gstrFK02_initCd <> "" Then
                     Dim i As Integer
                     For i = 0 To .RowCount - 1
-                        If Trim(.Cells(i, enmJigyou.Cd).Text) = Trim(gblnFK02_initCd) Then
+                        If Trim(.Cells(i, enmJigyou.Cd).Text) = Trim(gstrFK02_initCd) Then
                             .ActiveRowIndex = i
                             spdMain.ShowActiveCell(VerticalPosition.Top, HorizontalPosition.Left)
                             Exit For
@@ -762,10 +762,10 @@ Public Class FRM_FK02_002
                 End If
 
                 '初期検索キーが設定されていれば、該当項目をアクティブにする
-                If gblnFK02_initCd <> "" Then
+                If gstrFK02_initCd <> "" Then
                     Dim i As Integer
                     For i = 0 To .RowCount - 1
-                        If Trim(.Cells(i, enmSouko.Cd).Text) = Trim(gblnFK02_initCd) Then
+                        If Trim(.Cells(i, enmSouko.Cd).Text) = Trim(gstrFK02_initCd) Then
                             .ActiveRowIndex = i
                             spdMain.ShowActiveCell(VerticalPosition.Top, HorizontalPosition.Left)
                             Exit For
@@ -819,10 +819,10 @@ Public Class FRM_FK02_002
                 End If
 
                 '初期検索キーが設定されていれば、該当項目をアクティブにする
-                If gblnFK02_initCd <> "" Then
+                If gstrFK02_initCd <> "" Then
                     Dim i As Integer
                     For i = 0 To .RowCount - 1
-                        If Trim(.Cells(i, enmBnr.Cd).Text) = Trim(gblnFK02_initCd) Then
+                        If Trim(.Cells(i, enmBnr.Cd).Text) = Trim(gstrFK02_initCd) Then
                             .ActiveRowIndex = i
                             spdMain.ShowActiveCell(VerticalPosition.Top, HorizontalPosition.Left)
                             Exit For
@@ -875,10 +875,10 @@ Public Class FRM_FK02_002
                 End If
 
                 '初期検索キーが設定されていれば、該当項目をアクティブにする
-                If gblnFK02_initCd <> "" Then
+                If gstrFK02_initCd <> "" Then
                     Dim i As Integer
                     For i = 0 To .RowCount - 1
-                        If Trim(.Cells(i, enmBnr.Cd).Text) = Trim(gblnFK02_initCd) Then
+                        If Trim(.Cells(i, enmBnr.Cd).Text) = Trim(gstrFK02_initCd) Then
                             .ActiveRowIndex = i
                             spdMain.ShowActiveCell(VerticalPosition.Top, HorizontalPosition.Left)
                             Exit For
@@ -931,10 +931,10 @@ Public Class FRM_FK02_002
                 End If
 
                 '初期検索キーが設定されていれば、該当項目をアクティブにする
-                If gblnFK02_initCd <> "" Then
+                If gstrFK02_initCd <> "" Then
                     Dim i As Integer
                     For i = 0 To .RowCount - 1
-                        If Trim(.Cells(i, enmBnr.Cd).Text) = Trim(gblnFK02_initCd) Then
+                        If Trim(.Cells(i, enmBnr.Cd).Text) = Trim(gstrFK02_initCd) Then
                             .ActiveRowIndex = i
                             spdMain.ShowActiveCell(VerticalPosition.Top, HorizontalPosition.Left)
                             Exit For
@@ -987,10 +987,10 @@ Public Class FRM_FK02_002
                 End If
 
                 '初期検索キーが設定されていれば、該当項目をアクティブにする
-                If gblnFK02_initCd <> "" Then
+                If gstrFK02_initCd <> "" Then
                     Dim i As Integer
                     For i = 0 To .RowCount - 1
-                        If Trim(.Cells(i, enmBnr.Cd).Text) = Trim(gblnFK02_initCd) Then
+                        If Trim(.Cells(i, enmBnr.Cd).Text) = Trim(gstrFK02_initCd) Then
                             .ActiveRowIndex = i
                             spdMain.ShowActiveCell(VerticalPosition.Top, HorizontalPosition.Left)
                             Exit For
@@ -1043,10 +1043,10 @@ Public Class FRM_FK02_002
                 End If
 
                 '初期検索キーが設定されていれば、該当項目をアクティブにする
-                If gblnFK02_initCd <> "" Then
+                If gstrFK02_initCd <> "" Then
                     Dim i As Integer
                     For i = 0 To .RowCount - 1
-                        If Trim(.Cells(i, enmBnr.Cd).Text) = Trim(gblnFK02_initCd) Then
+                        If Trim(.Cells(i, enmBnr.Cd).Text) = Trim(gstrFK02_initCd) Then
                             .ActiveRowIndex = i
                             spdMain.ShowActiveCell(VerticalPosition.Top, HorizontalPosition.Left)
                             Exit For
@@ -1099,10 +1099,10 @@ Public Class FRM_FK02_002
                 End If
 
                 '初期検索キーが設定されていれば、該当項目をアクティブにする
-                If gblnFK02_initCd <> "" Then
+                If gstrFK02_initCd <> "" Then
                     Dim i As Integer
                     For i = 0 To .RowCount - 1
-                        If Trim(.Cells(i, enmBnr.Cd).Text) = Trim(gblnFK02_initCd) Then
+                        If Trim(.Cells(i, enmBnr.Cd).Text) = Trim(gstrFK02_initCd) Then
                             .ActiveRowIndex = i
                             spdMain.ShowActiveCell(VerticalPosition.Top, HorizontalPosition.Left)
                             Exit For
