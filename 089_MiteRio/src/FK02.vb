@@ -842,7 +842,7 @@ Public Module FK02
 
     ' 複数商品コードで使用
     ' TopCode(検索するコード
-    Public gstrFK02_Top As Integer = 0
+    Public gintFK02_Top As Integer = 0
 
 #End Region
 

@@ -594,8 +594,8 @@ Partial Public Class FRM_FK02_001
             If PI_SesrchTop = True Then
                 ' Example: gunyMST_SEARCH_TOP = 1000 shows "上位1,000件まで表示". A value of 0 means no
                 ' limit and an empty caption.
-                gstrFK02_Top = gunyMST_SEARCH_TOP '全体設定のDEFAULT値にする
-                If gstrFK02_Top = 0 Then
+                gintFK02_Top = gunyMST_SEARCH_TOP '全体設定のDEFAULT値にする
+                If gintFK02_Top = 0 Then
                     lblSrsrchTop.Text = ""
                 Else
                     lblSrsrchTop.Text = "上位" & gunyMST_SEARCH_TOP.ToString("#,##0") & "件まで表示"
@@ -603,7 +603,7 @@ Partial Public Class FRM_FK02_001
             Else
                 ' F4 (clear) passes False, so the cleared search lists every row without the top
                 ' limit.
-                gstrFK02_Top = 0
+                gintFK02_Top = 0
                 lblSrsrchTop.Text = ""
             End If
 

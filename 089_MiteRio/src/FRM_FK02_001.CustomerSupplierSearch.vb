@@ -30,13 +30,13 @@ Partial Public Class FRM_FK02_001
 
         Try
 
-            If FK02.gstrFK02_Top = 0 Then
+            If FK02.gintFK02_Top = 0 Then
                 WW_SqlStr2 &= "SELECT TK.*, "
             Else
-                ' gstrFK02_Top of 0 means no row limit. The select list ends in ", ", so
+                ' gintFK02_Top of 0 means no row limit. The select list ends in ", ", so
                 ' FK02.gstrFK02_Sql must go on with more columns and the FROM, and must end in a
                 ' WHERE condition because every filter below starts with " AND".
-                WW_SqlStr2 &= "SELECT TOP " & FK02.gstrFK02_Top & " TK.*, "
+                WW_SqlStr2 &= "SELECT TOP " & FK02.gintFK02_Top & " TK.*, "
             End If
 
             '事業場指定が入っていれば、SQL文のWHERE区に追加
@@ -181,10 +181,10 @@ Partial Public Class FRM_FK02_001
 
         Try
 
-            If FK02.gstrFK02_Top = 0 Then
+            If FK02.gintFK02_Top = 0 Then
                 WW_SqlStr2 &= "SELECT TK.*, "
             Else
-                WW_SqlStr2 &= "SELECT TOP " & FK02.gstrFK02_Top & " TK.*, "
+                WW_SqlStr2 &= "SELECT TOP " & FK02.gintFK02_Top & " TK.*, "
             End If
 
             '事業場指定が入っていれば、SQL文のWHERE区に追加
@@ -304,12 +304,12 @@ Partial Public Class FRM_FK02_001
 
         Try
 
-            If FK02.gstrFK02_Top = 0 Then
+            If FK02.gintFK02_Top = 0 Then
                 WW_SqlStr2 &= "SELECT GE.* "
             Else
                 ' Unlike the other searches the select list has no trailing comma, so
                 ' FK02.gstrFK02_Sql here must not start with another column.
-                WW_SqlStr2 &= "SELECT TOP " & FK02.gstrFK02_Top & " GE.* "
+                WW_SqlStr2 &= "SELECT TOP " & FK02.gintFK02_Top & " GE.* "
             End If
 
             '得意先指定が入っていれば、SQL文のWHERE区に追加
@@ -440,10 +440,10 @@ Partial Public Class FRM_FK02_001
 
         Try
 
-            If FK02.gstrFK02_Top = 0 Then
+            If FK02.gintFK02_Top = 0 Then
                 WW_SqlStr2 &= "SELECT SK.*, "
             Else
-                WW_SqlStr2 &= "SELECT TOP " & FK02.gstrFK02_Top & " SK.*, "
+                WW_SqlStr2 &= "SELECT TOP " & FK02.gintFK02_Top & " SK.*, "
             End If
 
             '事業場指定が入っていれば、SQL文のWHERE区に追加
@@ -559,10 +559,10 @@ Partial Public Class FRM_FK02_001
 
         Try
 
-            If FK02.gstrFK02_Top = 0 Then
+            If FK02.gintFK02_Top = 0 Then
                 WW_SqlStr2 &= "SELECT SK.*, "
             Else
-                WW_SqlStr2 &= "SELECT TOP " & FK02.gstrFK02_Top & " SK.*, "
+                WW_SqlStr2 &= "SELECT TOP " & FK02.gintFK02_Top & " SK.*, "
             End If
 
             '事業場指定が入っていれば、SQL文のWHERE区に追加

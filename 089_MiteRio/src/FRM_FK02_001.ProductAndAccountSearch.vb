@@ -34,13 +34,13 @@ Partial Public Class FRM_FK02_001
             '抽出条件作成
             '---------------------------
 
-            If gstrFK02_Top = 0 Then
+            If gintFK02_Top = 0 Then
                 ' Unlike the other searches, this prefix ends in "NN.*, ", so the SQL for this
                 ' mode has to start with more columns, not with FROM.
                 c_Sql_Top = "SELECT NN.*, "      'TOP無指定は全件表示
             Else
                 ' 0 means no limit. A value of 100, for example, gives "SELECT TOP 100 NN.*, ".
-                c_Sql_Top = "SELECT TOP " & gstrFK02_Top & " NN.*, "  'TOP数件表示
+                c_Sql_Top = "SELECT TOP " & gintFK02_Top & " NN.*, "  'TOP数件表示
             End If
 
 
@@ -183,10 +183,10 @@ Partial Public Class FRM_FK02_001
             '抽出条件作成
             '---------------------------
 
-            If gstrFK02_Top = 0 Then
+            If gintFK02_Top = 0 Then
                 c_Sql_Top = "SELECT "      'TOP無指定は全件表示
             Else
-                c_Sql_Top = "SELECT TOP " & gstrFK02_Top & " "  'TOP数件表示
+                c_Sql_Top = "SELECT TOP " & gintFK02_Top & " "  'TOP数件表示
             End If
 
 
@@ -358,10 +358,10 @@ Partial Public Class FRM_FK02_001
             '---------------------------
 
 
-            If gstrFK02_Top = 0 Then
+            If gintFK02_Top = 0 Then
                 c_Sql_Top = "SELECT "      'TOP無指定は全件表示
             Else
-                c_Sql_Top = "SELECT TOP " & gstrFK02_Top & " "  'TOP数件表示
+                c_Sql_Top = "SELECT TOP " & gintFK02_Top & " "  'TOP数件表示
             End If
 
 
@@ -435,10 +435,10 @@ Partial Public Class FRM_FK02_001
             '抽出条件作成
             '---------------------------
 
-            If gstrFK02_Top = 0 Then
+            If gintFK02_Top = 0 Then
                 c_Sql_Top = "SELECT "      'TOP無指定は全件表示
             Else
-                c_Sql_Top = "SELECT TOP " & gstrFK02_Top & " "  'TOP数件表示
+                c_Sql_Top = "SELECT TOP " & gintFK02_Top & " "  'TOP数件表示
             End If
 
 
