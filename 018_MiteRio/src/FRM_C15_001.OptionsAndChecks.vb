@@ -221,13 +221,13 @@ Partial Public Class FRM_C15_001
                                 If strCndVal = "" Then  '対象が空なら、	
                                     strMsg = "決算月日を指定してください"
                                     intErrRow = intLoopCnt
-                                    intErrCol = 3
+                                    intErrCol = enmCol.UnyoValHyoji
                                     Exit Try
                                 ElseIf CInt(Microsoft.VisualBasic.Left$(strCndVal, 2)) >= 1 And CInt(Microsoft.VisualBasic.Left$(strCndVal, 2)) <= 12 Then
                                 Else
                                     strMsg = "決算月日はmmddの形式で指定してください。月部分は01～12が指定できます(例：1月15日の場合0115、3月末の場合0399）"
                                     intErrRow = intLoopCnt
-                                    intErrCol = 3
+                                    intErrCol = enmCol.UnyoValHyoji
                                     Exit Try
                                 End If
                                 ' Days 28 to 31 are rejected and only "99" is accepted beyond 27.
@@ -237,14 +237,14 @@ Partial Public Class FRM_C15_001
                                 Else
                                     strMsg = "決算月日はmmddの形式で指定してください。日部分は01～27,99が指定できます(例：1月15日の場合0115、3月末の場合0399）"
                                     intErrRow = intLoopCnt
-                                    intErrCol = 3
+                                    intErrCol = enmCol.UnyoValHyoji
                                     Exit Try
                                 End If
                             Case "ZAIKO_KAISI_YMD"
                                 If strCndVal = "" Then  '対象が空なら、	
                                     strMsg = "在庫開始日を指定してください"
                                     intErrRow = intLoopCnt
-                                    intErrCol = 3
+                                    intErrCol = enmCol.UnyoValHyoji
                                     Exit Try
                                 End If
                                 ' Declining sets the error cell without a message, so Finally only
@@ -256,7 +256,7 @@ Partial Public Class FRM_C15_001
                       MessageBoxIcon.Question, _
                       MessageBoxDefaultButton.Button2) <> System.Windows.Forms.DialogResult.Yes Then
                                     intErrRow = intLoopCnt
-                                    intErrCol = 3
+                                    intErrCol = enmCol.UnyoValHyoji
                                     Exit Try
                                 End If
                             Case "ZEI_SANSYUTU"
@@ -283,21 +283,21 @@ Partial Public Class FRM_C15_001
                                 If strInp_min_ymd > strInp_max_ymd Then
                                     strMsg = "入力可能年月日の範囲が正しくありません"
                                     intErrRow = intLoopCnt
-                                    intErrCol = 3
+                                    intErrCol = enmCol.UnyoValHyoji
                                     Exit Try
                                 End If
                             Case "INP_MAX_YMD"
                                 If strInp_min_ymd > strInp_max_ymd Then
                                     strMsg = "入力可能年月日の範囲が正しくありません"
                                     intErrRow = intLoopCnt
-                                    intErrCol = 3
+                                    intErrCol = enmCol.UnyoValHyoji
                                     Exit Try
                                 End If
                             Case "INP_MIN_YMD_JYUHTU"
                                 If strInp_min_ymd_jyuhtu > strInp_max_ymd_jyuhtu Then
                                     strMsg = "受発注入力可能年月日の範囲が正しくありません"
                                     intErrRow = intLoopCnt
-                                    intErrCol = 3
+                                    intErrCol = enmCol.UnyoValHyoji
                                     Exit Try
                                 End If
                             Case "INP_MAX_YMD_JYUHTU"
@@ -307,7 +307,7 @@ Partial Public Class FRM_C15_001
                                 Else
                                     strMsg = "受発注入力可能年月日の範囲が正しくありません"
                                     intErrRow = intLoopCnt
-                                    intErrCol = 3
+                                    intErrCol = enmCol.UnyoValHyoji
                                     Exit Try
                                 End If
                             ' These keys are listed with no check, so changes to them always pass.
