@@ -365,16 +365,16 @@ Partial Public Class FRM_C15_001
                           PI_LastRow, spdMain.ActiveSheet.ColumnCount - 1,
                           SpdComm.genmCellState.Editable_NoSkip)
 
-            iFirstCol = 0
+            iFirstCol = enmCol.UnyoKey
             ' Columns 0 to 2 become read-only and are skipped by the cursor.
-            iLastCol = 2
+            iLastCol = enmCol.UnyoVal
             SpdComm.SetCellState(spdMain.ActiveSheet, PI_FirstRow, iFirstCol,
                           PI_LastRow, iLastCol,
                           SpdComm.genmCellState.UnEditable_Skip)
 
-            iFirstCol = 4
+            iFirstCol = enmCol.UnyoValNew
             ' Columns 4 to 7 become read-only, so column 3 is the only input column.
-            iLastCol = 7
+            iLastCol = enmCol.HyojiOk
             SpdComm.SetCellState(spdMain.ActiveSheet, PI_FirstRow, iFirstCol,
                           PI_LastRow, iLastCol,
                           SpdComm.genmCellState.UnEditable_Skip)
