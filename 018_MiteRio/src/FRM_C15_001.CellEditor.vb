@@ -149,7 +149,7 @@ Partial Public Class FRM_C15_001
 
         ' Only column 3 ever gets an editor. The key text in column 0 of the same row picks the
         ' editor type.
-        If SpdComm.GetCellState_Editable(spdMain.ActiveSheet, m_curRow, m_curCol) = True AndAlso m_curCol = 3 Then
+        If SpdComm.GetCellState_Editable(spdMain.ActiveSheet, m_curRow, m_curCol) = True AndAlso m_curCol = enmCol.UnyoValHyoji Then
             '１カラム目を抽出する
             wkName = spdMain.ActiveSheet.Cells(m_curRow, enmCol.UnyoKey).Text
             Select Case wkName
