@@ -109,7 +109,7 @@ Partial Public Class FRM_LU31_001
             ' Each ledger line is a pair of rows: the even row carries DATA_TYPE in the hidden
             ' column and the odd row carries the slip number. A click on either row is mapped to
             ' the same pair, e.g. row 5 gives data row 4 and parameter row 5.
-            If e.Row Mod 2 <> 0 Then
+            If e.Row Mod C_SPD_ROWS <> 0 Then
                 intDataRow = e.Row - 1
                 intParamsRow = e.Row
             Else

@@ -470,7 +470,7 @@ PROC_EXIT:
             For ct_sheet As Integer = 0 To spdMain.Sheets.Count - 1
                 ' The template sheet is included. The last two rows of each sheet stay pinned at
                 ' the bottom.
-                spdMain.Sheets(ct_sheet).FrozenTrailingRowCount = 2
+                spdMain.Sheets(ct_sheet).FrozenTrailingRowCount = C_SPD_ROWS
             Next
 
             'テンプレートシートを隠す
@@ -651,7 +651,7 @@ PROC_EXIT:
 
             'シートの固定行数設定
             For ct_sheet As Integer = 0 To spdMain.Sheets.Count - 1
-                spdMain.Sheets(ct_sheet).FrozenTrailingRowCount = 2
+                spdMain.Sheets(ct_sheet).FrozenTrailingRowCount = C_SPD_ROWS
             Next
 
             'テンプレートシートを隠す
