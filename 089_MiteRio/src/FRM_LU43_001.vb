@@ -615,10 +615,10 @@ Public Class FRM_LU43_001
             For lngTabIdx = 0 To m_ds.Tables.Count - 1
                 dt = m_ds.Tables(lngTabIdx)
                 If lngTabIdx = 0 Then
-                    ' Tab names are cut to their first 10 characters (the value of
-                    ' C_DSN_START_ROW). An empty name becomes a full-width space.
-                    If CStr(dt.Rows(0)("SYUKEI_NM_1")).Length > C_DSN_START_ROW Then
-                        spd1_Sheet1.SheetName = CStr(dt.Rows(0)("SYUKEI_NM_1")).Substring(0, C_DSN_START_ROW)
+                    ' Tab names are cut to their first 10 characters. An empty name becomes a
+                    ' full-width space.
+                    If CStr(dt.Rows(0)("SYUKEI_NM_1")).Length > 10 Then
+                        spd1_Sheet1.SheetName = CStr(dt.Rows(0)("SYUKEI_NM_1")).Substring(0, 10)
                     ElseIf CStr(dt.Rows(0)("SYUKEI_NM_1")) = "" Then
                         spd1_Sheet1.SheetName = "　"
                     Else
@@ -635,11 +635,11 @@ Public Class FRM_LU43_001
                         Exit Try
                     End If
                     'シート名は重複しない名称に変換して設定
-                    If CStr(dt.Rows(0)("SYUKEI_NM_1")).Length > C_DSN_START_ROW Then
+                    If CStr(dt.Rows(0)("SYUKEI_NM_1")).Length > 10 Then
                         ' The name is cut to 10 characters before CheckSameSheetNm sees it. Groups
                         ' whose names share their first 10 characters still reach it as equal
                         ' names.
-                        SetSheet.SheetName = SpdComm.CheckSameSheetNm(spd1, CStr(dt.Rows(0)("SYUKEI_NM_1")).Substring(0, C_DSN_START_ROW), False, 0)
+                        SetSheet.SheetName = SpdComm.CheckSameSheetNm(spd1, CStr(dt.Rows(0)("SYUKEI_NM_1")).Substring(0, 10), False, 0)
                     Else
                         SetSheet.SheetName = SpdComm.CheckSameSheetNm(spd1, CStr(dt.Rows(0)("SYUKEI_NM_1")), False, 0)
                     End If
