@@ -103,7 +103,7 @@ Partial Class FRM_LU31_001
         'pnlTitle
         '
         Me.pnlTitle.Size = New System.Drawing.Size(1037, 34)
-        Me.lblFrmTitle.Text = C_XLS_SHEET_NM
+        Me.lblFrmTitle.Text = "得意先元帳"
         '
         'pnl1
         '

@@ -82,7 +82,7 @@ Partial Public Class FRM_LU31_001
             strMSG = ex.Message & vbCrLf & vbCrLf & objFrame.GetMethod().ReflectedType.ToString & vbCrLf & objFrame.GetMethod.Name
         Finally
             If strMSG <> "" Then
-                MessageBox.Show(strMSG, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(strMSG, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
 
@@ -150,7 +150,7 @@ Partial Public Class FRM_LU31_001
                     ' PG_Hyoji means the sales entry program is already open on this terminal, so
                     ' a second copy is never started.
                     If intRtn = FKDef.genmKidoSts.PG_Hyoji Then
-                        MessageBox.Show("売上入力画面は表示中です。先に閉じてください", C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                        MessageBox.Show("売上入力画面は表示中です。先に閉じてください", C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         Exit Sub
                     End If
 
@@ -208,7 +208,7 @@ Partial Public Class FRM_LU31_001
                     intRtn = FK01_FncCheckHyojiPG(C_NYKINP_PGID, intTargetPGHandle, strMSG)
                     If intRtn < 0 Then Exit Sub
                     If intRtn = FKDef.genmKidoSts.PG_Hyoji Then
-                        MessageBox.Show("入金入力画面は表示中です。先に閉じてください", C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                        MessageBox.Show("入金入力画面は表示中です。先に閉じてください", C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         Exit Sub
                     End If
 
@@ -263,7 +263,7 @@ Partial Public Class FRM_LU31_001
             Me.Cursor = Cursors.Default
 
             If strMSG <> "" Then
-                MessageBox.Show(strMSG, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(strMSG, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
 
@@ -328,7 +328,7 @@ Partial Public Class FRM_LU31_001
         Finally
 
             If PO_ErrMsg <> "" Then
-                MessageBox.Show(PO_ErrMsg, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(PO_ErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
 
         End Try

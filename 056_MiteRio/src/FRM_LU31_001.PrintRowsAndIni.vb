@@ -474,7 +474,7 @@ Partial Public Class FRM_LU31_001
             If buf <> "" Then
                 ' Any exception is shown in a message box titled with the sheet name, and the
                 ' function returns -255.
-                MessageBox.Show(buf, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(buf, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
 
@@ -524,7 +524,7 @@ Partial Public Class FRM_LU31_001
             buf = ex.Message & vbCrLf & vbCrLf & st.GetMethod().ReflectedType.ToString & vbCrLf & st.GetMethod().Name
         Finally
             If buf <> "" Then
-                MessageBox.Show(buf, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(buf, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
 

@@ -134,7 +134,7 @@ Partial Public Class FRM_LU31_001
             Me.Cursor = Cursors.Default
 
             If strErrMsg <> "" Then
-                MessageBox.Show(strErrMsg, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             End If
         End Try
 
@@ -296,7 +296,7 @@ Partial Public Class FRM_LU31_001
 
         Finally
             If strMSG <> "" Then
-                MessageBox.Show(strMSG, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                MessageBox.Show(strMSG, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             End If
         End Try
 ' The cancel and zero-result paths also land here with the return value still -255.
@@ -489,7 +489,7 @@ PROC_EXIT:
 
         Finally
             If strMSG <> "" Then
-                MessageBox.Show(strMSG, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                MessageBox.Show(strMSG, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             End If
         End Try
     End Function
@@ -667,7 +667,7 @@ PROC_EXIT:
 
         Finally
             If strMSG <> "" Then
-                MessageBox.Show(strMSG, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                MessageBox.Show(strMSG, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             End If
         End Try
     End Function

@@ -130,7 +130,7 @@ Partial Public Class FRM_LU31_001
         Finally
             If g_message <> "" Then
                 ' The ledger sheet name doubles as the message-box caption.
-                MessageBox.Show(g_message, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(g_message, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Me.DialogResult = DialogResult.Abort
             End If
         End Try
@@ -211,7 +211,7 @@ Partial Public Class FRM_LU31_001
         Finally
             '異常終了時処理
             If g_message <> "" Then
-                MessageBox.Show(g_message, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(g_message, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 SubChangeMode(MyMode.InitErr)
             End If
         End Try
@@ -295,7 +295,7 @@ Partial Public Class FRM_LU31_001
 
         Finally
             If g_message <> "" Then
-                MessageBox.Show(g_message, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(g_message, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
             ' A form shown with ShowDialog is not disposed when it closes, so it is disposed here
             ' on every path.

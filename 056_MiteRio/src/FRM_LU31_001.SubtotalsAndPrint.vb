@@ -257,7 +257,7 @@ Partial Public Class FRM_LU31_001
             wEmsg = ex.Message + vbCrLf + vbCrLf + st.GetMethod().ReflectedType.ToString() + vbCrLf + st.GetMethod().Name
         Finally
             If wEmsg <> "" Then
-                MessageBox.Show(wEmsg, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(wEmsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
         Return RtnCd
@@ -484,7 +484,7 @@ nextCount:
             Catch ex As Exception
             End Try
             If wEmsg <> "" Then
-                MessageBox.Show(wEmsg, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(wEmsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
         Return RtnCd
@@ -677,7 +677,7 @@ OK_NEXT2:
             Catch ex As Exception
             End Try
             If wEmsg <> "" Then
-                MessageBox.Show(wEmsg, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(wEmsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
         Return RtnCd
@@ -809,7 +809,7 @@ OK_NEXT2:
             wEmsg = ex.Message + vbCrLf + vbCrLf + st.GetMethod().ReflectedType.ToString() + vbCrLf + st.GetMethod().Name
         Finally
             If wEmsg <> "" Then
-                MessageBox.Show(wEmsg, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(wEmsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
         Return RtnCd

@@ -203,7 +203,7 @@ Partial Public Class FRM_LU31_001
                         st.GetFrame(0).GetMethod.Name
         Finally
             If strErrMsg <> "" Then
-                MessageBox.Show(strErrMsg, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
 
@@ -258,7 +258,7 @@ Partial Public Class FRM_LU31_001
                 ' With no usable printer, preview is still allowed. Only direct printing is
                 ' refused.
                 If chkPreview.Checked = False And strDefaultPrinter = "" Then
-                    System.Windows.Forms.MessageBox.Show("使えるプリンタがありませんでした。印刷を中止します" & vbNewLine & "プリンタを設定してください", C_XLS_SHEET_NM, MessageBoxButtons.OK)
+                    System.Windows.Forms.MessageBox.Show("使えるプリンタがありませんでした。印刷を中止します" & vbNewLine & "プリンタを設定してください", C_MSGBOX_TITLE, MessageBoxButtons.OK)
                     ' Exit Sub inside Try still runs Finally, so the default printer is restored
                     ' and the form is re-enabled.
                     Exit Sub
@@ -313,7 +313,7 @@ Partial Public Class FRM_LU31_001
             Me.Cursor = Cursors.Default
 
             If strErrMsg <> "" Then
-                MessageBox.Show(strErrMsg, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             End If
         End Try
 
@@ -370,7 +370,7 @@ Partial Public Class FRM_LU31_001
             Me.Cursor = Cursors.Default
 
             If strErrMsg <> "" Then
-                MessageBox.Show(strErrMsg, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             End If
         End Try
 
@@ -519,7 +519,7 @@ Partial Public Class FRM_LU31_001
             Me.Enabled = True
             Me.Cursor = Cursors.Default
 
-            MessageBox.Show(strWkErrMsg, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            MessageBox.Show(strWkErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Warning)
 
             ' This is cleared so that Finally does not show the same message a second time.
             strWkErrMsg = ""
@@ -531,7 +531,7 @@ Partial Public Class FRM_LU31_001
                           stFrame.GetMethod.Name
         Finally
             If strWkErrMsg <> "" Then
-                MessageBox.Show(strWkErrMsg, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                MessageBox.Show(strWkErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             End If
         End Try
     End Function
