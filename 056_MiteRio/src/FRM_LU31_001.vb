@@ -149,7 +149,7 @@ Partial Public Class FRM_LU31_001
     Private m_exePath_UriInp As String
     Private m_exePath_NykInp As String
 
-    'バグNo.346 2009/01/16
+    'バグ 2009/01/16
 
     Private m_outPageCount As Integer
     Private m_xlsOutRowCount As Integer 'Excel印字時の行数(2014/12/07ソース解析で追加) 
