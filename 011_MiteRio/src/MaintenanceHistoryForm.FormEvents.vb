@@ -567,7 +567,7 @@ ExitPath:
             With Me.m_SpdInfo
                 ' Each record occupies two spread rows; Dan 0 is the upper row and Dan 1 the lower
                 ' one.
-                .DanSuu = 2
+                .DanSuu = C_SPD_DANSUU_ONELINE
                 .ColCnt_Dsp = 0
                 .ColCnt_All = 0
                 .FldCnt_Dsp = 8

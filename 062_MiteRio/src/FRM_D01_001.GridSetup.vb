@@ -122,7 +122,7 @@ Partial Public Class FRM_D01_001
 
             With m_SpdInfo
                 '二段組
-                .DanSuu = 2
+                .DanSuu = C_SPD_DANSUU_ONELINE
 
                 'ﾃﾞｰﾀ項目数
                 .ColCnt_Dsp = 0

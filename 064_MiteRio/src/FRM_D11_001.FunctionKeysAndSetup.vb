@@ -520,7 +520,7 @@ Partial Public Class FRM_D11_001
                 'ただし、セル編集不可なので、タブストップとして認識されず、２段目内でタブ移動してしまうが、それは許容する。
 
                 'スプレッド全体設定項目
-                .DanSuu = 2    '（段数ありで２段）
+                .DanSuu = C_SPD_DANSUU_ONELINE    '（段数ありで２段）
 
                 ' Both column counts are rebuilt from zero by the loops below, so the layout cases
                 ' alone decide the grid width.
