@@ -110,278 +110,278 @@ Partial Public Class FRM_M42_001
                 .RowCount = 0   '行数（0行）set
 
                 ' Column 0 is m_chgCol and is kept hidden.
-                .Columns(0).Visible = False
+                .Columns(enmCol.HenkoFlg).Visible = False
                 '明細部
-                With .Columns(2)
+                With .Columns(enmCol.Cd)
                     .Label = "ｺｰﾄﾞ"
                     .Width = 110
                 End With
 
                 '明細部
-                With .Columns(3)
+                With .Columns(enmCol.Nm1)
                     .Label = "名称１"
                     .Width = 290
                 End With
 
                 '明細部
-                With .Columns(4)
+                With .Columns(enmCol.Nm2)
                     .Label = "名称２"
                     .Width = 290
                 End With
                 '明細部
-                With .Columns(5)
+                With .Columns(enmCol.KeisyoNm)
                     .Label = "敬称"
                     .Width = 60
                 End With
                 '明細部
-                With .Columns(6)
+                With .Columns(enmCol.Rm)
                     .Label = "略名"
                     .Width = 150
                 End With
                 '明細部
-                With .Columns(7)
+                With .Columns(enmCol.PostNo)
                     .Label = "郵便番号"
                     .Width = 70
                 End With
                 '明細部
-                With .Columns(8)
+                With .Columns(enmCol.Adr1)
                     .Label = "住所１"
                     .Width = 290
                 End With
                 '明細部
-                With .Columns(9)
+                With .Columns(enmCol.Adr2)
                     .Label = "住所２"
                     .Width = 290
                 End With
                 '明細部
-                With .Columns(10)
+                With .Columns(enmCol.Telno)
                     .Label = "電話番号"
                     .Width = 130
                 End With
                 '明細部
-                With .Columns(11)
+                With .Columns(enmCol.Faxno)
                     .Label = "FAX"
                     .Width = 130
                 End With
                 '明細部
-                With .Columns(12)
+                With .Columns(enmCol.Mail)
                     .Label = "メール"
                     .Width = 200
                 End With
                 '明細部
-                With .Columns(13)
+                With .Columns(enmCol.Url)
                     .Label = "URL"
                     .Width = 200
                 End With
                 '明細部
-                With .Columns(14)
+                With .Columns(enmCol.Bikou)
                     .Label = "備考"
                     .Width = 290
                 End With
                 '明細部
-                With .Columns(15)
+                With .Columns(enmCol.Bikou2)
                     .Label = "備考2"
                     .Width = 290
                 End With
                 '明細部
-                With .Columns(16)
+                With .Columns(enmCol.Bikou3)
                     .Label = "備考3"
                     .Width = 290
                 End With
                 '明細部
-                With .Columns(17)
+                With .Columns(enmCol.Km)
                     .Label = "カナ"
                     .Width = 180
                 End With
                 '明細部
-                With .Columns(18)
+                With .Columns(enmCol.Gotantou)
                     .Label = "先方担当者"
                     .Width = 150
                 End With
 
                 ' The label on column 60 spans 60-64, so columns 61-64 carry no label of their own
                 ' and are sized to match (five columns of 25).
-                .ColumnHeader.Cells(0, 60).ColumnSpan = 5
+                .ColumnHeader.Cells(0, enmCol.SirskKbn1).ColumnSpan = 5
                 '明細部
-                With .Columns(60)
+                With .Columns(enmCol.SirskKbn1)
                     .Label = "仕入先区分1～5"
                     .Width = 25
                 End With
 
                 '明細部
-                .Columns(61).Width = 25
+                .Columns(enmCol.SirskKbn2).Width = 25
                 '明細部
-                .Columns(62).Width = 25
+                .Columns(enmCol.SirskKbn3).Width = 25
                 '明細部
-                .Columns(63).Width = 25
+                .Columns(enmCol.SirskKbn4).Width = 25
                 '明細部
-                .Columns(64).Width = 25
+                .Columns(enmCol.SirskKbn5).Width = 25
                 '明細部
-                .Columns(21).Visible = False
+                .Columns(enmCol.JigyouCd).Visible = False
 
                 '明細部
-                With .Columns(22)
+                With .Columns(enmCol.JigyouRm)
                     .Label = "事業所"
                     .Width = 100
                 End With
                 ' Two-column spans like this one put a single caption over a pair of columns. The
                 ' right-hand column of each pair is the one locked later in SetSpdCellLock.
-                .ColumnHeader.Cells(0, 58).ColumnSpan = 2
+                .ColumnHeader.Cells(0, enmCol.SirskBnrCd).ColumnSpan = 2
                 '明細部
-                With .Columns(58)
+                With .Columns(enmCol.SirskBnrCd)
                     .Label = "仕入先分類"
                     .Width = 60
                 End With
 
                 '明細部
-                .Columns(59).Width = 100
-                .ColumnHeader.Cells(0, 19).ColumnSpan = 2
+                .Columns(enmCol.SirskBnrNm).Width = 100
+                .ColumnHeader.Cells(0, enmCol.EigTntCd).ColumnSpan = 2
                 '明細部
-                With .Columns(19)
+                With .Columns(enmCol.EigTntCd)
                     .Label = "営業担当"
                     .Width = 60
                 End With
 
                 '明細部
-                .Columns(20).Width = 100
+                .Columns(enmCol.EigTntRm).Width = 100
                 '明細部
-                .Columns(23).Visible = False
+                .Columns(enmCol.OyaFl).Visible = False
 
                 '明細部
-                With .Columns(24)
+                With .Columns(enmCol.OyaFlNm)
                     .Label = "支払先として使用"
                     .Width = 100
                 End With
                 '明細部
-                With .Columns(25)
+                With .Columns(enmCol.SihskCd)
                     .Label = "支払先"
                     .Width = 125
                 End With
                 '明細部
-                With .Columns(27)
+                With .Columns(enmCol.SimeTypeNm)
                     .Label = "締切形式"
                     .Width = 300
                 End With
-                .Columns(26).Visible = False
-                .Columns(28).Visible = False
-                .Columns(29).Visible = False
-                .Columns(30).Visible = False
-                .Columns(31).Visible = False
-                .Columns(32).Visible = False
-                .Columns(33).Visible = False
+                .Columns(enmCol.SimeType).Visible = False
+                .Columns(enmCol.KaisyuCdTudo).Visible = False
+                .Columns(enmCol.KaisyuNmTudo).Visible = False
+                .Columns(enmCol.SimeYmd1).Visible = False
+                .Columns(enmCol.KaisyuCd1).Visible = False
+                .Columns(enmCol.KaisyuNm1).Visible = False
+                .Columns(enmCol.GenkakeFl).Visible = False
                 '明細部
-                With .Columns(34)
+                With .Columns(enmCol.GenkakeFlNm)
                     .Label = "現掛区分"
                     .Width = 100
                 End With
                 '明細部
-                .Columns(35).Visible = False
+                .Columns(enmCol.TesuuryoFl).Visible = False
                 ' The caption is two lines joined by vbCrLf; bottom alignment keeps it level with
                 ' the single-line captions.
-                .ColumnHeader.Cells(0, 36).VerticalAlignment = CellVerticalAlignment.Bottom
-                With .Columns(36)
+                .ColumnHeader.Cells(0, enmCol.TesuuryoFlNm).VerticalAlignment = CellVerticalAlignment.Bottom
+                With .Columns(enmCol.TesuuryoFlNm)
                     .Label = "手数料" & vbCrLf & "負担区分"
                     .Width = 85
                 End With
 
                 '明細部
-                With .Columns(37)
+                With .Columns(enmCol.TegataSite)
                     .Label = "手形ｻｲﾄ"
                     .Width = 60
                 End With
                 '明細部
-                .Columns(38).Visible = False
+                .Columns(enmCol.SirskSyubetu).Visible = False
                 '明細部
-                With .Columns(39)
+                With .Columns(enmCol.SirskSyubetuNm)
                     .Label = "仕入先種別"
                     .Width = 95
                 End With
                 '明細部
-                .Columns(40).Visible = False
+                .Columns(enmCol.KngHsuFl).Visible = False
                 '明細部
-                With .Columns(41)
+                With .Columns(enmCol.KngHsuFlNm)
                     .Label = "金額端数区分"
                     .Width = 95
                 End With
                 '明細部
-                .Columns(42).Visible = False
+                .Columns(enmCol.TaxProcFl).Visible = False
                 '明細部
-                With .Columns(43)
+                With .Columns(enmCol.TaxProcFlNm)
                     .Label = "税処理区分"
                     .Width = 110
                 End With
                 '明細部
-                .Columns(44).Visible = False
+                .Columns(enmCol.TaxHsuFl).Visible = False
                 '明細部
-                With .Columns(45)
+                With .Columns(enmCol.TaxHsuFlNm)
                     .Label = "税端数区分"
                     .Width = 90
                 End With
-                .ColumnHeader.Cells(0, 46).ColumnSpan = 2
+                .ColumnHeader.Cells(0, enmCol.KozaCd).ColumnSpan = 2
                 '明細部
-                With .Columns(46)
+                With .Columns(enmCol.KozaCd)
                     .Label = "取引口座"
                     .Width = 80
                 End With
                 '明細部
-                .Columns(47).Width = 220
+                .Columns(enmCol.KozaNm).Width = 220
 
                 '明細部
-                With .Columns(48)
+                With .Columns(enmCol.YayoiHjo)
                     .Label = "弥生補助"
                     .Width = 200
                 End With
                 ' The three accounting-link columns (48, 49, 50) are shown only when the matching
                 ' module flag allows it. Hidden columns still receive lock states in
                 ' SetSpdCellLock_SihskIzon.
-                .Columns(48).Visible = MDL_M42_Main.m_canUseYayoi
+                .Columns(enmCol.YayoiHjo).Visible = MDL_M42_Main.m_canUseYayoi
 
                 '明細部
-                With .Columns(49)
+                With .Columns(enmCol.BugyoTorisk)
                     .Label = "奉行取引先"
                     .Width = 130
                 End With
-                .Columns(49).Visible = MDL_M42_Main.m_canUseBugyo_i
+                .Columns(enmCol.BugyoTorisk).Visible = MDL_M42_Main.m_canUseBugyo_i
                 '明細部
-                With .Columns(50)
+                With .Columns(enmCol.DaijinHjo)
                     .Label = "大蔵大臣補助"
                     .Width = 100
                 End With
-                .Columns(50).Visible = MDL_M42_Main.m_canUseDaijin
-                .ColumnHeader.Cells(0, 51).ColumnSpan = 2
+                .Columns(enmCol.DaijinHjo).Visible = MDL_M42_Main.m_canUseDaijin
+                .ColumnHeader.Cells(0, enmCol.SousaiTokskCd).ColumnSpan = 2
                 '明細部
-                With .Columns(51)
+                With .Columns(enmCol.SousaiTokskCd)
                     .Label = "相殺得意先"
                     .Width = 110
                 End With
                 '明細部
-                .Columns(52).Width = 140
+                .Columns(enmCol.SousaiTokskRm).Width = 140
 
                 '明細部
-                .Columns(53).Visible = False
+                .Columns(enmCol.TkaSyurui).Visible = False
 
                 '明細部
-                With .Columns(54)
+                With .Columns(enmCol.TkaSyuruiNm)
                     .Label = "単価種類"
                     .Width = 120
                 End With
                 '明細部
-                With .Columns(55)
+                With .Columns(enmCol.TkaKakeRate)
                     .Label = "単価掛率"
                     .Width = 70
                 End With
 
                 '明細部
-                .Columns(56).Visible = False
+                .Columns(enmCol.ChuPrnFl).Visible = False
                 '明細部
-                With .Columns(57)
+                With .Columns(enmCol.ChuPrnFlNm)
                     .Label = "注文書種類"
                     .Width = 85
                 End With
                 '明細部
-                .Columns(65).Visible = False
+                .Columns(enmCol.SiyoKbn).Visible = False
                 '明細部
-                With .Columns(66)
+                With .Columns(enmCol.SiyoKbnNm)
                     .Label = "使用区分"
                     .Width = 100
                 End With
@@ -391,154 +391,154 @@ Partial Public Class FRM_M42_001
                 ' exist and are locked or unlocked by the flag routines.
                 If FK01.gunyMIHARAI_OPTION = FKDef.genmMiharaiOption.Ari Then
                     '明細部
-                    .Columns(67).Visible = False
+                    .Columns(enmCol.FbFl).Visible = False
 
-                    With .Columns(68)
+                    With .Columns(enmCol.FbFlNm)
                         .Label = "FB作成区分"
                         .Width = 100
                     End With
 
                     '明細部
-                    With .Columns(69)
+                    With .Columns(enmCol.FbBankCd)
                         .Label = "FB取引銀行番号"
                         .Width = 80
                     End With
                     '明細部
-                    With .Columns(70)
+                    With .Columns(enmCol.FbBankNm)
                         .Label = "FB銀行名"
                         .Width = 220
                     End With
                     '明細部
-                    With .Columns(71)
+                    With .Columns(enmCol.FbBankKn)
                         .Label = "FB銀行カナ"
                         .Width = 120
                     End With
                     '明細部
-                    With .Columns(72)
+                    With .Columns(enmCol.FbSitenCd)
                         .Label = "FB銀行支店番号"
                         .Width = 80
                     End With
                     '明細部
-                    With .Columns(73)
+                    With .Columns(enmCol.FbSitenNm)
                         .Label = "FB銀行支店名"
                         .Width = 220
                     End With
                     '明細部
-                    With .Columns(74)
+                    With .Columns(enmCol.FbSitenKn)
                         .Label = "FB銀行支店カナ"
                         .Width = 120
                     End With
                     '明細部
-                    With .Columns(75)
+                    With .Columns(enmCol.FbKozaNo)
                         .Label = "FB口座番号"
                         .Width = 100
                     End With
                     '明細部
-                    .Columns(76).Visible = False
+                    .Columns(enmCol.FbKozaSyu).Visible = False
 
                     '明細部
-                    With .Columns(77)
+                    With .Columns(enmCol.FbKozaSyuNm)
                         .Label = "FB口座種別"
                         .Width = 100
                     End With
                     '明細部
-                    With .Columns(78)
+                    With .Columns(enmCol.FbKozaKn)
                         .Label = "FB口座名義カナ"
                         .Width = 120
                     End With
                     '明細部
-                    .Columns(79).Visible = False
+                    .Columns(enmCol.FbTakoFl).Visible = False
                     '明細部
-                    With .Columns(80)
+                    With .Columns(enmCol.FbTakoFlNm)
                         .Label = "自社口座との関係"
                         .Width = 120
                     End With
                     '明細部
-                    .Columns(81).Visible = False
+                    .Columns(enmCol.FbTesuryoFl).Visible = False
 
                     '明細部
-                    With .Columns(82)
+                    With .Columns(enmCol.FbTesuryoFlNm)
                         .Label = "FB手数料計算区分"
                         .Width = 120
                     End With
                     '明細部
-                    With .Columns(83)
+                    With .Columns(enmCol.FbTesuryo)
                         .Label = "FB手数料"
                         .Width = 100
                     End With
                     '明細部
-                    .Columns(84).Visible = False
+                    .Columns(enmCol.FbFuriHouFl).Visible = False
                     '明細部
-                    With .Columns(85)
+                    With .Columns(enmCol.FbFuriHouFlNm)
                         .Label = "FB振込方法"
                         .Width = 100
                     End With
                 Else
                     '明細部
-                    .Columns(67).Visible = False
+                    .Columns(enmCol.FbFl).Visible = False
 
-                    .Columns(68).Visible = False
+                    .Columns(enmCol.FbFlNm).Visible = False
                     '明細部
-                    .Columns(68).Visible = False
+                    .Columns(enmCol.FbFlNm).Visible = False
                     '明細部
-                    .Columns(69).Visible = False
+                    .Columns(enmCol.FbBankCd).Visible = False
                     '明細部
-                    .Columns(70).Visible = False
+                    .Columns(enmCol.FbBankNm).Visible = False
                     '明細部
-                    .Columns(71).Visible = False
+                    .Columns(enmCol.FbBankKn).Visible = False
                     '明細部
-                    .Columns(72).Visible = False
+                    .Columns(enmCol.FbSitenCd).Visible = False
                     '明細部
-                    .Columns(73).Visible = False
+                    .Columns(enmCol.FbSitenNm).Visible = False
                     '明細部
-                    .Columns(74).Visible = False
+                    .Columns(enmCol.FbSitenKn).Visible = False
                     '明細部
-                    .Columns(75).Visible = False
+                    .Columns(enmCol.FbKozaNo).Visible = False
                     '明細部
-                    .Columns(76).Visible = False
+                    .Columns(enmCol.FbKozaSyu).Visible = False
                     '明細部
-                    .Columns(77).Visible = False
+                    .Columns(enmCol.FbKozaSyuNm).Visible = False
                     '明細部
-                    .Columns(78).Visible = False
+                    .Columns(enmCol.FbKozaKn).Visible = False
                     '明細部
-                    .Columns(79).Visible = False
+                    .Columns(enmCol.FbTakoFl).Visible = False
                     '明細部
-                    .Columns(80).Visible = False
+                    .Columns(enmCol.FbTakoFlNm).Visible = False
                     '明細部
-                    .Columns(81).Visible = False
+                    .Columns(enmCol.FbTesuryoFl).Visible = False
                     '明細部
-                    .Columns(82).Visible = False
+                    .Columns(enmCol.FbTesuryoFlNm).Visible = False
                     '明細部
-                    .Columns(83).Visible = False
+                    .Columns(enmCol.FbTesuryo).Visible = False
 
                     '明細部
-                    .Columns(84).Visible = False
+                    .Columns(enmCol.FbFuriHouFl).Visible = False
                     '明細部
-                    .Columns(85).Visible = False
+                    .Columns(enmCol.FbFuriHouFlNm).Visible = False
                 End If
 
                 '明細部
-                With .Columns(86)
+                With .Columns(enmCol.ShaSimYmd)
                     .Label = "最終支払締切日"
                     .Width = 200
                 End With
                 '明細部
-                With .Columns(87)
+                With .Columns(enmCol.TrkYmd)
                     .Label = "登録日時"
                     .Width = 140
                 End With
                 '明細部
-                With .Columns(88)
+                With .Columns(enmCol.MntYmd)
                     .Label = "更新日時"
                     .Width = 140
                 End With
                 '明細部
-                With .Columns(89)
+                With .Columns(enmCol.Inpman)
                     .Label = "入力担当者"
                     .Width = 95
                 End With
                 '明細部
-                With .Columns(90)
+                With .Columns(enmCol.Cnter)
                     .Label = "更新回数"
                     .Width = 70
                 End With
@@ -546,12 +546,12 @@ Partial Public Class FRM_M42_001
             End With
 
             '内部列番号採番
-            m_chgCol = 0
-            m_delCol = 1
-            m_cdCol = 2
-            m_nmCol = 3
-            m_rmCol = 6
-            m_trkCol = 87
+            m_chgCol = enmCol.HenkoFlg
+            m_delCol = enmCol.DelBtn
+            m_cdCol = enmCol.Cd
+            m_nmCol = enmCol.Nm1
+            m_rmCol = enmCol.Rm
+            m_trkCol = enmCol.TrkYmd
 
             SetSpdDefine = 0
         Catch ex As Exception
@@ -585,54 +585,54 @@ Partial Public Class FRM_M42_001
             PO_ErrMsg = ""
             With spdMaster
                 '明細エリア
-                If (m_kengenDel = True Or spdMaster.ActiveSheet.Cells(PI_FirstRow, 87).Text = "") Then                        '--- 追加可能
+                If (m_kengenDel = True Or spdMaster.ActiveSheet.Cells(PI_FirstRow, enmCol.TrkYmd).Text = "") Then                        '--- 追加可能
                     '宗　如何にかかわらず登録時は削除チェック可能とする。
                     '2007.11.08
-                    SpdComm.SetCellState(spdMaster.ActiveSheet, PI_FirstRow, 1, PI_LastRow, 1, SpdComm.genmCellState.Editable_Skip)
+                    SpdComm.SetCellState(spdMaster.ActiveSheet, PI_FirstRow, enmCol.DelBtn, PI_LastRow, enmCol.DelBtn, SpdComm.genmCellState.Editable_Skip)
                     ' Both the cell state and Locked are set for the delete check column, so the
                     ' two stay in agreement.
-                    spdMaster.ActiveSheet.Cells(PI_FirstRow, 1, PI_LastRow, 1).Locked = False
+                    spdMaster.ActiveSheet.Cells(PI_FirstRow, enmCol.DelBtn, PI_LastRow, enmCol.DelBtn).Locked = False
                 Else
-                    SpdComm.SetCellState(spdMaster.ActiveSheet, PI_FirstRow, 1, PI_LastRow, 1, SpdComm.genmCellState.UnEditable_Skip)
-                    spdMaster.ActiveSheet.Cells(PI_FirstRow, 1, PI_LastRow, 1).Locked = True
+                    SpdComm.SetCellState(spdMaster.ActiveSheet, PI_FirstRow, enmCol.DelBtn, PI_LastRow, enmCol.DelBtn, SpdComm.genmCellState.UnEditable_Skip)
+                    spdMaster.ActiveSheet.Cells(PI_FirstRow, enmCol.DelBtn, PI_LastRow, enmCol.DelBtn).Locked = True
                 End If
 
                 ' The add permission governs new rows and the edit permission governs existing
                 ' ones, with new or existing judged from column 87 of PI_FirstRow. Otherwise the
                 ' Else branch locks every column from 1 on, including the delete check column that
                 ' was just unlocked above.
-                If (MDL_M42_Main.m_kengenAdd And .ActiveSheet.Cells(PI_FirstRow, 87).Text = "") _
-                    Or (MDL_M42_Main.m_kengenEdt And .ActiveSheet.Cells(PI_FirstRow, 87).Text <> "") Then
+                If (MDL_M42_Main.m_kengenAdd And .ActiveSheet.Cells(PI_FirstRow, enmCol.TrkYmd).Text = "") _
+                    Or (MDL_M42_Main.m_kengenEdt And .ActiveSheet.Cells(PI_FirstRow, enmCol.TrkYmd).Text <> "") Then
                     ' 全項目のロックを解いていた
                     ' コード項目以外はロックを解除する様に変更
-                    SpdComm.SetCellState(.ActiveSheet, PI_FirstRow, 2, PI_LastRow, .ActiveSheet.ColumnCount - 1, SpdComm.genmCellState.Editable_NoSkip)
+                    SpdComm.SetCellState(.ActiveSheet, PI_FirstRow, enmCol.Cd, PI_LastRow, .ActiveSheet.ColumnCount - 1, SpdComm.genmCellState.Editable_NoSkip)
                     ' Columns 2 onward were first opened in one sweep, and the cells below are
                     ' then locked again. This order must stay: moving the sweep after them would
                     ' reopen the code, display and audit columns. The code column stays editable
                     ' only while the row is unregistered.
-                    If .ActiveSheet.Cells(PI_FirstRow, 87).Text <> "" Then
+                    If .ActiveSheet.Cells(PI_FirstRow, enmCol.TrkYmd).Text <> "" Then
                         '編集時は不可
-                        SpdComm.SetCellState(.ActiveSheet, PI_FirstRow, 2, PI_LastRow, 2, SpdComm.genmCellState.UnEditable_Skip)
+                        SpdComm.SetCellState(.ActiveSheet, PI_FirstRow, enmCol.Cd, PI_LastRow, enmCol.Cd, SpdComm.genmCellState.UnEditable_Skip)
                     End If
                     ' Columns 20, 59, 47 and 52 are the right-hand halves of the two-column header
                     ' spans set in SetSpdDefine (19-20, 58-59, 46-47, 51-52). They are locked in
                     ' every row whatever its flags.
-                    wkCol_Start = 20
+                    wkCol_Start = enmCol.EigTntRm
                     SpdComm.SetCellState(.ActiveSheet, PI_FirstRow, wkCol_Start, PI_LastRow, wkCol_Start, SpdComm.genmCellState.UnEditable_Skip)
 
-                    wkCol_Start = 59
+                    wkCol_Start = enmCol.SirskBnrNm
                     SpdComm.SetCellState(.ActiveSheet, PI_FirstRow, wkCol_Start, PI_LastRow, wkCol_Start, SpdComm.genmCellState.UnEditable_Skip)
 
-                    wkCol_Start = 47
+                    wkCol_Start = enmCol.KozaNm
                     SpdComm.SetCellState(.ActiveSheet, PI_FirstRow, wkCol_Start, PI_LastRow, wkCol_Start, SpdComm.genmCellState.UnEditable_Skip)
 
-                    wkCol_Start = 52
+                    wkCol_Start = enmCol.SousaiTokskRm
                     SpdComm.SetCellState(.ActiveSheet, PI_FirstRow, wkCol_Start, PI_LastRow, wkCol_Start, SpdComm.genmCellState.UnEditable_Skip)
 
                     ' Columns 86 to 90 (last closing date, registration and update times, input
                     ' user, update count) are never editable here.
-                    wkCol_Start = 86
-                    wkCol_End = 90
+                    wkCol_Start = enmCol.ShaSimYmd
+                    wkCol_End = enmCol.Cnter
                     SpdComm.SetCellState(.ActiveSheet, PI_FirstRow, wkCol_Start, PI_LastRow, wkCol_End, SpdComm.genmCellState.UnEditable_Skip)
 
                     ' The three flag routines run last and in this order, because each one
@@ -655,7 +655,7 @@ Partial Public Class FRM_M42_001
                 Else
                     ' Without the needed permission, every column after the delete check is
                     ' locked.
-                    SpdComm.SetCellState(.ActiveSheet, PI_FirstRow, 2, PI_LastRow, .ActiveSheet.ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
+                    SpdComm.SetCellState(.ActiveSheet, PI_FirstRow, enmCol.Cd, PI_LastRow, .ActiveSheet.ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
                 End If
 
             End With
@@ -685,64 +685,64 @@ Partial Public Class FRM_M42_001
                 For wkRow = PI_FirstRow To PI_LastRow
                     ' CInt of an empty cell (Nothing) gives 0, so a blank flag is treated as 0. A
                     ' non-numeric value throws, and the Catch returns -255.
-                    If CInt(Me.spdMaster.ActiveSheet.Cells(wkRow, 23).Value) = 0 Then
-                        l_Edit_Pt.Add(New Point(25, wkRow))
-                        l_UnEdit_Pt.Add(New Point(26, wkRow))
-                        l_UnEdit_Pt.Add(New Point(27, wkRow))
-                        l_UnEdit_Pt.Add(New Point(38, wkRow))
-                        l_UnEdit_Pt.Add(New Point(39, wkRow))
-                        l_UnEdit_Pt.Add(New Point(51, wkRow))
-                        l_UnEdit_Pt.Add(New Point(48, wkRow))
-                        l_UnEdit_Pt.Add(New Point(49, wkRow))
-                        l_UnEdit_Pt.Add(New Point(50, wkRow))
-                        l_UnEdit_Pt.Add(New Point(67, wkRow))
-                        l_UnEdit_Pt.Add(New Point(68, wkRow))
-                        l_UnEdit_Pt.Add(New Point(69, wkRow))
-                        l_UnEdit_Pt.Add(New Point(70, wkRow))
-                        l_UnEdit_Pt.Add(New Point(71, wkRow))
-                        l_UnEdit_Pt.Add(New Point(72, wkRow))
-                        l_UnEdit_Pt.Add(New Point(73, wkRow))
-                        l_UnEdit_Pt.Add(New Point(74, wkRow))
-                        l_UnEdit_Pt.Add(New Point(75, wkRow))
-                        l_UnEdit_Pt.Add(New Point(76, wkRow))
-                        l_UnEdit_Pt.Add(New Point(77, wkRow))
-                        l_UnEdit_Pt.Add(New Point(78, wkRow))
-                        l_UnEdit_Pt.Add(New Point(79, wkRow))
-                        l_UnEdit_Pt.Add(New Point(80, wkRow))
-                        l_UnEdit_Pt.Add(New Point(81, wkRow))
-                        l_UnEdit_Pt.Add(New Point(82, wkRow))
-                        l_UnEdit_Pt.Add(New Point(83, wkRow))
-                        l_UnEdit_Pt.Add(New Point(84, wkRow))
-                        l_UnEdit_Pt.Add(New Point(85, wkRow))
+                    If CInt(Me.spdMaster.ActiveSheet.Cells(wkRow, enmCol.OyaFl).Value) = 0 Then
+                        l_Edit_Pt.Add(New Point(enmCol.SihskCd, wkRow))
+                        l_UnEdit_Pt.Add(New Point(enmCol.SimeType, wkRow))
+                        l_UnEdit_Pt.Add(New Point(enmCol.SimeTypeNm, wkRow))
+                        l_UnEdit_Pt.Add(New Point(enmCol.SirskSyubetu, wkRow))
+                        l_UnEdit_Pt.Add(New Point(enmCol.SirskSyubetuNm, wkRow))
+                        l_UnEdit_Pt.Add(New Point(enmCol.SousaiTokskCd, wkRow))
+                        l_UnEdit_Pt.Add(New Point(enmCol.YayoiHjo, wkRow))
+                        l_UnEdit_Pt.Add(New Point(enmCol.BugyoTorisk, wkRow))
+                        l_UnEdit_Pt.Add(New Point(enmCol.DaijinHjo, wkRow))
+                        l_UnEdit_Pt.Add(New Point(enmCol.FbFl, wkRow))
+                        l_UnEdit_Pt.Add(New Point(enmCol.FbFlNm, wkRow))
+                        l_UnEdit_Pt.Add(New Point(enmCol.FbBankCd, wkRow))
+                        l_UnEdit_Pt.Add(New Point(enmCol.FbBankNm, wkRow))
+                        l_UnEdit_Pt.Add(New Point(enmCol.FbBankKn, wkRow))
+                        l_UnEdit_Pt.Add(New Point(enmCol.FbSitenCd, wkRow))
+                        l_UnEdit_Pt.Add(New Point(enmCol.FbSitenNm, wkRow))
+                        l_UnEdit_Pt.Add(New Point(enmCol.FbSitenKn, wkRow))
+                        l_UnEdit_Pt.Add(New Point(enmCol.FbKozaNo, wkRow))
+                        l_UnEdit_Pt.Add(New Point(enmCol.FbKozaSyu, wkRow))
+                        l_UnEdit_Pt.Add(New Point(enmCol.FbKozaSyuNm, wkRow))
+                        l_UnEdit_Pt.Add(New Point(enmCol.FbKozaKn, wkRow))
+                        l_UnEdit_Pt.Add(New Point(enmCol.FbTakoFl, wkRow))
+                        l_UnEdit_Pt.Add(New Point(enmCol.FbTakoFlNm, wkRow))
+                        l_UnEdit_Pt.Add(New Point(enmCol.FbTesuryoFl, wkRow))
+                        l_UnEdit_Pt.Add(New Point(enmCol.FbTesuryoFlNm, wkRow))
+                        l_UnEdit_Pt.Add(New Point(enmCol.FbTesuryo, wkRow))
+                        l_UnEdit_Pt.Add(New Point(enmCol.FbFuriHouFl, wkRow))
+                        l_UnEdit_Pt.Add(New Point(enmCol.FbFuriHouFlNm, wkRow))
                     Else
-                        l_Edit_Pt.Add(New Point(26, wkRow))
-                        l_Edit_Pt.Add(New Point(27, wkRow))
-                        l_Edit_Pt.Add(New Point(38, wkRow))
-                        l_Edit_Pt.Add(New Point(39, wkRow))
-                        l_Edit_Pt.Add(New Point(51, wkRow))
-                        l_Edit_Pt.Add(New Point(48, wkRow))
-                        l_Edit_Pt.Add(New Point(49, wkRow))
-                        l_Edit_Pt.Add(New Point(50, wkRow))
-                        l_Edit_Pt.Add(New Point(67, wkRow))
-                        l_Edit_Pt.Add(New Point(68, wkRow))
-                        l_Edit_Pt.Add(New Point(69, wkRow))
-                        l_Edit_Pt.Add(New Point(70, wkRow))
-                        l_Edit_Pt.Add(New Point(71, wkRow))
-                        l_Edit_Pt.Add(New Point(72, wkRow))
-                        l_Edit_Pt.Add(New Point(73, wkRow))
-                        l_Edit_Pt.Add(New Point(74, wkRow))
-                        l_Edit_Pt.Add(New Point(75, wkRow))
-                        l_Edit_Pt.Add(New Point(76, wkRow))
-                        l_Edit_Pt.Add(New Point(77, wkRow))
-                        l_Edit_Pt.Add(New Point(78, wkRow))
-                        l_Edit_Pt.Add(New Point(79, wkRow))
-                        l_Edit_Pt.Add(New Point(80, wkRow))
-                        l_Edit_Pt.Add(New Point(81, wkRow))
-                        l_Edit_Pt.Add(New Point(82, wkRow))
-                        l_Edit_Pt.Add(New Point(83, wkRow))
-                        l_Edit_Pt.Add(New Point(84, wkRow))
-                        l_Edit_Pt.Add(New Point(85, wkRow))
-                        l_UnEdit_Pt.Add(New Point(25, wkRow))
+                        l_Edit_Pt.Add(New Point(enmCol.SimeType, wkRow))
+                        l_Edit_Pt.Add(New Point(enmCol.SimeTypeNm, wkRow))
+                        l_Edit_Pt.Add(New Point(enmCol.SirskSyubetu, wkRow))
+                        l_Edit_Pt.Add(New Point(enmCol.SirskSyubetuNm, wkRow))
+                        l_Edit_Pt.Add(New Point(enmCol.SousaiTokskCd, wkRow))
+                        l_Edit_Pt.Add(New Point(enmCol.YayoiHjo, wkRow))
+                        l_Edit_Pt.Add(New Point(enmCol.BugyoTorisk, wkRow))
+                        l_Edit_Pt.Add(New Point(enmCol.DaijinHjo, wkRow))
+                        l_Edit_Pt.Add(New Point(enmCol.FbFl, wkRow))
+                        l_Edit_Pt.Add(New Point(enmCol.FbFlNm, wkRow))
+                        l_Edit_Pt.Add(New Point(enmCol.FbBankCd, wkRow))
+                        l_Edit_Pt.Add(New Point(enmCol.FbBankNm, wkRow))
+                        l_Edit_Pt.Add(New Point(enmCol.FbBankKn, wkRow))
+                        l_Edit_Pt.Add(New Point(enmCol.FbSitenCd, wkRow))
+                        l_Edit_Pt.Add(New Point(enmCol.FbSitenNm, wkRow))
+                        l_Edit_Pt.Add(New Point(enmCol.FbSitenKn, wkRow))
+                        l_Edit_Pt.Add(New Point(enmCol.FbKozaNo, wkRow))
+                        l_Edit_Pt.Add(New Point(enmCol.FbKozaSyu, wkRow))
+                        l_Edit_Pt.Add(New Point(enmCol.FbKozaSyuNm, wkRow))
+                        l_Edit_Pt.Add(New Point(enmCol.FbKozaKn, wkRow))
+                        l_Edit_Pt.Add(New Point(enmCol.FbTakoFl, wkRow))
+                        l_Edit_Pt.Add(New Point(enmCol.FbTakoFlNm, wkRow))
+                        l_Edit_Pt.Add(New Point(enmCol.FbTesuryoFl, wkRow))
+                        l_Edit_Pt.Add(New Point(enmCol.FbTesuryoFlNm, wkRow))
+                        l_Edit_Pt.Add(New Point(enmCol.FbTesuryo, wkRow))
+                        l_Edit_Pt.Add(New Point(enmCol.FbFuriHouFl, wkRow))
+                        l_Edit_Pt.Add(New Point(enmCol.FbFuriHouFlNm, wkRow))
+                        l_UnEdit_Pt.Add(New Point(enmCol.SihskCd, wkRow))
                     End If
                 Next
 
@@ -782,23 +782,23 @@ Partial Public Class FRM_M42_001
 
             With Me.spdMaster
                 For wkRow = PI_FirstRow To PI_LastRow
-                    If CInt(Me.spdMaster.ActiveSheet.Cells(wkRow, 23).Value) = 1 Then
+                    If CInt(Me.spdMaster.ActiveSheet.Cells(wkRow, enmCol.OyaFl).Value) = 1 Then
                         ' Column 35 = 0 locks 81, 82 and 83. When it is nonzero and column 81 = 0,
                         ' columns 81 and 82 are editable and 83 is locked. When both are nonzero,
                         ' all three are editable.
-                        If CInt(Me.spdMaster.ActiveSheet.Cells(wkRow, 35).Value) = 0 Then
-                            l_Edit_Pt.Add(New Point(81, wkRow))
-                            l_Edit_Pt.Add(New Point(82, wkRow))
-                            l_Edit_Pt.Add(New Point(83, wkRow))
+                        If CInt(Me.spdMaster.ActiveSheet.Cells(wkRow, enmCol.TesuuryoFl).Value) = 0 Then
+                            l_Edit_Pt.Add(New Point(enmCol.FbTesuryoFl, wkRow))
+                            l_Edit_Pt.Add(New Point(enmCol.FbTesuryoFlNm, wkRow))
+                            l_Edit_Pt.Add(New Point(enmCol.FbTesuryo, wkRow))
                         Else
-                            If CInt(Me.spdMaster.ActiveSheet.Cells(wkRow, 81).Value) = 0 Then
-                                l_UnEdit_Pt.Add(New Point(81, wkRow))
-                                l_UnEdit_Pt.Add(New Point(82, wkRow))
-                                l_Edit_Pt.Add(New Point(83, wkRow))
+                            If CInt(Me.spdMaster.ActiveSheet.Cells(wkRow, enmCol.FbTesuryoFl).Value) = 0 Then
+                                l_UnEdit_Pt.Add(New Point(enmCol.FbTesuryoFl, wkRow))
+                                l_UnEdit_Pt.Add(New Point(enmCol.FbTesuryoFlNm, wkRow))
+                                l_Edit_Pt.Add(New Point(enmCol.FbTesuryo, wkRow))
                             Else
-                                l_UnEdit_Pt.Add(New Point(81, wkRow))
-                                l_UnEdit_Pt.Add(New Point(82, wkRow))
-                                l_UnEdit_Pt.Add(New Point(83, wkRow))
+                                l_UnEdit_Pt.Add(New Point(enmCol.FbTesuryoFl, wkRow))
+                                l_UnEdit_Pt.Add(New Point(enmCol.FbTesuryoFlNm, wkRow))
+                                l_UnEdit_Pt.Add(New Point(enmCol.FbTesuryo, wkRow))
                             End If
                         End If
                     End If
@@ -837,12 +837,12 @@ Partial Public Class FRM_M42_001
 
             With Me.spdMaster
                 For wkRow = PI_FirstRow To PI_LastRow
-                    If CInt(Me.spdMaster.ActiveSheet.Cells(wkRow, 23).Value) = 1 Then
+                    If CInt(Me.spdMaster.ActiveSheet.Cells(wkRow, enmCol.OyaFl).Value) = 1 Then
                         ' As in Tesu, the first list ends up locked and the second editable.
-                        If CInt(Me.spdMaster.ActiveSheet.Cells(wkRow, 81).Value) = 0 Then
-                            l_Edit_Pt.Add(New Point(83, wkRow))
+                        If CInt(Me.spdMaster.ActiveSheet.Cells(wkRow, enmCol.FbTesuryoFl).Value) = 0 Then
+                            l_Edit_Pt.Add(New Point(enmCol.FbTesuryo, wkRow))
                         Else
-                            l_UnEdit_Pt.Add(New Point(83, wkRow))
+                            l_UnEdit_Pt.Add(New Point(enmCol.FbTesuryo, wkRow))
                         End If
                     End If
                 Next
