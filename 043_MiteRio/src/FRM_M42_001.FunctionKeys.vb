@@ -43,114 +43,114 @@ Partial Public Class FRM_M42_001
             ' styling, filling and locking are skipped for an empty list.
             If spdObject.RowCount <> 0 Then
                 '読み取り専用を解除
-                spdObject.Cells(0, 1, spdObject.RowCount - 1, 1).StyleName = C_STYLENAME_DELCHK
+                spdObject.Cells(0, enmCol.DelBtn, spdObject.RowCount - 1, enmCol.DelBtn).StyleName = C_STYLENAME_DELCHK
                 ' Order matters: the text style covers columns 2 to the last column first, and the
                 ' lines after it override single columns. Putting those lines first would let this
                 ' range wipe them out.
-                spdObject.Cells(0, 2, spdObject.RowCount - 1, spdObject.ColumnCount - 1).StyleName = C_STYLENAME_TEXT
+                spdObject.Cells(0, enmCol.Cd, spdObject.RowCount - 1, spdObject.ColumnCount - 1).StyleName = C_STYLENAME_TEXT
                 ' Columns 37, 55, 83 and 90 hold TEGATA_SITE, TKA_KAKE_RATE, FB_TESURYO and CNTER,
                 ' so they take the integer style. Columns 49 and 50 stay text but right-aligned.
-                spdObject.Cells(0, 37, spdObject.RowCount - 1, 37).StyleName = C_STYLENAME_INTEGER
-                spdObject.Cells(0, 83, spdObject.RowCount - 1, 83).StyleName = C_STYLENAME_INTEGER
-                spdObject.Cells(0, 55, spdObject.RowCount - 1, 55).StyleName = C_STYLENAME_INTEGER
-                spdObject.Cells(0, 90, spdObject.RowCount - 1, 90).StyleName = C_STYLENAME_INTEGER
-                spdObject.Cells(0, 49, spdObject.RowCount - 1, 49).StyleName = C_STYLENAME_TEXT_RIGHT
-                spdObject.Cells(0, 50, spdObject.RowCount - 1, 50).StyleName = C_STYLENAME_TEXT_RIGHT
+                spdObject.Cells(0, enmCol.TegataSite, spdObject.RowCount - 1, enmCol.TegataSite).StyleName = C_STYLENAME_INTEGER
+                spdObject.Cells(0, enmCol.FbTesuryo, spdObject.RowCount - 1, enmCol.FbTesuryo).StyleName = C_STYLENAME_INTEGER
+                spdObject.Cells(0, enmCol.TkaKakeRate, spdObject.RowCount - 1, enmCol.TkaKakeRate).StyleName = C_STYLENAME_INTEGER
+                spdObject.Cells(0, enmCol.Cnter, spdObject.RowCount - 1, enmCol.Cnter).StyleName = C_STYLENAME_INTEGER
+                spdObject.Cells(0, enmCol.BugyoTorisk, spdObject.RowCount - 1, enmCol.BugyoTorisk).StyleName = C_STYLENAME_TEXT_RIGHT
+                spdObject.Cells(0, enmCol.DaijinHjo, spdObject.RowCount - 1, enmCol.DaijinHjo).StyleName = C_STYLENAME_TEXT_RIGHT
 
                 ' Row i of the sheet always shows element i of m_sirskData. Placement follows the
                 ' column index, not statement order (19 to 22 are written out of sequence). Coded
                 ' fields keep the raw code in one column and the display name from GetValListNm in
                 ' the next.
                 For i As Integer = 0 To m_sirskData.Count - 1
-                    spdObject.Cells(i, 2).Text = Trim(m_sirskData(i).CD)                             'コード
-                    spdObject.Cells(i, 3).Text = Trim(m_sirskData(i).NM1)                            '名称１
-                    spdObject.Cells(i, 4).Text = Trim(m_sirskData(i).NM2)                            '名称２
-                    spdObject.Cells(i, 5).Text = Trim(m_sirskData(i).KEISYO_NM)                      '敬称表示名
-                    spdObject.Cells(i, 6).Text = Trim(m_sirskData(i).RM)                             '略称
-                    spdObject.Cells(i, 7).Text = Trim(m_sirskData(i).POST_NO)                        '郵便番号
-                    spdObject.Cells(i, 8).Text = Trim(m_sirskData(i).ADR1)                           '住所1
-                    spdObject.Cells(i, 9).Text = Trim(m_sirskData(i).ADR2)                           '住所2
-                    spdObject.Cells(i, 10).Text = Trim(m_sirskData(i).TELNO)                         '電話番号
-                    spdObject.Cells(i, 11).Text = Trim(m_sirskData(i).FAXNO)                         'FAX番号
-                    spdObject.Cells(i, 12).Text = Trim(m_sirskData(i).MAIL)                          'メール
-                    spdObject.Cells(i, 13).Text = Trim(m_sirskData(i).URL)                           'URL
-                    spdObject.Cells(i, 14).Text = Trim(m_sirskData(i).BIKOU)                         '備考
-                    spdObject.Cells(i, 15).Text = Trim(m_sirskData(i).BIKOU2)                        '備考2
-                    spdObject.Cells(i, 16).Text = Trim(m_sirskData(i).BIKOU3)                        '備考3
-                    spdObject.Cells(i, 17).Text = Trim(m_sirskData(i).KM)                            '仮名
-                    spdObject.Cells(i, 18).Text = Trim(m_sirskData(i).GOTANTOU)                      '御担当
-                    spdObject.Cells(i, 21).Text = Trim(m_sirskData(i).JIGYOU_CD)                     '事業所コード
-                    spdObject.Cells(i, 22).Text = Trim(m_sirskData(i).JIGYOU_RM)                     '事業所名略称
-                    spdObject.Cells(i, 19).Text = Trim(m_sirskData(i).EIG_TNT_CD)                    '営業担当者CD
-                    spdObject.Cells(i, 20).Text = Trim(m_sirskData(i).EIG_TNT_RM)                    '営業担当者名
-                    spdObject.Cells(i, 38).Text = m_sirskData(i).SIRSK_SYUBETU                       '仕入先種別
-                    spdObject.Cells(i, 39).Text = MstDef.GetValListNm(MDL_M42_Main.m_listSirskSyubetu, m_sirskData(i).SIRSK_SYUBETU) '仕入先種別
-                    spdObject.Cells(i, 23).Text = m_sirskData(i).OYA_FL                              '親相手区分
-                    spdObject.Cells(i, 24).Text = MstDef.GetValListNm(MDL_M42_Main.m_listSihSiyoKbn, m_sirskData(i).OYA_FL) '親相手区分の表示
-                    spdObject.Cells(i, 25).Text = Trim(m_sirskData(i).SIHSK_CD)                      '親仕入先CD
-                    spdObject.Cells(i, 26).Value = m_sirskData(i).SIME_TYPE                          '締日タイプ
-                    spdObject.Cells(i, 28).Text = m_sirskData(i).KAISYU_CD_TUDO.Trim                 '回収CD通常
-                    spdObject.Cells(i, 29).Text = m_sirskData(i).KAISYU_NM_TUDO.Trim                 '回収名通常
-                    spdObject.Cells(i, 30).Value = m_sirskData(i).SIME_YMD1                          '月次締日
-                    spdObject.Cells(i, 31).Text = m_sirskData(i).KAISYU_CD1.Trim                     '回収CD1？
-                    spdObject.Cells(i, 32).Text = m_sirskData(i).KAISYU_NM1.Trim                     '回収名1？
-                    spdObject.Cells(i, 27).Text = CreateSimeTypeString(i)                            '締区分
-                    spdObject.Cells(i, 33).Text = m_sirskData(i).GENKAKE_FL                          '減掛区分
-                    spdObject.Cells(i, 34).Text = MstDef.GetValListNm(MDL_M42_Main.m_listGenkakeFl, m_sirskData(i).GENKAKE_FL) '減掛区分の表示
-                    spdObject.Cells(i, 35).Text = m_sirskData(i).TESUURYO_FL                         '手数料区分
-                    spdObject.Cells(i, 36).Text = MstDef.GetValListNm(MDL_M42_Main.m_listTesuuryoFl, m_sirskData(i).TESUURYO_FL) '手数料区分の表示
-                    spdObject.Cells(i, 37).Value = m_sirskData(i).TEGATA_SITE                        '手形サイト
-                    spdObject.Cells(i, 40).Text = m_sirskData(i).KNG_HSU_FL                          '金額端数
-                    spdObject.Cells(i, 41).Text = MstDef.GetValListNm(MDL_M42_Main.m_listKngHsuFL, m_sirskData(i).KNG_HSU_FL) '金額端数の表示
-                    spdObject.Cells(i, 42).Text = m_sirskData(i).TAX_PROC_FL                         '税計算区分
-                    spdObject.Cells(i, 43).Text = MstDef.GetValListNm(MDL_M42_Main.m_listTaxProcFl, m_sirskData(i).TAX_PROC_FL) '税計算区分の表示
-                    spdObject.Cells(i, 44).Text = m_sirskData(i).TAX_HSU_FL                          '消費税端数区分
-                    spdObject.Cells(i, 45).Text = MstDef.GetValListNm(MDL_M42_Main.m_listTaxHsuFl, m_sirskData(i).TAX_HSU_FL) '消費税端数区分の表示
-                    spdObject.Cells(i, 46).Text = Trim(m_sirskData(i).KOZA_CD)                       '銀行口座コード
-                    spdObject.Cells(i, 47).Text = Trim(m_sirskData(i).KOZA_NM)                       '銀行口座名
-                    spdObject.Cells(i, 48).Text = m_sirskData(i).YAYOI_HJO                           '弥生補助
-                    spdObject.Cells(i, 49).Text = Trim(m_sirskData(i).BUGYO_TORISK)                  '部課取引先
-                    spdObject.Cells(i, 50).Text = Trim(m_sirskData(i).DAIJIN_HJO)                    '大人名補助科目
-                    spdObject.Cells(i, 51).Text = Trim(m_sirskData(i).SOUSAI_TOKSK_CD)               '相殺先取引先コード
-                    spdObject.Cells(i, 52).Text = Trim(m_sirskData(i).SOUSAI_TOKSK_RM)               '相殺先取引先名
-                    spdObject.Cells(i, 53).Text = m_sirskData(i).TKA_SYURUI                          '単価種類
-                    spdObject.Cells(i, 54).Text = MstDef.GetValListNm(MDL_M42_Main.m_listTkaSyurui, m_sirskData(i).TKA_SYURUI) '単価種類
-                    spdObject.Cells(i, 55).Value = m_sirskData(i).TKA_KAKE_RATE                      '単価掛率
-                    spdObject.Cells(i, 56).Text = m_sirskData(i).CHU_PRN_FL                          '注文書印刷区分
-                    spdObject.Cells(i, 57).Text = MstDef.GetValListNm(MDL_M42_Main.m_listChuPrnFl, m_sirskData(i).CHU_PRN_FL) '注文書印刷区分の表示
-                    spdObject.Cells(i, 58).Text = Trim(m_sirskData(i).SIRSK_BNR_CD)                  '仕入先分類コード
-                    spdObject.Cells(i, 59).Text = Trim(m_sirskData(i).SIRSK_BNR_NM)                  '仕入先分類名
-                    spdObject.Cells(i, 60).Text = Trim(m_sirskData(i).SIRSK_KBN1)                    '仕入先区分1
-                    spdObject.Cells(i, 61).Text = Trim(m_sirskData(i).SIRSK_KBN2)                    '仕入先区分2
-                    spdObject.Cells(i, 62).Text = Trim(m_sirskData(i).SIRSK_KBN3)                    '仕入先区分3
-                    spdObject.Cells(i, 63).Text = Trim(m_sirskData(i).SIRSK_KBN4)                    '仕入先区分4
-                    spdObject.Cells(i, 64).Text = Trim(m_sirskData(i).SIRSK_KBN5)                    '仕入先区分5
-                    spdObject.Cells(i, 65).Text = m_sirskData(i).SIYO_KBN                            '使用区分
-                    spdObject.Cells(i, 66).Text = MstDef.GetValListNm(MDL_M42_Main.m_listSiyoKbn, m_sirskData(i).SIYO_KBN) '使用区分の表示
-                    spdObject.Cells(i, 67).Text = m_sirskData(i).FB_FL                               'FB区分
-                    spdObject.Cells(i, 68).Text = MstDef.GetValListNm(MDL_M42_Main.m_listFbFl, m_sirskData(i).FB_FL) 'FB区分の表示
-                    spdObject.Cells(i, 69).Text = Trim(m_sirskData(i).FB_BANK_CD)                   '振込元銀行CD
-                    spdObject.Cells(i, 70).Text = Trim(m_sirskData(i).FB_BANK_NM)                   '振込元銀行名
-                    spdObject.Cells(i, 71).Text = Trim(m_sirskData(i).FB_BANK_KN)                   '振込元銀行名カナ
-                    spdObject.Cells(i, 72).Text = Trim(m_sirskData(i).FB_SITEN_CD)                  '振込元支店CD
-                    spdObject.Cells(i, 73).Text = Trim(m_sirskData(i).FB_SITEN_NM)                  '振込元支店名
-                    spdObject.Cells(i, 74).Text = Trim(m_sirskData(i).FB_SITEN_KN)                   '振込元支店カナ
-                    spdObject.Cells(i, 75).Text = Trim(m_sirskData(i).FB_KOZA_NO)                   '振込元口座番号
-                    spdObject.Cells(i, 76).Text = m_sirskData(i).FB_KOZA_SYU                         '振込元口座種別
-                    spdObject.Cells(i, 77).Text = MstDef.GetValListNm(MDL_M42_Main.m_listFbKozaSyu, m_sirskData(i).FB_KOZA_SYU) '振込元口座種別の表示
-                    spdObject.Cells(i, 78).Text = Trim(m_sirskData(i).FB_KOZA_KN)                   '振込元口座名
-                    spdObject.Cells(i, 79).Text = m_sirskData(i).FB_TAKO_FL                          '他行手数料負担区分
-                    spdObject.Cells(i, 80).Text = MstDef.GetValListNm(MDL_M42_Main.m_listFbTakoFl, m_sirskData(i).FB_TAKO_FL) '他行手数料負担の表示
-                    spdObject.Cells(i, 81).Text = m_sirskData(i).FB_TESURYO_FL                         '振込手数料負担区分
-                    spdObject.Cells(i, 82).Text = MstDef.GetValListNm(MDL_M42_Main.m_listFbTesuryoFl, m_sirskData(i).FB_TESURYO_FL) '振込手数料負担の表示
-                    spdObject.Cells(i, 83).Value = CStr(m_sirskData(i).FB_TESURYO)                   '振込手数料
-                    spdObject.Cells(i, 84).Text = m_sirskData(i).FB_FURI_HOU_FL                      '振込方法区分
-                    spdObject.Cells(i, 85).Text = MstDef.GetValListNm(MDL_M42_Main.m_listFbFuriHouFl, m_sirskData(i).FB_FURI_HOU_FL) '振込方法の表示
-                    spdObject.Cells(i, 86).Text = CreateSeiqSimString(m_sirskData(i).SHA_SIM_YMD)     '支払締日
-                    spdObject.Cells(i, 87).Text = m_sirskData(i).TRK_YMD                              '登録日
-                    spdObject.Cells(i, 88).Text = m_sirskData(i).MNT_YMD                              '最終登録日
-                    spdObject.Cells(i, 89).Text = m_sirskData(i).INPMAN                               '入力者
-                    spdObject.Cells(i, 90).Value = m_sirskData(i).CNTER                               'カウンタ値
+                    spdObject.Cells(i, enmCol.Cd).Text = Trim(m_sirskData(i).CD)                             'コード
+                    spdObject.Cells(i, enmCol.Nm1).Text = Trim(m_sirskData(i).NM1)                            '名称１
+                    spdObject.Cells(i, enmCol.Nm2).Text = Trim(m_sirskData(i).NM2)                            '名称２
+                    spdObject.Cells(i, enmCol.KeisyoNm).Text = Trim(m_sirskData(i).KEISYO_NM)                      '敬称表示名
+                    spdObject.Cells(i, enmCol.Rm).Text = Trim(m_sirskData(i).RM)                             '略称
+                    spdObject.Cells(i, enmCol.PostNo).Text = Trim(m_sirskData(i).POST_NO)                        '郵便番号
+                    spdObject.Cells(i, enmCol.Adr1).Text = Trim(m_sirskData(i).ADR1)                           '住所1
+                    spdObject.Cells(i, enmCol.Adr2).Text = Trim(m_sirskData(i).ADR2)                           '住所2
+                    spdObject.Cells(i, enmCol.Telno).Text = Trim(m_sirskData(i).TELNO)                         '電話番号
+                    spdObject.Cells(i, enmCol.Faxno).Text = Trim(m_sirskData(i).FAXNO)                         'FAX番号
+                    spdObject.Cells(i, enmCol.Mail).Text = Trim(m_sirskData(i).MAIL)                          'メール
+                    spdObject.Cells(i, enmCol.Url).Text = Trim(m_sirskData(i).URL)                           'URL
+                    spdObject.Cells(i, enmCol.Bikou).Text = Trim(m_sirskData(i).BIKOU)                         '備考
+                    spdObject.Cells(i, enmCol.Bikou2).Text = Trim(m_sirskData(i).BIKOU2)                        '備考2
+                    spdObject.Cells(i, enmCol.Bikou3).Text = Trim(m_sirskData(i).BIKOU3)                        '備考3
+                    spdObject.Cells(i, enmCol.Km).Text = Trim(m_sirskData(i).KM)                            '仮名
+                    spdObject.Cells(i, enmCol.Gotantou).Text = Trim(m_sirskData(i).GOTANTOU)                      '御担当
+                    spdObject.Cells(i, enmCol.JigyouCd).Text = Trim(m_sirskData(i).JIGYOU_CD)                     '事業所コード
+                    spdObject.Cells(i, enmCol.JigyouRm).Text = Trim(m_sirskData(i).JIGYOU_RM)                     '事業所名略称
+                    spdObject.Cells(i, enmCol.EigTntCd).Text = Trim(m_sirskData(i).EIG_TNT_CD)                    '営業担当者CD
+                    spdObject.Cells(i, enmCol.EigTntRm).Text = Trim(m_sirskData(i).EIG_TNT_RM)                    '営業担当者名
+                    spdObject.Cells(i, enmCol.SirskSyubetu).Text = m_sirskData(i).SIRSK_SYUBETU                       '仕入先種別
+                    spdObject.Cells(i, enmCol.SirskSyubetuNm).Text = MstDef.GetValListNm(MDL_M42_Main.m_listSirskSyubetu, m_sirskData(i).SIRSK_SYUBETU) '仕入先種別
+                    spdObject.Cells(i, enmCol.OyaFl).Text = m_sirskData(i).OYA_FL                              '親相手区分
+                    spdObject.Cells(i, enmCol.OyaFlNm).Text = MstDef.GetValListNm(MDL_M42_Main.m_listSihSiyoKbn, m_sirskData(i).OYA_FL) '親相手区分の表示
+                    spdObject.Cells(i, enmCol.SihskCd).Text = Trim(m_sirskData(i).SIHSK_CD)                      '親仕入先CD
+                    spdObject.Cells(i, enmCol.SimeType).Value = m_sirskData(i).SIME_TYPE                          '締日タイプ
+                    spdObject.Cells(i, enmCol.KaisyuCdTudo).Text = m_sirskData(i).KAISYU_CD_TUDO.Trim                 '回収CD通常
+                    spdObject.Cells(i, enmCol.KaisyuNmTudo).Text = m_sirskData(i).KAISYU_NM_TUDO.Trim                 '回収名通常
+                    spdObject.Cells(i, enmCol.SimeYmd1).Value = m_sirskData(i).SIME_YMD1                          '月次締日
+                    spdObject.Cells(i, enmCol.KaisyuCd1).Text = m_sirskData(i).KAISYU_CD1.Trim                     '回収CD1？
+                    spdObject.Cells(i, enmCol.KaisyuNm1).Text = m_sirskData(i).KAISYU_NM1.Trim                     '回収名1？
+                    spdObject.Cells(i, enmCol.SimeTypeNm).Text = CreateSimeTypeString(i)                            '締区分
+                    spdObject.Cells(i, enmCol.GenkakeFl).Text = m_sirskData(i).GENKAKE_FL                          '減掛区分
+                    spdObject.Cells(i, enmCol.GenkakeFlNm).Text = MstDef.GetValListNm(MDL_M42_Main.m_listGenkakeFl, m_sirskData(i).GENKAKE_FL) '減掛区分の表示
+                    spdObject.Cells(i, enmCol.TesuuryoFl).Text = m_sirskData(i).TESUURYO_FL                         '手数料区分
+                    spdObject.Cells(i, enmCol.TesuuryoFlNm).Text = MstDef.GetValListNm(MDL_M42_Main.m_listTesuuryoFl, m_sirskData(i).TESUURYO_FL) '手数料区分の表示
+                    spdObject.Cells(i, enmCol.TegataSite).Value = m_sirskData(i).TEGATA_SITE                        '手形サイト
+                    spdObject.Cells(i, enmCol.KngHsuFl).Text = m_sirskData(i).KNG_HSU_FL                          '金額端数
+                    spdObject.Cells(i, enmCol.KngHsuFlNm).Text = MstDef.GetValListNm(MDL_M42_Main.m_listKngHsuFL, m_sirskData(i).KNG_HSU_FL) '金額端数の表示
+                    spdObject.Cells(i, enmCol.TaxProcFl).Text = m_sirskData(i).TAX_PROC_FL                         '税計算区分
+                    spdObject.Cells(i, enmCol.TaxProcFlNm).Text = MstDef.GetValListNm(MDL_M42_Main.m_listTaxProcFl, m_sirskData(i).TAX_PROC_FL) '税計算区分の表示
+                    spdObject.Cells(i, enmCol.TaxHsuFl).Text = m_sirskData(i).TAX_HSU_FL                          '消費税端数区分
+                    spdObject.Cells(i, enmCol.TaxHsuFlNm).Text = MstDef.GetValListNm(MDL_M42_Main.m_listTaxHsuFl, m_sirskData(i).TAX_HSU_FL) '消費税端数区分の表示
+                    spdObject.Cells(i, enmCol.KozaCd).Text = Trim(m_sirskData(i).KOZA_CD)                       '銀行口座コード
+                    spdObject.Cells(i, enmCol.KozaNm).Text = Trim(m_sirskData(i).KOZA_NM)                       '銀行口座名
+                    spdObject.Cells(i, enmCol.YayoiHjo).Text = m_sirskData(i).YAYOI_HJO                           '弥生補助
+                    spdObject.Cells(i, enmCol.BugyoTorisk).Text = Trim(m_sirskData(i).BUGYO_TORISK)                  '部課取引先
+                    spdObject.Cells(i, enmCol.DaijinHjo).Text = Trim(m_sirskData(i).DAIJIN_HJO)                    '大人名補助科目
+                    spdObject.Cells(i, enmCol.SousaiTokskCd).Text = Trim(m_sirskData(i).SOUSAI_TOKSK_CD)               '相殺先取引先コード
+                    spdObject.Cells(i, enmCol.SousaiTokskRm).Text = Trim(m_sirskData(i).SOUSAI_TOKSK_RM)               '相殺先取引先名
+                    spdObject.Cells(i, enmCol.TkaSyurui).Text = m_sirskData(i).TKA_SYURUI                          '単価種類
+                    spdObject.Cells(i, enmCol.TkaSyuruiNm).Text = MstDef.GetValListNm(MDL_M42_Main.m_listTkaSyurui, m_sirskData(i).TKA_SYURUI) '単価種類
+                    spdObject.Cells(i, enmCol.TkaKakeRate).Value = m_sirskData(i).TKA_KAKE_RATE                      '単価掛率
+                    spdObject.Cells(i, enmCol.ChuPrnFl).Text = m_sirskData(i).CHU_PRN_FL                          '注文書印刷区分
+                    spdObject.Cells(i, enmCol.ChuPrnFlNm).Text = MstDef.GetValListNm(MDL_M42_Main.m_listChuPrnFl, m_sirskData(i).CHU_PRN_FL) '注文書印刷区分の表示
+                    spdObject.Cells(i, enmCol.SirskBnrCd).Text = Trim(m_sirskData(i).SIRSK_BNR_CD)                  '仕入先分類コード
+                    spdObject.Cells(i, enmCol.SirskBnrNm).Text = Trim(m_sirskData(i).SIRSK_BNR_NM)                  '仕入先分類名
+                    spdObject.Cells(i, enmCol.SirskKbn1).Text = Trim(m_sirskData(i).SIRSK_KBN1)                    '仕入先区分1
+                    spdObject.Cells(i, enmCol.SirskKbn2).Text = Trim(m_sirskData(i).SIRSK_KBN2)                    '仕入先区分2
+                    spdObject.Cells(i, enmCol.SirskKbn3).Text = Trim(m_sirskData(i).SIRSK_KBN3)                    '仕入先区分3
+                    spdObject.Cells(i, enmCol.SirskKbn4).Text = Trim(m_sirskData(i).SIRSK_KBN4)                    '仕入先区分4
+                    spdObject.Cells(i, enmCol.SirskKbn5).Text = Trim(m_sirskData(i).SIRSK_KBN5)                    '仕入先区分5
+                    spdObject.Cells(i, enmCol.SiyoKbn).Text = m_sirskData(i).SIYO_KBN                            '使用区分
+                    spdObject.Cells(i, enmCol.SiyoKbnNm).Text = MstDef.GetValListNm(MDL_M42_Main.m_listSiyoKbn, m_sirskData(i).SIYO_KBN) '使用区分の表示
+                    spdObject.Cells(i, enmCol.FbFl).Text = m_sirskData(i).FB_FL                               'FB区分
+                    spdObject.Cells(i, enmCol.FbFlNm).Text = MstDef.GetValListNm(MDL_M42_Main.m_listFbFl, m_sirskData(i).FB_FL) 'FB区分の表示
+                    spdObject.Cells(i, enmCol.FbBankCd).Text = Trim(m_sirskData(i).FB_BANK_CD)                   '振込元銀行CD
+                    spdObject.Cells(i, enmCol.FbBankNm).Text = Trim(m_sirskData(i).FB_BANK_NM)                   '振込元銀行名
+                    spdObject.Cells(i, enmCol.FbBankKn).Text = Trim(m_sirskData(i).FB_BANK_KN)                   '振込元銀行名カナ
+                    spdObject.Cells(i, enmCol.FbSitenCd).Text = Trim(m_sirskData(i).FB_SITEN_CD)                  '振込元支店CD
+                    spdObject.Cells(i, enmCol.FbSitenNm).Text = Trim(m_sirskData(i).FB_SITEN_NM)                  '振込元支店名
+                    spdObject.Cells(i, enmCol.FbSitenKn).Text = Trim(m_sirskData(i).FB_SITEN_KN)                   '振込元支店カナ
+                    spdObject.Cells(i, enmCol.FbKozaNo).Text = Trim(m_sirskData(i).FB_KOZA_NO)                   '振込元口座番号
+                    spdObject.Cells(i, enmCol.FbKozaSyu).Text = m_sirskData(i).FB_KOZA_SYU                         '振込元口座種別
+                    spdObject.Cells(i, enmCol.FbKozaSyuNm).Text = MstDef.GetValListNm(MDL_M42_Main.m_listFbKozaSyu, m_sirskData(i).FB_KOZA_SYU) '振込元口座種別の表示
+                    spdObject.Cells(i, enmCol.FbKozaKn).Text = Trim(m_sirskData(i).FB_KOZA_KN)                   '振込元口座名
+                    spdObject.Cells(i, enmCol.FbTakoFl).Text = m_sirskData(i).FB_TAKO_FL                          '他行手数料負担区分
+                    spdObject.Cells(i, enmCol.FbTakoFlNm).Text = MstDef.GetValListNm(MDL_M42_Main.m_listFbTakoFl, m_sirskData(i).FB_TAKO_FL) '他行手数料負担の表示
+                    spdObject.Cells(i, enmCol.FbTesuryoFl).Text = m_sirskData(i).FB_TESURYO_FL                         '振込手数料負担区分
+                    spdObject.Cells(i, enmCol.FbTesuryoFlNm).Text = MstDef.GetValListNm(MDL_M42_Main.m_listFbTesuryoFl, m_sirskData(i).FB_TESURYO_FL) '振込手数料負担の表示
+                    spdObject.Cells(i, enmCol.FbTesuryo).Value = CStr(m_sirskData(i).FB_TESURYO)                   '振込手数料
+                    spdObject.Cells(i, enmCol.FbFuriHouFl).Text = m_sirskData(i).FB_FURI_HOU_FL                      '振込方法区分
+                    spdObject.Cells(i, enmCol.FbFuriHouFlNm).Text = MstDef.GetValListNm(MDL_M42_Main.m_listFbFuriHouFl, m_sirskData(i).FB_FURI_HOU_FL) '振込方法の表示
+                    spdObject.Cells(i, enmCol.ShaSimYmd).Text = CreateSeiqSimString(m_sirskData(i).SHA_SIM_YMD)     '支払締日
+                    spdObject.Cells(i, enmCol.TrkYmd).Text = m_sirskData(i).TRK_YMD                              '登録日
+                    spdObject.Cells(i, enmCol.MntYmd).Text = m_sirskData(i).MNT_YMD                              '最終登録日
+                    spdObject.Cells(i, enmCol.Inpman).Text = m_sirskData(i).INPMAN                               '入力者
+                    spdObject.Cells(i, enmCol.Cnter).Value = m_sirskData(i).CNTER                               'カウンタ値
                 Next
 
                 '商品区分，消費税率，消費税区分，特定税率適用可否　入力セルロック
@@ -178,15 +178,15 @@ Partial Public Class FRM_M42_001
             spdObjSirsk = Nothing
 
             'フォーカス位置をセット
-            spdMaster.ActiveSheet.SetActiveCell(0, 4)
+            spdMaster.ActiveSheet.SetActiveCell(0, enmCol.Nm2)
             spdMaster.ShowActiveCell(FarPoint.Win.Spread.VerticalPosition.Top, FarPoint.Win.Spread.HorizontalPosition.Left)
 
-            spdMaster.ActiveSheet.SetActiveCell(0, 1)
+            spdMaster.ActiveSheet.SetActiveCell(0, enmCol.DelBtn)
             spdMaster.ShowActiveCell(FarPoint.Win.Spread.VerticalPosition.Nearest, FarPoint.Win.Spread.HorizontalPosition.Nearest)
 
             'エディタと説明をセット
-            ShowEditor(0, 1)
-            ShowSetumei(0, 1)
+            ShowEditor(0, enmCol.DelBtn)
+            ShowSetumei(0, enmCol.DelBtn)
 
             ' The mode becomes ItiranInit only when every earlier step succeeded.
             SubChangeMode(MyMode.ItiranInit)
@@ -284,7 +284,7 @@ Partial Public Class FRM_M42_001
                         If MessageBox.Show("表示内容を破棄してよろしいですか？", "仕入先登録", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = System.Windows.Forms.DialogResult.No Then
                             '編集エディタ表示
                             If m_curRow < 0 Then
-                                ShowEditor(0, 2)
+                                ShowEditor(0, enmCol.Cd)
                             Else
                                 ShowEditor(m_curRow, m_curCol)
                             End If
@@ -302,11 +302,11 @@ Partial Public Class FRM_M42_001
                     spdMaster.ActiveSheet.SetActiveCell(0, spdMaster.ActiveSheet.FrozenColumnCount + 1)
                     spdMaster.ShowActiveCell(FarPoint.Win.Spread.VerticalPosition.Nearest, FarPoint.Win.Spread.HorizontalPosition.Nearest)
 
-                    spdMaster.ActiveSheet.SetActiveCell(0, 1)
+                    spdMaster.ActiveSheet.SetActiveCell(0, enmCol.DelBtn)
                     spdMaster.ShowActiveCell(FarPoint.Win.Spread.VerticalPosition.Nearest, FarPoint.Win.Spread.HorizontalPosition.Nearest)
 
                     'エディタと説明をセット
-                    ShowEditor(0, 1)
+                    ShowEditor(0, enmCol.DelBtn)
 
                     '説明をクリア
                     lblSetumei.Text = ""
@@ -530,7 +530,7 @@ Partial Public Class FRM_M42_001
                     ' Only columns 2 to 66 are copied, which is 65 cells. The code in column 2 is
                     ' copied too. The check box in column 1 is not copied, nor are the transfer
                     ' fields, dates, input user and counter from column 67 onward.
-                    For intColIdx As Integer = 2 To 66
+                    For intColIdx As Integer = enmCol.Cd To enmCol.SiyoKbnNm
                         spdObject.Cells(intRowTo, intColIdx).Value = spdObject.Cells(intRowFr, intColIdx).Value
                     Next intColIdx
 
@@ -546,15 +546,15 @@ Partial Public Class FRM_M42_001
                     'スプレッドの行を黄色にする 金額合計行以外
                     spdObject.RowHeader.Rows(intRowTo).BackColor = FK01.gcolorChangeRow
 
-                    spdMaster.ActiveSheet.SetActiveCell(intRowTo, 6)
+                    spdMaster.ActiveSheet.SetActiveCell(intRowTo, enmCol.Rm)
                     spdMaster.ShowActiveCell(FarPoint.Win.Spread.VerticalPosition.Top, FarPoint.Win.Spread.HorizontalPosition.Left)
 
-                    spdMaster.ActiveSheet.SetActiveCell(intRowTo, 1)
+                    spdMaster.ActiveSheet.SetActiveCell(intRowTo, enmCol.DelBtn)
                     spdMaster.ShowActiveCell(FarPoint.Win.Spread.VerticalPosition.Nearest, FarPoint.Win.Spread.HorizontalPosition.Nearest)
 
                     'エディタと説明をセット
-                    ShowEditor(intRowTo, 2)
-                    ShowSetumei(intRowTo, 2)
+                    ShowEditor(intRowTo, enmCol.Cd)
+                    ShowSetumei(intRowTo, enmCol.Cd)
 
                     spdObject = Nothing
 

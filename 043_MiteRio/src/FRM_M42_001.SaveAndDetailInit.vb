@@ -67,80 +67,80 @@ Partial Public Class FRM_M42_001
                             If datLine.KousinSiji <> MstDef.defKousin.Skip Then
                                 ' For deletions only CD and JIGYOU_CD are read from the grid. The
                                 ' other fields keep the values Initialize gave them.
-                                datLine.CD = .Cells(i, 2).Text
-                                datLine.JIGYOU_CD = .Cells(i, 21).Text
+                                datLine.CD = .Cells(i, enmCol.Cd).Text
+                                datLine.JIGYOU_CD = .Cells(i, enmCol.JigyouCd).Text
 
                                 If datLine.KousinSiji = MstDef.defKousin.Add Or datLine.KousinSiji = MstDef.defKousin.Upd Then
-                                    datLine.NM1 = .Cells(i, 3).Text              '     仕入先名１
-                                    datLine.NM2 = .Cells(i, 4).Text              '     仕入先名２
-                                    datLine.KEISYO_NM = .Cells(i, 5).Text   '     敬称名
-                                    datLine.RM = .Cells(i, 6).Text                '     略称
-                                    datLine.POST_NO = .Cells(i, 7).Text       '     郵便番号
-                                    datLine.ADR1 = .Cells(i, 8).Text            '     住所１
-                                    datLine.ADR2 = .Cells(i, 9).Text            '     住所２
-                                    datLine.TELNO = .Cells(i, 10).Text          '     電話番号
-                                    datLine.FAXNO = .Cells(i, 11).Text          '     FAX番号
-                                    datLine.MAIL = .Cells(i, 12).Text            '     Ｅ－Ｍａｉｌアドレス
-                                    datLine.URL = .Cells(i, 13).Text              'UＲＬ
-                                    datLine.BIKOU = .Cells(i, 14).Text          '     備考１
-                                    datLine.BIKOU2 = .Cells(i, 15).Text        '     備考２
-                                    datLine.BIKOU3 = .Cells(i, 16).Text        '     備考３
-                                    datLine.KM = .Cells(i, 17).Text                '     カナ名
-                                    datLine.GOTANTOU = .Cells(i, 18).Text    '     御担当者
+                                    datLine.NM1 = .Cells(i, enmCol.Nm1).Text              '     仕入先名１
+                                    datLine.NM2 = .Cells(i, enmCol.Nm2).Text              '     仕入先名２
+                                    datLine.KEISYO_NM = .Cells(i, enmCol.KeisyoNm).Text   '     敬称名
+                                    datLine.RM = .Cells(i, enmCol.Rm).Text                '     略称
+                                    datLine.POST_NO = .Cells(i, enmCol.PostNo).Text       '     郵便番号
+                                    datLine.ADR1 = .Cells(i, enmCol.Adr1).Text            '     住所１
+                                    datLine.ADR2 = .Cells(i, enmCol.Adr2).Text            '     住所２
+                                    datLine.TELNO = .Cells(i, enmCol.Telno).Text          '     電話番号
+                                    datLine.FAXNO = .Cells(i, enmCol.Faxno).Text          '     FAX番号
+                                    datLine.MAIL = .Cells(i, enmCol.Mail).Text            '     Ｅ－Ｍａｉｌアドレス
+                                    datLine.URL = .Cells(i, enmCol.Url).Text              'UＲＬ
+                                    datLine.BIKOU = .Cells(i, enmCol.Bikou).Text          '     備考１
+                                    datLine.BIKOU2 = .Cells(i, enmCol.Bikou2).Text        '     備考２
+                                    datLine.BIKOU3 = .Cells(i, enmCol.Bikou3).Text        '     備考３
+                                    datLine.KM = .Cells(i, enmCol.Km).Text                '     カナ名
+                                    datLine.GOTANTOU = .Cells(i, enmCol.Gotantou).Text    '     御担当者
                                     ' Column indexes are tied to the grid layout, not to field
                                     ' order; SIYO_KBN comes from column 65. Moving a grid column
                                     ' changes what each field receives.
-                                    datLine.SIYO_KBN = .Cells(i, 65).Value          '     使用区分
-                                    datLine.JIGYOU_CD = .Cells(i, 21).Text            '     事業所コード
-                                    datLine.EIG_TNT_CD = .Cells(i, 19).Text          '     営業担当者コード
-                                    datLine.OYA_FL = .Cells(i, 23).Value                '     親フラグ
-                                    datLine.SIHSK_CD = .Cells(i, 25).Text     '     支払先コード
-                                    datLine.SIME_TYPE = .Cells(i, 26).Value        '     締めタイプ
-                                    datLine.KAISYU_CD_TUDO = .Cells(i, 28).Text '     回収区分コード（締め：都度）
-                                    datLine.SIME_YMD1 = .Cells(i, 30).Value             '     締め日１
-                                    datLine.KAISYU_CD1 = .Cells(i, 31).Text '     回収区分コード１
-                                    datLine.GENKAKE_FL = .Cells(i, 33).Value       '     現掛フラグ
-                                    datLine.TESUURYO_FL = .Cells(i, 35).Value        '     手数料フラグ
-                                    datLine.TEGATA_SITE = .Cells(i, 37).Value              '     手形サイト
-                                    datLine.SIRSK_SYUBETU = .Cells(i, 38).Value '     仕入先種別
-                                    datLine.KNG_HSU_FL = .Cells(i, 40).Value        '     金額端数処理フラグ
-                                    datLine.TAX_PROC_FL = .Cells(i, 42).Value      '     消費税処理フラグ
-                                    datLine.TAX_HSU_FL = .Cells(i, 44).Value       '     消費税端数処理フラグ
-                                    datLine.KOZA_CD = .Cells(i, 46).Text              '     口座コード
-                                    datLine.YAYOI_HJO = .Cells(i, 48).Text          '     弥生補助科目
-                                    datLine.BUGYO_TORISK = .Cells(i, 49).Text    '     部課担当
-                                    datLine.DAIJIN_HJO = .Cells(i, 50).Text        '     代金補助
-                                    datLine.SOUSAI_TOKSK_CD = .Cells(i, 51).Text '     相殺取引先コード
-                                    datLine.TKA_SYURUI = .Cells(i, 53).Value       '     単価種類
-                                    datLine.TKA_KAKE_RATE = .Cells(i, 55).Value       '     単価掛率
-                                    datLine.CHU_PRN_FL = .Cells(i, 56).Value        '     注文書印刷フラグ
-                                    datLine.SIRSK_BNR_CD = .Cells(i, 58).Text     '     仕入先分類コード
+                                    datLine.SIYO_KBN = .Cells(i, enmCol.SiyoKbn).Value          '     使用区分
+                                    datLine.JIGYOU_CD = .Cells(i, enmCol.JigyouCd).Text            '     事業所コード
+                                    datLine.EIG_TNT_CD = .Cells(i, enmCol.EigTntCd).Text          '     営業担当者コード
+                                    datLine.OYA_FL = .Cells(i, enmCol.OyaFl).Value                '     親フラグ
+                                    datLine.SIHSK_CD = .Cells(i, enmCol.SihskCd).Text     '     支払先コード
+                                    datLine.SIME_TYPE = .Cells(i, enmCol.SimeType).Value        '     締めタイプ
+                                    datLine.KAISYU_CD_TUDO = .Cells(i, enmCol.KaisyuCdTudo).Text '     回収区分コード（締め：都度）
+                                    datLine.SIME_YMD1 = .Cells(i, enmCol.SimeYmd1).Value             '     締め日１
+                                    datLine.KAISYU_CD1 = .Cells(i, enmCol.KaisyuCd1).Text '     回収区分コード１
+                                    datLine.GENKAKE_FL = .Cells(i, enmCol.GenkakeFl).Value       '     現掛フラグ
+                                    datLine.TESUURYO_FL = .Cells(i, enmCol.TesuuryoFl).Value        '     手数料フラグ
+                                    datLine.TEGATA_SITE = .Cells(i, enmCol.TegataSite).Value              '     手形サイト
+                                    datLine.SIRSK_SYUBETU = .Cells(i, enmCol.SirskSyubetu).Value '     仕入先種別
+                                    datLine.KNG_HSU_FL = .Cells(i, enmCol.KngHsuFl).Value        '     金額端数処理フラグ
+                                    datLine.TAX_PROC_FL = .Cells(i, enmCol.TaxProcFl).Value      '     消費税処理フラグ
+                                    datLine.TAX_HSU_FL = .Cells(i, enmCol.TaxHsuFl).Value       '     消費税端数処理フラグ
+                                    datLine.KOZA_CD = .Cells(i, enmCol.KozaCd).Text              '     口座コード
+                                    datLine.YAYOI_HJO = .Cells(i, enmCol.YayoiHjo).Text          '     弥生補助科目
+                                    datLine.BUGYO_TORISK = .Cells(i, enmCol.BugyoTorisk).Text    '     部課担当
+                                    datLine.DAIJIN_HJO = .Cells(i, enmCol.DaijinHjo).Text        '     代金補助
+                                    datLine.SOUSAI_TOKSK_CD = .Cells(i, enmCol.SousaiTokskCd).Text '     相殺取引先コード
+                                    datLine.TKA_SYURUI = .Cells(i, enmCol.TkaSyurui).Value       '     単価種類
+                                    datLine.TKA_KAKE_RATE = .Cells(i, enmCol.TkaKakeRate).Value       '     単価掛率
+                                    datLine.CHU_PRN_FL = .Cells(i, enmCol.ChuPrnFl).Value        '     注文書印刷フラグ
+                                    datLine.SIRSK_BNR_CD = .Cells(i, enmCol.SirskBnrCd).Text     '     仕入先分類コード
 
                                     '     マスク仕入先区分
-                                    datLine.SIRSK_KBN1 = .Cells(i, 60).Text '     仕入先区分1
-                                    datLine.SIRSK_KBN2 = .Cells(i, 61).Text '     仕入先区分2
-                                    datLine.SIRSK_KBN3 = .Cells(i, 62).Text '     仕入先区分3       
-                                    datLine.SIRSK_KBN4 = .Cells(i, 63).Text '     仕入先区分4       
-                                    datLine.SIRSK_KBN5 = .Cells(i, 64).Text '     仕入先区分5       
+                                    datLine.SIRSK_KBN1 = .Cells(i, enmCol.SirskKbn1).Text '     仕入先区分1
+                                    datLine.SIRSK_KBN2 = .Cells(i, enmCol.SirskKbn2).Text '     仕入先区分2
+                                    datLine.SIRSK_KBN3 = .Cells(i, enmCol.SirskKbn3).Text '     仕入先区分3       
+                                    datLine.SIRSK_KBN4 = .Cells(i, enmCol.SirskKbn4).Text '     仕入先区分4       
+                                    datLine.SIRSK_KBN5 = .Cells(i, enmCol.SirskKbn5).Text '     仕入先区分5       
 
                                     '     手動決済関連
-                                    datLine.FB_FL = .Cells(i, 67).Value
-                                    datLine.FB_BANK_CD = .Cells(i, 69).Text
-                                    datLine.FB_BANK_NM = .Cells(i, 70).Text
-                                    datLine.FB_BANK_KN = .Cells(i, 71).Text
-                                    datLine.FB_SITEN_CD = .Cells(i, 72).Text
-                                    datLine.FB_SITEN_NM = .Cells(i, 73).Text
-                                    datLine.FB_SITEN_KN = .Cells(i, 74).Text
-                                    datLine.FB_KOZA_NO = .Cells(i, 75).Text
-                                    datLine.FB_KOZA_SYU = .Cells(i, 76).Value
-                                    datLine.FB_KOZA_KN = .Cells(i, 78).Text
-                                    datLine.FB_TAKO_FL = .Cells(i, 79).Value
-                                    datLine.FB_TESURYO_FL = .Cells(i, 81).Value
-                                    datLine.FB_TESURYO = .Cells(i, 83).Value
-                                    datLine.FB_FURI_HOU_FL = .Cells(i, 84).Value
+                                    datLine.FB_FL = .Cells(i, enmCol.FbFl).Value
+                                    datLine.FB_BANK_CD = .Cells(i, enmCol.FbBankCd).Text
+                                    datLine.FB_BANK_NM = .Cells(i, enmCol.FbBankNm).Text
+                                    datLine.FB_BANK_KN = .Cells(i, enmCol.FbBankKn).Text
+                                    datLine.FB_SITEN_CD = .Cells(i, enmCol.FbSitenCd).Text
+                                    datLine.FB_SITEN_NM = .Cells(i, enmCol.FbSitenNm).Text
+                                    datLine.FB_SITEN_KN = .Cells(i, enmCol.FbSitenKn).Text
+                                    datLine.FB_KOZA_NO = .Cells(i, enmCol.FbKozaNo).Text
+                                    datLine.FB_KOZA_SYU = .Cells(i, enmCol.FbKozaSyu).Value
+                                    datLine.FB_KOZA_KN = .Cells(i, enmCol.FbKozaKn).Text
+                                    datLine.FB_TAKO_FL = .Cells(i, enmCol.FbTakoFl).Value
+                                    datLine.FB_TESURYO_FL = .Cells(i, enmCol.FbTesuryoFl).Value
+                                    datLine.FB_TESURYO = .Cells(i, enmCol.FbTesuryo).Value
+                                    datLine.FB_FURI_HOU_FL = .Cells(i, enmCol.FbFuriHouFl).Value
                                     ' INPMAN always comes from gstrInpMan, never from the grid.
                                     datLine.INPMAN = gstrInpMan
-                                    datLine.CNTER = .Cells(i, 90).Value                  '回数
+                                    datLine.CNTER = .Cells(i, enmCol.Cnter).Value                  '回数
                                 End If
 
                                 ' The log is written before SirskWriteList runs. An entry remains
@@ -395,7 +395,7 @@ Partial Public Class FRM_M42_001
         '　戻値：なし
         '
 
-        If m_curCol = 27 AndAlso cboItiranCombo.SelectedIndex = 1 Then
+        If m_curCol = enmCol.SimeTypeNm AndAlso cboItiranCombo.SelectedIndex = 1 Then
             ' Only column 27 combined with the second list entry opens the sub screen. Every other
             ' column or entry does nothing here.
             ShowSimeTypeSubGamen()
