@@ -32,121 +32,121 @@ Partial Public Class FRM_M42_001
             objSheet.AddRows(objSheet.RowCount, 1)
             Dim iLastRow As Integer = objSheet.RowCount - 1
 
-            objSheet.Cells(iLastRow, 1).StyleName = C_STYLENAME_DELCHK
+            objSheet.Cells(iLastRow, enmCol.DelBtn).StyleName = C_STYLENAME_DELCHK
             ' The range style is applied to columns 2 through the last column first, and the lines
             ' below then override single columns; reversing the order would reset those columns to
             ' plain text.
-            objSheet.Cells(iLastRow, 2, iLastRow, objSheet.ColumnCount - 1).StyleName = C_STYLENAME_TEXT
-            objSheet.Cells(iLastRow, 37).StyleName = C_STYLENAME_INTEGER
-            objSheet.Cells(iLastRow, 55).StyleName = C_STYLENAME_INTEGER
-            objSheet.Cells(iLastRow, 83).StyleName = C_STYLENAME_INTEGER
-            objSheet.Cells(iLastRow, 90).StyleName = C_STYLENAME_INTEGER
-            objSheet.Cells(iLastRow, 49).StyleName = C_STYLENAME_TEXT_RIGHT
-            objSheet.Cells(iLastRow, 50).StyleName = C_STYLENAME_TEXT_RIGHT
+            objSheet.Cells(iLastRow, enmCol.Cd, iLastRow, objSheet.ColumnCount - 1).StyleName = C_STYLENAME_TEXT
+            objSheet.Cells(iLastRow, enmCol.TegataSite).StyleName = C_STYLENAME_INTEGER
+            objSheet.Cells(iLastRow, enmCol.TkaKakeRate).StyleName = C_STYLENAME_INTEGER
+            objSheet.Cells(iLastRow, enmCol.FbTesuryo).StyleName = C_STYLENAME_INTEGER
+            objSheet.Cells(iLastRow, enmCol.Cnter).StyleName = C_STYLENAME_INTEGER
+            objSheet.Cells(iLastRow, enmCol.BugyoTorisk).StyleName = C_STYLENAME_TEXT_RIGHT
+            objSheet.Cells(iLastRow, enmCol.DaijinHjo).StyleName = C_STYLENAME_TEXT_RIGHT
 
             '事業所
-            objSheet.Cells(iLastRow, 21).Text = cboItiranJigyou.SelectedItem.Tag.ToString()
+            objSheet.Cells(iLastRow, enmCol.JigyouCd).Text = cboItiranJigyou.SelectedItem.Tag.ToString()
             ' This throws if no office is selected in cboItiranJigyou; the Catch shows the message
             ' and the appended row is left in place.
-            objSheet.Cells(iLastRow, 22).Text = cboItiranJigyou.SelectedItem.Text
+            objSheet.Cells(iLastRow, enmCol.JigyouRm).Text = cboItiranJigyou.SelectedItem.Text
 
             '仕入先分類コード
             Dim WK_STR As String = m_DefaultSirskBnrCd
-            objSheet.Cells(iLastRow, 58).Text = WK_STR
+            objSheet.Cells(iLastRow, enmCol.SirskBnrCd).Text = WK_STR
             txtSirskBnrCd.Text = WK_STR
             ' Column 59 is copied from lblSirskBnrNm after CdCheck runs on the default code, so
             ' the copy must stay below this call to pick up the label as it stands after the
             ' check.
             txtSirskBnrCd.CdCheck()
-            objSheet.Cells(iLastRow, 59).Text = lblSirskBnrNm.Text
+            objSheet.Cells(iLastRow, enmCol.SirskBnrNm).Text = lblSirskBnrNm.Text
             '仕入先種別
             WK_STR = CStr(0)
             ' The numeric cells 37, 55 and 83 are set through Value so that the integer-styled
             ' cell holds a number; column 90 is set through Text instead.
-            objSheet.Cells(iLastRow, 38).Text = WK_STR
-            objSheet.Cells(iLastRow, 39).Text = MstDef.GetValListNm(m_listSirskSyubetu, WK_STR)
+            objSheet.Cells(iLastRow, enmCol.SirskSyubetu).Text = WK_STR
+            objSheet.Cells(iLastRow, enmCol.SirskSyubetuNm).Text = MstDef.GetValListNm(m_listSirskSyubetu, WK_STR)
             '使用区分（初期値：使用する）
             WK_STR = CStr(FKDef.genmSiyoKbn.SiyoOn)
-            objSheet.Cells(iLastRow, 23).Text = WK_STR
-            objSheet.Cells(iLastRow, 24).Text = MstDef.GetValListNm(m_listSihSiyoKbn, WK_STR)
-            objSheet.Cells(iLastRow, 26).Text = CStr(0)
-            objSheet.Cells(iLastRow, 30).Text = "99"
+            objSheet.Cells(iLastRow, enmCol.OyaFl).Text = WK_STR
+            objSheet.Cells(iLastRow, enmCol.OyaFlNm).Text = MstDef.GetValListNm(m_listSihSiyoKbn, WK_STR)
+            objSheet.Cells(iLastRow, enmCol.SimeType).Text = CStr(0)
+            objSheet.Cells(iLastRow, enmCol.SimeYmd1).Text = "99"
             ' Columns 26 and 30 are filled before column 27 is built from the row index, so
             ' anything it reads from this row already holds those defaults.
-            objSheet.Cells(iLastRow, 27).Text = CreateSimeTypeString(iLastRow)
+            objSheet.Cells(iLastRow, enmCol.SimeTypeNm).Text = CreateSimeTypeString(iLastRow)
             '現掛区分
             WK_STR = CStr(1)
-            objSheet.Cells(iLastRow, 33).Text = WK_STR
-            objSheet.Cells(iLastRow, 34).Text = MstDef.GetValListNm(m_listGenkakeFl, WK_STR)
+            objSheet.Cells(iLastRow, enmCol.GenkakeFl).Text = WK_STR
+            objSheet.Cells(iLastRow, enmCol.GenkakeFlNm).Text = MstDef.GetValListNm(m_listGenkakeFl, WK_STR)
             '手数料負担区分
             WK_STR = CStr(FKDef.genmTesuuryoFl.Sakihou)
-            objSheet.Cells(iLastRow, 35).Text = WK_STR
-            objSheet.Cells(iLastRow, 36).Text = MstDef.GetValListNm(m_listTesuuryoFl, WK_STR)
+            objSheet.Cells(iLastRow, enmCol.TesuuryoFl).Text = WK_STR
+            objSheet.Cells(iLastRow, enmCol.TesuuryoFlNm).Text = MstDef.GetValListNm(m_listTesuuryoFl, WK_STR)
             '手形サイト
-            objSheet.Cells(iLastRow, 37).Value = 0
+            objSheet.Cells(iLastRow, enmCol.TegataSite).Value = 0
             '金額端数区分
             WK_STR = CStr(FKDef.genmKngHsuFl.Kirisute)
-            objSheet.Cells(iLastRow, 40).Text = WK_STR
-            objSheet.Cells(iLastRow, 41).Text = MstDef.GetValListNm(m_listKngHsuFL, WK_STR)
+            objSheet.Cells(iLastRow, enmCol.KngHsuFl).Text = WK_STR
+            objSheet.Cells(iLastRow, enmCol.KngHsuFlNm).Text = MstDef.GetValListNm(m_listKngHsuFL, WK_STR)
             '税処理区分
-            objSheet.Cells(iLastRow, 42).Text = CStr(typSirsk.TAX_PROC_FL)
-            objSheet.Cells(iLastRow, 43).Text = MstDef.GetValListNm(m_listTaxProcFl, CInt(typSirsk.TAX_PROC_FL))
+            objSheet.Cells(iLastRow, enmCol.TaxProcFl).Text = CStr(typSirsk.TAX_PROC_FL)
+            objSheet.Cells(iLastRow, enmCol.TaxProcFlNm).Text = MstDef.GetValListNm(m_listTaxProcFl, CInt(typSirsk.TAX_PROC_FL))
             '税端数区分
             WK_STR = CStr(FKDef.genmTaxHsuFl.Kirisute)
-            objSheet.Cells(iLastRow, 44).Text = WK_STR
-            objSheet.Cells(iLastRow, 45).Text = MstDef.GetValListNm(m_listTaxHsuFl, WK_STR)
+            objSheet.Cells(iLastRow, enmCol.TaxHsuFl).Text = WK_STR
+            objSheet.Cells(iLastRow, enmCol.TaxHsuFlNm).Text = MstDef.GetValListNm(m_listTaxHsuFl, WK_STR)
             '単価種類
             WK_STR = CStr(1)
-            objSheet.Cells(iLastRow, 53).Text = WK_STR
-            objSheet.Cells(iLastRow, 54).Text = MstDef.GetValListNm(m_listTkaSyurui, WK_STR)
+            objSheet.Cells(iLastRow, enmCol.TkaSyurui).Text = WK_STR
+            objSheet.Cells(iLastRow, enmCol.TkaSyuruiNm).Text = MstDef.GetValListNm(m_listTkaSyurui, WK_STR)
             '単価掛率
-            objSheet.Cells(iLastRow, 55).Value = 100
+            objSheet.Cells(iLastRow, enmCol.TkaKakeRate).Value = 100
             '注文書種類
             WK_STR = CStr(1)
-            objSheet.Cells(iLastRow, 56).Text = WK_STR
-            objSheet.Cells(iLastRow, 57).Text = MstDef.GetValListNm(m_listChuPrnFl, WK_STR)
+            objSheet.Cells(iLastRow, enmCol.ChuPrnFl).Text = WK_STR
+            objSheet.Cells(iLastRow, enmCol.ChuPrnFlNm).Text = MstDef.GetValListNm(m_listChuPrnFl, WK_STR)
             '使用区分
             WK_STR = CStr(FKDef.genmSiyoKbn.SiyoOn)
-            objSheet.Cells(iLastRow, 65).Text = WK_STR
-            objSheet.Cells(iLastRow, 66).Text = MstDef.GetValListNm(m_listSiyoKbn, WK_STR)
+            objSheet.Cells(iLastRow, enmCol.SiyoKbn).Text = WK_STR
+            objSheet.Cells(iLastRow, enmCol.SiyoKbnNm).Text = MstDef.GetValListNm(m_listSiyoKbn, WK_STR)
             'FB作成区分
             WK_STR = CStr(FKDef.genmFbFl.Sinai)
-            objSheet.Cells(iLastRow, 67).Text = WK_STR
-            objSheet.Cells(iLastRow, 68).Text = MstDef.GetValListNm(m_listFbFl, WK_STR)
+            objSheet.Cells(iLastRow, enmCol.FbFl).Text = WK_STR
+            objSheet.Cells(iLastRow, enmCol.FbFlNm).Text = MstDef.GetValListNm(m_listFbFl, WK_STR)
             'FB他行区分
             WK_STR = CStr(2)
-            objSheet.Cells(iLastRow, 79).Text = WK_STR
-            objSheet.Cells(iLastRow, 80).Text = MstDef.GetValListNm(m_listFbTakoFl, WK_STR)
+            objSheet.Cells(iLastRow, enmCol.FbTakoFl).Text = WK_STR
+            objSheet.Cells(iLastRow, enmCol.FbTakoFlNm).Text = MstDef.GetValListNm(m_listFbTakoFl, WK_STR)
             'FB手数料計算区分
             WK_STR = CStr(0)
-            objSheet.Cells(iLastRow, 81).Text = WK_STR
-            objSheet.Cells(iLastRow, 82).Text = MstDef.GetValListNm(m_listFbTesuryoFl, WK_STR)
+            objSheet.Cells(iLastRow, enmCol.FbTesuryoFl).Text = WK_STR
+            objSheet.Cells(iLastRow, enmCol.FbTesuryoFlNm).Text = MstDef.GetValListNm(m_listFbTesuryoFl, WK_STR)
             'FB振込方法
             WK_STR = CStr(0)
-            objSheet.Cells(iLastRow, 84).Text = WK_STR
-            objSheet.Cells(iLastRow, 85).Text = MstDef.GetValListNm(m_listFbFuriHouFl, WK_STR)
+            objSheet.Cells(iLastRow, enmCol.FbFuriHouFl).Text = WK_STR
+            objSheet.Cells(iLastRow, enmCol.FbFuriHouFlNm).Text = MstDef.GetValListNm(m_listFbFuriHouFl, WK_STR)
             'FB取引口座種別
             WK_STR = CStr(FKDef.genmKozaSyu.Toza)
-            objSheet.Cells(iLastRow, 76).Text = WK_STR
-            objSheet.Cells(iLastRow, 77).Text = MstDef.GetValListNm(m_listFbKozaSyu, WK_STR)
+            objSheet.Cells(iLastRow, enmCol.FbKozaSyu).Text = WK_STR
+            objSheet.Cells(iLastRow, enmCol.FbKozaSyuNm).Text = MstDef.GetValListNm(m_listFbKozaSyu, WK_STR)
             'FB手数料
-            objSheet.Cells(iLastRow, 83).Value = 0
+            objSheet.Cells(iLastRow, enmCol.FbTesuryo).Value = 0
             '最終支払締切日
-            objSheet.Cells(iLastRow, 86).Text = CreateSeiqSimString("")
+            objSheet.Cells(iLastRow, enmCol.ShaSimYmd).Text = CreateSeiqSimString("")
             '更新回数
-            objSheet.Cells(iLastRow, 90).Text = "0"
+            objSheet.Cells(iLastRow, enmCol.Cnter).Text = "0"
             ' Initialize(True) runs after the fixed defaults above, so columns 40 to 45 end up
             ' holding the structure's values and replace what was written earlier; column 5 takes
             ' the honorific only from here. Move any default for these columns below this call or
             ' it will be overwritten.
             typSirsk.Initialize(True)
-            objSheet.Cells(iLastRow, 5).Text = typSirsk.KEISYO_NM
-            objSheet.Cells(iLastRow, 42).Text = CStr(typSirsk.TAX_PROC_FL)
-            objSheet.Cells(iLastRow, 43).Text = MstDef.GetValListNm(m_listTaxProcFl, CInt(typSirsk.TAX_PROC_FL))
-            objSheet.Cells(iLastRow, 44).Text = CStr(typSirsk.TAX_HSU_FL)
-            objSheet.Cells(iLastRow, 45).Text = MstDef.GetValListNm(m_listTaxHsuFl, CInt(typSirsk.TAX_HSU_FL))
-            objSheet.Cells(iLastRow, 40).Text = CStr(typSirsk.KNG_HSU_FL)
-            objSheet.Cells(iLastRow, 41).Text = MstDef.GetValListNm(m_listKngHsuFL, CInt(typSirsk.KNG_HSU_FL))
+            objSheet.Cells(iLastRow, enmCol.KeisyoNm).Text = typSirsk.KEISYO_NM
+            objSheet.Cells(iLastRow, enmCol.TaxProcFl).Text = CStr(typSirsk.TAX_PROC_FL)
+            objSheet.Cells(iLastRow, enmCol.TaxProcFlNm).Text = MstDef.GetValListNm(m_listTaxProcFl, CInt(typSirsk.TAX_PROC_FL))
+            objSheet.Cells(iLastRow, enmCol.TaxHsuFl).Text = CStr(typSirsk.TAX_HSU_FL)
+            objSheet.Cells(iLastRow, enmCol.TaxHsuFlNm).Text = MstDef.GetValListNm(m_listTaxHsuFl, CInt(typSirsk.TAX_HSU_FL))
+            objSheet.Cells(iLastRow, enmCol.KngHsuFl).Text = CStr(typSirsk.KNG_HSU_FL)
+            objSheet.Cells(iLastRow, enmCol.KngHsuFlNm).Text = MstDef.GetValListNm(m_listKngHsuFL, CInt(typSirsk.KNG_HSU_FL))
 
             'カスタム------------------------------------------------------------------
             If (SetSpdCellLock(iLastRow, iLastRow, strMSG) < 0) Then
@@ -328,86 +328,86 @@ Partial Public Class FRM_M42_001
         ' or 80, so it gets the grid's help text.
         If sender Is txtCd Then
             'コード
-            ShowSetumei(0, 2)
+            ShowSetumei(0, enmCol.Cd)
 
         ElseIf sender Is txtNm1 Then
             '名称１
-            ShowSetumei(0, 3)
+            ShowSetumei(0, enmCol.Nm1)
             ' While txtNm1 has focus, the IME reading of what is typed goes to txtKm. It is set on
             ' each Enter so that whichever name box has focus feeds the same reading field.
             ImeComp.SetReadingStringOutput(txtNm1, New GrapeCity.Win.Editors.ReadingStringOutput(txtKm, GrapeCity.Win.Editors.ReadingStringOutputMode.Katakana))
 
         ElseIf sender Is txtNm2 Then
             '名称２
-            ShowSetumei(0, 4)
+            ShowSetumei(0, enmCol.Nm2)
             ' txtNm2 also feeds its reading into txtKm, the same target as txtNm1.
             ImeComp.SetReadingStringOutput(txtNm2, New GrapeCity.Win.Editors.ReadingStringOutput(txtKm, GrapeCity.Win.Editors.ReadingStringOutputMode.Katakana))
 
         ElseIf sender Is cboKeisyoNm Then
             '敬称
-            ShowSetumei(0, 5)
+            ShowSetumei(0, enmCol.KeisyoNm)
 
         ElseIf sender Is txtRm Then
             '略名
-            ShowSetumei(0, 6)
+            ShowSetumei(0, enmCol.Rm)
 
         ElseIf sender Is txtPostNo Then
             '郵便番号
-            ShowSetumei(0, 7)
+            ShowSetumei(0, enmCol.PostNo)
 
         ElseIf sender Is txtAdr1 Then
             '住所１
-            ShowSetumei(0, 8)
+            ShowSetumei(0, enmCol.Adr1)
 
         ElseIf sender Is txtAdr2 Then
             '住所２
-            ShowSetumei(0, 9)
+            ShowSetumei(0, enmCol.Adr2)
 
         ElseIf sender Is txtTelno Then
             '電話番号
-            ShowSetumei(0, 10)
+            ShowSetumei(0, enmCol.Telno)
 
         ElseIf sender Is txtFaxno Then
             'FAX
-            ShowSetumei(0, 11)
+            ShowSetumei(0, enmCol.Faxno)
 
         ElseIf sender Is txtMail Then
             'メール
-            ShowSetumei(0, 12)
+            ShowSetumei(0, enmCol.Mail)
 
         ElseIf sender Is txtUrl Then
             'URL
-            ShowSetumei(0, 13)
+            ShowSetumei(0, enmCol.Url)
 
         ElseIf sender Is txtBikou Then
             '備考
-            ShowSetumei(0, 14)
+            ShowSetumei(0, enmCol.Bikou)
 
         ElseIf sender Is txtBikou2 Then
             '備考2
-            ShowSetumei(0, 15)
+            ShowSetumei(0, enmCol.Bikou2)
 
         ElseIf sender Is txtBikou3 Then
             '備考3
-            ShowSetumei(0, 16)
+            ShowSetumei(0, enmCol.Bikou3)
 
         ElseIf sender Is txtKm Then
             '正式名称
-            ShowSetumei(0, 17)
+            ShowSetumei(0, enmCol.Km)
 
         ElseIf sender Is txtGotantou Then
             '先方担当者
-            ShowSetumei(0, 18)
+            ShowSetumei(0, enmCol.Gotantou)
         ElseIf sender Is cboSiyoKbn Then
             '使用区分
-            ShowSetumei(0, 65)
+            ShowSetumei(0, enmCol.SiyoKbn)
         ElseIf sender Is cboJigyou Then
             '事業所
-            ShowSetumei(0, 22)
+            ShowSetumei(0, enmCol.JigyouRm)
 
         ElseIf sender Is txtEigTntCd Then
             '営業担当
-            ShowSetumei(0, 19)
+            ShowSetumei(0, enmCol.EigTntCd)
 
         ElseIf sender Is chkOyaFl Then
             '支払先フラグ
@@ -415,7 +415,7 @@ Partial Public Class FRM_M42_001
 
         ElseIf sender Is txtSihskCd Then
             '支払先
-            ShowSetumei(0, 25)
+            ShowSetumei(0, enmCol.SihskCd)
 
         ElseIf sender Is radSimeTuki OrElse sender Is radSimeTudo Then
             '締込形式
@@ -444,52 +444,52 @@ Partial Public Class FRM_M42_001
 
         ElseIf sender Is cboGenkakeFl Then
             '現掛区分
-            ShowSetumei(0, 34)
+            ShowSetumei(0, enmCol.GenkakeFlNm)
         ElseIf sender Is cboTesuuryoFl Then
             '手数料負担区分
-            ShowSetumei(0, 36)
+            ShowSetumei(0, enmCol.TesuuryoFlNm)
         ElseIf sender Is txtTegataSite Then
             '手形サイト
-            ShowSetumei(0, 37)
+            ShowSetumei(0, enmCol.TegataSite)
         ElseIf sender Is cboSirskSyubetu Then
             '仕入先種別
-            ShowSetumei(0, 39)
+            ShowSetumei(0, enmCol.SirskSyubetuNm)
         ElseIf sender Is cboKngHsuFl Then
             '金額端数区分
-            ShowSetumei(0, 41)
+            ShowSetumei(0, enmCol.KngHsuFlNm)
         ElseIf sender Is cboTaxProcFl Then
             '税処理区分
-            ShowSetumei(0, 43)
+            ShowSetumei(0, enmCol.TaxProcFlNm)
         ElseIf sender Is cboTaxHsuFl Then
             '税端数処理区分
-            ShowSetumei(0, 45)
+            ShowSetumei(0, enmCol.TaxHsuFlNm)
         ElseIf sender Is txtKozaCd Then
             'とりあつかい口座
-            ShowSetumei(0, 46)
+            ShowSetumei(0, enmCol.KozaCd)
         ElseIf sender Is txtYayoiHjo Then
             '弥生補助
-            ShowSetumei(0, 48)
+            ShowSetumei(0, enmCol.YayoiHjo)
         ElseIf sender Is txtBugyoTorisk Then
             '奉行取引先
-            ShowSetumei(0, 49)
+            ShowSetumei(0, enmCol.BugyoTorisk)
         ElseIf sender Is txtDaijinHjo Then
             '大臣補助
-            ShowSetumei(0, 50)
+            ShowSetumei(0, enmCol.DaijinHjo)
         ElseIf sender Is txtSousaiTokskCd Then
             '相殺得意先
-            ShowSetumei(0, 51)
+            ShowSetumei(0, enmCol.SousaiTokskCd)
         ElseIf sender Is cboTkaSyurui Then
             '単価種類
-            ShowSetumei(0, 54)
+            ShowSetumei(0, enmCol.TkaSyuruiNm)
         ElseIf sender Is txtTkaKakeRate Then
             '単価掛率
-            ShowSetumei(0, 55)
+            ShowSetumei(0, enmCol.TkaKakeRate)
         ElseIf sender Is cboChuPrnFl Then
             '注文書種類
-            ShowSetumei(0, 57)
+            ShowSetumei(0, enmCol.ChuPrnFlNm)
         ElseIf sender Is txtSirskBnrCd Then
             '仕入先分類
-            ShowSetumei(0, 58)
+            ShowSetumei(0, enmCol.SirskBnrCd)
 
         ElseIf sender Is txtSirskKbn1 _
             OrElse sender Is txtSirskKbn2 _
@@ -498,63 +498,63 @@ Partial Public Class FRM_M42_001
             OrElse sender Is txtSirskKbn5 _
         Then
             '仕入先区分
-            ShowSetumei(0, 60)
+            ShowSetumei(0, enmCol.SirskKbn1)
 
         ElseIf sender Is chkFbFl Then
             'FB作成区分
-            ShowSetumei(0, 68)
+            ShowSetumei(0, enmCol.FbFlNm)
 
         ElseIf sender Is txtFbBankCd Then
             'FB取引銀行コード
-            ShowSetumei(0, 69)
+            ShowSetumei(0, enmCol.FbBankCd)
 
         ElseIf sender Is txtFbBankNm Then
             'FB取引銀行名
-            ShowSetumei(0, 70)
+            ShowSetumei(0, enmCol.FbBankNm)
 
         ElseIf sender Is txtFbBankkn Then
             'FB取引銀行カナ
-            ShowSetumei(0, 71)
+            ShowSetumei(0, enmCol.FbBankKn)
 
         ElseIf sender Is txtFbSitenCd Then
             'FB取引支店コード
-            ShowSetumei(0, 72)
+            ShowSetumei(0, enmCol.FbSitenCd)
 
         ElseIf sender Is txtFbSitenNm Then
             'FB取引支店名
-            ShowSetumei(0, 73)
+            ShowSetumei(0, enmCol.FbSitenNm)
 
         ElseIf sender Is txtFbSitenKn Then
             'FB取引支店カナ
-            ShowSetumei(0, 74)
+            ShowSetumei(0, enmCol.FbSitenKn)
 
         ElseIf sender Is txtFbKozaNo Then
             'FB取引口座番号
-            ShowSetumei(0, 75)
+            ShowSetumei(0, enmCol.FbKozaNo)
 
         ElseIf sender Is cboFbKozaSyu Then
             'FB取引口座種別
-            ShowSetumei(0, 77)
+            ShowSetumei(0, enmCol.FbKozaSyuNm)
 
         ElseIf sender Is txtFbKozaKn Then
             'FB口座名義カナ
-            ShowSetumei(0, 78)
+            ShowSetumei(0, enmCol.FbKozaKn)
 
         ElseIf sender Is cboFbTakoFl Then
             'FB他行区分
-            ShowSetumei(0, 80)
+            ShowSetumei(0, enmCol.FbTakoFlNm)
 
         ElseIf sender Is cboFbTesuryoFl Then
             'FB手数料計算区分
-            ShowSetumei(0, 82)
+            ShowSetumei(0, enmCol.FbTesuryoFlNm)
 
         ElseIf sender Is txtFbTesuryo Then
             'FB手数料
-            ShowSetumei(0, 83)
+            ShowSetumei(0, enmCol.FbTesuryo)
 
         ElseIf sender Is cboFbFuriHouFl Then
             'FB振込方法
-            ShowSetumei(0, 85)
+            ShowSetumei(0, enmCol.FbFuriHouFlNm)
 
         Else
             ' Any other control clears the help text rather than leaving the previous field's

@@ -36,7 +36,7 @@ Partial Public Class FRM_M42_001
                 Case enmCol.Cd
                     ' The code column gets an editor only while column 87 of the row is blank. Any
                     ' text there leaves the cell without an editor.
-                    If spdMaster.ActiveSheet.Cells(m_curRow, 87).Text = "" Then
+                    If spdMaster.ActiveSheet.Cells(m_curRow, enmCol.TrkYmd).Text = "" Then
                         m_curEditor = txtItiranCd
                     Else
                         m_curEditor = Nothing
@@ -421,9 +421,9 @@ Partial Public Class FRM_M42_001
                     Dim cboWork As GcComboBox = DirectCast(m_curEditor, GcComboBox)
                     ' Column 27 is never written from the combo. When column 25 changes, it is
                     ' rebuilt from the row by CreateSimeTypeString.
-                    If m_curCol <> 27 Then
+                    If m_curCol <> enmCol.SimeTypeNm Then
                         'PI_SpdRowのPI_SpdCol部分がコンボボックスのタグの値と異なる場合:正式なデータへの置き換え
-                        If m_curCol = 5 Then
+                        If m_curCol = enmCol.KeisyoNm Then
                             If .Cells(m_curRow, m_curCol).Text <> Trim(cboWork.Text) Then
                                 isChange = True
                                 .Cells(m_curRow, m_curCol).Text = Trim(m_curEditor.Text)
@@ -452,15 +452,15 @@ Partial Public Class FRM_M42_001
                         ' For column 25 on a row whose column 87 is blank, entering the row's own
                         ' code from column 2 skips the check and the name transfer. The plain text
                         ' comparison below still runs.
-                        If m_curCol = 25 And .Cells(m_curRow, 87).Text = "" And .Cells(m_curRow, 2).Text = m_curEditor.Text Then
+                        If m_curCol = enmCol.SihskCd And .Cells(m_curRow, enmCol.TrkYmd).Text = "" And .Cells(m_curRow, enmCol.Cd).Text = m_curEditor.Text Then
                             'データ移しを行わない
                         Else
                             txtItiranMstCd.CdCheck()
                             ' After CdCheck the looked-up name goes into the next column: m_Nm1
                             ' for column 46, m_Rm for the others (for example code at 58, name at
                             ' 59). Column 25 gets no name column.
-                            If m_curCol <> 25 Then
-                                If m_curCol = 46 Then
+                            If m_curCol <> enmCol.SihskCd Then
+                                If m_curCol = enmCol.KozaCd Then
                                     .Cells(m_curRow, m_curCol + 1).Value = txtItiranMstCd.m_Nm1
                                 Else
                                     .Cells(m_curRow, m_curCol + 1).Value = txtItiranMstCd.m_Rm
@@ -497,8 +497,8 @@ Partial Public Class FRM_M42_001
                         Case enmCol.Cd  'マスタと、一覧のコードが同じ場合,名称のみの設定が使われているマスタでは一覧も変更
                             ' When column 23 is 1, the parent supplier code in column 25 follows
                             ' every edit of the row's own code.
-                            If CInt(.Cells(m_curRow, 23).Value) = 1 Then
-                                .Cells(m_curRow, 25).Text = m_curEditor.Text
+                            If CInt(.Cells(m_curRow, enmCol.OyaFl).Value) = 1 Then
+                                .Cells(m_curRow, enmCol.SihskCd).Text = m_curEditor.Text
                             End If
                         Case enmCol.Nm1  '仕入先名称１←入力があってかつ 仕入先名称２に入力がない場合,仕入先名称２にコピーする　&　略称に追加
                             ' The short name is filled only when the new name is non-blank and the
@@ -511,13 +511,13 @@ Partial Public Class FRM_M42_001
                             ' The IME reading collected in txtItiranKm during this edit is
                             ' appended to the existing column 17 text. For example, "ABC" plus a
                             ' new reading "DEF" gives "ABCDEF".
-                            txtItiranKm.Text = .Cells(m_curRow, 17).Text & txtItiranKm.Text
-                            .Cells(m_curRow, 17).Text = txtItiranKm.Text
+                            txtItiranKm.Text = .Cells(m_curRow, enmCol.Km).Text & txtItiranKm.Text
+                            .Cells(m_curRow, enmCol.Km).Text = txtItiranKm.Text
                             ' While column 87 is blank, the name is also copied into column 48 and
                             ' its single-record control.
-                            If .Cells(m_curRow, 87).Text = "" Then
+                            If .Cells(m_curRow, enmCol.TrkYmd).Text = "" Then
                                 txtYayoiHjo.Text = Trim(m_curEditor.Text)
-                                .Cells(m_curRow, 48).Text = txtYayoiHjo.Text
+                                .Cells(m_curRow, enmCol.YayoiHjo).Text = txtYayoiHjo.Text
                             End If
                         Case enmCol.OyaFlNm  '締区分　更新区分="1"時、仕入区分 = 1（都度）部品振分金種 ’56
                             ' A negative result leaves the method here with wrkMsg set, and the
@@ -532,30 +532,30 @@ Partial Public Class FRM_M42_001
                             ' When it is 0, the parent supplier, parent customer and every bank
                             ' transfer field are blanked, and the fee is set to 0. Otherwise the
                             ' parent supplier defaults to the row's own code.
-                            If CInt(.Cells(m_curRow, 23).Value) = 0 Then
-                                spdMaster.ActiveSheet.Cells(m_curRow, 25).Text = "" '所属仕入先コード
-                                spdMaster.ActiveSheet.Cells(m_curRow, 51).Text = "" '所属得意先コード
-                                spdMaster.ActiveSheet.Cells(m_curRow, 52).Text = "" '所属得意先名称（マスタ帳票用）
-                                spdMaster.ActiveSheet.Cells(m_curRow, 69).Text = "" 'FB口座フリガナ文字（半角７６）
-                                spdMaster.ActiveSheet.Cells(m_curRow, 70).Text = "" 'FB振込銀行名
-                                spdMaster.ActiveSheet.Cells(m_curRow, 71).Text = "" 'FB振込銀行名カナ
-                                spdMaster.ActiveSheet.Cells(m_curRow, 72).Text = "" 'FB支店コード
-                                spdMaster.ActiveSheet.Cells(m_curRow, 73).Text = "" 'FB支店名
-                                spdMaster.ActiveSheet.Cells(m_curRow, 74).Text = "" 'FB支店名カナ
-                                spdMaster.ActiveSheet.Cells(m_curRow, 75).Text = "" 'FB口座番号
-                                spdMaster.ActiveSheet.Cells(m_curRow, 78).Text = "" 'FB口座フリガナ文字（半角１８）
-                                spdMaster.ActiveSheet.Cells(m_curRow, 83).Value = 0 'FB手数料（消費税込）
+                            If CInt(.Cells(m_curRow, enmCol.OyaFl).Value) = 0 Then
+                                spdMaster.ActiveSheet.Cells(m_curRow, enmCol.SihskCd).Text = "" '所属仕入先コード
+                                spdMaster.ActiveSheet.Cells(m_curRow, enmCol.SousaiTokskCd).Text = "" '所属得意先コード
+                                spdMaster.ActiveSheet.Cells(m_curRow, enmCol.SousaiTokskRm).Text = "" '所属得意先名称（マスタ帳票用）
+                                spdMaster.ActiveSheet.Cells(m_curRow, enmCol.FbBankCd).Text = "" 'FB口座フリガナ文字（半角７６）
+                                spdMaster.ActiveSheet.Cells(m_curRow, enmCol.FbBankNm).Text = "" 'FB振込銀行名
+                                spdMaster.ActiveSheet.Cells(m_curRow, enmCol.FbBankKn).Text = "" 'FB振込銀行名カナ
+                                spdMaster.ActiveSheet.Cells(m_curRow, enmCol.FbSitenCd).Text = "" 'FB支店コード
+                                spdMaster.ActiveSheet.Cells(m_curRow, enmCol.FbSitenNm).Text = "" 'FB支店名
+                                spdMaster.ActiveSheet.Cells(m_curRow, enmCol.FbSitenKn).Text = "" 'FB支店名カナ
+                                spdMaster.ActiveSheet.Cells(m_curRow, enmCol.FbKozaNo).Text = "" 'FB口座番号
+                                spdMaster.ActiveSheet.Cells(m_curRow, enmCol.FbKozaKn).Text = "" 'FB口座フリガナ文字（半角１８）
+                                spdMaster.ActiveSheet.Cells(m_curRow, enmCol.FbTesuryo).Value = 0 'FB手数料（消費税込）
                             Else
-                                spdMaster.ActiveSheet.Cells(m_curRow, 25).Text = spdMaster.ActiveSheet.Cells(m_curRow, 2).Text '所属仕入先コード
+                                spdMaster.ActiveSheet.Cells(m_curRow, enmCol.SihskCd).Text = spdMaster.ActiveSheet.Cells(m_curRow, enmCol.Cd).Text '所属仕入先コード
                             End If
                         Case enmCol.SihskCd  '所属仕入先コード 更新区分("1")="1"時、締区分('54')='4'  締め方区分’55’
                             ' An emptied parent code triggers no lookup, and column 27 keeps its
                             ' old text.
-                            If .Cells(m_curRow, 25).Text <> "" Then
-                                If (ReadOyaIzonKoumoku(.Cells(m_curRow, 25).Text, m_curRow, wrkMsg) < 0) Then
+                            If .Cells(m_curRow, enmCol.SihskCd).Text <> "" Then
+                                If (ReadOyaIzonKoumoku(.Cells(m_curRow, enmCol.SihskCd).Text, m_curRow, wrkMsg) < 0) Then
                                     Exit Sub
                                 End If
-                                .Cells(m_curRow, 27).Text = CreateSimeTypeString(m_curRow)
+                                .Cells(m_curRow, enmCol.SimeTypeNm).Text = CreateSimeTypeString(m_curRow)
                             End If
                         Case enmCol.TesuuryoFlNm  '手数料区分
                             If (SetSpdCellLock_ByLine_Tesu(m_curRow, m_curRow, wrkMsg) < 0) Then
@@ -563,16 +563,16 @@ Partial Public Class FRM_M42_001
                             End If
                             ' Column 35 holds the fee code written by the column 36 combo. A value
                             ' of 0 blanks the bank transfer fields and zeroes the fee.
-                            If CInt(.Cells(m_curRow, 35).Value) = 0 Then
-                                spdMaster.ActiveSheet.Cells(m_curRow, 69).Text = ""  'FB口座フリガナ文字（半角７６）
-                                spdMaster.ActiveSheet.Cells(m_curRow, 70).Text = ""  'FB振込銀行名
-                                spdMaster.ActiveSheet.Cells(m_curRow, 71).Text = ""  'FB振込銀行名カナ
-                                spdMaster.ActiveSheet.Cells(m_curRow, 72).Text = ""  'FB支店コード
-                                spdMaster.ActiveSheet.Cells(m_curRow, 73).Text = ""  'FB支店名
-                                spdMaster.ActiveSheet.Cells(m_curRow, 74).Text = ""  'FB支店名カナ
-                                spdMaster.ActiveSheet.Cells(m_curRow, 75).Text = ""  'FB口座番号
-                                spdMaster.ActiveSheet.Cells(m_curRow, 78).Text = ""  'FB口座フリガナ文字（半角）
-                                spdMaster.ActiveSheet.Cells(m_curRow, 83).Value = 0  'FB手数料（消費税込）
+                            If CInt(.Cells(m_curRow, enmCol.TesuuryoFl).Value) = 0 Then
+                                spdMaster.ActiveSheet.Cells(m_curRow, enmCol.FbBankCd).Text = ""  'FB口座フリガナ文字（半角７６）
+                                spdMaster.ActiveSheet.Cells(m_curRow, enmCol.FbBankNm).Text = ""  'FB振込銀行名
+                                spdMaster.ActiveSheet.Cells(m_curRow, enmCol.FbBankKn).Text = ""  'FB振込銀行名カナ
+                                spdMaster.ActiveSheet.Cells(m_curRow, enmCol.FbSitenCd).Text = ""  'FB支店コード
+                                spdMaster.ActiveSheet.Cells(m_curRow, enmCol.FbSitenNm).Text = ""  'FB支店名
+                                spdMaster.ActiveSheet.Cells(m_curRow, enmCol.FbSitenKn).Text = ""  'FB支店名カナ
+                                spdMaster.ActiveSheet.Cells(m_curRow, enmCol.FbKozaNo).Text = ""  'FB口座番号
+                                spdMaster.ActiveSheet.Cells(m_curRow, enmCol.FbKozaKn).Text = ""  'FB口座フリガナ文字（半角）
+                                spdMaster.ActiveSheet.Cells(m_curRow, enmCol.FbTesuryo).Value = 0  'FB手数料（消費税込）
                             End If
                         Case enmCol.FbTesuryoFlNm
                             If (SetSpdCellLock_ByLine_FBTesu(m_curRow, m_curRow, wrkMsg) < 0) Then
@@ -580,8 +580,8 @@ Partial Public Class FRM_M42_001
                             End If
                             ' Column 81 holds the code written by the column 82 combo. A value of
                             ' 0 only zeroes the fee in column 83.
-                            If CInt(.Cells(m_curRow, 81).Value) = 0 Then
-                                spdMaster.ActiveSheet.Cells(m_curRow, 83).Value = 0
+                            If CInt(.Cells(m_curRow, enmCol.FbTesuryoFl).Value) = 0 Then
+                                spdMaster.ActiveSheet.Cells(m_curRow, enmCol.FbTesuryo).Value = 0
                             End If
 
                     End Select
@@ -592,7 +592,7 @@ Partial Public Class FRM_M42_001
                     End If
 
                     '仕入先名称１、仕入先名称２、略称が変わったら現在レコード名を出す
-                    If m_curCol = 2 Or m_curCol = 3 Or m_curCol = 4 Then
+                    If m_curCol = enmCol.Cd Or m_curCol = enmCol.Nm1 Or m_curCol = enmCol.Nm2 Then
                         SetCurrentName(m_curRow)
                     End If
 
@@ -628,9 +628,9 @@ Partial Public Class FRM_M42_001
             With spdMaster.ActiveSheet
                 ' A row whose column 1 is true is locked from column 2 to the last column with the
                 ' skip state and coloured. Otherwise the normal per-row locking is recomputed.
-                If CBool(.Cells(PI_Row, 1).Value) Then
-                    SpdComm.SetCellState(spdMaster.ActiveSheet, PI_Row, 2, PI_Row, .ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
-                    .Cells(PI_Row, 2, PI_Row, .ColumnCount - 1).BackColor = SpdComm.spdDeathRowBackColor
+                If CBool(.Cells(PI_Row, enmCol.DelBtn).Value) Then
+                    SpdComm.SetCellState(spdMaster.ActiveSheet, PI_Row, enmCol.Cd, PI_Row, .ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
+                    .Cells(PI_Row, enmCol.Cd, PI_Row, .ColumnCount - 1).BackColor = SpdComm.spdDeathRowBackColor
                     '行色を変更する
                     .RowHeader.Rows(PI_Row).BackColor = FK01.gcolorChangeRow
 

@@ -446,7 +446,7 @@ Partial Public Class FRM_M42_001
                     Case enmTaisyo.Itiran
                         ' With no current row, the editor returns to row 0, column 2.
                         If m_curRow < 0 Then
-                            ShowEditor(0, 2)
+                            ShowEditor(0, enmCol.Cd)
                         Else
                             ShowEditor(m_curRow, m_curCol)
                         End If

@@ -143,11 +143,11 @@ Partial Public Class FRM_M42_001
                                 ' only with itself and earlier rows.
                                 inputData = New hjoCheck
                                 If MDL_M42_Main.m_canUseYayoi Then
-                                    inputData.hjoCd = .Cells(WW_Row, 48).Text
+                                    inputData.hjoCd = .Cells(WW_Row, enmCol.YayoiHjo).Text
                                 ElseIf MDL_M42_Main.m_canUseBugyo_i Then
-                                    inputData.hjoCd = .Cells(WW_Row, 49).Text
+                                    inputData.hjoCd = .Cells(WW_Row, enmCol.BugyoTorisk).Text
                                 Else
-                                    inputData.hjoCd = .Cells(WW_Row, 50).Text
+                                    inputData.hjoCd = .Cells(WW_Row, enmCol.DaijinHjo).Text
                                 End If
                                 ' rowIdx lets FindSameHjoIdx skip the row's own entry.
                                 inputData.rowIdx = WW_Row
@@ -169,12 +169,12 @@ Partial Public Class FRM_M42_001
                             ' CInt of an empty value is 0, so an unset cell takes this branch too.
                             ' It runs for every changed existing row whose value is 0, whether or
                             ' not the value was 1 before.
-                            If CInt(.Cells(WW_Row, 23).Value) = 0 Then
+                            If CInt(.Cells(WW_Row, enmCol.OyaFl).Value) = 0 Then
                                 '支払先から支払先以外に変更する場合は他の仕入先の支払先に指定されているか確認
                                 Dim chkMsg As String = ""
                                 ' Column 2 holds the row's own code; the same column is copied
                                 ' into column 25 for payee rows below.
-                                WW_RtnSts = MDL_M42_Main.m_clsSirsk.FncCheckOyaSiyo(.Cells(WW_Row, 2).Text, chkMsg, WW_RetMsg)
+                                WW_RtnSts = MDL_M42_Main.m_clsSirsk.FncCheckOyaSiyo(.Cells(WW_Row, enmCol.Cd).Text, chkMsg, WW_RetMsg)
                                 '他の仕入先の支払先に指定されていればエラー
                                 If WW_RtnSts < 0 Then
                                     ' -100 means other suppliers still name this one as payee, and
@@ -190,8 +190,8 @@ Partial Public Class FRM_M42_001
                             End If
 
                             '更新の場合 ***********************************************
-                            If CDec(.Cells(WW_Row, 83).Value) <> CDec(m_sirskData(WW_Row).FB_TESURYO) OrElse
-                               CDec(.Cells(WW_Row, 79).Value) <> CDec(m_sirskData(WW_Row).FB_TAKO_FL) Then
+                            If CDec(.Cells(WW_Row, enmCol.FbTesuryo).Value) <> CDec(m_sirskData(WW_Row).FB_TESURYO) OrElse
+                               CDec(.Cells(WW_Row, enmCol.FbTakoFl).Value) <> CDec(m_sirskData(WW_Row).FB_TAKO_FL) Then
                                 Dim msg As String
                                 msg = "既に作成済みの支払伝票の振込手数料は再計算されません。" & vbNewLine & "必要に応じて支払伝票を修正してください。" & vbNewLine & "このまま続行してもよろしいですか？"
                                 ' Asked once per changed row whose columns 83 or 79 differ. The
@@ -210,13 +210,13 @@ Partial Public Class FRM_M42_001
                                 Dim inputData As hjoCheck
                                 inputData = New hjoCheck
                                 If MDL_M42_Main.m_canUseYayoi Then
-                                    inputData.hjoCd = .Cells(WW_Row, 48).Text
+                                    inputData.hjoCd = .Cells(WW_Row, enmCol.YayoiHjo).Text
                                 ElseIf MDL_M42_Main.m_canUseBugyo_i Then
-                                    inputData.hjoCd = .Cells(WW_Row, 49).Text
+                                    inputData.hjoCd = .Cells(WW_Row, enmCol.BugyoTorisk).Text
                                 ElseIf MDL_M42_Main.m_canUseDaijin Then
                                     ' Same choice as for new rows; the outer condition guarantees
                                     ' one branch applies.
-                                    inputData.hjoCd = .Cells(WW_Row, 50).Text
+                                    inputData.hjoCd = .Cells(WW_Row, enmCol.DaijinHjo).Text
                                 End If
                                 inputData.rowIdx = WW_Row
 
@@ -248,61 +248,61 @@ Partial Public Class FRM_M42_001
                         End If
 
                         '営業担当者が未入力の場合
-                        If .Cells(WW_Row, 19).Text = "" Then
+                        If .Cells(WW_Row, enmCol.EigTntCd).Text = "" Then
                             WW_RetMsg = "営業担当者を入力して下さい。"
                             WW_ErrRow = WW_Row
-                            WW_ErrCol = 19
+                            WW_ErrCol = enmCol.EigTntCd
                             Exit Try
                         End If
 
-                        If CInt(.Cells(WW_Row, 23).Value) = 1 Then
+                        If CInt(.Cells(WW_Row, enmCol.OyaFl).Value) = 1 Then
                             '支払先の場合、支払先コードに自行指定
-                            .Cells(WW_Row, 25).Text = .Cells(WW_Row, 2).Text
+                            .Cells(WW_Row, enmCol.SihskCd).Text = .Cells(WW_Row, enmCol.Cd).Text
                         Else
                             '支払先が未設定の場合
-                            If .Cells(WW_Row, 25).Text = "" Then
+                            If .Cells(WW_Row, enmCol.SihskCd).Text = "" Then
                                 WW_RetMsg = "支払先を指定してください。"
                                 WW_ErrRow = WW_Row
-                                WW_ErrCol = 25
+                                WW_ErrCol = enmCol.SihskCd
                                 Exit Try
                             End If
 
                             '支払先に自行指定
-                            If .Cells(WW_Row, 2).Text = .Cells(WW_Row, 25).Text Then
+                            If .Cells(WW_Row, enmCol.Cd).Text = .Cells(WW_Row, enmCol.SihskCd).Text Then
                                 WW_RetMsg = "支払先として使用する場合は「支払先として使用」で「使用する」を選択してください" & vbNewLine & "別の仕入先を支払先にする場合は別コードの仕入先を支払先に指定してください"
                                 WW_ErrRow = WW_Row
-                                WW_ErrCol = 24
+                                WW_ErrCol = enmCol.OyaFlNm
                                 Exit Try
                             End If
                         End If
 
                         '都度支払の場合、税処理区分の支払時外税は不可
-                        If CInt(.Cells(WW_Row, 26).Value) = 2 And CInt(.Cells(WW_Row, 42).Value) = 0 Then
+                        If CInt(.Cells(WW_Row, enmCol.SimeType).Value) = 2 And CInt(.Cells(WW_Row, enmCol.TaxProcFl).Value) = 0 Then
                             WW_RetMsg = "都度支払の場合、税処理区分で支払時外税は選択できません"
                             WW_ErrRow = WW_Row
-                            WW_ErrCol = 43
+                            WW_ErrCol = enmCol.TaxProcFlNm
                             Exit Try
                         End If
 
                         '税処理区分が支払時一括の場合、現掛区分に現金は設定できない
-                        If CInt(.Cells(WW_Row, 42).Value) = 0 And CInt(.Cells(WW_Row, 33).Value) = 2 Then
+                        If CInt(.Cells(WW_Row, enmCol.TaxProcFl).Value) = 0 And CInt(.Cells(WW_Row, enmCol.GenkakeFl).Value) = 2 Then
                             WW_RetMsg = "税処理区分が支払時一括の場合、現掛区分に現金は設定できません"
                             WW_ErrRow = WW_Row
-                            WW_ErrCol = 34
+                            WW_ErrCol = enmCol.GenkakeFlNm
                             Exit Try
                         End If
 
-                        If CInt(.Cells(WW_Row, 23).Value) = 1 Then
+                        If CInt(.Cells(WW_Row, enmCol.OyaFl).Value) = 1 Then
                             '支払先の場合の入力チェック
-                            If CInt(.Cells(WW_Row, 26).Value) = 0 And .Cells(WW_Row, 31).Text = "" Then
+                            If CInt(.Cells(WW_Row, enmCol.SimeType).Value) = 0 And .Cells(WW_Row, enmCol.KaisyuCd1).Text = "" Then
                                 '支払方法を必須に
                                 WW_RetMsg = "支払方法を指定してください"
                                 WW_ErrRow = WW_Row
-                                WW_ErrCol = 27
+                                WW_ErrCol = enmCol.SimeTypeNm
                                 Exit Try
                             End If
                             '弥生補助重複確認(伝票弥生連携を使用している地方の場合)
-                            If MDL_M42_Main.m_canUseYayoi And Trim(.Cells(WW_Row, 48).Text) <> "" Then
+                            If MDL_M42_Main.m_canUseYayoi And Trim(.Cells(WW_Row, enmCol.YayoiHjo).Text) <> "" Then
                                 ' Returns -255 both on a lookup error and when the user answers No
                                 ' to the duplicate warning.
                                 WW_RtnSts = ErrCheckItiranYayoiHjo(WW_Row, hjoCheck)
@@ -312,7 +312,7 @@ Partial Public Class FRM_M42_001
                             End If
 
                             '奉行取引先重複確認(伝票奉行取込を使用している地方の場合)
-                            If MDL_M42_Main.m_canUseBugyo_i And Trim(.Cells(WW_Row, 49).Text) <> "" Then
+                            If MDL_M42_Main.m_canUseBugyo_i And Trim(.Cells(WW_Row, enmCol.BugyoTorisk).Text) <> "" Then
                                 WW_RtnSts = ErrCheckItiranBugyoTorisk(WW_Row, hjoCheck)
                                 If WW_RtnSts < 0 Then
                                     Exit Try
@@ -320,7 +320,7 @@ Partial Public Class FRM_M42_001
                             End If
 
                             '大蔵大臣補助重複確認
-                            If MDL_M42_Main.m_canUseDaijin And Trim(.Cells(WW_Row, 50).Text) <> "" Then
+                            If MDL_M42_Main.m_canUseDaijin And Trim(.Cells(WW_Row, enmCol.DaijinHjo).Text) <> "" Then
                                 WW_RtnSts = ErrCheckItiranDaijinHjo(WW_Row, hjoCheck)
                                 If WW_RtnSts < 0 Then
                                     Exit Try
@@ -328,101 +328,101 @@ Partial Public Class FRM_M42_001
                             End If
 
                             'FBデータを作成する設定になっている場合
-                            If CInt(.Cells(WW_Row, 67).Value) = 1 Then
+                            If CInt(.Cells(WW_Row, enmCol.FbFl).Value) = 1 Then
 
                                 'FB取引銀行番号は入力必須
-                                If .Cells(WW_Row, 69).Text = "" Then
+                                If .Cells(WW_Row, enmCol.FbBankCd).Text = "" Then
                                     WW_RetMsg = "FBデータを作成する場合は" & vbNewLine & "FB取引銀行番号を指定してください"
                                     WW_ErrRow = WW_Row
-                                    WW_ErrCol = 69
+                                    WW_ErrCol = enmCol.FbBankCd
                                     Exit Try
                                 End If
 
                                 'FB銀行カナ名は入力必須
-                                If .Cells(WW_Row, 71).Text = "" Then
+                                If .Cells(WW_Row, enmCol.FbBankKn).Text = "" Then
                                     WW_RetMsg = "FBデータを作成する場合は" & vbNewLine & "FB銀行カナを指定してください"
                                     WW_ErrRow = WW_Row
-                                    WW_ErrCol = 71
+                                    WW_ErrCol = enmCol.FbBankKn
                                     Exit Try
                                 End If
 
                                 'FB銀行カナ名に使用できない文字が含まれる場合はエラー
-                                If Not Com06.Com06_IsZenginString(.Cells(WW_Row, 71).Text) Then
+                                If Not Com06.Com06_IsZenginString(.Cells(WW_Row, enmCol.FbBankKn).Text) Then
                                     WW_RetMsg = "FB銀行カナに全銀ﾌｫｰﾏｯﾄで許可されていない文字が含まれています"
                                     WW_ErrRow = WW_Row
-                                    WW_ErrCol = 71
+                                    WW_ErrCol = enmCol.FbBankKn
                                     Exit Try
                                 End If
 
                                 'FB銀行支店番号は入力必須
-                                If .Cells(WW_Row, 72).Text = "" Then
+                                If .Cells(WW_Row, enmCol.FbSitenCd).Text = "" Then
                                     WW_RetMsg = "FBデータを作成する場合は" & vbNewLine & "FB銀行支店番号を指定してください"
                                     WW_ErrRow = WW_Row
-                                    WW_ErrCol = 72
+                                    WW_ErrCol = enmCol.FbSitenCd
                                     Exit Try
                                 End If
 
                                 'FB銀行支店カナ名は入力必須
-                                If .Cells(WW_Row, 74).Text = "" Then
+                                If .Cells(WW_Row, enmCol.FbSitenKn).Text = "" Then
                                     WW_RetMsg = "FBデータを作成する場合は" & vbNewLine & "FB銀行支店カナを指定してください"
                                     WW_ErrRow = WW_Row
-                                    WW_ErrCol = 74
+                                    WW_ErrCol = enmCol.FbSitenKn
                                     Exit Try
                                 End If
 
                                 'FB銀行支店カナ名に使用できない文字が含まれる場合はエラー
-                                If Not Com06.Com06_IsZenginString(.Cells(WW_Row, 74).Text) Then
+                                If Not Com06.Com06_IsZenginString(.Cells(WW_Row, enmCol.FbSitenKn).Text) Then
                                     WW_RetMsg = "FB銀行支店カナに全銀ﾌｫｰﾏｯﾄで許可されていない文字が含まれています"
                                     WW_ErrRow = WW_Row
-                                    WW_ErrCol = 74
+                                    WW_ErrCol = enmCol.FbSitenKn
                                     Exit Try
                                 End If
 
                                 'FB口座番号は入力必須
-                                If .Cells(WW_Row, 75).Text = "" Then
+                                If .Cells(WW_Row, enmCol.FbKozaNo).Text = "" Then
                                     WW_RetMsg = "FBデータを作成する場合は" & vbNewLine & "FB口座番号を指定してください"
                                     WW_ErrRow = WW_Row
-                                    WW_ErrCol = 75
+                                    WW_ErrCol = enmCol.FbKozaNo
                                     Exit Try
                                 End If
 
                                 'FB口座種別は入力必須
-                                If .Cells(WW_Row, 77).Text = "" Then
+                                If .Cells(WW_Row, enmCol.FbKozaSyuNm).Text = "" Then
                                     WW_RetMsg = "FBデータを作成する場合は" & vbNewLine & "FB口座種別を指定してください"
                                     WW_ErrRow = WW_Row
-                                    WW_ErrCol = 77
+                                    WW_ErrCol = enmCol.FbKozaSyuNm
                                     Exit Try
                                 End If
 
                                 'FB口座名義カナは入力必須
-                                If .Cells(WW_Row, 78).Text = "" Then
+                                If .Cells(WW_Row, enmCol.FbKozaKn).Text = "" Then
                                     WW_RetMsg = "FBデータを作成する場合は" & vbNewLine & "FB口座名義カナを指定してください"
                                     WW_ErrRow = WW_Row
-                                    WW_ErrCol = 78
+                                    WW_ErrCol = enmCol.FbKozaKn
                                     Exit Try
                                 End If
 
                                 'FB口座名義カナに使用できない文字が含まれる場合はエラー
-                                If Not Com06.Com06_IsZenginString(.Cells(WW_Row, 78).Text) Then
+                                If Not Com06.Com06_IsZenginString(.Cells(WW_Row, enmCol.FbKozaKn).Text) Then
                                     WW_RetMsg = "FB口座名義カナに全銀ﾌｫｰﾏｯﾄで許可されていない文字が含まれています"
                                     WW_ErrRow = WW_Row
-                                    WW_ErrCol = 78
+                                    WW_ErrCol = enmCol.FbKozaKn
                                     Exit Try
                                 End If
 
                                 '振込手数料計算は入力必須
-                                If .Cells(WW_Row, 82).Text = "" Then
+                                If .Cells(WW_Row, enmCol.FbTesuryoFlNm).Text = "" Then
                                     WW_RetMsg = "FBデータを作成する場合は" & vbNewLine & "振込手数料計算を指定してください"
                                     WW_ErrRow = WW_Row
-                                    WW_ErrCol = 82
+                                    WW_ErrCol = enmCol.FbTesuryoFlNm
                                     Exit Try
                                 End If
 
                                 '振込方法は入力必須
-                                If .Cells(WW_Row, 85).Text = "" Then
+                                If .Cells(WW_Row, enmCol.FbFuriHouFlNm).Text = "" Then
                                     WW_RetMsg = "FBデータを作成する場合は" & vbNewLine & "振込方法を指定してください"
                                     WW_ErrRow = WW_Row
-                                    WW_ErrCol = 85
+                                    WW_ErrCol = enmCol.FbFuriHouFlNm
                                     Exit Try
                                 End If
                             End If
@@ -500,7 +500,7 @@ Partial Public Class FRM_M42_001
                 '重複チェック用の情報を設定
                 m_targetHjo = New hjoCheck
 
-                m_targetHjo.hjoCd = .Cells(PI_RowIdx, 48).Text
+                m_targetHjo.hjoCd = .Cells(PI_RowIdx, enmCol.YayoiHjo).Text
                 m_targetHjo.rowIdx = PI_RowIdx
 
                 'DBをチェック
@@ -514,7 +514,7 @@ Partial Public Class FRM_M42_001
                     ' editor open on column 48.
                     Me.Enabled = True
                     Me.ActiveControl = spdMaster
-                    Call ShowEditor(PI_RowIdx, 48)
+                    Call ShowEditor(PI_RowIdx, enmCol.YayoiHjo)
 
                     If MessageBox.Show("弥生補助「" & m_targetHjo.hjoCd & "」は他の仕入先「" & WW_SameHjoSirCd & "」で既に使用されていますがよろしいですか？",
                                         "仕入先登録", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.No Then
@@ -542,10 +542,10 @@ Partial Public Class FRM_M42_001
                     If WW_HjoIdx <> -1 Then
                         ' The warning label is column 2 and column 6 of the first matching row,
                         ' joined by a space.
-                        WW_SameHjoSirCd = .Cells(PI_HjoList(WW_HjoIdx).rowIdx, 2).Text & " " & .Cells(PI_HjoList(WW_HjoIdx).rowIdx, 6).Text
+                        WW_SameHjoSirCd = .Cells(PI_HjoList(WW_HjoIdx).rowIdx, enmCol.Cd).Text & " " & .Cells(PI_HjoList(WW_HjoIdx).rowIdx, enmCol.Rm).Text
                         Me.Enabled = True
                         Me.ActiveControl = spdMaster
-                        Call ShowEditor(PI_RowIdx, 48)
+                        Call ShowEditor(PI_RowIdx, enmCol.YayoiHjo)
 
                         If MessageBox.Show("弥生補助「" & m_targetHjo.hjoCd & "」は他の仕入先「" & WW_SameHjoSirCd & "」で既に使用されていますがよろしいですか？",
                                             "仕入先登録", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.No Then
@@ -619,7 +619,7 @@ Partial Public Class FRM_M42_001
                 '重複チェック用の情報を設定
                 m_targetHjo = New hjoCheck
 
-                m_targetHjo.hjoCd = .Cells(PI_RowIdx, 49).Text
+                m_targetHjo.hjoCd = .Cells(PI_RowIdx, enmCol.BugyoTorisk).Text
                 m_targetHjo.rowIdx = PI_RowIdx
 
                 'DBをチェック
@@ -631,7 +631,7 @@ Partial Public Class FRM_M42_001
                 If WW_RtnSts = -100 Then
                     Me.Enabled = True
                     Me.ActiveControl = spdMaster
-                    Call ShowEditor(PI_RowIdx, 49)
+                    Call ShowEditor(PI_RowIdx, enmCol.BugyoTorisk)
 
                     If MessageBox.Show("奉行取引先「" & m_targetHjo.hjoCd & "」は他の仕入先「" & WW_SameHjoSirCd & "」で既に使用されていますがよろしいですか？",
                                         "仕入先登録", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.No Then
@@ -654,12 +654,12 @@ Partial Public Class FRM_M42_001
                     '----------------------------------------------
                     'リスト内の他行と重複がないか確認
                     '----------------------------------------------
-                    WW_HjoIdx = PI_HjoList.FindIndex(Function(item) item.rowIdx <> m_targetHjo.rowIdx And spdMaster.ActiveSheet.Cells(item.rowIdx, 49).Text = m_targetHjo.hjoCd)
+                    WW_HjoIdx = PI_HjoList.FindIndex(Function(item) item.rowIdx <> m_targetHjo.rowIdx And spdMaster.ActiveSheet.Cells(item.rowIdx, enmCol.BugyoTorisk).Text = m_targetHjo.hjoCd)
                     If WW_HjoIdx <> -1 Then
-                        WW_SameHjoSirCd = .Cells(PI_HjoList(WW_HjoIdx).rowIdx, 2).Text & " " & .Cells(PI_HjoList(WW_HjoIdx).rowIdx, 6).Text
+                        WW_SameHjoSirCd = .Cells(PI_HjoList(WW_HjoIdx).rowIdx, enmCol.Cd).Text & " " & .Cells(PI_HjoList(WW_HjoIdx).rowIdx, enmCol.Rm).Text
                         Me.Enabled = True
                         Me.ActiveControl = spdMaster
-                        Call ShowEditor(PI_RowIdx, 49)
+                        Call ShowEditor(PI_RowIdx, enmCol.BugyoTorisk)
 
                         If MessageBox.Show("奉行取引先「" & m_targetHjo.hjoCd & "」は他の仕入先「" & WW_SameHjoSirCd & "」で既に使用されていますがよろしいですか？",
                                             "仕入先登録", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.No Then
@@ -725,7 +725,7 @@ Partial Public Class FRM_M42_001
                 '重複チェック用の情報を設定
                 m_targetHjo = New hjoCheck
 
-                m_targetHjo.hjoCd = .Cells(PI_RowIdx, 50).Text
+                m_targetHjo.hjoCd = .Cells(PI_RowIdx, enmCol.DaijinHjo).Text
                 m_targetHjo.rowIdx = PI_RowIdx
 
                 'DBをチェック
@@ -737,7 +737,7 @@ Partial Public Class FRM_M42_001
                 If WW_RtnSts = -100 Then
                     Me.Enabled = True
                     Me.ActiveControl = spdMaster
-                    Call ShowEditor(PI_RowIdx, 50)
+                    Call ShowEditor(PI_RowIdx, enmCol.DaijinHjo)
 
                     If MessageBox.Show("大蔵大臣補助「" & m_targetHjo.hjoCd & "」は他の仕入先「" & WW_SameHjoSirCd & "」で既に使用されていますがよろしいですか？",
                                         "仕入先登録", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.No Then
@@ -760,12 +760,12 @@ Partial Public Class FRM_M42_001
                     '----------------------------------------------
                     'リスト内の他行と重複がないか確認
                     '----------------------------------------------
-                    WW_HjoIdx = PI_HjoList.FindIndex(Function(item) item.rowIdx <> m_targetHjo.rowIdx And spdMaster.ActiveSheet.Cells(item.rowIdx, 50).Text = m_targetHjo.hjoCd)
+                    WW_HjoIdx = PI_HjoList.FindIndex(Function(item) item.rowIdx <> m_targetHjo.rowIdx And spdMaster.ActiveSheet.Cells(item.rowIdx, enmCol.DaijinHjo).Text = m_targetHjo.hjoCd)
                     If WW_HjoIdx <> -1 Then
-                        WW_SameHjoSirCd = .Cells(PI_HjoList(WW_HjoIdx).rowIdx, 2).Text & " " & .Cells(PI_HjoList(WW_HjoIdx).rowIdx, 6).Text
+                        WW_SameHjoSirCd = .Cells(PI_HjoList(WW_HjoIdx).rowIdx, enmCol.Cd).Text & " " & .Cells(PI_HjoList(WW_HjoIdx).rowIdx, enmCol.Rm).Text
                         Me.Enabled = True
                         Me.ActiveControl = spdMaster
-                        Call ShowEditor(PI_RowIdx, 50)
+                        Call ShowEditor(PI_RowIdx, enmCol.DaijinHjo)
 
                         If MessageBox.Show("大蔵大臣補助「" & m_targetHjo.hjoCd & "」は他の仕入先「" & WW_SameHjoSirCd & "」で既に使用されていますがよろしいですか？",
                                             "仕入先登録", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.No Then

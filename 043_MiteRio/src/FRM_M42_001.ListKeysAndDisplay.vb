@@ -450,10 +450,10 @@ Partial Public Class FRM_M42_001
         Select Case m_curCol
             ' After a lookup selection, the chosen master's name field is written into the cell
             ' that displays it for the edited column. Other columns leave the sheet unchanged.
-            Case enmCol.EigTntCd : wk_sv.Cells(m_curRow, 20).Text = txtItiranMstCd.m_Rm
-            Case enmCol.SirskBnrCd : wk_sv.Cells(m_curRow, 59).Text = txtItiranMstCd.m_Rm
-            Case enmCol.KozaCd : wk_sv.Cells(m_curRow, 47).Text = txtItiranMstCd.m_Nm1
-            Case enmCol.SousaiTokskCd : wk_sv.Cells(m_curRow, 51).Text = txtItiranMstCd.m_Rm
+            Case enmCol.EigTntCd : wk_sv.Cells(m_curRow, enmCol.EigTntRm).Text = txtItiranMstCd.m_Rm
+            Case enmCol.SirskBnrCd : wk_sv.Cells(m_curRow, enmCol.SirskBnrNm).Text = txtItiranMstCd.m_Rm
+            Case enmCol.KozaCd : wk_sv.Cells(m_curRow, enmCol.KozaNm).Text = txtItiranMstCd.m_Nm1
+            Case enmCol.SousaiTokskCd : wk_sv.Cells(m_curRow, enmCol.SousaiTokskCd).Text = txtItiranMstCd.m_Rm
         End Select
 
         wk_sv = Nothing

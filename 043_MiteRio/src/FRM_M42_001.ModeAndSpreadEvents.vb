@@ -189,9 +189,9 @@ Partial Public Class FRM_M42_001
             ' The first call scrolls row 0 to the top. The second moves the active cell to column
             ' 1 with the least scrolling, so the view set by the first call is kept where
             ' possible.
-            spdMaster.ActiveSheet.SetActiveCell(0, 4)
+            spdMaster.ActiveSheet.SetActiveCell(0, enmCol.Nm2)
             spdMaster.ShowActiveCell(VerticalPosition.Top, HorizontalPosition.Left)
-            spdMaster.ActiveSheet.SetActiveCell(0, 1)
+            spdMaster.ActiveSheet.SetActiveCell(0, enmCol.DelBtn)
             spdMaster.ShowActiveCell(VerticalPosition.Nearest, HorizontalPosition.Nearest)
             ' -1 matches no row, so the next ShowEditor or EnterCell treats even row 0 as a row
             ' change and refreshes the current name.
@@ -296,7 +296,7 @@ Partial Public Class FRM_M42_001
     ' 名称ダブルクリック
     Private Sub spdMaster_CellDoubleClick(sender As Object, e As CellClickEventArgs) Handles spdMaster.CellDoubleClick
         ' Only a double-click on column 2 opens the detail view.
-        If e.Column = 2 Then
+        If e.Column = enmCol.Cd Then
             SubF8Syori()    '個別表示
         End If
     End Sub
