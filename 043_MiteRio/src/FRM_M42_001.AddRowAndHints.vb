@@ -69,7 +69,7 @@ Partial Public Class FRM_M42_001
             WK_STR = CStr(FKDef.genmSiyoKbn.SiyoOn)
             objSheet.Cells(iLastRow, enmCol.OyaFl).Text = WK_STR
             objSheet.Cells(iLastRow, enmCol.OyaFlNm).Text = MstDef.GetValListNm(m_listSihSiyoKbn, WK_STR)
-            objSheet.Cells(iLastRow, enmCol.SimeType).Text = CStr(0)
+            objSheet.Cells(iLastRow, enmCol.SimeType).Text = CStr(genmSimeType.Tuki)
             objSheet.Cells(iLastRow, enmCol.SimeYmd1).Text = "99"
             ' Columns 26 and 30 are filled before column 27 is built from the row index, so
             ' anything it reads from this row already holds those defaults.

@@ -497,7 +497,7 @@ Partial Public Class FRM_M42_001
                         Case enmCol.Cd  'マスタと、一覧のコードが同じ場合,名称のみの設定が使われているマスタでは一覧も変更
                             ' When column 23 is 1, the parent supplier code in column 25 follows
                             ' every edit of the row's own code.
-                            If CInt(.Cells(m_curRow, enmCol.OyaFl).Value) = 1 Then
+                            If CInt(.Cells(m_curRow, enmCol.OyaFl).Value) = genmOyaFl.Oya Then
                                 .Cells(m_curRow, enmCol.SihskCd).Text = m_curEditor.Text
                             End If
                         Case enmCol.Nm1  '仕入先名称１←入力があってかつ 仕入先名称２に入力がない場合,仕入先名称２にコピーする　&　略称に追加
@@ -532,7 +532,7 @@ Partial Public Class FRM_M42_001
                             ' When it is 0, the parent supplier, parent customer and every bank
                             ' transfer field are blanked, and the fee is set to 0. Otherwise the
                             ' parent supplier defaults to the row's own code.
-                            If CInt(.Cells(m_curRow, enmCol.OyaFl).Value) = 0 Then
+                            If CInt(.Cells(m_curRow, enmCol.OyaFl).Value) = genmOyaFl.Ko Then
                                 spdMaster.ActiveSheet.Cells(m_curRow, enmCol.SihskCd).Text = "" '所属仕入先コード
                                 spdMaster.ActiveSheet.Cells(m_curRow, enmCol.SousaiTokskCd).Text = "" '所属得意先コード
                                 spdMaster.ActiveSheet.Cells(m_curRow, enmCol.SousaiTokskRm).Text = "" '所属得意先名称（マスタ帳票用）
@@ -563,7 +563,7 @@ Partial Public Class FRM_M42_001
                             End If
                             ' Column 35 holds the fee code written by the column 36 combo. A value
                             ' of 0 blanks the bank transfer fields and zeroes the fee.
-                            If CInt(.Cells(m_curRow, enmCol.TesuuryoFl).Value) = 0 Then
+                            If CInt(.Cells(m_curRow, enmCol.TesuuryoFl).Value) = genmTesuuryoFl.Touhou Then
                                 spdMaster.ActiveSheet.Cells(m_curRow, enmCol.FbBankCd).Text = ""  'FB口座フリガナ文字（半角７６）
                                 spdMaster.ActiveSheet.Cells(m_curRow, enmCol.FbBankNm).Text = ""  'FB振込銀行名
                                 spdMaster.ActiveSheet.Cells(m_curRow, enmCol.FbBankKn).Text = ""  'FB振込銀行名カナ
@@ -580,7 +580,7 @@ Partial Public Class FRM_M42_001
                             End If
                             ' Column 81 holds the code written by the column 82 combo. A value of
                             ' 0 only zeroes the fee in column 83.
-                            If CInt(.Cells(m_curRow, enmCol.FbTesuryoFl).Value) = 0 Then
+                            If CInt(.Cells(m_curRow, enmCol.FbTesuryoFl).Value) = genmFbTesuryoFl.Syuugaku Then
                                 spdMaster.ActiveSheet.Cells(m_curRow, enmCol.FbTesuryo).Value = 0
                             End If
 

@@ -169,7 +169,7 @@ Partial Public Class FRM_M42_001
                             ' CInt of an empty value is 0, so an unset cell takes this branch too.
                             ' It runs for every changed existing row whose value is 0, whether or
                             ' not the value was 1 before.
-                            If CInt(.Cells(WW_Row, enmCol.OyaFl).Value) = 0 Then
+                            If CInt(.Cells(WW_Row, enmCol.OyaFl).Value) = genmOyaFl.Ko Then
                                 '支払先から支払先以外に変更する場合は他の仕入先の支払先に指定されているか確認
                                 Dim chkMsg As String = ""
                                 ' Column 2 holds the row's own code; the same column is copied
@@ -255,7 +255,7 @@ Partial Public Class FRM_M42_001
                             Exit Try
                         End If
 
-                        If CInt(.Cells(WW_Row, enmCol.OyaFl).Value) = 1 Then
+                        If CInt(.Cells(WW_Row, enmCol.OyaFl).Value) = genmOyaFl.Oya Then
                             '支払先の場合、支払先コードに自行指定
                             .Cells(WW_Row, enmCol.SihskCd).Text = .Cells(WW_Row, enmCol.Cd).Text
                         Else
@@ -277,7 +277,7 @@ Partial Public Class FRM_M42_001
                         End If
 
                         '都度支払の場合、税処理区分の支払時外税は不可
-                        If CInt(.Cells(WW_Row, enmCol.SimeType).Value) = 2 And CInt(.Cells(WW_Row, enmCol.TaxProcFl).Value) = 0 Then
+                        If CInt(.Cells(WW_Row, enmCol.SimeType).Value) = genmSimeType.Tudo And CInt(.Cells(WW_Row, enmCol.TaxProcFl).Value) = 0 Then
                             WW_RetMsg = "都度支払の場合、税処理区分で支払時外税は選択できません"
                             WW_ErrRow = WW_Row
                             WW_ErrCol = enmCol.TaxProcFlNm
@@ -292,9 +292,9 @@ Partial Public Class FRM_M42_001
                             Exit Try
                         End If
 
-                        If CInt(.Cells(WW_Row, enmCol.OyaFl).Value) = 1 Then
+                        If CInt(.Cells(WW_Row, enmCol.OyaFl).Value) = genmOyaFl.Oya Then
                             '支払先の場合の入力チェック
-                            If CInt(.Cells(WW_Row, enmCol.SimeType).Value) = 0 And .Cells(WW_Row, enmCol.KaisyuCd1).Text = "" Then
+                            If CInt(.Cells(WW_Row, enmCol.SimeType).Value) = genmSimeType.Tuki And .Cells(WW_Row, enmCol.KaisyuCd1).Text = "" Then
                                 '支払方法を必須に
                                 WW_RetMsg = "支払方法を指定してください"
                                 WW_ErrRow = WW_Row
@@ -328,7 +328,7 @@ Partial Public Class FRM_M42_001
                             End If
 
                             'FBデータを作成する設定になっている場合
-                            If CInt(.Cells(WW_Row, enmCol.FbFl).Value) = 1 Then
+                            If CInt(.Cells(WW_Row, enmCol.FbFl).Value) = genmFbFl.Suru Then
 
                                 'FB取引銀行番号は入力必須
                                 If .Cells(WW_Row, enmCol.FbBankCd).Text = "" Then

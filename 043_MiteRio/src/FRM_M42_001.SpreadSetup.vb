@@ -685,7 +685,7 @@ Partial Public Class FRM_M42_001
                 For wkRow = PI_FirstRow To PI_LastRow
                     ' CInt of an empty cell (Nothing) gives 0, so a blank flag is treated as 0. A
                     ' non-numeric value throws, and the Catch returns -255.
-                    If CInt(Me.spdMaster.ActiveSheet.Cells(wkRow, enmCol.OyaFl).Value) = 0 Then
+                    If CInt(Me.spdMaster.ActiveSheet.Cells(wkRow, enmCol.OyaFl).Value) = genmOyaFl.Ko Then
                         l_Edit_Pt.Add(New Point(enmCol.SihskCd, wkRow))
                         l_UnEdit_Pt.Add(New Point(enmCol.SimeType, wkRow))
                         l_UnEdit_Pt.Add(New Point(enmCol.SimeTypeNm, wkRow))
@@ -782,16 +782,16 @@ Partial Public Class FRM_M42_001
 
             With Me.spdMaster
                 For wkRow = PI_FirstRow To PI_LastRow
-                    If CInt(Me.spdMaster.ActiveSheet.Cells(wkRow, enmCol.OyaFl).Value) = 1 Then
+                    If CInt(Me.spdMaster.ActiveSheet.Cells(wkRow, enmCol.OyaFl).Value) = genmOyaFl.Oya Then
                         ' Column 35 = 0 locks 81, 82 and 83. When it is nonzero and column 81 = 0,
                         ' columns 81 and 82 are editable and 83 is locked. When both are nonzero,
                         ' all three are editable.
-                        If CInt(Me.spdMaster.ActiveSheet.Cells(wkRow, enmCol.TesuuryoFl).Value) = 0 Then
+                        If CInt(Me.spdMaster.ActiveSheet.Cells(wkRow, enmCol.TesuuryoFl).Value) = genmTesuuryoFl.Touhou Then
                             l_Edit_Pt.Add(New Point(enmCol.FbTesuryoFl, wkRow))
                             l_Edit_Pt.Add(New Point(enmCol.FbTesuryoFlNm, wkRow))
                             l_Edit_Pt.Add(New Point(enmCol.FbTesuryo, wkRow))
                         Else
-                            If CInt(Me.spdMaster.ActiveSheet.Cells(wkRow, enmCol.FbTesuryoFl).Value) = 0 Then
+                            If CInt(Me.spdMaster.ActiveSheet.Cells(wkRow, enmCol.FbTesuryoFl).Value) = genmFbTesuryoFl.Syuugaku Then
                                 l_UnEdit_Pt.Add(New Point(enmCol.FbTesuryoFl, wkRow))
                                 l_UnEdit_Pt.Add(New Point(enmCol.FbTesuryoFlNm, wkRow))
                                 l_Edit_Pt.Add(New Point(enmCol.FbTesuryo, wkRow))
@@ -837,9 +837,9 @@ Partial Public Class FRM_M42_001
 
             With Me.spdMaster
                 For wkRow = PI_FirstRow To PI_LastRow
-                    If CInt(Me.spdMaster.ActiveSheet.Cells(wkRow, enmCol.OyaFl).Value) = 1 Then
+                    If CInt(Me.spdMaster.ActiveSheet.Cells(wkRow, enmCol.OyaFl).Value) = genmOyaFl.Oya Then
                         ' As in Tesu, the first list ends up locked and the second editable.
-                        If CInt(Me.spdMaster.ActiveSheet.Cells(wkRow, enmCol.FbTesuryoFl).Value) = 0 Then
+                        If CInt(Me.spdMaster.ActiveSheet.Cells(wkRow, enmCol.FbTesuryoFl).Value) = genmFbTesuryoFl.Syuugaku Then
                             l_Edit_Pt.Add(New Point(enmCol.FbTesuryo, wkRow))
                         Else
                             l_UnEdit_Pt.Add(New Point(enmCol.FbTesuryo, wkRow))
