@@ -203,4 +203,35 @@ Public Class M21Tests
             Assert.That(Val("SELECT GOTANTOU_NM || SIYO_KBN FROM M81_GOTANTOU WHERE TOKSK_CD = 'M21T' AND GOTANTOU_CD = 'G2'"), [Is].EqualTo("新担当1"), msgs)
         End Using
     End Sub
+
+    <Test>
+    Public Sub M21_ContactDeleteBoxStaysOpenWithTheDeleteRightAlone()
+        Sql("INSERT INTO M30_KENGEN (KAISYA_CD, TAN_CD, PG_ID, KYOKA_KBN) VALUES ('0001', '0001', 'M21', 9)")
+        Try
+            Using ui As New Ui, frm = Opened()
+                Pick(frm, "radGotantou")
+                Ui.Find(Of Control)(frm, "txtTokskCd").Text = "M21T"
+                Ui.Click(frm, "btnHyoji_Gotantou")
+                Ui.Wait(frm)
+                Dim sh = Sheet(frm)
+                Assert.That(SpdComm.GetCellState_Editable(sh, Ui.RowOf(sh, 4, "G1"), 1), [Is].True, String.Join("|", ui.Messages))
+            End Using
+        Finally
+            Sql("DELETE FROM M30_KENGEN WHERE KAISYA_CD = '0001' AND TAN_CD = '0001' AND PG_ID = 'M21'")
+        End Try
+    End Sub
+
+    <Test>
+    Public Sub M21_UnitDeleteBoxStaysOpenWithTheDeleteRightAlone()
+        Sql("INSERT INTO M30_KENGEN (KAISYA_CD, TAN_CD, PG_ID, KYOKA_KBN) VALUES ('0001', '0001', 'M21', 9)")
+        Try
+            Using ui As New Ui, frm = Opened()
+                Pick(frm, "radTani")
+                Dim sh = Sheet(frm)
+                Assert.That(SpdComm.GetCellState_Editable(sh, Ui.RowOf(sh, 2, "M2A"), 1), [Is].True)
+            End Using
+        Finally
+            Sql("DELETE FROM M30_KENGEN WHERE KAISYA_CD = '0001' AND TAN_CD = '0001' AND PG_ID = 'M21'")
+        End Try
+    End Sub
 End Class

@@ -98,7 +98,7 @@ Partial Public Class AuxClassificationForm
             Else
                 '未登録（新規行）で権限無の場合、編集欄は全てロック
                 '編集要権限行：処理開始列～終了列
-                SpdComm.SetCellState(_sheet, PI_FirstRow, m_delCol, PI_LastRow, _sheet.ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
+                SpdComm.SetCellState(_sheet, PI_FirstRow, m_delCol + 1, PI_LastRow, _sheet.ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
 
             End If
 

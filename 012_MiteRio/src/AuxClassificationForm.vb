@@ -434,7 +434,7 @@ Partial Public Class AuxClassificationForm
 
             Else
                 '// 権限による入力制御(登録区分の入力可は常備区分のみかつ、権限がない場合は入力不可)
-                SpdComm.SetCellState(_sheet, PI_FirstRow, m_delCol, PI_LastRow, (_sheet.ColumnCount - 1), SpdComm.genmCellState.UnEditable_Skip)
+                SpdComm.SetCellState(_sheet, PI_FirstRow, m_delCol + 1, PI_LastRow, (_sheet.ColumnCount - 1), SpdComm.genmCellState.UnEditable_Skip)
             End If
 
             intRtn = 0
