@@ -234,4 +234,17 @@ Public Class M21Tests
             Sql("DELETE FROM M30_KENGEN WHERE KAISYA_CD = '0001' AND TAN_CD = '0001' AND PG_ID = 'M21'")
         End Try
     End Sub
+
+    <Test>
+    Public Sub M21_ReturnKindTickedForDeletionIsDeletedFromItsOwnKind()
+        Sql("INSERT INTO M37_HAIHEN (KAISYA_CD, HAIHEN_CD, HAIHEN_FL, HAIHEN_NM, SIYO_KBN, CNTER) VALUES ('0001', 'R21', 0, N'便二', 1, 0), ('0001', 'R21', 1, N'返二', 1, 0)")
+        Using ui As New Ui, frm = Opened()
+            Pick(frm, "ReturnClassRadio")
+            Dim sh = Sheet(frm)
+            sh.Cells(Ui.RowOf(sh, 2, "R21"), 1).Value = True
+            Ui.Click(frm, "btnF5")
+            Ui.Wait(frm)
+            Assert.That(Val("SELECT GROUP_CONCAT(HAIHEN_FL) FROM M37_HAIHEN WHERE HAIHEN_CD = 'R21'"), [Is].EqualTo("0"), String.Join("|", ui.Messages))
+        End Using
+    End Sub
 End Class

@@ -68,19 +68,21 @@ Partial Public Class AuxClassificationForm
                     ' Column 2 holds the code that identifies the row for every action.
                     udtWriteData.CD = _sheet.Cells(aIntRow, 2).Text
 
-                    ' Name, flag, user and counter are filled only for Add and Upd; a Del record
-                    ' gets nothing from the grid beyond the code.
+                    ' Only Haitatu and ReturnType set HAIHEN_FL; for any other m_curTaisyo it
+                    ' keeps the value Initialize left. The code and this flag identify the row for
+                    ' a delete as well.
+                    Select Case m_curTaisyo
+                        Case enmTaisyo.Haitatu
+                            udtWriteData.HAIHEN_FL = FKDef.genmHaihenFl.UriHaitatu
+                        Case enmTaisyo.ReturnType
+                            udtWriteData.HAIHEN_FL = FKDef.genmHaihenFl.UriHenkyaku
+                    End Select
+
+                    ' Name, user and counter are filled only for Add and Upd; a Del record gets
+                    ' nothing from the grid beyond the code.
                     If udtWriteData.KousinSiji = MstDef.defKousin.Add Or udtWriteData.KousinSiji = MstDef.defKousin.Upd Then
                         udtWriteData.NM = _sheet.Cells(aIntRow, 3).Text
 
-                        ' Only Haitatu and ReturnType set HAIHEN_FL; for any other m_curTaisyo it
-                        ' keeps the value Initialize left.
-                        Select Case m_curTaisyo
-                            Case enmTaisyo.Haitatu
-                                udtWriteData.HAIHEN_FL = FKDef.genmHaihenFl.UriHaitatu
-                            Case enmTaisyo.ReturnType
-                                udtWriteData.HAIHEN_FL = FKDef.genmHaihenFl.UriHenkyaku
-                        End Select
                         udtWriteData.MNT_YMD = ""
                         udtWriteData.INPMAN = FK01.gstrInpMan
                         ' CInt turns an empty cell into 0 and throws on non-numeric text; that
