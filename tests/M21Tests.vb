@@ -247,4 +247,14 @@ Public Class M21Tests
             Assert.That(Val("SELECT GROUP_CONCAT(HAIHEN_FL) FROM M37_HAIHEN WHERE HAIHEN_CD = 'R21'"), [Is].EqualTo("0"), String.Join("|", ui.Messages))
         End Using
     End Sub
+
+    <Test>
+    Public Sub M21_ReturnKindListHasItsCodeAndNameColumns()
+        Using ui As New Ui, frm = Opened()
+            Dim args() As Object = {AuxClassificationForm.enmTaisyo.ReturnType, New List(Of MstDef.gtypMstListKoumoku)}
+            Ui.Invoke(frm, "CreateKoumokuList", args)
+            Dim cols = CType(args(1), List(Of MstDef.gtypMstListKoumoku))
+            Assert.That(cols(0).JpnColNm & cols(0).SqlColNm & cols(1).JpnColNm & cols(1).SqlColNm, [Is].EqualTo("返却区分コードHAIHEN_CD返却区分名HAIHEN_NM"))
+        End Using
+    End Sub
 End Class

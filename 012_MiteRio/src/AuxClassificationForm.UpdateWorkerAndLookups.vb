@@ -731,8 +731,8 @@ Partial Public Class AuxClassificationForm
             '既に項目がある場合を考慮する
             .Clear()
 
-            ' A master with no Case here, such as ReturnType, gets only the five common columns
-            ' added after the Select.
+            ' A master with no Case here would get only the five common columns added after the
+            ' Select.
             Select Case PI_Taisyo
 
                 Case enmTaisyo.CustomerCategory
@@ -772,6 +772,12 @@ Partial Public Class AuxClassificationForm
                     Rec.JpnColNm = "配達区分コード" : Rec.SqlColNm = "HAIHEN_CD" : Rec.XlsDataType = MstDef.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
                     Rec.Initialize()
                     Rec.JpnColNm = "配達区分名" : Rec.SqlColNm = "HAIHEN_NM" : Rec.XlsDataType = MstDef.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
+
+                Case enmTaisyo.ReturnType
+                    Rec.Initialize()
+                    Rec.JpnColNm = "返却区分コード" : Rec.SqlColNm = "HAIHEN_CD" : Rec.XlsDataType = MstDef.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
+                    Rec.Initialize()
+                    Rec.JpnColNm = "返却区分名" : Rec.SqlColNm = "HAIHEN_NM" : Rec.XlsDataType = MstDef.defMstListExcelFormat.xlText : Rec.checked = False : .Add(Rec)
 
                 Case enmTaisyo.Remark
                     Rec.Initialize()
