@@ -257,4 +257,26 @@ Public Class M21Tests
             Assert.That(cols(0).JpnColNm & cols(0).SqlColNm & cols(1).JpnColNm & cols(1).SqlColNm, [Is].EqualTo("返却区分コードHAIHEN_CD返却区分名HAIHEN_NM"))
         End Using
     End Sub
+
+    <Test>
+    Public Sub M21_ExcelListsTheReturnKinds()
+        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "M21ReturnTest.xlsx")
+        IO.File.Delete(path)
+        Using ui As New Ui, frm = Opened()
+            Pick(frm, "ReturnClassRadio")
+            Dim cols As New List(Of MstDef.gtypMstListKoumoku)
+            Dim rec As New MstDef.gtypMstListKoumoku
+            rec.Initialize() : rec.JpnColNm = "コード" : rec.SqlColNm = "HAIHEN_CD" : rec.XlsDataType = MstDef.defMstListExcelFormat.xlText : cols.Add(rec)
+            rec.Initialize() : rec.JpnColNm = "名称" : rec.SqlColNm = "HAIHEN_NM" : rec.XlsDataType = MstDef.defMstListExcelFormat.xlText : cols.Add(rec)
+            Dim args() As Object = {cols, path, ""}
+            Ui.Invoke(frm, "MakeExcel_Direct", args)
+            Assert.That(IO.File.Exists(path), [Is].True, CStr(args(2)))
+        End Using
+        Using pkg As New OfficeOpenXml.ExcelPackage(New IO.FileInfo(path))
+            Dim ws = pkg.Workbook.Worksheets(1)
+            Dim rows = Enumerable.Range(2, ws.Dimension.End.Row - 1).Select(Function(r) ws.Cells(r, 1).Text & ws.Cells(r, 2).Text).ToList
+            Assert.That(rows, Has.Some.EqualTo("M2R返"))
+            Assert.That(rows, Has.None.EqualTo("M2H便"))
+        End Using
+    End Sub
 End Class

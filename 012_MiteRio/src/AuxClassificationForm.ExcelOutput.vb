@@ -46,6 +46,8 @@ Partial Public Class AuxClassificationForm
                 Case enmTaisyo.Haitatu
                     ' Only delivery kinds are read here, selected by the Haitatu flag.
                     intRet = m_clsHaihen.GetHaihen(FKDef.genmHaihenFl.Haitatu, dsList, "", PO_ErrMsg)
+                Case enmTaisyo.ReturnType
+                    intRet = m_clsHaihen.GetHaihen(FKDef.genmHaihenFl.Henpin, dsList, "", PO_ErrMsg)
                 Case enmTaisyo.Remark
                     intRet = m_clsTekiyou.GetTekiyou(dsList, "", PO_ErrMsg)
                 Case enmTaisyo.Tani
