@@ -554,15 +554,15 @@ Partial Public Class AuxClassificationForm
                 ' 2. Both codes are trimmed, and an empty code is passed as "".
                 Case enmTaisyo.ItemCategory2
                     If m_clsHinBnr.GetHinBnr("2", m_bnrData, _
-                                            Trim(txtHinBnrCd1.Text), _
+                                            Trim(CStr(Me.Invoke(New Func(Of String)(Function() txtHinBnrCd1.Text)))), _
                                             "", strMsg) < 0 Then
                         Exit Sub
                     End If
 
                 Case enmTaisyo.ItemCategory3
                     If m_clsHinBnr.GetHinBnr("3", m_bnrData, _
-                                            Trim(txtHinBnrCd1.Text), _
-                                            Trim(txtHinBnrCd2.Text), strMsg) < 0 Then
+                                            Trim(CStr(Me.Invoke(New Func(Of String)(Function() txtHinBnrCd1.Text)))), _
+                                            Trim(CStr(Me.Invoke(New Func(Of String)(Function() txtHinBnrCd2.Text)))), strMsg) < 0 Then
                         Exit Sub
                     End If
 
