@@ -279,4 +279,23 @@ Public Class M21Tests
             Assert.That(rows, Has.None.EqualTo("M2H便"))
         End Using
     End Sub
+
+    <Test>
+    Public Sub M21_LastUnitIsDeletedWithTheDeleteRightAlone()
+        Sql("INSERT INTO M21_TANI (KAISYA_CD, TANI_CD, TANI_NM) VALUES ('0001', 'ZZ1', N'末')",
+            "INSERT INTO M30_KENGEN (KAISYA_CD, TAN_CD, PG_ID, KYOKA_KBN) VALUES ('0001', '0001', 'M21', 9)")
+        Try
+            Using ui As New Ui, frm = Opened()
+                Pick(frm, "radTani")
+                Dim sh = Sheet(frm)
+                Assert.That(Ui.RowOf(sh, 2, "ZZ1"), [Is].EqualTo(sh.RowCount - 1))
+                sh.Cells(sh.RowCount - 1, 1).Value = True
+                Ui.Click(frm, "btnF5")
+                Ui.Wait(frm)
+                Assert.That(Val("SELECT COUNT(*) FROM M21_TANI WHERE TANI_CD = 'ZZ1'"), [Is].EqualTo("0"), String.Join("|", ui.Messages))
+            End Using
+        Finally
+            Sql("DELETE FROM M30_KENGEN WHERE KAISYA_CD = '0001' AND TAN_CD = '0001' AND PG_ID = 'M21'")
+        End Try
+    End Sub
 End Class

@@ -26,8 +26,8 @@ Partial Public Class AuxClassificationForm
 
         Try
             Dim strTokCd, strGotanCd As String
-            ' The loop stops at RowCount - 2, so the last sheet row is never checked.
-            For i = 0 To _sheet.RowCount - 2
+            ' The blank new row at the bottom, there only while the user may add, is not checked.
+            For i = 0 To _sheet.RowCount - If(m_kengenAdd, 2, 1)
                 blnChk = False
                 blnNmChk = False
                 strTokCd = _sheet.Cells(i, 2).Text.Trim()
@@ -135,8 +135,8 @@ Partial Public Class AuxClassificationForm
         Dim intRet As Integer = -255
 
         Try
-            ' The loop stops at RowCount - 2, so the last sheet row is never saved.
-            For i = 0 To _sheet.RowCount - 2
+            ' The blank new row at the bottom, there only while the user may add, is not saved.
+            For i = 0 To _sheet.RowCount - If(m_kengenAdd, 2, 1)
                 ' Reset for each row so the action and values of the previous row do not carry
                 ' into this one. The check below treats KousinSiji 0 as no action.
                 typBnr.Initialize()
@@ -282,7 +282,7 @@ Partial Public Class AuxClassificationForm
         Dim intRet As Integer = -255
 
         Try
-            For i = 0 To _sheet.RowCount - 2
+            For i = 0 To _sheet.RowCount - If(m_kengenAdd, 2, 1)
                 typBnr.Initialize()
                 If _sheet.Cells(i, m_trkCol).Text = "" Then
                     If Not CBool(_sheet.Cells(i, m_delCol).Value) Then
@@ -408,7 +408,7 @@ Partial Public Class AuxClassificationForm
         Dim intRet As Integer = -255
 
         Try
-            For i = 0 To _sheet.RowCount - 2
+            For i = 0 To _sheet.RowCount - If(m_kengenAdd, 2, 1)
                 typBnr.Initialize()
                 If _sheet.Cells(i, m_trkCol).Text = "" Then
                     If Not CBool(_sheet.Cells(i, m_delCol).Value) Then
@@ -539,7 +539,7 @@ Partial Public Class AuxClassificationForm
         Dim intRet As Integer = -255
 
         Try
-            For i = 0 To _sheet.RowCount - 2
+            For i = 0 To _sheet.RowCount - If(m_kengenAdd, 2, 1)
                 typBnr.Initialize()
                 If _sheet.Cells(i, m_trkCol).Text = "" Then
                     If Not CBool(_sheet.Cells(i, m_delCol).Value) Then

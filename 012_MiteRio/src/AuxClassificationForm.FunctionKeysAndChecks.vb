@@ -404,8 +404,8 @@ Partial Public Class AuxClassificationForm
         Dim intFncVal As Integer = -255
 
         Try
-            ' The last sheet row is never checked, because the loop stops at RowCount - 2.
-            For intRow = 0 To _sheet.RowCount - 2
+            ' The blank new row at the bottom, there only while the user may add, is not checked.
+            For intRow = 0 To _sheet.RowCount - If(m_kengenAdd, 2, 1)
 
                 blnCheck = False
                 blnUpdate = False
@@ -543,7 +543,7 @@ Partial Public Class AuxClassificationForm
         Dim intFncVal As Integer = -255
 
         Try
-            For intRow = 0 To _sheet.RowCount - 2
+            For intRow = 0 To _sheet.RowCount - If(m_kengenAdd, 2, 1)
 
                 blnCheck = False
                 blnUpdate = False
@@ -674,7 +674,7 @@ Partial Public Class AuxClassificationForm
                 wkNm = FK01.gstrHIN_BNR3
             End If
 
-            For intRow = 0 To _sheet.RowCount - 2
+            For intRow = 0 To _sheet.RowCount - If(m_kengenAdd, 2, 1)
 
                 blnCheck = False
                 blnUpdate = False

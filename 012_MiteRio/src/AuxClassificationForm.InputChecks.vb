@@ -37,13 +37,14 @@ Partial Public Class AuxClassificationForm
 
         Dim rtn As Integer = -255
 
-        ' Rows 0 to RowCount - 2 are checked, and the last sheet row is never read here. The first
-        ' failing row stops the whole check, so one call shows at most one message.
+        ' Every row but the blank new row at the bottom (there only while the user may add) is
+        ' checked. The first failing row stops the whole check, so one call shows at most one
+        ' message.
         Try
 
             'データチェック
             '   リスト分繰り返し
-            For i = 0 To _sheet.RowCount - 2
+            For i = 0 To _sheet.RowCount - If(m_kengenAdd, 2, 1)
 
                 'フラグクリア
                 blnAdd = False
@@ -199,8 +200,8 @@ Partial Public Class AuxClassificationForm
 
         Dim rtn As Integer = -255
 
-        ' This loop runs to RowCount - 1, so unlike the other checks here it reads the last row
-        ' too. Otherwise the rules match FncErrCheckSeibiBnr, apart from the flag passed to the
+        ' This loop runs to RowCount - 1, since these kinds get no blank new row at the bottom.
+        ' Otherwise the rules match FncErrCheckSeibiBnr, apart from the flag passed to the
         ' lookup.
         Try
 
@@ -338,7 +339,7 @@ Partial Public Class AuxClassificationForm
         Dim rtn As Integer = -255
 
         ' The rules are the same as in FncErrCheckSeibiBnr, checked against the estimate remark
-        ' table, with rows 0 to RowCount - 2.
+        ' table, with every row but the blank new row.
         Try
 
             ' This reads spdMaster.ActiveSheet at call time instead of _sheet. The column fields
@@ -347,7 +348,7 @@ Partial Public Class AuxClassificationForm
 
             'データチェック
             '   リスト分繰り返し
-            For i = 0 To sht.RowCount - 2
+            For i = 0 To sht.RowCount - If(m_kengenAdd, 2, 1)
 
                 'フラグクリア
                 blnAdd = False
@@ -533,14 +534,14 @@ Partial Public Class AuxClassificationForm
         Dim rtn As Integer = -255
 
         ' The rules are the same as in FncErrCheckSeibiBnr, checked against the remark table on
-        ' the active sheet, with rows 0 to RowCount - 2.
+        ' the active sheet, with every row but the blank new row.
         Try
 
             Dim sht As SheetView = spdMaster.ActiveSheet
 
             'データチェック
             '   リスト分繰り返し
-            For i = 0 To sht.RowCount - 2
+            For i = 0 To sht.RowCount - If(m_kengenAdd, 2, 1)
 
                 'フラグクリア
                 blnAdd = False
@@ -669,12 +670,12 @@ Partial Public Class AuxClassificationForm
         Dim rtn As Integer = -255
 
         ' The rules are the same as in FncErrCheckSeibiBnr, checked against the unit table on
-        ' _sheet, with rows 0 to RowCount - 2.
+        ' _sheet, with every row but the blank new row.
         Try
 
             'データチェック
             '   リスト分繰り返し
-            For i = 0 To _sheet.RowCount - 2
+            For i = 0 To _sheet.RowCount - If(m_kengenAdd, 2, 1)
 
                 'フラグクリア
                 blnAdd = False
@@ -802,12 +803,12 @@ Partial Public Class AuxClassificationForm
         Dim rtn As Integer = -255
 
         ' The rules are the same as in FncErrCheckSeibiBnr, checked against the honorific table on
-        ' _sheet, with rows 0 to RowCount - 2.
+        ' _sheet, with every row but the blank new row.
         Try
 
             'データチェック
             '   リスト分繰り返し
-            For i = 0 To _sheet.RowCount - 2
+            For i = 0 To _sheet.RowCount - If(m_kengenAdd, 2, 1)
 
                 'フラグクリア
                 blnAdd = False

@@ -33,8 +33,8 @@ Partial Public Class AuxClassificationForm
         udtWriteData = New MstDef.gtypBnr()
 
         Try
-            ' Reads every row of _sheet, the last one included; the MitTekiyo, Tekiyou and Tani
-            ' versions stop one row earlier.
+            ' Reads every row of _sheet, the last one included, as these kinds get no blank new
+            ' row; the MitTekiyo, Tekiyou and Tani versions leave that row out.
             For aIntRow = 0 To _sheet.RowCount - 1
                 ' A row whose KousinSiji is still Skip after the checks below is not written.
                 udtWriteData.Initialize()
@@ -234,7 +234,7 @@ Partial Public Class AuxClassificationForm
     ''' <remarks></remarks>
     Private Function KousinMitTekiyo() As Integer
         ' Same flow as KousinHaihenKbn for the estimate remark master, but it reads the active
-        ' sheet of spdMaster, never sets HAIHEN_FL and skips the last row.
+        ' sheet of spdMaster, never sets HAIHEN_FL and skips the blank new row.
         Dim aIntRow As Integer                              'ループカウンタ
         Dim strErrMsg As String = ""                        'エラーメッセージ
         Dim udtWriteData As MstDef.gtypBnr                  '書き込みデータ
@@ -246,10 +246,10 @@ Partial Public Class AuxClassificationForm
 
         Try
             With spdMaster.ActiveSheet
-                ' Stops one row before the end, so the last row of the sheet is never saved; with
-                ' RowCount 5 only rows 0 to 3 are read, and with RowCount 0 or 1 the body never
-                ' runs.
-                For aIntRow = 0 To .RowCount - 2
+                ' Stops one row before the end while the user may add, so the blank new row there
+                ' is never saved; with RowCount 5 only rows 0 to 3 are read, and with RowCount 0 or
+                ' 1 the body never runs.
+                For aIntRow = 0 To .RowCount - If(m_kengenAdd, 2, 1)
                     udtWriteData.Initialize()
                     '   ---更新指示の判断---
                     If .Cells(aIntRow, m_trkCol).Text = "" Then
@@ -562,8 +562,8 @@ Partial Public Class AuxClassificationForm
 
         Try
             With spdMaster.ActiveSheet
-                ' The last row of the sheet is never saved, as in KousinMitTekiyo.
-                For aIntRow = 0 To .RowCount - 2
+                ' The blank new row is never saved, as in KousinMitTekiyo.
+                For aIntRow = 0 To .RowCount - If(m_kengenAdd, 2, 1)
                     udtWriteData.Initialize()
                     '   ---更新指示の判断---
                     If .Cells(aIntRow, m_trkCol).Text = "" Then
@@ -712,8 +712,8 @@ Partial Public Class AuxClassificationForm
     ''' <returns>0=正常終了  0以外=異常、処理中断</returns>
     ''' <remarks></remarks>
     Private Function KousinTani() As Integer
-        ' Same flow as KousinHaihenKbn for the unit master: it reads _sheet, but stops one row
-        ' earlier and never sets HAIHEN_FL.
+        ' Same flow as KousinHaihenKbn for the unit master: it reads _sheet, but leaves out the
+        ' blank new row and never sets HAIHEN_FL.
         Dim aIntRow As Integer                              'ループカウンタ
         Dim strErrMsg As String = ""                        'エラーメッセージ
         Dim udtWriteData As MstDef.gtypBnr                  '書き込みデータ
@@ -724,8 +724,9 @@ Partial Public Class AuxClassificationForm
         udtWriteData = New MstDef.gtypBnr()
 
         Try
-            ' With RowCount 5 only rows 0 to 3 are read; the last row is never saved.
-            For aIntRow = 0 To _sheet.RowCount - 2
+            ' While the user may add, with RowCount 5 only rows 0 to 3 are read; the blank new row
+            ' is never saved.
+            For aIntRow = 0 To _sheet.RowCount - If(m_kengenAdd, 2, 1)
                 udtWriteData.Initialize()
                 '   ---更新指示の判断---
                 If _sheet.Cells(aIntRow, m_trkCol).Text = "" Then

@@ -39,10 +39,10 @@ Partial Public Class AuxClassificationForm
 
             '変更対象があるか？（追加、削除、変更）
 
-            For r = 0 To _sheet.RowCount - 2
+            For r = 0 To _sheet.RowCount - If(m_kengenAdd, 2, 1)
 
-                ' The loop's upper bound of RowCount - 2 leaves the last sheet row out, so
-                ' whatever it holds is never saved. RecData is reset for every row because the
+                ' The loop leaves out the blank new row that the bottom holds while the user may
+                ' add. RecData is reset for every row because the
                 ' same variable is reused, and the test below treats KousinSiji 0 as no change. A
                 ' value left from the previous row would repeat that row's action.
                 RecData.Initialize()
@@ -254,7 +254,7 @@ Partial Public Class AuxClassificationForm
 
             '変更対象があるか？（追加、削除、変更）
 
-            For r = 0 To _sheet.RowCount - 2
+            For r = 0 To _sheet.RowCount - If(m_kengenAdd, 2, 1)
 
                 ' Same classification as KousinKeisyo but with literal codes: 1 add, -1 delete, 2
                 ' update. These must stay equal to the Case values in WriteList_Gotantou.
