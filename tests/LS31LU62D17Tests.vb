@@ -74,6 +74,19 @@ Public Class LS31LU62D17Tests
         End Using
     End Sub
 
+    <Test>
+    Public Sub D17_PreviewKeepsTheZerosOfAWholeUnitPrice()
+        Sql("INSERT INTO D17_CAR_RENT (KAISYA_CD, DATA_NO, KARI_NAME, UNTE_NAME, KASI_KIKAN_FROM_YMD, KIN_KIHON_TANKA) VALUES ('0001', 93002, N'三〇単価', N'三〇運転', '20261201', 1500)",
+            "INSERT INTO C15_UNYO (KAISYA_CD, PG_ID, TAN_CD, UNYO_KEY, KEY_NM, CAPTION, UNYO_VAL, HENKO_OK, HYOJI_OK, INPMAN) VALUES ('0001', 'D17', '', 'TANKA_INJI_DEC_ZERO', 'TANKA_INJI_DEC_ZERO', 'TANKA_INJI_DEC_ZERO', '0', '1', '1', '0001')")
+        Try
+            Using ui As New Ui, frm As CarRentalEntryForm = DL11D17Tests.D17("btnF8", "93002")
+                Assert.That(Certificate(ui, frm), Has.Member("1,500").And.No.Member("1,5"))
+            End Using
+        Finally
+            Sql("UPDATE C15_UNYO SET UNYO_VAL = '2' WHERE PG_ID = 'D17' AND UNYO_KEY = 'TANKA_INJI_DEC_ZERO'")
+        End Try
+    End Sub
+
     ''' <summary>F10 with only 貸渡証 ticked: the cells of the previewed 貸渡証.</summary>
     Friend Shared Function Certificate(ByVal ui As Ui, ByVal frm As CarRentalEntryForm) As List(Of String)
         ui.CloseForms.Add("FRM_COM01_Preview")

@@ -121,10 +121,12 @@ Partial Public Class CarRentalEntryForm
                 .Cell("**差引Km").Value = m_CarNew.SIYO_DIFF_KYORI
 
                 '基本料金_単価
-                Select Case m_TankaInjiDecZero
+                Select Case If(FK01.gKetaTANKA_SYOSU_DISP = 0, enmInjiDecimalZero.Zero, m_TankaInjiDecZero)
                     ' m_TankaInjiDecZero decides how the four unit prices show their decimal
                     ' places. Zero uses ToEffectiveDigit_Zero, Space uses ToEffectiveDigit, and
-                    ' any other value uses the Zero form with trailing zeros stripped.
+                    ' any other value uses the Zero form with trailing zeros stripped. With no
+                    ' decimal places shown there is nothing to strip, so the Zero form is used and
+                    ' 1,500 prints whole.
                     Case enmInjiDecimalZero.Zero
                         .Cell("**基本料金_単価").Value = ToCurrency(Com06.ToEffectiveDigit_Zero(m_CarNew.KIN_KIHON_TANKA, FK01.gKetaTANKA_SYOSU_DISP))
                         '超過料金_時間_単価
