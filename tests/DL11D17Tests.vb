@@ -80,6 +80,19 @@ Public Class DL11D17Tests
         End Using
     End Sub
 
+    <Test>
+    Public Sub DL11_OrderDateRangeListsTheSlipsOfThoseOrders()
+        TestServer.Login("DL11")
+        Sql("INSERT INTO D06_JYU_HD (KAISYA_CD, JDATA_NO, DEN_YMD) VALUES ('0001', 901, '20261120')")
+        Dim msg As String = ""
+        MDL_DL11_001.m_Joken.Initialize()
+        MDL_DL11_001.m_Joken.JigyouCd = ""
+        MDL_DL11_001.m_Joken.JyuYmdFr = "20261101"
+        MDL_DL11_001.m_Joken.JyuYmdTo = "20261130"
+        Assert.That(MDL_DL11_001.GetData_Denpyo(msg), [Is].EqualTo(FKDef.FK_SUCCESS_Normal), msg)
+        Assert.That(MDL_DL11_001.m_dtDenpyo.Rows.Cast(Of DataRow).Select(Function(r) CInt(r("DATA_NO"))), [Is].EqualTo({901}))
+    End Sub
+
     ''' <summary>Opens D17 in the mode of the key (F7 add, F8 edit, F9 delete) and presses Enter on the slip number.</summary>
     Friend Shared Function D17(ByVal key As String, Optional ByVal dataNo As String = "") As CarRentalEntryForm
         TestServer.Login("D17")

@@ -357,6 +357,7 @@ Exit_Function:
             strSql.AppendLine("    LEFT JOIN M52_HIN AS HN ON HN.HIN_CD = B.HIN_CD AND HN.KAISYA_CD = '" & gstrKaiCd & "' ")
             strSql.AppendLine("    LEFT JOIN D53_KENSYU_HD AS D53 ON D53.KENSYU_DATA_NO = H.KENSYU_DATA_NO AND D53.KAISYA_CD = '" & gstrKaiCd & "' ")
             strSql.AppendLine("    LEFT JOIN M62_HIN_SYU AS HNS ON HNS.HIN_SYU_CD = B.HIN_SYU_CD AND HNS.KAISYA_CD = '" & gstrKaiCd & "' ")
+            strSql.AppendLine("    LEFT JOIN D06_JYU_HD AS JH ON JH.JDATA_NO = H.JDATA_NO AND JH.KAISYA_CD = '" & gstrKaiCd & "' ")
             ' Every fragment SubMakeJokenSql appends ends in " AND ". The fixed company condition
             ' appended next must therefore stay last to complete the expression. Its return value
             ' is not checked here.
