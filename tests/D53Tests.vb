@@ -117,6 +117,25 @@ Public Class D53Tests
     End Sub
 
     <Test>
+    Public Sub D53_NothingReturnedLeavesNoServicedRest()
+        Using ui As New Ui, frm As FRM_D53_001 = Shown()
+            FK01.gunyKENSYU_SEIBI_SUMI_SUR = FKDef.genmKyokaKbn.Ari
+            Ui.Click(frm, "btnF8")
+            Enter(frm, "txtKensyuNo", "5301")
+            Dim sh As SheetView = Sheet(frm)
+            sh.Cells(0, 10).Value = 0D
+            Dim key As Reflection.MethodInfo = frm.GetType.GetMethod("FncItiranKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            For Each c As Integer In {13, 15}
+                frm.GetType.GetMethod("ShowEditor", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {0, c, False, False})
+                sh.Cells(0, c).Value = 2D
+                key.Invoke(frm, {Ui.Find(Of FpSpread)(frm, "spd1"), New KeyEventArgs(Keys.Return)})
+                Assert.That(CDec(sh.Cells(0, 16).Value), [Is].EqualTo(0D), "column " & c)
+            Next
+            Assert.That(ui.Messages, [Is].Empty)
+        End Using
+    End Sub
+
+    <Test>
     Public Sub D53_UpdateRewritesLinesAndDropsCheckedOnes()
         Using ui As New Ui, frm As FRM_D53_001 = Shown()
             Ui.Click(frm, "btnF8")

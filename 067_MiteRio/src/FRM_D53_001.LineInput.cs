@@ -394,9 +394,16 @@ namespace MiteRio
                 L_HenkinSur = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)gemn_Spd1_Cl.HenkinSur].Dan, m_SpdInfo.Fld[(int)gemn_Spd1_Cl.HenkinSur].Retu);
                 L_KeppinSur = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)gemn_Spd1_Cl.KeppinSur].Dan, m_SpdInfo.Fld[(int)gemn_Spd1_Cl.KeppinSur].Retu);
                 L_HaikyakuSur = SpdComm.GetCellValue_Decimal(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)gemn_Spd1_Cl.HAIKYAKU_SUR].Dan, m_SpdInfo.Fld[(int)gemn_Spd1_Cl.HAIKYAKU_SUR].Retu);
-                // There is no zero guard here, so the result can be negative. For example, 0
-                // returned, 2 missing and 1 scrapped gives -3.
-                L_MesKeiSur = (L_HenkinSur - L_KeppinSur) - L_HaikyakuSur;
+                // With nothing returned, the derived quantity is forced to 0 instead of going
+                // negative from missing or scrapped counts.
+                if (L_HenkinSur == 0)
+                {
+                    L_MesKeiSur = 0;
+                }
+                else
+                {
+                    L_MesKeiSur = (L_HenkinSur - L_KeppinSur) - L_HaikyakuSur;
+                }
 
                 // 行番号取得
                 L_TaisyouGyou = SpdComm.GetCellValue_Integer(ref L_Spd, PI_FirstRow + m_SpdInfo.Fld[(int)gemn_Spd1_Cl.hideGRP].Dan, m_SpdInfo.Fld[(int)gemn_Spd1_Cl.hideGRP].Retu);

@@ -39,9 +39,16 @@ namespace MiteRio
 				spd1_Main = wkSpd;
 
 				// Remaining quantity is delivered (Fld[10]) minus measured loss (Fld[13]) minus
-				// prior loss (Fld[15]). For example, 10 - 3 - 2 = 5. Nothing here stops the result
-				// from going negative when the losses exceed the delivered quantity.
-				DbD_SeibiSumiSur = DbD_DelivSur - DbD_MesSonSur - DbD_ZenSonSur;
+				// prior loss (Fld[15]). For example, 10 - 3 - 2 = 5. With nothing delivered it is
+				// 0, as in the returned-quantity handler, instead of going negative.
+				if (DbD_DelivSur == 0)
+				{
+					DbD_SeibiSumiSur = 0;
+				}
+				else
+				{
+					DbD_SeibiSumiSur = DbD_DelivSur - DbD_MesSonSur - DbD_ZenSonSur;
+				}
 
 				wkSpd = spd1_Main;
 				IiD_SpdHideFldLstPos = SpdComm.GetCellValue_Integer(ref wkSpd, PI_FirstRow + m_SpdInfo.Fld[(int)gemn_Spd1_Cl.hideGRP].Dan, m_SpdInfo.Fld[(int)gemn_Spd1_Cl.hideGRP].Retu);
