@@ -131,6 +131,35 @@ Public Class DL18Tests
         End Try
     End Sub
 
+    ''' <summary>Receipt group G8 holds T18G (tax per slip, 1,000 + 100) and T18H (tax included, 2,000 + 200): the combined invoice brackets T18H's tax alone.</summary>
+    <Test>
+    Public Sub DL18_CombinedInvoiceFormatsEachClientsTax()
+        Sql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, SEQSK_CD, TOKSK_NM1, TOKSK_RM, TOKSK_KM, JIGYOU_CD, GENKAKE_FL, SIME_YMD1, SEK_PRN_FL, SIYO_KBN, SEIQ_SIM_YMD, SIME_TIME, NYUKIN_GRP_KBN, TAX_PROC_FL) VALUES " &
+                "('0001', 'T18G', 'T18G', N'一八南', N'南', 'ﾐﾅﾐ', '" & gstrInpJigyou & "', 1, 99, 1, 1, '20261299', '2026-12-31 10:00:00', 'G8', 1), " &
+                "('0001', 'T18H', 'T18H', N'一八北', N'北', 'ｷﾀ', '" & gstrInpJigyou & "', 1, 99, 1, 1, '20261299', '2026-12-31 10:00:00', 'G8', 2)",
+            "INSERT INTO LU10_SEIQ (KAISYA_CD, SEQSK_CD) VALUES ('0001', 'T18G'), ('0001', 'T18H')",
+            "INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, SIME_YMD, TOKSK_CD, SEQSK_CD, KEIJO_FL) VALUES ('0001', 1821, 1821, '20261210', '20261299', 'T18G', 'T18G', 1), ('0001', 1822, 1822, '20261210', '20261299', 'T18H', 'T18H', 1)",
+            "INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1, SUR, TANKA, KIN, ZEIOFF, IKKATUZEI, ZEIRIT) VALUES ('0001', 1821, 1, 1, 'Z18', 'H18', N'一八足場', 1, 1000, 1000, 1000, 100, 10), ('0001', 1822, 1, 1, 'Z18', 'H18', N'一八足場', 1, 2000, 2000, 2000, 200, 10)",
+            "INSERT INTO R12_SEIQ (KAISYA_CD, DATA_NO, DENKU_CD, DEN_BNR_CD, SEIQ_YMD, SEQSK_CD, TOKSK_CD, KEIJO_FL, ZEIOFF, IKKATUZEI) VALUES ('0001', 1821, 'Z18', '5', '20261299', 'T18G', 'T18G', 1, 1000, 100), ('0001', 1822, 'Z18', '5', '20261299', 'T18H', 'T18H', 1, 2000, 200)")
+        Using ui As New Ui, frm As InvoicePrintForm = Searched("")
+            Try
+                Settings(Sub(dlg)
+                             FK04_GetComboSelectIndex(Ui.Find(Of Ctl_GcColorCombo)(dlg, "cboNyukinGrpKbn"), "G8", True, 0, 1)
+                             Ui.Find(Of CheckBox)(dlg, "chkGokeiSeiqsyo").Checked = True
+                         End Sub)
+                Ui.Click(frm, "btnSearch")
+                Assert.That(Ui.Sheet(frm, "spdBody").RowCount, [Is].EqualTo(2))
+                Assert.That(ui.Printed(frm, "請求書"), Does.Contain("(200)").And.Not.Contains("(100)"), String.Join("/", ui.Messages))
+            Finally
+                Settings(Sub(dlg)
+                             Ui.Find(Of Ctl_GcColorCombo)(dlg, "cboNyukinGrpKbn").SelectedIndex = 0
+                             Ui.Find(Of CheckBox)(dlg, "chkGokeiSeiqsyo").Checked = False
+                         End Sub)
+                Sql("UPDATE M32_TOKSK SET SEIQ_FL = 0 WHERE TOKSK_CD IN ('T18G', 'T18H')")
+            End Try
+        End Using
+    End Sub
+
     <Test>
     Public Sub DL18_F6OpensTheBillingDetail()
         Using ui As New Ui, frm As InvoicePrintForm = Searched("T18")

@@ -330,7 +330,7 @@ Partial Public Class InvoicePrintForm
                     ' URI_KIN includes the lump-sum tax. For example, 11,000 with 1,000 tax prints
                     ' 10,000 here.
                     .Cell("**御買上額税抜", 0, wkCy).Value = CDec(PI_dr(i)("URI_KIN")) - CDec(PI_dr(i)("IKKATUZEI"))
-                    If CInt(_seqskRow("TAX_PROC_FL")) = 2 Then
+                    If CInt(PI_dr(i)("TAX_PROC_FL")) = 2 Then
                         .Cell("**消費税", 0, wkCy).Value = "(" & ToCurrency(PI_dr(i)("IKKATUZEI")) & ")"
                     Else
                         .Cell("**消費税", 0, wkCy).Attr.Format = "#,##0"
