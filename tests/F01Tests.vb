@@ -66,6 +66,12 @@ Public Class F01Tests
     End Sub
 
     <Test>
+    Public Sub Sirsk_ImportTakesARegisteredCategoryCode()
+        Assert.That(Import(2, {"code", "S6C" & vbTab & "01"}, "仕入先分類コード"), Has.Some.Contains("追加 1 件"))
+        Assert.That(Val("SELECT SIRSK_BNR_CD FROM M42_SIRSK WHERE SIRSK_CD = 'S6C'"), [Is].EqualTo("01"))
+    End Sub
+
+    <Test>
     Public Sub SeibiTnk_ImportReplacesTheCategorysPrices()
         Assert.That(Import(6, {"code", "01" & vbTab & "H6A" & vbTab & "1500"}, "単価"), Has.Some.Contains("追加 1 件"))
         Assert.That(Val("SELECT HIN_CD + '|' + CAST(CAST(TANKA AS INT) AS VARCHAR) FROM M71_SEIBI_TANKA WHERE SEIBI_BNR_CD = '01'"), [Is].EqualTo("H6A|1500"))

@@ -389,6 +389,11 @@ ExitPath:
                 GoTo ExitPath
             End If
 
+            m_clsSirskBnr = New CLS_M41_SirskBnr(gcnnMain)
+            intRtn = m_clsSirskBnr.GetSirskBnr(m_lstSirskBnr, PO_ErrMsg)
+            If intRtn < 0 Then
+                GoTo ExitPath
+            End If
             m_frmSyori.CountUp(1)    'プログレスバーをひとつ進める
             System.Windows.Forms.Application.DoEvents()
             If m_frmSyori.CancelClicked Then
