@@ -122,4 +122,16 @@ Public Class LU03LU06Tests
             Assert.That(ui.Messages, Has.Member("集計結果は０件でした。"))
         End Using
     End Sub
+
+    <Test>
+    Public Sub LU06_ReturnsLeftOnlyShowsAnOrderLineShippedTwiceOnce()
+        Sql("INSERT INTO D06_JYU_HD (KAISYA_CD, JDATA_NO, JYU_NO, DEN_YMD, TOKSK_CD, GENKAKE_FL) VALUES ('0001', 3621, 3621, '20261203', 'T36', 1)",
+            "INSERT INTO D07_JYU_BD (KAISYA_CD, JDATA_NO, JMEI_SEQ, LINE_NO, HIN_CD, HIN_NM1, DENKU_CD, GYO_SYU_FL, SUR, TANKA, KIN, ZEIOFF) VALUES ('0001', 3621, 1, 1, 'H36', N'三六足場', 'D36', 0, 10, 100, 1000, 1000)",
+            "INSERT INTO D08_SYUKKA (KAISYA_CD, SYUKKA_DATA_NO, JDATA_NO, JMEI_SEQ, SYUKKA_SUR, HEN_SUMI_SUR) VALUES ('0001', 3621, 3621, 1, 4, 1), ('0001', 3622, 3621, 1, 6, 0)")
+        Using ui As New Ui, frm As FRM_LU06_001 = Searched(Of FRM_LU06_001)("LU06")
+            Settings(frm, New FRM_LU06_002, Sub(d) Ui.Find(Of CheckBox)(d, "chkHenZanNomi").Checked = True)
+            Assert.That(ui.Messages, [Is].Empty)
+            Assert.That(Cells(frm).Split("|"c).Count(Function(c) c = "3621"), [Is].EqualTo(1))
+        End Using
+    End Sub
 End Class

@@ -1170,9 +1170,11 @@ Module MDL_LU06_001
                                                 " HNB3.HIN_BNR_CD = HN.HIN_BNR_CD3 AND HNB3.KAISYA_CD = '" & gstrKaiCd & "' ")
         sb.AppendLine("LEFT JOIN M29_TANTO AS TokTN ON " & _
                                                 "TokTN.TAN_CD = TK.EIG_TNT_CD AND TokTN.KAISYA_CD = '" & gstrKaiCd & "' ")
-        ' D08 rows are matched per order line, and only detail rows (GYO_SYU_FL Meisai) take part.
+        ' D08 rows are summed per order line (one row however many shipments it had; HEN_SUMI_FL
+        ' 0 while any shipment is still out), and only detail rows (GYO_SYU_FL Meisai) take part.
         If m_Joken.NeedJoinD08 Then
-            sb.AppendLine("LEFT JOIN D08_SYUKKA AS D08 ON " & _
+            sb.AppendLine("LEFT JOIN (SELECT KAISYA_CD, JDATA_NO, JMEI_SEQ, SUM(HEN_SUMI_SUR) AS HEN_SUMI_SUR, MIN(HEN_SUMI_FL) AS HEN_SUMI_FL " & _
+                                    "FROM D08_SYUKKA GROUP BY KAISYA_CD, JDATA_NO, JMEI_SEQ) AS D08 ON " & _
                                     "B.GYO_SYU_FL = " & genmGyoSyuFl.Meisai & " AND " & _
                                     " D08.JDATA_NO = B.JDATA_NO AND D08.JMEI_SEQ = B.JMEI_SEQ AND " & _
                                     "D08.KAISYA_CD = '" & gstrKaiCd & "' ")
