@@ -134,4 +134,39 @@ Public Class LU03LU06Tests
             Assert.That(Cells(frm).Split("|"c).Count(Function(c) c = "3621"), [Is].EqualTo(1))
         End Using
     End Sub
+
+    <Test>
+    Public Sub LU06_TotalsTakeTheReturnsLeftOnlyBox()
+        Using ui As New Ui, frm As FRM_LU06_001 = Searched(Of FRM_LU06_001)("LU06")
+            Ui.Find(Of Ctl_GcColorCombo)(frm, "cboJoken").SelectedIndex = 5
+            Settings(frm, New FRM_LU06_002, Sub(d) Ui.Find(Of CheckBox)(d, "chkHenZanNomi").Checked = True)
+            Assert.That(ui.Messages, [Is].Empty)
+            Assert.That(Cells(frm), Does.Contain("三六"))
+        End Using
+    End Sub
+
+    ''' <summary>A module of FkHb_LU06.exe (Friend there): MDL_LU06_001 or MDL_LU06_Main.</summary>
+    Private Shared Function LU06Module(ByVal name As String) As Type
+        Return GetType(FRM_LU06_001).Assembly.GetType("MiteRio." & name)
+    End Function
+
+    ''' <summary>New conditions of LU06 (MDL_LU06_001.Joken) from their defaults, with the given fields set.</summary>
+    Private Shared Function LU06Joken(ByVal fields As Dictionary(Of String, Object)) As ValueType
+        Dim j As ValueType = CType(Activator.CreateInstance(LU06Module("MDL_LU06_001").GetNestedType("Joken")), ValueType)
+        j.GetType.GetMethod("Initialize").Invoke(j, Nothing)
+        For Each f In fields
+            j.GetType.GetField(f.Key).SetValue(j, f.Value)
+        Next
+        Return j
+    End Function
+
+    <Test>
+    Public Sub LU06_ExportTakesTheReturnsLeftOnlyBox()
+        TestServer.Login("LU06")
+        LU06Module("MDL_LU06_Main").GetField("m_Joken").SetValue(Nothing, LU06Joken(New Dictionary(Of String, Object) From {{"Rental", True}, {"Hanbai", True}, {"HenZanNomi", True}}))
+        FK12.gusrFK12_ColSelect = {New FK12.gtypExpCol With {.SqlColNm = "H.JYU_NO"}}
+        Dim args() As Object = {New DataSet, ""}
+        Assert.That(LU06Module("MDL_LU06_001").GetMethod("GetExportData").Invoke(Nothing, args), [Is].EqualTo(0), CStr(args(1)))
+        Assert.That(CType(args(0), DataSet).Tables(0).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("JYU_NO")).Trim), Has.Member("3611"))
+    End Sub
 End Class

@@ -1172,7 +1172,7 @@ Module MDL_LU06_001
                                                 "TokTN.TAN_CD = TK.EIG_TNT_CD AND TokTN.KAISYA_CD = '" & gstrKaiCd & "' ")
         ' D08 rows are summed per order line (one row however many shipments it had; HEN_SUMI_FL
         ' 0 while any shipment is still out), and only detail rows (GYO_SYU_FL Meisai) take part.
-        If m_Joken.NeedJoinD08 Then
+        If m_Joken.NeedJoinD08 Or m_Joken.HenZanNomi Then
             sb.AppendLine("LEFT JOIN (SELECT KAISYA_CD, JDATA_NO, JMEI_SEQ, SUM(HEN_SUMI_SUR) AS HEN_SUMI_SUR, MIN(HEN_SUMI_FL) AS HEN_SUMI_FL " & _
                                     "FROM D08_SYUKKA GROUP BY KAISYA_CD, JDATA_NO, JMEI_SEQ) AS D08 ON " & _
                                     "B.GYO_SYU_FL = " & genmGyoSyuFl.Meisai & " AND " & _
@@ -3623,6 +3623,13 @@ Module MDL_LU06_001
                                     " TKB.TOKSK_BNR_CD = TK.TOKSK_BNR_CD AND TKB.KAISYA_CD = '" & gstrKaiCd & "' ")
             selectList.AppendLine("LEFT JOIN M29_TANTO AS TokTN ON " & _
                                     " TokTN.TAN_CD = TK.EIG_TNT_CD AND TokTN.KAISYA_CD = '" & gstrKaiCd & "' ")
+            If m_Joken.HenZanNomi Then
+                selectList.AppendLine("LEFT JOIN (SELECT KAISYA_CD, JDATA_NO, JMEI_SEQ, SUM(HEN_SUMI_SUR) AS HEN_SUMI_SUR, MIN(HEN_SUMI_FL) AS HEN_SUMI_FL " & _
+                                        "FROM D08_SYUKKA GROUP BY KAISYA_CD, JDATA_NO, JMEI_SEQ) AS D08 ON " & _
+                                        "B.GYO_SYU_FL = " & genmGyoSyuFl.Meisai & " AND " & _
+                                        " D08.JDATA_NO = B.JDATA_NO AND D08.JMEI_SEQ = B.JMEI_SEQ AND " & _
+                                        "D08.KAISYA_CD = '" & gstrKaiCd & "' ")
+            End If
 
             'ＷＨＥＲＥ
             selectList.AppendLine("WHERE " & MakeJokenSQL())
