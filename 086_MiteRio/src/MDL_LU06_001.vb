@@ -1277,9 +1277,11 @@ Module MDL_LU06_001
                                                     " HN.HIN_CD = B.HIN_CD AND HN.KAISYA_CD = '" & gstrKaiCd & "' ")
             strSQL.AppendLine("LEFT JOIN M62_HIN_SYU AS HNS ON " & _
                                                     " HNS.HIN_SYU_CD = B.HIN_SYU_CD AND HNS.KAISYA_CD = '" & gstrKaiCd & "' ")
-            ' Invoice rows are matched to each shipment. A shipment with no invoice row adds 0 to
-            ' the amounts through IsNull.
-            strSQL.AppendLine("LEFT JOIN D12_URI_BD AS UB ON " & _
+            ' Invoice rows are summed per shipment, so a shipment billed on several slips still
+            ' counts its quantity once. A shipment with no invoice row adds 0 to the amounts
+            ' through IsNull.
+            strSQL.AppendLine("LEFT JOIN (SELECT KAISYA_CD, SYUKKA_DATA_NO, JDATA_NO, JMEI_SEQ, SUM(KIN) AS KIN, SUM(ZEIOFF) AS ZEIOFF, SUM(IKKATUZEI) AS IKKATUZEI, SUM(GENKA) AS GENKA " & _
+                                    "FROM D12_URI_BD GROUP BY KAISYA_CD, SYUKKA_DATA_NO, JDATA_NO, JMEI_SEQ) AS UB ON " & _
                                                     " UB.SYUKKA_DATA_NO = D08.SYUKKA_DATA_NO AND " & _
                                                     " UB.JDATA_NO = D08.JDATA_NO AND " & _
                                                     " UB.JMEI_SEQ = D08.JMEI_SEQ AND " & _
