@@ -36,6 +36,21 @@ Public Class M42M52Tests
         End Using
     End Sub
 
+    <Test>
+    Public Sub M42_SearchTrimsTheKeyBoxOnTheFormsThread()
+        Dim check As Boolean = Control.CheckForIllegalCrossThreadCalls
+        Control.CheckForIllegalCrossThreadCalls = True
+        Try
+            Using ui As New Ui, frm As FRM_M42_001 = Ui.Shown(Of FRM_M42_001)("M42")
+                Dim sh = ListOf(frm, " S42A ")
+                Assert.That(Ui.RowOf(sh, 2, "S42A"), [Is].GreaterThanOrEqualTo(0), String.Join("|", ui.Messages))
+                Assert.That(Ui.Find(Of Control)(frm, "txtJoken").Text, [Is].EqualTo("S42A"))
+            End Using
+        Finally
+            Control.CheckForIllegalCrossThreadCalls = check
+        End Try
+    End Sub
+
     ''' <summary>Enters a code and name on the master's detail view, lets fill enter the rest and returns the messages after F5.</summary>
     Private Shared Function Kobetu(Of T As Form)(ByVal pgId As String, ByVal cd As String, ByVal nm As String, ByVal fill As Action(Of Form)) As List(Of String)
         Using ui As New Ui, frm As T = Ui.Shown(Of T)(pgId)

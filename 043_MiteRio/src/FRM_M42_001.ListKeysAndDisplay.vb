@@ -560,7 +560,7 @@ Partial Public Class FRM_M42_001
 
 
                 '検索キーの抽出
-                txtJoken.Text = Trim(txtJoken.Text)
+                Me.Invoke(New MethodInvoker(Sub() txtJoken.Text = Trim(txtJoken.Text)))
                 If txtJoken.Text <> "" Then
                     ' Code and kana each need their radio button checked; in every other case the
                     ' text is matched against the name.
