@@ -42,9 +42,9 @@ Partial Public Class AuxClassificationForm
             For r = 0 To _sheet.RowCount - If(m_kengenAdd, 2, 1)
 
                 ' The loop leaves out the blank new row that the bottom holds while the user may
-                ' add. RecData is reset for every row because the
-                ' same variable is reused, and the test below treats KousinSiji 0 as no change. A
-                ' value left from the previous row would repeat that row's action.
+                ' add. RecData is reset for every row because the same variable is reused, and the
+                ' test below treats KousinSiji 0 as no change. A value left from the previous row
+                ' would repeat that row's action.
                 RecData.Initialize()
 
                 ' An empty m_trkCol cell marks a row that has never been saved. A new row with its
